@@ -1,0 +1,14 @@
+namespace DevExpress.SolriNex.Core
+{
+    public enum AliasReplaceOption
+    {
+        aroDiscard,
+        aroKeep,
+        aroThrowException
+    }
+
+    /// <summary>
+    /// The handler must assign value before it returns.
+    /// </summary>
+    public delegate void AliasReplaceEventHandler(string name, AliasReplaceOption option, out string value);
+}

@@ -1,0 +1,12 @@
+using DevExpress.SolriNex.Core;
+
+namespace DevExpress.SolriNex.Core
+{
+    internal enum ComplexityType
+    {
+        /// <summary>
+        /// This is the only member.
+        /// </summary>
+        TimeComplexity
+    }
+}

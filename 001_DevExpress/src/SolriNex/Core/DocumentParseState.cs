@@ -1,0 +1,15 @@
+namespace DevExpress.SolriNex.Core
+{
+    public enum DocumentParseState
+    {
+        /// <summary>
+        /// There are two in-sync states and three out-of-sync or waiting states.
+        /// </summary>
+        InSyncFromFullParse,
+        InSyncFromIncrementalParse,
+        OutOfSyncDueToUncommittedTextChanges, 
+        OutOfSyncDueToCommittedChanges,
+        WaitingForFullParse
+    }
+
+}

@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.Core
+{
+    /// <summary>
+    /// A standard sender and arguments signature.
+    /// </summary>
+    public delegate void DrawRowEventHandler(object sender, DrawRowEventArgs ea);
+}

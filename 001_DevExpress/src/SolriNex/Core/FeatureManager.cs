@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.Core
+{
+    /// <summary>
+    /// A standard sender and arguments signature.
+    /// </summary>
+    public delegate void DisableFeatureHandler(object sender, DisableFeatureEventArgs ea);
+}

@@ -1,0 +1,122 @@
+using System;
+using System.ComponentModel;
+
+using DevExpress.SolriNex.Common;
+using XtraBars = DevExpress.SolriNex.Menus;
+
+namespace DevExpress.SolriNex.Core
+{
+    /// <summary>Obsolete - use DevExpress.SolriNex.Menus.MenuControl.</summary>
+    [EditorBrowsable(EditorBrowsableState.Never)]
+    [Obsolete("Use DevExpress.SolriNex.Menus.MenuControl")]
+    public class OfficeControl : DisposableObject
+    {
+        private XtraBars.IMenuControl _Control;
+
+        internal OfficeControl(XtraBars.IMenuControl aControl)
+        {
+            if (aControl == null)
+                throw new System.ArgumentNullException("aControl");
+
+            _Control = aControl;
+        }
+
+        /// <summary>Releases any resources being used by this object.</summary>
+        /// <param name="aDisposing">Zero if called by Garbage Collection; nonzero otherwise.</param>
+        protected override void Dispose(bool aDisposing) { }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveTo(OfficeBar aBar, int index)
+        {
+            _Control.MoveTo(aBar.Bar, index);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveTo(int index)
+        {
+            _Control.MoveTo(index);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveTo(OfficeBar bar)
+        {
+            _Control.MoveToEnd(bar.Bar);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveTo(OfficeBar bar, OfficeControl control)
+        {
+            _Control.MoveTo(bar.Bar, control.Control.Index);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveTo(OfficeControl control)
+        {
+            // Moves into this control's own parent at the other control's index.
+            _Control.MoveTo(_Control.Parent, control.Control.Index);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveToEnd()
+        {
+            _Control.MoveToEnd();
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveToEnd(OfficeBar bar)
+        {
+            _Control.MoveToEnd(bar.Bar);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public void MoveToStart()
+        {
+            _Control.MoveTo(0);
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public bool BeginGroup
+        {
+            get { return Control.BeginGroup; }
+            set { Control.BeginGroup = value; }
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public string Caption
+        {
+            get { return Control.Caption; }
+            set { Control.Caption = value; }
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public XtraBars.IMenuControl Control
+        {
+            get { return _Control; }
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public bool Visible
+        {
+            get { return Control.Visible; }
+            set { Control.Visible = value; }
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public OfficeControlType Type
+        {
+            get { return Control.Type; }
+        }
+
+        /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
+        public static OfficeControl GetControl(XtraBars.IMenuControl aControl)
+        {
+            switch (aControl.Type)
+            {
+                case XtraBars.ControlType.Button: return new OfficeButton((XtraBars.IMenuButton)aControl);
+                case XtraBars.ControlType.ComboBox: return new OfficeComboBox((XtraBars.IMenuComboBox)aControl);
+                case XtraBars.ControlType.Popup: return new OfficePopup((XtraBars.IMenuPopup)aControl);
+                default: return new OfficeControl(aControl);
+            }
+        }
+    }
+}

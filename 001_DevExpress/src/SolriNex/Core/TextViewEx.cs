@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.Core
+{
+    /// <summary>
+    /// Has no members.
+    /// </summary>
+    internal class TextViewEx { }
+}

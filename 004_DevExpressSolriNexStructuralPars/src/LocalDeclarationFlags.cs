@@ -1,0 +1,14 @@
+using System;
+using DevExpress.SolriNex.StructuralParser.Common;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// Byte-sized flags; a local may be both implicit and a return value.
+	/// </summary>
+	[Flags]
+	enum LocalDeclarationFlags : byte {
+		None		= 0x00,
+		Implicit	= 0x01,
+		ReturnValue = 0x02
+	}
+}

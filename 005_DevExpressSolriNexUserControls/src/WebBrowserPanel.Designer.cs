@@ -1,0 +1,3 @@
+namespace DevExpress.SolriNex.UserControls {
+	public delegate void WebBrowserElementEventHandler(object sender, WebBrowserElementEventArgs ea);
+}

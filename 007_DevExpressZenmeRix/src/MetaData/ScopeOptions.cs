@@ -1,0 +1,23 @@
+using System;
+using System.ComponentModel;
+namespace DevExpress.ZenmeRix.MetaData {
+	/// <summary>
+	/// Flags that control what is loaded from a scope. Combine them with a bitwise OR.
+	/// </summary>
+	[Flags]
+	public enum ScopeOptions {
+		/// <summary>
+		/// None loads only the basic metadata.
+		/// </summary>
+		None = 0,
+		LoadAssemblyReferences = 1,
+		OpenLocal = 2,
+		LoadInternalElements = 4,
+		[EditorBrowsable(EditorBrowsableState.Never)]
+		LoadPrivateElements = 8,
+		[EditorBrowsable(EditorBrowsableState.Never)]
+		LoadInvalidTypes = 2 | LoadPrivateElements,
+		[EditorBrowsable(EditorBrowsableState.Never)]
+		LoadMethodBodies = 32,
+	}
+}

@@ -1,0 +1,35 @@
+Public Interface LawViewDataUtil
+
+    Function LawDataAdd(ByVal LawTitle As String, _
+                        ByVal LawItemName As String, _
+                        ByVal HwpView As Boolean, _
+                        ByVal HwpData As String, _
+                        ByVal HwpDataWebUrlOrg As String, _
+                        ByVal HwpDataWebUrlMod As String, _
+                        ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
+                        ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
+                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ITEM, Optional ByVal EFDate As String = "") As String
+
+    Sub LawDataInsert(ByVal LawKey As String, _
+                        ByVal LawTitle As String, _
+                        ByVal LawItemName As String, _
+                        ByVal HwpView As Boolean, _
+                        ByVal HwpData As String, _
+                        ByVal HwpDataWebUrlOrg As String, _
+                        ByVal HwpDataWebUrlMod As String, _
+                        ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
+                        ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
+                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ART, Optional ByVal EFDate As String = "")
+
+    Sub LawDataRemove(ByVal LawKey As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.RevTreeMod)
+
+    Sub LawDataRemoveALL()
+
+    Sub LawDataMove(ByVal LawKey1 As String, ByVal LawKey2 As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.MODLINE)
+
+
+    Function GetLawData(Optional LawKey As String = "") As LawViewMainLawDataSub
+    Function GetLawDataTable() As System.Data.DataTable
+    Function GetLawDataList() As List(Of LawViewMainLawDataSub)
+
+End Interface

@@ -1,0 +1,92 @@
+Imports LawEditor.FrameWork.Com
+
+''' <summary>
+''' View over the AnnexItem entries. Unlike the AT view, it does not filter by effective date.
+''' </summary>
+Public Class LawViewDataUtilAD '<<부칙>>데이타 설정 클래스
+    Inherits LawViewDataBase
+
+    Sub New(ByVal LawViewMainLawData As LawViewMainLawData, ByVal EFDate As String)
+        MyBase.New(LawViewMainLawData, LawViewType.AnnexItem, EFDate)
+    End Sub
+
+    Public Overrides Sub SetLawViewWorkData()
+        ' The working list is a snapshot. Entries added later to the shared list appear here
+        ' only after this runs again.
+        Me._LawViewLawData = Me._LawViewMainLawData._LawViewLawData.FindAll(Function(x As LawViewMainLawDataSub) x.LawViewType = Me._LawViewType)
+    End Sub
+
+#Region "Table"
+    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.ETC, Optional ByVal EFDate As String = "") As String
+
+        ' Key and order come from separate calls: GetKey gives the key, and
+        ' LawViewDataKeyCreate(_LawViewType) gives the order.
+        Dim lawKey As String = Me._LawViewMainLawData.LawViewDataKeyCreate.GetKey
+
+        Dim lawData As New LawViewMainLawDataSub(lawKey, Me._LawViewMainLawData.LawViewDataKeyCreate(_LawViewType))
+        lawData.LawTitle = LawTitle
+        lawData.LawItemName = LawItemName
+        lawData.HwpView = HwpView
+
+        ' All five slots are created so later lookups by slot always find an entry. Only MStat
+        ' carries the given HwpData and file type; the rest are white.
+        lawData.LawViewHwpData.Add(LawWorkDetType.DB, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.OStat, New LawViewHwpData("", LawViewDataFileType.white, HwpDataWebUrlOrg))
+        lawData.LawViewHwpData.Add(LawWorkDetType.MStat, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.JoStat, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.OSver, New LawViewHwpData("", LawViewDataFileType.white, ""))
+
+        lawData.LawViewDataFileStateType = LawViewDataFileStateType
+        lawData.LawRevPartType = LawRevPartType
+        lawData.LawViewType = _LawViewType
+        lawData.EFDate = EFDate
+
+        ' Added to the shared list only, not to this view's working list.
+        Me._LawViewMainLawData._LawViewLawData.Add(lawData)
+        Me._LawViewMainLawData.LawFileModify = True
+
+        Return lawKey
+    End Function
+
+    Public Overrides Function GetLawData(Optional ByVal LawKey As String = "") As LawViewMainLawDataSub
+        ' LawKey is ignored. The result is the first AnnexItem in the working list, with its
+        ' OSver and DB slots overwritten by those of the first FirstItem entry of any date.
+        ' Returns Nothing if either entry is missing.
+        Dim lawData1 As LawViewMainLawDataSub = Me._LawViewMainLawData._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.LawViewType = LawViewType.FirstItem)
+        If lawData1 Is Nothing Then Return Nothing
+        Dim lawData2 As LawViewMainLawDataSub = Me._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.LawViewType = LawViewType.AnnexItem)
+        If lawData2 Is Nothing Then Return Nothing
+        lawData2.LawViewHwpData(LawWorkDetType.OSver) = lawData1.LawViewHwpData(LawWorkDetType.OSver)
+        lawData2.LawViewHwpData(LawWorkDetType.DB) = lawData1.LawViewHwpData(LawWorkDetType.DB)
+        Return lawData2
+    End Function
+
+    Public Overrides Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.UnderLine, Optional ByVal EFDate As String = "")
+        ' Must run before the new entry is added, so the new entry itself is not shifted.
+        Dim insertOrderMove As Integer = InsertDataOrderMove(LawKey)
+
+        Dim lawData As New LawViewMainLawDataSub(Me._LawViewMainLawData.LawViewDataKeyCreate.GetKey, insertOrderMove)
+        lawData.LawTitle = LawTitle
+        lawData.LawItemName = LawItemName
+        lawData.HwpView = HwpView
+
+        lawData.LawViewHwpData.Add(LawWorkDetType.DB, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        ' Unlike LawDataAdd, OStat here also receives HwpData.
+        lawData.LawViewHwpData.Add(LawWorkDetType.OStat, New LawViewHwpData(HwpData, LawViewDataFileType.white, HwpDataWebUrlOrg))
+        lawData.LawViewHwpData.Add(LawWorkDetType.MStat, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.JoStat, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.OSver, New LawViewHwpData("", LawViewDataFileType.white, ""))
+
+        lawData.LawViewDataFileStateType = LawViewDataFileStateType
+        lawData.LawRevPartType = LawRevPartType
+        lawData.LawViewType = _LawViewType
+        lawData.EFDate = EFDate
+
+        Me._LawViewMainLawData._LawViewLawData.Add(lawData)
+        Me._LawViewMainLawData.LawFileModify = True
+
+    End Sub
+
+#End Region
+
+End Class

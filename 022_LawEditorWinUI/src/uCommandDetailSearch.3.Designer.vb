@@ -1,0 +1,4 @@
+Partial Class uCommandDetailSearch
+    Inherits System.Windows.Forms.UserControl
+
+End Class

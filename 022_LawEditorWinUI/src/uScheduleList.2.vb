@@ -1,0 +1,61 @@
+Option Strict On
+Partial Public Class uScheduleList
+    Inherits System.Windows.Forms.UserControl
+
+#Region "Declare"
+
+
+#End Region
+
+#Region "실행이력조회"
+
+    Private Sub btn_searchHistory_Click(sender As Object, e As EventArgs) Handles btn_searchHistory.Click
+        ' DateTime.Parse throws if either date box is empty or unparseable, so both must hold a
+        ' date before searching.
+        Dim ExeFromDate As String = DateTime.Parse(dt_fromDate.Text.Trim()).ToString("yyyMMdd")
+        Dim ExeToDate As String = DateTime.Parse(dt_toDate.Text.Trim()).ToString("yyyMMdd")
+
+        Dim scheduleHelper As New FrameWork.Com.HttpWebHelper(FrameWork.Com.HttpWebHelper.HttpWebHelperType.SearchScheduleJob, FrameWork.Com.HttpWebHelper.HttpWebServerType.ApiServer)
+        scheduleHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.SelectedText)
+        scheduleHelper.WebParameter.Add("TARGET_CHANNEL", "CLIENT")
+        scheduleHelper.WebParameter.Add("FROM_DATE", ExeFromDate)
+        scheduleHelper.WebParameter.Add("TO_DATE", ExeToDate)
+        scheduleHelper.WebParameter.Add("STATUS", cb_status.SelectedText)
+        Dim resultHistory As DataTable = scheduleHelper.HttpWebRequest()
+
+        ' When the request returns Nothing, the grid and count label keep the previous search's
+        ' results.
+        If resultHistory IsNot Nothing Then
+            ' Cleared before refilling so repeated searches replace rows instead of appending. The
+            ' table must already have at least eight columns in this order.
+            dt_executeHistory.Clear()
+            ' One-based row number shown in the first column.
+            Dim index = 1
+            For Each eachRow As DataRow In resultHistory.Rows
+                Dim newRow As DataRow = dt_executeHistory.NewRow()
+                newRow.Item(0) = index
+                newRow.Item(1) = eachRow("JOB_COMMAND_TYPE")
+                newRow.Item(2) = eachRow("COMMAND_DESC")
+                ' CStr throws on DBNull, so every schedule field must be non-null in each returned
+                ' row.
+                newRow.Item(3) = calcPlanSchedule( _
+                    CStr(eachRow("PLAN_SCHEDULE_MINUTES")), CStr(eachRow("PLAN_SCHEDULE_HOURS")), _
+                    CStr(eachRow("PLAN_SCHEDULE_DAYOFMONTH")), CStr(eachRow("PLAN_SCHEDULE_MONTH")), _
+                    CStr(eachRow("PLAN_SCHEDULE_DAYOFWEEK")), CStr(eachRow("PLAN_SCHEDULE_YEAR")))
+                newRow.Item(4) = eachRow("START_DATE")
+                newRow.Item(5) = eachRow("END_DATE")
+                newRow.Item(6) = eachRow("STATUS")
+                newRow.Item(7) = eachRow("JOB_REQUEST_CODE")
+
+
+                dt_executeHistory.Rows.Add(newRow)
+                index += 1
+            Next
+            lbl_executeHistoryCount.Text = "  * 총 " + CStr(resultHistory.Rows.Count) + "개"
+            gc_executeHistory.DataSource = dt_executeHistory
+        End If
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class uSubCheckSpaces
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+End Class

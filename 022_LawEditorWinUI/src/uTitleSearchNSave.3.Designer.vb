@@ -1,0 +1,4 @@
+Partial Class uTitleSearchNSave
+    Inherits System.Windows.Forms.UserControl
+
+End Class
