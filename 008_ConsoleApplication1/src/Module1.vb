@@ -50,7 +50,7 @@ Module Module1
         ' Only the top level is searched; shortcuts in subfolders are kept.
         FIlst = DI.GetFiles("*.lnk")
 
-        Dim appPath As String = String.Format("{0}\{1}.exe", Application.StartupPath, "LawEditorUpdate")
+        Dim appPath As String = String.Format("{0}{1}{2}.exe", Application.StartupPath, System.IO.Path.DirectorySeparatorChar, "LawEditorUpdate")
 
         For Each FI In FIlst
             WshShell = New IWshRuntimeLibrary.WshShellClass
