@@ -1,0 +1,59 @@
+using System;
+using System.Runtime.InteropServices;
+
+namespace DevExpress.SolriNex.Interop.OLE
+{
+    // OLE interfaces as this library calls them: methods keep the native vtable order and return
+    // their HRESULT. The ones only passed around are declared by their identifier alone.
+
+    [Guid("6D5140C1-7436-11CE-8034-00AA006009FA"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IServiceProvider
+    {
+        [PreserveSig]
+        int QueryService([In] ref Guid guidService, [In] ref Guid riid, out IntPtr ppvObject);
+    }
+
+    [Guid("B196B284-BAB4-101A-B69C-00AA00341D07"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IConnectionPointContainer
+    {
+        [PreserveSig]
+        int EnumConnectionPoints(out IntPtr ppEnum);
+        [PreserveSig]
+        int FindConnectionPoint([In] ref Guid riid, [MarshalAs(UnmanagedType.Interface)] out IConnectionPoint ppCP);
+    }
+
+    [Guid("B196B286-BAB4-101A-B69C-00AA00341D07"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IConnectionPoint
+    {
+        [PreserveSig]
+        int GetConnectionInterface(out Guid pIID);
+        [PreserveSig]
+        int GetConnectionPointContainer([MarshalAs(UnmanagedType.Interface)] out IConnectionPointContainer ppCPC);
+        [PreserveSig]
+        int Advise([In, MarshalAs(UnmanagedType.IUnknown)] object pUnkSink, out uint pdwCookie);
+        [PreserveSig]
+        int Unadvise([In] uint dwCookie);
+    }
+
+    [Guid("B722BCCB-4E68-101B-A2BC-00AA00404770"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IOleCommandTarget { }
+
+    [Guid("0000010E-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IDataObject { }
+
+    [Guid("D001F200-EF97-11CE-9BC9-00AA00608E01"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IOleUndoManager { }
+
+    /// <summary>
+    /// Interface identifiers that Services passes to QueryService.
+    /// </summary>
+    public sealed class Guids
+    {
+        public static readonly Guid IID_IUnknown = new Guid("00000000-0000-0000-C000-000000000046");
+        public static readonly Guid IID_IOleCommandTarget = typeof(IOleCommandTarget).GUID;
+
+        private Guids()
+        {
+        }
+    }
+}

@@ -1,0 +1,96 @@
+// Stand-in for the vendor platform's diagnostics loggers: each area's Log writes its messages to
+// System.Diagnostics.Trace, indented by the nesting level.
+using System;
+using System.Diagnostics;
+
+namespace DevExpress.SolriNex.Diagnostics
+{
+    internal static class LogWriter
+    {
+        public static void Write(string area, string kind, string format, object[] args)
+        {
+            string text = args == null || args.Length == 0 ? format : string.Format(format, args);
+            Trace.WriteLine(string.Format("[{0}] {1}: {2}", area, kind, text));
+        }
+
+        public static void WriteWithStackTrace(string area, string kind, string format, object[] args)
+        {
+            Write(area, kind, format, args);
+            Trace.WriteLine(new StackTrace(2, false).ToString());
+        }
+
+        public static void WriteException(string area, string message, Exception e)
+        {
+            Write(area, "Exception", "{0} {1}", new object[] { message, e });
+        }
+    }
+}
+
+namespace DevExpress.SolriNex.Diagnostics.Internal
+{
+    public static class Log
+    {
+        public static void SendError(string message)
+        {
+            LogWriter.Write("Internal", "Error", message, null);
+        }
+
+        public static void SendErrorWithStackTrace(string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Internal", "Error", format, args);
+        }
+
+        public static void SendWarningWithStackTrace(string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Internal", "Warning", format, args);
+        }
+
+        public static void IncreaseLevel(string message)
+        {
+            LogWriter.Write("Internal", "Begin", message, null);
+            Trace.Indent();
+        }
+
+        public static void DecreaseLevel()
+        {
+            Trace.Unindent();
+        }
+    }
+}
+
+namespace DevExpress.SolriNex.Diagnostics.Core
+{
+    public static class Log
+    {
+        public static void SendMsg(DevExpress.SolriNex.Common.ImageType image, string format, params object[] args)
+        {
+            LogWriter.Write("Core", image.ToString(), format, args);
+        }
+
+        public static void SendErrorWithStackTrace(string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Core", "Error", format, args);
+        }
+
+        public static void SendException(string message, Exception e)
+        {
+            LogWriter.WriteException("Core", message, e);
+        }
+    }
+}
+
+namespace DevExpress.SolriNex.Diagnostics.Menus
+{
+    public static class Log
+    {
+        public static void SendErrorWithStackTrace(string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Menus", "Error", format, args);
+        }
+
+        public static void SendException(string message, Exception e)
+        {
+            LogWriter.WriteException("Menus", message, e);
+        }
+    }
+}
