@@ -1,0 +1,315 @@
+// Stand-in for the law editor's remote servers: law search and lookups (law/*), reference checks
+// (find/*), detail search (search/*) and law.go.kr's lawService.do, all computed over the data set.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+using System.Text.RegularExpressions;
+
+namespace LawServer
+{
+    partial class Routes
+    {
+        const int PageSize = 20;
+        static readonly string[] Kinds = { "lsi", "adm", "ord" };
+        static readonly Dictionary<string, string> KindOf = new Dictionary<string, string>
+        {
+            ["Law"] = "lsi", ["Lsi"] = "lsi", ["Ls"] = "lsi", ["Admrul"] = "adm", ["Ordin"] = "ord"
+        };
+
+        void LawRoutes()
+        {
+            // search by type and name, with paging
+            editor["law/selectLaw"] = r => T(Search(r, "lsi"));
+            editor["law/selectAdmrul"] = r => T(Search(r, "adm"));
+            editor["law/selectOrdin"] = r => T(Search(r, "ord"));
+            foreach (var k in KindOf)
+            {
+                string kind = k.Value;
+                editor["law/select" + k.Key + "ByName"] = r => T(data.Current(kind)
+                    .Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LAW_NAME"]) && (r["LS_ID"] == "" || l["LS_ID"] == r["LS_ID"])
+                        && (r["LS_CLS_NM"] == "" || l["LS_CLS_NM"] == r["LS_CLS_NM"])).Select(data.LawRow));
+                editor["law/select" + k.Key + "Law_lsnm"] = r => T(data.Current(kind).Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"])).Select(data.LawRow));
+                editor["law/select" + k.Key + "Law_efyd"] = r =>
+                {
+                    var now = data.ByName(Or(r["LAW_NAME"], r["LS_NM"]), kind);
+                    var then = now == null ? null : data.InForce(now["LS_ID"], Or(r["ANC_YD"], null));
+                    return T(then == null ? null : data.LawRow(then));
+                };
+                editor["law/select" + k.Key + "TelList"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => new Dictionary<string, string>
+                    { ["ORG_NM"] = data.Org(l["ORG_CD"])["ORG_NM"], ["DPT_NM"] = data.Org(l["DPT_CD"])["ORG_NM"], ["TEL_NO"] = data.Org(l["DPT_CD"])["TEL_NO"] }));
+                editor["law/select" + k.Key + "ArBodyList"] = r =>
+                {
+                    var law = r["LS_ID"] != "" ? data.InForce(r["LS_ID"]) : data.ByName(r["LAW_NAME"], kind);
+                    if (law == null) return T();
+                    var adds = law.Addenda.AsEnumerable();
+                    if (r["FETCH_ALL_YN"] != "Y") adds = adds.Skip(Math.Max(0, law.Addenda.Count - 1));
+                    return T(adds.Select(a => new Dictionary<string, string> { ["AR_CTS"] = a, ["LS_CLS_NM"] = law["LS_CLS_NM"], ["RR_CLS_NM"] = law["RR_CLS_NM"], ["LS_ID"] = law["LS_ID"] }));
+                };
+                editor["law/SelectAR" + k.Key + "List"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Select(Addendum));
+                editor["law/selectAR" + k.Key + "_one"] = r => T(Versions(r["LS_ID"]).Where(l => l["ANC_NO"] == r["ANC_NO"] || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1).Select(Addendum));
+                editor["law/getADAncRevType" + k.Key] = r => T(Versions(r["LS_ID"]).Where(l => l["ANC_NO"] == r["ANC_NO"] || l["ANC_YD"] == r["ANC_YD"]).Take(1).Select(l => Row("RR_CLS_NM", l["RR_CLS_NM"])));
+                editor["law/update" + k.Key + "SytledHwp"] = r =>
+                {
+                    data.Styled.Add(new Dictionary<string, string> { ["LS_ID"] = r["LS_ID"], ["LSI_SEQ"] = r["LSI_SEQ"], ["EF_YD"] = r["EF_YD"], ["FIELD"] = r["UPDATE_FILED_NAME"], ["VALUE"] = r["UPDATE_VALUE"] });
+                    return T(Row("RESULT", "S"));
+                };
+                editor["law/selectBefore" + k.Key + "_downloadUrl"] = r => T(Versions(r["LS_ID"]).Where(l => string.CompareOrdinal(l["EF_YD"], r["ANC_YD"]) < 0).Take(1).Select(l => Row("DOWNLOAD_URL", l.FilePath)));
+                editor["law/get" + k.Key + "Rvsdoc"] = r => T(Versions(r["LS_ID"]).Where(l => l["LSI_SEQ"] == r["LSI_SEQ"]).Select(l => Row("RVS_DOC", Changes(l))));
+            }
+            editor["law/selectLawInfo"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1).Select(data.LawRow));
+            editor["law/getLawLicFilePath"] = r => T(data.Laws.Where(l => l["LSI_SEQ"] == r["LSI_SEQ"]).Select(l => Row("FILE_PATH", l.FilePath)));
+            editor["law/selectLawHistory"] = r => T(Versions(r["LS_ID"]).Select(data.LawRow));
+            editor["law/getLsiAllAncList"] = r => T(Versions(r["LS_ID"]).Select(l => Row("ANC_NO", l["ANC_NO"])));
+            editor["law/getPlanARAncNoList"] = editor["law/getLsiAllAncList"];
+            editor["law/findLawTypeInLsid"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LAW_TYPE", l["KIND"])));
+            editor["law/selectLawByl"] = r => T(data.Attachments.Rows.Where(a => a["LSI_SEQ"] == Or(r["LSI_SEQ"], data.InForce(r["LS_ID"])?["LSI_SEQ"])).Select(a => new Dictionary<string, string>
+            {
+                ["BYL_NO"] = a["BYL_NO"], ["BYL_CLS_NM"] = a["BYL_CLS_NM"], ["BYL_NM"] = a["BYL_NM"], ["BYL_TABLE_YN"] = a["BYL_TABLE_YN"],
+                ["FILE_PATH"] = "original/byl/" + a["FILE_NAME"], ["FILE_PATH_BEFORE"] = "original/byl/" + a["FILE_NAME"], ["ORI_DOC_YN"] = "Y"
+            }));
+            editor["law/selectLawLinkType"] = r => T(data.Current().Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"]))
+                .Select(l => new Dictionary<string, string> { ["LAW_LINK_TYPE"] = Data.LinkType(l), ["LS_NM"] = l["LS_NM"] }));
+            editor["law/selectLawLinkTypeList"] = r => T(Cited(r["LS_ID"], r["LS_JO_NO"], r["LS_JO_BR_NO"]));
+            editor["find/selectLawLinkTypeList"] = editor["law/selectLawLinkTypeList"];
+            editor["law/selectLawLinkage"] = r => T(Linkage(data.InForce(r["LS_ID"])));
+            editor["law/deleteLawLinkage"] = r => T(Row("RESULT", "S"));
+            editor["law/insertLawLinkage"] = r => Reply.Text(Wire.Found(new List<Dictionary<string, string>>()));
+            editor["law/getScheduledJoChange"] = ScheduledChanges;
+            editor["law/getOrdinPlanLawName"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LS_NM", l["LS_NM"])));
+            editor["law/getRelTHDCMPLawList"] = r => T(Family(r).Select(data.LawRow));
+            editor["law/getRelTHDCMPIndexList"] = r => T(Family(r).SelectMany(l => l.Articles.Select(a => new Dictionary<string, string>
+                { ["LS_ID"] = l["LS_ID"], ["LS_NM"] = l["LS_NM"], ["IDX_NO"] = a.No, ["IDX_TITLE"] = a.Title, ["IDX_CONTENTS"] = a.Text })));
+            editor["find/getThirdCompareLsNmByNm"] = r =>
+            {
+                var fam = data.Family(r["LS_NM"]);
+                if (fam.Count == 0) return T();
+                Func<string, string> pick = s => fam.Where(l => s == "" ? !l["LS_NM"].Contains("시행") : l["LS_NM"].EndsWith(s)).Select(l => l["LS_NM"]).FirstOrDefault() ?? "";
+                return T(new Dictionary<string, string> { ["LS_NM_1"] = pick(""), ["LS_NM_2"] = pick("시행령"), ["LS_NM_3"] = pick("시행규칙") });
+            };
+            editor["find/refIndex"] = RefIndex;
+            editor["find/refContents"] = RefContents;
+            editor["find/checkReferLawIndex"] = RefContents;
+
+            editor["search/detail"] = DetailSearch;
+            editor["search/other"] = r => RevisionSearch(r, l => l["ORG_CD"] != Org(r));
+            editor["search/own"] = r => RevisionSearch(r, l => l["ORG_CD"] == Org(r));
+            editor["search/all"] = r => RevisionSearch(r, l => true);
+            // The titles of the listed articles, joined by ", " and not base64 (read as is).
+            editor["search/indexTitleList"] = r => Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "S", null, new Dictionary<string, string>
+                { ["TITLE_LIST"] = string.Join(", ", Listed(data.InForce(r["LS_ID"]), r["INDEX_DESC_LIST"]).Select(a => a.No + (a.Title == "" ? "" : "(" + a.Title + ")"))) }));
+            editor["search/indexContentsList"] = IndexContents;
+            editor["test/getSubFileList"] = SubFileList;
+        }
+
+        IEnumerable<Law> Versions(string lsId) { return data.Laws.Where(l => l["LS_ID"] == lsId).OrderByDescending(l => l["EF_YD"]); }
+
+        string Org(Req r)
+        {
+            var user = data.Users.Rows.FirstOrDefault(u => u["USER_ID"] == LoggedUser(r));
+            return user == null ? "" : user["ORG_CD"];
+        }
+
+        static Dictionary<string, string> Addendum(Law l)
+        {
+            return new Dictionary<string, string> { ["AR_CTS"] = l.Addenda.LastOrDefault() ?? "", ["ANC_NO"] = l["ANC_NO"], ["ANC_YD"] = l["ANC_YD"], ["LSI_SEQ"] = l["LSI_SEQ"] };
+        }
+
+        IEnumerable<Dictionary<string, string>> Search(Req r, string kind)
+        {
+            int page = int.TryParse(r["PAGE"], out int p) && p > 0 ? p : 1;
+            return data.Current(kind)
+                .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LAW_TYPE2"] == "" || l["LS_CLS_NM"] == r["LAW_TYPE2"])
+                    && (r["ORG_CD"] == "" || l["ORG_CD"] == r["ORG_CD"]))
+                .OrderBy(l => l["LS_NM"]).Skip((page - 1) * PageSize).Take(PageSize).Select(data.LawRow);
+        }
+
+        List<Law> Family(Req r)
+        {
+            var law = data.InForce(r["LS_ID"]);
+            return law == null ? new List<Law>() : data.Family(law["LS_NM"]);
+        }
+
+        /// <summary>The articles that differ between a version and the one before it.</summary>
+        string Changes(Law l)
+        {
+            var before = Versions(l["LS_ID"]).FirstOrDefault(v => string.CompareOrdinal(v["EF_YD"], l["EF_YD"]) < 0);
+            return string.Join("\n", l.Articles.Where(a => before == null || before.Find(a.No)?.Text != a.Text).Select(a => a.Lines[0]));
+        }
+
+        Reply ScheduledChanges(Req r)
+        {
+            var rows = new List<Dictionary<string, string>>();
+            foreach (var l in Versions(r["LS_ID"]).Where(v => string.CompareOrdinal(v["EF_YD"], Or(r["REQ_EF_YD"], Data.Today)) > 0).Reverse())
+            {
+                var before = Versions(l["LS_ID"]).FirstOrDefault(v => string.CompareOrdinal(v["EF_YD"], l["EF_YD"]) < 0);
+                int sn = 0;
+                foreach (var a in l.Articles.Where(a => before == null || before.Find(a.No)?.Text != a.Text))
+                    rows.Add(new Dictionary<string, string> { ["IDX_NO"] = a.No, ["IDX_SN"] = (++sn).ToString(), ["DOC_TYPE"] = "BODY", ["DOC_TYPE_DESC"] = "본문",
+                        ["ANC_NO"] = l["ANC_NO"], ["EF_YD"] = l["EF_YD"], ["RR_CLS_CD"] = l["RR_CLS_NM"] });
+            }
+            return T(rows);
+        }
+
+        // ---- links between laws: 「name」 citations in the article texts
+        static readonly Regex Citation = new Regex(@"「([^」]+)」\s*(제\d+조(?:의\d+)?)?");
+
+        IEnumerable<Dictionary<string, string>> Linkage(Law law)
+        {
+            if (law == null) yield break;
+            foreach (var a in law.Articles)
+                foreach (Match m in Citation.Matches(a.Text))
+                {
+                    var target = data.ByName(m.Groups[1].Value);
+                    yield return new Dictionary<string, string> { ["TG_CT"] = a.Title, ["TG_JO"] = a.No, ["LNK_LAW"] = m.Groups[1].Value,
+                        ["LNK_JO"] = m.Groups[2].Value, ["LNK_TYPE"] = target == null ? "" : Data.LinkType(target) };
+                }
+        }
+
+        /// <summary>The articles of other laws that cite a law's article (조 and 조의 number).</summary>
+        IEnumerable<Dictionary<string, string>> Cited(string lsId, string joNo, string joBrNo)
+        {
+            var law = data.InForce(lsId);
+            if (law == null) yield break;
+            string br = joBrNo.TrimStart('의').TrimStart('0');
+            string jo = "제" + joNo.TrimStart('0') + "조" + (br == "" ? "" : "의" + br);
+            // In a decree or rule of the same family, "법 제N조" cites the act and "영 제N조" the decree.
+            var family = data.Family(law["LS_NM"]);
+            string shortName = law["LS_NM"].EndsWith("시행령") ? "영" : law["LS_NM"].Contains("시행") ? null : "법";
+            foreach (var other in data.Current().Where(o => o["LS_ID"] != law["LS_ID"]))
+                foreach (var a in other.Articles)
+                {
+                    var cited = Citation.Matches(a.Text).Cast<Match>().Where(m => Data.Norm(m.Groups[1].Value) == Data.Norm(law["LS_NM"])).Select(m => m.Groups[2].Value).ToList();
+                    if (shortName != null && family.Contains(other))
+                        cited.AddRange(Regex.Matches(a.Text, @"(?<![가-힣])" + shortName + @" (제\d+조(?:의\d+)?)").Cast<Match>().Select(m => m.Groups[1].Value));
+                    if (cited.Any(c => joNo == "" || c == jo))
+                        yield return new Dictionary<string, string> { ["RLAT_LS_JO_NO"] = a.No, ["RLAT_LS_NM"] = other["LS_NM"], ["RLAT_LS_ID"] = other["LS_ID"] };
+                }
+        }
+
+        // ---- reference checks
+        Reply RefIndex(Req r)
+        {
+            var items = new List<Dictionary<string, string>>();
+            foreach (var item in (r.Json["LS_NM_LIST"] as Newtonsoft.Json.Linq.JArray) ?? new Newtonsoft.Json.Linq.JArray())
+            {
+                string nm = Wire.FromBase((string)item["LS_NM"] ?? ""), abbr = Wire.FromBase((string)item["ABBR_DESC"] ?? "");
+                string name = nm;
+                var law = data.ByName(name);
+                bool spacing = law != null && law["LS_NM"] != name;
+                items.Add(new Dictionary<string, string>
+                {
+                    ["LS_NM_ORI"] = nm, ["ABBR_DESC"] = abbr, ["LS_NM"] = law == null ? name : law["LS_NM"],
+                    ["IS_EXIST"] = law == null ? "N" : "Y", ["HAS_ERROR"] = law == null || spacing ? "Y" : "N", ["LS_ID"] = law == null ? "" : law["LS_ID"],
+                    ["ERROR_DESC"] = law == null ? "「" + name + "」은(는) 존재하지 않는 법령입니다." : spacing ? "「" + law["LS_NM"] + "」의 띄어쓰기가 다릅니다." : "",
+                    ["LAW_LINK_TYPE"] = law == null ? "" : Data.LinkType(law)
+                });
+            }
+            return Reply.Text(Wire.Found(items));
+        }
+
+        /// <summary>Whether each cited article exists: Y, N, D (deleted), or Y-history when it moved since.</summary>
+        Reply RefContents(Req r)
+        {
+            var law = r["LS_ID"] != "" ? data.InForce(r["LS_ID"]) : data.ByName(r["LS_NM"]);
+            var items = new List<Dictionary<string, string>>();
+            foreach (string jo in r.List("REF_JO"))
+            {
+                string has = "N";
+                if (law != null && jo.StartsWith("별")) has = data.Attachments.Rows.Any(a => a["LSI_SEQ"] == law["LSI_SEQ"]) ? "Y" : "N";
+                else if (law != null)
+                {
+                    var a = law.Find(jo);
+                    has = a == null ? "N" : a.Deleted ? "D" : "Y";
+                    var before = Versions(law["LS_ID"]).Skip(1).FirstOrDefault();
+                    if (a != null && !a.Deleted && before != null && before.Find(jo)?.Text != a.Text)
+                        has += "-<개정 " + int.Parse(law["ANC_YD"].Substring(0, 4)) + ". " + int.Parse(law["ANC_YD"].Substring(4, 2)) + ". " + int.Parse(law["ANC_YD"].Substring(6, 2)) + ".>";
+                }
+                items.Add(new Dictionary<string, string> { ["REF_JO"] = jo, ["HAS_CONTENTS"] = has });
+            }
+            return Reply.Text(Wire.Found(items));
+        }
+
+        // ---- detail search: words in the article texts, 부칙 and 별표 of the laws in force
+        IEnumerable<Law> SearchScope(Req r)
+        {
+            string cls = r["LS_CLS_NM"], up = r["UP_LS_CLS_NM"], org = r["RP_ORG_NM"], from = r["START_ANC_YD"].Replace("-", "").Replace(".", "");
+            return data.Current().Where(l => (cls == "" || cls == "전체" || cls.Split(',').Contains(l["LS_CLS_NM"]))
+                && (up == "" || up == Data.LinkType(l) || up == l["KIND"] || (up == "법령" && l["KIND"] == "lsi"))
+                && (org == "" || org == "전체" || data.Org(l["ORG_CD"])["ORG_NM"] == org)
+                && (from == "" || string.CompareOrdinal(l["ANC_YD"], from) >= 0));
+        }
+
+        Reply DetailSearch(Req r)
+        {
+            var words = r.List("REV_WORD").Where(w => w != "").ToList();
+            string except = r["EXCEPT_TEXT"];
+            if (words.Count == 0) return Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "F01"));
+            var items = new List<Dictionary<string, string>>();
+            foreach (var law in SearchScope(r))
+            {
+                var parts = new List<Tuple<string, string, string>>();   // kind, index, text
+                if (r["AREA_Body"] != "N") parts.AddRange(law.Articles.Select(a => Tuple.Create("본문", a.No, a.Text)));
+                if (r["AREA_AD"] == "Y") parts.AddRange(law.Addenda.Select((a, i) => Tuple.Create("부칙", "부칙" + (i + 1), a)));
+                foreach (var g in parts.Where(p => words.Any(w => p.Item3.Contains(w)) && (except == "" || !p.Item3.Contains(except))).GroupBy(p => p.Item1))
+                    items.Add(new Dictionary<string, string>
+                    {
+                        ["LS_NM"] = law["LS_NM"], ["LS_ID"] = law["LS_ID"], ["LSI_SEQ"] = law["LSI_SEQ"], ["LS_CLS_NM"] = law["LS_CLS_NM"],
+                        ["ANC_INFO"] = data.LawRow(law)["ANC_INFO"], ["EF_YD"] = law["EF_YD"], ["LS_TYPE_DESC"] = g.Key, ["DOC_TYPE_CODE"] = g.Key == "본문" ? "BODY" : "AD",
+                        ["JO_INDEX_TITLE_LIST"] = string.Join(",", g.Select(p => p.Item2)), ["INDEX_MAP_LIST"] = string.Join(",", g.Select(p => p.Item2)),
+                        ["RVS_JO_CONTENTS"] = string.Join("\n", g.Select(p => p.Item3)), ["RVS_JOMUN_DATA"] = string.Join("\n", g.Select(p => p.Item3))
+                    });
+            }
+            int page = int.TryParse(r["PAGE"], out int pg) && pg > 0 ? pg : 1;
+            int pages = Math.Max(1, (items.Count + PageSize - 1) / PageSize);
+            var shown = items.Skip((page - 1) * PageSize).Take(PageSize).ToList();
+            return Reply.Text(Wire.Found(shown, shown.Count == 0 ? "F03" : "S",
+                new Dictionary<string, string> { ["PAGE_COUNT"] = pages.ToString(), ["PAGE_NEXT"] = Math.Min(page + 1, pages).ToString() }));
+        }
+
+        /// <summary>search/other|own|all: the articles where the words to revise stand, in laws of other, own or all organisations.</summary>
+        Reply RevisionSearch(Req r, Func<Law, bool> whose)
+        {
+            var words = r.List("REV_WORD").Where(w => w != "").ToList();
+            var items = new List<Dictionary<string, string>>();
+            foreach (var law in SearchScope(r).Where(whose).Where(l => l["LS_ID"] != r["LS_ID"]))
+                foreach (var a in law.Articles.Where(a => words.Any(w => a.Text.Contains(w))))
+                    items.Add(new Dictionary<string, string>
+                    {
+                        ["LS_NM"] = law["LS_NM"], ["LS_ID"] = law["LS_ID"], ["LSI_SEQ"] = law["LSI_SEQ"], ["LS_CLS_NM"] = law["LS_CLS_NM"],
+                        ["CPT_OFI_NM"] = data.Org(law["ORG_CD"])["ORG_NM"], ["JO_NO"] = a.No, ["JO_TITLE"] = a.Title,
+                        ["REV_WORD"] = string.Join(",", words.Where(w => a.Text.Contains(w))), ["RVS_JO_CONTENTS"] = a.Text
+                    });
+            return Reply.Text(Wire.Found(items));
+        }
+
+        Reply IndexContents(Req r)
+        {
+            var law = data.Laws.FirstOrDefault(l => l["LSI_SEQ"] == r["LSI_SEQ"]) ?? data.InForce(r["LS_ID"]);
+            if (law == null) return Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "F01"));
+            var found = Listed(law, r["INDEX_DESC_LIST"]).Where(a => (r["SEARCH_TITLE"] == "" || a.Title.Contains(r["SEARCH_TITLE"]))
+                && (r["SEARCH_TEXT"] == "" || a.Text.Contains(r["SEARCH_TEXT"])) && (r["EXCEPT_TEXT"] == "" || !a.Text.Contains(r["EXCEPT_TEXT"]))).ToList();
+            // One item: the texts of the found articles, one line each.
+            return Reply.Text(Wire.Found(new List<Dictionary<string, string>> { new Dictionary<string, string>
+                { ["INDEX_CONTENTS"] = string.Join("\n", found.Select(a => a.Text)), ["BYL_FILE_PATH"] = "" } }));
+        }
+
+        /// <summary>The articles an INDEX_DESC_LIST (제2조,제3조) names, or all of them when it is empty.</summary>
+        static IEnumerable<Article> Listed(Law law, string list)
+        {
+            var wanted = list.Split(',').Select(s => s.Trim()).Where(s => s != "").ToList();
+            return law == null ? Enumerable.Empty<Article>() : law.Articles.Where(a => wanted.Count == 0 || wanted.Contains(a.No));
+        }
+
+        // ---- law.go.kr: lawService.do?target=eflaw|eflawdown&MST=|admrul&ID=|ordin&MST=
+        Reply LawService(Req r)
+        {
+            string seq = Or(r.Query.ContainsKey("MST") ? r.Query["MST"] : "", r.Query.ContainsKey("ID") ? r.Query["ID"] : "");
+            var law = data.BySeq(seq);
+            if (law == null) return Reply.NotFound();
+            var reply = Reply.Bytes(Encoding.UTF8.GetBytes(law.ToXml()), law["LS_ID"] + "_" + law["LSI_SEQ"] + "_" + law["EF_YD"] + ".xml");
+            reply.ContentType = "text/xml; charset=utf-8";
+            return reply;
+        }
+    }
+}
