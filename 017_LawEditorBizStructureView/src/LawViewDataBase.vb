@@ -16,10 +16,22 @@ Public MustInherit Class LawViewDataBase
     Public Property _EFDate As String = ""
 
     ''' <summary>
-    ''' This Windows shell comparison treats digit runs as numbers, so "제2조" sorts before
-    ''' "제10조". Both sort routines below use it.
+    ''' The comparison of the Windows shell (shlwapi's StrCmpLogicalW, not to be had off Windows),
+    ''' done here: digit runs compare as numbers and the rest ignores case, so "제2조" sorts
+    ''' before "제10조". Both sort routines below use it.
     ''' </summary>
-    Public Declare Unicode Function StrCmpLogicalW Lib "shlwapi.dll" (ByVal s1 As String, ByVal s2 As String) As Integer
+    Public Shared Function StrCmpLogicalW(ByVal s1 As String, ByVal s2 As String) As Integer
+        Dim parts1 As String() = Text.RegularExpressions.Regex.Split(If(s1, ""), "(\d+)")
+        Dim parts2 As String() = Text.RegularExpressions.Regex.Split(If(s2, ""), "(\d+)")
+        For i As Integer = 0 To Math.Min(parts1.Length, parts2.Length) - 1
+            ' Split keeps the digit runs at the odd places.
+            Dim a As String = If(i Mod 2 = 1, parts1(i).TrimStart("0"c), parts1(i))
+            Dim b As String = If(i Mod 2 = 1, parts2(i).TrimStart("0"c), parts2(i))
+            Dim result As Integer = If(i Mod 2 = 1, If(a.Length <> b.Length, a.Length.CompareTo(b.Length), String.CompareOrdinal(a, b)), String.Compare(a, b, True))
+            If result <> 0 Then Return Math.Sign(result)
+        Next
+        Return parts1.Length.CompareTo(parts2.Length)
+    End Function
 
 #Region "protected"
 
@@ -58,9 +70,9 @@ Public MustInherit Class LawViewDataBase
 #Region "abstract"
     Public MustOverride Function GetLawData(Optional ByVal LawKey As String = "") As LawViewMainLawDataSub Implements LawViewDataUtil.GetLawData
 
-    Public MustOverride Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.UnderLine, Optional ByVal EFDate As String = "") Implements LawViewDataUtil.LawDataInsert
+    Public MustOverride Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "") Implements LawViewDataUtil.LawDataInsert
 
-    Public MustOverride Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.ETC, Optional ByVal EFDate As String = "") As String Implements LawViewDataUtil.LawDataAdd
+    Public MustOverride Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String Implements LawViewDataUtil.LawDataAdd
 
 #End Region
 
@@ -149,30 +161,30 @@ Public MustInherit Class LawViewDataBase
             ' Revision markers replace the shown text only for the add/remove kinds. Other
             ' kinds show the raw name and title.
             Select Case Me._LawViewType
-                Case LawViewType.AddRemove, LawViewType.AddRemoveReplaceChapter
+                Case LawViewType.AT, LawViewType.FM
                     Select Case lawData.LawRevPartType
-                        Case LawRevPartType.Del
+                        Case LawRevPartType.DEL_REVT
                             dataRow("Val1") = "<삭 제>"
-                        Case LawRevPartType.New
+                        Case LawRevPartType.NEW_REVT
                             dataRow("Current") = "<신 설>"
-                        Case LawRevPartType.all
+                        Case LawRevPartType.FULL_REVT
                             If Not String.IsNullOrEmpty(lawData.LawItemEtc) AndAlso lawData.LawItemEtc IsNot Nothing Then
                                 dataRow("Val1") = lawData.LawItemEtc
                             End If
                             dataRow("Val2") = "<전문개정>" & lawData.LawTitle
-                        Case LawRevPartType.Amend
+                        Case LawRevPartType.PART_REVT
                             If Not lawData.LawItemEtc Is Nothing Then dataRow("Val1") = lawData.LawItemEtc
                     End Select
             End Select
             dataRow("Val3") = UtilLawTypeNameCode.GetLawTypeData(lawData.LawRevPartType, LawTypeDataUtil.TypeStringType.Name, True)
             dataRow("Val4") = lawData.LawViewDataFileStateType
             dataRow("Val8") = lawData.m_law_key
-            ' Both the OStat and MStat slots must exist here. Every add and insert path below
+            ' Both the OriginalJoMun and ModifiedJoMun slots must exist here. Every add and insert path below
             ' creates all five slots.
-            dataRow("Val9") = lawData.LawViewHwpData(FrameWork.Com.LawWorkDetType.OStat).LawViewHwpDataWebUrl
+            dataRow("Val9") = lawData.LawViewHwpData(FrameWork.Com.LawWorkDetType.OriginalJoMun).LawViewHwpDataWebUrl
             dataRow("Val10") = lawData.LawItemEtc
             dataRow("Val11") = lawData.LawKeyOrg
-            dataRow("Val12") = lawData.LawViewHwpData(FrameWork.Com.LawWorkDetType.MStat).LawViewHwpDataWebUrl
+            dataRow("Val12") = lawData.LawViewHwpData(FrameWork.Com.LawWorkDetType.ModifiedJoMun).LawViewHwpDataWebUrl
             dataRow("SortColumn") = lawData.SortColumn
 
             dataTable.Rows.Add(dataRow)
@@ -182,7 +194,7 @@ Public MustInherit Class LawViewDataBase
         Return dataTable
     End Function
 
-    Public Sub LawDataMove(ByVal LawKey1 As String, ByVal LawKey2 As String, Optional ByVal LawRevPartType As FrameWork.Com.LawRevPartType = FrameWork.Com.LawRevPartType.Amend) Implements LawViewDataUtil.LawDataMove
+    Public Sub LawDataMove(ByVal LawKey1 As String, ByVal LawKey2 As String, Optional ByVal LawRevPartType As FrameWork.Com.LawRevPartType = FrameWork.Com.LawRevPartType.PART_REVT) Implements LawViewDataUtil.LawDataMove
 
         ' Swaps the LawOrder values of two entries in the shared list, and both keys must be
         ' present there. List positions stay as they are; only the order numbers change.
@@ -194,7 +206,7 @@ Public MustInherit Class LawViewDataBase
 
     End Sub
 
-    Public Sub LawDataRemove(ByVal LawKey As String, Optional ByVal LawRevPartType As FrameWork.Com.LawRevPartType = FrameWork.Com.LawRevPartType.Del) Implements LawViewDataUtil.LawDataRemove
+    Public Sub LawDataRemove(ByVal LawKey As String, Optional ByVal LawRevPartType As FrameWork.Com.LawRevPartType = FrameWork.Com.LawRevPartType.DEL_REVT) Implements LawViewDataUtil.LawDataRemove
         ' Removes every entry with this key from the shared list, whatever its kind. The
         ' working list keeps it until SetLawViewWorkData runs again.
         Me._LawViewMainLawData._LawViewLawData.RemoveAll(Function(x As LawViewMainLawDataSub) x.m_law_key = LawKey)

@@ -946,14 +946,14 @@ Public Class LawViewMainLawDataSub
     ''' <summary>
     ''' Both constructors start with an empty dictionary and an EFDate of "". They also set
     ''' LawViewHwpDataRevisionCommand to a new object with empty HwpData, an empty web URL and
-    ''' file type 변경전. Neither member is Nothing after construction.
+    ''' file type NoExist. Neither member is Nothing after construction.
     ''' </summary>
     Public Sub New()
         LawViewHwpData = New Dictionary(Of LawWorkDetType, LawViewHwpData)
         EFDate = ""
         isExec = False
         '"개정문 추록 적용명령문" - 별표,서식 변경데이터&최종결과조문 조회 시 설정
-        LawViewHwpDataRevisionCommand = New LawViewHwpData("", LawViewDataFileType.변경전, "")
+        LawViewHwpDataRevisionCommand = New LawViewHwpData("", LawViewDataFileType.NoExist, "")
     End Sub
 
     ''' <summary>
@@ -967,7 +967,7 @@ Public Class LawViewMainLawDataSub
         Me.LawOrder = LawOrder
 
         '"개정문 추록 적용명령문" - 별표,서식 변경데이터&최종결과조문 조회 시 설정
-        LawViewHwpDataRevisionCommand = New LawViewHwpData("", LawViewDataFileType.변경전, "")
+        LawViewHwpDataRevisionCommand = New LawViewHwpData("", LawViewDataFileType.NoExist, "")
     End Sub
 
 #Region "클래스 종료를 위한 인터페이스"
@@ -980,11 +980,11 @@ Public Class LawViewMainLawDataSub
                 ' Setting a Dictionary entry through the indexer adds the key when it is
                 ' missing, so these lines never throw KeyNotFoundException. The Clear below
                 ' then removes every entry, including keys other than these five.
-                Me.LawViewHwpData(LawWorkDetType.AD) = Nothing
-                Me.LawViewHwpData(LawWorkDetType.AT1) = Nothing
-                Me.LawViewHwpData(LawWorkDetType.AT2) = Nothing
-                Me.LawViewHwpData(LawWorkDetType.FM1) = Nothing
-                Me.LawViewHwpData(LawWorkDetType.FM2) = Nothing
+                Me.LawViewHwpData(LawWorkDetType.CompareTable) = Nothing
+                Me.LawViewHwpData(LawWorkDetType.OriginalJoMun) = Nothing
+                Me.LawViewHwpData(LawWorkDetType.ModifiedJoMun) = Nothing
+                Me.LawViewHwpData(LawWorkDetType.RevisionCommand) = Nothing
+                Me.LawViewHwpData(LawWorkDetType.LawContentPlan) = Nothing
                 Me.LawViewHwpData.Clear()
                 ' After Dispose this is Nothing, so reading entries from a disposed section
                 ' throws NullReferenceException.

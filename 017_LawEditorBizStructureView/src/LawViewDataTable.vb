@@ -31,26 +31,26 @@ Public Class LawViewDataTable
         DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.RangeList))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.JoMunList))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawJoMunList))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.TabeobList))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawTabeobList))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.PGTelList))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawPGTelList))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.PGHistoryList))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawPGHistoryList))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.PGLink))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawPGLink))
         DataSet.Tables.Add(DataTable)
 
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.PGEEFDate))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawPGEFDate))
         DataSet.Tables.Add(DataTable)
         ' PGValidDate is not created here; the DataTable property creates it with its columns
         ' on first access.
-        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.PGRevisionInfo))
+        DataTable = New DataTable(LawViewDataTypeString(LawViewDataListType.LawPGRevisionInfo))
         DataSet.Tables.Add(DataTable)
 
         ''화면구성시 항목별 Column명 자동 생성
@@ -59,13 +59,13 @@ Public Class LawViewDataTable
         CreateColumn(LawViewDataListType.RangeList)
         CreateColumn(LawViewDataListType.TermList)
         CreateColumn(LawViewDataListType.BundleRevisionTermList)
-        CreateColumn(LawViewDataListType.JoMunList)
-        CreateColumn(LawViewDataListType.TabeobList)
-        CreateColumn(LawViewDataListType.PGTelList)
-        CreateColumn(LawViewDataListType.PGHistoryList)
-        CreateColumn(LawViewDataListType.PGLink)
-        CreateColumn(LawViewDataListType.PGEEFDate)
-        CreateColumn(LawViewDataListType.PGRevisionInfo)
+        CreateColumn(LawViewDataListType.LawJoMunList)
+        CreateColumn(LawViewDataListType.LawTabeobList)
+        CreateColumn(LawViewDataListType.LawPGTelList)
+        CreateColumn(LawViewDataListType.LawPGHistoryList)
+        CreateColumn(LawViewDataListType.LawPGLink)
+        CreateColumn(LawViewDataListType.LawPGEFDate)
+        CreateColumn(LawViewDataListType.LawPGRevisionInfo)
     End Sub
 
     Public Property DataSet() As DataSet
@@ -135,7 +135,7 @@ Public Class LawViewDataTable
         Dim str As String = ""
         ' Values other than Error and Warning return "".
         Select Case LawViewErrorGb
-            Case LawViewErrorGbType.Error
+            Case LawViewErrorGbType.Err
                 str = "오류"
             Case LawViewErrorGbType.Warning
                 str = "경고"
@@ -158,21 +158,21 @@ Public Class LawViewDataTable
                 str = "BundleRevisionTermList"
             Case LawViewDataListType.RangeList
                 str = "RangeList"
-            Case LawViewDataListType.JoMunList
+            Case LawViewDataListType.LawJoMunList
                 str = "JoMunList"
-            Case LawViewDataListType.TabeobList
+            Case LawViewDataListType.LawTabeobList
                 str = "TabeobList"
-            Case LawViewDataListType.PGTelList
+            Case LawViewDataListType.LawPGTelList
                 str = "PGTelList"
-            Case LawViewDataListType.PGHistoryList
+            Case LawViewDataListType.LawPGHistoryList
                 str = "PGHistoryList"
-            Case LawViewDataListType.PGLink
+            Case LawViewDataListType.LawPGLink
                 str = "PGLink"
-            Case LawViewDataListType.PGEEFDate
+            Case LawViewDataListType.LawPGEFDate
                 str = "PGEEFDate"
-            Case LawViewDataListType.PGValidDate
+            Case LawViewDataListType.LawPGValidDate
                 str = "PGValidDate"
-            Case LawViewDataListType.PGRevisionInfo
+            Case LawViewDataListType.LawPGRevisionInfo
                 str = "PGRevisionInfo"
         End Select
         Return str
@@ -228,77 +228,77 @@ Public Class LawViewDataTable
             Case LawViewDataListType.RangeList
                 AddColumns(LawViewDataListType.RangeList, "Val1", "선택", GetType(System.Boolean), False)
                 AddColumns(LawViewDataListType.RangeList, "Val2", "법령범위", GetType(System.String), "")
-            Case LawViewDataListType.JoMunList
-                AddColumns(LawViewDataListType.JoMunList, "Val1", "선택", GetType(System.Boolean), False)
-                AddColumns(LawViewDataListType.JoMunList, "Val2", "조문", GetType(System.String), "")
-                AddColumns(LawViewDataListType.JoMunList, "Val3", "시행일", GetType(System.String), "")
-                AddColumns(LawViewDataListType.JoMunList, "Val4", "삭제", GetType(System.String), "")
-                AddColumns(LawViewDataListType.JoMunList, "Val5", "", GetType(System.String), "")
-                AddColumns(LawViewDataListType.JoMunList, "Val6", "공포예정", GetType(System.String), "")
-            Case LawViewDataListType.TabeobList
-                AddColumns(LawViewDataListType.TabeobList, "Val1", "항번호", GetType(System.Int32), 0)
-                AddColumns(LawViewDataListType.TabeobList, "Val2", "법령명", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val3", "삭제", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val4", "법령종류", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val5", "법령ID", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val6", "문서종류", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val7", "개정지시문", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val8", "파일경로", GetType(System.String), "")
+            Case LawViewDataListType.LawJoMunList
+                AddColumns(LawViewDataListType.LawJoMunList, "Val1", "선택", GetType(System.Boolean), False)
+                AddColumns(LawViewDataListType.LawJoMunList, "Val2", "조문", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawJoMunList, "Val3", "시행일", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawJoMunList, "Val4", "삭제", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawJoMunList, "Val5", "", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawJoMunList, "Val6", "공포예정", GetType(System.String), "")
+            Case LawViewDataListType.LawTabeobList
+                AddColumns(LawViewDataListType.LawTabeobList, "Val1", "항번호", GetType(System.Int32), 0)
+                AddColumns(LawViewDataListType.LawTabeobList, "Val2", "법령명", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val3", "삭제", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val4", "법령종류", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val5", "법령ID", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val6", "문서종류", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val7", "개정지시문", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val8", "파일경로", GetType(System.String), "")
                 ' New TabeobList rows start in the 대기 state unless a value is set.
-                AddColumns(LawViewDataListType.TabeobList, "Val9", "상태", GetType(System.String), "대기")
-                AddColumns(LawViewDataListType.TabeobList, "Val10", "별표리스트", GetType(System.String), "")
-                AddColumns(LawViewDataListType.TabeobList, "Val11", "스타일파일경로", GetType(System.String), "")
-            Case LawViewDataListType.PGTelList
-                AddColumns(LawViewDataListType.PGTelList, "Val1", "번호", GetType(System.Int32), 0)
-                AddColumns(LawViewDataListType.PGTelList, "Val2", "조문번호", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGTelList, "Val3", "입안부서", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGTelList, "Val4", "연락처", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGTelList, "Val5", "삭제", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGTelList, "Val6", "시행일", GetType(System.String), "")
-            Case LawViewDataListType.PGLink
-                AddColumns(LawViewDataListType.PGLink, "Val1", "번호", GetType(System.Int32), 0)
-                AddColumns(LawViewDataListType.PGLink, "Val2", "대상구문", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val3", "대상조문", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val4", "연결법령명", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val5", "연결조문", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val6", "내용보기", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val7", "삭제", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val8", "구분", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val9", "시행일", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val10", "링크구분", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGLink, "Val11", "링크법령주소", GetType(System.String), "")
-            Case LawViewDataListType.PGHistoryList
-                AddColumns(LawViewDataListType.PGHistoryList, "Val1", "번호", GetType(System.Int32), 0)
-                AddColumns(LawViewDataListType.PGHistoryList, "Val2", "법령명", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGHistoryList, "Val3", "공포번호", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGHistoryList, "Val4", "공포일자", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGHistoryList, "Val5", "시행일자", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGHistoryList, "Val6", "개정구분", GetType(System.String), "")
-                AddColumns(LawViewDataListType.PGHistoryList, "Val7", "법령종류", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val9", "상태", GetType(System.String), "대기")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val10", "별표리스트", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawTabeobList, "Val11", "스타일파일경로", GetType(System.String), "")
+            Case LawViewDataListType.LawPGTelList
+                AddColumns(LawViewDataListType.LawPGTelList, "Val1", "번호", GetType(System.Int32), 0)
+                AddColumns(LawViewDataListType.LawPGTelList, "Val2", "조문번호", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGTelList, "Val3", "입안부서", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGTelList, "Val4", "연락처", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGTelList, "Val5", "삭제", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGTelList, "Val6", "시행일", GetType(System.String), "")
+            Case LawViewDataListType.LawPGLink
+                AddColumns(LawViewDataListType.LawPGLink, "Val1", "번호", GetType(System.Int32), 0)
+                AddColumns(LawViewDataListType.LawPGLink, "Val2", "대상구문", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val3", "대상조문", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val4", "연결법령명", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val5", "연결조문", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val6", "내용보기", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val7", "삭제", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val8", "구분", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val9", "시행일", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val10", "링크구분", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGLink, "Val11", "링크법령주소", GetType(System.String), "")
+            Case LawViewDataListType.LawPGHistoryList
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val1", "번호", GetType(System.Int32), 0)
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val2", "법령명", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val3", "공포번호", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val4", "공포일자", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val5", "시행일자", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val6", "개정구분", GetType(System.String), "")
+                AddColumns(LawViewDataListType.LawPGHistoryList, "Val7", "법령종류", GetType(System.String), "")
 
-            Case LawViewDataListType.PGEEFDate
-                AddColumns(LawViewDataListType.PGEEFDate, "BASIC_YN", "기본시행일 여부", GetType(String), "") '기본시행일여부
-                AddColumns(LawViewDataListType.PGEEFDate, "DATE_TYPE", "시행일 유형", GetType(String), "") '시행일 유형
-                AddColumns(LawViewDataListType.PGEEFDate, "CONDITION_DATE", "단서시행유형", GetType(String), "") ''단서시행유형 
-                AddColumns(LawViewDataListType.PGEEFDate, "DATE", "시행일", GetType(String), "") '시행일
-                AddColumns(LawViewDataListType.PGEEFDate, "JOMUN", "조문번호", GetType(String), "") '적용조문번호
-                AddColumns(LawViewDataListType.PGEEFDate, "EF_YD_ORI", "시행일", GetType(String), "") '연월일시행일
-                AddColumns(LawViewDataListType.PGEEFDate, "ORI_CONTENTS", "내용", GetType(String), "") '원문내역
+            Case LawViewDataListType.LawPGEFDate
+                AddColumns(LawViewDataListType.LawPGEFDate, "BASIC_YN", "기본시행일 여부", GetType(String), "") '기본시행일여부
+                AddColumns(LawViewDataListType.LawPGEFDate, "DATE_TYPE", "시행일 유형", GetType(String), "") '시행일 유형
+                AddColumns(LawViewDataListType.LawPGEFDate, "CONDITION_DATE", "단서시행유형", GetType(String), "") ''단서시행유형 
+                AddColumns(LawViewDataListType.LawPGEFDate, "DATE", "시행일", GetType(String), "") '시행일
+                AddColumns(LawViewDataListType.LawPGEFDate, "JOMUN", "조문번호", GetType(String), "") '적용조문번호
+                AddColumns(LawViewDataListType.LawPGEFDate, "EF_YD_ORI", "시행일", GetType(String), "") '연월일시행일
+                AddColumns(LawViewDataListType.LawPGEFDate, "ORI_CONTENTS", "내용", GetType(String), "") '원문내역
 
-            Case LawViewDataListType.PGValidDate
-                AddColumns(LawViewDataListType.PGValidDate, "Val1", "번호", GetType(String), "")
-                AddColumns(LawViewDataListType.PGValidDate, "Val2", "시행일", GetType(String), "")
-                AddColumns(LawViewDataListType.PGValidDate, "Val3", "조문번호", GetType(String), "")
-                AddColumns(LawViewDataListType.PGValidDate, "Val4", "단서조항", GetType(String), "")
-                AddColumns(LawViewDataListType.PGValidDate, "Val5", "유효기간", GetType(String), "")
-                AddColumns(LawViewDataListType.PGValidDate, "Val6", "조문번호", GetType(String), "")
+            Case LawViewDataListType.LawPGValidDate
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val1", "번호", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val2", "시행일", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val3", "조문번호", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val4", "단서조항", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val5", "유효기간", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGValidDate, "Val6", "조문번호", GetType(String), "")
 
-            Case LawViewDataListType.PGRevisionInfo
+            Case LawViewDataListType.LawPGRevisionInfo
                 '조문별 개정 내용
-                AddColumns(LawViewDataListType.PGRevisionInfo, "JOMUN", "조문번호", GetType(String), "")
-                AddColumns(LawViewDataListType.PGRevisionInfo, "TYPE", "개정유형", GetType(String), "")
-                AddColumns(LawViewDataListType.PGRevisionInfo, "BEFORE", "개정전", GetType(String), "")
-                AddColumns(LawViewDataListType.PGRevisionInfo, "AFTER", "개정전", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGRevisionInfo, "JOMUN", "조문번호", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGRevisionInfo, "TYPE", "개정유형", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGRevisionInfo, "BEFORE", "개정전", GetType(String), "")
+                AddColumns(LawViewDataListType.LawPGRevisionInfo, "AFTER", "개정전", GetType(String), "")
         End Select
     End Sub
 
@@ -306,7 +306,7 @@ Public Class LawViewDataTable
     ''' 별칙 등 법령조문-시행일 테이블(법령기본정보 화면)
     ''' </summary>
     Public Sub AddRowLawPGEFDate(ByVal JOMUN As String, ByVal PGDATE As String, ByVal BASIC_YN As String, ByVal DATE_TYPE As String, ByVal CONDITION_DATE As String, ByVal ori_contents As String)
-        Dim dtEF As DataTable = DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGEEFDate))
+        Dim dtEF As DataTable = DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGEFDate))
 
         Try
 
@@ -379,7 +379,7 @@ Public Class LawViewDataTable
 
         ' Ordinals 0 to 3 are JOMUN, TYPE, BEFORE and AFTER in the order CreateColumn adds
         ' them.
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGRevisionInfo))
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGRevisionInfo))
         rowData = table.NewRow()
 
         rowData.Item(0) = JOMUN
@@ -399,7 +399,7 @@ Public Class LawViewDataTable
 
         Dim rowData As DataRow = Nothing
 
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGTelList))
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGTelList))
         rowData = table.NewRow()
 
         rowData.Item(0) = NO
@@ -420,7 +420,7 @@ Public Class LawViewDataTable
 
         Dim rowData As DataRow = Nothing
 
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGLink))
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGLink))
 
         rowData = table.NewRow()
 
@@ -451,7 +451,7 @@ Public Class LawViewDataTable
         Dim rowData As DataRow = Nothing
 
         ''유효기간 조항 관리
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGValidDate))
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGValidDate))
         rowData = table.NewRow()
 
         ' A number of zero or less is replaced by the row count plus one; for example, with
@@ -479,7 +479,7 @@ Public Class LawViewDataTable
 
         Dim rowData As DataRow = Nothing
 
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.PGHistoryList)) 'PGHistoryList
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawPGHistoryList)) 'PGHistoryList
         rowData = table.NewRow()
 
         rowData.Item(0) = NO
@@ -499,7 +499,7 @@ Public Class LawViewDataTable
 
         Dim rowData As DataRow = Nothing
 
-        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.JoMunList)) 'JoMunList
+        table = Me.DataSet.Tables(LawViewDataTypeString(LawViewDataListType.LawJoMunList)) 'JoMunList
         rowData = table.NewRow()
         rowData.Item(0) = SelectJoMun
         rowData.Item(1) = JoMun
@@ -689,7 +689,7 @@ Public Class LawViewDataTable
     ''' </summary>
     ''' <param name="CurrenTerm">현행 용어</param>
     ''' <param name="RevisionTerm">개정 용어</param>
-    Public Sub AddRowItemTermList(ByVal CurrenTerm As String, ByVal RevisionTerm As String, Optional ByVal lawRevPartType As LawRevPartType = LawRevPartType.일반)
+    Public Sub AddRowItemTermList(ByVal CurrenTerm As String, ByVal RevisionTerm As String, Optional ByVal lawRevPartType As LawRevPartType = LawRevPartType.CHGW_REVT)
         ''카운트 처리해서 넣어준다....
         Dim dt As DataTable = DataSet.Tables(LawViewDataTypeString(LawViewDataListType.TermList))
         Dim iCount As Integer = 1
@@ -697,7 +697,7 @@ Public Class LawViewDataTable
         Dim dr As DataRow = dt.NewRow()
         ' 자구변경 is the label for every LawRevPartType except 조문이동.
         Dim v6 As String = "자구변경"
-        If lawRevPartType = LawRevPartType.조문이동 Then v6 = "조문이동"
+        If lawRevPartType = LawRevPartType.MOVE_REVT Then v6 = "조문이동"
 
         ' If an assignment in this layout throws, the row is filled again with the values in
         ' other columns, and then in a layout that leaves 구분 unset.
@@ -737,7 +737,7 @@ Public Class LawViewDataTable
     ''' </summary>
     ''' <param name="CurrenTerm">현행 용어</param>
     ''' <param name="RevisionTerm">개정 용어</param>
-    Public Sub AddRowItemBundleRevisionTermList(ByVal CurrenTerm As String, ByVal RevisionTerm As String, ByVal state As String, Optional ByVal lawRevPartType As LawRevPartType = LawRevPartType.일반)
+    Public Sub AddRowItemBundleRevisionTermList(ByVal CurrenTerm As String, ByVal RevisionTerm As String, ByVal state As String, Optional ByVal lawRevPartType As LawRevPartType = LawRevPartType.CHGW_REVT)
         ''카운트 처리해서 넣어준다....
         Dim dt As DataTable = DataSet.Tables(LawViewDataTypeString(LawViewDataListType.BundleRevisionTermList))
 

@@ -8,7 +8,7 @@ Public Interface LawViewDataUtil
                         ByVal HwpDataWebUrlMod As String, _
                         ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                         ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ITEM, Optional ByVal EFDate As String = "") As String
+                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
     Sub LawDataInsert(ByVal LawKey As String, _
                         ByVal LawTitle As String, _
@@ -19,13 +19,13 @@ Public Interface LawViewDataUtil
                         ByVal HwpDataWebUrlMod As String, _
                         ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                         ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ART, Optional ByVal EFDate As String = "")
+                        Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "")
 
-    Sub LawDataRemove(ByVal LawKey As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.RevTreeMod)
+    Sub LawDataRemove(ByVal LawKey As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT)
 
     Sub LawDataRemoveALL()
 
-    Sub LawDataMove(ByVal LawKey1 As String, ByVal LawKey2 As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.MODLINE)
+    Sub LawDataMove(ByVal LawKey1 As String, ByVal LawKey2 As String, Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.PART_REVT)
 
 
     Function GetLawData(Optional LawKey As String = "") As LawViewMainLawDataSub

@@ -7,7 +7,7 @@ Public Class LawViewDataUtilAT
     Inherits LawViewDataBase
 
     Sub New(ByVal LawViewMainLawData As LawViewMainLawData, ByVal EFDate As String)
-        MyBase.New(LawViewMainLawData, LawViewType.AddRemove, EFDate)
+        MyBase.New(LawViewMainLawData, LawViewType.AT, EFDate)
     End Sub
 
     Public Overrides Sub SetLawViewWorkData()
@@ -34,7 +34,7 @@ Public Class LawViewDataUtilAT
 
 #Region "Table"
 
-    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.ETC, Optional ByVal EFDate As String = "") As String
+    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         Dim lawKey As String = Me._LawViewMainLawData.LawViewDataKeyCreate.GetKey
 
@@ -49,25 +49,25 @@ Public Class LawViewDataUtilAT
         ' SortColumn is filled only here; LawDataInsert leaves it unset.
         lawData.SortColumn = LawEditor.FrameWork.Com.UtilString.getIndexColumnSortValue(LawItemName)
 
-        lawData.LawViewHwpData.Add(LawWorkDetType.DB, New LawViewHwpData("", LawViewDataFileType.white, ""))
-        ' Underlined entries keep OStat without HwpData. Other kinds store HwpData there as
+        lawData.LawViewHwpData.Add(LawWorkDetType.CompareTable, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
+        ' New (NEW_REVT) entries keep OriginalJoMun without HwpData. Other kinds store HwpData there as
         ' the original text too.
-        If LawRevPartType = LawRevPartType.UnderLine Then
-            lawData.LawViewHwpData.Add(LawWorkDetType.OStat, New LawViewHwpData("", LawViewDataFileType.white, HwpDataWebUrlOrg))
+        If LawRevPartType = LawRevPartType.NEW_REVT Then
+            lawData.LawViewHwpData.Add(LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         Else
-            lawData.LawViewHwpData.Add(LawWorkDetType.OStat, New LawViewHwpData(HwpData, LawViewDataFileType.white, HwpDataWebUrlOrg))
+            lawData.LawViewHwpData.Add(LawWorkDetType.OriginalJoMun, New LawViewHwpData(HwpData, LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         End If
 
-        lawData.LawViewHwpData.Add(LawWorkDetType.MStat, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
-        lawData.LawViewHwpData.Add(LawWorkDetType.JoStat, New LawViewHwpData("", LawViewDataFileType.white, ""))
-        lawData.LawViewHwpData.Add(LawWorkDetType.OSver, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
 
         lawData.LawViewDataFileStateType = LawViewDataFileStateType
         lawData.LawRevPartType = LawRevPartType
         lawData.LawViewType = _LawViewType
 
-        If LawRevPartType <> LawRevPartType.UnderLine Then '-- 밑줄부착 일 경우 원문 기록하지 않음
-            lawData.LawViewHwpData(LawWorkDetType.OStat).HwpDataORG = HwpData
+        If LawRevPartType <> LawRevPartType.NEW_REVT Then '-- 밑줄부착 일 경우 원문 기록하지 않음
+            lawData.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpDataORG = HwpData
         End If
 
         lawData.EFDate = EFDate
@@ -79,23 +79,23 @@ Public Class LawViewDataUtilAT
     End Function
 
     Public Overrides Function GetLawData(Optional ByVal LawKey As String = "") As LawViewMainLawDataSub
-        ' The FirstItem must share this view's _EFDate, otherwise Nothing is returned.
-        Dim lawData1 As LawViewMainLawDataSub = Me._LawViewMainLawData._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.LawViewType = LawViewType.FirstItem And x.EFDate = Me._EFDate)
+        ' The BODY entry must share this view's _EFDate, otherwise Nothing is returned.
+        Dim lawData1 As LawViewMainLawDataSub = Me._LawViewMainLawData._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.LawViewType = LawViewType.BODY And x.EFDate = Me._EFDate)
         If lawData1 Is Nothing Then Return Nothing
         Dim lawData2 As LawViewMainLawDataSub = Me._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.m_law_key = LawKey)
         ' As a fallback, LawKey may also be an item name, and the first match in the working
         ' list wins.
         If lawData2 Is Nothing Then lawData2 = Me._LawViewLawData.Find(Function(x As LawViewMainLawDataSub) x.LawItemName = LawKey)
         If lawData2 Is Nothing Then Return Nothing
-        ' The returned entry's JoStat, OSver and DB slots are overwritten on every call.
-        lawData2.LawViewHwpData(LawWorkDetType.JoStat) = lawData1.LawViewHwpDataRevisionCommand
-        lawData2.LawViewHwpData(LawWorkDetType.OSver) = lawData1.LawViewHwpData(LawWorkDetType.OSver)
-        lawData2.LawViewHwpData(LawWorkDetType.DB) = lawData1.LawViewHwpData(LawWorkDetType.DB)
+        ' The returned entry's RevisionCommand, LawContentPlan and CompareTable slots are overwritten on every call.
+        lawData2.LawViewHwpData(LawWorkDetType.RevisionCommand) = lawData1.LawViewHwpDataRevisionCommand
+        lawData2.LawViewHwpData(LawWorkDetType.LawContentPlan) = lawData1.LawViewHwpData(LawWorkDetType.LawContentPlan)
+        lawData2.LawViewHwpData(LawWorkDetType.CompareTable) = lawData1.LawViewHwpData(LawWorkDetType.CompareTable)
 
         Return lawData2
     End Function
 
-    Public Overrides Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.UnderLine, Optional ByVal EFDate As String = "")
+    Public Overrides Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "")
 
         Dim insertOrderMove As Integer = InsertDataOrderMove(LawKey)
 
@@ -104,13 +104,13 @@ Public Class LawViewDataUtilAT
         lawData.LawItemName = LawItemName
         lawData.HwpView = HwpView
 
-        lawData.LawViewHwpData.Add(LawWorkDetType.DB, New LawViewHwpData("", LawViewDataFileType.white, ""))
-        ' Unlike LawDataAdd, OStat never receives HwpData here, whatever the revision kind,
+        lawData.LawViewHwpData.Add(LawWorkDetType.CompareTable, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
+        ' Unlike LawDataAdd, OriginalJoMun never receives HwpData here, whatever the revision kind,
         ' and Current and SortColumn stay unset.
-        lawData.LawViewHwpData.Add(LawWorkDetType.OStat, New LawViewHwpData("", LawViewDataFileType.white, HwpDataWebUrlOrg))
-        lawData.LawViewHwpData.Add(LawWorkDetType.MStat, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
-        lawData.LawViewHwpData.Add(LawWorkDetType.JoStat, New LawViewHwpData("", LawViewDataFileType.white, ""))
-        lawData.LawViewHwpData.Add(LawWorkDetType.OSver, New LawViewHwpData("", LawViewDataFileType.white, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
+        lawData.LawViewHwpData.Add(LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
 
         lawData.LawViewDataFileStateType = LawViewDataFileStateType
         lawData.LawRevPartType = LawRevPartType

@@ -6,7 +6,7 @@ Public Class LawViewDataUtilBODY
     Inherits LawViewDataBase
 
     Sub New(ByVal LawViewMainLawData As LawViewMainLawData, EFDate As String)
-        MyBase.New(LawViewMainLawData, LawEditor.FrameWork.Com.LawViewType.NONE, EFDate)
+        MyBase.New(LawViewMainLawData, LawEditor.FrameWork.Com.LawViewType.BODY, EFDate)
     End Sub
 
     Overrides Sub SetLawViewWorkData()
@@ -27,7 +27,7 @@ Public Class LawViewDataUtilBODY
                                   ByVal HwpDataWebUrlMod As String, _
                                   ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                                   ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                                  Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ITEM, Optional ByVal EFDate As String = "") As String
+                                  Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         Dim LawKey As String = _LawViewMainLawData.LawViewDataKeyCreate.GetKey
 
@@ -35,11 +35,11 @@ Public Class LawViewDataUtilBODY
         addData.LawTitle = LawTitle
         addData.LawItemName = LawItemName
         addData.HwpView = HwpView
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentRev, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.MODLINE, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewDataFileStateType = LawViewDataFileStateType
         addData.LawRevPartType = LawRevPartType
         addData.LawViewType = _LawViewType
@@ -54,7 +54,7 @@ Public Class LawViewDataUtilBODY
 
     Overrides Function GetLawData(Optional LawKey As String = "") As LawViewMainLawDataSub
 
-        Dim lawData As LawViewMainLawDataSub = _LawViewLawData.Find(Function(x) x.LawViewType = LawEditor.FrameWork.Com.LawViewType.NONE)
+        Dim lawData As LawViewMainLawDataSub = _LawViewLawData.Find(Function(x) x.LawViewType = LawEditor.FrameWork.Com.LawViewType.BODY)
 
         Return lawData
     End Function
@@ -68,7 +68,7 @@ Public Class LawViewDataUtilBODY
                                 ByVal HwpDataWebUrlMod As String, _
                                 ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                                 ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                                Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ART, Optional ByVal EFDate As String = "")
+                                Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "")
 
 
         Dim order As Integer = InsertDataOrderMove(LawKey)
@@ -77,11 +77,11 @@ Public Class LawViewDataUtilBODY
         addData.LawTitle = LawTitle
         addData.LawItemName = LawItemName
         addData.HwpView = HwpView
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentRev, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.MODLINE, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewDataFileStateType = LawViewDataFileStateType
         addData.LawRevPartType = LawRevPartType
         addData.LawViewType = _LawViewType

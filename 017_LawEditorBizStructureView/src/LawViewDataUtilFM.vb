@@ -38,7 +38,7 @@ Public Class LawViewDataUtilFM
                                          ByVal HwpDataWebUrlMod As String, _
                                          ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                                          ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                                         Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ITEM, Optional ByVal EFDate As String = "") As String
+                                         Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         Dim LawKey As String = _LawViewMainLawData.LawViewDataKeyCreate.GetKey
 
@@ -49,23 +49,23 @@ Public Class LawViewDataUtilFM
         addData.HwpView = HwpView
         addData.SortColumn = LawEditor.FrameWork.Com.UtilString.getIndexColumnSortValue(LawItemName)
 
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentRev, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        If LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ADDITION Then
-            addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        If LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Then
+            addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         Else
-            addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG, New LawViewHwpData(HwpData, LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+            addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData(HwpData, LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         End If
 
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.MODLINE, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewDataFileStateType = LawViewDataFileStateType
         addData.LawRevPartType = LawRevPartType
         addData.LawViewType = _LawViewType
         addData.EFDate = EFDate
 
-        If LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.ADDITION Then
-            addData.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG).HwpDataORG = HwpData
+        If LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Then
+            addData.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun).HwpDataORG = HwpData
         End If
 
         _LawViewMainLawData._LawViewLawData.Add(addData)
@@ -78,7 +78,7 @@ Public Class LawViewDataUtilFM
     Overrides Function GetLawData(Optional LawKey As String = "") As LawViewMainLawDataSub
 
         '本則情報を取得
-        Dim LawDataFromBODY As LawViewMainLawDataSub = _LawViewMainLawData._LawViewLawData.Find(Function(x) x.LawViewType = LawEditor.FrameWork.Com.LawViewType.NONE And x.EFDate = _EFDate)
+        Dim LawDataFromBODY As LawViewMainLawDataSub = _LawViewMainLawData._LawViewLawData.Find(Function(x) x.LawViewType = LawEditor.FrameWork.Com.LawViewType.BODY And x.EFDate = _EFDate)
         If LawDataFromBODY Is Nothing Then
             Return Nothing
         End If
@@ -94,8 +94,8 @@ Public Class LawViewDataUtilFM
 
 
         LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand) = LawDataFromBODY.LawViewHwpDataRevisionCommand
-        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation)
-        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG)
+        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan)
+        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun)
 
         Return LawViewMainLawDataSub
     End Function
@@ -110,7 +110,7 @@ Public Class LawViewDataUtilFM
                             ByVal HwpDataWebUrlMod As String, _
                             ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
                             ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
-                            Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ART, Optional ByVal EFDate As String = "")
+                            Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "")
 
 
         Dim order As Integer = InsertDataOrderMove(LawKey)
@@ -119,11 +119,11 @@ Public Class LawViewDataUtilFM
         addData.LawTitle = LawTitle
         addData.LawItemName = LawItemName
         addData.HwpView = HwpView
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentRev, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CurrentORG, New LawViewHwpData(HwpData, LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.MODLINE, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData(HwpData, LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.AdditionalInformation, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewDataFileStateType = LawViewDataFileStateType
         addData.LawRevPartType = LawRevPartType
         addData.LawViewType = _LawViewType

@@ -33,6 +33,7 @@ Public Enum LawMainDataWorkType
 	File
     Struct
     ObjectPart
+	NONE
 End Enum
 
 Public Enum LawTopType
@@ -521,6 +522,8 @@ Public Enum ErrorType
 	Order
 	Title
 	Reference
+	오류
+	개정문
 End Enum
 
 
@@ -708,6 +711,7 @@ Public Enum LawViewDataFileType
 	Hwp
 	Xml
 
+	NoExist
 End Enum
 
 

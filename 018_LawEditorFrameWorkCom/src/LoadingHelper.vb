@@ -16,6 +16,7 @@ Public Class LoadingHelper
         Get
             If _loadingForm Is Nothing Then
                 _loadingForm = New frmLoading
+                AddHandler _loadingForm.WorkCancel, AddressOf OnWorkCancel
             End If
             Return _loadingForm
         End Get
@@ -38,6 +39,65 @@ Public Class LoadingHelper
     Public Shared Event WorkCancel()
     Private Shared Sub OnWorkCancel()
         RaiseEvent WorkCancel()
+    End Sub
+
+    ''' <summary>
+    ''' Runs one of the loading form's methods on the form's thread: from another thread it is handed
+    ''' over through the matching delegate.
+    ''' </summary>
+    Private Shared Sub OnFormThread(ByVal work As [Delegate], ByVal ParamArray args As Object())
+        If LoadingForm.InvokeRequired Then
+            LoadingForm.Invoke(work, args)
+        Else
+            work.DynamicInvoke(args)
+        End If
+    End Sub
+
+    Public Shared Sub NowLoading(ByVal sTitle As String, Optional ByVal sMsg As String = "작업을 진행중입니다...", Optional ByVal bWorkCancel As Boolean = False, Optional ByVal bFirstShow As Boolean = False)
+        OnFormThread(New DgNowLoading(AddressOf LoadingForm.NowLoading), sTitle, sMsg, bWorkCancel, bFirstShow)
+    End Sub
+
+    Public Shared Sub ProgressBarInitFirst(Optional ByVal nMinimum As Int32 = 0, Optional ByVal nMaximum As Int32 = 100, Optional ByVal nStep As Int32 = 10)
+        OnFormThread(New DgProgressBarInitFirst(AddressOf LoadingForm.ProgressBarInitFirst), nMinimum, nMaximum, nStep)
+    End Sub
+
+    Public Shared Sub ProgressBarInitSecond(Optional ByVal nMinimum As Int32 = 0, Optional ByVal nMaximum As Int32 = 100, Optional ByVal nStep As Int32 = 10)
+        OnFormThread(New DgProgressBarInitSecond(AddressOf LoadingForm.ProgressBarInitSecond), nMinimum, nMaximum, nStep)
+    End Sub
+
+    Public Shared Sub ProgressBarPerformStepFirst(ByVal sMsg As String)
+        OnFormThread(New DgProgressBarPerformStepFirst(AddressOf LoadingForm.ProgressBarPerformStepFirst), sMsg)
+    End Sub
+
+    Public Shared Sub ProgressBarPerformStepAddFirst(Optional ByVal EditValue As Integer = 1, Optional ByVal sMsg As String = "")
+        OnFormThread(New DgProgressBarPerformStepAddFirst(AddressOf LoadingForm.ProgressBarPerformStepAddFirst), EditValue, sMsg)
+    End Sub
+
+    Public Shared Sub ProgressBarPerformStep(Optional ByVal sMsg As String = "")
+        OnFormThread(New DgProgressBarPerformStep(AddressOf LoadingForm.ProgressBarPerformStep), sMsg)
+    End Sub
+
+    Public Shared Sub ProgressBarPerformStep(ByVal EditValue As Integer, Optional ByVal sMsg As String = "")
+        OnFormThread(New DgProgressBarPerformStep2(AddressOf LoadingForm.ProgressBarPerformStep), EditValue, sMsg)
+    End Sub
+
+    Public Shared Sub ProgressBarPerformStepAdd(Optional ByVal EditValue As Integer = 1, Optional ByVal sMsg As String = "")
+        OnFormThread(New DgProgressBarPerformStepAdd(AddressOf LoadingForm.ProgressBarPerformStepAdd), EditValue, sMsg)
+    End Sub
+
+    Public Shared Sub LoadingMessageFirst(ByVal sMsg As String)
+        OnFormThread(New DgLoadingMessageFirst(AddressOf LoadingForm.LoadingMessageFirst), sMsg)
+    End Sub
+
+    ''' <summary>
+    ''' The title comes first here, but the form's LoadingMessage takes the message first.
+    ''' </summary>
+    Public Shared Sub LoadingMessage(Optional ByVal sTitle As String = "", Optional ByVal sMsg As String = "")
+        OnFormThread(New DgLoadingMessage(AddressOf LoadingForm.LoadingMessage), sMsg, sTitle)
+    End Sub
+
+    Public Shared Sub LoadingClose()
+        OnFormThread(New DgLoadingClose(AddressOf LoadingForm.LoadingClose))
     End Sub
 
     Public Shared Property bFirstMsgChange As Boolean

@@ -3,7 +3,7 @@
 
 #End Region
 
-Public Class MessageHelper
+Partial Public Class MessageHelper
 
 	Public Enum DialogType
 		information		' 정보에 사용하는 아이콘표시 MessageBoxIcon.Information.

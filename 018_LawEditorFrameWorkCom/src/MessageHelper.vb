@@ -1,12 +1,4 @@
-Public Class MessageHelper
-
-    Public Enum DialogType
-        Warning
-        information
-        Question
-        Question2
-        Err
-    End Enum
+Partial Public Class MessageHelper
 
 #Region "public"
 

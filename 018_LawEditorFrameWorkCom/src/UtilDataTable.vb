@@ -1,7 +1,7 @@
 ''' <summary>
 ''' DataTable 관련 기능.
 ''' </summary>
-Public Class UtilDataTable
+Public Class DataTableHelper
 
     ''' <summary>
     ''' Adds a writable, non-unique, non-incrementing column; adding a name the table already has
@@ -17,5 +17,13 @@ Public Class UtilDataTable
         column.Unique = False
         table.Columns.Add(column)
     End Sub
+
+    ''' <summary>
+    ''' The number of rows; 0 for Nothing, which a failed web request returns.
+    ''' </summary>
+    Public Shared Function GetRowCount(ByVal table As DataTable) As Integer
+        If table Is Nothing Then Return 0
+        Return table.Rows.Count
+    End Function
 
 End Class

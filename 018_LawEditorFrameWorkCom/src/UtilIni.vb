@@ -15,22 +15,74 @@ Public Module UtilIni
 
 #Region "DllImports"
     ''' <summary>
-    ''' ANSI variant. The call copies at most nSize - 1 characters plus a terminating null into the
-    ''' buffer and returns the count copied.
+    ''' kernel32's profile functions are not to be had off Windows, so these two do their work on the
+    ''' ini file itself. Sections and keys match whatever their case, and values are trimmed. The
+    ''' call copies at most nSize - 1 characters into the buffer and returns the count copied.
     ''' </summary>
-    Declare Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileStringA" ( _
-        ByVal IpApplicationName As String, _
-        ByVal IpKeyName As String, _
-        ByVal IpDefault As String, _
-        ByVal IpReturnedString As StringBuilder, _
-        ByVal nSize As Integer, _
-        ByVal IpFileName As String) As Integer
+    Function GetPrivateProfileString(ByVal IpApplicationName As String, ByVal IpKeyName As String, ByVal IpDefault As String, ByVal IpReturnedString As StringBuilder, ByVal nSize As Integer, ByVal IpFileName As String) As Integer
+        Dim lines As List(Of String) = ReadIniLines(IpFileName)
+        Dim index As Integer = FindIniKey(lines, IpApplicationName, IpKeyName)
+        Dim value As String = If(index < 0, If(IpDefault, ""), lines(index).Substring(lines(index).IndexOf("="c) + 1).Trim())
+        If value.Length > nSize - 1 Then value = value.Substring(0, nSize - 1)
+        IpReturnedString.Length = 0
+        IpReturnedString.Append(value)
+        Return value.Length
+    End Function
 
-    Private Declare Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileStringA" ( _
-        ByVal IpApplicationName As String, _
-        ByVal IpKeyName As String, _
-        ByVal IpString As String, _
-        ByVal IpFileName As String) As Long
+    ''' <summary>
+    ''' A Nothing key removes the section, a Nothing value removes the key; a new key goes at the end
+    ''' of its section, and a new section at the end of the file.
+    ''' </summary>
+    Private Function WritePrivateProfileString(ByVal IpApplicationName As String, ByVal IpKeyName As String, ByVal IpString As String, ByVal IpFileName As String) As Long
+        Dim lines As List(Of String) = ReadIniLines(IpFileName)
+        Dim section As Integer = FindIniSection(lines, IpApplicationName)
+        Dim index As Integer = FindIniKey(lines, IpApplicationName, IpKeyName)
+        If IpKeyName Is Nothing Then
+            If section >= 0 Then lines.RemoveRange(section, NextIniSection(lines, section) - section)
+        ElseIf IpString Is Nothing Then
+            If index >= 0 Then lines.RemoveAt(index)
+        ElseIf index >= 0 Then
+            lines(index) = IpKeyName & "=" & IpString
+        ElseIf section >= 0 Then
+            lines.Insert(NextIniSection(lines, section), IpKeyName & "=" & IpString)
+        Else
+            lines.Add("[" & IpApplicationName & "]")
+            lines.Add(IpKeyName & "=" & IpString)
+        End If
+        IO.File.WriteAllLines(IpFileName, lines)
+        Return 1
+    End Function
+
+    Private Function ReadIniLines(ByVal fileName As String) As List(Of String)
+        If IO.File.Exists(fileName) Then Return New List(Of String)(IO.File.ReadAllLines(fileName))
+        Return New List(Of String)
+    End Function
+
+    Private Function FindIniSection(ByVal lines As List(Of String), ByVal section As String) As Integer
+        For i As Integer = 0 To lines.Count - 1
+            Dim line As String = lines(i).Trim()
+            If line.StartsWith("[") AndAlso line.EndsWith("]") AndAlso String.Equals(line.Substring(1, line.Length - 2).Trim(), section, StringComparison.OrdinalIgnoreCase) Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The line after the last line of the section that starts at line section.</summary>
+    Private Function NextIniSection(ByVal lines As List(Of String), ByVal section As Integer) As Integer
+        For i As Integer = section + 1 To lines.Count - 1
+            If lines(i).Trim().StartsWith("[") Then Return i
+        Next
+        Return lines.Count
+    End Function
+
+    Private Function FindIniKey(ByVal lines As List(Of String), ByVal section As String, ByVal key As String) As Integer
+        Dim start As Integer = FindIniSection(lines, section)
+        If start < 0 OrElse key Is Nothing Then Return -1
+        For i As Integer = start + 1 To NextIniSection(lines, start) - 1
+            Dim equals As Integer = lines(i).IndexOf("="c)
+            If equals > 0 AndAlso String.Equals(lines(i).Substring(0, equals).Trim(), key, StringComparison.OrdinalIgnoreCase) Then Return i
+        Next
+        Return -1
+    End Function
 
 #End Region
 

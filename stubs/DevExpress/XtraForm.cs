@@ -1,0 +1,26 @@
+// Stand-in for DevExpress.XtraEditors.XtraForm: a System.Windows.Forms.Form.
+using System.Drawing;
+using System.Windows.Forms;
+using DevExpress.Utils;
+
+namespace DevExpress.XtraEditors
+{
+    public class XtraForm : Form
+    {
+        public XtraForm() { Appearance = new AppearanceObject(this); }
+
+        public AppearanceObject Appearance { get; }
+
+        public ImageLayout BackgroundImageLayoutStore
+        {
+            get { return BackgroundImageLayout; }
+            set { BackgroundImageLayout = value; }
+        }
+
+        public Image BackgroundImageStore
+        {
+            get { return BackgroundImage; }
+            set { BackgroundImage = value; }
+        }
+    }
+}

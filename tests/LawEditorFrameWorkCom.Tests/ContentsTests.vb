@@ -1,0 +1,26 @@
+Public Class ContentsTests
+
+    <Fact>
+    Public Sub RepealHeaderTakesThePostpositionOfTheTitle()
+        ' 은 after a final consonant, 는 after a vowel; a number is read as its Korean numeral.
+        Assert.Equal("민법은 폐지한다.", UtilContents.getRevDocHeader("민법", LawRevType.REPEALED, LawType.ACT))
+        Assert.Equal("지방세는 폐지한다.", UtilContents.getRevDocHeader("지방세", LawRevType.REPEALED, LawType.ACT))
+        Assert.Equal("규칙 제3은 폐지한다.", UtilContents.getRevDocHeader("규칙 제3", LawRevType.REPEALED, LawType.ACT))
+        Assert.Equal("규칙 제2는 폐지한다.", UtilContents.getRevDocHeader("규칙 제2", LawRevType.REPEALED, LawType.ACT))
+        Assert.Equal("민법 일부를 다음과 같이 개정한다.", UtilContents.getRevDocHeader("민법", LawRevType.PARTREVISION, LawType.ACT))
+    End Sub
+
+    <Fact>
+    Public Sub ExcelSheetKeepsToAsciiAndEscapesCellText()
+        Dim header As New List(Of ExcelCellData) From {New ExcelCellData("조문")}
+        Dim row As New List(Of ExcelCellData) From {New ExcelCellData("A<B & '인용'")}
+        Dim lines As List(Of String) = UtilExcel.makesGrid(header, New List(Of List(Of ExcelCellData)) From {row})
+
+        Dim text As String = String.Join(vbCrLf, lines)
+        Assert.True(text.All(Function(c) AscW(c) < 128))
+        Assert.Contains("&#48264;&#54840;", text)
+        Assert.Contains("&#51312;&#47928;", text)
+        Assert.Contains("A&lt;B &amp; &#39;&#51064;&#50857;&#39;", text)
+    End Sub
+
+End Class

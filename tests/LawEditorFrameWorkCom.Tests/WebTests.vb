@@ -1,0 +1,99 @@
+Public Class WebTests
+
+    Private Shared Sub SignIn()
+        LawComGlobal.LawNetType = LawNetType.INNER
+        LawComGlobal.encKey = "0123456789abcdef"
+        LawEditorProgramInfo.LawUserInfo = New LawUserInfoData With {.UserId = "tester"}
+    End Sub
+
+    <Fact>
+    Public Sub EditorServerParametersGoOutAsUrlEncodedJsonOfBase64Values()
+        SignIn()
+        Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo)
+        helper.WebParameter.Add("USER_ID", "법제 처+1")
+        helper.WebParameter.Add("EMPTY", Nothing)
+        Dim wire As String = helper.GetParameter(True)
+
+        Assert.DoesNotContain(" ", wire)
+        Dim sent As JObject = JObject.Parse(HttpUtility.UrlDecode(wire))
+        Assert.Equal("67KV7KCcIOyymCsx", CStr(sent("USER_ID")))
+        Assert.Equal("", CStr(sent("EMPTY")))
+        ' The signed-in user goes along, AES-encrypted with the token key, then Base64 again.
+        Assert.Equal("ZTZRQnlxbGxrQUhXbTFIeERrL3lFUT09", CStr(sent("LOGGED_USER_ID")))
+        Assert.Equal(3, sent.Count)
+    End Sub
+
+    <Fact>
+    Public Sub MakingServerParametersGoOutAsAPlainQuery()
+        SignIn()
+        Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo, HttpWebHelper.HttpWebServerType.MakingServer)
+        helper.WebParameter.Add("lsId", "001")
+        helper.WebParameter.Add("type", "법률")
+        Assert.Equal("lsId=001&type=법률", helper.GetParameter(True))
+    End Sub
+
+    <Fact>
+    Public Sub AesEncryptsWithTheTokenKeyAndTheFixedIv()
+        LawComGlobal.encKey = "0123456789abcdef"
+        ' Expected values made with openssl enc -aes-128-cbc and the same key and IV.
+        Assert.Equal("e6QByqllkAHWm1HxDk/yEQ==", UtilAESEncrypt.encrypt("tester"))
+        Assert.Equal("xugBE7jB/b1waSuBlOWBFvDqI2skjxr1NZny7YZXgPo=", UtilAESEncrypt.encrypt("법제처 사용자"))
+        Assert.Equal("", UtilAESEncrypt.encrypt("  "))
+        ' A key of a length AES does not take gives the error text instead of a cipher text.
+        LawComGlobal.encKey = "short"
+        Dim result As String = UtilAESEncrypt.encrypt("tester")
+        Assert.NotEqual("", result)
+        Assert.Throws(Of FormatException)(Function() Convert.FromBase64String(result))
+    End Sub
+
+    ''' <summary>A web server on this machine that answers each request with the next reply.</summary>
+    Private Shared Function Serve(ByVal replies As String(), ByVal requests As List(Of Uri)) As String
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim listener As New HttpListener
+        listener.Prefixes.Add(String.Format("http://127.0.0.1:{0}/", port))
+        listener.Start()
+        Dim worker As New Thread(
+            Sub()
+                For Each reply As String In replies
+                    Dim context As HttpListenerContext = listener.GetContext()
+                    SyncLock requests
+                        requests.Add(context.Request.Url)
+                    End SyncLock
+                    Dim body As Byte() = Encoding.UTF8.GetBytes(reply)
+                    context.Response.OutputStream.Write(body, 0, body.Length)
+                    context.Response.Close()
+                Next
+                listener.Stop()
+            End Sub)
+        worker.IsBackground = True
+        worker.Start()
+        Return String.Format("http://127.0.0.1:{0}", port)
+    End Function
+
+    <Fact>
+    Public Sub EditorServerRepliesAreReadAsTablesOfDecodedCells()
+        SignIn()
+        Dim requests As New List(Of Uri)
+        Dim reply As String = HttpUtility.UrlEncode("{""body"":[{""USR_SEQ"":""MTc="",""NM"":""7ZmNIOq4uOuPmSs=""}]}")
+        Dim address As String = Serve({reply, "not json"}, requests)
+
+        Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo)
+        helper.targetServerAddress = address
+        helper.WebParameter.Add("USER_ID", "lawmaker")
+        Dim table As DataTable = helper.HttpWebRequest()
+
+        Assert.Equal(1, table.Rows.Count)
+        Assert.Equal("17", table.Rows(0)("USR_SEQ"))
+        Assert.Equal("홍 길동+", table.Rows(0)("NM"))
+        Assert.Equal("/user/select", requests(0).AbsolutePath)
+        Dim sent As JObject = JObject.Parse(HttpUtility.ParseQueryString(requests(0).Query)("request"))
+        Assert.Equal("bGF3bWFrZXI=", CStr(sent("USER_ID")))
+
+        ' A reply that is not JSON gives an empty table.
+        Assert.Equal(0, helper.HttpWebRequest().Rows.Count)
+    End Sub
+
+End Class
