@@ -15,7 +15,7 @@ namespace HWPCONTROLLib
     [ComSourceInterfaces("HWPCONTROLLib._DHwpCtrlEvents\0\0")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl)]
-    public class HwpCtrlClass : _DHwpCtrl, HwpCtrl, _DHwpCtrlEvents_Event
+    public partial class HwpCtrlClass : _DHwpCtrl, HwpCtrl, _DHwpCtrlEvents_Event
     {
         /// <summary>
         /// Each DispId picks the member the control runs when called through IDispatch. Changing

@@ -20,6 +20,7 @@ namespace HWPCONTROLLib
         object GetAnchorPos(int type);
     }
 
+#if HWPCONTROLLIB_DISPATCH_REPEATS // the empty repeat of DHwpCtrlCode; the copy with members is in DHwpCtrlCode.cs
     /// <summary>
     /// This dispatch-only interface has no members. It shares its GUID with HwpCtrlCodeClass below,
     /// so the coclass and this interface carry the same identity.
@@ -30,6 +31,7 @@ namespace HWPCONTROLLib
     public interface DHwpCtrlCode
     {
     }
+#endif
 
     // 기본 인터페이스를 구현하는 실제 코클래스입니다.
     [System.Runtime.InteropServices.ClassInterface(ClassInterfaceType.None)]

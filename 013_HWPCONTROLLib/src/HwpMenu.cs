@@ -24,6 +24,7 @@ namespace HWPCONTROLLib
         int RemoveMenu([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string strActionID);
     }
 
+#if HWPCONTROLLIB_DISPATCH_REPEATS // the empty repeat of DHwpMenu; the copy with members is in DHwpMenu.cs
     /// <summary>
     /// This dispatch-only interface is empty. Its GUID is reused as the GUID of HwpMenuClass, so
     /// keep the two identical if either changes.
@@ -34,6 +35,7 @@ namespace HWPCONTROLLib
     public interface DHwpMenu
     {
     }
+#endif
 
     // 기본 인터페이스를 구현하는 실제 코클래스입니다.
     [System.Runtime.InteropServices.ClassInterface(ClassInterfaceType.None)]

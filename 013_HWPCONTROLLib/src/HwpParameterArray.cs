@@ -40,6 +40,7 @@ namespace HWPCONTROLLib
         void SetItem(int index, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] object value);
     }
 
+#if HWPCONTROLLIB_DISPATCH_REPEATS // the empty repeat of DHwpParameterArray; the copy with members is in DHwpParameterArray.cs
     /// <summary>
     /// This is the empty dispatch interface whose GUID doubles as the GUID of
     /// HwpParameterArrayClass.
@@ -50,6 +51,7 @@ namespace HWPCONTROLLib
     public interface DHwpParameterArray
     {
     }
+#endif
 
     // 기본 인터페이스를 구현하는 실제 코클래스입니다.
     [System.Runtime.InteropServices.ClassInterface(ClassInterfaceType.None)]

@@ -86,6 +86,7 @@ namespace HWPCONTROLLib
         void SetItem([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string itemid, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] object value);
     }
 
+#if HWPCONTROLLIB_DISPATCH_REPEATS // the empty repeat of DHwpParameterSet; the copy with members is in DHwpParameterSet.cs
     /// <summary>
     /// This is the empty dispatch interface whose GUID is also the GUID of HwpParameterSetClass.
     /// </summary>
@@ -95,6 +96,7 @@ namespace HWPCONTROLLib
     public interface DHwpParameterSet
     {
     }
+#endif
 
     // 기본 인터페이스를 구현하는 실제 코클래스입니다.
     [System.Runtime.InteropServices.ClassInterface(ClassInterfaceType.None)]

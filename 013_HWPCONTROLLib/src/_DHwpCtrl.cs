@@ -15,7 +15,7 @@ namespace HWPCONTROLLib
     [ComImport]
     [Guid("377C0BC8-E22C-45ED-851A-FBA0208DDC23")]
     [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
-    public interface _DHwpCtrl
+    public partial interface _DHwpCtrl
     {
         /// <summary>
         /// Each optional parameter typed object is marshalled as a VARIANT. When the caller leaves

@@ -10,7 +10,7 @@ namespace AxHWPCONTROLLib
 	public class AxHwpCtrl : System.Windows.Forms.AxHost
 	{
 		/// <summary>
-		/// This stays null until AttachInterfaces succeeds. Every property and method below checks
+		/// This holds the stand-in (stubs/HwpCtrl) until AttachInterfaces succeeds. Every property and method below checks
 		/// it first and throws InvalidActiveXStateException rather than making a COM call on a
 		/// control that has not been created yet.
 		/// </summary>
@@ -48,6 +48,8 @@ namespace AxHWPCONTROLLib
 			// This routes the designer's "About" verb to the control's own about box. That verb
 			// also throws if the control has not been created.
 			SetAboutBoxDelegate(new System.Windows.Forms.AxHost.AboutBoxDelegate(AboutBox));
+			// Until AttachInterfaces hands over the ActiveX (never where there is no COM), the stand-in is the control.
+			ocx = HwpCtrl.HwpDocCtrl.Create(this, new AxHwpCtrlEventMulticaster(this));
 		}
 
 		/// <summary>
@@ -2301,7 +2303,7 @@ namespace AxHWPCONTROLLib
 			return (bool)typeof(HWPCONTROLLib._DHwpCtrl).GetMethod("MovePos").Invoke(ocx, array);
 		}
 
-		public virtual bool MovePos(object moveID, object para, object pos)
+		public virtual bool MovePos(object moveID, object para = null, object pos = null)
 		{
 			if (ocx == null)
 			{
@@ -2395,7 +2397,7 @@ namespace AxHWPCONTROLLib
 			return (bool)typeof(HWPCONTROLLib._DHwpCtrl).GetMethod("InitScan").Invoke(ocx, array);
 		}
 
-		public virtual bool InitScan(object option, object range, object spara, object spos, object epara, object epos)
+		public virtual bool InitScan(object option, object range, object spara = null, object spos = null, object epara = null, object epos = null)
 		{
 			if (ocx == null)
 			{
@@ -2435,6 +2437,14 @@ namespace AxHWPCONTROLLib
 			catch (System.Exception)
 			{
 			}
+		}
+
+		/// <summary>
+		/// Mono's AxHost makes no window off Windows, so there the control takes a plain one for the stand-in.
+		/// </summary>
+		protected override void CreateHandle()
+		{
+			if (System.Environment.OSVersion.Platform == System.PlatformID.Unix) HwpCtrl.HwpDocCtrl.CreatePlainHandle(this); else base.CreateHandle();
 		}
 
 		/// <summary>

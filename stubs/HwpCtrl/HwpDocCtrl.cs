@@ -1,0 +1,446 @@
+// Stand-in for the HWP document control, the ActiveX control that 014's AxHwpCtrl hosts (there is no COM here): a plain
+// in-memory document with a caret (list, para, pos), a selection with the "Select" extend mode, named fields and simple
+// tables, offering the members that the program calls and nothing more. It needs no window handle, is cheap to create
+// and frees its document on Dispose. Unknown actions do nothing.
+// Part of stubs/HwpCtrl, the in-memory stand-in of the HWP document control.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.Remoting.Messaging;
+using System.Runtime.Remoting.Proxies;
+using HWPCONTROLLib;
+
+namespace HwpCtrl
+{
+    public sealed partial class HwpDocCtrl : _DHwpCtrlEvents_Event, IDisposable
+    {
+        const int ParasPerPage = 40;
+        static string clipboard;
+
+        readonly List<List<Para>> lists = new List<List<Para>>();
+        readonly Dictionary<int, Table> cellTable = new Dictionary<int, Table>();
+        readonly Dictionary<int, string> cellNames = new Dictionary<int, string>();
+        int cl, cp, cpos;
+        int al = -1, ap, apos;
+        bool selectMode;
+        Attr insAttr;
+        List<string> scan;
+        int scanNext;
+        string path = "";
+        HwpSet viewProperties = new HwpSet("ViewProperties"), engineProperties = new HwpSet("EngineProperties"), pageDef;
+        int vertPos;
+        _DHwpCtrlEvents sink;
+
+        public event _DHwpCtrlEvents_NotifyMessageEventHandler NotifyMessage;
+        public event _DHwpCtrlEvents_OnMouseLButtonDownEventHandler OnMouseLButtonDown;
+        public event _DHwpCtrlEvents_OnScrollEventHandler OnScroll;
+        public event _DHwpCtrlEvents_OnMouseLButtonUpEventHandler OnMouseLButtonUp;
+
+        HwpDocCtrl() { NewDocument(); }
+
+        /// <summary>The control as AxHwpCtrl sees it: events go to sink, and the document is freed with host.</summary>
+        public static _DHwpCtrl Create(Component host, _DHwpCtrlEvents sink)
+        {
+            var ctrl = new HwpDocCtrl { sink = sink };
+            if (host != null) host.Disposed += (s, e) => ctrl.Dispose();
+            return (_DHwpCtrl)new Members(ctrl).GetTransparentProxy();
+        }
+
+        /// <summary>Hands each _DHwpCtrl call to the member of the same name and signature; an argument left out comes as null.</summary>
+        sealed class Members : RealProxy
+        {
+            static readonly Dictionary<MethodBase, MethodInfo> found = new Dictionary<MethodBase, MethodInfo>();
+            readonly HwpDocCtrl ctrl;
+            public Members(HwpDocCtrl ctrl) : base(typeof(_DHwpCtrl)) { this.ctrl = ctrl; }
+            public override IMessage Invoke(IMessage msg)
+            {
+                var call = (IMethodCallMessage)msg;
+                MethodInfo m;
+                lock (found)
+                    if (!found.TryGetValue(call.MethodBase, out m))
+                        found[call.MethodBase] = m = typeof(HwpDocCtrl).GetMethod(call.MethodName, BindingFlags.Instance | BindingFlags.Public, null, (Type[])call.MethodSignature, null);
+                if (m == null) return new ReturnMessage(new NotSupportedException("The stand-in HWP control has no " + call.MethodName), call);
+                var args = call.Args.Select(a => a == Missing.Value ? null : a).ToArray();
+                try
+                {
+                    return new ReturnMessage(m.Invoke(ctrl, args), args, args.Length, call.LogicalCallContext, call);
+                }
+                catch (TargetInvocationException e)
+                {
+                    return new ReturnMessage(e.InnerException, call);
+                }
+            }
+        }
+
+        static Action<System.Windows.Forms.Control> plainHandle;
+
+        /// <summary>Gives the host the window of a plain control: Mono's AxHost makes none off Windows (it throws).</summary>
+        public static void CreatePlainHandle(System.Windows.Forms.Control host)
+        {
+            if (plainHandle == null)
+            {
+                var m = new System.Reflection.Emit.DynamicMethod("CreatePlainHandle", null, new[] { typeof(System.Windows.Forms.Control) }, typeof(System.Windows.Forms.Control), true);
+                var il = m.GetILGenerator();
+                il.Emit(System.Reflection.Emit.OpCodes.Ldarg_0);
+                il.Emit(System.Reflection.Emit.OpCodes.Call, typeof(System.Windows.Forms.Control).GetMethod("CreateHandle", BindingFlags.Instance | BindingFlags.NonPublic));
+                il.Emit(System.Reflection.Emit.OpCodes.Ret);
+                plainHandle = (Action<System.Windows.Forms.Control>)m.CreateDelegate(typeof(Action<System.Windows.Forms.Control>));
+            }
+            plainHandle(host);
+        }
+
+        public void Dispose()
+        {
+            lists.Clear();
+            cellTable.Clear();
+            cellNames.Clear();
+            scan = null;
+        }
+
+        void NewDocument()
+        {
+            lists.Clear();
+            cellTable.Clear();
+            cellNames.Clear();
+            lists.Add(new List<Para> { new Para() });
+            cl = cp = cpos = 0;
+            Cancel();
+        }
+
+        /// <summary>Makes body the document, with the cell lists of the scratch control that read it; false when there is no body.</summary>
+        bool Adopt(HwpDocCtrl from, List<Para> body)
+        {
+            if (body == null) return false;
+            NewDocument();
+            lists.Clear();
+            lists.AddRange(from.lists);
+            lists[0] = body.Count > 0 ? body : new List<Para> { new Para() };
+            foreach (var kv in from.cellTable) cellTable[kv.Key] = kv.Value;
+            foreach (var kv in from.cellNames) cellNames[kv.Key] = kv.Value;
+            return true;
+        }
+
+        List<Para> L { get { return lists[cl]; } }
+        Para P { get { return lists[cl][cp]; } }
+
+        static int Int(object v, int none)
+        {
+            if (v == null || (v is string && ((string)v).Trim().Length == 0)) return none;
+            return Convert.ToInt32(v, System.Globalization.CultureInfo.InvariantCulture);
+        }
+
+        // ---- caret and selection ----
+
+        void Cancel() { al = -1; selectMode = false; }
+
+        /// <summary>Moves the caret; in the Select mode the selection follows it, otherwise it ends.</summary>
+        bool Move(int list, int para, int pos)
+        {
+            if (list < 0 || list >= lists.Count || para < 0 || para >= lists[list].Count) return false;
+            if (!selectMode) al = -1;
+            cl = list;
+            cp = para;
+            cpos = Math.Max(0, Math.Min(pos, lists[list][para].Cs.Count));
+            insAttr = null;
+            return true;
+        }
+
+        bool HasSelection { get { return al == cl && (ap != cp || apos != cpos); } }
+
+        void Selection(out int sp, out int spos, out int ep, out int epos)
+        {
+            bool caretFirst = cp < ap || (cp == ap && cpos < apos);
+            sp = caretFirst ? cp : ap; spos = caretFirst ? cpos : apos;
+            ep = caretFirst ? ap : cp; epos = caretFirst ? apos : cpos;
+            spos = Math.Min(spos, L[sp].Cs.Count);
+            epos = Math.Min(epos, L[ep].Cs.Count);
+        }
+
+        void Select(int list, int sp, int spos, int ep, int epos)
+        {
+            selectMode = false;
+            Move(list, ep, epos);
+            al = list; ap = sp; apos = Math.Min(spos, L[sp].Cs.Count);
+        }
+
+        Attr CurrentAttr()
+        {
+            if (insAttr != null) return insAttr;
+            if (cpos > 0) return P.Cs[cpos - 1].A;
+            return P.Cs.Count > 0 ? P.Cs[0].A : Attr.Plain;
+        }
+
+        // ---- editing ----
+
+        List<Para> Extract(int list, int sp, int spos, int ep, int epos)
+        {
+            var paras = new List<Para>();
+            for (int p = sp; p <= ep; p++)
+            {
+                var src = lists[list][p];
+                var copy = src.Like();
+                int from = p == sp ? spos : 0, to = p == ep ? epos : src.Cs.Count;
+                copy.Cs.AddRange(src.Cs.GetRange(from, to - from));
+                paras.Add(copy);
+            }
+            return paras;
+        }
+
+        List<Para> SelectedParas()
+        {
+            if (!HasSelection) return null;
+            int sp, spos, ep, epos;
+            Selection(out sp, out spos, out ep, out epos);
+            return Extract(cl, sp, spos, ep, epos);
+        }
+
+        void DeleteSelection()
+        {
+            if (!HasSelection) { Cancel(); return; }
+            int sp, spos, ep, epos;
+            Selection(out sp, out spos, out ep, out epos);
+            var first = L[sp];
+            var rest = L[ep].Cs.Skip(epos).ToList();
+            first.Cs.RemoveRange(spos, first.Cs.Count - spos);
+            first.Cs.AddRange(rest);
+            L.RemoveRange(sp + 1, ep - sp);
+            Cancel();
+            Move(cl, sp, spos);
+            IsModified = 1;
+        }
+
+        /// <summary>Puts paragraphs at the caret in place of the selection; the caret ends after them.</summary>
+        void Insert(List<Para> paras)
+        {
+            DeleteSelection();
+            if (paras == null || paras.Count == 0) return;
+            var here = P;
+            var tail = here.Cs.GetRange(cpos, here.Cs.Count - cpos);
+            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; }
+            here.Cs.RemoveRange(cpos, tail.Count);
+            here.Cs.AddRange(paras[0].Cs);
+            L.InsertRange(cp + 1, paras.Skip(1));
+            var last = L[cp + paras.Count - 1];
+            int pos = last.Cs.Count;
+            last.Cs.AddRange(tail);
+            Move(cl, cp + paras.Count - 1, pos);
+            IsModified = 1;
+        }
+
+        void InsertText(string text)
+        {
+            Insert(FromText(text, P, CurrentAttr()));
+        }
+
+        void DeleteChar(bool back)
+        {
+            if (HasSelection) { DeleteSelection(); return; }
+            Cancel();
+            if (back)
+            {
+                if (cpos == 0 && cp == 0) return;
+                if (cpos > 0) Move(cl, cp, cpos - 1); else Move(cl, cp - 1, L[cp - 1].Cs.Count);
+            }
+            if (cpos < P.Cs.Count) P.Cs.RemoveAt(cpos);
+            else if (cp + 1 < L.Count) { P.Cs.AddRange(L[cp + 1].Cs); L.RemoveAt(cp + 1); }
+            IsModified = 1;
+        }
+
+        /// <summary>The paragraphs that an action on paragraphs reaches: those of the selection, else the caret's.</summary>
+        IEnumerable<Para> TargetParas()
+        {
+            if (!HasSelection) return new[] { P };
+            int sp, spos, ep, epos;
+            Selection(out sp, out spos, out ep, out epos);
+            return L.Skip(sp).Take(ep - sp + 1);
+        }
+
+        // ---- find and replace ----
+
+        /// <summary>Selects the next (or previous) match of what in the caret's list, not wrapping round; 1 when found.</summary>
+        int Find(string what, bool back)
+        {
+            if (string.IsNullOrEmpty(what)) return 0;
+            int fromPara = cp, fromPos = cpos;
+            if (HasSelection)
+            {
+                int sp, spos, ep, epos;
+                Selection(out sp, out spos, out ep, out epos);
+                fromPara = back ? sp : ep; fromPos = back ? spos : epos;
+            }
+            for (int p = fromPara; back ? p >= 0 : p < L.Count; p += back ? -1 : 1)
+            {
+                var cs = L[p].Cs;
+                var posOf = Enumerable.Range(0, cs.Count).Where(i => cs[i].Obj == null).ToList();
+                string text = new string(posOf.Select(i => cs[i].C).ToArray());
+                int limit = p != fromPara ? (back ? text.Length : 0) : posOf.Count(i => i < fromPos);
+                int at = back ? (limit < what.Length ? -1 : text.LastIndexOf(what, limit - 1, limit, StringComparison.Ordinal))
+                              : text.IndexOf(what, limit, StringComparison.Ordinal);
+                if (at < 0) continue;
+                Select(cl, p, posOf[at], p, posOf[at + what.Length - 1] + 1);
+                return 1;
+            }
+            return 0;
+        }
+
+        int ReplaceAll(string what, string with, HwpSet shape)
+        {
+            if (string.IsNullOrEmpty(what)) return 0;
+            int list = cl, para = cp, pos = cpos, count = 0;
+            for (int l = 0; l < lists.Count; l++)
+            {
+                if (lists[l].Count == 0) continue;
+                Cancel();
+                Move(l, 0, 0);
+                while (Find(what, false) == 1)
+                {
+                    int sp, spos, ep, epos;
+                    Selection(out sp, out spos, out ep, out epos);
+                    insAttr = shape == null ? L[sp].Cs[spos].A : L[sp].Cs[spos].A.With(shape);
+                    InsertText(with ?? "");
+                    count++;
+                }
+            }
+            Cancel();
+            if (!Move(list, para, pos)) Move(0, 0, 0);
+            return count > 0 ? 1 : 0;
+        }
+
+        // ---- fields and tables ----
+
+        static string FieldBase(string name, out int index)
+        {
+            index = -1;
+            int i = name.IndexOf("{{", StringComparison.Ordinal);
+            if (i < 0) return name;
+            int.TryParse(name.Substring(i + 2).TrimEnd('}'), out index);
+            return name.Substring(0, i);
+        }
+
+        /// <summary>Fields in document order: the start marker, its list, paragraph and position.</summary>
+        IEnumerable<Tuple<FieldMark, int, int, int>> Fields()
+        {
+            for (int l = 0; l < lists.Count; l++)
+                for (int p = 0; p < lists[l].Count; p++)
+                    for (int i = 0; i < lists[l][p].Cs.Count; i++)
+                        if (lists[l][p].Cs[i].Obj is FieldMark) yield return Tuple.Create((FieldMark)lists[l][p].Cs[i].Obj, l, p, i);
+        }
+
+        /// <summary>The fields named name; name{{n}} is the n-th of them.</summary>
+        List<Tuple<FieldMark, int, int, int>> FieldsNamed(string name)
+        {
+            int index;
+            string bare = FieldBase(name, out index);
+            var all = Fields().Where(f => string.Equals(f.Item1.Name, bare, StringComparison.OrdinalIgnoreCase)).ToList();
+            return index < 0 ? all : all.Skip(index).Take(1).ToList();
+        }
+
+        /// <summary>Selects (or puts the caret at one end of) a field's contents: up to its end marker.</summary>
+        void GoToField(Tuple<FieldMark, int, int, int> f, bool start, bool select)
+        {
+            int l = f.Item2, sp = f.Item3, spos = f.Item4 + 1, ep = sp, epos = spos;
+            while (ep < lists[l].Count - 1 && !lists[l][ep].Cs.Skip(epos).Any(c => c.Obj != null)) { ep++; epos = 0; }
+            while (epos < lists[l][ep].Cs.Count && lists[l][ep].Cs[epos].Obj == null) epos++;
+            Cancel();
+            if (select) Select(l, sp, spos, ep, epos);
+            else if (start) Move(l, sp, spos);
+            else Move(l, ep, epos);
+        }
+
+        FieldMark CaretField()
+        {
+            for (int p = cp, i = cpos - 1; p >= 0; p--, i = p >= 0 ? L[p].Cs.Count - 1 : 0)
+                for (; i >= 0; i--)
+                {
+                    var obj = L[p].Cs[i].Obj;
+                    if (obj is FieldMark) return (FieldMark)obj;
+                    if (obj != null) return null;
+                }
+            return null;
+        }
+
+        IEnumerable<Tuple<Table, int, int, int>> Tables()
+        {
+            for (int p = 0; p < lists[0].Count; p++)
+                for (int i = 0; i < lists[0][p].Cs.Count; i++)
+                    if (lists[0][p].Cs[i].Obj is Table) yield return Tuple.Create((Table)lists[0][p].Cs[i].Obj, 0, p, i);
+        }
+
+        Tuple<Table, int, int, int> Anchor(Table t)
+        {
+            for (int l = 0; l < lists.Count; l++)
+                for (int p = 0; p < lists[l].Count; p++)
+                {
+                    int i = lists[l][p].Cs.FindIndex(c => c.Obj == t);
+                    if (i >= 0) return Tuple.Create(t, l, p, i);
+                }
+            return null;
+        }
+
+        internal object AnchorPos(Table t)
+        {
+            var a = Anchor(t);
+            var set = new HwpSet("ListParaPos");
+            set.SetItem("List", a == null ? 0 : a.Item2);
+            set.SetItem("Para", a == null ? 0 : a.Item3);
+            set.SetItem("Pos", a == null ? 0 : a.Item4);
+            return set;
+        }
+
+        internal object NeighbourCtrl(Table t, int step)
+        {
+            var tables = Tables().Select(x => x.Item1).ToList();
+            int i = tables.IndexOf(t) + step;
+            return i >= 0 && i < tables.Count && tables.Contains(t) ? new HwpCtrlCodeObj(this, tables[i]) : null;
+        }
+
+        /// <summary>Moves to a cell of the caret's table: the row and column found from the current ones.</summary>
+        bool MoveCell(Func<Table, int, int, Tuple<int, int>> target)
+        {
+            Table t;
+            if (!cellTable.TryGetValue(cl, out t)) return false;
+            int row = t.Rows.FindIndex(r => r.Contains(cl)), col = t.Rows[row].IndexOf(cl);
+            var to = target(t, row, col);
+            if (to == null || to.Item1 < 0 || to.Item1 >= t.Rows.Count || to.Item2 < 0 || to.Item2 >= t.Rows[to.Item1].Count) return false;
+            Cancel();
+            return Move(t.Rows[to.Item1][to.Item2], 0, 0);
+        }
+
+        static Tuple<int, int> Cell(int row, int col) { return Tuple.Create(row, col); }
+
+        static Tuple<int, int> NextCell(Table t, int row, int col, int step)
+        {
+            col += step;
+            if (col >= t.Rows[row].Count) { row++; col = 0; }
+            if (col < 0 && --row >= 0) col = t.Rows[row].Count - 1;
+            return Cell(row, col);
+        }
+
+        List<int> NewRow(Table t, int cols)
+        {
+            return Enumerable.Range(0, cols).Select(i => NewList(t, new List<Para> { new Para() })).ToList();
+        }
+
+        bool TableEdit(Action<Table, int, int> edit)
+        {
+            Table t;
+            if (!cellTable.TryGetValue(cl, out t)) return false;
+            int row = t.Rows.FindIndex(r => r.Contains(cl));
+            edit(t, row, t.Rows[row].IndexOf(cl));
+            IsModified = 1;
+            return true;
+        }
+
+        void CreateTable(int rows, int cols)
+        {
+            var t = new Table();
+            for (int r = 0; r < Math.Max(rows, 1); r++) t.Rows.Add(NewRow(t, Math.Max(cols, 1)));
+            var para = P.Like();
+            para.Cs.Add(new Ch { C = '\uFFFC', A = CurrentAttr(), Obj = t });
+            Insert(new List<Para> { para });
+            Move(t.Rows[0][0], 0, 0);
+        }
+    }
+}
