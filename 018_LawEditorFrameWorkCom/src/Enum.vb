@@ -28,6 +28,8 @@ Public NotInheritable Class ContentsDefined
     Public Shared ReadOnly DOCUMENT_COMMAND_FIX_CONTENTS As String = "<고정>"
     Public Shared ReadOnly DOCUMENT_COMMAND_COMPARETABLE_TITLE As String = "신ㆍ구조문대비표"
     Public Shared ReadOnly DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE As String = "신ㆍ구정원대비표"
+    Public Shared ReadOnly DOCUMENT_TABLE_PREFIX As String = "별표"
+    Public Shared ReadOnly DOCUMENT_FORM_PREFIX As String = "별지"
 
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_SUGGESTREASION() As String = {"제안이유", "개정이유", "제정이유", "개정(제정)이유", "폐지이유"}
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_SUGGESTREASION_PATTERN() As String = {"제안(\s)?이유", "개정(\s)?이유", "제정(\s)?이유", "개정(제정)(\s)?이유", "폐지(\s)?이유"}

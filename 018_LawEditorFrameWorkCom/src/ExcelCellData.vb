@@ -17,6 +17,11 @@ Public Class ExcelCellData
 		Number
 		Link
 		Image
+		' Names the other parts use, after the first members so that their values stay.
+		[CELL_TYPE_HYPERLINK]
+		[CELL_TYPE_TEXT]
+		[Normal]
+		[TEXT]
 	End Enum
 
 	''' <summary>
@@ -31,6 +36,11 @@ Public Class ExcelCellData
 		Blue
 		Yellow
 		none
+		' Names the other parts use, after the first members so that their values stay.
+		[LightGray]
+		[LightYellow]
+		[Merge]
+		[주황]
 	End Enum
 
 	''' <summary>
@@ -41,6 +51,13 @@ Public Class ExcelCellData
 		Left
 		Center
 		Right
+		' Names the other parts use, after the first members so that their values stay.
+		[ALIGN_CENTER]
+		[ALIGN_LEFT]
+		[CENTER_BOX]
+		[LEFT_BOX]
+		[MiddleCenter]
+		[MiddleLeft]
 	End Enum
 
 #End Region

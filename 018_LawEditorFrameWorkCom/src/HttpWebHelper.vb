@@ -169,6 +169,198 @@ Public Class HttpWebHelper
         selectAllOrgRelList
         updateOrgRpDesc
         checkSnsLogin
+
+        ' Names the callers use for the requests above (each is the same request: its parameters and the fields read back).
+        [LawFileDownload] = BodyDown
+        [FMS_LAWDOC_SERVER_004] = CheckAutoLogin
+        [HIGHER_POSITION_JOSPA] = checkDic
+        [LAWM_POPUP_POLL] = checkJoinInPoll
+        [WebBiz_Snslogin_Result] = checkSnsLogin
+        [SetDeleteSampleInfo] = deleteCheckIndexSample
+        [DeletePGLink] = DeleteLawLinkage
+        [revision_history_for_decree] = getADAncRevTypeAdmrul
+        [revision_history_for_law] = getADAncRevTypeLsi
+        [revision_history_for_rule] = getADAncRevTypeOrdin
+        [AdmRulfileDownload] = getAdmrulInfo
+        [ANCNO_FILE_PATH] = getAncFileSavedPath
+        [POST_CATEGORY_LORRODOR] = getCheckIndexCategory
+        [SELECT_COMBO_LIST] = getCheckIndexCategory
+        [SELECT_JO_STANDARD_SAMPLE_LIST] = getCheckIndexContentsList
+        [GET_WORD_TITLE] = getCheckIndexDescList
+        [SELECT_JO_STANDARD_INDEX_LIST] = getCheckIndexDescList
+        [SearchScheduleJob] = getClientJobCommandList
+        [Parameter_CT_EW_LIST_READ_STEP] = getEasyWordCategory
+        [Parameter_CT_EW_LIST] = getEasyWordList
+        [MainLineSV] = getErrorReport
+        [tp_lawSearch_05] = getIndexContentsList
+        [JomunTargetAnnouncesSearch_485730] = getIndexTitleList
+        [현행법령정보] = getLawmkGwanboInfo
+        [LMSTS_01_WEB_SERVICE] = getLmStsDescList
+        [AncListByLaw] = getLsiAllAncList
+        [RetrieveLobylowAll] = getLsiEtcInfo
+        [POST_linkedit_getParams] = getOpenLinkParams
+        [Req9328] = getOrdinInfo
+        [CORE_6_LOADER_LAW_FILE_BY_PARAM] = getOrdinPlanLawName
+        [NE_CTN_GET_ORG_LIST] = getOrdinRootOrgList
+        [ORDING_ORG_05_WEB_SERVICE] = getOrdinRootOrgList
+        [DEPARTMENT_RELATION_LIST] = getRelLawDocList
+        [GET_FILE_LINK_LAW_INFO] = getRelLawDocList
+        [GET_FILE_LINK_LAW_INFO_EXCEL] = getRelLawDocList
+        [LMSTS_RELTA_01_WEB_SERVICE] = getRelLawDocList
+        [시행법령이력데이터] = getRelTHDCMPIndexList
+        [작업용법령데이터] = getRelTHDCMPLawList
+        [개정안내용] = getScheduledJoChange
+        [GetLsiData] = getStyledLicLawList
+        [GET_FILE_LIST] = getSubFileList
+        [KLAWEVE_14_LAWLIST_BY_NMS_JOB] = getThirdCompareLsNmByNm
+        [LawResultSave] = insertAncLawInfo
+        [AppendCategory] = insertCheckIndexCategory
+        [SetAppendSampleInfo] = insertCheckIndexSample
+        [_117] = insertEditorPoll
+        [Up3EditInsertError] = insertErrorReport
+        [SendServerLogDataInfo] = LawEditorLogSend
+        [LawFileMerge_ANCL] = LawmkAncFileUpload
+        [MINISTRY_LOCAL_LAW_LIST] = LawServerList
+        [TestPonmulgam] = LawServerList
+        [RetrieveLawbillbase] = LawServerListDown
+        [CreateFileupload] = LawServerSend
+        [LawFileUpLoad] = LawServerSend
+        [Req9353FileStringUpload] = LawServerSend
+        [Up3EditErrReport] = LawServerSend
+        [UPERR_UPLOD] = LawServerSend
+        [UPLOAD_2] = LawServerSend
+        [WebUpLoad] = LawServerSend
+        [CreateReviewpagerec] = LawServerSendDocCount
+        [UpdateLawbillversion] = LawServerSendDS
+        [UpdateLawbillverReview] = LawServerSendSS
+        [LawList3SearchLbicId] = LawStatChk
+        [getLawXmlSiRyungGubun] = LawTest_getAdmrulRvsdoc
+        [TitleGetAdmruleTextInfo] = LawTest_getAdmrulRvsdoc
+        [getLawXmlLawGubun] = LawTest_getLsiRvsdoc
+        [TitleGetLawTextInfo] = LawTest_getLsiRvsdoc
+        [getLawXmlBuRyungGubun] = LawTest_getOrdinRvsdoc
+        [TitleGetOrdinTextInfo] = LawTest_getOrdinRvsdoc
+        [GetAdmruleTextInfo] = LawTest_selectBeforeAdmrul
+        [getLawXmlSiRyung] = LawTest_selectBeforeAdmrul
+        [GetLawTextInfo] = LawTest_selectBeforeLsi
+        [getLawXmlLaw] = LawTest_selectBeforeLsi
+        [getLawXmlBuRyung] = LawTest_selectBeforeOrdin
+        [GetOrdinTextInfo] = LawTest_selectBeforeOrdin
+        [CurrentLawMakingFileCreate] = LE_File_Download
+        [HttpWebFileDownLoad] = LE_File_Download
+        [LawSystemLibaryDownLoad] = LE_File_Download
+        [NewSearch] = LE_File_Download
+        [Req9310CSFileDownload] = LE_File_Download
+        [파일공통서블릿] = LE_File_Download
+        [LAW_ADMIN_LOGIN] = Login
+        [FMS_LAWDOC_SERVER_048] = LogMenuActionHistory
+        [FMS_LAWDOC_SERVER_047] = LogMenuMoveHistory
+        [FMS_LAWDOC_SERVER_046] = LogUsageHistory
+        [InsAdmrulLsiCur] = makesNewAdmrul
+        [InsRemndlfdlgCur] = makesNewLsi
+        [InsLsifCur] = makesNewLsiEtc
+        [GetLawDeptTable] = OPM_OM
+        [GetRevformList] = OPM_OM
+        [Sso] = QuestionUrl
+        [USER_REG_REQUEST] = QuestionUrl
+        [법령문서실조회URL] = QuestionUrl
+        [KLAW_API_53_SUB_JO_CHECK_JOB] = refContents
+        [KLAW_API_08_LAWNAME_TO_LINK_JOB] = refIndex
+        [LawBundleRevise] = SearchAllLaw
+        [HandleJobdocSearchList] = SearchLawDetail
+        [SEARCH_RELATION_WORD2] = SearchOtherLaw
+        [RELATION_WORD_CHANGE_LAW] = SearchOwnLaw
+        [Admrul] = SelectAdmrul
+        [LawApi행정규칙목록Json] = SelectAdmrul
+        [LocalLawadministrule] = SelectAdmrul
+        [LAW_JONGJEON_ADDITION_LIST2] = selectAdmrulArBodyList
+        [SchoolRule_Content] = selectAdmrulArBodyList
+        [GetRevInfo] = SelectAdmrulByName
+        [SendAdmrulName] = SelectAdmrulByName
+        [anc_subm] = SelectAdmrulLaw_lsnm
+        [PG_SRCH_ADMRUL_CPTOFI_NM] = SelectAdmrulLaw_lsnm
+        [SelectRuleInfoByLsNm] = SelectAdmrulLaw_lsnm
+        [PG_SRCH_ADMRUL_BODY] = SelectAdmrulLawEFYD
+        [SEARCH_ADMR_INFO_LIST] = SelectAdmrulLawEFYD
+        [행정규칙] = SelectAdmrulLawEFYD
+        [ADMRUL_TYPE_02_WEB_SERVICE] = selectAdmrulLsClsTypeList
+        [LawOrgList] = selectAdmrulLsClsTypeList
+        [AdminRuleSearchList] = selectAdmrulServerSavedList
+        [TitleRuleList] = selectAdmrulTelList
+        [PGSettingDeptRelOrgList] = selectAllOrgRelList
+        [PGSettingDeptOrgList] = selectAllOrgRepList
+        [PGSettingOrgList] = selectAllOrgTopList
+        [BuchikDetaile_Admrul] = selectARAdmrul_one
+        [BuchikList_Admrul] = SelectARAdmrulList
+        [BuchikDetaile_Statue] = selectARLsi_one
+        [BuchikList_Statue] = SelectARLsiList
+        [BuchikDetaile_Ordin] = selectAROrdin_one
+        [BuchikList_Ordin] = SelectAROrdinList
+        [CurrentLaw] = SelectCurrentLaw
+        [Lawadministrule] = SelectCurrentLaw
+        [LawApi현행연혁목록Json] = SelectCurrentLaw
+        [BylKindView] = SelectLawByl
+        [GET_ATCH_FROM_INFO_NON_TEST] = SelectLawByl
+        [LawAtFmList] = SelectLawByl
+        [GetLawInfo] = SelectLawByName
+        [SendLawFileName] = SelectLawByName
+        [MINISTRY_VIEW_LAW_LIST] = selectLawEtcServerSavedList
+        [GetLawSTypeHistory] = SelectLawHistory
+        [LAW_HISTORY_LIST] = SelectLawHistory
+        [LawViewSmly] = SelectLawInfo
+        [CurrentVersionBodyRefer] = SelectLawLinkage
+        [LawContentsDetailLinkType] = SelectLawLinkType
+        [LawViewAddr] = SelectLawLinkType
+        [LawJomunRlat] = SelectLawLinkTypeList
+        [URL_LawLinkSearch] = SelectLawLinkTypeList
+        [LawWorkList] = SelectLawSaveList
+        [RetrieveRegister] = selectLawServerSavedList
+        [GetAddrInfo] = SelectLawTelList
+        [LawDept] = SelectLawTelList
+        [TitleLawList] = SelectLawTelList
+        [Law_Content] = selectLsArBodyList
+        [LAW_JONGJEON_ADDITION_LIST1] = selectLsArBodyList
+        [LawKukhoiGroundOrgList] = selectLsiDeptList
+        [ORG_05_WEB_SERVICE] = selectLsiDeptList
+        [act_famnm] = SelectLsiLaw_lsnm
+        [PG_SRCH_LAW_CPTOFI_NM] = SelectLsiLaw_lsnm
+        [SelectLawInfoByLsNm] = SelectLsiLaw_lsnm
+        [TabeobLaw] = SelectLsiLaw_lsnm
+        [LawSearch] = SelectLsiLawEFYD
+        [PG_SRCH_LAW_BODY] = SelectLsiLawEFYD
+        [SEARCH_LAW_INFO_LIST] = SelectLsiLawEFYD
+        [LawApi자치법규목록Json] = SelectOrdin
+        [Ordin] = SelectOrdin
+        [Ordininfo] = SelectOrdin
+        [LAW_JONGJEON_ADDITION_LIST3] = selectOrdinArBodyList
+        [Ordinance_Content] = selectOrdinArBodyList
+        [GetLocLawInfo] = SelectOrdinByName
+        [SendOrdinName] = SelectOrdinByName
+        [anc_subm_chg] = SelectOrdinLaw_lsnm
+        [PG_SRCH_STDREG_CPTOFI_NM] = SelectOrdinLaw_lsnm
+        [SelectOrdinInfoByLsNm] = SelectOrdinLaw_lsnm
+        [PG_SRCH_STDREG_BODY] = SelectOrdinLawEFYD
+        [관련기관명령] = SelectOrdinLawEFYD
+        [Req9326] = selectOrdinServerSavedList
+        [TitleJachiList] = selectOrdinTelList
+        [GET_DEPT_COUNT] = selectOrgRepList
+        [SelectListOrgListByOrgNm] = selectOrgRepList
+        [GET_MINISTER_TITLE_NAME] = selectOrgRepTitleName
+        [SelectListOrgListByOrgNmParse] = selectOrgRepTitleName
+        [TEAM_COMMON_LAW_LIST] = SelectServerLawList
+        [LawmakGetUserInfo] = SelectUserSeq
+        [WebBiz_Sns_Frm_Login] = UerSnslogin
+        [LawFileMerge] = updateAdmrulFL
+        [UPDATE_STYLED_PLAN_FILE_YN_ADM] = updateAdmrulSytledHwp
+        [lcfRegistGzt] = updateLawmkGwanboInfo
+        [SET_DB_UPERR_LAW_GWANBO] = updateLawmkGwanboInfo
+        [FMS_LAWDOC_SERVER_005] = UpdateLogin
+        [CreateFileInfoBat] = updateLsiEtcFL
+        [UPDATE_STYLED_PLAN_FILE_YN] = updateLsiSytledHwp
+        [Req9329] = updateOrdinFL
+        [UPDATE_STYLED_PLAN_FILE_YN_ORD] = updateOrdinSytledHwp
+        [PGSettingDeptOrgSave] = updateOrgRpDesc
+        [LAW_ADMIN_LOADDATA_USER] = UserInfo
     End Enum
 
     Public Enum HttpWebServerType
@@ -176,7 +368,103 @@ Public Class HttpWebHelper
         MakingServer
         OpinionServer
         SearchSever
+
+        ' Names the callers use for the four servers (the one each caller's requests go to).
+        [anc_doc] = EditorServer
+        [ApiEdit] = EditorServer
+        [ApiServer] = EditorServer
+        [Arms] = EditorServer
+        [BIZ] = EditorServer
+        [CORP] = EditorServer
+        [ctl9_law] = EditorServer
+        [Default] = EditorServer
+        [DEFAULT_SERVER] = EditorServer
+        [DOTNET_SERVER] = EditorServer
+        [DRF_Page] = EditorServer
+        [EDITER_WEB] = EditorServer
+        [Education] = EditorServer
+        [EYE_REST] = EditorServer
+        [FCKBIZ] = EditorServer
+        [Forign] = EditorServer
+        [Gallera] = EditorServer
+        [Gwanbo] = EditorServer
+        [Intra] = EditorServer
+        [JSON_WEB] = EditorServer
+        [KLawAPI] = EditorServer
+        [KlawLaw] = EditorServer
+        [LANTEREL] = EditorServer
+        [Law] = EditorServer
+        [LAW_EDITOR] = EditorServer
+        [LAW_Editor_212] = EditorServer
+        [Law_nEdit] = EditorServer
+        [LAW_SERVER] = EditorServer
+        [LawActionService] = EditorServer
+        [LAWCONTENT] = EditorServer
+        [LawEditor] = EditorServer
+        [LawEditorConn] = EditorServer
+        [LawGo] = EditorServer
+        [LawServer] = EditorServer
+        [LawService] = EditorServer
+        [LawViewer] = EditorServer
+        [LE_WAS] = EditorServer
+        [LEGIS_SERVER] = EditorServer
+        [Legislation] = EditorServer
+        [Main] = EditorServer
+        [MAIN_SERVER] = EditorServer
+        [ML] = EditorServer
+        [None] = EditorServer
+        [Normal] = EditorServer
+        [PG] = EditorServer
+        [RealServer] = EditorServer
+        [SERVER_JOINKOR] = EditorServer
+        [ServerAESLocal] = EditorServer
+        [ServerLaw] = EditorServer
+        [ServerNJS] = EditorServer
+        [ServerURL] = EditorServer
+        [ServiceCenter] = EditorServer
+        [StyleFileServer] = EditorServer
+        [Target] = EditorServer
+        [경량형] = EditorServer
+        [국가법령정보센터] = EditorServer
+        [국가인증] = EditorServer
+        [기본서버] = EditorServer
+        [법제처] = EditorServer
+        [AWS] = MakingServer
+        [GwanboK] = MakingServer
+        [Home] = MakingServer
+        [JSP_SERVER] = MakingServer
+        [Klaw3File] = MakingServer
+        [Klaw3Jodori] = MakingServer
+        [Klaw3Web] = MakingServer
+        [LinkLaw] = MakingServer
+        [OPEN] = MakingServer
+        [ServerLocal] = MakingServer
+        [WebApiServer] = MakingServer
+        [WebBiz] = MakingServer
+        [WWW] = MakingServer
+        [LAW_Editor_211] = SearchSever
+        [SearchServer] = SearchSever
+        [TestServer] = SearchSever
     End Enum
+
+    ''' <summary>
+    ''' The connection type set from [INFO] QASERVER (LawComGlobal.ConnType): 0 HTTP, 1 HTTPS, 2 DEV, 3 LOCAL, 4 PHP.
+    ''' </summary>
+    Public Enum Protocol
+        HTTP
+        HTTPS
+        DEV
+        LOCAL
+        PHP
+    End Enum
+
+    ''' <summary>
+    ''' Parameter names of the law requests, for WebParameter keys.
+    ''' </summary>
+    Public NotInheritable Class KLawParamKeyType
+        Public Const LS_NM As String = "LS_NM"
+        Public Const LS_ID As String = "LS_ID"
+    End Class
 
     Public targetServerAddress As String
 
@@ -231,6 +519,7 @@ Public Class HttpWebHelper
                         targetServerAddress = "http://api.portal.example/SCH"
                     End If
             End Select
+            targetServerAddress = UtilHttpWeb.ToServerBase(targetServerAddress)
         End Set
     End Property
 
@@ -910,19 +1199,19 @@ Public Class HttpWebHelper
         Dim checkUrls As String = String.Format("http://api.portal.example/SE/edtr/check.txt", "gov")
         Dim logDestPath As String = String.Format("{0}\check.txt", UtilFolder.GetTmpFolder())
         Try
-            If UtilHttpWeb.HttpWebFileDownLoad(checkUrls, logDestPath) Then
+            If UtilHttpWeb.HttpWebFileDownLoad(UtilHttpWeb.ToServerBase(checkUrls), logDestPath) Then
                 Return LawNetType.INNER
             End If
 
             checkUrls = String.Format("http://api.portal.example/SE/edtr/check_out.txt", "gov")
-            If UtilHttpWeb.HttpWebFileDownLoad(checkUrls, logDestPath) Then
+            If UtilHttpWeb.HttpWebFileDownLoad(UtilHttpWeb.ToServerBase(checkUrls), logDestPath) Then
                 Return LawNetType.OUTSIDE
             End If
             Return LawNetType.NON
         Catch ex As Exception
             Try
                 checkUrls = String.Format("http://api.portal.example/SE/edtr/check_out.txt", "gov")
-                If UtilHttpWeb.HttpWebFileDownLoad(checkUrls, logDestPath) Then
+                If UtilHttpWeb.HttpWebFileDownLoad(UtilHttpWeb.ToServerBase(checkUrls), logDestPath) Then
                     Return LawNetType.OUTSIDE
                 End If
                 Return LawNetType.NON

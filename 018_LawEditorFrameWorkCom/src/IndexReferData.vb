@@ -34,6 +34,16 @@ Public Class IndexReferData
 		''' </summary>
 		Current = 0		' 현행법령
 		Other = 1			' 삭제법령, 이력법령
+		' Names the other parts use, after the first members so that their values stay.
+		[BASE_VIEW]
+		[LAW]
+		[ORHER_LAW]
+		[OtherLaw]
+		[THIS]
+		[fromOtherLaw]
+		[refer]
+		[request]
+		[시행법령]
 	End Enum
 
 	''' <summary>

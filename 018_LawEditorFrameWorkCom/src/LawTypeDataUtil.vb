@@ -155,6 +155,32 @@ Public Class LawTypeDataUtil
     Public Enum TypeStringType
         Code = 0
         Name = 1
+        ' Names the other parts use, after the first members so that their values stay.
+        [Analyzer]
+        [Arc_OnlyName]
+        [Basic]
+        [CodeString]
+        [Data1]
+        [Desc]
+        [FunctionName]
+        [KorName]
+        [LawDataNumeric]
+        [LawName]
+        [LawRevTypeString]
+        [LawRevType_Name]
+        [NameString]
+        [NameStringData]
+        [REV_CNT]
+        [ShortKorName]
+        [ShortName]
+        [String]
+        [TypeNM]
+        [eToualTypeString]
+        [lawtypeName]
+        [sType0]
+        [명칭]
+        [명칭약어]
+        [법률안]
     End Enum
 
 

@@ -12,6 +12,14 @@ Partial Public Class MessageHelper
 		Question		' 질문에 사용하는 기본 아이콘을 표시 MessageBoxIcon.Question.
 		Question2
 		Base
+		' Names the other parts use, after the first members so that their values stay.
+		[Message]
+		[None]
+		[OK]
+		[YES_NO]
+		[YES_NO_QUESTION]
+		[YesNo]
+		[save]
 	End Enum
 
 	Public Shared ParentMainForm As IMessageBox

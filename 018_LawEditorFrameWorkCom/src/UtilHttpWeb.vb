@@ -7,9 +7,25 @@ Imports System.Text
 '''     2012.07.03 HttpWebRequest method 추가 및 기존 method는 level 확인 후 새로운 method 호출
 ''' </summary>
 Public Class UtilHttpWeb
+    ''' <summary>
+    ''' With [INFO] SERVER_BASE in the user ini (such as http://127.0.0.1:8080), url with that
+    ''' scheme, host and port in place of its own; without it, url as it is.
+    ''' </summary>
+    Public Shared Function ToServerBase(ByVal url As String) As String
+        Dim base As String = ""
+        Try
+            base = UtilIni.GetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", "").Trim
+        Catch ex As Exception
+        End Try
+        If base.Length = 0 OrElse url Is Nothing Then Return url
+        Return Text.RegularExpressions.Regex.Replace(url, "^[A-Za-z]+://[^/?#]+", base.TrimEnd("/"c))
+    End Function
+
     Public Enum HttpWebMethodType
         HttpGet
         HttpPost
+        [GET] = HttpGet
+        POST = HttpPost
     End Enum
     ''' <summary>
     ''' Connect wait in ms for IsDomainAlive. It is halved after each quick connect and put back to

@@ -11,6 +11,8 @@ Public Module UtilIni
         HwpVer
         UpdateInfo
 
+        ' Names the other parts use, after the first members so that their values stay.
+        [Editor] = LawEditor
     End Enum
 
 #Region "DllImports"

@@ -15,6 +15,19 @@ Public Class UtilUI
         XML
         HWP_XML
         EXCEL
+        ' Names the other parts use, after the first members so that their values stay.
+        [AllFiles] = ALL
+        [FileTypeOpenFilterLaw3] = LAWOpen
+        [HWPX] = HWP
+        [HWPX_Type] = HWP
+        [HWP_FILE] = HWP
+        [HwpDoc] = HWP
+        [HwpFile] = HWP
+        [HwpOrXml] = HWP_XML
+        [LawFile] = LAWOpen
+        [ORG_TARGET_DOC]
+        [XLSX] = EXCEL
+        [hwp_hwpx] = HWP
     End Enum
     ''' <summary>
     ''' The incoming filename is shown as the dialog's default name.

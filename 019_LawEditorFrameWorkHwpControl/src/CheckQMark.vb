@@ -16,14 +16,14 @@ Public Class CheckQMark
     Private Shared Function GetQMarkString(ByVal QMType As QMarkType, ByVal bFront As Boolean, ByVal bTagString As Boolean) As String
         Dim sRet As String = ""
         Select Case QMType
-            Case QMarkType.NORMAL
+            Case QMarkType.DQM
                 If bTagString Then
                     If bFront Then sRet = "“" Else sRet = "”"
 
                 Else
                     If bFront Then sRet = "|66|" Else sRet = "|99|"
                 End If
-            Case QMarkType.SINGLE
+            Case QMarkType.SQM
                 If bTagString Then
                     If bFront Then sRet = "‘" Else sRet = "’"
                 Else
@@ -43,8 +43,8 @@ Public Class CheckQMark
             Try
                 oHwpCtrl.UtilHwp.SetData(sData, False)
 
-                CheckReplace(oHwpCtrl, QMarkType.NORMAL, viewLoading)
-                CheckReplace(oHwpCtrl, QMarkType.SINGLE, viewLoading)
+                CheckReplace(oHwpCtrl, QMarkType.DQM, viewLoading)
+                CheckReplace(oHwpCtrl, QMarkType.SQM, viewLoading)
                 Return oHwpCtrl.UtilHwp.GetData(False)
 
             Catch exThread As ThreadInterruptedException
@@ -62,8 +62,8 @@ Public Class CheckQMark
 
 
     Public Shared Function updatePlain(ByVal inText As String) As String
-        inText = updatePlain(inText, QMarkType.NORMAL)
-        inText = updatePlain(inText, QMarkType.SINGLE)
+        inText = updatePlain(inText, QMarkType.DQM)
+        inText = updatePlain(inText, QMarkType.SQM)
         Return inText
     End Function
 
@@ -84,9 +84,9 @@ Public Class CheckQMark
         Dim replaceQuotationMark As String = ""
 
         Select Case markType
-            Case QMarkType.NORMAL
+            Case QMarkType.DQM
                 replaceQuotationMark = """"
-            Case QMarkType.SINGLE
+            Case QMarkType.SQM
                 replaceQuotationMark = "'"
         End Select
 
@@ -147,9 +147,9 @@ Public Class CheckQMark
 
             Dim sQMarkText As String = ""
             Select Case QMType
-                Case QMarkType.NORMAL
+                Case QMarkType.DQM
                     sQMarkText = """"
-                Case QMarkType.SINGLE
+                Case QMarkType.SQM
                     sQMarkText = "'"
             End Select
 

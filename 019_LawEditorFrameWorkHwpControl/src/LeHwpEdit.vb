@@ -87,6 +87,18 @@ Public Class LEHwpEdit
 
     End Sub
 
+    ''' <summary>
+    ''' Handles UtilHwp.EventSaveAs: hands the save state on to the active main window (IFrmMain)
+    ''' on that window's thread.
+    ''' </summary>
+    Private Sub HwpSaveAs(ByVal status As HWPWorkType)
+        ActFrm = Form.ActiveForm
+        If TypeOf ActFrm Is IFrmMain Then
+            HwpStatusChanged = AddressOf CType(ActFrm, IFrmMain).ChangeHWPWorkStatus
+            ActFrm.Invoke(HwpStatusChanged, status)
+        End If
+    End Sub
+
 #End Region
 
 #Region "Document Managment"
@@ -217,13 +229,13 @@ Public Class LEHwpEdit
 
         strNewValue = String.Format("{0}FilePathCheckerModule.dll", path)
 
-        Dim strOldValue As String = LawEditor.FrameWork.Com.UtilRegistry.ReadValue("Software\Hnc\HwpCtrl\Modules", "HwpFilePathCheckerSE", UtilRegistry.RegistryType.UserApp)
+        Dim strOldValue As String = LawEditor.FrameWork.Com.UtilRegistry.ReadValue("Software\Hnc\HwpCtrl\Modules", "HwpFilePathCheckerSE", UtilRegistry.RegistryType.CurrentUser)
         ' The compare ignores case, so the value is rewritten only when the paths differ beyond
         ' letter case.
         If String.Compare(strNewValue, strOldValue, True) = 0 Then
 
         Else
-            UtilRegistry.WriteValue("Software\Hnc\HwpCtrl\Modules", "HwpFilePathCheckerSE", strNewValue, UtilRegistry.RegistryType.UserApp)
+            UtilRegistry.WriteValue("Software\Hnc\HwpCtrl\Modules", "HwpFilePathCheckerSE", strNewValue, UtilRegistry.RegistryType.CurrentUser)
         End If
 
         AxHwpCtrl1.RegisterModule("FilePathCheckDLL", "HwpFilePathCheckerSE")

@@ -21,7 +21,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' </summary>
     Public Function getIndexType(ByVal innnn_text As String) As LawPartType
 
-        Dim rtn_type As LawPartType = LawPartType.NONE
+        Dim rtn_type As LawPartType = LawPartType.NULL
 
         ' The first matching pattern decides the result, so the order of
         ' INDEX_SYMBOL_PATTERNS_DESC matters. It must line up index by index with
@@ -32,7 +32,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 Dim jo_hang_ho_mok As LawPartType = PatternDefined.INDEX_TEXT_PATTERNS_TYPE(Index)
                 ' Only JO through MOK get the trailing-text check; other matched types are
                 ' returned as they are.
-                If jo_hang_ho_mok >= LawPartType.JO AndAlso jo_hang_ho_mok <= LawPartType.MOK Then
+                If jo_hang_ho_mok >= LawPartType.JO AndAlso jo_hang_ho_mok <= LawPartType.MO Then
                     Dim matched As Match = Nothing
                     matched = System.Text.RegularExpressions.Regex.Match(innnn_text.Trim(), symbol_pattern_desc)
                     If matched IsNot Nothing AndAlso matched.Value.Length > 0 Then
@@ -41,7 +41,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
                         ' A number followed by any character other than "(" or a space is not
                         ' treated as numbering. No later pattern is tried in that case.
                         If is_strange.Length > 0 AndAlso is_strange.StartsWith("(") = False And is_strange.StartsWith(" ") = False Then
-                            rtn_type = LawPartType.NONE
+                            rtn_type = LawPartType.NULL
                             Exit For
                         End If
                     End If

@@ -217,6 +217,29 @@ Partial Public NotInheritable Class UtilHwpCtrl
     End Enum
 
 
+    ''' <summary>
+    ''' The kinds GetText returns while scanning: 1 ends the list, 2 and 3 carry text, 4 and 5
+    ''' enter and leave a control, and values above 100 are errors.
+    ''' </summary>
+    Enum TEXT_RETURN_CODE
+        FAILURE_OR_END = 0
+        START_OF_LIST = 1
+        NORMAL_STRING = 2
+        NEXT_PARA = 3
+        GOIN_CONTROL = 4
+        OUT_OF_CONTROL = 5
+        START_OF_DOC = 101
+        START_OF_OUTLIST = 102
+    End Enum
+
+    ''' <summary>
+    ''' Style indexes of the document templates; 9 is the plain text style that removeStyle and
+    ''' setHwpStyle fall back to.
+    ''' </summary>
+    Enum ParaStyle
+        Text = 9
+    End Enum
+
     Enum AlignType
         [Both]
         Left

@@ -197,18 +197,18 @@ Partial Public NotInheritable Class UtilHwpCtrl
             ' Moving to the end before and after the insert leaves the cursor after the new
             ' page. When addToBottom is False, the template goes in at the cursor and the
             ' cursor is not moved afterwards.
-            MovePos(moveCtrl.moveDocEnd)
+            MovePos(MOVE_POS_E.moveBottomOfFile)
         End If
         Me.InsertHWPFile(String.Format("{0}\{1}", UtilFolder.GetDocFolder, Resource.RFiles.COM_TMPT_01), addToBottom)
 
         If addToBottom Then
-            MovePos(moveCtrl.moveDocEnd)
+            MovePos(MOVE_POS_E.moveBottomOfFile)
         End If
     End Sub
 
     Public Sub appendTemplete(ByVal doc_full_path As String, Optional ByVal appendToNewPage As Boolean = True)
         Try
-            MovePos(moveCtrl.moveDocEnd)
+            MovePos(MOVE_POS_E.moveBottomOfFile)
             If (appendToNewPage) Then
                 InsertHWPFile(doc_full_path, True)
             Else
@@ -236,7 +236,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             End If
 
 
-            MovePos(moveCtrl.moveDocEnd)
+            MovePos(MOVE_POS_E.moveBottomOfFile)
         Catch ex1 As System.Threading.ThreadInterruptedException
         Catch ex2 As System.Threading.ThreadAbortException
         Catch ex As Exception

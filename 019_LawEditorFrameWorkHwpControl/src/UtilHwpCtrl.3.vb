@@ -151,7 +151,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         ' (0, True) resolves to the Integer overload: no breaks inserted, and blank lines are
         ' removed upward first. Downward removal follows.
         DeleteCrLf(0, True)
-        MovePos(EmpHwpMovePos.movePARADOWN)
+        MovePos(MOVE_POS_E.moveNextPara)
         DeleteCrLf(0, False)
     End Sub
 
@@ -397,7 +397,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         GetPos(posi.list, posi.para, posi.posi)
     End Sub
 
-    Public Sub GetPos(ByRef list As Integer, ByRef para As Integer, ByRef pos As Integer)
+    Public Sub GetPos(ByRef list As Integer, ByRef para As Integer, Optional ByRef pos As Integer = 0)
         AxHwpCtrl1.GetPos(list, para, pos)
     End Sub
 

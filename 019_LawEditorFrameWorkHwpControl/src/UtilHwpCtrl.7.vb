@@ -113,47 +113,47 @@ Partial Public NotInheritable Class UtilHwpCtrl
     Public Sub ApplyIndexStyle(ByVal joContents As String, ByVal indexType As Com.LawPartType)
         ' Number of leading blank characters getBlank reports for the contents; it picks the
         ' outline depth below.
-        Dim lBlankNum As Integer = getBlank(joContents, True).Length
+        Dim lBlankNum As Integer = UtilString.getBlank(joContents, True).Length
 
         Dim intStyleIdx As Integer = 1
         Select Case indexType
-            Case LawPartType.Hang1, LawPartType.Hang2, LawPartType.Hang3, LawPartType.Hang4
+            Case LawPartType.SHO, LawPartType.SMO, LawPartType.SSHO, LawPartType.SSMO
                 intStyleIdx = 10
-            Case LawPartType.Title : intStyleIdx = 1
-            Case LawPartType.Jang : intStyleIdx = 2
-            Case LawPartType.Jeol : intStyleIdx = 3
-            Case LawPartType.GwanHead : intStyleIdx = 4
-            Case LawPartType.SupBu : intStyleIdx = 5
-            Case LawPartType.Jo : intStyleIdx = 6
-            Case LawPartType.JoBon : intStyleIdx = 7
-            Case LawPartType.Hang : intStyleIdx = 8
+            Case LawPartType.NAME : intStyleIdx = 1
+            Case LawPartType.JA : intStyleIdx = 2
+            Case LawPartType.JE : intStyleIdx = 3
+            Case LawPartType.GW : intStyleIdx = 4
+            Case LawPartType.NAME_AD : intStyleIdx = 5
+            Case LawPartType.JO : intStyleIdx = 6
+            Case LawPartType.PCTX : intStyleIdx = 7
+            Case LawPartType.HA : intStyleIdx = 8
             Case Else : intStyleIdx = 9
         End Select
 
 
         ' Blank-count overrides depend on LawPartType ordering: only None and members ordered
         ' at or after Jang are re-styled here. For the rest, the Select result stands.
-        If (indexType = LawPartType.None Or indexType >= LawPartType.Jang) Then
-            If lBlankNum = 0 And Not indexType = LawPartType.None Then
+        If (indexType = LawPartType.NULL Or indexType >= LawPartType.JA) Then
+            If lBlankNum = 0 And Not indexType = LawPartType.NULL Then
                 '부칙
                 intStyleIdx = 2
-            ElseIf lBlankNum >= 2 And lBlankNum < 4 And Not (indexType = LawPartType.Jang Or indexType = LawPartType.Jeol) Then
+            ElseIf lBlankNum >= 2 And lBlankNum < 4 And Not (indexType = LawPartType.JA Or indexType = LawPartType.JE) Then
                 '1항
                 intStyleIdx = 3
-            ElseIf lBlankNum >= 4 And lBlankNum < 6 And Not (indexType = LawPartType.Jeol Or indexType = LawPartType.GwanHead) Then
+            ElseIf lBlankNum >= 4 And lBlankNum < 6 And Not (indexType = LawPartType.JE Or indexType = LawPartType.GW) Then
                 '2항
                 intStyleIdx = 4
-            ElseIf lBlankNum >= 6 And lBlankNum < 8 And Not (indexType = LawPartType.Jeol Or indexType = LawPartType.GwanHead) Then
+            ElseIf lBlankNum >= 6 And lBlankNum < 8 And Not (indexType = LawPartType.JE Or indexType = LawPartType.GW) Then
                 '3항
                 intStyleIdx = 5
-            ElseIf lBlankNum >= 8 And indexType <= LawPartType.SupBu Then
+            ElseIf lBlankNum >= 8 And indexType <= LawPartType.NAME_AD Then
                 '4항
                 intStyleIdx = 6
             End If
 
             ' For None, blank-count styles move down one. For example, 4 blanks give 4 and
             ' then 3, and 1 blank leaves 9 from the Select and gives 8.
-            If indexType = LawPartType.None And intStyleIdx > 1 And lBlankNum > 0 Then intStyleIdx -= 1
+            If indexType = LawPartType.NULL And intStyleIdx > 1 And lBlankNum > 0 Then intStyleIdx -= 1
 
         End If
 
@@ -200,13 +200,13 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Dim BasketList As New List(Of Integer)
 
         ' The last paragraph index bounds the scan below.
-        MovePos(MOVE_POS_E.moveDocEnd)
+        MovePos(MOVE_POS_E.moveBottomOfFile)
         GetPos(nowList, lastPara, nowPos)
 
-        MovePos(MOVE_POS_E.moveDocBegin)
+        MovePos(MOVE_POS_E.moveTopOfFile)
 
 Startwhile:
-        MovePos(MOVE_POS_E.moveCurColumnStart)
+        MovePos(MOVE_POS_E.moveStartOfPara)
         ' BasketList holds one style index per paragraph in document order; the replay loop
         ' relies on that order.
         BasketList.Add(UtilString.toInt(GetStyleHwpCtrl))
@@ -224,7 +224,7 @@ EndWhile:
         SelectAll()
         ApplyStyle(9)
 
-        MovePos(MOVE_POS_E.moveDocBegin)
+        MovePos(MOVE_POS_E.moveTopOfFile)
 
         For Each styleIndex As Integer In BasketList
             If styleIndex >= 0 Then

@@ -541,28 +541,28 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' <param name="inLawPartType"></param>
     ''' <param name="inLawWorkDetType"></param>
     ''' <remarks></remarks>
-    Public Sub setHwpStyle(ByVal inLawPartType As LawEditor.FrameWork.Com.LawPartType, Optional ByVal inLawWorkDetType As LawEditor.FrameWork.Com.LawWorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.신구조문표낱개, Optional ByVal viewType As LawEditor.FrameWork.Com.LawViewType = Nothing)
+    Public Sub setHwpStyle(ByVal inLawPartType As LawEditor.FrameWork.Com.LawPartType, Optional ByVal inLawWorkDetType As LawEditor.FrameWork.Com.LawWorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.CompareTable, Optional ByVal viewType As LawEditor.FrameWork.Com.LawViewType = Nothing)
 
         ' 일괄정비 is tested first, so viewType has no effect for it. That mode uses styles 11 to
         ' 19, and every type not listed gets 19.
-        If inLawWorkDetType = LawWorkDetType.일괄정비 Then
-            If inLawPartType = LawPartType.장 Then
+        If inLawWorkDetType = LawWorkDetType.LawContentPlan Then
+            If inLawPartType = LawPartType.JA Then
                 ApplyStyle(11, False)
-            ElseIf inLawPartType = LawPartType.절 Then
+            ElseIf inLawPartType = LawPartType.JE Then
                 ApplyStyle(12, False)
-            ElseIf inLawPartType = LawPartType.관 Then
+            ElseIf inLawPartType = LawPartType.GW Then
                 ApplyStyle(13, False)
-            ElseIf inLawPartType = LawPartType.조 Then
+            ElseIf inLawPartType = LawPartType.JO Then
                 ApplyStyle(14, False)
-            ElseIf inLawPartType = LawPartType.문 Then
+            ElseIf inLawPartType = LawPartType.PCTX Then
                 ApplyStyle(15, False)
-            ElseIf inLawPartType = LawPartType.항 Then
+            ElseIf inLawPartType = LawPartType.HA Then
                 ApplyStyle(16, False)
-            ElseIf inLawPartType = LawPartType.호 Then
+            ElseIf inLawPartType = LawPartType.HO Then
                 ApplyStyle(17, False)
-            ElseIf inLawPartType = LawPartType.목 Then
+            ElseIf inLawPartType = LawPartType.MO Then
                 ApplyStyle(18, False)
-            ElseIf inLawPartType = LawPartType.부칙내용 Then
+            ElseIf inLawPartType = LawPartType.NAME_AD Then
                 ApplyStyle(19, False)
             Else
                 ApplyStyle(19, False) '부칙. 
@@ -570,9 +570,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
 
         Else
             '편집뷰
-            If viewType = LawViewType.편집뷰 Or inLawWorkDetType = LawWorkDetType.제개정문 Then
+            If viewType = LawViewType.FM Or inLawWorkDetType = LawWorkDetType.RevisionCommand Then
                 Select Case inLawPartType
-                    Case LawPartType.편, LawPartType.부, LawPartType.판, LawPartType.권
+                    Case LawPartType.PY
                         ApplyStyle(22, False)
                     Case 11 : ApplyStyle(22, False)
                     Case 12 : ApplyStyle(23, False)
@@ -588,17 +588,17 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 ' The default mapping uses styles 1 to 10. 편, 부, 판 and 권 share 10, and
                 ' anything unlisted gets 9.
                 Select Case inLawPartType
-                    Case LawPartType.편, LawPartType.부, LawPartType.판, LawPartType.권
+                    Case LawPartType.PY
                         ApplyStyle(10, False)
-                    Case LawPartType.장 : ApplyStyle(1, False)
-                    Case LawPartType.절 : ApplyStyle(2, False)
-                    Case LawPartType.관 : ApplyStyle(3, False)
-                    Case LawPartType.조 : ApplyStyle(4, False)
-                    Case LawPartType.문 : ApplyStyle(5, False)
-                    Case LawPartType.항 : ApplyStyle(6, False)
-                    Case LawPartType.호 : ApplyStyle(7, False)
-                    Case LawPartType.목 : ApplyStyle(8, False)
-                    Case LawPartType.부칙내용 : ApplyStyle(9, False)
+                    Case LawPartType.JA : ApplyStyle(1, False)
+                    Case LawPartType.JE : ApplyStyle(2, False)
+                    Case LawPartType.GW : ApplyStyle(3, False)
+                    Case LawPartType.JO : ApplyStyle(4, False)
+                    Case LawPartType.PCTX : ApplyStyle(5, False)
+                    Case LawPartType.HA : ApplyStyle(6, False)
+                    Case LawPartType.HO : ApplyStyle(7, False)
+                    Case LawPartType.MO : ApplyStyle(8, False)
+                    Case LawPartType.NAME_AD : ApplyStyle(9, False)
                     Case Else : ApplyStyle(9, False)
                 End Select
             End If

@@ -20,11 +20,6 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' </summary>
     ''' <remarks></remarks>
     Public Const MMTOHWPUNIT As Double = 283.465
-    ''' <summary>
-    ''' An HWP unit is 1/7200 inch. One point (1/72 inch) is 7200 / 72 = 100 units, and one
-    ''' millimetre is 7200 / 25.4 ≈ 283.465 units.
-    ''' </summary>
-    Public Const PTTOHWPUNIT As Double = 7200 / 72.0
 
 
     Private Property _disp() As Object
@@ -908,12 +903,12 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Try
             ' Subscribers see SaveAs before the save and, through Finally, always see None
             ' afterwards, even when saving throws.
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.SaveAs)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPSAVE)
             ' An exception here is swallowed, and the function returns its default, False.
             Save = AxHwpCtrl1.Save()
         Catch ex As Exception
         Finally
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.None)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPIdle)
         End Try
     End Function
 
@@ -924,7 +919,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' <remarks></remarks>
     Public Function SaveAs(ByVal sFileName As String) As Boolean
         Try
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.SaveAs)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPSAVE)
             Dim bReturn As Boolean = False
 
             ' Only a name ending in "hwp" is saved as HWP. Every other name, whatever its
@@ -939,7 +934,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Catch ex As Exception
 
         Finally
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.None)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPIdle)
         End Try
 
     End Function
@@ -954,13 +949,13 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' <remarks></remarks>
     Public Function SaveAs(ByVal sFileName As String, ByVal format As Object, ByVal arg As Object) As Boolean
         Try
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.SaveAs)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPSAVE)
             ' This overload leaves the caret at the start of the document after saving.
             Me.MoveToBegin()
             SaveAs = AxHwpCtrl1.SaveAs(sFileName, format, arg)
         Catch ex As Exception
         Finally
-            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.None)
+            RaiseEvent EventSaveAs(LawEditor.FrameWork.Com.HWPWorkType.HWPIdle)
         End Try
     End Function
 

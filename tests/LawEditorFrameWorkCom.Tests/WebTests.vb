@@ -96,4 +96,32 @@ Public Class WebTests
         Assert.Equal(0, helper.HttpWebRequest().Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub ServerBaseSettingPointsTheRequestsAtAnotherServer()
+        SignIn()
+        UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", Nothing)
+        ' Without the setting the code keeps its own addresses.
+        Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo)
+        Assert.Equal("http://api.portal.example/LE3/user/select?request=x", helper.GetURL("x"))
+        Assert.Equal("https://www.lawmaking.go.kr:80/file/download/a", UtilHttpWeb.ToServerBase("https://www.lawmaking.go.kr:80/file/download/a"))
+
+        Dim requests As New List(Of Uri)
+        Dim reply As String = HttpUtility.UrlEncode("{""body"":[{""USR_SEQ"":""MTc=""}]}")
+        ' A spare last reply: the server stops as soon as it has sent its last one.
+        Dim address As String = Serve({"OK", reply, reply}, requests)
+        UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", address)
+        Try
+            ' The network probe and a request of the editor server both reach it, each on its own path.
+            Assert.Equal(LawNetType.INNER, HttpWebHelper.LawNetworkInner1())
+            helper = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LAW_ADMIN_LOADDATA_USER, HttpWebHelper.HttpWebServerType.JSON_WEB)
+            helper.WebParameter.Add("USER_ID", "lawmaker")
+            Dim table As DataTable = helper.HttpWebRequest()
+            Assert.Equal({"/SE/edtr/check.txt", "/LE3/user/select"}, requests.Select(Function(u) u.AbsolutePath))
+            Assert.Equal("17", table.Rows(0)("USR_SEQ"))
+            Assert.Equal(address & "/file/download/a", UtilHttpWeb.ToServerBase("https://www.lawmaking.go.kr:80/file/download/a"))
+        Finally
+            UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", Nothing)
+        End Try
+    End Sub
+
 End Class
