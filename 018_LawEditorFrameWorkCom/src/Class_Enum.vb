@@ -4,7 +4,7 @@
 Public Enum EFListType
 	EF = 0
 	TB = 1
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ANCList]
 	[EFList]
 	[Law]
@@ -16,7 +16,7 @@ Public Enum CommandProcessType
 	HasContents
 	findContents
 	removeContetns
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[BACKWARD]
 	[FORWARD]
 	[NONE]
@@ -34,7 +34,7 @@ Public Enum CommandRevisionType
 	Addition
 	Movement
 	NONE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[Add]
 	[CHANGE]
 	[D]
@@ -63,7 +63,7 @@ Public Enum LawMainDataWorkType
     Struct
     ObjectPart
 	NONE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADM_UPDATE]
 	[ANNEXDOCUMENT]
 	[BASIC]
@@ -149,17 +149,12 @@ Public Enum LawTopType
 	AL
 	ADR
 	ETC
-	' Names the other parts use, after the first members so that their values stay.
-	[ADM]
-	[ADMINRULE]
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADM_OR]
 	[AUT_ORD]
 	[Act]
-	[AdmRul]
-	[Adrule]
 	[AganOrg]
 	[Attach]
-	[AutonomyLaw]
 	[BUBRIK]
 	[BUBRYUNG]
 	[BUNGYUNG]
@@ -168,8 +163,6 @@ Public Enum LawTopType
 	[DECREE]
 	[Enforcement]
 	[Guid]
-	[HAENGJEONG]
-	[JACHYI]
 	[LAWTOP_00]
 	[LAW_CMT]
 	[LM]
@@ -184,7 +177,6 @@ Public Enum LawTopType
 	[LawRule]
 	[LawSelf]
 	[LawsInfo]
-	[Lsi]
 	[MAIN]
 	[MinistryOrg]
 	[NATIONAL]
@@ -192,10 +184,7 @@ Public Enum LawTopType
 	[National_Law]
 	[None]
 	[OGWANBO]
-	[ORD]
-	[ORDINANCE]
 	[ORDINANCE_1]
-	[Ordin]
 	[Org_Rule]
 	[RECALCD_3]
 	[RULE]
@@ -205,13 +194,24 @@ Public Enum LawTopType
 	[orinance]
 	[대통령]
 	[대통령령]
-	[법령]
 	[법률]
 	[법률Val]
 	[별표서식]
-	[자치법규]
 	[총리부령]
 	[해외DB]
+	[ADM] = AL
+	[ADMINRULE] = AL
+	[AdmRul] = AL
+	[Adrule] = AL
+	[AutonomyLaw] = ADR
+	[HAENGJEONG] = AL
+	[JACHYI] = ADR
+	[Lsi] = Law
+	[ORD] = ADR
+	[ORDINANCE] = ADR
+	[Ordin] = ADR
+	[법령] = Law
+	[자치법규] = ADR
 End Enum
 
 Public Enum LawType
@@ -233,7 +233,7 @@ Public Enum LawType
     PMDDT
     GL
     CSD
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AD]
 	[ADL]
 	[AL010]
@@ -407,7 +407,7 @@ Public Enum LawWorkDetType
 	RevisionCommand
 	CompareTable
 	LawContentPlan
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ACT]
 	[AD]
 	[ADD_BODY]
@@ -638,7 +638,7 @@ Public Enum LawEditorType
     DS_EDITOR
     SS_EDITOR
     SE_EDITOR
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [Hybride]
     [LawContent]
     [LawReview]
@@ -648,7 +648,7 @@ End Enum
 Public Enum QMarkType
 	DQM
 	SQM
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[DoubleQ_StringMark]
 	[PLAIN]
 	[SingleQ_StringMark]
@@ -679,7 +679,7 @@ Public Enum LawSpecialChrType
 	SymbolBoth
 	Dot
 	Wave
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AEng]
 	[Akor]
 	[AlphaOrNumber]
@@ -705,7 +705,7 @@ Public Enum LawContentIndexType
 	Maincontents
 	Suggest
 
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[본문]
 	[제개정이유]
 End Enum
@@ -715,7 +715,7 @@ Public Enum LawContentPlanType
 	PlanTypeAssG
 	PlanTypeAssC
 	PlanTypeCou
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AmndBefText]
 	[AssCor]
 	[AssInit]
@@ -761,7 +761,7 @@ Public Enum LawViewType
 	AD
 	AT
 	FM
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADDV]
 	[ADVIEW]
 	[AD_DOC]
@@ -975,18 +975,18 @@ Public Enum LawViewType
 	[개정조문]
 	[법조문_별표]
 	[별지서식]
-	[별표] = AT
 	[별표별지]
-	[본문] = BODY
-	[부칙] = AD
 	[부칙_공포안]
-	[서식] = FM
 	[이상_개정서식]
 	[전부개정안]
 	[주석법령]
 	[체계_별지서식]
 	[체계_별표]
 	[현행]
+	[별표] = AT
+	[본문] = BODY
+	[부칙] = AD
+	[서식] = FM
 End Enum
 
 
@@ -1007,7 +1007,7 @@ Public Enum RevMartType
 	BLUE
 	TEXT
 	FILE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADD_MARK_ALL]
 	[ADV_REV_PART]
 	[Added]
@@ -1037,7 +1037,7 @@ Public Enum RevProcessType
 	LAWDIFF
 	COMMAND
 	COMPARE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADDITIONAL_PROVISION_REVISION]
 	[FIX_CMM]
 	[NONE]
@@ -1050,7 +1050,7 @@ Public Enum LawReviewType
 	AlbeobReview
 	JoMunReview
 	LawNameReview
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[Asterisk]
 	[CHECK_EASY_STD]
 	[DanGu]
@@ -1074,7 +1074,7 @@ Public Enum LawAnalyzerType
     DocDiff
     COMP_DOC1
     COMP_DOC2
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ALL_REVI]
     [All]
     [AllChck]
@@ -1334,7 +1334,7 @@ Public Enum LawViewDataListType
 	LawPGEFDate
 	LawPGValidDate
 	LawPGRevisionInfo
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AD]
 	[ALL]
 	[ARTICLE]
@@ -1403,7 +1403,7 @@ Public Enum LawRevType
     BATCHREVISION
     BATCHREPEALED
     PARTREPEALEENACTMENT
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ABOLISH]
     [ABOLITION]
     [AD]
@@ -1511,25 +1511,25 @@ Public Enum LawNetType
     INNER
     OUTSIDE
     NON
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [DOEUM]
+    [NATIONWIDE_SERVICE]
+    [Standalone]
+    [Survey]
+    [WORK]
+    [ZalvavelTest]
+    [mois]
+    [교육청네트워크]
+    [법제처]
     [Innernet] = INNER
     [Internal] = INNER
     [Internet] = OUTSIDE
     [IntraNet] = INNER
     [Lawmaking] = INNER
-    [NATIONWIDE_SERVICE]
     [None] = NON
     [PollLawmaking] = OUTSIDE
-    [Standalone]
-    [Survey]
     [TYPE_NONE] = NON
-    [WORK]
-    [ZalvavelTest]
-    [mois]
-    [교육청네트워크]
     [내부] = INNER
-    [법제처]
     [오프라인] = NON
     [외부] = OUTSIDE
 End Enum
@@ -1561,7 +1561,7 @@ Public Enum LawPartType
     GEN
     PREV
     PCTX
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ADD_TYPE]
     [ADITEM_EUI_Han]
     [AD_INDEX]
@@ -1625,8 +1625,6 @@ Public Enum LawPartType
     [GMOK]
     [Gan]
     [GiheoInMok]
-    [Gwan] = GW
-    [HANG] = HA
     [HANG_INDEX_PREFIX]
     [HANG_LINE]
     [HEAD_FORE_MATR_NUMB]
@@ -1676,7 +1674,6 @@ Public Enum LawPartType
     [IngiheoInMok]
     [ItemCode]
     [J]
-    [JANG] = JA
     [JANGJEUL_INDEX]
     [JEMOK]
     [JEOLGWAN_INDEX]
@@ -1694,7 +1691,6 @@ Public Enum LawPartType
     [JoSub]
     [JomunDae_cont]
     [Jou]
-    [Jul] = JE
     [Jumun]
     [KryPara]
     [L]
@@ -1727,7 +1723,6 @@ Public Enum LawPartType
     [LPT_JO]
     [LawPart]
     [MAIN_PART]
-    [MOK] = MO
     [MOK_INDEX_PREFIX]
     [MOK_LINE]
     [MUN]
@@ -1735,7 +1730,6 @@ Public Enum LawPartType
     [MokList]
     [MokTitle]
     [Moked]
-    [NONE] = NULL
     [NO_ITEM]
     [NULL_NULL_UNFL]
     [NUMBER_MUN_LIST_OR_HANG]
@@ -1783,7 +1777,6 @@ Public Enum LawPartType
     [PT목]
     [PT세목]
     [PUNKT]
-    [PYEON] = PY
     [Paragraph1]
     [Paragraph2]
     [Paragraph3]
@@ -1792,7 +1785,6 @@ Public Enum LawPartType
     [Pjjg_jang]
     [Pjjg_mok]
     [ProvItemCode]
-    [Pyun] = PY
     [REGUIDE]
     [RE_ITEM_CODE]
     [RE_TABLE_CODE]
@@ -1918,23 +1910,31 @@ Public Enum LawPartType
     [別表]
     [目]
     [附則]
-    [관] = GW
     [관_조]
-    [목] = MO
     [목번]
     [별지]
     [별표]
     [서식]
-    [세목] = SMO
-    [장] = JA
     [전]
-    [절] = JE
     [제편]
-    [조] = JO
     [카나하위]
-    [항] = HA
     [항목]
     [항번]
+    [Gwan] = GW
+    [HANG] = HA
+    [JANG] = JA
+    [Jul] = JE
+    [MOK] = MO
+    [NONE] = NULL
+    [PYEON] = PY
+    [Pyun] = PY
+    [관] = GW
+    [목] = MO
+    [세목] = SMO
+    [장] = JA
+    [절] = JE
+    [조] = JO
+    [항] = HA
     [호] = HO
 End Enum
 
@@ -1959,7 +1959,7 @@ Public Enum LawRevPartArea
     TBL_ROW
     TBL_CELL
     XXXX
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ADDITION_ITEM]
     [ADDT]
     [ADDT_TITLE]
@@ -2334,7 +2334,7 @@ Public Enum LawRevPartType
     TEMP_NEW
     SUBL_REVT
 
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [AD]
     [ADD]
     [ADDD_WORD_CHGS]
@@ -2642,7 +2642,7 @@ Public Enum IndexErrorType
 	HAS_USER_INTENT
 	CUSTOM
     ETC
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ERROR_TYPE_1]
 	[ListNumberError]
 	[NoTxt]
@@ -2664,7 +2664,7 @@ Public Enum ErrorType
 	Reference
 	오류
 	개정문
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[All]
 	[INDEX_REFERENCE]
 	[NONE]
@@ -2689,7 +2689,7 @@ Public Enum USER_PUBLISH_FIELD_TYPE
 	EfThirdName
     AgendaDept
     AgendaPhone
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[EfAname]
 	[EfFrontName]
 End Enum
@@ -2722,7 +2722,7 @@ Public Enum RevionPlanContextType
 	TAIL  	'엔딩
 	ASS_TAIL	'담당자.
 	NONE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ALL_CONTEXT]
 	[ATTRACH_FILE]
 	[App_type_form]
@@ -2861,7 +2861,7 @@ Public Enum RevionCommandContextType
 	ATTACHED_ETC	'기타 첨부파일.
 	REV_REASON
 	NONE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ADUPTATION_DATE_PROVISION]
 	[ADUPTATION_PROVISION]
 	[AD_SUBJE_COMMAND]
@@ -2909,7 +2909,7 @@ Public Enum RevCommandDescType
 	CONTENTS
 	ALL_PARTREV
 	NONE
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ARTICLE]
 	[ARTICLE_COMMAND]
 	[ATTACHED_CONTENT]
@@ -2958,7 +2958,7 @@ Public Enum OutDocumentType
 	FILE
 	BODY
 	AD
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ALL_INDEX]
 	[Analyze]
 	[CLS]
@@ -3011,7 +3011,7 @@ Public Enum STYLE_TYPE
 	NEW_CONTENTS
 	DIFF
 	APPLY_REVISION
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[RevSupp]
 	[STYLE_B]
 	[STYLE_I]
@@ -3032,7 +3032,7 @@ Public Enum ContextStyleType
 	COMMAND_HEADER
 	COMMAND_COMMAND
 	COMMAND_CONTENTS
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[COMMENT]
 	[COMMENT_MAIN]
 	[REGUIDE]
@@ -3058,7 +3058,7 @@ Public Enum CheckProcessType
   TITLE
   ABBR
 
-  ' Names the other parts use, after the first members so that their values stay.
+  ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
   [AUTO_CONFIRM]
   [CHECK_ABBRESS]
   [Point_Check]
@@ -3125,7 +3125,7 @@ Public Enum LawViewDataFileType
 	Xml
 
 	NoExist
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[CHANGE_PART]
 	[Empty]
 	[FileReal]
@@ -3145,7 +3145,7 @@ Public Enum LawViewDataFileStateType
     Base
     NON
     DownLoad
-    ' Names the other parts use, after the first members so that their values stay.
+    ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ATFM]
     [Charter]
     [Create]
@@ -3201,7 +3201,7 @@ Public Enum planPageListType
 	TITLE
 	HEAD
 	TAIL
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[HardPageView]
 	[ShowAssHead]
 	[ShowAssTail]
@@ -3218,7 +3218,7 @@ Public Enum CommandDocumentType
 	AD_NEW
 	AT_ATT
 	FM_ATT
-	' Names the other parts use, after the first members so that their values stay.
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[APPEND]
 	[ATTACHED_FORM]
 	[ATTACHED_TABLE]

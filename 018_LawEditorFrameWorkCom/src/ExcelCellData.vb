@@ -17,7 +17,7 @@ Public Class ExcelCellData
 		Number
 		Link
 		Image
-		' Names the other parts use, after the first members so that their values stay.
+		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 		[CELL_TYPE_HYPERLINK]
 		[CELL_TYPE_TEXT]
 		[Normal]
@@ -36,7 +36,7 @@ Public Class ExcelCellData
 		Blue
 		Yellow
 		none
-		' Names the other parts use, after the first members so that their values stay.
+		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 		[LightGray]
 		[LightYellow]
 		[Merge]
@@ -51,7 +51,7 @@ Public Class ExcelCellData
 		Left
 		Center
 		Right
-		' Names the other parts use, after the first members so that their values stay.
+		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 		[ALIGN_CENTER]
 		[ALIGN_LEFT]
 		[CENTER_BOX]

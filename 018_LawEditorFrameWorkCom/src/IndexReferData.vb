@@ -34,7 +34,7 @@ Public Class IndexReferData
 		''' </summary>
 		Current = 0		' 현행법령
 		Other = 1			' 삭제법령, 이력법령
-		' Names the other parts use, after the first members so that their values stay.
+		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 		[BASE_VIEW]
 		[LAW]
 		[ORHER_LAW]

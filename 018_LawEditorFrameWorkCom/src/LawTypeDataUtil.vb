@@ -155,7 +155,7 @@ Public Class LawTypeDataUtil
     Public Enum TypeStringType
         Code = 0
         Name = 1
-        ' Names the other parts use, after the first members so that their values stay.
+        ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
         [Analyzer]
         [Arc_OnlyName]
         [Basic]

@@ -12,7 +12,7 @@ Partial Public Class MessageHelper
 		Question		' 질문에 사용하는 기본 아이콘을 표시 MessageBoxIcon.Question.
 		Question2
 		Base
-		' Names the other parts use, after the first members so that their values stay.
+		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 		[Message]
 		[None]
 		[OK]

@@ -11,7 +11,7 @@ Public Module UtilIni
         HwpVer
         UpdateInfo
 
-        ' Names the other parts use, after the first members so that their values stay.
+        ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
         [Editor] = LawEditor
     End Enum
 

@@ -388,12 +388,13 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' The character whose code is the hexadecimal text hex ("AC00" gives "가"); with asText
-    ''' False, its decimal reference ("&amp;#44032;") instead.
+    ''' The character whose code is the hexadecimal text hex ("AC00" gives "가", read as UTF-32 as
+    ''' TextCorrectUtil does); with asText False, its decimal reference ("&amp;#44032;") instead.
     ''' </summary>
     Public Shared Function getUnicodeByHexChar(ByVal hex As String, Optional ByVal asText As Boolean = True) As String
+        If hex Is Nothing OrElse hex.Trim.Length = 0 Then Return ""
         Dim code As Integer = Convert.ToInt32(hex, 16)
-        Return If(asText, ChrW(code).ToString, "&#" & code & ";")
+        Return If(asText, Encoding.UTF32.GetString(BitConverter.GetBytes(code)), "&#" & code & ";")
     End Function
 
 #End Region
@@ -453,10 +454,20 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' The same as RegExReturnMatchSeq.
+    ''' Of the first match of pattern (case ignored), group iSubMatch + 1 (iSubMatch counts from 0),
+    ''' or with nMode False the whole match; "" when there is no match.
     ''' </summary>
-    Public Shared Function RegExpReturnSubMatch(ByVal pattern As String, ByVal value As String, ByVal seq As Integer, Optional ByVal nMode As Boolean = True) As String
-        Return RegExReturnMatchSeq(pattern, value, seq, nMode)
+    Public Shared Function RegExpReturnSubMatch(ByVal pattern As String, ByVal value As String, ByVal iSubMatch As Integer, Optional ByVal nMode As Boolean = True) As String
+        Dim m As Match = Regex.Match(If(value, ""), pattern, RegexOptions.IgnoreCase)
+        If Not m.Success Then Return ""
+        Return If(nMode, m.Groups(iSubMatch + 1).Value, m.Value)
+    End Function
+
+    ''' <summary>
+    ''' The whole first match of pattern (case ignored); "" when there is none.
+    ''' </summary>
+    Public Shared Function RegExpReturnSubMatch(ByVal pattern As String, ByVal value As String) As String
+        Return RegExpReturnSubMatch(pattern, value, 0, False)
     End Function
 
     ''' <summary>

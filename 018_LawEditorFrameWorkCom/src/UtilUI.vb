@@ -15,7 +15,8 @@ Public Class UtilUI
         XML
         HWP_XML
         EXCEL
-        ' Names the other parts use, after the first members so that their values stay.
+        ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
+        [ORG_TARGET_DOC]
         [AllFiles] = ALL
         [FileTypeOpenFilterLaw3] = LAWOpen
         [HWPX] = HWP
@@ -25,7 +26,6 @@ Public Class UtilUI
         [HwpFile] = HWP
         [HwpOrXml] = HWP_XML
         [LawFile] = LAWOpen
-        [ORG_TARGET_DOC]
         [XLSX] = EXCEL
         [hwp_hwpx] = HWP
     End Enum

@@ -311,7 +311,7 @@ Public MustInherit Class LawUtilCom
     '20180129 텍스트 파일 관련해서 HTTP로 다운로드 하는걸로 수정
 #Region "LawNetworkInner : 내부망 확인"
     Public Shared Function LawNetworkInner1() As LawNetType
-        Dim link As String = "http://poll.lawmaking.go.kr/SE/edtr/check.txt"
+        Dim link As String = UtilHttpWeb.ToServerBase("http://poll.lawmaking.go.kr/SE/edtr/check.txt")
 
         Dim FiledRead As String = String.Format("{0}\check.txt", UtilFolder.GetTmpFolder())
 
@@ -323,14 +323,14 @@ Public MustInherit Class LawUtilCom
             If UtilHttpWeb.HttpWebFileDownLoad(link, FiledRead) = True Then
                 Return LawNetType.Lawmaking
             End If
-            link = "http://poll.lawmaking.go.kr/SE/edtr/check_out.txt"
+            link = UtilHttpWeb.ToServerBase("http://poll.lawmaking.go.kr/SE/edtr/check_out.txt")
             If UtilHttpWeb.HttpWebFileDownLoad(link, FiledRead) = True Then
                 Return LawNetType.PollLawmaking
             End If
             Return LawNetType.None
         Catch ex As Exception
             Try
-                link = "http://poll.lawmaking.go.kr/SE/edtr/check_out.txt"
+                link = UtilHttpWeb.ToServerBase("http://poll.lawmaking.go.kr/SE/edtr/check_out.txt")
                 If UtilHttpWeb.HttpWebFileDownLoad(link, FiledRead) = True Then
                     Return LawNetType.PollLawmaking
                 End If

@@ -235,7 +235,7 @@ Public Class WorkspaceAdmrulServerSave
         If IO.Path.GetExtension(DownLoadFileName) = ".gz" Then
             Dim doneFileName As String
             ''압축 파일인 경우 : .gz
-            Dim filedownurl As String = FrameWork.Com.ProductData.LINK_LAWMAKING_GO_KR & ":80/file/download/" & lsb_rvs_legacyPath
+            Dim filedownurl As String = FrameWork.Com.UtilHttpWeb.ToServerBase(FrameWork.Com.ProductData.LINK_LAWMAKING_GO_KR & ":80/file/download/" & lsb_rvs_legacyPath)
 
             Dim gugbun As Boolean = True
             doneFileName = UtilHttpWeb.HttpKlawFileDownLoad(filedownurl, Nothing, gugbun, Nothing)

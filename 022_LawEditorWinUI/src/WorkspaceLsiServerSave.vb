@@ -315,7 +315,7 @@ Public Class WorkspaceLsiServerSave : Inherits WorkspaceServerSaveIF
             Dim lawHttpPath As String
             Dim bIsLocalFile As Boolean
 
-            lawHttpPath = Com.ProductData.LINK_LAWMAKING_GO_KR & ":80/file/download/" & lsb_rvs_legacyPath
+            lawHttpPath = Com.UtilHttpWeb.ToServerBase(Com.ProductData.LINK_LAWMAKING_GO_KR & ":80/file/download/" & lsb_rvs_legacyPath)
             bIsLocalFile = True
 
 

@@ -187,7 +187,7 @@ Public Class WorkspaceOrdinServerSave
         If System.IO.Path.GetExtension(strLawDownPath) = ".gz" Then
             Dim url As String = ""
             Dim isLinkLaw As Boolean
-            url = String.Format("{0}:80/file/download/{1}", ProductData.LINK_LAWMAKING_GO_KR, lsb_rvs_legacyPath)
+            url = UtilHttpWeb.ToServerBase(String.Format("{0}:80/file/download/{1}", ProductData.LINK_LAWMAKING_GO_KR, lsb_rvs_legacyPath))
             isLinkLaw = True
             strLawDownPath = UtilHttpWeb.HttpKlawFileDownLoad(url, Nothing, isLinkLaw, Nothing)
             Return strLawDownPath

@@ -53,7 +53,7 @@ Partial Public Class frmErrorReportList
             ' report instead.
             If LawUtilCom.LawNetworkInner1() = LawNetType.inner Then
                 ' Passing a URL to Process.Start opens it in the default browser.
-                Process.Start("http://203.0.113.151")
+                Process.Start(UtilHttpWeb.ToServerBase("http://203.0.113.151"))
             Else
                 MessageBox.Show("외부망은 원격제어 지원이 불가합니다. 내용을 등록 후 저장해주시기 바랍니다.", "원격제어 불가", MessageBoxButtons.OK)
             End If

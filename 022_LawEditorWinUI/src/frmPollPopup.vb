@@ -7,7 +7,7 @@ Public Class frmPollPopup
     End Sub
     Private Sub OpenWeb()
         Dim strUrl As String = ""
-        strUrl = "http://poll.survey.example/NL/PollRpl.do?mntStmCd=190340"
+        strUrl = UtilHttpWeb.ToServerBase("http://poll.survey.example/NL/PollRpl.do?mntStmCd=190340")
         WebBrowser1.ScriptErrorsSuppressed = False
         WebBrowser1.Navigate(New Uri(strUrl))
         bfUrl = strUrl
