@@ -97,7 +97,7 @@ Public Class HwpEditTests
     Public Sub TextFileIsTypedIntoTheDocumentItOpens()
         Dim file As String = TempFile(".txt")
         Try
-            IO.File.WriteAllText(file, Jo1, Text.Encoding.Default)
+            IO.File.WriteAllText(file, Jo1)
             Using reader As LEHwpEdit = NewEditor()
                 reader.UtilHwp.Open(file)
                 Assert.Equal(Jo1, reader.UtilHwp.GetText().Trim())
