@@ -64,7 +64,7 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
 				return;
 			}
 			// PInvoke methods carry no IL body even with a nonzero RVA.
-			if(MetaData.Interop.CorMethodAttr.IsMdPinvokeImpl(methodRow.Flags)) {//no body for pinvoke method
+			if(ZenmeRix.MetaData.Interop.CorMethodAttr.IsMdPinvokeImpl(methodRow.Flags)) {//no body for pinvoke method
 				return;
 			}
 			// The finally restores the shared PE reader position even if a read throws, so later

@@ -5,6 +5,8 @@ using System.Collections;
 
 using DevExpress.ZenmeRix.MetaData.Internal.Info;
 using DevExpress.SolriNex.Struct;
+using FieldInfo = System.Reflection.FieldInfo;
+using TypeInfo = DevExpress.ZenmeRix.MetaData.Internal.Info.TypeInfo;
 
 namespace DevExpress.ZenmeRix.MetaData.Internal
 {

@@ -15,6 +15,8 @@ using DevExpress.ZenmeRix.MetaData.Interop;
 
 namespace DevExpress.ZenmeRix.MetaData.Internal
 {
+    using MetaData = DevExpress.ZenmeRix.AssemblyParser.MetaData;
+    using FileInfo = System.IO.FileInfo;
     /// <summary>
     /// Holds the tables and rows of one assembly's metadata, read from a file path or from bytes.
     /// Rows a load option leaves out are set to null in their table's row array, so callers must
@@ -53,8 +55,8 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
         /// </summary>
         private List<uint> _RowInternalsVisibleNumbers = new List<uint>();
         /// <summary>
-        /// TypeRef or TypeDef row ids named XmlnsDefinitionAttribute. Both tables add to one list,
-        /// so the numbers alone do not say which table a row came from.
+        /// TypeRef or TypeDef tokens named XmlnsDefinitionAttribute; _XmlnsAttributeRefsOrDefs holds
+        /// the MemberRef or MethodDef tokens of their members.
         /// </summary>
         private List<uint> _RowXmlNamespacesNumbers = new List<uint>();
         private List<uint> _XmlnsAttributeRefsOrDefs = new List<uint>();
@@ -385,7 +387,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
             string fullName = typedefRow.Name;
 
             if (fullName == _XmlDefinitionAttributeName)
-                _RowXmlNamespacesNumbers.Add((uint)typedefRow.ID);
+                _RowXmlNamespacesNumbers.Add(typedefRow.Token);
         }
 
         /// <summary>
@@ -401,13 +403,13 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
             _RowInternalsVisibleNumbersFromMemberRef.Add(rid);
         }
 
-        public void AddXmlNamespaceNumberRow(uint typeRefRid, uint rid)
+        public void AddXmlNamespaceNumberRow(uint typeToken, uint token)
         {
-            if (!_RowXmlNamespacesNumbers.Contains((uint)typeRefRid))
+            if (!_RowXmlNamespacesNumbers.Contains(typeToken))
             {
                 return;
             }
-            _XmlnsAttributeRefsOrDefs.Add(rid);
+            _XmlnsAttributeRefsOrDefs.Add(token);
         }
 
         public bool IsInternalVisibileToAttribute(uint rid)
@@ -415,9 +417,9 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
             return _RowInternalsVisibleNumbersFromMemberRef.Contains(rid);
         }
 
-        public bool IsXmlnsDefinitionAttribute(uint rid)
+        public bool IsXmlnsDefinitionAttribute(uint token)
         {
-            return _XmlnsAttributeRefsOrDefs.Contains(rid);
+            return _XmlnsAttributeRefsOrDefs.Contains(token);
         }
 
         void TypeRefsLoad(MetaDataTable table)
@@ -437,7 +439,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
                 }
                 else if (fullName == _XmlDefinitionAttributeName)
                 {
-                    _RowXmlNamespacesNumbers.Add((uint)row.ID);
+                    _RowXmlNamespacesNumbers.Add(row.Token);
                 }
             }
         }
@@ -537,7 +539,11 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
                 if (m_State == ScopeState.Closed && !string.IsNullOrEmpty(m_Location))
                 {
                     var bytes = ReadLocation();
-                    _MetaData = GetMetaData(bytes);
+                    // GetMetaData already reads the tables, so the method-body flag must be set here.
+                    bool oldValue = LoadMethodsOption.Load;
+                    LoadMethodsOption.Load = LoadMethodBodies;
+                    try { _MetaData = GetMetaData(bytes); }
+                    finally { LoadMethodsOption.Load = oldValue; }
                     DevExpress.ZenmeRix.Diagnostics.MetaData.Log.SendMsg("MetaData read: '{0}'", m_Location);
                 }
                 // The table objects are built from _MetaData before the null check below, so a

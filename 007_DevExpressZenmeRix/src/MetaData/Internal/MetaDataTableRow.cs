@@ -10,6 +10,7 @@ using DevExpress.ZenmeRix.MetaData.Interop;
 
 namespace DevExpress.ZenmeRix.MetaData.Internal
 {
+    using MetaData = DevExpress.ZenmeRix.AssemblyParser.MetaData;
     internal abstract class MetaDataTableRow : IMetaDataTableRow, IMetaDataScopeItem
     {
         private MetaDataTable m_Table;
@@ -18,6 +19,13 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
         private IMetaDataInfo m_ParentInfo;
         internal abstract void LoadData();
         protected TableContainer _TableContainer;
+        // The coded-index kinds (ECMA-335 II.24.2.6) that TokenFromCodedToken expands.
+        protected const uint CodedTypeDefOrRefOrSpecBits = TableColumnType.iTypeDefOrRef;
+        protected const uint CodedHasConstantBits = TableColumnType.iHasConstant;
+        protected const uint CodedCustomAttributeTypeBits = TableColumnType.iCustomAttributeType;
+        protected const uint CodedMemberRefParentBits = TableColumnType.iMemberRefParent;
+        protected const uint CodedImplementationBits = TableColumnType.iImplementation;
+        protected const uint CodedHasCustomAttributeBits = TableColumnType.iHasCustomAttribute;
 
         public MetaDataTableRow(MetaDataTable table, int id, MetaDataScope scope, TableContainer tableContainer)
         {

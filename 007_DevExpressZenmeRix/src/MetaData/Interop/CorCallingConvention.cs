@@ -38,6 +38,17 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
         public const uint IMAGE_CEE_CS_CALLCONV_THISCALL         = 0x3;
         public const uint IMAGE_CEE_CS_CALLCONV_FASTCALL         = 0x4;
 
+        // Short names the signature readers use.
+        public const uint DEFAULT   = IMAGE_CEE_CS_CALLCONV_DEFAULT;
+        public const uint C         = IMAGE_CEE_CS_CALLCONV_C;
+        public const uint STDCALL   = IMAGE_CEE_CS_CALLCONV_STDCALL;
+        public const uint THISCALL  = IMAGE_CEE_CS_CALLCONV_THISCALL;
+        public const uint FASTCALL  = IMAGE_CEE_CS_CALLCONV_FASTCALL;
+        public const uint VARARG    = IMAGE_CEE_CS_CALLCONV_VARARG;
+        public const uint FIELD     = IMAGE_CEE_CS_CALLCONV_FIELD;
+        public const uint LOCAL_SIG = IMAGE_CEE_CS_CALLCONV_LOCAL_SIG;
+        public const uint PROPERTY  = IMAGE_CEE_CS_CALLCONV_PROPERTY;
+
         /// <summary>
         /// Strips the flag bits, so compare the result with the kind constants, never the raw byte.
         /// </summary>

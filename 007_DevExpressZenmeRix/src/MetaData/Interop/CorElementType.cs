@@ -62,6 +62,15 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
 
         // R8 HFA (Hetrogenous Floating-point Aggregate) is only an element type, not a type. Ie. there are no R8 HFA encodings.
         public const uint ELEMENT_TYPE_R8_HFA         = (0x07 | ELEMENT_TYPE_MODIFIER);
+
+        // Short names the signature readers use.
+        public const uint Void = ELEMENT_TYPE_VOID;
+        public const uint ByRef = ELEMENT_TYPE_BYREF;
+        public const uint TypedByRef = ELEMENT_TYPE_TYPEDBYREF;
+        public const uint Pinned = ELEMENT_TYPE_PINNED;
+        public const uint Sentinel = ELEMENT_TYPE_SENTINEL;
+        public const uint Required = ELEMENT_TYPE_CMOD_REQD;
+        public const uint Optional = ELEMENT_TYPE_CMOD_OPT;
 #endregion
 
         /// <summary>

@@ -10,6 +10,7 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
 		public const uint mdtTypeRef = 0x01000000;
 		public const uint mdtTypeDef = 0x02000000;
 		public const uint mdtFieldDef = 0x04000000;
+		public const uint mdtField = mdtFieldDef;
 		public const uint mdtMethodDef = 0x06000000;
 		public const uint mdtParamDef = 0x08000000;
 		public const uint mdtInterfaceImpl = 0x09000000;

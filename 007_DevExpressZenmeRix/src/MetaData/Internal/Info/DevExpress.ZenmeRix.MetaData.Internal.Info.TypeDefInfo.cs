@@ -828,6 +828,11 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
 		}
 		#endregion
 
+		// Without generic arguments every index is out of range.
+		public override ITypeInfo GetGenericArgument(int index) {
+			throw new System.ArgumentOutOfRangeException("index", index, "Argument out of range.");
+		}
+
 		public TypeDefInfo1(MetaDataScope scope, uint token, ModuleInfo module) : base(scope, token, module) { }
 
 		public TypeDefInfo1(MetaDataScope scope, MetaDataTableRow row, ModuleInfo module) : base(scope, row, module) { }
@@ -884,12 +889,12 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
 				ITypeInfo[] genericArgs = GenericArguments;
 				int count = genericArgs.Length;
 				if(count > 0) {
-					genericArgs[0].BuildDisplayText(builder, options);
+					((IDisplayableItem)genericArgs[0]).BuildDisplayText(builder, options);
 				}
 				if(count > 1) {
 					for(int i = 1; i < count; i++) {
 						builder.Append(',');
-						genericArgs[i].BuildDisplayText(builder, options);
+						((IDisplayableItem)genericArgs[i]).BuildDisplayText(builder, options);
 					}
 				}
 				builder.Append('>');

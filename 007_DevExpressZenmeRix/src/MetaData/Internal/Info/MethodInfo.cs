@@ -139,11 +139,10 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
                     token = 0;
                 }
 
-                if (token == 0)
+                // Only a typed clause holds a class token; a filter clause holds an offset.
+                if (token == 0 || data.Type != ExceptionHandlerType.TypedExceptionClause)
                     continue;
 
-                // The value may be a filter offset rather than a token, in which case the lookup
-                // may match neither row kind and the class name stays unset.
                 MetaDataTableRow row = Scope.FindRowByToken(token);
                 MetaDataTypeRefRow refRow = row as MetaDataTypeRefRow;
                 if (refRow != null)

@@ -21,5 +21,14 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
 			// member pass through unchanged.
 			get { return (SecurityAction)m_Row.Action; }
 		}
+
+		// A permission set is named by its action.
+		public override string Name {
+			get { return Action.ToString(); }
+		}
+
+		public override void BuildDisplayText(System.Text.StringBuilder builder, DisplayTextOptions options) {
+			builder.Append(Name);
+		}
 	}
 }

@@ -12,7 +12,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
 	//
 	//////////////////////////////////////////////////
 	internal abstract class TypeInfo
-		: ModuleItem, ITypeInfo
+		: ModuleItem, ITypeInfo, IGenericResolver
 	{
 		//////////////////////////////////////////////////
 		//

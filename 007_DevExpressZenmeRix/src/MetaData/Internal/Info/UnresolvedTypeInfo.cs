@@ -7,7 +7,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
     /// nesting copied from the type reference are real; every member query answers null, false,
     /// zero or an empty shared array, so callers can walk it without special cases.
     /// </summary>
-    internal class UnresolvedTypeInfo : ITypeInfo {
+    internal class UnresolvedTypeInfo : ITypeInfo, IGenericResolver {
 
         #region Fields
 

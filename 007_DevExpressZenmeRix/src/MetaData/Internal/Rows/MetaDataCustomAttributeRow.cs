@@ -40,7 +40,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Rows {
             // constructor. InternalsVisibleTo is matched only through a MemberRef.
             if(type != MetaDataType.mdtMemberRef && type != MetaDataType.mdtMethodDef) return;
             uint rid = MetaDataToken.RidFromToken(m_Type);
-            if(!scope.IsXmlnsDefinitionAttribute(rid)) return;
+            if(!scope.IsXmlnsDefinitionAttribute(m_Type)) return;
             SetXmlNamespaceParams();
         }
         private void AddInvisibleToAttributeNameIfNeeded() {

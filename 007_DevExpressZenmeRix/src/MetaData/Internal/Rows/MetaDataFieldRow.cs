@@ -2,6 +2,7 @@ using DevExpress.ZenmeRix.AssemblyParser;
 using DevExpress.ZenmeRix.MetaData.Interop;
 using DevExpress.ZenmeRix.MetaData.Internal.Signatures;
 using System.Collections.Generic;
+using CorMethodAttributes = DevExpress.ZenmeRix.MetaData.Interop.CorMethodAttr;
 
 namespace DevExpress.ZenmeRix.MetaData.Internal.Rows {
     /// <summary>

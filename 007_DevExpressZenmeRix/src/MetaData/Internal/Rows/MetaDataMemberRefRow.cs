@@ -35,7 +35,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Rows {
                 return;
             uint rid = MetaDataToken.RidFromToken(m_Parent);
             Scope.AddInternalsVisibleNumberRow(rid, (uint)ID);
-            Scope.AddXmlNamespaceNumberRow(rid, (uint)ID);
+            Scope.AddXmlNamespaceNumberRow(m_Parent, Token);
         }
 
         public string Name { get { return m_Name; } }

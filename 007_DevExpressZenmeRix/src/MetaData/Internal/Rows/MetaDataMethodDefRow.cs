@@ -222,7 +222,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Rows
 			if (parentTable == 0x02000000)
 			{
 				uint parentRid = MetaDataToken.RidFromToken(m_Parent);
-				Scope.AddXmlNamespaceNumberRow(parentRid, (uint)ID);
+				Scope.AddXmlNamespaceNumberRow(m_Parent, Token);
 			}
 
 		}

@@ -1,5 +1,6 @@
 using System;
 using System.Text;
+using DevExpress.ZenmeRix.MetaData.Interop;
 
 namespace DevExpress.ZenmeRix.MetaData.Internal.Signatures {
 	/// <summary>
