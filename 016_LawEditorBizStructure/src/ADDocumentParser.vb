@@ -57,14 +57,14 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
             ' m_subw_type must be set before each setAd call. It decides whether parts go to
             ' the current or the revised side, and which side setAdChildNode links.
-            m_subw_type = LawWorkDetType.CurrentWork
+            m_subw_type = LawWorkDetType.OriginalJoMun
 
             '원문
             setAd(hwpCtrl, lawAdList)
 
             '수정문
             hwpCtrlRev.UtilHwp.SetData(modifiedHwpData)
-            m_subw_type = LawWorkDetType.ModifiedWork
+            m_subw_type = LawWorkDetType.ModifiedJoMun
             setAd(hwpCtrlRev, lawAdList)
 
             ' This is assigned only after both passes succeed. An exception leaves the
@@ -94,11 +94,11 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
             hwpCtrl.UtilHwp.SetData(sHwpData)
 
-            m_subw_type = LawWorkDetType.CurrentWork
+            m_subw_type = LawWorkDetType.OriginalJoMun
             setAd(hwpCtrl, lawAdList)
 
             hwpCtrlRev.UtilHwp.SetData(sHwpDataRev)
-            m_subw_type = LawWorkDetType.ModifiedWork
+            m_subw_type = LawWorkDetType.ModifiedJoMun
             setAd(hwpCtrlRev, lawAdList)
 
             RevCoreData.m_ad_docs = lawAdList
@@ -154,13 +154,13 @@ Public Class ADDocumentParser : Inherits DocumentParser
             hwpCtrl.UtilHwp.SetData(oldData, False)
 
             '구조화 작성을 위한 마지막 위치정보를 추출 한다.
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.DocEnd)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
             ' The last paragraph number serves as both the progress bar maximum and the basis
             ' of the loop guard.
             hwpCtrl.UtilHwp.GetPos(lastValidList, lastValidPara, lastValidPosi)
 
             '구조화 작성을 위한 첫번째 위치정보를 추출 한다.
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.DocStart)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile)
             hwpCtrl.UtilHwp.GetPos(validList, validPara, validPosi)
 
             Dim nPreList As Long = -1
@@ -195,7 +195,7 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
                         bIsFirst = False
 
-                        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.ParaEnd)
+                        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara)
                         hwpCtrl.UtilHwp.GetPos(nListNo, nParaNo, nPositive)
 
                         nPreList = validPara
@@ -352,7 +352,7 @@ Public Class ADDocumentParser : Inherits DocumentParser
                             End If
 
                             '인덱스 : 번호 있는 항목
-                            If (article.m_indx_type = LawPartType.None) AndAlso nText.Trim.EndsWith("생략") AndAlso UtilString.hasMatches(nText, PatternDefined.PTTN_CTXT_INDX_CONJECTION) Then
+                            If (article.m_indx_type = LawPartType.NULL) AndAlso nText.Trim.EndsWith("생략") AndAlso UtilString.hasMatches(nText, PatternDefined.PTTN_CTXT_INDX_CONJECTION) Then
 
                                 Dim patternVal = UtilString.getFirstMatch(nText, PatternDefined.PTTN_CTXT_INDX_CONJECTION)
                                 Dim preText = nText.Substring(0, nText.IndexOf(patternVal))
@@ -418,7 +418,7 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
                                 LawUtil.setAdLawPart(lawAdList, article, adSubtt, standardDate, MyBase.m_subw_type)
 
-                                If (0 And article.m_indx_type = LawPartType.Mok) Then
+                                If (0 And article.m_indx_type = LawPartType.MO) Then
                                     '별도의 subItem 생성하여야 한다.
                                     Dim AD As LawAD = New LawAD
                                     sortIndex = sortIndex + 1
@@ -452,10 +452,10 @@ Public Class ADDocumentParser : Inherits DocumentParser
                                         Dim newHangNoStr = Left(Trim(strValue), 1)
 
                                         If LawUtil.convertEasyHangNo(newHangNoStr) <= -1 Then
-                                            strValue = PatternDefined.INDEX_GIHO_LIST_HANG.Item(0) & strValue
+                                            strValue = PatternDefined.INDEX_GIHO_LIST_HANG(0) & strValue
                                         End If
                                     Else
-                                        strValue = PatternDefined.INDEX_GIHO_LIST_HANG.Item(0) & strValue
+                                        strValue = PatternDefined.INDEX_GIHO_LIST_HANG(0) & strValue
                                     End If
 
                                     LawUtil.setAdLawPart(lawAdList, subItem, adSubtt, standardDate, MyBase.m_subw_type)
@@ -466,7 +466,7 @@ Public Class ADDocumentParser : Inherits DocumentParser
                                 Else
                                     ' After a Mok that has children, following items attach to
                                     ' its last child.
-                                    If article.m_indx_type = LawPartType.Mok AndAlso article.m_child_list IsNot Nothing AndAlso article.m_child_list.Count > 0 Then
+                                    If article.m_indx_type = LawPartType.MO AndAlso article.m_child_list IsNot Nothing AndAlso article.m_child_list.Count > 0 Then
                                         lawObject = article.m_child_list.Item(article.m_child_list.Count - 1)
                                     Else
                                         lawObject = article
@@ -486,7 +486,7 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
                     bIsFirst = False
 
-                    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.ParaEnd)
+                    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara)
                     hwpCtrl.UtilHwp.GetPos(nListNo, nParaNo, nPositive)
 
                     nPreList = validPara
@@ -517,9 +517,9 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
         For Each AD As LawAD In lawAdList
 
-            If WorkType = LawWorkDetType.CurrentWork Then
+            If WorkType = LawWorkDetType.OriginalJoMun Then
                 setChildNode(AD.NowLawPartList)
-            ElseIf WorkType = LawWorkDetType.ModifiedWork Then
+            ElseIf WorkType = LawWorkDetType.ModifiedJoMun Then
                 setChildNode(AD.RevLawPartList)
             End If
 

@@ -28,7 +28,7 @@ Public MustInherit Class AbstractAttached
                                                ByRef lawParts As List(Of LawPart), _
                                                ByVal positionInfo As HwpCtrlPos, _
                                                ByRef mapIndexType As Dictionary(Of String, List(Of LawPart)), _
-                                               Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.Empty, _
+                                               Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, _
                                                Optional ByVal isCurrentLaw As Boolean = True, _
                                                Optional ByVal isBody As Boolean = False, _
                                                Optional ByVal skipTreeIndex As Boolean = False)
@@ -128,7 +128,7 @@ Public MustInherit Class AbstractAttached
 
             ' The current side is always built with an empty revision type. Only the revised side
             ' gets the caller's type and isCurrentLaw False.
-            lawAttachedTable.NowAttachedTable = Me.MakeLawAttachedDtl(curAttached, LawRevPartType:=LawRevPartType.Empty)
+            lawAttachedTable.NowAttachedTable = Me.MakeLawAttachedDtl(curAttached, LawRevPartType:=LawRevPartType.NON_REVT)
             lawAttachedTable.RevAttachedTable = MakeLawAttachedDtl(revAttached, LawRevPartType:=LawRevPartType, isCurrentLaw:=False)
 
             '부칙 타입을 저정한다.
@@ -148,7 +148,7 @@ Public MustInherit Class AbstractAttached
     ''' or a sentence, and the tables anchored in it are split recursively.
     ''' </summary>
     Public Overridable Function MakeLawAttachedDtl(ByVal data As String, _
-        Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.Empty, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As Boolean = False) As AttachedTableDtl
+        Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As Boolean = False) As AttachedTableDtl
 
 
         Dim rtAttachedTableDtl As New AttachedTableDtl
@@ -230,7 +230,7 @@ Public MustInherit Class AbstractAttached
             End If
             ' The copy is saved as HWPML under StartupPath\hml because the table readers parse XML
             ' from a file path. The file is deleted in Finally.
-            isTrue = tmpHwpCtrl2.UtilHwp.SaveAs(Application.StartupPath + "\hml\tb" + tmpTableFileKey + ".hml", "HWPML2X")
+            isTrue = tmpHwpCtrl2.UtilHwp.SaveAs(Application.StartupPath + "\hml\tb" + tmpTableFileKey + ".hml", "HWPML2X", "")
 
             tmpTableHwpPath = Application.StartupPath + "\hml\tb" + tmpTableFileKey + ".hml"
 
@@ -540,7 +540,7 @@ Public MustInherit Class AbstractAttached
                                            ByRef appendixTable As AttachedTableDtl, _
                                            ByRef lawParts As List(Of LawPart), _
                                            ByRef mapIndexType As Dictionary(Of String, List(Of LawPart)), _
-                                           Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.Empty, _
+                                           Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, _
                                            Optional ByVal isCurrentLaw As Boolean = True, _
                                            Optional ByVal isBody As Boolean = False, _
                                            Optional ByVal skipTreeIndex As Boolean = False)
@@ -735,10 +735,10 @@ Public MustInherit Class AbstractAttached
                     End Try
 
                 ElseIf (item.ContType = AttachPartType.LTable AndAlso Not item.PartsTree Is Nothing) Then
-                    Dim lawTable As LawTb = New LawTb
+                    Dim lawTable As LawPart = New LawTb
                     Dim parentLawPart As LawPart
 
-                    lawTable.ColCount = item.PartsTree.ColCount
+                    DirectCast(lawTable, LawTb).ColCount = item.PartsTree.ColCount
 
                     lawTable.m_child_list = New List(Of LawPart)
                     lawTable.m_ctxt_type = LawCommonCd.ContextType.TableCode
@@ -1192,7 +1192,7 @@ Public MustInherit Class AbstractAttached
                         tmpLawPart.BinData = tmpPictureInfo.ShapeComponent.OriWidth & "," & tmpPictureInfo.ShapeComponent.OriHeight
                         tmpLawPart.m_ctxt_type = LawCommonCd.ContextType.ImageCode
                         tmpLawPart.m_cont_type = LawCommonCd.NoSymbolType.Contents
-                        tmpLawPart.m_indx_type = LawPartType.Empty
+                        tmpLawPart.m_indx_type = LawPartType.NULL
                         tmpLawPart.m_is_exist_ori = True
 
 
@@ -1291,7 +1291,7 @@ Public MustInherit Class AbstractAttached
 
         '문장 파서 호출
         '------------------------------- 수정 2009.05.04 -------------------------
-        Dim tmpLawPart As LawPart = IndexParser.PARSE_ITEM_CONT(sentence, LawPartType.Empty)
+        Dim tmpLawPart As LawPart = IndexParser.PARSE_ITEM_CONT(sentence, LawPartType.NULL)
         '------------------------------ 종료 2009.05.04 --------------------------
 
         If Not tmpLawPart.m_child_list Is Nothing Then
@@ -1312,7 +1312,7 @@ Public MustInherit Class AbstractAttached
         End If
 
         If Not tmpLawPart.m_child_list Is Nothing AndAlso tmpLawPart.m_child_list.Count > 0 AndAlso (tmpLawPart.m_child_list(0).m_ctxt_type = LawCommonCd.ContextType.IndexCode _
-            AndAlso tmpLawPart.m_child_list(0).m_indx_type = LawPartType.Article) Then
+            AndAlso tmpLawPart.m_child_list(0).m_indx_type = LawPartType.JO) Then
             ' Keys are the numeric text of the LawPartType value. This CInt key and the CStr key
             ' below name the same map entry.
             AddLawPartInMap(tmpLawPart.m_child_list(0), CInt(tmpLawPart.m_child_list(0).m_indx_type), mapIndexType)
@@ -1609,7 +1609,7 @@ Public MustInherit Class AbstractAttached
                 End If
 
                 If remain.Trim.Length > 0 Then
-                    Dim tmpLawPart As LawPart = IndexParser.PARSE_ITEM_CONT(remain, LawPartType.Empty)
+                    Dim tmpLawPart As LawPart = IndexParser.PARSE_ITEM_CONT(remain, LawPartType.NULL)
                     tmpLawPart.m_pppp_lawi = inLawPart
                     tmpLawPart.m_pos_list = inLawPart.m_pos_list
                     tmpLawPart.m_pos_page = inLawPart.m_pos_page
@@ -1815,7 +1815,7 @@ Public MustInherit Class AbstractAttached
         ' Outside tables, the nearest ancestor of the same kind and type numbered one below the
         ' new part replaces compareLaw. When compareLaw also precedes it, the replacement happens
         ' only if the ancestor's text layout matches the new part's and compareLaw's does not.
-        If Not TableCellUtils.hasTablePart(compareLaw) And indexType <> LawPartType.Empty Then
+        If Not TableCellUtils.hasTablePart(compareLaw) And indexType <> LawPartType.NULL Then
             Dim partList As List(Of LawPart) = compareLaw.getParentLawList(False, True)
             For ii As Integer = partList.Count - 1 To 0 Step -1
                 Dim tmpPart As LawPart = partList(ii)

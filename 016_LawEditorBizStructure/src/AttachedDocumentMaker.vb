@@ -14,7 +14,7 @@ Public Class AttachedDocumentMaker
     ''' in document order. Returns Nothing if the thread is interrupted. The temporary HML file is
     ''' deleted in every case.
     ''' </summary>
-    Public Overrides Function MakeLawAttachedDtl(ByVal data As String, Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.RevNULL, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As [Boolean] = False) As AttachedTableDtl
+    Public Overrides Function MakeLawAttachedDtl(ByVal data As String, Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As [Boolean] = False) As AttachedTableDtl
         Dim paralist As Long, parapara As Long, parapos As Long
         Dim paraEndParalist As Long, paraEndParaPara As Long, paraEndParaPos As Long
         Dim index As Integer
@@ -51,11 +51,11 @@ Public Class AttachedDocumentMaker
 
             Dim eqedCount As Integer = tempHwp.UtilHwp.getEqedCtrlPos(eqedCtrlMap, linText)
             '첨부문서='문서 전체의 끝으로 이동
-            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosBottomOfFile, 0, 0)
+            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
             tempHwp.UtilHwp.GetPos(paraEndParalist, paraEndParaPara, paraEndParaPos)
 
             '첨부문서='문서 전체의 처음으로 이동
-            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosTopOfFile, 0, 0)
+            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             tempHwp.UtilHwp.GetPos(paralist, parapara, parapos)
 
             Dim postionInfo As HwpCtrlPos = New HwpCtrlPos()
@@ -110,10 +110,10 @@ Public Class AttachedDocumentMaker
                     If (paralist = paraEndParalist AndAlso parapara = paraEndParaPara AndAlso parapos = paraEndParaPos) Then
                         Exit While
                     Else
-                        tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosTopOfFile, 0, 0)
+                        tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
                         Dim paraIndex As Long
                         For paraIndex = 0 To parapara - 1
-                            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosNextPara, 0, 0)
+                            tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                         Next
                     End If
                 End If
@@ -189,7 +189,7 @@ Public Class AttachedDocumentMaker
 
                 End If
 
-                tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosNextPara, 0, 0)
+                tempHwp.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                 '문단 끝
                 prseParaPara = parapara
                 '리스트끝
@@ -382,7 +382,7 @@ Public Class AttachedDocumentMaker
      Protected Overrides Sub ProcessSentence(ByVal sentence As String, ByRef nSort As Integer, ByRef inPreLaw As  _
          LawPart, ByRef fixedParentPart As LawPart, ByRef appendixTable As AttachedTableDtl, ByRef lawParts As  _
          List(Of LawPart), ByVal positionInfo As HwpCtrlPos, ByRef mapIndexType As Dictionary(Of  _
-          String, List(Of LawPart)), Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.RevNULL, Optional ByVal isCurrentLaw As [Boolean] = True, Optional ByVal isBody As [Boolean] = False, Optional ByVal skipTreeIndex As [Boolean] = False)
+          String, List(Of LawPart)), Optional ByRef LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal isCurrentLaw As [Boolean] = True, Optional ByVal isBody As [Boolean] = False, Optional ByVal skipTreeIndex As [Boolean] = False)
         ' 문장 문단 설정
 
         Try
@@ -467,18 +467,18 @@ Public Class AttachedDocumentMaker
                             ' The revision type is changed only for a non-current law whose caller
                             ' passed a type other than RevNULL. It is ByRef, so the caller sees
                             ' the result. Text with none of the marks counts as RevNew.
-                            If (Not (isCurrentLaw) And LawRevPartType <> LawRevPartType.RevNULL) Then
+                            If (Not (isCurrentLaw) And LawRevPartType <> LawRevPartType.NON_REVT) Then
 
                                 If (paraText.Contains("<전문개정>")) Then
-                                    LawRevPartType = CType(LawRevPartType.RevAllRevise, LawRevPartType)
+                                    LawRevPartType = CType(LawRevPartType.FULL_REVT, LawRevPartType)
                                 ElseIf (paraText.Contains("<삭 제>")) Then
-                                    LawRevPartType = CType(LawRevPartType.RevDel, LawRevPartType)
+                                    LawRevPartType = CType(LawRevPartType.DEL_REVT, LawRevPartType)
                                 ElseIf (paraText.Contains("<종전의 ")) Then
                                     If (LawRevPartType <> LawRevPartType.RevPrev) Then
                                         LawRevPartType = LawRevPartType.RevPrev
                                     End If
                                 Else
-                                    LawRevPartType = CType(LawRevPartType.RevNew, LawRevPartType)
+                                    LawRevPartType = CType(LawRevPartType.NEW_REVT, LawRevPartType)
                                 End If
                             End If
 

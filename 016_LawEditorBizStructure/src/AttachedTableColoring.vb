@@ -27,15 +27,15 @@ Public Class AttachedTableColoring
                 If revGroup.m_revl_indi_list Is Nothing = False Then
                     For Each revPart As RevCommandPart In revGroup.m_revl_indi_list
                         Select Case revPart.m_rev_type
-                            Case LawRevPartType.AllRevision
+                            Case LawRevPartType.FULL_REVT
                                 AllRevColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
-                            Case LawRevPartType.NewContent
+                            Case LawRevPartType.NEW_REVT
                                 NewContentColoring(revPart, sMainContType, nDelCnt, hwpCtrl, lawViewType)
-                            Case LawRevPartType.Move
+                            Case LawRevPartType.MOVE_REVT
                                 PartRevColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
                             Case LawRevPartType.Revision_etc
                                 EtcColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
-                            Case LawRevPartType.PartRevision
+                            Case LawRevPartType.PART_REVT
                                 PartRevColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
                         End Select
                     Next
@@ -47,7 +47,7 @@ Public Class AttachedTableColoring
             For Each revGroup As RevCommandGroup In revGroupList
                 If revGroup.m_revl_indi_list Is Nothing = False Then
                     For Each revPart As RevCommandPart In revGroup.m_revl_indi_list
-                        If revPart.m_rev_type = LawRevPartType.DeleteContent Then
+                        If revPart.m_rev_type = LawRevPartType.DEL_REVT Then
                             DelContentColoring(revPart, sMainContType, nDelCnt, hwpCtrl, lawViewType)
 
                         End If
@@ -94,30 +94,30 @@ Public Class AttachedTableColoring
         ' for table, row and cell areas, or GetChildPart fails.
         Dim clonePart As LawPart = lawPart.Clone
         Dim RGBColor As Integer
-        If sMainContType = LawWorkDetType.RevisionMainContent Then
+        If sMainContType = LawWorkDetType.ModifiedJoMun Then
             clonePart = lawPart.m_conn_lawi
             RGBColor = RGB(255, 0, 0)
-        ElseIf sMainContType = LawWorkDetType.CurrentMainConent Then
+        ElseIf sMainContType = LawWorkDetType.OriginalJoMun Then
             RGBColor = RGB(0, 0, 255)
         End If
 
 
         ' Only table, row and cell areas are block-coloured here. Every other area leaves the
         ' document unchanged.
-        If partArea = LawRevPartArea.TableCode Then
+        If partArea = LawRevPartArea.TBL_FULL Then
             Dim newpart = GetChildPart(clonePart)
             If newpart Is Nothing = False Then
                 Global.LawEditor.Biz.Structure.LawUtil.SetTableBlockColor(hwpCtrl, _
                             newpart.m_pos_list, newpart.m_pos_para, newpart.m_pos_posi, RGBColor)
             End If
-        ElseIf partArea = LawRevPartArea.RowCode Then
+        ElseIf partArea = LawRevPartArea.TBL_ROW Then
             Dim newpart = GetChildPart(clonePart)
             If newpart Is Nothing = False Then
                 Global.LawEditor.Biz.Structure.LawUtil.SetRowBlockColor(hwpCtrl, _
                             newpart.m_pos_list, newpart.m_pos_para, newpart.m_pos_posi, RGBColor)
             End If
 
-        ElseIf partArea = LawRevPartArea.CellCode Then
+        ElseIf partArea = LawRevPartArea.TBL_CELL Then
             Dim newpart = GetChildPart(clonePart)
             If newpart Is Nothing = False Then
                 Global.LawEditor.Biz.Structure.LawUtil.SetCellBlockColor(hwpCtrl, _
@@ -134,7 +134,7 @@ Public Class AttachedTableColoring
             ' Each While here runs at most once and is left by Exit, so it acts as a guarded
             ' block. The whole-revision case colours only the current view. In the revision view
             ' this method does nothing.
-            While sMainContType = LawWorkDetType.CurrentMainConent
+            While sMainContType = LawWorkDetType.OriginalJoMun
                 If revPart.m_revv_law_list.Count < 1 Then Exit Sub
 
                 For Each lawPart As LawPart In revPart.m_revv_law_list
@@ -183,7 +183,7 @@ Public Class AttachedTableColoring
     Private Shared Sub PartRevColoring(revPart As RevCommandPart, sMainContType As LawWorkDetType, nDelCnt As Integer, ByRef hwpCtrl As LEHwpEdit)
         Dim curPos As UtilHwpCtrl.ocx_posi_t
 
-        While sMainContType = LawWorkDetType.CurrentMainConent '개정안인 경우 
+        While sMainContType = LawWorkDetType.OriginalJoMun '개정안인 경우 
             curPos.list = curPos.para <> curPos.posi
             If revPart.m_revv_law_list.Count < 1 Then
                 Exit While
@@ -194,7 +194,7 @@ Public Class AttachedTableColoring
                 If (lawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode Or lawPart.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode) _
                      AndAlso (lawPart.m_is_indx_symb_prn = True) _
                      AndAlso lawPart.m_indx_symb Is Nothing = False AndAlso lawPart.m_indx_symb.Trim.Length > 0 _
-                     AndAlso (DiffUtils.hasDiffType(lawPart, LawRevPartType.Move) Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul1_Move) _
+                     AndAlso (DiffUtils.hasDiffType(lawPart, LawRevPartType.MOVE_REVT) Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul1_Move) _
                      Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul2_Move)) Then
                     curPos.list = lawPart.m_conn_lawi.m_pos_list
                     curPos.para = lawPart.m_conn_lawi.m_pos_para
@@ -277,7 +277,7 @@ Public Class AttachedTableColoring
 
 
         '현행안에서의 변경 색상을 처리한다. 
-        While sMainContType = LawWorkDetType.RevisionMainContent
+        While sMainContType = LawWorkDetType.ModifiedJoMun
             curPos.list = curPos.para <> curPos.posi
             If revPart.m_revv_law_list.Count < 1 Then Exit While
             ' In the revision view the earlier text is coloured red at the linked part's position,
@@ -299,7 +299,7 @@ Public Class AttachedTableColoring
                     If (lawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode Or lawPart.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode) _
                                      AndAlso (lawPart.m_is_indx_symb_prn = True) _
                                      AndAlso lawPart.m_indx_symb Is Nothing = False AndAlso lawPart.m_indx_symb.Trim.Length > 0 _
-                                     AndAlso (DiffUtils.hasDiffType(lawPart, LawRevPartType.Move) Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul1_Move) _
+                                     AndAlso (DiffUtils.hasDiffType(lawPart, LawRevPartType.MOVE_REVT) Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul1_Move) _
                                      Or DiffUtils.hasDiffType(lawPart, LawRevPartType.Byul2_Move)) Then
                         curPos.posi = 0
                         hwpCtrl.UtilHwp.SetPos(curPos)
@@ -359,7 +359,7 @@ Public Class AttachedTableColoring
         Dim lawPart As LawPart
         Dim curPos As UtilHwpCtrl.ocx_posi_t
 
-        While sMainContType = LawWorkDetType.CurrentMainConent
+        While sMainContType = LawWorkDetType.OriginalJoMun
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             For Each lawPart In revPart.m_revv_law_list
@@ -388,7 +388,7 @@ Public Class AttachedTableColoring
                             ' Mok and Se index parts get only the full-text colouring.
                             ' SetLawContCont is skipped for them.
                             Select Case lawPart.m_indx_type
-                                Case LawPartType.IndexMok, LawPartType.IndexSe
+                                Case LawPartType.MO, LawPartType.IndexSe
                                     '목,세목 색인인 경우
 
                                 Case Else
@@ -430,7 +430,7 @@ Public Class AttachedTableColoring
 
         ' Deletions exist only in the revision view and are coloured red there. For a non-cell
         ' part, the linked part supplies the content to colour at this part's own position.
-        While sMainContType = LawWorkDetType.RevisionMainContent
+        While sMainContType = LawWorkDetType.ModifiedJoMun
             If revPart.m_revv_law_list.Count < 1 Then
 
             End If
@@ -472,7 +472,7 @@ Public Class AttachedTableColoring
     Private Shared Sub EtcColoring(revPart As RevCommandPart, sMainContType As LawWorkDetType, nDelCnt As Integer, ByRef hwpCtrl As LEHwpEdit)
         Dim lawPart As LawPart
         Dim curPos As UtilHwpCtrl.ocx_posi_t
-        While sMainContType = LawWorkDetType.CurrentMainConent '개정안에 대한 색상처리
+        While sMainContType = LawWorkDetType.OriginalJoMun '개정안에 대한 색상처리
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             For Each lawPart In revPart.m_revv_law_list
@@ -507,7 +507,7 @@ Public Class AttachedTableColoring
 
 
         '현행안에 대한 색상처리
-        While sMainContType = LawWorkDetType.RevisionMainContent
+        While sMainContType = LawWorkDetType.ModifiedJoMun
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             ' The revision view walks the revised list but colours each linked part's text in red.
@@ -698,7 +698,7 @@ Public Class AttachedTableColoring
         hwpCtrl.UtilHwp.SetPos(curlist, curPara, curPos)
         ' The search is limited to the current selection scope and runs downward from the
         ' paragraph start. The following Delete acts on whatever the search selected.
-        hwpCtrl.UtilHwp.findText(lawContCont, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.SELECTION, "")
+        hwpCtrl.UtilHwp.findText(lawContCont, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
         hwpCtrl.UtilHwp.Delete()
         hwpCtrl.UtilHwp.MoveParaEnd()
     End Sub

@@ -8,14 +8,14 @@ Imports LawEditor.FrameWork.HwpControl
 Partial Public Class AttachedTableCreator
     Inherits AbstractAttached
 
-    Public Sub New(ByVal revCoreData As RevCoreData)
+    Public Sub New(Optional ByVal revCoreData As RevCoreData = Nothing)
         MyBase.New(revCoreData)
     End Sub
 
     ''' <summary>
     ''' Hwp파일을 읽어와서 법령의 구조도를 만들고 LawPart를 채운다
     ''' </summary>
-    Public Overrides Function MakeLawAttachedDtl(ByVal data As String, Optional ByRef LawRevPartType As LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.None, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As Boolean = False) As AttachedTableDtl
+    Public Overrides Function MakeLawAttachedDtl(ByVal data As String, Optional ByRef LawRevPartType As LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional ByVal isCurrentLaw As Boolean = True, Optional ByVal skipTreeIndex As Boolean = False) As AttachedTableDtl
         Dim eListSecCnt As Integer
         Dim eListSecNo As Integer
         Dim eListPageNo As Integer
@@ -56,7 +56,7 @@ Partial Public Class AttachedTableCreator
             Dim currentPara2 As Long
             Dim currentPosition2 As Long
 
-            Call _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_FILE_BEGIN, 0, 0)
+            Call _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             Call _tgtHwpForImportTable.UtilHwp.MoveParaBegin()
             Call _tgtHwpForImportTable.UtilHwp.GetPos(currentList, currentPara, currentPosition)
 
@@ -121,9 +121,9 @@ Partial Public Class AttachedTableCreator
                     If currentList = currentList2 AndAlso currentPara = currentPara2 AndAlso currentPosition = currentPosition2 Then
                         Exit Do
                     End If
-                    _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_FILE_BEGIN, 0, 0)
+                    _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
                     For paraIdx As Long = 0 To currentPara - 1
-                        _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_NEXT_PARA, 0, 0)
+                        _tgtHwpForImportTable.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                     Next
                 End If
                 ' Navigation happens in _tgtHwpForImportTable, but text and key indicators are
@@ -202,19 +202,19 @@ Partial Public Class AttachedTableCreator
 
                     ' The revision type changes only for a non-current law whose caller passed
                     ' a type other than None. The first marker found in this order wins.
-                    If isCurrentLaw = False And LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.None Then
+                    If isCurrentLaw = False And LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.NON_REVT Then
                         If strContent.Contains("<전문개정>") Then
-                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.AllRevision
+                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT
                         ElseIf strContent.Contains("<신 설>") Then
                             LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Arise
                         ElseIf strContent.Contains("<삭 제>") Then
-                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Remove
+                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT
                         ElseIf strContent.Contains("<종전의 ") Then
                             If LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.Former Then
                                 LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Former
                             End If
                         Else
-                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Amend
+                            LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.PART_REVT
                         End If
                     End If
 
@@ -376,7 +376,7 @@ Partial Public Class AttachedTableCreator
     ''' <param name="isCurrentLaw"></param>
     ''' <param name="isBody"></param>
     ''' <remarks></remarks>
-    Protected Overrides Sub ProcessSentence(sentence As String, ByRef nSort As Integer, ByRef inPreLaw As LawPart, ByRef fixedParentPart As LawPart, ByRef appendixTable As AttachedTableDtl, ByRef lawParts As System.Collections.Generic.List(Of LawPart), positionInfo As HwpCtrlPos, ByRef mapIndexType As System.Collections.Generic.Dictionary(Of String, System.Collections.Generic.List(Of LawPart)), Optional ByRef LawRevPartType As LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.None, Optional isCurrentLaw As Boolean = True, Optional isBody As Boolean = False, Optional ByVal skipTreeIndex As Boolean = False)
+    Protected Overrides Sub ProcessSentence(sentence As String, ByRef nSort As Integer, ByRef inPreLaw As LawPart, ByRef fixedParentPart As LawPart, ByRef appendixTable As AttachedTableDtl, ByRef lawParts As System.Collections.Generic.List(Of LawPart), positionInfo As HwpCtrlPos, ByRef mapIndexType As System.Collections.Generic.Dictionary(Of String, System.Collections.Generic.List(Of LawPart)), Optional ByRef LawRevPartType As LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional isCurrentLaw As Boolean = True, Optional isBody As Boolean = False, Optional ByVal skipTreeIndex As Boolean = False)
         Try
             Dim strContent As String = sentence.Trim()
             Dim lpLaw As LawPart = Nothing
@@ -458,11 +458,11 @@ Partial Public Class AttachedTableCreator
                             ' A sentence becomes the index heading only while no index has
                             ' been recorded for this table.
                             If Regex.IsMatch(strReplaceBrace, PatternDefined.DOC_AT_FM_INDEX_SYMBOL) AndAlso Not concentIndexExist2 Then
-                                If isCurrentLaw = False And LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.None Then
+                                If isCurrentLaw = False And LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.NON_REVT Then
                                     If strContent.Contains("<전문개정>") Then
-                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.AllRevision
+                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT
                                     ElseIf strContent.Contains("<삭 제>") Then
-                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Remove
+                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT
                                     ElseIf strContent.Contains("<종전의 ") Then
                                         If LawRevPartType <> LawEditor.FrameWork.Com.LawRevPartType.Former Then
                                             LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Former
@@ -470,7 +470,7 @@ Partial Public Class AttachedTableCreator
                                     ElseIf strContent.Contains("<신 설>") Then
                                         LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Arise
                                     Else
-                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.Amend
+                                        LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.PART_REVT
                                     End If
                                 End If
                                 SetIdxInfo(appendixTable, strReplaceBrace, positionInfo)

@@ -33,12 +33,12 @@ Public Class AttachedTableUserIntent
                     If adtl.IdxFullCont.Contains("<종전의") Then
                         lawrevChk = LawRevPartType.별표을변경
                     Else
-                        lawrevChk = LawRevPartType.별표을추가
+                        lawrevChk = LawRevPartType.NEW_REVT
                     End If
 
                     Dim pos As HwpCtrlPos = adtl.IdxPosition
                     locHwp.UtilHwp.SetPos(pos.List, pos.Para, pos.Pos)
-                    locHwp.UtilHwp.findText("<전문개정>", UtilHwpCtrl.SEARCH_DIRECTION.dForward, UtilHwpCtrl.SEARCH_SCOPE.sAll)
+                    locHwp.UtilHwp.findText("<전문개정>", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top)
                     locHwp.UtilHwp.Delete()
                 Else
                     ' Returns Nothing when the index line already holds the description, so the
@@ -65,7 +65,7 @@ Public Class AttachedTableUserIntent
                     endPos = adtl.IdxFullCont.IndexOf("]") + 1
                     locaSrc = adtl.IdxFullCont.Substring(adtl.IdxFullCont.IndexOf("["), endPos - adtl.IdxFullCont.IndexOf("["))
 
-                    locHwp.UtilHwp.findText(locaSrc, UtilHwpCtrl.SEARCH_DIRECTION.dForward, UtilHwpCtrl.SEARCH_SCOPE.sAll)
+                    locHwp.UtilHwp.findText(locaSrc, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top)
                     '--index 부분 문자열 text 교체
                     locHwp.UtilHwp.InsertText(indexDesc)
 
@@ -143,7 +143,7 @@ Public Class AttachedTableUserIntent
                     description = description.Replace("]", "")
                 End If
 
-                IndexParser.ITEM_NO(description, LawPartType.서식구분, nMainNo, nSubNo)
+                IndexParser.ITEM_NO(description, LawPartType.NAME_FM, nMainNo, nSubNo)
 
                 ' Main 3 and sub 2 give "3호의2"; a sub of 0 gives "3호". The final text is "
                 ' LawTitle [별지 제3호의2서식]", with a leading space.
@@ -165,7 +165,7 @@ Public Class AttachedTableUserIntent
             ' if-clause 기능이 작동하므로 if-clause를 사용한다.
             With myHwp.UtilHwp
                 ' The description is written only when the template holds the placeholder.
-                If .findText("*^서식정보^*", UtilHwpCtrl.SEARCH_DIRECTION.dForward, UtilHwpCtrl.SEARCH_SCOPE.sAll) Then
+                If .findText("*^서식정보^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top) Then
                     myHwp.UtilHwp.InsertText(description)
                 End If
             End With
@@ -176,7 +176,7 @@ Public Class AttachedTableUserIntent
             End If
 
             With myHwp.UtilHwp
-                If .findText("*^서식명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.dForward, UtilHwpCtrl.SEARCH_SCOPE.sAll) Then
+                If .findText("*^서식명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top) Then
                     ' The title is split at its last "(". For "수수료 기준(제5조 관련)" this gives "수수료 기준"
                     ' and "(제5조 관련)"; whitespace before the "(" stays with the second part.
                     If AtFmTitle.Contains("(") And AtFmTitle.Trim.EndsWith("관련)") Then

@@ -62,7 +62,7 @@ Public Class BodyDocumentParser
 
             End If
 
-            If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+            If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 ' A part is created if missing so the title can be attached. toObjectByText
                 ' replaces the part only when it runs to the end.
                 If revCoreData.m_body_ctxt_data.OriginalPart Is Nothing Then
@@ -71,7 +71,7 @@ Public Class BodyDocumentParser
 
                 lastLawCont = revCoreData.m_body_ctxt_data.OriginalPart
 
-            ElseIf MyBase.m_subw_type = LawWorkDetType.MODIFICATION Then
+            ElseIf MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                 If revCoreData.m_body_ctxt_data.ModifiedPart Is Nothing Then
                     revCoreData.m_body_ctxt_data.ModifiedPart = New bodyPartContexts()
                 End If
@@ -253,9 +253,9 @@ Public Class BodyDocumentParser
             lastLawCont = New bodyPartContexts()
             lastLawCont.PartLawList = inPartLawList
 
-            If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+            If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 revCoreData.m_body_ctxt_data.OriginalPart = lastLawCont
-            ElseIf MyBase.m_subw_type = LawWorkDetType.MODIFICATION Then
+            ElseIf MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                 revCoreData.m_body_ctxt_data.ModifiedPart = lastLawCont
             End If
 
@@ -347,7 +347,7 @@ Public Class BodyDocumentParser
                                 For o_indx As Integer = ilaw_list.Count - 1 To 0 Step -1
 
                                     If ilaw_list(o_indx).m_ctxt_type = ContextType.IndexCode AndAlso _
-                                        ilaw_list(o_indx).m_indx_type = LawPartType.RE_ITEM_CODE Then
+                                        ilaw_list(o_indx).m_indx_type = LawPartType.JO Then
 
                                         If ilaw_list(o_indx).m_revi_hist_desc.Trim.Length > 0 Then
                                             ilaw_list(o_indx).m_revi_hist_desc += vbCrLf
@@ -408,7 +408,7 @@ Public Class BodyDocumentParser
                     ' too.
                     If edt_indx = True Then
                         nparalevl = IndexParser.ITEM_LIST_TYPE(oneParaLine.Trim)
-                        If nparalevl >= LawPartType.CBODY_JO_CODE AndAlso nparalevl <= LawPartType.RE_ITEM_CODE Then
+                        If nparalevl >= LawPartType.PY AndAlso nparalevl <= LawPartType.JO Then
 
                             edt_indx = False
                         End If
@@ -437,7 +437,7 @@ Public Class BodyDocumentParser
 
                 ' This runs for blank lines as well. entLaw is the last part as it stood before
                 ' this line was parsed.
-                If MyBase.m_subw_type = LawWorkDetType.MODIFICATION Then
+                If MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                     If ilaw_list.Count > 0 Then
                         ' 역사주석(개정이유, 개정문, 본문중 역사적문자열)
                         Dim his_cont As String = ""
@@ -450,7 +450,7 @@ Public Class BodyDocumentParser
                             ' 종전의 제목인 경우 역사면 아래 종전의 인덱스 앞에 위치시킨다
                             For ndx_his As Integer = ilaw_list.Count - 1 To 0 Step -1
                                 If ilaw_list(ndx_his).m_ctxt_type = ContextType.IndexCode AndAlso _
-                                   ilaw_list(ndx_his).m_indx_type = LawPartType.RE_ITEM_CODE Then
+                                   ilaw_list(ndx_his).m_indx_type = LawPartType.JO Then
 
                                     If ilaw_list(ndx_his).m_revi_hist_desc.Trim.Length > 0 Then
                                         ilaw_list(ndx_his).m_revi_hist_desc += vbCrLf
@@ -976,7 +976,7 @@ Public Class BodyDocumentParser
                     If bObject = True Then
 
                         nparalevl = IndexParser.ITEM_LIST_TYPE(ctntOneLine.Trim)
-                        If nparalevl >= LawPartType.CBODY_JO_CODE AndAlso nparalevl <= LawPartType.RE_ITEM_CODE Then
+                        If nparalevl >= LawPartType.PY AndAlso nparalevl <= LawPartType.JO Then
 
                             bObject = False
                         End If
@@ -1163,7 +1163,7 @@ Public Class BodyDocumentParser
                 ' Blank lines also reach this step. Bracketed lines are matched against the
                 ' original list from the root of the previous part. Lines with "<" and ">" are
                 ' matched from the previous part itself.
-                If MyBase.m_subw_type = LawWorkDetType.MODIFICATION And _
+                If MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun And _
                     Not revCoreData.m_body_ctxt_data.OriginalPart Is Nothing Then
 
 
@@ -1200,15 +1200,15 @@ Public Class BodyDocumentParser
             End While
 
             ' 전처리 결과를 가진다.
-            bodyHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_DOC_TOP, 0, 0)
+            bodyHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             Me.setChildNode(inPartLawList)
 
             Dim lastLawCont As bodyPartContexts = New bodyPartContexts()
             lastLawCont.PartLawList = inPartLawList
 
-            If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+            If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 revCoreData.m_body_ctxt_data.OriginalPart = lastLawCont
-            ElseIf MyBase.m_subw_type = LawWorkDetType.MODIFICATION Then
+            ElseIf MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                 revCoreData.m_body_ctxt_data.ModifiedPart = lastLawCont
             End If
 
@@ -1275,7 +1275,7 @@ Public Class BodyDocumentParser
                                 ' A first child that is sub-paragraph 1 is folded into this line's
                                 ' text. It is removed from both the flat list and the child list.
                                 If errData.LawData.m_child_list IsNot Nothing AndAlso errData.LawData.m_child_list.Count > 0 AndAlso _
-                                    errData.LawData.m_child_list.Item(0).m_indx_type = LawPartType.SUB_HANG_CODE AndAlso errData.LawData.m_child_list.Item(0).m_item_mno = 1 Then
+                                    errData.LawData.m_child_list.Item(0).m_indx_type = LawPartType.HA AndAlso errData.LawData.m_child_list.Item(0).m_item_mno = 1 Then
                                     errData.LawData.m_ctxt_cont += " " + Trim(errData.LawData.m_child_list.Item(0).m_ctxt_cont)
                                     errData.LawData.m_indx_else = ""
                                     inPartLawList.Remove(errData.LawData.m_child_list.Item(0))
@@ -1284,7 +1284,7 @@ Public Class BodyDocumentParser
                                 ' The numbers are cleared so the part no longer counts in index
                                 ' numbering.
                                 errData.LawData.m_ctxt_type = ContextType.NoSymbolCode
-                                errData.LawData.m_indx_type = LawPartType.UNKNOWN
+                                errData.LawData.m_indx_type = LawPartType.NULL
                                 errData.LawData.m_item_mno = 0
                                 errData.LawData.m_item_sno = 0
                                 errData.LawData.m_indx_else = ""
@@ -1331,7 +1331,7 @@ Public Class BodyDocumentParser
 
             Dim pre_pos As Integer
 
-            If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+            If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 lawData = Me.revCoreData.m_body_ctxt_data.OriginalPart
             Else
                 lawData = Me.revCoreData.m_body_ctxt_data.ModifiedPart
@@ -1402,7 +1402,7 @@ Public Class BodyDocumentParser
                         ' title text. Otherwise only the changed words are coloured: current words
                         ' in red in the original, revised words in blue in the modified text.
                         If titlePart.m_diff_prop_list.Item(0).m_rev_type = LawRevPartType.LET_CONT_C Then
-                            If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+                            If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                                 bodyHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), titlePart.m_ctxt_cont.Trim, False)
                             Else
                                 ' The modified side colours the connected part's text when there
@@ -1420,7 +1420,7 @@ Public Class BodyDocumentParser
                         Else
                             For Each Str As WordChanges In titlePart.m_diff_prop_list.Item(0).wordChangeList
 
-                                If MyBase.m_subw_type = LawWorkDetType.ORIGINAL Then
+                                If MyBase.m_subw_type = LawWorkDetType.OriginalJoMun Then
                                     bodyHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), Str.m_curr_data.Trim, False)
                                 Else
                                     bodyHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), Str.m_revv_data.Trim, False)
@@ -1441,7 +1441,7 @@ Public Class BodyDocumentParser
                             If rev_part.m_rev_type = LawRevPartType.LET_CONT_INSERT Then
                                 revConverter.PartRevBomunColor(rev_part)
 
-                            ElseIf rev_part.m_rev_type = LawRevPartType.NEW Then
+                            ElseIf rev_part.m_rev_type = LawRevPartType.NEW_REVT Then
                                 revConverter.NewContentBomunColor(rev_part)
 
                             ElseIf rev_part.m_rev_type = LawRevPartType.LET_CONT_C Then
@@ -1453,7 +1453,7 @@ Public Class BodyDocumentParser
                                 ElseIf rev_part.m_rev_area = LawRevPartArea.BODY_JO Or rev_part.m_rev_area = LawRevPartArea.BODY_HANG Then
                                     revConverter.AllRevBomunColor(rev_part)
 
-                                ElseIf rev_part.m_rev_area = LawRevPartArea.LAW_TITLE Or rev_part.m_rev_area = LawRevPartArea.JO_TITLE_REV _
+                                ElseIf rev_part.m_rev_area = LawRevPartArea.NAME Or rev_part.m_rev_area = LawRevPartArea.JO_TITLE_REV _
                                         Or rev_part.m_rev_area = LawRevPartArea.JO_TITLE_NOR Then
                                     revConverter.TitleRevBomunColor(rev_part)
 
@@ -1466,12 +1466,12 @@ Public Class BodyDocumentParser
 
                                 End If
 
-                            ElseIf rev_part.m_rev_type = LawRevPartType.D_ELTE Then
+                            ElseIf rev_part.m_rev_type = LawRevPartType.DEL_REVT Then
 
                                 ' In the modified view, deletions in the ETC, SUP, AFT and AFT_LAW
                                 ' areas are not coloured. Every other deletion goes to
                                 ' DelBomunColor.
-                                If MyBase.m_subw_type = LawWorkDetType.MODIFICATION AndAlso _
+                                If MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun AndAlso _
                                         (rev_part.m_rev_area = LawRevPartArea.ETC_JO Or rev_part.m_rev_area = LawRevPartArea.SUP_JO Or _
                                          rev_part.m_rev_area = LawRevPartArea.AFT_JO Or rev_part.m_rev_area = LawRevPartArea.AFT_LAW) Then
 
@@ -1500,7 +1500,7 @@ Public Class BodyDocumentParser
                 End If
 
 
-                If MyBase.m_subw_type = LawWorkDetType.MODIFICATION AndAlso Not revCoreData.m_body_ctxt_data.OmitModifiedLaw Is Nothing AndAlso revCoreData.m_body_ctxt_data.OmitModifiedLaw.Count > 0 Then
+                If MyBase.m_subw_type = LawWorkDetType.ModifiedJoMun AndAlso Not revCoreData.m_body_ctxt_data.OmitModifiedLaw Is Nothing AndAlso revCoreData.m_body_ctxt_data.OmitModifiedLaw.Count > 0 Then
 
                     bodyHwpCtrl.UtilHwp.MoveFileTop()
 
@@ -1531,7 +1531,7 @@ Public Class BodyDocumentParser
 
                         ' For the first sub-paragraph, the mark goes at that part's own found
                         ' position.
-                        If delLaw.m_indx_type = LawPartType.SUB_HANG_CODE And delLaw.m_item_mno = 1 Then
+                        If delLaw.m_indx_type = LawPartType.HA And delLaw.m_item_mno = 1 Then
                             If HwpPositionController.findIndexPosition(bodyHwpCtrl, delLaw, 0, py, pz, 0, False, True) Then
 
                                 bodyHwpCtrl.UtilHwp.SetPos(px, py, pz)
@@ -1581,7 +1581,7 @@ Public Class BodyDocumentParser
                                     ' One blank paragraph is always inserted. A second one is
                                     ' added when a part above item level is followed by a part
                                     ' from article to item level.
-                                    If delLaw.m_indx_type < LawPartType.RE_ITEM_CODE And nextPhyPart.m_indx_type >= LawPartType.CBODY_JO_CODE Then
+                                    If delLaw.m_indx_type < LawPartType.JO And nextPhyPart.m_indx_type >= LawPartType.PY Then
                                         bodyHwpCtrl.UtilHwp.InsertEnter(True)
                                     End If
                                     bodyHwpCtrl.UtilHwp.InsertEnter(True)
@@ -1594,7 +1594,7 @@ Public Class BodyDocumentParser
                                 If prevParts IsNot Nothing AndAlso _
                                     HwpPositionController.findIndexPosition(bodyHwpCtrl, prevParts, 0, py, pz, 0, True, True) Then
 
-                                    HwpPositionController.moveLastContents(bodyHwpCtrl, LawPartType.UNKNOWN)
+                                    HwpPositionController.moveLastContents(bodyHwpCtrl, LawPartType.NULL)
 
                                     If bodyHwpCtrl.UtilHwp.GetParaText(-1).Trim.Length > 0 OrElse bodyHwpCtrl.UtilHwp.hasObjectInLine(-1) Then
 
@@ -1602,7 +1602,7 @@ Public Class BodyDocumentParser
                                         bodyHwpCtrl.UtilHwp.InsertEnter(True)
                                     End If
 
-                                ElseIf delLaw.m_indx_type = LawPartType.RE_ITEM_CODE Then
+                                ElseIf delLaw.m_indx_type = LawPartType.JO Then
 
                                     ' With neither neighbour found, a RE_ITEM_CODE part is placed
                                     ' at its own found position.
@@ -1618,7 +1618,7 @@ Public Class BodyDocumentParser
 
                                     ' Parts above RE_ITEM_CODE start one paragraph higher before
                                     ' the upward walk.
-                                    If delLaw.m_indx_type > LawPartType.RE_ITEM_CODE Then
+                                    If delLaw.m_indx_type > LawPartType.JO Then
                                         bodyHwpCtrl.UtilHwp.MovePrevPara()
                                     End If
 
@@ -1751,7 +1751,7 @@ Public Class BodyDocumentParser
 
 
                     If one_law.m_ctxt_type = ContextType.IndexCode AndAlso _
-                        one_law.m_indx_type >= LawPartType.CBODY_JO_CODE AndAlso one_law.m_indx_type <= LawPartType.RE_ITEM_CODE Then
+                        one_law.m_indx_type >= LawPartType.PY AndAlso one_law.m_indx_type <= LawPartType.JO Then
 
                         Dim remove_index As Integer = 0
 
@@ -1792,7 +1792,7 @@ Public Class BodyDocumentParser
                     ' 1. UTF-8형식의 조.항.호.목에 대해서만이 해당된다
                     ' 2. 법체계리스트(ilaw_list)
 
-                    If one_law.m_indx_type = LawPartType.UNKNOWN Then
+                    If one_law.m_indx_type = LawPartType.NULL Then
                         If one_law.m_ctxt_cont Is Nothing OrElse _
                             one_law.m_ctxt_cont.Trim.Length = 0 Then
 
@@ -1831,7 +1831,7 @@ Public Class BodyDocumentParser
                     ' the flat list right after it. Only the last child gets this position, the
                     ' next sort index and level + 1. The raised level also applies to the rest of
                     ' this call.
-                    If ent_law.m_indx_type = LawPartType.RE_ITEM_CODE AndAlso ent_law.m_child_list IsNot Nothing AndAlso ent_law.m_child_list.Count > 0 Then
+                    If ent_law.m_indx_type = LawPartType.JO AndAlso ent_law.m_child_list IsNot Nothing AndAlso ent_law.m_child_list.Count > 0 Then
 
                         ilaw_list.AddRange(ent_law.m_child_list)
 

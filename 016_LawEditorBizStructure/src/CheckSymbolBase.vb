@@ -61,7 +61,7 @@ Friend MustInherit Class CheckSymbolBase
 
 
                     .UtilHwp.MoveToBegin()
-                    Do While .UtilHwp.findText(F_SymBol, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL, "")
+                    Do While .UtilHwp.findText(F_SymBol, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                         .UtilHwp.GetPos(nowPara, nowPos, nowLen)
 
                         If FirstRun = 1 Then
@@ -100,7 +100,7 @@ Friend MustInherit Class CheckSymbolBase
                                 Else
                                     If FirstRun = 1 Then
                                         .UtilHwp.SetPos(nowPara, nowPos, nowLen - 1)
-                                        If .UtilHwp.findText(Me.F_SymBol, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL, "") Then
+                                        If .UtilHwp.findText(Me.F_SymBol, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                             .UtilHwp.GetPos(enPara, enPos, enLen)
                                             firstLen = enLen
                                         End If

@@ -58,10 +58,10 @@ Public Class CheckSymbolUtil
 
                         If rTxt.EndsWith("다.") = False And rTxt.EndsWith("다") = True Then
                             Dim iLen = rTxt.Length()
-                            Dim lawitem As LawPart = IndexParser.PARSE_ITEM_CONT(rTxt, LawPartType.NONE)
+                            Dim lawitem As LawPart = IndexParser.PARSE_ITEM_CONT(rTxt, LawPartType.NULL)
 
                             ' Index lines whose index type is below Paragraph get no full stop.
-                            If lawitem.m_ctxt_type <> LawCommonCd.ContextType.IndexCode OrElse lawitem.m_indx_type >= LawCommonCd.IndexType.Paragraph Then
+                            If lawitem.m_ctxt_type <> LawCommonCd.ContextType.IndexCode OrElse lawitem.m_indx_type >= LawPartType.HA Then
                                 .UtilHwp.SetPos(toPos, toPara, iLen)
                                 .UtilHwp.InsertText(".")
                             End If
@@ -107,7 +107,7 @@ Public Class CheckSymbolUtil
                         .UtilHwp.GetTextPara(rTxt)
                         rTxt = rTxt.Trim
 
-                        Dim lawitem As LawPart = IndexParser.PARSE_ITEM_CONT(rTxt, LawPartType.NONE)
+                        Dim lawitem As LawPart = IndexParser.PARSE_ITEM_CONT(rTxt, LawPartType.NULL)
 
                         If toPara > 0 Then
                             Select Case lawitem.m_ctxt_type

@@ -22,7 +22,7 @@ Public Class CommandAnalyzerAD
     ''' but not at the same time. A Nothing token list returns an empty list.
     ''' </summary>
     Public Overrides Function parseCommand(commandDesc As String, commandOperList As List(Of String)) As List(Of RevRartCommandData)
-        m_rev_type = LawRevPartType.ORIGIN_DEFAULT
+        m_rev_type = LawRevPartType.NON_REVT
         m_rev_area = LawRevPartArea.PART_LINE
         m_ori_indx_data = New List(Of String)
         m_mod_indx_data = New List(Of String)
@@ -101,7 +101,7 @@ Public Class CommandAnalyzerAD
                         End If
                         ' Except for moves, the modified list mirrors the originals so that each
                         ' target has a counterpart.
-                        If m_ori_indx_data.Count > m_mod_indx_data.Count AndAlso m_rev_type <> LawRevPartType.PART_MOVE Then
+                        If m_ori_indx_data.Count > m_mod_indx_data.Count AndAlso m_rev_type <> LawRevPartType.MOVE_REVT Then
                             m_mod_indx_data.Clear()
                             m_mod_indx_data.AddRange(m_ori_indx_data)
                         End If
@@ -233,9 +233,9 @@ Public Class CommandAnalyzerAD
                     Dim comOperWordStr2 As String = comOperWordStr
                     comOperWordStr2 = comOperWordStr2.Replace(",", "")
                     If comOperWordStr2.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim()) Then
-                        m_rev_area = LawRevPartArea.PART_INDX_ETC
+                        m_rev_area = LawRevPartArea.SUBL_ELSE
                     ElseIf comOperWordStr2.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim()) Or comOperWordStr2.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim()) Then
-                        m_rev_area = LawRevPartArea.PART_INDX
+                        m_rev_area = LawRevPartArea.SUB_LIST
                     ElseIf comOperWordStr2 = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim() Then
                         m_rev_area = LawRevPartArea.PART_MAIN
                     ElseIf comOperWordStr2 = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim() Then
@@ -259,14 +259,14 @@ Public Class CommandAnalyzerAD
                     If m_is_pjjg_indi = True Then
                         m_rev_area = LawRevPartArea.ORIGIN_DEFAULT
                     Else
-                        m_rev_area = LawRevPartArea.PART_TITL
+                        m_rev_area = LawRevPartArea.NAME
                     End If
                 ElseIf comOperWordStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Jeonmun.Trim() Then
                     m_mod_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Jeonmun)
                     m_ori_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Jeonmun)
                 ElseIf comOperWordStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title.Trim() Then
                     m_rev_type = LawRevPartType.POPERTY_CHANGE
-                    m_rev_area = LawRevPartArea.PART_TITL
+                    m_rev_area = LawRevPartArea.NAME
                     m_mod_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
                     m_ori_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
                 ElseIf comOperWordStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PrePosition.Trim() Then
@@ -293,17 +293,17 @@ Public Class CommandAnalyzerAD
                     ' the next one selecting the remainder area.
                     If Regex.IsMatch(comOperWordStr, "(각\s(항|호|목|세호|세목|세세호|세세목))") Then
                         If comOperWordStr.Contains("외의") Or currOrdTestStr.Contains("외의") Then
-                            m_rev_area = LawRevPartArea.PART_INDX_ETC
+                            m_rev_area = LawRevPartArea.SUBL_ELSE
                         Else
-                            m_rev_area = LawRevPartArea.PART_INDX
+                            m_rev_area = LawRevPartArea.SUB_LIST
                         End If
                         If m_ori_indx_data.Count > 0 Then
                             Dim ori_word_list As New List(Of String)
                             Dim ori_type_list As New List(Of LawPartType)
                             IndexParser.PARSE_ITEM_FROM_ROW(m_ori_indx_data(m_ori_indx_data.Count - 1), ori_word_list, ori_type_list)
-                            ' If the last original ends at SEQ_ITEM_LVL6, "제1항" is appended so
+                            ' If the last original ends at JO (조), "제1항" is appended so
                             ' that the per-item area has a paragraph to attach to.
-                            If ori_type_list.Count > 0 AndAlso ori_type_list(ori_type_list.Count - 1) = LawPartType.SEQ_ITEM_LVL6 Then
+                            If ori_type_list.Count > 0 AndAlso ori_type_list(ori_type_list.Count - 1) = LawPartType.JO Then
                                 m_ori_indx_data(m_ori_indx_data.Count - 1) += "제1항"
                             End If
                         End If
@@ -362,19 +362,19 @@ Public Class CommandAnalyzerAD
         If operStr.EndsWith("을") Or operStr.EndsWith("를") Or operStr.EndsWith("부터") And m_ori_indx_data.Count = 0 Then
             If beforeIndexDesc.Trim().Length > 0 Then
                 beforeIndxDesc = beforeIndexDesc
-                ' A carried prefix ending at SEQ_ITEM_LVL6 or deeper turns the command into an
+                ' A carried prefix ending at JO (조) or deeper turns the command into an
                 ' addition rather than a move.
-                If IndexParser.getIndexLastType(beforeIndexDesc) >= LawPartType.SEQ_ITEM_LVL6 Then
+                If IndexParser.getIndexLastType(beforeIndexDesc) >= LawPartType.JO Then
                     m_rev_type = LawRevPartType.PART_ADD
                 End If
             ElseIf operStr.EndsWith("부터") AndAlso curOperIdx > 0 AndAlso operStrList(curOperIdx - 1).Equals("각각") Then
             ElseIf curOperIdx > 0 AndAlso operStrList(curOperIdx - 1).Equals("및") Then
             Else
-                m_rev_type = LawRevPartType.PART_MOVE
+                m_rev_type = LawRevPartType.MOVE_REVT
                 m_is_from_indx = True
             End If
         ElseIf operStr.EndsWith("로") Or operStr.EndsWith("으로") Or operStr.EndsWith("로,") Or operStr.EndsWith("으로,") Then
-            m_rev_type = LawRevPartType.PART_MOVE
+            m_rev_type = LawRevPartType.MOVE_REVT
             m_is_from_indx = False
         End If
         indxDescList = New List(Of String)
@@ -516,12 +516,12 @@ Public Class CommandAnalyzerAD
         End If
         IndexParser.PARSE_ITEM_FROM_ROW(indxDesc, indxDescList, curIndxDais)
 
-        ' Components shallower than SEQ_ITEM_LVL6 are appended to m_uppr_pjjg_desc when the
-        ' reference ends in "에" or reaches SEQ_ITEM_LVL6. The field is only cleared at the start
+        ' Components shallower than JO (조) are appended to m_uppr_pjjg_desc when the
+        ' reference ends in "에" or reaches JO (조). The field is only cleared at the start
         ' of parseCommand, so it accumulates across tokens.
-        If curIndxDais IsNot Nothing AndAlso curIndxDais.Count > 0 AndAlso curIndxDais(0) < LawPartType.SEQ_ITEM_LVL6 AndAlso curIndxDais(0) >= LawPartType.SEQ_ITEM_LVL0 AndAlso (indxDesc.Trim().EndsWith("에") Or curIndxDais(curIndxDais.Count - 1) >= LawPartType.SEQ_ITEM_LVL6) Then
+        If curIndxDais IsNot Nothing AndAlso curIndxDais.Count > 0 AndAlso curIndxDais(0) < LawPartType.JO AndAlso curIndxDais(0) >= LawPartType.PY AndAlso (indxDesc.Trim().EndsWith("에") Or curIndxDais(curIndxDais.Count - 1) >= LawPartType.JO) Then
             For cnt As Integer = 0 To curIndxDais.Count - 1
-                If curIndxDais(cnt) < LawPartType.SEQ_ITEM_LVL6 AndAlso curIndxDais(cnt) >= LawPartType.SEQ_ITEM_LVL0 AndAlso indxDescList.Count > cnt Then
+                If curIndxDais(cnt) < LawPartType.JO AndAlso curIndxDais(cnt) >= LawPartType.PY AndAlso indxDescList.Count > cnt Then
                     m_uppr_pjjg_desc += indxDescList(cnt)
                 End If
             Next
@@ -547,9 +547,9 @@ Public Class CommandAnalyzerAD
             '예시 : 별표 7제2호가목(2)(라)의 단서 중 "같은 가목(2)(라)"를 "같은 가목(2)(마)"로 한다.
         Next
         If curIndxDais IsNot Nothing Then
-            ' A reference starting at SEQ_ITEM_LVL6 or deeper, or the first token, may act as a
+            ' A reference starting at JO (조) or deeper, or the first token, may act as a
             ' container prefix for the following tokens.
-            If curIndxDais.Count > 0 AndAlso (curIndxDais(0) >= LawPartType.SEQ_ITEM_LVL6 Or curOperIdx = 0) Then
+            If curIndxDais.Count > 0 AndAlso (curIndxDais(0) >= LawPartType.JO Or curOperIdx = 0) Then
                 nextChk = True
             End If
         End If
@@ -593,12 +593,12 @@ Public Class CommandAnalyzerAD
             End If
             m_is_from_indx = False
         Else
-            ' If the last parsed reference began at SEQ_ITEM_LVL6 and the carried prefix starts at
+            ' If the last parsed reference began at JO (조) and the carried prefix starts at
             ' another level, the stored components before that level are put in front of the
             ' prefix. The prefix is left unchanged when no stored level matches.
             If m_rev_last_indx_data IsNot Nothing AndAlso m_rev_last_indx_data.Count > 0 _
                 AndAlso m_rev_last_type_data IsNot Nothing AndAlso m_rev_last_type_data.Count > 0 _
-                AndAlso m_rev_last_type_data(0) = LawPartType.SEQ_ITEM_LVL6 Then
+                AndAlso m_rev_last_type_data(0) = LawPartType.JO Then
                 Dim pre_no_ana_ver_indx_desc_list As New List(Of String)
                 Dim pre_no_ana_ver_indx_type_list As New List(Of LawPartType)
                 IndexParser.PARSE_ITEM_FROM_ROW(beforeIndexDesc, pre_no_ana_ver_indx_desc_list, pre_no_ana_ver_indx_type_list)
@@ -606,7 +606,7 @@ Public Class CommandAnalyzerAD
                 Dim rev_data_str As String = ""
                 If pre_no_ana_ver_indx_type_list.Count > 0 Then
                     whether_use_rev_data = False
-                    If pre_no_ana_ver_indx_type_list(0) <> LawPartType.SEQ_ITEM_LVL6 Then
+                    If pre_no_ana_ver_indx_type_list(0) <> LawPartType.JO Then
                         For rev_idx As Integer = 0 To m_rev_last_type_data.Count - 1
                             If m_rev_last_indx_data.Count <= rev_idx Then
                                 Exit For
@@ -655,9 +655,9 @@ Public Class CommandAnalyzerAD
         End If
         ' Leading components of the previous reference are inherited until the current reference's
         ' first level is reached. This is skipped only when the current reference starts at
-        ' SEQ_ITEM_LVL6 or deeper while the previous one started between SEQ_ITEM_LVL0 and below
-        ' SEQ_ITEM_LVL6.
-        If curIndxDais Is Nothing OrElse curIndxDais.Count <= 0 OrElse curIndxDais(0) < LawPartType.SEQ_ITEM_LVL6 OrElse m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.SEQ_ITEM_LVL6 OrElse m_rev_last_type_data(0) < LawPartType.SEQ_ITEM_LVL0 Then
+        ' JO (조) or deeper while the previous one started between PY (편) and below
+        ' JO (조).
+        If curIndxDais Is Nothing OrElse curIndxDais.Count <= 0 OrElse curIndxDais(0) < LawPartType.JO OrElse m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.JO OrElse m_rev_last_type_data(0) < LawPartType.PY Then
 
             For cnt As Integer = 0 To m_rev_last_type_data.Count - 1
                 Dim rev_last_type As LawPartType = m_rev_last_type_data(cnt)
@@ -931,9 +931,9 @@ Public Class CommandAnalyzerAD
                 If currentLawList IsNot Nothing Then
                     If RevRartCommandData.m_rev_type = LawRevPartType.PART_ADD Then
                         ln = DiffUtils.getLawPart(revisionLawList, indxDescList, False, False, False)
-                        ' For additions, a hit between SEQ_ITEM_LVL0 and below SEQ_ITEM_LVL6 is
+                        ' For additions, a hit between PY (편) and below JO (조) is
                         ' discarded, so only deeper revised parts are used.
-                        If ln IsNot Nothing AndAlso ln.m_indx_type >= LawPartType.SEQ_ITEM_LVL0 AndAlso ln.m_indx_type < LawPartType.SEQ_ITEM_LVL6 Then
+                        If ln IsNot Nothing AndAlso ln.m_indx_type >= LawPartType.PY AndAlso ln.m_indx_type < LawPartType.JO Then
                             ln = Nothing
                         End If
                     Else
@@ -971,10 +971,10 @@ Public Class CommandAnalyzerAD
                 End If
                 If ln IsNot Nothing Then
 
-                    If RevRartCommandData.m_rev_type = LawRevPartType.ALL_PARTS_MODI AndAlso RevRartCommandData.m_rev_area <> LawRevPartArea.PART_TITL Then
-                        ' A SEQ_ITEM_LVL6 part whose only child has m_is_indx_symb_prn False is
+                    If RevRartCommandData.m_rev_type = LawRevPartType.ALL_PARTS_MODI AndAlso RevRartCommandData.m_rev_area <> LawRevPartArea.NAME Then
+                        ' A JO (조) part whose only child has m_is_indx_symb_prn False is
                         ' replaced by that child for in-text edits.
-                        If ln.m_indx_type = LawPartType.SEQ_ITEM_LVL6 AndAlso ln.m_child_list IsNot Nothing AndAlso ln.m_child_list.Count = 1 AndAlso ln.m_child_list(0).m_is_indx_symb_prn = False Then
+                        If ln.m_indx_type = LawPartType.JO AndAlso ln.m_child_list IsNot Nothing AndAlso ln.m_child_list.Count = 1 AndAlso ln.m_child_list(0).m_is_indx_symb_prn = False Then
                             ln = ln.m_child_list(0)
                         End If
                     End If
@@ -988,12 +988,12 @@ Public Class CommandAnalyzerAD
                         ' When the original text is not in the part itself but the part has a
                         ' child, the first child goes to the revised list. Additions with the
                         ' default area are excluded.
-                        If RevRartCommandData.OriginalContList IsNot Nothing AndAlso RevRartCommandData.OriginalContList.Count > 0 AndAlso ln.m_ctxt_cont.Contains(RevRartCommandData.OriginalContList(0)) = False AndAlso ln.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso ln.m_indx_type = LawPartType.SEQ_ITEM_LVL6 AndAlso ln.m_child_list IsNot Nothing AndAlso ln.m_child_list.Count > 0 AndAlso ln.m_child_list(0).m_is_indx_symb_prn = False AndAlso RevRartCommandData.m_rev_area <> LawRevPartArea.PART_TITL Then
+                        If RevRartCommandData.OriginalContList IsNot Nothing AndAlso RevRartCommandData.OriginalContList.Count > 0 AndAlso ln.m_ctxt_cont.Contains(RevRartCommandData.OriginalContList(0)) = False AndAlso ln.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso ln.m_indx_type = LawPartType.JO AndAlso ln.m_child_list IsNot Nothing AndAlso ln.m_child_list.Count > 0 AndAlso ln.m_child_list(0).m_is_indx_symb_prn = False AndAlso RevRartCommandData.m_rev_area <> LawRevPartArea.NAME Then
                             If (ln.m_child_list(0) IsNot Nothing AndAlso revPart.m_revv_law_list.Contains(ln.m_child_list(0)) = False) _
                                 AndAlso (revPart.m_rev_type <> LawRevPartType.PART_ADD Or revPart.m_rev_area <> LawRevPartArea.ORIGIN_DEFAULT) Then
                                 revPart.m_revv_law_list.Add(ln.m_child_list(0))
                             End If
-                        ElseIf RevRartCommandData.m_rev_type = LawRevPartType.PART_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE_ADD Then
+                        ElseIf RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE_ADD Then
                             If ln.m_is_curr = False AndAlso ln.m_conn_lawi IsNot Nothing Then
                                 ln = ln.m_conn_lawi
                             End If
@@ -1009,7 +1009,7 @@ Public Class CommandAnalyzerAD
                             End If
                         End If
 
-                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.PART_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DELT Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE_ADD Then
+                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DELT Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE Or RevRartCommandData.m_rev_type = LawRevPartType.PART_DEL_MOVE_ADD Then
                         If ln.m_is_curr = False AndAlso ln.m_conn_lawi IsNot Nothing Then
                             ln = ln.m_conn_lawi
                         End If
@@ -1032,9 +1032,9 @@ Public Class CommandAnalyzerAD
                 ' that hold more than one of these markers. Each descriptor overwrites the area
                 ' set by the one before.
                 If indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_INDX_ETC
+                    RevRartCommandData.m_rev_area = LawRevPartArea.SUBL_ELSE
                 ElseIf indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim()) Or indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndex.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_INDX
+                    RevRartCommandData.m_rev_area = LawRevPartArea.SUB_LIST
                 ElseIf indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim()) Or indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim()) Then
                     RevRartCommandData.m_rev_area = LawRevPartArea.PART_MAIN_PAST
                 ElseIf indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim()) Or indxDesc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim()) Then

@@ -78,7 +78,7 @@ Public Class CommandAnalyzerAT
 
         Try
 
-            m_rev_type = LawRevPartType.None
+            m_rev_type = LawRevPartType.NON_REVT
             Me.m_rev_area = LawRevPartArea.Undefined
             Me.m_ori_indx_data = New List(Of String)
             Me.m_mod_indx_data = New List(Of String)
@@ -256,21 +256,21 @@ Public Class CommandAnalyzerAT
                         ' The first matching test wins, so PartIndexEtcUnit takes precedence over
                         ' PartIndexUnit.
                         If intAreaStr.EndsWith(DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim()) Then
-                            m_rev_area = LawRevPartArea.PartIndexEtc
+                            m_rev_area = LawRevPartArea.SUBL_ELSE
                         ElseIf intAreaStr.EndsWith(DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim()) Then
-                            m_rev_area = LawRevPartArea.Index
+                            m_rev_area = LawRevPartArea.ITEM_NO
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim Then
-                            m_rev_area = LawRevPartArea.Main
+                            m_rev_area = LawRevPartArea.PART_MAIN
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim Then
-                            m_rev_area = LawRevPartArea.Pre
+                            m_rev_area = LawRevPartArea.PART_FRNT
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim Then
-                            m_rev_area = LawRevPartArea.Sub
+                            m_rev_area = LawRevPartArea.PART_COND
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim Then
-                            m_rev_area = LawRevPartArea.Post
+                            m_rev_area = LawRevPartArea.PART_REAR
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim Or intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim Then
-                            m_rev_area = LawRevPartArea.MainPost
+                            m_rev_area = LawRevPartArea.MAIN_REAR
                         ElseIf intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim Or intAreaStr = DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim Then
-                            m_rev_area = LawRevPartArea.SubPost
+                            m_rev_area = LawRevPartArea.COND_REAR
                         End If
                         If IndexParser.isIndexPattern(intAreaStr) Then
                             m_mod_indx_data.Add(intAreaStr)
@@ -282,14 +282,14 @@ Public Class CommandAnalyzerAT
                         If m_is_pjjg_indi Then
                             m_rev_area = LawRevPartArea.None
                         Else
-                            m_rev_area = LawRevPartArea.Title
+                            m_rev_area = LawRevPartArea.NAME
                         End If
 
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.Title.Trim Then
                         ' Title is stored as both source and target index so makesCommandGroup can
                         ' match it by equality.
-                        m_rev_type = LawRevPartType.Modify
-                        m_rev_area = LawRevPartArea.Title
+                        m_rev_type = LawRevPartType.PART_REVT
+                        m_rev_area = LawRevPartArea.NAME
                         m_mod_indx_data.Add(DOC_COMMAND_PRESERVED_TEXT.Title)
                         m_ori_indx_data.Add(DOC_COMMAND_PRESERVED_TEXT.Title)
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.PrePosition.Trim Then
@@ -303,11 +303,11 @@ Public Class CommandAnalyzerAT
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.AsBelow.Trim Then
                         ICommandAnalyzer.renewRevPart(m_rev_type, m_rev_area)
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached.Trim Then
-                        m_rev_type = LawRevPartType.Modify
+                        m_rev_type = LawRevPartType.PART_REVT
                         m_rev_area = LawRevPartArea.None
 
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.Deletion.Trim Then
-                        m_rev_type = LawRevPartType.Delete
+                        m_rev_type = LawRevPartType.DEL_REVT
                         ' An area already chosen in this clause, such as Main, survives a
                         ' deletion.
                         If m_rev_area = LawRevPartArea.Undefined Then
@@ -316,14 +316,14 @@ Public Class CommandAnalyzerAT
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.InnerSelect.Trim Then
                         m_rev_type = LawRevPartType.InnerSelect
                     ElseIf operStr = DOC_COMMAND_PRESERVED_TEXT.Creation.Trim Then
-                        m_rev_type = LawRevPartType.Create
+                        m_rev_type = LawRevPartType.NEW_REVT
                     Else
                         ' "외의" in this token or the next selects PartIndexEtc instead of Index.
                         If Regex.IsMatch(operStr, "(각\s(항|호|목|세호|세목|세세호|세세목))") Then
                             If operStr.Contains("외의") Or operNextStr.Contains("외의") Then
-                                m_rev_area = LawRevPartArea.PartIndexEtc
+                                m_rev_area = LawRevPartArea.SUBL_ELSE
                             Else
-                                m_rev_area = LawRevPartArea.Index
+                                m_rev_area = LawRevPartArea.ITEM_NO
                             End If
                         Else
                             ' Unrecognised tokens do not count as valid words, but findRevArea
@@ -381,10 +381,10 @@ Public Class CommandAnalyzerAT
 
                 End If
 
-                If IndexParser.getIndexLastType(lastIndexOper) >= LawPartType.Jang Then
-                    m_rev_type = LawRevPartType.Create
+                If IndexParser.getIndexLastType(lastIndexOper) >= LawPartType.JO Then
+                    m_rev_type = LawRevPartType.NEW_REVT
                 Else
-                    m_rev_type = LawRevPartType.Move
+                    m_rev_type = LawRevPartType.MOVE_REVT
                     m_is_from_indx = True
                 End If
             Else
@@ -395,12 +395,12 @@ Public Class CommandAnalyzerAT
                 ElseIf curOperIdx > 0 AndAlso operStrList(curOperIdx - 1).Equals("및") Then
                 Else
                     '부터
-                    m_rev_type = LawRevPartType.Move
+                    m_rev_type = LawRevPartType.MOVE_REVT
                     m_is_from_indx = True
                 End If
             End If
         ElseIf operStr.EndsWith("로") Or operStr.EndsWith("으로") Or operStr.EndsWith("로,") Or operStr.EndsWith("으로,") Then
-            m_rev_type = LawRevPartType.Move
+            m_rev_type = LawRevPartType.MOVE_REVT
             m_is_from_indx = False
 
         End If
@@ -476,7 +476,7 @@ Public Class CommandAnalyzerAT
             End If
 
             Dim lastSubDocSubIndex As String = ""
-            Dim lastSubDocSubIndexType As LawPartType = LawPartType.None
+            Dim lastSubDocSubIndexType As LawPartType = LawPartType.NULL
 
             If lastSubDocIndex.Trim().Contains(" ") Then
 
@@ -528,7 +528,7 @@ Public Class CommandAnalyzerAT
 
         ' A PartIndexEtcUnit token drops the last part of the current path and rebuilds the source
         ' index from the remaining parts. A space follows each part whose type lies outside
-        ' Pjjg_jang..Pjjg_mok. Example: part A outside that band and part B inside it give "A B".
+        ' PY..SSMO (편 to 세세목). Example: part A outside that band and part B inside it give "A B".
         If operStr.StartsWith(DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit) AndAlso m_ori_indx_data.Count > 0 AndAlso m_rev_cur_indx_data.Count > 1 Then
             m_rev_cur_indx_data.RemoveAt(m_rev_cur_indx_data.Count - 1)
             m_rev_cur_type_data.RemoveAt(m_rev_cur_type_data.Count - 1)
@@ -537,7 +537,7 @@ Public Class CommandAnalyzerAT
                 Dim tempStr As String = m_rev_cur_indx_data(addedIdx)
                 lastIndexPattern = lastIndexPattern + tempStr
                 If m_rev_cur_type_data.Count > addedIdx Then
-                    If m_rev_cur_type_data(addedIdx) < LawPartType.Pjjg_jang Or m_rev_cur_type_data(addedIdx) > LawPartType.Pjjg_mok Then
+                    If m_rev_cur_type_data(addedIdx) < LawPartType.PY Or m_rev_cur_type_data(addedIdx) > LawPartType.SSMO Then
                         lastIndexPattern = lastIndexPattern + " "
                     End If
                 End If
@@ -556,7 +556,7 @@ Public Class CommandAnalyzerAT
                     Dim tempStr As String = m_rev_last_indx_data(addedIdx)
                     lastIndexPattern = lastIndexPattern + tempStr
                     If m_rev_last_type_data.Count > addedIdx Then
-                        If m_rev_last_type_data(addedIdx) < LawPartType.Pjjg_jang Or m_rev_last_type_data(addedIdx) > LawPartType.Pjjg_mok Then
+                        If m_rev_last_type_data(addedIdx) < LawPartType.PY Or m_rev_last_type_data(addedIdx) > LawPartType.SSMO Then
                             lastIndexPattern = lastIndexPattern + " "
                         End If
                     End If
@@ -577,7 +577,7 @@ Public Class CommandAnalyzerAT
             IndexParser.PARSE_ITEM_FROM_ROW(indexDesc, parsedIndexData, parsedIndexTypeData)
             If parsedIndexData.Count = 0 Then
                 parsedIndexData.Add(indexDesc)
-                parsedIndexTypeData.Add(LawPartType.None)
+                parsedIndexTypeData.Add(LawPartType.NULL)
             End If
 
             ' The new token inherits the current path up to, but not including, the first part
@@ -585,7 +585,7 @@ Public Class CommandAnalyzerAT
             ' 제3조/제2항. A None-typed first part never stops the loop, so the whole path is
             ' inherited.
             For addedIdx As Integer = 0 To m_rev_cur_type_data.Count - 1
-                If m_rev_cur_type_data(addedIdx) = parsedIndexTypeData(0) And Not (parsedIndexTypeData(0) = LawPartType.None) Then
+                If m_rev_cur_type_data(addedIdx) = parsedIndexTypeData(0) And Not (parsedIndexTypeData(0) = LawPartType.NULL) Then
                     Exit For
                 End If
                 If m_rev_cur_indx_data.Count > addedIdx Then
@@ -597,12 +597,12 @@ Public Class CommandAnalyzerAT
             currentIndexDataList.AddRange(parsedIndexData)
             currentIndexTypeList.AddRange(parsedIndexTypeData)
 
-            ' Parts in the Pjjg band are appended to m_uppr_pjjg_desc. This accumulates over the
+            ' Parts in the Pjjg band (편 to 관, PY up to JO) are appended to m_uppr_pjjg_desc. This accumulates over the
             ' sentence and is reset only by parseCommand.
-            If currentIndexTypeList IsNot Nothing AndAlso currentIndexTypeList.Count > 0 AndAlso currentIndexTypeList(0) < LawPartType.Jang AndAlso currentIndexTypeList(0) >= LawPartType.Pjjg_jang AndAlso _
-                (indexDesc.Trim().EndsWith("에") Or currentIndexTypeList(currentIndexTypeList.Count - 1) >= LawPartType.Jang) Then
+            If currentIndexTypeList IsNot Nothing AndAlso currentIndexTypeList.Count > 0 AndAlso currentIndexTypeList(0) < LawPartType.JO AndAlso currentIndexTypeList(0) >= LawPartType.PY AndAlso _
+                (indexDesc.Trim().EndsWith("에") Or currentIndexTypeList(currentIndexTypeList.Count - 1) >= LawPartType.JO) Then
                 For addedIdx As Integer = 0 To currentIndexTypeList.Count - 1
-                    If currentIndexTypeList(addedIdx) < LawPartType.Jang AndAlso currentIndexTypeList(addedIdx) >= LawPartType.Pjjg_jang AndAlso currentIndexDataList.Count > addedIdx Then
+                    If currentIndexTypeList(addedIdx) < LawPartType.JO AndAlso currentIndexTypeList(addedIdx) >= LawPartType.PY AndAlso currentIndexDataList.Count > addedIdx Then
                         m_uppr_pjjg_desc += currentIndexDataList(addedIdx)
                     End If
                 Next
@@ -627,7 +627,7 @@ Public Class CommandAnalyzerAT
                 Next
             Next
 
-            If currentIndexTypeList IsNot Nothing AndAlso currentIndexTypeList.Count > 0 AndAlso currentIndexTypeList(0) >= LawPartType.Jang Then
+            If currentIndexTypeList IsNot Nothing AndAlso currentIndexTypeList.Count > 0 AndAlso currentIndexTypeList(0) >= LawPartType.JO Then
                 isStartTitle = True
             End If
 
@@ -683,7 +683,7 @@ Public Class CommandAnalyzerAT
 
                     Dim lastSubDocIndex As String = ""
                     '"같은 제13조제4항제4호 단서 중 "제1항제4호에 따른 업무"는 "제1항제4호 및 제5호에 따른 업무"에서 "제2항제8호에 따른 업무"는 "제3항에 따른 업무" 로 한다."
-                    Dim lastSubDocSubIndexType As LawPartType = LawPartType.None
+                    Dim lastSubDocSubIndexType As LawPartType = LawPartType.NULL
 
                     If operStr.Trim().Contains(" ") Then
                         lastSubDocIndex = operStr.Trim().Substring(operStr.Trim().LastIndexOf(" "), operStr.Trim().Length - operStr.Trim().LastIndexOf(" ")).Trim()
@@ -692,7 +692,7 @@ Public Class CommandAnalyzerAT
                         End If
                     End If
 
-                    If lastSubDocSubIndexType <> LawPartType.None Then
+                    If lastSubDocSubIndexType <> LawPartType.NULL Then
                         For idx As Integer = 0 To m_rev_last_type_data.Count - 1
                             If m_rev_last_indx_data.Count > idx Then
                                 currentIndexDataList.Add(m_rev_last_indx_data(idx))
@@ -731,8 +731,8 @@ Public Class CommandAnalyzerAT
                 '중복해서 들어가는 부분
                 '종전의 제4조 제1항 제1호의 2의 경우 첫번째 호에 해당하는 부분을 제거
                 If oldIndexTypeList.Count > 0 And currentIndexTypeList2.Count > 0 AndAlso
-                    oldIndexTypeList(oldIndexTypeList.Count - 1) >= LawPartType.Pjjg_jang AndAlso oldIndexTypeList(oldIndexTypeList.Count - 1) <= LawPartType.letter AndAlso
-                    currentIndexTypeList2(currentIndexTypeList2.Count - 1) >= LawPartType.Pjjg_jang AndAlso currentIndexTypeList2(currentIndexTypeList2.Count - 1) <= LawPartType.letter Then
+                    oldIndexTypeList(oldIndexTypeList.Count - 1) >= LawPartType.PY AndAlso oldIndexTypeList(oldIndexTypeList.Count - 1) <= LawPartType.SSMO AndAlso
+                    currentIndexTypeList2(currentIndexTypeList2.Count - 1) >= LawPartType.PY AndAlso currentIndexTypeList2(currentIndexTypeList2.Count - 1) <= LawPartType.SSMO Then
 
                     beforeIndexDesc = ""
                     For addedIdx As Integer = 0 To oldIndexTypeList.Count - 1
@@ -740,7 +740,7 @@ Public Class CommandAnalyzerAT
                             Exit For
                         End If
                         If oldIndexDataList.Count > addedIdx Then
-                            If oldIndexTypeList(addedIdx) >= LawPartType.Pjjg_jang And oldIndexTypeList(addedIdx) <= LawPartType.letter Then
+                            If oldIndexTypeList(addedIdx) >= LawPartType.PY And oldIndexTypeList(addedIdx) <= LawPartType.SSMO Then
                                 beforeIndexDesc += oldIndexDataList(addedIdx)
                             Else
                                 beforeIndexDesc += oldIndexDataList(addedIdx) + " "
@@ -764,10 +764,10 @@ Public Class CommandAnalyzerAT
             Dim isIndexChecked As Boolean = False
 
             ' Previous path parts are collected until one matches the new path's last type.
-            ' Collection is skipped only when the new path starts at Jang or above and the
+            ' Collection is skipped only when the new path starts at JO (조) or deeper and the
             ' previous one starts in the Pjjg band.
-            If currentIndexTypeList Is Nothing OrElse currentIndexTypeList.Count <= 0 OrElse currentIndexTypeList(0) < LawPartType.Jang OrElse _
-                m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.Jang OrElse m_rev_last_type_data(0) < LawPartType.Pjjg_jang Then
+            If currentIndexTypeList Is Nothing OrElse currentIndexTypeList.Count <= 0 OrElse currentIndexTypeList(0) < LawPartType.JO OrElse _
+                m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.JO OrElse m_rev_last_type_data(0) < LawPartType.PY Then
                 For addedIdx As Integer = 0 To m_rev_last_type_data.Count - 1
                     Dim lastIndexType As LawPartType = m_rev_last_type_data(addedIdx)
                     If currentIndexTypeList.Count > 0 AndAlso lastIndexType = currentIndexTypeList(currentIndexTypeList.Count - 1) Then
@@ -968,8 +968,8 @@ Public Class CommandAnalyzerAT
                     For addedIdx As Integer = 0 To operStrBefore.Count - 1
                         Dim resultStr As String = operStrBefore(addedIdx)
                         If beforeTypeList.Count > addedIdx And addedIdx > 0 Then
-                            If (beforeTypeList(addedIdx - 1) >= LawPartType.Pjjg_jang And beforeTypeList(addedIdx - 1) <= LawPartType.letter) And
-                                (beforeTypeList(addedIdx) >= LawPartType.Pjjg_jang And beforeTypeList(addedIdx) <= LawPartType.letter) Then
+                            If (beforeTypeList(addedIdx - 1) >= LawPartType.PY And beforeTypeList(addedIdx - 1) <= LawPartType.SSMO) And
+                                (beforeTypeList(addedIdx) >= LawPartType.PY And beforeTypeList(addedIdx) <= LawPartType.SSMO) Then
                                 addStr = addStr + resultStr
                             Else
                                 addStr = addStr + " " + resultStr
@@ -1070,9 +1070,9 @@ Public Class CommandAnalyzerAT
             Dim RevCommandPart As New RevCommandPart
 
             If RevRartCommandData.lastOperStr.Contains("삭제") Then
-                RevRartCommandData.m_rev_type = LawRevPartType.Delete
+                RevRartCommandData.m_rev_type = LawRevPartType.DEL_REVT
             ElseIf (RevRartCommandData.lastOperStr.Contains("신설") Or RevRartCommandData.lastOperStr.Contains("삽입")) Then
-                RevRartCommandData.m_rev_type = LawRevPartType.Create
+                RevRartCommandData.m_rev_type = LawRevPartType.NEW_REVT
                 splitedIdxList = RevRartCommandData.m_indx_desc_rev_list
             End If
             If RevRartCommandData.m_rev_area = LawRevPartArea.Undefined Then
@@ -1121,12 +1121,12 @@ Public Class CommandAnalyzerAT
 
                 Dim lawPartData As LawPart = Nothing
                 If currentLawList IsNot Nothing Then
-                    ' Create looks in the revised list and discards nodes below Jang, leaving them
+                    ' Create looks in the revised list and discards 편 to 관 nodes (PY up to JO), leaving them
                     ' unresolved. Both lookups are skipped when currentLawList is Nothing.
-                    If RevRartCommandData.m_rev_type = LawRevPartType.Create Then
+                    If RevRartCommandData.m_rev_type = LawRevPartType.NEW_REVT Then
                         lawPartData = DiffUtils.getLawPart(revisionLawList, offArticalIndexList, False, False, False)
-                        If lawPartData IsNot Nothing AndAlso lawPartData.m_indx_type >= LawPartType.Pjjg_jang AndAlso _
-                                                        lawPartData.m_indx_type < LawPartType.Jang Then
+                        If lawPartData IsNot Nothing AndAlso lawPartData.m_indx_type >= LawPartType.PY AndAlso _
+                                                        lawPartData.m_indx_type < LawPartType.JO Then
                             lawPartData = Nothing
                         End If
                     Else
@@ -1136,7 +1136,7 @@ Public Class CommandAnalyzerAT
 
                 If indx_desc.Equals(DOC_COMMAND_PRESERVED_TEXT.Title) Then
                     '제목의 경우 항의 앞에있는 제목임.
-                    RevCommandPart.m_rev_type = LawRevPartType.Modify
+                    RevCommandPart.m_rev_type = LawRevPartType.PART_REVT
                     ' Data is filled only when empty, so the first Title index supplies the texts.
                     If RevCommandPart.m_curr_data Is Nothing OrElse RevCommandPart.m_curr_data.Trim().Length = 0 Then
                         If RevRartCommandData.OriginalContList.Count > 0 Then
@@ -1189,23 +1189,23 @@ Public Class CommandAnalyzerAT
                             RevRartCommandData.OriginalContList.Count > 0 AndAlso
                             Not lawPartData.m_ctxt_cont.Contains(RevRartCommandData.OriginalContList(0)) AndAlso
                             lawPartData.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso
-                            lawPartData.m_indx_type = LawPartType.Jang AndAlso
+                            lawPartData.m_indx_type = LawPartType.JO AndAlso
                             Not lawPartData.m_child_list Is Nothing AndAlso
                             lawPartData.m_child_list.Count > 0 AndAlso
                             Not lawPartData.m_child_list.Item(0).m_is_indx_symb_prn AndAlso
-                            RevRartCommandData.m_rev_area <> LawRevPartArea.Title Then
+                            RevRartCommandData.m_rev_area <> LawRevPartArea.NAME Then
                             '부칙을 제외하는 코드
 
                             Dim flag As Integer = If(Not lawPartData.m_child_list.Item(0) Is Nothing AndAlso _
                                                      Not RevCommandPart.m_revv_law_list.Contains(lawPartData.m_child_list.Item(0)), 1, 0) _
-                                                    And If(Not (RevCommandPart.m_rev_type = LawRevPartType.Create And RevCommandPart.m_rev_area = LawRevPartArea.None), 1, 0)
+                                                    And If(Not (RevCommandPart.m_rev_type = LawRevPartType.NEW_REVT And RevCommandPart.m_rev_area = LawRevPartArea.None), 1, 0)
 
 
                             If flag Then
                                 RevCommandPart.m_revv_law_list.Add(lawPartData.m_child_list.Item(0))
                             End If
 
-                        ElseIf (RevRartCommandData.m_rev_type = LawRevPartType.Move) Or (RevRartCommandData.m_rev_type = LawRevPartType.ItemMove) Or (RevRartCommandData.m_rev_type = LawRevPartType.ItemMoveCopy) Then
+                        ElseIf (RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT) Or (RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT) Or (RevRartCommandData.m_rev_type = LawRevPartType.ItemMoveCopy) Then
                             If Not lawPartData.m_is_curr AndAlso Not lawPartData.m_conn_lawi Is Nothing Then
                                 lawPartData = lawPartData.m_conn_lawi
                             End If
@@ -1216,13 +1216,13 @@ Public Class CommandAnalyzerAT
                             If lawPartData.m_is_curr = True AndAlso Not lawPartData.m_conn_lawi Is Nothing Then
                                 lawPartData = lawPartData.m_conn_lawi
                             End If
-                            If Not lawPartData Is Nothing And Not RevCommandPart.m_revv_law_list.Contains(lawPartData) And Not (RevCommandPart.m_rev_type = LawRevPartType.Create And RevCommandPart.m_rev_area = LawRevPartArea.None) Then
+                            If Not lawPartData Is Nothing And Not RevCommandPart.m_revv_law_list.Contains(lawPartData) And Not (RevCommandPart.m_rev_type = LawRevPartType.NEW_REVT And RevCommandPart.m_rev_area = LawRevPartArea.None) Then
                                 RevCommandPart.m_revv_law_list.Add(lawPartData)
                             End If
                         End If
 
-                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.Move Or RevRartCommandData.m_rev_type = LawRevPartType.Delete Or _
-                        RevRartCommandData.m_rev_type = LawRevPartType.ItemMove Or RevRartCommandData.m_rev_type = LawRevPartType.ItemMoveCopy Then
+                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Or RevRartCommandData.m_rev_type = LawRevPartType.DEL_REVT Or _
+                        RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Or RevRartCommandData.m_rev_type = LawRevPartType.ItemMoveCopy Then
 
                         If Not lawPartData.m_is_curr AndAlso Not lawPartData.m_conn_lawi Is Nothing Then
                             lawPartData = lawPartData.m_conn_lawi
@@ -1249,24 +1249,24 @@ Public Class CommandAnalyzerAT
                 ' RevCommandPart.m_rev_area was copied earlier, so only RevRartCommandData sees
                 ' this value, for example in the word-change area and the Post/Sub offset test.
                 If indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.PartIndexEtc
+                    RevRartCommandData.m_rev_area = LawRevPartArea.SUBL_ELSE
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Index
+                    RevRartCommandData.m_rev_area = LawRevPartArea.ITEM_NO
 
                     '"본문/후단" ~ "항후단"을 "항단서 후단"으로 하는 경우등 "부분"이 겹쳐 표시되는 경우 처리 
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim()) Or indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.MainPost
+                    RevRartCommandData.m_rev_area = LawRevPartArea.MAIN_REAR
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim()) Or indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.SubPost
+                    RevRartCommandData.m_rev_area = LawRevPartArea.COND_REAR
 
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Main
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_MAIN
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Pre
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_FRNT
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Sub
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_COND
                 ElseIf indx_desc.Contains(DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim()) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Post
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_REAR
                 End If
             Next
 
@@ -1377,8 +1377,8 @@ Public Class CommandAnalyzerAT
 
                                     If Not revviLaw.m_conn_lawi Is Nothing AndAlso _
                                             Not revviLaw.m_conn_lawi.m_indx_else Is Nothing Then
-                                        If revviLaw.m_conn_lawi.m_hdtl_split AndAlso (RevRartCommandData.m_rev_area = LawRevPartArea.Post _
-                                                                                        OrElse RevRartCommandData.m_rev_area = LawRevPartArea.Sub) Then
+                                        If revviLaw.m_conn_lawi.m_hdtl_split AndAlso (RevRartCommandData.m_rev_area = LawRevPartArea.PART_REAR _
+                                                                                        OrElse RevRartCommandData.m_rev_area = LawRevPartArea.PART_COND) Then
                                             ' The word is located inside the full text, head then
                                             ' tail. Example: head text of 20 characters and the
                                             ' word at 5 in the tail gives 25, which is kept as
@@ -1389,7 +1389,7 @@ Public Class CommandAnalyzerAT
 
                                             multi_num = foundIdx
                                             For Each diffPropData As DiffProps In revviLaw.m_diff_prop_list
-                                                If (diffPropData.diffArea = LawRevPartArea.Main Or diffPropData.diffArea = LawRevPartArea.Pre) _
+                                                If (diffPropData.diffArea = LawRevPartArea.PART_MAIN Or diffPropData.diffArea = LawRevPartArea.PART_FRNT) _
                                                     AndAlso diffPropData.m_rev_type = LawRevPartType.InnerSelect Then
 
                                                     For Each wordChangeData As WordChanges In diffPropData.wordChangeList

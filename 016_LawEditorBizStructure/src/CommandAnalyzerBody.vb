@@ -31,7 +31,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
     ''' </summary>
     Public Overrides Function parseCommand(innn_revl_indi As String, innn_oper_list As List(Of String)) As List(Of RevRartCommandData)
 
-        m_rev_type = LawRevPartType.Unknown
+        m_rev_type = LawRevPartType.NON_REVT
         m_rev_area = LawRevPartArea.None
 
         m_ori_indx_data = New List(Of String)
@@ -132,7 +132,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                         Dim is_begin_flag = False
                                         mdfy_ori_indi = m_move_bef_indx_data.Item(0)
                                         For type_idx = 0 To mdfy_type_data_list.Count - 1
-                                            Dim mdfy_pjjg_type_data = LawPartType.None
+                                            Dim mdfy_pjjg_type_data = LawPartType.NULL
                                             mdfy_pjjg_type_data = mdfy_type_data_list(type_idx)
 
                                             If mdfy_pjjg_type_data = type_data_list(type_data_list.Count - 1) Then
@@ -159,7 +159,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         ' target list is replaced by a copy of the sources so the two stay paired
                         ' one to one.
                         If m_ori_indx_data.Count > m_mod_indx_data.Count Then
-                            If m_rev_type <> LawRevPartType.Move Then
+                            If m_rev_type <> LawRevPartType.MOVE_REVT Then
                                 m_mod_indx_data.Clear()
                                 m_mod_indx_data.AddRange(m_ori_indx_data)
                             End If
@@ -354,20 +354,20 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         m_rev_area = LawRevPartArea.Header
                     ElseIf test_cmmd.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) _
                         Or test_cmmd.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) Then
-                        m_rev_area = LawRevPartArea.Indx
+                        m_rev_area = LawRevPartArea.ITEM_NO
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim Then
-                        m_rev_area = LawRevPartArea.Main
+                        m_rev_area = LawRevPartArea.PART_MAIN
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim Then
-                        m_rev_area = LawRevPartArea.Pre
+                        m_rev_area = LawRevPartArea.PART_FRNT
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim Then
-                        m_rev_area = LawRevPartArea.Sub
+                        m_rev_area = LawRevPartArea.PART_COND
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim Then
-                        m_rev_area = LawRevPartArea.Post
+                        m_rev_area = LawRevPartArea.PART_REAR
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim _
                             Or test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim Then
-                        m_rev_area = LawRevPartArea.Main_Post
+                        m_rev_area = LawRevPartArea.MAIN_REAR
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim Or test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim Then
-                        m_rev_area = LawRevPartArea.Sub_Post
+                        m_rev_area = LawRevPartArea.COND_REAR
                     End If
 
                     ' List members shaped like indexes are collected as targets.
@@ -395,9 +395,9 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
 
                     m_rev_area = LawRevPartArea.Header
                 ElseIf cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexNoAndTitle) >= 0 Then
-                    m_rev_area = LawRevPartArea.Title_Indx
+                    m_rev_area = LawRevPartArea.ITEM_NMNO
                 ElseIf cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexNo) >= 0 Then
-                    m_rev_area = LawRevPartArea.Indx_No
+                    m_rev_area = LawRevPartArea.ITEM_NO
                     m_rev_type = LawRevPartType.Change
                 ElseIf (cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.TitleTail.Trim) _
                     Or cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartTitle Then
@@ -405,7 +405,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     If m_is_pjjg_indi Then
                         m_rev_area = LawRevPartArea.ALL
                     Else
-                        m_rev_area = LawRevPartArea.Title
+                        m_rev_area = LawRevPartArea.NAME
                     End If
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Jeonmun.Trim Then
                     ' 전문 stands for the whole text and is put in both lists as its own index.
@@ -414,7 +414,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title.Trim Then
                     ' The Title word makes this a Project change on the title.
                     m_rev_type = LawRevPartType.Project
-                    m_rev_area = LawRevPartArea.Title
+                    m_rev_area = LawRevPartArea.NAME
                     m_mod_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
                     m_ori_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PrePosition.Trim Then
@@ -434,22 +434,22 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelow.Trim Then
                     Call ICommandAnalyzer.renewRevPart(m_rev_type, m_rev_area)
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Deletion.Trim Then
-                    m_rev_type = LawRevPartType.Deletion
+                    m_rev_type = LawRevPartType.DEL_REVT
                     ' A deletion with no area named removes the whole part.
                     If m_rev_area = LawRevPartArea.None Then m_rev_area = LawRevPartArea.ALL
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.InnerSelect.Trim Then
                     m_rev_type = LawRevPartType.Change
                 ElseIf cur_word = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Creation.Trim Then
-                    m_rev_type = LawRevPartType.Addition
+                    m_rev_type = LawRevPartType.NEW_REVT
                 ElseIf ((cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub) = 0) _
                     Or (cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost) = 0)) _
                     AndAlso (cur_word.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.ConnectWith_3.Trim)) Then
                     ' PartSub or PartPost at the start of a word ending in ConnectWith_3 only sets
                     ' the area, because the terminator branch excludes this case.
                     If (cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub) = 0) Then
-                        m_rev_area = LawRevPartArea.Sub
+                        m_rev_area = LawRevPartArea.PART_COND
                     ElseIf (cur_word.IndexOf(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost) = 0) Then
-                        m_rev_area = LawRevPartArea.Post
+                        m_rev_area = LawRevPartArea.PART_REAR
                     End If
                 Else
                     ' For "각 항", "각 호" and the like, "외의" in this word or the next puts the change
@@ -460,7 +460,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         If (cur_word.Contains("외의") Or next_word.Contains("외의")) Then
                             m_rev_area = LawRevPartArea.Header
                         Else
-                            m_rev_area = LawRevPartArea.Indx
+                            m_rev_area = LawRevPartArea.ITEM_NO
                         End If
 
                         If m_ori_indx_data.Count > 0 Then
@@ -468,7 +468,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                             Dim type_data_list = New List(Of LawPartType)
                             IndexParser.PARSE_ITEM_FROM_ROW(m_ori_indx_data.Item(m_ori_indx_data.Count - 1), type_cnt_list, type_data_list)
                             If (type_data_list.Count > 0) Then
-                                If (type_data_list(type_data_list.Count - 1) = LawPartType.ArtcItem) Then
+                                If (type_data_list(type_data_list.Count - 1) = LawPartType.JO) Then
                                     m_ori_indx_data.Item(m_ori_indx_data.Count - 1) = m_ori_indx_data.Item(m_ori_indx_data.Count - 1) & "제1항"
                                 End If
                             End If
@@ -537,7 +537,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     last_kyojeong_type = beforeIndexDesc
                     If IndexParser.getIndexLastType(beforeIndexDesc) >= 11 Then
                         '항 이후의 조문, 항, 호, 목 인덱스의 경우 신설은 파트 신설과 다르다. 
-                        m_rev_type = LawRevPartType.Addition
+                        m_rev_type = LawRevPartType.NEW_REVT
                     End If
                 Else
                     ' "각각 …부터" and words after "및" keep the current revision type. Any other
@@ -545,13 +545,13 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     If (operStr.EndsWith("부터")) AndAlso curOperIdx > 0 AndAlso (operStrList(curOperIdx - 1).Equals("각각")) Then
                     ElseIf (curOperIdx > 0) AndAlso (operStrList(curOperIdx - 1).Equals("및")) Then
                     Else
-                        m_rev_type = LawRevPartType.Move
+                        m_rev_type = LawRevPartType.MOVE_REVT
                         m_is_from_indx = True
                     End If
                 End If
             ElseIf (operStr.EndsWith("로") Or operStr.EndsWith("으로") Or operStr.EndsWith("로,") Or operStr.EndsWith("으로,")) Then
                 ' A 로/으로 word is the destination of a move.
-                m_rev_type = LawRevPartType.Move
+                m_rev_type = LawRevPartType.MOVE_REVT
                 m_is_from_indx = False
             End If
 
@@ -652,7 +652,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 End If
 
                 Dim last_indx_str = ""
-                Dim last_item_type = LawPartType.None
+                Dim last_item_type = LawPartType.NULL
                 If last_indx_desc.Trim.Contains(" ") Then
                     last_indx_str = last_indx_desc.Trim.Substring(last_indx_desc.Trim.LastIndexOf(" "), last_indx_desc.Trim.Length - last_indx_desc.Trim.LastIndexOf(" ")).Trim
                     If last_indx_str.Trim.Length > 0 Then
@@ -664,7 +664,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     End If
                 End If
 
-                If last_item_type <> LawPartType.None Then
+                If last_item_type <> LawPartType.NULL Then
                     cur_word_str = ""
                     If m_ori_indx_data IsNot Nothing AndAlso m_ori_indx_data.Count > 0 Then
                         Dim mcm_str As String = m_ori_indx_data(m_ori_indx_data.Count - 1)
@@ -710,9 +710,9 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
             ' Levels from PyeonItem up to, but not including, ArtcItem are added to
             ' m_uppr_pjjg_desc. This applies when they appear in a 에 word or on the way down to an
             ' article.
-            If type_data_list IsNot Nothing AndAlso type_data_list.Count > 0 AndAlso type_data_list(0) < LawPartType.ArtcItem AndAlso type_data_list(0) >= LawPartType.PyeonItem AndAlso (cur_word_str.Trim.EndsWith("에") Or type_data_list(type_data_list.Count - 1) >= LawPartType.ArtcItem) Then
+            If type_data_list IsNot Nothing AndAlso type_data_list.Count > 0 AndAlso type_data_list(0) < LawPartType.JO AndAlso type_data_list(0) >= LawPartType.PY AndAlso (cur_word_str.Trim.EndsWith("에") Or type_data_list(type_data_list.Count - 1) >= LawPartType.JO) Then
                 For idx As Integer = 0 To type_data_list.Count - 1
-                    If type_data_list(idx) < LawPartType.ArtcItem AndAlso type_data_list(idx) >= LawPartType.PyeonItem AndAlso type_cnt_list.Count > idx Then
+                    If type_data_list(idx) < LawPartType.JO AndAlso type_data_list(idx) >= LawPartType.PY AndAlso type_cnt_list.Count > idx Then
                         m_uppr_pjjg_desc = m_uppr_pjjg_desc & type_cnt_list(idx)
                     End If
                 Next
@@ -739,7 +739,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
             Next
 
             '맨 처음에 "항 제제목 외의 부분에" 와 같은 형태의 문구인 경우 현행에 표시한다.
-            If type_data_list IsNot Nothing AndAlso type_data_list.Count > 0 AndAlso (type_data_list(0) >= LawPartType.ArtcItem Or curOperIdx = 0) Then
+            If type_data_list IsNot Nothing AndAlso type_data_list.Count > 0 AndAlso (type_data_list(0) >= LawPartType.JO Or curOperIdx = 0) Then
                 is_next_curr_indi = True
             End If
 
@@ -797,7 +797,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ' resolved index, but only when that index contains the prefix's first level.
                 ' Example: last 제3조제2항 and prefix 제5항 give 제3조제5항. With prefix 제4호 nothing is
                 ' added.
-                If m_rev_last_indx_data IsNot Nothing AndAlso m_rev_last_indx_data.Count > 0 AndAlso m_rev_last_type_data IsNot Nothing AndAlso m_rev_last_type_data.Count > 0 AndAlso m_rev_last_type_data(0) = LawPartType.ArtcItem Then
+                If m_rev_last_indx_data IsNot Nothing AndAlso m_rev_last_indx_data.Count > 0 AndAlso m_rev_last_type_data IsNot Nothing AndAlso m_rev_last_type_data.Count > 0 AndAlso m_rev_last_type_data(0) = LawPartType.JO Then
                     Dim type_cnt_list2 = New List(Of String)
                     Dim type_data_list2 = New List(Of LawPartType)
 
@@ -807,7 +807,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     Dim prefx_str = ""
                     If type_data_list2.Count > 0 Then
                         is_prefix_indi = False
-                        If type_data_list2(0) <> LawPartType.ArtcItem Then
+                        If type_data_list2(0) <> LawPartType.JO Then
                             For prefx_idx = 0 To m_rev_last_type_data.Count - 1
                                 If m_rev_last_indx_data.Count <= prefx_idx Then Exit For
                                 If m_rev_last_type_data(prefx_idx) = type_data_list2(0) Then
@@ -833,7 +833,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ' last resolved index) down to level X.
                 If operStr.Trim.StartsWith("같은 ") AndAlso type_data_list.Count = 0 Then
                     Dim last_indx_str = ""
-                    Dim last_item_type = LawPartType.None
+                    Dim last_item_type = LawPartType.NULL
                     If operStr.Trim.Contains(" ") Then
                         last_indx_str = operStr.Trim.Substring(operStr.Trim.LastIndexOf(" "), operStr.Trim.Length - operStr.Trim.LastIndexOf(" ")).Trim
                         If last_indx_str.Trim.Length > 0 Then
@@ -842,7 +842,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         End If
                     End If
 
-                    If last_item_type <> LawPartType.None Then
+                    If last_item_type <> LawPartType.NULL Then
                         If m_ori_indx_data.Count > 0 Then
                             Dim ori_type_cnt_list = New List(Of String)
                             Dim ori_type_data_list = New List(Of LawPartType)
@@ -880,7 +880,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
             ' article. Example: last source 제3조제2항제1호 and word 제4호 give 제3조, 제2항, 제4호.
             ' last_kyojeong_type starts with any source prefix, so only levels shallower than this
             ' index are added.
-            If type_data_list Is Nothing OrElse type_data_list.Count <= 0 OrElse type_data_list(0) < LawPartType.ArtcItem OrElse m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.ArtcItem OrElse m_rev_last_type_data(0) < LawPartType.PyeonItem Then
+            If type_data_list Is Nothing OrElse type_data_list.Count <= 0 OrElse type_data_list(0) < LawPartType.JO OrElse m_rev_last_type_data.Count <= 0 OrElse m_rev_last_type_data(0) >= LawPartType.JO OrElse m_rev_last_type_data(0) < LawPartType.PY Then
                 If (m_ori_indx_data.Count > 0) Then
                     Dim ori_type_cd_list = New List(Of String)
                     Dim ori_type_data_list = New List(Of LawPartType)
@@ -1072,7 +1072,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
 
                         Call IndexParser.PARSE_ITEM_FROM_ROW(nextWord, next_word_type_idx, next_word_type_val)
 
-                        If next_word_type_val.Count > 0 AndAlso next_word_type_val(0) <> LawPartType.None Then
+                        If next_word_type_val.Count > 0 AndAlso next_word_type_val(0) <> LawPartType.NULL Then
                             is_next_add_chck = True
                         Else
                             is_next_add_chck = False
@@ -1134,7 +1134,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                             AndAlso operStrList.Count > 0 _
                                             AndAlso operStrList(curOperIdx - 1).IndexOf("같은 ") = 0 Then
                                         Dim last_indx_str = operStrList(curOperIdx - 1)
-                                        Dim last_item_type = LawPartType.None
+                                        Dim last_item_type = LawPartType.NULL
                                         If last_indx_str.Trim.Contains(" ") Then
                                             Dim last_indx_str_val = last_indx_str.Trim.Substring(last_indx_str.Trim.LastIndexOf(" "), last_indx_str.Trim.Length - last_indx_str.Trim.LastIndexOf(" ")).Trim
                                             If last_indx_str_val.Trim.Length > 0 Then
@@ -1142,7 +1142,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                             End If
                                         End If
 
-                                        If last_item_type <> LawPartType.None Then
+                                        If last_item_type <> LawPartType.NULL Then
                                             Dim ori_type_cnt_list = New List(Of String)
                                             Dim ori_type_data_list = New List(Of LawPartType)
 
@@ -1226,7 +1226,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
         Dim item_sno As Integer
         Try
             Dim indx_desc_list As List(Of String) = Nothing
-            Dim indx_type = LawPartType.None
+            Dim indx_type = LawPartType.NULL
             Dim next_desc_list As List(Of String) = Nothing
             Dim gap_cnt = 0
             Dim indx_else_text = ""
@@ -1237,13 +1237,13 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ' The final wording overrides the parsed type: 삭제 means deletion, and 신설 or 삽입
                 ' means addition.
                 If innn_revl_data.lastOperStr.Contains("삭제") Then
-                    innn_revl_data.m_rev_type = LawRevPartType.Deletion
+                    innn_revl_data.m_rev_type = LawRevPartType.DEL_REVT
                 ElseIf innn_revl_data.lastOperStr.Contains("신설") Or innn_revl_data.lastOperStr.Contains("삽입") Then
-                    innn_revl_data.m_rev_type = LawRevPartType.Addition
+                    innn_revl_data.m_rev_type = LawRevPartType.NEW_REVT
                     ' Added parts are looked up by their revised indexes, except when only an area
                     ' from Main through Sub_Post is added to an existing part. This relies on
                     ' those enum values being contiguous.
-                    If Not (innn_revl_data.m_rev_area >= LawRevPartArea.Main And innn_revl_data.m_rev_area <= LawRevPartArea.Sub_Post) Then
+                    If Not (innn_revl_data.m_rev_area >= LawRevPartArea.PART_MAIN And innn_revl_data.m_rev_area <= LawRevPartArea.COND_REAR) Then
                         indx_desc_list = innn_revl_data.m_indx_desc_rev_list
                     End If
                 End If
@@ -1256,7 +1256,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 ' upper-level description for every part of this command.
                 If innn_revl_data.m_indx_desc_rev_list IsNot Nothing AndAlso innn_revl_data.m_indx_desc_rev_list.Count > 1 Then
                     indx_type = IndexParser.getIndexLastType(innn_revl_data.m_indx_desc_rev_list(0))
-                    If indx_type >= LawPartType.PyeonItem AndAlso indx_type < LawPartType.ArtcItem Then
+                    If indx_type >= LawPartType.PY AndAlso indx_type < LawPartType.JO Then
                         m_uppr_pjjg_desc = innn_revl_data.m_indx_desc_rev_list(0)
                     End If
                 End If
@@ -1273,7 +1273,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 rev_part.m_prev_curr_desc_list = innn_revl_data.m_prev_curr_desc_list
                 rev_part.m_uppr_pjjg_desc = m_uppr_pjjg_desc
                 rev_part.m_rev_indi = innn_revl_data.m_revl_indi
-                rev_part.m_doc_type = CommandDocumentType.Body
+                rev_part.m_doc_type = CommandDocumentType.BODY_REV
 
                 ' For an insertion, the first modified text is the inserted text.
                 If innn_revl_data.lastOperStr.Contains("삽입") AndAlso (Not (innn_revl_data.ModifiedContList Is Nothing) And innn_revl_data.ModifiedContList.Count > 0) Then
@@ -1296,9 +1296,9 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                     If innn_curr_data IsNot Nothing Then
                         ' Additions exist only in the revised law, so a hit above article level is
                         ' discarded.
-                        If innn_revl_data.m_rev_type = LawRevPartType.Addition Then
+                        If innn_revl_data.m_rev_type = LawRevPartType.NEW_REVT Then
                             law_part = DiffUtils.getLawPart(innn_revv_data, indx_item_list, False, False, False)
-                            If law_part IsNot Nothing AndAlso law_part.m_indx_type >= LawPartType.PyeonItem AndAlso law_part.m_indx_type < LawPartType.ArtcItem Then
+                            If law_part IsNot Nothing AndAlso law_part.m_indx_type >= LawPartType.PY AndAlso law_part.m_indx_type < LawPartType.JO Then
                                 law_part = Nothing
                             End If
                         Else
@@ -1307,7 +1307,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                             ' level and number agree.
                             IndexParser.getIndexInfo(innn_revl_data.m_indx_desc_rev_list(0), indx_type, item_mno, item_sno)
                             is_prev_found = False
-                            If indx_type >= LawPartType.PyeonItem AndAlso indx_type < LawPartType.ArtcItem _
+                            If indx_type >= LawPartType.PY AndAlso indx_type < LawPartType.JO _
                                 AndAlso innn_revl_data.m_next_curr_desc_list IsNot Nothing _
                                 AndAlso innn_revl_data.m_next_curr_desc_list.Count > 0 _
                                 AndAlso innn_revl_data.m_next_curr_desc_list(0).Length > 0 Then
@@ -1329,8 +1329,8 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                             ' on a paragraph hit apply to its m_pppp_lawi.
                             If Not is_prev_found Then
                                 law_part = DiffUtils.getLawPart(innn_curr_data, indx_item_list, False, False, False)
-                                If law_part IsNot Nothing AndAlso law_part.m_indx_type = LawPartType.HangItem AndAlso law_part.m_pppp_lawi IsNot Nothing _
-                                    AndAlso (rev_part.m_rev_area = LawRevPartArea.Indx_No Or rev_part.m_rev_area = LawRevPartArea.Title_Indx) Then
+                                If law_part IsNot Nothing AndAlso law_part.m_indx_type = LawPartType.HA AndAlso law_part.m_pppp_lawi IsNot Nothing _
+                                    AndAlso (rev_part.m_rev_area = LawRevPartArea.ITEM_NO Or rev_part.m_rev_area = LawRevPartArea.ITEM_NMNO) Then
                                     law_part = law_part.m_pppp_lawi
                                 End If
                             End If
@@ -1375,10 +1375,10 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         ' A content change on an article with a single child that has no index
                         ' symbol applies to that child.
                         If innn_revl_data.m_rev_type = LawRevPartType.Change _
-                            And Not (innn_revl_data.m_rev_area = LawRevPartArea.Title) _
-                            And Not (rev_part.m_rev_area = LawRevPartArea.Indx_No) _
-                            And Not (rev_part.m_rev_area = LawRevPartArea.Title_Indx) _
-                            AndAlso law_part.m_indx_type = LawPartType.ArtcItem _
+                            And Not (innn_revl_data.m_rev_area = LawRevPartArea.NAME) _
+                            And Not (rev_part.m_rev_area = LawRevPartArea.ITEM_NO) _
+                            And Not (rev_part.m_rev_area = LawRevPartArea.ITEM_NMNO) _
+                            AndAlso law_part.m_indx_type = LawPartType.JO _
                             AndAlso law_part.m_child_list IsNot Nothing _
                             AndAlso law_part.m_child_list.Count = 1 _
                             AndAlso Not law_part.m_child_list(0).m_is_indx_symb_prn Then
@@ -1395,21 +1395,21 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         ' parts covering ALL are never put in m_revv_law_list.
                         If innn_revl_data.m_rev_type = LawRevPartType.Change And Not (law_part.m_ctxt_cont Is Nothing) Then
                             If innn_revl_data.OriginalContList IsNot Nothing _
-                                AndAlso innn_revl_data.m_rev_area <> LawRevPartArea.Title _
+                                AndAlso innn_revl_data.m_rev_area <> LawRevPartArea.NAME _
                                 AndAlso innn_revl_data.OriginalContList.Count > 0 _
                                 AndAlso law_part.m_ctxt_type = LawCommonCd.ContextType.IndexCode _
-                                AndAlso law_part.m_indx_type = LawPartType.ArtcItem _
+                                AndAlso law_part.m_indx_type = LawPartType.JO _
                                 AndAlso law_part.m_child_list IsNot Nothing _
                                 AndAlso law_part.m_child_list.Count > 0 _
                                 AndAlso Not law_part.m_child_list(0).m_is_indx_symb_prn _
                                 AndAlso Not law_part.m_ctxt_cont.Contains(innn_revl_data.OriginalContList(0)) Then
                                 If (law_part.m_child_list(0) IsNot Nothing AndAlso Not rev_part.m_revv_law_list.Contains(law_part.m_child_list(0))) _
-                                    And Not (rev_part.m_rev_type = LawRevPartType.Addition And rev_part.m_rev_area = LawRevPartArea.ALL) Then
+                                    And Not (rev_part.m_rev_type = LawRevPartType.NEW_REVT And rev_part.m_rev_area = LawRevPartArea.ALL) Then
                                     rev_part.m_revv_law_list.Add(law_part.m_child_list(0))
                                 End If
-                            ElseIf innn_revl_data.m_rev_type = LawRevPartType.Move _
-                                Or innn_revl_data.m_rev_type = LawRevPartType.MoveBefore _
-                                Or innn_revl_data.m_rev_type = LawRevPartType.MoveAfter Then
+                            ElseIf innn_revl_data.m_rev_type = LawRevPartType.MOVE_REVT _
+                                Or innn_revl_data.m_rev_type = LawRevPartType.MVDL_REVT _
+                                Or innn_revl_data.m_rev_type = LawRevPartType.MVNW_REVT Then
                                 If Not law_part.m_is_curr AndAlso law_part.m_conn_lawi IsNot Nothing Then
                                     law_part = law_part.m_conn_lawi
                                 End If
@@ -1422,14 +1422,14 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                 End If
                                 If Not (law_part Is Nothing) _
                                     And Not rev_part.m_revv_law_list.Contains(law_part) _
-                                    And Not (rev_part.m_rev_type = LawRevPartType.Addition And rev_part.m_rev_area = LawRevPartArea.ALL) Then
+                                    And Not (rev_part.m_rev_type = LawRevPartType.NEW_REVT And rev_part.m_rev_area = LawRevPartArea.ALL) Then
                                     rev_part.m_revv_law_list.Add(law_part)
                                 End If
                             End If
-                        ElseIf innn_revl_data.m_rev_type = LawRevPartType.Move _
-                            Or innn_revl_data.m_rev_type = LawRevPartType.Deletion _
-                            Or innn_revl_data.m_rev_type = LawRevPartType.MoveBefore _
-                            Or innn_revl_data.m_rev_type = LawRevPartType.MoveAfter Then
+                        ElseIf innn_revl_data.m_rev_type = LawRevPartType.MOVE_REVT _
+                            Or innn_revl_data.m_rev_type = LawRevPartType.DEL_REVT _
+                            Or innn_revl_data.m_rev_type = LawRevPartType.MVDL_REVT _
+                            Or innn_revl_data.m_rev_type = LawRevPartType.MVNW_REVT Then
                             ' Moves and deletions are recorded on the current side, so a revised
                             ' part is swapped back for its connected part.
                             If Not law_part.m_is_curr AndAlso law_part.m_conn_lawi IsNot Nothing Then
@@ -1460,21 +1460,21 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         innn_revl_data.m_rev_area = LawRevPartArea.Header
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) _
                         Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndex.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Indx
+                        innn_revl_data.m_rev_area = LawRevPartArea.ITEM_NO
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim) _
                         Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Main_Post
+                        innn_revl_data.m_rev_area = LawRevPartArea.MAIN_REAR
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim) _
                         Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Sub_Post
+                        innn_revl_data.m_rev_area = LawRevPartArea.COND_REAR
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Main
+                        innn_revl_data.m_rev_area = LawRevPartArea.PART_MAIN
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Pre
+                        innn_revl_data.m_rev_area = LawRevPartArea.PART_FRNT
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Sub
+                        innn_revl_data.m_rev_area = LawRevPartArea.PART_COND
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.Post
+                        innn_revl_data.m_rev_area = LawRevPartArea.PART_REAR
                     End If
                 Next
 
@@ -1554,7 +1554,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         cont_part.m_uppr_pjjg_desc = m_uppr_pjjg_desc
                         cont_part.m_is_multi = innn_revl_data.m_is_multi
                         cont_part.m_rev_indi = innn_revl_data.m_revl_indi
-                        cont_part.m_doc_type = CommandDocumentType.Body
+                        cont_part.m_doc_type = CommandDocumentType.BODY_REV
 
                         If cont_part IsNot Nothing AndAlso Not innn_rev_grp.m_revl_indi_list.Contains(cont_part) Then
                             innn_rev_grp.m_revl_indi_list.Add(cont_part)
@@ -1614,14 +1614,14 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                             ' 10-character head and the phrase at 4 in the tail
                                             ' give 14. One earlier Main change from 3 to 1
                                             ' characters then gives rev_pos 12.
-                                            If diff_law.m_conn_lawi.m_hdtl_split And (innn_revl_data.m_rev_area = LawRevPartArea.Post Or innn_revl_data.m_rev_area = LawRevPartArea.Sub) Then
+                                            If diff_law.m_conn_lawi.m_hdtl_split And (innn_revl_data.m_rev_area = LawRevPartArea.PART_REAR Or innn_revl_data.m_rev_area = LawRevPartArea.PART_COND) Then
                                                 Dim shift_cnt = 0
                                                 ori_pos = head_text.Length + tail_text.IndexOf(word_change.m_curr_data)
                                                 rev_pos = ori_pos
                                                 Try
                                                     For Each prev_diff In diff_law.m_diff_prop_list
                                                         If prev_diff.m_rev_type = LawRevPartType.Change Then
-                                                            If prev_diff.diffArea = LawRevPartArea.Main Or prev_diff.diffArea = LawRevPartArea.Pre Then
+                                                            If prev_diff.diffArea = LawRevPartArea.PART_MAIN Or prev_diff.diffArea = LawRevPartArea.PART_FRNT Then
                                                                 For Each prev_word In prev_diff.wordChangeList
                                                                     shift_cnt += prev_word.m_curr_data.Length - prev_word.m_revv_data.Length
                                                                 Next

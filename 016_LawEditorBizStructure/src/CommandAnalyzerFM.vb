@@ -67,7 +67,7 @@ Public Class CommandAnalyzerFM
     Public Overrides Function parseCommand(ByVal commandDesc As String, ByVal commandOperList As List(Of String)) As List(Of RevRartCommandData)
         ' All parse state is per call. Nothing carries over from an earlier parseCommand except
         ' what the base class holds.
-        m_rev_type = LawRevPartType.None
+        m_rev_type = LawRevPartType.NON_REVT
         m_rev_area = LawRevPartArea.None
         m_ori_indx_data = New List(Of String)
         m_mod_indx_data = New List(Of String)
@@ -208,21 +208,21 @@ Public Class CommandAnalyzerFM
                 ' The first matching test wins, so this order decides the area when a text matches
                 ' several names.
                 If semmiTmpStr.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim) Then
-                    m_rev_area = LawRevPartArea.IndexEtcUnit
+                    m_rev_area = LawRevPartArea.SUBL_ELSE
                 ElseIf semmiTmpStr.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) Then
-                    m_rev_area = LawRevPartArea.IndexOnly
+                    m_rev_area = LawRevPartArea.ITEM_NO
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim Then
-                    m_rev_area = LawRevPartArea.Main
+                    m_rev_area = LawRevPartArea.PART_MAIN
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim Then
-                    m_rev_area = LawRevPartArea.PreNote
+                    m_rev_area = LawRevPartArea.PART_FRNT
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim Then
                     m_rev_area = LawRevPartArea.SubItem
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim Then
-                    m_rev_area = LawRevPartArea.PostNote
+                    m_rev_area = LawRevPartArea.PART_REAR
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim Or semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim Then
-                    m_rev_area = LawRevPartArea.MainPostNote
+                    m_rev_area = LawRevPartArea.MAIN_REAR
                 ElseIf semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim Or semmiTmpStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim Then
-                    m_rev_area = LawRevPartArea.SubPostNote
+                    m_rev_area = LawRevPartArea.COND_REAR
                 End If
                 If IndexParser.isIndexPattern(semmiTmpStr) Then
                     m_mod_indx_data.Add(semmiTmpStr)
@@ -233,11 +233,11 @@ Public Class CommandAnalyzerFM
                 If m_is_pjjg_indi Then
                     Me.m_rev_area = LawRevPartArea.IndexUnit
                 Else
-                    Me.m_rev_area = LawRevPartArea.TitleOnly
+                    Me.m_rev_area = LawRevPartArea.NAME
                 End If
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title.Trim Then
-                m_rev_type = LawRevPartType.Modification
-                m_rev_area = LawRevPartArea.TitleOnly
+                m_rev_type = LawRevPartType.PART_REVT
+                m_rev_area = LawRevPartArea.NAME
                 m_mod_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
                 m_ori_indx_data.Add(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title)
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PrePosition.Trim Then
@@ -249,10 +249,10 @@ Public Class CommandAnalyzerFM
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelow.Trim Then
                 ICommandAnalyzer.renewRevPart(m_rev_type, m_rev_area)
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached.Trim Then
-                Me.m_rev_type = LawRevPartType.Modification
+                Me.m_rev_type = LawRevPartType.PART_REVT
                 Me.m_rev_area = LawRevPartArea.IndexUnit
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Deletion.Trim Then
-                Me.m_rev_type = LawRevPartType.Deletion
+                Me.m_rev_type = LawRevPartType.DEL_REVT
                 ' A deletion with no named area applies to the whole unit.
                 If m_rev_area = LawRevPartArea.None Then
                     m_rev_area = LawRevPartArea.IndexUnit
@@ -260,15 +260,15 @@ Public Class CommandAnalyzerFM
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.InnerSelect.Trim Then
                 Me.m_rev_type = LawRevPartType.InnerSelection
             ElseIf tmpOperStr = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Creation.Trim Then
-                Me.m_rev_type = LawRevPartType.Creation
+                Me.m_rev_type = LawRevPartType.NEW_REVT
             Else
                 ' Matches "각" followed by whitespace and a unit word. With "외의" in this part or
                 ' the next, the area becomes the units other than those named.
                 If System.Text.RegularExpressions.Regex.IsMatch(tmpOperStr, "(각\s(항|호|목|세호|세목|세세호|세세목))") Then
                     If tmpOperStr.Contains("외의") Or tmpNextOperStr.Contains("외의") Then
-                        m_rev_area = LawRevPartArea.IndexEtcUnit
+                        m_rev_area = LawRevPartArea.SUBL_ELSE
                     Else
-                        m_rev_area = LawRevPartArea.IndexOnly
+                        m_rev_area = LawRevPartArea.ITEM_NO
                     End If
                 Else
                     ' An unrecognised part is not counted as valid, but it still goes through
@@ -312,13 +312,13 @@ Public Class CommandAnalyzerFM
         If operStr.EndsWith("앞에") Or operStr.EndsWith("다음에") Then Exit Sub
 
         ' An object or "from" ending with carried context uses that context as prefix, and makes
-        ' the instruction a creation when the context ends at IndexPrevNote or deeper. Without
+        ' the instruction a creation when the context ends at JO (조) or deeper. Without
         ' context the part is a move source, unless it directly follows "각각" (for "부터") or "및".
         If operStr.EndsWith("을") Or operStr.EndsWith("를") Or operStr.EndsWith("부터") Then
             If beforeIndexDesc.Trim.Length > 0 Then
                 prev_desc = beforeIndexDesc
-                If IndexParser.getIndexLastType(beforeIndexDesc) >= LawPartType.IndexPrevNote Then
-                    Me.m_rev_type = LawRevPartType.Creation
+                If IndexParser.getIndexLastType(beforeIndexDesc) >= LawPartType.JO Then
+                    Me.m_rev_type = LawRevPartType.NEW_REVT
                 End If
             Else
                 If operStr.EndsWith("부터") AndAlso curOperIdx > 0 AndAlso operStrList.Item(curOperIdx - 1).Equals("각각") Then
@@ -326,12 +326,12 @@ Public Class CommandAnalyzerFM
                 ElseIf curOperIdx > 0 AndAlso operStrList.Item(curOperIdx - 1).Equals("및") Then
                     'Pass
                 Else
-                    Me.m_rev_type = LawRevPartType.IndexMove
+                    Me.m_rev_type = LawRevPartType.MOVE_REVT
                     Me.m_is_from_indx = True
                 End If
             End If
         ElseIf operStr.EndsWith("로") Or operStr.EndsWith("으로") Or operStr.EndsWith("로,") Or operStr.EndsWith("으로,") Then
-            Me.m_rev_type = LawRevPartType.IndexMove
+            Me.m_rev_type = LawRevPartType.MOVE_REVT
             Me.m_is_from_indx = False
         End If
 
@@ -391,7 +391,7 @@ Public Class CommandAnalyzerFM
                 End If
                 ' If the last word maps to no type, idx_r keeps the text from the "(종전의"
                 ' stripping.
-                If Not last_typ = LawPartType.None Then
+                If Not last_typ = LawPartType.NULL Then
                     idx_r = ""
                     For a As Integer = 0 To m_rev_last_type_data.Count - 1
                         idx_r += m_rev_last_indx_data(a)
@@ -411,13 +411,13 @@ Public Class CommandAnalyzerFM
         ' have an element 0 below.
         If rcnt_cod_list.Count = 0 Then
             rcnt_cod_list.Add(idx_r)
-            rcnt_typ_list.Add(LawPartType.None)
+            rcnt_typ_list.Add(LawPartType.NULL)
         End If
         ' Codes of the current instruction are prefixed until one has the same type as the new
         ' part's first code. Example: current "제3조","제2항" and part "제4항" give idx_his "제3조","제4항".
         ' A part whose first type is None takes the whole current list as prefix.
         For i As Integer = 0 To Me.m_rev_cur_type_data.Count - 1
-            If m_rev_cur_type_data(i) = rcnt_typ_list(0) And Not rcnt_typ_list(0) = LawPartType.None Then
+            If m_rev_cur_type_data(i) = rcnt_typ_list(0) And Not rcnt_typ_list(0) = LawPartType.NULL Then
                 Exit For
             Else
                 If Me.m_rev_cur_indx_data.Count > i Then
@@ -431,10 +431,10 @@ Public Class CommandAnalyzerFM
         ' m_uppr_pjjg_desc is appended to, not replaced, for every qualifying part within one
         ' parseCommand call. parseCommand clears it at the start.
         If Not typ_desc_cl Is Nothing AndAlso typ_desc_cl.Count > 0 Then
-            If typ_desc_cl(0) < LawPartType.IndexPrevNote AndAlso typ_desc_cl(0) >= LawPartType.Item Then
-                If idx_r.Trim.EndsWith("에") Or typ_desc_cl(typ_desc_cl.Count - 1) >= LawPartType.IndexPrevNote Then
+            If typ_desc_cl(0) < LawPartType.JO AndAlso typ_desc_cl(0) >= LawPartType.PY Then
+                If idx_r.Trim.EndsWith("에") Or typ_desc_cl(typ_desc_cl.Count - 1) >= LawPartType.JO Then
                     For a As Integer = 0 To typ_desc_cl.Count - 1
-                        If typ_desc_cl(a) < LawPartType.IndexPrevNote AndAlso typ_desc_cl(a) >= LawPartType.Item AndAlso idx_his_list.Count > a Then
+                        If typ_desc_cl(a) < LawPartType.JO AndAlso typ_desc_cl(a) >= LawPartType.PY AndAlso idx_his_list.Count > a Then
                             Me.m_uppr_pjjg_desc &= idx_his_list(a)
                         End If
                     Next
@@ -460,7 +460,7 @@ Public Class CommandAnalyzerFM
         Next
 
         If Not typ_desc_cl Is Nothing AndAlso typ_desc_cl.Count > 0 Then
-            If typ_desc_cl(0) >= LawPartType.IndexPrevNote Then
+            If typ_desc_cl(0) >= LawPartType.JO Then
                 sameIdxOK = True
             End If
         End If
@@ -520,7 +520,7 @@ Public Class CommandAnalyzerFM
                             last_typ = IndexParser.ITEM_ABBR_TYPE(item_desc)
                         End If
                     End If
-                    If Not last_typ = LawPartType.None Then
+                    If Not last_typ = LawPartType.NULL Then
                         For a As Integer = 0 To m_rev_last_type_data.Count - 1
                             If m_rev_last_indx_data.Count > a Then
                                 idx_his_list.Add(m_rev_last_indx_data(a))
@@ -544,17 +544,17 @@ Public Class CommandAnalyzerFM
             Dim cur_typ_list As New List(Of LawPartType)
             IndexParser.PARSE_ITEM_FROM_ROW(beforeIndexDesc, beforecodeList, beforetypeList)
             IndexParser.PARSE_ITEM_FROM_ROW(idx_r, cur_cod_list, cur_typ_list)
-            ' When both the carried and the new location end at Item..HoUnit levels, the carried
-            ' codes are cut where the new first type starts. Item..HoUnit codes are joined without
+            ' When both the carried and the new location end at PY..SSMO levels (편 to 세세목), the carried
+            ' codes are cut where the new first type starts. PY..SSMO codes are joined without
             ' spaces and other codes with one space; then the new text is appended.
             If beforetypeList.Count > 0 And cur_typ_list.Count > 0 AndAlso
-                beforetypeList(beforetypeList.Count - 1) >= LawPartType.Item AndAlso beforetypeList(beforetypeList.Count - 1) <= LawPartType.HoUnit AndAlso
-                cur_typ_list(cur_typ_list.Count - 1) >= LawPartType.Item AndAlso cur_typ_list(cur_typ_list.Count - 1) <= LawPartType.HoUnit Then
+                beforetypeList(beforetypeList.Count - 1) >= LawPartType.PY AndAlso beforetypeList(beforetypeList.Count - 1) <= LawPartType.SSMO AndAlso
+                cur_typ_list(cur_typ_list.Count - 1) >= LawPartType.PY AndAlso cur_typ_list(cur_typ_list.Count - 1) <= LawPartType.SSMO Then
                 beforeIndexDesc = ""
                 For c As Integer = 0 To beforetypeList.Count - 1
                     If beforetypeList(c) = cur_typ_list(0) Then Exit For
                     If beforecodeList.Count > c Then
-                        If beforetypeList(c) >= LawPartType.Item AndAlso beforetypeList(c) <= LawPartType.HoUnit Then
+                        If beforetypeList(c) >= LawPartType.PY AndAlso beforetypeList(c) <= LawPartType.SSMO Then
                             beforeIndexDesc &= beforecodeList(c)
                         Else
                             beforeIndexDesc &= beforecodeList(c) & " "
@@ -571,11 +571,11 @@ Public Class CommandAnalyzerFM
         End If
 
         add_rem_frnt = False
-        ' A part starting at IndexPrevNote or deeper, while the last instruction started at Item
+        ' A part starting at JO (조) or deeper, while the last instruction started at a PY..GW (편 to 관)
         ' level, takes no prefix from the last instruction. Otherwise the last instruction's codes
         ' above the part's first level become the prefix and extend prev_desc.
-        If Not typ_desc_cl Is Nothing AndAlso typ_desc_cl.Count > 0 AndAlso typ_desc_cl(0) >= LawPartType.IndexPrevNote AndAlso
-            m_rev_last_type_data.Count > 0 AndAlso m_rev_last_type_data(0) < LawPartType.IndexPrevNote AndAlso m_rev_last_type_data(0) >= LawPartType.Item Then
+        If Not typ_desc_cl Is Nothing AndAlso typ_desc_cl.Count > 0 AndAlso typ_desc_cl(0) >= LawPartType.JO AndAlso
+            m_rev_last_type_data.Count > 0 AndAlso m_rev_last_type_data(0) < LawPartType.JO AndAlso m_rev_last_type_data(0) >= LawPartType.PY Then
             'pass
         Else
             '이전 개정지시 동일부분 보존
@@ -741,13 +741,13 @@ Public Class CommandAnalyzerFM
             If Not need_next_type Then
                 Dim add_idx As String = ""
 
-                ' Adjacent codes typed within Item..HoUnit are joined without a space; all other
+                ' Adjacent codes typed within PY..SSMO are joined without a space; all other
                 ' codes are separated by one space.
                 For i As Integer = 0 To from_chg_list.Count - 1
                     Dim tmp_cod = from_chg_list(i)
                     If from_chg_typ_list.Count > i And i > 0 Then
-                        If from_chg_typ_list(i - 1) >= LawPartType.Item And from_chg_typ_list(i - 1) <= LawPartType.HoUnit _
-                        And from_chg_typ_list(i) >= LawPartType.Item And from_chg_typ_list(i) <= LawPartType.HoUnit Then
+                        If from_chg_typ_list(i - 1) >= LawPartType.PY And from_chg_typ_list(i - 1) <= LawPartType.SSMO _
+                        And from_chg_typ_list(i) >= LawPartType.PY And from_chg_typ_list(i) <= LawPartType.SSMO Then
                             add_idx = add_idx & tmp_cod
                         Else
                             add_idx = add_idx & " " & tmp_cod
@@ -814,9 +814,9 @@ Public Class CommandAnalyzerFM
             Dim tmp_indi As New RevCommandPart
             ' "삭제" is tested first, so it wins over "신설" or "삽입" in the same text.
             If RevRartCommandData.lastOperStr.Contains("삭제") Then
-                RevRartCommandData.m_rev_type = LawRevPartType.Deletion
+                RevRartCommandData.m_rev_type = LawRevPartType.DEL_REVT
             ElseIf RevRartCommandData.lastOperStr.Contains("신설") Or RevRartCommandData.lastOperStr.Contains("삽입") Then
-                RevRartCommandData.m_rev_type = LawRevPartType.Creation
+                RevRartCommandData.m_rev_type = LawRevPartType.NEW_REVT
                 srch_indx = RevRartCommandData.m_indx_desc_rev_list
             End If
             If RevRartCommandData.m_rev_area = LawRevPartArea.None Then
@@ -853,10 +853,10 @@ Public Class CommandAnalyzerFM
                 Dim law_part As LawPart = Nothing
                 If Not currentLawList Is Nothing Then '개정대상조문이 있을경우 해당조문을 추출한다.
                     ' For a creation the target comes from the revised law. Parts typed
-                    ' Item..below IndexPrevNote are dropped.
-                    If RevRartCommandData.m_rev_type = LawRevPartType.Creation Then
+                    ' PY up to JO (편 to 관) are dropped.
+                    If RevRartCommandData.m_rev_type = LawRevPartType.NEW_REVT Then
                         law_part = DiffUtils.getLawPart(revisionLawList, tmp_idx_list)
-                        If Not law_part Is Nothing AndAlso law_part.m_indx_type >= LawPartType.Item AndAlso law_part.m_indx_type < LawPartType.IndexPrevNote Then
+                        If Not law_part Is Nothing AndAlso law_part.m_indx_type >= LawPartType.PY AndAlso law_part.m_indx_type < LawPartType.JO Then
                             law_part = Nothing
                         End If
 
@@ -867,7 +867,7 @@ Public Class CommandAnalyzerFM
                 ' A title target is always a modification. Its texts are taken from the first
                 ' original and modified entries only when still empty.
                 If indx_desc.Equals(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Title) Then
-                    tmp_indi.m_rev_type = LawRevPartType.Modification
+                    tmp_indi.m_rev_type = LawRevPartType.PART_REVT
                     If tmp_indi.m_curr_data Is Nothing OrElse tmp_indi.m_curr_data.Trim.Length = 0 Then
                         If RevRartCommandData.OriginalContList.Count > 0 Then
                             tmp_indi.m_curr_data = RevRartCommandData.OriginalContList(0)
@@ -907,23 +907,23 @@ Public Class CommandAnalyzerFM
                     End If
                     If RevRartCommandData.m_rev_type = LawRevPartType.InnerSelection And Not law_part.m_ctxt_cont Is Nothing Then
                         ' Inner wording not found in the part's own text is attached to its first
-                        ' child. This applies only when the part is an IndexPrevNote index code,
+                        ' child. This applies only when the part is a JO (조) index code,
                         ' that child is not marked m_is_indx_symb_prn and the area is not title
                         ' only.
                         If Not RevRartCommandData.OriginalContList Is Nothing AndAlso RevRartCommandData.OriginalContList.Count > 0 _
                             AndAlso Not law_part.m_ctxt_cont.Contains(RevRartCommandData.OriginalContList(0)) _
                             AndAlso law_part.m_ctxt_type = LawCommonCd.ContextType.IndexCode _
-                            AndAlso law_part.m_indx_type = LawPartType.IndexPrevNote _
+                            AndAlso law_part.m_indx_type = LawPartType.JO _
                             AndAlso Not law_part.m_child_list Is Nothing AndAlso law_part.m_child_list.Count > 0 _
                             AndAlso Not law_part.m_child_list(0).m_is_indx_symb_prn _
-                            AndAlso Not RevRartCommandData.m_rev_area = LawRevPartArea.TitleOnly Then
+                            AndAlso Not RevRartCommandData.m_rev_area = LawRevPartArea.NAME Then
                             If Not law_part.m_child_list(0) Is Nothing AndAlso Not tmp_indi.m_revv_law_list.Contains(law_part.m_child_list(0)) _
-                                AndAlso Not (tmp_indi.m_rev_type = LawRevPartType.Creation And tmp_indi.m_rev_area = LawRevPartArea.IndexUnit) Then
+                                AndAlso Not (tmp_indi.m_rev_type = LawRevPartType.NEW_REVT And tmp_indi.m_rev_area = LawRevPartArea.IndexUnit) Then
                                 tmp_indi.m_revv_law_list.Add(law_part.m_child_list(0))
                             End If
-                        ElseIf RevRartCommandData.m_rev_type = LawRevPartType.IndexMove _
-                                Or RevRartCommandData.m_rev_type = LawRevPartType.HangMove _
-                                Or RevRartCommandData.m_rev_type = LawRevPartType.HoMove Then
+                        ElseIf RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT _
+                                Or RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT _
+                                Or RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Then
 
                             ' Moves and deletions keep the current-law side in m_curr_law_list;
                             ' other changes keep the revised side in m_revv_law_list.
@@ -938,14 +938,14 @@ Public Class CommandAnalyzerFM
                                 law_part = law_part.m_conn_lawi
                             End If
                             If Not law_part Is Nothing And Not tmp_indi.m_revv_law_list.Contains(law_part) _
-                                And Not (tmp_indi.m_rev_type = LawRevPartType.Creation And tmp_indi.m_rev_area = LawRevPartArea.IndexUnit) Then
+                                And Not (tmp_indi.m_rev_type = LawRevPartType.NEW_REVT And tmp_indi.m_rev_area = LawRevPartArea.IndexUnit) Then
                                 tmp_indi.m_revv_law_list.Add(law_part)
                             End If
                         End If
-                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.IndexMove _
-                            Or RevRartCommandData.m_rev_type = LawRevPartType.Deletion _
-                            Or RevRartCommandData.m_rev_type = LawRevPartType.HangMove _
-                            Or RevRartCommandData.m_rev_type = LawRevPartType.HoMove Then
+                    ElseIf RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT _
+                            Or RevRartCommandData.m_rev_type = LawRevPartType.DEL_REVT _
+                            Or RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT _
+                            Or RevRartCommandData.m_rev_type = LawRevPartType.MOVE_REVT Then
                         If Not law_part.m_is_curr AndAlso Not law_part.m_conn_lawi Is Nothing Then
                             law_part = law_part.m_conn_lawi
                         End If
@@ -968,21 +968,21 @@ Public Class CommandAnalyzerFM
                 ' This sets only RevRartCommandData's area. tmp_indi already took its area above,
                 ' so the new value reaches only the word changes built below.
                 If indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.IndexEtcUnit
+                    RevRartCommandData.m_rev_area = LawRevPartArea.SUBL_ELSE
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.IndexOnly
+                    RevRartCommandData.m_rev_area = LawRevPartArea.ITEM_NO
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim) Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.MainPostNote
+                    RevRartCommandData.m_rev_area = LawRevPartArea.MAIN_REAR
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim) Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.SubPostNote
+                    RevRartCommandData.m_rev_area = LawRevPartArea.COND_REAR
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.Main
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_MAIN
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.PreNote
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_FRNT
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim) Then
                     RevRartCommandData.m_rev_area = LawRevPartArea.SubItem
                 ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim) Then
-                    RevRartCommandData.m_rev_area = LawRevPartArea.PostNote
+                    RevRartCommandData.m_rev_area = LawRevPartArea.PART_REAR
                 End If
             Next
 
@@ -1077,14 +1077,14 @@ Public Class CommandAnalyzerFM
                                         ' the position is the head length plus the position in the
                                         ' tail. Earlier inner changes in Main or PreNote also
                                         ' shift the revised position.
-                                        If tmp_revv.m_conn_lawi.m_hdtl_split And (RevRartCommandData.m_rev_area = LawRevPartArea.PostNote Or _
+                                        If tmp_revv.m_conn_lawi.m_hdtl_split And (RevRartCommandData.m_rev_area = LawRevPartArea.PART_REAR Or _
                                         RevRartCommandData.m_rev_area = LawRevPartArea.SubItem) Then
                                             b_rev_cnt = tmp_revv.m_conn_lawi.m_frhd_data.m_cont_data.Length + _
                                                 tmp_revv.m_conn_lawi.getTailText(LawRevPartArea.IndexUnit).IndexOf(wd_cg.m_curr_data)
                                             b_ori_cnt = b_rev_cnt
 
                                             For Each tmp_dp As DiffProps In tmp_revv.m_diff_prop_list
-                                                If (tmp_dp.diffArea = LawRevPartArea.Main Or tmp_dp.diffArea = LawRevPartArea.PreNote) AndAlso tmp_dp.m_rev_type = LawRevPartType.InnerSelection Then
+                                                If (tmp_dp.diffArea = LawRevPartArea.PART_MAIN Or tmp_dp.diffArea = LawRevPartArea.PART_FRNT) AndAlso tmp_dp.m_rev_type = LawRevPartType.InnerSelection Then
                                                     For Each tmp_wdcg As WordChanges In tmp_dp.wordChangeList
                                                         b_rev_cnt = b_rev_cnt - (tmp_wdcg.m_curr_data.Length - tmp_wdcg.m_revv_data.Length)
                                                     Next

@@ -79,7 +79,7 @@ Public Class CommandDocumentParser
 
             Dim sPara, sParaOrg As String
 
-            docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.last, 0, 0)
+            docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
             docx.UtilHwp.GetPos(pos3)
 
             docx.UtilHwp.MoveParaBegin()
@@ -92,7 +92,7 @@ Public Class CommandDocumentParser
                 docx.UtilHwp.InsertText(ControlChars.NewLine)
             End If
 
-            docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.firstList, 0, 0)
+            docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList, 0, 0)
             docx.UtilHwp.GetPos(pos1)
 
             If Me.showLoading And LoadingHelper.bFirstShow = True Then
@@ -202,7 +202,7 @@ Public Class CommandDocumentParser
                                 ' When the index type can't be read from the paragraph itself, it
                                 ' falls back to the last index type of the previous group's
                                 ' statement.
-                                If (descType = LawPartType.Unknown AndAlso cmdList.Count > 0 AndAlso _
+                                If (descType = LawPartType.NULL AndAlso cmdList.Count > 0 AndAlso _
                                            Not cmdList(cmdList.Count - 1).m_rev_indi_sbr Is Nothing AndAlso _
                                            cmdList(cmdList.Count - 1).m_rev_indi_sbr.ToString().Trim.Length > 0) Then
                                     Dim lastRevGrps As List(Of RevRartCommandData) = parseCmd.parseCommand(cmdList(cmdList.Count - 1).m_rev_indi_sbr.ToString())
@@ -212,7 +212,7 @@ Public Class CommandDocumentParser
                                     End If
                                 End If
 
-                                If descType = LawPartType.Unknown Then
+                                If descType = LawPartType.NULL Then
                                     docx.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(curPartDesc), False)
                                 Else
                                     docx.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(descType), False)
@@ -224,7 +224,7 @@ Public Class CommandDocumentParser
                         If sPara.StartsWith("별표 ") Then
                             curPart = LawViewType.MAPDY
                         ElseIf sPara.StartsWith("별지 ") Or sPara.StartsWith("별지서식 ") Then
-                            curPart = LawViewType.FOMLT
+                            curPart = LawViewType.FM
                         ElseIf sPara.IndexOf(" 부칙 ") > 0 Then
                             ' A " 부칙 " only switches to addenda when it comes before the first
                             ' opening quote (U+201C, or an ASCII quote if there is none). One
@@ -237,10 +237,10 @@ Public Class CommandDocumentParser
 
                             If commaPos >= 0 Then
                                 If (sPara.Substring(0, commaPos).IndexOf(" 부칙 ") > 0) Then
-                                    curPart = LawViewType.ADDENDA
+                                    curPart = LawViewType.AD
                                 End If
                             Else
-                                curPart = LawViewType.ADDENDA
+                                curPart = LawViewType.AD
                             End If
                         End If
                         docx.UtilHwp.ApplyStyle(9, False)
@@ -390,10 +390,10 @@ Public Class CommandDocumentParser
 
                             If commaPos >= 0 Then
                                 If (sPara.Substring(0, commaPos).IndexOf(" 부칙 ") > 0) Then
-                                    curCmd.DocumentType = CommandDocumentType.cmdAddenda
+                                    curCmd.DocumentType = CommandDocumentType.AD_REV
                                 End If
                             Else
-                                curCmd.DocumentType = CommandDocumentType.cmdAddenda
+                                curCmd.DocumentType = CommandDocumentType.AD_REV
                             End If
                         End If
 
@@ -448,14 +448,14 @@ Public Class CommandDocumentParser
                     End If
                 End If
 
-                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.nextList, 0, 0)
+                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                 docx.UtilHwp.GetPos(pos2Last)
 
                 ' This runs after the move, so it resets the alignment of the paragraph the cursor
                 ' now sits in. paraCnt stays 1 across blank paragraphs, so it can repeat for each
                 ' of them.
                 If paraCnt = 1 Then '첫번째 라인은 무조건 정렬... 법령명칭 넣을려면 넣어야 하는데... 몇번째꺼인지....
-                    docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.none, "")
+                    docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
                 End If
 
                 tempShowProgressBarCnt = pos1.para
@@ -594,10 +594,10 @@ Public Class CommandDocumentParser
 
                 Dim pos1, pos2, pos3, pos1Last, pos2Last As UtilHwpCtrl.ocx_posi_t
 
-                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.last, 0, 0)
+                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
                 docx.UtilHwp.GetPos(pos3)
 
-                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.firstList, 0, 0)
+                docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList, 0, 0)
                 docx.UtilHwp.GetPos(pos1)
                 Dim tempShowProgressBarCnt As Long = -1
                 Dim m_data As New bodyContextData
@@ -610,7 +610,7 @@ Public Class CommandDocumentParser
 
                     If sPara.Trim() <> "" Then
                         Dim sStyle As String = docx.UtilHwp.GetStyleHwpCtrl
-                        Dim lpt As LawPart = IndexParser.PARSE_ITEM_CONT(sPara, LawPartType.Unknown)
+                        Dim lpt As LawPart = IndexParser.PARSE_ITEM_CONT(sPara, LawPartType.NULL)
 
                         If lpt.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso lpt.m_indx_type = LawPartType.PHRASE_LAST_TYPE Then
                             Dim revGrp As New RevCommandGroup
@@ -645,7 +645,7 @@ Public Class CommandDocumentParser
 
                     End If
                     paraCnt += 1
-                    docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.nextList, 0, 0)
+                    docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                     docx.UtilHwp.GetPos(pos2Last)
 
                     tempShowProgressBarCnt = pos1.list

@@ -580,7 +580,7 @@ Public Class DiffUtils
             For Each find_same_law In find_same_siblist
                 If find_same_law IsNot Nothing AndAlso _
                    find_same_law.m_conn_lawi IsNot Nothing AndAlso _
-                   hasDiffType(find_same_law, LawRevPartType.MoveBefore) Then
+                   hasDiffType(find_same_law, LawRevPartType.MVDL_REVT) Then
                     If innn_lawi.m_ctxt_type = find_same_law.m_ctxt_type AndAlso _
                         innn_lawi.m_indx_type = find_same_law.m_conn_lawi.m_indx_type AndAlso _
                             innn_lawi.m_item_mno = find_same_law.m_item_mno AndAlso innn_lawi.m_item_sno = find_same_law.m_item_sno Then
@@ -610,11 +610,11 @@ Public Class DiffUtils
             For Each aw_ptyp As DiffProps In innn_lawi.m_diff_prop_list
                 If aw_ptyp Is Nothing Then Continue For
                 Dim curr_revp_type As LawRevPartType = aw_ptyp.m_rev_type
-                If curr_revp_type = LawRevPartType.MoveTo Or curr_revp_type = LawRevPartType.MoveAfter Then
-                    curr_revp_type = LawRevPartType.MoveBefore
+                If curr_revp_type = LawRevPartType.MOVE_REVT Or curr_revp_type = LawRevPartType.MVNW_REVT Then
+                    curr_revp_type = LawRevPartType.MVDL_REVT
                 End If
-                If rev_type = LawRevPartType.MoveTo Or rev_type = LawRevPartType.MoveAfter Then
-                    rev_type = LawRevPartType.MoveBefore
+                If rev_type = LawRevPartType.MOVE_REVT Or rev_type = LawRevPartType.MVNW_REVT Then
+                    rev_type = LawRevPartType.MVDL_REVT
                 End If
                 If curr_revp_type = rev_type Then
                     has_diff = True
@@ -641,11 +641,11 @@ Public Class DiffUtils
                 revt_type = LawRevPartType.Original
                 If aw_ptyp Is Nothing Then Continue For
                 revt_type = aw_ptyp.m_rev_type
-                If revt_type = LawRevPartType.MoveTo Or revt_type = LawRevPartType.MoveAfter Then
-                    revt_type = LawRevPartType.MoveBefore
+                If revt_type = LawRevPartType.MOVE_REVT Or revt_type = LawRevPartType.MVNW_REVT Then
+                    revt_type = LawRevPartType.MVDL_REVT
                 End If
-                If innn_item_revt = LawRevPartType.MoveTo Or innn_item_revt = LawRevPartType.MoveAfter Then
-                    innn_item_revt = LawRevPartType.MoveBefore
+                If innn_item_revt = LawRevPartType.MOVE_REVT Or innn_item_revt = LawRevPartType.MVNW_REVT Then
+                    innn_item_revt = LawRevPartType.MVDL_REVT
                 End If
                 If revt_type = innn_item_revt Then
                     ' The Exit For right after Remove is what keeps the For Each from failing on a
@@ -666,7 +666,7 @@ Public Class DiffUtils
     ''' False.
     ''' </summary>
     Public Shared Function hasChildDiffType(ByVal innn_law_item As LawPart, ByVal innn_rev_type As LawRevPartType, _
-                                            Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.Any) As Boolean
+                                            Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.ALL) As Boolean
         Dim has_diff As Boolean
 
         has_diff = False
@@ -676,7 +676,7 @@ Public Class DiffUtils
                 If child_law.m_diff_prop_list.Count < 1 Then Continue For
                 For Each aw_ptyp As DiffProps In child_law.m_diff_prop_list
                     If (aw_ptyp.m_rev_type = innn_rev_type) AndAlso _
-                       (opt_rev_area = LawRevPartArea.Any Or opt_rev_area = aw_ptyp.diffArea Or _
+                       (opt_rev_area = LawRevPartArea.ALL Or opt_rev_area = aw_ptyp.diffArea Or _
                         (opt_rev_area = LawRevPartArea.HeadTitle Or opt_rev_area = LawRevPartArea.HeadTitleApndx) And _
                         (aw_ptyp.diffArea = LawRevPartArea.HeadTitle Or aw_ptyp.diffArea = LawRevPartArea.HeadTitleApndx) Or _
                         (opt_rev_area = LawRevPartArea.TailTitle Or opt_rev_area = LawRevPartArea.TailTitleApndx) And _
@@ -696,14 +696,14 @@ Public Class DiffUtils
     ''' head/tail pairing. When opt_inc_subl is set, the counts of all descendants are added.
     ''' </summary>
     Public Shared Function hasDiffCount(ByVal innn_law_item As LawPart, ByVal innn_rev_type As LawRevPartType, _
-                                            Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.Any, _
+                                            Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.ALL, _
                                             Optional opt_inc_subl As Boolean = False) As Integer
         Dim ptCnt As Integer = 0
 
         If innn_law_item.m_diff_prop_list IsNot Nothing Then
             For Each aw_ptyp As DiffProps In innn_law_item.m_diff_prop_list
                 If (innn_rev_type = aw_ptyp.m_rev_type) And _
-                   (opt_rev_area = LawRevPartArea.Any OrElse opt_rev_area = aw_ptyp.diffArea) Then
+                   (opt_rev_area = LawRevPartArea.ALL OrElse opt_rev_area = aw_ptyp.diffArea) Then
                     ptCnt = ptCnt + 1
                 End If
             Next
@@ -729,7 +729,7 @@ Public Class DiffUtils
                 If child_law.m_diff_prop_list Is Nothing Then Continue For
                 If child_law.m_diff_prop_list.Count < 1 Then Continue For
                 For Each aw_ptyp As DiffProps In child_law.m_diff_prop_list
-                    If (innn_rev_area = LawRevPartArea.Any Or innn_rev_area = aw_ptyp.diffArea Or _
+                    If (innn_rev_area = LawRevPartArea.ALL Or innn_rev_area = aw_ptyp.diffArea Or _
                         (innn_rev_area = LawRevPartArea.HeadTitle Or innn_rev_area = LawRevPartArea.HeadTitleApndx) And _
                         (aw_ptyp.diffArea = LawRevPartArea.HeadTitle Or aw_ptyp.diffArea = LawRevPartArea.HeadTitleApndx) Or _
                         (innn_rev_area = LawRevPartArea.TailTitle Or innn_rev_area = LawRevPartArea.TailTitleApndx) And _
@@ -760,7 +760,7 @@ Public Class DiffUtils
         If Not opt_incno_prn_indx AndAlso innn_law_item IsNot Nothing AndAlso _
             innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
             innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-            innn_law_item.m_indx_type = LawPartType.SubItem AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
+            innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
             innn_law_item = innn_law_item.m_pppp_lawi
         End If
 
@@ -787,7 +787,7 @@ Public Class DiffUtils
     ''' </summary>
     Public Shared Function getDiffProp(ByVal innn_law_item As LawPart, _
                                              ByVal innn_rev_type As LawRevPartType, _
-                                             Optional ByVal innn_rev_area As LawRevPartArea = LawRevPartArea.Any, Optional ByVal opt_inc_noprn_indx As Boolean = False) As DiffProps
+                                             Optional ByVal innn_rev_area As LawRevPartArea = LawRevPartArea.ALL, Optional ByVal opt_inc_noprn_indx As Boolean = False) As DiffProps
         Dim diff_prop As DiffProps = Nothing
 
         diff_prop = Nothing
@@ -796,7 +796,7 @@ Public Class DiffUtils
                 For Each aw_var As DiffProps In innn_law_item.m_diff_prop_list
                     If aw_var Is Nothing Then Continue For
                     If aw_var.m_rev_type = innn_rev_type AndAlso _
-                        (innn_rev_area = LawRevPartArea.Any Or innn_rev_area = aw_var.diffArea Or _
+                        (innn_rev_area = LawRevPartArea.ALL Or innn_rev_area = aw_var.diffArea Or _
                          (innn_rev_area = LawRevPartArea.HeadTitle Or innn_rev_area = LawRevPartArea.HeadTitleApndx) And _
                          (aw_var.diffArea = LawRevPartArea.HeadTitle Or aw_var.diffArea = LawRevPartArea.HeadTitleApndx) Or _
                          (innn_rev_area = LawRevPartArea.TailTitle Or innn_rev_area = LawRevPartArea.TailTitleApndx) And _
@@ -808,14 +808,14 @@ Public Class DiffUtils
             End If
             If Not opt_inc_noprn_indx AndAlso innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                 innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_indx_type = LawPartType.SubItem AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
+                innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
                 innn_law_item = innn_law_item.m_pppp_lawi
             End If
             If innn_law_item.m_diff_prop_list IsNot Nothing AndAlso innn_law_item.m_diff_prop_list.Count > 0 Then
                 For Each aw_var As DiffProps In innn_law_item.m_diff_prop_list
                     If aw_var Is Nothing Then Continue For
                     If aw_var.m_rev_type = innn_rev_type AndAlso _
-                        (innn_rev_area = LawRevPartArea.Any Or innn_rev_area = aw_var.diffArea Or _
+                        (innn_rev_area = LawRevPartArea.ALL Or innn_rev_area = aw_var.diffArea Or _
                          (innn_rev_area = LawRevPartArea.HeadTitle Or innn_rev_area = LawRevPartArea.HeadTitleApndx) And _
                          (aw_var.diffArea = LawRevPartArea.HeadTitle Or aw_var.diffArea = LawRevPartArea.HeadTitleApndx) Or _
                          (innn_rev_area = LawRevPartArea.TailTitle Or innn_rev_area = LawRevPartArea.TailTitleApndx) And _
@@ -855,7 +855,7 @@ Public Class DiffUtils
             End If
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                 innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_indx_type = LawPartType.SubItem AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
+                innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn Then
                 innn_law_item = innn_law_item.m_pppp_lawi
             End If
             If innn_law_item.m_diff_prop_list IsNot Nothing AndAlso innn_law_item.m_diff_prop_list.Count > 0 Then
@@ -902,7 +902,7 @@ Public Class DiffUtils
             End If
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                 innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_indx_type = LawPartType.SubItem AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn AndAlso _
+                innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 AndAlso Not innn_law_item.m_is_indx_symb_prn AndAlso _
                 Not innn_rev_area = LawRevPartArea.HeadTitleAll Then
                 innn_law_item = innn_law_item.m_pppp_lawi
             End If
@@ -936,8 +936,8 @@ Public Class DiffUtils
         parent_list = New List(Of LawPart)
         For Each parent_law As LawPart In innn_law_item.getParentLawList(False, True)
             For Each rev_law As DiffProps In parent_law.m_diff_prop_list
-                If (is_inc_used Or Not rev_law.isUsed) AndAlso (rev_law.m_rev_type = LawRevPartType.MoveBefore Or _
-                    rev_law.m_rev_type = LawRevPartType.MoveTo Or rev_law.m_rev_type = LawRevPartType.MoveAfter) Then
+                If (is_inc_used Or Not rev_law.isUsed) AndAlso (rev_law.m_rev_type = LawRevPartType.MVDL_REVT Or _
+                    rev_law.m_rev_type = LawRevPartType.MOVE_REVT Or rev_law.m_rev_type = LawRevPartType.MVNW_REVT) Then
                     parent_list.Add(parent_law)
                 End If
             Next
@@ -980,7 +980,7 @@ Public Class DiffUtils
             End If
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso Not innn_law_item.m_is_indx_symb_prn AndAlso _
                 innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_indx_type = LawPartType.SubItem AndAlso innn_law_item.m_item_mno = 1 AndAlso _
+                innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 AndAlso _
                 innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
                 innn_law_item = innn_law_item.m_pppp_lawi
             End If
@@ -1025,7 +1025,7 @@ Public Class DiffUtils
         hasDiff = hasDiffType(find_lawi, revt_type)
         While find_lawi IsNot Nothing And hasDiff = False
             has_type = False
-            If find_lawi.m_indx_type < LawPartType.MokList OrElse find_lawi.m_indx_type > LawPartType.MaxItem Then Exit While
+            If find_lawi.m_indx_type < LawPartType.PY OrElse find_lawi.m_indx_type > LawPartType.SSMO Then Exit While
             has_type = hasDiffType(find_lawi, revt_type)
             ' The base check comes after the lookup but before its result is used. A parent whose
             ' type is below base therefore ends the climb without counting, even when it has the
@@ -1116,7 +1116,7 @@ Public Class DiffUtils
                 ' "제1항" and is the last one, the paragraph itself is the match. Otherwise its
                 ' children are searched with the next label.
                 If aw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                    aw.m_indx_type = LawPartType.SubItem AndAlso aw.m_item_mno = 1 AndAlso Not aw.m_is_indx_symb_prn Then
+                    aw.m_indx_type = LawPartType.HA AndAlso aw.m_item_mno = 1 AndAlso Not aw.m_is_indx_symb_prn Then
                     If innn_indx_list(innn_seek_mem_indx).Equals("제1항") And innn_indx_list.Count - 1 = innn_seek_mem_indx Then
                         innn_adopt_law_list.Add(aw)
                         Exit Sub
@@ -1236,7 +1236,7 @@ NEXT_REV_INDX:
                     ' a paragraph label ("항"). A leading "제1항" or "제0항" is dropped if more labels
                     ' follow, and the result of searching its children is final for this list.
                     If up_ctxt_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                       up_ctxt_law.m_indx_type = LawPartType.SubItem AndAlso _
+                       up_ctxt_law.m_indx_type = LawPartType.HA AndAlso _
                        up_ctxt_law.m_item_mno = 1 AndAlso Not up_ctxt_law.m_is_indx_symb_prn AndAlso _
                        Not innn_indx_list(innn_indx_list.Count - 1).EndsWith("항") Then
                         If innn_indx_list.Count > 1 AndAlso (innn_indx_list(0).Equals("제1항") Or innn_indx_list(0).Equals("제0항")) Then
@@ -1250,12 +1250,12 @@ NEXT_REV_INDX:
                     rev_up_ctxt_law = up_ctxt_law
                     ' A part that was moved away is compared using the label of its connected
                     ' part.
-                    If hasDiffType(up_ctxt_law, LawRevPartType.MoveBefore) Then
+                    If hasDiffType(up_ctxt_law, LawRevPartType.MVDL_REVT) Then
                         rev_up_ctxt_law = up_ctxt_law.m_conn_lawi
                     End If
                     If innn_indx_list.Count = 1 AndAlso innn_indx_list(0).EndsWith("제0항") Then
                         law_desc = "제1항"
-                    ElseIf rev_up_ctxt_law.m_indx_type = LawPartType.SubItem AndAlso rev_up_ctxt_law.m_item_mno = 1 AndAlso _
+                    ElseIf rev_up_ctxt_law.m_indx_type = LawPartType.HA AndAlso rev_up_ctxt_law.m_item_mno = 1 AndAlso _
                         rev_up_ctxt_law.m_item_sno = 0 AndAlso Not rev_up_ctxt_law.m_is_indx_symb_prn Then
                         law_desc = "제1항"
                     Else
@@ -1281,7 +1281,7 @@ NEXT_REV_INDX:
                         next_law = innn_cur_law_list(indx + 1)
                         If innn_indx_list.Count = 1 AndAlso innn_indx_list(0).EndsWith("제0항") Then
                             law_desc = "제1항"
-                        ElseIf next_law.m_indx_type = LawPartType.SubItem AndAlso next_law.m_item_mno = 1 AndAlso _
+                        ElseIf next_law.m_indx_type = LawPartType.HA AndAlso next_law.m_item_mno = 1 AndAlso _
                             next_law.m_item_sno = 0 AndAlso Not next_law.m_is_indx_symb_prn Then
                             law_desc = "제1항"
                         Else
@@ -1300,7 +1300,7 @@ NEXT_REV_INDX:
                     Next
                     ' A part is taken only when is_excpt_new is False and it has no NewCont entry.
                     ' Otherwise the scan moves on to its siblings.
-                    If is_excpt_new = False And Not hasDiffType(up_ctxt_law, LawRevPartType.NewCont) Then
+                    If is_excpt_new = False And Not hasDiffType(up_ctxt_law, LawRevPartType.NEW_REVT) Then
                         innn_indx_list.RemoveAt(0)
                         If innn_indx_list.Count = 0 Then
                             match_law = up_ctxt_law
@@ -1428,7 +1428,7 @@ NEXT_REV_INDX:
                     End If
                     ' An unprinted first paragraph is searched through getLawPart with the
                     ' remaining labels.
-                    If show_lawp.m_indx_type = LawPartType.SubItem AndAlso show_lawp.m_item_mno = 1 AndAlso Not show_lawp.m_is_indx_symb_prn Then
+                    If show_lawp.m_indx_type = LawPartType.HA AndAlso show_lawp.m_item_mno = 1 AndAlso Not show_lawp.m_is_indx_symb_prn Then
                         disp_law = getLawPart(show_lawp.m_child_list, item_desc_list, True, False, False)
                         is_find_next = True
                     Else
@@ -1506,7 +1506,7 @@ NEXT_REV_INDX:
     ''' where Any is compared as an area value.
     ''' </summary>
     Public Shared Function findOtherDiffInSameIndex(ByVal comp_lawi As LawPart, ByVal innn_lawi As LawPart, ByRef rsp_same As LawPart, _
-                                                    ByVal rev_type As LawRevPartType, Optional ByVal rev_area As LawRevPartArea = LawRevPartArea.Any) As Boolean
+                                                    ByVal rev_type As LawRevPartType, Optional ByVal rev_area As LawRevPartArea = LawRevPartArea.ALL) As Boolean
         Dim same_lawp_list As List(Of LawPart) = Nothing
         Dim has_same_diff As Boolean
 
@@ -1514,7 +1514,7 @@ NEXT_REV_INDX:
         same_lawp_list = IndexParser.findSameIndexSiblingList(comp_lawi, innn_lawi, 0)
         For Each aw_lawp As LawPart In same_lawp_list
             If innn_lawi.Equals(aw_lawp) Then Continue For
-            If rev_area = LawRevPartArea.Any Then
+            If rev_area = LawRevPartArea.ALL Then
                 If hasDiffType(aw_lawp, rev_type) Then
                     rsp_same = aw_lawp
                     has_same_diff = True
@@ -1535,21 +1535,21 @@ NEXT_REV_INDX:
     ''' specific rev_area, any entry in that area also counts, regardless of type.
     ''' </summary>
     Public Shared Function hasOtherDiff(ByVal innnn_lawi As LawPart, _
-                                        ByVal rev_type As LawRevPartType, Optional ByVal rev_area As LawRevPartArea = LawRevPartArea.Any) As Boolean
+                                        ByVal rev_type As LawRevPartType, Optional ByVal rev_area As LawRevPartArea = LawRevPartArea.ALL) As Boolean
         Dim has_diff As Boolean
 
         has_diff = False
-        If rev_type = LawRevPartType.MoveTo Or rev_type = LawRevPartType.MoveAfter Then
-            rev_type = LawRevPartType.MoveBefore
+        If rev_type = LawRevPartType.MOVE_REVT Or rev_type = LawRevPartType.MVNW_REVT Then
+            rev_type = LawRevPartType.MVDL_REVT
         End If
         For Each aw_ptyp As DiffProps In innnn_lawi.m_diff_prop_list
-            Dim curr_revp_type As LawRevPartType = LawRevPartType.None
+            Dim curr_revp_type As LawRevPartType = LawRevPartType.NON_REVT
             curr_revp_type = aw_ptyp.m_rev_type
-            If curr_revp_type = LawRevPartType.MoveTo Or curr_revp_type = LawRevPartType.MoveAfter Then
-                curr_revp_type = LawRevPartType.MoveBefore
+            If curr_revp_type = LawRevPartType.MOVE_REVT Or curr_revp_type = LawRevPartType.MVNW_REVT Then
+                curr_revp_type = LawRevPartType.MVDL_REVT
             End If
             If (Not curr_revp_type = rev_type) Or _
-               (Not rev_area = LawRevPartArea.Any And rev_area = aw_ptyp.diffArea) Then
+               (Not rev_area = LawRevPartArea.ALL And rev_area = aw_ptyp.diffArea) Then
                 has_diff = True
                 Exit For
             End If
@@ -1624,7 +1624,7 @@ NEXT_REV_INDX:
             ' When the upper description ends with the item's own symbol, that symbol is removed
             ' so the description names only the enclosing entry. Replace removes every occurrence,
             ' not only the last one.
-            If innn_law_item.m_indx_type >= LawPartType.MokList AndAlso innn_law_item.m_indx_type < LawPartType.Jo AndAlso _
+            If innn_law_item.m_indx_type >= LawPartType.PY AndAlso innn_law_item.m_indx_type < LawPartType.Jo AndAlso _
                innn_uppr_pjjg_desc.Trim.Length > 0 AndAlso innn_law_item.m_indx_symb IsNot Nothing AndAlso innn_law_item.m_indx_symb.Length > 0 AndAlso _
                innn_uppr_pjjg_desc.EndsWith(innn_law_item.m_indx_symb) Then
 
@@ -1641,7 +1641,7 @@ NEXT_REV_INDX:
                     If indx >= max_end_indx Then Exit For
                     If cmp_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
                         If innn_uppr_pjjg_desc IsNot Nothing AndAlso innn_uppr_pjjg_desc.Trim.Length > 0 AndAlso _
-                            cmp_law.m_indx_type >= LawPartType.MokList AndAlso cmp_law.m_indx_type < LawPartType.Jo Then
+                            cmp_law.m_indx_type >= LawPartType.PY AndAlso cmp_law.m_indx_type < LawPartType.Jo Then
                             ' Reaching the entry named by the upper description opens its block;
                             ' the entries after it decide the position.
                             If innn_uppr_pjjg_desc.Equals(IndexParser.getFullIndexDesc(cmp_law, False)) Then
@@ -1657,7 +1657,7 @@ NEXT_REV_INDX:
                                         uper_indx = indx
                                         Exit For
                                     End If
-                                ElseIf innn_law_item.m_indx_type >= LawPartType.MokList AndAlso innn_law_item.m_indx_type < LawPartType.Jo Then
+                                ElseIf innn_law_item.m_indx_type >= LawPartType.PY AndAlso innn_law_item.m_indx_type < LawPartType.Jo Then
                                     ' Inside the block, a symbol-list item goes before the first
                                     ' entry of a lower type value, or before the first entry of
                                     ' its own type numbered at or above it. With innn_next_jo_desc
@@ -1688,7 +1688,7 @@ NEXT_REV_INDX:
                         ' Example: siblings Jo 3 and Jo 5 with item Jo 4 give position 1.
                         If cmp_law.m_indx_type = innn_law_item.m_indx_type AndAlso (cmp_law.m_item_mno > innn_law_item.m_item_mno OrElse (cmp_law.m_item_mno = innn_law_item.m_item_mno And cmp_law.m_item_sno >= innn_law_item.m_item_sno)) Then
                             uper_indx = indx
-                            If cmp_law.m_indx_type >= LawPartType.MokList And cmp_law.m_indx_type < LawPartType.Jo Then
+                            If cmp_law.m_indx_type >= LawPartType.PY And cmp_law.m_indx_type < LawPartType.Jo Then
                                 in_smb_list = True
                                 If innn_law_item.m_cell_uppr_indx IsNot Nothing AndAlso innn_law_item.m_cell_uppr_indx.Trim.Length > 0 Then
                                     chk_cell_indx = New List(Of String)
@@ -1716,12 +1716,12 @@ NEXT_REV_INDX:
                                 End If
                             ElseIf indx > 0 Then
                                 If innn_uppr_pjjg_desc Is Nothing OrElse innn_uppr_pjjg_desc.Trim.Length = 0 Then
-                                    If cmp_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso cmp_law.m_indx_type >= LawPartType.Jo AndAlso cmp_law.m_indx_type <= LawPartType.MaxItem Then
+                                    If cmp_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso cmp_law.m_indx_type >= LawPartType.Jo AndAlso cmp_law.m_indx_type <= LawPartType.SSMO Then
                                         Dim upper_law As LawPart = Nothing
                                         upper_law = cmp_law.m_prev_lawi
                                         Do While upper_law IsNot Nothing AndAlso _
                                                  upper_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                                                 upper_law.m_indx_type >= LawPartType.MokList AndAlso upper_law.m_indx_type < LawPartType.Jo
+                                                 upper_law.m_indx_type >= LawPartType.PY AndAlso upper_law.m_indx_type < LawPartType.Jo
                                             cur_cel_indx_desc = IndexParser.getFullIndexDesc(upper_law, False)
                                             If innn_law_item.m_cell_uppr_indx IsNot Nothing AndAlso innn_law_item.m_cell_uppr_indx.EndsWith(cur_cel_indx_desc) Then
                                                 Exit For
@@ -1735,7 +1735,7 @@ NEXT_REV_INDX:
                                 End If
                                 If indx > 0 AndAlso _
                                    cmp_law.m_cell_uppr_indx IsNot Nothing AndAlso cmp_law.m_cell_uppr_indx.Trim.Length > 0 AndAlso _
-                                    cmp_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso cmp_law.m_indx_type >= LawPartType.Jo AndAlso cmp_law.m_indx_type <= LawPartType.MaxItem AndAlso _
+                                    cmp_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso cmp_law.m_indx_type >= LawPartType.Jo AndAlso cmp_law.m_indx_type <= LawPartType.SSMO AndAlso _
                                     cmp_law.m_cell_uppr_indx.Equals(innn_law_item.m_cell_uppr_indx) Then
                                     Exit For
                                 End If
@@ -1761,7 +1761,7 @@ NEXT_REV_INDX:
                         ElseIf cmp_law.m_indx_type = innn_law_item.m_indx_type Then
                             uper_indx = indx + 1
                             Continue For
-                        ElseIf (Not innn_law_item.m_indx_type >= LawPartType.MokList OrElse Not innn_law_item.m_indx_type < LawPartType.Jo) AndAlso _
+                        ElseIf (Not innn_law_item.m_indx_type >= LawPartType.PY OrElse Not innn_law_item.m_indx_type < LawPartType.Jo) AndAlso _
                          (in_smb_list Or (innn_uppr_pjjg_desc Is Nothing OrElse innn_uppr_pjjg_desc.Trim.Length = 0)) Then
                             If innn_next_jo_desc.Trim.Length < 0 Then
                                 Continue For
@@ -1780,7 +1780,7 @@ NEXT_REV_INDX:
                         dummy_law = innn_law_list(uper_indx)
                         ' When a new part meets a moved-away part with the same index, the new one
                         ' is placed after the moved one.
-                        If hasDiffType(innn_law_item, LawRevPartType.NewCont) AndAlso hasDiffType(dummy_law, LawRevPartType.MoveBefore) Then
+                        If hasDiffType(innn_law_item, LawRevPartType.NEW_REVT) AndAlso hasDiffType(dummy_law, LawRevPartType.MVDL_REVT) Then
                             If dummy_law.m_is_curr AndAlso dummy_law.sameIndexAs(innn_law_item) OrElse _
                                 Not dummy_law.m_is_curr AndAlso dummy_law.sameIndexAs(innn_law_item) Then
                                 uper_indx += 1
@@ -1789,7 +1789,7 @@ NEXT_REV_INDX:
                         End If
                         ' In the reverse case, a moved part meeting a new part with the same index
                         ' goes one position earlier.
-                        If uper_indx > 0 AndAlso hasDiffType(innn_law_item, LawRevPartType.MoveBefore) AndAlso hasDiffType(dummy_law, LawRevPartType.NewCont) Then
+                        If uper_indx > 0 AndAlso hasDiffType(innn_law_item, LawRevPartType.MVDL_REVT) AndAlso hasDiffType(dummy_law, LawRevPartType.NEW_REVT) Then
                             If innn_law_item.m_is_curr AndAlso innn_law_item.sameIndexAs(dummy_law) OrElse _
                                 Not innn_law_item.m_is_curr AndAlso innn_law_item.sameIndexAs(dummy_law) Then
                                 uper_indx -= 1
@@ -1812,7 +1812,7 @@ FIND_END_INDX:
                         ' position, m_next_lawi goes to the entry at the position when the item's
                         ' m_cell_uppr_indx ends with that entry's description. Otherwise the link
                         ' walks back over preceding Jo-level entries.
-                        If innn_uppr_pjjg_desc.Trim.Length = 0 AndAlso uper_indx > 0 AndAlso innn_law_list(uper_indx - 1).m_indx_type >= LawPartType.MokList AndAlso _
+                        If innn_uppr_pjjg_desc.Trim.Length = 0 AndAlso uper_indx > 0 AndAlso innn_law_list(uper_indx - 1).m_indx_type >= LawPartType.PY AndAlso _
                            innn_law_list(uper_indx - 1).m_indx_type < LawPartType.Jo Then
                             cur_cel_indx_desc = IndexParser.getFullIndexDesc(innn_law_list(uper_indx - 1), False)
                             If innn_law_item.m_cell_uppr_indx IsNot Nothing AndAlso innn_law_item.m_cell_uppr_indx.EndsWith(cur_cel_indx_desc) Then
@@ -1877,7 +1877,7 @@ FIND_END_INDX:
     ''' position, else from the last child, else from the parent. Does nothing when inLaw is already
     ''' a child.
     ''' </summary>
-    Public Shared Sub insertChildLaw(ByRef revParentLaw As LawPart, ByVal inLaw As LawPart, Optional ByVal inDiffType As LawRevPartType = LawRevPartType.NewText)
+    Public Shared Sub insertChildLaw(ByRef revParentLaw As LawPart, ByVal inLaw As LawPart, Optional ByVal inDiffType As LawRevPartType = LawRevPartType.NEW_REVT)
         Dim findIdx As Integer
         Dim dummyLaw As LawPart
 
@@ -1901,10 +1901,10 @@ FIND_END_INDX:
                                                         (cmpLaw.m_item_mno = inLaw.m_item_mno AndAlso cmpLaw.m_item_sno >= inLaw.m_item_sno)) Then
                         findIdx = indx
                         Exit For
-                    ElseIf cmpLaw.m_indx_type = inLaw.m_indx_type AndAlso (inDiffType = LawRevPartType.NewCont OrElse _
-                                                        hasDiffType(cmpLaw, LawRevPartType.MoveBefore) OrElse _
-                                                        hasDiffType(cmpLaw, LawRevPartType.MoveTo) OrElse _
-                                                        hasDiffType(cmpLaw, LawRevPartType.MoveAfter)) AndAlso _
+                    ElseIf cmpLaw.m_indx_type = inLaw.m_indx_type AndAlso (inDiffType = LawRevPartType.NEW_REVT OrElse _
+                                                        hasDiffType(cmpLaw, LawRevPartType.MVDL_REVT) OrElse _
+                                                        hasDiffType(cmpLaw, LawRevPartType.MOVE_REVT) OrElse _
+                                                        hasDiffType(cmpLaw, LawRevPartType.MVNW_REVT)) AndAlso _
                                                         (cmpLaw.m_item_mno >= inLaw.m_item_mno OrElse (cmpLaw.m_item_mno = inLaw.m_item_mno _
                                                                         AndAlso cmpLaw.m_item_sno >= inLaw.m_item_sno)) Then
                         findIdx = indx
@@ -2054,7 +2054,7 @@ FIND_END_INDX:
                     Next
                     uppr_indx += 1
                     is_find_indx = True
-                ElseIf revType = LawRevPartType.NewCont AndAlso innn_law_item.m_indx_type >= LawPartType.MokList AndAlso innn_law_item.m_indx_type < LawPartType.Jo Then
+                ElseIf revType = LawRevPartType.NEW_REVT AndAlso innn_law_item.m_indx_type >= LawPartType.PY AndAlso innn_law_item.m_indx_type < LawPartType.Jo Then
                     next_pre_law = innn_law_item.m_next_lawi
                     prev_law_list = New List(Of LawPart)
                     Do While next_pre_law IsNot Nothing
@@ -2125,7 +2125,7 @@ FIND_END_INDX:
                                     Continue For
 
 
-                                ElseIf procLaw.Equals(prev.m_conn_lawi) And Not hasDiffType(prev, LawRevPartType.MoveBefore) Then
+                                ElseIf procLaw.Equals(prev.m_conn_lawi) And Not hasDiffType(prev, LawRevPartType.MVDL_REVT) Then
                                     uppr_indx = idx
                                     Exit For
 
@@ -2133,9 +2133,9 @@ FIND_END_INDX:
                                     innn_law_item.m_ctxt_type = procLaw.m_ctxt_type AndAlso innn_law_item.m_indx_type = procLaw.m_indx_type Then
 
                                     If idx = innn_ctxt_list.Count - 1 OrElse innn_ctxt_list(idx + 1).m_indx_type = innn_law_item.m_indx_type Then
-                                        If (revType = LawRevPartType.NewCont) And (innn_law_item.m_item_mno >= procLaw.m_item_mno And innn_law_item.m_item_sno = procLaw.m_item_sno Or _
+                                        If (revType = LawRevPartType.NEW_REVT) And (innn_law_item.m_item_mno >= procLaw.m_item_mno And innn_law_item.m_item_sno = procLaw.m_item_sno Or _
                                              innn_law_item.m_item_mno = procLaw.m_item_mno And innn_law_item.m_item_sno >= procLaw.m_item_sno) Or _
-                                           (Not revType = LawRevPartType.NewCont) And _
+                                           (Not revType = LawRevPartType.NEW_REVT) And _
                                             (innn_law_item.m_item_mno > procLaw.m_item_mno And innn_law_item.m_item_sno = procLaw.m_item_sno Or _
                                             innn_law_item.m_item_mno = procLaw.m_item_mno And innn_law_item.m_item_sno > procLaw.m_item_sno) Then
                                             prev = innn_ctxt_list(idx)
@@ -2167,14 +2167,14 @@ FIND_END_INDX:
 
                             ' For NewCont the walk starts at the found target entry itself; for
                             ' other types, at its connected part.
-                            If revType = LawRevPartType.NewCont Then
+                            If revType = LawRevPartType.NEW_REVT Then
                                 prevLawPart = prev
                             End If
                             If Not prevLawPart Is Nothing Then
                                 processedPrevCnt = 0
                                 Do While prevLawPart.m_next_lawi IsNot Nothing AndAlso _
                                     prevLawPart.m_conn_lawi IsNot Nothing AndAlso _
-                                    (hasDiffType(prevLawPart.m_conn_lawi, LawRevPartType.MoveBefore) Or hasDiffType(prevLawPart, LawRevPartType.MoveBefore))
+                                    (hasDiffType(prevLawPart.m_conn_lawi, LawRevPartType.MVDL_REVT) Or hasDiffType(prevLawPart, LawRevPartType.MVDL_REVT))
 
                                     ' Steps over moved parts that follow. It stops before a part
                                     ' of the copy's context and type whose main number is higher
@@ -2191,7 +2191,7 @@ FIND_END_INDX:
                                     If processedPrevCnt > 5 Then Exit Do
                                     processedPrevCnt += 1
                                 Loop
-                                If prevLawPart.m_conn_lawi Is Nothing AndAlso hasDiffType(prevLawPart.m_conn_lawi, LawRevPartType.MoveBefore) Then
+                                If prevLawPart.m_conn_lawi Is Nothing AndAlso hasDiffType(prevLawPart.m_conn_lawi, LawRevPartType.MVDL_REVT) Then
                                     prevLawPart.m_next_lawi = copy_law
                                     copy_law.m_prev_lawi = prevLawPart
                                     copy_law.m_next_lawi = prevLawPart.m_next_lawi
@@ -2344,12 +2344,12 @@ FIND_END_INDX:
             ' the source is marked and the copy is not added to innn_ctxt_list.
             innn_law_item.addDiff(revType, revPart, Nothing)
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso (hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.TextCont, LawRevPartArea.None) Or _
-                                                    hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.TextAdd, LawRevPartArea.None)) Then
+                                                    hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.NEW_REVT, LawRevPartArea.None)) Then
                 Exit Sub
             End If
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso innn_law_item.m_pppp_lawi.m_conn_lawi IsNot Nothing AndAlso _
                 (hasDiffType(innn_law_item.m_pppp_lawi.m_conn_lawi, LawRevPartType.TextCont, LawRevPartArea.None) Or _
-                hasDiffType(innn_law_item.m_pppp_lawi.m_conn_lawi, LawRevPartType.TextAdd, LawRevPartArea.None)) Then
+                hasDiffType(innn_law_item.m_pppp_lawi.m_conn_lawi, LawRevPartType.NEW_REVT, LawRevPartArea.None)) Then
                 Exit Sub
             End If
 
@@ -2464,12 +2464,12 @@ FIND_END_INDX:
             ' A first line that is not an index line, and that pLaw's text already ends with, is
             ' skipped when more lines follow.
             If indx = 0 AndAlso contentsList.Count >= 2 AndAlso _
-                IndexParser.ITEM_TYPE(rev_desc) = LawPartType.Unknown AndAlso _
+                IndexParser.ITEM_TYPE(rev_desc) = LawPartType.NULL AndAlso _
                 pLaw.m_ctxt_cont IsNot Nothing AndAlso rev_desc.Trim.Length > 0 AndAlso _
                 pLaw.m_ctxt_cont.Trim.EndsWith(rev_desc.Trim) Then
                 Continue For
             End If
-            rev_indx_type = LawPartType.Unknown
+            rev_indx_type = LawPartType.NULL
             row_one_desc = rev_desc.Trim
             ' The index token is the text before "(" when "(" comes before the first space and is
             ' not the first character. Otherwise it is the text before the first space. Examples:
@@ -2491,7 +2491,7 @@ FIND_END_INDX:
             ElseIf indx_smbl IsNot Nothing AndAlso indx_smbl.Equals(row_indx_smbl) Then
                 top_yn = True
 
-            ElseIf top_yn = True And Not rev_indx_type = LawPartType.Unknown AndAlso pLaw.m_indx_type >= rev_indx_type Then
+            ElseIf top_yn = True And Not rev_indx_type = LawPartType.NULL AndAlso pLaw.m_indx_type >= rev_indx_type Then
                 Exit For
             End If
             If Not top_yn Then Continue For
@@ -2513,7 +2513,7 @@ FIND_END_INDX:
                 End If
                 parentLaw.m_indx_else = UtilString.ReplaceFirst(left_jo_indx, IndexParser.getLawSymbol(parentLaw), "", 0)
                 parentLaw.m_ctxt_cont = left_jo_indx
-                jo_law = IndexParser.PARSE_ITEM_CONT(right_jo_indx, LawPartType.SubItem)
+                jo_law = IndexParser.PARSE_ITEM_CONT(right_jo_indx, LawPartType.HA)
                 jo_law.m_is_curr = False
                 parentLaw.m_child_list = New List(Of LawPart)
                 If Not parentLaw.m_child_list.Contains(jo_law) Then
@@ -2530,7 +2530,7 @@ FIND_END_INDX:
                     IndexParser.ITEM_NO(rev_desc, parentLaw.m_indx_type, parentLaw.m_item_mno, parentLaw.m_item_sno)
                     parentLaw.m_indx_symb = IndexParser.getIndexStandardSymbol(parentLaw.m_indx_type, parentLaw.m_item_mno, parentLaw.m_item_sno)
                 Else
-                    sub_law = IndexParser.PARSE_ITEM_CONT(rev_desc, LawPartType.Unknown)
+                    sub_law = IndexParser.PARSE_ITEM_CONT(rev_desc, LawPartType.NULL)
                     sub_law.m_is_curr = False
                     If parentLaw.m_child_list Is Nothing Then
                         parentLaw.m_child_list = New List(Of LawPart)

@@ -167,7 +167,7 @@ Public Class DocumentParser
             For Each rev_user As UserIntent In chlpart.m_user_indt_list
                 ' The loop keeps overwriting parpart, so the last MOVER or MOVER_DELETE intent
                 ' wins. parpart stays Nothing when there is none.
-                If rev_user.LawIntentRevPartType = LawCommonCd.RevPartType.MOVER Or rev_user.LawIntentRevPartType = LawCommonCd.RevPartType.MOVER_DELETE Then
+                If rev_user.LawIntentRevPartType = LawRevPartType.MOVE_REVT Or rev_user.LawIntentRevPartType = LawRevPartType.MVDL_REVT Then
                     parpart = rev_user.nowLawPart
                 End If
             Next
@@ -188,7 +188,7 @@ Public Class DocumentParser
                 For Each chilpart As LawPart In tmp_list
                     If chilpart.m_user_indt_list.Count = 0 Then
                         Dim userintent As New UserIntent
-                        userintent.LawIntentRevPartType = LawCommonCd.RevPartType.NEW_CREATE
+                        userintent.LawIntentRevPartType = LawRevPartType.NEW_REVT
                         ' parpart may be Nothing here when the parent has no move intent.
                         Dim beflaw As LawPart = LawUtil.FindCurLawPart(parpart, chilpart)
                         userintent.nowLawPart = beflaw
@@ -220,7 +220,7 @@ Public Class DocumentParser
             ' is not removed here. Exit For is needed: Remove inside For Each would throw on the
             ' next iteration.
             For Each rev_user As UserIntent In chlpart.m_user_indt_list
-                If rev_user.LawIntentRevPartType = LawCommonCd.RevPartType.NEW_CREATE Then
+                If rev_user.LawIntentRevPartType = LawRevPartType.NEW_REVT Then
                     chlpart.m_user_indt_list.Remove(rev_user)
                     Exit For
                 End If

@@ -56,7 +56,7 @@ Public Class ErrorDetector
             Dim daimyun_prefix = ""
             ' Assembly and repeal documents are not checked. Their styling rows are still
             ' cleared so no stale errors remain.
-            If ((revCoreData.m_rev_type = LawRevType.ASSEMBLY) Or (revCoreData.m_rev_type = LawRevType.REPEAL)) Then
+            If ((revCoreData.m_rev_type = LawRevType.ASSEMBLY) Or (revCoreData.m_rev_type = LawRevType.REPEALED)) Then
                 '이송/폐지인 경우 오류 체크 제외
                 MainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.MODIFIED, ErrorType.STYLING)
 
@@ -64,14 +64,14 @@ Public Class ErrorDetector
             Else
                 ' With AUTO, any revision type other than NORMAL_REV becomes ALL. In the body
                 ' view, ALL ends in the final Else below without any check.
-                If (inLawWorkDetType = LawWorkDetType.AUTO) And revCoreData.m_rev_type <> LawRevType.NORMAL_REV Then
+                If (inLawWorkDetType = LawWorkDetType.AUTO) And revCoreData.m_rev_type <> LawRevType.REVISION Then
                     inLawWorkDetType = LawWorkDetType.ALL
                 End If
             End If
             '--------------------------------------------------------------------------------------------
             ' 대표부칙이 한개인 경우만 존재하므로...revCoreData.m_ad_docs 의 마지막 개체 리스트를 불러와서 체크.
             '--------------------------------------------------------------------------------------------
-            If revCoreData.m_view_type = LawViewType.VIEW_TYPE_AD Then
+            If revCoreData.m_view_type = LawViewType.AD Then
                 ' Only the last addendum is checked; with no addenda pLawList stays empty and
                 ' nothing is reported. revisionType is forced to ASSEMBLY, so the gap checks
                 ' limited to NORMAL_REV are skipped and the checks for branch numbers, 삭제 and
@@ -82,25 +82,25 @@ Public Class ErrorDetector
                 revisionType = LawRevType.ASSEMBLY
                 daimyun_prefix = "부칙"
             Else
-                If revCoreData.m_view_type <> LawViewType.VIEW_TYPE_BODY OrElse revCoreData Is Nothing OrElse revCoreData.m_body_ctxt_data Is Nothing Then Exit Sub
+                If revCoreData.m_view_type <> LawViewType.BODY OrElse revCoreData Is Nothing OrElse revCoreData.m_body_ctxt_data Is Nothing Then Exit Sub
             End If
 
             ' AUTO can only reach this point for NORMAL_REV, and it means the original text.
             If inLawWorkDetType = LawWorkDetType.AUTO Then
-                Me.LawWorkDetType = LawWorkDetType.ORIGINAL
+                Me.LawWorkDetType = LawWorkDetType.OriginalJoMun
             Else
                 Me.LawWorkDetType = inLawWorkDetType
             End If
 
 
-            If revCoreData.m_view_type = LawViewType.VIEW_TYPE_BODY Then
+            If revCoreData.m_view_type = LawViewType.BODY Then
 
-                If Me.LawWorkDetType = LawWorkDetType.ORIGINAL Then
+                If Me.LawWorkDetType = LawWorkDetType.OriginalJoMun Then
                     If revCoreData.m_body_ctxt_data.OriginalPart Is Nothing Then Exit Sub
 
                     pLawList = revCoreData.m_body_ctxt_data.OriginalPart.PartLawList
                     daimyun_prefix = "현행조문"
-                ElseIf Me.LawWorkDetType = LawWorkDetType.MODIFIED Then
+                ElseIf Me.LawWorkDetType = LawWorkDetType.ModifiedJoMun Then
                     If revCoreData.m_body_ctxt_data.ModifiedPart Is Nothing Then Exit Sub
 
                     pLawList = revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList
@@ -140,7 +140,7 @@ Public Class ErrorDetector
                 For cntLaw As Integer = 0 To pLawList.Count - 1
                     ' Only top-level parts and parts of type up to ITEM are passed in. Deeper
                     ' parts are reached through collectIndex's recursion over child lists.
-                    If pLawList(cntLaw).m_pppp_lawi Is Nothing OrElse (pLawList(cntLaw).m_indx_type <= LawPartType.ITEM) Then
+                    If pLawList(cntLaw).m_pppp_lawi Is Nothing OrElse (pLawList(cntLaw).m_indx_type <= LawPartType.JO) Then
                         pRevisionLawPartList.Add(pLawList(cntLaw))
                     End If
                 Next
@@ -185,7 +185,7 @@ Public Class ErrorDetector
     ''' the addendum view; otherwise it keeps the value from an earlier detect call, and that
     ''' value decides the checks limited to NORMAL_REV.
     ''' </summary>
-    Public Function getErrorList(ByVal revCoreData As RevCoreData, Optional ByVal inLawWorkDetType As LawWorkDetType = LawWorkDetType.MODIFIED) As List(Of ErrorCollectData)
+    Public Function getErrorList(ByVal revCoreData As RevCoreData, Optional ByVal inLawWorkDetType As LawWorkDetType = LawWorkDetType.ModifiedJoMun) As List(Of ErrorCollectData)
         Dim pLawList As List(Of LawPart) = Nothing
         Try
             Me.errorDataList = New List(Of ErrorCollectData)
@@ -199,7 +199,7 @@ Public Class ErrorDetector
             If revCoreData.m_rev_type = LawRevType.ASSEMBLY Then
                 Return Me.errorDataList
 
-            ElseIf revCoreData.m_view_type = LawViewType.VIEW_TYPE_AD Then
+            ElseIf revCoreData.m_view_type = LawViewType.AD Then
                 ' m_body_ctxt_data and its ModifiedPart must be set for the addendum view.
                 pLawList = revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList
 
@@ -207,18 +207,18 @@ Public Class ErrorDetector
                 Me.revisionType = LawRevType.ASSEMBLY
                 daimyun_prefix = "부칙"
             Else
-                If revCoreData.m_view_type <> LawViewType.VIEW_TYPE_BODY OrElse revCoreData Is Nothing OrElse revCoreData.m_body_ctxt_data Is Nothing Then
+                If revCoreData.m_view_type <> LawViewType.BODY OrElse revCoreData Is Nothing OrElse revCoreData.m_body_ctxt_data Is Nothing Then
                     Return Me.errorDataList
                 End If
             End If
 
-            If revCoreData.m_view_type = LawViewType.VIEW_TYPE_BODY Then
+            If revCoreData.m_view_type = LawViewType.BODY Then
 
-                If Me.LawWorkDetType = LawWorkDetType.ORIGINAL Then
+                If Me.LawWorkDetType = LawWorkDetType.OriginalJoMun Then
                     If revCoreData.m_body_ctxt_data.OriginalPart Is Nothing Then Return Me.errorDataList
 
                     pLawList = revCoreData.m_body_ctxt_data.OriginalPart.PartLawList
-                ElseIf Me.LawWorkDetType = LawWorkDetType.MODIFIED Then
+                ElseIf Me.LawWorkDetType = LawWorkDetType.ModifiedJoMun Then
                     If revCoreData.m_body_ctxt_data.ModifiedPart Is Nothing Then Return Me.errorDataList
 
                     pLawList = revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList
@@ -289,10 +289,10 @@ Public Class ErrorDetector
             ' For errors other than division and existChildContentAndPart, the bracket shows
             ' the part's context, and that text is removed from the message so it is not
             ' repeated.
-            If Not errorData.LawData Is Nothing And Not errorData.errorType = IndexErrorType.division And Not errorData.errorType = IndexErrorType.existChildContentAndPart Then
+            If Not errorData.LawData Is Nothing And Not errorData.errorType = IndexErrorType.division And Not errorData.errorType = IndexErrorType.HAS_MONO_CHILD Then
                 ' A top-level part between ITEM and SUBITEM_TITLE that has an upper index uses
                 ' that upper index as its context.
-                If errorData.LawData.m_pppp_lawi Is Nothing AndAlso (errorData.LawData.m_indx_type > LawPartType.ITEM) AndAlso (errorData.LawData.m_indx_type <= LawPartType.SUBITEM_TITLE) AndAlso Not errorData.LawData.m_cell_uppr_indx Is Nothing AndAlso errorData.LawData.m_cell_uppr_indx.Trim().Length > 0 Then
+                If errorData.LawData.m_pppp_lawi Is Nothing AndAlso (errorData.LawData.m_indx_type > LawPartType.JO) AndAlso (errorData.LawData.m_indx_type <= LawPartType.SSMO) AndAlso Not errorData.LawData.m_cell_uppr_indx Is Nothing AndAlso errorData.LawData.m_cell_uppr_indx.Trim().Length > 0 Then
                     tmpStr2 = errorData.LawData.m_cell_uppr_indx
                 Else
                     tmpStr2 = Me.getParentIndexDesc(errorData.LawData)
@@ -347,7 +347,7 @@ Public Class ErrorDetector
                 ' collected. Only numbered parts (m_item_mno > 0) enter the stack.
                 If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_item_mno > 0 Then
                     ' Punkt(번호기술? 링크문제?)로 인하여 중간번호 건너띄어진 경우 대한 연산
-                    If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (pLaw.m_indx_type < LawPartType.ITEM) AndAlso (pLaw.m_indx_type >= LawPartType.PATREV_TITLE) Then
+                    If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (pLaw.m_indx_type < LawPartType.JO) AndAlso (pLaw.m_indx_type >= LawPartType.PY) Then
                         ' With an empty stack the part is only pushed, and it gets no upper
                         ' index from this list.
                         If punkt_list.Count > 0 Then
@@ -433,7 +433,7 @@ Public Class ErrorDetector
 
                 ' Only index parts from PATREV_TITLE to SUBITEM_TITLE are checked. The Count
                 ' test keeps indxKeyList(cnt) in range.
-                If indxKeyList.Count > cnt AndAlso pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_indx_type >= LawPartType.PATREV_TITLE AndAlso pLaw.m_indx_type <= LawPartType.SUBITEM_TITLE Then
+                If indxKeyList.Count > cnt AndAlso pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_indx_type >= LawPartType.PY AndAlso pLaw.m_indx_type <= LawPartType.SSMO Then
                     '---------------------------------------------------------------
                     ' 전문개정이 되었을 때(소속되어 있을 때), 해당 항목에 대하여 
                     ' - 다음번에 전문개정, 신설 이 없어야 함
@@ -454,14 +454,14 @@ Public Class ErrorDetector
                             mainIndxDescOfBaseOrigin = "가지번호가"
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.divisionOfBaseIsRepobmlic
+                            errorData.errorType = IndexErrorType.HAS_SUB_NO
                             errorData.LawData = pLaw
 
                         ElseIf UserIntentController.hasDeleteIntent(pLaw.m_indx_else) Then
                             mainIndxDescOfBaseOrigin = "삭제가"
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.deleteContentOfBaseExistence
+                            errorData.errorType = IndexErrorType.DELETED
                             errorData.LawData = pLaw
 
                         ElseIf pLaw.m_pppp_lawi IsNot Nothing _
@@ -473,7 +473,7 @@ Public Class ErrorDetector
                             '하위번호만 있을 경우 파트 번호를 생략할 수 없음
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.existChildContentAndPart
+                            errorData.errorType = IndexErrorType.HAS_MONO_CHILD
                             errorData.LawData = pLaw
                             mainIndxDescOfBaseOrigin = "하위 내용 기술오류"
                         End If
@@ -503,7 +503,7 @@ Public Class ErrorDetector
                             End If
 
 
-                            If errorData.errorType = IndexErrorType.existChildContentAndPart Then
+                            If errorData.errorType = IndexErrorType.HAS_MONO_CHILD Then
                                 ' m_indx_symb is used as written. The standard symbol is built
                                 ' only when it is empty.
                                 Dim indexOmitedDesc As String = pLaw.m_indx_symb
@@ -518,7 +518,7 @@ Public Class ErrorDetector
                             errorData.errorIndexKey = prevIndxKey
                             errorData.has_error = True
 
-                            If errorData.errorType = IndexErrorType.existChildContentAndPart Then
+                            If errorData.errorType = IndexErrorType.HAS_MONO_CHILD Then
                                 errorData.errorDesc = String.Format("{0}된 {1}에 하위 번호가 하나만 존재합니다.{2}", errorData.errorTypedesc, errorTargetParentDesc, subIndxDescOfBaseOrigin)
                             Else
                                 errorData.errorDesc = String.Format("{0}된 {1}에 {2} 존재할 수 없습니다.", errorData.errorTypedesc, errorTargetParentDesc, mainIndxDescOfBaseOrigin)
@@ -538,7 +538,7 @@ Public Class ErrorDetector
                             Dim parentIndxDesc As String = Me.getIndexSymbolDesc(pLaw.m_pppp_lawi, False)
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.existChildContentAndPart
+                            errorData.errorType = IndexErrorType.HAS_MONO_CHILD
                             errorData.LawData = pLaw
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                             errorData.LawData = pLaw
@@ -571,7 +571,7 @@ Public Class ErrorDetector
                             ' 가지번호가 하나인 경우....위반<첫번째가지번호
                             '-----------------------------------------------------------
                             errorData = New ErrorCollectData()
-                            errorData.errorType = IndexErrorType.wrongRevision
+                            errorData.errorType = IndexErrorType.INDEX_ORDER
                             errorData.LawData = pLaw
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                             Dim typicalExampleDesc As String = ""
@@ -585,16 +585,16 @@ Public Class ErrorDetector
                             errorData.has_error = True
                             Me.addErrorData(errorData)
 
-                        ElseIf pLaw.m_indx_type = LawPartType.PATREV_CONT OrElse pLaw.m_indx_type = LawPartType.SUBITEM OrElse pLaw.m_indx_type = LawPartType.PUNKT OrElse pLaw.m_indx_type = LawPartType.SUBITEM_TITLE Then
+                        ElseIf pLaw.m_indx_type = LawPartType.HA OrElse pLaw.m_indx_type = LawPartType.MO OrElse pLaw.m_indx_type = LawPartType.SMO OrElse pLaw.m_indx_type = LawPartType.SSMO Then
                             '***************************************************************************
                             '개정된 조문 내의 가지번호 표기된 항 또는 호 (오류)
                             '***************************************************************************
                             Dim 목str_ As String = "목"
-                            If pLaw.m_indx_type = LawPartType.PATREV_CONT Then
+                            If pLaw.m_indx_type = LawPartType.HA Then
                                 목str_ = "항"
                             End If
                             errorData = New ErrorCollectData()
-                            errorData.WorkDocumentDetType = LawWorkDetType.MODIFIED
+                            errorData.WorkDocumentDetType = LawWorkDetType.ModifiedJoMun
                             errorData.errorType = IndexErrorType.disabledGanjiIndex
                             errorData.LawData = pLaw
 
@@ -606,7 +606,7 @@ Public Class ErrorDetector
                         ElseIf pLaw.m_next_lawi Is Nothing AndAlso cnt = pLawList.Count - 1 Then
                             If Not p_parent_trash Is Nothing OrElse Not parentTrash Is Nothing OrElse DiffUtils.hasDiffType(pLaw, LawRevPartType.FORMER_AD, LawRevPartArea.ALL, Nothing) OrElse DiffUtils.hasDiffType(pLaw, LawRevPartType.TRASH, LawRevPartArea.ALL, Nothing) Then
                                 errorData = New ErrorCollectData()
-                                errorData.WorkDocumentDetType = LawWorkDetType.MODIFIED
+                                errorData.WorkDocumentDetType = LawWorkDetType.ModifiedJoMun
                                 errorData.errorType = IndexErrorType.disabledGanjiIndex
                                 errorData.LawData = pLaw
 
@@ -622,7 +622,7 @@ Public Class ErrorDetector
                     '---------------------------------------------------------------
                     ' 내용이 없는 번호
                     '---------------------------------------------------------------
-                    If Not DiffUtils.hasDiffType(pLaw, LawRevPartType.REVISION) AndAlso pLaw.m_indx_type <> LawPartType.ITEM AndAlso pLaw.m_indx_type <> LawPartType.PART_CONT AndAlso pLaw IsNot Nothing Then
+                    If Not DiffUtils.hasDiffType(pLaw, LawRevPartType.REVISION) AndAlso pLaw.m_indx_type <> LawPartType.JO AndAlso pLaw.m_indx_type <> LawPartType.PART_CONT AndAlso pLaw IsNot Nothing Then
                         If pLaw.m_indx_else Is Nothing OrElse pLaw.m_indx_else.Trim().Length = 0 Then
                             If pLaw.m_child_list Is Nothing OrElse pLaw.m_child_list.Count = 0 Then
                                 errorData = New ErrorCollectData()
@@ -630,12 +630,12 @@ Public Class ErrorDetector
                                 ' A first paragraph with no content of its own is reported on
                                 ' its parent, so the message names the parent rather than an
                                 ' unnumbered paragraph.
-                                If pLaw.m_pppp_lawi IsNot Nothing AndAlso pLaw.m_indx_type = LawPartType.PATREV_CONT AndAlso pLaw.m_item_mno = 1 Then
+                                If pLaw.m_pppp_lawi IsNot Nothing AndAlso pLaw.m_indx_type = LawPartType.HA AndAlso pLaw.m_item_mno = 1 Then
                                     If pLaw.m_ctxt_cont Is Nothing OrElse pLaw.m_ctxt_cont.Trim().Length = 0 Then
                                         emptyLawPart = pLaw.m_pppp_lawi
                                     End If
                                 End If
-                                errorData.errorType = IndexErrorType.empty
+                                errorData.errorType = IndexErrorType.NO_CONTENTS
                                 errorData.LawData = emptyLawPart
                                 errorData.errorIndexKey = prevIndxKey
                                 errorData.errorIndexDesc = Me.getIndexSymbolDesc(emptyLawPart, True)
@@ -670,7 +670,7 @@ Public Class ErrorDetector
                             If isDuplicated Then
                                 errorData = New ErrorCollectData()
                                 errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                                errorData.errorType = IndexErrorType.duplicate
+                                errorData.errorType = IndexErrorType.DUPLICATED
                                 errorData.LawData = pLaw
                                 errorData.errorIndexKey = prevIndxKey
                                 errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -688,7 +688,7 @@ Public Class ErrorDetector
                         If pLaw.m_item_mno = prevAdiIndx.m_item_mno _
                         And (prevAdiIndx.m_item_sno > 0 Or pLaw.m_item_sno > 2) _
                         And (pLaw.m_item_sno > (prevAdiIndx.m_item_sno + 1)) _
-                        And revisionType = LawRevType.NORMAL_REV Then
+                        And revisionType = LawRevType.REVISION Then
 
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
@@ -719,7 +719,7 @@ Public Class ErrorDetector
                             errorData.LawData = pLaw
                             If leftEmptyList.Count = 0 Then
                                 strEmptyNum = Me.getIndexSymbolDesc(pLaw, True)
-                                errorData.errorType = IndexErrorType.wrongRevision
+                                errorData.errorType = IndexErrorType.INDEX_ORDER
                                 errorData.errorIndexDesc = strEmptyNum
                             Else
                                 ' Missing numbers are named like this: one alone, two joined
@@ -734,7 +734,7 @@ Public Class ErrorDetector
                                     strEmptyNum = Me.getIndexSymbolDesc(pLaw, True, pLaw.m_item_mno, leftEmptyList(0)) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, pLaw.m_item_mno, leftEmptyList(leftEmptyList.Count - 1)) & "까지"
                                 End If
 
-                                errorData.errorType = IndexErrorType.unleastRevision
+                                errorData.errorType = IndexErrorType.OMITTED
                                 errorData.errorIndexDesc = strEmptyNum
                             End If
 
@@ -801,7 +801,7 @@ Public Class ErrorDetector
                                         strMisNum = Me.getIndexSymbolDesc(pLaw, True, leftMisList(0), 0) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, leftMisList(leftMisList.Count - 1), 0) & "까지"
                                     End If
 
-                                    errorData.errorType = IndexErrorType.unleastRevision
+                                    errorData.errorType = IndexErrorType.OMITTED
                                     errorData.errorIndexDesc = strMisNum
                                     errorData.LawData = pLaw
                                     errorData.errorIndexKey = prevIndxKey
@@ -814,7 +814,7 @@ Public Class ErrorDetector
                                 strMisNum = Me.getIndexSymbolDesc(pLaw, True)
 
                                 errorData.LawData = pLaw
-                                errorData.errorType = IndexErrorType.wrongRevision
+                                errorData.errorType = IndexErrorType.INDEX_ORDER
                                 errorData.errorIndexDesc = strMisNum
                                 errorData.LawData = pLaw
                                 errorData.errorIndexKey = prevIndxKey
@@ -831,7 +831,7 @@ Public Class ErrorDetector
 
                                 errorData = New ErrorCollectData()
                                 errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                                errorData.errorType = IndexErrorType.wrongRevision
+                                errorData.errorType = IndexErrorType.INDEX_ORDER
                                 errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                                 errorData.LawData = pLaw
                                 errorData.errorIndexKey = prevIndxKey
@@ -843,7 +843,7 @@ Public Class ErrorDetector
                                 If indxKeyList.Contains(prevIndxKey) AndAlso prevIndxKey.Length > 0 Then
                                     errorData = New ErrorCollectData()
                                     errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                                    errorData.errorType = IndexErrorType.duplicate
+                                    errorData.errorType = IndexErrorType.DUPLICATED
                                     errorData.LawData = pLaw
                                     errorData.errorIndexKey = prevIndxKey
                                     errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -857,7 +857,7 @@ Public Class ErrorDetector
                         '----------------------------------------
                         'prevAdiIndx is nothing
                         '----------------------------------------
-                        If pLaw.m_indx_type = LawPartType.PATREV_CONT AndAlso pLaw.m_item_mno = 1 AndAlso pLaw.m_item_sno = 0 AndAlso Not pLaw.m_is_indx_symb_prn AndAlso Not pLaw.m_ctxt_cont.Trim.StartsWith(PatternDefined.INDEX_GIHO_LIST_HANG(0)) _
+                        If pLaw.m_indx_type = LawPartType.HA AndAlso pLaw.m_item_mno = 1 AndAlso pLaw.m_item_sno = 0 AndAlso Not pLaw.m_is_indx_symb_prn AndAlso Not pLaw.m_ctxt_cont.Trim.StartsWith(PatternDefined.INDEX_GIHO_LIST_HANG(0)) _
                             AndAlso pLaw.m_pppp_lawi IsNot Nothing AndAlso pLaw.m_pppp_lawi.m_child_list.Count >= 2 AndAlso pLaw.m_pppp_lawi.m_child_list(1).m_indx_type <> LawPartType.PATREV Then
                             '조번호를 제외한 조문 내 첫번째 번호에는 번호표시가 있어야 한다.(단 조번호가 둘 이상일 경우는 대상에서 제외한다)
                             '두번째 번호가 인용표 또는 이미지인 경우는 제외한다.
@@ -871,7 +871,7 @@ Public Class ErrorDetector
                                 ' with an <img tag counts as an image.
                                 errorData = New ErrorCollectData()
                                 errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                                errorData.errorType = IndexErrorType.unleast_second
+                                errorData.errorType = IndexErrorType.INDEX_PRINT
                                 errorData.LawData = pLaw
                                 errorData.errorIndexKey = prevIndxKey
                                 errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -883,10 +883,10 @@ Public Class ErrorDetector
 
                         ' A first numbered part other than a paragraph with main number 0 is
                         ' an order error.
-                        If pLaw.m_indx_type <> LawPartType.PATREV_CONT And pLaw.m_item_mno = 0 Then
+                        If pLaw.m_indx_type <> LawPartType.HA And pLaw.m_item_mno = 0 Then
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.wrongRevision
+                            errorData.errorType = IndexErrorType.INDEX_ORDER
                             errorData.LawData = pLaw
                             errorData.errorIndexKey = prevIndxKey
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -921,7 +921,7 @@ Public Class ErrorDetector
                                 ' as out of order instead. omited_desc is always empty here.
                                 If leftBeforeEmptyList.Count = 0 Then
                                     strBeforeEmptyNum = Me.getIndexSymbolDesc(pLaw, True)
-                                    errorData.errorType = IndexErrorType.wrongRevision
+                                    errorData.errorType = IndexErrorType.INDEX_ORDER
                                 Else
                                     If leftBeforeEmptyList.Count = 1 Then
                                         strBeforeEmptyNum = Me.getIndexSymbolDesc(pLaw, True, leftBeforeEmptyList(0), 0)
@@ -931,7 +931,7 @@ Public Class ErrorDetector
                                         strBeforeEmptyNum = Me.getIndexSymbolDesc(pLaw, True, leftBeforeEmptyList(0), 0) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, leftBeforeEmptyList(leftBeforeEmptyList.Count - 1), 0) & "까지"
                                     End If
 
-                                    errorData.errorType = IndexErrorType.unleastRevision
+                                    errorData.errorType = IndexErrorType.OMITTED
                                 End If
 
                                 errorData.LawData = pLaw
@@ -950,7 +950,7 @@ Public Class ErrorDetector
                         If pLaw.m_item_sno > 1 Then
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.unleastRevision
+                            errorData.errorType = IndexErrorType.OMITTED
                             errorData.LawData = pLaw
                             errorData.errorIndexKey = prevIndxKey
 
@@ -971,7 +971,7 @@ Public Class ErrorDetector
 
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.duplicate
+                            errorData.errorType = IndexErrorType.DUPLICATED
                             errorData.LawData = pLaw
                             errorData.errorIndexKey = prevIndxKey
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -986,13 +986,13 @@ Public Class ErrorDetector
                     ' view set to ASSEMBLY, three things are errors: branch numbers under a
                     ' new or fully revised ancestor, a 삭제 text, and any remaining diff
                     ' properties.
-                    If Not revisionType = LawRevType.NORMAL_REV Then
+                    If Not revisionType = LawRevType.REVISION Then
                         If pLaw.m_item_sno > 0 Then
 
                             If Not p_parent_trash Is Nothing OrElse Not parentTrash Is Nothing Then
                                 errorData = New ErrorCollectData()
                                 errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                                errorData.errorType = IndexErrorType.divisionOfBaseIsRepobmlic
+                                errorData.errorType = IndexErrorType.HAS_SUB_NO
                                 errorData.LawData = pLaw
                                 errorData.errorIndexKey = prevIndxKey
                                 errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -1004,7 +1004,7 @@ Public Class ErrorDetector
                         If Not pLaw.m_indx_else Is Nothing AndAlso pLaw.m_indx_else.Trim.Equals("삭제") Then
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.deleteContentOfBaseExistence
+                            errorData.errorType = IndexErrorType.DELETED
                             errorData.LawData = pLaw
                             errorData.errorIndexKey = prevIndxKey
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -1017,7 +1017,7 @@ Public Class ErrorDetector
                         If Not pLaw.m_diff_prop_list Is Nothing AndAlso pLaw.m_diff_prop_list.Count > 0 Then
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.hasIntent
+                            errorData.errorType = IndexErrorType.HAS_USER_INTENT
                             errorData.LawData = pLaw
                             errorData.errorIndexKey = prevIndxKey
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
@@ -1060,7 +1060,7 @@ Public Class ErrorDetector
         '******************************************************************************************************
         ' 목 번호 중 건너뛰는 번호(갸~햐, 겨~혀, 교~효, 규~휴)는 누락 목록에서 제외
         '******************************************************************************************************
-        If omitIndexList.Count >= 14 And (pLaw.m_indx_type = LawPartType.SUBITEM Or pLaw.m_indx_type = LawPartType.PUNKT Or pLaw.m_indx_type = LawPartType.SUBITEM_TITLE) Then
+        If omitIndexList.Count >= 14 And (pLaw.m_indx_type = LawPartType.MO Or pLaw.m_indx_type = LawPartType.SMO Or pLaw.m_indx_type = LawPartType.SSMO) Then
             Dim 간, 햐, 겨, 혀, 교, 효, 규, 휴 As Integer
             간 = IndexParser.MOK_NO("갸")
             햐 = IndexParser.MOK_NO("햐")
@@ -1105,7 +1105,7 @@ Public Class ErrorDetector
 
             If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_item_mno > 0 Then
                 ' Punkt(번호기술? 링크문제?)로 인하여 중간번호 건너띄어진 경우 대한 연산
-                If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (pLaw.m_indx_type < LawPartType.ITEM) AndAlso (pLaw.m_indx_type >= LawPartType.PATREV_TITLE) Then
+                If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (pLaw.m_indx_type < LawPartType.JO) AndAlso (pLaw.m_indx_type >= LawPartType.PY) Then
                     If punkt_list.Count > 0 Then
 
                         Dim beforeCellUpperIndx As String = ""
@@ -1172,9 +1172,9 @@ Public Class ErrorDetector
 
                 ' In NORMAL_REV revisions, the part that follows a sibling with branch 1 is
                 ' reported.
-                If Not prevAdiIndx Is Nothing AndAlso (prevAdiIndx.m_item_sno = 1) AndAlso revisionType = LawRevType.NORMAL_REV Then
+                If Not prevAdiIndx Is Nothing AndAlso (prevAdiIndx.m_item_sno = 1) AndAlso revisionType = LawRevType.REVISION Then
                     errorData = New ErrorCollectData()
-                    errorData.errorType = IndexErrorType.wrongRevision
+                    errorData.errorType = IndexErrorType.INDEX_ORDER
                     errorData.LawData = pLaw
                     errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                     Dim typicalExampleDesc As String = ""
@@ -1186,11 +1186,11 @@ Public Class ErrorDetector
                     Me.addErrorData(errorData)
                 End If
 
-                If Not (DiffUtils.hasDiffType(pLaw, LawRevPartType.REVISION) OrElse pLaw.m_indx_type = LawPartType.ITEM) And Not pLaw Is Nothing Then
+                If Not (DiffUtils.hasDiffType(pLaw, LawRevPartType.REVISION) OrElse pLaw.m_indx_type = LawPartType.JO) And Not pLaw Is Nothing Then
 
                     If pLaw.m_indx_else Is Nothing OrElse pLaw.m_indx_else.Trim.Length = 0 Then
                         errorData = New ErrorCollectData()
-                        errorData.errorType = IndexErrorType.empty
+                        errorData.errorType = IndexErrorType.NO_CONTENTS
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1203,7 +1203,7 @@ Public Class ErrorDetector
                     If indxDescList.Contains(prevIndxKey) Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.duplicate
+                        errorData.errorType = IndexErrorType.DUPLICATED
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1216,7 +1216,7 @@ Public Class ErrorDetector
                     If pLaw.m_item_mno = prevAdiIndx.m_item_mno _
                     And (prevAdiIndx.m_item_sno > 0) _
                     And (pLaw.m_item_sno > (prevAdiIndx.m_item_sno + 1)) _
-                    And revisionType = LawRevType.NORMAL_REV Then
+                    And revisionType = LawRevType.REVISION Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
 
@@ -1236,7 +1236,7 @@ Public Class ErrorDetector
                         errorData.LawData = pLaw
                         If leftMisList.Count = 0 Then
                             strMisNum = Me.getIndexSymbolDesc(pLaw, True)
-                            errorData.errorType = IndexErrorType.wrongRevision
+                            errorData.errorType = IndexErrorType.INDEX_ORDER
                             errorData.errorIndexDesc = strMisNum
                         Else
                             If leftMisList.Count = 1 Then
@@ -1247,7 +1247,7 @@ Public Class ErrorDetector
                                 strMisNum = Me.getIndexSymbolDesc(pLaw, True, pLaw.m_item_mno, leftMisList(0)) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, pLaw.m_item_mno, leftMisList(leftMisList.Count - 1)) & "까지"
                             End If
 
-                            errorData.errorType = IndexErrorType.unleastRevision
+                            errorData.errorType = IndexErrorType.OMITTED
                             errorData.errorIndexDesc = strMisNum
                         End If
 
@@ -1293,7 +1293,7 @@ Public Class ErrorDetector
                                 strMisNum = Me.getIndexSymbolDesc(pLaw, True, leftMisList(0), 0) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, leftMisList(leftMisList.Count - 1), 0) & "까지"
                             End If
 
-                            errorData.errorType = IndexErrorType.unleastRevision
+                            errorData.errorType = IndexErrorType.OMITTED
                             errorData.errorIndexDesc = strMisNum
                             errorData.LawData = pLaw
                             errorData.errorIndexDesc = strMisNum
@@ -1305,7 +1305,7 @@ Public Class ErrorDetector
                                   ((prevAdiIndx.m_item_mno = pLaw.m_item_mno) And (prevAdiIndx.m_item_sno > pLaw.m_item_sno)) Then
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                            errorData.errorType = IndexErrorType.wrongRevision
+                            errorData.errorType = IndexErrorType.INDEX_ORDER
                             errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                             errorData.LawData = pLaw
                             errorData.has_error = True
@@ -1317,12 +1317,12 @@ Public Class ErrorDetector
                     '----------------------------------------
                     'prevAdiIndx is nothing
                     '----------------------------------------
-                    If pLaw.m_indx_type = LawPartType.PATREV_CONT AndAlso pLaw.m_item_mno = 1 AndAlso pLaw.m_item_sno = 0 AndAlso Not pLaw.m_is_indx_symb_prn _
+                    If pLaw.m_indx_type = LawPartType.HA AndAlso pLaw.m_item_mno = 1 AndAlso pLaw.m_item_sno = 0 AndAlso Not pLaw.m_is_indx_symb_prn _
                         AndAlso Not pLaw.m_pppp_lawi Is Nothing AndAlso pLaw.m_pppp_lawi.m_child_list.Count >= 2 AndAlso pLaw.m_pppp_lawi.m_child_list(1).m_indx_type <> LawPartType.PATREV Then
                         '조번호를 제외한 조문 내 첫번째 번호에는 번호표시가 있어야 한다.(단 조번호가 둘 이상일 경우는 대상에서 제외한다)
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.unleast_second
+                        errorData.errorType = IndexErrorType.INDEX_PRINT
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.AdditionalDesc = "조문내 항이 두 개 이상 존재할 경우 1항의 항번호(①)를 기입하여야 합니다."
@@ -1330,10 +1330,10 @@ Public Class ErrorDetector
                         Me.addErrorData(errorData)
                     End If
 
-                    If pLaw.m_indx_type <> LawPartType.PATREV_CONT And pLaw.m_item_mno = 0 Then
+                    If pLaw.m_indx_type <> LawPartType.HA And pLaw.m_item_mno = 0 Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.wrongRevision
+                        errorData.errorType = IndexErrorType.INDEX_ORDER
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1359,7 +1359,7 @@ Public Class ErrorDetector
                         Me.removeMokSkipIndex(pLaw, leftEmptyList)
                         If leftEmptyList.Count = 0 Then
                             strEmptyNum = Me.getIndexSymbolDesc(pLaw, True)
-                            errorData.errorType = IndexErrorType.wrongRevision
+                            errorData.errorType = IndexErrorType.INDEX_ORDER
                         Else
                             If leftEmptyList.Count = 1 Then
                                 strEmptyNum = Me.getIndexSymbolDesc(pLaw, True, leftEmptyList(0), 0)
@@ -1369,7 +1369,7 @@ Public Class ErrorDetector
                                 strEmptyNum = Me.getIndexSymbolDesc(pLaw, True, leftEmptyList(0), 0) & "부터 " & Me.getIndexSymbolDesc(pLaw, False, leftEmptyList(leftEmptyList.Count - 1), 0) & "까지"
                             End If
 
-                            errorData.errorType = IndexErrorType.unleastRevision
+                            errorData.errorType = IndexErrorType.OMITTED
                         End If
 
                         errorData.LawData = pLaw
@@ -1382,7 +1382,7 @@ Public Class ErrorDetector
                     If pLaw.m_item_sno > 1 Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.unleastRevision
+                        errorData.errorType = IndexErrorType.OMITTED
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.AdditionalDesc = "(가지번호로 시작할 수 없습니다)"
@@ -1393,7 +1393,7 @@ Public Class ErrorDetector
 
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.duplicate
+                        errorData.errorType = IndexErrorType.DUPLICATED
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1404,11 +1404,11 @@ Public Class ErrorDetector
 
                 ' In this variant, any branch number is an error in non-normal revisions,
                 ' whatever the ancestors are.
-                If Not revisionType = LawRevType.NORMAL_REV Then
+                If Not revisionType = LawRevType.REVISION Then
                     If pLaw.m_item_sno > 0 Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.divisionOfBaseIsRepobmlic
+                        errorData.errorType = IndexErrorType.HAS_SUB_NO
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1418,7 +1418,7 @@ Public Class ErrorDetector
                     If Not pLaw.m_indx_else Is Nothing AndAlso pLaw.m_indx_else.Trim.Equals("삭제") Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.deleteContentOfBaseExistence
+                        errorData.errorType = IndexErrorType.DELETED
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1428,7 +1428,7 @@ Public Class ErrorDetector
                     If Not pLaw.m_diff_prop_list Is Nothing AndAlso pLaw.m_diff_prop_list.Count > 0 Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
-                        errorData.errorType = IndexErrorType.hasIntent
+                        errorData.errorType = IndexErrorType.HAS_USER_INTENT
                         errorData.LawData = pLaw
                         errorData.errorIndexDesc = Me.getIndexSymbolDesc(pLaw, True)
                         errorData.has_error = True
@@ -1439,7 +1439,7 @@ Public Class ErrorDetector
             End If
 
             If Not pLaw.m_child_list Is Nothing AndAlso pLaw.m_child_list.Count > 0 Then
-                Me.collectIndex(pLaw.m_child_list, LawViewType.VIEW_TYPE_AD)
+                Me.collectIndex(pLaw.m_child_list, LawViewType.AD)
             End If
 
 
@@ -1484,34 +1484,34 @@ Public Class ErrorDetector
             ' for it. existChildContentAndPart and unleast_second keep the errorDesc set by
             ' the caller. divisionOfBaseIsRepobmlic and disabledGanjiIndex fill it in only
             ' when it is empty.
-            If errorData.errorType = IndexErrorType.unleastRevision Then
+            If errorData.errorType = IndexErrorType.OMITTED Then
                 errorData.errorDesc = String.Format("{0} 누락되었습니다.", errorData.errorIndexDesc & UtilString.getPostPosition(errorData.errorIndexDesc, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 1, False))
                 errorData.errorTypedesc = "누락"
-            ElseIf errorData.errorType = IndexErrorType.wrongStructure Then
+            ElseIf errorData.errorType = IndexErrorType.INDEX_HIERARCHY Then
                 errorData.errorDesc = errorData.errorIndexDesc & "의 상하위 구조가 잘못되었습니다."
                 errorData.errorTypedesc = "조문구조"
-            ElseIf errorData.errorType = IndexErrorType.wrongRevision Then
+            ElseIf errorData.errorType = IndexErrorType.INDEX_ORDER Then
                 errorData.errorDesc = errorData.errorIndexDesc & "의 순서가 잘못되었습니다."
                 errorData.errorTypedesc = "조문순서"
-            ElseIf errorData.errorType = IndexErrorType.unleast_second Then
+            ElseIf errorData.errorType = IndexErrorType.INDEX_PRINT Then
                 errorData.errorTypedesc = "번호표기"
-            ElseIf errorData.errorType = IndexErrorType.duplicate Then
+            ElseIf errorData.errorType = IndexErrorType.DUPLICATED Then
                 errorData.errorDesc = String.Format("{0} 중복되었습니다.", errorData.errorIndexDesc + UtilString.getPostPosition(errorData.errorIndexDesc, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 1, False))
                 errorData.errorTypedesc = "중복"
-            ElseIf errorData.errorType = IndexErrorType.empty Then
+            ElseIf errorData.errorType = IndexErrorType.NO_CONTENTS Then
                 errorData.errorDesc = errorData.errorIndexDesc & "의 내용이 없습니다."
                 errorData.errorTypedesc = "내용없음"
-            ElseIf errorData.errorType = IndexErrorType.divisionOfBaseIsRepobmlic Then
+            ElseIf errorData.errorType = IndexErrorType.HAS_SUB_NO Then
                 If errorData.errorDesc Is Nothing OrElse errorData.errorDesc.Length = 0 Then
                     errorData.errorDesc = errorData.errorIndexDesc & "의 가지번호가 존재합니다."
                 End If
                 errorData.errorTypedesc = "가지번호"
-            ElseIf errorData.errorType = IndexErrorType.existChildContentAndPart Then
+            ElseIf errorData.errorType = IndexErrorType.HAS_MONO_CHILD Then
                 errorData.errorTypedesc = "하위내용 기술"
-            ElseIf errorData.errorType = IndexErrorType.hasIntent Then
+            ElseIf errorData.errorType = IndexErrorType.HAS_USER_INTENT Then
                 errorData.errorDesc = errorData.errorIndexDesc & "의 개정의도가 존재합니다."
                 errorData.errorTypedesc = "개정의도"
-            ElseIf errorData.errorType = IndexErrorType.deleteContentOfBaseExistence Then
+            ElseIf errorData.errorType = IndexErrorType.DELETED Then
                 errorData.errorDesc = errorData.errorIndexDesc & "에 삭제가 존재합니다."
                 errorData.errorTypedesc = "삭제"
             ElseIf errorData.errorType = IndexErrorType.disabledGanjiIndex Then
@@ -1566,8 +1566,8 @@ Public Class ErrorDetector
         For cnt As Integer = index + 1 To pLawList.Count - 1
             Dim ori_prev As LawPart = pLawList(cnt)
 
-            If ori_prev.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (compLaw.m_indx_type = LawPartType.INDX_NOT_DEFINED Or ori_prev.m_indx_type = compLaw.m_indx_type) Then
-                If Not compLaw.m_cell_uppr_indx Is Nothing AndAlso compLaw.m_cell_uppr_indx.Trim.Length > 0 AndAlso (ori_prev.m_indx_type < LawPartType.ITEM) AndAlso (ori_prev.m_indx_type >= LawPartType.PATREV_TITLE) Then
+            If ori_prev.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso (compLaw.m_indx_type = LawPartType.NULL Or ori_prev.m_indx_type = compLaw.m_indx_type) Then
+                If Not compLaw.m_cell_uppr_indx Is Nothing AndAlso compLaw.m_cell_uppr_indx.Trim.Length > 0 AndAlso (ori_prev.m_indx_type < LawPartType.JO) AndAlso (ori_prev.m_indx_type >= LawPartType.PY) Then
                     If Not ori_prev.m_cell_uppr_indx Is Nothing AndAlso ori_prev.m_cell_uppr_indx.Trim.Equals(compLaw.m_cell_uppr_indx) Then
                         Return ori_prev
                     End If
@@ -1602,10 +1602,10 @@ Public Class ErrorDetector
             Dim ori_prev As LawPart = pLawList(cnt)
 
             If ori_prev.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
-                If compLaw.m_indx_type = LawPartType.INDX_NOT_DEFINED Or ori_prev.m_indx_type = compLaw.m_indx_type Then
+                If compLaw.m_indx_type = LawPartType.NULL Or ori_prev.m_indx_type = compLaw.m_indx_type Then
                     ' Unlike findNextPart, a part of the same type is returned here even when
                     ' its upper index differs.
-                    If Not compLaw.m_cell_uppr_indx Is Nothing AndAlso compLaw.m_cell_uppr_indx.Trim.Length > 0 AndAlso (ori_prev.m_indx_type < LawPartType.ITEM) AndAlso (ori_prev.m_indx_type >= LawPartType.PATREV_TITLE) Then
+                    If Not compLaw.m_cell_uppr_indx Is Nothing AndAlso compLaw.m_cell_uppr_indx.Trim.Length > 0 AndAlso (ori_prev.m_indx_type < LawPartType.JO) AndAlso (ori_prev.m_indx_type >= LawPartType.PY) Then
                         If Not ori_prev.m_cell_uppr_indx Is Nothing AndAlso ori_prev.m_cell_uppr_indx.Trim.Equals(compLaw.m_cell_uppr_indx) Then
                             Return ori_prev
                         End If
@@ -1618,7 +1618,7 @@ Public Class ErrorDetector
                         Return ori_prev
                     End If
 
-                ElseIf compLaw.m_indx_type >= LawPartType.PATREV_TITLE AndAlso compLaw.m_indx_type < LawPartType.ITEM AndAlso ori_prev.m_indx_type < compLaw.m_indx_type Then
+                ElseIf compLaw.m_indx_type >= LawPartType.PY AndAlso compLaw.m_indx_type < LawPartType.JO AndAlso ori_prev.m_indx_type < compLaw.m_indx_type Then
                     '------------------------------------------------------------------------------------------------------------------
                     ' 조일 경우 부모 조까지...찾고 그이전은 찾지 않게한다. 부모조를찾아 그자식중 하나를 리턴한다.
                     '------------------------------------------------------------------------------------------------------------------
@@ -1649,11 +1649,11 @@ Public Class ErrorDetector
     Public Function getParentIndexDesc(ByVal pLaw As LawPart) As String
         Dim parentIndxDesc As String = ""
 
-        If pLaw Is Nothing OrElse pLaw.m_ctxt_type <> LawCommonCd.ContextType.IndexCode OrElse pLaw.m_indx_type = LawPartType.ITEM Then
-        ElseIf pLaw.m_indx_type > LawPartType.ITEM AndAlso pLaw.m_indx_type < LawPartType.PUNKT Then
+        If pLaw Is Nothing OrElse pLaw.m_ctxt_type <> LawCommonCd.ContextType.IndexCode OrElse pLaw.m_indx_type = LawPartType.JO Then
+        ElseIf pLaw.m_indx_type > LawPartType.JO AndAlso pLaw.m_indx_type < LawPartType.SMO Then
             For Each parentIndx As LawPart In pLaw.getParentLawList(False, True)
 
-                If parentIndx.m_indx_type >= LawPartType.ITEM OrElse parentIndx.m_indx_type < LawPartType.PATREV_TITLE Then
+                If parentIndx.m_indx_type >= LawPartType.JO OrElse parentIndx.m_indx_type < LawPartType.PY Then
                     If parentIndx.m_indx_type >= pLaw.m_indx_type Then
                         Exit For
                     Else
@@ -1665,7 +1665,7 @@ Public Class ErrorDetector
 
             Next
 
-        ElseIf pLaw.m_indx_type < LawPartType.ITEM AndAlso pLaw.m_indx_type >= LawPartType.PATREV_TITLE Then
+        ElseIf pLaw.m_indx_type < LawPartType.JO AndAlso pLaw.m_indx_type >= LawPartType.PY Then
             parentIndxDesc = pLaw.m_cell_uppr_indx
         End If
 
@@ -1730,7 +1730,7 @@ Public Class ErrorDetector
         End If
 
         If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
-            If (pLaw.m_indx_type < LawPartType.ITEM) AndAlso (pLaw.m_indx_type >= LawPartType.PATREV_TITLE) Then
+            If (pLaw.m_indx_type < LawPartType.JO) AndAlso (pLaw.m_indx_type >= LawPartType.PY) Then
                 ' Including the upper index keeps the same number under different upper
                 ' numbers apart.
                 lawIndxKey = lawIndxKey & pLaw.m_ctxt_type & "#" & pLaw.m_cell_uppr_indx & "/" & pLaw.m_indx_type & "="

@@ -51,7 +51,7 @@ Public Class HWPADDocParser
 			' whether it yields an object picks the paragraph-based or the line-based parser. Any
 			' failure, including opening the template, falls back to the line-based parser, and
 			' the probe is disposed in every case.
-			objHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.TEMPLATE_MODE, False)
+			objHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
 			objHwp.UtilHwp.InsertText(vbCrLf)
 			'Hwp의 오브젝트로 변환하여 객체를 생성한다.
 			objHwp.UtilHwp.InsertData(fullBodyContents)
@@ -84,15 +84,15 @@ Public Class HWPADDocParser
 		Dim prev_date_index As Integer
 		Dim clauseDateIndex As Integer = 0
 
-		Dim prev_top_type As LawEditor.FrameWork.Com.LawPartType = LawPartType.art
+		Dim prev_top_type As LawEditor.FrameWork.Com.LawPartType = LawPartType.JO
 
-		Dim prev_ctxt_stl_type As ContextStyleType = ContextStyleType.None
+		Dim prev_ctxt_stl_type As ContextStyleType = ContextStyleType.ANY
 
 		Dim bIsAppendix As Boolean = False
 		Dim bIsOtherLawModified As Boolean = False
 
 
-		Dim multiByteLawPartType As LawPartType = LawPartType.non '다중바이트 조문단위인지 확인하기 위해 조문단위를 파싱한다.
+		Dim multiByteLawPartType As LawPartType = LawPartType.NULL '다중바이트 조문단위인지 확인하기 위해 조문단위를 파싱한다.
 
 		Dim iList_del_Recursion As Integer = 0 '인덱스  - Hwp로 부터 조문 데이가 삭제되는 동안 iList 증가
 
@@ -169,9 +169,9 @@ Public Class HWPADDocParser
 					If prev_top_type = multiByteLawPartType AndAlso
 					   (UtilString.hasMatches(lawContents, PatternDefined.AD_TITLE_OTHERLAW_REPEALED) Or
 						UtilString.hasMatches(lawContents, PatternDefined.AD_TITLE_OTHERLAW_RELATION)) Then
-						prev_ctxt_stl_type = ContextStyleType.None
+						prev_ctxt_stl_type = ContextStyleType.ANY
 					ElseIf prev_ctxt_stl_type = ContextStyleType.subsid Then
-						prev_ctxt_stl_type = ContextStyleType.None
+						prev_ctxt_stl_type = ContextStyleType.ANY
 					End If
 
 					trimmedText = UtilString.removeCDATA(lawContents.Trim())
@@ -231,11 +231,11 @@ Public Class HWPADDocParser
 		Dim bIsOtherLawModified As Boolean = False
 
 		Dim clauseDateIndex As Integer = 0
-		Dim multiByteLawPartType As LawPartType = LawPartType.non '다중바이트 조문단위인지 확인하기 위해 조문단위를 파싱한다.
-		Dim prev_top_type As LawEditor.FrameWork.Com.LawPartType = LawPartType.art
+		Dim multiByteLawPartType As LawPartType = LawPartType.NULL '다중바이트 조문단위인지 확인하기 위해 조문단위를 파싱한다.
+		Dim prev_top_type As LawEditor.FrameWork.Com.LawPartType = LawPartType.JO
 
 		'부칙의 경우 개정문이후 바로 내용으로 설정
-		Dim prev_ctxt_stl_type As ContextStyleType = ContextStyleType.None
+		Dim prev_ctxt_stl_type As ContextStyleType = ContextStyleType.ANY
 
 		Dim lawContents As String
 
@@ -322,16 +322,16 @@ Public Class HWPADDocParser
 					' TABLE_END. The following lines, joined with CRLF, are collected up to one
 					' framed by TABLE_CLOSE_START and TABLE_CLOSE_END. Without such a closing line
 					' nothing is converted and the lines are parsed as text.
-					If Not bIsOtherLawModified AndAlso TableCellUtils.startsWith(lawContents.Trim(), ChuckyunCellMarkerType.TABLE_START) _
-					   AndAlso TableCellUtils.endsWith(lawContents.Trim(), ChuckyunCellMarkerType.TABLE_END) Then
+					If Not bIsOtherLawModified AndAlso TableCellUtils.startsWith(lawContents.Trim(), TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.TOP_LEFT) _
+					   AndAlso TableCellUtils.endsWith(lawContents.Trim(), TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.TOP_RIGHT) Then
                         bTableEnd = False
 						buffTable = lawContents.Trim
 
 						For index2 As Integer = index + 1 To lawComponents.Length - 1
 							Dim tempLawTable As String = lawComponents(index2).Trim
                             buffTable &= vbCrLf & tempLawTable
-                            If TableCellUtils.startsWith(tempLawTable.Trim(), ChuckyunCellMarkerType.TABLE_CLOSE_START) _
-						   AndAlso TableCellUtils.endsWith(tempLawTable.Trim(), ChuckyunCellMarkerType.TABLE_CLOSE_END) Then
+                            If TableCellUtils.startsWith(tempLawTable.Trim(), TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.BOTTOM_LEFT) _
+						   AndAlso TableCellUtils.endsWith(tempLawTable.Trim(), TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.BOTTOM_RIGHT) Then
                             	bTableEnd = True
                             	Exit For
                         	End If
@@ -351,8 +351,8 @@ Public Class HWPADDocParser
 					' closing line are skipped, because they were passed to convertTextToTable as
 					' one block.
 					If bIsTable Then
-						If TableCellUtils.startsWith(lawContents.Trim, ChuckyunCellMarkerType.TABLE_CLOSE_START) AndAlso
-						   TableCellUtils.endsWith(lawContents.Trim(), ChuckyunCellMarkerType.TABLE_CLOSE_END) Then
+						If TableCellUtils.startsWith(lawContents.Trim, TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.BOTTOM_LEFT) AndAlso
+						   TableCellUtils.endsWith(lawContents.Trim(), TableCellUtils.TEXT_TABLE_SYMBOL_INDEX.BOTTOM_RIGHT) Then
 							bIsTable = False
 						End If
 						Continue For
@@ -419,9 +419,9 @@ Public Class HWPADDocParser
 					If prev_top_type = multiByteLawPartType AndAlso
 					   (UtilString.hasMatches(lawContents, PatternDefined.AD_TITLE_OTHERLAW_REPEALED) Or
 						UtilString.hasMatches(lawContents, PatternDefined.AD_TITLE_OTHERLAW_RELATION)) Then
-						prev_ctxt_stl_type = ContextStyleType.None
+						prev_ctxt_stl_type = ContextStyleType.ANY
 					ElseIf prev_ctxt_stl_type = ContextStyleType.subsid Then		'부칙  내용
-						prev_ctxt_stl_type = ContextStyleType.None
+						prev_ctxt_stl_type = ContextStyleType.ANY
 					End If
 
 

@@ -321,7 +321,7 @@ Public Class HWPBodyDocParser
 
                                         Else
 
-                                            If hwp_ctrl.UtilHwp.findText("</img>", UtilHwpCtrl.SEARCH_DIRECTION.BACKWARD, UtilHwpCtrl.SEARCH_SCOPE.DOCUMENT, "") Then
+                                            If hwp_ctrl.UtilHwp.findText("</img>", UtilHwpCtrl.SEARCH_DIRECTION.up, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                                 hwp_ctrl.UtilHwp.Delete()
                                             End If
                                             Exit For
@@ -366,7 +366,7 @@ Public Class HWPBodyDocParser
 
 
                                     If img_arrange_tag.Trim.Length > 0 Then
-                                        If hwp_ctrl.UtilHwp.findText(img_arrange_tag, UtilHwpCtrl.SEARCH_DIRECTION.BACKWARD, UtilHwpCtrl.SEARCH_SCOPE.DOCUMENT, "") Then
+                                        If hwp_ctrl.UtilHwp.findText(img_arrange_tag, UtilHwpCtrl.SEARCH_DIRECTION.up, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                             hwp_ctrl.UtilHwp.Delete()
                                         End If
                                     End If
@@ -479,7 +479,7 @@ Public Class HWPBodyDocParser
                     End If
                 End If
 
-                Dim sid_content_src As LawEditor.FrameWork.Com.ContextStyleType = ContextStyleType.index_content
+                Dim sid_content_src As LawEditor.FrameWork.Com.ContextStyleType = ContextStyleType.CONTENTS
                 Dim item_stc_as As Boolean = False
                 If open_qdetect = False And pre_ctxt.Trim.Length > 0 Then
                     ''[] 규칙 처리
@@ -487,7 +487,7 @@ Public Class HWPBodyDocParser
                     prev_case_type = IndexParser.ITEM_LIST_TYPE(pre_ctxt)
 
                     ' For a new document, a marker paragraph can end parsing. This happens when it
-                    ' is not of a chapt_type to deep_addi_pro_type kind and it starts with "[별표"
+                    ' is not of a PY to MO kind (편 to 목) and it starts with "[별표"
                     ' or "[별지". A new page is then added and everything from this paragraph to
                     ' max_body_para is copied unparsed.
                     If opt_newm_doc And (System.Text.RegularExpressions.Regex.IsMatch(pre_ctxt, PatternDefined.DOC_AT_INDEX_SYMBOL_INDOC) _
@@ -495,7 +495,7 @@ Public Class HWPBodyDocParser
                                          OrElse pre_ctxt.Trim.Equals("별지 1")) Then
                         ''별표 별지 1인 경우이다.
 
-                        If prev_case_type >= LawEditor.FrameWork.Com.LawPartType.chapt_type AndAlso prev_case_type <= LawEditor.FrameWork.Com.LawPartType.deep_addi_pro_type Then
+                        If prev_case_type >= LawEditor.FrameWork.Com.LawPartType.PY AndAlso prev_case_type <= LawEditor.FrameWork.Com.LawPartType.MO Then
                             ''부칙은 처리하지 않는다.
 
                         Else
@@ -537,13 +537,13 @@ Public Class HWPBodyDocParser
 
 
                         If pre_ctxt.Trim.StartsWith("[시행") And pre_ctxt.EndsWith("]") And Not (pre_ctxt.StartsWith("제") Or pre_ctxt.StartsWith("第")) Then
-                            sid_content_src = ContextStyleType.apply_content
+                            sid_content_src = ContextStyleType.CONTENTS
                             hwp_ctrl.UtilHwp.MoveNextPara()
                             ' These skips bypass the counter increase at the loop bottom.
                             Continue While
 
                         ElseIf law_doc_script.Count = 0 Then
-                            sid_content_src = ContextStyleType.index_title
+                            sid_content_src = ContextStyleType.BODY_TITLE
 
                             cur_Title_as = True
                         ElseIf law_doc_script.Count > 0 And Not (pre_ctxt.StartsWith("제") Or pre_ctxt.StartsWith("第")) Then
@@ -913,7 +913,7 @@ Public Class HWPBodyDocParser
                                 ' another. The head runs up to the first ")" if it lies at index 1
                                 ' to 99, else up to the first "조" or "條" at index 1 to 9. For
                                 ' example, "제1조(목적) ..." gives ")" at 6.
-                                If prev_case_type = LawEditor.FrameWork.Com.LawPartType.supply_rule_type Then
+                                If prev_case_type = LawEditor.FrameWork.Com.LawPartType.JO Then
                                     Dim indx_unt As Integer = -1
 
                                     m_style_docx.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 1, True, False, False, "")
@@ -933,12 +933,12 @@ Public Class HWPBodyDocParser
                                         m_style_docx.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
                                     End If
 
-                                ElseIf prev_case_type < LawEditor.FrameWork.Com.LawPartType.supply_rule_type And prev_case_type >= LawEditor.FrameWork.Com.LawPartType.chapt_type Then
+                                ElseIf prev_case_type < LawEditor.FrameWork.Com.LawPartType.JO And prev_case_type >= LawEditor.FrameWork.Com.LawPartType.PY Then
                                     m_style_docx.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
                                 End If
 
                                 '2011.02.21 add 목
-                                If prev_case_type >= LawEditor.FrameWork.Com.LawPartType.chapt_type And prev_case_type <= LawEditor.FrameWork.Com.LawPartType.deep_addi_pro_type Then
+                                If prev_case_type >= LawEditor.FrameWork.Com.LawPartType.PY And prev_case_type <= LawEditor.FrameWork.Com.LawPartType.MO Then
                                     Dim indt_txt As String = ""
 
                                     m_style_docx.UtilHwp.removePreBlank()
@@ -954,7 +954,7 @@ Public Class HWPBodyDocParser
                             End If
                         ElseIf hwp_ctrl.UtilHwp.hasObjectInLine(-1) Then
 
-                            m_style_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Justify, "")
+                            m_style_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
 
 
                         End If
@@ -962,7 +962,7 @@ Public Class HWPBodyDocParser
 
                     ' hasObject is set walking the list backward from the last part. The walk
                     ' stops at, and includes, the first part with no parent or of
-                    ' supply_rule_type. It follows list order, not parent links.
+                    ' type JO. It follows list order, not parent links.
                     If Not law_index_data_list Is Nothing Then
 
                         For index_upper As Integer = law_index_data_list.Count - 1 To 0 Step -1
@@ -970,7 +970,7 @@ Public Class HWPBodyDocParser
                             upper_lp = law_index_data_list(index_upper)
                             upper_lp.hasObject = True
 
-                            If upper_lp.m_pppp_lawi Is Nothing OrElse upper_lp.m_indx_type = LawEditor.FrameWork.Com.LawPartType.supply_rule_type Then
+                            If upper_lp.m_pppp_lawi Is Nothing OrElse upper_lp.m_indx_type = LawEditor.FrameWork.Com.LawPartType.JO Then
                                 Exit For
                             End If
                         Next
@@ -982,18 +982,18 @@ Public Class HWPBodyDocParser
                     If effective_cont_as Then
 
                         ' After a "[시행일" line, the following paragraphs are content until one of a
-                        ' chapt_type to supply_rule_type kind clears the flag.
-                        If prev_case_type <= LawEditor.FrameWork.Com.LawPartType.supply_rule_type And prev_case_type >= LawEditor.FrameWork.Com.LawPartType.chapt_type Then
+                        ' PY to JO kind (편 to 조) clears the flag.
+                        If prev_case_type <= LawEditor.FrameWork.Com.LawPartType.JO And prev_case_type >= LawEditor.FrameWork.Com.LawPartType.PY Then
 
                             effective_cont_as = False
 
                         Else
-                            sid_content_src = ContextStyleType.content
+                            sid_content_src = ContextStyleType.CONTENTS
                         End If
                     End If
 
                     If item_stc_as And prev_case_type = 0 And pre_ctxt.Trim.StartsWith("[시행일") Then
-                        sid_content_src = ContextStyleType.content
+                        sid_content_src = ContextStyleType.CONTENTS
                         effective_cont_as = True
                     End If
 
@@ -1016,19 +1016,19 @@ Public Class HWPBodyDocParser
                                 If law_index_data_list.Count - ilpci > 1 Then
                                     updateParentChildrenMap(law_index_data_list, ilpci)
                                 End If
-                                If defInitParams And opt_newm_doc And Not (prev_case_type = 0) And prev_case_type > LawEditor.FrameWork.Com.LawPartType.supply_rule_type Then
+                                If defInitParams And opt_newm_doc And Not (prev_case_type = 0) And prev_case_type > LawEditor.FrameWork.Com.LawPartType.JO Then
 
 
-                                    If prev_case_type = LawEditor.FrameWork.Com.LawPartType.hang_type AndAlso law_index_data_list(ilpci).m_item_mno = 1 AndAlso _
+                                    If prev_case_type = LawEditor.FrameWork.Com.LawPartType.HA AndAlso law_index_data_list(ilpci).m_item_mno = 1 AndAlso _
                                         ilpci < law_index_data_list.Count - 1 AndAlso Not law_index_data_list(ilpci).m_ctxt_cont.Trim.StartsWith("①") Then
 
                                         For inext_item_add As Integer = ilpci + 1 To law_index_data_list.Count - 1
-                                            updateHwpData(law_index_data_list(inext_item_add), ContextStyleType.none)
+                                            updateHwpData(law_index_data_list(inext_item_add), ContextStyleType.ANY)
 
                                         Next
                                     Else
 
-                                        updateHwpData(law_index_data_list(ilpci), ContextStyleType.none)
+                                        updateHwpData(law_index_data_list(ilpci), ContextStyleType.ANY)
                                     End If
 
                                     inext_item_change = True
@@ -1045,7 +1045,7 @@ Public Class HWPBodyDocParser
                     curr_case_type = IndexParser.ITEM_LIST_TYPE(pre_ctxt) ''현재 인식된 case_type
 
                     ' Paragraphs inside an open bracket block get no style.
-                    If open_qdetect Then sid_content_src = ContextStyleType.none
+                    If open_qdetect Then sid_content_src = ContextStyleType.ANY
 
 
                     ' Text is added only when no existing part was rewritten for this paragraph.
@@ -1069,9 +1069,9 @@ Public Class HWPBodyDocParser
             If opt_newm_doc And cur_Title_as = False AndAlso Not m_rev_core_data Is Nothing AndAlso Not m_rev_core_data.m_doc_name Is Nothing AndAlso m_rev_core_data.m_doc_name.Trim.Length > 0 Then
 
                 If m_style_back_docx.UtilHwp.GetText(False).Length > 0 Then
-                    u_styler.addContents(m_style_back_docx, m_rev_core_data.m_doc_name, ContextStyleType.index_title)
+                    u_styler.addContents(m_style_back_docx, m_rev_core_data.m_doc_name, ContextStyleType.BODY_TITLE)
                 Else
-                    u_styler.addContents(m_style_docx, m_rev_core_data.m_doc_name, ContextStyleType.index_title)
+                    u_styler.addContents(m_style_docx, m_rev_core_data.m_doc_name, ContextStyleType.BODY_TITLE)
                 End If
             End If
 
@@ -1132,9 +1132,9 @@ Public Class HWPBodyDocParser
             Next
 
             Dim law_part_list = New List(Of LawPart)
-            ' Only parts of supply_rule_type or a higher type collect children. Lower types get an
+            ' Only parts of type JO or a later member (조 and below) collect children. Lower types get an
             ' empty list.
-            If upper_law_part.m_indx_type >= LawEditor.FrameWork.Com.LawPartType.supply_rule_type Then
+            If upper_law_part.m_indx_type >= LawEditor.FrameWork.Com.LawPartType.JO Then
 
                 law_part_list = innn_law_list.FindAll(Function(child_lp As LawPart) Not child_lp.m_pppp_lawi Is Nothing AndAlso child_lp.m_pppp_lawi.Equals(sid_law_find_ul.LawPart))
                 ''문단 단위일 경우

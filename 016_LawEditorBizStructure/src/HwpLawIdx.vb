@@ -76,7 +76,7 @@ Public Class HwpLawIdx
         HwpSeSeMokNo = compareHwpLawIdx.HwpSeSeMokNo Then
 
       intIsEqule = 1
-    ElseIf HwpIdxType = FrameWork.Com.LawPartType.조 And
+    ElseIf HwpIdxType = FrameWork.Com.LawPartType.JO And
         HwpJoNo = compareHwpLawIdx.HwpJoNo And
         HwpJoSubNo = compareHwpLawIdx.HwpJoSubNo Then
 
@@ -218,26 +218,26 @@ Public Class HwpLawIdx
     Dim intIsEqule = 0
 
     '1항 이하의 항은 조로 처리
-    If HwpIdxType = FrameWork.Com.LawPartType.항 And HwpHangNo <= 1 Then
-      HwpIdxType = FrameWork.Com.LawPartType.조
+    If HwpIdxType = FrameWork.Com.LawPartType.HA And HwpHangNo <= 1 Then
+      HwpIdxType = FrameWork.Com.LawPartType.JO
       HwpHangNo = 1
     End If
-    If compareHwpLawIdx.HwpIdxType = FrameWork.Com.LawPartType.항 And compareHwpLawIdx.HwpHangNo <= 1 Then
-      compareHwpLawIdx.HwpIdxType = FrameWork.Com.LawPartType.항
+    If compareHwpLawIdx.HwpIdxType = FrameWork.Com.LawPartType.HA And compareHwpLawIdx.HwpHangNo <= 1 Then
+      compareHwpLawIdx.HwpIdxType = FrameWork.Com.LawPartType.HA
       compareHwpLawIdx.HwpHangNo = 1
     End If
 
     ' A 조, or any level below 항, with no 항 number is compared as 항 1. So a 호 placed directly
     ' under a 조 lines up with the first 항 of that article.
-    If HwpIdxType = LawEditor.FrameWork.Com.LawPartType.조 And HwpHangNo = 0 Then
+    If HwpIdxType = LawEditor.FrameWork.Com.LawPartType.JO And HwpHangNo = 0 Then
       HwpHangNo = 1
-    ElseIf HwpIdxType > LawEditor.FrameWork.Com.LawPartType.항 And HwpHangNo = 0 Then
+    ElseIf HwpIdxType > LawEditor.FrameWork.Com.LawPartType.HA And HwpHangNo = 0 Then
       HwpHangNo = 1
     End If
 
-    If compareHwpLawIdx.HwpIdxType = LawEditor.FrameWork.Com.LawPartType.조 And compareHwpLawIdx.HwpHangNo = 0 Then
+    If compareHwpLawIdx.HwpIdxType = LawEditor.FrameWork.Com.LawPartType.JO And compareHwpLawIdx.HwpHangNo = 0 Then
       compareHwpLawIdx.HwpHangNo = 1
-    ElseIf compareHwpLawIdx.HwpIdxType > LawEditor.FrameWork.Com.LawPartType.항 And compareHwpLawIdx.HwpHangNo = 0 Then
+    ElseIf compareHwpLawIdx.HwpIdxType > LawEditor.FrameWork.Com.LawPartType.HA And compareHwpLawIdx.HwpHangNo = 0 Then
       compareHwpLawIdx.HwpHangNo = 1
     End If
 
@@ -252,7 +252,7 @@ Public Class HwpLawIdx
         Return intIsEqule
       ElseIf HwpFyunNo = compareHwpLawIdx.HwpFyunNo And
           HwpFyunSubNo = compareHwpLawIdx.HwpFyunSubNo Then
-        If HwpIdxType = FrameWork.Com.LawPartType.부칙 Then
+        If HwpIdxType = FrameWork.Com.LawPartType.NAME_AD Then
           intIsEqule = 1
           Return intIsEqule
         End If
@@ -272,7 +272,7 @@ Public Class HwpLawIdx
           Return intIsEqule
         ElseIf HwpJangNo = compareHwpLawIdx.HwpJangNo And
             HwpJangSubNo = compareHwpLawIdx.HwpJangSubNo Then
-          If HwpIdxType = FrameWork.Com.LawPartType.장 Then
+          If HwpIdxType = FrameWork.Com.LawPartType.JA Then
             intIsEqule = 1
             Return intIsEqule
           End If
@@ -294,7 +294,7 @@ Public Class HwpLawIdx
           Return intIsEqule
         ElseIf HwpJerlNo = compareHwpLawIdx.HwpJerlNo And
             HwpJerlSubNo = compareHwpLawIdx.HwpJerlSubNo Then
-          If HwpIdxType = FrameWork.Com.LawPartType.절 Then
+          If HwpIdxType = FrameWork.Com.LawPartType.JE Then
             intIsEqule = 1
             Return intIsEqule
           End If
@@ -318,7 +318,7 @@ Public Class HwpLawIdx
           Return intIsEqule
         ElseIf HwpKwanNo = compareHwpLawIdx.HwpKwanNo And
             HwpKwanSubNo = compareHwpLawIdx.HwpKwanSubNo Then
-          If HwpIdxType = FrameWork.Com.LawPartType.관 Then
+          If HwpIdxType = FrameWork.Com.LawPartType.GW Then
             intIsEqule = 1
             Return intIsEqule
           End If
@@ -328,7 +328,7 @@ Public Class HwpLawIdx
 
     ' A 부칙, 장, 절 or 관 heading that was not matched or ranked above returns 0 here. The
     ' comparisons use LawPartType in hierarchy order, from 부칙 down to 세세목.
-    If HwpIdxType < FrameWork.Com.LawPartType.조 Then
+    If HwpIdxType < FrameWork.Com.LawPartType.JO Then
       intIsEqule = 0
       Return intIsEqule
     End If
@@ -353,7 +353,7 @@ Public Class HwpLawIdx
 
 
       intIsEqule = 1
-    ElseIf HwpIdxType = FrameWork.Com.LawPartType.조 And
+    ElseIf HwpIdxType = FrameWork.Com.LawPartType.JO And
         HwpJoNo = compareHwpLawIdx.HwpJoNo And
         HwpJoSubNo = compareHwpLawIdx.HwpJoSubNo Then
 
@@ -475,7 +475,7 @@ Public Class HwpLawIdx
   ''' </summary>
   Public Sub InitNo(ByVal sField As FrameWork.Com.LawPartType)
     Select Case sField
-      Case LawEditor.FrameWork.Com.LawPartType.부칙
+      Case LawEditor.FrameWork.Com.LawPartType.NAME_AD
         HwpFyunNo = 0
         HwpFyunSubNo = 0
         HwpJangNo = 0
@@ -496,7 +496,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.장
+      Case LawEditor.FrameWork.Com.LawPartType.JA
         HwpJangNo = 0
         HwpJangSubNo = 0
         HwpJerlNo = 0
@@ -515,7 +515,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.절
+      Case LawEditor.FrameWork.Com.LawPartType.JE
         HwpJerlNo = 0
         HwpJerlSubNo = 0
         HwpKwanNo = 0
@@ -532,7 +532,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.관
+      Case LawEditor.FrameWork.Com.LawPartType.GW
         HwpKwanNo = 0
         HwpKwanSubNo = 0
         HwpJoNo = 0
@@ -547,7 +547,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         HwpJoNo = 0
         HwpJoSubNo = 0
         HwpHangNo = 0
@@ -560,7 +560,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         HwpHangNo = 0
         HwpHoNo = 0
         HwpHoSubNo = 0
@@ -571,7 +571,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         HwpHoNo = 0
         HwpHoSubNo = 0
         HwpMokNo = 0
@@ -581,7 +581,7 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         HwpMokNo = 0
         HwpSeHoNo = 0
         HwpSeHoSubNo = 0
@@ -589,23 +589,23 @@ Public Class HwpLawIdx
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         HwpSeHoNo = 0
         HwpSeHoSubNo = 0
         HwpSeMokNo = 0
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         HwpSeMokNo = 0
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         HwpSeSeHoNo = 0
         HwpSeSeHoSubNo = 0
         HwpSeSeMokNo = 0
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         HwpSeSeMokNo = 0
     End Select
 
@@ -635,37 +635,37 @@ Public Class HwpLawIdx
     End If
 
     Select Case sField
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.부칙)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.NAME_AD)
         HwpFyunNo = nNo
         HwpFyunSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.장)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.JA)
         HwpJangNo = nNo
         HwpJangSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.절)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.JE)
         HwpJerlNo = nNo
         HwpJerlSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.관)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.GW)
         HwpKwanNo = nNo
         HwpKwanSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.조)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.JO)
         HwpJoNo = nNo
         HwpJoSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.항)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.HA)
         HwpHangNo = nNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.호)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.HO)
         HwpHoNo = nNo
         HwpHoSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.목)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.MO)
         HwpMokNo = nNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.세호)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.SHO)
         HwpSeHoNo = nNo
         HwpSeHoSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.세목)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.SMO)
         HwpSeMokNo = nNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.세세호)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.SSHO)
         HwpSeSeHoNo = nNo
         HwpSeSeHoSubNo = nSubNo
-      Case CStr(LawEditor.FrameWork.Com.LawPartType.세세목)
+      Case CStr(LawEditor.FrameWork.Com.LawPartType.SSMO)
         HwpSeSeMokNo = nNo
 
     End Select
@@ -708,35 +708,35 @@ Public Class HwpLawIdx
 
     Select Case sField
 
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         m_item_mno = nJoNo
         m_item_sno = nSubJoNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         m_item_mno = nHangNo
         m_item_sno = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         m_item_mno = nHoNo
         m_item_sno = nHoSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         m_item_mno = nMokNo
         m_item_sno = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         m_item_mno = nSeHoNo
         m_item_sno = nSeHoSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         m_item_mno = nSeMokNo
         m_item_sno = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         m_item_mno = nSeSeHoNo
         m_item_sno = nSeSeHoSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         m_item_mno = nSeSeMokNo
         m_item_sno = 0
     End Select
@@ -753,29 +753,29 @@ Public Class HwpLawIdx
   Public Function GetIdxSymbol()
     Dim slawIdxSymbol As String = ""
     Select Case HwpIdxType
-      Case LawEditor.FrameWork.Com.LawPartType.부칙
+      Case LawEditor.FrameWork.Com.LawPartType.NAME_AD
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpFyunNo, HwpFyunSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.장
+      Case LawEditor.FrameWork.Com.LawPartType.JA
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpJangNo, HwpJangSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.절
+      Case LawEditor.FrameWork.Com.LawPartType.JE
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpJerlNo, HwpJerlSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.관
+      Case LawEditor.FrameWork.Com.LawPartType.GW
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpKwanNo, HwpKwanSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpJoNo, HwpJoSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpHangNo, 0)
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpHoNo, HwpHoSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpMokNo, 0)
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpSeHoNo, HwpSeHoSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpSeMokNo, 0)
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpSeSeHoNo, HwpSeSeHoSubNo)
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         slawIdxSymbol = LawUtil.GetIdxSymbol(HwpIdxType, HwpSeSeMokNo, 0)
     End Select
 
@@ -790,47 +790,47 @@ Public Class HwpLawIdx
   Public Sub SetIdxNo()
     Select Case HwpIdxType
 
-      Case LawEditor.FrameWork.Com.LawPartType.부칙
+      Case LawEditor.FrameWork.Com.LawPartType.NAME_AD
         m_item_mno = HwpFyunNo
         m_item_sno = HwpFyunSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.장
+      Case LawEditor.FrameWork.Com.LawPartType.JA
         m_item_mno = HwpJangNo
         m_item_sno = HwpJangSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.절
+      Case LawEditor.FrameWork.Com.LawPartType.JE
         m_item_mno = HwpJerlNo
         m_item_sno = HwpJerlSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.관
+      Case LawEditor.FrameWork.Com.LawPartType.GW
         m_item_mno = HwpKwanNo
         m_item_sno = HwpKwanSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         m_item_mno = HwpJoNo
         m_item_sno = HwpJoSubNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         m_item_mno = HwpHangNo
         m_item_sno = 0
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         m_item_mno = HwpHoNo
         m_item_sno = HwpHoSubNo
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         m_item_mno = HwpMokNo
         m_item_sno = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         m_item_mno = HwpSeHoNo
         m_item_sno = HwpSeHoSubNo
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         m_item_mno = HwpSeMokNo
         m_item_sno = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         m_item_mno = HwpSeSeHoNo
         m_item_sno = HwpSeSeHoSubNo
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         m_item_mno = HwpSeSeMokNo
         m_item_sno = 0
     End Select
@@ -848,7 +848,7 @@ Public Class HwpLawIdx
 
     Select Case HwpIdxType
 
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
 
         If m_item_sno > 0 Then
           slawMoveString = "  [종전의 제" & m_item_mno & "조의" & m_item_sno & "에서 이동]"
@@ -856,37 +856,37 @@ Public Class HwpLawIdx
           slawMoveString = "  [종전의 제" & m_item_mno & "조에서 이동]"
         End If
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         slawMoveString = "  <종전의 제" & m_item_mno & "항에서 이동>"
 
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         If m_item_sno > 0 Then
           slawMoveString = "  <종전의 제" & m_item_mno & "호의" & m_item_sno & "에서 이동>"
         Else
           slawMoveString = "  <종전의 제" & m_item_mno & "호에서 이동>"
         End If
 
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         slawMoveString = "  <종전의 " & LawUtil.convertNoMock(m_item_mno) & "목에서 이동>"
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         If m_item_sno > 0 Then
           slawMoveString = "  <종전의 " & m_item_mno & "의" & m_item_sno & ")에서 이동>"
         Else
           slawMoveString = "  <종전의 " & m_item_mno & ")에서 이동>"
         End If
 
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         slawMoveString = "  <종전의 " & LawUtil.convertNoMock(m_item_mno) & ")에서 이동>"
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         If m_item_sno > 0 Then
           slawMoveString = "  <종전의 (" & m_item_mno & "의" & m_item_sno & ")에서 이동>"
         Else
           slawMoveString = "  <종전의 (" & m_item_mno & ")에서 이동>"
         End If
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         slawMoveString = "  <종전의 (" & LawUtil.convertNoMock(m_item_mno) & ")에서 이동>"
     End Select
     Return slawMoveString
@@ -901,43 +901,43 @@ Public Class HwpLawIdx
     Dim strIdxText As String = ""
 
     ' 조
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.조 Then
-      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.조, HwpJoNo, HwpJoSubNo)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.JO Then
+      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.JO, HwpJoNo, HwpJoSubNo)
     End If
 
     ' 항
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.항 Then
-      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.항, HwpHangNo, 0)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.HA Then
+      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.HA, HwpHangNo, 0)
     End If
 
     ' 호
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.호 Then
-      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.호, HwpHoNo, HwpHoSubNo)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.HO Then
+      strIdxText = strIdxText & IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.HO, HwpHoNo, HwpHoSubNo)
     End If
 
     ' 목
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.목 Then
-      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.목, HwpMokNo, 0)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.MO Then
+      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.MO, HwpMokNo, 0)
     End If
 
     ' 세호
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.세호 Then
-      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.세호, HwpSeHoNo, HwpSeHoSubNo)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.SHO Then
+      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.SHO, HwpSeHoNo, HwpSeHoSubNo)
     End If
 
     ' 세목
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.세목 Then
-      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.세목, HwpSeMokNo, 0)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.SMO Then
+      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.SMO, HwpSeMokNo, 0)
     End If
 
     ' 세세호
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.세세호 Then
-      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.세세호, HwpSeSeHoNo, HwpSeSeHoSubNo)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.SSHO Then
+      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.SSHO, HwpSeSeHoNo, HwpSeSeHoSubNo)
     End If
 
     '세세목
-    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.세세목 Then
-      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.세세목, HwpSeSeMokNo, 0)
+    If HwpIdxType >= LawEditor.FrameWork.Com.LawPartType.SSMO Then
+      strIdxText = strIdxText + IndexParser.getIndexDesc(LawEditor.FrameWork.Com.LawPartType.SSMO, HwpSeSeMokNo, 0)
     End If
 
     Return strIdxText
@@ -952,34 +952,34 @@ Public Class HwpLawIdx
     Dim strIdxText As String = ""
 
     Select Case HwpIdxType
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         If HwpJoSubNo > 0 Then
           strIdxText = "  제" & HwpJoNo & "조의" & HwpJoSubNo
         Else
           strIdxText = "제" & HwpJoNo & "조"
         End If
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         strIdxText = " 제" & HwpHangNo & "항"
 
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         If HwpHoSubNo > 0 Then
           strIdxText = "제" & HwpHoNo & "호의" & HwpHoSubNo
         Else
           strIdxText = "제" & HwpHoNo & "호"
         End If
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         strIdxText = LawUtil.convertNoMock(HwpMokNo) & "목"
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         If HwpSeHoSubNo > 0 Then
           strIdxText = "제" & HwpSeHoNo & "세호의" & HwpSeHoSubNo
         Else
           strIdxText = "제" & HwpSeHoNo & "세호"
         End If
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         strIdxText = "제" & LawUtil.convertNoMock(HwpSeMokNo) & "세목"
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         If HwpSeSeHoSubNo > 0 Then
           strIdxText = "제" & HwpSeSeHoNo & "세세호의" & HwpSeSeHoSubNo
         Else
@@ -987,7 +987,7 @@ Public Class HwpLawIdx
         End If
 
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         strIdxText = "제" & LawUtil.convertNoMock(HwpSeSeMokNo) & "세세목"
 
     End Select
@@ -1004,28 +1004,28 @@ Public Class HwpLawIdx
 
     Select Case HwpIdxType
 
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         nNo = HwpJoNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         nNo = HwpHangNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         nNo = HwpHoNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         nNo = HwpMokNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         nNo = HwpSeHoNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         nNo = HwpSeMokNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         nNo = HwpSeSeHoNo
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         nNo = HwpSeSeMokNo
 
     End Select
@@ -1038,28 +1038,28 @@ Public Class HwpLawIdx
 
     Select Case HwpIdxType
 
-      Case LawEditor.FrameWork.Com.LawPartType.조
+      Case LawEditor.FrameWork.Com.LawPartType.JO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.항
+      Case LawEditor.FrameWork.Com.LawPartType.HA
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.호
+      Case LawEditor.FrameWork.Com.LawPartType.HO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.목
+      Case LawEditor.FrameWork.Com.LawPartType.MO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세호
+      Case LawEditor.FrameWork.Com.LawPartType.SHO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세목
+      Case LawEditor.FrameWork.Com.LawPartType.SMO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세호
+      Case LawEditor.FrameWork.Com.LawPartType.SSHO
         nSubNo = 0
 
-      Case LawEditor.FrameWork.Com.LawPartType.세세목
+      Case LawEditor.FrameWork.Com.LawPartType.SSMO
         nSubNo = 0
 
     End Select
@@ -1127,59 +1127,59 @@ Public Class HwpLawIdx
   ''' below keep their values. Example: a 호 takes 부칙 through 항 from PreHwpLawIdx.
   ''' </summary>
   Public Sub CopyParentIdx(ByVal PreHwpLawIdx As HwpLawIdx)
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.부칙 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.NAME_AD Then
       HwpFyunNo = PreHwpLawIdx.HwpFyunNo
       HwpFyunSubNo = PreHwpLawIdx.HwpFyunSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.장 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.JA Then
       HwpJangNo = PreHwpLawIdx.HwpJangNo
       HwpJangSubNo = PreHwpLawIdx.HwpJangSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.절 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.JE Then
       HwpJerlNo = PreHwpLawIdx.HwpJerlNo
       HwpJerlSubNo = PreHwpLawIdx.HwpJerlSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.관 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.GW Then
       HwpKwanNo = PreHwpLawIdx.HwpKwanNo
       HwpKwanSubNo = PreHwpLawIdx.HwpKwanSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.조 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.JO Then
       HwpJoNo = PreHwpLawIdx.HwpJoNo
       HwpJoSubNo = PreHwpLawIdx.HwpJoSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.항 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.HA Then
       HwpHangNo = PreHwpLawIdx.HwpHangNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.호 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.HO Then
       HwpHoNo = PreHwpLawIdx.HwpHoNo
       HwpHoSubNo = PreHwpLawIdx.HwpHoSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.목 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.MO Then
       HwpMokNo = PreHwpLawIdx.HwpMokNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.세호 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.SHO Then
       HwpSeHoNo = PreHwpLawIdx.HwpSeHoNo
       HwpSeHoSubNo = PreHwpLawIdx.HwpSeHoSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.세목 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.SMO Then
       HwpSeMokNo = PreHwpLawIdx.HwpSeMokNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.세세호 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.SSHO Then
       HwpSeSeHoNo = PreHwpLawIdx.HwpSeSeHoNo
       HwpSeSeHoSubNo = PreHwpLawIdx.HwpSeSeHoSubNo
     End If
 
-    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.세세목 Then
+    If HwpIdxType > LawEditor.FrameWork.Com.LawPartType.SSMO Then
       HwpSeSeMokNo = PreHwpLawIdx.HwpSeSeMokNo
     End If
   End Sub
@@ -1212,11 +1212,11 @@ Public Class HwpLawIdx
     hwpCtrl.UtilHwp.GetPos(nBeginList, nBeginPara, nBeginPos)
 
     '문서 끝 위치
-    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosDocEnd, 0, 0)
+    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
     hwpCtrl.UtilHwp.GetPos(nCtlListNum, nCtlParaNum, nCtlPos)
 
     '문서 처음 위치
-    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosDocBegin, 0, 0)
+    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
     hwpCtrl.UtilHwp.GetPos(nCurrHwpList, nCurrHwpPara, nCurrHwpPos)
 
     ' Scanning starts at the stored start of this entry. nCurrHwpPara still holds the
@@ -1263,7 +1263,7 @@ Public Class HwpLawIdx
         AllCont = AllCont & c1
 
         '다음 문단으로 이동
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePosNextPara, 0, 0)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
         hwpCtrl.UtilHwp.GetPos(nCurrCtlHwpList, nCurrCtlHwpPara, nCurrCtlHwpPos)
 
         nPrevHwpPara = nCurrHwpPara
@@ -1280,7 +1280,7 @@ Public Class HwpLawIdx
 
     ' Only a 조 swaps, and other types leave both objects unchanged. The 부칙, 장, 절 and 관 numbers
     ' trade places between the two objects, while 조 and below stay with their owners.
-    If HwpIdxType = FrameWork.Com.LawPartType.조 Then
+    If HwpIdxType = FrameWork.Com.LawPartType.JO Then
       '조문 상위번호 중 변경전후 다른번호가 있으면 교환한다.
       Dim vFyunNo As Integer = HwpFyunNo
       Dim vFyunSubNo As Integer = HwpFyunSubNo

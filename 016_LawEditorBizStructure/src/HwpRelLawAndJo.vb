@@ -12,7 +12,7 @@ Public Class HwpRelLawAndJo
     Public Sub makesRelLawDocListxxx()
         Dim inHwpCtrl As New LEHwpEdit
         Try
-            inHwpCtrl.UtilHwp.Open("A:\문서\test\a.hwp", UtilHwpCtrl.OpenModeType.mode_read, False)
+            inHwpCtrl.UtilHwp.Open("A:\문서\test\a.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly, False)
             inHwpCtrl.UtilHwp.SetPos(2, 0, 0)
 
             Dim idx As Integer = 22010840
@@ -21,7 +21,7 @@ Public Class HwpRelLawAndJo
                     If idx > 0 Then
                         inHwpCtrl.UtilHwp.SaveAs("A:\문서\test\a\" & idx & ".hwp")
                     End If
-                    inHwpCtrl.UtilHwp.Open("A:\문서\test\a.hwp", UtilHwpCtrl.OpenModeType.mode_read, False)
+                    inHwpCtrl.UtilHwp.Open("A:\문서\test\a.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                     inHwpCtrl.UtilHwp.SetPos(2, 0, 0)
                 End If
 
@@ -124,7 +124,7 @@ Public Class HwpRelLawAndJo
                 Exit Sub
             End If
 
-            inHwpCtrl.UtilHwp.Open(root_path & "\sample_rellaw.hwp", UtilHwpCtrl.OpenModeType.mode_read, False)
+            inHwpCtrl.UtilHwp.Open(root_path & "\sample_rellaw.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly, False)
             Dim mais As String
             Dim sogwan_text As String = ""
             mais = ""
@@ -186,7 +186,7 @@ Public Class HwpRelLawAndJo
                 inHwpCtrl.UtilHwp.FieldInsertText("F_소관및연락처", sogwan_text)
             End If
             inHwpCtrl.UtilHwp.replaceAllText("#law_name#", law_name, True)
-            inHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.EndOfDocument, 0, 0)
+            inHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
             inHwpCtrl.UtilHwp.SetPos(8, 0, 0)
 
             ' The first row is written into the template's existing row. Every later row is
@@ -315,7 +315,7 @@ Public Class HwpRelLawAndJo
                                 linkRowIdxList.Add(listNo)
                                 linkTextList.Add(jomunList(0))
                             Else
-                                inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ParaLeft, "")
+                                inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                                 setLink(inHwpCtrl, jomunList(0))
                             End If
 
@@ -357,7 +357,7 @@ Public Class HwpRelLawAndJo
                                         linkRowIdxList.Add(listNo)
                                         linkTextList.Add(jomunList(jid))
                                     Else
-                                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ParaLeft, "")
+                                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                                         setLink(inHwpCtrl, jomunList(jid))
                                     End If
 
@@ -406,7 +406,7 @@ Public Class HwpRelLawAndJo
                 inHwpCtrl.UtilHwp.ApplyStyle(4, False)
                 inHwpCtrl.UtilHwp.Cancel()
                 inHwpCtrl.UtilHwp.SetPos(linkRowIdxList(idx), 0, 0)
-                inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ParaLeft, "")
+                inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
 
                 If linkTextList.Count > idx Then
                     setLink(inHwpCtrl, linkTextList(idx))

@@ -185,19 +185,19 @@ Partial Public Class HwpRevisedCommand
                         ' start of the document, not at the cursor. All other cases write it
                         ' left-aligned on the new line.
                         If revGroup.m_revl_indi_type = RevCommandDescType.Args And revGroup.m_revl_indi_list.Count = 0 Then
-                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignVert, "")
+                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                         Else
-                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignLeft, "")
+                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                         End If
 
                         If revGroup.m_revl_indi_type = RevCommandDescType.Args And revGroup.m_revl_indi_list.Count = 0 Then
-                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignLeft, "")
+                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                             cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                             ' The cursor jumps to the document start here, so the heading goes
                             ' above everything already written.
                             cmdHwpCtrl.UtilHwp.MoveToBegin()
                             cmdHwpCtrl.UtilHwp.MoveParaBegin()
-                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignVert, "")
+                            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                             cmdHwpCtrl.UtilHwp.setFontSize(16, "")
                             ' Line breaks are removed so the instruction stays in a single
                             ' paragraph. Otherwise the offsets used for red coloring would run
@@ -267,7 +267,7 @@ Partial Public Class HwpRevisedCommand
                                     ' Add and delete parts in the three table-based areas are not
                                     ' written here. They are handled in the addenda block below
                                     ' after the clipboard is cleared.
-                                    If rev_indi.m_rev_type = LawRevPartType.DeleteLawPart OrElse rev_indi.m_rev_type = LawRevPartType.AddLawPart Then
+                                    If rev_indi.m_rev_type = LawRevPartType.DEL_REVT OrElse rev_indi.m_rev_type = LawRevPartType.NEW_REVT Then
 
                                         If rev_indi.m_rev_area <> LawRevPartArea.RevisedForeTailWord AndAlso _
                                             rev_indi.m_rev_area <> LawRevPartArea.RevisedForeTailText AndAlso _
@@ -278,7 +278,7 @@ Partial Public Class HwpRevisedCommand
                                             ' An added article caption writes nothing in this
                                             ' branch.
                                             If is_only_addi_seq = True And _
-                                                (rev_indi.m_rev_area <> LawRevPartArea.RevisedArticleCaption Or rev_indi.m_rev_type <> LawRevPartType.AddLawPart) Then
+                                                (rev_indi.m_rev_area <> LawRevPartArea.RevisedArticleCaption Or rev_indi.m_rev_type <> LawRevPartType.NEW_REVT) Then
 
 
                                                 ' Every written law part starts on its own new
@@ -432,7 +432,7 @@ Partial Public Class HwpRevisedCommand
                                                         End If
                                                         ' Item parts keep their revision history text; every
                                                         ' other type has it removed.
-                                                        If v_LawPart.m_indx_type <> LawPartType.Item Then
+                                                        If v_LawPart.m_indx_type <> LawPartType.JO Then
                                                             cont_str = IndexStyleUtil.RemoveRevisionHistory(cont_str, lawType, False)
                                                         End If
                                                         If v_LawPart.m_child_list Is Nothing Then
@@ -442,7 +442,7 @@ Partial Public Class HwpRevisedCommand
 
                                                             ' Number parts with children are aligned vertically.
                                                             If v_LawPart.m_indx_type = LawPartType.Number Then
-                                                                cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignVert, "")
+                                                                cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                                                             End If
 
                                                             ' The indent prefix and text are written only when
@@ -570,7 +570,7 @@ Partial Public Class HwpRevisedCommand
                                                     ' m_indx_else must not be Nothing here, since Trim
                                                     ' is called on it directly.
                                                     Dim cont_str As String = v_LawPart.m_indx_else.Trim
-                                                    If v_LawPart.m_indx_type <> LawPartType.Item Then
+                                                    If v_LawPart.m_indx_type <> LawPartType.JO Then
                                                         cont_str = IndexStyleUtil.RemoveRevisionHistory(cont_str, lawType, False)
                                                     End If
 
@@ -580,7 +580,7 @@ Partial Public Class HwpRevisedCommand
                                             End If
                                         End If
 
-                                    ElseIf rev_indi.m_rev_type = LawRevPartType.DeleteParagraph AndAlso v_LawPart.m_indx_type >= LawPartType.Item Then
+                                    ElseIf rev_indi.m_rev_type = LawRevPartType.DEL_REVT AndAlso v_LawPart.m_indx_type >= LawPartType.JO Then
                                         cmdHwpCtrl.UtilHwp.MoveParaEnd()
                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
 
@@ -590,7 +590,7 @@ Partial Public Class HwpRevisedCommand
                                         ' called on it directly.
                                         Dim indx_else_str As String = v_LawPart.m_indx_else.Trim
 
-                                        If v_LawPart.m_indx_type <> LawPartType.Item Then
+                                        If v_LawPart.m_indx_type <> LawPartType.JO Then
                                             indx_else_str = IndexStyleUtil.RemoveRevisionHistory(indx_else_str, lawType, False)
                                         End If
 
@@ -609,7 +609,7 @@ Partial Public Class HwpRevisedCommand
                                     ' their own calls fill it.
                                     Call LawEditor.FrameWork.Com.UtilContents.ClipboardClearData()
                                     '附則の部分
-                                    If rev_indi.m_rev_type = LawRevPartType.AddLawPart OrElse rev_indi.m_rev_type = LawRevPartType.DeleteLawPart Then
+                                    If rev_indi.m_rev_type = LawRevPartType.NEW_REVT OrElse rev_indi.m_rev_type = LawRevPartType.DEL_REVT Then
 
                                         ' The clone is searched below, so the part in the group
                                         ' list is never read through this copy.
@@ -622,7 +622,7 @@ Partial Public Class HwpRevisedCommand
                                             If Not revHwpCtrl Is Nothing Then
 
                                                 ' Nothing is written unless revHwpCtrl is given.
-                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf FindLawPartArticleCaption_Table)
+                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf fineTableArea)
                                                 Dim val As String = ""
                                                 Dim tableLawPart As LawPart = TableCellUtils.getTablePart(v_LawPart_addenda)
                                                 ' If no caption table child is found, the table's
@@ -654,7 +654,7 @@ Partial Public Class HwpRevisedCommand
 
                                                 ' The first subtitle table child gives the row that
                                                 ' is read.
-                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf FindLawPartSub1_Table)
+                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf fineTableArea)
                                                 Dim val As String = ""
 
                                                 If contLawPart IsNot Nothing Then
@@ -685,7 +685,7 @@ Partial Public Class HwpRevisedCommand
                                         ElseIf rev_indi.m_rev_area = LawRevPartArea.RevisedTailWord AndAlso Not revHwpCtrl Is Nothing Then
                                             ' The first subheader table child gives the cell that
                                             ' is read.
-                                            Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf FindLawPartSubheader_Table)
+                                            Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf findCellname)
                                             Dim val As String = ""
 
                                             If contLawPart IsNot Nothing Then
@@ -739,6 +739,5 @@ Partial Public Class HwpRevisedCommand
             Throw ex
         End Try
     End Sub
-
 
 End Class

@@ -186,7 +186,7 @@ Partial Public Class HwpRevisedCommand
             End If
 
             ' Children are written only when the content area differs.
-            If DiffUtils.hasDiffArea(partItem, LawRevPartArea.AREA_CONTENT) Then
+            If DiffUtils.hasDiffArea(partItem, LawRevPartArea.PART_MAIN) Then
                 If Not (partItem.m_child_list Is Nothing) AndAlso (partItem.m_child_list.Count > 0) Then
                     setChildHwpContentsToCommand(cmdHwpCtrl, revHwpCtrl, partItem.m_child_list)
                 End If
@@ -295,7 +295,7 @@ Partial Public Class HwpRevisedCommand
             revl_docx.UtilHwp.Paste()
         ElseIf revPart.m_ctxt_cont IsNot Nothing AndAlso revPart.m_ctxt_cont.IndexOf("<img") >= 0 Then
             'LEHwpEdit에서 이미지를 복사한다.
-            setImageContentsToCommand(revv_docx, revl_docx, revPart, LawRevPartArea.AREA_CONTENT)
+            setImageContentsToCommand(revv_docx, revl_docx, revPart, LawRevPartArea.PART_MAIN)
         Else
             'Pass 조건
             'origin 문서에서 내용이 삭제된 경우 Pass
@@ -307,7 +307,7 @@ Partial Public Class HwpRevisedCommand
             End If
 
             Dim tmppara As String
-            If LawViewType = LawViewType.AT_CHG Or LawViewType = LawViewType.ATFM_CHG Then
+            If LawViewType = LawViewType.AT Or LawViewType = LawViewType.FM Then
                 Dim slist As Integer = 0
                 Dim spara As Integer = 0
                 Dim sposi As Integer = 0
@@ -346,8 +346,8 @@ Partial Public Class HwpRevisedCommand
                         ' A part without an index symbol takes its index type from m_pppp_lawi
                         ' and keeps it, because the value is written back into revPart.
                         revPart.m_indx_type = revPart.m_pppp_lawi.m_indx_type
-                        revl_docx.UtilHwp.setHwpStyle(revPart.m_indx_type, LawWorkDetType.Revision, LawViewType.RevCompare)
-                        If revPart.m_indx_type = LawPartType.undefined_noitem Then
+                        revl_docx.UtilHwp.setHwpStyle(revPart.m_indx_type, LawWorkDetType.ModifiedJoMun, LawViewType.RevCompare)
+                        If revPart.m_indx_type = LawPartType.NULL Then
                             revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left)
                             ' An undefined item has no index text, only a three-space lead,
                             ' and is left-aligned.
@@ -356,7 +356,7 @@ Partial Public Class HwpRevisedCommand
                             revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) + "   " & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
                         End If
                     Else
-                        revl_docx.UtilHwp.setHwpStyle(revPart.m_indx_type, LawWorkDetType.Revision, LawViewType.RevCompare)
+                        revl_docx.UtilHwp.setHwpStyle(revPart.m_indx_type, LawWorkDetType.ModifiedJoMun, LawViewType.RevCompare)
                         revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
                     End If
                 End If
@@ -394,7 +394,7 @@ Partial Public Class HwpRevisedCommand
 
 
             viewHwp.UtilHwp.Clear()
-            viewHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.Open, False)
+            viewHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
             viewHwp.UtilHwp.ApplyStyle(9, False)
             viewHwp.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
 
@@ -412,9 +412,9 @@ Partial Public Class HwpRevisedCommand
 
                 ' Revision types other than PartRev, AllRev and AllAdd leave the lead sentence
                 ' empty.
-                If revCoreData.m_rev_type = LawRevType.PartRev Then
+                If revCoreData.m_rev_type = LawRevType.PARTREVISION Then
                     revContA = "" + revCoreData.m_doc_name.TrimEnd + " " + RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.PartRev
-                ElseIf revCoreData.m_rev_type = LawRevType.AllRev Then
+                ElseIf revCoreData.m_rev_type = LawRevType.ALLREVISION Then
                     revContA = "" + revCoreData.m_doc_name.TrimEnd + " " + RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.AllRev
                 ElseIf revCoreData.m_rev_type = LawRevType.AllAdd Then
                     '폐지개정
@@ -476,12 +476,12 @@ Partial Public Class HwpRevisedCommand
             ' AT_CHG and ATFM_CHG use their own template; every other view type uses
             ' COM_TMPT_01.
             Select Case lawViewType
-                Case LawViewType.AT_CHG, LawViewType.ATFM_CHG
+                Case LawViewType.AT, LawViewType.FM
                     sTmpltPath = String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_ATFM)
                 Case Else
                     sTmpltPath = String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01)
             End Select
-            viewHwp.UtilHwp.Open(sTmpltPath, UtilHwpCtrl.OpenModeType.Open, False)
+            viewHwp.UtilHwp.Open(sTmpltPath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
             viewHwp.UtilHwp.ApplyStyle(9, False)
             viewHwp.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
 

@@ -30,7 +30,7 @@ Partial Public Class HwpRevisedCommand
             Dim end_block As Integer = -1
             ' If the call leaves end_block at -1, or not past start_block, nothing is selected or
             ' deleted.
-            getContPosHwp(hwp, RevionCommandContextType.BODY, start_block, end_block, allPartRevWordList, Nothing)
+            getContPosHwp(hwp, RevionCommandContextType.BODY_REV, start_block, end_block, allPartRevWordList, Nothing)
 
             If start_block < end_block Then
                 hwp.UtilHwp.SelectBlock(start_block, end_block)
@@ -81,7 +81,7 @@ Partial Public Class HwpRevisedCommand
                         ' Sorts each cited current-law part into five lists by change area.
                         ' Contains keeps each list free of duplicates, because the same part can
                         ' come from several change entries.
-                        If revWordStruct.m_rev_type = LawRevPartType.addition Or revWordStruct.m_rev_type = LawRevPartType.modify Then
+                        If revWordStruct.m_rev_type = LawRevPartType.NEW_REVT Or revWordStruct.m_rev_type = LawRevPartType.PART_REVT Then
 
                             If revWordStruct.m_rev_area = LawRevPartArea.art_body Then
 
@@ -112,7 +112,7 @@ Partial Public Class HwpRevisedCommand
                                     arr4.Add(lawp)
                                 End If
 
-                            ElseIf revWordStruct.m_rev_area = LawRevPartArea.article Then
+                            ElseIf revWordStruct.m_rev_area = LawRevPartArea.ALL Then
 
                                 If Not arr5.Contains(lawp) Then
                                     arr5.Add(lawp)
@@ -120,8 +120,8 @@ Partial Public Class HwpRevisedCommand
 
                             End If
 
-                        ElseIf revWordStruct.m_rev_type = LawRevPartType.deletion Or _
-                                revWordStruct.m_rev_area = LawRevPartArea.article Then
+                        ElseIf revWordStruct.m_rev_type = LawRevPartType.DEL_REVT Or _
+                                revWordStruct.m_rev_area = LawRevPartArea.ALL Then
 
                             If Not arr5.Contains(lawp) Then
                                 arr5.Add(lawp)
@@ -294,7 +294,7 @@ Partial Public Class HwpRevisedCommand
                                     If idxd.Equals(current_work_string) Then
 
                                         '전체 단어 제외
-                                        If idxd.IndexOf(" 제목") < 0 AndAlso DiffUtils.hasDiffType(lp, LawRevPartType.addition, LawRevPartArea.article, Nothing) Then
+                                        If idxd.IndexOf(" 제목") < 0 AndAlso DiffUtils.hasDiffType(lp, LawRevPartType.NEW_REVT, LawRevPartArea.ALL, Nothing) Then
                                             ' Skips only this part, so the reference can still be
                                             ' dropped by a later part in arr5.
                                             Continue For
@@ -317,7 +317,7 @@ Partial Public Class HwpRevisedCommand
                                                 ' conver_word2 is not found inside text that is
                                                 ' being removed.
                                                 For Each dp As DiffProps In lp.m_conn_lawi.m_diff_prop_list
-                                                    If dp.m_rev_type = LawRevPartType.deletion AndAlso dp.wordChangeList IsNot Nothing AndAlso dp.wordChangeList.Count > 0 Then
+                                                    If dp.m_rev_type = LawRevPartType.DEL_REVT AndAlso dp.wordChangeList IsNot Nothing AndAlso dp.wordChangeList.Count > 0 Then
 
                                                         For Each wc As WordChanges In dp.wordChangeList
                                                             changeTarget = UtilString.replaceAll(changeTarget, wc.m_revv_data, "#")
@@ -480,7 +480,7 @@ Partial Public Class HwpRevisedCommand
                             ' searching down through the document instead.
                             If hwp.UtilHwp.GetText(True).IndexOf(wo.m_word) < 0 Then
 
-                                hwp.UtilHwp.findText(wo.m_word, UtilHwpCtrl.SEARCH_DIRECTION.DIRECTION_DOWN, UtilHwpCtrl.SEARCH_SCOPE.DOCUMENT, "")
+                                hwp.UtilHwp.findText(wo.m_word, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                             End If
                             hwp.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)

@@ -38,7 +38,7 @@ Partial Public Class HwpRevisedCommand
 
             Dim contBegIndex = 0
             Dim contEndIndex = -1
-            Me.getContPosHwp(hwpNewEdit, RevionCommandContextType.ALL_PARTi_COMMAND, contBegIndex, contEndIndex, allPartRevWordList, Nothing)
+            Me.getContPosHwp(hwpNewEdit, RevionCommandContextType.ALLPART_REV, contBegIndex, contEndIndex, allPartRevWordList, Nothing)
             ' With the end left at its initial -1, nothing is deleted.
             If contBegIndex < contEndIndex Then
                 hwpNewEdit.UtilHwp.SelectBlock(contBegIndex, contEndIndex)
@@ -75,7 +75,7 @@ Partial Public Class HwpRevisedCommand
             For Each revCommandPart As RevCommandPart In revGroupParts
 
                 For Each termPosiPara As LawPart In revCommandPart.m_curr_law_list
-                    If revCommandPart.m_rev_type = LawRevPartType.MODIFY Or revCommandPart.m_rev_type = LawRevPartType.ADD Then
+                    If revCommandPart.m_rev_type = LawRevPartType.PART_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
 
                         If revCommandPart.m_rev_area = LawRevPartArea.HANG Then '항 변경
                             If termPosiParaList.Contains(termPosiPara) = False Then
@@ -230,7 +230,7 @@ Partial Public Class HwpRevisedCommand
                                 ' m_indx_else never drop anything.
                                 If tempWordPart2.Equals(tempWordPart) Then
                                     If tempWordPart2.IndexOf(" 제목") < 0 Then
-                                        If DiffUtils.hasDiffType(termPosiPara, LawRevPartType.MODIFY, LawRevPartArea.JO, Nothing) = True Then
+                                        If DiffUtils.hasDiffType(termPosiPara, LawRevPartType.PART_REVT, LawRevPartArea.JO, Nothing) = True Then
                                             Continue For
                                         End If
                                     End If
@@ -383,7 +383,7 @@ Partial Public Class HwpRevisedCommand
                     hwpNewEdit.UtilHwp.SelectText(ilist, icell + oldRevWord.m_posi, ilist, icell + oldRevWord.m_posi + oldRevWord.m_word.Length)
 
                     If hwpNewEdit.UtilHwp.GetText(True).IndexOf(oldRevWord.m_word) < 0 Then
-                        hwpNewEdit.UtilHwp.findText(oldRevWord.m_word, UtilHwpCtrl.SEARCH_DIRECTION.ALL, UtilHwpCtrl.SEARCH_SCOPE.ALL_DOC, "")
+                        hwpNewEdit.UtilHwp.findText(oldRevWord.m_word, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     End If
 
                     hwpNewEdit.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
@@ -445,9 +445,9 @@ Partial Public Class HwpRevisedCommand
         revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
         If innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.JO Then
+        ElseIf innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.JO_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.JUBCHICK Then
+        ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND
@@ -476,9 +476,9 @@ Partial Public Class HwpRevisedCommand
         revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
         If innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.JO Then
+        ElseIf innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.JO_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.JUBCHICK Then
+        ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND
@@ -568,9 +568,9 @@ Partial Public Class HwpRevisedCommand
                 '조문에 부칙을 추가할 경우 조문에 부칙이 없었을 경우
 
                 '현재 조문 내용
-                For Each termal_sub As LawEditor.Biz.Structure.View.LawViewMainLawDataSub In innn_lvm_data.LawViewLawSubUtil(LawViewType.JO, Nothing).GetLawDataList
+                For Each termal_sub As LawEditor.Biz.Structure.View.LawViewMainLawDataSub In innn_lvm_data.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawDataList
                     '첫번째 조문을 가져온다.
-                    hwpNewEdit.SetData(termal_sub.LawViewHwpData.Item(LawWorkDetType.BEFORE_LAW_DATA).HwpData, False)
+                    hwpNewEdit.SetData(termal_sub.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData, False)
                     ' Only the first JO entry is used.
                     Exit For
                 Next
@@ -591,7 +591,7 @@ Partial Public Class HwpRevisedCommand
                 '선택된 부칙의 내용 삭제
                 ref_docx.UtilHwp.Delete()
 
-                Dim AdText As String = innn_lvm_data.LawViewLawSubUtil(LawViewType.JO, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.BEFORE_LAW_DATA).HwpData
+                Dim AdText As String = innn_lvm_data.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
 
 
                 Try
@@ -617,7 +617,7 @@ Partial Public Class HwpRevisedCommand
             End If
 
             '법문구 개정문_부칙을 찾아서
-            ref_docx.UtilHwp.findText(UtilContents.getRevDocTitle(m_law_name, m_docm_grp, m_docm_type, m_docm_etcn, m_rev_type, True), UtilHwpCtrl.SEARCH_DIRECTION.ALL, UtilHwpCtrl.SEARCH_SCOPE.ALL_DOC, "")
+            ref_docx.UtilHwp.findText(UtilContents.getRevDocTitle(m_law_name, m_docm_grp, m_docm_type, m_docm_etcn, m_rev_type, True), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             '글자크기 셋팅
             ref_docx.UtilHwp.setFontSize(16, "")
             ' These settings act on whatever the title search selected, so the search must run
@@ -627,7 +627,7 @@ Partial Public Class HwpRevisedCommand
             ref_docx.UtilHwp.setFontBold(False, "")
 
             '부칙을 찾아서
-            ref_docx.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.ALL, UtilHwpCtrl.SEARCH_SCOPE.ALL_DOC, "")
+            ref_docx.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             ' This acts on the selection made by the section-title search.
             ref_docx.UtilHwp.SetAlignType(3, "")
             ref_docx.UtilHwp.setFontBold(False, "")

@@ -217,7 +217,7 @@ Partial Public Class HwpRevisedCommand
                         ctrl_subCtrlch = ctrl_line_text
 
                         If innn_req_type = FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_ORG Then
-                            ctrl_lawPart = FrameWork.Com.LawPartType.noDefined
+                            ctrl_lawPart = FrameWork.Com.LawPartType.NULL
 
                             ' The first line is empty because an object leads the page. The label
                             ' is read from inside the object, and the position is restored if it
@@ -236,7 +236,7 @@ Partial Public Class HwpRevisedCommand
 
                             ctrl_lawPart = IndexParser.ITEM_LIST_TYPE(UtilString.TrimInnerTextCompare(ctrl_subCtrlch))
                             '   문서 구분이 '목'
-                            If Text.RegularExpressions.Regex.IsMatch(UtilString.TrimInnerTextCompare(ctrl_subCtrlch), DOC_ATFM_INDEX_SYMBOL_INDOC) And (ctrl_lawPart = LawEditor.FrameWork.Com.LawPartType.noDefined Or ctrl_lawPart < LawEditor.FrameWork.Com.LawPartType.Jeoul Or ctrl_lawPart > LawEditor.FrameWork.Com.LawPartType.Whak) Then
+                            If Text.RegularExpressions.Regex.IsMatch(UtilString.TrimInnerTextCompare(ctrl_subCtrlch), DOC_ATFM_INDEX_SYMBOL_INDOC) And (ctrl_lawPart = LawEditor.FrameWork.Com.LawPartType.NULL Or ctrl_lawPart < LawEditor.FrameWork.Com.LawPartType.JE Or ctrl_lawPart > LawEditor.FrameWork.Com.LawPartType.Whak) Then
                                 '   관련 법령 목차일때
                                 ref_begp = ctrl_line_lpos
                                 Exit Do
@@ -271,7 +271,7 @@ Partial Public Class HwpRevisedCommand
                              , ByVal req_type As FrameWork.Com.RevionCommandContextType _
                              , ByRef rsp_begp As Integer _
                              , ByRef rsp_endp As Integer _
-                             , ByVal rev_word_list As List(Of String) _
+                             , Optional ByVal rev_word_list As List(Of String) = Nothing _
                              , Optional ByVal docm_subn As String = Nothing)
 
         ' PARA
@@ -400,7 +400,7 @@ Partial Public Class HwpRevisedCommand
 
                 If (req_type = LawEditor.FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_PROV_LAWS _
                 Or req_type = LawEditor.FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_APPEND_CONTENT Or req_type = LawEditor.FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_LAWPLAN_EXPLAIN) _
-                And cont_ctrl.Trim.Length > 0 AndAlso lawPart = LawEditor.FrameWork.Com.LawPartType.noDefined Then
+                And cont_ctrl.Trim.Length > 0 AndAlso lawPart = LawEditor.FrameWork.Com.LawPartType.NULL Then
 
                     Dim docm_subn_namc As String = ""
 
@@ -593,7 +593,7 @@ Partial Public Class HwpRevisedCommand
                                     rec_last_type = (FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_APPEND_EXPLAIN)
                                 End If
 
-                            ElseIf ((lawPart >= FrameWork.Com.LawPartType.Jeoul AndAlso lawPart <= FrameWork.Com.LawPartType.Whak)) _
+                            ElseIf ((lawPart >= FrameWork.Com.LawPartType.JE AndAlso lawPart <= FrameWork.Com.LawPartType.Whak)) _
                             And rec_last_type < LawEditor.FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_PROV_LAWS Then
 
 

@@ -68,7 +68,7 @@ Partial Public Class HwpRevisedCommand
             Return retValue
         End If
 
-        If innn_req_type = FrameWork.Com.RevionCommandContextType.CTXT_ATTACH_TABLE Or innn_req_type = FrameWork.Com.RevionCommandContextType.CTXT_ATTACH_FORM Then
+        If innn_req_type = FrameWork.Com.RevionCommandContextType.ATTACHED_AT Or innn_req_type = FrameWork.Com.RevionCommandContextType.ATTACHED_FM Then
 
             Dim atfmIndexDescs As New List(Of String)
             Dim atfmContents As New List(Of String)
@@ -81,11 +81,11 @@ Partial Public Class HwpRevisedCommand
 
                 all_hwp_ctrl.UtilHwp.SetData(innn_revl, False)
 
-                getContPosHwp(all_hwp_ctrl, FrameWork.Com.RevionCommandContextType.CTXT_ATTACH, att_para, att_pos, Nothing, Nothing)
+                getContPosHwp(all_hwp_ctrl, FrameWork.Com.RevionCommandContextType.ATTACHED, att_para, att_pos, Nothing, Nothing)
 
                 ' The last position of the document bounds the selection, so everything from the
                 ' attachment start onward is split.
-                all_hwp_ctrl.UtilHwp.MovePos(movePosCpos.moveMAXPos)
+                all_hwp_ctrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
                 all_hwp_ctrl.UtilHwp.GetPos(posi)
 
                 all_hwp_ctrl.UtilHwp.SelectBlock(att_para, CInt(posi.para))
@@ -184,7 +184,7 @@ Partial Public Class HwpRevisedCommand
         Try
 
 
-            innn_docx.UtilHwp.MovePos(movePosCpos.moveMAXPos)
+            innn_docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
             innn_docx.UtilHwp.GetPos(para, pos, subpos)
 
 
@@ -219,7 +219,7 @@ Partial Public Class HwpRevisedCommand
             For w As Integer = blank_paras.Count - 1 To 0 Step -1
 
                 add_pos = 0
-                innn_docx.UtilHwp.MovePos(movePosCpos.moveMAXPos)
+                innn_docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
                 innn_docx.UtilHwp.GetPos(para, pos, subpos)
 
                 Dim tmp_pos = blank_paras(w)
@@ -769,7 +769,7 @@ Partial Public Class HwpRevisedCommand
         Dim cnt As Integer
         Dim backTableContain As Boolean
         cnt = 0
-        hwpCtrl.UtilHwp.MovePos(movePosCpos.moveMAXPos)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
         backTableContain = False
 
 

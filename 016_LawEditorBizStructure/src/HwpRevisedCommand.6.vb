@@ -29,7 +29,7 @@ Partial Public Class HwpRevisedCommand
         Try
 
             devidedAF.UtilHwp.SetData(cmdHwpData, False)
-            devidedAF.UtilHwp.MovePos(CtrlCode.MOVE_DOC_END)
+            devidedAF.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
 
             Dim data_para_no_end As Integer, data_pos_no_cur As Integer
             Dim para_no_pos As Integer
@@ -135,7 +135,7 @@ Partial Public Class HwpRevisedCommand
             ' 부속문서 내용이 있으면 분리
             ' 서식문서 내용이 있으면 분리
 
-            devidedAF.UtilHwp.MovePos(CtrlCode.MOVE_PAGE_BEGIN)
+            devidedAF.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile)
 
             Dim c As Integer = 0
             Dim currKey As String = ""
@@ -187,7 +187,7 @@ Partial Public Class HwpRevisedCommand
 
                     If index_key_start >= 0 Then
                         ' The start is read at the end of the line holding the symbol.
-                        devidedAF.UtilHwp.MovePos(CtrlCode.MOVE_LINE_END)
+                        devidedAF.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfLine)
                         devidedAF.UtilHwp.GetPos(Nothing, para_no_pos, data_pos_no_cur)
                         atfmStartPara(index_key_start) = para_no_pos
                     End If
@@ -276,7 +276,7 @@ Partial Public Class HwpRevisedCommand
                         If DEBUG_FLAG And devidedAF.UtilHwp.hasTableObjectInLine(para_no_fm_start, -1) Then
 
                             devidedAF.UtilHwp.SetPos(0, para_no_fm_start, 0)
-                            devidedAF.UtilHwp.MovePos(CtrlCode.MOVE_LINE_UP)
+                            devidedAF.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevLine)
                             devidedAF.UtilHwp.GetPos(data_para_no_end, para_no_pos, Nothing)
 
 

@@ -106,7 +106,7 @@ Partial Public Class HwpRevisedCommand
             CheckHwp.UtilHwp.GetPos(startADPosX, startADPosY, startADPos)
             ' -1 is never a paragraph index, so the loop condition is false on the first pass.
             GetADDataPos = -1
-            CheckHwp.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+            CheckHwp.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             CheckHwp.UtilHwp.GetPos(getADPosX, getADPosY, getADPos)
 
             '================================================================================
@@ -157,7 +157,7 @@ Partial Public Class HwpRevisedCommand
             LeHwp.UtilHwp.SetData(CheckHwp.UtilHwp.GetData(False), False)
             '여기까지 변경
 
-            LeHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+            LeHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             LeHwp.UtilHwp.MoveParaEnd()
             LeHwp.UtilHwp.MoveNextPara()
             LeHwp.UtilHwp.MoveParaBegin()
@@ -259,7 +259,7 @@ Partial Public Class HwpRevisedCommand
 
                                     CheckHwp.UtilHwp.MoveParaBegin()
                                     CheckHwp.UtilHwp.GetPos(startADSubTitlePosX, startADSubTitlePosXm, startADSubTitlePosYm)
-                                    CheckHwp.UtilHwp.findText(modSubTitle, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                    CheckHwp.UtilHwp.findText(modSubTitle, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                                     ' When a following heading exists, the block to replace ends
                                     ' at the end of the paragraph before it.
                                     If modSubTitle <> "" Then
@@ -313,7 +313,7 @@ Partial Public Class HwpRevisedCommand
                                     CheckHwp.UtilHwp.GetPos(setStyleADSelectCheckPosX, setStyleADSelectCheckPosY, setStyleADSelectCheckPos)
 
                                     CheckHwp.UtilHwp.MoveToBegin()
-                                    CheckHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                    CheckHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                                     CheckHwp.UtilHwp.GetPos(getADStyleNewPosXDelSubsc, getADStyleNewPosYDelSubsc, getADStyleNewPosXmDelSubsc)
                                     ' If the repeal heading lies below the current paragraph, the
@@ -322,7 +322,7 @@ Partial Public Class HwpRevisedCommand
                                     ' alone is selected.
                                     If getADStyleNewPosYDelSubsc > setStyleADSelectCheckPosY Then
                                         CheckHwp.UtilHwp.MoveToBegin()
-                                        CheckHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                        CheckHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                                         CheckHwp.UtilHwp.MoveParaEnd()
 
                                         CheckHwp.UtilHwp.GetPos(getADStyleNewPosXmEnter, getADStyleNewPosYmEnter, getADStyleNewPosYEnter)
@@ -331,14 +331,14 @@ Partial Public Class HwpRevisedCommand
                                         If subContent_Title.Contains("개정)") Then
                                             '2014.09.05
                                             '제목 앞에 부분이 추가되어서 이어지는 현황이 있으면...
-                                            CheckHwp.UtilHwp.findText("개정)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                            CheckHwp.UtilHwp.findText("개정)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                                             CheckHwp.UtilHwp.MoveParaEnd()
                                             CheckHwp.UtilHwp.HwpRun("Select")
                                             CheckHwp.UtilHwp.MoveParaBegin()
                                         ElseIf subContent_Title.Contains("改正)") Then
                                             '2014.09.05
                                             '제목 앞에 부분이 추가되어서 이어지는 현황이 있으면...
-                                            CheckHwp.UtilHwp.findText("改正)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                            CheckHwp.UtilHwp.findText("改正)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                                             CheckHwp.UtilHwp.MoveParaEnd()
                                             CheckHwp.UtilHwp.HwpRun("Select")
                                             CheckHwp.UtilHwp.MoveParaBegin()
@@ -417,7 +417,7 @@ Partial Public Class HwpRevisedCommand
 
                                     '위치 셋팅 하면서 제거해줘야함
 
-                                    CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                    CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                                     ' The range between the two cursor positions taken after the
                                     ' enforcement-date heading is replaced with hwpContent.
                                     CheckHwp.UtilHwp.MovePos(6)
@@ -478,7 +478,7 @@ Partial Public Class HwpRevisedCommand
 
                             ' For a paragraph beginning "(시행일)", the label is cut and the rest is
                             ' written back over the selection.
-                            CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                            CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                             CheckHwp.UtilHwp.MoveParaEnd()
                             CheckHwp.UtilHwp.HwpRun("Select")
                             CheckHwp.UtilHwp.MoveParaBegin()
@@ -526,7 +526,7 @@ Partial Public Class HwpRevisedCommand
                             End If
                         Else
                             If SetADWrite = False And ModHwp.UtilHwp.GetText(False) Is Nothing = False And hwpContent <> "" Then
-                                If CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "") = False Then
+                                If CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = False Then
                                     ' Same stripping as above: the text after the first ')' and
                                     ' one space.
                                     hwpContent = hwpContent.Substring(hwpContent.IndexOf(")") + 2, hwpContent.Trim.Length - hwpContent.IndexOf(")") - 2)
@@ -534,7 +534,7 @@ Partial Public Class HwpRevisedCommand
                                     '2014.02.19
                                     '새로운 부칙이 추가된 경우 제2조(시행일)부터 새로 부여되어 중간에 부칙이 첨가되면
                                     '부칙을 모두 수정해야 하는 문제점 수정
-                                    CheckHwp.UtilHwp.findText("시행한다", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                    CheckHwp.UtilHwp.findText("시행한다", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                                     ' With no enforcement-date heading, the range to replace is
                                     ' located from the first "시행한다" instead.
@@ -548,7 +548,7 @@ Partial Public Class HwpRevisedCommand
 
                                     CheckHwp.UtilHwp.InsertText(hwpContent)
                                 Else
-                                    If CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "") = True Then
+                                    If CheckHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
                                         CheckHwp.UtilHwp.MovePos(6)
                                         CheckHwp.UtilHwp.GetPos(startADSelectCheckPosX, startADSelectCheckPosY, startADSelectCheckPos)
                                         CheckHwp.UtilHwp.MovePos(7)
@@ -629,7 +629,7 @@ Partial Public Class HwpRevisedCommand
                                     AdendPos = String.Format("제2조(다른 {0}의 개정)", AdJoTransPostPosition)
 
                                     '2014.08.06 조문번호가 변경되어도 시행일조에서 확인하므로 기존에 있는 것으로 바르게 반환
-                                    If indexAdFirstType = LawPartType.NONE And startADPosY = 2 Then
+                                    If indexAdFirstType = LawPartType.NULL And startADPosY = 2 Then
                                         '2014.06.02
                                         '부칙 조문이 첫번째 조문에 없을 경우,
                                         '대상법령의 부칙에 타법개정에 대한 계속내용이 없다면
@@ -663,7 +663,7 @@ Partial Public Class HwpRevisedCommand
                                             CheckHwp.UtilHwp.MoveParaEnd()
                                             CheckHwp.UtilHwp.GetPos(getADSubTitleNewPosXCheck, getADSubTitleNewPosYCheck, getADNewContentPosYCheck)
 
-                                            CheckHwp.UtilHwp.findText(AdjoTrans_Ad, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                                            CheckHwp.UtilHwp.findText(AdjoTrans_Ad, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                                             CheckHwp.UtilHwp.GetPos(getADSubTitleNewPosXmCheck, getADSubTitleNewPosYmCheck, getADNewContentPosYmCheck)
 
@@ -819,7 +819,7 @@ Partial Public Class HwpRevisedCommand
                         ' lacks "시행한다.".
                         If AdStyleContent_Nodif_text = False Then
                             LeHwp.UtilHwp.findText("시행일",
-                            UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                            UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                             LeHwp.UtilHwp.MoveParaBegin()
                             LeHwp.UtilHwp.HwpRun("Select")
@@ -883,7 +883,7 @@ Partial Public Class HwpRevisedCommand
                     '저장 전 체크 때문에 추가
                     If LeHwp.UtilHwp.GetText(False).Contains("제1조(시행일)") Then
 
-                        LeHwp.UtilHwp.findText("제1조(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOC, "")
+                        LeHwp.UtilHwp.findText("제1조(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                         LeHwp.UtilHwp.MoveParaEnd()
                         LeHwp.UtilHwp.HwpRun("Select")

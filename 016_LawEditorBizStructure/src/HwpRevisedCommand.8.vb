@@ -19,15 +19,15 @@ Partial Public Class HwpRevisedCommand
         ' style. Every type falls back to style 2 unless SetADWrite selects one of the styles 22
         ' to 29.
         Select Case IndexParser.getIndexFirstType(sText)
-            Case LawPartType.TypeHo
+            Case LawPartType.HO
                 NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본
-            Case LawPartType.TypeHang
+            Case LawPartType.HA
                 NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
-            Case LawPartType.TypeMok
+            Case LawPartType.MO
                 NewADHwpCtrl.UtilHwp.ApplyStyle(2)
             Case LawPartType.TypeCham
                 NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
-            Case LawPartType.TypePyo
+            Case LawPartType.NAME_AT
                 If SetADWrite Then
                     NewADHwpCtrl.UtilHwp.ApplyStyle(22)  '머릿말
                 Else
@@ -56,25 +56,25 @@ Partial Public Class HwpRevisedCommand
                 Else
                     NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
                 End If
-            Case LawPartType.Jang
+            Case LawPartType.JA
                 If SetADWrite Then
                     NewADHwpCtrl.UtilHwp.ApplyStyle(25)
                 Else
                     NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
                 End If
-            Case LawPartType.Jeol
+            Case LawPartType.JE
                 If SetADWrite Then
                     NewADHwpCtrl.UtilHwp.ApplyStyle(26)
                 Else
                     NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
                 End If
-            Case LawPartType.Gwan
+            Case LawPartType.GW
                 If SetADWrite Then
                     NewADHwpCtrl.UtilHwp.ApplyStyle(27)
                 Else
                     NewADHwpCtrl.UtilHwp.ApplyStyle(2) '기본 
                 End If
-            Case LawPartType.Pyeon
+            Case LawPartType.PY
                 If SetADWrite Then
                     NewADHwpCtrl.UtilHwp.ApplyStyle(28)
                 Else
@@ -124,9 +124,9 @@ Partial Public Class HwpRevisedCommand
         Dim AnswerInt As Integer = 1
         Dim ADCnt As List(Of String) = New List(Of String)
 
-        NewADHwpCtrl.UtilHwp.MovePos(MovePosConst.moveTOPOFFILE)
+        NewADHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile)
         NewADHwpCtrl.UtilHwp.GetPos(nstart, sposstart, sposend)
-        NewADHwpCtrl.UtilHwp.MovePos(MovePosConst.moveTOPOFCELL)
+        NewADHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfCell)
         NewADHwpCtrl.UtilHwp.GetPos(nend, sposstart2, sposend2)
 
 
@@ -187,7 +187,7 @@ Partial Public Class HwpRevisedCommand
                         sNewText = String.Format("제{0}조", AnswerInt)
                         sNewGHText = Regex.Replace(sFindText, "제(.+?)조", sNewText).Trim
 
-                        NewADHwpCtrl.UtilHwp.findText(sFindText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD)
+                        NewADHwpCtrl.UtilHwp.findText(sFindText, UtilHwpCtrl.SEARCH_DIRECTION.down)
                         NewADHwpCtrl.UtilHwp.ReplaceString(sFindText, sNewGHText)
 
                         AnswerInt += 1
@@ -195,7 +195,7 @@ Partial Public Class HwpRevisedCommand
                 End If
             End If
 
-            NewADHwpCtrl.UtilHwp.MovePos(MovePosConst.moveNEXTCELL)
+            NewADHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell)
             NewADHwpCtrl.UtilHwp.GetPos(n1, j, n2)
             j = sposstart2
             NewADHwpCtrl.UtilHwp.GetPos(nstart, sposstart2, sposend2)
@@ -204,12 +204,12 @@ Partial Public Class HwpRevisedCommand
 
         ' Because And does not short-circuit, the search runs and moves the cursor even when the
         ' count is not 1.
-        If ADCnt.Count = 1 And NewADHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD) Then
+        If ADCnt.Count = 1 And NewADHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down) Then
             '시행일 목록이 하나인 경우 조문 3줄로 강제 표시
             '한줄에 복사/붙여넣기 형식으로 작성된 시행일 조문을 3줄로 재 작성
             Dim sOrgData As String
 
-            NewADHwpCtrl.UtilHwp.findText("제1조(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD)
+            NewADHwpCtrl.UtilHwp.findText("제1조(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down)
             NewADHwpCtrl.UtilHwp.MoveParaEnd()
             NewADHwpCtrl.UtilHwp.HwpRun("Select")
             NewADHwpCtrl.UtilHwp.MoveParaBegin()
@@ -232,9 +232,9 @@ Partial Public Class HwpRevisedCommand
         '커서가 있는 셀의 영역을 좌표로 
         HwpCtrl.UtilHwp.findText("(시행일)")
         ' This replaces the whole table row that holds the first "(시행일)" with hwpContent.
-        HwpCtrl.UtilHwp.MovePos(MovePosConst.moveSTARTOFROW)
+        HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfCell)
         HwpCtrl.UtilHwp.GetPos(nflist, nCellstartPos, nCellstartPos2)
-        HwpCtrl.UtilHwp.MovePos(MovePosConst.moveENDOFROW)
+        HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfCell)
         HwpCtrl.UtilHwp.GetPos(nflist2, nCellEndPos, nCellEndPos2) ' 오른쪽 커서 가 
 
         '좌표에 해당하는 데이타 삭제

@@ -131,7 +131,7 @@ Partial Public Class HwpRevisedCommand
                         ' text and the colour covers the tagged span. Each search continues
                         ' forward from the previous match, so the words are coloured in the order
                         ' they occur. A repeated word matches its next occurrence.
-                        cmdHwpCtrl.UtilHwp.findText(RevisionResouce.REV_MARKTAG_PAIR(4, 0) & revContsWord.m_word & RevisionResouce.REV_MARKTAG_PAIR(4, 1), UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.ONLY_CUR_CELL)
+                        cmdHwpCtrl.UtilHwp.findText(RevisionResouce.REV_MARKTAG_PAIR(4, 0) & revContsWord.m_word & RevisionResouce.REV_MARKTAG_PAIR(4, 1), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top)
                         cmdHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0))
                     Next
                     ' The cursor goes back to the paragraph start so the date search covers the
@@ -140,7 +140,7 @@ Partial Public Class HwpRevisedCommand
                     '개정일자문 색상 BLUE 처리
                     Dim rev_date_list As List(Of LawWord) = LawUtil.getRevContWordList(revCont.m_rev_indi_sbr.ToString(), RevisionResouce.REV_MARKTAG_PAIR(5, 0), RevisionResouce.REV_MARKTAG_PAIR(5, 1))
                     For Each revDateWord As LawWord In rev_date_list
-                        cmdHwpCtrl.UtilHwp.findText(RevisionResouce.REV_MARKTAG_PAIR(5, 0) & revDateWord.m_word & RevisionResouce.REV_MARKTAG_PAIR(5, 1), UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.ONLY_CUR_CELL)
+                        cmdHwpCtrl.UtilHwp.findText(RevisionResouce.REV_MARKTAG_PAIR(5, 0) & revDateWord.m_word & RevisionResouce.REV_MARKTAG_PAIR(5, 1), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top)
                         cmdHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255))
                     Next
                     ' This restores the end-of-statement position saved before colouring, so later
@@ -171,7 +171,7 @@ Partial Public Class HwpRevisedCommand
                                     ' LawPartType is compared by value. Types at or below
                                     ' Detail_Sub_Item, other than NONE, are not written by this
                                     ' block, and neither is the article-number area.
-                                    If (revLawPart.m_indx_type = LawPartType.NONE Or revLawPart.m_indx_type > LawPartType.Detail_Sub_Item) And Not revLawGrp.m_rev_area = LawRevPartArea.BASE_ARTICLE_NO Then
+                                    If (revLawPart.m_indx_type = LawPartType.NULL Or revLawPart.m_indx_type > LawPartType.Detail_Sub_Item) And Not revLawGrp.m_rev_area = LawRevPartArea.ITEM_NO Then
                                         'IsParentLine
                                         If cmdHwpCtrl.UtilHwp.GetParaText().Trim.Length > 0 OrElse cmdHwpCtrl.UtilHwp.hasObjectInLine() Then
                                             cmdHwpCtrl.UtilHwp.MoveParaEnd()
@@ -257,7 +257,7 @@ Partial Public Class HwpRevisedCommand
                                                     If revLawPart.m_pos_list <= 0 AndAlso Not revLawPart.m_child_list Is Nothing Then
                                                         For Each chdPart As LawPart In revLawPart.m_child_list
                                                             If chdPart.m_ctxt_type = LawCommonCd.ContextType.ImageCode Then
-                                                                revHwpCtrl.UtilHwp.MovePos(chdPart.m_pos_list, chdPart.m_pos_para)
+                                                                revHwpCtrl.UtilHwp.MovePos(chdPart.m_pos_list, chdPart.m_pos_para, 0)
                                                                 revHwpCtrl.UtilHwp.SelectCtrlReverse()
                                                                 revHwpCtrl.UtilHwp.Copy()
                                                                 cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
@@ -282,7 +282,7 @@ Partial Public Class HwpRevisedCommand
                                                                 cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                                                 cmdHwpCtrl.UtilHwp.Paste()
                                                             ElseIf chdPart.m_ctxt_type = LawCommonCd.ContextType.FormulaCode Then
-                                                                revHwpCtrl.UtilHwp.MovePos(chdPart.m_pos_list, chdPart.m_pos_para)
+                                                                revHwpCtrl.UtilHwp.MovePos(chdPart.m_pos_list, chdPart.m_pos_para, 0)
                                                                 ' A formula is copied by selecting its whole
                                                                 ' paragraph, whereas images and tables are selected
                                                                 ' as the control before the cursor.
@@ -338,19 +338,19 @@ Partial Public Class HwpRevisedCommand
                                                     End If
                                                     For Each chdLawPart As LawPart In revLawPart.m_child_list
                                                         If chdLawPart.m_ctxt_type = LawCommonCd.ContextType.ImageCode Then
-                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para)
+                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para, 0)
                                                             revHwpCtrl.UtilHwp.SelectCtrlReverse()
                                                             revHwpCtrl.UtilHwp.Copy()
                                                             cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                                             cmdHwpCtrl.UtilHwp.Paste()
                                                         ElseIf chdLawPart.m_ctxt_type = LawCommonCd.ContextType.TableCode Then
-                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para)
+                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para, 0)
                                                             revHwpCtrl.UtilHwp.SelectCtrlReverse()
                                                             revHwpCtrl.UtilHwp.Copy()
                                                             cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                                             cmdHwpCtrl.UtilHwp.Paste()
                                                         ElseIf chdLawPart.m_ctxt_type = LawCommonCd.ContextType.FormulaCode Then
-                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para)
+                                                            revHwpCtrl.UtilHwp.MovePos(chdLawPart.m_pos_list, chdLawPart.m_pos_para, 0)
                                                             revHwpCtrl.UtilHwp.SelectPara()
                                                             revHwpCtrl.UtilHwp.Copy()
                                                             cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
@@ -369,7 +369,7 @@ Partial Public Class HwpRevisedCommand
                                                 ' m_child_list must be set whenever m_ctxt_cont is.
                                                 For Each childPart As LawPart In revLawPart.m_child_list
                                                     If childPart.m_ctxt_type = LawCommonCd.ContextType.ImageCode Then
-                                                        revHwpCtrl.UtilHwp.MovePos(childPart.m_pos_list, childPart.m_pos_para)
+                                                        revHwpCtrl.UtilHwp.MovePos(childPart.m_pos_list, childPart.m_pos_para, 0)
                                                         revHwpCtrl.UtilHwp.SelectCtrlReverse()
                                                         revHwpCtrl.UtilHwp.Copy()
                                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
@@ -389,7 +389,7 @@ Partial Public Class HwpRevisedCommand
                                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                                         cmdHwpCtrl.UtilHwp.Paste()
                                                     ElseIf childPart.m_ctxt_type = LawCommonCd.ContextType.FormulaCode Then
-                                                        revHwpCtrl.UtilHwp.MovePos(childPart.m_pos_list, childPart.m_pos_para)
+                                                        revHwpCtrl.UtilHwp.MovePos(childPart.m_pos_list, childPart.m_pos_para, 0)
                                                         revHwpCtrl.UtilHwp.SelectPara()
                                                         revHwpCtrl.UtilHwp.Copy()
                                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
@@ -586,4 +586,20 @@ Partial Public Class HwpRevisedCommand
             cmdHwpCtrl.UtilHwp.SetCtrlObjectTreatAsCharAll(False, True)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Predicates for the table areas of a 표 revision: the table itself, a header (name) cell and
+    ''' a value cell.
+    ''' </summary>
+    Private Function fineTableArea(ByVal part As LawPart) As Boolean
+        Return part.m_ctxt_type = LawCommonCd.ContextType.TableCode
+    End Function
+
+    Private Function findCellname(ByVal part As LawPart) As Boolean
+        Return part.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso DirectCast(part, LawTbCell).IsHeader
+    End Function
+
+    Private Function findValue(ByVal part As LawPart) As Boolean
+        Return part.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso Not DirectCast(part, LawTbCell).IsHeader
+    End Function
 End Class

@@ -61,7 +61,7 @@ Partial Public Class HwpRevisedCommand
                                      rsp_data.m_doc_name, _
                                      rev_type)
 
-            Case LawEditor.FrameWork.Com.LawViewType.VIEW_TYPE_AD_FILE
+            Case LawEditor.FrameWork.Com.LawViewType.AD
                 For Each v_ad_data In rsp_data.m_ad_docs
                     setRevlTitleContents(v_ad_data.m_rev_grp_list, _
                                          rsp_data.m_docm_grp, _
@@ -73,7 +73,7 @@ Partial Public Class HwpRevisedCommand
                 Next
             Case LawEditor.FrameWork.Com.LawViewType.VIEW_TYPE_BODY_N_AD
 
-            Case LawEditor.FrameWork.Com.LawViewType.VIEW_TYPE_BODY
+            Case LawEditor.FrameWork.Com.LawViewType.BODY
             Case Else
         End Select
 
@@ -97,7 +97,7 @@ Partial Public Class HwpRevisedCommand
         Dim contpos_endx = -1
         Dim contpos_nstx = New List(Of String)
 
-        getContPosHwp(revl_docx, LawEditor.FrameWork.Com.RevionCommandContextType.REV_CMD_BODY, contpos_sttx, contpos_endx, contpos_nstx, Nothing)
+        getContPosHwp(revl_docx, LawEditor.FrameWork.Com.RevionCommandContextType.BODY_REV, contpos_sttx, contpos_endx, contpos_nstx, Nothing)
 
         ' Both positions start at -1, so when getContPosHwp leaves them unchanged the
         ' insertion still runs.
@@ -115,14 +115,14 @@ Partial Public Class HwpRevisedCommand
                 If strRevTitle.Length > 0 Then
                     ' Text is inserted only when it is not already found anywhere in the
                     ' document, so repeated calls do not duplicate it.
-                    If revl_docx.UtilHwp.findText(strRevTitle, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "") = False Then
+                    If revl_docx.UtilHwp.findText(strRevTitle, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = False Then
                         ' The empty paragraph is created first and the cursor steps back into
                         ' it, so the font and alignment apply to the new title rather than to
                         ' existing text.
                         revl_docx.UtilHwp.InsertText(vbNewLine)
                         revl_docx.UtilHwp.MovePrevPara()
                         revl_docx.UtilHwp.setFontSize(16, "")
-                        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+                        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                         revl_docx.UtilHwp.setFontBold(True, "")
                         revl_docx.UtilHwp.InsertText(strRevTitle)
                         revl_docx.UtilHwp.InsertEnter(True)
@@ -131,10 +131,10 @@ Partial Public Class HwpRevisedCommand
                 End If
 
                 If strRevHead.Length > 0 Then
-                    If revl_docx.UtilHwp.findText(strRevHead, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "") = False Then
+                    If revl_docx.UtilHwp.findText(strRevHead, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = False Then
                         ' Resets alignment and bold so the header does not inherit the
                         ' centered bold title format.
-                        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_LEFT, "")
+                        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                         revl_docx.UtilHwp.setFontBold(False, "")
                         revl_docx.UtilHwp.MoveParaBegin()
                         revl_docx.UtilHwp.InsertText(strRevHead)
@@ -160,9 +160,9 @@ Partial Public Class HwpRevisedCommand
         revl_docx.UtilHwp.ApplyStyle(9, False)
         revl_docx.UtilHwp.setFontBold(True, "")
         revl_docx.UtilHwp.setFontSize(16, "")
-        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+        revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
 
-        revl_docx.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "")
+        revl_docx.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
         Dim list_no As Integer, para As Integer, pos As Integer
 
@@ -172,7 +172,7 @@ Partial Public Class HwpRevisedCommand
         If para > 0 Then
             revl_docx.UtilHwp.SelectPara()
             revl_docx.UtilHwp.setFontBold(True, "")
-            revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+            revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
         End If
 
     End Sub
@@ -222,7 +222,7 @@ Partial Public Class HwpRevisedCommand
 
             revl = New RevCommandGroup()
             revl.m_rev_indi_sbr.Append(rev_title)
-            revl.m_revl_indi_type = RevCommandDescType.CMD_TITLE
+            revl.m_revl_indi_type = RevCommandDescType.TITLE
 
             ' The title must sit at index 0 and the header at index 1, so the title is
             ' inserted first and the header after it.
@@ -251,13 +251,13 @@ Partial Public Class HwpRevisedCommand
 
         innn_docx.UtilHwp.MovePos(2)
 
-        innn_docx.UtilHwp.findText(cmdRevTitleDesc, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "")
+        innn_docx.UtilHwp.findText(cmdRevTitleDesc, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
         If lawTitle.Trim().Length > 0 Then
             If innn_docx.UtilHwp.GetParaText(-1).StartsWith(lawTitle.Trim()) Then
                 innn_docx.UtilHwp.MoveParaBegin()
                 innn_docx.UtilHwp.SelectPara()
-                innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+                innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                 innn_docx.UtilHwp.hwpCtrlSetFont(16, FrameWork.Com.ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True, False, "")
                 innn_docx.UtilHwp.setFontSize(16, "")
                 innn_docx.UtilHwp.setFontBold(True, "")
@@ -268,7 +268,7 @@ Partial Public Class HwpRevisedCommand
                     innn_docx.UtilHwp.InsertEnter(True)
                     innn_docx.UtilHwp.MovePrevPara()
                 End If
-                innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_LEFT, "")
+                innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                 innn_docx.UtilHwp.DeleteCrLf(1, False)
             End If
         End If
@@ -282,7 +282,7 @@ Partial Public Class HwpRevisedCommand
             ' Tries at most 11 paragraphs; cnt reaching 11 ends the loop. Only a paragraph
             ' whose trimmed text equals lawTitle exactly is formatted.
             Do
-                innn_docx.UtilHwp.findText(lawTitle, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "")
+                innn_docx.UtilHwp.findText(lawTitle, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 innn_docx.UtilHwp.MoveParaBegin()
                 innn_docx.UtilHwp.GetTextPara(text)
                 If text.Trim().Equals(lawTitle) = True Then
@@ -292,7 +292,7 @@ Partial Public Class HwpRevisedCommand
                     ' Selects from the paragraph start to its end position, so formatting
                     ' stays inside that one paragraph.
                     innn_docx.UtilHwp.SelectText(para, 0, para, pos)
-                    innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+                    innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                     innn_docx.UtilHwp.setFontBold(True, "")
                     innn_docx.UtilHwp.setFontSize(16, "")
                     innn_docx.UtilHwp.hwpCtrlSetFont(16, FrameWork.Com.ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True, False, "")
@@ -307,7 +307,7 @@ Partial Public Class HwpRevisedCommand
 
         Dim rev_bf = ""
 
-        innn_docx.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_SFC, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_ALL_DOC, "")
+        innn_docx.UtilHwp.findText(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
         innn_docx.UtilHwp.GetTextPara(rev_bf)
 
         ' Formatting needs the whole trimmed paragraph to equal the heading, so a sentence
@@ -315,7 +315,7 @@ Partial Public Class HwpRevisedCommand
         If rev_bf.Trim().Equals(LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
             innn_docx.UtilHwp.MoveParaBegin()
             innn_docx.UtilHwp.SelectPara()
-            innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER, "")
+            innn_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
             innn_docx.UtilHwp.setFontBold(True, "")
             innn_docx.UtilHwp.MoveParaEnd()
 

@@ -38,11 +38,11 @@ Partial Public Class HwpRevisedCommand
         ' The document type REV_CSD is checked before any revision type, so it wins over PartCode,
         ' AllCode and ScattCode. MocCode, NoneCode and UnknownCode leave sRevCmd empty, and an
         ' empty command paragraph is still inserted.
-        If revCoreData.m_docm_type = LawType.REV_CSD Then
+        If revCoreData.m_docm_type = LawType.CSD Then
             sRevCmd = String.Concat("", revCoreData.m_doc_name.TrimEnd, " ", RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.CsdRev)
-        ElseIf revCoreData.m_rev_type = LawRevType.PartCode Then
+        ElseIf revCoreData.m_rev_type = LawRevType.PARTREVISION Then
             sRevCmd = String.Concat("", revCoreData.m_doc_name.TrimEnd, " ", RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.PartRev)
-        ElseIf revCoreData.m_rev_type = LawRevType.AllCode Then
+        ElseIf revCoreData.m_rev_type = LawRevType.ALLREVISION Then
             sRevCmd = String.Concat("", revCoreData.m_doc_name.TrimEnd, " ", RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.AllRev)
         ElseIf revCoreData.m_rev_type = LawRevType.ScattCode Then
             ' ScattCode places a postposition chosen by getPostPosition for the trimmed name
@@ -141,11 +141,11 @@ Partial Public Class HwpRevisedCommand
                 ' template is opened in its place.
                 If sData2 Is Nothing OrElse revCoreData.m_is_othr_tab Then
                     sVaildHwp = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01)
-                    Call hwpCtrl.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.NoInitScan, False)
+                    Call hwpCtrl.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
                 ElseIf sData2.Trim.Equals("") Then
                     sVaildHwp = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01)
-                    Call hwpCtrl.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.NoInitScan, False)
+                    Call hwpCtrl.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.modeEditMode, False)
                 End If
 
                 sSubDocType = UtilContents.getLawSubTypeFullDesc(revCoreData.m_docm_type, revCoreData.m_docm_subn, revCoreData.m_docm_etcn)
@@ -235,7 +235,7 @@ Partial Public Class HwpRevisedCommand
                         End If
 
                         Call hwpCtrl.UtilHwp.MovePos(10)
-                        If hwpCtrl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.None, "") Then
+                        If hwpCtrl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                             Call hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                             Call hwpCtrl.UtilHwp.DeleteCrLf(0, True)
 
@@ -332,7 +332,7 @@ Partial Public Class HwpRevisedCommand
 
                             ' Selects from the start of the supplementary title paragraph to the
                             ' end of hwpDocCmd.
-                            Call hwpDocCmd.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.None, "")
+                            Call hwpDocCmd.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                             Call hwpDocCmd.UtilHwp.MoveParaBegin()
                             Call hwpDocCmd.UtilHwp.GetPos(iList, iAdStPara, Nothing)
 
@@ -355,7 +355,7 @@ Partial Public Class HwpRevisedCommand
                                 sVaildHwp = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01)
                                 ' Pasting into a fresh template lets styles be stripped without
                                 ' touching hwpDocCmd. Only the re-formatted copy reaches hwpCtrl.
-                                Call hwpRangeCopy.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.NoInitScan, False)
+                                Call hwpRangeCopy.UtilHwp.Open(sVaildHwp, UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
                                 Call hwpDocCmd.UtilHwp.Copy()
                                 Call hwpRangeCopy.UtilHwp.Paste()
@@ -365,7 +365,7 @@ Partial Public Class HwpRevisedCommand
                                 sSTmpt = hwpRangeCopy.UtilHwp.GetText(False)
 
                                 If sSTmpt IsNot Nothing AndAlso sSTmpt.Contains(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
-                                    Call hwpRangeCopy.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.None, "")
+                                    Call hwpRangeCopy.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.Down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                                 End If
                                 Call hwpRangeCopy.UtilHwp.MoveParaBegin()

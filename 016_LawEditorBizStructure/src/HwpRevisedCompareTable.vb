@@ -14,6 +14,103 @@ Public Class HwpRevisedCompareTable
     Private Shared Property danseoStr As String
 
     ''' <summary>
+    ''' Builds the 신구조문대비표 of revCoreData.m_body_ctxt_data.RevisionCompareList on the table
+    ''' template: one row per entry, the current text on the left with its changed words underlined,
+    ''' the revised text on the right (setRevCont: new words underlined, unchanged runs as dashes
+    ''' placed by getUnderlinePos). Tables, images and formulas of entries without differences are
+    ''' copied from currHwpData and revvHwpData when given. A batch run appends the table to
+    ''' prevTableData. With no entries, compareHwpData comes back unchanged.
+    ''' </summary>
+    Public Function makesCompareTableDocs(ByVal revCoreData As RevCoreData, ByVal isBatch As Boolean, ByVal prevTableData As String, _
+                                          Optional ByVal compareHwpData As String = "", Optional ByVal currHwpData As String = "", _
+                                          Optional ByVal revvHwpData As String = "") As String
+        Dim compareList As List(Of RevCompInfo) = Nothing
+        If revCoreData IsNot Nothing AndAlso revCoreData.m_body_ctxt_data IsNot Nothing Then
+            compareList = revCoreData.m_body_ctxt_data.RevisionCompareList
+        End If
+        If compareList Is Nothing OrElse compareList.Count = 0 Then Return compareHwpData
+
+        Dim tableCtrl As New LEHwpEdit
+        Dim currCtrl As LEHwpEdit = Nothing
+        Dim revvCtrl As LEHwpEdit = Nothing
+        Try
+            If Not String.IsNullOrEmpty(currHwpData) Then
+                currCtrl = New LEHwpEdit
+                currCtrl.UtilHwp.SetData(currHwpData, False)
+            End If
+            If Not String.IsNullOrEmpty(revvHwpData) Then
+                revvCtrl = New LEHwpEdit
+                revvCtrl.UtilHwp.SetData(revvHwpData, False)
+            End If
+
+            tableCtrl.UtilHwp.InsertHWPFile(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TBL_02), True)
+            ' The caret goes from the header cell down into the template's first row.
+            tableCtrl.UtilHwp.MoveToBegin()
+            tableCtrl.UtilHwp.findText("개   정   안")
+            tableCtrl.UtilHwp.HwpRun("Cancel")
+            tableCtrl.UtilHwp.MoveDown()
+            tableCtrl.UtilHwp.TableColBegin()
+
+            For count As Integer = 0 To compareList.Count - 1
+                Dim info As RevCompInfo = compareList(count)
+                Dim cellList, cellPara, cellPos As Integer
+                tableCtrl.UtilHwp.GetPos(cellList, cellPara, cellPos)
+
+                insertUnderlinedText(tableCtrl, If(info.m_curr_cont, ""))
+                If currCtrl IsNot Nothing Then appendObjectData(currCtrl, tableCtrl, info.m_curr_law_list)
+
+                Dim posStr As String = ""
+                tableCtrl.UtilHwp.SetPos(cellList, cellPara, cellPos)
+                getUnderlinePos(tableCtrl, info, posStr)
+
+                tableCtrl.UtilHwp.MoveTableRightCell()
+                setRevCont(tableCtrl, If(info.m_revv_cont, ""), posStr)
+                If revvCtrl IsNot Nothing Then appendObjectData(revvCtrl, tableCtrl, info.m_revv_law_list)
+
+                If count < compareList.Count - 1 Then
+                    tableCtrl.UtilHwp.TableAppendRow()
+                    tableCtrl.UtilHwp.TableColBegin()
+                End If
+            Next
+
+            Dim tableData As String = tableCtrl.UtilHwp.GetData(False)
+            If isBatch AndAlso Not String.IsNullOrEmpty(prevTableData) Then
+                tableCtrl.UtilHwp.SetData(prevTableData, False)
+                tableCtrl.UtilHwp.MoveToEnd()
+                tableCtrl.UtilHwp.InsertHWPFileData(tableData)
+                tableData = tableCtrl.UtilHwp.GetData(False)
+            End If
+            Return tableData
+        Finally
+            tableCtrl.Dispose()
+            If currCtrl IsNot Nothing Then currCtrl.Dispose()
+            If revvCtrl IsNot Nothing Then revvCtrl.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Types text at the caret with the spans between the underline tags underlined; the other
+    ''' revision tags are dropped.
+    ''' </summary>
+    Private Shared Sub insertUnderlinedText(ByVal hwpCtrl As LEHwpEdit, ByVal text As String)
+        Dim pieces As String() = text.Split(New String() {UnderOpenTag}, StringSplitOptions.None)
+        For i As Integer = 0 To pieces.Length - 1
+            Dim underlined As String = ""
+            Dim plain As String = pieces(i)
+            If i > 0 AndAlso plain.Contains(UnderCloseTag) Then
+                underlined = plain.Substring(0, plain.IndexOf(UnderCloseTag))
+                plain = plain.Substring(plain.IndexOf(UnderCloseTag) + UnderCloseTag.Length)
+            End If
+            If underlined.Length > 0 Then
+                hwpCtrl.UtilHwp.setUnderLine(True, "", False)
+                hwpCtrl.UtilHwp.InsertText(UtilString.removeCompareTag(underlined))
+                hwpCtrl.UtilHwp.setUnderLine(False, "", False)
+            End If
+            If plain.Length > 0 Then hwpCtrl.UtilHwp.InsertText(UtilString.removeCompareTag(plain))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Rebuilds one revised passage at the caret. sOriginalTxt carries dash tags (deleted text) and
     ''' underline tags (new text). posStr is a "|"-separated list of "para,line,column" entries, one
     ''' taken per marked span in order. Plain text is inserted as is, new text is underlined, and
@@ -367,7 +464,7 @@ D3:
         For Each frePart In frePartList
             If (Not addAfter) AndAlso (idxType IsNot Nothing) AndAlso (idxType.m_ctxt_cont IsNot Nothing) AndAlso (idxType.m_ctxt_cont.IndexOf(")") > 0) AndAlso (frePart.IndexOf(")") > 0) Then
                 addAfter = True
-                If (idxType.m_indx_type = LawPartType.목) AndAlso (idxType.m_ctxt_cont.IndexOf(")") >= 0) Then
+                If (idxType.m_indx_type = LawPartType.MO) AndAlso (idxType.m_ctxt_cont.IndexOf(")") >= 0) Then
                     idxList.Add(frePart)
                 Else
                     idxList.Add(frePart)
@@ -392,7 +489,7 @@ D3:
                     Dim srcList As String() = tPart.Split("."c)
                     For Each oLawPart As LawPart In compareInfo.m_curr_law_list
 
-                        If oLawPart.m_indx_type = LawPartType.목 AndAlso oLawPart.m_child_list IsNot Nothing AndAlso oLawPart.m_child_list.Count > 0 Then
+                        If oLawPart.m_indx_type = LawPartType.MO AndAlso oLawPart.m_child_list IsNot Nothing AndAlso oLawPart.m_child_list.Count > 0 Then
                             oLawPart = oLawPart.m_child_list(0)
                         End If
                         If (oLawPart.m_rrtl_list.Count > 1) Then
@@ -592,7 +689,7 @@ D2:
             ' if it holds an underline open tag, and is written with its tags removed.
             For Each info As EmpCompInfo In at.EmpCompInfoList
                 If info.EmpTitleDesc.Trim = "ㆍ" Then
-                    hwpCtrl_.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Dot, "")
+                    hwpCtrl_.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                 Else
                     hwpCtrl_.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                 End If

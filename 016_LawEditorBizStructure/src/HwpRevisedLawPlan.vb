@@ -25,7 +25,7 @@ Public Class HwpRevisedLawPlan
     ''' Decides which heading patterns getContentsLocation uses; convertPlanDocTo and the
     ''' constructor set it.
     ''' </summary>
-    Dim m_subm_plan_type As LawContentPlanType = LawContentPlanType.안
+    Dim m_subm_plan_type As LawContentPlanType = LawContentPlanType.PlanTypeGov
 
     ''' <summary>
     ''' Outputs of the last KeyIndicator call. m_indi_prn_pgno is the printed page compared with
@@ -153,7 +153,7 @@ Public Class HwpRevisedLawPlan
     ''' and a page break are then put in front and the fields filled. ref_rev_leg_data is replaced
     ''' only when every step succeeds.
     ''' </summary>
-    Public Sub setHardPageView(ByRef ref_rev_leg_data As String, ByVal is_view As Boolean, ByVal innn_law_is_exam As Boolean, Optional opt_plan_type As LawContentPlanType = LawContentPlanType.안)
+    Public Sub setHardPageView(ByRef ref_rev_leg_data As String, ByVal is_view As Boolean, ByVal innn_law_is_exam As Boolean, Optional opt_plan_type As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
         Dim API_HWP_CTRL As LEHwpEdit = Nothing
         Dim TMPT_HWP_CTRL As LEHwpEdit = Nothing
@@ -172,7 +172,7 @@ Public Class HwpRevisedLawPlan
 
 
             API_HWP_CTRL.UtilHwp.MovePos(2)
-            If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.제안이유및주요내용, "", False, -1) = True) Then
+            If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.BODY_REASON_PG, "", False, -1) = True) Then
                 Dim end_para As Integer = 0
                 end_para = API_HWP_CTRL.UtilHwp.getLastPara()
                 API_HWP_CTRL.UtilHwp.MovePos(6)
@@ -190,7 +190,7 @@ Public Class HwpRevisedLawPlan
                     API_HWP_CTRL.UtilHwp.MovePos(6)
                     API_HWP_CTRL.UtilHwp.SelectBlock(0, 0, m_indi_para_pos, 0)
                     API_HWP_CTRL.UtilHwp.Delete()
-                    API_HWP_CTRL.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignLeft, "")
+                    API_HWP_CTRL.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                 End If
             ElseIf (Not is_view) And (PageNo > 1) Then
                 Dim before_indent As Integer = -1
@@ -199,13 +199,13 @@ Public Class HwpRevisedLawPlan
                 ' ref_pos becomes the earliest of the three section starts. It can only move
                 ' earlier. It stays -1 when 제안이유및주요내용 is missing, because -1 is never greater than
                 ' a found start.
-                If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.제안이유및주요내용, "", False, -1) = True) Then
+                If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.BODY_REASON_PG, "", False, -1) = True) Then
                     ref_pos = m_cont_para_beg
                 End If
                 If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.제안이유, "", False, -1) = True) AndAlso (ref_pos > m_cont_para_beg) Then
                     ref_pos = m_cont_para_beg
                 End If
-                If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.주요내용, "", False, -1) = True) AndAlso (ref_pos > m_cont_para_beg) Then
+                If (getContentsLocation(API_HWP_CTRL, RevionPlanContextType.BODY_SUMMARY, "", False, -1) = True) AndAlso (ref_pos > m_cont_para_beg) Then
                     ref_pos = m_cont_para_beg
                 End If
                 API_HWP_CTRL.UtilHwp.MovePos(2)
@@ -223,7 +223,7 @@ Public Class HwpRevisedLawPlan
                     If (PageNo1 > 1) OrElse ((ref_pos > 0) And (para >= ref_pos)) Then
                         API_HWP_CTRL.UtilHwp.SelectBlock(0, 0, para, 0)
                         API_HWP_CTRL.UtilHwp.Delete()
-                        API_HWP_CTRL.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignLeft, "")
+                        API_HWP_CTRL.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                         Exit While
                     End If
                     If (before_indent = para) Then
@@ -249,13 +249,13 @@ Public Class HwpRevisedLawPlan
                 End If
                 ' The cover depends on law type and layout. For 법률, 대통령령 and 고시 with a layout
                 ' other than 안 or 의안, only the page break is added.
-                If (m_doc_map_type = LawType.법률 Or m_doc_map_type = LawType.대통령령 Or m_doc_map_type = LawType.고시) Then
-                    If (opt_plan_type = LawContentPlanType.안) Then
+                If (m_doc_map_type = LawType.ACT Or m_doc_map_type = LawType.PD Or m_doc_map_type = LawType.고시) Then
+                    If (opt_plan_type = LawContentPlanType.PlanTypeGov) Then
                         TMPT_HWP_CTRL.UtilHwp.appendTemplete(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_LIC_TIT_01), False)
-                    ElseIf (opt_plan_type = LawContentPlanType.의안) Then
+                    ElseIf (opt_plan_type = LawContentPlanType.PlanTypeCou) Then
                         TMPT_HWP_CTRL.UtilHwp.appendTemplete(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_LIC_TIT_02), False)
                     End If
-                ElseIf (m_doc_map_type = LawType.조례) Then
+                ElseIf (m_doc_map_type = LawType.AL) Then
                     TMPT_HWP_CTRL.UtilHwp.appendTemplete(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ORD_TIT_01), False)
                 Else
                     TMPT_HWP_CTRL.UtilHwp.appendTemplete(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_TIT_01), False)
@@ -322,7 +322,7 @@ Public Class HwpRevisedLawPlan
                 Next
                 API_HWP_CTRL.UtilHwp.MoveFileTop()
                 If isView = True Then
-                    If m_rev_type = LawRevType.제정 Then
+                    If m_rev_type = LawRevType.ENACTMENT Then
                         API_HWP_CTRL.UtilHwp.InsertHWPFile(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.LRP_ASS_HEAD_ORD_01), False)
                     Else
                         API_HWP_CTRL.UtilHwp.InsertHWPFile(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.LRP_ASS_HEAD_ORD_02), False)
@@ -356,7 +356,7 @@ Public Class HwpRevisedLawPlan
             End If
 
             API_HWP_CTRL.UtilHwp.removeBlankPage()
-            updateFieldText(API_HWP_CTRL, False, False, LawContentPlanType.국회안)
+            updateFieldText(API_HWP_CTRL, False, False, LawContentPlanType.PlanTypeAssC)
 
             RevisedPlanData = API_HWP_CTRL.UtilHwp.GetData(False)
         Catch ex1 As ThreadInterruptedException
@@ -417,7 +417,7 @@ Public Class HwpRevisedLawPlan
     ''' (or a fresh template) is loaded, and the reason, main content, title block and comparison
     ''' table are carried over. Does nothing when the target is already the current layout.
     ''' </summary>
-    Public Sub convertPlanDocTo(ByVal workspaceDataList As LawViewMainList, ByVal LawIsExam As Boolean, Optional ByVal convertType_to As LawContentPlanType = LawContentPlanType.안)
+    Public Sub convertPlanDocTo(ByVal workspaceDataList As LawViewMainList, ByVal LawIsExam As Boolean, Optional ByVal convertType_to As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
         If (workspaceDataList.LawViewMainLawDataList.LawContentPlanType = convertType_to) Then
             Exit Sub
@@ -430,21 +430,21 @@ Public Class HwpRevisedLawPlan
 
         Dim planHwpCtrl_from As New LEHwpEdit
         Dim planHwpCtrl_to As New LEHwpEdit
-        Dim sourceContentPlanType As LawContentPlanType = LawContentPlanType.안
+        Dim sourceContentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov
 
         Dim source_doc_data As String = ""
 
         sourceContentPlanType = workspaceDataList.LawViewMainLawDataList.LawContentPlanType
-        source_doc_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData
+        source_doc_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData
 
         Try
 
             LoadingHelper.NowLoading("문서작성", "법령안 문서를 변환하고 있습니다.", False, False)
             planHwpCtrl_from.UtilHwp.SetData(source_doc_data, False)
 
-            Dim doc_type As LawTopType = LawTopType.법률
-            Dim doc_sub_type As LawType = LawType.법률
-            Dim rev_type As LawRevType = LawRevType.일부개정
+            Dim doc_type As LawTopType = LawTopType.Law
+            Dim doc_sub_type As LawType = LawType.ACT
+            Dim rev_type As LawRevType = LawRevType.PARTREVISION
             Dim etcTypeName As String = ""
             Dim doc_title As String = ""
             ' The parsed title replaces the stored name and types only when no name is set or the
@@ -464,14 +464,14 @@ Public Class HwpRevisedLawPlan
             ' The source is saved before switching, so converting back later starts from the
             ' edited copy.
             Select Case sourceContentPlanType
-                Case LawContentPlanType.안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov = source_doc_data
-                Case LawContentPlanType.정부안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG = source_doc_data
-                Case LawContentPlanType.국회안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC = source_doc_data
-                Case LawContentPlanType.의안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou = source_doc_data
+                Case LawContentPlanType.PlanTypeGov
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov = source_doc_data
+                Case LawContentPlanType.PlanTypeAssG
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG = source_doc_data
+                Case LawContentPlanType.PlanTypeAssC
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC = source_doc_data
+                Case LawContentPlanType.PlanTypeCou
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou = source_doc_data
             End Select
 
             LoadingHelper.ProgressBarPerformStep(20, "")
@@ -490,13 +490,13 @@ Public Class HwpRevisedLawPlan
             End If
             LoadingHelper.ProgressBarPerformStep(22, "")
 
-            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.개정이유, "", False, -1)) Then
+            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.BODY_REASON, "", False, -1)) Then
                 planHwpCtrl_from.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
                 PORP_CONTENTS = planHwpCtrl_from.UtilHwp.GetData(True)
             End If
             LoadingHelper.ProgressBarPerformStep(24, "")
 
-            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.주요내용, "", False, -1)) Then
+            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.BODY_SUMMARY, "", False, -1)) Then
                 planHwpCtrl_from.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
                 DP_CONTENTS = planHwpCtrl_from.UtilHwp.GetData(True)
                 Dim text_DP As String = UtilHwpCtrl.getHwpText(DP_CONTENTS)
@@ -515,11 +515,11 @@ Public Class HwpRevisedLawPlan
             End If
             LoadingHelper.ProgressBarPerformStep(32, "")
 
-            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.신구조문대비표, "", False, -1)) Then
+            If (getContentsLocation(planHwpCtrl_from, RevionPlanContextType.COMPARE, "", False, -1)) Then
                 ' When a 법률 plan moves from 안 or 의안 to 국회안 or 정부안 and the source has the F_입안부서
                 ' field, the last paragraph of the comparison range is left out. This applies only
                 ' when the range has at least three paragraphs.
-                If (workspaceDataList.LawViewMainLawDataList.LawType = LawType.법률) AndAlso Not (sourceContentPlanType = LawContentPlanType.국회안 Or sourceContentPlanType = LawContentPlanType.정부안) AndAlso (convertType_to = LawContentPlanType.국회안 Or convertType_to = LawContentPlanType.정부안) Then
+                If (workspaceDataList.LawViewMainLawDataList.LawType = LawType.ACT) AndAlso Not (sourceContentPlanType = LawContentPlanType.PlanTypeAssC Or sourceContentPlanType = LawContentPlanType.PlanTypeAssG) AndAlso (convertType_to = LawContentPlanType.PlanTypeAssC Or convertType_to = LawContentPlanType.PlanTypeAssG) Then
                     If (planHwpCtrl_from.UtilHwp.IsExistField("F_입안부서") = True) And (m_cont_para_beg < m_cont_para_end - 1) Then
                         planHwpCtrl_from.UtilHwp.SelectBlock(m_cont_para_beg, m_cont_para_end - 1)
                     Else
@@ -535,14 +535,14 @@ Public Class HwpRevisedLawPlan
 
             Dim source_view_data As String = ""
             Select Case convertType_to
-                Case LawContentPlanType.안
-                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov
-                Case LawContentPlanType.정부안
-                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG
-                Case LawContentPlanType.국회안
-                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC
-                Case LawContentPlanType.의안
-                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou
+                Case LawContentPlanType.PlanTypeGov
+                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov
+                Case LawContentPlanType.PlanTypeAssG
+                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG
+                Case LawContentPlanType.PlanTypeAssC
+                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC
+                Case LawContentPlanType.PlanTypeCou
+                    source_view_data = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou
             End Select
 
             planHwpCtrl_to.UtilHwp.SetData(source_view_data, False)
@@ -569,11 +569,11 @@ Public Class HwpRevisedLawPlan
                 planHwpCtrl_to.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
                 planHwpCtrl_to.UtilHwp.InsertData(ATFM_CONTENTS)
             End If
-            If (PORP_CONTENTS IsNot Nothing) AndAlso (PORP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.개정이유, "", False, -1) = True) Then
+            If (PORP_CONTENTS IsNot Nothing) AndAlso (PORP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.BODY_REASON, "", False, -1) = True) Then
                 planHwpCtrl_to.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
                 planHwpCtrl_to.UtilHwp.InsertData(PORP_CONTENTS)
             End If
-            If (DP_CONTENTS IsNot Nothing) AndAlso (DP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.주요내용, "", False, -1) = True) Then
+            If (DP_CONTENTS IsNot Nothing) AndAlso (DP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.BODY_SUMMARY, "", False, -1) = True) Then
                 planHwpCtrl_to.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
                 planHwpCtrl_to.UtilHwp.InsertData(DP_CONTENTS)
             End If
@@ -587,7 +587,7 @@ Public Class HwpRevisedLawPlan
 
             ' The comparison table replaces everything from its heading to the target's last
             ' paragraph.
-            If (ASSRP_CONTENTS IsNot Nothing) AndAlso (ASSRP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.신구조문대비표, "", False, -1) = True) Then
+            If (ASSRP_CONTENTS IsNot Nothing) AndAlso (ASSRP_CONTENTS.Trim.Length > 0) AndAlso (getContentsLocation(planHwpCtrl_to, RevionPlanContextType.COMPARE, "", False, -1) = True) Then
                 planHwpCtrl_to.UtilHwp.SelectBlock(m_cont_para_beg, planHwpCtrl_to.UtilHwp.getLastPara())
                 planHwpCtrl_to.UtilHwp.InsertData(ASSRP_CONTENTS)
             End If
@@ -595,10 +595,10 @@ Public Class HwpRevisedLawPlan
             ' 법률 plans in the 안 and 의안 layouts get the department block. It is appended only when
             ' neither its heading text nor the F_입안부서 field exists, so repeated conversions do not
             ' add it twice.
-            If (workspaceDataList.LawViewMainLawDataList.LawType = LawType.법률) AndAlso ((convertType_to = LawContentPlanType.안) Or (convertType_to = LawContentPlanType.의안)) Then
+            If (workspaceDataList.LawViewMainLawDataList.LawType = LawType.ACT) AndAlso ((convertType_to = LawContentPlanType.PlanTypeGov) Or (convertType_to = LawContentPlanType.PlanTypeCou)) Then
                 planHwpCtrl_to.UtilHwp.MoveFileTop()
                 Dim findText As String = "의안 소관 부서명"
-                If (Not planHwpCtrl_to.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.file, "")) And (Not planHwpCtrl_to.UtilHwp.IsExistField("F_입안부서")) Then
+                If (Not planHwpCtrl_to.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) And (Not planHwpCtrl_to.UtilHwp.IsExistField("F_입안부서")) Then
                     planHwpCtrl_to.UtilHwp.appendTemplete(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_TAIL_01), True)
                 End If
             End If
@@ -614,19 +614,19 @@ Public Class HwpRevisedLawPlan
 
 
             Select Case convertType_to
-                Case LawContentPlanType.안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov = plan_data
-                Case LawContentPlanType.정부안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG = plan_data
-                Case LawContentPlanType.국회안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC = plan_data
-                Case LawContentPlanType.의안
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou = plan_data
+                Case LawContentPlanType.PlanTypeGov
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_gov = plan_data
+                Case LawContentPlanType.PlanTypeAssG
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assG = plan_data
+                Case LawContentPlanType.PlanTypeAssC
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_assC = plan_data
+                Case LawContentPlanType.PlanTypeCou
+                    workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData_cou = plan_data
             End Select
             LoadingHelper.ProgressBarPerformStep(80, "")
 
             ' The result is stored both in the target's slot and as the current document.
-            workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData = plan_data
+            workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HwpData).HwpData = plan_data
 
 
             LoadingHelper.ProgressBarPerformStep(100, "")
@@ -654,7 +654,7 @@ Public Class HwpRevisedLawPlan
     ''' layout. Existing content in RevisedPlanData is cleared first; only the result is written
     ''' back.
     ''' </summary>
-    Public Sub makeDocument(ByRef RevisedPlanData As String, ByVal LawIsExam As Boolean, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.안)
+    Public Sub makeDocument(ByRef RevisedPlanData As String, ByVal LawIsExam As Boolean, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
         Dim API_HWP_CTRL As New LEHwpEdit
 
         Try
@@ -667,7 +667,7 @@ Public Class HwpRevisedLawPlan
             removeBlankPage(API_HWP_CTRL, True)
 
             ' 총리령 and 법률시행규칙 documents get removePgHd applied.
-            If (m_doc_map_type = LawType.총리령 Or m_doc_map_type = LawType.법률시행규칙) Then
+            If (m_doc_map_type = LawType.OPM Or m_doc_map_type = LawType.OM) Then
                 API_HWP_CTRL.UtilHwp.removePgHd()
             End If
 
@@ -691,33 +691,33 @@ Public Class HwpRevisedLawPlan
     ''' replaces the document, so the cover and the 정부안/국회안 body must come first, and later parts
     ''' are appended in document order. Layouts other than these four add nothing.
     ''' </summary>
-    Public Sub appendDefaultContext(ByVal planHwpCtrl As LEHwpEdit, ByVal DocContextType As RevionPlanContextType, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.안)
+    Public Sub appendDefaultContext(ByVal planHwpCtrl As LEHwpEdit, ByVal DocContextType As RevionPlanContextType, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
         Dim TemplatePath As String = ""
 
         ' 정부안 and 국회안 ignore DocContextType and always build body, law text, addenda and
         ' comparison table, for every revision type.
-        If (ContentPlanType = LawContentPlanType.정부안 Or ContentPlanType = LawContentPlanType.국회안) Then
+        If (ContentPlanType = LawContentPlanType.PlanTypeAssG Or ContentPlanType = LawContentPlanType.PlanTypeAssC) Then
 
             TemplatePath = ""
-            If (m_doc_map_type = LawType.조례) Then
+            If (m_doc_map_type = LawType.AL) Then
                 Select Case m_rev_type
-                    Case LawRevType.제정, LawRevType.일괄개정
+                    Case LawRevType.ENACTMENT, LawRevType.BATCHREVISION
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_ORD_01)
-                    Case LawRevType.전부개정
+                    Case LawRevType.ALLREVISION
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_ORD_03)
-                    Case LawRevType.폐지, LawRevType.일괄폐지, LawRevType.폐지제정
+                    Case LawRevType.REPEALED, LawRevType.BATCHREPEALED, LawRevType.PARTREPEALEENACTMENT
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_ORD_04)
                     Case Else
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_ORD_02)
                 End Select
-            ElseIf (ContentPlanType = LawContentPlanType.국회안) Then
+            ElseIf (ContentPlanType = LawContentPlanType.PlanTypeAssC) Then
                 TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_02)
             Else
                 TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ASS_BODY_01)
             End If
 
             If (TemplatePath.Length > 0) Then
-                planHwpCtrl.UtilHwp.Open(TemplatePath, UtilHwpCtrl.OpenModeType.EditType, False)
+                planHwpCtrl.UtilHwp.Open(TemplatePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
             End If
             TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_REV_03)
             planHwpCtrl.UtilHwp.appendTemplete(TemplatePath, True)
@@ -734,65 +734,65 @@ Public Class HwpRevisedLawPlan
             planHwpCtrl.UtilHwp.appendTemplete(TemplatePath, True)
 
 
-        ElseIf (ContentPlanType = LawContentPlanType.의안 Or ContentPlanType = LawContentPlanType.안) Then
+        ElseIf (ContentPlanType = LawContentPlanType.PlanTypeCou Or ContentPlanType = LawContentPlanType.PlanTypeGov) Then
 
             ' Only 표제부 and 표지부 open the cover, which replaces what the control held.
             If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.표지부) Then
 
                 TemplatePath = ""
-                If (m_doc_map_type = LawType.법률) Or (m_doc_map_type = LawType.대통령령) Then
-                    If (ContentPlanType = LawContentPlanType.안) Then
+                If (m_doc_map_type = LawType.ACT) Or (m_doc_map_type = LawType.PD) Then
+                    If (ContentPlanType = LawContentPlanType.PlanTypeGov) Then
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_LIC_TIT_01)
-                    ElseIf (ContentPlanType = LawContentPlanType.의안) Then
+                    ElseIf (ContentPlanType = LawContentPlanType.PlanTypeCou) Then
                         TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_LIC_TIT_02)
                     End If
-                ElseIf (m_doc_map_type = LawType.조례) Then
+                ElseIf (m_doc_map_type = LawType.AL) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_ORD_TIT_01)
                 Else
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_LIC_TIT_00)
                 End If
 
                 If (TemplatePath.Length > 0) Then
-                    planHwpCtrl.UtilHwp.Open(TemplatePath, UtilHwpCtrl.OpenModeType.EditType, False)
+                    planHwpCtrl.UtilHwp.Open(TemplatePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
                 End If
             End If
 
 
 
-            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.제안이유및주요내용) Then
+            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.BODY_REASON_PG) Then
 
                 '본문 틀 붙이기..
                 TemplatePath = ""
-                If (ContentPlanType = LawContentPlanType.의안) Then
+                If (ContentPlanType = LawContentPlanType.PlanTypeCou) Then
                     TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_05
                 Else
-                    If (m_law_top_type = LawTopType.법률) Then
-                        If (m_doc_map_type = LawType.법률) Or (m_doc_map_type = LawType.대통령령) Then
-                            If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                    If (m_law_top_type = LawTopType.Law) Then
+                        If (m_doc_map_type = LawType.ACT) Or (m_doc_map_type = LawType.PD) Then
+                            If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_02
                             Else
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_01
                             End If
-                        ElseIf (m_doc_map_type = LawType.총리령) Or (m_doc_map_type = LawType.법률시행규칙) Or (m_doc_map_type = LawType.훈령) Then
-                            If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                        ElseIf (m_doc_map_type = LawType.OPM) Or (m_doc_map_type = LawType.OM) Or (m_doc_map_type = LawType.훈령) Then
+                            If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_04
                             Else
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_03
                             End If
                         Else
-                            If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                            If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_04
                             Else
                                 TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_LIC_BDY_03
                             End If
                         End If
                     ElseIf (m_law_top_type = LawTopType.대통령) Then
-                        If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                        If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                             TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_ADM_BDY_02
                         Else
                             TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_ADM_BDY_01
                         End If
-                    ElseIf (m_law_top_type = LawTopType.조례) Then
+                    ElseIf (m_law_top_type = LawTopType.AL) Then
                         TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_ORD_BDY_01
                     Else
                         TemplatePath = UtilFolder.GetDocFolder() & "\" & RFiles.LRP_ORD_BDY_01
@@ -803,16 +803,16 @@ Public Class HwpRevisedLawPlan
                 End If
             End If
 
-            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.법안본문) Then
+            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.BODY) Then
 
                 TemplatePath = ""
-                If (m_rev_type = LawRevType.제정) Or (m_rev_type = LawRevType.폐지제정) Or (m_rev_type = LawRevType.일괄폐지) Then
+                If (m_rev_type = LawRevType.ENACTMENT) Or (m_rev_type = LawRevType.PARTREPEALEENACTMENT) Or (m_rev_type = LawRevType.BATCHREPEALED) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_REV_01)
-                ElseIf (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                ElseIf (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_REV_03)
-                ElseIf (m_rev_type = LawRevType.전부개정) Then
+                ElseIf (m_rev_type = LawRevType.ALLREVISION) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_REV_02)
-                ElseIf (m_rev_type = LawRevType.폐지) Then
+                ElseIf (m_rev_type = LawRevType.REPEALED) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_REV_04)
                 End If
 
@@ -821,16 +821,16 @@ Public Class HwpRevisedLawPlan
                 End If
             End If
 
-            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.부칙) Then
+            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.APPENDIX_CMD) Then
 
                 TemplatePath = ""
                 planHwpCtrl.UtilHwp.MovePos(3)
                 planHwpCtrl.UtilHwp.InsertText(vbCrLf)
                 planHwpCtrl.UtilHwp.InsertText(vbCrLf)
 
-                If (m_rev_type = LawRevType.폐지) Then
+                If (m_rev_type = LawRevType.REPEALED) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_AD_03)
-                ElseIf (m_doc_map_type = LawType.법률) Or (m_doc_map_type = LawType.대통령령) Then
+                ElseIf (m_doc_map_type = LawType.ACT) Or (m_doc_map_type = LawType.PD) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_AD_01)
                 Else
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_AD_02)
@@ -842,10 +842,10 @@ Public Class HwpRevisedLawPlan
             End If
 
 
-            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.신구조문대비표) Then
+            If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.COMPARE) Then
                 TemplatePath = ""
                 ' Only partial and batch revisions get a comparison table.
-                If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+                If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TBL_01)
                 End If
                 If (TemplatePath.Length > 0) Then
@@ -856,9 +856,9 @@ Public Class HwpRevisedLawPlan
             If (DocContextType = RevionPlanContextType.표제부 Or DocContextType = RevionPlanContextType.입안부서정보) Then
                 TemplatePath = ""
                 ' Department info applies only to 법률, 대통령령 and 조례; other types get nothing.
-                If (m_doc_map_type = LawType.법률) Or (m_doc_map_type = LawType.대통령령) Then
+                If (m_doc_map_type = LawType.ACT) Or (m_doc_map_type = LawType.PD) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_TAIL_01)
-                ElseIf (m_doc_map_type = LawType.조례) Then
+                ElseIf (m_doc_map_type = LawType.AL) Then
                     TemplatePath = String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.LRP_COM_TAIL_01)
                 End If
 
@@ -970,7 +970,7 @@ Public Class HwpRevisedLawPlan
                 cmdHwpCtrl.UtilHwp.ApplyStyle(paraStyleNum, False)
             End If
             If (paraStyleNum = 10) Then '제목..
-                cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignCenter, "")
+                cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
             End If
             cmdHwpCtrl.UtilHwp.MovePos(10)
         Next
@@ -999,7 +999,7 @@ Public Class HwpRevisedLawPlan
             Dim para_pos_info1 As Integer = 0, para_pos_info2 As Integer = 0, para_pos_info3 As Integer = 0
 
             cmdHwpCtrl.UtilHwp.MoveToBegin()
-            cmdHwpCtrl.UtilHwp.findText(before_law_name, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.file, "")
+            cmdHwpCtrl.UtilHwp.findText(before_law_name, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
             cmdHwpCtrl.UtilHwp.MovePos(10)
             cmdHwpCtrl.UtilHwp.MovePos(6)
@@ -1023,7 +1023,7 @@ Public Class HwpRevisedLawPlan
 
             ' For full revisions, a paragraph that is exactly the law name within the next six
             ' paragraphs gets ParaShape_BreakNonLatinWord(False).
-            If (m_rev_type = LawRevType.전부개정) Then
+            If (m_rev_type = LawRevType.ALLREVISION) Then
 
                 Dim para_page As Integer = cmdHwpCtrl.UtilHwp.GetPara()
 
@@ -1058,7 +1058,7 @@ Public Class HwpRevisedLawPlan
             cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
             cmdHwpCtrl.UtilHwp.MoveToBegin()
             cmdHwpCtrl.UtilHwp.MovePos(6)
-            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignCenter, "")
+            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
             cmdHwpCtrl.UtilHwp.setFontBold(True, "")
             cmdHwpCtrl.UtilHwp.setFontSize(16, "")
             cmdHwpCtrl.UtilHwp.hwpCtrlSetFont(16, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True, False, "")
@@ -1067,7 +1067,7 @@ Public Class HwpRevisedLawPlan
             cmdHwpCtrl.UtilHwp.InsertText(before_law_name)
             cmdHwpCtrl.UtilHwp.ParaShape_BreakNonLatinWord(False)
 
-            If (m_rev_type = LawRevType.전부개정) Then
+            If (m_rev_type = LawRevType.ALLREVISION) Then
                 cmdHwpCtrl.UtilHwp.MoveNextPara()
                 Dim strPara As String = ""
                 Dim para_loop As Integer = 0
@@ -1076,7 +1076,7 @@ Public Class HwpRevisedLawPlan
                 ' is centred, bold and 16pt.
                 While (True)
                     If para_loop > 10 Then Exit While
-                    cmdHwpCtrl.UtilHwp.findText(m_doc_name, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.file, "")
+                    cmdHwpCtrl.UtilHwp.findText(m_doc_name, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     cmdHwpCtrl.UtilHwp.MoveParaBegin()
                     cmdHwpCtrl.UtilHwp.GetTextPara(strPara)
                     If (strPara.Trim.Equals(m_doc_name)) Then
@@ -1084,7 +1084,7 @@ Public Class HwpRevisedLawPlan
                         cmdHwpCtrl.UtilHwp.GetPos(para_pos_info1, para_pos_info2, para_pos_info3)
                         cmdHwpCtrl.UtilHwp.SelectText(para_pos_info2, 0, para_pos_info2, para_pos_info3)
 
-                        cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignCenter, "")
+                        cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                         cmdHwpCtrl.UtilHwp.setFontBold(True, "")
                         cmdHwpCtrl.UtilHwp.setFontSize(16, "")
                         Exit While
@@ -1098,14 +1098,14 @@ Public Class HwpRevisedLawPlan
         End If
 
         '부칙 찾기..
-        If (getContentsLocation(cmdHwpCtrl, RevionPlanContextType.부칙, "", False, -1)) Then
+        If (getContentsLocation(cmdHwpCtrl, RevionPlanContextType.APPENDIX_CMD, "", False, -1)) Then
 
             cmdHwpCtrl.UtilHwp.SetPos(m_indi_list_pos, m_indi_para_pos, 0)
             cmdHwpCtrl.UtilHwp.SelectPara()
             cmdHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True, False, "")
             cmdHwpCtrl.UtilHwp.setFontSize(14, "")
             cmdHwpCtrl.UtilHwp.setFontBold(True, "")
-            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignCenter, "")
+            cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
 
         End If
 
@@ -1122,7 +1122,7 @@ Public Class HwpRevisedLawPlan
 
         For Each findtextsing In findtext
             While (InStr(inHwpCtrl.UtilHwp.GetText(False), findtextsing) > 0)
-                inHwpCtrl.UtilHwp.findText(findtextsing, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.file, "")
+                inHwpCtrl.UtilHwp.findText(findtextsing, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 inHwpCtrl.UtilHwp.HwpRun("Delete")
             End While
         Next
@@ -1228,14 +1228,14 @@ Public Class HwpRevisedLawPlan
             Dim org_list_pos As String = ""
             Dim org_para_pos As String = ""
 
-            check_data = getContentsLocation(APIHwpCtrl, RevionPlanContextType.법안본문, "", False, -1)
+            check_data = getContentsLocation(APIHwpCtrl, RevionPlanContextType.BODY, "", False, -1)
             ' Without a law-text section, the plan is rebuilt as an 안 template whatever
             ' m_subm_plan_type holds, and its earlier content is lost.
             If (check_data = False) Then
                 APIHwpCtrl.UtilHwp.SelectAll()
                 APIHwpCtrl.UtilHwp.HwpRun("Delete")
                 RevisedPlanData = APIHwpCtrl.UtilHwp.GetData(False)
-                makeDocument(RevisedPlanData, LawIsExam, LawContentPlanType.안)
+                makeDocument(RevisedPlanData, LawIsExam, LawContentPlanType.PlanTypeGov)
                 APIHwpCtrl.UtilHwp.SetData(RevisedPlanData, False)
             End If
 
@@ -1244,7 +1244,7 @@ Public Class HwpRevisedLawPlan
             ' GetPos fills list, paragraph and position in that order. So sel_start_pos receives a
             ' list number, and sel_end_para marks the end of the block deleted below.
             APIHwpCtrl.UtilHwp.GetPos(sel_start_pos, sel_end_para, sel_end_pos)
-            If (getContentsLocation(APIHwpCtrl, RevionPlanContextType.법안본문, "", False, -1)) Then
+            If (getContentsLocation(APIHwpCtrl, RevionPlanContextType.BODY, "", False, -1)) Then
 
                 ' With chkLawAss, deletion starts after the section's first paragraph; otherwise
                 ' it starts after the paragraph where the heading cursor was recorded.
@@ -1318,7 +1318,7 @@ Public Class HwpRevisedLawPlan
             APIHwpCtrl.UtilHwp.MovePos(7)
 
             ' Only partial and batch revisions get a comparison table.
-            If (m_rev_type = LawRevType.일부개정) Or (m_rev_type = LawRevType.일괄개정) Then
+            If (m_rev_type = LawRevType.PARTREVISION) Or (m_rev_type = LawRevType.BATCHREVISION) Then
                 APIHwpCtrl.UtilHwp.InsertHWPFileData(CompareDescriptData)
             End If
 
@@ -1328,7 +1328,7 @@ Public Class HwpRevisedLawPlan
             ' The body runs at most once. With chkLawAss, or when no department data was found,
             ' the department block is not restored.
             While (ATFM_CHECK = True AndAlso chkLawAss = False)
-                appendDefaultContext(APIHwpCtrl, RevionPlanContextType.입안부서정보, LawContentPlanType.안)
+                appendDefaultContext(APIHwpCtrl, RevionPlanContextType.입안부서정보, LawContentPlanType.PlanTypeGov)
 
                 ' Saved values win. The user profile fills whatever was empty, trying AgendaPhone
                 ' before Phone.
@@ -1464,7 +1464,7 @@ Public Class HwpRevisedLawPlan
                     planHwpCtrl.UtilHwp.GetPos(cur_list_loc, cur_para_loc, cur_pos_loc)
                     planHwpCtrl.UtilHwp.SetPos(cur_list, 0, 0)
                     planHwpCtrl.UtilHwp.SelectPara()
-                    planHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignLeft, "")
+                    planHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                     planHwpCtrl.UtilHwp.setFontBold(True, "")
                     planHwpCtrl.UtilHwp.setFontSize(15, "")
                     planHwpCtrl.UtilHwp.SetPos(cur_list_loc, cur_para_loc, cur_pos_loc)
@@ -1506,11 +1506,11 @@ Public Class HwpRevisedLawPlan
 
             Dim fm_ref_para, at_ref_para As Integer
 
-            getContentsLocation(PlanHwpCtrl, RevionPlanContextType.법안본문, "", False, -1)
+            getContentsLocation(PlanHwpCtrl, RevionPlanContextType.BODY, "", False, -1)
             PlanHwpCtrl.UtilHwp.SetPos(0, m_cont_para_beg, 0)
             fm_ref_para = PlanHwpCtrl.UtilHwp.getPageNo()
 
-            getContentsLocation(PlanHwpCtrl, RevionPlanContextType.부칙, "", False, -1)
+            getContentsLocation(PlanHwpCtrl, RevionPlanContextType.APPENDIX_CMD, "", False, -1)
             PlanHwpCtrl.UtilHwp.SetPos(0, m_cont_para_end, 0)
             at_ref_para = PlanHwpCtrl.UtilHwp.getPageNo()
 
@@ -1528,7 +1528,7 @@ Public Class HwpRevisedLawPlan
             ' one, otherwise the page reached by MovePos(3).
             Dim cur_pg_num As Integer = m_indi_prn_pgno
 
-            If (getContentsLocation(PlanHwpCtrl, RevionPlanContextType.신구조문대비표, "", False, -1)) Then
+            If (getContentsLocation(PlanHwpCtrl, RevionPlanContextType.COMPARE, "", False, -1)) Then
                 PlanHwpCtrl.UtilHwp.SetPos(0, m_cont_para_beg, 0)
                 cur_pg_num = PlanHwpCtrl.UtilHwp.getPageNo()
             End If
@@ -1615,9 +1615,9 @@ Public Class HwpRevisedLawPlan
     ''' </summary>
     Public Function parseLawInfo(ByVal inHwpData As String, _
                                 Optional ByRef titleRevDesc As String = "", _
-                                Optional ByRef revType As LawRevType = LawRevType.일부개정, _
-                                Optional ByRef topType As LawTopType = LawTopType.법률, _
-                                Optional ByRef subtype As LawType = LawType.법률) As String
+                                Optional ByRef revType As LawRevType = LawRevType.PARTREVISION, _
+                                Optional ByRef topType As LawTopType = LawTopType.Law, _
+                                Optional ByRef subtype As LawType = LawType.ACT) As String
 
         Dim API_HWP_CTRL As New LEHwpEdit
         Try
@@ -1678,7 +1678,7 @@ Public Class HwpRevisedLawPlan
             If (m_cont_para_beg < 0) OrElse (m_cont_para_end < 0) Then
                 Return ""
             End If
-            If (docContentsType <> RevionPlanContextType.제안이유및주요내용) AndAlso (m_cont_para_beg < m_cont_para_end) Then
+            If (docContentsType <> RevionPlanContextType.BODY_REASON_PG) AndAlso (m_cont_para_beg < m_cont_para_end) Then
                 m_cont_para_beg = m_cont_para_beg + 1
             End If
 
@@ -1755,7 +1755,7 @@ Public Class HwpRevisedLawPlan
 
             ' Only 제안이유및주요내용 keeps its heading paragraph; the other types start one paragraph
             ' after it.
-            If (docContentsType = RevionPlanContextType.제안이유및주요내용) Then
+            If (docContentsType = RevionPlanContextType.BODY_REASON_PG) Then
                 API_HWP_CTRL.UtilHwp.SelectBlock(m_cont_para_beg, m_cont_para_end)
             Else
                 API_HWP_CTRL.UtilHwp.SelectBlock(m_cont_para_beg + 1, m_cont_para_end)
@@ -1763,8 +1763,8 @@ Public Class HwpRevisedLawPlan
 
             ' These three types are pasted into the COM_TMPT_01 template and take its styles.
             ' Others go into an empty control.
-            If (docContentsType = RevionPlanContextType.부칙) Or (docContentsType = RevionPlanContextType.개정이유) Or (docContentsType = RevionPlanContextType.주요내용) Then
-                TEMP_HWP_CTRL.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.EditType, False)
+            If (docContentsType = RevionPlanContextType.APPENDIX_CMD) Or (docContentsType = RevionPlanContextType.BODY_REASON) Or (docContentsType = RevionPlanContextType.BODY_SUMMARY) Then
+                TEMP_HWP_CTRL.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
             End If
             API_HWP_CTRL.UtilHwp.Copy()
 
@@ -1863,7 +1863,7 @@ Public Class HwpRevisedLawPlan
 
             End If
 
-            If (docContentsType = RevionPlanContextType.부칙) Or (docContentsType = RevionPlanContextType.개정이유) Or (docContentsType = RevionPlanContextType.주요내용) Then
+            If (docContentsType = RevionPlanContextType.APPENDIX_CMD) Or (docContentsType = RevionPlanContextType.BODY_REASON) Or (docContentsType = RevionPlanContextType.BODY_SUMMARY) Then
 
                 TEMP_HWP_CTRL.UtilHwp.MoveFileTop()
                 Dim para_indent As Integer = 0
@@ -2011,11 +2011,11 @@ Public Class HwpRevisedLawPlan
                 inHwpCtrl.UtilHwp.KeyIndicator(m_indi_sec_cnt, m_indi_sec_no, m_indi_prn_pgno, m_indi_col_no, m_indi_line_pos, m_indi_col_pos, m_indi_ins_over, m_indi_ctrl_name)
 
                 Return True
-            Case RevionPlanContextType.제안이유및주요내용
+            Case RevionPlanContextType.BODY_REASON_PG
                 ' 국회안 and 정부안 documents have no numbered "1." headings, so the patterns depend on
                 ' m_subm_plan_type. That field must describe the document being searched, not the
                 ' one being converted from.
-                If (m_subm_plan_type <> LawContentPlanType.국회안) And (m_subm_plan_type <> LawContentPlanType.정부안) Then
+                If (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) And (m_subm_plan_type <> LawContentPlanType.PlanTypeAssG) Then
                     begin_idx.Add(New TextCompareData("1.", 3))
                 End If
                 begin_idx.Add(New TextCompareData("제안이유", 3))
@@ -2030,7 +2030,7 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
             Case RevionPlanContextType.제안이유
-                If (m_subm_plan_type <> LawContentPlanType.국회안) And (m_subm_plan_type <> LawContentPlanType.정부안) Then
+                If (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) And (m_subm_plan_type <> LawContentPlanType.PlanTypeAssG) Then
                     start_idx.Add(New TextCompareData("1.", 3))
                     start_idx.Add(New TextCompareData("의결주문", 3))
                 End If
@@ -2051,8 +2051,8 @@ Public Class HwpRevisedLawPlan
 
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.개정이유, RevionPlanContextType.입법예고개정이유
-                If (m_subm_plan_type <> LawContentPlanType.국회안) And (m_subm_plan_type <> LawContentPlanType.정부안) Then
+            Case RevionPlanContextType.BODY_REASON, RevionPlanContextType.입법예고개정이유
+                If (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) And (m_subm_plan_type <> LawContentPlanType.PlanTypeAssG) Then
                     start_idx.Add(New TextCompareData("1.", 3))
                 End If
                 If (docContentsType = RevionPlanContextType.입법예고개정이유) Then
@@ -2072,8 +2072,8 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData(ContentsDefined.DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE, 3))
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.주요내용
-                If (m_subm_plan_type <> LawContentPlanType.국회안) And (m_subm_plan_type <> LawContentPlanType.정부안) Then
+            Case RevionPlanContextType.BODY_SUMMARY
+                If (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) And (m_subm_plan_type <> LawContentPlanType.PlanTypeAssG) Then
                     start_idx.Add(New TextCompareData("1.", 3))
                 End If
                 begin_idx.Add(New TextCompareData("주요내용", 4))
@@ -2088,11 +2088,11 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData(ContentsDefined.DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE, 3))
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.법안본문
+            Case RevionPlanContextType.BODY
                 ' min_page rejects headings whose printed page number is lower, so matching text
                 ' on earlier pages is ignored.
                 min_page = 2
-                If (m_subm_plan_type <> LawContentPlanType.국회안) And (m_subm_plan_type <> LawContentPlanType.정부안) Then
+                If (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) And (m_subm_plan_type <> LawContentPlanType.PlanTypeAssG) Then
                     start_idx.Add(New TextCompareData("1.", 3))
                 End If
 
@@ -2109,7 +2109,7 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData(ContentsDefined.DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE, 3))
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.법안제목
+            Case RevionPlanContextType.TITLE
                 min_page = 2
                 start_idx.Add(New TextCompareData(PatternDefined.REV_PLAN_GUIDE_COMMAND_ST, 5))
                 begin_idx.Add(New TextCompareData(m_doc_name, 3))
@@ -2189,7 +2189,7 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData("[별표", 2))
                 end_idx.Add(New TextCompareData("[별지 ", 2))
 
-            Case RevionPlanContextType.부칙
+            Case RevionPlanContextType.APPENDIX_CMD
                 min_page = 2
                 start_idx.Add(New TextCompareData(PatternDefined.REV_PLAN_GUIDE_COMMAND_ST, 5))
                 start_idx.Add(New TextCompareData(m_doc_name, 3))
@@ -2217,7 +2217,7 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData(ContentsDefined.DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE, 3))
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.별표
+            Case RevionPlanContextType.ATTACHED_TABLE
                 min_page = 3
                 start_idx.Add(New TextCompareData(PatternDefined.AD_TITLE_NEW_APPENDIX, 5))
                 start_idx.Add(New TextCompareData(m_doc_name, 3))
@@ -2229,7 +2229,7 @@ Public Class HwpRevisedLawPlan
                 end_idx.Add(New TextCompareData(ContentsDefined.DOCUMENT_COMMAND_EMPCMPARETABLE_TITLE, 3))
                 end_idx.Add(New TextCompareData("〈 의안 소관 부서명", 3))
 
-            Case RevionPlanContextType.별지서식
+            Case RevionPlanContextType.ATTACHED_FORM
                 min_page = 3
                 start_idx.Add(New TextCompareData(PatternDefined.AD_TITLE_NEW_APPENDIX, 5))
                 start_idx.Add(New TextCompareData(m_doc_name, 3))
@@ -2245,7 +2245,7 @@ Public Class HwpRevisedLawPlan
 
             Case RevionPlanContextType.부칙서식
                 min_page = 3
-            Case RevionPlanContextType.신구조문대비표
+            Case RevionPlanContextType.COMPARE
                 min_page = 3
                 start_idx.Add(New TextCompareData(PatternDefined.AD_TITLE_NEW_APPENDIX, 5))
                 start_idx.Add(New TextCompareData("[별지", 2))
@@ -2333,10 +2333,10 @@ Public Class HwpRevisedLawPlan
             prev_page_no = m_indi_prn_pgno
 
             Select Case docContentsType
-                Case RevionPlanContextType.제안이유및주요내용,
-                     RevionPlanContextType.주요내용,
+                Case RevionPlanContextType.BODY_REASON_PG,
+                     RevionPlanContextType.BODY_SUMMARY,
                      RevionPlanContextType.제안이유,
-                     RevionPlanContextType.법안본문,
+                     RevionPlanContextType.BODY,
                      RevionPlanContextType.법안제목_시행일자_개정명
                     ' For these types, a blank paragraph with an object is peeked two characters
                     ' to the right for text beside the object. SetPos afterwards puts the cursor
@@ -2363,12 +2363,12 @@ Public Class HwpRevisedLawPlan
                 If (UtilString.isMatches(chk_text_para, begin_idx, chk_pos)) Then
                     m_cont_para_beg = cur_para
                     todo_end_check = True
-                    begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.Title_Law)
+                    begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.NAME)
                 Else
 
                     ' In 국회안 and 정부안 layouts, reaching a 제안이유 or 주요내용 heading (spaces ignored)
                     ' closes the current range.
-                    If (todo_end_check) AndAlso ((m_subm_plan_type = LawContentPlanType.국회안) Or (m_subm_plan_type = LawContentPlanType.정부안)) AndAlso ((UtilString.removeBlank(chk_text_para) = "제안이유") Or (UtilString.removeBlank(chk_text_para) = "주요내용")) Then
+                    If (todo_end_check) AndAlso ((m_subm_plan_type = LawContentPlanType.PlanTypeAssC) Or (m_subm_plan_type = LawContentPlanType.PlanTypeAssG)) AndAlso ((UtilString.removeBlank(chk_text_para) = "제안이유") Or (UtilString.removeBlank(chk_text_para) = "주요내용")) Then
                         m_cont_para_end = cur_para - 1
                         Exit While
                     End If
@@ -2376,7 +2376,7 @@ Public Class HwpRevisedLawPlan
                     ' A paragraph with the same kind of index as the heading closes the range. If
                     ' it is the heading paragraph itself, the range is that single paragraph.
                     If (begin_code IsNot Nothing) Then
-                        Dim chk_code As LawPart = IndexParser.PARSE_ITEM_CONT(chk_text_para.Trim, LawPartType.Title_Law)
+                        Dim chk_code As LawPart = IndexParser.PARSE_ITEM_CONT(chk_text_para.Trim, LawPartType.NAME)
                         If (begin_code.m_ctxt_type = chk_code.m_ctxt_type) Then
                             If (begin_code.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode) OrElse ((chk_code.m_ctxt_type = LawCommonCd.ContextType.IndexCode) AndAlso (chk_code.m_indx_type = begin_code.m_indx_type)) Then
                                 If (m_cont_para_beg = cur_para) Then
@@ -2395,11 +2395,11 @@ Public Class HwpRevisedLawPlan
 
                 ' For the reason and main-content sections outside 국회안, the first Cont_S2
                 ' paragraph closes the range.
-                If ((docContentsType = RevionPlanContextType.주요내용) Or
-                    (docContentsType = RevionPlanContextType.개정이유) Or
+                If ((docContentsType = RevionPlanContextType.BODY_SUMMARY) Or
+                    (docContentsType = RevionPlanContextType.BODY_REASON) Or
                     (docContentsType = RevionPlanContextType.입법예고개정이유) Or
                     (docContentsType = RevionPlanContextType.제안이유)) AndAlso
-                     (m_subm_plan_type <> LawContentPlanType.국회안) AndAlso
+                     (m_subm_plan_type <> LawContentPlanType.PlanTypeAssC) AndAlso
                      (IndexParser.getIndexFirstType(chk_text_para) = LawPartType.Cont_S2) Then
                     If (m_cont_para_beg = cur_para) Then
                         m_cont_para_end = cur_para
@@ -2424,7 +2424,7 @@ Public Class HwpRevisedLawPlan
                     (prev_text.Trim.Length > 0) AndAlso
                     (prev_text.IndexOf("일부개정") >= 0) Then
 
-                    Dim prev_code As LawPart = IndexParser.PARSE_ITEM_CONT(prev_text, LawPartType.Title_Law)
+                    Dim prev_code As LawPart = IndexParser.PARSE_ITEM_CONT(prev_text, LawPartType.NAME)
                     If (prev_code.m_ctxt_type <> LawCommonCd.ContextType.IndexCode) Then
                         m_cont_para_end = m_cont_para_end - 1
                     End If
@@ -2482,10 +2482,10 @@ Public Class HwpRevisedLawPlan
                 ' For title-like types, a paragraph ending in "안" is a candidate even without a
                 ' pattern match, provided a law name is set.
                 If (ansi_chk) OrElse
-                    (((docContentsType = RevionPlanContextType.법안제목) Or
+                    (((docContentsType = RevionPlanContextType.TITLE) Or
                       (docContentsType = RevionPlanContextType.목차) Or
                       (docContentsType = RevionPlanContextType.법안제목_시행일자_개정명) Or
-                      (docContentsType = RevionPlanContextType.법안본문)) AndAlso (chk_text_para.Trim.EndsWith("안")) AndAlso (m_doc_name.Trim.Length > 0)) Then
+                      (docContentsType = RevionPlanContextType.BODY)) AndAlso (chk_text_para.Trim.EndsWith("안")) AndAlso (m_doc_name.Trim.Length > 0)) Then
 
 
                     ' Matches before req_start_para are ignored. Passing -1 turns this limit off.
@@ -2496,8 +2496,8 @@ Public Class HwpRevisedLawPlan
                         If (ansi_chk) Then
                             m_cont_para_beg = cur_para
                             todo_end_check = True
-                            begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.Title_Law)
-                        ElseIf (cur_para > 1) AndAlso ((docContentsType = RevionPlanContextType.법안제목) Or (docContentsType = RevionPlanContextType.목차) Or (docContentsType = RevionPlanContextType.법안제목_시행일자_개정명) Or (docContentsType = RevionPlanContextType.법안본문)) AndAlso (chk_text_para.Trim.EndsWith("안")) AndAlso (m_doc_name.Trim.Length > 0) Then
+                            begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.NAME)
+                        ElseIf (cur_para > 1) AndAlso ((docContentsType = RevionPlanContextType.TITLE) Or (docContentsType = RevionPlanContextType.목차) Or (docContentsType = RevionPlanContextType.법안제목_시행일자_개정명) Or (docContentsType = RevionPlanContextType.BODY)) AndAlso (chk_text_para.Trim.EndsWith("안")) AndAlso (m_doc_name.Trim.Length > 0) Then
 
                             ' Handles a title wrapped over several paragraphs. Up to six earlier
                             ' paragraphs are prepended, with blanks removed, until the joined text
@@ -2523,7 +2523,7 @@ Public Class HwpRevisedLawPlan
                                     If (ver_find_txt.IndexOf(doc_name_text) = 0) Then
                                         m_cont_para_beg = cur_para
                                         todo_end_check = True
-                                        begin_code = IndexParser.PARSE_ITEM_CONT(law_name_ver, LawPartType.Title_Law)
+                                        begin_code = IndexParser.PARSE_ITEM_CONT(law_name_ver, LawPartType.NAME)
                                         Exit While
                                     End If
                                 End If
@@ -2643,7 +2643,7 @@ Public Class HwpRevisedLawPlan
     ''' <summary>
     ''' Returns the updated data, or the input unchanged when the thread is interrupted.
     ''' </summary>
-    Public Function updateFieldText(ByVal RevisedPlanData As String, ByVal hasKMGChecked As Boolean, Optional ByVal changeBlank As Boolean = False, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.안) As String
+    Public Function updateFieldText(ByVal RevisedPlanData As String, ByVal hasKMGChecked As Boolean, Optional ByVal changeBlank As Boolean = False, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov) As String
         Dim PlanHwpCtrl As New LEHwpEdit
 
         Try
@@ -2689,7 +2689,7 @@ Public Class HwpRevisedLawPlan
     ''' Fields go through setTextField, so with changeBlank only empty ones are written. The review
     ''' fields are always written only when empty.
     ''' </summary>
-    Public Sub updateFieldText(ByVal planHwpCtrl As LEHwpEdit, ByVal hasKMGChecked As Boolean, Optional ByVal changeBlank As Boolean = False, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.안)
+    Public Sub updateFieldText(ByVal planHwpCtrl As LEHwpEdit, ByVal hasKMGChecked As Boolean, Optional ByVal changeBlank As Boolean = False, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
         Dim reviewTitle As String = ""
         Dim submitDate As String = ""
@@ -2714,7 +2714,7 @@ Public Class HwpRevisedLawPlan
         Dim rev_title As String = UtilContents.getRevDocTitle(m_doc_name, m_law_top_type, m_doc_map_type, m_docm_etc_name, m_rev_type, True)
 
 
-        If (contentPlanType = LawContentPlanType.의안) Then
+        If (contentPlanType = LawContentPlanType.PlanTypeCou) Then
             ' For 의안, the title loses its last character before filling the placeholders, and the
             ' field gets that text plus " 공포안". An empty title makes Remove throw.
             reviewTitle = reviewTitle.Remove(reviewTitle.Length - 1, 1)
@@ -2727,7 +2727,7 @@ Public Class HwpRevisedLawPlan
             planHwpCtrl.UtilHwp.replaceAllLoop("*^F_법규안명^*", reviewTitle)
         End If
 
-        If ((contentPlanType = LawContentPlanType.안) Or (contentPlanType = LawContentPlanType.의안)) AndAlso (planHwpCtrl.UtilHwp.IsExistField("F_법규안명")) Then
+        If ((contentPlanType = LawContentPlanType.PlanTypeGov) Or (contentPlanType = LawContentPlanType.PlanTypeCou)) AndAlso (planHwpCtrl.UtilHwp.IsExistField("F_법규안명")) Then
 
             planHwpCtrl.UtilHwp.MoveToFieldSelect("F_법규안명")
             Dim chk_first_para As String = ""
@@ -2776,10 +2776,10 @@ Public Class HwpRevisedLawPlan
             planHwpCtrl.UtilHwp.replaceAllLoop("*^F_법규명_낫^*", "「" & Replace(m_doc_name, vbCrLf, "") & "」")
         End If
 
-        If (m_rev_type = LawRevType.제정) Or (m_rev_type = LawRevType.폐지제정) Then
+        If (m_rev_type = LawRevType.ENACTMENT) Or (m_rev_type = LawRevType.PARTREPEALEENACTMENT) Then
             planHwpCtrl.UtilHwp.replaceAllText("제정(개정)", "제정", True)
             planHwpCtrl.UtilHwp.replaceAllText("개정(제정)", "제정", True)
-        ElseIf (m_rev_type = LawRevType.폐지) Then
+        ElseIf (m_rev_type = LawRevType.REPEALED) Then
             planHwpCtrl.UtilHwp.replaceAllText("제정(개정)", "폐지", True)
             planHwpCtrl.UtilHwp.replaceAllText("개정(제정)", "폐지", True)
         Else
@@ -2902,7 +2902,7 @@ Public Class HwpRevisedLawPlan
         planHwpCtrl.UtilHwp.replaceAllText("*^제출연월일^*", submitDate, True)
 
 
-        If (contentPlanType = LawContentPlanType.국회안) Then
+        If (contentPlanType = LawContentPlanType.PlanTypeAssC) Then
             Dim submit_agent_str As String = LawEditorProgramInfo.LawUserInfo.assProposer
             Dim submit_agent_head As String = ""
             If (submit_agent_str Is Nothing) OrElse (submit_agent_str.Trim.Length = 0) Then
@@ -3046,16 +3046,16 @@ Public Class HwpRevisedLawPlan
                             attachPaperList.Add(cCounterText2)
 
                             If (cCounterText2.Trim.StartsWith("별표")) Then
-                                If (indicateTypeList.Contains(RevionPlanContextType.별표) = False) Then
-                                    indicateTypeList.Add(RevionPlanContextType.별표)
+                                If (indicateTypeList.Contains(RevionPlanContextType.ATTACHED_TABLE) = False) Then
+                                    indicateTypeList.Add(RevionPlanContextType.ATTACHED_TABLE)
                                     indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                                     indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
                                 End If
                                 atCnt = atCnt + 1
 
                             Else
-                                If (indicateTypeList.Contains(RevionPlanContextType.별지서식) = False) Then
-                                    indicateTypeList.Add(RevionPlanContextType.별지서식)
+                                If (indicateTypeList.Contains(RevionPlanContextType.ATTACHED_FORM) = False) Then
+                                    indicateTypeList.Add(RevionPlanContextType.ATTACHED_FORM)
                                     indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                                     indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
                                 End If
@@ -3076,8 +3076,8 @@ Public Class HwpRevisedLawPlan
                     indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                     indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
 
-                ElseIf (cCounterText.EndsWith("구조문대비표")) And (indicateTypeList.Contains(RevionPlanContextType.신구조문대비표) = False) Then
-                    indicateTypeList.Add(RevionPlanContextType.신구조문대비표)
+                ElseIf (cCounterText.EndsWith("구조문대비표")) And (indicateTypeList.Contains(RevionPlanContextType.COMPARE) = False) Then
+                    indicateTypeList.Add(RevionPlanContextType.COMPARE)
                     indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                     indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
 
@@ -3090,7 +3090,7 @@ Public Class HwpRevisedLawPlan
                     indicateTypeList.Add(RevionPlanContextType.입안부서정보)
                     indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                     indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
-                ElseIf (indicateTypeList.Contains(RevionPlanContextType.법안본문) = False) AndAlso ((sPage > 0) And (cCounterText.Trim.Length > 0)) Then
+                ElseIf (indicateTypeList.Contains(RevionPlanContextType.BODY) = False) AndAlso ((sPage > 0) And (cCounterText.Trim.Length > 0)) Then
                     ' Scans forward from the page start, up to 10001 paragraphs, for the sentence
                     ' that opens the law text. The recorded paragraph is four earlier: 30 gives
                     ' 26, and 4 or less is kept. If 부칙 comes first, both types are recorded at the
@@ -3102,10 +3102,10 @@ Public Class HwpRevisedLawPlan
                         If (cur_para_text.Trim.Length > 0) Then
                             ' IndexOf > 0 means a paragraph that starts with the phrase does not
                             ' count.
-                            If (indicateTypeList.Contains(RevionPlanContextType.법안본문) = False) AndAlso ((cur_para_text.IndexOf("다음과 같이 개정한다.") > 0) Or
+                            If (indicateTypeList.Contains(RevionPlanContextType.BODY) = False) AndAlso ((cur_para_text.IndexOf("다음과 같이 개정한다.") > 0) Or
                                  (cur_para_text.IndexOf("다음과 같이 제정한다.") > 0) Or
                                  (cur_para_text.IndexOf("다음과 같이 폐지한다.") > 0)) Then
-                                indicateTypeList.Add(RevionPlanContextType.법안본문)
+                                indicateTypeList.Add(RevionPlanContextType.BODY)
                                 startXPara = planHwpCtrl.UtilHwp.GetPara()
                                 If (startXPara > 4) Then
                                     startXPara = startXPara - 4
@@ -3113,16 +3113,16 @@ Public Class HwpRevisedLawPlan
                                 indicateParaList.Add(startXPara)
                                 indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(startXPara).Trim)
 
-                            ElseIf (indicateTypeList.Contains(RevionPlanContextType.부칙) = False) AndAlso (UtilString.removeBlank(cur_para_text).Equals("부칙") Or UtilString.removeBlank(cur_para_text).Equals("附則")) Then
-                                indicateTypeList.Add(RevionPlanContextType.부칙)
+                            ElseIf (indicateTypeList.Contains(RevionPlanContextType.APPENDIX_CMD) = False) AndAlso (UtilString.removeBlank(cur_para_text).Equals("부칙") Or UtilString.removeBlank(cur_para_text).Equals("附則")) Then
+                                indicateTypeList.Add(RevionPlanContextType.APPENDIX_CMD)
                                 indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                                 indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
 
-                                If (indicateTypeList.Contains(RevionPlanContextType.법안본문)) Then
+                                If (indicateTypeList.Contains(RevionPlanContextType.BODY)) Then
                                     Exit While
                                 End If
 
-                                indicateTypeList.Add(RevionPlanContextType.법안본문)
+                                indicateTypeList.Add(RevionPlanContextType.BODY)
                                 indicateParaList.Add(planHwpCtrl.UtilHwp.GetPara())
                                 indicateParaTextList.Add(planHwpCtrl.UtilHwp.GetParaText(-1).Trim)
                                 Exit While

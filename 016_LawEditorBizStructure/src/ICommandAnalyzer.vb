@@ -79,9 +79,9 @@ Public Class ICommandAnalyzer
         ' "삭제" is tested first, so it wins when "신설" or "삽입" also appears. Any other text keeps
         ' the type the caller already set.
         If operStr.Contains("삭제") Then
-            m_rev_type = LawRevPartType.REVT_DELT
+            m_rev_type = LawRevPartType.DEL_REVT
         ElseIf operStr.Contains("신설") Or operStr.Contains("삽입") Then
-            m_rev_type = LawRevPartType.REVT_INSR
+            m_rev_type = LawRevPartType.NEW_REVT
         Else
             '일반 조문 질의:수정에 대한  처리
         End If
@@ -119,7 +119,7 @@ Public Class ICommandAnalyzer
             End If
         End If
         '수정지표에서 종결어로 지정되는 경우 예외처리
-        If Not Text.RegularExpressions.Regex.IsMatch(commandPartOperStr, $"({INDX_TEXT_PTTN_PJJG}\(제)") And Not (m_rev_type = LawRevPartType.REVT_WORD And commandPartOperStr.IndexOf(" 각각 ") > 0) And Not (m_ori_indx_data.Count = m_mod_indx_data.Count) And Not commandPartOperStr.Trim.EndsWith("로,") Then
+        If Not Text.RegularExpressions.Regex.IsMatch(commandPartOperStr, $"({INDX_TEXT_PTTN_PJJG}\(제)") And Not (m_rev_type = LawRevPartType.CHGW_REVT And commandPartOperStr.IndexOf(" 각각 ") > 0) And Not (m_ori_indx_data.Count = m_mod_indx_data.Count) And Not commandPartOperStr.Trim.EndsWith("로,") Then
             '인덱스 조정
             removeUpperIndexInSiblings(m_ori_indx_data)
             removeUpperIndexInSiblings(m_mod_indx_data)
@@ -153,12 +153,12 @@ Public Class ICommandAnalyzer
                 Dim ChckTypeList As New List(Of LawPartType)
                 '항 번확 제외 한번 더 분리 해봄
                 IndexParser.PARSE_ITEM_FROM_ROW(m_mod_indx_data(0), ChckStrList, ChckTypeList)
-                ' A lone index that parses to just a TYPE_SYJM part gets a paragraph part. It
-                ' takes the original's second part when that part is a TYPE_HANG, or else "제0항".
+                ' A lone index that parses to just a JO (조) part gets a paragraph part. It
+                ' takes the original's second part when that part is an HA (항), or else "제0항".
                 ' This is skipped for INVD, FRNT, SBLT and WHOL areas.
-                If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.TYPE_SYJM Then
+                If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.JO Then
                     '2018.11.01
-                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.REVA_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.REVA_WHOL) Then
+                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.PART_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
 
                     Else
                         ChckStrList = New List(Of String)
@@ -166,7 +166,7 @@ Public Class ICommandAnalyzer
                         If m_ori_indx_data IsNot Nothing AndAlso m_ori_indx_data.Count = 1 Then
                             IndexParser.PARSE_ITEM_FROM_ROW(m_ori_indx_data(0), ChckStrList, ChckTypeList)
                         End If
-                        If ChckTypeList.Count > 1 AndAlso ChckTypeList(1) = LawPartType.TYPE_HANG AndAlso ChckStrList.Count > 1 Then
+                        If ChckTypeList.Count > 1 AndAlso ChckTypeList(1) = LawPartType.HA AndAlso ChckStrList.Count > 1 Then
                             '수정 중간제목에 대해서는 원본 제0호를 사용
                             m_mod_indx_data(0) = m_mod_indx_data(0) + ChckStrList(1)
                         Else
@@ -187,8 +187,8 @@ Public Class ICommandAnalyzer
                 IndexParser.PARSE_ITEM_FROM_ROW(m_ori_indx_data(0), ChckStrList, ChckTypeList)
                 ' Mirrors the block above. It runs after it, so it may parse a modified index that
                 ' was already extended.
-                If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.TYPE_SYJM Then
-                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.REVA_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.REVA_WHOL) Then
+                If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.JO Then
+                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.PART_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
 
                     Else
                         ChckStrList = New List(Of String)
@@ -196,7 +196,7 @@ Public Class ICommandAnalyzer
                         If m_mod_indx_data IsNot Nothing AndAlso m_mod_indx_data.Count = 1 Then
                             IndexParser.PARSE_ITEM_FROM_ROW(m_mod_indx_data(0), ChckStrList, ChckTypeList)
                         End If
-                        If ChckTypeList.Count > 1 AndAlso ChckTypeList(1) = LawPartType.TYPE_HANG AndAlso ChckStrList.Count > 1 Then
+                        If ChckTypeList.Count > 1 AndAlso ChckTypeList(1) = LawPartType.HA AndAlso ChckStrList.Count > 1 Then
                             '수정 중간제목에 대해서는 원본 제0호를 사용
                             m_ori_indx_data(0) = m_ori_indx_data(0) + ChckStrList(1)
                         Else
@@ -241,7 +241,7 @@ Public Class ICommandAnalyzer
         ' The neighbour desc lists, m_uppr_pjjg_desc, the word counts and m_is_pjjg_indi are not
         ' reset here. The next record gets the same values and list objects.
         m_rev_area = LawRevPartArea.REVA_NOON
-        m_rev_type = LawRevPartType.REVT_NOON
+        m_rev_type = LawRevPartType.NON_REVT
         m_is_from_indx = True
         m_is_multi_indi = False
     End Sub
@@ -286,9 +286,9 @@ Public Class ICommandAnalyzer
                 next_lt_type = next_lt_type_list(0)
             End If
 
-            ' This relies on the LawPartType order. An entry typed from TYPE_JO up to, but not
-            ' including, TYPE_SYJM is dropped when the next entry is TYPE_SYJM or higher.
-            If current_lt_type <> 0 AndAlso next_lt_type <> 0 AndAlso next_lt_type >= LawPartType.TYPE_SYJM AndAlso current_lt_type < LawPartType.TYPE_SYJM AndAlso current_lt_type >= LawPartType.TYPE_JO Then
+            ' This relies on the LawPartType order. An entry typed from PY (편) up to, but not
+            ' including, JO (조) is dropped when the next entry is JO or deeper.
+            If current_lt_type <> 0 AndAlso next_lt_type <> 0 AndAlso next_lt_type >= LawPartType.JO AndAlso current_lt_type < LawPartType.JO AndAlso current_lt_type >= LawPartType.PY Then
                 '상위 타입의 전환 조정 - 항 -> 조
                 target_index.Add(idx)
             ElseIf current_lt < next_lt Then
@@ -356,7 +356,7 @@ Public Class ICommandAnalyzer
                 m_mod_indx_data.Add(innn_pjjg_indx_desc)
                 m_ori_indx_data.Add(innn_pjjg_indx_desc)
             End If
-            m_rev_type = LawRevPartType.REVT_WORD
+            m_rev_type = LawRevPartType.CHGW_REVT
             ' Marker tags are removed first, so they never show up in the stored words.
             If operStr.Contains(REV_MARKTAG_PAIR(5, 0)) Then
                 operStr = operStr.Replace(REV_MARKTAG_PAIR(5, 0), "")
@@ -379,7 +379,7 @@ Public Class ICommandAnalyzer
                 m_aft_cont_list.Add(operStr)
             End If
         Else
-            m_rev_type = LawRevPartType.REVT_WORD
+            m_rev_type = LawRevPartType.CHGW_REVT
             If operStr.Contains(REV_MARKTAG_PAIR(5, 0)) Then
                 operStr = operStr.Replace(REV_MARKTAG_PAIR(5, 0), "")
             End If
@@ -450,15 +450,15 @@ Public Class ICommandAnalyzer
 
         ' The type always becomes REVT_MODI, whatever the area. The branches below only decide
         ' whether the area is kept.
-        RevPartType = LawRevPartType.REVT_MODI
+        RevPartType = LawRevPartType.PART_REVT
 
         If RevPartArea = LawRevPartArea.REVA_TPCH Or RevPartArea = LawRevPartArea.REVA_UPPR Then
-        ElseIf RevPartArea = LawRevPartArea.REVA_PRNT Or RevPartArea = LawRevPartArea.REVA_MAIN Then
-            RevPartType = LawRevPartType.REVT_MODI
-        ElseIf RevPartArea = LawRevPartArea.REVA_PRLT Or RevPartArea = LawRevPartArea.REVA_SUB Or RevPartArea = LawRevPartArea.REVA_SUBP Or RevPartArea = LawRevPartArea.REVA_PTLT Then
-            RevPartType = LawRevPartType.REVT_MODI
-        ElseIf RevPartArea = LawRevPartArea.REVA_FRNT Then
-        ElseIf RevPartArea = LawRevPartArea.REVA_SBLT Or RevPartArea = LawRevPartArea.REVA_WHOL Then
+        ElseIf RevPartArea = LawRevPartArea.REVA_PRNT Or RevPartArea = LawRevPartArea.PART_MAIN Then
+            RevPartType = LawRevPartType.PART_REVT
+        ElseIf RevPartArea = LawRevPartArea.REVA_PRLT Or RevPartArea = LawRevPartArea.SUB_LIST Or RevPartArea = LawRevPartArea.REVA_SUBP Or RevPartArea = LawRevPartArea.REVA_PTLT Then
+            RevPartType = LawRevPartType.PART_REVT
+        ElseIf RevPartArea = LawRevPartArea.PART_FRNT Then
+        ElseIf RevPartArea = LawRevPartArea.REVA_SBLT Or RevPartArea = LawRevPartArea.ALL Then
         Else
             ' Any area not listed above becomes INVD.
             RevPartArea = LawRevPartArea.REVA_INVD
@@ -482,11 +482,11 @@ Public Class ICommandAnalyzer
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPost.Trim()) Or indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSubPostNew.Trim()) Then
             rsp_rnge = LawRevPartArea.REVA_PTLT
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim()) Then
-            rsp_rnge = LawRevPartArea.REVA_MAIN
+            rsp_rnge = LawRevPartArea.PART_MAIN
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim()) Then
             rsp_rnge = LawRevPartArea.REVA_PRNT
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim()) Then
-            rsp_rnge = LawRevPartArea.REVA_SUB
+            rsp_rnge = LawRevPartArea.SUB_LIST
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim()) Then
             rsp_rnge = LawRevPartArea.REVA_PRLT
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.InsertConnect.Trim()) Then

@@ -81,13 +81,13 @@ Public MustInherit Class IDocumentStyle
     ''' confirms.
     ''' </summary>
     Public Sub splitBody() Implements StyleController.splitBody
-        Dim etcTabeobList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Appendix, Nothing).GetLawDataList()
-        Dim etcAttachedList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttachedList, Nothing).GetLawDataList()
+        Dim etcTabeobList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawDataList()
+        Dim etcAttachedList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawDataList()
         ' Splitting only runs while no Appendix or AttachedList entries exist. Once any form
         ' is registered, later calls do nothing.
         If (etcTabeobList Is Nothing OrElse etcTabeobList.Count = 0) And (etcAttachedList Is Nothing OrElse etcAttachedList.Count = 0) Then
-            Dim contantsHwp As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData
-            Dim contantsHwp_rev As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OldNew).HwpData
+            Dim contantsHwp As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
+            Dim contantsHwp_rev As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
 
             Dim hwpUtil As New HwpRevisedCommand
             Dim _posBuchik As Integer
@@ -100,7 +100,7 @@ Public MustInherit Class IDocumentStyle
             If showLoading Then LoadingHelper.ProgressBarPerformStep(8, "")
 
             ' The positions are taken from the Current body only.
-            hwpUtil.getContentsLocation(contantsHwp, RevionCommandContextType.부칙, _posBuchik, _posEndCurrent, Nothing, Nothing)
+            hwpUtil.getContentsLocation(contantsHwp, RevionCommandContextType.AD_REV, _posBuchik, _posEndCurrent, Nothing, Nothing)
             If showLoading Then LoadingHelper.ProgressBarPerformStep(10, "")
             hwpUtil.getContentsLocation(contantsHwp, RevionCommandContextType.별지, _posBylge, _posEndRev, Nothing, Nothing)
 
@@ -147,7 +147,7 @@ Public MustInherit Class IDocumentStyle
                             Try
                                 bodyHwp.UtilHwp.SetData(contantsHwp, False)
                                 bodyHwp.UtilHwp.SelectBlock(_posBuchik, _posEndCurrent)
-                                buchikHwp.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Buchik, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData, False)
+                                buchikHwp.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData, False)
                                 buchikHwp.UtilHwp.MoveFileTop()
                                 ' The extracted 부칙 block goes at the top of whatever the
                                 ' Buchik workspace already holds.
@@ -155,7 +155,7 @@ Public MustInherit Class IDocumentStyle
                                 If showLoading Then LoadingHelper.ProgressBarPerformStep(18, "")
                                 ' This is the last step in the Try, so an earlier failure
                                 ' leaves the Buchik workspace unchanged.
-                                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Buchik, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData = buchikHwp.UtilHwp.GetData(False)
+                                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = buchikHwp.UtilHwp.GetData(False)
                             Catch ex As Exception
 
                             End Try
@@ -203,9 +203,9 @@ Public MustInherit Class IDocumentStyle
                                             ' Only titles starting with 별표 go to the Appendix
                                             ' workspace. Every other form goes to AttachedList.
                                             If title.Trim.StartsWith("별표") Then
-                                                _tabeobMainSubType = LawViewType.Appendix
+                                                _tabeobMainSubType = LawViewType.AT
                                             Else
-                                                _tabeobMainSubType = LawViewType.AttachedList
+                                                _tabeobMainSubType = LawViewType.AT
                                             End If
                                             Dim newKeyString As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(_tabeobMainSubType, Nothing).LawDataAdd(reptitle, title, True, _tabeobHwpText, "", "", LawViewDataFileStateType.Hwp, LawViewDataFileType.None, LawRevPartType.ATTACHED_LIST, workspaceDataList.LawViewMainLawDataList.LawSelectEFDate)
                                         Catch ex1 As System.Threading.ThreadAbortException
@@ -224,12 +224,12 @@ Public MustInherit Class IDocumentStyle
                     If _buchikPos_None > 0 Then
                         Using bodyHwp As New LEHwpEdit
                             Try
-                                bodyHwp.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData, False)
+                                bodyHwp.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData, False)
                                 ' Everything from the earliest 부칙 or 별지 start onward is
                                 ' dropped. This re-reads the stored Current body rather than
                                 ' contantsHwp.
                                 bodyHwp.UtilHwp.SelectBlock(0, _buchikPos_None - 1)
-                                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData = bodyHwp.UtilHwp.GetData(True)
+                                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = bodyHwp.UtilHwp.GetData(True)
                             Catch ex1 As System.Threading.ThreadAbortException
                             Catch ex2 As System.Threading.ThreadInterruptedException
                             Catch ex As Exception
@@ -253,23 +253,23 @@ Public MustInherit Class IDocumentStyle
         Dim targetHwp As String = ""
         If workspaceDataList IsNot Nothing AndAlso workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
             Select Case F_lawWorkDetType
-                Case LawWorkDetType.Current, LawWorkDetType.Revision
+                Case LawWorkDetType.OriginalJoMun, LawWorkDetType.ModifiedJoMun
                     Select Case F_lawViewType
-                        Case LawViewType.Main, LawViewType.Buchik
-                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData
+                        Case LawViewType.BODY, LawViewType.AD
+                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
                         ' Form workspaces always count as styled in the Current/Revision job.
-                        Case LawViewType.Appendix, LawViewType.AttachedList
+                        Case LawViewType.AT, LawViewType.AT
                             Return True
                     End Select
-                Case LawWorkDetType.OldNew
+                Case LawWorkDetType.CompareTable
                     Select Case F_lawViewType
-                        Case LawViewType.Main
-                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OldNew).HwpData
-                        Case LawViewType.Buchik
-                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OldNew).HwpData
-                        Case LawViewType.Appendix, LawViewType.AttachedList
-                            If Not workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Appendix, Nothing).GetLawData("") Is Nothing Then
-                                targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Appendix, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OldNew).HwpData
+                        Case LawViewType.BODY
+                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
+                        Case LawViewType.AD
+                            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
+                        Case LawViewType.AT, LawViewType.AT
+                            If Not workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData("") Is Nothing Then
+                                targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
                             End If
                             ' For OldNew forms the Appendix data is read but the answer is
                             ' always True.
@@ -302,34 +302,34 @@ Public MustInherit Class IDocumentStyle
         Try
             LoadingHelper.ProgressBarPerformStepAddFirst(5, "")
             Select Case F_lawWorkDetType
-                Case LawWorkDetType.Current, LawWorkDetType.Revision
+                Case LawWorkDetType.OriginalJoMun, LawWorkDetType.ModifiedJoMun
                     If showLoading Then LoadingHelper.LoadingMessageFirst("현행본문 스타일링 중 입니다.")
                     If showLoading Then LoadingHelper.LoadingMessage("", "현행본문 스타일링 중 입니다.")
-                    onStyleExec(LawWorkDetType.Current)
+                    onStyleExec(LawWorkDetType.OriginalJoMun)
                     If showLoading Then LoadingHelper.ProgressBarPerformStepAddFirst(20, "")
                     If showLoading Then LoadingHelper.LoadingMessageFirst("개정본문 스타일링 중 입니다.")
                     ' The revision pass needs revCoreData, so it is recreated if it was
                     ' cleared.
                     If revCoreData Is Nothing Then revCoreData = New RevCoreData(workspaceDataList)
-                    onStyleExec(LawWorkDetType.Revision)
+                    onStyleExec(LawWorkDetType.ModifiedJoMun)
                     If showLoading Then LoadingHelper.ProgressBarPerformStepAddFirst(20, "")
 
                     If showLoading Then LoadingHelper.LoadingMessageFirst("개정본문 스타일링 중 입니다.")
 
                     ' After both passes, a Current job is switched to Revision, so error
                     ' detection and later calls work on the revised text.
-                    If F_lawWorkDetType = LawWorkDetType.Current Then
-                        F_lawWorkDetType = LawWorkDetType.Revision
+                    If F_lawWorkDetType = LawWorkDetType.OriginalJoMun Then
+                        F_lawWorkDetType = LawWorkDetType.ModifiedJoMun
                     End If
 
                     ' A new detector is created only on the Current/Revision path.
                     ' getErrorDetector returns Nothing until this has run.
                     errorDetector = New ErrorDetector
                     errorDetector.detect(revCoreData, workspaceDataList.LawViewMainLawDataList, True, F_lawWorkDetType, True)
-                Case LawWorkDetType.OldNew
+                Case LawWorkDetType.CompareTable
                     If showLoading Then LoadingHelper.LoadingMessageFirst("개정문 스타일링 중 입니다.")
 
-                    onStyleExec(LawWorkDetType.OldNew)
+                    onStyleExec(LawWorkDetType.CompareTable)
                     If showLoading Then LoadingHelper.ProgressBarPerformStepAddFirst(40, "")
                 Case LawWorkDetType.LawOriginal
                     If showLoading Then LoadingHelper.LoadingMessageFirst("법령안 스타일링 중 입니다.")
@@ -353,7 +353,7 @@ Public MustInherit Class IDocumentStyle
         Dim targetSub As LawViewMainLawDataSub = Nothing
         Dim targetHwp As String = ""
         Select Case Me.F_lawViewType
-            Case LawViewType.Main, LawViewType.Buchik
+            Case LawViewType.BODY, LawViewType.AD
                 If workspaceDataList.LawViewMainLawDataList.isTabeob Then
                     ' In tabeob mode the item under LawTabeobLastKey is styled instead of the
                     ' main list.
@@ -362,10 +362,10 @@ Public MustInherit Class IDocumentStyle
                     targetSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Me.F_lawViewType, Nothing).GetLawData("")
                 End If
                 targetHwp = targetSub.LawViewHwpData(lawWorkDetType).HwpData
-            Case LawViewType.Appendix, LawViewType.AttachedList
+            Case LawViewType.AT, LawViewType.AT
                 ' Appendix and AttachedList views style the Main entry's revision-command
                 ' data, not their own.
-                targetSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Main, Nothing).GetLawData("")
+                targetSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("")
                 targetHwp = targetSub.LawViewHwpDataRevisionCommand.HwpData
         End Select
 
@@ -386,13 +386,13 @@ Public MustInherit Class IDocumentStyle
             If showLoading Then LoadingHelper.ProgressBarPerformStep(80, "")
             Dim resultString As String = helper.UtilHwp.GetData(False)
             Select Case F_lawViewType
-                Case LawViewType.Main, LawViewType.Buchik
+                Case LawViewType.BODY, LawViewType.AD
                     targetSub.LawViewHwpData(lawWorkDetType).HwpData = resultString
                     ' The stored position fields are reset to 0 together with the new content.
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalList = 0
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalPara = 0
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalPos = 0
-                Case LawViewType.Appendix, LawViewType.AttachedList
+                Case LawViewType.AT, LawViewType.AT
                     targetSub.LawViewHwpDataRevisionCommand.HwpData = resultString
                     targetSub.LawViewHwpDataRevisionCommand.HwpOriginalList = 0
                     targetSub.LawViewHwpDataRevisionCommand.HwpOriginalPara = 0
@@ -435,9 +435,9 @@ Public MustInherit Class IDocumentStyle
                         ' Empty paragraphs are left as they are.
                         If paratext.Length > 0 Then
                             Dim indexType As LawPartType = IndexParser.ITEM_LIST_TYPE(paratext)
-                            ' This relies on the declared order of LawPartType. Types from 항번
-                            ' through 카나하위 are treated as numbered items.
-                            If indexType >= LawPartType.항번 And indexType <= LawPartType.카나하위 Then
+                            ' This relies on the declared order of LawPartType. Types from HA (항)
+                            ' through SSMO (세세목) are treated as numbered items.
+                            If indexType >= LawPartType.HA And indexType <= LawPartType.SSMO Then
                                 ' The indent stays in effect for the following unnumbered
                                 ' paragraphs until the next numbered one.
                                 _baseTextIndent = IndexParser.ITEM_TYPE_INDT_TEXT(indexType, 0)
@@ -447,12 +447,12 @@ Public MustInherit Class IDocumentStyle
                                 helper.UtilHwp.InsertText(_baseTextIndent & paratext)
                                 helper.UtilHwp.ApplyIndexStyle(_baseTextIndent & paratext, indexType)
 
-                                If indexType >= LawPartType.항번 And indexType <= LawPartType.목번 Then
+                                If indexType >= LawPartType.HA And indexType <= LawPartType.SMO Then
                                     Dim nText As String = paratext
-                                    ' The number token for 목번 ends at the first ")". Others
+                                    ' The number token for SMO ("가)") ends at the first ")". Others
                                     ' end before the first space, e.g. "1. 내용" gives "1.".
                                     ' Without a space the whole text is used.
-                                    If indexType = LawPartType.목번 And paratext.IndexOf(")") > 0 Then
+                                    If indexType = LawPartType.SMO And paratext.IndexOf(")") > 0 Then
                                         nText = paratext.Substring(0, paratext.IndexOf(")") + 1)
                                     ElseIf paratext.IndexOf(" ") > 0 Then
                                         nText = paratext.Substring(0, paratext.IndexOf(" "))
@@ -534,18 +534,18 @@ Public MustInherit Class IDocumentStyle
         Dim helper As New LEHwpEdit
         Try
             LoadingHelper.ProgressBarPerformStepAddFirst(20, "")
-            Dim targetHwp As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData
+            Dim targetHwp As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
             helper.UtilHwp.SetData(targetHwp, False)
             ' Each pass is written back only when renumbering reports True. Current is done
             ' before Revision, and both reuse one editor.
             If updateNumberOrder(helper) Then
-                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData = helper.UtilHwp.GetData(False)
+                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = helper.UtilHwp.GetData(False)
             End If
             LoadingHelper.ProgressBarPerformStepAddFirst(40, "")
-            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Revision).HwpData
+            targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData
             helper.UtilHwp.SetData(targetHwp, False)
             If updateNumberOrder(helper) Then
-                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Revision).HwpData = helper.UtilHwp.GetData(False)
+                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = helper.UtilHwp.GetData(False)
             End If
             LoadingHelper.ProgressBarPerformStepAddFirst(60, "")
 

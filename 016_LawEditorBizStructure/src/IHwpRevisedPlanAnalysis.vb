@@ -13,7 +13,7 @@ Public Interface IHwpRevisedPlanAnalysis
     Function NewDocument(inRevData As RevCoreData) As String
 
     '예시분리
-    Sub SetHardPageView(ByRef revLegData As String, isView As Boolean, inLawIsExam As Boolean, Optional ByVal OptPlanType As LawContentPlanType = LawContentPlanType.basicPlan)
+    Sub SetHardPageView(ByRef revLegData As String, isView As Boolean, inLawIsExam As Boolean, Optional ByVal OptPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
     '부칙 앞/앗 
     Sub SetAssHeadTailView(ByRef RevisedPlanData As String, isHead As Boolean, isView As Boolean)
@@ -21,13 +21,13 @@ Public Interface IHwpRevisedPlanAnalysis
     ''' <summary>
     ''' ConvertTypeTo names the target plan type and is basicPlan when the caller leaves it out.
     ''' </summary>
-    Sub ConvertPlanDocTo(WorkSpaceDataList As LawViewMainList, ByVal LawIsExam As Boolean, Optional ByVal ConvertTypeTo As LawContentPlanType = LawContentPlanType.basicPlan)
+    Sub ConvertPlanDocTo(WorkSpaceDataList As LawViewMainList, ByVal LawIsExam As Boolean, Optional ByVal ConvertTypeTo As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
     '대상문자열을 문서화한다.
-    Sub MakeDocument(ByRef RevisedPlanData As String, ByVal LawIsExam As Boolean, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.basicPlan)
+    Sub MakeDocument(ByRef RevisedPlanData As String, ByVal LawIsExam As Boolean, Optional ByVal ContentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
     '개정문에 기본 컨텐츠 삽입
-    Sub AppendDefaultContext(PlanHwpCtrl As LEHwpEdit, DocContextType As RevionPlanContextType, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.basicPlan)
+    Sub AppendDefaultContext(PlanHwpCtrl As LEHwpEdit, DocContextType As RevionPlanContextType, Optional ByVal contentPlanType As LawContentPlanType = LawContentPlanType.PlanTypeGov)
 
     '개정문에 기본판 컨텐츠 삽입 후 위치정보 반환 
     Function GetContentsLocation(ByRef _inHwpCtrl As LEHwpEdit, _DocContentType As RevionPlanContextType, Optional ByVal _inFindText As String = "", Optional ByVal _blnfindDeforeLine As Boolean = False, Optional ByVal _ReqStartPara As Integer = -1) As Boolean

@@ -119,20 +119,20 @@ Public MustInherit Class ITransBase
                             Try
                                 If updateMove Then
                                     Select Case revCmdPart.m_rev_type
-                                        Case LawRevPartType.Move, LawRevPartType.MoveBefore, LawRevPartType.MoveAfter
+                                        Case LawRevPartType.MOVE_REVT, LawRevPartType.MVDL_REVT, LawRevPartType.MVNW_REVT
                                             reqPartUpdator.move(cmdGrp, revCmdPart)
-                                        Case LawRevPartType.Delete
+                                        Case LawRevPartType.DEL_REVT
                                             reqPartUpdator.delete(revCmdPart, updateMove)
                                     End Select
                                 Else
                                     Select Case revCmdPart.m_rev_type
-                                        Case LawRevPartType.Create
+                                        Case LawRevPartType.NEW_REVT
                                             reqPartUpdator.create(cmdGrp, revCmdPart)
                                         Case LawRevPartType.AllRev
                                             reqPartUpdator.allRev(cmdGrp, revCmdPart)
-                                        Case LawRevPartType.PartRev
+                                        Case LawRevPartType.PART_REVT
                                             reqPartUpdator.partRev(revCmdPart)
-                                        Case LawRevPartType.Delete
+                                        Case LawRevPartType.DEL_REVT
                                             reqPartUpdator.delete(revCmdPart, updateMove)
                                     End Select
                                 End If
@@ -170,11 +170,11 @@ Public MustInherit Class ITransBase
             Dim hwpRevCommand As New HwpRevisedCommand()
             ' Org_Type is the base the commands edit. Mod_Type is read only for its
             ' supplementary block.
-            bodyNewHwp.UtilHwp.SetData(revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.Org_Type).HwpData)
-            bodyMoveHwp.UtilHwp.SetData(revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.Mod_Type).HwpData)
+            bodyNewHwp.UtilHwp.SetData(revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData)
+            bodyMoveHwp.UtilHwp.SetData(revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData)
 
             ' 부칙 정보.
-            hwpRevCommand.getContPosHwp(bodyMoveHwp, RevionCommandContextType.Supplementary, contStartPos, contEndPos)
+            hwpRevCommand.getContPosHwp(bodyMoveHwp, RevionCommandContextType.AD_REV, contStartPos, contEndPos)
             cmdContText = ""
             ' A start position of 0 counts as no supplementary block, and nothing is appended.
             If contStartPos > 0 Then
@@ -204,18 +204,18 @@ Public MustInherit Class ITransBase
                             Dim revCmdPart As RevCommandPart = cmdGrp.m_revl_indi_list.Item(k)
                             Try
                                 Select Case revCmdPart.m_rev_type
-                                    Case LawRevPartType.Create
+                                    Case LawRevPartType.NEW_REVT
                                         reqPartUpdator.create(cmdGrp, revCmdPart)
                                     Case LawRevPartType.AllRev
                                         reqPartUpdator.allRev(cmdGrp, revCmdPart)
-                                    Case LawRevPartType.PartRev
+                                    Case LawRevPartType.PART_REVT
                                         reqPartUpdator.partRev(revCmdPart)
-                                    Case LawRevPartType.Delete
+                                    Case LawRevPartType.DEL_REVT
                                         ' This path has a single pass, so each delete runs its
                                         ' move-phase and edit-phase steps back to back.
                                         reqPartUpdator.delete(revCmdPart, True)
                                         reqPartUpdator.delete(revCmdPart, False)
-                                    Case LawRevPartType.Move, LawRevPartType.MoveBefore, LawRevPartType.MoveAfter
+                                    Case LawRevPartType.MOVE_REVT, LawRevPartType.MVDL_REVT, LawRevPartType.MVNW_REVT
                                         reqPartUpdator.move(cmdGrp, revCmdPart)
                                 End Select
 
@@ -259,7 +259,7 @@ Public MustInherit Class ITransBase
             rtnStr = bodyNewHwp.UtilHwp.GetData()
             ' The result is stored as New_Type and also returned. An interrupted run returns
             ' "" and stores nothing.
-            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = rtnStr
+            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = rtnStr
         Catch ex As Threading.ThreadInterruptedException
             '사용자에 의하여 실행 중지
         Catch ex As Threading.ThreadAbortException
@@ -292,7 +292,7 @@ Public MustInherit Class ITransBase
             Dim newContent As LawViewMainLawDataSub = revCoreData.workspaceDataList.LawViewMainLawDataList. _
                 LawViewLawSubUtil(workViewType).GetLawData(revContKey)
             If newContent IsNot Nothing Then
-                newContent.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = newContent.LawViewHwpData.Item(LawWorkDetType.Org_Type).HwpData
+                newContent.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = newContent.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData
             End If
         Next
 
@@ -304,7 +304,7 @@ Public MustInherit Class ITransBase
                     ' A single Move anywhere switches every group and every part to
                     ' first-to-last order. Without one, both groups and parts run last to
                     ' first.
-                    If revPart.m_rev_type = LawRevPartType.Move Then
+                    If revPart.m_rev_type = LawRevPartType.MOVE_REVT Then
                         bAllRev = True
                         Exit For
                     End If
@@ -335,7 +335,7 @@ Public MustInherit Class ITransBase
                             ' Only partial revisions not yet marked multi, with both old and
                             ' new text, are checked. A part already marked multi keeps that
                             ' flag.
-                            If revCmdPart.m_rev_type = LawRevPartType.PartRev AndAlso _
+                            If revCmdPart.m_rev_type = LawRevPartType.PART_REVT AndAlso _
                                 Not revCmdPart.m_is_multi AndAlso revCmdPart.m_curr_data IsNot Nothing AndAlso _
                                 revCmdPart.m_curr_data.Length > 0 AndAlso revCmdPart.m_revv_data IsNot Nothing Then
 
@@ -350,7 +350,7 @@ Public MustInherit Class ITransBase
                                     ' changes "A" into "C". The earlier text contains "A" but
                                     ' not "C", so this part is marked multi, and TransPartRev
                                     ' keeps replacing past the first hit instead of stopping.
-                                    If revChkPart.m_rev_type = LawRevPartType.PartRev AndAlso _
+                                    If revChkPart.m_rev_type = LawRevPartType.PART_REVT AndAlso _
                                        revChkPart.m_curr_data IsNot Nothing AndAlso revChkPart.m_curr_data.Length > 0 AndAlso _
                                        revChkPart.m_curr_data.IndexOf(revCmdPart.m_curr_data) >= 0 AndAlso _
                                        revChkPart.m_curr_data.IndexOf(revCmdPart.m_revv_data) < 0 Then
@@ -364,10 +364,10 @@ Public MustInherit Class ITransBase
 
                         If revCmdPart.m_has_root_rev Then
                             Select Case revCmdPart.m_rev_type
-                                Case LawRevPartType.Create
+                                Case LawRevPartType.NEW_REVT
                                     Dim formName As String = ""
                                     If revCmdPart.m_revv_law_list.Count > 0 Then
-                                        If revCmdPart.m_doc_type = CommandDocumentType.FormForm_Rev Then
+                                        If revCmdPart.m_doc_type = CommandDocumentType.FM_REV Then
                                             formName = revCmdPart.m_revv_law_list(0).m_indx_symb
                                         Else
                                             formName = UtilString.GetFMName(revCmdPart.m_revv_law_list(0).m_indx_symb, False)
@@ -394,22 +394,22 @@ Public MustInherit Class ITransBase
                                         ' itself a Move. A form that is being moved away keeps
                                         ' its entry.
                                         If createData.LawItemEtc.Equals(formName) AndAlso _
-                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttForm).GetLawData(createData.m_law_key) IsNot Nothing AndAlso _
-                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttForm).GetLawData(createData.m_law_key).LawRevPartType <> LawRevPartType.Move Then
-                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).LawDataRemove(createData.m_law_key, LawRevPartType.Delete)
+                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).GetLawData(createData.m_law_key) IsNot Nothing AndAlso _
+                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).GetLawData(createData.m_law_key).LawRevPartType <> LawRevPartType.MOVE_REVT Then
+                                            revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).LawDataRemove(createData.m_law_key, LawRevPartType.DEL_REVT)
                                         End If
                                     End If
 
                                     Dim newLawKey As String = revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).LawDataAdd( _
                                         AllRevCmdGrp.Header.ToString, formName, True, AllRevCmdGrp.m_cont_hwp_data, "", "", _
-                                        LawViewDataFileStateType.None, LawViewDataFileType.None, LawRevPartType.Create, _
+                                        LawViewDataFileStateType.None, LawViewDataFileType.None, LawRevPartType.NEW_REVT, _
                                         revCoreData.workspaceDataList.LawViewMainLawDataList.LawSelectEFDate)
                                     createData = revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).GetLawData(newLawKey)
                                     ' A created form has no original document. New_Type holds
                                     ' the group content, and Current shows "<신설>".
                                     createData.Current = "<신설>"
-                                    createData.LawViewHwpData.Item(LawWorkDetType.Org_Type).HwpData = ""
-                                    createData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = AllRevCmdGrp.m_cont_hwp_data
+                                    createData.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData = ""
+                                    createData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = AllRevCmdGrp.m_cont_hwp_data
                                 Case LawRevPartType.AllRev
                                     If revCmdPart.m_map_key IsNot Nothing AndAlso revCmdPart.m_map_key.Trim.Length > 0 Then
                                         Dim lawData As LawViewMainLawDataSub = revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).GetLawData(revCmdPart.m_map_key)
@@ -420,14 +420,14 @@ Public MustInherit Class ITransBase
                                         End If
                                         lawData.LawItemEtc = lawData.LawItemEtc
                                         lawData.LawRevPartType = LawRevPartType.AllRev
-                                        lawData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = AllRevCmdGrp.m_cont_hwp_data
+                                        lawData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = AllRevCmdGrp.m_cont_hwp_data
 
                                         If Not String.IsNullOrEmpty(AllRevCmdGrp.Header.ToString) Then
                                             lawData.LawTitle = AllRevCmdGrp.Header.ToString
                                         End If
                                     End If
-                                Case LawRevPartType.PartRev
-                                Case LawRevPartType.Delete
+                                Case LawRevPartType.PART_REVT
+                                Case LawRevPartType.DEL_REVT
                                     If revCmdPart.m_map_key IsNot Nothing AndAlso revCmdPart.m_map_key.Trim.Length > 0 Then
 
                                         Dim lawDeleteData As LawViewMainLawDataSub = revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(workViewType).GetLawData(revCmdPart.m_map_key)
@@ -440,15 +440,15 @@ Public MustInherit Class ITransBase
                                         ' FM_BLNK_01 is used for AttForm entries and
                                         ' AT_BLNK_01 for all others.
                                         Dim attFileName As String = RFiles.AT_BLNK_01
-                                        If lawDeleteData.LawViewType = LawViewType.AttForm Then
+                                        If lawDeleteData.LawViewType = LawViewType.FM Then
                                             attFileName = RFiles.FM_BLNK_01
                                         End If
 
                                         Using tmpEdit As LEHwpEdit = New LEHwpEdit()
-                                            tmpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), attFileName), UtilHwpCtrl.OpenModeType.Template)
+                                            tmpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), attFileName), UtilHwpCtrl.OpenModeType.modeEditMode)
                                             ' FormForm entries show Current as it is; other
                                             ' entries pass it through GetFMName first.
-                                            If lawDeleteData.LawViewType = LawViewType.FormForm Then
+                                            If lawDeleteData.LawViewType = LawViewType.FM Then
                                                 tmpEdit.UtilHwp.InsertText(String.Format("[{0}]", lawDeleteData.Current))
                                             Else
                                                 tmpEdit.UtilHwp.InsertText(String.Format("[{0}]", UtilString.GetFMName(lawDeleteData.Current)))
@@ -458,13 +458,13 @@ Public MustInherit Class ITransBase
 
                                         Dim delDataTmp As String = AttachedTableUserIntent.DeleteTable(attDeleteTable)
 
-                                        lawDeleteData.LawRevPartType = LawRevPartType.Delete
+                                        lawDeleteData.LawRevPartType = LawRevPartType.DEL_REVT
                                         ' LawItemEtc takes the same "<삭 제>" text as the table
                                         ' description.
                                         lawDeleteData.LawItemEtc = attDeleteTable.Description
-                                        lawDeleteData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = delDataTmp
+                                        lawDeleteData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = delDataTmp
                                     End If
-                                Case LawRevPartType.Move
+                                Case LawRevPartType.MOVE_REVT
                                     For p As Integer = revCmdPart.m_revv_law_list.Count - 1 To 0 Step -1
                                         Dim lawMovePart As LawPart = revCmdPart.m_revv_law_list(p)
                                         Dim mapKey As String = lawMovePart.m_map_key
@@ -484,20 +484,20 @@ Public MustInherit Class ITransBase
                                         ' The note uses Current, the entry's name before this
                                         ' move.
                                         attMoveTable.Description = String.Format("<종전의 {0}에서 이동>", lawMoveData.Current)
-                                        attMoveTable.Data = lawMoveData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData
+                                        attMoveTable.Data = lawMoveData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData
                                         Dim moveLocation As String = String.Format("[{0}]", lawMovePart.m_indx_symb)
                                         Dim moveData As String = AttachedTableUserIntent.MoveTable(attMoveTable, moveLocation)
                                         '변경 후 데이터 수정.
                                         If moveData IsNot Nothing Then
-                                            lawMoveData.LawRevPartType = LawRevPartType.Move
-                                            If lawMoveData.LawViewType = LawViewType.FormForm Then
+                                            lawMoveData.LawRevPartType = LawRevPartType.MOVE_REVT
+                                            If lawMoveData.LawViewType = LawViewType.FM Then
                                                 ' Example: "별지 제5호서식" gives "5호" for FormForm
                                                 ' entries and "서식 5호" for the others.
                                                 lawMoveData.LawItemEtc = lawMovePart.m_indx_symb.Replace("별지 제", "").Replace("서식", "").Trim()
                                             Else
                                                 lawMoveData.LawItemEtc = String.Format("서식 {0}", lawMovePart.m_indx_symb.Replace("별지 제", "").Replace("서식", "").Trim())
                                             End If
-                                            lawMoveData.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = moveData
+                                            lawMoveData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = moveData
                                         End If
                                     Next
                             End Select
@@ -516,24 +516,24 @@ Public MustInherit Class ITransBase
                                 Dim oldHwpCtrl As LEHwpEdit = New LEHwpEdit()
                                 Try
                                     ' 개정후...
-                                    newHwpCtrl.UtilHwp.SetData(newContent.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData)
+                                    newHwpCtrl.UtilHwp.SetData(newContent.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData)
                                     ' 개정전.
-                                    oldHwpCtrl.UtilHwp.SetData(newContent.LawViewHwpData.Item(LawWorkDetType.Org_Type).HwpData)
+                                    oldHwpCtrl.UtilHwp.SetData(newContent.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData)
 
                                     ' 개정후 정보.
                                     Select Case revCmdPart.m_rev_type
-                                        Case LawRevPartType.Create
+                                        Case LawRevPartType.NEW_REVT
                                             ' Passing False makes each routine jump to the
                                             ' part's saved list position before searching,
                                             ' instead of searching from wherever the cursor is.
                                             TransNewContent(newHwpCtrl, AllRevCmdGrp, revCmdPart, False)
                                         Case LawRevPartType.AllRev
                                             TransAllRev(newHwpCtrl, AllRevCmdGrp, revCmdPart, False)
-                                        Case LawRevPartType.PartRev
-                                            TransPartRev(newHwpCtrl, revCmdPart, LawViewType.FormForm, False)
-                                        Case LawRevPartType.Delete
+                                        Case LawRevPartType.PART_REVT
+                                            TransPartRev(newHwpCtrl, revCmdPart, LawViewType.FM, False)
+                                        Case LawRevPartType.DEL_REVT
                                             TransDel(newHwpCtrl, revCmdPart, False)
-                                        Case LawRevPartType.Move
+                                        Case LawRevPartType.MOVE_REVT
                                             TransMove(newHwpCtrl, revCmdPart, False)
                                     End Select
 
@@ -564,12 +564,12 @@ Public MustInherit Class ITransBase
                                             Select Case revCmdPart.m_rev_type
                                                 ' A created part has nothing in the original to
                                                 ' mark.
-                                                Case LawRevPartType.Create
-                                                Case LawRevPartType.PartRev
+                                                Case LawRevPartType.NEW_REVT
+                                                Case LawRevPartType.PART_REVT
                                                     If Not oldHwpCtrl.UtilHwp.findText(revCmdPart.m_curr_data) Then
                                                         Continue For
                                                     End If
-                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.Org_Type)
+                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.OriginalJoMun)
                                                 Case LawRevPartType.AllRev
                                                     If String.IsNullOrEmpty(newLawPartMove.m_ctxt_cont) Then
                                                         Continue For
@@ -577,16 +577,16 @@ Public MustInherit Class ITransBase
                                                     If Not oldHwpCtrl.UtilHwp.findText(newLawPartMove.m_ctxt_cont.Trim) Then
                                                         Continue For
                                                     End If
-                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.Org_Type)
-                                                Case LawRevPartType.Delete
+                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.OriginalJoMun)
+                                                Case LawRevPartType.DEL_REVT
                                                     If String.IsNullOrEmpty(newLawPartMove.m_ctxt_cont) Then
                                                         Continue For
                                                     End If
                                                     If Not oldHwpCtrl.UtilHwp.findText(newLawPartMove.m_ctxt_cont.Trim) Then
                                                         Continue For
                                                     End If
-                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.Org_Type)
-                                                Case LawRevPartType.Move
+                                                    ContentColorStyle(oldHwpCtrl, LawWorkDetType.OriginalJoMun)
+                                                Case LawRevPartType.MOVE_REVT
                                                     If Not oldHwpCtrl.UtilHwp.findText(newLawPartMove.m_indx_symb.Trim) Then
                                                         Continue For
                                                     End If
@@ -632,17 +632,17 @@ Public MustInherit Class ITransBase
                                                 If beginPos >= endPos Or iLoopCount > 100 Then
                                                     Exit Do
                                                 End If
-                                                ContentColorStyle(oldHwpCtrl, LawWorkDetType.Org_Type)
+                                                ContentColorStyle(oldHwpCtrl, LawWorkDetType.OriginalJoMun)
                                                 iLoopCount = iLoopCount + 1
                                                 beginPos = lastPara * 10000 + lastPos * 100 + lastInPara
                                             Loop
                                         End If
                                     End If
 
-                                    newContent.LawViewHwpData.Item(LawWorkDetType.New_Type).HwpData = newHwpCtrl.UtilHwp.GetData(False)
+                                    newContent.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData = newHwpCtrl.UtilHwp.GetData(False)
                                     ' The original is written back as well because it now
                                     ' carries the highlights.
-                                    newContent.LawViewHwpData.Item(LawWorkDetType.Org_Type).HwpData = oldHwpCtrl.UtilHwp.GetData(False)
+                                    newContent.LawViewHwpData.Item(LawWorkDetType.OriginalJoMun).HwpData = oldHwpCtrl.UtilHwp.GetData(False)
 
                                 Catch ex As Exception
                                     Throw ex
@@ -677,13 +677,13 @@ Public MustInherit Class ITransBase
         ' Former and proviso areas lose only their tail text. Every other area has the whole
         ' paragraph replaced by "<symbol> 삭제" and coloured.
         If revCmdPart.m_rev_area = LawRevPartArea.FormerSub Or _
-            revCmdPart.m_rev_area = LawRevPartArea.ProvisoSub Then
+            revCmdPart.m_rev_area = LawRevPartArea.PART_COND Then
 
             For Each lawPart In revCmdPart.m_revv_law_list
                 ' With bTop False the cursor first goes to the saved list and paragraph. With
                 ' True each part is handled wherever the cursor is.
                 If Not bTop Then
-                    reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para)
+                    reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para, 0)
                 End If
 
                 TransDelAfter(reqHwpCtrl, lawPart)
@@ -691,7 +691,7 @@ Public MustInherit Class ITransBase
         Else
             For Each lawPart In revCmdPart.m_revv_law_list
                 If Not bTop Then
-                    reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para)
+                    reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para, 0)
                 End If
 
                 TransDel(reqHwpCtrl, lawPart)
@@ -707,7 +707,7 @@ Public MustInherit Class ITransBase
                 reqHwpCtrl.UtilHwp.HwpRun("Select")
                 reqHwpCtrl.UtilHwp.MoveParaEnd()
 
-                ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
 
             Next
         End If
@@ -751,9 +751,9 @@ Public MustInherit Class ITransBase
                     ' Parts without an index symbol are not searched for. The replacement
                     ' starts from their saved paragraph.
                     If conTextType = LawCommonCd.ContextType.NoSymbolCode Then
-                        reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(lawPart.m_pos_list, lawPart.m_pos_para, 0)
                         TransPartRev(reqHwpCtrl, revCmdPart.m_curr_data, revCmdPart.m_revv_data)
-                        ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                        ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                         Continue For
                     End If
                     Dim currPara As LawPart = Nothing
@@ -771,13 +771,13 @@ Public MustInherit Class ITransBase
                         reqHwpCtrl.UtilHwp.SetPos(currPara.m_pos_list, 0, 0)
                     End If
                     If Not HwpPositionController.findIndexPosition(reqHwpCtrl, currPara, , , , , True, True) Then
-                        reqHwpCtrl.UtilHwp.SetPos(currPara.m_pos_list, currPara.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(currPara.m_pos_list, currPara.m_pos_para, 0)
                         TransPartRev(reqHwpCtrl, revCmdPart.m_curr_data, revCmdPart.m_revv_data)
-                        ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                        ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                     End If
 
                     If revCmdPart.m_rev_area = LawRevPartArea.FormerSub Or _
-                        revCmdPart.m_rev_area = LawRevPartArea.ProvisoSub Then
+                        revCmdPart.m_rev_area = LawRevPartArea.PART_COND Then
 
                         ' In former and proviso areas the cursor is moved past the fore text,
                         ' so the replacement happens in the tail.
@@ -796,7 +796,7 @@ Public MustInherit Class ITransBase
 
                     TransPartRev(reqHwpCtrl, revCmdPart.m_curr_data, revCmdPart.m_revv_data)
 
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
 
                     ' A single-occurrence part stops after the first listed part.
                     If Not revCmdPart.m_is_multi Then
@@ -838,7 +838,7 @@ Public MustInherit Class ITransBase
 
                             reqHwpCtrl.UtilHwp.MoveParaBegin()
                             TransPartRev(reqHwpCtrl, revCmdPart.m_curr_data, revCmdPart.m_revv_data)
-                            ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                            ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                             iPrevPos = currContentParaPos
                             ' The check comes after the replacement, so the loop makes at most
                             ' 102 replacements.
@@ -878,7 +878,7 @@ Public MustInherit Class ITransBase
 
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
                     TransPartRev(reqHwpCtrl, revCmdPart.m_curr_data, revCmdPart.m_revv_data)
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                     iLoopCount = iLoopCount + 1
                     beginPos = listPos * 10000 + paraPos * 100 + pos
                     ' Without the multi flag, only the first hit after the cursor is replaced.
@@ -974,7 +974,7 @@ Public MustInherit Class ITransBase
                 ' 처리시...
 
                 If Not bFind Then
-                    reqHwpCtrl.UtilHwp.SetPos(currLawPart.m_pos_list, currLawPart.m_pos_para)
+                    reqHwpCtrl.UtilHwp.SetPos(currLawPart.m_pos_list, currLawPart.m_pos_para, 0)
 
                     bFind = HwpPositionController.findIndexPosition(reqHwpCtrl, currLawPart, currLawPart.m_pos_list, currLawPart.m_pos_para, , , True, False)
                     If Not bFind Then
@@ -990,17 +990,17 @@ Public MustInherit Class ITransBase
 
                 allRevCont = TransAllRevCont(revCmdPart, currLawPart)
                 Select Case revCmdPart.m_rev_area
-                    Case LawRevPartArea.ProvisoSub, LawRevPartArea.FormerSub
+                    Case LawRevPartArea.PART_COND, LawRevPartArea.FormerSub
                         ' Former and proviso areas anchor on the connected part's tail text,
                         ' and body and main areas on its front head text. Every other area
                         ' goes through the part-level TransAllRev.
                         TransAllRevPreAfter(reqHwpCtrl, currLawPart.m_conn_lawi.getTailText(), reqCmdGrp, allRevCont, revCmdPart.m_rev_area)
-                    Case LawRevPartArea.BodySub, LawRevPartArea.MainBody
+                    Case LawRevPartArea.BodySub, LawRevPartArea.PART_MAIN
                         TransAllRevPreAfter(reqHwpCtrl, currLawPart.m_conn_lawi.m_frhd_data.m_cont_data, reqCmdGrp, allRevCont, revCmdPart.m_rev_area)
                     Case Else
                         TransAllRev(reqHwpCtrl, currLawPart, bMove, allRevCont, revCmdPart.m_rev_area)
                 End Select
-                ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
             Next
         Catch ex As System.Threading.ThreadInterruptedException
             '사용자에 의하여 실행 중지
@@ -1022,9 +1022,9 @@ Public MustInherit Class ITransBase
                     aptString = "본문 "
                 Case LawRevPartArea.FormerSub
                     aptString = "후단 "
-                Case LawRevPartArea.MainBody
+                Case LawRevPartArea.PART_MAIN
                     aptString = "전단 "
-                Case LawRevPartArea.ProvisoSub
+                Case LawRevPartArea.PART_COND
                     aptString = "단서 "
             End Select
             ' Mix returns the getEtcAllRev text unchanged. Other areas are wrapped with two
@@ -1033,7 +1033,7 @@ Public MustInherit Class ITransBase
             If RevCommandPart.m_rev_area = LawRevPartArea.Mix Then
                 rtnStr = aptString
             Else
-                If reqPart.m_indx_type = LawPartType.DocTitle Then
+                If reqPart.m_indx_type = LawPartType.NAME Then
                     rtnStr = String.Format("  [{0}전문개정]", aptString)
                 Else
                     rtnStr = String.Format("  <{0}전문개정>", aptString)
@@ -1131,7 +1131,7 @@ Public MustInherit Class ITransBase
             If dstr.Length > 0 Then
                 reqHwpCtrl.UtilHwp.Delete()
             Else
-                reqHwpCtrl.UtilHwp.SetPos(reqPart.m_pos_list, reqPart.m_pos_para)
+                reqHwpCtrl.UtilHwp.SetPos(reqPart.m_pos_list, reqPart.m_pos_para, 0)
                 reqHwpCtrl.UtilHwp.SelectPara()
                 dstr = reqHwpCtrl.UtilHwp.GetText(True)
             End If
@@ -1168,7 +1168,7 @@ Public MustInherit Class ITransBase
                 If reqPart.m_ctxt_cont IsNot Nothing Then
                     ' Form views get the old indentation, a blue font and the indent of the
                     ' nearest sibling.
-                    If revCoreData.m_view_type = LawViewType.FormForm Or revCoreData.m_view_type = LawViewType.AttForm Then
+                    If revCoreData.m_view_type = LawViewType.FM Or revCoreData.m_view_type = LawViewType.FM Then
                         reqHwpCtrl.UtilHwp.InsertText(movestr & UtilString.NTrim(reqPart.m_ctxt_cont.Trim))
                         reqHwpCtrl.UtilHwp.MoveParaBegin()
                         reqHwpCtrl.UtilHwp.SelectPara()
@@ -1197,7 +1197,7 @@ Public MustInherit Class ITransBase
             ' The note is written only in MainForm and never for head parts. Titles get it on
             ' a new paragraph; other parts get it at the end of their first paragraph.
             If workViewType = LawViewType.MainForm And Not reqPart.m_frhd_data.m_hdtl_type = LawRevPartArea.Head Then
-                If reqPart.m_indx_type = LawPartType.DocTitle Then
+                If reqPart.m_indx_type = LawPartType.NAME Then
                     reqHwpCtrl.UtilHwp.MoveParaEnd()
                     If workViewType = LawViewType.MainForm Then
                         reqHwpCtrl.UtilHwp.InsertEnter()
@@ -1211,7 +1211,7 @@ Public MustInherit Class ITransBase
                     reqHwpCtrl.UtilHwp.InsertColorText(dstr & AllRevCont, LawComGlobal.cRevColorUserIntent)
                 End If
             End If
-            If reqPart.m_indx_type = LawPartType.DocTitle Then
+            If reqPart.m_indx_type = LawPartType.NAME Then
                 reqHwpCtrl.UtilHwp.SetPos(iContPosListPos, iContPosParaPos, iContPosPos)
                 reqHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, reqPart.m_ctxt_cont)
             End If
@@ -1251,7 +1251,7 @@ Public MustInherit Class ITransBase
             ' Former and proviso areas are handled first to last and lose only their tail
             ' text.
             If revCmdPart.m_rev_area = LawRevPartArea.FormerSub Or _
-                revCmdPart.m_rev_area = LawRevPartArea.ProvisoSub Then
+                revCmdPart.m_rev_area = LawRevPartArea.PART_COND Then
 
                 For Each prevLawPart As LawPart In revCmdPart.m_revv_law_list
                     If Not bTop Then
@@ -1259,7 +1259,7 @@ Public MustInherit Class ITransBase
                     End If
 
                     If Not HwpPositionController.findIndexPosition(reqHwpCtrl, revCmdPart.m_revv_law_list(0), , , , , True, True) Then
-                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para, 0)
                         strCheck = reqHwpCtrl.UtilHwp.GetParaText(-1)
                         IndexParser.getIndexInfo(strCheck, firstItemNo, firstItemMNo, firstItemSNo)
                         ' The same acceptance check is used for former and proviso areas. A
@@ -1279,11 +1279,11 @@ Public MustInherit Class ITransBase
                 For idx As Integer = revCmdPart.m_revv_law_list.Count - 1 To 0 Step -1
                     Dim prevLawPart As LawPart = revCmdPart.m_revv_law_list(idx)
                     If Not bTop Then
-                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para, 0)
                     End If
 
                     If Not HwpPositionController.findIndexPosition(reqHwpCtrl, prevLawPart, , , , , True, True) Then
-                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para, 0)
                         strCheck = reqHwpCtrl.UtilHwp.GetParaText(-1)
                         IndexParser.getIndexInfo(strCheck, iLoopCnt, iLoopMNo, iLoopSNo)
                         ' When the index search fails, the saved paragraph is accepted only if
@@ -1299,7 +1299,7 @@ Public MustInherit Class ITransBase
                     End If
                     TransDel(reqHwpCtrl, prevLawPart)
 
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                 Next
             End If
         Catch ex As System.Threading.ThreadInterruptedException
@@ -1322,7 +1322,7 @@ Public MustInherit Class ITransBase
             reqHwpCtrl.UtilHwp.MoveParaBegin()
             ' The search is limited to the current paragraph, so matching tail text elsewhere
             ' is not touched.
-            If reqHwpCtrl.UtilHwp.findText(reqPart.getTailText(), UtilHwpCtrl.SEARCH_DIRECTION.Forward, UtilHwpCtrl.SEARCH_SCOPE.Current) Then
+            If reqHwpCtrl.UtilHwp.findText(reqPart.getTailText(), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top) Then
                 reqHwpCtrl.UtilHwp.Delete()
             End If
 
@@ -1345,7 +1345,7 @@ Public MustInherit Class ITransBase
         Try
             ' Types ordered below DocTitle are removed as whole paragraphs with no marker.
             ' DocTitle and above keep a line saying the part was deleted.
-            If reqPart.m_indx_type < LawPartType.DocTitle Then
+            If reqPart.m_indx_type < LawPartType.NAME Then
                 reqHwpCtrl.UtilHwp.GetPos(beginListPos, beginParaPos, beginPosi)
 
                 reqHwpCtrl.UtilHwp.MoveParaBegin()
@@ -1398,9 +1398,9 @@ Public MustInherit Class ITransBase
                 ' 전부 삭제일 경우 번호 삭제 처리.
                 reqHwpCtrl.UtilHwp.InsertText(reqPart.m_indx_symb & " 삭제")
 
-            ElseIf reqPart.m_indx_type >= LawPartType.DocTitle Then
+            ElseIf reqPart.m_indx_type >= LawPartType.NAME Then
                 ' 삭제 내역 입력 후...
-                If reqPart.m_indx_type = LawPartType.DocTitle Then
+                If reqPart.m_indx_type = LawPartType.NAME Then
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
                     reqHwpCtrl.UtilHwp.HwpRun("Select")
                     reqHwpCtrl.UtilHwp.MoveParaEnd()
@@ -1567,7 +1567,7 @@ Public MustInherit Class ITransBase
             ' All and ArticleContent go through TransNewExec. Former and proviso areas append
             ' the group contents after each part. Other areas change nothing.
             If revCmdPart.m_rev_area = LawRevPartArea.All Or _
-                revCmdPart.m_rev_area = LawRevPartArea.ArticleContent Then
+                revCmdPart.m_rev_area = LawRevPartArea.PART_MAIN Then
                 ' article content일때 mix와 같은 방식으로 처리 한다.
                 ' article content의 경우 발생한 것들 중에서 조문에 대해서 발생하는 것들이 있다이에 대해서 대처를 해야한다.
 
@@ -1576,14 +1576,14 @@ Public MustInherit Class ITransBase
                 Exit Sub
 
             ElseIf revCmdPart.m_rev_area = LawRevPartArea.FormerSub Or _
-                 revCmdPart.m_rev_area = LawRevPartArea.ProvisoSub Then
+                 revCmdPart.m_rev_area = LawRevPartArea.PART_COND Then
 
                 For Each prevLawPart As LawPart In revCmdPart.m_revv_law_list
                     If Not bTop Then
                         reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, 0, 0)
                     End If
                     If Not HwpPositionController.findIndexPosition(reqHwpCtrl, prevLawPart, , , , , True, True) Then
-                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para)
+                        reqHwpCtrl.UtilHwp.SetPos(prevLawPart.m_pos_list, prevLawPart.m_pos_para, 0)
                         strCheck = reqHwpCtrl.UtilHwp.GetParaText(-1)
                         IndexParser.getIndexInfo(strCheck, firstItemNo, firstItemMNo, firstItemSNo)
                         If prevLawPart.m_indx_type = firstItemNo And prevLawPart.m_item_mno = firstItemMNo And prevLawPart.m_item_sno = firstItemSNo Then
@@ -1591,7 +1591,7 @@ Public MustInherit Class ITransBase
 
                     End If
                     TransNewAfter(reqHwpCtrl, revCmdGrp)
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
                 Next
                 Exit Sub
             End If
@@ -1619,8 +1619,8 @@ Public MustInherit Class ITransBase
                 ' bMove latches once any part's root is an article or a supplementary
                 ' provision. From then on, every remaining part replaces whole paragraphs.
                 If bMove = False AndAlso rootLaw IsNot Nothing Then
-                    If rootLaw.m_indx_type = LawPartType.ArticleCode OrElse _
-                        rootLaw.m_indx_type = LawPartType.SuppCode Then
+                    If rootLaw.m_indx_type = LawPartType.JO OrElse _
+                        rootLaw.m_indx_type = LawPartType.NAME_AD Then
                         bMove = True
                     End If
 
@@ -1637,7 +1637,7 @@ Public MustInherit Class ITransBase
 
                 If bAreaInsert Then
                     ' Types ordered below DocTitle are never searched for directly.
-                    If newPart.m_indx_type < LawPartType.DocTitle Then
+                    If newPart.m_indx_type < LawPartType.NAME Then
                         bFind = False
                     Else
                         bFind = HwpPositionController.findIndexPosition(reqHwpCtrl, newPart, , , , , False, True)
@@ -1667,7 +1667,7 @@ Public MustInherit Class ITransBase
                         ' A found part is overwritten. Without bMove, parts at DocTitle or
                         ' above lose only their index block content; otherwise the whole
                         ' paragraph goes.
-                        If Not bMove AndAlso newPart.m_indx_type >= LawPartType.DocTitle Then
+                        If Not bMove AndAlso newPart.m_indx_type >= LawPartType.NAME Then
                             ' 조문에서의...
                             ' 번호를 삭제 처리 한다.
 
@@ -1697,13 +1697,13 @@ Public MustInherit Class ITransBase
                     End If
                     ' Types below DocTitle write the command's revised text; all others write
                     ' the part's own content.
-                    If newPart.m_indx_type < LawPartType.DocTitle Then
+                    If newPart.m_indx_type < LawPartType.NAME Then
                         TransNew(reqHwpCtrl, revCmdPart)
                     Else
                         TransNew(reqHwpCtrl, newPart)
                     End If
 
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
 
                 Else
                     ' 항에 대한 처리.
@@ -1740,7 +1740,7 @@ Public MustInherit Class ITransBase
                         Loop
 
                     End If
-                    If newPart.m_indx_type < LawPartType.DocTitle Then
+                    If newPart.m_indx_type < LawPartType.NAME Then
                         TransNew(reqHwpCtrl, revCmdPart)
                     Else
                         If workViewType = LawViewType.MainForm Then
@@ -1749,7 +1749,7 @@ Public MustInherit Class ITransBase
 
                         TransNew(reqHwpCtrl, newPart)
                     End If
-                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.New_Type)
+                    ContentColorStyle(reqHwpCtrl, LawWorkDetType.ModifiedJoMun)
 
                 End If
             Next
@@ -1818,7 +1818,7 @@ Public MustInherit Class ITransBase
                     reqHwpCtrl.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(modPart))
                     reqHwpCtrl.UtilHwp.InsertText(typoStr & modPart.m_ctxt_cont.Trim())
                 Else
-                    If revCoreData.m_view_type = LawViewType.FormForm Or revCoreData.m_view_type = LawViewType.AttForm Then
+                    If revCoreData.m_view_type = LawViewType.FM Or revCoreData.m_view_type = LawViewType.FM Then
                         reqHwpCtrl.UtilHwp.InsertText(modPart.m_ctxt_cont)
                         reqHwpCtrl.UtilHwp.MoveParaBegin()
                         reqHwpCtrl.UtilHwp.SelectPara()
@@ -1836,7 +1836,7 @@ Public MustInherit Class ITransBase
             reqHwpCtrl.UtilHwp.GetPos(afterPosListPos, afterPosParaPos, afterPosInPara)
 
 
-            If modPart.m_indx_type = LawPartType.DocTitle Then
+            If modPart.m_indx_type = LawPartType.NAME Then
                 reqHwpCtrl.UtilHwp.SetPos(prevPosListPos, prevPosParaPos, prevPosInPara)
                 If workViewType = LawViewType.MainForm Then
                     reqHwpCtrl.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(modPart))
@@ -1973,7 +1973,7 @@ Public MustInherit Class ITransBase
             ' 항/호.
             If revCmdPart.m_revv_data IsNot Nothing Then
                 ' append
-                If workViewType = LawViewType.FormForm Or workViewType = LawViewType.AttForm Then
+                If workViewType = LawViewType.FM Or workViewType = LawViewType.FM Then
                     reqHwpCtrl.UtilHwp.InsertText(typoStr & revCmdPart.m_revv_data.Trim)
                     reqHwpCtrl.UtilHwp.SelectPara()
                     ' Form views shade the new text blue.
@@ -2026,7 +2026,7 @@ Public MustInherit Class ITransBase
                 reqHwpCtrl.UtilHwp.InsertText(IndexStyleUtil.RemoveRevisionHistory(reqPart.m_ctxt_cont, revCoreData.workspaceDataList.LawMainDataType))
 
             End If
-            If workViewType = LawViewType.FormForm Or workViewType = LawViewType.AttForm Then
+            If workViewType = LawViewType.FM Or workViewType = LawViewType.FM Then
                 reqHwpCtrl.UtilHwp.SelectPara()
                 reqHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255))
                 updateAttStyle(reqHwpCtrl, reqPart)
@@ -2153,7 +2153,7 @@ Public MustInherit Class ITransBase
                     If reqTmpHwp.UtilHwp.findText(prevLaw.m_indx_symb) Then
                         ' title...
                         ' 영역 따로 처리.
-                        If prevLaw.m_indx_type = LawPartType.DocTitle Then
+                        If prevLaw.m_indx_type = LawPartType.NAME Then
                             reqTmpHwp.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
                         End If
 
@@ -2161,14 +2161,14 @@ Public MustInherit Class ITransBase
                             reqTmpHwp.UtilHwp.setUnderLine(True)
                             reqTmpHwp.UtilHwp.setShadeColor(RGB(204, 255, 255))
                         End If
-                        ContentColorStyle(reqTmpHwp, LawWorkDetType.New_Type)
+                        ContentColorStyle(reqTmpHwp, LawWorkDetType.ModifiedJoMun)
                     End If
 
                     reqTmpHwp.UtilHwp.NTrim(True)
 
                     ' A DocTitle block gets its move note at the very end. Other parts get it
                     ' at the end of their first line.
-                    If currLaw.m_indx_type = LawPartType.DocTitle Then
+                    If currLaw.m_indx_type = LawPartType.NAME Then
                         reqTmpHwp.UtilHwp.MoveFileEnd()
                     Else
                         reqTmpHwp.UtilHwp.MoveFileTop()
@@ -2180,7 +2180,7 @@ Public MustInherit Class ITransBase
                         If currLaw.m_ctxt_cont IsNot Nothing AndAlso Not currLaw.m_ctxt_cont.StartsWith("삭제") Then
                             movePartStr = Me.GetMoveString(currLaw)
                             reqTmpHwp.UtilHwp.InsertColorText(movePartStr, LawComGlobal.cRevColorUserIntent)
-                            If currLaw.m_indx_type = LawPartType.DocTitle Then
+                            If currLaw.m_indx_type = LawPartType.NAME Then
                                 reqTmpHwp.UtilHwp.ApplyStyle(9)
                             End If
                         End If
@@ -2246,7 +2246,7 @@ Public MustInherit Class ITransBase
                     If currLaw.m_next_lawi Is Nothing Then
                         ' 첫째 항 삽입.
                         ' 부칙의 경우 문서의 마지막.
-                        If currLaw.m_indx_type <= LawPartType.DocTitle And currLaw.m_indx_type >= LawPartType.ProvItemCode Then
+                        If currLaw.m_indx_type <= LawPartType.NAME And currLaw.m_indx_type >= LawPartType.NULL Then
                             reqHwpCtrl.UtilHwp.MoveFileBottom()
 
                             reqHwpCtrl.UtilHwp.MoveParaEnd()
@@ -2262,7 +2262,7 @@ Public MustInherit Class ITransBase
                             End If
                         End If
                     Else
-                        If DiffUtils.hasDiffType(currLaw.m_next_lawi, LawRevPartType.Move) Then
+                        If DiffUtils.hasDiffType(currLaw.m_next_lawi, LawRevPartType.MOVE_REVT) Then
                             ' 단순 위치 처리.
                             ' 이전 내역 처리시 삭제에 대한 처리 확인 필요.
                             If currLaw.m_conn_lawi IsNot Nothing Then
@@ -2327,11 +2327,11 @@ Public MustInherit Class ITransBase
 
                             While nextLaw IsNot Nothing
 
-                                ' Parts from ProvItemCode up to, but not including, DocTitle
+                                ' Parts from NULL up to, but not including, DocTitle
                                 ' count as found even when the index search fails. The text
                                 ' then goes in before the paragraph the cursor is on.
                                 If HwpPositionController.findIndexPosition(reqHwpCtrl, nextLaw, , , , , True, True) Or _
-                                (nextLaw.m_indx_type >= LawPartType.ProvItemCode And nextLaw.m_indx_type < LawPartType.DocTitle) Then
+                                (nextLaw.m_indx_type >= LawPartType.NULL And nextLaw.m_indx_type < LawPartType.NAME) Then
                                     reqHwpCtrl.UtilHwp.MovePrevPara()
                                     reqHwpCtrl.UtilHwp.MoveParaEnd()
                                     bFind = True
@@ -2443,17 +2443,17 @@ Public MustInherit Class ITransBase
         hwpLawIdx.m_item_sno = pLawPart.m_item_sno
         Dim strMove As String = hwpLawIdx.GetMoveString()
         ' A title's move note is placed on its own line.
-        If pLawPart.m_indx_type = LawPartType.DocTitle Then
+        If pLawPart.m_indx_type = LawPartType.NAME Then
             strMove = vbCrLf & strMove
         End If
         Return strMove
     End Function
 
-    Protected Sub ContentColorStyle(ByVal reqHwpCtrl As LEHwpEdit, Optional ByVal workDetType As LawWorkDetType = LawWorkDetType.New_Type)
+    Protected Sub ContentColorStyle(ByVal reqHwpCtrl As LEHwpEdit, Optional ByVal workDetType As LawWorkDetType = LawWorkDetType.ModifiedJoMun)
         Select Case workDetType
-            Case LawWorkDetType.New_Type
+            Case LawWorkDetType.ModifiedJoMun
                 reqHwpCtrl.UtilHwp.setFontColor(cRevColorMod)
-            Case LawWorkDetType.Org_Type
+            Case LawWorkDetType.OriginalJoMun
                 reqHwpCtrl.UtilHwp.setFontColor(cRevColorOrg)
         End Select
         ' Colours the current selection and then cancels it, so callers must select first. Any

@@ -33,11 +33,11 @@ Public Class ITransLawPG
                 Me.revCoreData.m_revl_grp_list = New List(Of RevCommandGroup)
             End If
 
-            BODYlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.BODY)
+            BODYlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.BODY_REV)
 
-            ADlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AD)
-            ATFMMenu1ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.ATFM1)
-            ATFMMenu2ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.ATFM2)
+            ADlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AD_REV)
+            ATFMMenu1ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AT_REV)
+            ATFMMenu2ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.FM_REV)
 
             '제·개정문 변환:BODY
             Me.workViewType = LawEditor.FrameWork.Com.LawViewType.BODY
@@ -48,11 +48,11 @@ Public Class ITransLawPG
             ITransAD(ADlistGroup)
 
             '제·개정문 변환:ATFM1
-            Me.workViewType = LawEditor.FrameWork.Com.LawViewType.ATFM1
+            Me.workViewType = LawEditor.FrameWork.Com.LawViewType.AT
             ITransATFM(ATFMMenu1ListGroup)
 
             '제·개정문 변환:ATFM2
-            Me.workViewType = LawEditor.FrameWork.Com.LawViewType.ATFM2
+            Me.workViewType = LawEditor.FrameWork.Com.LawViewType.FM
             ITransATFM(ATFMMenu2ListGroup)
 
             ' bodyHwpData is replaced only after all four passes succeed. An interrupted thread

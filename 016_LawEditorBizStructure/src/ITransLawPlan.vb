@@ -33,7 +33,7 @@ Public Class ITransLawPlan
                     End If
 
                     'BODY중 계획서에서 필요한 명령어만 필터링
-                    BODYlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.BODY)
+                    BODYlistGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.BODY_REV)
 
                     Me.workViewType = LawViewType.BODY
 
@@ -57,7 +57,7 @@ Public Class ITransLawPlan
                 Case LawEditor.FrameWork.Com.LawViewType.AD
                     Try
 
-                        Dim ADlistGroup As List(Of RevCommandGroup) = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AD)
+                        Dim ADlistGroup As List(Of RevCommandGroup) = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AD_REV)
 
                         Me.workViewType = LawViewType.AD
                         ' For AD, the string form of ITransAD's result is the return value.
@@ -70,17 +70,17 @@ Public Class ITransLawPlan
 
                 ' A request for either ATFM1 or ATFM2 runs both passes, ATFM1 first. Neither
                 ' result is kept, so this case returns an empty string.
-                Case LawEditor.FrameWork.Com.LawViewType.ATFM1, LawEditor.FrameWork.Com.LawViewType.ATFM2
-                    Dim ATFMMenu1ListGroup As List(Of RevCommandGroup) = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.ATFM1)
+                Case LawEditor.FrameWork.Com.LawViewType.AT, LawEditor.FrameWork.Com.LawViewType.FM
+                    Dim ATFMMenu1ListGroup As List(Of RevCommandGroup) = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.AT_REV)
 
-                    Me.workViewType = LawViewType.ATFM1
+                    Me.workViewType = LawViewType.AT
                     ITransATFM(ATFMMenu1ListGroup)
 
                     Dim ATFMMenu2ListGroup As List(Of RevCommandGroup) = Nothing
 
-                    ATFMMenu2ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.ATFM2)
+                    ATFMMenu2ListGroup = Me.revCoreData.m_revl_grp_list.FindAll(Function(x) x.DocumentType = CommandDocumentType.FM_REV)
 
-                    Me.workViewType = LawViewType.ATFM2
+                    Me.workViewType = LawViewType.FM
                     ITransATFM(ATFMMenu2ListGroup)
 
             End Select

@@ -197,7 +197,7 @@ Class ITransUpdator
                         ' that case, as with a failed find, the insertion goes at the paragraph
                         ' end.
                         If tail_text.IndexOf(item.m_frhd_data.m_cont_data) > 0 Then
-                            If Me.inHwpCtrl.UtilHwp.findText(item.m_frhd_data.m_cont_data, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") = True Then
+                            If Me.inHwpCtrl.UtilHwp.findText(item.m_frhd_data.m_cont_data, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
                                 inHwpCtrl.UtilHwp.GetPos(revParaIndex, nParaIndex, nHeadIndex)
                                 inHwpCtrl.UtilHwp.MoveRight()
                                 inHwpCtrl.UtilHwp.MoveLeft()
@@ -291,7 +291,7 @@ Class ITransUpdator
                             ' findText searches forward from the paragraph start.
                             If cont_text.IndexOf(strTail) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
                                     inHwpCtrl.UtilHwp.Delete()
                                     Continue For
@@ -311,7 +311,7 @@ Class ITransUpdator
 
                             If cont_text.IndexOf(strTail) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
                                     inHwpCtrl.UtilHwp.Delete()
                                 End If
@@ -335,7 +335,7 @@ Class ITransUpdator
                             ' trimmed tail, but findText searches the untrimmed one.
                             If strTail.Trim.Length > 0 AndAlso cont_text.IndexOf(strTail.Trim) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                     inHwpCtrl.UtilHwp.Delete()
                                 End If
                             End If
@@ -399,10 +399,10 @@ Class ITransUpdator
 
                     IsPrint = revldrp.m_is_indx_symb_prn
 
-                    ' Only a first KryPara item (m_item_mno <= 1, m_item_sno <= 0) keeps the
+                    ' Only a first 항 (HA) item (m_item_mno <= 1, m_item_sno <= 0) keeps the
                     ' revised part's own symbol-print flag. Every other part is captured with its
                     ' index symbol printed.
-                    If revldrp.m_indx_type = LawPartType.KryPara AndAlso revldrp.m_item_mno <= 1 AndAlso revldrp.m_item_sno <= 0 Then
+                    If revldrp.m_indx_type = LawPartType.HA AndAlso revldrp.m_item_mno <= 1 AndAlso revldrp.m_item_sno <= 0 Then
 
                     Else
                         IsPrint = True
@@ -501,17 +501,17 @@ PASS_jo_ho_di_hang:
 
                 Dim delString As Boolean = False
 
-                If lhd.m_indx_type >= LawPartType.KryPara Then
+                If lhd.m_indx_type >= LawPartType.HA Then
                     Dim nextlhd As LawPart = lhd.m_next_lawi
 
                     Dim ncount As Integer = 0
                     While nextlhd IsNot Nothing
 
-                        If nextlhd.m_is_diff = False Or DiffUtils.hasDiffType(nextlhd, LawRevPartType.Delete, LawRevPartArea.All, Nothing) = False Then
+                        If nextlhd.m_is_diff = False Or DiffUtils.hasDiffType(nextlhd, LawRevPartType.DEL_REVT, LawRevPartArea.All, Nothing) = False Then
                             delString = True
                             Exit While
                         Else
-                            If (DiffUtils.hasDiffType(nextlhd, LawRevPartType.InsertText) = True AndAlso nextlhd.m_item_mno > lhd.m_item_mno) _
+                            If (DiffUtils.hasDiffType(nextlhd, LawRevPartType.NEW_REVT) = True AndAlso nextlhd.m_item_mno > lhd.m_item_mno) _
                                     Or (nextlhd.m_item_mno = lhd.m_item_mno And nextlhd.m_item_sno > lhd.m_item_sno) Then
 
                                 delString = True
@@ -708,7 +708,7 @@ PASS_jo_ho_di_hang:
                     End If
 
                     '전단에 사람이 있는 수정시 처리 
-                    If lawItem.m_indx_type = LawPartType.KryPara And lawItem.m_item_mno = 1 Then
+                    If lawItem.m_indx_type = LawPartType.HA And lawItem.m_item_mno = 1 Then
                         ' A first KryPara item starts its search after the first ')' or space of
                         ' the paragraph, by the same rule as the appendix name end column.
                         Me.inHwpCtrl.UtilHwp.SetPos(nSameStartIndex, nFromParaIndex, nCurParaIndex)
@@ -734,7 +734,7 @@ PASS_jo_ho_di_hang:
                             ' revised list is preferred, with the current list as fallback.
                             nRevLastIdx = (commandPart.m_revv_law_list(0).m_indx_symb.Length + commandPart.m_revv_law_list(0).m_frhd_data.m_cont_data.Length + 1)
 
-                            If commandPart.m_revv_law_list(0).m_indx_type = LawPartType.KryPara AndAlso commandPart.m_revv_law_list(0).m_item_mno = 1 Then
+                            If commandPart.m_revv_law_list(0).m_indx_type = LawPartType.HA AndAlso commandPart.m_revv_law_list(0).m_item_mno = 1 Then
                                 Dim parantLaw As LawPart = commandPart.m_revv_law_list(0).m_pppp_lawi
                                 If Not parantLaw Is Nothing Then
                                     nRevLastIdx = nRevLastIdx + parantLaw.m_ctxt_cont.Length
@@ -744,7 +744,7 @@ PASS_jo_ho_di_hang:
                             If commandPart.m_curr_law_list.Count > 0 Then
                                 nRevLastIdx = (commandPart.m_curr_law_list(0).m_indx_symb.Length + commandPart.m_curr_law_list(0).m_frhd_data.m_cont_data.Length + 1)
 
-                                If commandPart.m_curr_law_list(0).m_indx_type = LawPartType.KryPara AndAlso commandPart.m_curr_law_list(0).m_item_mno = 1 Then
+                                If commandPart.m_curr_law_list(0).m_indx_type = LawPartType.HA AndAlso commandPart.m_curr_law_list(0).m_item_mno = 1 Then
                                     Dim parantLaw As LawPart = commandPart.m_curr_law_list(0).m_pppp_lawi
                                     If Not parantLaw Is Nothing Then
                                         nRevLastIdx = nRevLastIdx + parantLaw.m_ctxt_cont.Length
@@ -777,7 +777,7 @@ PASS_jo_ho_di_hang:
 
                     Me.inHwpCtrl.UtilHwp.SetPos(nSameStartIndex, nFromParaIndex, nCurParaIndex)
 
-                    Do While Me.inHwpCtrl.UtilHwp.findText(curData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                    Do While Me.inHwpCtrl.UtilHwp.findText(curData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                         nPrevIndex += 1
 
@@ -802,7 +802,7 @@ PASS_jo_ho_di_hang:
                             Me.inHwpCtrl.UtilHwp.InsertText(revData)
                             Me.inHwpCtrl.UtilHwp.SetPos(nLastNParaIndex, nFindParaIndex, nFindPosIndex)
 
-                            If Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+                            If Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                 Me.inHwpCtrl.UtilHwp.setFontColor(LawComGlobal.cRevColorMod, "", False)
                             End If
 
@@ -834,7 +834,7 @@ PASS_jo_ho_di_hang:
                             ' nTxtOffset is the column just after the inserted text, e.g. a start
                             ' of 19 plus a 7-character revised text gives 26.
                             nTxtOffset = nFindPosIndex + revData.Length
-                            If Not Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+                            If Not Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                 Exit Do
                             End If
 
@@ -1008,7 +1008,7 @@ PASS_jo_ho_di_hang:
         Dim rtRevHwpData As String
 
         Try
-            revHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.Normal, False)
+            revHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
             HBody.UtilHwp.SetData(contentsHwpData, False)
 
@@ -1059,7 +1059,7 @@ PASS_jo_ho_di_hang:
                             ' greater than the part's.
                             If partType = pLawPart.m_indx_type And nItemNo = pLawPart.m_item_mno And nSubItemNo = pLawPart.m_item_sno Then
                                 nStartPara = revStart
-                            ElseIf nStartPara >= 0 And partType <= pLawPart.m_indx_type And partType <> LawPartType.NoDefine Then
+                            ElseIf nStartPara >= 0 And partType <= pLawPart.m_indx_type And partType <> LawPartType.NULL Then
 
                                 HBody.UtilHwp.SelectBlock(nStartPara, revStart)
 
@@ -1110,7 +1110,7 @@ PASS_jo_ho_di_hang:
             ' paragraphs.
             Do
 
-                styleMng.setStyle(revHwp, IndexParser.ITEM_LIST_TYPE(revHwp.UtilHwp.GetParaText(-1)), ContextStyleType.Normal)
+                styleMng.setStyle(revHwp, IndexParser.ITEM_LIST_TYPE(revHwp.UtilHwp.GetParaText(-1)), ContextStyleType.ANY)
 
                 revStart = revHwp.UtilHwp.GetPara()
 
@@ -1167,8 +1167,8 @@ PASS_RTRNDATA:
         Dim revHwp As New LEHwpEdit()
 
         Try
-            revHwp.UtilHwp.Open("", UtilHwpCtrl.OpenModeType.Normal, False)
-            revHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.Normal, False)
+            revHwp.UtilHwp.Open("", UtilHwpCtrl.OpenModeType.modeEditMode, False)
+            revHwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
             revHang = ""
             Dim tempData As String
@@ -1234,7 +1234,7 @@ PASS_RTRNDATA:
 
                 Do
 
-                    styleMng.setStyle(revHwp, IndexParser.ITEM_LIST_TYPE(revHwp.UtilHwp.GetParaText(-1)), ContextStyleType.Normal)
+                    styleMng.setStyle(revHwp, IndexParser.ITEM_LIST_TYPE(revHwp.UtilHwp.GetParaText(-1)), ContextStyleType.ANY)
                     If revHwp.UtilHwp.GetPara() >= lastPara Then
                         Exit Do
                     Else
@@ -1249,7 +1249,7 @@ PASS_RTRNDATA:
             revHwp.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
             revHwp.UtilHwp.MoveContentEnd(False)
 
-            If DiffUtils.hasDiffType(pLawPart, LawRevPartType.AllRevision, revArea, Nothing) Then
+            If DiffUtils.hasDiffType(pLawPart, LawRevPartType.FULL_REVT, revArea, Nothing) Then
 
                 If pLawPart.m_indx_type = LawPartType.AttachStatement Then
                     ' Attach statements get the bracketed label on a new line. Other parts get an
@@ -1259,7 +1259,7 @@ PASS_RTRNDATA:
                     revHwp.UtilHwp.MoveParaEnd()
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
-                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
                 Else
 
@@ -1307,7 +1307,7 @@ PASS_RTRNDATA:
                     revHwp.UtilHwp.MoveParaEnd()
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
-                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
 
                 End If
@@ -1379,24 +1379,24 @@ PASS_RTRNDATA:
 
         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
-        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
 
         '신구개정 비교표에서 호번호 개정  (호번호) (소제목) 한경우에 대한 처리 
-        If Not reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+        If Not reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
             reqHwpCtrl.UtilHwp.SetPos(ahead, apos, aposition)
             Dim cont_text As String = reqHwpCtrl.UtilHwp.GetParaText(-1)
 
             If RevPartArea = LawRevPartArea.ArticleHead OrElse RevPartArea = LawRevPartArea.ArticleHangHead Then
                 Dim headString As String = UtilString.splitForeTailText(cont_text, True)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
             ElseIf RevPartArea = LawRevPartArea.ArticleHangTail OrElse RevPartArea = LawRevPartArea.ArticleTail Or RevPartArea = LawRevPartArea.KryParaHangHead Or RevPartArea = LawRevPartArea.KryParaHangTail Then
 
                 Dim tailString As String = UtilString.splitForeTailText(cont_text, False)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
             End If
 
@@ -1435,7 +1435,7 @@ PASS_RTRNDATA:
 
         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
-        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
         If Not bFind Then
 
@@ -1445,13 +1445,13 @@ PASS_RTRNDATA:
             If RevPartArea = LawRevPartArea.ArticleHead OrElse RevPartArea = LawRevPartArea.ArticleHangHead Then
                 Dim headString As String = UtilString.splitForeTailText(cont_text, True)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
             ElseIf RevPartArea = LawRevPartArea.ArticleHangTail OrElse RevPartArea = LawRevPartArea.ArticleTail Or RevPartArea = LawRevPartArea.KryParaHangHead Or RevPartArea = LawRevPartArea.KryParaHangTail Then
 
                 Dim tailString As String = UtilString.splitForeTailText(cont_text, False)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
             End If
 
@@ -1472,12 +1472,12 @@ PASS_RTRNDATA:
 
                 bFind = False
                 For Each tmpItem As String In strContName.Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.RemoveEmptyEntries)
-                    idxType = LawPartType.NoDefine
+                    idxType = LawPartType.NULL
 
 
                     IndexParser.getIndexInfo(tmpItem, idxType, nItemNo, nSubItemNo)
 
-                    If idxType = LawPartType.NoDefine Then
+                    If idxType = LawPartType.NULL Then
 
                         If RevPartArea = LawRevPartArea.ArticleHead OrElse RevPartArea = LawRevPartArea.ArticleHangHead Then
                             strContName = tmpItem.Trim
@@ -1540,7 +1540,7 @@ PASS_RTRNDATA:
                     reqHwpCtrl.UtilHwp.MoveParaEnd()
                     reqHwpCtrl.UtilHwp.InsertText(insertText)
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
-                    reqHwpCtrl.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
+                    reqHwpCtrl.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     reqHwpCtrl.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
                     reqHwpCtrl.UtilHwp.SelectText(apos, aposition, apos, fc)
                 End If
@@ -1578,7 +1578,7 @@ PASS_RTRNDATA:
         End If
 
         If Not revPart.m_indx_symb Is Nothing AndAlso revPart.m_indx_symb.Length > 0 AndAlso revPart.m_is_indx_symb_prn = True _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
@@ -1603,7 +1603,7 @@ PASS_RTRNDATA:
                         End If
 
                     End If
-                    If reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") = True Then
+                    If reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
                         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
                         reqHwpCtrl.UtilHwp.Cancel()
@@ -1627,23 +1627,23 @@ PASS_RTRNDATA:
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 
         ElseIf Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_conn_lawi.m_ctxt_cont Is Nothing AndAlso revPart.m_conn_lawi.m_ctxt_cont.Trim.Length > 0 _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
             reqHwpCtrl.UtilHwp.Delete()
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 
         ElseIf Not revPart.m_ctxt_cont Is Nothing AndAlso revPart.m_ctxt_cont.Trim.Length > 0 _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
             reqHwpCtrl.UtilHwp.Delete()
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 
-        ElseIf revPart.m_is_indx_symb_prn = False AndAlso revPart.m_indx_type = LawPartType.KryPara AndAlso revPart.m_item_mno = 1 Then
+        ElseIf revPart.m_is_indx_symb_prn = False AndAlso revPart.m_indx_type = LawPartType.HA AndAlso revPart.m_item_mno = 1 Then
             Dim tailText As String = reqHwpCtrl.UtilHwp.GetParaText(-1)
 
-            If Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_indx_else Is Nothing AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_indx_else, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+            If Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_indx_else Is Nothing AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_indx_else, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 
             Else
                 ' ']' is tried before ')', then a space, each only past column 0, e.g. "[A] text"
@@ -1689,7 +1689,7 @@ PASS_RTRNDATA:
         Dim ahead, apos, aposition As Integer
         Dim nahead, napos, naposition As Integer
 
-        If revPart.m_indx_type = LawPartType.KryPara And revPart.m_item_mno = 1 Then
+        If revPart.m_indx_type = LawPartType.HA And revPart.m_item_mno = 1 Then
 
             LawUtil.SelectBlockIdxCont(reqHwpCtrl, False, True, False)
 
@@ -1800,7 +1800,7 @@ PASS_RTRNDATA:
 
         Dim tHead As String = ""
 
-        If LawPart.m_indx_type = LawPartType.KryPara And LawPart.m_item_mno = 1 Then
+        If LawPart.m_indx_type = LawPartType.HA And LawPart.m_item_mno = 1 Then
 
             tHead = " "
 
@@ -1850,13 +1850,13 @@ PASS_RTRNDATA:
 
             intentText = ""
 
-            If commandPart.m_rev_type = LawRevPartType.AllRevision And commandPart.m_rev_area <> LawRevPartArea.AppendixContents And commandPart.m_rev_area <> LawRevPartArea.AppendixTitle Then
+            If commandPart.m_rev_type = LawRevPartType.FULL_REVT And commandPart.m_rev_area <> LawRevPartArea.AppendixContents And commandPart.m_rev_area <> LawRevPartArea.AppendixTitle Then
                 intentText = "[전문개정]"
-            ElseIf commandPart.m_rev_type = LawRevPartType.InsertText AndAlso Not revLawPart.m_conn_lawi Is Nothing Then
+            ElseIf commandPart.m_rev_type = LawRevPartType.NEW_REVT AndAlso Not revLawPart.m_conn_lawi Is Nothing Then
 
                 If HwpPositionController.findIndexPosition(inHwpCtrl, revLawPart, 0, ahead, apos, aposition, True, True) = True Then
 
-                    intentText = UserIntent.GetIntentString(LawRevPartType.InsertText, LawRevPartArea.All, revLawPart.m_conn_lawi.m_indx_type, _
+                    intentText = UserIntent.GetIntentString(LawRevPartType.NEW_REVT, LawRevPartArea.All, revLawPart.m_conn_lawi.m_indx_type, _
                                                                 revLawPart.m_conn_lawi.m_item_mno, revLawPart.m_conn_lawi.m_item_sno, True)
 
                 End If

@@ -32,7 +32,7 @@ Partial Public Class IndexParser
             ' treated as an image.
             If innn_1stmatch.IndexOf("<img ") = 0 Then
                 m_indx_ret.m_ctxt_type = LawCommonCd.ContextType.ImageCode
-            ElseIf m_indx_ret.m_indx_type = LawPartType.None Then
+            ElseIf m_indx_ret.m_indx_type = LawPartType.NULL Then
                 m_indx_ret.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode
             End If
             If innn_1stmatch IsNot Nothing _
@@ -46,14 +46,14 @@ Partial Public Class IndexParser
 
                 ' Each delimiter counts only within the first ten characters of the trimmed text.
                 ' Example: sub-paragraph "제3조(목적)" has "(" at 3, so the symbol becomes "제3조".
-                If m_indx_ret.m_indx_type = LawPartType.IndxSubPara And iPosOfig > 0 And iPosOfig < 10 Then
+                If m_indx_ret.m_indx_type = LawPartType.JO And iPosOfig > 0 And iPosOfig < 10 Then
                     m_indx_ret.m_indx_symb = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf("(")).Trim
-                ElseIf (m_indx_ret.m_indx_type = LawPartType.IndxGana Or m_indx_ret.m_indx_type = LawPartType.IndxAn3ga) And iPosOfig3 > 0 And iPosOfig3 < 10 Then
+                ElseIf (m_indx_ret.m_indx_type = LawPartType.MO Or m_indx_ret.m_indx_type = LawPartType.HO) And iPosOfig3 > 0 And iPosOfig3 < 10 Then
                     m_indx_ret.m_indx_symb = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf(".") + 1).Trim
-                ElseIf (m_indx_ret.m_indx_type = LawPartType.IndxKor Or m_indx_ret.m_indx_type = LawPartType.IndxKor2 Or m_indx_ret.m_indx_type = LawPartType.IndxAl3pha Or m_indx_ret.m_indx_type = LawPartType.IndxAl3pha2) _
+                ElseIf (m_indx_ret.m_indx_type = LawPartType.SMO Or m_indx_ret.m_indx_type = LawPartType.SSMO Or m_indx_ret.m_indx_type = LawPartType.SHO Or m_indx_ret.m_indx_type = LawPartType.SSHO) _
                     And iPosOfig2 > 0 And iPosOfig2 < 10 Then
                     m_indx_ret.m_indx_symb = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf(")") + 1).Trim
-                ElseIf m_indx_ret.m_indx_type = LawPartType.IndxHang And iPosOfig4 = 0 And iPosOfig5 > 0 Then
+                ElseIf m_indx_ret.m_indx_type = LawPartType.HA And iPosOfig4 = 0 And iPosOfig5 > 0 Then
                     m_indx_ret.m_indx_symb = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf(">") + 1)
                 ElseIf innn_1stmatch.Trim.Contains(" ") Then
                     m_indx_ret.m_indx_symb = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf(" ")).Trim
@@ -110,7 +110,7 @@ Partial Public Class IndexParser
                     Dim ipos1 As Int32 = innn_1stmatch.IndexOf(m_indx_ret.m_indx_symb_desc, StringComparison.Ordinal)
                     Dim ipos2 As Int32 = ipos1 + m_indx_ret.m_indx_symb_desc.Length
                     m_indx_ret.m_indx_else = innn_1stmatch.Substring(ipos2)
-                ElseIf m_indx_ret.m_indx_type = LawPartType.IndxHang AndAlso innn_1stmatch.Trim.IndexOf("<") = 0 AndAlso innn_1stmatch.Trim.IndexOf(">") > 0 Then
+                ElseIf m_indx_ret.m_indx_type = LawPartType.HA AndAlso innn_1stmatch.Trim.IndexOf("<") = 0 AndAlso innn_1stmatch.Trim.IndexOf(">") > 0 Then
                     Dim first1index As String = innn_1stmatch.Trim.Substring(0, innn_1stmatch.Trim.IndexOf(">") + 1)
                     Dim ipos1 As Int32 = innn_1stmatch.IndexOf(first1index)
                     Dim ipos2 As Int32 = ipos1 + first1index.Length
@@ -128,13 +128,13 @@ Partial Public Class IndexParser
             m_indx_ret.m_ctxt_cont = innn_1stmatch
             m_indx_ret.m_is_exist_ori = True
 
-            If m_indx_ret.m_indx_type = LawPartType.IndxHang And m_indx_ret.m_item_mno = 1 And m_indx_ret.m_item_sno = 0 And Not innn_1stmatch.Contains("") Then
+            If m_indx_ret.m_indx_type = LawPartType.HA And m_indx_ret.m_item_mno = 1 And m_indx_ret.m_item_sno = 0 And Not innn_1stmatch.Contains("") Then
                 m_indx_ret.m_is_indx_symb_prn = False
             End If
             ' A sub-paragraph is split in two. This part keeps the heading, and a clone becomes
             ' its first paragraph. The clone is taken after the fields above are set, so it starts
             ' with the heading's values.
-            If m_indx_ret.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso m_indx_ret.m_indx_type = LawPartType.IndxSubPara Then
+            If m_indx_ret.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso m_indx_ret.m_indx_type = LawPartType.JO Then
                 Dim sub_para_indx_symb As String = ""
                 Dim sub_para_ctxt_cont As String = ""
                 Dim sub_para_indx_clon As LawPart = CType(m_indx_ret.Clone(), LawPart)
@@ -201,10 +201,10 @@ after_if_else:
                 ' the default paragraph 1 and is printed.
                 getIndexInfo(sub_para_ctxt_cont.Trim, sub_para_i_indx_type, sub_para_i_item_mno, sub_para_i_item_sno)
                 sub_para_indx_symb_stndr = getIndexStandardSymbol(sub_para_i_indx_type, sub_para_i_item_mno, sub_para_i_item_sno)
-                If sub_para_i_indx_type = LawPartType.IndxHang AndAlso sub_para_i_item_mno > 1 AndAlso sub_para_ctxt_cont.Trim.StartsWith(sub_para_indx_symb_stndr) Then
+                If sub_para_i_indx_type = LawPartType.HA AndAlso sub_para_i_item_mno > 1 AndAlso sub_para_ctxt_cont.Trim.StartsWith(sub_para_indx_symb_stndr) Then
                     sub_para_indx_clon.m_indx_symb = sub_para_indx_symb_stndr
                     sub_para_indx_clon.m_indx_symb_desc = sub_para_indx_symb_stndr
-                    sub_para_indx_clon.m_indx_type = LawPartType.IndxHang
+                    sub_para_indx_clon.m_indx_type = LawPartType.HA
                     sub_para_indx_clon.m_item_mno = sub_para_i_item_mno
                     sub_para_indx_clon.m_item_sno = sub_para_i_item_sno
                     sub_para_indx_clon.m_indx_else = sub_para_ctxt_cont.Substring(sub_para_ctxt_cont.IndexOf(sub_para_indx_symb_stndr) + 1).Trim
@@ -215,7 +215,7 @@ after_if_else:
                     ' inherited from the heading.
                     sub_para_indx_clon.m_indx_symb = PatternDefined.INDEX_GIHO_LIST_HANG(0)
                     sub_para_indx_clon.m_indx_symb_desc = PatternDefined.INDEX_GIHO_LIST_HANG(0)
-                    sub_para_indx_clon.m_indx_type = LawPartType.IndxHang
+                    sub_para_indx_clon.m_indx_type = LawPartType.HA
                     sub_para_indx_clon.m_item_mno = 1
                     sub_para_indx_clon.m_item_sno = 0
                 End If
@@ -259,9 +259,9 @@ after_if_else:
             ' Any exception lands here. item_mno starts at 0, so a failure before ITEM_NO assigns
             ' a number also produces the zero-number message for these types, and the original
             ' exception is dropped.
-            If item_mno = 0 AndAlso (m_indx_ret.m_indx_type = LawPartType.IndxHangHo Or m_indx_ret.m_indx_type = LawPartType.IndxJomok Or m_indx_ret.m_indx_type = LawPartType.IndxMog Or m_indx_ret.m_indx_type = LawPartType.Indx_Go Or _
-                    m_indx_ret.m_indx_type = LawPartType.IndxSubPara Or m_indx_ret.m_indx_type = LawPartType.IndxHang Or m_indx_ret.m_indx_type = LawPartType.IndxGana Or m_indx_ret.m_indx_type = LawPartType.IndxAn3ga Or _
-                    m_indx_ret.m_indx_type = LawPartType.IndxKor Or m_indx_ret.m_indx_type = LawPartType.IndxAl3pha Or m_indx_ret.m_indx_type = LawPartType.IndxAl3pha2) Then
+            If item_mno = 0 AndAlso (m_indx_ret.m_indx_type = LawPartType.IndxHangHo Or m_indx_ret.m_indx_type = LawPartType.IndxJomok Or m_indx_ret.m_indx_type = LawPartType.MO Or m_indx_ret.m_indx_type = LawPartType.Indx_Go Or _
+                    m_indx_ret.m_indx_type = LawPartType.JO Or m_indx_ret.m_indx_type = LawPartType.HA Or m_indx_ret.m_indx_type = LawPartType.MO Or m_indx_ret.m_indx_type = LawPartType.HO Or _
+                    m_indx_ret.m_indx_type = LawPartType.SMO Or m_indx_ret.m_indx_type = LawPartType.SHO Or m_indx_ret.m_indx_type = LawPartType.SSHO) Then
 
                 Throw New Exception(String.Format("{0}에는 0 {0}가 올 수 없습니다.", ITEM_TYPE_NAME(m_indx_ret.m_indx_type)))
             Else

@@ -15,8 +15,8 @@ Partial Public Class IndexParser
     ''' <returns>조문내용항목</returns>
     ''' <remarks></remarks>
     Public Shared Function NEW_CTXT_ITEM(ByVal innn_data As String, _
-                                         ByVal innn_pre_law_item As LawPart, _
-                                         ByVal innn_subm_type As LawMainDataWorkType, _
+                                         Optional ByVal innn_pre_law_item As LawPart = Nothing, _
+                                         Optional ByVal innn_subm_type As LawMainDataWorkType = Nothing, _
                                          Optional ByVal opt_err_code As Integer = 0) As LawPart
 
         'NoSymbolCode(번호가 없는 내용): 주어진 내용항목에 번호기호가 없는 경우.
@@ -58,12 +58,12 @@ Partial Public Class IndexParser
             End If
 
             ''index text parsing
-            r = PARSE_ITEM_CONT(v_data, LawPartType.Ignore)
+            r = PARSE_ITEM_CONT(v_data, LawPartType.NULL)
             ' A line that is exactly "다." after a numbered item whose type value is below
             ' Moked and not Ignore stays plain text. It is not read as the item symbol 다.
-            If v_data.Trim = "다." AndAlso innn_pre_law_item IsNot Nothing AndAlso innn_pre_law_item.m_indx_type < LawPartType.Moked AndAlso innn_pre_law_item.m_indx_type <> LawPartType.Ignore Then
+            If v_data.Trim = "다." AndAlso innn_pre_law_item IsNot Nothing AndAlso innn_pre_law_item.m_indx_type < LawPartType.MO AndAlso innn_pre_law_item.m_indx_type <> LawPartType.NULL Then
                 r.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode
-                r.m_indx_type = LawPartType.Ignore
+                r.m_indx_type = LawPartType.NULL
             End If
 
             ''번호가 없는 경우
@@ -193,7 +193,7 @@ Partial Public Class IndexParser
                     PARSE_ITEM_FROM_ROW(v_data, v_row_str, v_type, v_num1, v_num2)
                     If v_num1 = 0 Then
                         r.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode
-                        r.m_indx_type = LawPartType.Ignore
+                        r.m_indx_type = LawPartType.NULL
                     End If
                 End If
             End If
@@ -208,7 +208,7 @@ Partial Public Class IndexParser
                 ' An unnumbered line right after a Jo with an empty, non-null child list
                 ' becomes its paragraph 1: Hang, mno 1, with no printed symbol.
                 r.m_ctxt_type = LawCommonCd.ContextType.IndexCode
-                r.m_indx_type = LawPartType.Hang
+                r.m_indx_type = LawPartType.HA
                 r.m_item_mno = 1
                 ' With this flag False, the content is replaced by m_indx_else further down.
                 r.m_is_indx_symb_prn = False
@@ -236,7 +236,7 @@ Partial Public Class IndexParser
                 Else
                     ' Text directly after a Jang is top-level full text at level 1, not a
                     ' child of the chapter.
-                    If innn_pre_law_item.m_indx_type = LawPartType.Jang Then
+                    If innn_pre_law_item.m_indx_type = LawPartType.JA Then
 
                         r.m_is_top = True
                         r.m_item_levl = 1
@@ -306,11 +306,11 @@ Partial Public Class IndexParser
 
             ''####번호유형
             ii = LawUtil.ChkUpper(v_text, r.m_indx_type)
-            If r.m_indx_type <> LawPartType.Ignore And innn_pre_law_item IsNot Nothing Then
+            If r.m_indx_type <> LawPartType.NULL And innn_pre_law_item IsNot Nothing Then
                 ''이전항목이 있는 경우.  항목은 하위설정되고, 그외는 모두 이전항목의 레벨과 같다.
 
 
-                If (r.m_indx_type < LawPartType.Hang) Or (r.m_indx_type = LawPartType.JoSub) Then
+                If (r.m_indx_type < LawPartType.HA) Or (r.m_indx_type = LawPartType.JoSub) Then
                     If r.m_indx_type = LawPartType.Jo Then
                         ''2.23
                         Dim pre_jo = LawUtil.FindJoLawPart(innn_pre_law_item)
@@ -378,14 +378,14 @@ Partial Public Class IndexParser
                         ' first numbered one with a smaller type value. This is skipped when
                         ' that parent is a Jo with at most one child. If none qualifies, r
                         ' gets no parent here.
-                        If innn_pre_law_item.m_indx_type = LawPartType.Ignore And r.m_indx_type <> LawPartType.Ignore And _
+                        If innn_pre_law_item.m_indx_type = LawPartType.NULL And r.m_indx_type <> LawPartType.NULL And _
                                 Not (innn_pre_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                                      innn_pre_law_item.m_pppp_lawi.m_indx_type = LawPartType.Jo AndAlso _
                                      innn_pre_law_item.m_pppp_lawi.m_child_list.Count <= 1) Then
                             Dim items As List(Of LawPart) = innn_pre_law_item.getParentLawList(False, True)
 
                             For ii = items.Count - 1 To 0 Step -1
-                                If items(ii).m_indx_type <> LawPartType.Ignore And items(ii).m_indx_type < r.m_indx_type Then
+                                If items(ii).m_indx_type <> LawPartType.NULL And items(ii).m_indx_type < r.m_indx_type Then
                                     r.m_pppp_lawi = items(ii)
 
                                     If r.m_pppp_lawi IsNot Nothing Then
@@ -496,7 +496,7 @@ Partial Public Class IndexParser
                 ' Applies when r has the same context type as the previous item and the
                 ' previous type is not 0. Types from Jeal up to, but not including, Jo get no
                 ' parent reference.
-                If r.m_indx_type < LawPartType.Jo AndAlso r.m_indx_type >= LawPartType.Jeal Then
+                If r.m_indx_type < LawPartType.Jo AndAlso r.m_indx_type >= LawPartType.JE Then
                     r.m_pppp_lawi = Nothing
                     If r.m_pppp_lawi IsNot Nothing Then
                         If r.m_pppp_lawi.m_child_list.Contains(r) Then
@@ -582,24 +582,24 @@ Partial Public Class IndexParser
             f_type = getIndexFirstType(innn_text)
 
             Select Case f_type
-                Case LawPartType.Jo, LawPartType.Hang, LawPartType.Item, LawPartType.Moked, LawPartType.Ho, LawPartType.Semok, LawPartType.Mok, LawPartType.Jou
+                Case LawPartType.Jo, LawPartType.HA, LawPartType.JO, LawPartType.MO, LawPartType.Ho, LawPartType.SMO, LawPartType.MO, LawPartType.Jou
                     v_item_type = LawCommonCd.ContextType.IndexCode
 
-                Case LawPartType.Jaeng
+                Case LawPartType.JA
                     v_type = UNFORMAL_ITEM_TYPE(innn_text, is_page_indx)
-                    If v_type <> LawPartType.Ignore Then
+                    If v_type <> LawPartType.NULL Then
                         v_item_type = LawCommonCd.ContextType.UnformalIndexCode
                     Else
                         v_item_type = LawCommonCd.ContextType.NoSymbolCode
                     End If
-                Case LawPartType.Ignore
+                Case LawPartType.NULL
                     If innn_text.Trim() = "" Then
 
                         v_item_type = LawCommonCd.ContextType.NoSymbolCode
 
                     Else
                         v_type = UNFORMAL_ITEM_TYPE(innn_text, is_page_indx)
-                        If v_type <> LawPartType.Ignore Then
+                        If v_type <> LawPartType.NULL Then
                             v_item_type = LawCommonCd.ContextType.UnformalIndexCode
                         Else
                             v_item_type = LawCommonCd.ContextType.NoSymbolCode
@@ -629,10 +629,10 @@ Partial Public Class IndexParser
        Optional ByRef ref_symb_grp_key As String = "", _
         Optional ByRef ref_ori_name As String = Nothing) As LawPartType
 
-        UNFORMAL_ITEM_TYPE = LawPartType.Ignore
+        UNFORMAL_ITEM_TYPE = LawPartType.NULL
         ' The irregular-index list is loaded on first use.
         If LawCommonShared.LawUnFormalIndexList.IndexList Is Nothing Then LawUtil.GetUnFormalIndexList()
-        Dim v_item_type As New LawPartType : v_item_type = LawPartType.Ignore
+        Dim v_item_type As New LawPartType : v_item_type = LawPartType.NULL
         Try
 
             While innn_text IsNot Nothing AndAlso innn_text.Trim.Length > 0
@@ -687,7 +687,7 @@ Partial Public Class IndexParser
     Public Shared Function SUB_ITEM_TYPE(ByVal innn_law_item As LawPart) As LawPartType   ' 주어진 항목의 하위항목의 종류를 리턴한다.
         ' Ignore is returned for Nothing, for a null child list, and for an item with no
         ' children whose type is unlisted or last in INDEX_TEXT_PATTERNS_TYPE.
-        SUB_ITEM_TYPE = LawPartType.Ignore
+        SUB_ITEM_TYPE = LawPartType.NULL
 
         While innn_law_item IsNot Nothing AndAlso innn_law_item.m_child_list IsNot Nothing
 
@@ -696,7 +696,7 @@ Partial Public Class IndexParser
             Dim ii As Integer = 0
             Dim v_indx_type As New LawPartType
             For ii = 0 To PatternDefined.INDEX_TEXT_PATTERNS_TYPE.Length - 1
-                v_indx_type = LawPartType.Ignore
+                v_indx_type = LawPartType.NULL
                 v_indx_type = PatternDefined.INDEX_TEXT_PATTERNS_TYPE(ii)
                 ' A listed type that is not last returns the next entry of the pattern order.
                 ' This takes precedence over the first child's type.

@@ -26,7 +26,7 @@ Partial Public Class IndexParser
 											ByVal rev_type As LawRevPartType, _
 											ByVal same_lawi As LawPart, _
 											Optional ByVal same_dpth As Integer = -1, _
-											Optional ByVal last_ctxt_type As ContextType = ContextType.NoSymbolCode, _
+											Optional ByVal last_ctxt_type As LawCommonCd.ContextType = LawCommonCd.ContextType.NoSymbolCode, _
 											Optional ByVal inc_self As Boolean = True, _
 											Optional ByVal prn_move_indx As Boolean = False, _
 											Optional ByVal is_prn_etc As Boolean = False) As String
@@ -46,7 +46,7 @@ Partial Public Class IndexParser
 			' printed is cited by its parent article instead.
 			If innn_lawi.m_pppp_lawi IsNot Nothing Then
 				If innn_lawi.m_ctxt_type = ContextType.IndexCode _
-					And innn_lawi.m_indx_type = LawPartType.HangCode _
+					And innn_lawi.m_indx_type = LawPartType.HA _
 					And innn_lawi.m_item_mno = 1 _
 					And innn_lawi.m_is_indx_symb_prn = False Then
 					innn_lawi = innn_lawi.m_pppp_lawi
@@ -217,7 +217,7 @@ Partial Public Class IndexParser
 
 				'증개축 되는 셀중에 행머리셀은 같은행의 상위행머리 비교시에 최상위 행머리를 찾아야 하기때문에 연결된 법령을 찾아야한다
 				If innn_lawi.m_is_curr = False AndAlso innn_lawi.m_conn_lawi IsNot Nothing _
-					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.DELT) Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.MODI)) _
+					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.DEL_REVT) Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.PART_REVT)) _
 					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.OLD) _
 						Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.AUTH_AEXT) _
 						Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.AUTH_REPE)) = False Then
@@ -249,7 +249,7 @@ Partial Public Class IndexParser
 
 						If rev_type <> LawRevPartType.OLD _
 							AndAlso innn_lawi.m_is_curr = False AndAlso innn_lawi.m_conn_lawi IsNot Nothing _
-								AndAlso DiffUtils.hasDiffType(innn_lawi, LawRevPartType.CONT_MOVE) = False Then
+								AndAlso DiffUtils.hasDiffType(innn_lawi, LawRevPartType.MOVE_REVT) = False Then
 
 							' For a non-current part with a counterpart, the row header is
 							' read from the counterpart unless the content was moved.
@@ -372,7 +372,7 @@ Partial Public Class IndexParser
 
 				'증개축 되는 셀중에 행머리셀은 같은행의 상위행머리 비교시에 최상위 행머리를 찾아야 하기때문에 연결된 법령을 찾아야한다
 				If innn_lawi.m_is_curr = False AndAlso innn_lawi.m_conn_lawi IsNot Nothing _
-					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.DELT) Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.MODI)) _
+					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.DEL_REVT) Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.PART_REVT)) _
 					AndAlso (DiffUtils.hasDiffType(innn_lawi, LawRevPartType.OLD) _
 						Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.AUTH_AEXT) _
 						Or DiffUtils.hasDiffType(innn_lawi, LawRevPartType.AUTH_REPE)) = False Then
@@ -476,7 +476,7 @@ Partial Public Class IndexParser
 									If is_symb_row = False Then
 										If rev_type <> LawRevPartType.OLD _
 												AndAlso innn_lawi.m_is_curr = False AndAlso innn_lawi.m_conn_lawi IsNot Nothing _
-												AndAlso DiffUtils.hasDiffType(innn_lawi, LawRevPartType.CONT_MOVE) = False Then
+												AndAlso DiffUtils.hasDiffType(innn_lawi, LawRevPartType.MOVE_REVT) = False Then
 
 											row_ctxt_str = TableCellUtils.getRowHeaderDesc(innn_lawi.m_conn_lawi, same_lawi, row_height_cd, False, rev_type)
 
@@ -680,7 +680,7 @@ Partial Public Class IndexParser
 			End If
 		End If
 
-		If innn_lawi.m_indx_type = LawPartType.MokCode Or innn_lawi.m_indx_type = LawPartType.SubMokCode Then
+		If innn_lawi.m_indx_type = LawPartType.MO Or innn_lawi.m_indx_type = LawPartType.SMO Then
 			is_mok_item_prn = False
 		End If
 
@@ -748,8 +748,8 @@ Partial Public Class IndexParser
 							If last_ctxt_type = ContextType.IndexCode _
 								AndAlso innn_lawi.m_ctxt_type = ContextType.IndexCode Then
 								If upper_idx_lawi Is Nothing _
-									OrElse (upper_idx_lawi.m_indx_type = LawPartType.MokCode Or _
-									upper_idx_lawi.m_indx_type = LawPartType.SubMokCode) = False Then
+									OrElse (upper_idx_lawi.m_indx_type = LawPartType.MO Or _
+									upper_idx_lawi.m_indx_type = LawPartType.SMO) = False Then
 
 									result_value = UtilString.TrimRight(result_value)
 								End If
@@ -915,7 +915,7 @@ Partial Public Class IndexParser
 		If pLawPart.m_prev_lawi IsNot Nothing Then
 			Dim tPart As LawPart = pLawPart.m_prev_lawi
 			' This comparison relies on the declared order of LawPartType values.
-			If tPart.m_indx_type < idxType And tPart.m_indx_type >= LawPartType.JoCode Then
+			If tPart.m_indx_type < idxType And tPart.m_indx_type >= LawPartType.JO Then
 
 				rtnStr &= getLawIndexDesc(tPart, False, False)
 

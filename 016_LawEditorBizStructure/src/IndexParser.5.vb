@@ -45,10 +45,10 @@ Partial Public Class IndexParser
                         ' child's first item both fall in Pyeon..IngiheoInMok and the child starts
                         ' with that item, so two index headings run together. Otherwise the parts
                         ' are separated by one space.
-                        If (intArr_p(intArr_p.Count - 1) >= LawPartType.Pyeon AndAlso _
-                                intArr_p(intArr_p.Count - 1) <= LawPartType.IngiheoInMok) AndAlso _
-                            (intArr(0) >= LawPartType.Pyeon AndAlso _
-                                intArr(0) <= LawPartType.IngiheoInMok) Then
+                        If (intArr_p(intArr_p.Count - 1) >= LawPartType.PY AndAlso _
+                                intArr_p(intArr_p.Count - 1) <= LawPartType.SSMO) AndAlso _
+                            (intArr(0) >= LawPartType.PY AndAlso _
+                                intArr(0) <= LawPartType.SSMO) Then
                             sRet = ""
                         Else
                             sRet = " "
@@ -139,7 +139,7 @@ Partial Public Class IndexParser
 
             '항목번호 없는 호의 경우 작성일자로 총칙으로 인식되어 날짜를 대신하는 경우에 사용한다.
             If innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-               innn_law_item.m_indx_type = LawPartType.Hang AndAlso _
+               innn_law_item.m_indx_type = LawPartType.HA AndAlso _
                innn_law_item.m_item_mno = 1 AndAlso _
                innn_law_item.m_is_indx_symb_prn = False AndAlso _
                innn_law_item.m_pppp_lawi Is Nothing = False Then
@@ -151,7 +151,7 @@ Partial Public Class IndexParser
                 Return "란"
             ElseIf innn_law_item.m_ctxt_type = LawCommonCd.ContextType.TableCode Then
                 Return "표"
-            ElseIf innn_law_item.m_indx_type = LawPartType.Supplementary Then
+            ElseIf innn_law_item.m_indx_type = LawPartType.NAME_AD Then
                 Return "부칙"
             End If
 
@@ -161,7 +161,7 @@ Partial Public Class IndexParser
                 ' Types from DetailGiho to IngiheoInMok are described by their symbol: the stored
                 ' symbol first, then the stored description, then the standard symbol. Other index
                 ' types get the type name.
-                If innn_law_item.m_indx_type >= LawPartType.DetailGiho And innn_law_item.m_indx_type <= LawPartType.IngiheoInMok Then
+                If innn_law_item.m_indx_type >= LawPartType.SHO And innn_law_item.m_indx_type <= LawPartType.SSMO Then
                     If innn_law_item.m_indx_symb IsNot Nothing AndAlso innn_law_item.m_indx_symb.Length > 0 Then
                         Return innn_law_item.m_indx_symb
                     ElseIf innn_law_item.m_indx_symb_desc IsNot Nothing AndAlso innn_law_item.m_indx_symb_desc.Length > 0 Then
@@ -195,15 +195,15 @@ Partial Public Class IndexParser
     ''' <remarks></remarks>
     Public Shared Function LAW_CONT_DESC(ByVal innn_law_item As LawPart, _
                                    Optional ByVal opt_inc_subl As Boolean = True, _
-                                   Optional ByVal opt_rev_type As LawRevPartArea = LawRevPartArea.Article _
+                                   Optional ByVal opt_rev_type As LawRevPartArea = LawRevPartArea.ALL _
                                    ) As String
         Dim p_ret As String = ""
         p_ret = "" : Dim sLawitem As String = ""
 
         LAW_CONT_DESC = "" : Dim sCont As String = ""
 
-        If opt_rev_type = LawRevPartArea.Article Then
-            If innn_law_item.m_indx_type = LawPartType.Jumun Then
+        If opt_rev_type = LawRevPartArea.ALL Then
+            If innn_law_item.m_indx_type = LawPartType.JO Then
                 sCont = innn_law_item.m_indx_symb.Trim
             Else
                 sCont = innn_law_item.m_ctxt_cont
@@ -212,21 +212,21 @@ Partial Public Class IndexParser
             sCont = innn_law_item.m_frhd_data.m_cont_data
         Else
 
-            sCont = innn_law_item.getTailText(LawRevPartArea.Article)
+            sCont = innn_law_item.getTailText(LawRevPartArea.ALL)
         End If
         sCont = UtilString.NTrim(sCont, False)
 
         If innn_law_item.m_indx_type > LawPartType.Jo Then
             Dim ind_txt As String = ITEM_TYPE_INDT_TEXT(innn_law_item.m_indx_type, 0)
             ' A first Hang gets only a single space instead of the normal indentation.
-            If innn_law_item.m_indx_type = LawPartType.Hang AndAlso innn_law_item.m_item_mno = 1 Then
+            If innn_law_item.m_indx_type = LawPartType.HA AndAlso innn_law_item.m_item_mno = 1 Then
                 ind_txt = " "
             End If
             sCont = ind_txt & sCont.Trim
         End If
 
         If innn_law_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
-            If innn_law_item.m_indx_type = LawPartType.Hang And innn_law_item.m_item_mno = 1 Then
+            If innn_law_item.m_indx_type = LawPartType.HA And innn_law_item.m_item_mno = 1 Then
                 sLawitem = sCont & vbCrLf
             ElseIf innn_law_item.m_indx_type = LawPartType.Jo Then
                 sLawitem = sCont
@@ -240,10 +240,10 @@ Partial Public Class IndexParser
             ' Supplementary, four otherwise.
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                 innn_law_item.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.Jumun Then
+                innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.JO Then
                 sLawitem = Chr(32) & UtilString.TrimAll(sCont) & vbCrLf
             ElseIf innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
-                     innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.Supplementary Then
+                     innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.NAME_AD Then
                 sLawitem = Chr(32) & Chr(32) & UtilString.TrimAll(sCont) & vbCrLf
             Else
                 sLawitem = Chr(32) & Chr(32) & Chr(32) & Chr(32) & UtilString.TrimAll(sCont) & vbCrLf
@@ -313,7 +313,7 @@ Partial Public Class IndexParser
         For iitem As Integer = nPos To innn_item_type_list.Count - 1
             ' Only index types Pyeon..IngiheoInMok contribute. Types without a matching
             ' description are skipped, and nothing is inserted between pieces.
-            If (innn_item_type_list(iitem) >= LawPartType.Pyeon And innn_item_type_list(iitem) <= LawPartType.IngiheoInMok) AndAlso innn_item_desc_list.Count > iitem Then
+            If (innn_item_type_list(iitem) >= LawPartType.PY And innn_item_type_list(iitem) <= LawPartType.SSMO) AndAlso innn_item_desc_list.Count > iitem Then
                 sRet += innn_item_desc_list(iitem)
             End If
         Next
@@ -382,7 +382,7 @@ Partial Public Class IndexParser
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function ALL_SUBL_CONT(ByVal innn_law_item As LawPart, _
-               Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.Article, _
+               Optional ByVal opt_rev_area As LawRevPartArea = LawRevPartArea.ALL, _
                Optional ByVal opt_skip_item_desc As Boolean = True) As String
 
         Dim sRet = "" : Dim sMainCont As String = ""
@@ -408,7 +408,7 @@ Partial Public Class IndexParser
         ' The area text is added only when m_ctxt_cont is non-empty, even for the header and tail
         ' areas.
         If innn_law_item.m_ctxt_cont IsNot Nothing AndAlso innn_law_item.m_ctxt_cont.Length > 0 Then
-            If opt_rev_area = LawRevPartArea.Article Then
+            If opt_rev_area = LawRevPartArea.ALL Then
                 Dim sCont1 = ""
                 sCont1 = innn_law_item.m_ctxt_cont.Trim : Dim sCont2 = ""
 
@@ -424,7 +424,7 @@ Partial Public Class IndexParser
                 ' Header data is joined to the child text with no separator.
                 sMainCont = innn_law_item.m_frhd_data.m_cont_data & sMainCont
             Else
-                sMainCont = innn_law_item.getTailText(LawRevPartArea.Article).Trim & " " & sMainCont.Trim
+                sMainCont = innn_law_item.getTailText(LawRevPartArea.ALL).Trim & " " & sMainCont.Trim
             End If
 
             If sMainCont.Trim.Length > 0 Then sMainCont = " " & sMainCont
@@ -465,52 +465,52 @@ Partial Public Class IndexParser
 
         Dim Ret As String = ""
 
-        If idxType >= LawPartType.Pyeon And idxType <= LawPartType.Ho Then
+        If idxType >= LawPartType.PY And idxType <= LawPartType.Ho Then
             Dim _type As LawPartType = idxType
 
             Ret = "제" & CStr(idxNo_) & ITEM_TYPE_NAME(idxType)
             ' A subnumber above 0 is appended as "의n", including 1.
             If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
 
-        ElseIf idxType = LawPartType.Mok Or _
-               idxType = LawPartType.GiheoInMok Or _
-               idxType = LawPartType.IngiheoInMok Then
+        ElseIf idxType = LawPartType.MO Or _
+               idxType = LawPartType.SMO Or _
+               idxType = LawPartType.SSMO Then
 
             ' For Mok, GiheoInMok and IngiheoInMok, a number of zero or below leaves the result
             ' "".
-            If idxType = LawPartType.Mok And idxNo_ > 0 Then
+            If idxType = LawPartType.MO And idxNo_ > 0 Then
                 Ret = PatternDefined.INDEX_GIHO_LIST_MOK(idxNo_ - 1) & ITEM_TYPE_NAME(idxType)
                 If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
-            ElseIf idxType = LawPartType.GiheoInMok And idxNo_ > 0 Then
+            ElseIf idxType = LawPartType.SMO And idxNo_ > 0 Then
                 Ret = PatternDefined.INDEX_GIHO_LIST_MOK(idxNo_ - 1)
                 If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
                 Ret = Ret & ")"
-            ElseIf idxType = LawPartType.IngiheoInMok And idxNo_ > 0 Then
+            ElseIf idxType = LawPartType.SSMO And idxNo_ > 0 Then
                 Ret = "(" & PatternDefined.INDEX_GIHO_LIST_MOK(idxNo_ - 1)
                 If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
                 Ret = Ret & ")"
             End If
 
-        ElseIf idxType = LawPartType.DetailGiho Or idxType = LawPartType.RightSeparator Then
+        ElseIf idxType = LawPartType.SHO Or idxType = LawPartType.SSHO Then
 
             Ret = CStr(idxNo_)
             If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
-            If idxType = LawPartType.DetailGiho Then
+            If idxType = LawPartType.SHO Then
                 Ret = Ret & ")"
-            ElseIf idxType = LawPartType.RightSeparator Then
+            ElseIf idxType = LawPartType.SSHO Then
                 Ret = "(" & Ret & ")"
             End If
 
-        ElseIf idxType = LawPartType.Appendix Then
+        ElseIf idxType = LawPartType.NAME_AT Then
             Ret = "별표 " & CStr(idxNo_)
             If idxSubno_ > 0 Then Ret = Ret & "의" & CStr(idxSubno_)
 
-        ElseIf idxType = LawPartType.Appendixform Then
+        ElseIf idxType = LawPartType.NAME_FM Then
 
             Ret = "별지 제" & CStr(idxNo_)
             If idxSubno_ > 0 Then Ret = Ret & "호의" & CStr(idxSubno_) Else Ret = Ret & "호"
             Ret = Ret & "서식"
-        ElseIf idxType = LawPartType.Jumun Then
+        ElseIf idxType = LawPartType.JO Then
             Ret = "전문"
         End If
         Return Ret
@@ -547,7 +547,7 @@ Partial Public Class IndexParser
             If Regex.IsMatch(indexContents.Trim, PatternDefined.INDEX_SYMBOL_PATTERNS_DESC(iInternal)) Then
                 ' If a Jo pattern matches while a Hang is asked for, only the first Hang symbol is
                 ' returned, or "" if it is absent. Later patterns are not tried.
-                If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(iInternal) = LawPartType.Jo And idxType = LawPartType.Hang Then
+                If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(iInternal) = LawPartType.Jo And idxType = LawPartType.HA Then
                     If indexContents.Contains(PatternDefined.INDEX_GIHO_LIST_HANG(0)) Then
                         Return PatternDefined.INDEX_GIHO_LIST_HANG(0)
                     Else
@@ -570,21 +570,21 @@ Partial Public Class IndexParser
         Dim ret As String
 
         Select Case indexPart.m_indx_type
-            Case LawPartType.Pyeon : ret = "0"
-            Case LawPartType.Jang : ret = "1"
-            Case LawPartType.Jeol : ret = "2"
-            Case LawPartType.Gwan : ret = "3"
+            Case LawPartType.PY : ret = "0"
+            Case LawPartType.JA : ret = "1"
+            Case LawPartType.JE : ret = "2"
+            Case LawPartType.GW : ret = "3"
             Case LawPartType.Jo : ret = "4"
-            Case LawPartType.Hang : ret = "5"
+            Case LawPartType.HA : ret = "5"
             Case LawPartType.Ho : ret = "6"
-            Case LawPartType.Mok : ret = "7"
-            Case LawPartType.DetailGiho : ret = "8"
-            Case LawPartType.GiheoInMok : ret = "9"
-            Case LawPartType.RightSeparator : ret = "10"
-            Case LawPartType.IngiheoInMok : ret = "11"
-            Case LawPartType.Supplementary : ret = "12"
-            Case LawPartType.Appendix : ret = "13"
-            Case LawPartType.Appendixform : ret = "14"
+            Case LawPartType.MO : ret = "7"
+            Case LawPartType.SHO : ret = "8"
+            Case LawPartType.SMO : ret = "9"
+            Case LawPartType.SSHO : ret = "10"
+            Case LawPartType.SSMO : ret = "11"
+            Case LawPartType.NAME_AD : ret = "12"
+            Case LawPartType.NAME_AT : ret = "13"
+            Case LawPartType.NAME_FM : ret = "14"
         End Select
 
         ' The format is "typecode=mno-sno". For example, Jo 3 with subnumber 0 gives "4=3-0". An
@@ -609,11 +609,11 @@ Partial Public Class IndexParser
         ' emit it.
         If subno = 1 Then subno = 0
 
-        If indextType <= LawPartType.Jo AndAlso indextType >= LawPartType.Pyeon Then
+        If indextType <= LawPartType.Jo AndAlso indextType >= LawPartType.PY Then
             idxSymbol = "제" & CStr(no) & ITEM_TYPE_NAME(indextType)
             If subno > 0 Then idxSymbol = idxSymbol & "의" & CStr(subno)
 
-        ElseIf indextType = LawPartType.Hang Then
+        ElseIf indextType = LawPartType.HA Then
 
             ' Hang numbers above 50 are written as "<n>". Numbers 1 to 50 index
             ' INDEX_GIHO_LIST_HANG at no-1, so that list must hold 50 entries.
@@ -623,32 +623,32 @@ Partial Public Class IndexParser
                 idxSymbol = PatternDefined.INDEX_GIHO_LIST_HANG(no - 1)
             End If
 
-        ElseIf indextType = LawPartType.Ho Or indextType = LawPartType.DetailGiho Or indextType = LawPartType.RightSeparator Then
+        ElseIf indextType = LawPartType.Ho Or indextType = LawPartType.SHO Or indextType = LawPartType.SSHO Then
             idxSymbol = CStr(no) & ""
             If subno > 0 Then idxSymbol = idxSymbol & "의" & CStr(subno)
-        ElseIf indextType = LawPartType.Mok Or indextType = LawPartType.GiheoInMok Or indextType = LawPartType.IngiheoInMok Then
+        ElseIf indextType = LawPartType.MO Or indextType = LawPartType.SMO Or indextType = LawPartType.SSMO Then
             ' no-1 must fall inside INDEX_GIHO_LIST_MOK, or the lookup throws.
             idxSymbol = PatternDefined.INDEX_GIHO_LIST_MOK(no - 1)
             If subno > 0 Then idxSymbol = idxSymbol & "의" & CStr(subno)
-        ElseIf indextType = LawPartType.Appendix Then
+        ElseIf indextType = LawPartType.NAME_AT Then
             idxSymbol = "별표 " & CStr(no)
             If subno > 0 Then idxSymbol = idxSymbol & "의" & CStr(subno)
-        ElseIf indextType = LawPartType.Appendixform Then
+        ElseIf indextType = LawPartType.NAME_FM Then
 
             idxSymbol = "별지 제" & CStr(no)
             If subno > 0 Then idxSymbol = idxSymbol & "호의" & CStr(subno) Else idxSymbol = idxSymbol & "호"
             idxSymbol = idxSymbol & "서식"
-        ElseIf indextType = LawPartType.Supplementary Then
+        ElseIf indextType = LawPartType.NAME_AD Then
             idxSymbol = "부칙 " & "제" & CStr(no) & "호"
             If subno > 0 Then idxSymbol = idxSymbol & "의" & CStr(subno)
         End If
         ' Punctuation is added after any subnumber. For no 3 and subno 2: Ho gives "3의2.",
         ' DetailGiho gives "3의2)", RightSeparator gives "(3의2)".
-        If indextType = LawPartType.Ho Or indextType = LawPartType.Mok Then
+        If indextType = LawPartType.Ho Or indextType = LawPartType.MO Then
             idxSymbol = idxSymbol & "."
-        ElseIf indextType = LawPartType.DetailGiho Or indextType = LawPartType.GiheoInMok Then
+        ElseIf indextType = LawPartType.SHO Or indextType = LawPartType.SMO Then
             idxSymbol = idxSymbol & ")"
-        ElseIf indextType = LawPartType.RightSeparator Or indextType = LawPartType.IngiheoInMok Then
+        ElseIf indextType = LawPartType.SSHO Or indextType = LawPartType.SSMO Then
             idxSymbol = "(" & idxSymbol & ")"
         End If
 

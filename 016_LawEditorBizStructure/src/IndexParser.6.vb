@@ -75,7 +75,7 @@ Partial Public Class IndexParser
             ' This returns the type of the last parsed entry, or NONE when nothing parsed.
             Return pIndexTypeList(pIndexTypeList.Count - 1)
         Else
-            Return LawPartType.NONE
+            Return LawPartType.NULL
         End If
 
     End Function
@@ -87,7 +87,7 @@ Partial Public Class IndexParser
     ''' <param name="indexDesc">정형화된 목차 문자열</param>
     Public Shared Function getIndexFirstType(ByVal indexDesc As String) As LawPartType
         '목차문자열이 없으면
-        If indexDesc Is Nothing OrElse indexDesc.Trim.Length = 0 Then Return LawPartType.NONE
+        If indexDesc Is Nothing OrElse indexDesc.Trim.Length = 0 Then Return LawPartType.NULL
 
         '개정이력일 세팅방어 코드 추가
         Dim r As Regex = New Regex(PatternDefined.REVISION_HISTORY_DATE_PATTERN)
@@ -99,7 +99,7 @@ Partial Public Class IndexParser
                 ' A text that opens with any match of the revision-history date pattern is always
                 ' NONE.
                 If indexDesc.Trim.StartsWith(m.Value.Trim) Then
-                    Return LawPartType.NONE
+                    Return LawPartType.NULL
                 End If
             Next
         End If
@@ -129,7 +129,7 @@ Partial Public Class IndexParser
                 ' The text is cut through the first dot: "가.목적" becomes "가.".
                 indexTexts = indexTexts.Trim.Substring(0, indexTexts.Trim.IndexOf(".") + 1)
             Else
-                Return LawPartType.NONE
+                Return LawPartType.NULL
             End If
         ElseIf indexTexts.Contains(")") Then
             indexTexts = indexTexts.Trim.Substring(0, indexTexts.Trim.IndexOf(")") + 1)
@@ -156,15 +156,15 @@ Partial Public Class IndexParser
                 If IsNumeric(temp1) Then
                     Return LawPartType.HO
                 Else
-                    Return LawPartType.NONE
+                    Return LawPartType.NULL
                 End If
             Else
                 ''가. 나...
                 '숫자가 아닌 문자
                 If Regex.IsMatch(indexTexts.Trim, "^[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "]") Then
-                    Return LawPartType.MOK
+                    Return LawPartType.MO
                 Else
-                    Return LawPartType.NONE
+                    Return LawPartType.NULL
                 End If
             End If
         ElseIf indexTexts.Trim.EndsWith(")") Then
@@ -176,14 +176,14 @@ Partial Public Class IndexParser
                     Dim temp1 As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
                     temp1 = temp1.Replace("의", "").Replace("(", "").Replace(")", "").Replace(" ", "").Trim
                     If IsNumeric(temp1) Then
-                        Return LawPartType.SUBSUBHO
+                        Return LawPartType.SSHO
                     Else
-                        Return LawPartType.NONE
+                        Return LawPartType.NULL
                     End If
                 ElseIf Regex.IsMatch(indexTexts.Trim, "^(\()[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](\))") Then
-                    Return LawPartType.SUBSUBMOK
+                    Return LawPartType.SSMO
                 Else
-                    Return LawPartType.NONE
+                    Return LawPartType.NULL
                 End If
             Else
                 '1), 2).... or 가), 나)...
@@ -191,25 +191,25 @@ Partial Public Class IndexParser
                     Dim temp1 As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
                     temp1 = temp1.Replace("의", "").Replace(")", "").Replace(" ", "").Trim
                     If IsNumeric(temp1) Then
-                        Return LawPartType.SUBHO
+                        Return LawPartType.SHO
                     Else
-                        Return LawPartType.NONE
+                        Return LawPartType.NULL
                     End If
                 ElseIf Regex.IsMatch(indexTexts.Trim, "^[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](\))") Then
-                    Return LawPartType.SUBMOK
+                    Return LawPartType.SMO
                 Else
-                    Return LawPartType.NONE
+                    Return LawPartType.NULL
                 End If
             End If
         ElseIf UtilString.startsWith(indexTexts, PatternDefined.INDEX_GIHO_LIST_HANG) Then
             '①...  
-            Return LawPartType.HANG
+            Return LawPartType.HA
         ElseIf indexTexts.StartsWith("별표") Then
-            Return LawPartType.BYULPYO
+            Return LawPartType.NAME_AT
         ElseIf indexTexts.StartsWith("서식") Or indexTexts.StartsWith("별지") Then
-            Return LawPartType.BYULGEUP
+            Return LawPartType.NAME_FM
         ElseIf indexTexts.Trim.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.Jeonmun) Then
-            Return LawPartType.JUP_RULE
+            Return LawPartType.PREV
         End If
 
         Dim pIndexDescList As New List(Of String)
@@ -220,7 +220,7 @@ Partial Public Class IndexParser
         If pIndexTypeList.Count > 0 Then
             Return pIndexTypeList(0)
         Else
-            Return LawPartType.NONE
+            Return LawPartType.NULL
         End If
     End Function
 
@@ -356,10 +356,10 @@ Partial Public Class IndexParser
 
             ' The BU_CHOO..BO_MOK range relies on the declaration order of LawPartType. Reordering
             ' the enum changes which types take this path.
-            If (item_type <= LawPartType.BO_MOK AndAlso item_type >= LawPartType.BU_CHOO) _
+            If (item_type <= LawPartType.JO AndAlso item_type >= LawPartType.PY) _
                 OrElse item_type = LawPartType.HO _
-                OrElse item_type = LawPartType.SUBHO _
-                OrElse item_type = LawPartType.SUBSUBHO Then
+                OrElse item_type = LawPartType.SHO _
+                OrElse item_type = LawPartType.SSHO Then
                 Dim m As Match = Nothing
                 ' Regex.Match never returns Nothing. A failed match has an empty Value, which the
                 ' IsNumeric check rejects, leaving no_ at 1.
@@ -376,7 +376,7 @@ Partial Public Class IndexParser
                     End If
 
 
-                    If item_type >= LawPartType.BU_CHOO AndAlso item_type <= LawPartType.BO_MOK Then
+                    If item_type >= LawPartType.PY AndAlso item_type <= LawPartType.JO Then
                         ' The sub-number is the digit run right after "제" or "第", the same number,
                         ' the type name and "의". Anything else leaves it 0.
                         If innn_desc.Trim.StartsWith("제" & no_) Then
@@ -439,7 +439,7 @@ Partial Public Class IndexParser
                             subno_ = 0
                         End If
 
-                    ElseIf innn_desc.Contains("의") And (item_type = LawPartType.SUBHO Or item_type = LawPartType.SUBSUBHO) Then
+                    ElseIf innn_desc.Contains("의") And (item_type = LawPartType.SHO Or item_type = LawPartType.SSHO) Then
                         '의가 끝에 있으면 숫자로 간주한다.
                         If innn_desc.Contains(")") And innn_desc.Contains("의") AndAlso innn_desc.IndexOf(")") > innn_desc.IndexOf("의") Then
                             '목차 앞부분에서 의가 나올때 - 숫자로 간주
@@ -467,7 +467,7 @@ Partial Public Class IndexParser
                     Exit Sub
 
                 End If
-            ElseIf item_type = LawPartType.HANG Then
+            ElseIf item_type = LawPartType.HA Then
                 '+----------------------------------------
                 '|항번호 결정 : 숫자, ①,... 순서로 찾는다.
                 '+----------------------------------------
@@ -509,7 +509,7 @@ Partial Public Class IndexParser
                     no_ = 1
                     Exit Sub
                 End If
-            ElseIf item_type = LawPartType.MOK Or item_type = LawPartType.SUBMOK Or item_type = LawPartType.SUBSUBMOK Then
+            ElseIf item_type = LawPartType.MO Or item_type = LawPartType.SMO Or item_type = LawPartType.SSMO Then
                 '가 나 다 라 - 숫자가 아님에 주의
                 For i As Integer = 0 To PatternDefined.INDEX_GIHO_LIST_MOK.Length - 1
                     ' The first list entry that prefixes the text wins, so an entry that is a
@@ -519,7 +519,7 @@ Partial Public Class IndexParser
                         Exit For
                     End If
                 Next
-                If item_type = LawPartType.MOK AndAlso innn_desc.Contains("의") AndAlso innn_desc.Contains(".") AndAlso innn_desc.Trim.IndexOf("의") < innn_desc.Trim.IndexOf(".") Then
+                If item_type = LawPartType.MO AndAlso innn_desc.Contains("의") AndAlso innn_desc.Contains(".") AndAlso innn_desc.Trim.IndexOf("의") < innn_desc.Trim.IndexOf(".") Then
                     '목차 앞부분에서 의가 나올때 - 숫자로 간주
                     Dim chk As String = innn_desc.Substring(innn_desc.IndexOf("의") + 1, innn_desc.Length - (innn_desc.IndexOf("의") + 1))
                     ' For "가의2." chk becomes "2" and subno_ 2. The cut needs the dot after the
@@ -540,13 +540,13 @@ Partial Public Class IndexParser
                     End If
                 End If
 
-            ElseIf item_type = LawPartType.BYULPYO Or item_type = LawPartType.BYULGEUP Or item_type = LawPartType.BYULDO Then
+            ElseIf item_type = LawPartType.NAME_AT Or item_type = LawPartType.NAME_FM Or item_type = LawPartType.NAME_AE Then
                 Dim srchPattern As String = ""
-                If item_type = LawPartType.BYULPYO Then
+                If item_type = LawPartType.NAME_AT Then
                     srchPattern = PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT
-                ElseIf item_type = LawPartType.BYULGEUP Then
+                ElseIf item_type = LawPartType.NAME_FM Then
                     srchPattern = PatternDefined.DOC_FM_INDEX_SYMBOL_INTEXT
-                ElseIf item_type = LawPartType.BYULDO Then
+                ElseIf item_type = LawPartType.NAME_AE Then
                     srchPattern = PatternDefined.DOC_ATTACH_INDEX_SYMBOL_INTEXT
                 End If
 
@@ -598,7 +598,7 @@ Partial Public Class IndexParser
                     Next
                     Exit Sub
                 End If
-            ElseIf item_type = LawPartType.JANG Then
+            ElseIf item_type = LawPartType.JA Then
                 ' Only the first digit run is used and subno_ stays 0. Types not handled above
                 ' leave both at 0.
                 Dim mc_no As MatchCollection = Regex.Matches(innn_desc, "\d{1,}")

@@ -169,13 +169,13 @@ Partial Public Class IndexParser
                 End If
 
 
-            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode And (pLawPart.m_indx_type = LawPartType.JO_SYMBOL Or pLawPart.m_indx_type = LawPartType.BY_AGO_BY_AGO_HANG) Then
+            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode And (pLawPart.m_indx_type = LawPartType.JO Or pLawPart.m_indx_type = LawPartType.BY_AGO_BY_AGO_HANG) Then
                 ' Ino 표시
                 str = "제" & pLawPart.m_item_mno & ITEM_TYPE_ABBR_DESC(pLawPart)
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
-            ElseIf pLawPart.m_indx_type = LawPartType.BY_CHUNAGEHANG Then
+            ElseIf pLawPart.m_indx_type = LawPartType.HA Then
                 Dim hangCount As Integer = 0
                 Dim bTitleEtc As Boolean = False
                 Dim titleEtcString As String = ""
@@ -227,8 +227,8 @@ Partial Public Class IndexParser
                 ' index gets a placeholder. It gets the item-unit text when it had items, was not
                 ' inserted and its title area is unchanged. It gets nothing when its title area
                 ' did change, and the title placeholder in all other cases.
-                If Not pLawPart.m_is_indx_symb_prn AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_item_sno = 0 AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.INSERT_TYPE) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.DELETE_TYPE)) Then
-                    If hangCount > 0 AndAlso Not DiffUtils.hasDiffType(pLawPart, LawRevPartType.INSERT_TYPE) Then
+                If Not pLawPart.m_is_indx_symb_prn AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_item_sno = 0 AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.DEL_REVT)) Then
+                    If hangCount > 0 AndAlso Not DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Then
 
                         If Not DiffUtils.hasDiffArea(pLawPart, LawRevPartArea.TITLE_ETC) Then
 
@@ -249,42 +249,42 @@ Partial Public Class IndexParser
                     End If
                 End If
 
-            ElseIf pLawPart.m_indx_type = LawPartType.WON_SYMBOL Then
+            ElseIf pLawPart.m_indx_type = LawPartType.MO Then
                 ' INDEX_GIHO_LIST_MOK is indexed from zero, so main number 1 selects its first
                 ' entry. The number must be at least 1 and within the list.
                 str = LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_MOK(pLawPart.m_item_mno - 1) & ITEM_TYPE_ABBR_DESC(pLawPart)
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
-            ElseIf pLawPart.m_indx_type = LawPartType.PAREN_SYMBOL Then
+            ElseIf pLawPart.m_indx_type = LawPartType.SHO Then
                 ' The integer converts implicitly: main 3 with sub 2 gives "3의2)".
                 str = pLawPart.m_item_mno
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
                 str = str & ")"
-            ElseIf pLawPart.m_indx_type = LawPartType.PAREN_GIHO Then
+            ElseIf pLawPart.m_indx_type = LawPartType.SMO Then
                 str = LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_MOK(pLawPart.m_item_mno - 1)
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
                 str = str & ")"
-            ElseIf pLawPart.m_indx_type = LawPartType.PAREN_START_SYMBOL Then
+            ElseIf pLawPart.m_indx_type = LawPartType.SSHO Then
                 ' Main 3 gives "(3)"; main 3 with sub 2 gives "(3의2)".
                 str = "(" & pLawPart.m_item_mno
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
                 str = str & ")"
-            ElseIf pLawPart.m_indx_type = LawPartType.PAREN_START_GIHO Then
+            ElseIf pLawPart.m_indx_type = LawPartType.SSMO Then
                 str = "(" & LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_MOK(pLawPart.m_item_mno - 1)
                 If pLawPart.m_item_sno > 0 Then
                     str = str & "의" & pLawPart.m_item_sno
                 End If
                 str = str & ")"
-            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_indx_type = LawPartType.JUN_BOO_CHICK Then
+            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_indx_type = LawPartType.PREV Then
                 str = "전문"
-            ElseIf pLawPart.m_indx_type = LawPartType.BOO_BY_PYO Then '별표번호
+            ElseIf pLawPart.m_indx_type = LawPartType.NAME_AT Then '별표번호
                 If Not (pLawPart.m_conn_lawi Is Nothing) AndAlso Not (pLawPart.m_conn_lawi.m_indx_symb Is Nothing) AndAlso pLawPart.m_conn_lawi.m_indx_symb.Trim.Length = 0 Then
                     str = pLawPart.m_conn_lawi.m_indx_symb
 
@@ -330,7 +330,7 @@ Partial Public Class IndexParser
                 ' made only of that space counts as empty.
                 str = UtilString.TrimRight(str) & " "
 
-            ElseIf pLawPart.m_indx_type = LawPartType.BOO_BY_SUSIK Then
+            ElseIf pLawPart.m_indx_type = LawPartType.NAME_FM Then
                 ' A form label is rebuilt only when its body changed; otherwise the stored symbol
                 ' is used as it is.
                 If DiffUtils.hasDiffType(pLawPart, LawRevPartType.CHANGE_BODY_TYPE, Nothing, Nothing) Then
@@ -350,12 +350,12 @@ Partial Public Class IndexParser
 
                 str = UtilString.TrimRight(str) & " "
 
-            ElseIf pLawPart.m_indx_type = LawPartType.BY_AGO_CHUK Then
+            ElseIf pLawPart.m_indx_type = LawPartType.NAME_AD Then
                 str = "부칙 제" & pLawPart.m_item_mno & "호 "
             End If
 
             If str.Trim.Length > 0 Then
-                If printMoveIndex AndAlso (Not (pLawPart.m_conn_lawi Is Nothing)) AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.INSERT_TYPE) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.MOVE_TYPE)) Then
+                If printMoveIndex AndAlso (Not (pLawPart.m_conn_lawi Is Nothing)) AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.MOVE_REVT)) Then
                     ' The recursive call passes printEtcPrintYN as True, so the connected part is
                     ' labelled as itself and not replaced by its parent. It leaves printMoveIndex
                     ' False, so the "(종전의 ...)" suffix is added at most once and the recursion
@@ -366,7 +366,7 @@ Partial Public Class IndexParser
 
         ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode AndAlso pLawPart.m_cont_type = LawCommonCd.NoSymbolType.TitleCode Then
             str = "제명"
-        ElseIf pLawPart.m_indx_type = LawPartType.BY_AGO_CHUK Then
+        ElseIf pLawPart.m_indx_type = LawPartType.NAME_AD Then
             str = "부칙 제" & pLawPart.m_item_mno & "호 "
         ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode AndAlso pLawPart.m_indx_symb_desc IsNot Nothing AndAlso pLawPart.m_indx_symb_desc.Trim.Length > 0 Then
             str = pLawPart.m_indx_symb_desc
@@ -470,12 +470,12 @@ Partial Public Class IndexParser
     ' pLwerPart.m_pppp_lawi.m_indx_else의 내용으로 ... 부분을 대체하여 출력하도록 한다.
     Public Shared Function getTitleEtcIndexDesc(ByVal pLawPart As LawPart) As String
         If pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso
-            pLawPart.m_indx_type = LawPartType.BY_CHUNAGEHANG AndAlso
+            pLawPart.m_indx_type = LawPartType.HA AndAlso
             pLawPart.m_item_mno = 1 AndAlso
             pLawPart.m_is_indx_symb_prn = False AndAlso
             pLawPart.m_pppp_lawi IsNot Nothing AndAlso
             pLawPart.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso
-            pLawPart.m_pppp_lawi.m_indx_type = LawPartType.JO_SYMBOL Then
+            pLawPart.m_pppp_lawi.m_indx_type = LawPartType.JO Then
             If pLawPart.m_pppp_lawi.m_diff_prop_list IsNot Nothing AndAlso pLawPart.m_pppp_lawi.m_diff_prop_list.Count > 0 Then
                 If DiffUtils.hasDiffArea(pLawPart.m_pppp_lawi, LawRevPartArea.PART_TITLE) Then
                     Return RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartTitleEtc

@@ -36,7 +36,7 @@ Partial Public Class IndexParser
 
                 ' Without a printed symbol, only a Row part falls back to its trimmed symbol.
                 ' Every other type returns an empty string.
-                If pLaw.m_indx_type = LawCommonCd.LawPartType.Row Then
+                If pLaw.m_indx_type = LawPartType.Row Then
                     s = pLaw.m_indx_symb.Trim
                 End If
 
@@ -69,7 +69,7 @@ Partial Public Class IndexParser
 
             If pLawPart.m_prev_lawi IsNot Nothing Then
 
-                If pLawPart.m_prev_lawi.m_indx_type >= LawCommonCd.LawPartType.Jo Then
+                If pLawPart.m_prev_lawi.m_indx_type >= LawPartType.Jo Then
                     Return pLawPart.m_prev_lawi
                 End If
 
@@ -106,7 +106,7 @@ Partial Public Class IndexParser
 
             If pLawPart.m_next_lawi IsNot Nothing Then
 
-                If pLawPart.m_next_lawi.m_indx_type >= LawCommonCd.LawPartType.Jo Then
+                If pLawPart.m_next_lawi.m_indx_type >= LawPartType.Jo Then
                     Return pLawPart.m_next_lawi
                 End If
             End If
@@ -473,7 +473,7 @@ Partial Public Class IndexParser
             If compLaw.m_conn_lawi IsNot Nothing AndAlso compLaw.m_conn_lawi.m_user_indt_list IsNot Nothing AndAlso compLaw.m_conn_lawi.m_user_indt_list.Count > 0 Then
                 Dim chkFg As Boolean = False    '이동관련 탐색 
                 For Each objIndt As UserIntent In compLaw.m_conn_lawi.m_user_indt_list
-                    If objIndt.LawIntentRevPartType = LawRevPartType.Move Then
+                    If objIndt.LawIntentRevPartType = LawRevPartType.MOVE_REVT Then
                         chkFg = True
                         Exit For
                     End If
@@ -678,7 +678,7 @@ Partial Public Class IndexParser
                      AndAlso _
                          ((baseParts.m_is_indx_symb_prn And targetPart.m_is_indx_symb_prn) _
                         OrElse (DiffUtils.hasDiffType(baseParts, LawRevPartType.Jo)) _
-                        OrElse (baseParts.m_indx_type = LawPartType.Jo OrElse baseParts.m_indx_type = LawPartType.Row OrElse baseParts.m_indx_type = LawPartType.Mok)) Then
+                        OrElse (baseParts.m_indx_type = LawPartType.Jo OrElse baseParts.m_indx_type = LawPartType.Row OrElse baseParts.m_indx_type = LawPartType.MO)) Then
                         '동일조문인 상태에서 인지 또는 조,번호출력이 동일하면.
                         '조가 비교대상자임.
                         ' 결과를 받으면 동일 인덱스번에서 찾으려 과거처리되었으나 이전버전처럼 조 단위로 처리하기 위해 
@@ -885,7 +885,7 @@ Partial Public Class IndexParser
             If tgtlaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
                 ' Sntn parts with empty or blank content are skipped. Every candidate must be
                 ' IndexCode with the same type, main number and sub number.
-                If (tgtlaw.m_indx_type <> LawCommonCd.LawPartType.Sntn OrElse (Not tgtlaw.m_ctxt_cont Is Nothing AndAlso tgtlaw.m_ctxt_cont.Trim.Length > 0)) _
+                If (tgtlaw.m_indx_type <> LawPartType.HA OrElse (Not tgtlaw.m_ctxt_cont Is Nothing AndAlso tgtlaw.m_ctxt_cont.Trim.Length > 0)) _
                     AndAlso tgtlaw.m_ctxt_type = pLaw.m_ctxt_type _
                         AndAlso tgtlaw.m_indx_type = pLaw.m_indx_type _
                         AndAlso tgtlaw.m_item_mno = pLaw.m_item_mno _
@@ -893,7 +893,7 @@ Partial Public Class IndexParser
 
                     ' An unnumbered first Sntn counts as a match only when it carries m_indx_else
                     ' text.
-                    If tgtlaw.m_indx_type = LawCommonCd.LawPartType.Sntn AndAlso tgtlaw.m_item_mno = 1 AndAlso tgtlaw.m_is_indx_symb_prn = False Then
+                    If tgtlaw.m_indx_type = LawPartType.HA AndAlso tgtlaw.m_item_mno = 1 AndAlso tgtlaw.m_is_indx_symb_prn = False Then
                         '제1항인데 인덱스심볼제외항일경우 다른상황이 있을것으로판단.
                         If tgtlaw.m_indx_else Is Nothing OrElse tgtlaw.m_indx_else.Trim.Length = 0 Then
                             Return False
@@ -1019,7 +1019,7 @@ Partial Public Class IndexParser
         For Each pLawPart As LawPart In innn_law_item.getParentLawList(True, True)
             ' An unnumbered first Sntn (paragraph 1 with no printed symbol) is left out, or
             ' written as "제1항" when opt_prn_etc_yn is set.
-            If pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_indx_type = LawCommonCd.LawPartType.Sntn AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_is_indx_symb_prn = False Then
+            If pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_indx_type = LawPartType.HA AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_is_indx_symb_prn = False Then
 
                 If opt_prn_etc_yn Then
                     returnDesc = returnDesc & "제1항"
@@ -1055,7 +1055,7 @@ Partial Public Class IndexParser
             If pLawPart.m_pppp_lawi Is Nothing Then
                 returnDesc = "본문"
                 Continue For
-            ElseIf pLawPart.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_pppp_lawi.m_indx_type = LawCommonCd.LawPartType.Sntn AndAlso pLawPart.m_pppp_lawi.m_item_mno = 1 AndAlso pLawPart.m_pppp_lawi.m_is_indx_symb_prn = False Then
+            ElseIf pLawPart.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLawPart.m_pppp_lawi.m_indx_type = LawPartType.HA AndAlso pLawPart.m_pppp_lawi.m_item_mno = 1 AndAlso pLawPart.m_pppp_lawi.m_is_indx_symb_prn = False Then
 
                 If printEtcPrintYN Then
                     returnDesc = returnDesc & "제1항"

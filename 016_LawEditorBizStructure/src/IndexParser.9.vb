@@ -28,10 +28,10 @@ Partial Public Class IndexParser
                 ' The range test relies on ITEM through SUB_BYLN_ITEM being contiguous in
                 ' LawPartType. BYLAW and ATTACH count only with opt_inc_byln.
                 If Not (( _
-                                            (tmplaw_part_type_list(0) >= LawPartType.ITEM AndAlso _
-                                             tmplaw_part_type_list(0) <= LawPartType.SUB_BYLN_ITEM) OrElse _
-                    (opt_inc_byln AndAlso (tmplaw_part_type_list(0) = LawPartType.BYLAW _
-                                            OrElse tmplaw_part_type_list(0) = LawPartType.ATTACH)))) Then
+                                            (tmplaw_part_type_list(0) >= LawPartType.JO AndAlso _
+                                             tmplaw_part_type_list(0) <= LawPartType.HA) OrElse _
+                    (opt_inc_byln AndAlso (tmplaw_part_type_list(0) = LawPartType.NAME_AD _
+                                            OrElse tmplaw_part_type_list(0) = LawPartType.NAME_AT)))) Then
                     Exit While
                 End If
                 r_val = True
@@ -40,11 +40,11 @@ Partial Public Class IndexParser
 
             If innn_item_desc.Trim.StartsWith( _
                                         tmp_class_desc_list(tmp_class_desc_list.Count - 1)) Then
-                If Not ((tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) >= LawPartType.ITEM AndAlso _
-                                             tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) <= LawPartType.SUB_BYLN_ITEM) OrElse _
+                If Not ((tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) >= LawPartType.JO AndAlso _
+                                             tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) <= LawPartType.HA) OrElse _
                         (opt_inc_byln AndAlso _
-                         (tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) = LawPartType.BYLAW _
-                                            OrElse tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) = LawPartType.ATTACH))) Then
+                         (tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) = LawPartType.NAME_AD _
+                                            OrElse tmplaw_part_type_list(tmplaw_part_type_list.Count - 1) = LawPartType.NAME_AT))) Then
                     Exit While
                 End If
                 r_val = True
@@ -115,7 +115,7 @@ Partial Public Class IndexParser
                     '부칙일 경우 
                     result = result.Substring(0, result.IndexOf("호") + 1)
                     ref_type_desc_list.Add(result.Trim)
-                    ref_item_type_list.Add(LawPartType.ADDENDA)
+                    ref_item_type_list.Add(LawPartType.NAME_AD)
                     ' The addenda part is cut off by length, which relies on result being a
                     ' leading part of the text. "부칙 제2호 제1조" records "부칙 제2호" and leaves "제1조" for
                     ' pattern matching.
@@ -125,7 +125,7 @@ Partial Public Class IndexParser
                     result = UtilString.subNStr(current_and_parents_desc.Trim, " ", 2).Trim
 
                     ref_type_desc_list.Add(result.Trim)
-                    ref_item_type_list.Add(LawPartType.UNDEFINED)
+                    ref_item_type_list.Add(LawPartType.NULL)
                     ' Cut by length in the same way. The leading text is recorded as UNDEFINED,
                     ' and only the rest is matched against patterns.
                     current_and_parents_desc = current_and_parents_desc.Substring(result.Length).Trim
@@ -146,7 +146,7 @@ Partial Public Class IndexParser
                     result = current_and_parents_desc.Trim
 
                     ref_type_desc_list.Add(result)
-                    ref_item_type_list.Add(LawPartType.ATTACH)
+                    ref_item_type_list.Add(LawPartType.NAME_AT)
                     ' Returns at once with the whole text as a single ATTACH part. No pattern
                     ' matching or sub-title splitting runs for these.
                     Exit Sub
@@ -214,7 +214,7 @@ Partial Public Class IndexParser
                             If tmpStr.Trim.Length > 0 Then
                                 ',문자가 존재한다면, idx에 추가, 존재하지 않는다면, idx 추가안함
                                 ref_type_desc_list.Add(tmpStr)
-                                ref_item_type_list.Add(LawPartType.UNDEFINED)
+                                ref_item_type_list.Add(LawPartType.NULL)
                             End If
                         End If
 
@@ -232,7 +232,7 @@ Partial Public Class IndexParser
                     ',idx에 문자열들이없고, 문자열이 존재하거나
                     ',문자열에서 조사들을 제거하고, 문자열이 존재한다면, idx에 추가,존재하지않는다면, 추가안함
                     ref_type_desc_list.Add(current_and_parents_desc.Trim)
-                    ref_item_type_list.Add(LawPartType.UNDEFINED)
+                    ref_item_type_list.Add(LawPartType.NULL)
 
                 End If
                 Exit Sub
@@ -269,7 +269,7 @@ Partial Public Class IndexParser
                 ' index first would shift every later one.
                 For j = item_text_list.Count - 1 To 0 Step -1
                     ref_type_desc_list.Insert(item_index_list(j), item_text_list(j))
-                    ref_item_type_list.Insert(item_index_list(j), LawPartType.UNDEFINED)
+                    ref_item_type_list.Insert(item_index_list(j), LawPartType.NULL)
                 Next
 
                 'last try get index 
@@ -280,7 +280,7 @@ Partial Public Class IndexParser
                 ' finds none of these endings in it. Otherwise it is dropped.
                 If rest_str.Trim.Length > 0 AndAlso Not UtilString.contains(rest_str.Trim, tmpEnd, False) Then
                     ref_type_desc_list.Add(rest_str.Trim)
-                    ref_item_type_list.Add(LawPartType.UNDEFINED)
+                    ref_item_type_list.Add(LawPartType.NULL)
                 End If
             End If
 
@@ -326,10 +326,10 @@ Partial Public Class IndexParser
             IndexParser.PARSE_ITEM_FROM_ROW(innn_bef_item_desc, bef_type_desc_list, bef_item_type_list)
 
             If tmp_item_type_list.Count > 0 And bef_item_type_list.Count > 0 AndAlso _
-                        (tmp_item_type_list(tmp_item_type_list.Count - 1) >= LawPartType.ITEM And _
-                        tmp_item_type_list(tmp_item_type_list.Count - 1) <= LawPartType.SUB_BYLN_ITEM) AndAlso _
-                        (bef_item_type_list(bef_item_type_list.Count - 1) >= LawPartType.ITEM And _
-                        bef_item_type_list(bef_item_type_list.Count - 1) <= LawPartType.SUB_BYLN_ITEM) Then
+                        (tmp_item_type_list(tmp_item_type_list.Count - 1) >= LawPartType.JO And _
+                        tmp_item_type_list(tmp_item_type_list.Count - 1) <= LawPartType.HA) AndAlso _
+                        (bef_item_type_list(bef_item_type_list.Count - 1) >= LawPartType.JO And _
+                        bef_item_type_list(bef_item_type_list.Count - 1) <= LawPartType.HA) Then
 
                 Dim is_determined As Boolean = False
                 tmp_item_desc = ""
@@ -343,7 +343,7 @@ Partial Public Class IndexParser
 
                     If bef_type_desc_list.Count > i Then
 
-                        If bef_item_type_list(i) >= LawPartType.ITEM And bef_item_type_list(i) <= LawPartType.SUB_BYLN_ITEM Then
+                        If bef_item_type_list(i) >= LawPartType.JO And bef_item_type_list(i) <= LawPartType.HA Then
                             tmp_item_desc += bef_type_desc_list(i)
                         Else
                             tmp_item_desc += bef_type_desc_list(i) & " "
@@ -402,7 +402,7 @@ Partial Public Class IndexParser
     End Function
     'get sub element list when inStr is complex sentence
     '문장이 복합적일 경우, 하위 문장(idx패턴)을 포함시킨다.(하나의 idx문장안에 여러개의 idx가 존재한다면, 그것을 분리해서 리턴)
-    Public Shared Function getIncludedIndiesList(inStr As String, ByRef matchIndexDescList As List(Of String), matchIndexPosList As List(Of Integer), needOnlyIndex As Boolean, Optional addBetweenIndex As Boolean = True) As List(Of String)
+    Public Shared Function getIncludedIndiesList(inStr As String, ByRef matchIndexDescList As List(Of String), matchIndexPosList As List(Of Integer), Optional needOnlyIndex As Boolean = False, Optional addBetweenIndex As Boolean = True) As List(Of String)
 
         Dim resultIdiesConnectionList As New List(Of String)
 
@@ -442,8 +442,8 @@ Partial Public Class IndexParser
                 Dim subParentIndexDesc As String = ""
                 Dim tmpIndex As String = ""
                 Dim tmpRestTxt As String
-                Dim parentIndexType As LawPartType = LawPartType.UNDEFINED
-                Dim currentIndexType As LawPartType = LawPartType.UNDEFINED
+                Dim parentIndexType As LawPartType = LawPartType.NULL
+                Dim currentIndexType As LawPartType = LawPartType.NULL
 
                 tmpMinPos = -1
                 ' End of this match, searched from curPos. With curPos 10 and the match found 5
@@ -568,13 +568,13 @@ Partial Public Class IndexParser
                         ' ITEM, or is BYLAW". If it holds and the parent is ITEM or BYLAW, a
                         ' current type above SUB_BYLN_ITEM up to PART drops this match entirely.
                         ' Nothing is added for it, and curPos moves past it.
-                        If Not currentIndexType = LawPartType.ITEM Or _
-                            currentIndexType = LawPartType.BYLAW Then
+                        If Not currentIndexType = LawPartType.JO Or _
+                            currentIndexType = LawPartType.NAME_AD Then
 
-                            If parentIndexType = LawPartType.ITEM Or _
-                                parentIndexType = LawPartType.BYLAW Then
-                                If currentIndexType > LawPartType.SUB_BYLN_ITEM And _
-                                    currentIndexType <= LawPartType.PART Then
+                            If parentIndexType = LawPartType.JO Or _
+                                parentIndexType = LawPartType.NAME_AD Then
+                                If currentIndexType > LawPartType.HA And _
+                                    currentIndexType <= LawPartType.SSMO Then
                                     curPos = originMinPosition
                                     Continue For
                                 End If
@@ -740,13 +740,13 @@ Partial Public Class IndexParser
 
                                 If Not grandParentlawPartTypeList(i) = obtainedUpperType Then
                                     indexPrefix += grandParentClassDescList(i)
-                                    If Not (grandParentlawPartTypeList(i) >= LawPartType.ITEM AndAlso grandParentlawPartTypeList(i) <= LawPartType.PART) Then
+                                    If Not (grandParentlawPartTypeList(i) >= LawPartType.JO AndAlso grandParentlawPartTypeList(i) <= LawPartType.SSMO) Then
                                         indexPrefix += " "
                                     End If
                                 ElseIf grandParentlawPartTypeList(i) = obtainedUpperType Then
                                     indexPrefix += grandParentClassDescList(i)
 
-                                    If (grandParentlawPartTypeList(i) >= LawPartType.ITEM AndAlso grandParentlawPartTypeList(i) <= LawPartType.PART) Then
+                                    If (grandParentlawPartTypeList(i) >= LawPartType.JO AndAlso grandParentlawPartTypeList(i) <= LawPartType.SSMO) Then
                                     Else
 
                                         indexPrefix += " "
@@ -769,8 +769,8 @@ Partial Public Class IndexParser
 
 
                 If grandParentlawPartTypeList.Count > 0 AndAlso _
-                    (grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.ATTACH _
-                        Or grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.BYLAW) Then
+                    (grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.NAME_AT _
+                        Or grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.NAME_AD) Then
 
                     Return ""
                 End If
@@ -797,7 +797,7 @@ Partial Public Class IndexParser
 
                             indexPrefix += grandParentClassDescList(i)
 
-                            If Not (grandParentlawPartTypeList(i) >= LawPartType.ITEM AndAlso grandParentlawPartTypeList(i) <= LawPartType.PART) Then
+                            If Not (grandParentlawPartTypeList(i) >= LawPartType.JO AndAlso grandParentlawPartTypeList(i) <= LawPartType.SSMO) Then
 
                                 indexPrefix += " "
                             End If

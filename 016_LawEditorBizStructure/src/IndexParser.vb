@@ -166,35 +166,35 @@ Partial Public Class IndexParser
         rsp_name = ""
 
         Select Case innn_item_type
-            Case LawPartType.Pyun_type      ' Item Type에 대한 Korean Document상에서 사용되는 속성명
+            Case LawPartType.PY      ' Item Type에 대한 Korean Document상에서 사용되는 속성명
                 rsp_name = "편"
-            Case LawPartType.Jang_type
+            Case LawPartType.JA
                 rsp_name = "장"
-            Case LawPartType.Jul_type
+            Case LawPartType.JE
                 rsp_name = "절"
-            Case LawPartType.Kwan_type
+            Case LawPartType.GW
                 rsp_name = "관"
-            Case LawPartType.Jo_type
+            Case LawPartType.JO
                 rsp_name = "조"
-            Case LawPartType.Hang_type
+            Case LawPartType.HA
                 rsp_name = "항"
-            Case LawPartType.Ho_type
+            Case LawPartType.HO
                 rsp_name = "호"
-            Case LawPartType.Mok_type
+            Case LawPartType.MO
                 rsp_name = "목"
-            Case LawPartType.Se_ho_type
+            Case LawPartType.SHO
                 rsp_name = "세호"
-            Case LawPartType.Se_mok_type
+            Case LawPartType.SMO
                 rsp_name = "세목"
-            Case LawPartType.Se_se_ho_type
+            Case LawPartType.SSHO
                 rsp_name = "세세호"
-            Case LawPartType.Se_se_mok_type
+            Case LawPartType.SSMO
                 rsp_name = "세세목"
-            Case LawPartType.Buchick_type
+            Case LawPartType.NAME_AD
                 rsp_name = "부칙"
-            Case LawPartType.Pyo_type
+            Case LawPartType.NAME_AT
                 rsp_name = "표"
-            Case LawPartType.UnformalType
+            Case LawPartType.NAME_FM
                 rsp_name = "서식"
         End Select
         Return rsp_name
@@ -209,38 +209,38 @@ Partial Public Class IndexParser
         rsp_name = ""
 
         Select Case innn_item_type
-            Case LawPartType.Pyun_type      '  Original Word Document상에서 표기되는 예약어
+            Case LawPartType.PY      '  Original Word Document상에서 표기되는 예약어
                 ' The four upper levels and Jo return the Hanja used in the source documents.
                 ' Lower levels return the same Hangul as ITEM_TYPE_NAME, and unlisted types return
                 ' "".
                 rsp_name = "編"
-            Case LawPartType.Jang_type
+            Case LawPartType.JA
                 rsp_name = "章"
-            Case LawPartType.Jul_type
+            Case LawPartType.JE
                 rsp_name = "節"
-            Case LawPartType.Kwan_type
+            Case LawPartType.GW
                 rsp_name = "款"
-            Case LawPartType.Jo_type
+            Case LawPartType.JO
                 rsp_name = "條"
-            Case LawPartType.Hang_type
+            Case LawPartType.HA
                 rsp_name = "항"
-            Case LawPartType.Ho_type
+            Case LawPartType.HO
                 rsp_name = "호"
-            Case LawPartType.Mok_type
+            Case LawPartType.MO
                 rsp_name = "목"
-            Case LawPartType.Se_ho_type
+            Case LawPartType.SHO
                 rsp_name = "세호"
-            Case LawPartType.Se_mok_type
+            Case LawPartType.SMO
                 rsp_name = "세목"
-            Case LawPartType.Se_se_ho_type
+            Case LawPartType.SSHO
                 rsp_name = "세세호"
-            Case LawPartType.Se_se_mok_type
+            Case LawPartType.SSMO
                 rsp_name = "세세목"
-            Case LawPartType.Buchick_type
+            Case LawPartType.NAME_AD
                 rsp_name = "부칙"
-            Case LawPartType.Pyo_type
+            Case LawPartType.NAME_AT
                 rsp_name = "표"
-            Case LawPartType.UnformalType
+            Case LawPartType.NAME_FM
                 rsp_name = "서식"
         End Select
         Return rsp_name
@@ -262,36 +262,36 @@ Partial Public Class IndexParser
 
         Select Case innn_abr_desc
             Case "편"
-                rsp_type = LawPartType.Pyun_type
+                rsp_type = LawPartType.PY
             Case "장"
-                rsp_type = LawPartType.Jang_type
+                rsp_type = LawPartType.JA
             Case "절"
-                rsp_type = LawPartType.Jul_type
+                rsp_type = LawPartType.JE
             Case "관"
-                rsp_type = LawPartType.Kwan_type
+                rsp_type = LawPartType.GW
             Case "조"
-                rsp_type = LawPartType.Jo_type
+                rsp_type = LawPartType.JO
             Case "항"
-                rsp_type = LawPartType.Hang_type
+                rsp_type = LawPartType.HA
             Case "호"
-                rsp_type = LawPartType.Ho_type
+                rsp_type = LawPartType.HO
             Case "목"
-                rsp_type = LawPartType.Mok_type
+                rsp_type = LawPartType.MO
             Case "세호"
-                rsp_type = LawPartType.Se_ho_type
+                rsp_type = LawPartType.SHO
             Case "세목"
-                rsp_type = LawPartType.Se_mok_type
+                rsp_type = LawPartType.SMO
             Case "세세호"
-                rsp_type = LawPartType.Se_se_ho_type
+                rsp_type = LawPartType.SSHO
             Case "세세목"
-                rsp_type = LawPartType.Se_se_mok_type
+                rsp_type = LawPartType.SSMO
             Case "부칙"
-                rsp_type = LawPartType.Buchick_type
+                rsp_type = LawPartType.NAME_AD
             ' Both "표" and "별표" map to Pyo_type.
             Case "표", "별표"
-                rsp_type = LawPartType.Pyo_type
+                rsp_type = LawPartType.NAME_AT
             Case "서식"
-                rsp_type = LawPartType.UnformalType
+                rsp_type = LawPartType.NAME_FM
         End Select
 
         Return rsp_type
@@ -309,19 +309,19 @@ Partial Public Class IndexParser
 
         ' 단계별(Indentation) 예약적인 글자수만큼 별도로 리턴함.
         Select Case innn_item_type
-            Case LawPartType.Hang_type
+            Case LawPartType.HA
                 rsp_indt_name = rsp_chk_name
-            Case LawPartType.Ho_type
+            Case LawPartType.HO
                 rsp_indt_name = rsp_chk_name + " "
-            Case LawPartType.Mok_type
+            Case LawPartType.MO
                 rsp_indt_name = rsp_chk_name + "  "
-            Case LawPartType.Se_ho_type
+            Case LawPartType.SHO
                 rsp_indt_name = rsp_chk_name + "   "
-            Case LawPartType.Se_mok_type
+            Case LawPartType.SMO
                 rsp_indt_name = rsp_chk_name + "    "
-            Case LawPartType.Se_se_ho_type
+            Case LawPartType.SSHO
                 rsp_indt_name = rsp_chk_name + "     "
-            Case LawPartType.Se_se_mok_type
+            Case LawPartType.SSMO
                 rsp_indt_name = rsp_chk_name + "      "
             Case Else
                 rsp_indt_name = rsp_chk_name
@@ -342,17 +342,17 @@ Partial Public Class IndexParser
         Dim rsp_indt_name As String = ""
 
         Select Case innn_item_type
-            Case LawPartType.Pyun_type
+            Case LawPartType.PY
                 rsp_indt_name = "  "   '편 indentation은 2Byte
-            Case LawPartType.Jang_type
+            Case LawPartType.JA
                 rsp_indt_name = "   "  '장 indentation은 3Byte
-            Case LawPartType.Jul_type
+            Case LawPartType.JE
                 rsp_indt_name = "    " '절 indentation은 4Byte
-            Case LawPartType.Kwan_type
+            Case LawPartType.GW
                 rsp_indt_name = "     " '관 indentation은 5Byte
-            Case LawPartType.Jo_type
+            Case LawPartType.JO
                 rsp_indt_name = "" '조 indentation은 0Byte
-            Case LawPartType.Hang_type
+            Case LawPartType.HA
                 ' 항번호는 제 1항 처리문제로 분기처리가 필요함.
                 If opt_item_no = 1 Then
                     ' Paragraph 1 is indented one space instead of two, so callers must pass
@@ -361,17 +361,17 @@ Partial Public Class IndexParser
                 Else
                     rsp_indt_name = "  " '항 indentation은 2Byte
                 End If
-            Case LawPartType.Ho_type
+            Case LawPartType.HO
                 rsp_indt_name = "  " '호 indentation은 2Byte
-            Case LawPartType.Mok_type
+            Case LawPartType.MO
                 rsp_indt_name = "    " '목 indentation은 4Byte
-            Case LawPartType.Se_ho_type
+            Case LawPartType.SHO
                 rsp_indt_name = "      " '세호 indentation은 6Byte
-            Case LawPartType.Se_mok_type '세목 indentation은 8Byte
+            Case LawPartType.SMO '세목 indentation은 8Byte
                 rsp_indt_name = "        "
-            Case LawPartType.Se_se_ho_type '세세호 indentation은 10Byte
+            Case LawPartType.SSHO '세세호 indentation은 10Byte
                 rsp_indt_name = "          "
-            Case LawPartType.Se_se_mok_type '세세목 indentation은 12Byte
+            Case LawPartType.SSMO '세세목 indentation은 12Byte
                 rsp_indt_name = "            "
         End Select
         Return rsp_indt_name
@@ -387,28 +387,28 @@ Partial Public Class IndexParser
 
         '단계(Indentation) ITEM Type 
         Select Case innn_item_type
-            Case LawPartType.Pyun_type
-                rsp_type = LawPartType.Jang_type
-            Case LawPartType.Jang_type
-                rsp_type = LawPartType.Jul_type
-            Case LawPartType.Jul_type
-                rsp_type = LawPartType.Kwan_type
-            Case LawPartType.Kwan_type
-                rsp_type = LawPartType.Jo_type
-            Case LawPartType.Jo_type
-                rsp_type = LawPartType.Hang_type
-            Case LawPartType.Hang_type
-                rsp_type = LawPartType.Ho_type
-            Case LawPartType.Ho_type
-                rsp_type = LawPartType.Mok_type
-            Case LawPartType.Mok_type
-                rsp_type = LawPartType.Se_ho_type
-            Case LawPartType.Se_ho_type
-                rsp_type = LawPartType.Se_mok_type
-            Case LawPartType.Se_mok_type
-                rsp_type = LawPartType.Se_se_ho_type
-            Case LawPartType.Se_se_ho_type
-                rsp_type = LawPartType.Se_se_mok_type
+            Case LawPartType.PY
+                rsp_type = LawPartType.JA
+            Case LawPartType.JA
+                rsp_type = LawPartType.JE
+            Case LawPartType.JE
+                rsp_type = LawPartType.GW
+            Case LawPartType.GW
+                rsp_type = LawPartType.JO
+            Case LawPartType.JO
+                rsp_type = LawPartType.HA
+            Case LawPartType.HA
+                rsp_type = LawPartType.HO
+            Case LawPartType.HO
+                rsp_type = LawPartType.MO
+            Case LawPartType.MO
+                rsp_type = LawPartType.SHO
+            Case LawPartType.SHO
+                rsp_type = LawPartType.SMO
+            Case LawPartType.SMO
+                rsp_type = LawPartType.SSHO
+            Case LawPartType.SSHO
+                rsp_type = LawPartType.SSMO
         End Select
         Return rsp_type
     End Function
@@ -503,7 +503,7 @@ Partial Public Class IndexParser
                     pat_match = System.Text.RegularExpressions.Regex.Match(trim_data, pattern_desc)
 
                     ' 해당패턴에 대한 문자열 뒤의 텍스트 데이터를 점검한다.
-                    If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) >= LawPartType.Pyun_type AndAlso PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) <= LawPartType.Jo_type AndAlso _
+                    If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) >= LawPartType.PY AndAlso PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) <= LawPartType.JO AndAlso _
                         Not pat_match Is Nothing AndAlso pat_match.Value.Length > 0 Then
                         ' Only heading levels from Pyun_type to Jo_type, by numeric enum order,
                         ' get this test. The match must be followed by nothing, a space, "(" or
@@ -528,7 +528,7 @@ Partial Public Class IndexParser
                         rev_parser = New RevCommandParser()
 
                         ' "제11조제1항(..." 조번호로 체크됨. 예외처리케이스
-                        If tmp_type = LawPartType.Jo_type AndAlso Not pat_match Is Nothing AndAlso pat_match.Value.Length > 0 AndAlso innn_data.Trim.StartsWith(pat_match.Value & "(") AndAlso Not innn_data.Trim.StartsWith(pat_match.Value & "(종전의") Then
+                        If tmp_type = LawPartType.JO AndAlso Not pat_match Is Nothing AndAlso pat_match.Value.Length > 0 AndAlso innn_data.Trim.StartsWith(pat_match.Value & "(") AndAlso Not innn_data.Trim.StartsWith(pat_match.Value & "(종전의") Then
                             ' 개정령 포맷 문장 체크 예외처리
                         Else
                             If rev_parser.getCommandType(innn_data, Nothing) = RevCommandDescType.LAW_REVISION Then
@@ -539,7 +539,7 @@ Partial Public Class IndexParser
                     End If
 
                     ' 각호 외의 부분에 정의된 문장에 대한 배제처리
-                    If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) = LawPartType.Ho_type AndAlso innn_data.Trim().IndexOf(pat_match.Value) = 0 Then
+                    If PatternDefined.INDEX_TEXT_PATTERNS_TYPE(i) = LawPartType.HO AndAlso innn_data.Trim().IndexOf(pat_match.Value) = 0 Then
                         ' A Ho match at the very start is rejected when the next character, with
                         ' no space between, is of type RULES_SYMB. Text that only begins like an
                         ' item number therefore returns 0.

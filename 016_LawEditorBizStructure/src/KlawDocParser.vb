@@ -103,13 +103,13 @@ Public Class KlawDocParser
             innn_doc_cont = ""
         End If
         '뷰 타입이 구조화이고 전부개정 또는 신설인 경우 데이타 생성하지 않는다.
-        If m_view_type = LawViewType.Structure AndAlso Not m_rev_core_data Is Nothing AndAlso (m_rev_core_data.m_rev_type = LawRevType.Wholly_Amend OrElse m_rev_core_data.m_rev_type = LawRevType.New_Estabil) Then
+        If m_view_type = LawViewType.Structure AndAlso Not m_rev_core_data Is Nothing AndAlso (m_rev_core_data.m_rev_type = LawRevType.ALLREVISION OrElse m_rev_core_data.m_rev_type = LawRevType.ENACTMENT) Then
             '구조화 수행전 신규 생성된 문서를 설정한다.
             m_style_hwpd_mod = createNewDocument()
             ' In the structure view, whole amendments and new laws ignore the incoming content
             ' entirely and have no before-state.
             m_style_hwpd_ori = ""
-        ElseIf m_view_type = LawViewType.Structure AndAlso Not m_rev_core_data Is Nothing AndAlso m_rev_core_data.m_rev_type = LawRevType.Batch_Repeal Then
+        ElseIf m_view_type = LawViewType.Structure AndAlso Not m_rev_core_data Is Nothing AndAlso m_rev_core_data.m_rev_type = LawRevType.BATCHREPEALED Then
             '일괄폐지 개정문서인경우 구조화문서에 표준 데이타 설정
             m_style_hwpd_mod = createBatchRepealDocument()
             ' Batch repeals in the structure view likewise ignore the content, and m_law_list is
@@ -191,8 +191,8 @@ Public Class KlawDocParser
         '사본 문서 편집기 데이타를 바인딩한다.
         m_style_back_docx = New LEHwpEdit
 
-        m_style_docx.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.Blank, False)
-        m_style_back_docx.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.Blank, False)
+        m_style_docx.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
+        m_style_back_docx.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
     End Sub
 
@@ -204,7 +204,7 @@ Public Class KlawDocParser
     ''' </summary>
     ''' <param name="innn_law_item"></param>
     ''' <remarks></remarks>
-    Friend Sub updateHwpData(ByVal innn_law_item As LawPart, Optional ByVal innn_style_type As ContextStyleType = ContextStyleType.Default)
+    Friend Sub updateHwpData(ByVal innn_law_item As LawPart, Optional ByVal innn_style_type As ContextStyleType = ContextStyleType.ANY)
 
         ' Unlike makesHwpCtrl, this creates only the main editor and does not open the template.
         If m_style_docx Is Nothing Then
@@ -344,7 +344,7 @@ Public Class KlawDocParser
 
                     ElseIf lawMItem.m_ctxt_type = LawCommonCd.ContextType.IndexCode And _
                         lawSItem.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                        lawMItem.m_indx_type < lawSItem.m_indx_type AndAlso lawSItem.m_indx_type <> LawEditor.FrameWork.Com.LawPartType.Mok Then
+                        lawMItem.m_indx_type < lawSItem.m_indx_type AndAlso lawSItem.m_indx_type <> LawEditor.FrameWork.Com.LawPartType.MO Then
 
                         '상위 조문과 인덱스 유형이 다르면서 
                         '상위-하위 조문이 목차이고 상위 인덱스 유형 코드가 하위 인덱스 유형 코드 보다 작으면 ( 상위 조문의 인덱스 유형이 하위조문보다 높으면 )
@@ -437,12 +437,12 @@ Public Class KlawDocParser
                 ' index 10 or earlier, is demoted to plain text with no index type or number.
                 ' ChrW(12288) is the full-width space; it is turned into a normal space before the
                 ' blank test.
-                If cont_item.m_indx_type = LawPartType.Mok AndAlso Not UtilString.getBlank(in_cont.Replace(ChrW(12288), " "), True).Length = 0 Then
+                If cont_item.m_indx_type = LawPartType.MO AndAlso Not UtilString.getBlank(in_cont.Replace(ChrW(12288), " "), True).Length = 0 Then
                     If in_cont.IndexOf("(") < 0 OrElse in_cont.IndexOf("(") > 10 Then
 
                         If in_cont.Trim().IndexOf(cont_item.m_indx_symb.Trim + " 각") = 0 Then
                             cont_item.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode
-                            cont_item.m_indx_type = LawPartType.None
+                            cont_item.m_indx_type = LawPartType.NULL
                             cont_item.m_item_mno = 0
                             cont_item.m_item_sno = 0
                             cont_item.m_ctxt_cont = in_cont
@@ -479,7 +479,7 @@ Public Class KlawDocParser
                 ' the sort index, level and positions, and it becomes the previous item for the
                 ' next line. Example: with sort 5 the Mok item gets 5, the last child 6, and the
                 ' next line starts at 7.
-                If add_item.m_indx_type = LawPartType.Mok Then
+                If add_item.m_indx_type = LawPartType.MO Then
                     '항목을 한칸 내려서 추가한다.
                     If add_item.m_child_list IsNot Nothing AndAlso add_item.m_child_list.Count > 0 Then
                         innn_law_list.AddRange(add_item.m_child_list)
@@ -542,14 +542,14 @@ Public Class KlawDocParser
             Dim sourceFilePath As String = String.Format("{0}\{1}", FrameWork.Com.UtilFolder.GetDocFolder(), FrameWork.Resource.RFiles.COM_TMPT_01)
 
             '제목 설정
-            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.Blank, False)
+            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
             ' Two line breaks leave the title paragraph followed by an empty one before the caret
             ' returns to the start.
             docReader.UtilHwp.InsertText(vbCrLf)
             docReader.UtilHwp.InsertText(vbCrLf)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Doc, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             docReader.UtilHwp.ApplyStyle(10, False)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
 
             docReader.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
 
@@ -558,10 +558,10 @@ Public Class KlawDocParser
                 docReader.UtilHwp.InsertText(m_rev_core_data.m_doc_name.Replace(vbCrLf, ""))
             End If
 
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.End_Line, 0, 0)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfLine, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
 
             title_data = docReader.UtilHwp.GetData(False)
 
@@ -598,12 +598,12 @@ Public Class KlawDocParser
             Dim sourceFilePath As String = String.Format("{0}\{1}", FrameWork.Com.UtilFolder.GetDocFolder(), FrameWork.Resource.RFiles.COM_TMPT_01)
 
             '제목 설정
-            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.Blank, False)
+            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
             docReader.UtilHwp.InsertText(vbCrLf)
             docReader.UtilHwp.InsertText(vbCrLf)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Doc, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             docReader.UtilHwp.ApplyStyle(10, False)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
 
             docReader.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
 
@@ -611,14 +611,14 @@ Public Class KlawDocParser
                 docReader.UtilHwp.InsertText(m_rev_core_data.m_doc_name.Replace(vbCrLf, ""))
             End If
 
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.End_Line, 0, 0)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfLine, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
 
             '비어있는 조문 문단 생성
             docReader.UtilHwp.ApplyStyle(10, False)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Left, "")
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
             ' The template holds a chapter heading, articles 1 and 2 with a sample item and
             ' sub-item, and articles 3 to 7, seven articles in all.
             docReader.UtilHwp.InsertText("   " + IndexStyleUtil.RemoveRevisionHistory("제1장  총  칙", LawMainDataWorkType.No, False) & vbCrLf)
@@ -699,12 +699,12 @@ Public Class KlawDocParser
             Dim law_subtype As String = "○○○○"
 
             '제목 설정
-            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.Blank, False)
+            docReader.UtilHwp.Open(sourceFilePath, UtilHwpCtrl.OpenModeType.modeEditMode, False)
             docReader.UtilHwp.InsertText(vbCrLf)
             docReader.UtilHwp.InsertText(vbCrLf)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Doc, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             docReader.UtilHwp.ApplyStyle(10, False)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
 
             docReader.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
 
@@ -728,14 +728,14 @@ Public Class KlawDocParser
 
             docReader.UtilHwp.InsertText(md.Replace(vbCrLf, ""))
 
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.End_Line, 0, 0)
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Center, "")
-            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.St_Line, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfLine, 0, 0)
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
+            docReader.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveStartOfLine, 0, 0)
 
             '비어있는 조문 문단 생성
             docReader.UtilHwp.ApplyStyle(10, False)
-            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Alin_Left, "")
+            docReader.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
             ' getPostPosition picks the particle that follows the subtype. The double break leaves
             ' an empty paragraph.
             docReader.UtilHwp.InsertText("다음 각 호의 " & law_subtype & UtilString.getPostPosition(law_subtype, 0, False) & " 각각 폐지한다." & vbCrLf & vbCrLf)

@@ -13,21 +13,6 @@ Public Class LawCommonCd
 
 
     ''' <summary>
-    ''' Values start at 1, so an unset SEARCH_SCOPE or SEARCH_DIRECTION holds 0 and matches no
-    ''' member.
-    ''' </summary>
-    Public Enum SEARCH_SCOPE As Integer
-        Top = 1
-        Bottom = 2
-    End Enum
-
-    Public Enum SEARCH_DIRECTION As Integer
-        up = 1
-        down = 2
-    End Enum
-
-
-    ''' <summary>
     ''' 문활성화 컨텍스트의 유형
     ''' </summary>
     Public Enum ContextType
@@ -88,23 +73,6 @@ Public Class LawCommonCd
         Str = 0
         Int = 1
         GroupValue = 2
-    End Enum
-
-    ''' <summary>
-    ''' 문서 삽입 
-    ''' </summary>
-    Public Enum INSERT_TEXT_START_POINT_TYPE As Integer
-        TOP_OF_DOC = &H2
-        BOTTOM_OF_DOC = &H3
-
-        END_OF_LINE = &H17
-        ''' <summary>
-        ''' In Visual Basic, &amp;HFFFFFFFF is an Integer literal, so CURRENT_POSITION equals -1.
-        ''' </summary>
-        CURRENT_POSITION = &HFFFFFFFF
-        NEXT_LINE = &H14
-        MOVE_SCREEN_CURRENT_CARRET = &H1C
-
     End Enum
 
 #End Region

@@ -369,7 +369,7 @@ Public Class LawContentsErrorDetector
                     stdIdxSymbol = IndexParser.getIndexStandardSymbol(refIdx.idxType, refIdx.idxno, refIdx.idxsubno)
                     hwpEditInstance.UtilHwp.MovePrevPara()
                     hwpEditInstance.UtilHwp.MoveParaBegin()
-                    If hwpEditInstance.UtilHwp.findText(stdIdxSymbol, UtilHwpCtrl.SEARCH_DIRECTION._3_ALL) Then
+                    If hwpEditInstance.UtilHwp.findText(stdIdxSymbol, UtilHwpCtrl.SEARCH_DIRECTION.down) Then
                         hwpEditInstance.UtilHwp.Cancel()
                         ' A hit in a paragraph before the entry's own is treated as the wrong
                         ' occurrence. The search is redone from the position that
@@ -384,7 +384,7 @@ Public Class LawContentsErrorDetector
                             If cmp_pos_para > 0 Then
                                 hwpEditInstance.UtilHwp.SetPos(0, cmp_pos_para - 1, 0)
                             End If
-                            If Not hwpEditInstance.UtilHwp.findText(stdIdxSymbol, UtilHwpCtrl.SEARCH_DIRECTION._3_ALL) Then
+                            If Not hwpEditInstance.UtilHwp.findText(stdIdxSymbol, UtilHwpCtrl.SEARCH_DIRECTION.down) Then
                                 Exit Sub
                             End If
                         End If

@@ -14,7 +14,7 @@ Public Class IndexStyleUtil
 
         If LawPart Is Nothing Then Return 9
 
-        If LawPart.m_indx_type = LawPartType.HANG And LawPart.m_item_mno = 1 Then
+        If LawPart.m_indx_type = LawPartType.HA And LawPart.m_item_mno = 1 Then
             Return 1
         End If
 
@@ -28,23 +28,23 @@ Public Class IndexStyleUtil
     Public Shared Function getHwpStyleSeq(idxType As LawPartType) As Integer
 
         Select Case idxType
-            Case LawPartType.HO, LawPartType.MOK, LawPartType.BU, LawPartType.MUN
+            Case LawPartType.HO, LawPartType.MO, LawPartType.BU, LawPartType.MUN
                 Return 10
             Case LawPartType.JO
                 Return 1
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 Return 2
             Case LawPartType.SUB_HANG
                 Return 3
-            Case LawPartType.JANG
+            Case LawPartType.JA
                 Return 4
-            Case LawPartType.JUL
+            Case LawPartType.JE
                 Return 5
-            Case LawPartType.GWAN
+            Case LawPartType.GW
                 Return 6
             Case LawPartType.DUM
                 Return 7
-            Case LawPartType.PYEON
+            Case LawPartType.PY
                 Return 8
             Case Else
                 Return 9
@@ -217,7 +217,7 @@ Public Class IndexStyleUtil
     ''' <param name="sContText"></param>
     ''' <param name="bStyling"></param>
     ''' <remarks>'2015.06.11</remarks>
-    Public Shared Function RemoveRevisionHistory(ByVal sContText As String, ByVal lawType As LawMainDataWorkType, Optional bStyling As Boolean = False) As String
+    Public Shared Function RemoveRevisionHistory(ByVal sContText As String, Optional ByVal lawType As LawMainDataWorkType = Nothing, Optional bStyling As Boolean = False) As String
 
         Dim sText, sNewText As String, i As Integer
         Dim arrText As String()

@@ -1087,15 +1087,15 @@ Public Class LawPart
             ' An image tag in any word change turns the whole call into an addition. The area
             ' becomes NULL, or CONT_NAME if the part has children. Only the first such change
             ' matters, because every branch leaves the loop.
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS _
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT _
                 AndAlso Not word_chgs_list Is Nothing AndAlso word_chgs_list.Count > 0 Then
                 For Each tmp_chgs As WordChanges In word_chgs_list
                     If tmp_chgs.m_curr_data.IndexOf("<img") >= 0 Or _
                         tmp_chgs.m_revv_data.IndexOf("<img") >= 0 Then
-                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD
-                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL
+                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT
+                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL
                         If (Me.m_child_list IsNot Nothing AndAlso Me.m_child_list.Count > 0) Then
-                            rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_NAME
+                            rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NAME
                             Exit For
                         Else
                             Exit For
@@ -1135,15 +1135,15 @@ Public Class LawPart
             ' recorded is merged. The existing entries are rewritten to MOVE_BOTH and nothing new
             ' is added. If MOVE_BOTH is already present, the call is a no-op.
             If m_diff_prop_list IsNot Nothing AndAlso m_diff_prop_list.Count > 0 AndAlso _
-                rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD AndAlso _
+                rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT AndAlso _
                 ((rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE) Or (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS)) Then
 
-                If DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.ADDD, LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BOTH, Nothing) Then
+                If DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BOTH, Nothing) Then
                     Exit Sub
                 End If
 
-                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE AndAlso DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.ADDD, LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS, Nothing)) OrElse _
-                    (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS AndAlso DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.ADDD, LawEditor.FrameWork.Com.LawRevPartArea.MOVE, Nothing)) Then
+                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE AndAlso DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS, Nothing)) OrElse _
+                    (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS AndAlso DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT, LawEditor.FrameWork.Com.LawRevPartArea.MOVE, Nothing)) Then
                     For Each tmp_d_prop As DiffProps In m_diff_prop_list
                         If tmp_d_prop.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS Or tmp_d_prop.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MOVE Then
                             tmp_d_prop.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BOTH
@@ -1154,10 +1154,10 @@ Public Class LawPart
             End If
             If rnge_uppr_top_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode And _
                             rnge_uppr_top_item.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ARTC_TITL Then
-                rnge_area = LawEditor.FrameWork.Com.LawViewType.ART
+                rnge_area = LawEditor.FrameWork.Com.LawViewType.BODY
             ElseIf rnge_uppr_top_item.m_ctxt_type = LawCommonCd.ContextType.IndexCode And _
                             rnge_uppr_top_item.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ATTCH_FILE_TITL Then
-                rnge_area = LawEditor.FrameWork.Com.LawViewType.ANX
+                rnge_area = LawEditor.FrameWork.Com.LawViewType.AT
             ElseIf rnge_uppr_top_item.m_indx_type = LawEditor.FrameWork.Com.LawPartType.PREM_HEAD_ARTI_INTR_NUMB Then
                 rnge_area = LawEditor.FrameWork.Com.LawViewType._NULL
 
@@ -1170,16 +1170,16 @@ Public Class LawPart
                         (Me.m_indx_type >= LawEditor.FrameWork.Com.LawPartType.PARA_INDX_NUMB AndAlso _
                         Me.m_indx_type < LawEditor.FrameWork.Com.LawPartType.HEAD_FORE_MATR_NUMB) Then
 
-                If rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD AndAlso rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY AndAlso _
+                If rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT AndAlso rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN AndAlso _
                     (DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR) = True Or _
                      DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) = True) Then
                     Exit Sub
                 End If
 
                 If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) AndAlso _
-                    DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.ADDD) = True Then
+                    DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT) = True Then
                     For Each tmp_prop As DiffProps In m_diff_prop_list
-                        If tmp_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Then
+                        If tmp_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Then
                             ' Removing from the list being enumerated is only allowed because Exit
                             ' For follows straight after. Another pass would throw
                             ' InvalidOperationException.
@@ -1195,13 +1195,13 @@ Public Class LawPart
             If (Me.m_hdtl_split = False AndAlso (Me.m_conn_lawi Is Nothing OrElse _
                    Me.m_conn_lawi.m_hdtl_split <> True)) _
                 And rev_type <> LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR And rev_type <> LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR _
-                And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or _
-                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
-                rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL
+                And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or _
+                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
+                rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL
             End If
 
             ' Word changes on article titles and attachment titles are not recorded.
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS And (Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ARTC_TITL Or Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ATTCH_FILE_TITL) Then
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT And (Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ARTC_TITL Or Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.ATTCH_FILE_TITL) Then
                 Exit Sub
             End If
             ' Depth 1 makes an ADDD/ADDT on any ancestor count as well. A part under a wholly
@@ -1222,12 +1222,12 @@ Public Class LawPart
             ' data, m_is_frhd and m_bef_ori_cnt all match.
             If m_diff_prop_list IsNot Nothing AndAlso word_chgs_list IsNot Nothing Then
                 For Each chk_prop As DiffProps In m_diff_prop_list
-                    If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD) And _
-                        (chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD) AndAlso _
-                        chk_prop.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL AndAlso rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Then
+                    If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT) And _
+                        (chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT) AndAlso _
+                        chk_prop.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL AndAlso rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Then
                         Exit Sub
                     End If
-                    If chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS AndAlso chk_prop.diffArea = rev_area AndAlso _
+                    If chk_prop.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT AndAlso chk_prop.diffArea = rev_area AndAlso _
                         chk_prop.wordChangeList IsNot Nothing AndAlso chk_prop.wordChangeList.Count = word_chgs_list.Count Then
                         For eachChg As Integer = 0 To chk_prop.wordChangeList.Count - 1
                             tmp_curr = word_chgs_list(eachChg).m_curr_data
@@ -1254,10 +1254,10 @@ Public Class LawPart
 
             ' Once an ADDD or MDFY covers the NULL area or the requested area, further word
             ' changes or area entries add nothing.
-            If (Not m_diff_prop_list Is Nothing) And (rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS Or Not rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL) Then
+            If (Not m_diff_prop_list Is Nothing) And (rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT Or Not rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL) Then
                 For Each diffProp As DiffProps In m_diff_prop_list
-                    If (diffProp IsNot Nothing) AndAlso (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or diffProp.diffArea = rev_area) AndAlso _
-                            (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) Then
+                    If (diffProp IsNot Nothing) AndAlso (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = rev_area) AndAlso _
+                            (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) Then
                         Exit Sub
                     End If
                 Next
@@ -1268,14 +1268,14 @@ Public Class LawPart
             ' A whole-part revision (area NULL, ADDT or MTTR_JSON, of a type other than CURR_NUMB,
             ' WORD_CHGS, DELT or TITL) replaces everything below it. All child revisions are
             ' cleared first.
-            If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ADDT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON) And _
-                    Not (rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS Or _
-                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL) Then
+            If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ADDT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) And _
+                    Not (rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT Or _
+                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT) Then
 
                 '-- 자식들이 존재하면 검토 시작
                 removeChildRevision(rspRevList, False)
-                If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) AndAlso _
-                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
+                If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) AndAlso _
+                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
                     AndAlso Me.m_diff_prop_list IsNot Nothing AndAlso Me.m_diff_prop_list.Count > 0 Then
 
                     ' For ADDD and MDFY_BEFR on the NULL area, this part's own entries go too,
@@ -1286,38 +1286,38 @@ Public Class LawPart
                         Dim currDiffProp As DiffProps = Nothing
                         currDiffProp = Me.m_diff_prop_list(eachIdx)
                         If Not (currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or
-                            currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or
-                            currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL) Then
+                            currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or
+                            currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT) Then
                             m_diff_prop_list.RemoveAt(eachIdx)
                         End If
 
                     Next
                 End If
                 '-- 자식들이 존재하면 검토 종료
-                If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.CONT Then
+                If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Then
                     Me.m_has_child_diff = False
                 End If
 
-            ElseIf rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL And _
-                    (rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or _
-                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL) AndAlso _
-                        (DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing) Or _
-                        DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.DELT, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing) Or _
-                        DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.TITL, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing)) Then
+            ElseIf rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL And _
+                    (rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or _
+                        rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT) AndAlso _
+                        (DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing) Or _
+                        DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing) Or _
+                        DiffUtils.hasDiffType(Me, LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing)) Then
                 Exit Sub
             End If
             ' A MAIN_BODY addition clears the revisions of every child of m_pppp_lawi, so
             ' m_pppp_lawi must not be Nothing here.
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Then
-                If rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY Then
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Then
+                If rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Then
                     Me.m_pppp_lawi.removeChildRevision(rspRevList, False)
-                    If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.CONT Then
+                    If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Then
                         Me.m_has_child_diff = False
                     End If
                 End If
 
-                If rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT AndAlso Not Me.m_child_list Is Nothing Then
-                    If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.CONT Then
+                If rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN AndAlso Not Me.m_child_list Is Nothing Then
+                    If rev_area <> LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Then
                         Me.m_has_child_diff = False
                     End If
                     ' A CONT addition clears each non-cell child together with the child's own
@@ -1343,22 +1343,22 @@ Public Class LawPart
                         Continue For
                     End If
                     If (diffProp.m_rev_type = rev_type) And (diffProp.diffArea = rev_area) And _
-                                (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or _
-                                 diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON Or _
-                                                             diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) And _
+                                (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or _
+                                 diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Or _
+                                                             diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) And _
                                             (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB) Then
                         Exit Sub
                     Else
 
 
-                        If diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS Then
-                            If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or _
+                        If diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT Then
+                            If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or _
                                             rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) And _
-                            (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or _
-                                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON Or diffProp.diffArea = rev_area) Then
+                            (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or _
+                                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Or diffProp.diffArea = rev_area) Then
                                 m_diff_prop_list.RemoveAt(eachIndex)
                             End If
-                        ElseIf Not diffProp Is Nothing AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or _
+                        ElseIf Not diffProp Is Nothing AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or _
                                             diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) AndAlso _
                                             Not word_chgs_list Is Nothing AndAlso word_chgs_list.Count > 0 Then
                             For eachChgIndex As Integer = word_chgs_list.Count - 1 To 0 Step -1
@@ -1369,16 +1369,16 @@ Public Class LawPart
                                 If rnge_chg_prop Is Nothing Then
                                     Continue For
                                 End If
-                                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) Then
+                                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) Then
                                     ' Removing by object from word_chgs_list while indexing
                                     ' backwards only shifts positions that have already been
                                     ' visited.
                                     word_chgs_list.Remove(rnge_chg_prop)
-                                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
-                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) And _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
-                                    Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) Then
+                                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
+                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) And _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
+                                    Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) Then
                                     word_chgs_list.Remove(rnge_chg_prop)
                                 End If
                             Next
@@ -1389,7 +1389,7 @@ Public Class LawPart
 
             ' An addition on a head or tail area drops the word changes in that same half. That
             ' half is shown as added, so the word-level changes would add nothing.
-            If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD_WORD_CHGS) AndAlso _
+            If (rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD_WORD_CHGS) AndAlso _
                                             Not word_chgs_list Is Nothing AndAlso word_chgs_list.Count > 0 Then
                 For eachChgIndex As Integer = word_chgs_list.Count - 1 To 0 Step -1
                     Dim rnge_chg_prop As WordChanges = Nothing
@@ -1398,11 +1398,11 @@ Public Class LawPart
                     If rnge_chg_prop Is Nothing Then
                         Continue For
                     End If
-                    If Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) AndAlso _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) Then
+                    If Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) AndAlso _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) Then
                         word_chgs_list.Remove(rnge_chg_prop)
-                    ElseIf Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) AndAlso _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
+                    ElseIf Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) AndAlso _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
                         word_chgs_list.Remove(rnge_chg_prop)
                     End If
                 Next
@@ -1412,13 +1412,13 @@ Public Class LawPart
             ' Whole-part word changes on an index part whose first child is also an index are
             ' moved to a narrower area. HEAD_FORE_MATR_NUMB uses MOVE_BEBS and everything else
             ' uses CONT_NAME.
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS And rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL And _
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT And rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL And _
                     (Me.m_ctxt_type = LawCommonCd.ContextType.IndexCode) AndAlso (Not Me.m_child_list Is Nothing AndAlso Me.m_child_list.Count > 0) AndAlso _
                     (Me.m_child_list(0).m_ctxt_type = LawCommonCd.ContextType.IndexCode) Then
                 If Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.HEAD_FORE_MATR_NUMB Then
                     rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS
                 Else
-                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_NAME
+                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NAME
                 End If
 
             End If
@@ -1453,17 +1453,17 @@ Public Class LawPart
             For eachIndex As Integer = 0 To Me.m_diff_prop_list.Count - 1
                 Dim currDiffProp As DiffProps = Nothing
                 currDiffProp = Me.m_diff_prop_list(eachIndex)
-                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
-                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
+                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
+                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
                     point_indx = eachIndex
                     Exit For
-                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) And _
-                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) Then
+                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) And _
+                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) Then
                 Else
                     If currDiffProp Is Nothing Then
                         Continue For
                     End If
-                    If (currDiffProp.m_rev_type > rev_type) And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) And _
+                    If (currDiffProp.m_rev_type > rev_type) And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) And _
                         Not (currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or currDiffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) Then
                         Exit For
                     End If
@@ -1472,11 +1472,11 @@ Public Class LawPart
             Next
             ' DELT, TITL, CURR_NUMB and a whole-part MDFY_BEFR always go to the front, whatever
             ' position was computed above.
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL Then
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT Then
                 point_indx = 0
             End If
 
-            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR And rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL Then
+            If rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR And rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Then
                 point_indx = 0
             ElseIf rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Then
                 point_indx = 0
@@ -1489,7 +1489,7 @@ Public Class LawPart
             ' than _NULL and ART reach the lifting below.
             Select Case rnge_area
                 Case LawEditor.FrameWork.Com.LawViewType._NULL
-                Case LawEditor.FrameWork.Com.LawViewType.ART
+                Case LawEditor.FrameWork.Com.LawViewType.BODY
                 Case Else
                     '-- 호,목 들은 제외
                     If rnge_revi_part.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode OrElse rnge_revi_part.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode Then
@@ -1509,7 +1509,7 @@ Public Class LawPart
                             If rnge_revi_part.m_pppp_lawi.m_indx_type <> LawEditor.FrameWork.Com.LawPartType.ATTCH_FILE_TITL AndAlso _
                                     rnge_revi_part.m_pppp_lawi.m_indx_type <> LawEditor.FrameWork.Com.LawPartType.ARTC_TITL AndAlso _
                             (rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR) AndAlso _
-                            (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL) Then
+                            (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL) Then
 
                                 Dim hasAllNum As Boolean = False
                                 ' Only a sibling that is itself unformal or no-symbol triggers the
@@ -1520,7 +1520,7 @@ Public Class LawPart
                                         If same_lawi.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode OrElse _
                                         same_lawi.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode Then
                                             rnge_revi_part = rnge_revi_part.m_pppp_lawi
-                                            rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD
+                                            rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT
                                             Dim rep_hist_list As List(Of LawPart) = Nothing
                                             rep_hist_list = New List(Of LawPart)
                                             rnge_revi_part.removeChildDummy(rep_hist_list)
@@ -1538,7 +1538,7 @@ Public Class LawPart
                                             If same_lawi.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode OrElse _
                                             same_lawi.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode Then
                                                 rnge_revi_part = rnge_revi_part.m_pppp_lawi
-                                                rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD
+                                                rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT
                                                 Dim rep_hist_list As List(Of LawPart) = Nothing
                                                 rep_hist_list = New List(Of LawPart)
                                                 rnge_revi_part.removeChildDummy(rep_hist_list)
@@ -1564,7 +1564,7 @@ end_rnge:
             ' siblings on either side. tmp_revi_part ends up on the side where m_is_curr is False,
             ' and tmp_curr_revi_parti on the side where it is True.
             If rnge_area = LawEditor.FrameWork.Com.LawViewType._NULL AndAlso rnge_revi_part.m_indx_type = LawEditor.FrameWork.Com.LawPartType.NULL_NULL_UNFL AndAlso _
-                 rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL AndAlso _
+                 rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL AndAlso _
                   (rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR Or rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR) AndAlso _
                    Not rnge_revi_part.m_pppp_lawi Is Nothing Then
 
@@ -1588,7 +1588,7 @@ end_rnge:
                     End If
 
                     If (rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR _
-                            And rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL) Then
+                            And rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL) Then
 
                         Dim same_top As LawPart = Nothing
                         same_top = Nothing
@@ -1627,7 +1627,7 @@ end_rnge:
 
                     If is_continu Then
                         rnge_revi_part = rnge_revi_part.m_pppp_lawi
-                        rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD
+                        rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT
                         Dim rep_hist_list As List(Of LawPart) = Nothing
                         rep_hist_list = New List(Of LawPart)
                         rnge_revi_part.removeChildDummy(rep_hist_list)
@@ -1665,7 +1665,7 @@ end_rnge:
             ' it is appended (-1).
             If Not rnge_revi_part.m_diff_prop_list Is Nothing AndAlso rnge_revi_part.m_diff_prop_list.Count > 0 _
                 AndAlso (rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) _
-                AndAlso (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) Then
+                AndAlso (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) Then
                 point_indx = -1
 
                 For eachIndex As Integer = 0 To rnge_revi_part.m_diff_prop_list.Count - 1
@@ -1735,9 +1735,9 @@ end_triple:
                 curr_child = Nothing
                 curr_child = Me.m_child_list(eachCh)
                 If curr_child.m_is_diff = True Then
-                    If (curr_child.m_is_curr AndAlso DiffUtils.hasDiffType(curr_child, LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing)) Then
+                    If (curr_child.m_is_curr AndAlso DiffUtils.hasDiffType(curr_child, LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing)) Then
                         m_child_list.Remove(curr_child)
-                    ElseIf (Not curr_child.m_is_curr AndAlso DiffUtils.hasDiffType(curr_child, LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing)) Then
+                    ElseIf (Not curr_child.m_is_curr AndAlso DiffUtils.hasDiffType(curr_child, LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing)) Then
                         m_child_list.Remove(curr_child)
                     End If
 
@@ -1793,7 +1793,7 @@ end_triple:
     ''' everything below. And binds tighter than Or, so the ADDD/MDFY_AFTR test only applies when
     ''' revt is ALL.
     ''' </summary>
-    Public Function getParentAllRevision(Optional ByVal revt As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ALL) As LawPart
+    Public Function getParentAllRevision(Optional ByVal revt As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.ANY_REVT) As LawPart
         Dim rspItem As LawPart
         Dim rnge_item As LawPart = Nothing
         rnge_item = Nothing
@@ -1803,19 +1803,19 @@ end_triple:
             up_item = Me.m_pppp_lawi
             If Not up_item.m_diff_prop_list Is Nothing Then
                 For Each diffProp As DiffProps In up_item.m_diff_prop_list
-                    If (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT) _
-                            And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) Then
+                    If (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT) _
+                            And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) Then
                         '--- 상위부터 체크하는데, 위(상위)가 DELT이면 아래도 포함됨...
                         rnge_item = Nothing
                         rspItem = rnge_item
                         Return rspItem
-                    ElseIf (diffProp.m_rev_type = revt Or revt = LawEditor.FrameWork.Com.LawRevPartType.ALL _
-                                And (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR)) _
-                            And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) Then
+                    ElseIf (diffProp.m_rev_type = revt Or revt = LawEditor.FrameWork.Com.LawRevPartType.ANY_REVT _
+                                And (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR)) _
+                            And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) Then
                         rnge_item = up_item
                         Exit For
 
@@ -1849,13 +1849,13 @@ end_triple:
             While Not Me Is Nothing
                 If Not Me.m_diff_prop_list Is Nothing Then
                     For Each diffProp As DiffProps In Me.m_diff_prop_list
-                        If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NULL) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
-                            Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT _
-                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) _
-                        And Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL) Then
+                        If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
+                            Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) _
+                        And Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT) Then
                             rspItem = True
-                        ElseIf (depth > 0 AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD AndAlso diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ADDT)) Then
+                        ElseIf (depth > 0 AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT AndAlso diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ADDT)) Then
                             rspItem = True
                         End If
                     Next
@@ -1867,13 +1867,13 @@ end_triple:
                 '--- 삭제된 것은 반대편에서 찾아서.....
                 If Not Me.m_conn_lawi Is Nothing AndAlso Not Me.m_conn_lawi.m_diff_prop_list Is Nothing Then
                     For Each diffProp As DiffProps In Me.m_conn_lawi.m_diff_prop_list
-                        If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NULL) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
-                            Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON _
-                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT _
-                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) _
-                        And Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.WORD_CHGS Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DELT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.TITL) Then
+                        If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
+                            Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) _
+                        And Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.CHGW_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.DEL_REVT Or diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.FULL_REVT) Then
                             rspItem = True
-                        ElseIf (depth > 0 AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.ADDD AndAlso diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ADDT)) Then
+                        ElseIf (depth > 0 AndAlso (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT AndAlso diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ADDT)) Then
                             rspItem = True
                         End If
                     Next
@@ -1907,9 +1907,9 @@ end_triple:
 
             If Not Me.m_diff_prop_list Is Nothing Then
                 For Each diffProp As DiffProps In Me.m_diff_prop_list
-                    If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NULL) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL _
-                        Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_JSON _
-                        Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_BODY) _
+                    If Not (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT) And (diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL _
+                        Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN _
+                        Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_MAIN) _
                         And (diffProp.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) Then
                         rspItem = True
                         Exit For
@@ -2035,8 +2035,8 @@ end_triple:
                     insOrdr = eachIndex
                     Exit For
                 End If
-                If DiffUtils.hasDiffType(innn_law_item, LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing) AndAlso _
-                    DiffUtils.hasDiffType(new_law_item, LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB, LawEditor.FrameWork.Com.LawRevPartArea.NULL, Nothing) AndAlso new_law_item.m_conn_lawi IsNot Nothing AndAlso _
+                If DiffUtils.hasDiffType(innn_law_item, LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing) AndAlso _
+                    DiffUtils.hasDiffType(new_law_item, LawEditor.FrameWork.Com.LawRevPartType.CURR_NUMB, LawEditor.FrameWork.Com.LawRevPartArea.ALL, Nothing) AndAlso new_law_item.m_conn_lawi IsNot Nothing AndAlso _
                     new_law_item.m_conn_lawi.m_indx_type = innn_law_item.m_indx_type AndAlso _
                     ((new_law_item.m_conn_lawi.m_item_mno > innn_law_item.m_item_mno) Or _
                     (new_law_item.m_conn_lawi.m_item_mno = innn_law_item.m_item_mno AndAlso new_law_item.m_conn_lawi.m_item_sno > innn_law_item.m_item_sno)) Then
@@ -2234,8 +2234,8 @@ end_triple:
                 End If
             Next
             '-- 후어데이터랑 첫번 테일데이터랑 길이가 같으면....
-            If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
-                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
+            If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
+                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
                 rspData = Me.m_rrtl_list(0)
                 Exit While
             Else
@@ -2259,7 +2259,7 @@ end_triple:
             rspVal = True
         ElseIf (Me.m_rrtl_list Is Nothing) Then
             rspVal = False
-        ElseIf (innn_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL) Then
+        ElseIf (innn_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL) Then
             rspVal = True
         Else
             For Each tail_data As TextSplitData In Me.m_rrtl_list
@@ -2270,10 +2270,10 @@ end_triple:
                     If tail_data.m_hdtl_type = innn_area Then
                         rspVal = True
                         Exit For
-                    ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
-                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
-                            Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
-                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
+                    ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
+                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
+                            Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
+                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
                         rspVal = True
                         Exit For
                     End If
@@ -2290,7 +2290,7 @@ end_triple:
     ''' and MTTR_TAIL interchangeable, and otherwise falls back to the first entry. m_rrtl_list must
     ''' not be Nothing.
     ''' </summary>
-    Public Function getTailText(Optional ByVal innn_tail_area As LawEditor.FrameWork.Com.LawRevPartArea = LawEditor.FrameWork.Com.LawRevPartArea.NULL) As String
+    Public Function getTailText(Optional ByVal innn_tail_area As LawEditor.FrameWork.Com.LawRevPartArea = LawEditor.FrameWork.Com.LawRevPartArea.ALL) As String
         Dim rspCont As [String] = ""
         rspCont = ""
         While Me.m_rrtl_list.Count > 0
@@ -2300,16 +2300,16 @@ end_triple:
 
             For Each tail_data As TextSplitData In Me.m_rrtl_list
                 If ((Not tail_data.m_cont_data Is Nothing) AndAlso tail_data.m_cont_data.Trim.Length >= 1) Then
-                    If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.NULL) Then
+                    If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL) Then
                         pp_tail_cont = pp_tail_cont & tail_data.m_cont_data
                     Else
                         If tail_data.m_hdtl_type = innn_tail_area Then
                             rspCont = tail_data.m_cont_data
                             Exit While
-                        ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
-                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
-                           Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
-                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
+                        ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
+                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
+                           Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
+                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
                             '-- 후어데이터랑 첫번 테일데이터랑 길이가 같으면....
                             rspCont = tail_data.m_cont_data
                             Exit While
@@ -2317,9 +2317,9 @@ end_triple:
                     End If
                 End If
             Next
-            If pp_tail_cont.Trim.Length = 0 And ((innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
-             AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
-                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL)) Then
+            If pp_tail_cont.Trim.Length = 0 And ((innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
+             AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
+                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR)) Then
                 rspCont = Me.m_rrtl_list(0).m_cont_data
                 Exit While
             Else
@@ -2381,8 +2381,8 @@ end_triple:
             ' A segment starting with a DAN word becomes DAN_HEAD and the head becomes MTTR_HEAD.
             ' Any text after it is kept whole as one HANG_TAIL, and splitting stops.
             If LawEditor.FrameWork.Com.UtilString.startsWith(currTailCont, LawEditor.FrameWork.Com.PatternDefined.DAN_START_WORDS) Then
-                nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD
-                m_frhd_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD
+                nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND
+                m_frhd_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT
                 hasDanHead = True
                 If rsp_cont.Trim.Length > 0 Then
                     m_rrtl_list.Add(nv_hdtl_data)
@@ -2390,7 +2390,7 @@ end_triple:
 
                     nv_hdtl_data = New TextSplitData
                     nv_hdtl_data.m_cont_data = rsp_cont
-                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL
+                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR
                     nv_hdtl_data.m_bndry_posi = currOrdr
                     m_rrtl_list.Add(nv_hdtl_data)
                     Exit While
@@ -2406,7 +2406,7 @@ end_triple:
                     Dim rnge_f_hd_data As TextSplitData = m_rrtl_list(0)
                     rnge_f_hd_data.m_cont_data = rnge_f_hd_data.m_cont_data & currTailCont
                 Else
-                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL
+                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR
                     m_rrtl_list.Add(nv_hdtl_data)
                     currOrdr += currTailCont.Length
                 End If
@@ -2422,10 +2422,10 @@ end_triple:
         '-- 단이 있는 경우, 다음 문서양식상 table 
         If m_rrtl_list.Count > 1 Then
             If hasDanHead Then
-                If m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Then
-                    m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL
-                ElseIf m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD And m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Then
-                    m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL
+                If m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Then
+                    m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR
+                ElseIf m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND And m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Then
+                    m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR
                 End If
             End If
 

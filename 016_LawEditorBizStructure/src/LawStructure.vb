@@ -114,7 +114,7 @@ Public Class UserIntentDefinedData
     Friend Overridable Function dgetIndexDesc(indexType As LawPartType, no As Integer, sn As Integer) As String
         Dim retStr As String = ""
 
-        If indexType = LawPartType.ARTICLE_INDEX Then
+        If indexType = LawPartType.JO Then
 
             ' Article labels are always produced. For example, no 12 with sn 2 gives "제12조의2", and
             ' with sn 0 gives "제12조". The other types give "" when no is 0 or less.
@@ -126,7 +126,7 @@ Public Class UserIntentDefinedData
 
             End If
 
-        ElseIf indexType = LawPartType.HANG_INDEX Then
+        ElseIf indexType = LawPartType.HA Then
 
             '자리수에 따라 숫자 변환
 
@@ -136,7 +136,7 @@ Public Class UserIntentDefinedData
 
             End If
 
-        ElseIf indexType = LawPartType.HO_INDEX Then
+        ElseIf indexType = LawPartType.HO Then
 
             If no > 0 Then
                 retStr = no & ""
@@ -147,7 +147,7 @@ Public Class UserIntentDefinedData
                 retStr = retStr & "의" & CStr(sn)
 
             End If
-        ElseIf indexType = LawPartType.MOK_INDEX Then
+        ElseIf indexType = LawPartType.MO Then
 
             If no > 0 Then
 
@@ -195,7 +195,7 @@ Public Class UserIntentDefinedData
             ' paragraph child with an empty indexValue also matches when the label equals the
             ' first entry of INDEX_GIHO_LIST_HANG.
             If (Replace(Replace(temp.indexValue, ".", ""), ")", "") = Replace(Replace(tempidx, ".", ""), ")", "") = True Or
-                    (temp.indexType = LawPartType.HANG_INDEX And tempidx = PatternDefined.INDEX_GIHO_LIST_HANG(0) And
+                    (temp.indexType = LawPartType.HA And tempidx = PatternDefined.INDEX_GIHO_LIST_HANG(0) And
                      temp.indexValue = "")) Then
 
                 ' This is a substring test on the text forms of the two types, not an equality
@@ -255,7 +255,7 @@ Public Class UserIntentDefinedData
             sn = UtilString.toInt(sn_str)
         End If
 
-        If indexType = LawPartType.ARTICLE_INDEX Then
+        If indexType = LawPartType.JO Then
 
             ' A failed parse still gives an article label, "제0조".
             retStr = "제" & CStr(no) & "조"
@@ -266,7 +266,7 @@ Public Class UserIntentDefinedData
 
             End If
 
-        ElseIf indexType = LawPartType.HANG_INDEX Then    '자리수에 따라 숫자 변환
+        ElseIf indexType = LawPartType.HA Then    '자리수에 따라 숫자 변환
 
             ' Only the no > 0 test uses the parsed value. The branches below build the label from
             ' the raw no_str and sn_str text.
@@ -274,7 +274,7 @@ Public Class UserIntentDefinedData
                 retStr = LawUtil.convertEasyHangGiho(CInt(no_str))
             End If
 
-        ElseIf indexType = LawPartType.HO_INDEX Then
+        ElseIf indexType = LawPartType.HO Then
 
             If no > 0 Then
                 ' Copied as given, so a leading zero or trailing space in no_str stays in the
@@ -287,7 +287,7 @@ Public Class UserIntentDefinedData
                 retStr = retStr & "의" & sn_str
 
             End If
-        ElseIf indexType = LawPartType.MOK_INDEX Then
+        ElseIf indexType = LawPartType.MO Then
 
             If no > 0 Then
 

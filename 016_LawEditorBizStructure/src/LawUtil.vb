@@ -148,19 +148,19 @@ Public Class LawUtil
         Select Case sField
             Case LawPartType.JO
                 nFieldNo = 1
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 nFieldNo = 2
             Case LawPartType.HO
                 nFieldNo = 3
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 nFieldNo = 4
-            Case LawPartType.SE_HO
+            Case LawPartType.SHO
                 nFieldNo = 5
-            Case LawPartType.SE_MOK
+            Case LawPartType.SMO
                 nFieldNo = 6
-            Case LawPartType.SEE_HO
+            Case LawPartType.SSHO
                 nFieldNo = 7
-            Case LawPartType.SEE_MOK
+            Case LawPartType.SSMO
                 nFieldNo = 8
         End Select
 
@@ -210,40 +210,40 @@ Public Class LawUtil
         sRevMok = UtilString.RegExpReturnSubMatch(PatternDefined.INDEX_PATTERN.patternRevMok, sIdxTxt, 0, True)
         ' The first matching level wins, in the order tested.
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternFyun) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.FYUN
+            IdxType = LawEditor.FrameWork.Com.LawPartType.PY
             Exit Sub
         End If
 
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternFyunSub) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.FYUN
+            IdxType = LawEditor.FrameWork.Com.LawPartType.PY
             Exit Sub
 
         End If
 
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternJang) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JANG
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JA
             Exit Sub
         End If
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternJangSub) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JANG
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JA
             Exit Sub
         End If
 
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternJerl) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JUL
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JE
             Exit Sub
         End If
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternJerlSub) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JUL
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JE
             Exit Sub
         End If
 
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternKwan) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JUL
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JE
             Exit Sub
         End If
         If UtilString.hasMatches(sIdxTxt, PatternDefined.INDEX_PATTERN.patternKwanSub) Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.JUL
+            IdxType = LawEditor.FrameWork.Com.LawPartType.JE
             Exit Sub
         End If
 
@@ -304,13 +304,13 @@ Public Class LawUtil
             IdxType = LawEditor.FrameWork.Com.LawPartType.JO
         End If
         If nHangNo > 0 Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.HANG
+            IdxType = LawEditor.FrameWork.Com.LawPartType.HA
         End If
         If nHoNo > 0 Then
             IdxType = LawEditor.FrameWork.Com.LawPartType.HO
         End If
         If nMokNo > 0 Then
-            IdxType = LawEditor.FrameWork.Com.LawPartType.MOK
+            IdxType = LawEditor.FrameWork.Com.LawPartType.MO
         End If
 
         ' An item given without a paragraph counts as under paragraph 1. "제3조제2호" gives 항 1 and 호
@@ -370,7 +370,7 @@ Public Class LawUtil
 
         Dim nPos As Integer = 0
         bodyCtxt = New bodyPartContexts
-        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.ORIGINAL Then
+        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun Then
             bodyCtxt = revCoreData.m_body_ctxt_data.OriginalPart
         Else
             bodyCtxt = revCoreData.m_body_ctxt_data.ModifiedPart
@@ -398,7 +398,7 @@ Public Class LawUtil
                     ' A title command colours the law title text, found by search, not a stored
                     ' position.
                     If idxSearch.StartsWith("제명") Then
-                        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.ORIGINAL Then
+                        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun Then
 
                             ' RGB puts red in the low byte, so RGB(255, 0, 0) = 255 and RGB(0, 0,
                             ' 255) = 16711680.
@@ -413,26 +413,26 @@ Public Class LawUtil
                                 ' The original side positions on the first current-law part, the
                                 ' modified side on the first revised part. With no part, the caret
                                 ' stays where the previous command left it.
-                                If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.ORIGINAL AndAlso revCmd.m_curr_law_list.Count > 0 Then
+                                If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun AndAlso revCmd.m_curr_law_list.Count > 0 Then
                                     lawPart2 = revCmd.m_curr_law_list(0)
-                                ElseIf sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.MODIFIED AndAlso revCmd.m_revv_law_list.Count > 0 Then
+                                ElseIf sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun AndAlso revCmd.m_revv_law_list.Count > 0 Then
                                     lawPart2 = revCmd.m_revv_law_list(0)
                                 End If
 
                                 If Not lawPart2 Is Nothing Then
                                     tmpHwpCtrl.UtilHwp.SetPos(lawPart2.m_pos_list, lawPart2.m_pos_para, 0)
                                 End If
-                                If revCmd.m_rev_type = LawRevPartType.MOONJANG_REV Then '전문개정일경우 문장의 색상 적용
+                                If revCmd.m_rev_type = LawRevPartType.PART_REVT Then '전문개정일경우 문장의 색상 적용
                                     tmpRevConverter.PartRevBomunColor(revCmd)
-                                ElseIf revCmd.m_rev_type = LawRevPartType.XNEW Then
+                                ElseIf revCmd.m_rev_type = LawRevPartType.NEW_REVT Then
                                     tmpRevConverter.NewContentBomunColor(revCmd)
-                                ElseIf revCmd.m_rev_type = LawRevPartType.ALL_REV Then
+                                ElseIf revCmd.m_rev_type = LawRevPartType.FULL_REVT Then
                                     tmpRevConverter.AllRevBomunColor(revCmd)
-                                ElseIf revCmd.m_rev_type = LawRevPartType.ONLY_DEL Then
+                                ElseIf revCmd.m_rev_type = LawRevPartType.DEL_REVT Then
                                     tmpRevConverter.DelBomunColor(revCmd, sMainContType, revCoreData)
                                 ElseIf revCmd.m_rev_type = LawRevPartType.ETC_REV Then
                                     tmpRevConverter.EtcRevBomunColor(revCmd, sMainContType)
-                                ElseIf revCmd.m_rev_type = LawRevPartType.ONLY_MOVE Then
+                                ElseIf revCmd.m_rev_type = LawRevPartType.MOVE_REVT Then
                                     tmpRevConverter.MoveBomunColor(revCmd, sMainContType)
                                 End If
                             Next
@@ -716,7 +716,7 @@ Public Class LawUtil
                     Dim otherCheck As Integer
                     ' This applies only in COMMAND mode. Together with "개정)" in the next test, it
                     ' marks the following parts as belonging to another law.
-                    If WorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.COMMAND AndAlso InStr(contentString.Trim, "(다른") > 0 Then '(다른 법령의개정)
+                    If WorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand AndAlso InStr(contentString.Trim, "(다른") > 0 Then '(다른 법령의개정)
                         otherCheck = 1
                     Else
                         otherCheck = 0
@@ -732,7 +732,7 @@ Public Class LawUtil
 
                     ' Heading handling runs only outside COMMAND mode. In COMMAND mode, matched
                     ' lines fall through to the plain-text and item checks.
-                    If m.Success And updateflag And Not (WorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.COMMAND) Then
+                    If m.Success And updateflag And Not (WorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand) Then
 
                         Dim title As String
 
@@ -1027,9 +1027,9 @@ Public Class LawUtil
         Dim sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi, curSrchPos_list, curSrchPos_para, curSrchPos_posi, nextPos_list, nextPos_para, nextPos_posi, lastl, lastp, lastx As Long
         Dim prevPara As Long
         Dim m_cont As String = ""
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_END, 0, 0)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfList, 0, 0)
         hwpCtrl.UtilHwp.GetPos(lastl, lastp, lastx)
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_BEGIN, 0, 0)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList, 0, 0)
         hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
         prevPara = -1
         While curSrchPos_para <> prevPara
@@ -1038,7 +1038,7 @@ Public Class LawUtil
                 isTitleCheck = True
                 hwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
             End If
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
             hwpCtrl.UtilHwp.GetPos(nextPos_list, nextPos_para, nextPos_posi)
             prevPara = curSrchPos_para
             hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
@@ -1184,7 +1184,7 @@ Public Class LawUtil
             End If
             Dim curPartType As LawEditor.FrameWork.Com.LawPartType
             appendHwpCtrl.UtilHwp.Clear()
-            appendHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.K30Hwp)
+            appendHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode)
 
             ' StringSplitOptions.None keeps empty lines, and each one becomes an empty paragraph.
             strBuf = comStrBuf.Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.None)
@@ -1195,13 +1195,13 @@ Public Class LawUtil
 
                 If strBuf2.Trim.EndsWith(RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.PartRev) Then
                     If applyToAD Then
-                        appendHwpCtrl.UtilHwp.setHwpStyle(LawEditor.FrameWork.Com.LawPartType.HANG, LawWorkDetType.ORIGINAL, LawViewType.MODIFIED)
+                        appendHwpCtrl.UtilHwp.setHwpStyle(LawEditor.FrameWork.Com.LawPartType.HA, LawWorkDetType.OriginalJoMun, LawViewType.MODIFIED)
                     Else
-                        appendHwpCtrl.UtilHwp.setHwpStyle()
+                        appendHwpCtrl.UtilHwp.setHwpStyle(LawPartType.NULL)
                     End If
                 Else
                     If applyToAD Then
-                        appendHwpCtrl.UtilHwp.setHwpStyle(curPartType, LawWorkDetType.ORIGINAL, LawViewType.MODIFIED)
+                        appendHwpCtrl.UtilHwp.setHwpStyle(curPartType, LawWorkDetType.OriginalJoMun, LawViewType.MODIFIED)
                     Else
                         appendHwpCtrl.UtilHwp.setHwpStyle(curPartType)
                     End If
@@ -1286,7 +1286,7 @@ Public Class LawUtil
     ''' <param name="hwpCtrl">hwpActiveX 컨트롤</param>
     ''' <param name="detType">문서 구분</param>
     ''' <returns></returns> 
-    Public Shared Function FindHwpIdx(ByVal hwpCtrl As LEHwpEdit, Optional ByVal detType As LawWorkDetType = LawWorkDetType.ORIGINAL) As HwpLawIdx
+    Public Shared Function FindHwpIdx(ByVal hwpCtrl As LEHwpEdit, Optional ByVal detType As LawWorkDetType = LawWorkDetType.OriginalJoMun) As HwpLawIdx
         ' Works out which law part the caret belongs to. It reads paragraphs and moves with
         ' MOVE_PARA_PREV until the paragraph number stops changing. The caret is moved and, in
         ' most branches, not restored. For attached tables the walk goes cell by cell and returns
@@ -1349,7 +1349,7 @@ Public Class LawUtil
             End While
 
         Else
-            If detType <> LawWorkDetType.COMMAND Then
+            If detType <> LawWorkDetType.RevisionCommand Then
                 If doclist > 0 Then
                     hwpCtrl.UtilHwp.MoveListEnd()
                     hwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
@@ -1418,7 +1418,7 @@ Public Class LawUtil
 
                 strBuf = hwpCtrl.UtilHwp.GetParaText()
                 itCont = strBuf
-                If detType = LawWorkDetType.ORIGINAL Or detType = LawWorkDetType.MODIFIED Then
+                If detType = LawWorkDetType.OriginalJoMun Or detType = LawWorkDetType.ModifiedJoMun Then
                     itCont2 = IndexParser.PARSE_ITEM_CONT(strBuf)
                     revHwpLawIdx.SetHwpLawIdx(CStr(itCont2.m_indx_type), itCont2.m_item_mno, itCont2.m_item_sno)
                     revHwpLawIdx.nHwpList = posList
@@ -1434,7 +1434,7 @@ Public Class LawUtil
                         Return revHwpLawIdx
                     End If
 
-                ElseIf detType = LawWorkDetType.COMMAND Then
+                ElseIf detType = LawWorkDetType.RevisionCommand Then
                     revCmdList = rev_command_parser.parseCommand(strBuf)
                     If revCmdList IsNot Nothing AndAlso revCmdList.Count > 0 AndAlso revCmdList(0).m_indx_desc_rev_list.Count > 0 Then
                         Dim labelList As List(Of String) = New List(Of String)
@@ -1453,7 +1453,7 @@ Public Class LawUtil
                         mokHwpLawIdx.CopyIdx(revHwpLawIdx)
                         mokHwpLawIdx.HwpIdxType = LawPartType.JO
                         mokHwpLawIdx.IdxCont = strBuf
-                    ElseIf itCont3.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso itCont3.m_indx_type = LawPartType.FYUN Then
+                    ElseIf itCont3.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso itCont3.m_indx_type = LawPartType.PY Then
                     ElseIf itCont3.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso CInt(itCont3.m_indx_type) > LawPartType.JO Then
                         ' A part below article level is rebuilt as index text and reparsed. For a
                         ' HANG part, GetNewRevCont returns the "제2항" text unchanged, or "" when no
@@ -1482,7 +1482,7 @@ Public Class LawUtil
                     End If
                 End If
 
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
                 hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
                 prevPosPara = posPara
                 hwpCtrl.UtilHwp.GetPos(posList, posPara, posPos)
@@ -1503,7 +1503,7 @@ Public Class LawUtil
     ''' <param name="detType">문서 구분</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function FindHwpIdx(ByVal hwpCtrl As LEHwpEdit, ByVal searchHwpLawIdx As HwpLawIdx, ByRef nEqual As Integer, Optional ByVal detType As LawWorkDetType = LawWorkDetType.ORIGINAL, Optional ByVal RepeatYN As Boolean = False) As HwpLawIdx
+    Public Shared Function FindHwpIdx(ByVal hwpCtrl As LEHwpEdit, ByVal searchHwpLawIdx As HwpLawIdx, Optional ByRef nEqual As Integer = 0, Optional ByVal detType As LawWorkDetType = LawWorkDetType.OriginalJoMun, Optional ByVal RepeatYN As Boolean = False) As HwpLawIdx
         ' Searches for the paragraph whose index matches searchHwpLawIdx. nEqual is written only
         ' on a match. With no match the result is a new HwpLawIdx at 0,0,0, because posList,
         ' posPara and posPos are still 0 when copied.
@@ -1585,9 +1585,9 @@ Public Class LawUtil
             ' When the shared flag is False, the search starts from the caret instead of the list
             ' start.
             If isFindHwpIdxTopSearch Then
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_END, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfList, 0, 0)
                 hwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_BEGIN, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList, 0, 0)
             End If
             hwpCtrl.UtilHwp.GetPos(posList, posPara, posPos)
             prevPosPara = -1
@@ -1596,10 +1596,10 @@ Public Class LawUtil
                 hwpCtrl.UtilHwp.GetTextPara(strBuf)
                 itCont21Text = strBuf
                 itCont21 = IndexParser.PARSE_ITEM_CONT(strBuf)
-                If detType = LawWorkDetType.ORIGINAL Or detType = LawWorkDetType.MODIFIED Then
+                If detType = LawWorkDetType.OriginalJoMun Or detType = LawWorkDetType.ModifiedJoMun Then
                     srchLawPart.SetHwpLawIdx(itCont21)
-                    If srchLawPart.HwpIdxType = LawPartType.JO AndAlso (searchHwpLawIdx.HwpIdxType = LawPartType.HANG And searchHwpLawIdx.HwpHangNo = 1) Then
-                        srchLawPart.HwpIdxType = LawPartType.HANG
+                    If srchLawPart.HwpIdxType = LawPartType.JO AndAlso (searchHwpLawIdx.HwpIdxType = LawPartType.HA And searchHwpLawIdx.HwpHangNo = 1) Then
+                        srchLawPart.HwpIdxType = LawPartType.HA
                         srchLawPart.HwpHangNo = 1
                         srchLawPart.m_item_mno = 1
                         srchLawPart.m_indx_symb = PatternDefined.INDEX_GIHO_LIST_HANG(0)
@@ -1634,7 +1634,7 @@ Public Class LawUtil
                     findLawPart.nHwpPara = srchLawPart.nHwpPara
                     findLawPart.nHwpPos = srchLawPart.nHwpPos
 
-                ElseIf detType = LawWorkDetType.COMMAND Then
+                ElseIf detType = LawWorkDetType.RevisionCommand Then
                     ' In command documents, only ONLY_TAJUL_IDEOB lines are reparsed from their
                     ' first index label. Only article-level lines are compared.
                     If rev_command_parser.getCommandType(strBuf) = RevCommandDescType.ONLY_TAJUL_IDEOB Then
@@ -1670,7 +1670,7 @@ Public Class LawUtil
                 End If
 
 
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
                 hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
                 prevPosPara = posPara
                 hwpCtrl.UtilHwp.GetPos(posList, posPara, posPos)
@@ -1742,10 +1742,10 @@ Public Class LawUtil
             ' A result strictly between 1 and the type's limit marks where the part ends. For
             ' HANG, with a limit of 13, results 2 to 12 count.
             If nComp > 1 And nComp < iEndVal Then
-                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_TABLE_RIGHT_CELL, 0, 0)
+                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell, 0, 0)
                 ' Results below 10 move a second time.
                 If nComp < 10 Then
-                    HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_TABLE_RIGHT_CELL, 0, 0)
+                    HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell, 0, 0)
                 End If
 
 
@@ -1758,7 +1758,7 @@ Public Class LawUtil
                 If sInSig.StartsWith("[") AndAlso CInt(IndexParser.getIndexFirstType(inHwpLawIdx.m_indx_symb)) > LawPartType.JO Then
                     HwpCtrl.UtilHwp.MovePrevPara()
                 End If
-                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_VIEW_TEXT_END, 0, 0)
+                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfPara, 0, 0)
                 HwpCtrl.UtilHwp.GetPos(resList, respara, respos)
                 resHwpLawIdx.nHwpList = resList
                 resHwpLawIdx.nHwpPara = respara
@@ -1768,7 +1768,7 @@ Public Class LawUtil
             ElseIf nComp = 1 Then
                 inHwpLawIdx.CopyIdx(resHwpLawIdx)
             End If
-            HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV, 0, 0)
+            HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
             HwpCtrl.UtilHwp.GetPos(resList, respara, respos)
             prevPara = sCurSrPo_para
             HwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
@@ -1794,22 +1794,22 @@ Public Class LawUtil
             Case LawEditor.FrameWork.Com.LawPartType.JO
                 indx_name = "  <각 호 " & etc_String & "전문개정>"
 
-            Case LawEditor.FrameWork.Com.LawPartType.HANG
+            Case LawEditor.FrameWork.Com.LawPartType.HA
                 indx_name = "  <각 호 " & etc_String & "전문개정>"
 
             Case LawEditor.FrameWork.Com.LawPartType.HO
                 indx_name = "  <각 목 " & etc_String & "전문개정>"
 
-            Case LawEditor.FrameWork.Com.LawPartType.MOK
+            Case LawEditor.FrameWork.Com.LawPartType.MO
                 indx_name = "  <각 세호 " & etc_String & "전문개정>"
 
-            Case LawEditor.FrameWork.Com.LawPartType.SE_HO
+            Case LawEditor.FrameWork.Com.LawPartType.SHO
                 indx_name = "  <각 세목 " & etc_String & "전문개정>"
 
-            Case LawEditor.FrameWork.Com.LawPartType.SE_MOK
+            Case LawEditor.FrameWork.Com.LawPartType.SMO
                 indx_name = "  <각 세세호 " & etc_String & "전문개정>"
 
-            Case LawEditor.FrameWork.Com.LawPartType.SEE_HO
+            Case LawEditor.FrameWork.Com.LawPartType.SSHO
                 indx_name = "  <각 세세목 " & etc_String & "전문개정>"
 
         End Select
@@ -1970,29 +1970,29 @@ Public Class LawUtil
     Public Shared Function ConvertLawPartTypeToStr(ByVal inLawPartType As LawPartType)
         Dim convStr As String = ""
         Select Case inLawPartType
-            Case LawPartType.FYUN
+            Case LawPartType.PY
                 convStr = "편"
-            Case LawPartType.JANG
+            Case LawPartType.JA
                 convStr = "장"
-            Case LawPartType.JUL
+            Case LawPartType.JE
                 convStr = "절"
-            Case LawPartType.GWAN
+            Case LawPartType.GW
                 convStr = "관"
             Case LawPartType.JO
                 convStr = "조"
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 convStr = "항"
             Case LawPartType.HO
                 convStr = "호"
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 convStr = "목"
-            Case LawPartType.SE_HO
+            Case LawPartType.SHO
                 convStr = "세호"
-            Case LawPartType.SE_MOK
+            Case LawPartType.SMO
                 convStr = "세목"
-            Case LawPartType.SEE_HO
+            Case LawPartType.SSHO
                 convStr = "세세호"
-            Case LawPartType.SEE_MOK
+            Case LawPartType.SSMO
                 convStr = "세세목"
         End Select
 
@@ -2004,19 +2004,19 @@ Public Class LawUtil
         Select Case inLawPartType
             Case LawPartType.JO
                 convInt = 12
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 convInt = 13
             Case LawPartType.HO
                 convInt = 15
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 convInt = 16
-            Case LawPartType.SE_HO
+            Case LawPartType.SHO
                 convInt = 18
-            Case LawPartType.SE_MOK
+            Case LawPartType.SMO
                 convInt = 19
-            Case LawPartType.SEE_HO
+            Case LawPartType.SSHO
                 convInt = 21
-            Case LawPartType.SEE_MOK
+            Case LawPartType.SSMO
                 convInt = 22
         End Select
 
@@ -2045,7 +2045,7 @@ Public Class LawUtil
             hwpCtrl.UtilHwp.GetTextSpecified(tGiho, para, pos, para, pos + 1)
 
             If tGiho = PatternDefined.INDEX_GIHO_LIST_HANG(0) Then
-                revHwpLawIdx.HwpIdxType = LawPartType.HANG
+                revHwpLawIdx.HwpIdxType = LawPartType.HA
                 revHwpLawIdx.nHwpList = list
                 revHwpLawIdx.nHwpPara = para
                 revHwpLawIdx.nHwpPos = pos
@@ -2065,26 +2065,26 @@ Public Class LawUtil
     Public Shared Function GetIdxSymbol(ByVal inLawPartType As LawPartType, ByVal nNo As Integer, ByVal nSubNo As Integer)
         Dim idxSymbolName As String = ""
         Select Case inLawPartType
-            Case LawPartType.FYUN
+            Case LawPartType.PY
                 If nSubNo > 0 Then
                     idxSymbolName = "제" & nNo & "편" & "의" & nSubNo
                 Else
                     idxSymbolName = "제" & nNo & "편"
                 End If
 
-            Case LawPartType.JANG
+            Case LawPartType.JA
                 If nSubNo > 0 Then
                     idxSymbolName = "제" & nNo & "장" & "의" & nSubNo
                 Else
                     idxSymbolName = "제" & nNo & "장"
                 End If
-            Case LawPartType.JUL
+            Case LawPartType.JE
                 If nSubNo > 0 Then
                     idxSymbolName = "제" & nNo & "절" & "의" & nSubNo
                 Else
                     idxSymbolName = "제" & nNo & "절"
                 End If
-            Case LawPartType.GWAN
+            Case LawPartType.GW
                 If nSubNo > 0 Then
                     idxSymbolName = "제" & nNo & "관" & "의" & nSubNo
                 Else
@@ -2098,7 +2098,7 @@ Public Class LawUtil
                     idxSymbolName = "제" & nNo & "조"
                 End If
 
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 idxSymbolName = convertEasyHangGiho(nNo)
             Case LawPartType.HO
                 If nSubNo > 0 Then
@@ -2107,25 +2107,25 @@ Public Class LawUtil
                     idxSymbolName = nNo & "."
                 End If
 
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 idxSymbolName = convertNoMock(nNo) & "."
-            Case LawPartType.SE_HO
+            Case LawPartType.SHO
                 If nSubNo > 0 Then
                     idxSymbolName = nNo & "-" & nSubNo & ")"
                 Else
                     idxSymbolName = nNo & ")"
                 End If
 
-            Case LawPartType.SE_MOK
+            Case LawPartType.SMO
                 idxSymbolName = convertNoMock(nNo) & ")"
-            Case LawPartType.SEE_HO
+            Case LawPartType.SSHO
                 If nSubNo > 0 Then
                     idxSymbolName = "(" & nNo & "-" & nSubNo & ")"
                 Else
                     idxSymbolName = "(" & nNo & ")"
                 End If
 
-            Case LawPartType.SEE_MOK
+            Case LawPartType.SSMO
                 idxSymbolName = "(" & convertNoMock(nNo) & ")"
 
         End Select
@@ -2170,10 +2170,10 @@ Public Class LawUtil
             findCurJoLawPart.SetHwpLawIdx(CStr(innn_sel_item.HwpIdxType), intJoNo, intHangNo)
 
             findCurJoLawPart.HwpIdxType = innn_sel_item.HwpIdxType
-            findCurJoLawPart.HwpFyunNo = innn_sel_item.GetTypeIdxKey(LawPartType.FYUN)
-            findCurJoLawPart.HwpJangNo = innn_sel_item.GetTypeIdxKey(LawPartType.JANG)
-            findCurJoLawPart.HwpJerlNo = innn_sel_item.GetTypeIdxKey(LawPartType.JUL)
-            findCurJoLawPart.HwpKwanNo = innn_sel_item.GetTypeIdxKey(LawPartType.GWAN)
+            findCurJoLawPart.HwpFyunNo = innn_sel_item.GetTypeIdxKey(LawPartType.PY)
+            findCurJoLawPart.HwpJangNo = innn_sel_item.GetTypeIdxKey(LawPartType.JA)
+            findCurJoLawPart.HwpJerlNo = innn_sel_item.GetTypeIdxKey(LawPartType.JE)
+            findCurJoLawPart.HwpKwanNo = innn_sel_item.GetTypeIdxKey(LawPartType.GW)
 
             findCurJoLawPart.HwpJoNo = innn_sel_item.GetTypeIdxKey(LawPartType.JO)
             findCurJoLawPart.HwpJoSubNo = innn_sel_item.GetTypeIdxKey(LawPartType.JO, True)
@@ -2229,10 +2229,10 @@ Public Class LawUtil
 
                 Dim bFound = FindHangIdxStart(hwpCtrl, revHwpLawIdx)
                 If bFound Then
-                    iType = LawPartType.HANG
-                    revHwpLawIdx.SetHwpLawIdx(CStr(LawPartType.HANG), 1, 0)
+                    iType = LawPartType.HA
+                    revHwpLawIdx.SetHwpLawIdx(CStr(LawPartType.HA), 1, 0)
 
-                    revHwpLawIdx.HwpIdxType = LawPartType.HANG
+                    revHwpLawIdx.HwpIdxType = LawPartType.HA
                     revHwpLawIdx.m_indx_symb = PatternDefined.INDEX_GIHO_LIST_HANG(0)
                     revHwpLawIdx.m_item_mno = 1
                     revHwpLawIdx.m_item_sno = 0
@@ -2347,7 +2347,7 @@ Public Class LawUtil
     Public Shared Function GetLawPartIdx(ByVal lawPart As LawPart) As String
         Dim sHangNm As String = ""
         If lawPart.m_is_indx_symb_prn Then
-            If lawPart.m_indx_type = LawPartType.MOK Then
+            If lawPart.m_indx_type = LawPartType.MO Then
                 sHangNm = convertNoMock(lawPart.m_item_mno) & ConvertLawPartTypeToStr(lawPart.m_indx_type)
             Else
                 If lawPart.m_item_sno > 0 Then
@@ -2450,9 +2450,9 @@ Public Class LawUtil
                     End If
                     inHwpCtrl.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(inLawPart))
                     If inLawPart.m_cont_type = LawCommonCd.NoSymbolType.TitleCode Then
-                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER)
+                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center)
                     ElseIf inLawPart.m_indx_type < LawPartType.JO Then
-                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_LEFT)
+                        inHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left)
                     End If
                 End If
 
@@ -2592,7 +2592,7 @@ Public Class LawUtil
     ''' <param name="sPubDt"></param>
     ''' <remarks></remarks>
     Public Shared Sub setAdList(ByRef AdList As List(Of LawAD), ByVal lawSubType As String, ByVal revTypeDesc As String, _
-                                ByVal sPubNo As String, ByVal sPubDt As String, ByVal NewYN As Boolean)
+                                ByVal sPubNo As String, ByVal sPubDt As String, Optional ByVal NewYN As Boolean = False)
         ' Adds a LawAD only when no entry has the same publication number and date. m_sort_indx is
         ' 1-based in insertion order, so the third entry gets 3.
         Dim newflag As Boolean = True
@@ -2615,7 +2615,7 @@ Public Class LawUtil
             lawAd.m_law_type_name = lawSubType
             lawAd.RevTypeDesc = revTypeDesc
             If NewYN Then
-                lawAd.LawRevPartType = LawRevPartType.XNEW
+                lawAd.LawRevPartType = LawRevPartType.NEW_REVT
             End If
             AdList.Add(lawAd)
 
@@ -2640,9 +2640,9 @@ Public Class LawUtil
         ' MODIFIED, or no matching AD, add nothing.
         For Each lawAd As LawAD In AdList
             If lawAd.m_pub_no = sPubNo And lawAd.m_pub_date = sPubDt Then
-                If WorkType = LawWorkDetType.ORIGINAL Then
+                If WorkType = LawWorkDetType.OriginalJoMun Then
                     lawAd.NowLawPartList.Add(inLawPart)
-                ElseIf WorkType = LawWorkDetType.MODIFIED Then
+                ElseIf WorkType = LawWorkDetType.ModifiedJoMun Then
                     lawAd.RevLawPartList.Add(inLawPart)
                 End If
                 Exit Sub
@@ -2735,21 +2735,21 @@ Public Class LawUtil
 
 
         Select Case sField
-            Case LawPartType.HANG
+            Case LawPartType.HA
                 sHangNm = sIdxFindTxt
             Case LawPartType.HO
                 sHangNm = sRicontent + sIdxFindTxt
 
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 sHangNm = sRicontent + srhcontent + sIdxFindTxt
-            Case LawPartType.SE_HO
+            Case LawPartType.SHO
                 sHangNm = sRicontent + srhcontent + smocontent + sIdxFindTxt
 
-            Case LawPartType.SE_MOK
+            Case LawPartType.SMO
 
-            Case LawPartType.SEE_HO
+            Case LawPartType.SSHO
 
-            Case LawPartType.SEE_MOK
+            Case LawPartType.SSMO
 
         End Select
 
@@ -2769,7 +2769,7 @@ Public Class LawUtil
         Dim strRet As String = ""
 
         Select Case sField
-            Case LawPartType.MOK
+            Case LawPartType.MO
                 strRet = convertNoMock(nNo) & ConvertLawPartTypeToStr(sField)
             Case Else
                 If nSubNo > 0 Then
@@ -2861,7 +2861,7 @@ Public Class LawUtil
                         End If
                         '전문개정 스타일 셋팅
                         cmdHwpCtrl.UtilHwp.ApplyStyle(9)
-                        cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_LEFT)
+                        cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left)
                         cmdHwpCtrl.UtilHwp.setFontColor(ConsoleColor.Black)
                         cmdHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2)
                         cmdHwpCtrl.UtilHwp.InsertText(sRevCommand.Replace(vbCrLf, ""))
@@ -2888,22 +2888,22 @@ Public Class LawUtil
                             For Each revCmd As RevCommandPart In revGrp.m_revl_indi_list
                                 For Each revLawPart As LawPart In revCmd.m_revv_law_list
                                     '법령내용을 추가해준다.
-                                    If revCmd.m_rev_type = LawRevPartType.XNEW OrElse revCmd.m_rev_type = LawRevPartType.ALL_REV Then
+                                    If revCmd.m_rev_type = LawRevPartType.NEW_REVT OrElse revCmd.m_rev_type = LawRevPartType.FULL_REVT Then
                                         cmdHwpCtrl.UtilHwp.MoveParaEnd()
                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                         If revCmd.m_rev_area = LawRevPartArea.REVISED_AFTER OrElse revCmd.m_rev_area = LawRevPartArea.REVISED Then
-                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.COMMAND)
+                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.RevisionCommand)
                                             Dim t_CtxtCont As String = UtilString.splitForeTailText(revLawPart.m_indx_else, False)
                                             t_CtxtCont = IndexParser.ITEM_TYPE_INDT_TEXT(revLawPart.m_indx_type, revLawPart.m_item_mno) & "  " & t_CtxtCont.Trim
                                             cmdHwpCtrl.UtilHwp.InsertColorText(t_CtxtCont, RGB(0, 0, 255))
                                         ElseIf revCmd.m_rev_area = LawRevPartArea.REVISED_BEFORE OrElse revCmd.m_rev_area = LawRevPartArea.MOVE Then
-                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.COMMAND)
+                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.RevisionCommand)
                                             Dim t_CtxtCont As String = UtilString.splitForeTailText(revLawPart.m_indx_else, True)
                                             t_CtxtCont = IndexParser.ITEM_TYPE_INDT_TEXT(revLawPart.m_indx_type, revLawPart.m_item_mno) & "  " & t_CtxtCont.Trim
                                             cmdHwpCtrl.UtilHwp.InsertColorText(t_CtxtCont, RGB(0, 0, 255))
                                         ElseIf revCmd.m_rev_area = LawRevPartArea.MOONJANG_REV Then
                                             '전문개정문
-                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.COMMAND)
+                                            cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.RevisionCommand)
                                             Dim strBufCx As String = revLawPart.m_ctxt_cont.Trim
                                             strBufCx = IndexParser.ITEM_TYPE_INDT_TEXT(revLawPart.m_indx_type, revLawPart.m_item_mno) & strBufCx.Trim
                                             cmdHwpCtrl.UtilHwp.InsertColorText(strBufCx, RGB(0, 0, 255))
@@ -2912,14 +2912,14 @@ Public Class LawUtil
                                                 Dim strHangCx As String
                                                 ' Paragraph 1 continues on the article line after a
                                                 ' space. Every other child starts a new paragraph.
-                                                If curJoHang.m_indx_type = LawPartType.HANG And curJoHang.m_item_mno = 1 Then
+                                                If curJoHang.m_indx_type = LawPartType.HA And curJoHang.m_item_mno = 1 Then
                                                     strAddIdx = " "
                                                 Else
                                                     cmdHwpCtrl.UtilHwp.InsertEnter(True)
                                                     strAddIdx = IndexParser.ITEM_TYPE_INDT_TEXT(curJoHang.m_indx_type, 0)
                                                 End If
 
-                                                cmdHwpCtrl.UtilHwp.setHwpStyle(curJoHang.m_indx_type, LawWorkDetType.COMMAND)
+                                                cmdHwpCtrl.UtilHwp.setHwpStyle(curJoHang.m_indx_type, LawWorkDetType.RevisionCommand)
                                                 strHangCx = curJoHang.m_ctxt_cont.Trim()
                                                 strHangCx = strAddIdx & IndexParser.ITEM_TYPE_INDT_TEXT(revLawPart.m_indx_type, revLawPart.m_item_mno) & strHangCx.Trim
                                                 cmdHwpCtrl.UtilHwp.InsertColorText(strHangCx, RGB(0, 0, 255))
@@ -2979,14 +2979,14 @@ Public Class LawUtil
         Dim selectHwp As LEHwpEdit
         Dim row_text As String
 
-        cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_BEGIN)
+        cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList)
 
         cmdHwpCtrl.UtilHwp.KeyIndicator(sellist, selpara, selposi, eleList, eleRow, elePosi, eleajql, sAdCont)
         eleList = selpara
 
         If sellist = selpara Then
 
-            cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_END)
+            cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfList)
         Else
             Dim nLastPara As Integer = -1
             While selpara = eleList
@@ -2994,12 +2994,12 @@ Public Class LawUtil
                 cmdHwpCtrl.UtilHwp.GetTextPara(row_text)
                 cmdHwpCtrl.UtilHwp.KeyIndicator(sellist, elepjml, selposi, eleList, eleRow, elepjpi, eleajql, sAdCont)
                 If selpara <> elepjml Then
-                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_TABLE_RIGHT_CELL)
+                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell)
                     Exit While
 
                 End If
                 nLastPara = eleRow
-                cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV)
+                cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara)
             End While
         End If
 
@@ -3041,11 +3041,11 @@ Public Class LawUtil
                     cmdHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True)
                     cmdHwpCtrl.UtilHwp.setFontSize(14)
                     cmdHwpCtrl.UtilHwp.setFontBold(True)
-                    cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.ALIGN_CENTER)
+                    cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center)
 
-                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_TABLE_RIGHT_CELL)
+                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell)
                     cmdHwpCtrl.UtilHwp.DeleteCrLf(0, True)
-                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV)
+                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara)
                     cmdHwpCtrl.UtilHwp.DeleteCrLf(1, False)
                 End If
             End If
@@ -3101,11 +3101,11 @@ Public Class LawUtil
         Dim startPosPosi As Integer
         Dim sPrevText As String = ""
 
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_END)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfList)
         hwpCtrl.UtilHwp.GetPos(cntList, prPosPara, cntPosi)
 
 
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_LIST_BEGIN, 0, 0)
+        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfList, 0, 0)
 
         hwpCtrl.UtilHwp.GetPos(cntList, cntIdx, cntPosi)
 
@@ -3147,7 +3147,7 @@ Public Class LawUtil
             End If
 
 
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.MOVE_PARA_PREV, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
 
             hwpCtrl.UtilHwp.GetPos(nextList, nextPara, nextPosi)
             cntIdx2 = cntIdx
@@ -3251,7 +3251,7 @@ Public Class LawUtil
 
         Try
             If LawTopType = LawEditor.FrameWork.Com.LawTopType.LAW_CMT Then
-                If lawDetType = LawType.LAW_LAW Or _
+                If lawDetType = LawType.ACT Or _
                     lawDetType = LawType.REG_LICENSE Or _
                     lawDetType = LawType.REG_REGULATION Then
                     If (revsionType = LawRevType.CMT_BOMUN_OLD) Or (revsionType = LawRevType.CMT_BOMUN) Then

@@ -140,7 +140,7 @@ Public Class LawViewMainUtilRangeChange
             pUserIntent.pIndexTypeList = pIndexTypeList
 
 
-            If workViewType = LawViewType.Bubu Then
+            If workViewType = LawViewType.AD Then
                 '부칙과 관련되어서 부칙단락의 조문을 찾는다.
                 Dim prevI As Integer = 0
                 Dim paraText As String
@@ -395,7 +395,7 @@ Public Class LawViewMainUtilRangeChange
 
         Dim pIndexType As LawPartType = IndexParser.ITEM_LIST_TYPE(stdParaText)
         '조는 무시한다.
-        If workViewType = LawViewType.Normal Or workViewType = LawViewType.Bubu Then
+        If workViewType = LawViewType.Normal Or workViewType = LawViewType.AD Then
             ' In Normal and Bubu views, a selection without an item number in paragraph 0 or 1 is
             ' rejected.
             If pIndexType = LawPartType.StartNonItem And stdPara < 2 Then

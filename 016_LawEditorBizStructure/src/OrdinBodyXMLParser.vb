@@ -103,7 +103,7 @@ Public Class OrdinBodyXMLParser
                         ' Items from later 조내용 blocks continue the sort order after the title.
                         nsort_indx += 1
 
-                        If needToMakeHwpDoc Then m_style_docx.addContents(item_text, ContextStyleType.eLawTitleStyle)
+                        If needToMakeHwpDoc Then u_styler.addContents(m_style_docx, item_text, ContextStyleType.BODY_TITLE)
                     End If
 
                 ElseIf xmlReader.Name = "조내용" And xmlReader.NodeType = System.Xml.XmlNodeType.Element Then
@@ -141,7 +141,7 @@ Public Class OrdinBodyXMLParser
                                 ElseIf itemCont.Trim = "</img>" Then 'ko_new_img
                                     Continue For
                                 ElseIf UtilString.NTrim(itemCont.Trim, False).Length > 0 Then
-                                    m_style_docx.addContents(itemCont.Trim, ContextStyleType.eItemCont)
+                                    u_styler.addContents(m_style_docx, itemCont.Trim, ContextStyleType.CONTENTS)
                                 End If
                             Next
                         End If
@@ -169,9 +169,9 @@ Public Class OrdinBodyXMLParser
             result.PartLawList = body_part_list
             ' Only these two work types store the result on the revision data. For any other type
             ' the parts are still returned but not stored.
-            If Me.m_subw_type = LawWorkDetType.eConditionOrgLaw Then
+            If Me.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 m_rev_core_data.m_body_ctxt_data.OriginalPart = result
-            ElseIf Me.m_subw_type = LawWorkDetType.eConditionVersionLaw Then
+            ElseIf Me.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                 m_rev_core_data.m_body_ctxt_data.ModifiedPart = result
             End If
         Catch e As Threading.ThreadAbortException

@@ -30,9 +30,9 @@ Public Class ReferenceContentsChecker
 
         If gv_viewType = LawViewType.ADDV Then
             gv_viewTypeDesc = "부칙"
-        ElseIf gv_viewType = LawViewType.ATTACH Then
+        ElseIf gv_viewType = LawViewType.AT Then
             gv_viewTypeDesc = "별표"
-        ElseIf gv_viewType = LawViewType.ATFORM Then
+        ElseIf gv_viewType = LawViewType.FM Then
             gv_viewTypeDesc = "서식"
         End If
 
@@ -133,9 +133,9 @@ Public Class ReferenceContentsChecker
         If Not MainViewData Is Nothing Then
             ' requestHwpData is passed ByRef, so the assignment at 109 stores the document
             ' that setOtherLawHyperLink returned.
-            Dim requestHwpData = MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData
+            Dim requestHwpData = MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
             setOtherLawHyperLink(contentsReferList, MainViewData.LawTopType, MainViewData.LawName, checkError, skipBlankLawName, requestHwpData, fromRate, toRate)
-            MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData = requestHwpData
+            MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = requestHwpData
         End If
     End Sub
 
@@ -261,7 +261,7 @@ Public Class ReferenceContentsChecker
                                                 linkageValue = retLawType + "/"
                                             End If
                                             linkageValue = linkageValue + referData.law_name
-                                            MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_LINK_MSG, nError, gv_viewTypeDesc, referData.request_index, referData.error_desc, referData.para, LawWorkDetType.ORI_DATA, True, linkageValue)
+                                            MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Reference, nError, gv_viewTypeDesc, referData.request_index, referData.error_desc, referData.para, LawWorkDetType.OriginalJoMun, True, linkageValue)
                                         End If
                                     End If
                                 End If
@@ -434,15 +434,15 @@ Public Class ReferenceContentsChecker
                         ' with no error.
                         If Not curr_DTO.m_indx_desc_ori_list Is Nothing AndAlso curr_DTO.m_indx_desc_ori_list.Count > 0 AndAlso
                             curr_DTO.m_indx_desc_ori_list.Contains(referData.refer_index) AndAlso
-                            (curr_DTO.m_rev_type = LawRevPartType.DELETE Or curr_DTO.m_rev_type = LawRevPartType.ALL_RENEW Or curr_DTO.m_rev_type = LawRevPartType.MOVE_NEW) Then
+                            (curr_DTO.m_rev_type = LawRevPartType.DEL_REVT Or curr_DTO.m_rev_type = LawRevPartType.FULL_REVT Or curr_DTO.m_rev_type = LawRevPartType.MVNW_REVT) Then
 
                             isExistReferData = True
                             Dim checkErrorExp As String = ""
-                            If curr_DTO.m_rev_type = LawRevPartType.ALL_RENEW AndAlso curr_DTO.m_rev_area = LawRevPartArea.PART Then
+                            If curr_DTO.m_rev_type = LawRevPartType.FULL_REVT AndAlso curr_DTO.m_rev_area = LawRevPartArea.PART Then
                                 checkErrorExp = "전부개정"
-                            ElseIf curr_DTO.m_rev_type = LawRevPartType.DELETE AndAlso curr_DTO.m_rev_area = LawRevPartArea.PART Then
+                            ElseIf curr_DTO.m_rev_type = LawRevPartType.DEL_REVT AndAlso curr_DTO.m_rev_area = LawRevPartArea.PART Then
                                 checkErrorExp = "삭제"
-                            ElseIf curr_DTO.m_rev_type = LawRevPartType.MOVE_NEW Then
+                            ElseIf curr_DTO.m_rev_type = LawRevPartType.MVNW_REVT Then
                                 Dim move_new_index_desc As String = ""
                                 '이동 후 인덱스 찾기
                                 For j = 0 To curr_DTO.m_indx_desc_ori_list.Count - 1
@@ -470,8 +470,8 @@ Public Class ReferenceContentsChecker
                                 nError += 1
                                 referData.has_error = True
                                 referData.error_desc = errorExp
-                                MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp,
-                                                                                     referData.para, LawWorkDetType.ORI_DATA, True)
+                                MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData.request_index, errorExp,
+                                                                                     referData.para, LawWorkDetType.OriginalJoMun, True)
                             End If
                         End If
                     Next
@@ -528,7 +528,7 @@ Public Class ReferenceContentsChecker
                         referData.has_error = True
                         referData.error_desc = errorExp
                         nError += 1
-                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.ORI_DATA, True)
+                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.OriginalJoMun, True)
                     End If
 
                 End If
@@ -686,8 +686,8 @@ Public Class ReferenceContentsChecker
                                                 referData_z.error_desc = String.Format("{0}{1}{2} 삭제 되었습니다.", law_nm, refer_j, UtilString.getPostPosition(refer_j))
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
-                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
-                                                                                                         referData_z.para, LawWorkDetType.ORI_DATA, True, tabLink)
+                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
+                                                                                                         referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
                                                 End If
 
                                             ElseIf hasContents.Equals("N") Then '존재하지 않음
@@ -696,8 +696,8 @@ Public Class ReferenceContentsChecker
                                                 referData_z.error_desc = String.Format("{0}{1}{2} 존재하지 않습니다.", law_nm, refer_j, UtilString.getPostPosition(refer_j))
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
-                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
-                                                                                                         referData_z.para, LawWorkDetType.ORI_DATA, True, tabLink)
+                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
+                                                                                                         referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
                                                 End If
                                             End If
                                         End If
@@ -935,7 +935,7 @@ Public Class ReferenceContentsChecker
 
     ''' <summary>
     ''' Collects references from every part. Builds the abbreviation dictionary, scans each
-    ''' part's text, and recurses into children when the root is SUBI or HOGI or when
+    ''' part's text, and recurses into children when the root is HA or HO (항, 호) or when
     ''' checkChildPart is set. Blank law names of LAW references are then filled from the
     ''' requested law's names, and entries with no index and no name are dropped. The list
     ''' passed in is replaced by the new list; entries it held before are not carried over.
@@ -995,7 +995,7 @@ Public Class ReferenceContentsChecker
 
                     ' In annex and form views, a bracketed line that comes before any
                     ' reference is skipped.
-                    If (gv_viewType = LawViewType.ATFORM Or gv_viewType = LawViewType.ATTACH) And localIndexReferList.Count = 0 And contextContents.IndexOf("[") >= 0 And contextContents.IndexOf("]") > 0 Then
+                    If (gv_viewType = LawViewType.FM Or gv_viewType = LawViewType.AT) And localIndexReferList.Count = 0 And contextContents.IndexOf("[") >= 0 And contextContents.IndexOf("]") > 0 Then
                         Continue For
                     End If
 
@@ -1099,9 +1099,9 @@ Public Class ReferenceContentsChecker
                     updateReferContentsList(MainViewData, referPart, contextContents, gv_abbressiveWordDictionary, localIndexReferList, law_name_last, bIsErrorDetector)
                 End If
 
-                ' Children are scanned only under a SUBI or HOGI root, or when checkChildPart
+                ' Children are scanned only under an HA or HO root (항, 호), or when checkChildPart
                 ' is set.
-                If Not referPart.m_child_list Is Nothing AndAlso referPart.m_child_list.Count > 0 AndAlso (referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_SUBI Or referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_HOGI Or checkChildPart) Then
+                If Not referPart.m_child_list Is Nothing AndAlso referPart.m_child_list.Count > 0 AndAlso (referPart.getRootLaw.m_indx_type = LawPartType.HA Or referPart.getRootLaw.m_indx_type = LawPartType.HO Or checkChildPart) Then
                     Call getReferContentsList(localIndexReferList, requestLawName, referPart.m_child_list, MainViewData, bIsErrorDetector, fromRate, toRate, checkChildPart)
                 End If
             Next
@@ -1217,7 +1217,7 @@ Public Class ReferenceContentsChecker
                 End If
 
                 Dim stPos As Integer = 0
-                If part.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL AndAlso part.m_item_mno = 1 AndAlso Not part.m_pppp_lawi Is Nothing AndAlso part.m_pppp_lawi.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI AndAlso Not part.m_pppp_lawi.m_ctxt_cont Is Nothing Then
+                If part.m_indx_type = LawPartType.HA AndAlso part.m_item_mno = 1 AndAlso Not part.m_pppp_lawi Is Nothing AndAlso part.m_pppp_lawi.m_indx_type = LawPartType.JO AndAlso Not part.m_pppp_lawi.m_ctxt_cont Is Nothing Then
                     stPos += part.m_pppp_lawi.m_ctxt_cont.Length
                 End If
                 stPos += beforeText.Length
@@ -1385,10 +1385,10 @@ Public Class ReferenceContentsChecker
                                 Next
 
                                 ' If the level is not in the previous reference and is between
-                                ' SUBI and CHUI, or is HOGI or MOKI, the shorthand is dropped
+                                ' HA and SSMO (항 to 세세목), or is HO or MO, the shorthand is dropped
                                 ' and only the text after it is kept.
                                 If Not isMatched Then
-                                    If (skipType >= LawPartType.PART_TYPE_SUBI AndAlso skipType <= LawPartType.PART_TYPE_CHUI) OrElse skipType = LawPartType.PART_TYPE_HOGI OrElse skipType = LawPartType.PART_TYPE_MOKI Then
+                                    If (skipType >= LawPartType.HA AndAlso skipType <= LawPartType.SSMO) OrElse skipType = LawPartType.HO OrElse skipType = LawPartType.MO Then
                                         referValue = referValue.Substring(referValue.IndexOf(matchItem.Value) + matchItem.Value.Length).Trim
                                     End If
                                 End If
@@ -1422,15 +1422,15 @@ Public Class ReferenceContentsChecker
                     Call IndexParser.PARSE_ITEM_FROM_ROW(UtilString.removeMatches(checkRefer, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)"), currTerms, currTypes)
 
                     ' An article-key item whose main number is above 1000 is skipped.
-                    If currTypes.Count > 0 AndAlso currTypes(currTypes.Count - 1) = LawPartType.PART_TYPE_KEY Then
+                    If currTypes.Count > 0 AndAlso currTypes(currTypes.Count - 1) = LawPartType.JO Then
 
                         Dim key_mno As Integer, key_sno As Integer
-                        Call IndexParser.ITEM_NO(currTerms(currTerms.Count - 1), LawPartType.PART_TYPE_KEY, key_mno, key_sno)
+                        Call IndexParser.ITEM_NO(currTerms(currTerms.Count - 1), LawPartType.JO, key_mno, key_sno)
                         If key_mno > 1000 Then
                             Continue For
                         End If
 
-                    ElseIf currTypes.Count = 1 AndAlso currTypes(currTypes.Count - 1) = LawPartType.PART_TYPE_NO_SYMB And contextContents_part.IndexOf(checkRefer) >= 0 Then
+                    ElseIf currTypes.Count = 1 AndAlso currTypes(currTypes.Count - 1) = LawPartType.NULL And contextContents_part.IndexOf(checkRefer) >= 0 Then
                         Dim str_before As String = contextContents_part.Substring(0, contextContents_part.IndexOf(checkRefer))
                         Dim str_after As String = contextContents_part.Substring(contextContents_part.IndexOf(checkRefer) + checkRefer.Length)
 
@@ -1487,7 +1487,7 @@ Public Class ReferenceContentsChecker
                         referValue = referValue.Substring(referValue.IndexOf(abbr_lawType_short) + abbr_lawType_short.Length).Trim
 
                         If UtilString.hasMatches(abbr_lawType_short, "(법|法)") Then
-                            If Not MainViewData Is Nothing AndAlso MainViewData.LawType = LawType.LAW Then
+                            If Not MainViewData Is Nothing AndAlso MainViewData.LawType = LawType.ACT Then
                                 abbr_lawType = ""
                                 referLawType = IndexReferData.ReferLawType.THIS
                             Else
@@ -1510,7 +1510,7 @@ Public Class ReferenceContentsChecker
                             End If
 
                         ElseIf UtilString.hasMatches(abbr_lawType_short, "(규칙|規則)") Then
-                            If Not MainViewData Is Nothing AndAlso (MainViewData.LawType = LawType.LAWRULE Or MainViewData.LawType = LawType.LAWADMINRULE) Then
+                            If Not MainViewData Is Nothing AndAlso (MainViewData.LawType = LawType.RL Or MainViewData.LawType = LawType.ADR) Then
                                 abbr_lawType = ""
                                 referLawType = IndexReferData.ReferLawType.THIS
                             Else
@@ -1523,7 +1523,7 @@ Public Class ReferenceContentsChecker
                         End If
 
                         ' An abbreviation followed only by a no-symbol item is skipped.
-                        If IndexParser.getIndexFirstType(referValue) = LawPartType.PART_TYPE_NO_SYMB Then
+                        If IndexParser.getIndexFirstType(referValue) = LawPartType.NULL Then
                             Continue For
                         End If
                     End If
@@ -1545,7 +1545,7 @@ Public Class ReferenceContentsChecker
                 ' A reference that starts below the article-key level gets the missing higher
                 ' levels from the previous reference or from the requesting index. Example:
                 ' requesting index "제3조" and reference "제2항" give "제3조제2항".
-                If partTypeList.Count > 0 AndAlso partTypeList(0) > LawPartType.PART_TYPE_KEY AndAlso partTypeList(0) <= LawPartType.PART_TYPE_CHUI Then
+                If partTypeList.Count > 0 AndAlso partTypeList(0) > LawPartType.JO AndAlso partTypeList(0) <= LawPartType.SSMO Then
                     If indexExpression_last = full_index_desc Then
 
                         For i = indexReferList.Count - 1 To 0 Step -1
@@ -1553,7 +1553,7 @@ Public Class ReferenceContentsChecker
                             If indexReferList(i).request_index <> full_index_desc Then
                                 Exit For
                             End If
-                            If partTypeList_lastValid.Count > 0 AndAlso partTypeList_lastValid(0) <= LawPartType.PART_TYPE_GANJI AndAlso partTypeList_lastValid(0) >= LawPartType.PART_TYPE_MUYK AndAlso partTypeList_lastValid(0) <> partTypeList(0) Then
+                            If partTypeList_lastValid.Count > 0 AndAlso partTypeList_lastValid(0) <= LawPartType.JO AndAlso partTypeList_lastValid(0) >= LawPartType.PY AndAlso partTypeList_lastValid(0) <> partTypeList(0) Then
                                 parseTexts.Clear()
                                 partTypeList_lastValid.Clear()
                                 If IndexParser.hasConjuction(contextContents_part) Or IndexParser.hasConjuction(indexReferList(i).contents) Then
@@ -1617,7 +1617,7 @@ Public Class ReferenceContentsChecker
                         Dim currContent As String = contextContents_part
                         If Not pPart.m_ctxt_cont Is Nothing Then
                             currContent = pPart.m_ctxt_cont
-                            If pPart.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL And Not pPart.m_pppp_lawi Is Nothing Then
+                            If pPart.m_indx_type = LawPartType.HA And Not pPart.m_pppp_lawi Is Nothing Then
                                 currContent = pPart.m_pppp_lawi.m_ctxt_cont + currContent
                             End If
                         End If
@@ -1809,11 +1809,11 @@ sameRefer:
                         partTypeList_lastValid.Clear()
                         Call IndexParser.PARSE_ITEM_FROM_ROW(prev_linear_refer.refer_index, parseTexts, partTypeList_lastValid)
 
-                        ' When both first levels lie in GANJI..CHUI and differ, the higher
+                        ' When both first levels lie in JO..SSMO (조 to 세세목) and differ, the higher
                         ' levels of the previous index are prepended. Example: previous
                         ' "제3조제1항" and current "제2호" would give "제3조제1항제2호" if the parser
                         ' yields those items and types.
-                        If partTypeList_lastValid.Count > 0 AndAlso partTypeList_lastValid(0) >= LawPartType.PART_TYPE_GANJI AndAlso partTypeList_lastValid(0) <= LawPartType.PART_TYPE_CHUI AndAlso partTypeList.Count > 0 AndAlso partTypeList(0) >= LawPartType.PART_TYPE_GANJI AndAlso partTypeList(0) <= LawPartType.PART_TYPE_CHUI AndAlso partTypeList(0) <> partTypeList_lastValid(0) Then
+                        If partTypeList_lastValid.Count > 0 AndAlso partTypeList_lastValid(0) >= LawPartType.JO AndAlso partTypeList_lastValid(0) <= LawPartType.SSMO AndAlso partTypeList.Count > 0 AndAlso partTypeList(0) >= LawPartType.JO AndAlso partTypeList(0) <= LawPartType.SSMO AndAlso partTypeList(0) <> partTypeList_lastValid(0) Then
                             Dim addIndexExp As String = ""
 
                             For z = 0 To partTypeList_lastValid.Count - 1
@@ -1932,9 +1932,9 @@ cntRefer:
         End If
         For Each pPart In pPartList
             ' A no-symbol reference under the first item of a
-            ' PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL part without a printed symbol is looked up
+            ' HA (항) part without a printed symbol is looked up
             ' among that item's children.
-            If indexTypeList(0) = LawPartType.PART_TYPE_NO_SYMB AndAlso pPart.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL AndAlso pPart.m_item_mno = 1 AndAlso Not pPart.m_is_indx_symb_prn Then Return hasReferBodyIndex(pPart.m_child_list, indexDescList, indexTypeList)
+            If indexTypeList(0) = LawPartType.NULL AndAlso pPart.m_indx_type = LawPartType.HA AndAlso pPart.m_item_mno = 1 AndAlso Not pPart.m_is_indx_symb_prn Then Return hasReferBodyIndex(pPart.m_child_list, indexDescList, indexTypeList)
 
             If pPart.m_indx_type = indexTypeList(0) Then
                 If IndexParser.getIndexDesc(pPart.m_indx_type, pPart.m_item_mno, pPart.m_item_sno).Equals(indexDescList(0)) Then
@@ -1992,7 +1992,7 @@ cntRefer:
         Dim bodyHwpCtrl = New FrameWork.HwpControl.LEHwpEdit
 
         Try
-            Dim atHwpData As View.LawViewMainLawDataSub = MainLawData.LawViewLawSubUtil(LawViewType.ATTACH, Nothing).GetLawData(lawKey)
+            Dim atHwpData As View.LawViewMainLawDataSub = MainLawData.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData(lawKey)
             If atHwpData Is Nothing Then
                 '다른 로직으로 검증 유도
                 Return True
@@ -2007,7 +2007,7 @@ cntRefer:
                 Dim bodyIndex As String = bBasTitle.Substring(bBasTitle.IndexOf("(") + 1)
                 bodyIndex = bodyIndex.Substring(0, bodyIndex.IndexOf("관련")).Trim
 
-                bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData)
+                bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData)
 
                 Dim indexList As New List(Of String)
                 Dim indexPosList As New List(Of Integer)
@@ -2075,13 +2075,13 @@ cntRefer:
         Dim bodyHwpCtrl = New FrameWork.HwpControl.LEHwpEdit
 
         Try
-            Dim atHwpData As View.LawViewMainLawDataSub = MainLawData.LawViewLawSubUtil(LawViewType.ATFORM, Nothing).GetLawData(lawKey)
+            Dim atHwpData As View.LawViewMainLawDataSub = MainLawData.LawViewLawSubUtil(LawViewType.FM, Nothing).GetLawData(lawKey)
             If fmHwpData Is Nothing Then
                 '다른 로직으로 검증 유도
                 Return True
             End If
 
-            bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData)
+            bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData)
 
             Dim partList As New List(Of LawPart)
             Dim fmhwpCtrl As New FrameWork.HwpControl.LEHwpEdit
@@ -2106,12 +2106,12 @@ cntRefer:
                 fmhwpCtrl.Dispose()
             End Try
 
-            Dim checkerNoActFmFm As New ReferenceContentsChecker(MainLawData, LawViewType.ATFORM)
+            Dim checkerNoActFmFm As New ReferenceContentsChecker(MainLawData, LawViewType.FM)
             Dim referDataList_afFm As New List(Of IndexReferData)
             checkerNoActFmFm.getReferContentsList(referDataList_afFm, MainLawData.LawName, partList, Nothing)
             Dim referDataList_law = checkerNoActFmFm.getReferList(referDataList_afFm, IndexReferData.ReferLawType.LAW)
 
-            Dim checkerBody As New ReferenceContentsChecker(MainLawData, LawViewType.ATFORM)
+            Dim checkerBody As New ReferenceContentsChecker(MainLawData, LawViewType.FM)
             ' Passing Nothing as the document only resolves law names and inserts no links;
             ' checkError False records no error rows.
             checkerBody.setOtherLawHyperLink(referDataList_law, UtilContents.getLawTopTypeDesc(MainLawData.LawTopType), MainLawData.LawName, False, False, Nothing, -1)

@@ -46,7 +46,7 @@ Public Class RevCommandParser
 
         ' Text that is blank once the markers are stripped has nothing to classify.
         If commandDesc Is Nothing OrElse commandDesc.Trim.Length = 0 Then
-            Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_NONE
+            Return RevCommandDescType.NONE
         End If
 
         ' 2010/03/05 눈.오.비대응
@@ -65,9 +65,9 @@ Public Class RevCommandParser
                     Or commandDesc.StartsWith(ContentsDefined.DOCUMENT_TABLE_PREFIX) _
                     Or commandDesc.StartsWith(ContentsDefined.DOCUMENT_FORM_PREFIX) _
                     Or (currentAdTitleDesc.Length > 0 And commandDesc.StartsWith(currentAdTitleDesc)) Then
-                    Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_FOREWORD
+                    Return RevCommandDescType.HEAD
                 ElseIf commandDesc.Trim().EndsWith("한다.") And commandDesc.Contains("다음과 같이") And commandDesc.Length = 0 Then
-                    Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_FOREWORD
+                    Return RevCommandDescType.HEAD
                 End If
 
             ElseIf commandDesc.IndexOf(currentAdTitleDesc) = 0 AndAlso UtilString.updateSpecCharsText(commandDesc, Nothing).IndexOf(UtilString.updateSpecCharsText(revCoreData.m_doc_name, Nothing)) > 0 Then
@@ -102,7 +102,7 @@ Public Class RevCommandParser
             commandDesc.Trim.EndsWith(RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.Repealed) Then
 
             ' 타법개정 <구담보 및 조특법 개정>  or   제7조 및 제28조  ==> 적용할 조항호목이 없는 경우 타법개정 옵션 사용
-            Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_FOREWORD
+            Return RevCommandDescType.HEAD
         End If
 
         ' Doubled spaces are collapsed first, so the word counts checked below come from
@@ -120,14 +120,14 @@ Public Class RevCommandParser
             Then
             ' Reached when no part was parsed or the line lacks one of these closing verbs.
             ' parseCommand also returns an empty list for index types SPECIAL through HANG.
-            Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+            Return RevCommandDescType.CONTENTS
 
         Else
 
             ' One failing part makes the whole line BODY. COMMAND is returned only after all parts
             ' pass, or early for a table, form or addendum heading.
             For Each parsedCommandData As RevRartCommandData In parsedCommandList
-                If parsedCommandData.m_rev_type = LawRevPartType.INSERT Then
+                If parsedCommandData.m_rev_type = LawRevPartType.NEW_REVT Then
                     ' Spaces are removed first, so "신설 한다" also counts. An INSERT part without an
                     ' insert verb is wording that merely mentions insertion.
                     If parsedCommandData.m_revl_indi IsNot Nothing AndAlso _
@@ -136,15 +136,15 @@ Public Class RevCommandParser
                                 Or parsedCommandData.m_revl_indi.Replace(" ", "").Contains("신설한다") _
                                 Or parsedCommandData.m_revl_indi.Replace(" ", "").Contains("삽입한다")) Then
 
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
-                ElseIf parsedCommandData.m_rev_type = LawRevPartType.deleted Then
+                ElseIf parsedCommandData.m_rev_type = LawRevPartType.DEL_REVT Then
                     If parsedCommandData.m_revl_indi IsNot Nothing AndAlso _
                             Not (parsedCommandData.m_revl_indi.Replace(" ", "").Contains("삭제하고") _
                                 Or parsedCommandData.m_revl_indi.Replace(" ", "").Contains("삭제하며") _
                                 Or parsedCommandData.m_revl_indi.Replace(" ", "").Contains("삭제한다")) Then
 
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
                 End If
 
@@ -157,7 +157,7 @@ Public Class RevCommandParser
                     ' Example: 3 valid words out of 8 gives 0.375, below 0.5, so the line is BODY.
                     ' Fewer than 2 valid words is BODY regardless. The / operator yields a Double,
                     ' so nothing is truncated.
-                    Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                    Return RevCommandDescType.CONTENTS
                 End If
 
                 ' This tests the whole line, not the part, so the decision falls at the first part
@@ -169,7 +169,7 @@ Public Class RevCommandParser
                     commandDesc.StartsWith(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
 
                     'OR제48조 및 '별지서식 제1호부터 제4호'까지를 각각 삭제한다. <삭제 2013. 5. 23.> 
-                    Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_COMMAND
+                    Return RevCommandDescType.COMMAND
                 End If
 
                 ' '부칙 제5조제2항 본문을 다음과 같이 한다.' 변경전/변경후가 모두 존재하는 경우에만 Body
@@ -186,7 +186,7 @@ Public Class RevCommandParser
                         ' An addendum part passes only when the original and modified lists are
                         ' both non-empty and the same length. It then falls through to the next
                         ' part.
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
                 ElseIf parsedCommandData.m_rev_type = LawRevPartType.JANG Or _
                         parsedCommandData.m_rev_type = LawRevPartType.SECTION Or _
@@ -197,7 +197,7 @@ Public Class RevCommandParser
                         parsedCommandData.m_indx_desc_rev_list.Count > 0 Then
                         Continue For
                     Else
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
                 ElseIf parsedCommandData.m_rev_type = LawRevPartType.DAE Then
 
@@ -207,31 +207,31 @@ Public Class RevCommandParser
                     Else
                         ' The DAE, INSERT and deleted branches need only the current index
                         ' descriptions.
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
-                ElseIf parsedCommandData.m_rev_type = LawRevPartType.INSERT Then
+                ElseIf parsedCommandData.m_rev_type = LawRevPartType.NEW_REVT Then
 
                     If parsedCommandData.m_indx_desc_ori_list.Count > 0 Then
                         Continue For
                     Else
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
-                ElseIf parsedCommandData.m_rev_type = LawRevPartType.deleted Then
+                ElseIf parsedCommandData.m_rev_type = LawRevPartType.DEL_REVT Then
 
                     If parsedCommandData.m_indx_desc_ori_list.Count > 0 Then
                         Continue For
                     Else
-                        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                        Return RevCommandDescType.CONTENTS
                     End If
                 Else
                     ' Any other part type makes the line BODY.
-                    Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_BODY
+                    Return RevCommandDescType.CONTENTS
                 End If
             Next
 
         End If
 
-        Return RevCommandDescType.DOCUMENT_COMMAND_TYPE_COMMAND
+        Return RevCommandDescType.COMMAND
 
     End Function
 
@@ -309,7 +309,7 @@ Public Class RevCommandParser
                     ElseIf revGroupIndication.Trim.StartsWith(ContentsDefined.DOCUMENT_FORM_PREFIX) Then
                         docType = LawViewType.FM
                     ElseIf revisionLawList IsNot Nothing AndAlso revisionLawList.Count > 0 AndAlso _
-                            revisionLawList(0).m_indx_type = LawPartType.FORE Then
+                            revisionLawList(0).m_indx_type = LawPartType.PREV Then
                         docType = LawViewType.AD
                     ElseIf revGroupIndication.IndexOf("부칙 ") >= 0 Then
 
@@ -345,7 +345,7 @@ Public Class RevCommandParser
 
                     If docType = LawViewType.NONE Then
                         commandAnalyzer = New CommandAnalyzerBody(currentLawList, revisionLawList)
-                        revGroup.DocumentType = CommandDocumentType.BODY
+                        revGroup.DocumentType = CommandDocumentType.BODY_REV
                         ' BODY and AD split with the last flag True, AT and FM with False.
                         splitCommandList = UtilString.splitPatterns(revGroupIndication, _
                                                                     PatternDefined.COMMAND_PATTERN_ALL_DEFINED, True)
@@ -353,19 +353,19 @@ Public Class RevCommandParser
 
                     ElseIf docType = LawViewType.AD Then
                         commandAnalyzer = New CommandAnalyzerAD(currentLawList, revisionLawList)
-                        revGroup.DocumentType = CommandDocumentType.AD
+                        revGroup.DocumentType = CommandDocumentType.AD_REV
                         splitCommandList = UtilString.splitPatterns(revGroupIndication, _
                                                                     PatternDefined.COMMAND_PATTERN_ALL_DEFINED, True)
 
                     ElseIf docType = LawViewType.AT Then
                         commandAnalyzer = New CommandAnalyzerAT(currentLawList, revisionLawList)
-                        revGroup.DocumentType = CommandDocumentType.AT
+                        revGroup.DocumentType = CommandDocumentType.AT_REV
                         splitCommandList = UtilString.splitPatterns(revGroupIndication, _
                                                                     PatternDefined.COMMAND_PATTERN_ALL_DEFINED, False)
 
                     ElseIf docType = LawViewType.FM Then
                         commandAnalyzer = New CommandAnalyzerFM(currentLawList, revisionLawList)
-                        revGroup.DocumentType = CommandDocumentType.FM
+                        revGroup.DocumentType = CommandDocumentType.FM_REV
                         splitCommandList = UtilString.splitPatterns(revGroupIndication, _
                                                                     PatternDefined.COMMAND_PATTERN_ALL_DEFINED, False)
 
@@ -410,7 +410,7 @@ Public Class RevCommandParser
         ' not returned.
         commandGroup = New RevCommandGroup()
 
-        cotDescType = RevCommandDescType.DOCUMENT_COMMAND_TYPE_NONE
+        cotDescType = RevCommandDescType.NONE
 
         Try
             For Each revCommandDesc As String In cmmtList
@@ -423,7 +423,7 @@ Public Class RevCommandParser
                 Else
                     cotDescType = commandParser.getCommandType(revCommandDesc)
 
-                    If cotDescType = RevCommandDescType.DOCUMENT_COMMAND_TYPE_COMMAND Then
+                    If cotDescType = RevCommandDescType.COMMAND Then
                         commandGroup = New RevCommandGroup
 
                         commandGroup.m_rev_indi_sbr = New StringBuilder(revCommandDesc)
@@ -509,7 +509,7 @@ Public Class RevCommandParser
             docPart = IndexParser.getIndexFirstType(revl_indi_text)
 
             '문의 성격이 JO거나 SPECIAL일 경우 partIndexName의 첫번째 값, 나머지는 문자열의 가장앞
-            If ((docPart >= LawPartType.SPECIAL) AndAlso (docPart <= LawPartType.HANG)) Then '아무것도 아닌것들
+            If ((docPart >= LawPartType.SPECIAL) AndAlso (docPart <= LawPartType.HA)) Then '아무것도 아닌것들
                 ' These index types yield an empty list, which getCommandType treats as BODY.
                 actionList = New List(Of RevRartCommandData)
                 Exit While

@@ -105,12 +105,12 @@ Public Class RevCoreData
         ' view type. The attached-table parser receives neither workDetType nor viewType, and the
         ' body parser does not receive showLoading.
         Select Case workDetType
-            Case LawEditor.FrameWork.Com.LawWorkDetType.R_COMM
+            Case LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand
                 Return New CommandDocumentParser(Me, workDetType, viewType, showLoading)
             Case Else
-                If viewType = LawEditor.FrameWork.Com.LawViewType.ADDENDA Then
+                If viewType = LawEditor.FrameWork.Com.LawViewType.AD Then
                     Return New ADDocumentParser(Me, workDetType, viewType, showLoading)
-                ElseIf viewType = LawEditor.FrameWork.Com.LawViewType.ATTACHED Or viewType = LawEditor.FrameWork.Com.LawViewType.ATTACHEDFOMULA Then
+                ElseIf viewType = LawEditor.FrameWork.Com.LawViewType.AT Or viewType = LawEditor.FrameWork.Com.LawViewType.FM Then
                     Return New ATFMDocumentParser(Me, showLoading)
                 Else
                     Return New BodyDocumentParser(Me, workDetType, viewType)

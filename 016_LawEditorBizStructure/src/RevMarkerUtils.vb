@@ -148,10 +148,10 @@ Public Class RevMarkerUtils
             Loop
 
             ' The indent prefix is added after the loops, so it applies to marked and unmarked
-            ' labels alike. The first item of INDX_CHK_TYPE_4 copies the leading blanks of its own
+            ' labels alike. The first item of HA (항) copies the leading blanks of its own
             ' content when its connected item is also first, and otherwise gets the standard
             ' indent for its type.
-            If start_lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_4 And start_lawi.m_item_mno = 1 Then
+            If start_lawi.m_indx_type = LawPartType.HA And start_lawi.m_item_mno = 1 Then
                 If start_lawi.m_conn_lawi IsNot Nothing AndAlso start_lawi.m_conn_lawi.m_item_mno = 1 Then
                     rspv_curr = UtilString.getBlank(start_lawi.m_ctxt_cont, True) + rspv_curr
                 Else
@@ -165,7 +165,7 @@ Public Class RevMarkerUtils
             ' The revised-side indent follows the connected item's type and content when there is
             ' one.
             If start_lawi.m_conn_lawi IsNot Nothing Then
-                If start_lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_4 And start_lawi.m_item_mno = 1 Then
+                If start_lawi.m_indx_type = LawPartType.HA And start_lawi.m_item_mno = 1 Then
                     If start_lawi.m_conn_lawi.m_item_mno = 1 Then
                         rspv_revv = UtilString.getBlank(start_lawi.m_conn_lawi.m_ctxt_cont, True) + rspv_revv
                     Else
@@ -178,7 +178,7 @@ Public Class RevMarkerUtils
             Else
                 ' With no connected item, the inner test on m_conn_lawi is always false, so the
                 ' standard indent for the current type is used.
-                If start_lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_4 And start_lawi.m_item_mno = 1 Then
+                If start_lawi.m_indx_type = LawPartType.HA And start_lawi.m_item_mno = 1 Then
                     If start_lawi.m_conn_lawi IsNot Nothing AndAlso start_lawi.m_conn_lawi.m_item_mno = 1 Then
                         rspv_revv = UtilString.getBlank(start_lawi.m_ctxt_cont, True) + rspv_revv
                     Else
@@ -227,9 +227,9 @@ Public Class RevMarkerUtils
             Return ""
         End If
 
-        ' Only the first item of INDX_CHK_TYPE_4 whose symbol was inserted or deleted gets
+        ' Only the first item of HA (항) whose symbol was inserted or deleted gets
         ' Rev_Change marks around the symbol.
-        If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_indx_type = LawPartType.INDX_CHK_TYPE_4 AndAlso _
+        If pLaw.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso pLaw.m_indx_type = LawPartType.HA AndAlso _
             pLaw.m_item_mno = 1 AndAlso pLaw.m_is_indx_symb_prn AndAlso _
             (DiffUtils.hasDiffType(pLaw, LawRevPartType.REV_SYMB_INSERT_TYPE) Or DiffUtils.hasDiffType(pLaw, LawRevPartType.REV_SYMB_DELETE_TYPE)) Then
             lawSym = setMark(lawSym, RevMartType.Rev_Change, True, True)
@@ -252,13 +252,13 @@ Public Class RevMarkerUtils
                 If innn_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
                     If innn_lawi.m_indx_type < 11 Then
                         temp_context = setMark(UtilString.NTrim(innn_lawi.m_ctxt_cont), mark_type, True)
-                    ElseIf innn_lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_0 Then
+                    ElseIf innn_lawi.m_indx_type = LawPartType.JO Then
                         temp_context = setMark(UtilString.NTrim(innn_lawi.m_ctxt_cont), mark_type, True)
-                    ElseIf innn_lawi.m_indx_type <= LawPartType.INDX_CHK_TYPE_4 And innn_lawi.m_item_mno = 1 Then
+                    ElseIf innn_lawi.m_indx_type <= LawPartType.HA And innn_lawi.m_item_mno = 1 Then
                         temp_context = setMark(" " & UtilString.TrimLeft(innn_lawi.m_ctxt_cont), mark_type, is_root) + vbCrLf
                     ElseIf Not innn_lawi.m_is_exist_ori AndAlso innn_lawi.m_indx_else IsNot Nothing AndAlso UtilString.removeBlank(innn_lawi.m_indx_else).Equals("삭제") Then
                         temp_context = IndexParser.ITEM_TYPE_INDT_TEXT(innn_lawi.m_indx_type) + IndexParser.getLawSymbol(innn_lawi) + " 삭  제" + vbCrLf
-                    ElseIf innn_lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_4 And innn_lawi.m_item_mno <= 1 Then
+                    ElseIf innn_lawi.m_indx_type = LawPartType.HA And innn_lawi.m_item_mno <= 1 Then
                         Dim lawSym As String = IndexParser.getLawSymbol(innn_lawi).Trim
                         Dim lawCont As String = IndexParser.getLawContents(innn_lawi)
                         lawCont = UtilString.NTrim(lawCont)
@@ -310,23 +310,23 @@ Public Class RevMarkerUtils
                 Dim rng_desc_rev As String = ""
                 For Each lawi In innn_lawi.m_child_list
 
-                    ' A child of INDX_CHK_TYPE_0 ends processing of all remaining children.
-                    If lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_0 Then
+                    ' A child of type JO (조) ends processing of all remaining children.
+                    If lawi.m_indx_type = LawPartType.JO Then
                         Exit For
                     End If
                     ' The empty Then skips children inserted on the current side or deleted on the
                     ' original side, because they have no text on this side.
-                    If (innn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi, LawRevPartType.REV_INSERT_TYPE)) _
-                        OrElse (Not innn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi, LawRevPartType.REV_DELETE_TYPE)) Then
+                    If (innn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi, LawRevPartType.NEW_REVT)) _
+                        OrElse (Not innn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi, LawRevPartType.DEL_REVT)) Then
                     Else
                         ' A child is also skipped when its counterpart is a deleted current part
                         ' or an inserted original part.
-                        If lawi.m_conn_lawi IsNot Nothing AndAlso lawi.m_conn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi.m_conn_lawi, LawRevPartType.REV_DELETE_TYPE) Then
+                        If lawi.m_conn_lawi IsNot Nothing AndAlso lawi.m_conn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi.m_conn_lawi, LawRevPartType.DEL_REVT) Then
                             Continue For
 
                         End If
 
-                        If lawi.m_conn_lawi IsNot Nothing AndAlso Not lawi.m_conn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi.m_conn_lawi, LawRevPartType.REV_INSERT_TYPE) Then
+                        If lawi.m_conn_lawi IsNot Nothing AndAlso Not lawi.m_conn_lawi.m_is_curr AndAlso DiffUtils.hasDiffType(lawi.m_conn_lawi, LawRevPartType.NEW_REVT) Then
                             Continue For
 
                         End If
@@ -348,7 +348,7 @@ Public Class RevMarkerUtils
                             ' last" or "firstㆍlast" line followed by the deletion label. Deleted
                             ' children outside this condition fall through and are written one by
                             ' one.
-                            If lawi.m_is_curr AndAlso DiffUtils.hasDiffType(innn_lawi, LawPartType.INDX_CHK_TYPE_0, LawRevPartType.REV_LABEL_TYPE) Then
+                            If lawi.m_is_curr AndAlso DiffUtils.hasDiffType(innn_lawi, LawPartType.JO, LawRevPartType.REV_LABEL_TYPE) Then
                                 temp_sub_list.Add(lawi)
                                 Continue For
 
@@ -368,9 +368,9 @@ a1:                         If temp_sub_list.Count > 0 Then
 
 
                             End If
-                            ' The first sub-item of INDX_CHK_TYPE_4 continues on the current line,
+                            ' The first sub-item of HA (항) continues on the current line,
                             ' without a break.
-                            If temp_context.Trim.Length > 0 And Not (lawi.m_indx_type = LawPartType.INDX_CHK_TYPE_4 And lawi.m_item_mno = 1) Then
+                            If temp_context.Trim.Length > 0 And Not (lawi.m_indx_type = LawPartType.HA And lawi.m_item_mno = 1) Then
                                 temp_context += vbCrLf
                             End If
 
@@ -492,7 +492,7 @@ a1:                         If temp_sub_list.Count > 0 Then
             Return ""
         End If
         ' A lone "." is never marked as inserted text.
-        If fullContents.Equals(".") And markType = RevMartType.Rev_InsertText Then
+        If fullContents.Equals(".") And markType = RevMartType.TEXT Then
             Return fullContents
         End If
         ' Blanks are captured before trimming and restored outside the tags at the end. For
@@ -506,7 +506,7 @@ a1:                         If temp_sub_list.Count > 0 Then
         fullContents = UtilString.NTrim(fullContents, False)
         fromTailText = UtilString.splitForeTailText(fullContents, True)
         ForeTailText = UtilString.splitForeTailText(fullContents, False)
-        If isSplitted And markType = RevMartType.Rev_InsertText And ForeTailText.Length > 0 And ForeTailText.IndexOf(".") > 0 And (fromTailText.LastIndexOf(".") < fromTailText.Length) Then
+        If isSplitted And markType = RevMartType.TEXT And ForeTailText.Length > 0 And ForeTailText.IndexOf(".") > 0 And (fromTailText.LastIndexOf(".") < fromTailText.Length) Then
             If fromTailText.IndexOf(".") >= 0 Then
                 fullContents = fromTailText.Substring(0, fromTailText.LastIndexOf(".")) + RevisionResouce.REV_MARKTAG_PAIR(markType, 1) + _
                                     fromTailText.Substring(fromTailText.LastIndexOf(".") + 1, fromTailText.Length - fromTailText.LastIndexOf(".") - 1) + "."
@@ -521,7 +521,7 @@ a1:                         If temp_sub_list.Count > 0 Then
 
         Dim temp_cont = ""
 
-        If markType = RevMartType.Rev_InsertText Then
+        If markType = RevMartType.TEXT Then
             temp_cont = ""
             Dim temp_text = ""
             temp_text = UtilString.TrimAll(fullContents)

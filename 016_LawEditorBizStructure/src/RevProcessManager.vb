@@ -19,7 +19,7 @@ Public Class AllRevProcess
     Inherits RevProcessManager
 
     Public Overrides Sub coloring(ByRef hwpCtrl As FrameWork.HwpControl.LEHwpEdit, ByVal sMainContType As FrameWork.Com.LawWorkDetType, revPart As RevCommandPart, ByRef nDelCnt As Integer)
-        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.R_LAW Then
+        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun Then
             If revPart.m_revv_law_list.Count > 0 Then
                 For Each pPart As LawPart In revPart.m_revv_law_list
 
@@ -37,7 +37,7 @@ Public Class AllRevProcess
                             LawUtil.SetLawContCont(pSubPart, RGB(0, 0, 255), hwpCtrl, LawEditor.FrameWork.Com.LawViewType.BODY)
                         Next
 
-                    ElseIf revPart.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NONE Then
+                    ElseIf revPart.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.None Then
                         '***number업데이트***
                         If pPart.m_is_indx_symb_prn Then
 
@@ -108,7 +108,7 @@ Public Class AllRevProcess
             End If
         End If
 
-        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.O_LAW Then
+        If sMainContType = LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun Then
             If revPart.m_revv_law_list.Count > 0 Then
                 For Each pPart As LawPart In revPart.m_revv_law_list
 
@@ -126,7 +126,7 @@ Public Class AllRevProcess
                                 LawUtil.SetLawContCont(pSubPart, RGB(255, 0, 0), hwpCtrl, LawEditor.FrameWork.Com.LawViewType.BODY)
                             Next
 
-                        ElseIf revPart.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NONE Then
+                        ElseIf revPart.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.None Then
                             '***number업데이트***
                             If pPart.m_conn_lawi.m_is_indx_symb_prn Then
                                 ' Unlike the new version, no paragraph selection is made for a

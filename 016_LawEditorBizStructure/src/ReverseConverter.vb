@@ -47,7 +47,7 @@ Public Class ReverseConverter
 
             Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-            If (Me.sMainContType = LawWorkDetType.PreviousType = True) Then
+            If (Me.sMainContType = LawWorkDetType.OriginalJoMun = True) Then
                 oPartLawList = revCmdPart.m_curr_law_list
                 objCharColor = RGB(255, 0, 0)
             End If
@@ -77,10 +77,10 @@ Public Class ReverseConverter
                             Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                             hwpIdx.setLawPart(curPart)
 
-                            ' Every m_label_home index is searched as its parent m_part with
+                            ' Every JO (조) index is searched as its parent m_part with
                             ' hang number 0, whatever its hang number. The other methods here
                             ' do this only for hang number 1.
-                            If (hwpIdx.HwpIdxType = LawPartType.m_label_home) Then
+                            If (hwpIdx.HwpIdxType = LawPartType.JO) Then
                                 hwpIdx.HwpIdxType = LawPartType.m_part
                                 hwpIdx.HwpHangNo = 0
                             End If
@@ -124,7 +124,7 @@ Public Class ReverseConverter
                                     ' matching the text on screen.
                                     Dim nRevCont As Integer = wcItem.m_bef_rev_cnt
 
-                                    If (Me.sMainContType = LawWorkDetType.PreviousType = True) Then 'current (종전)
+                                    If (Me.sMainContType = LawWorkDetType.OriginalJoMun = True) Then 'current (종전)
                                         nRevCont = wcItem.m_bef_ori_cnt
                                     End If
 
@@ -165,12 +165,12 @@ Public Class ReverseConverter
                                     Else
                                         ' A zero offset leaves endP where the lookup put it.
                                         If (nRevCont > 0) Then
-                                            If (curPart.m_indx_type = LawPartType.m_label_home And _
+                                            If (curPart.m_indx_type = LawPartType.JO And _
                                                 curPart.m_item_mno = 1 = True) Then
 
                                                 If (curPart.m_pppp_lawi IsNot Nothing AndAlso curPart.m_pppp_lawi.m_ctxt_cont IsNot Nothing) Then
 
-                                                    ' For the first hang of an m_label_home item the
+                                                    ' For the first hang of an JO (조) item the
                                                     ' parent's article text length is added. Example:
                                                     ' offset 5 and a 7-character parent text give 12.
                                                     endP = nRevCont + curPart.m_pppp_lawi.m_ctxt_cont.Length
@@ -194,7 +194,7 @@ Public Class ReverseConverter
                                     Me.hwpCtrl.UtilHwp.SetPos(lSt, p, endP)
 
                                     Dim sRevcont As String = wcItem.m_revv_data
-                                    If (Me.sMainContType = LawWorkDetType.PreviousType = True) Then 'current (종전)
+                                    If (Me.sMainContType = LawWorkDetType.OriginalJoMun = True) Then 'current (종전)
                                         sRevcont = wcItem.m_curr_data
                                     End If
 
@@ -261,7 +261,7 @@ Public Class ReverseConverter
                 If (dProp.wordChangeList Is Nothing) Then Continue For
 
                 For Each wChangeData As WordChanges In dProp.wordChangeList
-                    If (LawWorkDetType = LawWorkDetType.CurrentType) Then
+                    If (LawWorkDetType = LawWorkDetType.OriginalJoMun) Then
                         Me.hwpCtrl.UtilHwp.findText(wChangeData.m_curr_data, 2, 1, "")
                         Me.hwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0))
                     Else
@@ -286,7 +286,7 @@ Public Class ReverseConverter
         Dim oPartLawList As List(Of LawPart) = revCmdPart.m_revv_law_list
         Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-        If (Me.sMainContType = LAwWorkDetType.PreviousType = True) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True) Then
             oPartLawList = revCmdPart.m_curr_law_list
             objCharColor = RGB(255, 0, 0)
         End If
@@ -305,7 +305,7 @@ Public Class ReverseConverter
                     Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                     hwpIdx.setLawPart(curPart)
 
-                    If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
+                    If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
                         hwpIdx.HwpIdxType = LawPartType.m_part
                         hwpIdx.HwpHangNo = 0
                     End If
@@ -325,7 +325,7 @@ Public Class ReverseConverter
                 Me.hwpCtrl.UtilHwp.SetPos(lSt, p, endP)
 
                 Dim sCont As String = revCmdPart.m_revv_data
-                If (Me.sMainContType = LAwWorkDetType.PreviousType = True) Then 'current (종전)
+                If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True) Then 'current (종전)
                     sCont = revCmdPart.m_curr_data
                 End If
 
@@ -369,7 +369,7 @@ Public Class ReverseConverter
 
             Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-            If (Me.sMainContType = LAwWorkDetType.PreviousType = True) Then
+            If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True) Then
                 oPartLawList = revCmdPart.m_curr_law_list
                 objCharColor = RGB(255, 0, 0)
             End If
@@ -382,7 +382,7 @@ Public Class ReverseConverter
                     Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                     hwpIdx.setLawPart(curPart)
 
-                    If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
+                    If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
                         hwpIdx.HwpIdxType = LawPartType.m_part
                         hwpIdx.HwpHangNo = 0
                     End If
@@ -438,7 +438,7 @@ Public Class ReverseConverter
         Dim oPartLawList As List(Of LawPart) = revCmdPart.m_revv_law_list
         Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-        If (Me.sMainContType = LAwWorkDetType.PreviousType = True) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True) Then
             oPartLawList = revCmdPart.m_curr_law_list
             objCharColor = RGB(255, 0, 0)
         End If
@@ -450,7 +450,7 @@ Public Class ReverseConverter
                 Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                 hwpIdx.setLawPart(curPart)
 
-                If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
+                If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
                     hwpIdx.HwpIdxType = LawPartType.m_part
                     hwpIdx.HwpHangNo = 0
                 End If
@@ -481,7 +481,7 @@ Public Class ReverseConverter
 
         ' And evaluates both sides, so m_revv_law_list is read even in the current view and
         ' must not be Nothing.
-        If (Me.sMainContType = LAwWorkDetType.PreviousType = True And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
 
             For Each revPart As LawPart In revCmdPart.m_revv_law_list
                 '문자열 삽입
@@ -516,9 +516,9 @@ Public Class ReverseConverter
                         Me.hwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), s_content)
 
                         ' Depends on the numeric order of LawPartType. Types up to
-                        ' m_label_home also get the DOCUMENT_TYPO_FONT_HYGODIC face and
+                        ' JO (조) also get the DOCUMENT_TYPO_FONT_HYGODIC face and
                         ' alignment 2 on their text.
-                        If (revPart.m_indx_type <= LawPartType.m_label_home) Then
+                        If (revPart.m_indx_type <= LawPartType.JO) Then
                             Me.hwpCtrl.UtilHwp.MoveParaBegin()
                             Me.hwpCtrl.UtilHwp.findText(s_content, 2, 1, "")
 
@@ -567,7 +567,7 @@ Public Class ReverseConverter
         Dim oPartLawList As List(Of LawPart) = revCmdPart.m_revv_law_list
         Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-        If (Me.sMainContType = LawWorkDetType.PreviousType = True) Then
+        If (Me.sMainContType = LawWorkDetType.OriginalJoMun = True) Then
             oPartLawList = revCmdPart.m_curr_law_list
             objCharColor = RGB(255, 0, 0)
         End If
@@ -603,7 +603,7 @@ Public Class ReverseConverter
                     If (revPart.m_is_indx_symb_prn = True) Then
                         Dim sContent As String = revPart.m_ctxt_cont.Trim()
 
-                        If (revPart.m_indx_type = LawPartType.m_label_home And revPart.m_item_mno = 1) Then
+                        If (revPart.m_indx_type = LawPartType.JO And revPart.m_item_mno = 1) Then
                             Me.hwpCtrl.UtilHwp.setFontColor(objCharColor, sContent)
                         Else
                             ' nEndPos stays 0 when no lookup ran, so that case always takes
@@ -667,7 +667,7 @@ Public Class ReverseConverter
 
 #Region "DeleteTitleColor"
     ''' <summary>
-    ''' Inserts a blue deletion mark at the caret, indented by item level. m_label_home (other
+    ''' Inserts a blue deletion mark at the caret, indented by item level. JO (조) (other
     ''' than hang 1) and m_label_mok take two spaces, and each later case adds two more, up to
     ''' twelve for m_label_mok_sub. Styles run from 2 to 8 in the same order.
     ''' </summary>
@@ -682,7 +682,7 @@ Public Class ReverseConverter
         End If
 
         Select Case reqPart.m_indx_type
-            Case LawPartType.m_label_home
+            Case LawPartType.JO
                 ' For the first hang the mark goes after the paragraph's trimmed text length.
                 ' Example: offset 7 for "제3조(정의)".
                 If reqPart.m_item_mno = 1 Then
@@ -736,7 +736,7 @@ Public Class ReverseConverter
                     Me.hwpCtrl.UtilHwp.ApplyStyle(2)
                     Me.hwpCtrl.UtilHwp.InsertColorText("  " & sDelSign, RGB(0, 0, 255))
                 End If
-            Case LawPartType.m_label_mok
+            Case LawPartType.MO
                 Me.hwpCtrl.UtilHwp.ApplyStyle(3)
                 Me.hwpCtrl.UtilHwp.InsertColorText("  " & sDelSign, RGB(0, 0, 255))
             Case LawPartType.m_label_mok_hangul
@@ -775,7 +775,7 @@ Public Class ReverseConverter
             nStartPara As Integer, _
             nStartPos As Integer
 
-        If (Me.sMainContType = LAwWorkDetType.CurrentType = True And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
 
             'Memo : 전.후 비교범위가 1.2.3. 처럼 다수 이거나
             '사이에 몇개의 조문이 있는지 알 수 없을때...
@@ -803,10 +803,10 @@ Public Class ReverseConverter
                     Me.hwpCtrl.UtilHwp.MoveParaBegin()
                     Dim hangStr As String = LawEditor.FrameWork.Com.UtilString.NTrim(Me.hwpCtrl.UtilHwp.GetParaText())
 
-                    ' For m_label_home the text is cut to start at the first hang symbol, or
+                    ' For JO (조) the text is cut to start at the first hang symbol, or
                     ' else at ")" or a space. The character found is kept at the start of the
                     ' result.
-                    If (revvLaw.m_indx_type = LAwPartType.m_label_home = True) Then
+                    If (revvLaw.m_indx_type = LAwPartType.JO = True) Then
                         If (hangStr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) >= 0 = True) Then
                             hangStr = hangStr.Substring(hangStr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)))
                         ElseIf (hangStr.IndexOf(")") >= 0 = True) Then
@@ -856,7 +856,7 @@ Public Class ReverseConverter
                 '문자열 삭제 및 서식 적용
 
                 'Memo : 신구 대응 관계 있는 법률 부터 처리....
-                If (Me.sMainContType = LAwWorkDetType.PreviousType = True And Not (revPart.m_conn_lawi Is Nothing) = True) Then
+                If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And Not (revPart.m_conn_lawi Is Nothing) = True) Then
 
                     ' A connected part with the same type, main number and sub number is
                     ' coloured at its own position. Otherwise the original item is looked up
@@ -955,7 +955,7 @@ Public Class ReverseConverter
         Dim oPartLawList As List(Of LawPart) = revCmdPart.m_revv_law_list
         Dim objCharColor As ConsoleColor = RGB(0, 0, 255)
 
-        If (Me.sMainContType = LAwWorkDetType.PreviousType = True) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True) Then
             oPartLawList = revCmdPart.m_curr_law_list
             objCharColor = RGB(255, 0, 0)
         End If
@@ -1026,7 +1026,7 @@ Public Class ReverseConverter
             tmpPosParaStart As Integer,
             tmpLPosStart As Integer
 
-        If (Me.sMainContType = LAwWorkDetType.CurrentType = True And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
             '이동한 법률
             For Each revPart As LAwPart In revCmdPart.m_revv_law_list
 
@@ -1097,7 +1097,7 @@ Public Class ReverseConverter
         End If
 
 
-        If (Me.sMainContType = LAwWorkDetType.PreviousType And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun And revCmdPart.m_revv_law_list.Count > 0) Then
             '이동전
             For Each revPart As LawPart In revCmdPart.m_revv_law_list
                 Dim preRevLaw As LAwPart = revPart.m_conn_lawi

@@ -16,12 +16,12 @@ Public Interface StyleController
     ''' <summary>
     ''' Omitted arguments style the text as a body paragraph in the Normal style.
     ''' </summary>
-    Function setStyle(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, Optional ByVal indexType As FrameWork.Com.LawPartType = FrameWork.Com.LawPartType.BodyPara, Optional ByVal styleType As FrameWork.Com.ContextStyleType = FrameWork.Com.ContextStyleType.Normal) As Boolean
+    Function setStyle(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, Optional ByVal indexType As FrameWork.Com.LawPartType = FrameWork.Com.LawPartType.NULL, Optional ByVal styleType As FrameWork.Com.ContextStyleType = FrameWork.Com.ContextStyleType.ANY) As Boolean
 
     ''' <summary>
     ''' styleType is Normal when omitted.
     ''' </summary>
-    Function addContents(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, inText As String, Optional ByVal styleType As FrameWork.Com.ContextStyleType = FrameWork.Com.ContextStyleType.Normal) As Boolean
+    Function addContents(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, inText As String, Optional ByVal styleType As FrameWork.Com.ContextStyleType = FrameWork.Com.ContextStyleType.ANY) As Boolean
 
     Function getErrorDetector() As ErrorDetector
 

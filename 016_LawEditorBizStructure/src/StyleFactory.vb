@@ -35,12 +35,12 @@ Public Class StyleFactory
         ' styler must be built before the field is overwritten below, so it gets the original work
         ' type. stylerRc is built afterwards and so gets the REVCOMMAND controller.
         styler = StyleUtilCreate()
-        If LawWorkDetType = Com.LawWorkDetType.CONTENTS Or LawWorkDetType = Com.LawWorkDetType.SIMPLE Then
-            If LawViewType = Com.LawViewType.NEW_LAW Or LawViewType = Com.LawViewType.CURRENT Then
+        If LawWorkDetType = Com.LawWorkDetType.OriginalJoMun Or LawWorkDetType = Com.LawWorkDetType.ModifiedJoMun Then
+            If LawViewType = Com.LawViewType.BODY Or LawViewType = Com.LawViewType.AD Then
                 ' From here on the field reads REVCOMMAND for these combinations. Every later
                 ' check of LawWorkDetType in this class sees that value, not the constructor
                 ' argument.
-                Me.LawWorkDetType = Com.LawWorkDetType.REVCOMMAND
+                Me.LawWorkDetType = Com.LawWorkDetType.RevisionCommand
                 stylerRc = StyleUtilCreate()
             End If
         End If
@@ -58,7 +58,7 @@ Public Class StyleFactory
         Dim preIsNotHasErrorContextList As Boolean = False
 
         ' 본문에서만 조문 들여쓰기 오류 체크
-        If (LawViewType = Com.LawViewType.NEW_LAW And (LawWorkDetType = Com.LawWorkDetType.SIMPLE Or LawWorkDetType = Com.LawWorkDetType.CONTENTS)) Then
+        If (LawViewType = Com.LawViewType.BODY And (LawWorkDetType = Com.LawWorkDetType.ModifiedJoMun Or LawWorkDetType = Com.LawWorkDetType.OriginalJoMun)) Then
             If Com.LoadingHelper.bFirstShow = -1 Then
                 ' Loading 화면
                 LoadingHelper.ProgressBarPerformStep("")
@@ -69,8 +69,8 @@ Public Class StyleFactory
 
             ' hwpidd holds the CONTENTS text and hwpidx the SIMPLE text of the NEW_LAW data. The
             ' one detector is switched between them with setData.
-            Dim hwpidd As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.CONTENTS).HwpData
-            hwpidx = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.SIMPLE).HwpData
+            Dim hwpidd As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.OriginalJoMun).HwpData
+            hwpidx = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.ModifiedJoMun).HwpData
 
             idd = New LawContentsErrorDetector(hwpidd)
 
@@ -127,7 +127,7 @@ Public Class StyleFactory
                     If pre <> preIsNotHasErrorContextList Then
                         idd.setData(hwpidd)
                         idd.reformIndexDesc(True)
-                        workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.CONTENTS).HwpData = idd.inHwpData
+                        workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.OriginalJoMun).HwpData = idd.inHwpData
                     End If
 
                     If Com.LoadingHelper.bFirstShow = -1 Then
@@ -137,7 +137,7 @@ Public Class StyleFactory
                     If next2 <> preIsNotHasErrorContextList Then
                         idd.setData(hwpidx)
                         idd.reformIndexDesc(True)
-                        workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.SIMPLE).HwpData = idd.inHwpData
+                        workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.ModifiedJoMun).HwpData = idd.inHwpData
                     End If
 
                     If Com.LoadingHelper.bFirstShow = -1 Then
@@ -162,14 +162,14 @@ Public Class StyleFactory
         Dim sData As String = ""
 
 
-        workspace = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.NEW_LAW, Nothing)
-        sData = workspace.GetLawData("").LawViewHwpData(Com.LawWorkDetType.SIMPLE).HwpData
+        workspace = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Com.LawViewType.BODY, Nothing)
+        sData = workspace.GetLawData("").LawViewHwpData(Com.LawWorkDetType.ModifiedJoMun).HwpData
         ' Both error checks in this method use the controller's detector, so this must run after
         ' styler.onStyle. updateStyleAll keeps that order.
         ide = New LawContentsErrorDetector(sData)
 
         ' With AndAlso, hasContentsError runs only when the view and work-type test passes.
-        If LawViewType = Com.LawViewType.NEW_LAW AndAlso (LawWorkDetType = Com.LawWorkDetType.SIMPLE Or LawWorkDetType = Com.LawWorkDetType.CONTENTS) _
+        If LawViewType = Com.LawViewType.BODY AndAlso (LawWorkDetType = Com.LawWorkDetType.ModifiedJoMun Or LawWorkDetType = Com.LawWorkDetType.OriginalJoMun) _
             AndAlso ide.hasContentsError(styler.getErrorDetector) Then
 
             Dim selectedErrorLaw As OmitPartAndData = Nothing
@@ -216,7 +216,7 @@ Public Class StyleFactory
                 tgtSymbol = IndexParser.getIndexStandardSymbol(selectedErrorLaw.indexNoList.Item(0).idxType, selectedErrorLaw.indexNoList.Item(0).idxno, selectedErrorLaw.indexNoList.Item(0).idxsubno)
 
                 ' The title reads "현행" for CONTENTS and "개정" otherwise.
-                If LawWorkDetType = FrameWork.Com.LawWorkDetType.CONTENTS Then
+                If LawWorkDetType = FrameWork.Com.LawWorkDetType.OriginalJoMun Then
                     titleDesc = "현행"
                 End If
 
@@ -234,7 +234,7 @@ Public Class StyleFactory
                     ide.setData(sData)
                     ide.reformContents(ide.ContentsErrorList)
                     sData = ide.inHwpData
-                    workspace.GetLawData("").LawViewHwpData(Com.LawWorkDetType.SIMPLE).HwpData = sData
+                    workspace.GetLawData("").LawViewHwpData(Com.LawWorkDetType.ModifiedJoMun).HwpData = sData
                     errorListBackUp = styler.getErrorDetector.errorDataList
 
                     ' For each handled error, at most one entry with the same LawData is dropped,
@@ -272,21 +272,21 @@ Public Class StyleFactory
 
         ' BASICPLAN refreshes, styles and writes back its own text, then returns before the Try.
         ' It skips both error checks.
-        If Me.LawWorkDetType = FrameWork.Com.LawWorkDetType.BASICPLAN Then
-            Dim ed As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(FrameWork.Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.BASICPLAN).HwpData
+        If Me.LawWorkDetType = FrameWork.Com.LawWorkDetType.LawContentPlan Then
+            Dim ed As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.LawContentPlan).HwpData
             LawUtil.RefreshHwpFile(ed, Me.workspaceDataList.LawViewMainLawDataList.LawTopType, Me.workspaceDataList.LawViewMainLawDataList.LawType, Me.workspaceDataList.LawViewMainLawDataList.LawRevType)
             Dim sClass As basicContentPlanStyle
 
-            sClass = New basicContentPlanStyle(Me.workspaceDataList, FrameWork.Com.LawViewType.NEW_LAW, FrameWork.Com.LawWorkDetType.BASICPLAN, FrameWork.Com.OutDocumentType.FULL)
+            sClass = New basicContentPlanStyle(Me.workspaceDataList, FrameWork.Com.LawViewType.BODY, FrameWork.Com.LawWorkDetType.LawContentPlan, FrameWork.Com.OutDocumentType.FULL)
 
             sClass.applyStyleCommand(ed)
 
-            workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(FrameWork.Com.LawViewType.NEW_LAW, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.BASICPLAN).HwpData = ed
+            workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.LawContentPlan).HwpData = ed
 
             Return
 
             ' 작업중인 문서가 개정문이라면
-        ElseIf Me.workspaceDataList.LawMainDataType = FrameWork.Com.LawMainDataWorkType.REV_CMD And Me.LawWorkDetType = Com.LawWorkDetType.CONTENTS Then
+        ElseIf Me.workspaceDataList.LawMainDataType = FrameWork.Com.LawMainDataWorkType.REV_CMD And Me.LawWorkDetType = Com.LawWorkDetType.OriginalJoMun Then
 
             FrameWork.Com.LoadingHelper.LoadingMessageFirst("개정문을 분리하고 있습니다.")
 
@@ -356,13 +356,13 @@ Public Class StyleFactory
         Return styler.onStyleHwp(sData, LawWorkDetType, doSimple)
     End Function
 
-    Public Function setStyle(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, Optional ByVal indexType As FrameWork.Com.LawPartType = Com.LawPartType.NONE, Optional ByVal styleType As FrameWork.Com.ContextStyleType = Com.ContextStyleType.NONE) As Boolean
+    Public Function setStyle(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, Optional ByVal indexType As FrameWork.Com.LawPartType = Com.LawPartType.NULL, Optional ByVal styleType As FrameWork.Com.ContextStyleType = Com.ContextStyleType.ANY) As Boolean
 
         Return styler.setStyle(HwpCtl, indexType, styleType)
 
     End Function
 
-    Public Function addContents(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, ByVal inText As String, Optional ByVal styleType As FrameWork.Com.ContextStyleType = Com.ContextStyleType.NONE) As Boolean
+    Public Function addContents(ByRef HwpCtl As FrameWork.HwpControl.LEHwpEdit, ByVal inText As String, Optional ByVal styleType As FrameWork.Com.ContextStyleType = Com.ContextStyleType.ANY) As Boolean
 
         Return styler.addContents(HwpCtl, inText, styleType)
 
@@ -388,15 +388,15 @@ Public Class StyleFactory
         ' different controller. BASICPLAN always uses FULL and ignores OutDocumentType and
         ' showLoading.
         Select Case LawWorkDetType
-            Case FrameWork.Com.LawWorkDetType.CONTENTS, FrameWork.Com.LawWorkDetType.SIMPLE
-                If LawViewType = Com.LawViewType.NEW_LAW Then
+            Case FrameWork.Com.LawWorkDetType.OriginalJoMun, FrameWork.Com.LawWorkDetType.ModifiedJoMun
+                If LawViewType = Com.LawViewType.BODY Then
                     dTreeUtil = New StyleLawBodyImpl(Me.workspaceDataList, LawViewType, LawWorkDetType, OutDocumentType, showLoading)
                 Else
                     dTreeUtil = New StyleLawADImpl(Me.workspaceDataList, LawViewType, LawWorkDetType, OutDocumentType, showLoading)
                 End If
-            Case FrameWork.Com.LawWorkDetType.REVCOMMAND
+            Case FrameWork.Com.LawWorkDetType.RevisionCommand
                 dTreeUtil = New StyleRevCommandImpl(Me.workspaceDataList, LawViewType, LawWorkDetType, OutDocumentType, showLoading)
-            Case FrameWork.Com.LawWorkDetType.BASICPLAN
+            Case FrameWork.Com.LawWorkDetType.LawContentPlan
                 dTreeUtil = New basicContentPlanStyle(Me.workspaceDataList, LawViewType, LawWorkDetType, FrameWork.Com.OutDocumentType.FULL)
             ' An unsupported work type throws, which makes the constructor throw.
             Case Else

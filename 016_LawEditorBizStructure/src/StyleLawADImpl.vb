@@ -256,9 +256,9 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
             ' ending with the partial-revision tail. When it is a REPLACE_TEXT command it is
             ' marked as attached, which gives it a two-space prefix and the PART style instead
             ' of a level indent.
-            If eachText.Trim.EndsWith("한다.") And styleType = ContextStyleType.REVISION_TEXT Then
-                If indexType = LawPartType.HANG And eachText.Trim.EndsWith(RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.PartRev) Then
-                    styleType = ContextStyleType.TEXT
+            If eachText.Trim.EndsWith("한다.") And styleType = ContextStyleType.BODY_REVDESC Then
+                If indexType = LawPartType.HA And eachText.Trim.EndsWith(RevisionCompareDefine.DOC_COMMAND_TAIL_DESC.PartRev) Then
+                    styleType = ContextStyleType.CONTENTS
                 Else
                     If RevCommandParseUtil.getCommandType(eachText) = RevCommandDescType.REPLACE_TEXT Then
                         isAttachRevTextPara = True
@@ -266,13 +266,13 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 End If
             End If
 
-            If styleType = ContextStyleType.APPENDIX_TITLE AndAlso Regex.IsMatch(eachText.Trim, PatternDefined.AD_TITLE_ANC_APPENDIX) Then
+            If styleType = ContextStyleType.AD_TITLE AndAlso Regex.IsMatch(eachText.Trim, PatternDefined.AD_TITLE_ANC_APPENDIX) Then
                 reqHwpCtrl.UtilHwp.MoveParaBegin()
                 reqHwpCtrl.UtilHwp.SelectPara()
                 reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.BUCHICK_MAIN)
                 reqHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 0))
                 reqHwpCtrl.UtilHwp.SelectPara()
-                reqHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.None)
+                reqHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both)
                 reqHwpCtrl.UtilHwp.MoveParaBegin()
 
                 Dim regexBCMain As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex(PatternDefined.AD_TITLE_ANC_APPENDIX)
@@ -310,7 +310,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
 
                 Dim revType As RevCommandDescType = RevCommandDescType.REPLACE_DELETE
 
-                If styleType = ContextStyleType.REVISION_TEXT Then
+                If styleType = ContextStyleType.BODY_REVDESC Then
                     revType = RevCommandParseUtil.getCommandType(newText)
                 End If
 
@@ -343,12 +343,12 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
 
                     reqHwpCtrl.UtilHwp.SetPos(0, paraNum, 0)
 
-                ElseIf paraNum > 3 AndAlso indexType >= LawPartType.LIST_NO AndAlso indexType < LawPartType.GAMOK Then
+                ElseIf paraNum > 3 AndAlso indexType >= LawPartType.HO AndAlso indexType < LawPartType.MO Then
                     reqHwpCtrl.UtilHwp.MovePrevPara()
                     Dim beforeIndexText As String = reqHwpCtrl.UtilHwp.GetParaText()
                     indexTypeUpdated = IndexParser.ITEM_LIST_TYPE(beforeIndexText)
 
-                    If beforeIndexText.Trim.Length > 0 AndAlso (indexTypeUpdated < LawPartType.LIST_NO Or indexTypeUpdated >= LawPartType.GAMOK) Then
+                    If beforeIndexText.Trim.Length > 0 AndAlso (indexTypeUpdated < LawPartType.HO Or indexTypeUpdated >= LawPartType.MO) Then
                         reqHwpCtrl.UtilHwp.MoveParaEnd()
                         reqHwpCtrl.UtilHwp.InsertEnter()
 
@@ -361,11 +361,11 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 newText = UtilString.NTrim(newText)
                 newText = newText.Trim
 
-                If styleType = ContextStyleType.REVISION_TEXT And isAttachRevTextPara Then
+                If styleType = ContextStyleType.BODY_REVDESC And isAttachRevTextPara Then
                     newText = "  " + newText
 
                 ElseIf indexType = LawPartType.PART Then
-                    If indexTypeUpdated = LawPartType.APPENDIX Then
+                    If indexTypeUpdated = LawPartType.NAME_AT Then
                         newText = IndexParser.ITEM_TYPE_INDT_TEXT(indexType) + newText
                     ElseIf indexTypeUpdated = LawPartType.SUB_ITEM Then
                         newText = IndexParser.ITEM_TYPE_INDT_TEXT(indexTypeUpdated) + "  " + newText
@@ -378,7 +378,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
 
                 ' Revision text that is not attached gets two spaces in front of its level
                 ' indent. Attached revision text gets the two spaces only.
-                If styleType = ContextStyleType.REVISION_TEXT And Not isAttachRevTextPara Then
+                If styleType = ContextStyleType.BODY_REVDESC And Not isAttachRevTextPara Then
                     newText = "  " + newText
                 End If
 
@@ -394,7 +394,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 reqHwpCtrl.UtilHwp.SelectPara()
 
                 ' Revision text uses the OLD_NEW variant of the style.
-                If styleType = ContextStyleType.REVISION_TEXT Then
+                If styleType = ContextStyleType.BODY_REVDESC Then
                     If isAttachRevTextPara Then
                         reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.PART, LawWorkDetType.NONE, LawViewType.OLD_NEW)
                     Else
@@ -417,16 +417,16 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 reqHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO)
                 reqHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 0))
                 reqHwpCtrl.UtilHwp.SelectPara()
-                reqHwpCtrl.UtilHwp.SetAlignType()
+                reqHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both)
 
-                If styleType <> ContextStyleType.REVISION_TEXT Then
+                If styleType <> ContextStyleType.BODY_REVDESC Then
                     Dim isCheckList As Boolean = False
 
-                    If indexType >= LawPartType.LIST_NO And indexType <= LawPartType.GAMOK Then
+                    If indexType >= LawPartType.HO And indexType <= LawPartType.MO Then
                         isCheckList = True
                     End If
 
-                    If isCheckList Or indexType = LawPartType.APPENDIX Then
+                    If isCheckList Or indexType = LawPartType.NAME_AT Then
                         reqHwpCtrl.UtilHwp.MoveParaBegin()
 
                         Dim t As Integer = 0
@@ -436,7 +436,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                         ' ")". Without one it stops at the first space, then at "삭제", and
                         ' otherwise covers the whole paragraph. Offsets come from the text as
                         ' it was before re-indenting.
-                        If indexType = LawPartType.GAMOK Then
+                        If indexType = LawPartType.MO Then
                             If eachText.Contains(")") Then
                                 reqHwpCtrl.UtilHwp.SelectBlock(paraNum, t, paraNum, t + eachText.IndexOf(")") + 1)
                             ElseIf eachText.Contains(" ") Then
@@ -511,7 +511,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 reqHwpCtrl.UtilHwp.InsertText(inText.Trim)
             End If
 
-            updateStyle(reqHwpCtrl, LawPartType.BUCHICK_MAIN, ContextStyleType.APPENDIX_TITLE)
+            updateStyle(reqHwpCtrl, LawPartType.BUCHICK_MAIN, ContextStyleType.AD_TITLE)
 
             reqHwpCtrl.UtilHwp.MoveParaEnd()
 
@@ -529,7 +529,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
             ' past blank ones, and when the line found is a 가목 line the text is appended to it
             ' after a space. Otherwise it is written at the original cursor position with a
             ' two-space indent.
-            If textIndexTypeUpdated = LawPartType.HANG And t = 1 Then
+            If textIndexTypeUpdated = LawPartType.HA And t = 1 Then
                 Dim ct As String = reqHwpCtrl.UtilHwp.GetParaText()
                 Dim cc As Integer = 0
 
@@ -540,19 +540,19 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                     If cc > 10 Then Exit While
                 End While
 
-                If IndexParser.ITEM_LIST_TYPE(ct) = LawPartType.GAMOK Then
+                If IndexParser.ITEM_LIST_TYPE(ct) = LawPartType.MO Then
                     Dim c0, c1, c2 As Integer
 
                     reqHwpCtrl.UtilHwp.MoveParaEnd()
                     reqHwpCtrl.UtilHwp.GetPos(c0, c1, c2)
                     reqHwpCtrl.UtilHwp.InsertText(" " + inText)
 
-                    updateStyle(reqHwpCtrl, LawPartType.GAMOK)
+                    updateStyle(reqHwpCtrl, LawPartType.MO)
                 Else
                     reqHwpCtrl.UtilHwp.SetPos(origialHang, origialText, origialLine)
                     reqHwpCtrl.UtilHwp.InsertText("  " + inText)
 
-                    updateStyle(reqHwpCtrl, LawPartType.HANG)
+                    updateStyle(reqHwpCtrl, LawPartType.HA)
                 End If
 
                 reqHwpCtrl.UtilHwp.MoveNextPara()
@@ -569,12 +569,12 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                 ' origialText holds the paragraph number from GetPos. The rule for the empty
                 ' paragraph is the same as in updateStyle, and the cursor then returns to the
                 ' insertion line.
-                If origialText > 3 AndAlso textIndexTypeUpdated >= LawPartType.LIST_NO AndAlso textIndexTypeUpdated < LawPartType.GAMOK Then
+                If origialText > 3 AndAlso textIndexTypeUpdated >= LawPartType.HO AndAlso textIndexTypeUpdated < LawPartType.MO Then
                     reqHwpCtrl.UtilHwp.MovePrevPara()
                     Dim beforeIndexText As String = reqHwpCtrl.UtilHwp.GetParaText()
                     beforeIndexType = IndexParser.ITEM_LIST_TYPE(beforeIndexText)
 
-                    If beforeIndexText.Trim.Length > 0 AndAlso (beforeIndexType < LawPartType.LIST_NO Or beforeIndexType >= LawPartType.GAMOK) Then
+                    If beforeIndexText.Trim.Length > 0 AndAlso (beforeIndexType < LawPartType.HO Or beforeIndexType >= LawPartType.MO) Then
                         reqHwpCtrl.UtilHwp.MoveParaEnd()
                         reqHwpCtrl.UtilHwp.InsertEnter()
                     End If
@@ -591,7 +591,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
 
         ' Every path except the joined first 항 ends with a fresh empty paragraph, so the next
         ' insertText starts on a clean line.
-        If Not (textIndexTypeUpdated = LawPartType.HANG And t = 1) Then
+        If Not (textIndexTypeUpdated = LawPartType.HA And t = 1) Then
             reqHwpCtrl.UtilHwp.MoveParaEnd()
             reqHwpCtrl.UtilHwp.InsertEnter()
         End If

@@ -71,12 +71,12 @@ Public Class StyleLawBodyImpl
         hwpDataRev = bodyHwpCtrl.UtilHwp.GetData(False)
         Dim pLawPartList As List(Of LawPart) = parser.parseContents(hwpDataRev, True)
 
-        If WorkDetType = LawWorkDetType.ORIGINAL Then
+        If WorkDetType = LawWorkDetType.OriginalJoMun Then
             If revCoreData.m_body_ctxt_data.OriginalPart Is Nothing Then revCoreData.m_body_ctxt_data.OriginalPart = New bodyPartContexts
             revCoreData.m_body_ctxt_data.OriginalPart.PartLawList = pLawPartList
 
             hwpDataRev = parser.m_style_hwpd_ori
-        ElseIf WorkDetType = LawWorkDetType.REVISE Then
+        ElseIf WorkDetType = LawWorkDetType.ModifiedJoMun Then
 
             If revCoreData.m_body_ctxt_data.ModifiedPart Is Nothing Then revCoreData.m_body_ctxt_data.ModifiedPart = New bodyPartContexts
             revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList = pLawPartList
@@ -95,12 +95,12 @@ Public Class StyleLawBodyImpl
         bodyHwpCtrl.UtilHwp.SetData(hwpDataRev, False)
 
         ' 원문에서는 밑줄속성 제거.
-        If WorkDetType = LawWorkDetType.ORIGINAL Then
+        If WorkDetType = LawWorkDetType.OriginalJoMun Then
             ' 밑줄 속성 삭제
             bodyHwpCtrl.UtilHwp.setUnderLine(False, "ALL")
         End If
 
-        If WorkDetType = LawWorkDetType.REVISE Then
+        If WorkDetType = LawWorkDetType.ModifiedJoMun Then
             ' 밑줄 속성 삭제
             bodyHwpCtrl.UtilHwp.setUnderLine(False, "ALL")
         End If
@@ -176,10 +176,10 @@ Public Class StyleLawBodyImpl
             ActionhwpCtrl.UtilHwp.SetData(sHwpData, False)
             ActionhwpCtrl.UtilHwp.removeAllHyperlink()
 
-            If jomunType = LawWorkDetType.ORIGINAL Or jomunType = LawWorkDetType.REVISE Then
+            If jomunType = LawWorkDetType.OriginalJoMun Or jomunType = LawWorkDetType.ModifiedJoMun Then
                 Dim hwpUtilLawStyle As New UtilLawStyle(ActionhwpCtrl)
                 hwpUtilLawStyle.lawHwpStyleWithImage()
-                If jomunType = LawWorkDetType.REVISE Then
+                If jomunType = LawWorkDetType.ModifiedJoMun Then
                     redrawAllIntent(ActionhwpCtrl, LawViewUserIntent)
                 End If
             ElseIf jomunType = LawWorkDetType.SUPPORT Then
@@ -342,8 +342,8 @@ END_FORM:
     ''' <param name="indexType">조문 구분</param>
     ''' <param name="styleType">변경 스타일 종류</param>
     ''' <returns>성공시 : true, 실패시 : false</returns>
-    Friend Overrides Function updateStyle(ByRef reqHwpCtrl As LEHwpEdit, Optional ByVal indexType As LawPartType = LawEditor.FrameWork.Com.LawPartType.UNKNOWN, _
-                                          Optional ByVal styleType As LawEditor.FrameWork.Com.ContextStyleType = LawEditor.FrameWork.Com.ContextStyleType.LOCAL_STYPE) As Boolean
+    Friend Overrides Function updateStyle(ByRef reqHwpCtrl As LEHwpEdit, Optional ByVal indexType As LawPartType = LawEditor.FrameWork.Com.LawPartType.NULL, _
+                                          Optional ByVal styleType As LawEditor.FrameWork.Com.ContextStyleType = LawEditor.FrameWork.Com.ContextStyleType.ANY) As Boolean
         Dim nowLIne As String
         Dim pIndexType As LawPartType
         Dim nowLineLevel As Integer
@@ -365,7 +365,7 @@ END_FORM:
             reqHwpCtrl.UtilHwp.MoveParaBegin()
             reqHwpCtrl.UtilHwp.SelectPara()
 
-            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.REGUIDE, LawWorkDetType.ORIGINAL)
+            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.REGUIDE, LawWorkDetType.OriginalJoMun)
             reqHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 0))
             reqHwpCtrl.UtilHwp.SetAlignType(3)
 
@@ -436,8 +436,8 @@ END_FORM:
                 indexContent = nowLIne
 
                 '변환 문자 
-                indexContent = CheckQMark.updatePlain(indexContent, QMarkType.SINGLE_EXT_MINUS)
-                indexContent = CheckQMark.updatePlain(indexContent, QMarkType.DOUBLE_EXT_MINUS)
+                indexContent = CheckQMark.updatePlain(indexContent, QMarkType.SQM)
+                indexContent = CheckQMark.updatePlain(indexContent, QMarkType.DQM)
 
                 indexContent = TextCorrectUtil.updateSpecChars(indexContent)
 
@@ -447,19 +447,19 @@ END_FORM:
                     Return True
                 End If
 
-                pIndexType = LawPartType.UNKNOWN
+                pIndexType = LawPartType.NULL
                 ' When no type is given, the code walks back up to 11 paragraphs to find the
                 ' nearest one with a known type. The caret then returns to nowLPara.
-                If indexType = LawPartType.UNKNOWN Then
+                If indexType = LawPartType.NULL Then
                     Dim findindex As String = "", findx As Integer = 0
 
                     pIndexType = IndexParser.ITEM_LIST_TYPE(findindex)
-                    Do While findindex.Trim.Length = 0 Or pIndexType = LawPartType.UNKNOWN
+                    Do While findindex.Trim.Length = 0 Or pIndexType = LawPartType.NULL
 
                         reqHwpCtrl.UtilHwp.MovePrevPara()
                         findindex = reqHwpCtrl.UtilHwp.GetParaText()
                         pIndexType = IndexParser.ITEM_LIST_TYPE(findindex)
-                        If pIndexType <> LawPartType.UNKNOWN Then
+                        If pIndexType <> LawPartType.NULL Then
                             Exit Do
                         End If
                         findx = findx + 1
@@ -468,7 +468,7 @@ END_FORM:
                         End If
                     Loop
                     reqHwpCtrl.UtilHwp.SetPos(0, nowLPara, 0)
-                ElseIf (nowLPara > 3 And (indexType >= LawPartType.JANG_DAEBON_INDEX And indexType < LawPartType.JOMUN_INDEX)) Then
+                ElseIf (nowLPara > 3 And (indexType >= LawPartType.PY And indexType < LawPartType.JO)) Then
 
                     '2015.4.3
                     reqHwpCtrl.UtilHwp.MovePrevPara()
@@ -476,7 +476,7 @@ END_FORM:
                     pIndexType = IndexParser.ITEM_LIST_TYPE(prevLine)
                     If prevLine.Trim.Length > 0 Then
 
-                        If (pIndexType < LawPartType.JANG_DAEBON_INDEX Or pIndexType >= LawPartType.JOMUN_INDEX) Then
+                        If (pIndexType < LawPartType.PY Or pIndexType >= LawPartType.JO) Then
                             ''편,장,절,관  이전 문자열과 중복되면 문단 분리
                             reqHwpCtrl.UtilHwp.MoveParaEnd()
                             reqHwpCtrl.UtilHwp.InsertEnter(True)
@@ -498,7 +498,7 @@ END_FORM:
                     '개정이유
                     Dim cmdParser As New RevCommandParser
                     If cmdParser.getCommandType(indexContent) = RevCommandDescType.RESON Then
-                        pIndexType = LawPartType.JOMUN_INDEX
+                        pIndexType = LawPartType.JO
                         isNeedNewLineParaSub = True
                     Else
                         isNeedNewLineParaPrev = True
@@ -508,14 +508,14 @@ END_FORM:
                 Dim prevParName As Integer
                 Dim strclevelstging As String
 
-                If indexType = LawPartType.UNKNOWN Then
+                If indexType = LawPartType.NULL Then
                     ' And binds tighter than Or, so this reads: (starts with "[" and ends with
                     ' "]") or starts with "[시행일".
                     If nowLIne.Trim.StartsWith("[") And nowLIne.Trim.EndsWith("]") Or nowLIne.Trim().StartsWith("[시행일") Then
                         indexContent = "  " & indexContent.Trim()
                     ElseIf pIndexType = LawPartType.BAEGYUNG_INDEX Then
                         indexContent = IndexParser.ITEM_TYPE_INDT_TEXT(indexType, 0) & indexContent.Trim()
-                    ElseIf pIndexType = LawPartType.HANG_INDEX_PREFIX Then
+                    ElseIf pIndexType = LawPartType.HA Then
                         indexContent = IndexParser.ITEM_TYPE_INDT_TEXT(pIndexType, 0) & "  " + indexContent.Trim()
                     Else
                         ' A line without a known type is indented one level below the nearest
@@ -622,7 +622,7 @@ END_FORM:
                                             UtilHttpWeb.downloadImage(image_src, tempImageFile)
                                             If File.Exists(tempImageFile) Then
 
-                                                Dim imageFile As Image = Image.FromFile(tempImageFile)
+                                                Dim imageFile As System.Drawing.Image = System.Drawing.Image.FromFile(tempImageFile)
                                                 If imageFile.Height <= 14 Then
                                                     image_width = imageFile.Width
                                                     image_height = imageFile.Height
@@ -662,27 +662,27 @@ END_FORM:
                 reqHwpCtrl.UtilHwp.MoveParaBegin()
                 reqHwpCtrl.UtilHwp.SelectPara()
 
-                If indexType = LawPartType.UNKNOWN Then
+                If indexType = LawPartType.NULL Then
                     If isNeedNewLineParaPrev Then
                         If nowLIne.Trim.StartsWith("[") And nowLIne.Trim.EndsWith("]") Or nowLIne.Trim().StartsWith("[시행일") Then
-                            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JOMUN_INDEX, LawWorkDetType.SUPPORT)
+                            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JO, LawWorkDetType.SUPPORT)
                         Else
                             reqHwpCtrl.UtilHwp.setHwpStyle(pIndexType, LawWorkDetType.SUPPORT)
                         End If
                     ElseIf isNeedNewLineParaSub Then
-                        reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JOMUN_TITLE_SUB, LawWorkDetType.ORIGINAL)
+                        reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JOMUN_TITLE_SUB, LawWorkDetType.OriginalJoMun)
                     Else
                         If nowLIne.Trim.StartsWith("[") And nowLIne.Trim.EndsWith("]") Or nowLIne.Trim().StartsWith("[시행일") Then
-                            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JOMUN_INDEX, LawWorkDetType.ORIGINAL)
+                            reqHwpCtrl.UtilHwp.setHwpStyle(LawPartType.JO, LawWorkDetType.OriginalJoMun)
                         Else
-                            reqHwpCtrl.UtilHwp.setHwpStyle(pIndexType, LawWorkDetType.ORIGINAL)
+                            reqHwpCtrl.UtilHwp.setHwpStyle(pIndexType, LawWorkDetType.OriginalJoMun)
                         End If
                     End If
                 Else
                     If isNeedNewLineParaPrev Then
                         reqHwpCtrl.UtilHwp.setHwpStyle(indexType, LawWorkDetType.SUPPORT)
                     Else
-                        reqHwpCtrl.UtilHwp.setHwpStyle(indexType, LawWorkDetType.ORIGINAL)
+                        reqHwpCtrl.UtilHwp.setHwpStyle(indexType, LawWorkDetType.OriginalJoMun)
                     End If
                 End If
                 reqHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO)
@@ -745,15 +745,15 @@ END_FORM:
 
                 ' For headings, only the index part is set in the gothic font. For example, in
                 ' "제3조(목적) 이 법은" the first 7 characters, "제3조(목적)", are selected.
-                If ((indexType >= LawPartType.JANG_DAEBON_INDEX And indexType <= LawPartType.JOMUN_INDEX) Or indexType = LawPartType.BAEGYUNG_INDEX) Then
+                If ((indexType >= LawPartType.PY And indexType <= LawPartType.JO) Or indexType = LawPartType.BAEGYUNG_INDEX) Then
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
 
                     col_indx_no = 0
                     reqHwpCtrl.UtilHwp.GetPos(Nothing, endline, col_indx_no)
                     nowLIne = reqHwpCtrl.UtilHwp.GetParaText()
 
-                    If indexType = LawPartType.JOMUN_INDEX Then
-                        Dim indexSymbol As String = IndexParser.getIndexSymbol((nowLIne), LawPartType.UNKNOWN, 0, 0)
+                    If indexType = LawPartType.JO Then
+                        Dim indexSymbol As String = IndexParser.getIndexSymbol((nowLIne), LawPartType.NULL, 0, 0)
 
                         If nowLIne.Contains("]") And nowLIne.Replace(" ", "").Trim.StartsWith(indexSymbol & "[") Then
                             ' The bracketed form counts as an article title only if the text
@@ -876,7 +876,7 @@ END_FORM:
             End If
 
             reqHwpCtrl.UtilHwp.InsertText(curLine)
-            updateStyle(reqHwpCtrl, LawPartType.UNKNOWN, ContextStyleType.COMMENT)
+            updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.COMMENT)
 
             reqHwpCtrl.UtilHwp.InsertEnter(True)
 
@@ -892,7 +892,7 @@ END_FORM:
             End If
 
             reqHwpCtrl.UtilHwp.InsertText(curLine)
-            updateStyle(reqHwpCtrl, LawPartType.UNKNOWN, ContextStyleType.COMMENT_MAIN)
+            updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.COMMENT_MAIN)
 
             reqHwpCtrl.UtilHwp.InsertEnter(True)
 
@@ -903,7 +903,7 @@ END_FORM:
             End If
 
             reqHwpCtrl.UtilHwp.InsertData(curLine)
-            updateStyle(reqHwpCtrl, LawPartType.UNKNOWN, ContextStyleType.TBL_IN)
+            updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.TBL_IN)
 
             reqHwpCtrl.UtilHwp.InsertEnter(True)
 
@@ -916,11 +916,11 @@ END_FORM:
                 reqHwpCtrl.UtilHwp.ApplyIndexStyle("", LawPartType.JOMUN_TITLE_SUB)
                 reqHwpCtrl.UtilHwp.InsertText("  " & inText)
             Else
-                reqHwpCtrl.UtilHwp.ApplyIndexStyle("  ", LawPartType.MOK_INDEX_PREFIX)
+                reqHwpCtrl.UtilHwp.ApplyIndexStyle("  ", LawPartType.HO)
                 reqHwpCtrl.UtilHwp.InsertText("  " & inText)
             End If
 
-            updateStyle(reqHwpCtrl, LawPartType.UNKNOWN, ContextStyleType.TBL_EN)
+            updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.TBL_EN)
 
         Else
             If inText.Trim.Length > 0 Then
@@ -932,7 +932,7 @@ END_FORM:
 
                 ' An article symbol without "(" in its first 10 characters and followed by " 각",
                 ' such as "제3조 각 호", is treated as a reference, not a heading.
-                If pIndexType = LawPartType.JOMUN_INDEX And LawEditor.FrameWork.Com.UtilString.getBlank(inText, True).Length > 0 Then
+                If pIndexType = LawPartType.JO And LawEditor.FrameWork.Com.UtilString.getBlank(inText, True).Length > 0 Then
                     '(\([\d| ]{1,}\))[조]{1}[의]{1}[\d| ]{1,}  1 번째 패턴 값에 () 없는 경우 문단 스타일 변경된 문단이 매번  삭제 됨.
                     If inText.IndexOf("(") < 0 OrElse inText.IndexOf("(") > 10 Then
 
@@ -950,7 +950,7 @@ END_FORM:
                 ' The code looks back up to 11 paragraphs. If the counts of "[" and "]" differ,
                 ' the text lies inside a bracketed block and loses its heading type. The caret is
                 ' then restored and the numbers are read again.
-                If styleType = ContextStyleType.LOCAL_STYPE And pIndexType >= LawPartType.JANG_DAEBON_INDEX And pIndexType <= LawPartType.HANG_INDEX_PREFIX Then
+                If styleType = ContextStyleType.ANY And pIndexType >= LawPartType.PY And pIndexType <= LawPartType.HA Then
 
                     While True
                         Dim text As String
@@ -980,7 +980,7 @@ END_FORM:
                 Dim isSubPara As Boolean = False, prevLine As String = ""
                 ' Untyped text that follows an article heading ending in ")", or a short "제N조"
                 ' line under 7 characters, becomes a title sub joined to that heading's paragraph.
-                If pIndexType = LawPartType.UNKNOWN AndAlso reqHwpCtrl.UtilHwp.GetPara > 0 Then
+                If pIndexType = LawPartType.NULL AndAlso reqHwpCtrl.UtilHwp.GetPara > 0 Then
 
                     prevLine = reqHwpCtrl.UtilHwp.GetParaText().Trim()
                     If prevLine.Trim.Length = 0 Then
@@ -992,7 +992,7 @@ END_FORM:
                     prevLineType = IndexParser.ITEM_LIST_TYPE(prevLine)
 
                     If prevLine.Trim.Length > 0 Then
-                        If prevLine.Length > 0 AndAlso prevLineType = LawPartType.JOMUN_INDEX AndAlso prevLine.Trim.EndsWith(")") Then
+                        If prevLine.Length > 0 AndAlso prevLineType = LawPartType.JO AndAlso prevLine.Trim.EndsWith(")") Then
 
                         ElseIf (prevLine.StartsWith("제")) AndAlso prevLine.Trim.EndsWith("조") AndAlso prevLine.Length < 7 Then
                         Else
@@ -1058,7 +1058,7 @@ LABLE_MOVE_NO_PARA:
                     End If
                     reqHwpCtrl.UtilHwp.InsertText(" " & inText)
 
-                    updateStyle(reqHwpCtrl, LawPartType.UNKNOWN)
+                    updateStyle(reqHwpCtrl, LawPartType.NULL)
 
                     '문단이 조문인경우 조문의 문단수가 1 인경우 문단 삽입후 조문단위 스타일 적용
                 ElseIf ((pIndexType = LawPartType.JOMUN_TITLE_SUB And clevel <= 1) Or isSubPara) Then
@@ -1073,7 +1073,7 @@ LABLE_MOVE_NO_PARA:
                     ' AndAlso binds tighter than OrElse. If prevLine is an article heading, the
                     ' text is appended to it as JOMUN_INDEX. Otherwise it goes at the original
                     ' caret as JOMUN_TITLE_SUB.
-                    If IndexParser.ITEM_LIST_TYPE(prevLine) = LawPartType.JOMUN_INDEX AndAlso (prevLine.Trim.EndsWith(")") Or prevLine.Trim.EndsWith("]")) OrElse _
+                    If IndexParser.ITEM_LIST_TYPE(prevLine) = LawPartType.JO AndAlso (prevLine.Trim.EndsWith(")") Or prevLine.Trim.EndsWith("]")) OrElse _
                         (prevLine.Trim.StartsWith("제") Or prevLine.Trim.StartsWith("第")) AndAlso (prevLine.Trim.EndsWith("조") Or prevLine.Trim.EndsWith("條")) AndAlso prevLine.Trim.Length < 7 Then
 
                         reqHwpCtrl.UtilHwp.MoveParaEnd()
@@ -1081,7 +1081,7 @@ LABLE_MOVE_NO_PARA:
                         reqHwpCtrl.UtilHwp.GetPos(strPos, colNumber, colSNumber)
                         reqHwpCtrl.UtilHwp.InsertText(" " & inText)
 
-                        updateStyle(reqHwpCtrl, LawPartType.JOMUN_INDEX)
+                        updateStyle(reqHwpCtrl, LawPartType.JO)
                     Else
                         reqHwpCtrl.UtilHwp.SetPos(strp, strl, strc)
                         reqHwpCtrl.UtilHwp.InsertText("  " & inText)
@@ -1098,15 +1098,15 @@ LABLE_MOVE_NO_PARA:
                         reqHwpCtrl.UtilHwp.InsertEnter(True)
                     End If
 
-                    Dim prevParaType As LawPartType = LawPartType.UNKNOWN
+                    Dim prevParaType As LawPartType = LawPartType.NULL
                     ' This is the same heading separation as in updateStyle. Here strl = 0 also
                     ' triggers it.
-                    If pIndexType >= LawPartType.JANG_DAEBON_INDEX AndAlso pIndexType < LawPartType.JOMUN_INDEX Then
+                    If pIndexType >= LawPartType.PY AndAlso pIndexType < LawPartType.JO Then
                         reqHwpCtrl.UtilHwp.MovePrevPara()
                         Dim prevParaText As String = reqHwpCtrl.UtilHwp.GetParaText()
                         prevParaType = IndexParser.ITEM_LIST_TYPE(prevParaText)
                         If prevParaText.Trim.Length > 0 Or strl = 0 Then
-                            If prevParaType < LawPartType.JANG_DAEBON_INDEX OrElse prevParaType >= LawPartType.JOMUN_INDEX Then
+                            If prevParaType < LawPartType.PY OrElse prevParaType >= LawPartType.JO Then
                                 ''편,장,절,관  이전 문자열과 중복되면 문단 분리
                                 reqHwpCtrl.UtilHwp.MoveParaEnd()
                                 reqHwpCtrl.UtilHwp.InsertEnter(True)
@@ -1202,11 +1202,11 @@ LABLE_MOVE_NO_PARA:
                 reqHwpCtl.UtilHwp.GetPos(strp, nowParclevel, strc)
                 nowLine = reqHwpCtl.UtilHwp.GetParaText()
 
-                nowLineType = LawPartType.UNKNOWN
+                nowLineType = LawPartType.NULL
                 IndexParser.getIndexInfo(nowLine, nowLineType, jomunindx1, nowParclevelTmp)
 
                 '라인에서 포함된 인덱스 및 문단위치 set
-                diffType = LawPartType.UNKNOWN
+                diffType = LawPartType.NULL
                 ctntSymbolstr = ""
                 insertIndex = 0
 
@@ -1222,7 +1222,7 @@ LABLE_MOVE_NO_PARA:
 
                 If ctntSymbolstr.Trim.Length > 0 Then
 
-                    diffType_s = LawPartType.UNKNOWN
+                    diffType_s = LawPartType.NULL
 
                     IndexParser.getIndexInfo(ctntSymbolstr, diffType_s, diffIndex_s, ParClevel)
 
@@ -1248,7 +1248,7 @@ LABLE_MOVE_NO_PARA:
 
                         If nexttext.Trim.Length > 0 Then
                             IndexParser.getIndexInfo(nexttext, diffType_s, nextIdxNo, nextIdxSNo)
-                            If diffType_s > LawPartType.HANG_INDEX_PREFIX Or diffType_s < LawPartType.JANG_DAEBON_INDEX Then
+                            If diffType_s > LawPartType.HA Or diffType_s < LawPartType.PY Then
                                 GoTo LABLE_CONTINUE_IS_BREAK
                             End If
 
@@ -1258,7 +1258,7 @@ LABLE_MOVE_NO_PARA:
                                 End If
                                 isinsert = False
                                 Exit Do
-                            ElseIf (diffType >= LawPartType.JOMUN_INDEX And diffType_s < LawPartType.JOMUN_INDEX And diffType_s >= LawPartType.JANG_DAEBON_INDEX) Then
+                            ElseIf (diffType >= LawPartType.JO And diffType_s < LawPartType.JO And diffType_s >= LawPartType.PY) Then
                                 GoTo LABLE_CONTINUE_IS_BREAK
 
                             ElseIf diffType > diffType_s Then
@@ -1280,7 +1280,7 @@ LABLE_CONTINUE_IS_BREAK:
                     Loop
                     reqHwpCtl.UtilHwp.SetPos(strp, nowParclevel, insertIndex)
                     ' Types above HANG_INDEX_PREFIX are never split off.
-                    If diffType > LawPartType.HANG_INDEX_PREFIX Or diffType_s < LawPartType.JANG_DAEBON_INDEX Then
+                    If diffType > LawPartType.HA Or diffType_s < LawPartType.PY Then
                         isinsert = False
                     End If
 
@@ -1300,11 +1300,11 @@ LABLE_CONTINUE_IS_BREAK:
 
                             reqHwpCtl.UtilHwp.setHwpStyle(diffType)
 
-                            If diffType >= LawPartType.JANG_DAEBON_INDEX And diffType <= LawPartType.JOMUN_INDEX Then
+                            If diffType >= LawPartType.PY And diffType <= LawPartType.JO Then
                                 reqHwpCtl.UtilHwp.MoveParaBegin()
                                 nexttext = reqHwpCtl.UtilHwp.GetParaText()
 
-                                If diffType <= LawPartType.JOMUN_INDEX Then
+                                If diffType <= LawPartType.JO Then
                                     If nexttext.IndexOf("(") > 0 And nexttext.IndexOf("(") < 10 And nexttext.IndexOf(")") > nexttext.IndexOf("(") Then
                                         reqHwpCtl.UtilHwp.findText(nexttext.Substring(0, nexttext.IndexOf(")") + 1))
                                     ElseIf nexttext.Trim.IndexOf("조") > 0 Then
@@ -1342,7 +1342,7 @@ LABLE_CONTINUE_IS_BREAK:
 
 
                 '2015.5.26 조 처리 수정 
-                If nowLineType >= LawPartType.JANG_DAEBON_INDEX And nowLineType <= LawPartType.HANG_INDEX_PREFIX Then
+                If nowLineType >= LawPartType.PY And nowLineType <= LawPartType.HA Then
 
                     diffType_s = -1
 
@@ -1351,7 +1351,7 @@ LABLE_CONTINUE_IS_BREAK:
                         For idx = 0 To prevIndxType.Count - 1
                             diffType = prevIndxType(idx)
                             If nowLineType <= diffType Then
-                                If nowLineType >= LawPartType.JANG_DAEBON_INDEX And nowLineType < LawPartType.JOMUN_INDEX Then
+                                If nowLineType >= LawPartType.PY And nowLineType < LawPartType.JO Then
                                     diffType_s = idx
                                 End If
 
@@ -1363,10 +1363,10 @@ LABLE_CONTINUE_IS_BREAK:
                                 ' index of the first entry whose type was equal or deeper.
                                 For sortIndex = prevIndxType.Count - 1 To 0 Step -1
 
-                                    If nowLineType >= LawPartType.JANG_DAEBON_INDEX And nowLineType < LawPartType.JOMUN_INDEX Then
+                                    If nowLineType >= LawPartType.PY And nowLineType < LawPartType.JO Then
 
                                         '상위파트와 관계있는경우 
-                                        If prevIndxType(sortIndex) = LawPartType.JOMUN_INDEX Then
+                                        If prevIndxType(sortIndex) = LawPartType.JO Then
                                             Continue For
                                         End If
                                     ElseIf prevIndxType(sortIndex) = nowLineType Then
@@ -1409,7 +1409,7 @@ LABLE_CONTINUE_IS_BREAK:
                         ' An article line that also contains the first paragraph symbol past its
                         ' start pushes an extra JOMUN_TITLE_SUB entry with range 1. The paragraph
                         ' it opened is then part of the stack.
-                        If nowLineType = LawPartType.JOMUN_INDEX AndAlso nowLine.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) > 0 Then
+                        If nowLineType = LawPartType.JO AndAlso nowLine.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) > 0 Then
                             prevIndxType.Add(LawPartType.JOMUN_TITLE_SUB)
                             prevIdxRange.Add(1)
                             prevIdxNo.Add(0)
@@ -1462,23 +1462,23 @@ LABLE_CONTINUE_IS_BREAK:
             ' that was not found.
             If nextFindIdxSymbol.Trim.Length > 0 AndAlso inText.IndexOf(nextFindIdxSymbol) <= 0 Then
                 '해당 문자열 시작에 인덱스 심볼 없는경우 삭제
-                nextFindIdxType = LawPartType.UNKNOWN
+                nextFindIdxType = LawPartType.NULL
                 nextFindIdxSymbol = ""
                 Exit Sub
             ElseIf nextFindIdxSymbol.Trim.Length > 0 Then
                 If inText.Trim.IndexOf(nextFindIdxSymbol) = 0 Then
-                    nextFindIdxType = LawPartType.UNKNOWN
+                    nextFindIdxType = LawPartType.NULL
                     nextFindIdxSymbol = ""
                 End If
 
                 '인텐트 인식하기위해 사전에 구분선 정리
                 Dim freindx As Integer = 0, fromIndexOf As String = "", validIntext As String = ""
-                Dim tmpValue As LawPartType = LawPartType.UNKNOWN, tmpSymbol As String = ""
+                Dim tmpValue As LawPartType = LawPartType.NULL, tmpSymbol As String = ""
                 ' This narrows to an earlier symbol: the text before the current symbol is
                 ' searched again, at most 12 times. It stops when nothing is found or the prefix
                 ' repeats.
                 Do While True
-                    tmpValue = LawPartType.UNKNOWN
+                    tmpValue = LawPartType.NULL
                     tmpSymbol = ""
                     validIntext = inText.Substring(0, inText.IndexOf(nextFindIdxSymbol))
 
@@ -1519,7 +1519,7 @@ LABLE_CONTINUE_IS_BREAK:
                 Do While validIntext.LastIndexOf("<") > validIntext.LastIndexOf(">") OrElse validIntext.LastIndexOf("[") > validIntext.LastIndexOf("]") OrElse validIntext.LastIndexOf("(") > validIntext.LastIndexOf(")")
                     stPos = inText.IndexOf(nextFindIdxSymbol, stPos + 1)
                     If stPos < 0 Then
-                        nextFindIdxType = LawPartType.UNKNOWN
+                        nextFindIdxType = LawPartType.NULL
                         nextFindIdxSymbol = ""
                         Exit Do
                     End If
@@ -1561,12 +1561,12 @@ LABLE_CONTINUE_IS_BREAK:
 
             Dim tCntntSm_grp_pnv As String
 
-            findType = LawPartType.UNKNOWN
+            findType = LawPartType.NULL
             IndexParser.getIndexInfo(inText, findType, pn, ps)
 
             findSymbol = IndexParser.getIndexStandardSymbol(findType, pn, 0)
 
-            If (findType >= LawPartType.JANG_DAEBON_INDEX And findType <= LawPartType.HANG_INDEX_PREFIX) Then
+            If (findType >= LawPartType.PY And findType <= LawPartType.HA) Then
 
                 tCntntSm_pn_p1 = IndexParser.getIndexStandardSymbol(findType, pn + 1, 0)
                 tCntntSm_pn_ps_p1 = IndexParser.getIndexStandardSymbol(findType, pn, ps + 1)
@@ -1580,14 +1580,14 @@ LABLE_CONTINUE_IS_BREAK:
                 If partType_queue.Count > 0 Then
                     ' Part, chapter, section and sub-section lines take their predictions from the
                     ' first JOMUN_INDEX entry in the stack, not from their own numbers.
-                    If findType >= LawPartType.JANG_DAEBON_INDEX AndAlso findType < LawPartType.JOMUN_INDEX Then
+                    If findType >= LawPartType.PY AndAlso findType < LawPartType.JO Then
                         For i = 0 To partType_queue.Count - 1
                             clevel = partType_queue(i)
-                            If clevel = LawPartType.JOMUN_INDEX Then
-                                tCntntSm_pn_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JOMUN_INDEX, idxNo_queue(i) + 1, 0)
-                                tCntntSm_pn_ps_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JOMUN_INDEX, idxNo_queue(i), idxSn_queue(i) + 1)
+                            If clevel = LawPartType.JO Then
+                                tCntntSm_pn_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JO, idxNo_queue(i) + 1, 0)
+                                tCntntSm_pn_ps_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JO, idxNo_queue(i), idxSn_queue(i) + 1)
                                 If ps = 0 Then
-                                    tCntntSm_pn_ps_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JOMUN_INDEX, idxNo_queue(i), 2)
+                                    tCntntSm_pn_ps_p1 = IndexParser.getIndexStandardSymbol(LawPartType.JO, idxNo_queue(i), 2)
                                 End If
 
                                 Exit For
@@ -1609,41 +1609,41 @@ LABLE_CONTINUE_IS_BREAK:
                 ' Each later If overwrites the earlier ones, so the last of 편, 장, 절, 관 that is
                 ' absent wins. For example, a text containing " 제1장" but not " 제1관" ends with
                 ' GWAN_INDEX and "제1관 ".
-                If (findType >= LawPartType.JANG_DAEBON_INDEX And findType < LawPartType.JOMUN_INDEX AndAlso inText.Trim.IndexOf(" " + pnSymb) < 0) Then
+                If (findType >= LawPartType.PY And findType < LawPartType.JO AndAlso inText.Trim.IndexOf(" " + pnSymb) < 0) Then
                     'sobon 장절관편 조건에 해당 없는경우
                     If inText.Trim.IndexOf(" 제1편") < 0 Then
-                        tvPn = LawPartType.JANG_DAEBON_INDEX
+                        tvPn = LawPartType.PY
                         pnSymb = "제1편 "
                     End If
                     If inText.Trim.IndexOf(" 제1장") < 0 Then
-                        tvPn = LawPartType.JANGJEUL_INDEX
+                        tvPn = LawPartType.JA
                         pnSymb = "제1장 "
                     End If
 
                     If inText.Trim.IndexOf(" 제1절") < 0 Then
-                        tvPn = LawPartType.JEOLGWAN_INDEX
+                        tvPn = LawPartType.JE
                         pnSymb = "제1절 "
                     End If
 
                     If inText.Trim.IndexOf(" 제1관") < 0 Then
-                        tvPn = LawPartType.GWAN_INDEX
+                        tvPn = LawPartType.GW
                         pnSymb = "제1관 "
                     End If
 
 
-                ElseIf findType = LawPartType.JOMUN_INDEX Then
+                ElseIf findType = LawPartType.JO Then
                     'pn => 조문의 경우 
                     pnSymb = IndexParser.getIndexStandardSymbol(tvPn, 2, 0)
                     If inText.Trim.IndexOf(pnSymb) < 0 Then
                         pnSymb = "1. "
-                        tvPn = LawPartType.MOK_INDEX_PREFIX
+                        tvPn = LawPartType.HO
                     ElseIf inText.Trim.IndexOf(pnSymb) > 0 And inText.Trim.IndexOf(pnSymb) < inText.Trim.IndexOf(pnSymb) Then
 
                         tCntntSm_grp_pnv = inText.Trim.Substring(0, inText.Trim.IndexOf(pnSymb))
 
                         If tCntntSm_grp_pnv.LastIndexOf("<") <= tCntntSm_grp_pnv.LastIndexOf(">") AndAlso tCntntSm_grp_pnv.LastIndexOf("[") <= tCntntSm_grp_pnv.LastIndexOf("]") AndAlso tCntntSm_grp_pnv.LastIndexOf("(") <= tCntntSm_grp_pnv.LastIndexOf(")") Then
                             pnSymb = "1. "
-                            tvPn = LawPartType.MOK_INDEX_PREFIX
+                            tvPn = LawPartType.HO
                         End If
 
                     End If
@@ -1653,7 +1653,7 @@ LABLE_CONTINUE_IS_BREAK:
                 ' Each occurrence of "1. " past position 0 is checked, up to 12 of them. An
                 ' occurrence counts only if the text after it has no unmatched >, ] or ). If no
                 ' occurrence counts, the child prediction is dropped.
-                If tvPn = LawPartType.MOK_INDEX_PREFIX And inText.Trim.IndexOf(pnSymb) > 0 Then
+                If tvPn = LawPartType.HO And inText.Trim.IndexOf(pnSymb) > 0 Then
 
                     '조 번호 순차적으로 증가 유지
                     '순환을 하는 이유 : 이전 상위값을 알아야 목번호 기준을 정할수 있음.

@@ -95,7 +95,7 @@ Public Class StyleRevCommandImpl
 				End If
 
 				'항상 작게 조문 스타일로 저장된다.
-				factory = New StyleFactory(LawViewType.CURRENT, LawWorkDetType.CURRENT, commandView, OutDocumentType, False)
+				factory = New StyleFactory(LawViewType.AD, LawWorkDetType.OriginalJoMun, commandView, OutDocumentType, False)
 				result = factory.onStyleHwp(tmpHwpCtrl.UtilHwp.GetData(False), False)
 				tmpHwpCtrl.UtilHwp.SetData(result, False)
 				tmpHwpCtrl.UtilHwp.removeStyle()
@@ -110,7 +110,7 @@ Public Class StyleRevCommandImpl
 				'부칙
 				commandHwpCtrl.UtilHwp.MoveParaBegin()
 				commandHwpCtrl.UtilHwp.SelectPara()
-				commandHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.FOR_LEFT, "")
+				commandHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
 				commandHwpCtrl.UtilHwp.setFontBold(True, "")
 				commandHwpCtrl.UtilHwp.MoveParaEnd()
 				commandHwpCtrl.UtilHwp.InsertEnter(True)
@@ -132,8 +132,8 @@ Public Class StyleRevCommandImpl
 		End If
 
 		Dim strMainTitle As String = ""
-		Dim topType As LawTopType = LawTopType.UNKNOWN
-		Dim mainLawType As LawType = LawType.UNKNOWN
+		Dim topType As LawTopType = LawTopType.ETC
+		Dim mainLawType As LawType = LawType.ETC
 		Dim mainRevType As LawRevType = LawRevType.ALL
 		Dim lawEtcName As String = ""
 		If Not workspaceDataList Is Nothing AndAlso Not workspaceDataList.LawViewMainLawDataList Is Nothing Then
@@ -147,7 +147,7 @@ Public Class StyleRevCommandImpl
 		Dim strRevCmdTitle As String = UtilContents.getRevDocTitle(strMainTitle, topType, mainLawType, lawEtcName, mainRevType, True)
 		' If the generated title is not found from the caret onward and ends in 안, that last
 		' character is dropped before eseldavo.
-		If commandHwpCtrl.UtilHwp.findText(strRevCmdTitle, UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "") = False And strRevCmdTitle.EndsWith("안") Then
+		If commandHwpCtrl.UtilHwp.findText(strRevCmdTitle, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = False And strRevCmdTitle.EndsWith("안") Then
 			strRevCmdTitle = strRevCmdTitle.Substring(0, strRevCmdTitle.Length - 1)
 		End If
 		oHwpRevisedCommand.setFontEseldavo(commandHwpCtrl, strRevCmdTitle, strMainTitle, mainRevType)
@@ -272,10 +272,10 @@ Public Class StyleRevCommandImpl
 			' the tag is still present but cannot be found from the caret onward, the loop exits
 			' instead of spinning.
 			While strAllText.IndexOf("<img") >= 0 OrElse strAllText.IndexOf("</img") >= 0
-				If hwpViewerCtrl.UtilHwp.findText("<img", UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "") Then
+				If hwpViewerCtrl.UtilHwp.findText("<img", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 					hwpViewerCtrl.UtilHwp.GetPos(nImgList, nImgPara, nImgPos)
 					hwpViewerCtrl.UtilHwp.deletePara(nImgPara <> 0)
-				ElseIf hwpViewerCtrl.UtilHwp.findText("</img", UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "") Then
+				ElseIf hwpViewerCtrl.UtilHwp.findText("</img", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
 					hwpViewerCtrl.UtilHwp.GetPos(nImgList, nImgPara, nImgPos)
 					hwpViewerCtrl.UtilHwp.deletePara(nImgPara <> 0)
 				Else
@@ -322,7 +322,7 @@ Public Class StyleRevCommandImpl
 					hwpViewerCtrl.UtilHwp.MoveParaBegin()
 					hwpViewerCtrl.UtilHwp.SelectPara()
 					hwpViewerCtrl.UtilHwp.ApplyStyle(9, False)
-					hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.FOR_LEFT, "")
+					hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
 					hwpViewerCtrl.UtilHwp.setFontBold(True, "")
 					hwpViewerCtrl.UtilHwp.MoveNextPara()
 				Else
@@ -352,13 +352,13 @@ Public Class StyleRevCommandImpl
 							hwpViewerCtrl.UtilHwp.MoveParaBegin()
 							hwpViewerCtrl.UtilHwp.SelectPara()
 							hwpViewerCtrl.UtilHwp.ApplyStyle(9, False)
-							hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.FOR_LEFT, "")
+							hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
 							hwpViewerCtrl.UtilHwp.setFontBold(True, "")
 						Else
 							hwpViewerCtrl.UtilHwp.MoveParaBegin()
 							hwpViewerCtrl.UtilHwp.SelectPara()
 							hwpViewerCtrl.UtilHwp.ApplyStyle(9, False)
-							hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.FOR_JUSTIFY, "")
+							hwpViewerCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
 							hwpViewerCtrl.UtilHwp.setFontBold(False, "")
 						End If
 						hwpViewerCtrl.UtilHwp.MoveNextPara()
@@ -538,7 +538,7 @@ Public Class StyleRevCommandImpl
 
 						Dim bHasChanged As Boolean = False
 
-						If (cmdHwpCtrl.UtilHwp.findText(strOriContentsBulsok + postPosition, UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "")) Then
+						If (cmdHwpCtrl.UtilHwp.findText(strOriContentsBulsok + postPosition, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
 							Dim nFindList As Integer, nFindPara As Integer, nFindPos As Integer
 							cmdHwpCtrl.UtilHwp.GetPos(nFindList, nFindPara, nFindPos)
 
@@ -549,7 +549,7 @@ Public Class StyleRevCommandImpl
 							' not the postposition.
 							If nFindPos > 0 AndAlso cmdHwpCtrl.UtilHwp.SelectBlock(nFindPara, nFindPos - strOriContentsBulsok.Length - postPosition.Length, nFindPara, nFindPos - postPosition.Length) AndAlso cmdHwpCtrl.UtilHwp.GetText(True).Length > 0 Then
 								' 첨가
-								If revRcvCmd.m_rev_type = LawRevPartType.ADD Then
+								If revRcvCmd.m_rev_type = LawRevPartType.NEW_REVT Then
 									cmdHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
 								Else
 									cmdHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
@@ -565,9 +565,9 @@ Public Class StyleRevCommandImpl
 						End If
 
 						If Not bHasChanged Then
-							If (cmdHwpCtrl.UtilHwp.findText(strOriContentsBulsok, UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "")) Then
+							If (cmdHwpCtrl.UtilHwp.findText(strOriContentsBulsok, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
 								'첨가
-								If revRcvCmd.m_rev_type = LawRevPartType.ADD Then
+								If revRcvCmd.m_rev_type = LawRevPartType.NEW_REVT Then
 									cmdHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
 								Else
 									cmdHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
@@ -615,7 +615,7 @@ Public Class StyleRevCommandImpl
 						paraPos = UtilString.ReplaceFirst(paraPos, strOriContentsJosa, "@@@", 0)
 
 						'내용 변경 치환
-						If (cmdHwpCtrl.UtilHwp.findText(strOriContentsJosa + postPosition, UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "")) Then
+						If (cmdHwpCtrl.UtilHwp.findText(strOriContentsJosa + postPosition, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
 							Dim nModList As Integer, nModPara As Integer, nModPos As Integer
 							cmdHwpCtrl.UtilHwp.GetPos(nModList, nModPara, nModPos)
 
@@ -633,7 +633,7 @@ Public Class StyleRevCommandImpl
 
 						'개정 내역 찾아서 출력되지 못한 경우 수행
 						If Not bHasModified Then
-							If (cmdHwpCtrl.UtilHwp.findText(strOriContentsJosa, UtilHwpCtrl.SEARCH_DIRECTION.FROM_SCAN_POINT, UtilHwpCtrl.SEARCH_SCOPE.FROM_CUR_POS, "")) Then
+							If (cmdHwpCtrl.UtilHwp.findText(strOriContentsJosa, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
 								cmdHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
 								If count2 = 0 Then
 									cmdHwpCtrl.UtilHwp.GetPos(nCurList, oriPara, oriPos)
@@ -725,7 +725,7 @@ Public Class StyleRevCommandImpl
 
 	Friend Overrides Function insertText(ByRef HwpCtl As LEHwpEdit, ByVal inText As String, Optional ByVal styleType As ContextStyleType = 0) As Boolean
 		Select Case styleType
-			Case ContextStyleType.CONTENT
+			Case ContextStyleType.CONTENTS
 			Case Else
 		End Select
 

@@ -710,7 +710,7 @@ Public Class TableCellUtils
         ' otherwise the first child that has a diff. The first child cell met ends the search,
         ' whatever it returns, so later siblings are not examined.
         If pLaw Is Nothing Then
-            Return LawRevPartType.Null
+            Return LawRevPartType.NON_REVT
         End If
         While pLaw IsNot Nothing
             If (pLaw.m_ctxt_type = LawCommonCd.ContextType.CellCode) Then
@@ -739,7 +739,7 @@ Public Class TableCellUtils
 
         End If
 
-        Return LawRevPartType.Null
+        Return LawRevPartType.NON_REVT
     End Function
 
     ''' <summary>
@@ -845,7 +845,7 @@ Public Class TableCellUtils
     Public Shared Function getRowHaederCellIndexDesc(pLaw As LawPart, ByRef contextType As LawCommonCd.ContextType, isContainsContents As Boolean, revisionType As LawEditor.FrameWork.Com.LawRevPartType) As String
         Dim returnIndexDesc As String = ""
 
-        If revisionType <> LawRevPartType.deleted AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.deleted) AndAlso pLaw.m_conn_lawi IsNot Nothing AndAlso pLaw.m_is_curr Then
+        If revisionType <> LawRevPartType.DEL_REVT AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.DEL_REVT) AndAlso pLaw.m_conn_lawi IsNot Nothing AndAlso pLaw.m_is_curr Then
             ' 대비표에서는 삭제 일때는 있는 조문. 
             pLaw = pLaw.m_conn_lawi
         End If
@@ -862,7 +862,7 @@ Public Class TableCellUtils
                     If innn_tbl_law.m_is_curr Then
                     Else
 
-                        If innn_tbl_law.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso DiffUtils.hasDiffType(innn_tbl_law.m_pppp_lawi, LawRevPartType.deleted) Then
+                        If innn_tbl_law.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso DiffUtils.hasDiffType(innn_tbl_law.m_pppp_lawi, LawRevPartType.DEL_REVT) Then
                             ' 해당 레벨에 삭제가 있으면 내용출력 안함 
                         ElseIf innn_tbl_law.m_conn_lawi IsNot Nothing Then
                             innn_tbl_law = innn_tbl_law.m_conn_lawi
@@ -892,7 +892,7 @@ Public Class TableCellUtils
             If pTable IsNot Nothing Then
 
                 Dim pSibList As List(Of LawTbCell) = getRowSiblingList(pTable, 0, -1, -1)
-                If pLaw.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso pLaw.m_item_sno = 0 AndAlso pTable.ColCount > 0 AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.deleted) Then
+                If pLaw.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso pLaw.m_item_sno = 0 AndAlso pTable.ColCount > 0 AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.DEL_REVT) Then
                 ElseIf pSibList IsNot Nothing AndAlso pSibList.Count > 0 Then
 
                     Dim typeName As String = IndexParser.getLawIndexDesc(pSibList(0), False, False).Trim()
@@ -919,7 +919,7 @@ Public Class TableCellUtils
         End If
 
         ' 전고하 이동 일경우 출력 
-        If revisionType <> LawRevPartType.deleted AndAlso pLaw.m_conn_lawi IsNot Nothing AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.deleted) Then
+        If revisionType <> LawRevPartType.DEL_REVT AndAlso pLaw.m_conn_lawi IsNot Nothing AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.DEL_REVT) Then
             Dim changeCell As String = getCellIndexDesc(pLaw.m_conn_lawi, contextType, isContainsContents, " ")
             If (changeCell IsNot Nothing AndAlso changeCell.Trim.Length > 0) Then
                 returnIndexDesc = returnIndexDesc & "(종전의 " & changeCell.Trim & ")"
@@ -936,7 +936,7 @@ Public Class TableCellUtils
     ''' newLineChar in its place. For non-index parts, all spaces are removed when every line passes
     ''' hasOnlySingleChars.
     ''' </summary>
-    Public Shared Function getCellIndexDesc(pLaw As LawPart, ByRef contextType As LawCommonCd.ContextType, Optional isContainsContents As Boolean = True, Optional newLineChar As String = " ") As String
+    Public Shared Function getCellIndexDesc(pLaw As LawPart, Optional ByRef contextType As LawCommonCd.ContextType = Nothing, Optional isContainsContents As Boolean = True, Optional newLineChar As String = " ") As String
         Dim returnIndexDesc As String = ""
         Try
             returnIndexDesc = getCellIndexFullDesc(pLaw, contextType, isContainsContents, "<BR>").Trim
@@ -1020,7 +1020,7 @@ Public Class TableCellUtils
                                 ' original side, are collected once per distinct text and later
                                 ' shown as a range. A plain index child elsewhere adds nothing
                                 ' here.
-                                If DiffUtils.hasDiffType(pLaw, LawRevPartType.modified) OrElse pChildCell.m_is_exist_ori Then
+                                If DiffUtils.hasDiffType(pLaw, LawRevPartType.PART_REVT) OrElse pChildCell.m_is_exist_ori Then
                                     If pAddContentsList.Contains(childIndexLaw) = False Then
                                         pContentsList.Add(pChildCell)
                                         pAddContentsList.Add(childIndexLaw)
@@ -1831,8 +1831,8 @@ Public Class TableCellUtils
             For Each pChild As LawPart In pCell.m_child_list
                 If pChild.m_ctxt_type = LawCommonCd.ContextType.CellCode Then
 
-                    If (pChild.m_is_curr = False And DiffUtils.hasDiffType(pChild, LawRevPartType.modified)) Or
-                         (pChild.m_is_curr And DiffUtils.hasDiffType(pChild, LawRevPartType.inserted)) Then
+                    If (pChild.m_is_curr = False And DiffUtils.hasDiffType(pChild, LawRevPartType.PART_REVT)) Or
+                         (pChild.m_is_curr And DiffUtils.hasDiffType(pChild, LawRevPartType.NEW_REVT)) Then
                         Continue For
                     End If
 
@@ -2788,10 +2788,10 @@ Public Class TableCellUtils
 
                                     If (UtilString.getBlank(cellValue, True).Length > 0) _
                                         And (UtilString.getBlank(cellValue, False).Length > 0) Then
-                                        hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Distributive, "")
+                                        hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Distribute, "")
                                     Else
 
-                                        hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left_Justification, "")
+                                        hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left, "")
                                     End If
                                     hwpCtrl.UtilHwp.hwpSetFont(12, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 1, True, False, False, "")
                                 End If
@@ -3053,7 +3053,7 @@ Public Class TableCellUtils
             hwpCtrl.UtilHwp.MoveFileTop()
 
             hwpCtrl.UtilHwp.SelectAll()
-            hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Distributive, "")
+            hwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Distribute, "")
 
 
             Dim multiKeyData As String = hwpCtrl.UtilHwp.GetData(False)

@@ -33,7 +33,7 @@ Public Class UnformalIndexParser
             Return False
         End If
         Dim parseResult = LawCommonShared.LawUnFormalIndexList.IndexList.Find(
-                    Function(symbolItem As View.RootIndexType)
+                    Function(symbolItem As RootIndexType)
                         If symbolItem.Items.Exists(Function(index) indexStr.Trim.Equals(index.Name)) Then
                             result = symbolItem.Items.Find(Function(index) indexStr.Trim.Equals(index.Name))
                             If symbolItem.ID = "특정어절" Then
@@ -78,7 +78,7 @@ Public Class UnformalIndexParser
     ''' <param name="originalName"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function getUnformalIndexInfo(ByVal inputStr As String, Optional ByRef originalName As String = "") As View.SubIndexType
+    Public Shared Function getUnformalIndexInfo(ByVal inputStr As String, Optional ByRef originalName As String = "") As SubIndexType
         Dim result As SubIndexType = Nothing
         Dim indexStr As String = inputStr
 
@@ -102,7 +102,7 @@ Public Class UnformalIndexParser
             Return Nothing
         End If
         Dim parseResult = LawCommonShared.LawUnFormalIndexList.IndexList.Find(
-                    Function(symbolItem As View.RootIndexType)
+                    Function(symbolItem As RootIndexType)
                         If symbolItem.Items.Exists(Function(index) indexStr.Trim.Equals(index.Name)) Then
                             result = symbolItem.Items.Find(Function(index) indexStr.Trim.Equals(index.Name))
                             If symbolItem.ID = "특정어절" Then
@@ -133,7 +133,7 @@ Public Class UnformalIndexParser
     ''' <param name="inputStr"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function getUnformalIndexType(ByVal inputStr As String) As View.RootIndexType
+    Public Shared Function getUnformalIndexType(ByVal inputStr As String) As RootIndexType
         Dim result As SubIndexType = Nothing
         Dim indexStr As String = inputStr
 
@@ -155,7 +155,7 @@ Public Class UnformalIndexParser
             Return Nothing
         End If
         Dim parseResult = LawCommonShared.LawUnFormalIndexList.IndexList.Find(
-                    Function(symbolItem As View.RootIndexType)
+                    Function(symbolItem As RootIndexType)
                         If symbolItem.Items.Exists(Function(index) indexStr.Trim.Equals(index.Name)) Then
                             result = symbolItem.Items.Find(Function(index) indexStr.Trim.Equals(index.Name))
                             If symbolItem.ID = "특정어절" Then
@@ -207,7 +207,7 @@ Public Class UnformalIndexParser
             LawUtil.GetUnFormalIndexList()
         End If
         Dim parseResult = LawCommonShared.LawUnFormalIndexList.IndexList.Find(
-                    Function(symbolItem As View.RootIndexType)
+                    Function(symbolItem As RootIndexType)
                         If symbolItem.Items.Exists(Function(index) indexStr.Trim.Equals(index.Name)) Then
                             result = symbolItem.Items.Find(Function(index) indexStr.Trim.Equals(index.Name))
                             If symbolItem.ID = "특정어절" Then

@@ -47,10 +47,10 @@ Imports LawEditor.Biz.Structure.View
 
         ' For index types ordered after the article line, a hang number below 1 is raised to 1
         ' before classification.
-        If indx.HwpIdxType > LawPartType.JO_CTXT_IDX_LINE And indx.HwpHangNo < 1 Then indx.HwpHangNo = 1
+        If indx.HwpIdxType > LawPartType.JO And indx.HwpHangNo < 1 Then indx.HwpHangNo = 1
         ' Article lines are classified from IdxAllCont, because their note sits on its own line
         ' after the article text. Other types use IdxCont only.
-        If indx.HwpIdxType = LawPartType.JO_CTXT_IDX_LINE Then
+        If indx.HwpIdxType = LawPartType.JO Then
             ret = getIncludeIntentType(indx.IdxAllCont)
         Else
             ret = getIncludeIntentType(indx.IdxCont)
@@ -58,7 +58,7 @@ Imports LawEditor.Biz.Structure.View
 
         ' levl becomes "1" only when a recognised note is found; otherwise it keeps the caller's
         ' value.
-        If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+        If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
             levl = 1
         End If
         Return ret
@@ -77,7 +77,7 @@ Imports LawEditor.Biz.Structure.View
                     If Not inLawPart.Equals(rev_law) Then
                         Continue For
                     End If
-                    If rev_commP.m_rev_type <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+                    If rev_commP.m_rev_type <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                         Return rev_commP.m_rev_type
                     End If
                 Next
@@ -97,11 +97,11 @@ Imports LawEditor.Biz.Structure.View
             If inLawPart.m_child_list IsNot Nothing Then
                 For Each co_lawv As LawPart In inLawPart.m_child_list
                     ret = getIncludeIntentType(co_lawv.m_ctxt_cont)
-                    If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+                    If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                         GoTo END_EXT
                     End If
                     ret = ChkRevOrderChild(co_lawv)
-                    If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+                    If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                         GoTo END_EXT
                     End If
                 Next
@@ -120,11 +120,11 @@ END_EXT:
         Do While Not inLawPart Is Nothing
             If inLawPart.m_pppp_lawi Is Nothing Then Exit Do
             ret = getIncludeIntentType(inLawPart.m_pppp_lawi.m_ctxt_cont)
-            If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+            If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                 Exit Do
             End If
             ret = ChkRevOrderParent(inLawPart.m_pppp_lawi)
-            If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NONE_PART Then
+            If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NON_REVT Then
             Else
                 Exit Do
             End If
@@ -145,11 +145,11 @@ END_EXT:
             End If
             For Each co_lawv As LawPart In inLawPart.m_child_list
                 ret = ChkRevOrderCont(co_lawv, revCoreData)
-                If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+                If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                     Exit Do
                 End If
                 ret = ChkRevOrderChild(co_lawv, revCoreData)
-                If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NONE_PART Then
+                If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NON_REVT Then
                 Else
                     Exit Do
                 End If
@@ -167,11 +167,11 @@ END_EXT:
         Do While Not inLawPart Is Nothing
             If inLawPart.m_pppp_lawi Is Nothing Then Exit Do
             ret = ChkRevOrderCont(inLawPart.m_pppp_lawi, revCoreData)
-            If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NONE_PART Then
+            If ret <> LawRevPartType.ELSE_PART And ret <> LawRevPartType.NON_REVT Then
                 Exit Do
             End If
             ret = ChkRevOrderParent(inLawPart.m_pppp_lawi, revCoreData)
-            If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NONE_PART Then
+            If ret = LawRevPartType.ELSE_PART Or ret = LawRevPartType.NON_REVT Then
             Else
                 Exit Do
             End If
@@ -187,11 +187,11 @@ END_EXT:
         If sCont.Contains("[전문개정]") Then
             ret = LawRevPartType.REV_EXACT_PART
         ElseIf sCont.Contains("[본조신설]") Then
-            ret = LawRevPartType.NEW_PART
+            ret = LawRevPartType.NEW_REVT
         ElseIf sCont.Contains("<전문개정>") Then
             ret = LawRevPartType.REV_EXACT_PART
         ElseIf sCont.Contains("<신설>") Then
-            ret = LawRevPartType.NEW_PART
+            ret = LawRevPartType.NEW_REVT
         ElseIf sCont.Contains("<전단 전문개정>") Then
             ret = LawRevPartType.REV_FRONT_PART
         ElseIf sCont.Contains("<본문 전문개정>") Then
@@ -205,9 +205,9 @@ END_EXT:
         ElseIf sCont.Contains("<각 ") And sCont.Contains(" 전문개정>") Then
             ret = LawRevPartType.REV_INDX_PART
         ElseIf sCont.Contains("<종전의 제") And sCont.Contains("에서 이동>") Then
-            ret = LawRevPartType.MOVE_PART
+            ret = LawRevPartType.MOVE_REVT
         ElseIf sCont.Contains("[종전의 제") And sCont.Contains("에서 이동]") Then
-            ret = LawRevPartType.MOVE_PART
+            ret = LawRevPartType.MOVE_REVT
         End If
         Return ret
     End Function
@@ -225,11 +225,11 @@ END_EXT:
         Select Case revt
             Case LawRevPartType.REV_EXACT_PART
                 ret = PatternDefined.PTTN_BRC_TYPE3_OPEN & PatternDefined.INTENT_PTTN_ALL_REV & PatternDefined.PTTN_BRC_TYPE3_CLOSE
-            Case LawRevPartType.MOVE_PART
+            Case LawRevPartType.MOVE_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE3_OPEN & PatternDefined.INTENT_PTTN_MOVE & PatternDefined.PTTN_BRC_TYPE3_CLOSE
-            Case LawRevPartType.NEW_PART
+            Case LawRevPartType.NEW_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE3_OPEN & PatternDefined.INTENT_PTTN_NEW_CONTENTS & PatternDefined.PTTN_BRC_TYPE3_CLOSE
-            Case LawRevPartType.DELETE_PART
+            Case LawRevPartType.DEL_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE3_OPEN & PatternDefined.INTENT_PTTN_DEL & PatternDefined.PTTN_BRC_TYPE3_CLOSE
 
             ' The four partial-revision types share one pattern, so a match cannot tell which of
@@ -248,11 +248,11 @@ END_EXT:
         Select Case revt
             Case LawRevPartType.REV_EXACT_PART
                 ret = PatternDefined.PTTN_BRC_TYPE1_OPEN & PatternDefined.INTENT_PTTN_ALL_REV & PatternDefined.PTTN_BRC_TYPE1_CLOSE
-            Case LawRevPartType.MOVE_PART
+            Case LawRevPartType.MOVE_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE1_OPEN & PatternDefined.INTENT_PTTN_MOVE & PatternDefined.PTTN_BRC_TYPE1_CLOSE
-            Case LawRevPartType.NEW_PART
+            Case LawRevPartType.NEW_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE1_OPEN & PatternDefined.INTENT_PTTN_NEW_CONTENTS & PatternDefined.PTTN_BRC_TYPE1_CLOSE
-            Case LawRevPartType.DELETE_PART
+            Case LawRevPartType.DEL_REVT
                 ret = PatternDefined.PTTN_BRC_TYPE1_OPEN & PatternDefined.INTENT_PTTN_DEL & PatternDefined.PTTN_BRC_TYPE1_CLOSE
 
             Case LawRevPartType.REV_BODY_PART, LawRevPartType.REV_ETSE_PART, LawRevPartType.REV_FRONT_PART, LawRevPartType.REV_BACK_PART
@@ -279,7 +279,7 @@ END_EXT:
 
             ' Article notes are sought on the last line, where GetIntentString places them after a
             ' line break. Notes on other index types are sought on the first line.
-            If new_part_yn = LawPartType.JO_CTXT_IDX_LINE Then
+            If new_part_yn = LawPartType.JO Then
 
                 '인텐드 존재 여부 확인
                 ret = UtilString.hasMatches(cont_A(cont_A.Length - 1), getJoIntentPattern(revType))
@@ -296,13 +296,13 @@ END_EXT:
     Public Shared Function hasMoveIntent(ByVal inHwpLawIdx As HwpLawIdx) As Boolean
         Dim ret As Boolean = False
         Dim cont As String = ""
-        If inHwpLawIdx.HwpIdxType = LawPartType.JO_CTXT_IDX_LINE Then
+        If inHwpLawIdx.HwpIdxType = LawPartType.JO Then
             cont = inHwpLawIdx.IdxAllCont
         Else
             cont = inHwpLawIdx.IdxCont
         End If
         Dim revt As LawRevPartType = ChkRevMoveCont(cont, inHwpLawIdx.HwpIdxType)
-        If revt = LawRevPartType.MOVE_PART Then
+        If revt = LawRevPartType.MOVE_REVT Then
             ret = True
         End If
         Return ret
@@ -313,13 +313,13 @@ END_EXT:
     ''' </summary>
     Public Shared Function ChkRevMoveCont(ByVal sCont As String, ByVal LawType As LawPartType) As LawRevPartType
         Dim ret As LawRevPartType = LawRevPartType.ELSE_PART
-        If LawType = LawPartType.JO_CTXT_IDX_LINE Then
+        If LawType = LawPartType.JO Then
             If InStr(sCont, "[종전의") > 0 Then
-                ret = LawRevPartType.MOVE_PART
+                ret = LawRevPartType.MOVE_REVT
             End If
         Else
             If InStr(sCont, "<종전의") > 0 Then
-                ret = LawRevPartType.MOVE_PART
+                ret = LawRevPartType.MOVE_REVT
             End If
         End If
         Return ret
@@ -335,7 +335,7 @@ END_EXT:
 
         ' law_indx defaults to the enum's zero value. Any type ordered before the article line
         ' yields an empty string.
-        If law_indx < LawPartType.JO_CTXT_IDX_LINE Then
+        If law_indx < LawPartType.JO Then
             Return ""
         End If
 
@@ -347,7 +347,7 @@ END_EXT:
                 ' The article test comes first, so an article always gets "[전문개정]" whatever
                 ' revi_area says. The leading line break puts the note on its own line below the
                 ' article text.
-                If law_indx = LawPartType.JO_CTXT_IDX_LINE Then
+                If law_indx = LawPartType.JO Then
                     Return Chr(13) & Chr(10) & "  [전문개정]"
                 ElseIf revi_area = LawRevPartArea.REV_BODY_PART Then
                     Return "  <본문 전문개정>"
@@ -366,14 +366,14 @@ END_EXT:
                     Return "  <전문개정>"
                 End If
 
-            Case LawRevPartType.MOVE_PART
+            Case LawRevPartType.MOVE_REVT
                 Dim idxdesc = IndexParser.getIndexDesc(law_indx, toNo, toSubNo)
                 ' For APND_SPPL_GANA, a toNo of 0 or less replaces the index description with "제목
                 ' 외의 부분". toNo 1 with have_syml False gives the same wording.
                 If law_indx = LawPartType.APND_SPPL_GANA And toNo <= 0 Then
                     idxdesc = "제목 외의 부분"
                 End If
-                If law_indx = LawPartType.JO_CTXT_IDX_LINE Then
+                If law_indx = LawPartType.JO Then
                     Return Chr(13) & Chr(10) & "  [종전의 " & idxdesc & "에서 이동]"
                 ElseIf law_indx = LawPartType.APND_SPPL_GANA And toNo = 1 And have_syml = False Then
                     Return "  <종전의 제목 외의 부분에서 이동>"
@@ -382,11 +382,11 @@ END_EXT:
                 End If
             ' Only article lines get "[본조신설]". Other index types fall through to the empty result,
             ' as do the delete and partial-revision types below.
-            Case LawRevPartType.NEW_PART '"<본조신설>
-                If law_indx = LawPartType.JO_CTXT_IDX_LINE Then
+            Case LawRevPartType.NEW_REVT '"<본조신설>
+                If law_indx = LawPartType.JO Then
                     Return (Chr(13) & Chr(10) & "  [본조신설]")
                 End If
-            Case LawRevPartType.DELETE_PART
+            Case LawRevPartType.DEL_REVT
             Case LawRevPartType.REV_FRONT_PART
             Case LawRevPartType.REV_BODY_PART
             Case LawRevPartType.REV_BACK_PART

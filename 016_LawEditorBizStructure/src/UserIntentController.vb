@@ -59,14 +59,14 @@ Public Class UserIntentController
             If sIntentTxt.IndexOf("[본조신설]") >= 0 Then
                 Dim intent As UserIntent
                 intent = New UserIntent
-                intent.setIntentData(LawRevPartType.new_revision, lawIdx, NowLawPartList)
+                intent.setIntentData(LawRevPartType.NEW_REVT, lawIdx, NowLawPartList)
                 lawIdx.m_user_indt_list.Add(intent)
             End If
             ' [전문개정]
             If sIntentTxt.IndexOf("[전문개정]") >= 0 Then
                 Dim intent As UserIntent
                 intent = New UserIntent
-                intent.setIntentData(LawRevPartType.total_revision, lawIdx, NowLawPartList)
+                intent.setIntentData(LawRevPartType.FULL_REVT, lawIdx, NowLawPartList)
                 lawIdx.m_user_indt_list.Add(intent)
             End If
             If intentTxt.Contains("[종전의") And intentTxt.Contains("에서 이동]") Then
@@ -129,18 +129,18 @@ Public Class UserIntentController
             End If
             Select Case sRevTxt
                 Case "<신설>"
-                    oIntent.setIntentData(LawRevPartType.new_revision, sourceLawPart, NowLawPartList)
+                    oIntent.setIntentData(LawRevPartType.NEW_REVT, sourceLawPart, NowLawPartList)
                     inLawPart.m_user_indt_list.Add(oIntent)
                 Case "<전문개정>"
                     '전체개정은 조, 항, 호, 목 단위까지 가능.
                     '개정문장은 "다음과 같이 전문을 개정한다" 
-                    oIntent.setIntentData(LawRevPartType.total_revision, sourceLawPart, NowLawPartList)
+                    oIntent.setIntentData(LawRevPartType.FULL_REVT, sourceLawPart, NowLawPartList)
                     inLawPart.m_user_indt_list.Add(oIntent)
                 Case "<본문 전문개정>"
                     oIntent.setIntentData(LawRevPartType.Content_total_revision, sourceLawPart, NowLawPartList)
                     inLawPart.m_user_indt_list.Add(oIntent)
                 Case "<단서 전문개정>"
-                    oIntent.setIntentData(LawRevPartType.Other_total_revision, sourceLawPart, NowLawPartList)
+                    oIntent.setIntentData(LawRevPartType.ETC_FULL, sourceLawPart, NowLawPartList)
                     inLawPart.m_user_indt_list.Add(oIntent)
                 Case "<전단 전문개정>"
                     oIntent.setIntentData(LawRevPartType.Front_Part, sourceLawPart, NowLawPartList)
@@ -200,13 +200,13 @@ Public Class UserIntentController
     ''' <remarks></remarks>
     Public Shared Sub SetRangeJomun(ByRef hwpCtrl As LEHwpEdit)
         Dim iStart, iListTmp, iParaTmp As Integer
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
         Dim HwpIdx1 As HwpLawIdx
         Dim HwpIdx2 As HwpLawIdx
 
 
         ' PreIntentChk runs before the level check and shows its own message when it blocks.
-        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.total_revision) Then Exit Sub
+        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.FULL_REVT) Then Exit Sub
 
         ' Types ordered below JO in LawPartType cannot take this instruction.
         If oHwpIdx.HwpIdxType < LawPartType.JO Then
@@ -230,9 +230,9 @@ Public Class UserIntentController
     ''' </summary>
     ''' <remarks></remarks>
     Public Shared Sub SetRangeHang(ByRef hwpCtrl As LEHwpEdit)
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
-        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.total_revision) Then Exit Sub
+        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.FULL_REVT) Then Exit Sub
 
         ' The caret goes back to the index paragraph, so the marker is appended to that paragraph
         ' rather than where the user clicked.
@@ -251,7 +251,7 @@ Public Class UserIntentController
     '<제목 외의 부분 전문개정>
     '<편, 장 또는 관의 제목 전문개정>
     Public Shared Sub SetRangeIndexEtc(ByRef hwpCtrl As LEHwpEdit, isTitle As Boolean)
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
         hwpCtrl.UtilHwp.SetPos(oHwpIdx.nHwpList, oHwpIdx.nHwpPara, oHwpIdx.nHwpPos)
 
@@ -278,7 +278,7 @@ Public Class UserIntentController
     '<각 장의 제목 전문개정>
     '<각 관의 제목 전문개정>
     Public Shared Sub SetRangeIndex(ByRef hwpCtrl As LEHwpEdit)
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
         hwpCtrl.UtilHwp.SetPos(oHwpIdx.nHwpList, oHwpIdx.nHwpPara, oHwpIdx.nHwpPos)
 
@@ -308,7 +308,7 @@ Public Class UserIntentController
         sourceParaText2 = ""
         sourceParaText3 = ""
 
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
         ' sourceParaText2 is compared below with "전단" and "본문". Any other value leaves kindStrRev
         ' empty, and only the two spaces are inserted.
@@ -349,11 +349,11 @@ Public Class UserIntentController
         sourceParaText2 = ""
         sourceParaText3 = ""
 
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
         isPre = LawUtil.setPreParaTxt(sourceParaText1, sourceParaText2, sourceParaText3, oHwpIdx.HwpIdxType)
 
-        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.Other_total_revision) Then Exit Sub
+        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.ETC_FULL) Then Exit Sub
         hwpCtrl.UtilHwp.SetPos(oHwpIdx.nHwpList, oHwpIdx.nHwpPara, oHwpIdx.nHwpPos)
 
         If oHwpIdx.HwpIdxType < LawPartType.JO Then
@@ -378,13 +378,13 @@ Public Class UserIntentController
     ''' <param name="BodyHwpCtrl"></param>
     ''' <param name="LawWorkDetType"></param>
     ''' <remarks></remarks>
-    Public Shared Sub ContentColorStyle(ByVal BodyHwpCtrl As LEHwpEdit, Optional ByVal LawWorkDetType As LawEditor.FrameWork.Com.LawWorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.MOD)
+    Public Shared Sub ContentColorStyle(ByVal BodyHwpCtrl As LEHwpEdit, Optional ByVal LawWorkDetType As LawEditor.FrameWork.Com.LawWorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun)
 
         ' Only MOD and ORG set a color. Cancel runs in every case.
         Select Case LawWorkDetType
-            Case LawEditor.FrameWork.Com.LawWorkDetType.MOD
+            Case LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun
                 BodyHwpCtrl.UtilHwp.setFontColor(LawComGlobal.cRevColorMod, "", False)
-            Case LawEditor.FrameWork.Com.LawWorkDetType.ORG
+            Case LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun
                 BodyHwpCtrl.UtilHwp.setFontColor(LawComGlobal.cRevColorOrg, "", False)
         End Select
         BodyHwpCtrl.UtilHwp.Cancel()
@@ -412,7 +412,7 @@ Public Class UserIntentController
         Try
             LEHwpEditTemp.UtilHwp.SetData(tmpData, False)
             LEHwpEditTemp.UtilHwp.SetPos(nList, nPara, 0)
-            pHwpLawIdx = LawUtil.FindHwpIdx(LEHwpEditTemp, LawWorkDetType.ORG)
+            pHwpLawIdx = LawUtil.FindHwpIdx(LEHwpEditTemp, LawWorkDetType.OriginalJoMun)
 
             LEHwpEditTemp.UtilHwp.SetPos(nList, nPara, 0)
             LEHwpEditTemp.UtilHwp.GetTextPara(paraText)
@@ -426,14 +426,14 @@ Public Class UserIntentController
             ' If the paragraph text is empty once the index symbol is removed, NOL_TYPE is
             ' returned and the flags are left unset.
             If paraText.Trim = "" Then
-                Return LawPartType.NOL_TYPE
+                Return LawPartType.NULL
             End If
 
             ' The next paragraph's type decides bLowType, which is whether a child level follows
             ' the current part.
             LEHwpEditTemp.UtilHwp.MoveNextPara() '현재 조문에서 하위 1문단으로 
             Dim lawIdx_next As HwpLawIdx
-            lawIdx_next = LawUtil.FindHwpIdx(LEHwpEditTemp, LawWorkDetType.ORG) '다음조문을 찾아서 textPara가 있는지를 판단한다.
+            lawIdx_next = LawUtil.FindHwpIdx(LEHwpEditTemp, LawWorkDetType.OriginalJoMun) '다음조문을 찾아서 textPara가 있는지를 판단한다.
             LEHwpEditTemp.UtilHwp.MovePrevPara() '현재 조문으로 돌려준다.
             bPreChk = LawUtil.setPreParaTxt(paraText, sBtnPreNm, sBtnAftNm, pHwpLawIdx.HwpIdxType)
             Select Case pHwpLawIdx.HwpIdxType
@@ -443,14 +443,14 @@ Public Class UserIntentController
                 Case LawPartType.JO_SUB_TITLE
                     bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.JO_SUB_TITLE)
 
-                Case LawPartType.HANG
-                    bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.HANG)
+                Case LawPartType.HA
+                    bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.HA)
 
                 Case LawPartType.HO
                     bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.HO)
 
-                Case LawPartType.MOK
-                    bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.MOK)
+                Case LawPartType.MO
+                    bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.MO)
 
                 Case LawPartType.ONLYTEXT
                     bLowType = LawUtil.chkChildType(lawIdx_next.HwpIdxType, LawPartType.ONLYTEXT)
@@ -477,9 +477,9 @@ Public Class UserIntentController
     Public Shared Sub SetNewJomun(ByRef hwpCtrl As LEHwpEdit)
         Dim iStart, iListTmp, iParaTmp As Integer
         Dim oHwpIdx2 As HwpLawIdx
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
-        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.new_revision) Then Exit Sub
+        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.NEW_REVT) Then Exit Sub
 
         If oHwpIdx.HwpIdxType < LawPartType.JO Then
             MessageHelper.openMessageBox("선택한 항목에 대해 신설을 지시할 수 없습니다.")
@@ -500,9 +500,9 @@ Public Class UserIntentController
     ''' </summary>
     ''' <remarks></remarks>
     Public Shared Sub SetNewHang(ByRef hwpCtrl As LEHwpEdit)
-        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.ORG)
+        Dim oHwpIdx As HwpLawIdx = LawUtil.FindHwpIdx(hwpCtrl, LawWorkDetType.OriginalJoMun)
 
-        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.new_revision) Then Exit Sub
+        If PreIntentChk(hwpCtrl, oHwpIdx, LawRevPartType.NEW_REVT) Then Exit Sub
 
         hwpCtrl.UtilHwp.SetPos(oHwpIdx.nHwpList, oHwpIdx.nHwpPara, oHwpIdx.nHwpPos)
 
@@ -532,7 +532,7 @@ Public Class UserIntentController
 
         ' An existing move does not block a full revision. Unfixed and partial revisions never
         ' block anything.
-        If ChkRevOrder = LawRevPartType.Move_Number And NowOrder = LawRevPartType.total_revision Then
+        If ChkRevOrder = LawRevPartType.Move_Number And NowOrder = LawRevPartType.FULL_REVT Then
             '적용순서상 전문개정과 신설 사이에 이동가능
             Return False
 
@@ -576,15 +576,15 @@ Public Class UserIntentController
         ' Types not listed here give "".
         Dim sOrderName As String = ""
         Select Case inOrder
-            Case LawRevPartType.CharacterChange : sOrderName = "자구변경"
-            Case LawRevPartType.total_revision : sOrderName = "전문개정"
-            Case LawRevPartType.Delete_Provision : sOrderName = "삭제"
-            Case LawRevPartType.new_revision : sOrderName = "신설"
+            Case LawRevPartType.CHGW_REVT : sOrderName = "자구변경"
+            Case LawRevPartType.FULL_REVT : sOrderName = "전문개정"
+            Case LawRevPartType.DEL_REVT : sOrderName = "삭제"
+            Case LawRevPartType.NEW_REVT : sOrderName = "신설"
             Case LawRevPartType.Move_Number : sOrderName = "이동"
             Case LawRevPartType.UnfixedRevision : sOrderName = "미개정"
             Case LawRevPartType.OnlyTextRevision : sOrderName = "일부개정"
             Case LawRevPartType.Content_total_revision : sOrderName = "본문 전문개정"
-            Case LawRevPartType.Other_total_revision : sOrderName = "단서 전문개정"
+            Case LawRevPartType.ETC_FULL : sOrderName = "단서 전문개정"
             Case LawRevPartType.Front_Part : sOrderName = "전단 전문개정"
             Case LawRevPartType.Back_Part : sOrderName = "후단 전문개정"
             Case LawRevPartType.ExceptTitle_totalRevision : sOrderName = "외 전문개정"

@@ -150,7 +150,7 @@ Public Class UtilLawStyle
     ' non-matching paragraph is found at that index.
     LeHwpEditor.UtilHwp.MoveToEnd()
     LeHwpEditor.UtilHwp.GetPos(Lcurlist, LcurPara, LcurPos)
-    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_DOC_BEGIN, 0, 0)
+    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile, 0, 0)
 
     Dim ii As Integer = 0
     For lookFor = ii To lawLines.Length - 1
@@ -201,19 +201,19 @@ Public Class UtilLawStyle
                   Next
                   If Isctrl = False Then
                     LeHwpEditor.UtilHwp.HwpRun("Cancel")
-                    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_BEGIN)
+                    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfPara)
                     LeHwpEditor.UtilHwp.HwpRun("Select")
-                    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END)
+                    LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara)
                     LeHwpEditor.UtilHwp.HwpRun("Delete")
                   End If
                 Else
-                  LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+                  LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
                 End If
               Else
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
               End If
             Else
-              LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+              LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
             End If
           Else ' 틀림, 스타일을 설정해준다.
             errCnt += 1
@@ -223,7 +223,7 @@ Public Class UtilLawStyle
             LeHwpEditor.UtilHwp.GetPos(Mlist, Mpara, Mpos)
             ' Clears the paragraph text, then returns the cursor to its saved position before the
             ' text is typed again.
-            LeHwpEditor.UtilHwp.HwpRun("Cancel") : LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_BEGIN) : LeHwpEditor.UtilHwp.HwpRun("Select") : LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END)
+            LeHwpEditor.UtilHwp.HwpRun("Cancel") : LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfPara) : LeHwpEditor.UtilHwp.HwpRun("Select") : LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara)
             LeHwpEditor.UtilHwp.HwpRun("Delete")
             LeHwpEditor.UtilHwp.SetPos(Mlist, Mpara, Mpos)
 
@@ -240,13 +240,13 @@ Public Class UtilLawStyle
                 ElseIf (lawLinesIdx(lookFor).n_jogubun = 4) Then
                   LeHwpEditor.UtilHwp.InsertText("      " & lawLinesStd(lookFor).a_word1 & " " & lawLinesStd(lookFor).b_word2 & vbCrLf)
                 End If
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 LeHwpEditor.UtilHwp.changeParaShapeStyle(1, 230, "", 0)
               Case 5
                 LeHwpEditor.UtilHwp.ApplyStyle(1, False)
                 LeHwpEditor.UtilHwp.SetPos(Mlist, Mpara, Mpos) : LeHwpEditor.UtilHwp.InsertText(lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_BEGIN, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfPara, 0, 0)
                 ' The label goes in HYGODIC bold and the body in SHINMYUNGJO. The runs are found
                 ' by their text, not by their offset.
                 LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).a_word1, lawLinesStd(lookFor).a_word1, 14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False)
@@ -255,7 +255,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(2, False)
                 LeHwpEditor.UtilHwp.InsertText("  " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 ' When the next line starts a new structural unit (types 1 to 5), this line's text
                 ' is set back to the body font.
                 If (lookFor < UBound(lawLinesIdx)) Then
@@ -267,7 +267,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(3, False)
                 LeHwpEditor.UtilHwp.InsertText("  " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -277,7 +277,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(4, False)
                 LeHwpEditor.UtilHwp.InsertText("    " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -287,7 +287,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(5, False)
                 LeHwpEditor.UtilHwp.InsertText("      " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -297,7 +297,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(6, False)
                 LeHwpEditor.UtilHwp.InsertText("        " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -307,7 +307,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(7, False)
                 LeHwpEditor.UtilHwp.InsertText("          " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -317,7 +317,7 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(8, False)
                 LeHwpEditor.UtilHwp.InsertText("            " & lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).z_standard, lawLinesStd(lookFor).z_standard, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
@@ -327,14 +327,14 @@ Public Class UtilLawStyle
                 LeHwpEditor.UtilHwp.ApplyStyle(6, False)
                 LeHwpEditor.UtilHwp.InsertText(lawLinesStd(lookFor).a_word1)
                 LeHwpEditor.UtilHwp.InsertText(" " & lawLinesStd(lookFor).b_word2 & vbCrLf)
-                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LIST_END, 0, 0)
+                LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfList, 0, 0)
                 If (lookFor < UBound(lawLinesIdx)) Then
                   If lawLinesIdx(lookFor + 1).n_jogubun >= 1 And lawLinesIdx(lookFor + 1).n_jogubun <= 5 Then
                     LeHwpEditor.UtilHwp.AllReplaceCharShape(lawLinesStd(lookFor).a_word1, lawLinesStd(lookFor).a_word1, 14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False)
                   End If
                 End If
             End Select
-            LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+            LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
           End If
         Else
           ' The paragraph did not match, so advance only the cursor; lookFor still moves to the
@@ -381,9 +381,9 @@ Public Class UtilLawStyle
     Try
       eHwpEditor.UtilHwp.Clear()
       eHwpEditor.UtilHwp.SetData(sData, False)
-      eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_DOC_BEGIN, 0, 0)
+      eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile, 0, 0)
       eHwpEditor.UtilHwp.HwpRun("Select")
-      eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_DOC_END, 0, 0)
+      eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfFile, 0, 0)
       eHwpEditor.UtilHwp.InsertColor(RGB(0, 0, 0))
       eHwpEditor.UtilHwp.setUnderLine(False, "ALL", False)
       eHwpEditor.UtilHwp.setShadeColor(RGB(255, 255, 255), "ALL")
@@ -448,28 +448,28 @@ Public Class UtilLawStyle
             eHwpEditor.UtilHwp.MovePos(List, para, 0)
             ' Only the label found from the paragraph start is set bold; the rest of the line
             ' keeps its font.
-            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             eHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
             eHwpEditor.UtilHwp.HwpRun("Cancel")
           End If
           If (Typeinteger = 2) Then
             If (LeftCnt <> 3) Then eHwpEditor.UtilHwp.InsertText("   ")
             eHwpEditor.UtilHwp.MovePos(List, para, 0)
-            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             eHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
             eHwpEditor.UtilHwp.HwpRun("Cancel")
           End If
           If (Typeinteger = 3) Then
             If ((LeftCnt <> 4)) Then eHwpEditor.UtilHwp.InsertText("    ")
             eHwpEditor.UtilHwp.MovePos(List, para, 0)
-            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             eHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
             eHwpEditor.UtilHwp.HwpRun("Cancel")
           End If
           If (Typeinteger = 4) Then
             If ((LeftCnt <> 5)) Then eHwpEditor.UtilHwp.InsertText("     ")
             eHwpEditor.UtilHwp.MovePos(List, para, 0)
-            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+            eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             eHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
             eHwpEditor.UtilHwp.HwpRun("Cancel")
           End If
@@ -482,7 +482,7 @@ Public Class UtilLawStyle
             eHwpEditor.UtilHwp.HwpRun("Delete")
           End If
           eHwpEditor.UtilHwp.MovePos(List, para, 0)
-          eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+          eHwpEditor.UtilHwp.findText(oJumunNames.a_word1, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
           eHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
           eHwpEditor.UtilHwp.HwpRun("Cancel")
         ElseIf (Typeinteger = 6) Or (Typeinteger = 7) Then
@@ -541,8 +541,8 @@ Public Class UtilLawStyle
         End If
 
 nextStep:
-        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
-        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_BEGIN, 0, 0)
+        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
+        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfPara, 0, 0)
       End While
 
       sData = eHwpEditor.UtilHwp.GetData(False)
@@ -616,7 +616,7 @@ nextStep:
 
     If jomunLists Is Nothing Then Exit Sub
 
-    LeHwpEditor.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.Template, False)
+    LeHwpEditor.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
     RevParser = New RevCommandParser
 
     Dim adItem As adStructure
@@ -647,7 +647,7 @@ nextStep:
             LeHwpEditor.UtilHwp.InsertEnter(True)
           End If
           LeHwpEditor.UtilHwp.ApplyStyle(9, False)
-          LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Center, "")
+          LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
           LeHwpEditor.UtilHwp.InsertString(adItem.jomunStr)
           If adItem.contentStr.Trim.Length > 0 Then
             LeHwpEditor.UtilHwp.InsertString(" " & adItem.contentStr)
@@ -655,7 +655,7 @@ nextStep:
           LeHwpEditor.UtilHwp.MoveParaBegin()
           ' The label is found from the paragraph start and set bold; a "부칙" or "附則" inside it is
           ' set bold again below.
-          LeHwpEditor.UtilHwp.findText(UtilString.NTrim(adItem.jomunStr, False), UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+          LeHwpEditor.UtilHwp.findText(UtilString.NTrim(adItem.jomunStr, False), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
           LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
           LeHwpEditor.UtilHwp.MoveParaEnd()
           If adItem.jomunStr.Contains("부칙") Then
@@ -671,7 +671,7 @@ nextStep:
           LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
           ' Later items go to the end of the document, justified.
           LeHwpEditor.UtilHwp.MoveFileBottom()
-          LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Both, "")
+          LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
         Else
           If adItem.otherLawFlag Then
             ' Other-law items go through the revision command parser, unless jomunStr holds both
@@ -683,13 +683,13 @@ nextStep:
               ' from IndexParser; any other command line gets style 2.
               If cmdType = RevCommandDescType.Index Then
                 indexType = IndexParser.getIndexFirstType(cmdText.Trim)
-                If indexType <= LawPartType.JoItem Then
+                If indexType <= LawPartType.JO Then
                   LeHwpEditor.UtilHwp.ApplyStyle(22, False)
-                ElseIf indexType = LawPartType.BoHangItem Then
+                ElseIf indexType = LawPartType.HA Then
                   LeHwpEditor.UtilHwp.ApplyStyle(23, False)
-                ElseIf indexType = LawPartType.BoHoItem Then
+                ElseIf indexType = LawPartType.HO Then
                   LeHwpEditor.UtilHwp.ApplyStyle(24, False)
-                ElseIf indexType = LawPartType.BoMokItem Then
+                ElseIf indexType = LawPartType.MO Then
                   LeHwpEditor.UtilHwp.ApplyStyle(25, False)
                 ElseIf indexType = LawPartType.SubItem Then
                   LeHwpEditor.UtilHwp.ApplyStyle(26, False)
@@ -713,13 +713,13 @@ nextStep:
           End If
 
           If adItem.jomunGubun = 1 Then
-            LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Both, "")
+            LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
             LeHwpEditor.UtilHwp.ApplyStyle(9, False)
             LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
             LeHwpEditor.UtilHwp.InsertString(adItem.jomunStr)
             LeHwpEditor.UtilHwp.InsertEnter(True)
           ElseIf adItem.jomunGubun = 2 OrElse adItem.jomunGubun = 12 Then
-            LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Both, "")
+            LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
             LeHwpEditor.UtilHwp.ApplyStyle(1, False)
             LeHwpEditor.UtilHwp.hwpCtrlSetFontFace(ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, "")
             LeHwpEditor.UtilHwp.setFontSize(14, "")
@@ -1768,29 +1768,29 @@ nextStep:
 
     If tmpName.StartsWith("부칙<") Or tmpName.StartsWith("부칙(") Then
       LeHwpEditor.UtilHwp.ApplyStyle(6, False)
-      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Center, "")
+      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
       LeHwpEditor.UtilHwp.InsertString(JomunName.a_word1.Trim)
       LeHwpEditor.UtilHwp.MoveParaBegin()
-      LeHwpEditor.UtilHwp.findText("부칙", UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+      LeHwpEditor.UtilHwp.findText("부칙", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
       LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
       LeHwpEditor.UtilHwp.MoveParaEnd()
       LeHwpEditor.UtilHwp.InsertString(vbCrLf)
       LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
-      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Both, "")
-      LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LINE_START, 0, 0)
+      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
+      LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfLine, 0, 0)
     ElseIf tmpName.Trim.Equals(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
       InsertAd = False
       LeHwpEditor.UtilHwp.ApplyStyle(6, False)
-      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Center, "")
+      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
       LeHwpEditor.UtilHwp.InsertString(JomunName.a_word1.Trim)
       LeHwpEditor.UtilHwp.MoveParaBegin()
-      LeHwpEditor.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+      LeHwpEditor.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
       LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
       LeHwpEditor.UtilHwp.MoveParaEnd()
       LeHwpEditor.UtilHwp.InsertString(vbCrLf)
       LeHwpEditor.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
-      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Align_Both, "")
-      LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_SCOPE_LINE_START, 0, 0)
+      LeHwpEditor.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
+      LeHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveStartOfLine, 0, 0)
     End If
     Return InsertAd
   End Function
@@ -1814,7 +1814,7 @@ nextStep:
     Dim Lcount As Integer = -1
     Dim AdList As List(Of LawAD)
 
-    Dim Lawcore As New RevCoreData(Nothing)
+    Dim Lawcore As New RevCoreData()
 
     AdList = New List(Of LawAD)
     Try
@@ -1828,9 +1828,9 @@ nextStep:
         Catch ex As Exception
           CmpDocHwp.UtilHwp.InsertText(AdhwpData)
         End Try
-        CmpDocHwp.UtilHwp.MovePos(MOVE_POS_E.MOVE_DOC_END)
+        CmpDocHwp.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfFile)
         CmpDocHwp.UtilHwp.GetPos(CurLcount, EndPcount, CurLastpos)
-        CmpDocHwp.UtilHwp.MovePos(MOVE_POS_E.MOVE_DOC_BEGIN)
+        CmpDocHwp.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile)
         Dim tmptext = ""
         Dim AdRev As New RevCommandParser
 
@@ -1843,13 +1843,13 @@ nextStep:
 
           If telType = RevCommandDescType.Index Then
             Dim imsiIstruct As LawPartType = IndexParser.getIndexFirstType(tmptext.Trim)
-            If imsiIstruct <= LawPartType.JoItem Then
+            If imsiIstruct <= LawPartType.JO Then
               CmpDocHwp.UtilHwp.ApplyStyle(22, False)
-            ElseIf imsiIstruct = LawPartType.BoHangItem Then
+            ElseIf imsiIstruct = LawPartType.HA Then
               CmpDocHwp.UtilHwp.ApplyStyle(23, False)
-            ElseIf imsiIstruct = LawPartType.BoHoItem Then
+            ElseIf imsiIstruct = LawPartType.HO Then
               CmpDocHwp.UtilHwp.ApplyStyle(24, False)
-            ElseIf imsiIstruct = LawPartType.BoMokItem Then
+            ElseIf imsiIstruct = LawPartType.MO Then
               CmpDocHwp.UtilHwp.ApplyStyle(25, False)
             ElseIf imsiIstruct = LawPartType.SubItem Then
               CmpDocHwp.UtilHwp.ApplyStyle(26, False)
@@ -1883,7 +1883,7 @@ nextStep:
         CmpDocHwp.Dispose()
       End Try
 
-      Lawcore.getDocumentParser(LawWorkDetType.Rev, LawViewType.Compare, True).toObject(AHwpC.UtilHwp.GetData(False), AdList)
+      Lawcore.getDocumentParser(LawWorkDetType.RevisionCommand, LawViewType.Compare, True).toObject(AHwpC.UtilHwp.GetData(False), AdList)
 
       For Each LawAdItem As LawAD In AdList
         If LawAdItem.LawRevPartType = LawRevPartType.AD Then
@@ -1906,7 +1906,7 @@ nextStep:
             AHwpC.UtilHwp.Delete()
 
             If AHwpC.UtilHwp.GetText(False).Contains("관계)") Then
-              AHwpC.UtilHwp.findText("관계)", UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+              AHwpC.UtilHwp.findText("관계)", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
               AHwpC.UtilHwp.DeleteCrLf(False)
             Else
               AHwpC.UtilHwp.MoveToEnd()
@@ -1983,7 +1983,7 @@ nextStep:
     For Each AdItem In lawPartList
       Dim nAlType As LawCommonCd.AdType = AdItem.m_law_util.GetAdType()
 
-      If AdItem.m_indx_type = LawPartType.JoItem Then
+      If AdItem.m_indx_type = LawPartType.JO Then
         tmpIndexSmBlom = AdItem.m_indx_symb
         tmpAdText_Index = AdItem.m_ctxt_cont
 
@@ -2026,7 +2026,7 @@ nextStep:
         If FindSmbIndex = True Then
           hwpCtrl.UtilHwp.SetPos(AdItem.m_pos_list, AdItem.m_pos_para + 1, AdItem.m_pos_posi)
 
-          hwpCtrl.UtilHwp.findText(tmpIndexSmBlom, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+          hwpCtrl.UtilHwp.findText(tmpIndexSmBlom, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
           Dim tmpInsertText As String = "제" & nMaxADNo & "조"
           hwpCtrl.UtilHwp.InsertText(tmpInsertText)
         Else
@@ -2043,7 +2043,7 @@ nextStep:
 
           hwpCtrl.UtilHwp.MoveNextPara()
           hwpCtrl.UtilHwp.MoveParaBegin()
-          hwpCtrl.UtilHwp.findText(tmpIndexSmBlom, UtilHwpCtrl.SEARCH_DIRECTION.SEARCH_DIRECTION_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SEARCH_SCOPE_CURRENT_POSTION, "")
+          hwpCtrl.UtilHwp.findText(tmpIndexSmBlom, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
           nMaxADNo += 1
           Dim tmpInsertText2 As String = "제" & nMaxADNo & "조"
           hwpCtrl.UtilHwp.InsertText(tmpInsertText2)
@@ -2155,7 +2155,7 @@ nextStep:
         eHwpEditor.UtilHwp.SelectAll()
         eHwpEditor.UtilHwp.Delete()
         eHwpEditor.UtilHwp.InsertText(sAdd)
-      ElseIf WorkDetType = LawWorkDetType.Rev Then           ' 개정문 법규 문서상세 유형 : 개정문
+      ElseIf WorkDetType = LawWorkDetType.RevisionCommand Then           ' 개정문 법규 문서상세 유형 : 개정문
         LawUtil.ADMoveHwp(eHwpEditor)
         eHwpEditor.UtilHwp.InsertText(vbCrLf)
         eHwpEditor.UtilHwp.MovePrevPara()
@@ -2202,7 +2202,7 @@ nextStep:
       If styleval.Equals("1") AndAlso tmpText.Contains("(종전의 ") Then
         HwpCtrl.UtilHwp.ApplyStyle(9, False)
       End If
-      HwpCtrl.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+      HwpCtrl.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
       HwpCtrl.UtilHwp.GetPos(sList, sPara, sPos)
       paraID = ePara
       HwpCtrl.UtilHwp.GetPos(eList, ePara, ePos)
@@ -2285,7 +2285,7 @@ nextStep:
         End If
         minPara += 1
 
-        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.MOVE_PARA_END, 0, 0)
+        eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveEndOfPara, 0, 0)
         eHwpEditor.UtilHwp.GetPos(sList, sPara, sPos)
 
         paraID = ePara

@@ -90,7 +90,7 @@ Public Class AdmrulBodyXMLParser
                         If sidxAsCtxt > 0 Then lpc.m_law_util.setError(sidxAsCtxt)
                         bodyparts.LawTitle = lpc
                         index_sort += 1
-                        u_styler.addContents(m_style_docx, sname, ContextStyleType.XL_법률제목)
+                        u_styler.addContents(m_style_docx, sname, ContextStyleType.BODY_TITLE)
                     End If
                 ElseIf XMLtextReader.Name = "조문내용" And XMLtextReader.NodeType = XmlNodeType.Element Then
                     If LoadingHelper.bFirstShow = -1 Then
@@ -132,7 +132,7 @@ Public Class AdmrulBodyXMLParser
                                     ' Lines that NTrim reduces to nothing are skipped, but the
                                     ' plain-trimmed text is what gets written.
                                     If strim.Length > 0 Then
-                                        u_styler.addContents(m_style_docx, toXCont.Trim(), ContextStyleType.XL_본문)
+                                        u_styler.addContents(m_style_docx, toXCont.Trim(), ContextStyleType.CONTENTS)
                                     End If
                                 End If
                             Next
@@ -242,7 +242,7 @@ Public Class LsiBodyXMLParser
                         bodyparts.LawTitle = lpc
                         index_sort += 1
                         If needToMakeHwpDoc Then
-                            u_styler.addContents(m_style_docx, sname, ContextStyleType.XL_법률제목)
+                            u_styler.addContents(m_style_docx, sname, ContextStyleType.BODY_TITLE)
                         End If
                     End If
                 ElseIf XMLtextReader.Name = "조문" And XMLtextReader.NodeType = XmlNodeType.Element Then
@@ -363,7 +363,7 @@ Public Class LsiBodyXMLParser
                                         Dim needToNext As Boolean = False
                                         For toNText As Integer = 0 To subTextContents.Count - 1
                                             Dim toText As String = subTextContents(toNText)
-                                            Dim bodyScope As ContextStyleType = ContextStyleType.XL_본문
+                                            Dim bodyScope As ContextStyleType = ContextStyleType.CONTENTS
                                             ' reachNumericItem lives at method level, so the
                                             ' centered table-text style carries across 조문단위
                                             ' elements. It ends only on a line whose
@@ -379,7 +379,7 @@ Public Class LsiBodyXMLParser
                                             End If
                                             ' 20161019 테이블 작성 오류 대응
                                             If parts.Count > 2 And toText.Trim().StartsWith("[시행일") Then
-                                                bodyScope = ContextStyleType.XL_본문
+                                                bodyScope = ContextStyleType.CONTENTS
                                                 reachNumericItem = True
                                             End If
                                             If (needToMakeHwpDoc) Then
@@ -460,7 +460,7 @@ Public Class LsiBodyXMLParser
                                         subXmlPartReader.Value.Trim().Length > 0 Then
                                         Dim moonjajaheStr As String = Com.UtilString.removeCDATA(subXmlPartReader.Value).Trim()
                                         If needToMakeHwpDoc Then
-                                            u_styler.addContents(m_style_docx, moonjajaheStr, ContextStyleType.XL_문자)
+                                            u_styler.addContents(m_style_docx, moonjajaheStr, ContextStyleType.CONTENTS)
                                         End If
                                         subXmlPartReader.Read()
                                     Else

@@ -120,7 +120,7 @@ Public Class basicContentPlanStyle
 
         Dim patInsertList As New Dictionary(Of String, LawPartType)
 
-        reqHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveSelEnd)
+        reqHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile)
         reqHwpCtrl.UtilHwp.GetPos(posPos, posLine, posVPara)
 
 
@@ -128,7 +128,7 @@ Public Class basicContentPlanStyle
 
         ' Styling starts on the line where "1." is found, searching from the document start.
         ' Lines above it are not styled.
-        reqHwpCtrl.UtilHwp.findText("1.", UtilHwpCtrl.SEARCH_DIRECTION.up_search, UtilHwpCtrl.SEARCH_SCOPE.search_from_begin, "")
+        reqHwpCtrl.UtilHwp.findText("1.", UtilHwpCtrl.SEARCH_DIRECTION.up, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
         reqHwpCtrl.UtilHwp.GetPos(posPos, posLine, posVPara)
         reqHwpCtrl.UtilHwp.SetPos(0, posLine, 0)
         '첫째 라인 번호 : 이 값이 바뀌면 처리를 종료한다. 
@@ -369,7 +369,7 @@ Public Class basicContentPlanStyle
 ContinueMacroAutomation:
 
 
-            reqHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveSelLineEnd, 0, 0)
+            reqHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveEndOfLine, 0, 0)
             reqHwpCtrl.UtilHwp.GetPos(beforeTotalLine, topLine, prevPosVPara)
 
             ' topLine keeps the line just handled. When the next GetPos reports the same line,

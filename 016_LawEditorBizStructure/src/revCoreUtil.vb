@@ -60,7 +60,7 @@ Public NotInheritable Class revCoreUtil
 
                 Case LawWorkDetType.KaiseiAnn
                     '改正アリバイ案条文
-                    objLEHwpEdit.UtilHwp.Open(Application.StartupPath & "\tmp\curJo.hwp", UtilHwpCtrl.OpenModeType.Read)
+                    objLEHwpEdit.UtilHwp.Open(Application.StartupPath & "\tmp\curJo.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly)
                     sHwpData = objLEHwpEdit.UtilHwp.GetData()
                     ' With bHwpDataOnly set, the saved file's data is returned as read, without
                     ' colouring.
@@ -71,7 +71,7 @@ Public NotInheritable Class revCoreUtil
                     End If
                 Case LawWorkDetType.KaiseiAnn2
                     '改正アリバイ案(改正後)
-                    objLEHwpEdit.UtilHwp.Open(Application.StartupPath & "\tmp\revJo.hwp", UtilHwpCtrl.OpenModeType.Read)
+                    objLEHwpEdit.UtilHwp.Open(Application.StartupPath & "\tmp\revJo.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly)
                     sHwpData = objLEHwpEdit.UtilHwp.GetData()
                     If bHwpDataOnly = False Then
                         sRevCont = Me.m_rev_data.getDocumentParser(sMainContType).updateColoring(sHwpData, False, True)

@@ -1,0 +1,269 @@
+Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' Places the caret on law parts in an HWP document and edits whole parts there. A part's
+''' paragraph is its stored position (m_pos_list, m_pos_para) while that paragraph still begins
+''' with the part's head (its index symbol, or the start of its text). Otherwise it is the first
+''' paragraph with that head after the paragraph of the part's parent. A part runs from its
+''' paragraph to the paragraph before the next part of the same or a higher level.
+''' </summary>
+Public NotInheritable Class HwpPositionController
+
+    ''' <summary>
+    ''' Finds the paragraph of lawPart. nList, nPara and nPos get its start and nContPos the offset
+    ''' where the text after the head begins. With moveCaret the caret is left there, otherwise it
+    ''' goes back. Without searchDocument only the stored position is tried.
+    ''' </summary>
+    Public Shared Function findIndexPosition(ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, _
+                                             Optional ByRef nList As Integer = 0, _
+                                             Optional ByRef nPara As Integer = 0, _
+                                             Optional ByRef nPos As Integer = 0, _
+                                             Optional ByRef nContPos As Integer = 0, _
+                                             Optional ByVal moveCaret As Boolean = False, _
+                                             Optional ByVal searchDocument As Boolean = True) As Boolean
+        If hwpCtrl Is Nothing OrElse lawPart Is Nothing Then Return False
+
+        Dim curList, curPara, curPos As Integer
+        hwpCtrl.UtilHwp.GetPos(curList, curPara, curPos)
+
+        Dim head As String = getPartHead(lawPart)
+        Dim list As Integer = lawPart.m_pos_list
+        Dim para As Integer = -1
+
+        If head.Length > 0 AndAlso headOffset(hwpCtrl.UtilHwp.GetParaText(list, lawPart.m_pos_para), head) >= 0 Then
+            para = lawPart.m_pos_para
+        ElseIf searchDocument AndAlso head.Length > 0 Then
+            Dim fromPara As Integer = 0
+            Dim parentList, parentPara As Integer
+            If lawPart.m_pppp_lawi IsNot Nothing AndAlso _
+                findIndexPosition(hwpCtrl, lawPart.m_pppp_lawi, parentList, parentPara, 0, 0, False, True) Then
+                list = parentList
+                fromPara = parentPara
+            End If
+            para = findHeadPara(hwpCtrl, list, fromPara, head)
+        End If
+
+        If para >= 0 Then
+            nList = list
+            nPara = para
+            nPos = 0
+            nContPos = headOffset(hwpCtrl.UtilHwp.GetParaText(list, para), head) + head.Length
+        End If
+
+        If para >= 0 AndAlso moveCaret Then
+            hwpCtrl.UtilHwp.SetPos(nList, nPara, nPos)
+        Else
+            hwpCtrl.UtilHwp.SetPos(curList, curPara, curPos)
+        End If
+        Return para >= 0
+    End Function
+
+    ''' <summary>
+    ''' Moves the caret from the paragraph it is in to the end of the last paragraph before the next
+    ''' part of level partType or higher; with NULL, before the next part of any level.
+    ''' </summary>
+    Public Shared Sub moveLastContents(ByVal hwpCtrl As LEHwpEdit, Optional ByVal partType As LawPartType = LawPartType.NULL)
+        Dim list, para, pos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, para, pos)
+        Dim lastPara As Integer = hwpCtrl.UtilHwp.getLastPara()
+        While para < lastPara AndAlso Not startsPart(hwpCtrl.UtilHwp.GetParaText(list, para + 1), partType)
+            para += 1
+        End While
+        hwpCtrl.UtilHwp.SetPos(list, para, 0)
+        hwpCtrl.UtilHwp.MoveParaEnd()
+    End Sub
+
+    ''' <summary>
+    ''' Inserts the document data of a new part after the previous part that is in the document,
+    ''' or before the next one when there is no previous part.
+    ''' </summary>
+    Public Shared Sub insertIndexPart(ByVal revGroup As RevCommandGroup, ByVal commandPart As RevCommandPart, _
+                                      ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, ByVal hwpData As String)
+        Dim prevPart As LawPart = getValidPrevPhyPart(lawPart, True)
+        If prevPart IsNot Nothing AndAlso findIndexPosition(hwpCtrl, prevPart, , , , , True, True) Then
+            moveLastContents(hwpCtrl, If(prevPart Is lawPart.m_pppp_lawi, lawPart.m_indx_type, prevPart.m_indx_type))
+            hwpCtrl.UtilHwp.InsertEnter(True)
+            hwpCtrl.UtilHwp.InsertData(hwpData)
+            Exit Sub
+        End If
+
+        Dim nextPart As LawPart = getValidNextPhyPart(lawPart, True)
+        If nextPart IsNot Nothing AndAlso findIndexPosition(hwpCtrl, nextPart, , , , , True, True) Then
+            hwpCtrl.UtilHwp.MoveParaBegin()
+            hwpCtrl.UtilHwp.InsertData(hwpData)
+            hwpCtrl.UtilHwp.InsertEnter(True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the paragraphs of a part. With keepPara one empty paragraph stays in their place, so
+    ''' that content can be inserted there.
+    ''' </summary>
+    Public Shared Sub deleteIndexPart(ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, _
+                                      ByVal keepPara As Boolean, ByVal searchDocument As Boolean)
+        Dim list, startPara, pos As Integer
+        If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, 0, True, searchDocument) Then Exit Sub
+
+        moveLastContents(hwpCtrl, lawPart.m_indx_type)
+        Dim endPara As Integer = hwpCtrl.UtilHwp.GetPara()
+
+        hwpCtrl.UtilHwp.SelectBlock(startPara, 0, endPara)
+        hwpCtrl.UtilHwp.Delete()
+        If Not keepPara Then
+            ' The emptied paragraph is joined with the next one.
+            hwpCtrl.UtilHwp.Delete()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The document data of the part that starts at the caret, through its last paragraph. Without
+    ''' isPrint the part's index symbol is left out. The caret goes back afterwards.
+    ''' </summary>
+    Public Shared Function getHwpDataOnselected(ByVal hwpCtrl As LEHwpEdit, ByVal indexType As LawPartType, _
+                                                ByVal itemNo As Integer, ByVal itemSubNo As Integer, ByVal isPrint As Boolean) As String
+        Dim list, startPara, startPos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, startPara, startPos)
+
+        If Not isPrint Then
+            Dim symbol As String = IndexParser.getIndexStandardSymbol(indexType, itemNo, itemSubNo)
+            Dim offset As Integer = headOffset(hwpCtrl.UtilHwp.GetParaText(list, startPara), symbol)
+            If symbol.Length > 0 AndAlso offset >= 0 Then startPos = offset + symbol.Length
+        End If
+
+        moveLastContents(hwpCtrl, indexType)
+        Dim endPara As Integer = hwpCtrl.UtilHwp.GetPara()
+
+        hwpCtrl.UtilHwp.SelectBlock(startPara, startPos, endPara)
+        Dim data As String = hwpCtrl.UtilHwp.GetData(True)
+        hwpCtrl.UtilHwp.Cancel()
+        hwpCtrl.UtilHwp.SetPos(list, startPara, 0)
+        Return data
+    End Function
+
+    ''' <summary>
+    ''' The index path of the caret paragraph, from the highest level down: the symbol of the
+    ''' nearest part of each level above the caret, e.g. {"제2장", "제5조", "①"}.
+    ''' </summary>
+    Public Shared Sub getCurIndexList(ByVal hwpCtrl As LEHwpEdit, ByRef indexDescList As List(Of String), _
+                                      ByRef indexTypeList As List(Of LawPartType))
+        Dim list, para, pos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, para, pos)
+
+        Dim upperLevel As LawPartType = LawPartType.PCTX
+        For p As Integer = para To 0 Step -1
+            Dim text As String = hwpCtrl.UtilHwp.GetParaText(list, p)
+            Dim partType As LawPartType = IndexParser.ITEM_LIST_TYPE(text)
+            If isLevel(partType) AndAlso partType < upperLevel Then
+                indexDescList.Insert(0, IndexParser.getIndexSymbol(text))
+                indexTypeList.Insert(0, partType)
+                upperLevel = partType
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The text of the part at the end of an index path such as {"제3조", "제2항"}, each symbol
+    ''' found after the one before it; "" when a symbol is not found.
+    ''' </summary>
+    Public Shared Function getIndexContents(ByVal hwpCtrl As LEHwpEdit, ByVal indexList As List(Of String)) As String
+        Dim list, curPara, curPos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, curPara, curPos)
+
+        Dim para As Integer = 0
+        For Each symbol As String In indexList
+            para = findHeadPara(hwpCtrl, 0, para, symbol.Trim)
+            If para < 0 Then Return ""
+        Next
+
+        Dim partType As LawPartType = IndexParser.ITEM_LIST_TYPE(hwpCtrl.UtilHwp.GetParaText(0, para))
+        Dim contents As New System.Text.StringBuilder(hwpCtrl.UtilHwp.GetParaText(0, para))
+        Dim lastPara As Integer = hwpCtrl.UtilHwp.getLastPara()
+        For p As Integer = para + 1 To lastPara
+            Dim text As String = hwpCtrl.UtilHwp.GetParaText(0, p)
+            If startsPart(text, partType) Then Exit For
+            contents.Append(vbCrLf).Append(text)
+        Next
+        Return contents.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The next part after lawPart that is in the document (not deleted). With toUpper, when no
+    ''' later sibling is left, the next part after the parent.
+    ''' </summary>
+    Public Shared Function getValidNextPhyPart(ByVal lawPart As LawPart, ByVal toUpper As Boolean) As LawPart
+        Return getValidSibling(lawPart, toUpper, True)
+    End Function
+
+    ''' <summary>
+    ''' The part before lawPart that is in the document (not deleted). With toUpper, when no earlier
+    ''' sibling is left, the parent, whose paragraph comes before its children.
+    ''' </summary>
+    Public Shared Function getValidPrevPhyPart(ByVal lawPart As LawPart, ByVal toUpper As Boolean) As LawPart
+        Return getValidSibling(lawPart, toUpper, False)
+    End Function
+
+    Private Shared Function getValidSibling(ByVal lawPart As LawPart, ByVal toUpper As Boolean, ByVal forward As Boolean) As LawPart
+        Dim part As LawPart = lawPart
+        While part IsNot Nothing
+            Dim sibling As LawPart = If(forward, part.m_next_lawi, part.m_prev_lawi)
+            While sibling IsNot Nothing AndAlso Not isPhysical(sibling)
+                sibling = If(forward, sibling.m_next_lawi, sibling.m_prev_lawi)
+            End While
+            If sibling IsNot Nothing OrElse Not toUpper Then Return sibling
+            part = part.m_pppp_lawi
+            If Not forward AndAlso part IsNot Nothing AndAlso isPhysical(part) Then Return part
+        End While
+        Return Nothing
+    End Function
+
+    Private Shared Function isPhysical(ByVal lawPart As LawPart) As Boolean
+        Return Not lawPart.m_is_del AndAlso Not DiffUtils.hasDiffType(lawPart, LawRevPartType.DEL_REVT)
+    End Function
+
+    ''' <summary>
+    ''' The levels of the part hierarchy, 제명 and 별표/부칙 headings through 세세목.
+    ''' </summary>
+    Private Shared Function isLevel(ByVal partType As LawPartType) As Boolean
+        Return partType >= LawPartType.NAME AndAlso partType <= LawPartType.SSMO
+    End Function
+
+    ''' <summary>
+    ''' Whether a paragraph opens a part of level partType or higher (any level for NULL).
+    ''' </summary>
+    Private Shared Function startsPart(ByVal text As String, ByVal partType As LawPartType) As Boolean
+        Dim paraType As LawPartType = IndexParser.ITEM_LIST_TYPE(text)
+        Return isLevel(paraType) AndAlso (partType = LawPartType.NULL OrElse Not isLevel(partType) OrElse paraType <= partType)
+    End Function
+
+    ''' <summary>
+    ''' The index symbol of an index part, otherwise the start of its text.
+    ''' </summary>
+    Private Shared Function getPartHead(ByVal lawPart As LawPart) As String
+        If lawPart.m_indx_symb IsNot Nothing AndAlso lawPart.m_indx_symb.Trim.Length > 0 Then Return lawPart.m_indx_symb.Trim
+        Dim text As String = If(lawPart.m_ctxt_cont, "").Trim
+        Return If(text.Length > 20, text.Substring(0, 20), text)
+    End Function
+
+    ''' <summary>
+    ''' Where head begins the paragraph text (after leading blanks), or -1. A head followed by "의"
+    ''' or a digit is another number ("제3조" does not begin "제3조의2" or "제30조").
+    ''' </summary>
+    Private Shared Function headOffset(ByVal text As String, ByVal head As String) As Integer
+        If text Is Nothing OrElse head.Length = 0 Then Return -1
+        Dim offset As Integer = text.Length - text.TrimStart().Length
+        If String.CompareOrdinal(text, offset, head, 0, head.Length) <> 0 Then Return -1
+        Dim after As Integer = offset + head.Length
+        If after < text.Length AndAlso (text(after) = "의"c OrElse Char.IsDigit(text(after))) Then Return -1
+        Return offset
+    End Function
+
+    Private Shared Function findHeadPara(ByVal hwpCtrl As LEHwpEdit, ByVal list As Integer, ByVal fromPara As Integer, ByVal head As String) As Integer
+        Dim lastPara As Integer = hwpCtrl.UtilHwp.getLastPara()
+        For p As Integer = fromPara To lastPara
+            If headOffset(hwpCtrl.UtilHwp.GetParaText(list, p), head) >= 0 Then Return p
+        Next
+        Return -1
+    End Function
+
+End Class
