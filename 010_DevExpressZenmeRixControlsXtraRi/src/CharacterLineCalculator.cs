@@ -1,5 +1,4 @@
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
-    using DevExpress.Utils;
     using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
     public delegate int GetRangeUnderlineTypeDelegate(TextRange range);
     public delegate bool UnderlineBreakChecker(bool underlineTypeChanged, bool rangeChanged);

@@ -11,7 +11,6 @@ using DevExpress.ZenmeRix.Controls.XtraRichTextEdit;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Helpers;
 using System.Drawing;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Styles;
 #endregion

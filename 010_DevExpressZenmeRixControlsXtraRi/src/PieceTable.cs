@@ -3,7 +3,6 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 	using System.Text;
 	using System.Diagnostics;
 	using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
-	using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Internal;
 	using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Styles;
 	using System.Collections.Generic;
 	using System.Drawing;

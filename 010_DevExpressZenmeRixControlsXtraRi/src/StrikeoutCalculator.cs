@@ -1,7 +1,6 @@
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
     #region Using Directives
     using System.Drawing;
-    using DevExpress.Utils;
     using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
     #endregion
     public class StrikeoutCalculator : CharacterLineCalculator {

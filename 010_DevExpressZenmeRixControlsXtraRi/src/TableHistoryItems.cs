@@ -1,5 +1,4 @@
 using System;
-using DevExpress.ZenmeRix.Controls.Data.Internal;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables;
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 	#region TableRowHistoryItemBase

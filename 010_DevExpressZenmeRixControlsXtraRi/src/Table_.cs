@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Model;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Layout;
 using System.Drawing;
 
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {

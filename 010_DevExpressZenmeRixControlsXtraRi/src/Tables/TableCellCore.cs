@@ -1,8 +1,5 @@
 #region Using Directives
 
-using DevExpress.Utils;
-using DevExpress.Utils.About;
-using DevExpress.Utils.Drawing;
 
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
 #endregion

@@ -3,24 +3,9 @@ using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 
-using DevExpress.Utils;
-using DevExpress.Utils.About;
-using DevExpress.Utils.Drawing;
-using DevExpress.Utils.Text;
-using DevExpress.Utils.Text.Internal;
 
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Model;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils.Internal;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Export.Rtf;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Forms;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.History;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Drawing.Native;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables.Native;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Export;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Bookmarks.Native;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Fields.Native;
-using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Fields;
 #endregion
 
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables {

@@ -2,9 +2,6 @@
 using System;
 using System.Collections.Generic;
 
-using DevExpress.Utils;
-using DevExpress.Utils.About;
-using DevExpress.Utils.Drawing;
 
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables.Native;

@@ -1,0 +1,38 @@
+using System;
+using DevExpress.ZenmeRix.Controls.XtraRichTextEdit;
+using Xunit;
+
+public class ModelTests {
+	[Fact]
+	public void UnderlineRepositoryKeepsOneStylePerIdAndRefusesRepeats() {
+		UnderlineRepository repository = new UnderlineRepository();
+		Assert.Equal(16, repository.Items.Count);
+		Assert.False(repository.RegisterUnderline(new UnderlineWave()));
+		Assert.False(repository.UnregisterUnderline(0));
+		Assert.True(repository.UnregisterUnderline(DefaultUnderlineId.Wave));
+		Assert.Null(repository.GetUnderlineById(DefaultUnderlineId.Wave));
+		Assert.Throws<ArgumentException>(() => repository.RegisterUnderline(null));
+	}
+
+	[Fact]
+	public void WidthUnitCacheHandsOutOneIndexPerDistinctValue() {
+		WidthUnitInfoCache cache = new WidthUnitInfoCache();
+		Assert.Equal(WidthUnitTypes.Auto, cache[WidthUnitInfoCache.FirstDefaultItemIndex].Type);
+		Assert.Equal(WidthUnitTypes.Nil, cache[WidthUnitInfoCache.SecondDefaultItemIndex].Type);
+		Assert.Equal(1, cache.GetItemIndex(new WidthUnitInfo { Type = WidthUnitTypes.Nil }));
+		int index = cache.GetItemIndex(new WidthUnitInfo { Type = WidthUnitTypes.ModelUnits, Value = 5 });
+		Assert.Equal(2, index);
+		Assert.Equal(index, cache.GetItemIndex(new WidthUnitInfo { Type = WidthUnitTypes.ModelUnits, Value = 5 }));
+	}
+
+	[Fact]
+	public void CellMarginsCompareSideBySideAndRejectNegativeSides() {
+		TableWidthUnit five = new TableWidthUnit { Value = 5 };
+		TableCellMargins margins = new TableCellMargins { Top = five };
+		Assert.True(margins == margins.Clone());
+		Assert.False(margins == new TableCellMargins());
+		Assert.True(new TableCellMargins() == new TableCellMargins());
+		ArgumentException e = Assert.Throws<ArgumentException>(() => margins.Left = new TableWidthUnit { Value = -1 });
+		Assert.Contains("left", e.Message);
+	}
+}
