@@ -8,13 +8,13 @@ Imports System.Text
 ''' </summary>
 Public Class UtilHttpWeb
     ''' <summary>
-    ''' With [INFO] SERVER_BASE in the user ini (such as http://127.0.0.1:8080), url with that
+    ''' With [INFO] SERVER_BASE in the editor ini, LawEditor.ini (such as http://127.0.0.1:8080), url with that
     ''' scheme, host and port in place of its own; without it, url as it is.
     ''' </summary>
     Public Shared Function ToServerBase(ByVal url As String) As String
         Dim base As String = ""
         Try
-            base = UtilIni.GetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", "").Trim
+            base = UtilIni.GetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", "").Trim
         Catch ex As Exception
         End Try
         If base.Length = 0 OrElse url Is Nothing Then Return url

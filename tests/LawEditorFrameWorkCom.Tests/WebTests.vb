@@ -99,7 +99,7 @@ Public Class WebTests
     <Fact>
     Public Sub ServerBaseSettingPointsTheRequestsAtAnotherServer()
         SignIn()
-        UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", Nothing)
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
         ' Without the setting the code keeps its own addresses.
         Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo)
         Assert.Equal("http://api.portal.example/LE3/user/select?request=x", helper.GetURL("x"))
@@ -109,7 +109,7 @@ Public Class WebTests
         Dim reply As String = HttpUtility.UrlEncode("{""body"":[{""USR_SEQ"":""MTc=""}]}")
         ' A spare last reply: the server stops as soon as it has sent its last one.
         Dim address As String = Serve({"OK", reply, reply}, requests)
-        UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", address)
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", address)
         Try
             ' The network probe and a request of the editor server both reach it, each on its own path.
             Assert.Equal(LawNetType.INNER, HttpWebHelper.LawNetworkInner1())
@@ -120,7 +120,7 @@ Public Class WebTests
             Assert.Equal("17", table.Rows(0)("USR_SEQ"))
             Assert.Equal(address & "/file/download/a", UtilHttpWeb.ToServerBase("https://www.lawmaking.go.kr:80/file/download/a"))
         Finally
-            UtilIni.SetValue(UtilIni.IniType.User, "INFO", "SERVER_BASE", Nothing)
+            UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
         End Try
     End Sub
 
