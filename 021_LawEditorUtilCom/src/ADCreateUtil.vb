@@ -861,9 +861,9 @@ Public Class ADCreateUtil
                                 lineCount += 1
                             End If
                             wordFIndText = "제" & currIdxSubItemIdx & "조"
-                            direction = UtilHwpCtrl.SEARCH_DIRECTION.BEGIN
+                            direction = UtilHwpCtrl.SEARCH_DIRECTION.down
 
-                            Scope = UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOCUMENT
+                            Scope = UtilHwpCtrl.SEARCH_SCOPE.Top
 
                             jStrSymbol = ""
 
@@ -927,7 +927,7 @@ Public Class ADCreateUtil
                         If adCmdCurrText.Trim.IndexOf("(시행일)") = 0 Then
                             newAdCmdHwpCtrl.UtilHwp.MoveParaBegin()
                             lineCount = 1
-                            If newAdCmdHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOCUMENT, "") Then
+                            If newAdCmdHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                 newAdCmdHwpCtrl.UtilHwp.Delete()
                                 newAdCmdHwpCtrl.UtilHwp.ApplyStyle(9)
                                 Exit While
@@ -936,7 +936,7 @@ Public Class ADCreateUtil
                         ElseIf ITEM_LIST_TYPE(adCmdCurrText) = LawPartType.ARTICLE AndAlso adCmdCurrText.IndexOf("(시행일)") >= 0 Then
                             newAdCmdHwpCtrl.UtilHwp.MoveParaBegin()
                             lineCount = 1
-                            If newAdCmdHwpCtrl.UtilHwp.findText(adCmdCurrText.Substring(0, adCmdCurrText.IndexOf(")") + 1), UtilHwpCtrl.SEARCH_DIRECTION.BEGIN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOCUMENT, "") Then
+                            If newAdCmdHwpCtrl.UtilHwp.findText(adCmdCurrText.Substring(0, adCmdCurrText.IndexOf(")") + 1), UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                                 newAdCmdHwpCtrl.UtilHwp.Delete()
                                 newAdCmdHwpCtrl.UtilHwp.trimHwp(True, True)
                                 newAdCmdHwpCtrl.UtilHwp.ApplyStyle(9)
@@ -1300,7 +1300,7 @@ Public Class ADCreateUtil
             prevPara = -1
 
             '부칙제목 찾기
-            myHwp.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.BEGIN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOCUMENT, "")
+            myHwp.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             myHwp.UtilHwp.GetPos(sTList, sTPara, sTPos)
             myHwp.UtilHwp.MovePos(11)
             myHwp.UtilHwp.GetPos(eTList, eTPara, eTPos)
@@ -1342,7 +1342,7 @@ Public Class ADCreateUtil
             ' the first "(시행일)". The loop below appends only paragraphs that differ from the base
             ' addendum.
             sEditor.UtilHwp.SetData(myHwp.UtilHwp.GetData(False))
-            sEditor.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN, UtilHwpCtrl.SEARCH_SCOPE.WHOLE_DOCUMENT)
+            sEditor.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top)
             sEditor.UtilHwp.MoveParaEnd()
             sEditor.UtilHwp.MoveNextPara()
             sEditor.UtilHwp.MoveParaBegin()
@@ -1430,7 +1430,7 @@ Public Class ADCreateUtil
                                     Dim beginList, beginPara, beginPos As Integer
                                     myHwp.UtilHwp.GetPos(beginList, beginPara, beginPos)
 
-                                    myHwp.UtilHwp.findText(rmCnt, UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                    myHwp.UtilHwp.findText(rmCnt, UtilHwpCtrl.SEARCH_DIRECTION.down)
 
                                     ''다음 조번호 까지 삭제
                                     Dim StartList, PPara, StartPos As Integer
@@ -1486,25 +1486,25 @@ Public Class ADCreateUtil
                                     myHwp.UtilHwp.GetPos(listID, parapos, POS)
 
                                     myHwp.UtilHwp.MoveToBegin()
-                                    myHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                    myHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.down)
                                     Dim listID2, parapos2, POS2 As Integer
                                     myHwp.UtilHwp.GetPos(listID2, parapos2, POS2)
 
                                     If parapos2 > parapos Then
                                         myHwp.UtilHwp.MoveToBegin()
-                                        myHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                        myHwp.UtilHwp.findText("폐지)", UtilHwpCtrl.SEARCH_DIRECTION.down)
                                         myHwp.UtilHwp.MoveParaEnd()
                                         Dim listID3, parapos3, POS3 As Integer
                                         myHwp.UtilHwp.GetPos(listID3, parapos3, POS3)
                                         myHwp.UtilHwp.SelectBlock(parapos, parapos3 - 1)
                                     Else
                                         If replaceTxt.Contains("개정)") Then
-                                            myHwp.UtilHwp.findText("개정)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                            myHwp.UtilHwp.findText("개정)", UtilHwpCtrl.SEARCH_DIRECTION.down)
                                             myHwp.UtilHwp.MoveParaEnd()
                                             myHwp.UtilHwp.HwpRun("Select")
                                             myHwp.UtilHwp.MoveParaBegin()
                                         ElseIf replaceTxt.Contains("改正)") Then
-                                            myHwp.UtilHwp.findText("改正)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                            myHwp.UtilHwp.findText("改正)", UtilHwpCtrl.SEARCH_DIRECTION.down)
                                             myHwp.UtilHwp.MoveParaEnd()
                                             myHwp.UtilHwp.HwpRun("Select")
                                             myHwp.UtilHwp.MoveParaBegin()
@@ -1559,7 +1559,7 @@ Public Class ADCreateUtil
                                         hwpContent = String.Format("{0}", hwpContent.Remove(0, hwpContent.LastIndexOf(")") + 1).Trim)
                                     End If
 
-                                    myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                    myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down)
                                     myHwp.UtilHwp.MovePos(6)
                                     Dim baseID As Integer
                                     Dim baep As Integer
@@ -1614,7 +1614,7 @@ Public Class ADCreateUtil
                                 End Select
                             End If
                         ElseIf replaceTxt = "(시" Then
-                            myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                            myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down)
 
                             Dim zText As String = ""
                             myHwp.UtilHwp.MoveParaEnd()
@@ -1658,10 +1658,10 @@ Public Class ADCreateUtil
                             Exit While
 
                         ElseIf Not SetADWrite And Not NewADHwpCtrl.UtilHwp.GetText(False) Is Nothing And Not hwpContent = "" Then
-                            If myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN) = False Then
+                            If myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down) = False Then
                                 hwpContent = hwpContent.Substring((hwpContent.IndexOf(")") + 2), hwpContent.Trim.Length - hwpContent.IndexOf(")") - 2)
 
-                                myHwp.UtilHwp.findText("시행한다", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                myHwp.UtilHwp.findText("시행한다", UtilHwpCtrl.SEARCH_DIRECTION.down)
 
                                 myHwp.UtilHwp.MovePos(6)
                                 Dim baseID As Integer
@@ -1677,7 +1677,7 @@ Public Class ADCreateUtil
                                 myHwp.UtilHwp.Delete()
                                 myHwp.UtilHwp.InsertText(hwpContent)
                                 Exit While
-                            ElseIf myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN) = True Then
+                            ElseIf myHwp.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down) = True Then
                                 myHwp.UtilHwp.MovePos(6)
                                 Dim baseID As Integer
                                 Dim baep As Integer
@@ -1777,7 +1777,7 @@ Public Class ADCreateUtil
                                     Dim beullCnt As Integer
                                     Dim beullPos As Integer
                                     myHwp.UtilHwp.GetPos(basicCnt, beullCnt, beullPos)
-                                    myHwp.UtilHwp.findText(FindText, UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                                    myHwp.UtilHwp.findText(FindText, UtilHwpCtrl.SEARCH_DIRECTION.down)
 
                                     Dim findList As Integer
                                     Dim findPara As Integer
@@ -1884,7 +1884,7 @@ Public Class ADCreateUtil
                         ' 9. Text lacking "시행한다." is replaced by the default sentence.
                         If sonbul = True Then
 
-                            sEditor.UtilHwp.findText("시행일", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+                            sEditor.UtilHwp.findText("시행일", UtilHwpCtrl.SEARCH_DIRECTION.down)
 
                             sEditor.UtilHwp.MoveParaBegin()
                             sEditor.UtilHwp.HwpRun("Select")
@@ -2185,7 +2185,7 @@ Public Class ADCreateUtil
         ' A single heading in total is the enforcement article. Its "제1조(시행일)" label is removed
         ' and the text is rewritten with AloneChk, which gives style 9.
         Dim timeCheck As Boolean = EJO.Count = 1
-        If timeCheck And NewADHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN) Then
+        If timeCheck And NewADHwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down) Then
             NewADHwpCtrl.UtilHwp.findText("제1조(시행일)")
             NewADHwpCtrl.UtilHwp.MoveParaEnd()
             NewADHwpCtrl.UtilHwp.HwpRun("Select")
@@ -2208,7 +2208,7 @@ Public Class ADCreateUtil
     ''' </summary>
     Private Sub setSoloExtdt(ByRef HwpCtrl As LEHwpEdit, ByVal hwpContent As String)
 
-        HwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.BEGIN)
+        HwpCtrl.UtilHwp.findText("(시행일)", UtilHwpCtrl.SEARCH_DIRECTION.down)
         HwpCtrl.UtilHwp.MovePos(6)
         Dim baseID As Integer
         Dim baep As Integer

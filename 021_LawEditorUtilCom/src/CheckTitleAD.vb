@@ -49,7 +49,7 @@ Public Class CheckTitleAD
             LoadingHelper.ProgressBarPerformStepAdd(5, "문서를 구조화하고 있습니다.")
             ' The text is parsed only when no supplementary documents have been built yet.
             If Me.revCoreData.m_ad_docs Is Nothing Then
-                Me.revCoreData.getDocumentParser(LawWorkDetType.RevisionData, LawViewType.AD, True).toObject(adHwpData, False, False)
+                Me.revCoreData.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.AD, True).toObject(adHwpData, False, False)
             End If
 
             Dim partList As List(Of LawPart)
@@ -63,7 +63,7 @@ Public Class CheckTitleAD
                 LoadingHelper.ProgressBarPerformStepAdd(view, "제목순서를 위한 데이터를 생성합니다.")
                 ' Only article index parts are checked. Other parts of the document are
                 ' ignored.
-                partList = ad.NowLawPartList.FindAll(Function(x) (DirectCast(x, LawPartDtl).m_indx_type = LawPartType.IndexAD))
+                partList = ad.NowLawPartList.FindAll(Function(x) (DirectCast(x, LawPartDtl).m_indx_type = LawPartType.JO))
                 checkTitleTarget = CheckTitleDataCreate(partList)
 
                 LoadingHelper.ProgressBarPerformStepAdd(view, "제목순서 검사를 실행합니다.")

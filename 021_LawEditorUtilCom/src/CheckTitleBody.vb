@@ -52,12 +52,12 @@ Public Class CheckTitleBody
         ' Parsing runs only when no modified part has been built yet. Otherwise the existing
         ' structure is reused.
         If Me.revCoreData Is Nothing OrElse Me.revCoreData.m_body_ctxt_data.ModifiedPart Is Nothing Then
-            Me.revCoreData.getDocumentParser(LawWorkDetType.RevisionData, LawViewType.Body, True).toObject(sData, True, False)
+            Me.revCoreData.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.Body, True).toObject(sData, True, False)
         End If
 
         ' Only article index parts are checked. This uses the same type filter as the
         ' supplementary view.
-        Dim PartList As List(Of LawPart) = Me.revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList.FindAll(Function(x) (DirectCast(x, LawPartDtl).m_indx_type = LawPartType.IndexAD))
+        Dim PartList As List(Of LawPart) = Me.revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList.FindAll(Function(x) (DirectCast(x, LawPartDtl).m_indx_type = LawPartType.JO))
 
         ' With no articles, the later progress steps are skipped and an empty list is
         ' returned.

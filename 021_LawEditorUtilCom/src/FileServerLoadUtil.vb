@@ -57,12 +57,12 @@ Public Class FileServerLoadUtil
     ''' <remarks></remarks>
     Public Shared Function getStyleSavedFilePath(ByVal lawType As LawEditor.FrameWork.Com.LawTopType, _
                                                  ByVal workType As LawEditor.FrameWork.Com.LawMainDataWorkType) As String
-        ' Any work type other than LAW_FILE or LAW_PG, including the default 0 of callers, maps to
-        ' plan/. For example, LAW_PG with ADM gives "pg/adm/".
+        ' Any work type other than File or PG, including the default 0 of callers, maps to
+        ' plan/. For example, PG with AL gives "pg/adm/".
         Dim sPath As String = ""
-        If workType = LawMainDataWorkType.LAW_FILE Then
+        If workType = LawMainDataWorkType.File Then
             sPath = "file/"
-        ElseIf workType = LawMainDataWorkType.LAW_PG Then
+        ElseIf workType = LawMainDataWorkType.PG Then
             sPath = "pg/"
         Else
             sPath = "plan/"
@@ -80,11 +80,11 @@ Public Class FileServerLoadUtil
     ''' <remarks></remarks>
     Public Shared Function getStyleSavedLawType(ByVal lawType As LawEditor.FrameWork.Com.LawTopType) As String
         Dim sLawType As String = ""
-        ' Any law type other than ADM or ORD maps to lsi/. The result always ends in a slash so
+        ' Any law type other than AL or ADR maps to lsi/. The result always ends in a slash so
         ' that a file name can be appended directly.
-        If lawType = LawTopType.ADM Then
+        If lawType = LawTopType.AL Then
             sLawType &= "adm/"
-        ElseIf lawType = LawTopType.ORD Then
+        ElseIf lawType = LawTopType.ADR Then
             sLawType &= "ord/"
         Else
             sLawType &= "lsi/"
@@ -102,12 +102,12 @@ Public Class FileServerLoadUtil
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function getLEOriginalLawtypePath(ByVal lawType As LawEditor.FrameWork.Com.LawTopType) As String
-        ' Same mapping as getStyleSavedLawType but without the trailing slash, e.g. ORD gives
+        ' Same mapping as getStyleSavedLawType but without the trailing slash, e.g. ADR gives
         ' "ord", which callers join with "/".
         Dim sLawType As String = "lsi"
-        If lawType = LawTopType.ADM Then
+        If lawType = LawTopType.AL Then
             sLawType = "adm"
-        ElseIf lawType = LawTopType.ORD Then
+        ElseIf lawType = LawTopType.ADR Then
             sLawType = "ord"
         End If
         Return sLawType
@@ -152,7 +152,7 @@ Public Class FileServerLoadUtil
             ' empty string is returned.
             If fileName.Length > 0 Then
 
-                hwpEditor.UtilHwp.Open(fileName, UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                hwpEditor.UtilHwp.Open(fileName, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
 
                 ' The same width of 180 is set in every hwp download reader here; keep them in
                 ' step.
@@ -196,7 +196,7 @@ Public Class FileServerLoadUtil
                 If onlyUseHwp = False Then
                     Return Nothing
                 End If
-                hwpEditor.UtilHwp.Open(lawBody_FilePath, UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                hwpEditor.UtilHwp.Open(lawBody_FilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                 Call hwpEditor.UtilHwp.SetHwpPaperWidth(180)
 
                 sTXML = hwpEditor.UtilHwp.GetData(False)
@@ -242,7 +242,7 @@ Public Class FileServerLoadUtil
                                                          ByVal bodyObjFileName As String) As String
         Dim sFilePath As String = ""
         Try
-            ' e.g. an ORD law with file 100_2_3.xml is fetched from style/bpart/ord/100_2_3.xml.
+            ' e.g. an ADR law with file 100_2_3.xml is fetched from style/bpart/ord/100_2_3.xml.
             Dim sServerFilePath As String = "style/bpart/" & getStyleSavedLawType(lawType) & bodyObjFileName
             sFilePath = UtilHttpWeb.HttpLEFileDownLoadToLocalFile(sServerFilePath, bodyObjFileName, Nothing)
         Catch ex As Exception
@@ -295,7 +295,7 @@ Public Class FileServerLoadUtil
 
             If UtilFile.WriteFile(sFilePath, sContents) Then
                 uploadBodyPartObjToServer(lawTopType, sFilePath)
-                FileServerLoadUtil.updateStyledHwpCompleted(lawTopType, ls_id, lsi_seq, ef_yd, LawMainDataWorkType.LAW_BODY)
+                FileServerLoadUtil.updateStyledHwpCompleted(lawTopType, ls_id, lsi_seq, ef_yd, LawMainDataWorkType.Struct)
             End If
         End If
     End Sub
@@ -354,14 +354,14 @@ Public Class FileServerLoadUtil
             hwpEditor = New LEHwpEdit
 
             sPath = "style/"
-            ' e.g. ADM with LAW_FILE and name 100_2_3.hwp gives style/file/adm/100_2_3.hwp.
+            ' e.g. AL with File and name 100_2_3.hwp gives style/file/adm/100_2_3.hwp.
             sPath &= getStyleSavedFilePath(lawType, workType)
             sPath &= sName
 
             fileName = UtilHttpWeb.HttpLEFileDownLoadToLocalFile(sPath, sName, Nothing)
             If fileName.Length > 0 Then
 
-                hwpEditor.UtilHwp.Open(fileName, UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                hwpEditor.UtilHwp.Open(fileName, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
 
                 Call hwpEditor.UtilHwp.SetHwpPaperWidth(180)
 
@@ -502,12 +502,12 @@ Public Class FileServerLoadUtil
         Dim filed_name As String = ""
         Dim field_value As String = ""
 
-        ' The ADM and ORD request types go to different endpoints; any other law type uses the
+        ' The AL and ADR request types go to different endpoints; any other law type uses the
         ' plain one.
         Dim wh_www As HttpWebHelper
-        If lawType = LawTopType.ADM Then
+        If lawType = LawTopType.AL Then
             wh_www = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UPDATE_STYLED_PLAN_FILE_YN_ADM, HttpWebHelper.HttpWebServerType.LE_WAS)
-        ElseIf lawType = LawTopType.ORD Then
+        ElseIf lawType = LawTopType.ADR Then
             wh_www = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UPDATE_STYLED_PLAN_FILE_YN_ORD, HttpWebHelper.HttpWebServerType.LE_WAS)
         Else
             wh_www = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UPDATE_STYLED_PLAN_FILE_YN, HttpWebHelper.HttpWebServerType.LE_WAS)
@@ -516,19 +516,19 @@ Public Class FileServerLoadUtil
         field_value = "Y"
         filed_name = "STYLED_PLAN_SAVE_YN"
 
-        ' BODY_OBJ_INDEX is the only case that sends indexDesc_list as the value; every other work
+        ' ObjectPart is the only case that sends indexDesc_list as the value; every other work
         ' type sends "Y".
-        If workType = LawMainDataWorkType.BODY_OBJ_INDEX Then 'FIELD_NAME 2015.03.24
+        If workType = LawMainDataWorkType.ObjectPart Then 'FIELD_NAME 2015.03.24
             filed_name = "OBJCT_PART_INDEX_DESC"
             field_value = indexDesc_list
 
-        ElseIf workType = LawMainDataWorkType.LAW_FILE Then
+        ElseIf workType = LawMainDataWorkType.File Then
             filed_name = "STYLED_FILE_SAVE_YN"
 
-        ElseIf workType = LawMainDataWorkType.LAW_PG Then
+        ElseIf workType = LawMainDataWorkType.PG Then
             filed_name = "STYLED_PG_SAVE_YN"
 
-        ElseIf workType = LawMainDataWorkType.LAW_BODY Then
+        ElseIf workType = LawMainDataWorkType.Struct Then
             filed_name = "STYLED_STRUCT_SAVE_YN"
         Else
 

@@ -22,5 +22,18 @@ Public Interface IPGDocumentUtil
     Sub UpdateMinisterDeptInfo(pg_HwpEdit As LEHwpEdit, in_ministerDeptDesc As String, in_ministerRepName As String)
     Sub SetPGLawTitleInfo()
     Sub SetFWLawTitleInfo()
+    Property LawTitle As String
+    Property LawTypeTop As LawTopType
+    Property LawTypeSub As LawType
+    Property MinisterDeptDesc As String
+    Property RevisionType As LawRevType
+    Property RevTitleDesc As String
+    Property DeptDesc As String
+    Property DeptDescList As String
+    Property HwpLawPlanType As LawContentPlanType
+    Property LawAncSchDate(Optional ByVal DateType As Integer = -1) As String
+    ReadOnly Property AncInfo As String
+    ReadOnly Property PgHwpCtrl As LEHwpEdit
+    Property RevCoreData As RevCoreData
 
 End Interface

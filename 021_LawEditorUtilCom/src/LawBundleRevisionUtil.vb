@@ -284,8 +284,8 @@ Public Class LawBundleRevisionUtil
                             End If
                             For Each term_lawi As LawPart In find_law_list
                                 Dim cont_text As String = ""
-                                If term_lawi.m_ctxt_type = LawCommonCd.ContextType.RuleText Then
-                                    cont_text = IndexParser.getUpperIndexDesc(term_lawi, LawRevPartType.ARTP_JO, Nothing, -1, LawCommonCd.ContextType.Source, True, False, False)
+                                If term_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
+                                    cont_text = IndexParser.getUpperIndexDesc(term_lawi, LawRevPartType.ARTP_JO, Nothing, -1, LawCommonCd.ContextType.NoSymbolCode, True, False, False)
                                     ' Relies on the LawPartType values from PART_MOK to
                                     ' PART_GWMOK forming one contiguous numeric range.
                                     If CInt(term_lawi.m_indx_type) >= LawPartType.PART_MOK And CInt(term_lawi.m_indx_type) <= LawPartType.PART_GWMOK Then
@@ -348,7 +348,7 @@ Public Class LawBundleRevisionUtil
                                 Else '부칙'
                                     ' Such a part is skipped entirely. A part matching neither
                                     ' branch leaves cont_text empty and adds nothing.
-                                    If term_lawi.m_pppp_lawi Is Nothing AndAlso term_lawi.m_cont_type = LawCommonCd.NoSymbolType.PlainText Then
+                                    If term_lawi.m_pppp_lawi Is Nothing AndAlso term_lawi.m_cont_type = LawCommonCd.NoSymbolType.Contents Then
                                         Continue For
                                     ElseIf term_lawi.m_pppp_lawi IsNot Nothing Then
                                         cont_text = IndexParser.getLawIndexDesc(term_lawi.m_pppp_lawi, False, False)
@@ -500,8 +500,8 @@ Public Class LawBundleRevisionUtil
                             End If
                             For Each term_lawi As LawPart In find_law_list
                                 Dim cont_text As String = ""
-                                If term_lawi.m_ctxt_type = LawCommonCd.ContextType.RuleText Then
-                                    cont_text = IndexParser.getUpperIndexDesc(term_lawi, LawRevPartType.ARTP_JO, Nothing, -1, LawCommonCd.ContextType.Source, True, False, False)
+                                If term_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
+                                    cont_text = IndexParser.getUpperIndexDesc(term_lawi, LawRevPartType.ARTP_JO, Nothing, -1, LawCommonCd.ContextType.NoSymbolCode, True, False, False)
                                     If CInt(term_lawi.m_indx_type) >= LawPartType.PART_MOK And CInt(term_lawi.m_indx_type) <= LawPartType.PART_GWMOK Then
                                         cont_text &= " " & RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartTitle
                                     Else
@@ -548,7 +548,7 @@ Public Class LawBundleRevisionUtil
                                         End If
                                     End If
                                 Else '부칙'
-                                    If term_lawi.m_pppp_lawi Is Nothing AndAlso term_lawi.m_cont_type = LawCommonCd.NoSymbolType.PlainText Then
+                                    If term_lawi.m_pppp_lawi Is Nothing AndAlso term_lawi.m_cont_type = LawCommonCd.NoSymbolType.Contents Then
                                         Continue For
                                     ElseIf term_lawi.m_pppp_lawi IsNot Nothing Then
                                         cont_text = IndexParser.getLawIndexDesc(term_lawi.m_pppp_lawi, False, False)
@@ -717,7 +717,7 @@ Public Class LawBundleRevisionUtil
                     Dim LawViewHwpDataWebUrl As String = lawView.LawViewHwpData.Item(LawWorkDetType.Current).LawViewHwpDataWebUrl
                     Dim LawViewHwpDataWebUrl2 As String = lawView.LawViewHwpData.Item(LawWorkDetType.Revision).LawViewHwpDataWebUrl
                     hwpFilePath = UtilHttpWeb.HttpKlawFileDownLoad(LawViewHwpDataWebUrl, LawViewHwpDataWebUrl2, True, Nothing)
-                    termHwp.UtilHwp.Open(hwpFilePath, UtilHwpCtrl.OpenModeType.HWP, False)
+                    termHwp.UtilHwp.Open(hwpFilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                 Else
                     termHwp.SetData(lawView.LawViewHwpData.Item(LawWorkDetType.Current).HwpData, False)
                 End If

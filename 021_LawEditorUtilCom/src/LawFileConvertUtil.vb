@@ -23,7 +23,7 @@ Public Class LawFileConvertUtil
                 workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.CONST_LAW, Nothing).GetLawData("").LawViewHwpDataRevisionCommand = New LawViewHwpData("", LawViewDataFileType.HWP_FILE, "")
                 ' The revision command document starts from the COM_TMPT_01 template in the doc
                 ' folder, opened read-only.
-                hwpController.UtilHwp.Open(String.Format("{0}\{1}", FrameWork.Com.UtilFolder.GetDocFolder, LawEditor.FrameWork.Resource.RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                hwpController.UtilHwp.Open(String.Format("{0}\{1}", FrameWork.Com.UtilFolder.GetDocFolder, LawEditor.FrameWork.Resource.RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                 hwpData = hwpController.UtilHwp.GetData(False)
 
                 workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.CONST_LAW, Nothing).GetLawData("").LawViewHwpDataRevisionCommand.HwpData = hwpData

@@ -196,7 +196,7 @@ Public Class PGDocumentADR
 
                 'Plan문서에서 개정문,부칙,개정안,개정이유및 주요내용 데이터를 추출후 시행문서에 데이터 삽입
                 With PgHwpCtrl
-                    .UtilHwp.findText("*^이유내용^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                    .UtilHwp.findText("*^이유내용^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     .UtilHwp.InsertData(_BodyreasonHwpData.RevPlanContextHwpData)
                     .UtilHwp.SelectAll()
                     .UtilHwp.setLineSpacing(190, "")
@@ -217,7 +217,7 @@ Public Class PGDocumentADR
             ElseIf (AllPGText.Contains("*^주요내용^*")) Then
                 'Plan문서에서 개정문,부칙,개정안,개정이유및 주요내용 데이터를 추출후 시행문서에 데이터 삽입
                 With PgHwpCtrl
-                    .UtilHwp.findText("*^주요내용^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                    .UtilHwp.findText("*^주요내용^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     .UtilHwp.InsertData(_BodySummaryHwpData.RevPlanContextHwpData)
                     .UtilHwp.SelectAll()
                     .UtilHwp.setLineSpacing(190, "")
@@ -248,21 +248,21 @@ Public Class PGDocumentADR
                                                   pagesetgutter, _
                                                   pagesetleft, pagesetright, pagesettop, _
                                                   pagesetbottom,
-                                                  HwpUnitType.Mili_Inch)
+                                                  -1)
 
             ' Progress moves to 40 here and to 50 at the end of the method.
             LoadingHelper.ProgressBarPerformStep(40, "")
             'F_부칙 필드 삽입
             'Plan문서에서 개정문,부칙,개정안,개정이유및 주요내용 데이터를 추출후 시행문서에 데이터 삽입
             If AllPGText.Contains("*^부칙^*") Then
-                PgHwpCtrl.UtilHwp.findText("*^부칙^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                PgHwpCtrl.UtilHwp.findText("*^부칙^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 ' The supplement placeholder is replaced with empty data, so no supplement
                 ' text reaches the document.
                 PgHwpCtrl.UtilHwp.InsertData("")
             End If
 
             If AllPGText.Contains("*^개정문^*") Then
-                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 ' The PG document's page definition is copied to the scratch document so
                 ' SetPagedefFromTempletDoc can apply it to attachment tables.
                 PgHwpCtrl.UtilHwp.getPageDefInfo(True)
@@ -352,7 +352,7 @@ Public Class PGDocumentADR
                 PgHwpCtrl.UtilHwp.MoveParaEnd()
                 ' The placeholder is searched again after MoveParaEnd so the insertion lands
                 ' on the placeholder itself.
-                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 ' The whole scratch document, with empty paragraphs trimmed, replaces the
                 ' amendment placeholder.
                 PgHwpCtrl.UtilHwp.InsertData(templetHWP.UtilHwp.GetData(False))
@@ -364,7 +364,7 @@ Public Class PGDocumentADR
             If AllPGText.Contains("*^개정안^*") Then
 
                 'Plan문서에서 개정문,부칙,개정안,개정이유및 주요내용 데이터를 추출후 시행문서에 데이터 삽입
-                PgHwpCtrl.UtilHwp.findText("*^개정안^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                PgHwpCtrl.UtilHwp.findText("*^개정안^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 With templetHWP
                     .UtilHwp.SetData(_CommandEntHwpData.RevPlanContextHwpData, False)
                     .UtilHwp.SelectBlock(0, .UtilHwp.getLastPara)

@@ -17,7 +17,7 @@ Public Class PGDocumentFactory
 
     Private Shared _LawTypeSub As LawType
     Private Shared _RevisionType As LawRevType
-    Private Shared _revCoreData As New LawEditor.Biz.Structure.RevCoreData(Nothing)
+    Private Shared _revCoreData As New LawEditor.Biz.Structure.RevCoreData()
     Private Shared _LawTitle As String = ""
     Private Shared _LawRevTitle As String = ""
     Private Shared _LawTypeSubDesc As String = ""
@@ -81,9 +81,9 @@ Public Class PGDocumentFactory
             ' Chooses the builder by top group. Any group other than the two listed gets
             ' PGDocumentADR.
             Select Case _LawTypeTop
-                Case LawTopType.해외DB
+                Case LawTopType.Law
                     LContents = New PGDocumentLaw(_revCoreData)
-                Case LawTopType.별표서식
+                Case LawTopType.AL
                     LContents = New PGDocumentAL(_revCoreData)
                 Case Else
                     LContents = New PGDocumentADR(_revCoreData)

@@ -298,7 +298,7 @@ Public Class PGDocumentLaw
             Else
                 If Me.AllPGText.Contains("*^이유내용^*") Then
                     With PgHwpCtrl
-                        .UtilHwp.findText("*^이유내용^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        .UtilHwp.findText("*^이유내용^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                         .UtilHwp.InsertData(Me._BodyreasonHwpData.RevPlanContextHwpData)
                         .UtilHwp.SelectAll()
                         .UtilHwp.setLineSpacing(190, "")
@@ -318,7 +318,7 @@ Public Class PGDocumentLaw
             Else
                 If Me.AllPGText.Contains("*^주요내용^*") Then
                     With PgHwpCtrl
-                        .UtilHwp.findText("*^주요내용^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        .UtilHwp.findText("*^주요내용^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                         .UtilHwp.InsertData(Me._BodySummaryHwpData.RevPlanContextHwpData)
                         .UtilHwp.SelectAll()
@@ -336,14 +336,14 @@ Public Class PGDocumentLaw
 
             LoadingHelper.ProgressBarPerformStep(40, "")
             If Me.AllPGText.Contains("*^부칙^*") Then
-                PgHwpCtrl.UtilHwp.findText("*^부칙^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                PgHwpCtrl.UtilHwp.findText("*^부칙^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 ' Inserting empty data at the found "*^부칙^*" placeholder leaves that spot with no
                 ' content.
                 PgHwpCtrl.UtilHwp.InsertData("")
             End If
             '개정문이 있으면
             If Me.AllPGText.Contains("*^개정문^*") Then
-                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 PgHwpCtrl.UtilHwp.getPageDefInfo(True)
                 With PGDataCtrl
                     .UtilHwp.DefaultTempletPageDef = PgHwpCtrl.UtilHwp.DefaultTempletPageDef
@@ -411,7 +411,7 @@ Public Class PGDocumentLaw
 
                 '부칙제거 명령 추가(개정문만 저장용)
                 PgHwpCtrl.UtilHwp.MoveParaEnd()
-                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                PgHwpCtrl.UtilHwp.findText("*^개정문^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 ' The whole scratch document, with blank paragraphs removed and tables handled,
                 ' replaces the placeholder.
                 PgHwpCtrl.UtilHwp.InsertData(PGDataCtrl.UtilHwp.GetData(False))
@@ -469,7 +469,7 @@ Public Class PGDocumentLaw
             If PgHwpCtrl.UtilHwp.IsExistField("F_의결내용") Then
             Else
                 If Me.AllPGText.Contains("*^의결내용^*") Then
-                    PgHwpCtrl.UtilHwp.findText("*^의결내용^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                    PgHwpCtrl.UtilHwp.findText("*^의결내용^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                     If (sRevisionDocSubDiv IsNot Nothing AndAlso sRevisionDocSubDiv.ToString.Trim.Length > 0) Then
                         PgHwpCtrl.UtilHwp.replaceAllText("*^의결내용^*", sRevisionDocSubDiv.Trim.ToString, True)
@@ -485,7 +485,7 @@ Public Class PGDocumentLaw
 
             Else
                 If Me.AllPGText.Contains("*^공포번호^*") Then
-                    PgHwpCtrl.UtilHwp.findText("*^공포번호^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                    PgHwpCtrl.UtilHwp.findText("*^공포번호^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                     If (Me.LawAncSchNo IsNot Nothing AndAlso Me.LawAncSchNo.ToString.Trim().Length > 0) Then
                         PgHwpCtrl.UtilHwp.replaceAllText("*^공포번호^*", Me.LawAncSchNo.ToString().Trim(), True)
                     Else
@@ -504,7 +504,7 @@ Public Class PGDocumentLaw
                     PgHwpCtrl.UtilHwp.InsertText(sCurDepart)
                 Else
                     If Me.AllPGText.Contains("*^대통령명칭^*") Then
-                        PgHwpCtrl.UtilHwp.findText("*^대통령명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        PgHwpCtrl.UtilHwp.findText("*^대통령명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                         If (sCurDepart IsNot Nothing AndAlso sCurDepart.ToString.Trim.Length > 0) Then
                             PgHwpCtrl.UtilHwp.replaceAllText("*^대통령명칭^*", Me.SetPersonNameBlank(sCurDepart.Trim.ToString, 2, True), True)
                         Else
@@ -523,7 +523,7 @@ Public Class PGDocumentLaw
                     PgHwpCtrl.UtilHwp.InsertText(sMinister)
                 Else
                     If Me.AllPGText.Contains("*^대통령명^*") Then
-                        PgHwpCtrl.UtilHwp.findText("*^대통령명^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        PgHwpCtrl.UtilHwp.findText("*^대통령명^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                         If (sMinister IsNot Nothing AndAlso sMinister.ToString.Trim.Length > 0) Then
                             PgHwpCtrl.UtilHwp.replaceAllText("*^대통령명^*", Me.SetPersonNameBlank(UtilString.ReplaceCarrigeReturn(sMinister.Trim.ToString), 2, True), True)
                         Else
@@ -544,7 +544,7 @@ Public Class PGDocumentLaw
                 Else
                     If Me.AllPGText.Contains("*^국무총리명칭^*") Then
 
-                        PgHwpCtrl.UtilHwp.findText("*^국무총리명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        PgHwpCtrl.UtilHwp.findText("*^국무총리명칭^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                         If (sCurDepart IsNot Nothing AndAlso sCurDepart.ToString.Trim.Length > 0) Then
                             PgHwpCtrl.UtilHwp.replaceAllText("*^국무총리명칭^*", UtilString.ReplaceCarrigeReturn(sCurDepart.Trim.ToString), True)
@@ -561,7 +561,7 @@ Public Class PGDocumentLaw
                 Else
                     If Me.AllPGText.Contains("*^국무총리명^*") Then
 
-                        PgHwpCtrl.UtilHwp.findText("*^국무총리명^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                        PgHwpCtrl.UtilHwp.findText("*^국무총리명^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                         If (sMinister IsNot Nothing AndAlso sMinister.ToString.Trim.Length > 0) Then
                             PgHwpCtrl.UtilHwp.replaceAllText("*^국무총리명^*", Me.SetPersonNameBlank(sMinister.Trim.ToString, 1, True), True)
@@ -579,7 +579,7 @@ Public Class PGDocumentLaw
                 PgHwpCtrl.UtilHwp.InsertText(Me.LawAncSchDate())
             Else
                 If Me.AllPGText.Contains("*^공포일자^*") Then
-                    PgHwpCtrl.UtilHwp.findText("*^공포일자^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                    PgHwpCtrl.UtilHwp.findText("*^공포일자^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
 
                     If (Me.LawAncSchDate IsNot Nothing AndAlso Me.LawAncSchDate().ToString.Trim.Length > 0) Then
                         PgHwpCtrl.UtilHwp.replaceAllText("*^공포일자^*", Me.LawAncSchDate().Trim.ToString, True)
@@ -595,7 +595,7 @@ Public Class PGDocumentLaw
             If Me.AllPGText.Contains("*^법령_제개정구분^*") = True Then
                 sMinisterDeptName = LawEditor.FrameWork.Com.UtilContents.getRevDocTitle(Me.LawTitle, Me.LawTypeTop, Me.LawTypeSub, "", Me.RevisionType, False)
 
-                PgHwpCtrl.UtilHwp.findText("*^법령_제개정구분^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                PgHwpCtrl.UtilHwp.findText("*^법령_제개정구분^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 If (sMinisterDeptName IsNot Nothing AndAlso sMinisterDeptName.ToString.Trim.Length > 0) Then
                     PgHwpCtrl.UtilHwp.replaceAllText("*^법령_제개정구분^*", sMinisterDeptName.Trim.ToString, True)
                 Else
@@ -606,7 +606,7 @@ Public Class PGDocumentLaw
             '2014.12.03
             '*^법규구분상세^*(ex. 대통령령안, 총리령안)
             If Me.AllPGText.Contains("*^법규구분상세^*") = True Then
-                PgHwpCtrl.UtilHwp.findText("*^법규구분상세^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "")
+                PgHwpCtrl.UtilHwp.findText("*^법규구분상세^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 If Me.RevTitleDesc IsNot Nothing AndAlso Me.RevTitleDesc.ToString.Trim.Length > 0 Then
                     PgHwpCtrl.UtilHwp.replaceAllText("*^법규구분상세^*", Me.LawTypeSubDesc, True)
                 Else
@@ -647,7 +647,7 @@ Public Class PGDocumentLaw
                     End If
                 End If
 
-                If PgHwpCtrl.UtilHwp.findText("*^국무위원호칭^*", UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.FROM_CURRENT, "") = True Then
+                If PgHwpCtrl.UtilHwp.findText("*^국무위원호칭^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
                     ' Titles of 7 or more characters merge the cell with the next column when
                     ' GetList() is above 1. For example, "과학기술정보통신부장관" (11 characters) merges,
                     ' while "법무부장관" (5 characters) does not.
@@ -688,7 +688,7 @@ Public Class PGDocumentLaw
             PgHwpCtrl.UtilHwp.FieldInsertText("F_법령명", Replace(Me.LawTitle, vbNewLine, ""))
             ' The placeholder name marks where an object particle follows the title.
             ' getPostPosition picks the particle form to match the title's final syllable.
-            PgHwpCtrl.UtilHwp.replaceAllText("*^법령명#를^*", UtilString.getPostPosition(Me.LawTitle, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, CompareCode.JOSA_IDX_0, False), True)
+            PgHwpCtrl.UtilHwp.replaceAllText("*^법령명#를^*", UtilString.getPostPosition(Me.LawTitle, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, ContextContentsUtil.enumJosaType.krEUL, False), True)
 
             PgHwpCtrl.UtilHwp.FieldInsertText("F_이유구분", Me.RevisionTypeDescOfIssue)
             PgHwpCtrl.UtilHwp.FieldInsertText("F_공고일자", Format(DateAdd("d", 7, Now), "yyyy년 M월 d일"))
@@ -709,7 +709,7 @@ Public Class PGDocumentLaw
 
             '*^입안부서#로^*
             '2015/08/24
-            PgHwpCtrl.UtilHwp.replaceAllText("*^입안부서#로^*", UtilString.getPostPosition(LawEditorProgramInfo.LawUserInfo.AgendaDept, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, CompareCode.JOSA_IDX_4, False), True)
+            PgHwpCtrl.UtilHwp.replaceAllText("*^입안부서#로^*", UtilString.getPostPosition(LawEditorProgramInfo.LawUserInfo.AgendaDept, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, ContextContentsUtil.enumJosaType.krRO, False), True)
         Catch ex As Exception
             Throw ex
         End Try

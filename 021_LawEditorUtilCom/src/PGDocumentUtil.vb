@@ -104,7 +104,7 @@ Public MustInherit Class PGDocumentUtil
     Public Overloads Sub InitContents(Optional ByVal revCoreData As RevCoreData = Nothing) Implements IPGDocumentUtil.InitContents
         Try
             If revCoreData IsNot Nothing Then
-                Me._revCoreData = New RevCoreData(Nothing)
+                Me._revCoreData = New RevCoreData()
                 Me._revCoreData = revCoreData
 
             End If
@@ -487,7 +487,7 @@ Public MustInherit Class PGDocumentUtil
         Return True
     End Function
 
-    Public Property RevisionType As LawEditor.FrameWork.Com.LawRevType
+    Public Property RevisionType As LawEditor.FrameWork.Com.LawRevType Implements IPGDocumentUtil.RevisionType
         Get
             Return Me._RevisionType
         End Get
@@ -515,14 +515,14 @@ Public MustInherit Class PGDocumentUtil
     End Property
 
     ''' <summary>
-    ''' New and AllRev both map to "제정" and All maps to "폐지"; every other revision type gives
-    ''' "개정".
+    ''' ENACTMENT and ALLREVISION both map to "제정" and REPEALED maps to "폐지"; every other
+    ''' revision type gives "개정".
     ''' </summary>
     Public ReadOnly Property RevisionTypeDescOfIssue As String
         Get
-            If Me._RevisionType = LawRevType.[New] Or Me._RevisionType = LawRevType.AllRev Then
+            If Me._RevisionType = LawRevType.ENACTMENT Or Me._RevisionType = LawRevType.ALLREVISION Then
                 Return "제정"
-            ElseIf Me._RevisionType = LawRevType.All Then
+            ElseIf Me._RevisionType = LawRevType.REPEALED Then
                 Return "폐지"
             Else
                 Return "개정"
@@ -548,21 +548,21 @@ Public MustInherit Class PGDocumentUtil
                     Select Case Me.LawTypeSub
                         Case LawEditor.FrameWork.Com.LawType.DecreeOfUse
                             Select Case Me.RevisionType
-                                Case LawRevType.Pro, LawRevType.PubR, LawRevType.All
+                                Case LawRevType.PARTREVISION, LawRevType.BATCHREVISION, LawRevType.REPEALED
                                     filePath = RFiles.PG_009
-                                Case LawRevType.[New], LawRevType.AllRev
+                                Case LawRevType.ENACTMENT, LawRevType.ALLREVISION
                                     filePath = RFiles.PG_010
                             End Select
                         Case LawEditor.FrameWork.Com.LawType.DecreeOfStd
                             Select Case Me.RevisionType
-                                Case LawRevType.Pro, LawRevType.PubR, LawRevType.All
+                                Case LawRevType.PARTREVISION, LawRevType.BATCHREVISION, LawRevType.REPEALED
                                     filePath = RFiles.PG_011
-                                Case LawRevType.[New], LawRevType.AllRev
+                                Case LawRevType.ENACTMENT, LawRevType.ALLREVISION
                                     filePath = RFiles.PG_012
                             End Select
                         Case LawEditor.FrameWork.Com.LawType.Instruct
                             Select Case Me.RevisionType
-                                Case LawRevType.All
+                                Case LawRevType.REPEALED
                                     filePath = RFiles.PG_014
 
                                 Case Else
@@ -570,7 +570,7 @@ Public MustInherit Class PGDocumentUtil
                             End Select
                         Case LawEditor.FrameWork.Com.LawType.Decree, LawEditor.FrameWork.Com.LawType.RuleOfAdd, LawEditor.FrameWork.Com.LawType.RuleOfFormer, LawEditor.FrameWork.Com.LawType.TrtRule
                             Select Case Me.RevisionType
-                                Case LawRevType.All
+                                Case LawRevType.REPEALED
                                     filePath = RFiles.PG_016
 
                                 Case Else
@@ -582,18 +582,18 @@ Public MustInherit Class PGDocumentUtil
                     Select Case Me.LawTypeSub
                         Case LawEditor.FrameWork.Com.LawType.Ordinance '조례
                             Select Case Me._RevisionType
-                                Case LawRevType.Pro, LawRevType.PubR, LawRevType.All
+                                Case LawRevType.PARTREVISION, LawRevType.BATCHREVISION, LawRevType.REPEALED
                                     filePath = RFiles.PG_017
-                                Case LawRevType.[New], LawRevType.AllRev
+                                Case LawRevType.ENACTMENT, LawRevType.ALLREVISION
                                     filePath = RFiles.PG_018
 
                             End Select
                         Case LawEditor.FrameWork.Com.LawType.Commis, LawEditor.FrameWork.Com.LawType.LocalGov
                             Select Case Me._RevisionType
-                                Case LawRevType.Pro, LawRevType.PubR, LawRevType.All
+                                Case LawRevType.PARTREVISION, LawRevType.BATCHREVISION, LawRevType.REPEALED
 
                                     filePath = RFiles.PG_020
-                                Case LawRevType.[New], LawRevType.AllRev
+                                Case LawRevType.ENACTMENT, LawRevType.ALLREVISION
 
                                     filePath = RFiles.PG_019
                             End Select
@@ -749,9 +749,9 @@ Public MustInherit Class PGDocumentUtil
         Try
             Me._HwpLawReviedPlan = New HwpRevisedLawPlan(Me._LawVMainListData.LawContentPlanType, Me.LawTitle, Me.LawTypeTop, Me.LawTypeSub, "", Me.RevisionType, Me.HwpLawPlanType)
             If isFW = False Then
-                _pgHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, Me.GetPgDocPath), UtilHwpCtrl.OpenModeType.Read, True)
+                _pgHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, Me.GetPgDocPath), UtilHwpCtrl.OpenModeType.modeReadOnly, True)
             Else
-                _pgHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, Me.GetFwDocTmpFile), UtilHwpCtrl.OpenModeType.Read, True)
+                _pgHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, Me.GetFwDocTmpFile), UtilHwpCtrl.OpenModeType.modeReadOnly, True)
             End If
 
             Me._pgHwpCtrl.UtilHwp.getPageDefInfo(True)
@@ -999,7 +999,7 @@ Public MustInherit Class PGDocumentUtil
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property DeptDesc As String
+    Public Property DeptDesc As String Implements IPGDocumentUtil.DeptDesc
         Get
             Return Me._DeptDesc
         End Get
@@ -1007,7 +1007,7 @@ Public MustInherit Class PGDocumentUtil
             Me._DeptDesc = value
         End Set
     End Property
-    Public Property DeptDescList As String
+    Public Property DeptDescList As String Implements IPGDocumentUtil.DeptDescList
         Get
             Return Me._DeptDescList
         End Get
@@ -1015,7 +1015,7 @@ Public MustInherit Class PGDocumentUtil
             Me._DeptDescList = value
         End Set
     End Property
-    Public Property HwpLawPlanType As LawContentPlanType
+    Public Property HwpLawPlanType As LawContentPlanType Implements IPGDocumentUtil.HwpLawPlanType
         Get
             Return Me._HwpLawPlanType
         End Get
@@ -1029,7 +1029,7 @@ Public MustInherit Class PGDocumentUtil
     ''' groups separated by non-digits. DateType 0 gives "Y. M. D."; any other value gives "Y년
     ''' M월 D일". A value that does not match is returned unchanged.
     ''' </summary>
-    Public Property LawAncSchDate(Optional ByVal DateType As Integer = -1) As String
+    Public Property LawAncSchDate(Optional ByVal DateType As Integer = -1) As String Implements IPGDocumentUtil.LawAncSchDate
         Get
 
             Dim dateString As String = Me._LawAncSchDate
@@ -1062,7 +1062,7 @@ Public MustInherit Class PGDocumentUtil
             Me._LawAncSchNo = value
         End Set
     End Property
-    Public Property LawTitle As String
+    Public Property LawTitle As String Implements IPGDocumentUtil.LawTitle
         Get
             Return Me._LawTitle
         End Get
@@ -1076,7 +1076,7 @@ Public MustInherit Class PGDocumentUtil
     ''' <value>LawType(법률,대통령령 ,총리령,규칙)</value>
     ''' <returns>LawType(법률,대통령령 ,총리령,규칙)</returns>
     ''' <remarks></remarks>
-    Public Property LawTypeSub As LawEditor.FrameWork.Com.LawType
+    Public Property LawTypeSub As LawEditor.FrameWork.Com.LawType Implements IPGDocumentUtil.LawTypeSub
         Get
             Return Me._LawTypeSub
         End Get
@@ -1084,7 +1084,7 @@ Public MustInherit Class PGDocumentUtil
             Me._LawTypeSub = value
         End Set
     End Property
-    Public Property LawTypeTop As LawEditor.FrameWork.Com.LawTopType
+    Public Property LawTypeTop As LawEditor.FrameWork.Com.LawTopType Implements IPGDocumentUtil.LawTypeTop
         Get
             Return Me._LawTypeTop
         End Get
@@ -1111,7 +1111,7 @@ Public MustInherit Class PGDocumentUtil
         End Get
         Set(value As RevCoreData)
             If Me._RevPlanCoreData Is Nothing Then
-                Me._RevPlanCoreData = New RevCoreData(Nothing)
+                Me._RevPlanCoreData = New RevCoreData()
             End If
             Me._RevPlanCoreData = value
         End Set
@@ -1122,7 +1122,7 @@ Public MustInherit Class PGDocumentUtil
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property RevTitleDesc As String
+    Public Property RevTitleDesc As String Implements IPGDocumentUtil.RevTitleDesc
         Get
             Return Me._RevTitleDesc
         End Get
@@ -1135,13 +1135,13 @@ Public MustInherit Class PGDocumentUtil
     '개정문서관련 작업 속성
 
 
-    Public Property RevCoreData As RevCoreData
+    Public Property RevCoreData As RevCoreData Implements IPGDocumentUtil.RevCoreData
         Get
             Return Me._revCoreData
         End Get
         Set(value As RevCoreData)
             If Me._revCoreData Is Nothing Then
-                Me._revCoreData = New RevCoreData(Nothing)
+                Me._revCoreData = New RevCoreData()
             End If
 
 
@@ -1153,7 +1153,7 @@ Public MustInherit Class PGDocumentUtil
     ''' <summary>
     ''' With no control assigned, returns a new unattached control on each call; it is not kept.
     ''' </summary>
-    Public ReadOnly Property PgHwpCtrl As LawEditor.FrameWork.HwpControl.LEHwpEdit
+    Public ReadOnly Property PgHwpCtrl As LawEditor.FrameWork.HwpControl.LEHwpEdit Implements IPGDocumentUtil.PgHwpCtrl
         Get
             If Not Me._pgHwpCtrl Is Nothing Then Return Me._pgHwpCtrl
             Return New LEHwpEdit
@@ -1169,7 +1169,7 @@ Public MustInherit Class PGDocumentUtil
         End Get
     End Property
 
-    Public Property MinisterDeptDesc As String '해당 국무총리 소관
+    Public Property MinisterDeptDesc As String Implements IPGDocumentUtil.MinisterDeptDesc '해당 국무총리 소관
         Get
             Return Me._ministerDeptDesc
         End Get
@@ -1182,7 +1182,7 @@ Public MustInherit Class PGDocumentUtil
     ''' Builds "제{number}호_{title}_{departments}_{date}". With no number, "제○○○○호" is used. With
     ''' an empty date, today's date is used in the form yyyy년MM월dd일.
     ''' </summary>
-    Public ReadOnly Property AncInfo As String
+    Public ReadOnly Property AncInfo As String Implements IPGDocumentUtil.AncInfo
         Get
             Try
                 Dim AncInfo401 As String

@@ -506,7 +506,7 @@ LOOP_PARA:
             ' steps are skipped, and the method returns normally.
             Try
                 ' 빈문서를 열어서 수정부분을 만들기 위한 hwpCtrl
-                revisedDoc.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                revisedDoc.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeReadOnly, False)
 
 
                 '조문부분 + 항추가 로 전체 개정 부분 조문부분
@@ -787,9 +787,9 @@ LOOP_PARA:
             ' The annex template is used when bATFM is set and the general template otherwise. A
             ' non-empty title replaces the template content.
             If bATFM Then
-                HwpCtl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_ATFM), UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                HwpCtl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_ATFM), UtilHwpCtrl.OpenModeType.modeReadOnly, False)
             Else
-                HwpCtl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                HwpCtl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeReadOnly, False)
             End If
 
             ' 제왕에 제목 붙이기
@@ -808,12 +808,12 @@ LOOP_PARA:
             HwpCtl.UtilHwp.MoveToBegin()
             ' The heading is formatted only when its text is found; otherwise the document is
             ' returned as assembled.
-            If HwpCtl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.AllDoc, UtilHwpCtrl.SEARCH_SCOPE.Document, "") Then
+            If HwpCtl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
                 HwpCtl.UtilHwp.SelectPara()
                 HwpCtl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, True, False, "")
                 HwpCtl.UtilHwp.setFontSize(14, "")
                 HwpCtl.UtilHwp.setFontBold(True, "")
-                HwpCtl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.PARA_ALIGN_CENTER, "")
+                HwpCtl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                 HwpCtl.UtilHwp.MovePos(11)
                 HwpCtl.UtilHwp.DeleteCrLf(0, True)
                 HwpCtl.UtilHwp.MovePos(10)

@@ -18,7 +18,7 @@ Public Class RevisionOthrUtil
         While Not innn Is Nothing
 
             pppp_lawi = Nothing
-            If CType(innn, LawPartDtl).m_indx_type <> LawPartType.SubItem8 Then
+            If CType(innn, LawPartDtl).m_indx_type <> LawPartType.HO Then
                 Exit While
             End If
             pppp_lawi = innn.m_pppp_lawi

@@ -47,6 +47,14 @@ End Class
 Public Class ContextContentsUtil
 
     ''' <summary>
+    ''' Row of RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR that getPostPosition picks from.
+    ''' </summary>
+    Public Enum enumJosaType
+        krEUL = 0
+        krRO = 4
+    End Enum
+
+    ''' <summary>
     ''' Uses the default symbol pair table.
     ''' </summary>
     Public Shared Function getPostPosition(ByVal str As String, ByVal index As Integer) As String
