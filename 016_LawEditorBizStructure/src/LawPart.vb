@@ -32,8 +32,6 @@ Public Class LawPart
     Public Property m_prev_lawi As LawPart
     Public Property m_next_lawi As LawPart
     Public Property m_ctxt_type As LawCommonCd.ContextType
-    Public Property m_pos_list As Integer
-    Public Property m_pos_para As Integer
     Public Property m_pos_posi As Integer
     Public Property m_pos_page As Integer
     Public Property m_pos_lnum As Integer

@@ -19,6 +19,8 @@ Public Class LawPartDtl
     Public Property m_is_new_yn As Boolean = False  ' 신설 / 종전 [True -> 신설조문]
 
     Public Property m_indx_else As String = ""  ' 편, 장, 절, 관, 부칙 등
+    Public Property m_pos_list As Integer
+    Public Property m_pos_para As Integer
 
     Public Property m_cell_uppr_indx As String = ""     ' 표셀 상단 열 
     Public Property m_cell_uppr_lawi As LawPart         ' 표셀 상단 열

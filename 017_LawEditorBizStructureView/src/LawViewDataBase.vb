@@ -72,7 +72,7 @@ Public MustInherit Class LawViewDataBase
 
     Public MustOverride Sub LawDataInsert(ByVal LawKey As String, ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NEW_REVT, Optional ByVal EFDate As String = "") Implements LawViewDataUtil.LawDataInsert
 
-    Public MustOverride Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String Implements LawViewDataUtil.LawDataAdd
+    Public MustOverride Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, Optional ByVal HwpView As Boolean = True, Optional ByVal HwpData As String = "", Optional ByVal HwpDataWebUrlOrg As String = "", Optional ByVal HwpDataWebUrlMod As String = "", Optional ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType = FrameWork.Com.LawViewDataFileStateType.Base, Optional ByVal File_Type As FrameWork.Com.LawViewDataFileType = FrameWork.Com.LawViewDataFileType.Hwp, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String Implements LawViewDataUtil.LawDataAdd
 
 #End Region
 

@@ -587,7 +587,7 @@ Public Class LawViewMainLawData
     ''' is omitted, Nothing or "", the helper gets LawSelectEFDate, which may itself still be
     ''' Nothing.
     ''' </summary>
-    Public Function LawViewLawSubUtil(ByVal LawViewType As LawViewType, Optional ByVal efDateCustom As String = Nothing) As LawViewDataUtil
+    Public Function LawViewLawSubUtil(Optional ByVal LawViewType As LawViewType = LawViewType.BODY, Optional ByVal efDateCustom As String = Nothing) As LawViewDataUtil
         Dim [Date] As String = LawSelectEFDate
 
         If efDateCustom IsNot Nothing AndAlso efDateCustom.Length > 0 Then

@@ -17,7 +17,7 @@ Public Class LawViewDataUtilAD '<<부칙>>데이타 설정 클래스
     End Sub
 
 #Region "Table"
-    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
+    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, Optional ByVal HwpView As Boolean = True, Optional ByVal HwpData As String = "", Optional ByVal HwpDataWebUrlOrg As String = "", Optional ByVal HwpDataWebUrlMod As String = "", Optional ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType = FrameWork.Com.LawViewDataFileStateType.Base, Optional ByVal File_Type As FrameWork.Com.LawViewDataFileType = FrameWork.Com.LawViewDataFileType.Hwp, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         ' Key and order come from separate calls: GetKey gives the key, and
         ' LawViewDataKeyCreate(_LawViewType) gives the order.
@@ -32,7 +32,7 @@ Public Class LawViewDataUtilAD '<<부칙>>데이타 설정 클래스
         ' carries the given HwpData and file type; the rest are NoExist.
         lawData.LawViewHwpData.Add(LawWorkDetType.CompareTable, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
         lawData.LawViewHwpData.Add(LawWorkDetType.OriginalJoMun, New LawViewHwpData("", LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
-        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, File_Type, HwpDataWebUrlMod))
         lawData.LawViewHwpData.Add(LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
         lawData.LawViewHwpData.Add(LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
 

@@ -34,7 +34,7 @@ Public Class LawViewDataUtilAT
 
 #Region "Table"
 
-    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, ByVal HwpView As Boolean, ByVal HwpData As String, ByVal HwpDataWebUrlOrg As String, ByVal HwpDataWebUrlMod As String, ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType, ByVal LawViewDataFileType As FrameWork.Com.LawViewDataFileType, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
+    Public Overrides Function LawDataAdd(ByVal LawTitle As String, ByVal LawItemName As String, Optional ByVal HwpView As Boolean = True, Optional ByVal HwpData As String = "", Optional ByVal HwpDataWebUrlOrg As String = "", Optional ByVal HwpDataWebUrlMod As String = "", Optional ByVal LawViewDataFileStateType As FrameWork.Com.LawViewDataFileStateType = FrameWork.Com.LawViewDataFileStateType.Base, Optional ByVal File_Type As FrameWork.Com.LawViewDataFileType = FrameWork.Com.LawViewDataFileType.Hwp, Optional LawRevPartType As LawRevPartType = LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         Dim lawKey As String = Me._LawViewMainLawData.LawViewDataKeyCreate.GetKey
 
@@ -58,7 +58,7 @@ Public Class LawViewDataUtilAT
             lawData.LawViewHwpData.Add(LawWorkDetType.OriginalJoMun, New LawViewHwpData(HwpData, LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         End If
 
-        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        lawData.LawViewHwpData.Add(LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, File_Type, HwpDataWebUrlMod))
         lawData.LawViewHwpData.Add(LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
         lawData.LawViewHwpData.Add(LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawViewDataFileType.NoExist, ""))
 

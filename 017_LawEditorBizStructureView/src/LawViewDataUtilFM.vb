@@ -32,12 +32,12 @@ Public Class LawViewDataUtilFM
 
     Public Overrides Function LawDataAdd(ByVal LawTitle As String, _
                                          ByVal LawItemName As String, _
-                                         ByVal HwpView As Boolean, _
-                                         ByVal HwpData As String, _
-                                         ByVal HwpDataWebUrlOrg As String, _
-                                         ByVal HwpDataWebUrlMod As String, _
-                                         ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType, _
-                                         ByVal LawViewDataFileType As LawEditor.FrameWork.Com.LawViewDataFileType, _
+                                         Optional ByVal HwpView As Boolean = True, _
+                                         Optional ByVal HwpData As String = "", _
+                                         Optional ByVal HwpDataWebUrlOrg As String = "", _
+                                         Optional ByVal HwpDataWebUrlMod As String = "", _
+                                         Optional ByVal LawViewDataFileStateType As LawEditor.FrameWork.Com.LawViewDataFileStateType = LawEditor.FrameWork.Com.LawViewDataFileStateType.Base, _
+                                         Optional ByVal File_Type As LawEditor.FrameWork.Com.LawViewDataFileType = LawEditor.FrameWork.Com.LawViewDataFileType.Hwp, _
                                          Optional LawRevPartType As LawEditor.FrameWork.Com.LawRevPartType = LawEditor.FrameWork.Com.LawRevPartType.NON_REVT, Optional ByVal EFDate As String = "") As String
 
         Dim LawKey As String = _LawViewMainLawData.LawViewDataKeyCreate.GetKey
@@ -56,7 +56,7 @@ Public Class LawViewDataUtilFM
             addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun, New LawViewHwpData(HwpData, LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, HwpDataWebUrlOrg))
         End If
 
-        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, LawViewDataFileType, HwpDataWebUrlMod))
+        addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.ModifiedJoMun, New LawViewHwpData(HwpData, File_Type, HwpDataWebUrlMod))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewHwpData.Add(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan, New LawViewHwpData("", LawEditor.FrameWork.Com.LawViewDataFileType.NoExist, ""))
         addData.LawViewDataFileStateType = LawViewDataFileStateType

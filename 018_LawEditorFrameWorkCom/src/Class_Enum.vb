@@ -6,11 +6,11 @@ Public Enum EFListType
 	TB = 1
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ANCList]
-	[EFList]
 	[Law]
-	[Tabeob]
-	[시행일]
-	[타법개정]
+	[EFList] = EF
+	[시행일] = EF
+	[Tabeob] = TB
+	[타법개정] = TB
 End Enum
 Public Enum CommandProcessType
 	HasContents
@@ -35,22 +35,22 @@ Public Enum CommandRevisionType
 	Movement
 	NONE
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[Add]
 	[CHANGE]
-	[D]
-	[DELETE]
-	[I]
 	[MODIFY]
-	[Move]
 	[Move_And_Modify]
 	[NONMODIFY]
 	[NotModified]
 	[NothingWord]
-	[없음]
-	[이동]
 	[정상]
 	[조문내용]
 	[참조]
+	[Add] = Addition
+	[I] = Addition
+	[DELETE] = Deletion
+	[D] = Deletion
+	[Move] = Movement
+	[이동] = Movement
+	[없음] = NONE
 End Enum
 
 ''' <summary>
@@ -84,8 +84,6 @@ Public Enum LawMainDataWorkType
 	[LAWDOCUMENT]
 	[LAW_BODY]
 	[LAW_ETC]
-	[LAW_FILE]
-	[LAW_PG]
 	[Law3X]
 	[Main]
 	[MainData]
@@ -100,13 +98,6 @@ Public Enum LawMainDataWorkType
 	[ORIGIN]
 	[ORIGINAL]
 	[PCLoadWork]
-	[PGWork]
-	[PG_WRITE]
-	[PgLaw]
-	[PromulagtionData]
-	[Promulgation]
-	[PromulgationData]
-	[PromulgationLaw]
 	[Proposer]
 	[REV_CMD]
 	[RealMaster]
@@ -125,23 +116,32 @@ Public Enum LawMainDataWorkType
 	[UN_DEF]
 	[Unknown]
 	[Work]
-	[WorkTypeNewPLAN]
 	[WorkTypeOLD]
 	[Work_Temp]
 	[Write]
-	[anc_law]
 	[lawTitle]
 	[modifyContent]
 	[subsid]
-	[공포문]
-	[공포문서]
 	[기본]
-	[법령안]
 	[법령초기배치]
 	[법률]
 	[품질관리]
 	[현장설명]
 	[현행법령]
+	[PromulgationData] = PG
+	[PromulagtionData] = PG
+	[Promulgation] = PG
+	[PromulgationLaw] = PG
+	[공포문] = PG
+	[공포문서] = PG
+	[LAW_PG] = PG
+	[PGWork] = PG
+	[PG_WRITE] = PG
+	[PgLaw] = PG
+	[anc_law] = PG
+	[법령안] = Plan
+	[WorkTypeNewPLAN] = Plan
+	[LAW_FILE] = File
 End Enum
 
 Public Enum LawTopType
@@ -150,27 +150,18 @@ Public Enum LawTopType
 	ADR
 	ETC
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ADM_OR]
-	[AUT_ORD]
-	[Act]
 	[AganOrg]
 	[Attach]
 	[BUBRIK]
-	[BUBRYUNG]
 	[BUNGYUNG]
 	[CentralOrg]
 	[Command]
-	[DECREE]
 	[Enforcement]
 	[Guid]
-	[LAWTOP_00]
 	[LAW_CMT]
 	[LM]
 	[LN]
-	[LOCAL]
-	[LOCALREGULATION_2]
 	[LOCALSTANDARD]
-	[LOCAL_LAW]
 	[LawEditorProduct]
 	[LawLimit]
 	[LawOrder]
@@ -179,25 +170,16 @@ Public Enum LawTopType
 	[LawsInfo]
 	[MAIN]
 	[MinistryOrg]
-	[NATIONAL]
-	[NORMALLAW_0]
-	[National_Law]
 	[None]
 	[OGWANBO]
 	[ORDINANCE_1]
 	[Org_Rule]
-	[RECALCD_3]
 	[RULE]
 	[Rules]
 	[SCHOOLRULE]
 	[STDREG]
-	[orinance]
 	[대통령]
-	[대통령령]
-	[법률]
-	[법률Val]
 	[별표서식]
-	[총리부령]
 	[해외DB]
 	[ADM] = AL
 	[ADMINRULE] = AL
@@ -212,6 +194,24 @@ Public Enum LawTopType
 	[Ordin] = ADR
 	[법령] = Law
 	[자치법규] = ADR
+	[법률] = Law
+	[법률Val] = Law
+	[대통령령] = Law
+	[총리부령] = Law
+	[DECREE] = Law
+	[Act] = Law
+	[NATIONAL] = Law
+	[National_Law] = Law
+	[BUBRYUNG] = Law
+	[NORMALLAW_0] = Law
+	[LAWTOP_00] = Law
+	[ADM_OR] = AL
+	[AUT_ORD] = ADR
+	[LOCAL] = ADR
+	[LOCAL_LAW] = ADR
+	[LOCALREGULATION_2] = ADR
+	[orinance] = ADR
+	[RECALCD_3] = ETC
 End Enum
 
 Public Enum LawType
@@ -362,28 +362,28 @@ Public Enum LawType
 	[국무총리훈령]
 	[국제조약]
 	[규칙]
-	[기타]
 	[대법원규칙]
-	[대통령령]
 	[대통령훈령]
 	[법]
-	[법률]
 	[별표]
 	[별표서식]
-	[부령]
 	[서식]
 	[시행령]
 	[예규]
-	[자치법규]
 	[자치법규별지]
 	[자치법규별표]
 	[자치법규서식]
 	[조례]
 	[지침]
-	[총리령]
-	[행정규칙]
 	[훈령]
 	[훈령예규별표서식]
+	[법률] = ACT
+	[대통령령] = PD
+	[총리령] = OPM
+	[부령] = OM
+	[행정규칙] = AL
+	[자치법규] = ADR
+	[기타] = ETC
 End Enum
 
 Public Enum LawOrgClassType
@@ -408,230 +408,230 @@ Public Enum LawWorkDetType
 	CompareTable
 	LawContentPlan
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ACT]
-	[AD]
-	[ADD_BODY]
-	[AD_IP]
-	[AD_RE]
-	[ALLDOCM]
-	[APPLIED_DATA]
-	[AS_IS]
-	[AS_IS_TOOL]
-	[ATFRW]
-	[ATTACHED]
-	[ATTACHED_TABLE]
-	[AUTO]
-	[AdType]
-	[AdminLaw]
-	[All]
-	[AttachedTable]
-	[AttachedTableDoc]
-	[BEFORE]
-	[BOTH]
-	[BasicLawClass]
-	[Body]
-	[Bulchik]
-	[ByUnit]
-	[Byulpyo]
-	[CABINET]
-	[CHA_CHA]
-	[CHA_TO_BE]
-	[CMD_CONTENTS]
-	[CMMD]
-	[COMPANY]
-	[COMPARE]
-	[COMPAREMODE]
-	[CONTENTS]
-	[CONTENT_EDITOR]
-	[CTRL_LAWCONT]
-	[CURRENT]
-	[CURR_ORIGIN]
-	[Change]
-	[CheckHwpData]
-	[CheckWord]
-	[CompareAnn]
-	[Context]
-	[ContextApplyStyle]
-	[Ctrl]
-	[CurLaw]
-	[DETAIL]
-	[DOC_ADD_NEW]
-	[DOC_ORIGIN_MODIFY]
-	[DOC_PROMULGATION]
-	[DOC_RAW_DATA]
-	[Dae]
-	[Default]
-	[ERROR_CHECK]
-	[Edit]
-	[EditorPage]
-	[FULL]
-	[FinalHang]
-	[FormFix]
-	[Free]
-	[GONGPO_BON]
-	[Goso]
-	[GwanBo]
-	[HANGI_REVOCATION]
-	[HOBO]
-	[HOGI_REVOCATION]
-	[HOGI_VIEW]
-	[HOKA_COMMNET]
-	[Head]
-	[HeiseiKaiseiBefor]
-	[History]
-	[HistoryPre]
-	[Hwp]
-	[HwpData]
-	[HwpEdit]
-	[HwpEditOrigin]
-	[HwpFile]
-	[HwpL]
-	[HwpPromulgation]
-	[INSERT]
-	[ImportLaw]
-	[IndexGenerating]
-	[JUMUN_CMP_HWP]
-	[JUMUN_HTML]
-	[JUMUN_HWP]
-	[KD1]
-	[KaiseiAnn]
-	[KaiseiAnn2]
-	[KaiseiKijiAll]
-	[KaiseiKijiGou]
-	[KaiseiKijiJo]
-	[KaiseiKijiKou]
-	[Khm]
-	[LAW_BON]
-	[LAW_NOM]
-	[LINE]
-	[LIST]
-	[LWDT_WORK]
-	[Law]
-	[LawANCDoc]
-	[LawBon]
-	[LawExplain]
-	[LawModify]
-	[LawOriginal]
-	[LawPureMiyong]
-	[LawTotal]
-	[ListOrgHonbun]
-	[M]
-	[MODIFIED]
-	[MODIFIEDMODE]
-	[MOD_LAW]
-	[Main]
-	[ModData]
-	[ModWork]
-	[Modify]
-	[NEW]
-	[NEWCMP]
-	[NEWLAWDOCM]
-	[NEWORG]
-	[NEW_LAW]
-	[NEW_RAW_DATA]
-	[NONE]
-	[NOTOPEN_4]
-	[NOT_SET]
-	[NULL]
-	[NewHang]
-	[NewHwpData]
-	[NewLawContent]
-	[NewOrgLaw]
-	[O]
-	[OLD_LAW]
-	[OPINION]
-	[ORIGINAL]
-	[ORIGINALMODE]
-	[ORIGINAL_LEFT]
-	[ORIGINAL_RIGHT]
-	[ORIGIN_DATA]
-	[Official]
-	[OldHwpData]
-	[One]
-	[Org]
-	[OriginalView]
-	[PAGE_REASON]
-	[PG_IP]
-	[PG_RE]
-	[PLAIN_DATA]
-	[PLAN_CON]
-	[PLAN_REV]
-	[PREV_ORIGIN]
-	[PROPOSED]
-	[Part]
-	[PlainData]
-	[Plan]
-	[Promlgation]
-	[REV]
-	[REVCONT]
-	[REVISION_DATA]
-	[REVISION_LAW]
-	[REV_CMD]
-	[REV_CONT]
-	[REV_ORI]
-	[RevContLaw]
-	[RevCurrent]
-	[RevEtc]
-	[RevHistory]
-	[RevLaw]
-	[RevOrgData]
-	[Revdat]
-	[Revise]
-	[RevisedLawPlan]
-	[RevisedTitle]
-	[Revision]
-	[RevisionCompare]
-	[RevisionData]
-	[SIMPLE]
-	[SRC_ID_LINE]
-	[SUBCMT]
-	[SUPPORT]
-	[Sentence]
-	[Split]
-	[Standard]
-	[Sub]
-	[TAB_GANJUP]
-	[TAB_JO_LIST]
-	[TARGET_LAW]
-	[TRANS]
-	[TREATY]
-	[Tabeob]
-	[Table]
-	[Title]
-	[VersionNew]
-	[VersionOrg]
-	[WORKDATA]
-	[WORKINGDATA]
-	[WorkEasyLaw]
-	[WorkNewHWP]
-	[aryNumChapter]
-	[content]
-	[lsb]
-	[orgData]
-	[syncAll]
-	[syncBody]
-	[word]
-	[개정문]
-	[교정문]
-	[교정지]
-	[단연결장案]
-	[법편집]
-	[변경GLP]
-	[별표]
-	[본칙연혁案]
-	[부칙]
-	[신구조문대비표]
-	[연혁案]
-	[원문]
-	[원본]
-	[작업중]
-	[제개정이유案]
-	[조문]
-	[최초입법예고전문]
-	[표]
-	[현행]
-	[현행법령]
-	[화면전환]
+	[ACT] = ModifiedJoMun
+	[AD] = ModifiedJoMun
+	[ADD_BODY] = ModifiedJoMun
+	[AD_IP] = ModifiedJoMun
+	[AD_RE] = ModifiedJoMun
+	[ALLDOCM] = RevisionCommand
+	[APPLIED_DATA] = ModifiedJoMun
+	[AS_IS] = OriginalJoMun
+	[AS_IS_TOOL] = OriginalJoMun
+	[ATFRW] = ModifiedJoMun
+	[ATTACHED] = ModifiedJoMun
+	[ATTACHED_TABLE] = ModifiedJoMun
+	[AUTO] = ModifiedJoMun
+	[AdType] = ModifiedJoMun
+	[AdminLaw] = ModifiedJoMun
+	[All] = ModifiedJoMun
+	[AttachedTable] = ModifiedJoMun
+	[AttachedTableDoc] = ModifiedJoMun
+	[BEFORE] = OriginalJoMun
+	[BOTH] = ModifiedJoMun
+	[BasicLawClass] = ModifiedJoMun
+	[Body] = ModifiedJoMun
+	[Bulchik] = ModifiedJoMun
+	[ByUnit] = ModifiedJoMun
+	[Byulpyo] = ModifiedJoMun
+	[CABINET] = ModifiedJoMun
+	[CHA_CHA] = ModifiedJoMun
+	[CHA_TO_BE] = ModifiedJoMun
+	[CMD_CONTENTS] = RevisionCommand
+	[CMMD] = RevisionCommand
+	[COMPANY] = ModifiedJoMun
+	[COMPARE] = CompareTable
+	[COMPAREMODE] = CompareTable
+	[CONTENTS] = ModifiedJoMun
+	[CONTENT_EDITOR] = ModifiedJoMun
+	[CTRL_LAWCONT] = ModifiedJoMun
+	[CURRENT] = OriginalJoMun
+	[CURR_ORIGIN] = OriginalJoMun
+	[Change] = ModifiedJoMun
+	[CheckHwpData] = ModifiedJoMun
+	[CheckWord] = ModifiedJoMun
+	[CompareAnn] = CompareTable
+	[Context] = ModifiedJoMun
+	[ContextApplyStyle] = ModifiedJoMun
+	[Ctrl] = ModifiedJoMun
+	[CurLaw] = OriginalJoMun
+	[DETAIL] = ModifiedJoMun
+	[DOC_ADD_NEW] = ModifiedJoMun
+	[DOC_ORIGIN_MODIFY] = ModifiedJoMun
+	[DOC_PROMULGATION] = LawContentPlan
+	[DOC_RAW_DATA] = OriginalJoMun
+	[Dae] = ModifiedJoMun
+	[Default] = ModifiedJoMun
+	[ERROR_CHECK] = ModifiedJoMun
+	[Edit] = ModifiedJoMun
+	[EditorPage] = ModifiedJoMun
+	[FULL] = ModifiedJoMun
+	[FinalHang] = ModifiedJoMun
+	[FormFix] = ModifiedJoMun
+	[Free] = ModifiedJoMun
+	[GONGPO_BON] = LawContentPlan
+	[Goso] = ModifiedJoMun
+	[GwanBo] = LawContentPlan
+	[HANGI_REVOCATION] = ModifiedJoMun
+	[HOBO] = ModifiedJoMun
+	[HOGI_REVOCATION] = ModifiedJoMun
+	[HOGI_VIEW] = ModifiedJoMun
+	[HOKA_COMMNET] = ModifiedJoMun
+	[Head] = ModifiedJoMun
+	[HeiseiKaiseiBefor] = OriginalJoMun
+	[History] = ModifiedJoMun
+	[HistoryPre] = ModifiedJoMun
+	[Hwp] = ModifiedJoMun
+	[HwpData] = ModifiedJoMun
+	[HwpEdit] = ModifiedJoMun
+	[HwpEditOrigin] = OriginalJoMun
+	[HwpFile] = ModifiedJoMun
+	[HwpL] = ModifiedJoMun
+	[HwpPromulgation] = LawContentPlan
+	[INSERT] = ModifiedJoMun
+	[ImportLaw] = ModifiedJoMun
+	[IndexGenerating] = ModifiedJoMun
+	[JUMUN_CMP_HWP] = CompareTable
+	[JUMUN_HTML] = ModifiedJoMun
+	[JUMUN_HWP] = ModifiedJoMun
+	[KD1] = ModifiedJoMun
+	[KaiseiAnn] = RevisionCommand
+	[KaiseiAnn2] = RevisionCommand
+	[KaiseiKijiAll] = RevisionCommand
+	[KaiseiKijiGou] = RevisionCommand
+	[KaiseiKijiJo] = RevisionCommand
+	[KaiseiKijiKou] = RevisionCommand
+	[Khm] = ModifiedJoMun
+	[LAW_BON] = ModifiedJoMun
+	[LAW_NOM] = ModifiedJoMun
+	[LINE] = ModifiedJoMun
+	[LIST] = ModifiedJoMun
+	[LWDT_WORK] = ModifiedJoMun
+	[Law] = ModifiedJoMun
+	[LawANCDoc] = LawContentPlan
+	[LawBon] = ModifiedJoMun
+	[LawExplain] = LawContentPlan
+	[LawModify] = ModifiedJoMun
+	[LawOriginal] = OriginalJoMun
+	[LawPureMiyong] = OriginalJoMun
+	[LawTotal] = ModifiedJoMun
+	[ListOrgHonbun] = OriginalJoMun
+	[M] = ModifiedJoMun
+	[MODIFIED] = ModifiedJoMun
+	[MODIFIEDMODE] = ModifiedJoMun
+	[MOD_LAW] = ModifiedJoMun
+	[Main] = ModifiedJoMun
+	[ModData] = ModifiedJoMun
+	[ModWork] = ModifiedJoMun
+	[Modify] = ModifiedJoMun
+	[NEW] = ModifiedJoMun
+	[NEWCMP] = CompareTable
+	[NEWLAWDOCM] = CompareTable
+	[NEWORG] = OriginalJoMun
+	[NEW_LAW] = ModifiedJoMun
+	[NEW_RAW_DATA] = ModifiedJoMun
+	[NONE] = ModifiedJoMun
+	[NOTOPEN_4] = ModifiedJoMun
+	[NOT_SET] = ModifiedJoMun
+	[NULL] = ModifiedJoMun
+	[NewHang] = ModifiedJoMun
+	[NewHwpData] = ModifiedJoMun
+	[NewLawContent] = ModifiedJoMun
+	[NewOrgLaw] = CompareTable
+	[O] = ModifiedJoMun
+	[OLD_LAW] = OriginalJoMun
+	[OPINION] = ModifiedJoMun
+	[ORIGINAL] = OriginalJoMun
+	[ORIGINALMODE] = OriginalJoMun
+	[ORIGINAL_LEFT] = OriginalJoMun
+	[ORIGINAL_RIGHT] = ModifiedJoMun
+	[ORIGIN_DATA] = OriginalJoMun
+	[Official] = LawContentPlan
+	[OldHwpData] = OriginalJoMun
+	[One] = ModifiedJoMun
+	[Org] = OriginalJoMun
+	[OriginalView] = OriginalJoMun
+	[PAGE_REASON] = LawContentPlan
+	[PG_IP] = LawContentPlan
+	[PG_RE] = LawContentPlan
+	[PLAIN_DATA] = ModifiedJoMun
+	[PLAN_CON] = LawContentPlan
+	[PLAN_REV] = LawContentPlan
+	[PREV_ORIGIN] = OriginalJoMun
+	[PROPOSED] = LawContentPlan
+	[Part] = ModifiedJoMun
+	[PlainData] = ModifiedJoMun
+	[Plan] = LawContentPlan
+	[Promlgation] = LawContentPlan
+	[REV] = ModifiedJoMun
+	[REVCONT] = RevisionCommand
+	[REVISION_DATA] = ModifiedJoMun
+	[REVISION_LAW] = ModifiedJoMun
+	[REV_CMD] = RevisionCommand
+	[REV_CONT] = RevisionCommand
+	[REV_ORI] = OriginalJoMun
+	[RevContLaw] = RevisionCommand
+	[RevCurrent] = OriginalJoMun
+	[RevEtc] = ModifiedJoMun
+	[RevHistory] = ModifiedJoMun
+	[RevLaw] = ModifiedJoMun
+	[RevOrgData] = OriginalJoMun
+	[Revdat] = RevisionCommand
+	[Revise] = ModifiedJoMun
+	[RevisedLawPlan] = LawContentPlan
+	[RevisedTitle] = RevisionCommand
+	[Revision] = ModifiedJoMun
+	[RevisionCompare] = CompareTable
+	[RevisionData] = ModifiedJoMun
+	[SIMPLE] = ModifiedJoMun
+	[SRC_ID_LINE] = ModifiedJoMun
+	[SUBCMT] = ModifiedJoMun
+	[SUPPORT] = ModifiedJoMun
+	[Sentence] = ModifiedJoMun
+	[Split] = ModifiedJoMun
+	[Standard] = ModifiedJoMun
+	[Sub] = ModifiedJoMun
+	[TAB_GANJUP] = ModifiedJoMun
+	[TAB_JO_LIST] = ModifiedJoMun
+	[TARGET_LAW] = ModifiedJoMun
+	[TRANS] = ModifiedJoMun
+	[TREATY] = OriginalJoMun
+	[Tabeob] = ModifiedJoMun
+	[Table] = ModifiedJoMun
+	[Title] = ModifiedJoMun
+	[VersionNew] = ModifiedJoMun
+	[VersionOrg] = OriginalJoMun
+	[WORKDATA] = ModifiedJoMun
+	[WORKINGDATA] = ModifiedJoMun
+	[WorkEasyLaw] = ModifiedJoMun
+	[WorkNewHWP] = ModifiedJoMun
+	[aryNumChapter] = ModifiedJoMun
+	[content] = ModifiedJoMun
+	[lsb] = ModifiedJoMun
+	[orgData] = OriginalJoMun
+	[syncAll] = ModifiedJoMun
+	[syncBody] = ModifiedJoMun
+	[word] = ModifiedJoMun
+	[개정문] = RevisionCommand
+	[교정문] = ModifiedJoMun
+	[교정지] = ModifiedJoMun
+	[단연결장案] = ModifiedJoMun
+	[법편집] = ModifiedJoMun
+	[변경GLP] = ModifiedJoMun
+	[별표] = ModifiedJoMun
+	[본칙연혁案] = ModifiedJoMun
+	[부칙] = ModifiedJoMun
+	[신구조문대비표] = CompareTable
+	[연혁案] = ModifiedJoMun
+	[원문] = OriginalJoMun
+	[원본] = OriginalJoMun
+	[작업중] = ModifiedJoMun
+	[제개정이유案] = LawContentPlan
+	[조문] = ModifiedJoMun
+	[최초입법예고전문] = ModifiedJoMun
+	[표] = ModifiedJoMun
+	[현행] = OriginalJoMun
+	[현행법령] = OriginalJoMun
+	[화면전환] = ModifiedJoMun
 End Enum
 
 Public Enum LawEditorType
@@ -649,10 +649,10 @@ Public Enum QMarkType
 	DQM
 	SQM
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[DoubleQ_StringMark]
 	[PLAIN]
-	[SingleQ_StringMark]
 	[TEXT]
+	[DoubleQ_StringMark] = DQM
+	[SingleQ_StringMark] = SQM
 End Enum
 ''' <summary>
 ''' Values run from 0, so NumberN equals N - 1. For example, Number10 is 9, Number15 is 14 and
@@ -706,8 +706,8 @@ Public Enum LawContentIndexType
 	Suggest
 
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[본문]
-	[제개정이유]
+	[본문] = Maincontents
+	[제개정이유] = Suggest
 End Enum
 
 Public Enum LawContentPlanType
@@ -718,22 +718,15 @@ Public Enum LawContentPlanType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AmndBefText]
 	[AssCor]
-	[AssInit]
 	[AttachBefererence]
 	[CHANGECOMPARE]
-	[COMMITTEEPLAN]
-	[CPAssembly]
 	[CPConcorT]
 	[CPMinistries]
 	[Cabinet_Office]
 	[Default]
 	[FULLPLAN]
-	[GOVERNMENT]
-	[GOVERNMENTPLAN]
 	[GouCor]
-	[GovInit]
 	[MUNIC]
-	[MUNIC_COUNCIL]
 	[MainLaw]
 	[Ministry]
 	[NORMAL]
@@ -746,6 +739,13 @@ Public Enum LawContentPlanType
 	[PROMULGATION]
 	[PROMULGATIONPLAN]
 	[PlanOriginal]
+	[GOVERNMENT] = PlanTypeGov
+	[GOVERNMENTPLAN] = PlanTypeGov
+	[GovInit] = PlanTypeGov
+	[AssInit] = PlanTypeAssG
+	[CPAssembly] = PlanTypeAssG
+	[COMMITTEEPLAN] = PlanTypeAssC
+	[MUNIC_COUNCIL] = PlanTypeCou
 End Enum
 
 ''' <summary>
@@ -762,231 +762,231 @@ Public Enum LawViewType
 	AT
 	FM
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ADDV]
-	[ADVIEW]
-	[AD_DOC]
-	[AF]
-	[AFFM]
-	[ALL_VIEW]
-	[ANNEXDOC]
-	[ANNEXTABLE]
-	[APPENDIX]
-	[AS_IS]
-	[ATFM]
-	[ATFMView]
-	[ATFM_NEW]
-	[ATFM_ORG]
-	[ATLaw]
-	[ATT_CONTEXT_VIEW]
-	[ATT_FORM_VIEW]
-	[ATView]
-	[AT_FM_ATTACH]
-	[AT_FM_REVISION]
-	[A_BEFER_LAW_VIEW]
-	[Addenda]
-	[Addendum]
-	[AdminRule]
-	[All]
-	[ApView]
-	[Append]
-	[Article]
-	[AttView]
-	[AttachBookForm]
-	[AttachForm]
-	[AttachPart]
-	[AttachedForm]
-	[AttachedTable]
-	[Attachment]
-	[AttatchedFileList]
-	[BF]
-	[BUCHIK]
-	[BYELAW]
-	[BY_AD]
-	[BY_CTXT]
-	[BY_FM]
-	[BY_LA]
-	[Base]
-	[BodyTOC]
-	[BuChick]
-	[Bubmok]
-	[Bucheck]
-	[ButLaw]
-	[Bydd]
-	[ByelpyoUnit]
-	[ByeolpyoView]
-	[Byla]
-	[Bylf]
-	[ByulPyo]
-	[CLA2]
-	[CMDDATARIGHTTABLE]
-	[CONST_LAW]
-	[CONST_LAW_HANG]
-	[CONST_LAW_JANG]
-	[CONST_LAW_JO]
-	[Command]
-	[Compare]
-	[CompareTable]
-	[Con]
-	[ConversionViewCode]
-	[CreateReViewContent]
-	[Current]
-	[CurrentLaw_At]
-	[CurrentLaw_Fm]
-	[CurrentPromulgation]
-	[CurrentView]
-	[DEFAULT]
-	[DIFF]
-	[DOCUMENT]
-	[DocCompare]
-	[EditView]
-	[Editor]
-	[FMLaw]
-	[FMView]
-	[First]
-	[Form]
-	[FormUnit]
-	[FormView]
-	[HAENGJUNG]
-	[HEAD_AD]
-	[HEAD_HEAD]
-	[HISTORY]
-	[HOGI_VIEW]
-	[HWP]
-	[HWP_ADD]
-	[HangmogData]
-	[Honmun]
-	[HtmlEditor]
-	[InfoViewCode]
-	[InitView]
-	[JO_VIEW]
-	[JUNGJIN]
-	[Jo]
-	[JoView]
-	[JomunView]
-	[KAKUTEI_KOUSIN]
-	[KYUU_TAISYOU]
-	[LAWBON]
-	[LAWDATA]
-	[LAWTMPT]
-	[LAWVIEW_ATTACHED]
-	[LAW_HONBUN]
-	[LAW_VIEWTYPE_ATTACHED]
-	[LVW_ADDENDA_EDIT_TYPE]
-	[LVW_BYUL1_EDIT_TYPE]
-	[LVW_FROM_EDIT_TYPE]
-	[LVW_LAW_VIEW_MAIN_TYPE]
-	[Law]
-	[LawEdit]
-	[LawMAData]
-	[LawViewTypeJo]
-	[LawViewTypeRev]
-	[MAIN_LAW_VIEW]
-	[MAPDY]
-	[MODIFIED]
-	[MOD_NEW]
-	[MOD_ORI]
-	[Main]
-	[MainForm]
-	[MainLaw]
-	[MainLawView]
-	[MainView]
-	[NEW_LAW]
-	[NEW_LAW_VIEW]
-	[NEW_OLD]
-	[NOLAW]
-	[NOMAL]
-	[NONE_TYPE]
-	[NORMAL]
-	[NewsForm]
-	[None]
-	[OLD_NEW]
-	[ORIGIN]
-	[ORIGINAL]
-	[ORIGLAW]
-	[OT_promulgation]
-	[OldLaw]
-	[OldNewCompare]
-	[One]
-	[OriginalView]
-	[PGALLVIEW_PG]
-	[Plan]
-	[PresentDB]
-	[REVISIONDATA]
-	[REVISION_MAIN_DATA]
-	[REVISION_STATE]
-	[REVISION_SUB_DATA]
-	[REV_CREATE]
-	[REV_VIEW]
-	[RefJo]
-	[Rev]
-	[RevCheckView]
-	[RevComp]
-	[RevCompare]
-	[RevContCode]
-	[RevFinalView]
-	[RevMain]
-	[RevOld]
-	[RevTopView]
-	[ReviewView]
-	[Revision]
-	[RevisionTable]
-	[RevisionText]
-	[RevisionTextTable]
-	[SIN]
-	[SINKYUU]
-	[SIN_TAISYOU]
-	[SUB_ATTACHED_TABLE]
-	[Sihang]
-	[SplitRevContSubCode]
-	[Structure]
-	[SubEtc]
-	[SubLaw]
-	[SubMain]
-	[TBL_VIEW]
-	[TYPE_AD]
-	[TYPE_EDITOR]
-	[Tabcal]
-	[Tabel]
-	[TablePart]
-	[Three]
-	[ThreeStageCompare]
-	[Tree]
-	[TuJuJo]
-	[VIEW_00]
-	[VIEW_04]
-	[VIEW_168_LEFT]
-	[VIEW_169_LEFT]
-	[VIEW_TYPE_BODY_N_AD]
-	[VIEW_TYPE_NOTHING]
-	[View]
-	[ViewMainList]
-	[View_PROV_PARA]
-	[_NULL]
-	[bodyJo]
-	[enViewMain]
-	[entire]
-	[formFile]
-	[klaw_struct]
-	[lawName]
-	[online_view]
-	[orgData]
-	[table_view]
-	[개정법령]
-	[개정조문]
-	[법조문_별표]
-	[별지서식]
-	[별표별지]
-	[부칙_공포안]
-	[이상_개정서식]
-	[전부개정안]
-	[주석법령]
-	[체계_별지서식]
-	[체계_별표]
-	[현행]
 	[별표] = AT
 	[본문] = BODY
 	[부칙] = AD
 	[서식] = FM
+	[ADDV] = AD
+	[ADVIEW] = AD
+	[AD_DOC] = AD
+	[AF] = BODY
+	[AFFM] = FM
+	[ALL_VIEW] = BODY
+	[ANNEXDOC] = AT
+	[ANNEXTABLE] = AT
+	[APPENDIX] = AT
+	[AS_IS] = BODY
+	[ATFM] = AT
+	[ATFMView] = AT
+	[ATFM_NEW] = AT
+	[ATFM_ORG] = AT
+	[ATLaw] = AT
+	[ATT_CONTEXT_VIEW] = AT
+	[ATT_FORM_VIEW] = FM
+	[ATView] = AT
+	[AT_FM_ATTACH] = AT
+	[AT_FM_REVISION] = AT
+	[A_BEFER_LAW_VIEW] = BODY
+	[Addenda] = AD
+	[Addendum] = AD
+	[AdminRule] = BODY
+	[All] = BODY
+	[ApView] = FM
+	[Append] = AT
+	[Article] = BODY
+	[AttView] = AT
+	[AttachBookForm] = FM
+	[AttachForm] = FM
+	[AttachPart] = AT
+	[AttachedForm] = FM
+	[AttachedTable] = AT
+	[Attachment] = AT
+	[AttatchedFileList] = AT
+	[BF] = BODY
+	[BUCHIK] = AD
+	[BYELAW] = AT
+	[BY_AD] = AD
+	[BY_CTXT] = BODY
+	[BY_FM] = FM
+	[BY_LA] = AT
+	[Base] = BODY
+	[BodyTOC] = BODY
+	[BuChick] = AD
+	[Bubmok] = BODY
+	[Bucheck] = AD
+	[ButLaw] = BODY
+	[Bydd] = AD
+	[ByelpyoUnit] = AT
+	[ByeolpyoView] = AT
+	[Byla] = AT
+	[Bylf] = FM
+	[ByulPyo] = AT
+	[CLA2] = BODY
+	[CMDDATARIGHTTABLE] = BODY
+	[CONST_LAW] = BODY
+	[CONST_LAW_HANG] = BODY
+	[CONST_LAW_JANG] = BODY
+	[CONST_LAW_JO] = BODY
+	[Command] = BODY
+	[Compare] = BODY
+	[CompareTable] = BODY
+	[Con] = BODY
+	[ConversionViewCode] = BODY
+	[CreateReViewContent] = BODY
+	[Current] = BODY
+	[CurrentLaw_At] = AT
+	[CurrentLaw_Fm] = FM
+	[CurrentPromulgation] = BODY
+	[CurrentView] = BODY
+	[DEFAULT] = BODY
+	[DIFF] = BODY
+	[DOCUMENT] = BODY
+	[DocCompare] = BODY
+	[EditView] = BODY
+	[Editor] = BODY
+	[FMLaw] = FM
+	[FMView] = FM
+	[First] = BODY
+	[Form] = FM
+	[FormUnit] = FM
+	[FormView] = FM
+	[HAENGJUNG] = BODY
+	[HEAD_AD] = AD
+	[HEAD_HEAD] = BODY
+	[HISTORY] = BODY
+	[HOGI_VIEW] = BODY
+	[HWP] = BODY
+	[HWP_ADD] = BODY
+	[HangmogData] = BODY
+	[Honmun] = BODY
+	[HtmlEditor] = BODY
+	[InfoViewCode] = BODY
+	[InitView] = BODY
+	[JO_VIEW] = BODY
+	[JUNGJIN] = BODY
+	[Jo] = BODY
+	[JoView] = BODY
+	[JomunView] = BODY
+	[KAKUTEI_KOUSIN] = BODY
+	[KYUU_TAISYOU] = BODY
+	[LAWBON] = BODY
+	[LAWDATA] = BODY
+	[LAWTMPT] = BODY
+	[LAWVIEW_ATTACHED] = AT
+	[LAW_HONBUN] = BODY
+	[LAW_VIEWTYPE_ATTACHED] = FM
+	[LVW_ADDENDA_EDIT_TYPE] = AD
+	[LVW_BYUL1_EDIT_TYPE] = AT
+	[LVW_FROM_EDIT_TYPE] = FM
+	[LVW_LAW_VIEW_MAIN_TYPE] = BODY
+	[Law] = BODY
+	[LawEdit] = BODY
+	[LawMAData] = BODY
+	[LawViewTypeJo] = BODY
+	[LawViewTypeRev] = BODY
+	[MAIN_LAW_VIEW] = BODY
+	[MAPDY] = BODY
+	[MODIFIED] = BODY
+	[MOD_NEW] = BODY
+	[MOD_ORI] = BODY
+	[Main] = BODY
+	[MainForm] = BODY
+	[MainLaw] = BODY
+	[MainLawView] = BODY
+	[MainView] = BODY
+	[NEW_LAW] = BODY
+	[NEW_LAW_VIEW] = BODY
+	[NEW_OLD] = BODY
+	[NOLAW] = BODY
+	[NOMAL] = BODY
+	[NONE_TYPE] = BODY
+	[NORMAL] = BODY
+	[NewsForm] = BODY
+	[None] = BODY
+	[OLD_NEW] = BODY
+	[ORIGIN] = BODY
+	[ORIGINAL] = BODY
+	[ORIGLAW] = BODY
+	[OT_promulgation] = BODY
+	[OldLaw] = BODY
+	[OldNewCompare] = BODY
+	[One] = BODY
+	[OriginalView] = BODY
+	[PGALLVIEW_PG] = BODY
+	[Plan] = BODY
+	[PresentDB] = BODY
+	[REVISIONDATA] = BODY
+	[REVISION_MAIN_DATA] = BODY
+	[REVISION_STATE] = BODY
+	[REVISION_SUB_DATA] = BODY
+	[REV_CREATE] = BODY
+	[REV_VIEW] = BODY
+	[RefJo] = BODY
+	[Rev] = BODY
+	[RevCheckView] = BODY
+	[RevComp] = BODY
+	[RevCompare] = BODY
+	[RevContCode] = BODY
+	[RevFinalView] = BODY
+	[RevMain] = BODY
+	[RevOld] = BODY
+	[RevTopView] = BODY
+	[ReviewView] = BODY
+	[Revision] = BODY
+	[RevisionTable] = BODY
+	[RevisionText] = BODY
+	[RevisionTextTable] = BODY
+	[SIN] = BODY
+	[SINKYUU] = BODY
+	[SIN_TAISYOU] = BODY
+	[SUB_ATTACHED_TABLE] = AT
+	[Sihang] = FM
+	[SplitRevContSubCode] = BODY
+	[Structure] = BODY
+	[SubEtc] = BODY
+	[SubLaw] = BODY
+	[SubMain] = BODY
+	[TBL_VIEW] = AT
+	[TYPE_AD] = AD
+	[TYPE_EDITOR] = BODY
+	[Tabcal] = AT
+	[Tabel] = AT
+	[TablePart] = AT
+	[Three] = BODY
+	[ThreeStageCompare] = BODY
+	[Tree] = BODY
+	[TuJuJo] = BODY
+	[VIEW_00] = BODY
+	[VIEW_04] = BODY
+	[VIEW_168_LEFT] = AT
+	[VIEW_169_LEFT] = FM
+	[VIEW_TYPE_BODY_N_AD] = AD
+	[VIEW_TYPE_NOTHING] = BODY
+	[View] = BODY
+	[ViewMainList] = BODY
+	[View_PROV_PARA] = BODY
+	[_NULL] = BODY
+	[bodyJo] = BODY
+	[enViewMain] = BODY
+	[entire] = BODY
+	[formFile] = FM
+	[klaw_struct] = BODY
+	[lawName] = BODY
+	[online_view] = BODY
+	[orgData] = BODY
+	[table_view] = AT
+	[개정법령] = BODY
+	[개정조문] = BODY
+	[법조문_별표] = AT
+	[별지서식] = FM
+	[별표별지] = AT
+	[부칙_공포안] = FM
+	[이상_개정서식] = FM
+	[전부개정안] = BODY
+	[주석법령] = BODY
+	[체계_별지서식] = FM
+	[체계_별표] = AT
+	[현행] = BODY
 End Enum
 
 
@@ -1011,7 +1011,6 @@ Public Enum RevMartType
 	[ADD_MARK_ALL]
 	[ADV_REV_PART]
 	[Added]
-	[DASH_MARKER]
 	[DELETE]
 	[Deleted]
 	[INSERT]
@@ -1027,10 +1026,11 @@ Public Enum RevMartType
 	[Rev_Change]
 	[iCONT]
 	[iIDX]
-	[문자열]
 	[변경전]
 	[삭제]
 	[신설]
+	[DASH_MARKER] = DASH
+	[문자열] = TEXT
 End Enum
 
 Public Enum RevProcessType
@@ -1060,8 +1060,8 @@ Public Enum LawReviewType
 	[PMD]
 	[RevFormatType]
 	[SubCheckWord]
-	[reviewCheckJomun]
 	[정보체계]
+	[reviewCheckJomun] = JoMunReview
 End Enum
 
 Public Enum LawAnalyzerType
@@ -1075,36 +1075,18 @@ Public Enum LawAnalyzerType
     COMP_DOC1
     COMP_DOC2
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-    [ALL_REVI]
     [All]
     [AllChck]
     [AnalyzerAFToBF]
     [AnalyzerBFToAF]
-    [BATCH_REVI]
-    [COMPARE]
-    [DEVIDE_PLAND]
-    [DICTIONARY]
-    [DIFF_COMPARE]
-    [DIFF_COMPARE_MANUAL]
-    [DOCUMENT_CTRL]
-    [DOCU_COMP]
-    [DocumentForms]
-    [EDITOR]
     [EasyLaw]
-    [FILE_NEW]
-    [FORWARD_REVI]
-    [Forward]
     [LAWDATA]
     [LAW_ARTICLE_GISUL_REV]
-    [LawCompare]
     [LawFile]
-    [MODIFY]
     [MainList]
     [NEW_Input_DB_Main_timerMain_Sub]
     [NOMALMAL]
     [NON]
-    [OTHER_REVI]
-    [PRECEDENT]
     [PgFile]
     [RevDiffCopy]
     [RevUtil]
@@ -1120,19 +1102,37 @@ Public Enum LawAnalyzerType
     [TotalPost]
     [_2ndAnalyze]
     [_3rdAnalyze]
-    [autonomy]
     [개정문]
     [구조분석]
-    [문서비교생성]
-    [문서비교취소]
     [문서작성]
     [새로구문]
-    [신규법령오픈]
     [일괄데이타기본정보취득]
     [일시만들기]
     [전체신구조문대비표생성]
-    [타법개정]
     [하선]
+    [DIFF_COMPARE] = COMP_DOC1
+    [DOCUMENT_CTRL] = COMP_DOC1
+    [PRECEDENT] = COMP_DOC1
+    [문서비교생성] = COMP_DOC1
+    [DIFF_COMPARE_MANUAL] = COMP_DOC2
+    [DICTIONARY] = COMP_DOC2
+    [문서비교취소] = COMP_DOC2
+    [FILE_NEW] = FileNew
+    [FORWARD_REVI] = Revision
+    [ALL_REVI] = RevisionAll
+    [OTHER_REVI] = RevisionTabeob
+    [BATCH_REVI] = RevisionBatch
+    [DEVIDE_PLAND] = DevidePlan
+    [DOCU_COMP] = DocDiff
+    [신규법령오픈] = FileNew
+    [DocumentForms] = FileNew
+    [타법개정] = RevisionTabeob
+    [LawCompare] = DocDiff
+    [COMPARE] = DocDiff
+    [Forward] = Revision
+    [MODIFY] = Revision
+    [EDITOR] = Revision
+    [autonomy] = Revision
 End Enum
 
 
@@ -1305,6 +1305,99 @@ Public Enum LawMenuEventType
 	LawToPGCreate
     ErrorReport
     BatchJob
+	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
+	[ATFMEdit]
+	[ApplyResult]
+	[BracketRevisionOpen]
+	[CmdEndcustom]
+	[CmdHistoryRafresh]
+	[CmdMainDebugPrint]
+	[CmdMainDell]
+	[CmdMainGroupList]
+	[CmdMainOldSchool]
+	[CmdMainOldSchoolSave]
+	[CreateDoc]
+	[LawBaseTerm]
+	[LawConnectToATFM]
+	[LawJomunReview]
+	[LawMasterSchInfo]
+	[LawNewDateFlow]
+	[LawNewOldCompare]
+	[LawReports]
+	[LawRevisionDocumentMngnt]
+	[LawShortChange]
+	[Make_DelegateText]
+	[Make_Reason]
+	[Make_RevText]
+	[NewProject]
+	[OpenOriginalCompare]
+	[ResearchCheck]
+	[btnADSamechangeAnc]
+	[btnADanc]
+	[btnADcutAnc]
+	[btnAdDivisionOrganMerge]
+	[btnEditPointNewDanSeueoNewTypeHangInsert]
+	[btnEditPointNewDanSueo]
+	[btnEditPointNewHangInsert]
+	[btnEditPointNewHwangNumberInsert]
+	[btnEditPointNewMockInsert]
+	[btnEditPointNewTypeInsert]
+	[btnInsertTable]
+	[btnListAppend]
+	[btnLwUpJomunDRevIns]
+	[btnOldNewVersion]
+	[btnPreView]
+	[btnUnionColumns]
+	[btnYangSikStampingInsert]
+	[btnadOldDataSend]
+	[cmdCorrectContactPG]
+	[cmdCorrectHisoryPG]
+	[cmdMainAstMove_Del]
+	[cmdMainBlockView]
+	[cmdMainColor]
+	[cmdMainConvert]
+	[cmdMainCurrentLawView]
+	[cmdMainEleAdMoveEleRev]
+	[cmdMainGuNewView]
+	[cmdMainOpendialAlign]
+	[cmdMainPrint]
+	[cmdMainRegist]
+	[cmdMainReloadOrgLawfile]
+	[cmdMainSearch]
+	[cmdMainSearchList]
+	[cmdMainSpaceView]
+	[cmdMainTableForm]
+	[cmdProperty]
+	[cmdViewWebLinkPG]
+	[lbcFWTaAddData]
+	[sDocmentSch]
+	[tabJoMunATMoveWork]
+	[tabJoMunText]
+	[ConvertPlanToCOU] = PlanConvertToCou
+	[LAW_AUTHORREV_HANG] = RevisionToolRangeIndex
+	[LAW_AUTHORREV_JO] = RevisionToolRangeJomun
+	[LAW_AUTHORREV_JO_PART] = RevisionToolRangeBody
+	[LEFT_MOVE] = RevisionToolForceToMove
+	[LEFT_MOVE_EXCHANGE] = RevisionToolForceToExchange
+	[LEFT_MOVE_MARK] = RevisionToolUpdateToMove
+	[LawInfo] = setLawInfo
+	[LawRevExec] = RevisionProProcess
+	[LawRevExecActToAct] = RevisionProProcessAll
+	[MenuSearchNReplaceF11] = OptSchTool
+	[NEW_PROMU] = FileNewPG
+	[NOT_SET] = FileNew
+	[RevEfDate] = RevisionProProcess
+	[ServerSave] = FileSaveServer_main
+	[Styling2] = OptStyling
+	[btnPmOpenListDel] = FileOpenListDel
+	[btnPmOpenListNotExistDel] = FileOpenListNotExistDel
+	[btnPmServerFileOpen] = FileOpenServerFileOpen
+	[w_GuideFile001] = DataAlbeobStan
+	[w_GuideFile002] = DataLawStan
+	[w_GuideFile003] = DataOrdinGuide
+	[w_GuideFile006] = DataLawStan2
+	[w_GuideFile007] = DataLawStan3
+	[w_GuideFile008] = DataLawStan4
 
 End Enum
 
@@ -1354,7 +1447,6 @@ Public Enum LawViewDataListType
 	[HISTORY_DATA]
 	[Head]
 	[HistoryDB]
-	[ItemDiff]
 	[ItemDiffNoDelList]
 	[LAW_OLD_JO]
 	[LAW_REV]
@@ -1391,6 +1483,7 @@ Public Enum LawViewDataListType
 	[개정문]
 	[부칙별_기본정보_목록_및_시행일자_항목]
 	[참조_연결정보_목록]
+	[ItemDiff] = ErrorPopList
 End Enum
 
 
@@ -1404,17 +1497,13 @@ Public Enum LawRevType
     BATCHREPEALED
     PARTREPEALEENACTMENT
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-    [ABOLISH]
-    [ABOLITION]
     [AD]
     [ALL]
-    [ALLAMEND]
     [ALLAREPEAL]
     [ALLNEW]
     [ARCHIV]
     [ASSEMBLY]
     [AllAdd]
-    [AllRev]
     [CANCELLATION]
     [CHAPPEND]
     [CMT_BOMUN]
@@ -1422,89 +1511,93 @@ Public Enum LawRevType
     [CORRECTION]
     [CitOrd]
     [Commandinclude]
-    [CompleteRev]
     [Current_Law_Sogan]
     [DELETE]
     [DIFF]
     [DIFF_INT]
-    [DISCARD]
     [Del]
-    [Disuse]
-    [ENACT]
     [ENFD]
     [ET_IK]
     [FormOriSa]
     [Frame]
-    [GeneralRevise]
-    [HAISHI]
     [INIT]
     [JAE_GAEJEONG_PART_ALL]
     [LAW]
     [LAW_REV_TYPE_ADDENDUM]
     [LAW_REV_TYPE_ENFORCEMENT_DECREE_REV]
     [LawRevTypeLib]
-    [Legislation]
     [MINMOV]
     [MODIFY]
     [Make]
     [MocCode]
     [N]
-    [NEWENACTMENT]
     [NEWLY]
     [NEW_ALL]
     [NEW_ANOTHER]
     [NOPAGE]
-    [New_Act]
     [None]
     [NoneCode]
     [OTHER]
     [OtherDiffTabeob]
     [OtherRev]
-    [PARTAMENDMENT]
-    [PARTIAL_REVISION]
-    [PART_REV]
-    [PartRev]
     [Pro]
     [PubR]
-    [REV]
     [REVIESEDETIRE]
     [REV_0]
-    [REV_ALL]
     [REV_ANOTHER]
     [REV_INTEGRATE]
-    [REV_PART]
     [REV_REPEAL]
     [REV_TYPE_00]
     [REV_TYPE_MOD]
     [Reg]
-    [Repeal_Act]
     [Resolution]
     [RevTabeob]
-    [Revised_All]
-    [Revised_Partial]
-    [SHINKI]
     [SHINKYUU_TAISHOU_HYOU]
     [ScattCode]
     [TABEOB]
     [TAISYOHOU]
     [TILT]
     [UnknownCode]
-    [WHOLE_REV]
     [conf]
     [enKindPost]
     [lngjob]
     [revplan]
     [tabeobRev]
-    [개정문]
     [법률]
     [알수없음]
-    [일괄처리]
-    [일부개정]
-    [전부개정]
     [제개정문]
-    [제정]
-    [폐지]
-    [폐지제정]
+    [ENACT] = ENACTMENT
+    [NEWENACTMENT] = ENACTMENT
+    [제정] = ENACTMENT
+    [Legislation] = ENACTMENT
+    [SHINKI] = ENACTMENT
+    [New_Act] = ENACTMENT
+    [REV] = REVISION
+    [개정문] = REVISION
+    [PARTAMENDMENT] = PARTREVISION
+    [PARTIAL_REVISION] = PARTREVISION
+    [PART_REV] = PARTREVISION
+    [PartRev] = PARTREVISION
+    [REV_PART] = PARTREVISION
+    [Revised_Partial] = PARTREVISION
+    [일부개정] = PARTREVISION
+    [ALLAMEND] = ALLREVISION
+    [AllRev] = ALLREVISION
+    [CompleteRev] = ALLREVISION
+    [GeneralRevise] = ALLREVISION
+    [REV_ALL] = ALLREVISION
+    [Revised_All] = ALLREVISION
+    [WHOLE_REV] = ALLREVISION
+    [전부개정] = ALLREVISION
+    [ABOLISH] = REPEALED
+    [ABOLITION] = REPEALED
+    [Disuse] = REPEALED
+    [DISCARD] = REPEALED
+    [HAISHI] = REPEALED
+    [Repeal_Act] = REPEALED
+    [폐지] = REPEALED
+    [일괄처리] = BATCHREVISION
+    [폐지제정] = PARTREPEALEENACTMENT
 End Enum
 
 Public Enum LawNetType
@@ -1563,20 +1656,13 @@ Public Enum LawPartType
     PCTX
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ADD_TYPE]
-    [ADITEM_EUI_Han]
-    [AD_INDEX]
     [APND_SPPL_GANA]
     [APPENDIX]
     [ARTC_TITL]
-    [ARTICLE]
     [ARTICLE_NO]
     [ATTACH]
-    [ATTACHED_TABLE]
     [ATTCH_FILE_TITL]
-    [Addendum]
     [Addi]
-    [AttachStatement]
-    [AttachTable]
     [BAEGYUNG_INDEX]
     [BAN_PARAGRAPH]
     [BL]
@@ -1584,7 +1670,6 @@ Public Enum LawPartType
     [BO_MOK]
     [BPART]
     [BU]
-    [BUCHICK_MAIN]
     [BUCHICK_MOK]
     [BUCHIK_ITEM]
     [BU_CHOO]
@@ -1595,7 +1680,6 @@ Public Enum LawPartType
     [BY_AGO_BY_AGO_HANG]
     [BY_AGO_CHUK]
     [BY_CHUNAGEHANG]
-    [BodyItem]
     [BuChikJomun_cont]
     [BuChikSubJomun_cont]
     [BuChikSubJomun_cont_HANG]
@@ -1604,12 +1688,9 @@ Public Enum LawPartType
     [CANCEL_PARA_NO]
     [CBODY_JO_CODE]
     [CELL_UNFL]
-    [CHANG]
     [CLAUSE]
     [CLOSE_HANG_HANG_CHILD]
-    [CLOSE_MOK_DESC]
     [CTXT]
-    [Chapt]
     [Comm]
     [Cont]
     [Cont_S2]
@@ -1617,46 +1698,31 @@ Public Enum LawPartType
     [DUM]
     [Dan]
     [DetailGiho]
-    [Detail_Sub_Item]
     [Detail_Sub_Y_Item]
     [Document]
     [FM_GO]
-    [Form]
     [GMOK]
     [Gan]
     [GiheoInMok]
     [HANG_INDEX_PREFIX]
-    [HANG_LINE]
     [HEAD_FORE_MATR_NUMB]
     [HOBEE]
-    [HO_LINE]
     [HangTitle]
-    [HoUnit]
     [I]
-    [INDEX_AREA]
     [INDEX_FIXMSG]
-    [INDEX_HANG]
     [INDEX_ITEM_NO]
     [INDEX_ITEM_SUB]
-    [INDEX_JO]
-    [INDEX_MOK]
-    [INDEX_NONE]
+    [INDEX_AREA]
     [INDEX_SYMB]
     [INDEX_UNSANG]
-    [INDX_CHK_TYPE_0]
-    [INDX_CHK_TYPE_4]
-    [INDX_CHK_TYPE_9]
     [INDX_REV_ADD_TYPE]
     [INDX_REV_DEL_TYPE]
-    [INIT]
-    [IP_HANG_NBR]
     [IP_MUN_NBR]
-    [ITEM]
     [ITEM_Gana_Han]
+    [ADITEM_EUI_Han]
     [ITEM_LIST]
     [ITEM_LIST_PARA_NO]
     [ITEM_SENTENCE]
-    [IndexAD]
     [IndexPart]
     [IndexPrevNote]
     [IndexSe]
@@ -1675,12 +1741,9 @@ Public Enum LawPartType
     [ItemCode]
     [J]
     [JANGJEUL_INDEX]
-    [JEMOK]
     [JEOLGWAN_INDEX]
     [JMOK_DOT_INDEX]
-    [JOMUN]
     [JOMUN_TITLE_SUB]
-    [JO_LINE]
     [JO_SUB_TITLE]
     [JO_SYMBOL]
     [JUN_BOO_CHICK]
@@ -1690,41 +1753,19 @@ Public Enum LawPartType
     [JoItem]
     [JoSub]
     [JomunDae_cont]
-    [Jou]
-    [Jumun]
     [KryPara]
     [L]
     [LAWCLAUSES]
-    [LAWITEM_LEVEL3_JO]
-    [LAWITEM_LEVEL4_HANG]
-    [LAW_ATTACHED_TABLE]
-    [LAW_AppdxItem]
     [LAW_CONTENT_SUB]
     [LAW_INDEX_DD]
     [LAW_INDEX_DT]
     [LAW_KibyoID]
-    [LAW_None]
-    [LAW_PART_HANG]
+    [LAW_AppdxItem]
     [LAW_Prov]
-    [LAW_SUB_PARAGRAPH]
     [LAW_image800]
-    [LEVEL_10]
-    [LEVEL_11]
-    [LEVEL_12]
-    [LEVEL_13]
-    [LEVEL_14]
-    [LEVEL_15]
-    [LEVEL_16]
-    [LEVEL_5]
-    [LEVEL_6]
-    [LEVEL_7]
-    [LEVEL_8]
-    [LEVEL_9]
-    [LPT_JO]
     [LawPart]
     [MAIN_PART]
     [MOK_INDEX_PREFIX]
-    [MOK_LINE]
     [MUN]
     [MaxItem]
     [MokList]
@@ -1739,10 +1780,9 @@ Public Enum LawPartType
     [OMokN]
     [ONLYTEXT]
     [OPEN_JO_BODY]
+    [CLOSE_MOK_DESC]
     [ORIGIN_DEFAULT]
     [OTHERCONTENT]
-    [PARA]
-    [PARA_INDX_NUMB]
     [PAREN_GIHO]
     [PAREN_START_GIHO]
     [PAREN_START_SYMBOL]
@@ -1750,19 +1790,16 @@ Public Enum LawPartType
     [PART_ADD]
     [PART_CONT]
     [PART_GWMOK]
-    [PART_HANG]
-    [PART_MOK]
     [PART_MUN]
     [PART_TYPE_CHUI]
-    [PART_TYPE_CONT]
     [PART_TYPE_GANJI]
     [PART_TYPE_HOGI]
     [PART_TYPE_KEY]
     [PART_TYPE_MOKI]
     [PART_TYPE_MUYK]
     [PART_TYPE_NO_SYMB]
-    [PART_TYPE_NO_SYMB2_REV_HIST]
     [PART_TYPE_NO_SYMB2_SUB_NO_ITEM_TEXT_TABLE]
+    [PART_TYPE_NO_SYMB2_REV_HIST]
     [PART_TYPE_RVSE_IDST_LAWI]
     [PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL]
     [PART_TYPE_SUBI]
@@ -1773,16 +1810,12 @@ Public Enum LawPartType
     [PRGP_CIRCLE_NO]
     [PRGP_NO]
     [PRGP_S_BLANK]
-    [PROVISO]
-    [PT목]
-    [PT세목]
     [PUNKT]
     [Paragraph1]
     [Paragraph2]
     [Paragraph3]
     [Paragraph4]
     [Part]
-    [Pjjg_jang]
     [Pjjg_mok]
     [ProvItemCode]
     [REGUIDE]
@@ -1795,7 +1828,6 @@ Public Enum LawPartType
     [SEQ_ITEM_LVL6]
     [SINGLE_CONTENTS]
     [SPC_SUB]
-    [SPECIAL]
     [SPLITE_VER_ARROW]
     [SPLITE_VER_HBAR]
     [SPLITE_VER_HBAR_LEFT_ANGLE_BAR]
@@ -1803,21 +1835,14 @@ Public Enum LawPartType
     [SUBITEM2_COLON]
     [SUBITEM5]
     [SUBITEM_TITLE]
-    [SUBPARA]
-    [SUBSUBSUB_ITEM]
-    [SUBSUBSUB_NO]
-    [SUBSUB_ITEM]
-    [SUBSUB_NO]
     [SUB_BYLN_ITEM]
     [SUB_HANG]
     [SUB_HANG_CODE]
     [SUB_HO_LIST]
     [SUB_ITEM]
     [SUB_ITEM1]
+    [PROVISO]
     [SUB_ITEM9]
-    [SUB_NO]
-    [SUPL]
-    [Section]
     [Sentence]
     [Sntn]
     [Spare]
@@ -1842,33 +1867,20 @@ Public Enum LawPartType
     [TB_ETC]
     [TEMP_TEXT]
     [TITLE_ETC]
-    [TIT_CHAPTER]
-    [TIT_ITEM]
-    [TIT_PARAGRAPH]
-    [TIT_SECTION]
-    [TIT_SUBPARAGRAPH]
     [TIT_TITLE]
-    [TYPE_FM]
-    [TYPE_IMG_SYOU]
+    [AttachStatement]
     [TYPE_IMG_TOU]
-    [TYPE_NONE]
-    [TYPE_STR_BETUHYOU]
     [TYPE_STR_DAI]
-    [TYPE_STR_JOU]
+    [TYPE_IMG_SYOU]
     [TYPE_SYJM]
     [TableIndex]
-    [Title]
     [Together]
-    [TypeBu]
     [TypeCham]
     [TypeIp]
-    [UNIT_ARTICLE]
     [UnFormalIndex]
-    [Undefined]
     [UnformalIndexCode]
     [UnformalType]
     [WON_SYMBOL]
-    [Whak]
     [_13_RM_HANGNO]
     [_15_RM_JOKNO]
     [_17_RM_HANGNO]
@@ -1880,24 +1892,17 @@ Public Enum LawPartType
     [article_title]
     [bdi]
     [bmok]
-    [chapt_type]
     [cls_hmok_name]
     [context]
     [deep_addi_pro_type]
     [grp]
     [hmok_name]
-    [ht]
-    [invalid_part_type]
     [jomak_name]
     [letter]
     [m_coment_body]
-    [m_label_ho]
     [m_label_home]
-    [m_label_mok_dot]
-    [m_label_mok_hangul]
     [m_label_mok_sub]
     [m_part]
-    [nope]
     [pplm]
     [sihang]
     [stdrev]
@@ -1905,21 +1910,12 @@ Public Enum LawPartType
     [subsid_item_item]
     [supply_rule_type]
     [sw]
-    [tabel]
+    [ht]
     [table_rown]
-    [別表]
-    [目]
-    [附則]
     [관_조]
-    [목번]
-    [별지]
-    [별표]
-    [서식]
     [전]
-    [제편]
     [카나하위]
     [항목]
-    [항번]
     [Gwan] = GW
     [HANG] = HA
     [JANG] = JA
@@ -1936,6 +1932,103 @@ Public Enum LawPartType
     [조] = JO
     [항] = HA
     [호] = HO
+    [ARTICLE] = JO
+    [INDEX_JO] = JO
+    [JOMUN] = JO
+    [JO_LINE] = JO
+    [LPT_JO] = JO
+    [TYPE_STR_JOU] = JO
+    [Jou] = JO
+    [UNIT_ARTICLE] = JO
+    [LAWITEM_LEVEL3_JO] = JO
+    [Jumun] = JO
+    [HANG_LINE] = HA
+    [INDEX_HANG] = HA
+    [LAW_PART_HANG] = HA
+    [PART_HANG] = HA
+    [PARA] = HA
+    [TIT_PARAGRAPH] = HA
+    [LAWITEM_LEVEL4_HANG] = HA
+    [IP_HANG_NBR] = HA
+    [PARA_INDX_NUMB] = HA
+    [항번] = HA
+    [HO_LINE] = HO
+    [SUBPARA] = HO
+    [TIT_SUBPARAGRAPH] = HO
+    [LAW_SUB_PARAGRAPH] = HO
+    [m_label_ho] = HO
+    [HoUnit] = HO
+    [MOK_LINE] = MO
+    [INDEX_MOK] = MO
+    [PART_MOK] = MO
+    [TIT_ITEM] = MO
+    [m_label_mok_dot] = MO
+    [m_label_mok_hangul] = MO
+    [PT목] = MO
+    [목번] = MO
+    [目] = MO
+    [PT세목] = SMO
+    [Detail_Sub_Item] = SMO
+    [CHANG] = JA
+    [Chapt] = JA
+    [TIT_CHAPTER] = JA
+    [chapt_type] = JA
+    [Pjjg_jang] = JA
+    [Section] = JE
+    [TIT_SECTION] = JE
+    [제편] = PY
+    [LAW_None] = NULL
+    [TYPE_NONE] = NULL
+    [INDEX_NONE] = NULL
+    [Undefined] = NULL
+    [INIT] = NULL
+    [invalid_part_type] = NULL
+    [nope] = NULL
+    [SPECIAL] = NULL
+    [JEMOK] = NAME
+    [Title] = NAME
+    [ATTACHED_TABLE] = NAME_AT
+    [AttachTable] = NAME_AT
+    [LAW_ATTACHED_TABLE] = NAME_AT
+    [별표] = NAME_AT
+    [別表] = NAME_AT
+    [TYPE_STR_BETUHYOU] = NAME_AT
+    [tabel] = NAME_AT
+    [Addendum] = NAME_AD
+    [附則] = NAME_AD
+    [SUPL] = NAME_AD
+    [TypeBu] = NAME_AD
+    [AD_INDEX] = NAME_AD
+    [IndexAD] = NAME_AD
+    [BUCHICK_MAIN] = NAME_AD
+    [Form] = NAME_FM
+    [TYPE_FM] = NAME_FM
+    [서식] = NAME_FM
+    [별지] = NAME_FM
+    [BodyItem] = PY
+    [PART_TYPE_CONT] = PCTX
+    [LEVEL_5] = NAME_AE
+    [LEVEL_6] = DIFF
+    [LEVEL_7] = PY
+    [LEVEL_8] = JA
+    [LEVEL_9] = JE
+    [LEVEL_10] = GW
+    [LEVEL_11] = JO
+    [LEVEL_12] = HA
+    [LEVEL_13] = HO
+    [LEVEL_14] = MO
+    [LEVEL_15] = SHO
+    [LEVEL_16] = SMO
+    [INDX_CHK_TYPE_0] = NULL
+    [INDX_CHK_TYPE_4] = NAME_FM
+    [INDX_CHK_TYPE_9] = JE
+    [ITEM] = MO
+    [SUB_NO] = HO
+    [SUBSUB_NO] = SHO
+    [SUBSUB_ITEM] = SMO
+    [SUBSUBSUB_NO] = SSHO
+    [SUBSUBSUB_ITEM] = SSMO
+    [Whak] = SSMO
 End Enum
 
 ''' <summary>
@@ -1975,7 +2068,6 @@ Public Enum LawRevPartArea
     [After_Line_Delete]
     [After_Paragraph_Change]
     [After_Paragraph_Delete]
-    [AllArea]
     [AllCode]
     [AppendixContents]
     [AppendixName]
@@ -1999,7 +2091,6 @@ Public Enum LawRevPartArea
     [BunMae]
     [CASE_ITEM1]
     [CASE_ITEM2]
-    [CELL]
     [CHECK_DOC]
     [CHILDREN]
     [CHILDREN_ALL]
@@ -2080,7 +2171,6 @@ Public Enum LawRevPartArea
     [LawContCode]
     [LawContExCode]
     [MAIN_INDX]
-    [MAIN_PART]
     [MAIN_PART_DETAIL]
     [MAIN_PART_HEAD]
     [MODIFY_BEFORE]
@@ -2142,7 +2232,6 @@ Public Enum LawRevPartArea
     [REVISED]
     [REVISED_AFTER]
     [REVISED_BEFORE]
-    [REVISION_ALL_AREA]
     [REVISION_ARTICLE_SUB_NO]
     [REVISION_HEAD_ITEM_MAIN_NO]
     [REVISION_HEAD_ITEM_MAIN_POST_NO]
@@ -2166,7 +2255,6 @@ Public Enum LawRevPartArea
     [REV_PART_INTENT_TERM]
     [REV_PREF_CONT]
     [ROAD_TITLE_SECTION]
-    [ROW]
     [ROW_CELL]
     [RREV]
     [RREVBIKOU]
@@ -2197,14 +2285,12 @@ Public Enum LawRevPartArea
     [SubItem]
     [SubTitle1]
     [TABLE_CAPTION]
-    [TABLE_CELL]
     [TABLE_FORM]
     [TABLE_IMAGE]
     [TABLE_JOIN]
     [TABLE_NAME_ROW]
     [TABLE_NAME_ROW_NAME]
     [TABLE_NAME_ROW_VALUE]
-    [TABLE_ROW]
     [TABLE_TITLE]
     [TAIL_CONT]
     [TITLE]
@@ -2212,7 +2298,6 @@ Public Enum LawRevPartArea
     [TITLE_PART]
     [TOTAL]
     [TYPE_NONE]
-    [Tadashigaki]
     [TailTitle]
     [TailTitleAll]
     [TailTitleApndx]
@@ -2227,7 +2312,6 @@ Public Enum LawRevPartArea
     [UpperMok]
     [VIEW_HD]
     [WORDCHANGE]
-    [Whole]
     [ZBMK]
     [art_afff]
     [art_beff]
@@ -2293,13 +2377,22 @@ Public Enum LawRevPartArea
     [附則表]
     [내용]
     [목번호]
-    [본문]
     [전문]
     [제목]
-    [조번호]
     [조제목]
     [항번호]
     [호번호]
+    [AllArea] = ALL
+    [Whole] = ALL
+    [REVISION_ALL_AREA] = ALL
+    [조번호] = ITEM_NO
+    [본문] = PART_MAIN
+    [MAIN_PART] = PART_MAIN
+    [Tadashigaki] = PART_COND
+    [TABLE_ROW] = TBL_ROW
+    [ROW] = TBL_ROW
+    [TABLE_CELL] = TBL_CELL
+    [CELL] = TBL_CELL
 End Enum
 
 
@@ -2367,7 +2460,6 @@ Public Enum LawRevPartType
     [Added]
     [Adjust]
     [AllModify]
-    [AllRev]
     [Amdt]
     [Arise]
     [BUCHIK]
@@ -2384,28 +2476,20 @@ Public Enum LawRevPartType
     [CHANGE_SYMB_LIST]
     [CODE_MODIFY]
     [CONTENTS]
-    [CRE]
     [CURR_NUMB]
     [Changed]
     [ComeOn_NoChage]
-    [Content_total_revision]
     [Context]
     [Copy]
-    [Created]
-    [Creation]
     [Creation_Basis]
     [Currnet]
     [CurrnetModify]
     [DAE]
     [DEFINEFULL]
-    [DEL]
-    [DELETE]
     [Delegation]
     [DeleteIndexSymbol]
     [DeleteRow]
     [DeleteSentence]
-    [Deleted]
-    [Deletion]
     [ELSE_PART]
     [END_TITLE_DIFF]
     [ETC_REV]
@@ -2421,10 +2505,6 @@ Public Enum LawRevPartType
     [FREE]
     [Former]
     [Front_Part]
-    [INS]
-    [INSERT]
-    [INSERTED]
-    [INSERTION]
     [Index_ALLTITLE_REVISION]
     [InnerSelect]
     [InnerSelection]
@@ -2456,9 +2536,6 @@ Public Enum LawRevPartType
     [MOD_ALL]
     [MOK3]
     [MOK4]
-    [MOV]
-    [MOVE]
-    [MOVEMENT]
     [MOVE_DESTINATION]
     [MOVE_IN_DESC]
     [MOVE_LINE_FROM]
@@ -2473,10 +2550,7 @@ Public Enum LawRevPartType
     [Move_Number]
     [MovementAJustText]
     [MovementAfterAjustText]
-    [NEW]
     [NEW_LAW]
-    [NONE]
-    [NO_REVISION]
     [NewDoc]
     [OLD]
     [ORG]
@@ -2497,12 +2571,8 @@ Public Enum LawRevPartType
     [REPLACE]
     [REVISION]
     [REVISION_AFTER]
-    [REVISION_CREATION]
-    [REVISION_DELETE]
     [REVISION_DOCKEY]
-    [REVISION_INSERT]
     [REVISION_MODIFY]
-    [REVISION_MOVE]
     [REVISION_MOVE_INTO]
     [REVISION_ORDER]
     [REVISION_SIDE_LINE]
@@ -2549,7 +2619,6 @@ Public Enum LawRevPartType
     [SVUBR]
     [Segment]
     [Setted]
-    [Shinsul]
     [ShinsulKey]
     [SubSub_Hang]
     [Sub_Jo]
@@ -2584,7 +2653,6 @@ Public Enum LawRevPartType
     [insert_line]
     [move_hang_etc]
     [new_revision]
-    [no_change_s]
     [refresh]
     [reg]
     [renewal_revision]
@@ -2593,39 +2661,64 @@ Public Enum LawRevPartType
     [step_current]
     [step_subtitle]
     [term]
-    [whole_revision]
-    [一部改正]
-    [全部改正]
-    [削除]
     [改正文]
-    [新規追加]
     [未定義]
     [項目名変更]
     [가2_PART_ADD]
     [관련법령]
     [기타]
-    [나1_FULL_REV]
-    [나4_PART_REV]
     [나5_PART_NONE]
     [나6_PART_MOVE]
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
     [다4_PART_DEL]
     [단순개정]
-    [명령_삭제]
-    [명령_삽입]
-    [명령_추가]
     [별표除외]
     [별표서식]
     [별표을변경]
     [부칙]
-    [삭제]
-    [신설]
-    [이동]
     [카텍고리없음]
     [타법개정]
     [타이틀삭제]
     [합쳐짐]
+    [全部改正] = FULL_REVT
+    [whole_revision] = FULL_REVT
+    [나1_FULL_REV] = FULL_REVT
+    [Content_total_revision] = FULL_REVT
+    [AllRev] = FULL_REVT
+    [DEL] = DEL_REVT
+    [DELETE] = DEL_REVT
+    [Deleted] = DEL_REVT
+    [Deletion] = DEL_REVT
+    [削除] = DEL_REVT
+    [삭제] = DEL_REVT
+    [REVISION_DELETE] = DEL_REVT
+    [명령_삭제] = DEL_REVT
+    [NEW] = NEW_REVT
+    [Shinsul] = NEW_REVT
+    [신설] = NEW_REVT
+    [新規追加] = NEW_REVT
+    [INS] = NEW_REVT
+    [INSERT] = NEW_REVT
+    [INSERTED] = NEW_REVT
+    [INSERTION] = NEW_REVT
+    [Created] = NEW_REVT
+    [Creation] = NEW_REVT
+    [CRE] = NEW_REVT
+    [REVISION_INSERT] = NEW_REVT
+    [REVISION_CREATION] = NEW_REVT
+    [명령_추가] = NEW_REVT
+    [명령_삽입] = NEW_REVT
+    [MOVE] = MOVE_REVT
+    [MOV] = MOVE_REVT
+    [MOVEMENT] = MOVE_REVT
+    [이동] = MOVE_REVT
+    [REVISION_MOVE] = MOVE_REVT
+    [NONE] = NON_REVT
+    [NO_REVISION] = NON_REVT
+    [no_change_s] = NON_REVT
+    [一部改正] = PART_REVT
+    [나4_PART_REV] = PART_REVT
 End Enum
 
 
@@ -2666,13 +2759,13 @@ Public Enum ErrorType
 	개정문
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[All]
-	[INDEX_REFERENCE]
 	[NONE]
-	[OrderError]
-	[ReferenceError]
 	[STYLING]
 	[Style]
-	[TitleError]
+	[OrderError] = Order
+	[TitleError] = Title
+	[ReferenceError] = Reference
+	[INDEX_REFERENCE] = Reference
 End Enum
 
 
@@ -2723,7 +2816,6 @@ Public Enum RevionPlanContextType
 	ASS_TAIL	'담당자.
 	NONE
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ALL_CONTEXT]
 	[ATTRACH_FILE]
 	[App_type_form]
 	[BDForm_PGReason]
@@ -2738,8 +2830,6 @@ Public Enum RevionPlanContextType
 	[ByLaw_Summary]
 	[Bylaw_RevDoc]
 	[CHANGE_CONTENT]
-	[CMD_Ent]
-	[COMPARE_TABLE]
 	[ContAddProvBeg]
 	[ContAmndNext]
 	[ContAttacheBeg]
@@ -2750,7 +2840,6 @@ Public Enum RevionPlanContextType
 	[DIFF_DOC_CONTENT]
 	[DIFF_GARDEN_CONTENT]
 	[FORM_CONTENT]
-	[G_COMPARE_TABLE]
 	[G_REGULATION_PART]
 	[HEAD_CONTENT]
 	[HwpText_CommandEnt]
@@ -2780,7 +2869,6 @@ Public Enum RevionPlanContextType
 	[RC_103]
 	[RC_151]
 	[RC_152]
-	[RC_ALL]
 	[RC_BYULJI_SIKIK]
 	[RC_BYULPYUN]
 	[RC_COVER]
@@ -2799,46 +2887,51 @@ Public Enum RevionPlanContextType
 	[Suppliment]
 	[Suppliment_Sub]
 	[TAIL_CONTENT]
-	[_별표]
-	[_부칙]
-	[_제개정문]
 	[_제개정이유]
 	[_표지]
-	[개정문]
 	[개정요약개정문]
 	[개정요약부칙]
 	[개정요약부칙요약]
 	[개정요약서문]
 	[개정요지]
-	[개정이유_및_주요내용]
 	[개정이유_정부제외]
 	[개정이유개정이유]
 	[개정이유개정이유PG]
-	[관련서식]
 	[대조조문서식]
 	[목차]
 	[법안제목_부가부_개정명]
 	[법안제목_시행일자_개정명]
 	[별표서식]
-	[본문]
-	[부칙]
 	[부칙서식]
 	[서명부]
 	[소관부처의견]
 	[수신]
 	[신구정원대비표]
-	[신구조문대비표]
 	[신설개정필요조문]
 	[신소주완]
 	[입법예고개정이유]
 	[입안부서정보]
 	[제개정안]
 	[제안사유]
-	[제안이유]
 	[조문내용체계도]
-	[주요내용]
 	[표제부]
 	[표지부]
+	[신구조문대비표] = COMPARE
+	[COMPARE_TABLE] = COMPARE
+	[G_COMPARE_TABLE] = COMPARE
+	[부칙] = APPENDIX_CMD
+	[_부칙] = APPENDIX_CMD
+	[개정문] = COMMAND
+	[_제개정문] = COMMAND
+	[개정이유_및_주요내용] = BODY_REASON_PG
+	[제안이유] = BODY_REASON
+	[주요내용] = BODY_SUMMARY
+	[본문] = BODY
+	[ALL_CONTEXT] = ALL
+	[RC_ALL] = ALL
+	[_별표] = ATTACHED_TABLE
+	[관련서식] = ATTACHED_FORM
+	[CMD_Ent] = COMMAND_ENT
 End Enum
 
 
@@ -2865,16 +2958,12 @@ Public Enum RevionCommandContextType
 	[ADUPTATION_DATE_PROVISION]
 	[ADUPTATION_PROVISION]
 	[AD_SUBJE_COMMAND]
-	[BuChick]
-	[BuChik]
-	[ByeoLpyo]
 	[CTXT_FORM]
 	[Contents_Cmd]
 	[DOCUMENT_REVW_APPEND_CONTENT]
 	[DOCUMENT_REVW_APPEND_EXPLAIN]
 	[DOCUMENT_REVW_LAWPLAN]
 	[DOCUMENT_REVW_LAWPLAN_EXPLAIN]
-	[DOCUMENT_REVW_LAWPLAN_PROC]
 	[DOCUMENT_REVW_ORG]
 	[DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN]
 	[DOCUMENT_REVW_PROVISION]
@@ -2895,11 +2984,15 @@ Public Enum RevionCommandContextType
 	[TargetFinish]
 	[TargetStart]
 	[cmdParaList]
-	[별지]
 	[주석_관련뉴스]
 	[주석_별표]
 	[주석_본문]
 	[주석_서식]
+	[BuChick] = AD_REV
+	[BuChik] = AD_REV
+	[ByeoLpyo] = ATTACHED_AT
+	[별지] = ATTACHED_FM
+	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
 End Enum
 
 Public Enum RevCommandDescType
@@ -2917,7 +3010,6 @@ Public Enum RevCommandDescType
 	[CHANGE_PHRASE]
 	[CMD_BODY]
 	[CMD_DEL]
-	[CommandDesc]
 	[ETC_COMMAND]
 	[FORE_SCHEDULED]
 	[GWAN]
@@ -2949,9 +3041,10 @@ Public Enum RevCommandDescType
 	[descByRev]
 	[descNormal]
 	[revCmdByContent]
-	[revCmdIsContent]
 	[現在の改正情報]
 	[전체개정]
+	[revCmdIsContent] = CONTENTS
+	[CommandDesc] = COMMAND
 End Enum
 
 Public Enum OutDocumentType
@@ -3060,14 +3153,14 @@ Public Enum CheckProcessType
 
   ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
   [AUTO_CONFIRM]
-  [CHECK_ABBRESS]
   [Point_Check]
-  [단축용어]
-  [띄어쓰기]
-  [인용조문]
-  [제목순서]
   [조문검사]
-  [조문번호]
+  [조문번호] = NUMBER
+  [띄어쓰기] = BLANK
+  [인용조문] = REFERENCE
+  [제목순서] = TITLE
+  [단축용어] = ABBR
+  [CHECK_ABBRESS] = ABBR
 End Enum
 
 
@@ -3203,8 +3296,8 @@ Public Enum planPageListType
 	TAIL
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[HardPageView]
-	[ShowAssHead]
-	[ShowAssTail]
+	[ShowAssHead] = HEAD
+	[ShowAssTail] = TAIL
 End Enum
 
 

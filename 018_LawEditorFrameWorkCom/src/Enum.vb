@@ -43,3 +43,32 @@ Public NotInheritable Class ContentsDefined
     Public Shared ReadOnly MESSAGE_ALERT_SERVER_NOT_WORK As String = "서버접속이 원활하지 않습니다. 잠시 후 다시 시도하세요"
     Public Shared ReadOnly LAWMK_REL_URL_PROTOCOL_HEAD As String = "le3.openlink://"
 End Class
+
+''' <summary>
+''' The 정보체계 review's tabs: word search, term review, 한자 search and conversion.
+''' </summary>
+Public Enum LawEasyCheckType
+    단어찾기
+    용어검토
+    한자찾기변환
+End Enum
+
+''' <summary>
+''' How a found word is applied, by the position of the method combo's item: every hit, hits of
+''' 3 characters or more, hits of 4 or more.
+''' </summary>
+Public Enum CompareWordMethodType
+    [AND]
+    BoundaryAND
+    Phrase
+End Enum
+
+''' <summary>
+''' The spacing search's method, by the position of its combo's item: the whole word, 3
+''' characters or more, 4 or more.
+''' </summary>
+Public Enum LawLocalSearchType
+    FullWord
+    Word2
+    Word3
+End Enum

@@ -159,28 +159,28 @@ Public Class LawTypeDataUtil
         [Analyzer]
         [Arc_OnlyName]
         [Basic]
-        [CodeString]
         [Data1]
         [Desc]
         [FunctionName]
-        [KorName]
         [LawDataNumeric]
         [LawName]
         [LawRevTypeString]
         [LawRevType_Name]
-        [NameString]
-        [NameStringData]
         [REV_CNT]
-        [ShortKorName]
-        [ShortName]
         [String]
-        [TypeNM]
         [eToualTypeString]
-        [lawtypeName]
         [sType0]
         [명칭]
         [명칭약어]
         [법률안]
+        [CodeString] = Code
+        [NameString] = Name
+        [NameStringData] = Name
+        [KorName] = Name
+        [lawtypeName] = Name
+        [TypeNM] = Name
+        [ShortName] = Name
+        [ShortKorName] = Name
     End Enum
 
 

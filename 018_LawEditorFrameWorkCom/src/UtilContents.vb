@@ -5,6 +5,8 @@
 ''' </summary>
 Public Class UtilContents
 
+    ' The 시행일 list's name of the basic 시행일 row (its BASIC_YN is "Y").
+    Public Shared ReadOnly LAW_LIST_EFYD_NAME_BASIC As String = "기본"
 
     Public Shared Sub ClipboardClearData()
 

@@ -44,7 +44,7 @@ Public Class UtilFile
     ''' <summary>
     ''' 임시파일명 추출
     ''' </summary>
-    Public Shared Function GetTempFileName(ByVal fileType As FileType) As String
+    Public Shared Function GetTempFileName(Optional ByVal fileType As FileType = FileType.Hwp) As String
         Dim sFileName As String
         ' "hwp" is the default for any value that no Case below matches.
         Dim sFileType As String = "hwp"

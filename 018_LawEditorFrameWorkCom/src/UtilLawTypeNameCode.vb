@@ -6,6 +6,7 @@
 ''' </summary>
 ''' <remarks></remarks>
 Public Class UtilLawTypeNameCode
+	Inherits LawTypeDataUtil
 
 	''' <summary>
 	''' 전역 LawTypeDataUtil 개체선언

@@ -290,5 +290,36 @@ Public Class frmLoading
 
     End Function
 
+    ' The main form's requests made while this form is in front go to the main form.
+    Private ReadOnly Property OwnerMain As IFrmMain
+        Get
+            Return TryCast(Me.MainForm, IFrmMain)
+        End Get
+    End Property
+
+    Public Sub RequestedMakeGwanbo(ByVal obj As IGwanbo) Implements IFrmMain.RequestedMakeGwanbo
+        If OwnerMain IsNot Nothing Then OwnerMain.RequestedMakeGwanbo(obj)
+    End Sub
+
+    Public Sub RequestBatchGwanboLocal() Implements IFrmMain.RequestBatchGwanboLocal
+        If OwnerMain IsNot Nothing Then OwnerMain.RequestBatchGwanboLocal()
+    End Sub
+
+    Public Sub RequestBatchGwanbo(ByVal colObj As Dictionary(Of String, IGwanbo)) Implements IFrmMain.RequestBatchGwanbo
+        If OwnerMain IsNot Nothing Then OwnerMain.RequestBatchGwanbo(colObj)
+    End Sub
+
+    Public Sub updateToForceMove(ByVal moveEventType As LawMenuEventType, Optional ByVal revAreaType As LawMenuEventType = Nothing, Optional ByVal target_desc As String = "") Implements IFrmMain.updateToForceMove
+        If OwnerMain IsNot Nothing Then OwnerMain.updateToForceMove(moveEventType, revAreaType, target_desc)
+    End Sub
+
+    Public Sub RevExec(ByVal LawMenuType As LawMenuEventType) Implements IFrmMain.RevExec
+        If OwnerMain IsNot Nothing Then OwnerMain.RevExec(LawMenuType)
+    End Sub
+
+    Public Function MenuProcess(ByVal LawMenuType As LawMenuEventType) As Boolean Implements IFrmMain.MenuProcess
+        Return OwnerMain IsNot Nothing AndAlso OwnerMain.MenuProcess(LawMenuType)
+    End Function
+
 
 End Class

@@ -18,14 +18,14 @@ Public Class CheckQMark
         Select Case QMType
             Case QMarkType.DQM
                 If bTagString Then
-                    If bFront Then sRet = "“" Else sRet = "”"
+                    If bFront Then sRet = ChrW(&H201C) Else sRet = ChrW(&H201D)
 
                 Else
                     If bFront Then sRet = "|66|" Else sRet = "|99|"
                 End If
             Case QMarkType.SQM
                 If bTagString Then
-                    If bFront Then sRet = "‘" Else sRet = "’"
+                    If bFront Then sRet = ChrW(&H2018) Else sRet = ChrW(&H2019)
                 Else
                     If bFront Then sRet = "|6|" Else sRet = "|9|"
                 End If

@@ -37,28 +37,89 @@ Partial Public NotInheritable Class UtilHwpCtrl
         LINE_TRANSFER = 22
         TRANSFERSPLIT = 23
         TRANSFER_SPLIT = 24
+        Modify = SIMPLE_CHANGE
     End Enum
 
     Enum OpenModeType
         modeReadOnly
         modeEditMode
         modeFormatMode
+        FHWPX_SHADOW = modeReadOnly
+        HwpFileOpenModeRead = modeReadOnly
+        Open_CT_SHARE_READ = modeReadOnly
+        Open_Read_Only = modeReadOnly
+        R = modeReadOnly
+        [ReadOnly] = modeReadOnly
+        READ_ONLY = modeReadOnly
+        Read = modeReadOnly
+        View = modeReadOnly
+        TOpenCur = modeReadOnly
+        FILE_OPEN_FORMAT_HWP = modeFormatMode
+        ImportFormat = modeFormatMode
+        TEMPLATE_TYPE = modeFormatMode
+        binary = modeFormatMode
+        Edit = modeEditMode
+        HwpDoc = modeEditMode
+        InitCtrlAppend = modeEditMode
+        LOAD = modeEditMode
+        NEW_ORG_FILE_DEL = modeEditMode
+        Normal = modeEditMode
+        Opening = modeEditMode
+        REVISION = modeEditMode
+        SORO = modeEditMode
+        WithOpen = modeEditMode
+        fa_AddSave = modeEditMode
+        기존파일 = modeEditMode
+        임시파일 = modeEditMode
     End Enum
 
     Enum SEARCH_DIRECTION
         up = 1
         down = 2
+        ALL = down
+        AllDoc = down
+        DIR_FORWARD = down
+        FIND_DOWN = down
+        FIND_FROM_NOW = down
+        FORWARD = down
+        FORWARD_SEARCH = down
+        NormalSearch = down
+        SEARCH_DOWN = down
+        SEARCH_FORWARD = down
+        BACKWARD = up
+        UpperLimit = up
     End Enum
 
 
     Enum SEARCH_SCOPE
         Top = 1
         Bottom = 2
+        ALL = Top
+        BODY_SCOPE = Top
+        DOCUMENT = Top
+        DOCUMENT_SCOPE = Top
+        FIND_ALL = Top
+        REGEX_SEARCH = Top
+        SCOPE_ALL = Top
+        SS_CURRENT_FILE = Top
+        scopeAll = Top
+        CURRENT_POSITION = Bottom
+        CUR_PARAGRAPH = Bottom
+        Current = Bottom
+        CurrentPosSearch = Bottom
+        EXCEPT_FINDING = Bottom
+        SEARCH_COUR = Bottom
+        SEARCH_SECTION = Bottom
+        Sc_finStr = Bottom
+        UnderPosition = Bottom
     End Enum
 
     Enum ToolBarType
         Base = 0
         Type1 = 1
+        ExtendAllowTool = Type1
+        HWP_TOOLBAR_NONE = Base
+        NORMAL = Base
     End Enum
 
 
@@ -200,6 +261,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
         moveBottomOfCell = 107
         moveScrPos = 200
         moveScanPos = 201
+        moveLineBegin = moveStartOfLine
+        moveScurPosRight = moveRightOfCell
     End Enum
 
     Enum FieldType
@@ -246,6 +309,13 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Right
         Center
         Distribute
+        ALIGN_LEFT = Left
+        AlignLeft = Left
+        aligLeft = Left
+        aligCenter = Center
+        aligRight = Right
+        Justify = [Both]
+        ALIGN_MAXMUN = Distribute
     End Enum
 
 

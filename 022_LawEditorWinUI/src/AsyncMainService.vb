@@ -146,4 +146,47 @@ End Class
 
 #Region "서브클래스 정의"
 
+''' <summary>A message a client sent, with the connection it came on.</summary>
+Public Class ProcessInfoType
+    Public ProcessBuffer As String
+    Public Client As ClassSocket
+End Class
+
+''' <summary>One client connection of the service: what the client sends is queued for the service's receive thread.</summary>
+Public Class ClassSocket
+    Private ReadOnly clientSocket As Socket
+    Private ReadOnly service As AsyncMainService
+    Private ReadOnly buffer(4095) As Byte
+
+    Public Sub New(ByVal clientSocket As Socket, ByVal service As AsyncMainService)
+        Me.clientSocket = clientSocket
+        Me.service = service
+        clientSocket.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf ReceiveComplete, Nothing)
+    End Sub
+
+    Private Sub ReceiveComplete(ByVal ar As IAsyncResult)
+        Try
+            Dim count As Integer = clientSocket.EndReceive(ar)
+            If count <= 0 Then
+                Close()
+                Return
+            End If
+            Dim info As New ProcessInfoType()
+            info.ProcessBuffer = Encoding.UTF8.GetString(buffer, 0, count)
+            info.Client = Me
+            SyncLock service.ProcessQueue
+                service.ProcessQueue.Enqueue(info)
+            End SyncLock
+            service.ProcessEvent.Set()
+            clientSocket.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf ReceiveComplete, Nothing)
+        Catch ex As Exception
+            Close()
+        End Try
+    End Sub
+
+    Public Sub Close()
+        clientSocket.Close()
+    End Sub
+End Class
+
 #End Region

@@ -3,8 +3,8 @@ Public Interface LawEditorDataUtil
     ''' Nested in the interface, so callers refer to it as LawEditorDataUtil.ATFMMoveType.
     ''' </summary>
     Enum ATFMMoveType
-        PrevDoc
-        NextDoc
+        Prev
+        [Next]
     End Enum
 
     Sub LawEditorDataLoad(ByVal isNew As Boolean)

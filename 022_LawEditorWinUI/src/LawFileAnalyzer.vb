@@ -559,3 +559,48 @@ Public Class LawFileAnalyzerPG
     End Sub
 
 End Class
+
+''' <summary>
+''' Analyzer for the editor's own work: opening and saving law files, and the revision runs.
+''' </summary>
+Public Class LawFileAnalyzer
+    Inherits LawFileAnalyzerBase
+
+    ''' <summary>
+    ''' For opening, saving and converting law files only.
+    ''' </summary>
+    Public Sub New(ByVal frmMain As frmMain)
+        Me.frmMain = frmMain
+    End Sub
+
+    ''' <summary>
+    ''' For an analysis run; the editor's current text is saved first so the run sees it.
+    ''' </summary>
+    Public Sub New(ByVal frmMain As frmMain,
+                   ByVal LawAnalyzerType As LawAnalyzerType,
+                   ByVal workspaceDataList As LawViewMainList,
+                   ByVal LawViewMainLawData As LawViewMainLawData,
+                   ByVal ViewType As LawViewType,
+                   Optional ByVal WorkDetType As LawWorkDetType = LawWorkDetType.NOT_SET)
+
+        Me.frmMain = frmMain
+
+        If Not frmMain.workspaceEditorTab Is Nothing Then
+            frmMain.workspaceEditorTab.SetEditorDataAllSave()
+        End If
+
+        Me.AzUtil = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType,
+                                                      workspaceDataList,
+                                                      LawViewMainLawData,
+                                                      ViewType,
+                                                      WorkDetType)
+        Me.AnalyzerType = LawAnalyzerType
+
+        LoadingHelper.NowLoading("법령안 분석", "", True, True)
+    End Sub
+
+    Friend Overrides Sub LoadingBarInit()
+        LoadingHelper.ProgressBarInitFirst(0, 100, 10)
+    End Sub
+
+End Class

@@ -29,7 +29,7 @@ Partial Public Class LawFileException
     Private Property IsServerExec As Boolean
     Private frmMain As frmMain
     Public Worker As System.Threading.Thread
-    Public autoEvent As System.Threading.AutoResetEvent
+    Public autoEvent As New System.Threading.AutoResetEvent(False)
     Private _bFileBak_Open As Boolean
 
     Public Sub WorkStart(ByVal frmMain As frmMain)
@@ -74,6 +74,77 @@ Partial Public Class LawFileException
     Public Sub Delete()
         System.IO.File.Delete(LawFilePath)
         System.IO.File.Delete(LawFilePathBak)
+    End Sub
+
+    ''' <summary>How often the watcher saves the open workspace.</summary>
+    Private Const SaveInterval As Integer = 3 * 60 * 1000
+
+    ''' <summary>
+    ''' Saves the workspace to the autosave file; the one before it is kept as the backup copy.
+    ''' </summary>
+    Public Sub Save(ByVal workspaceDataList As LawViewMainList)
+        If workspaceDataList Is Nothing Then Return
+        If System.IO.File.Exists(LawFilePath) Then System.IO.File.Copy(LawFilePath, LawFilePathBak, True)
+        LawViewMainDataFileSave.Save(LawFilePath, workspaceDataList)
+        IsFileEx = True
+        IsServerExec = workspaceDataList.LawViewMainLawDataList IsNot Nothing AndAlso workspaceDataList.LawViewMainLawDataList.IsServerExec
+    End Sub
+
+    ''' <summary>
+    ''' True when an autosave file (or, failing it, its backup) is left from an abnormal end and
+    ''' loads; it is then in workspaceDataList. The file asked to open is never itself recovered.
+    ''' </summary>
+    Public Function IsRecovery(ByVal requestedFile As String) As Boolean
+        For Each path As String In New String() {LawFilePath, LawFilePathBak}
+            If System.IO.File.Exists(path) AndAlso Not String.Equals(path, requestedFile, StringComparison.OrdinalIgnoreCase) Then
+                Dim loaded As Object = Nothing
+                Try
+                    LawViewMainDataFileSave.Open(path, loaded)
+                Catch ex As Exception
+                    UtilLog.DateLog(ex)
+                End Try
+                workspaceDataList = TryCast(loaded, LawViewMainList)
+                If workspaceDataList IsNot Nothing Then
+                    _bFileBak_Open = (path = LawFilePathBak)
+                    Return True
+                End If
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Copies the recovered workspace out of the autosave files, which are removed, and returns the copy's path.
+    ''' </summary>
+    Public Function Recovery() As String
+        Dim recovered As String = String.Format("{0}\Recovery.law3", UtilFolder.GetUserFolder)
+        System.IO.File.Copy(If(_bFileBak_Open, LawFilePathBak, LawFilePath), recovered, True)
+        Delete()
+        Return recovered
+    End Function
+
+    ''' <summary>
+    ''' The watcher: saves the main window's workspace every SaveInterval while it has changes,
+    ''' until WorkStop interrupts it.
+    ''' </summary>
+    Private Sub SurveillanceStart(ByVal state As Object)
+        Dim mainForm As frmMain = CType(state, frmMain)
+        Try
+            Do
+                System.Threading.Thread.Sleep(SaveInterval)
+                If mainForm.IsDisposed Then Exit Do
+                If mainForm.workspaceDataList IsNot Nothing AndAlso mainForm.workspaceDataList.LawViewMainLawDataList IsNot Nothing _
+                    AndAlso mainForm.workspaceDataList.LawViewMainLawDataList.LawFileModify Then
+                    mainForm.Invoke(New Action(Sub()
+                                                   If mainForm.workspaceEditorTab IsNot Nothing Then mainForm.workspaceEditorTab.SetEditorDataAllSave()
+                                                   Save(mainForm.workspaceDataList)
+                                               End Sub))
+                End If
+            Loop
+        Catch ex As System.Threading.ThreadInterruptedException
+        Catch ex As Exception
+            UtilLog.DateLog(ex)
+        End Try
     End Sub
 
 End Class

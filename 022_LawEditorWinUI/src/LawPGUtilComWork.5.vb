@@ -12,7 +12,6 @@ Imports LawEditor.Biz.Structure.View
 Imports LawEditor.Biz.Legislation.Service
 
 Partial Public Class LawPGUtilComWork
-    Inherits PGUtilComWork
 
 
     ''' <summary>

@@ -6,7 +6,6 @@ Imports LawEditor.FrameWork.Resource
 
 Partial Public Class LawPGUtilComWork
 
-    Private textCorrUtil As LawEditor.Biz.Structure.TextCorrectUtil
 
 #Region " 문서 생성 "
 

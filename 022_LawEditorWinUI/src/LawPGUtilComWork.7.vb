@@ -65,10 +65,9 @@ Partial Public Class LawPGUtilComWork
 
         LoadingHelper.ProgressBarPerformStep(20)
 
-        Dim commUtil As CommonLawUtil = New CommonLawUtil
         tabeobViewData.LawLSID = LS_ID
         tabeobViewData.LawLSISeq = LSI_SEQ
-        tabeobViewData.LawType = commUtil.ConvertStrToLawType(LS_CLS_NM)
+        tabeobViewData.LawType = UtilContents.ConvertStrToLawType(LS_CLS_NM)
         tabeobViewData.LawName = LS_NM
         tabeobViewData.LawANCNO = ANC_NO
         tabeobViewData.LawANCDate = ANC_YD

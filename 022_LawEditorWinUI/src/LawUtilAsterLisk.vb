@@ -5,7 +5,6 @@ Imports LawEditor.Biz.Structure.View
 Imports LawEditor.Biz.Structure
 Imports LawEditor.FrameWork.Resource
 
-Imports LawEditor.Biz.Structure.View.LawViewMainLawDataSub
 Imports LawEditor.Util.Com
 
 ''' <summary>

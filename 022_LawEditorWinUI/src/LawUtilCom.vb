@@ -224,10 +224,10 @@ Public MustInherit Class LawUtilCom
             Dim DES As New System.Security.Cryptography.DESCryptoServiceProvider()
 
             ' Set the mode
-            DES.Mode = Security.Cryptography.CipherMode.ECB
+            DES.Mode = System.Security.Cryptography.CipherMode.ECB
             DES.Key = encKey
             Dim strm As New System.IO.MemoryStream
-            Dim encStream As Security.Cryptography.CryptoStream = New Security.Cryptography.CryptoStream(strm, DES.CreateEncryptor(), Security.Cryptography.CryptoStreamMode.Write)
+            Dim encStream As System.Security.Cryptography.CryptoStream = New System.Security.Cryptography.CryptoStream(strm, DES.CreateEncryptor(), System.Security.Cryptography.CryptoStreamMode.Write)
 
             ' Perform the encryption
             encStream.Write(key, 0, key.Length - 1)

@@ -615,7 +615,7 @@ Partial Public Class MainViewWorker
 #End Region
 
             ' Runs for both cases, before the tabs switch to LAWDATA and the title view.
-            Me.frmMain.OnLawViewMainUtilAction(Me.frmMain.workspaceDataList, False)
+            Me.frmMain.OnLawViewMainUtilAction(Me.frmMain.workspaceDataList, False, "", False)
 
             Me.frmMain.workspaceEditorTab.SetSelectedTabPageLeft(LawEditor.FrameWork.Com.LawViewType.LAWDATA)
             Me.frmMain.workspaceEditorTab.LawEditorMain.SelectlawWorkDetType = LawEditor.FrameWork.Com.LawWorkDetType.TITLE

@@ -287,9 +287,9 @@ Partial Public Class MainViewWorker
 
       If frmMain.workspaceDataList.LawViewMainDataListTabeob.Count > 0 Then
          Select Case frmMain.workspaceDataList.LawMainDataType
-            Case LawMainDataType.Consult
+            Case LawMainDataWorkType.Consult
                frmMain.workspaceEditorTab.SetVisibleTabPageTop(frmMain.workspaceEditorTab.HeaderTop.TabeobIndex, True)
-            Case LawMainDataType.ViewOther
+            Case LawMainDataWorkType.ViewOther
 
          End Select
       End If

@@ -549,6 +549,6 @@ Partial Public Class MainViewWorker
     End Sub
 
     Public Sub LawReviewTool(ByVal ReviewType As LawReviewType, Optional ByVal TabSelectIdx As Integer = 0)
-        Me.frmMain.workspaceEditorTab.ReView(ReviewType, TabSelectIdx) = True
+        Me.frmMain.workspaceEditorTab(ReviewType, TabSelectIdx) = True
     End Sub
 End Class

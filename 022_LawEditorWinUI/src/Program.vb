@@ -216,7 +216,7 @@ Friend NotInheritable Class Program
 
             ' frmMain is created before the duplicate check, so its constructor runs even when the
             ' user then declines to start.
-            frmMain = New frmMain
+            frmMain = My.Forms.frmMain
 
             '중복 체크
             Dim ps() As Process = Process.GetProcessesByName(Assembly.GetEntryAssembly().GetName().Name)

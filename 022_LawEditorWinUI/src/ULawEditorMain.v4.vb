@@ -62,9 +62,9 @@ Partial Public Class frmMain
 
             Select Case Code__Menu_Call
 
-                ' Insert buttons keep their popup items exactly as designed. None are hidden
+                ' Insert buttons and the open and save buttons keep their popup items exactly as designed. None are hidden
                 ' or renamed.
-                Case LawMenuEventType.btnEditPointNewHangInsert, LawMenuEventType.btnEditPointNewHwangNumberInsert, LawMenuEventType.btnEditPointNewMockInsert, LawMenuEventType.btnEditPointNewTypeInsert, LawMenuEventType.btnEditPointNewDanSeueoNewTypeHangInsert, LawMenuEventType.btnEditPointNewDanSueo
+                Case LawMenuEventType.btnEditPointNewHangInsert, LawMenuEventType.btnEditPointNewHwangNumberInsert, LawMenuEventType.btnEditPointNewMockInsert, LawMenuEventType.btnEditPointNewTypeInsert, LawMenuEventType.btnEditPointNewDanSeueoNewTypeHangInsert, LawMenuEventType.btnEditPointNewDanSueo, LawMenuEventType.FileOpen, LawMenuEventType.FileSave
 
                 Case Else
 
@@ -91,7 +91,7 @@ Partial Public Class frmMain
 
                         ' These popups use items 0 to 2 without a count guard, so they must
                         ' have at least three links.
-                        Case LawMenuEventType.btnEditRevForceMoveSearchMove, LawMenuEventType.btnEditRevUpdateMoveSearchMove, LawMenuEventType.btnEditRevForceMoveSearchExchange
+                        Case LawMenuEventType.RevisionToolForceToMove, LawMenuEventType.RevisionToolUpdateToMove, LawMenuEventType.RevisionToolForceToExchange
 
                             Que__Popup.ItemLinks(0).Visible = False
                             'Caret Cursur on Body , Dansuoe or Hang
@@ -110,13 +110,13 @@ Partial Public Class frmMain
                             End Select
                             ' Only the update-move button adds item 2. It needs the caret on a
                             ' HANG or a paragraph containing the first hang marker.
-                            If Code__Menu_Call = LawMenuEventType.btnEditRevUpdateMoveSearchMove AndAlso (is_String_Active_Text_Type = LawPartType.HANG Or Data__Sel_Get_Paragraph_text_with_none_Selection.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) >= 0) Then
+                            If Code__Menu_Call = LawMenuEventType.RevisionToolUpdateToMove AndAlso (is_String_Active_Text_Type = LawPartType.HANG Or Data__Sel_Get_Paragraph_text_with_none_Selection.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) >= 0) Then
 
                                 Que__Popup.ItemLinks(2).Caption = "제목 외의 부분"
                                 Que__Popup.ItemLinks(2).Visible = True
                             End If
 
-                        Case LawMenuEventType.btnEditRevForceToEndDelStamped
+                        Case LawMenuEventType.RevisionToolUpdateToDelete
 
                             Que__Popup.ItemLinks(0).Visible = False
                             Select Case is_String_Active_Text_Type
@@ -145,7 +145,7 @@ Partial Public Class frmMain
 
                         ' This branch uses item 6 without a guard, so the all-move popup needs
                         ' at least seven links.
-                        Case LawMenuEventType.btnEditRevForceMoveSearchAllMove
+                        Case LawMenuEventType.RevisionToolUpdateToAllRev
 
                             Que__Popup.ItemLinks(6).Visible = False
                             ' Peeks at the next paragraph to see whether a list of sub-items
@@ -273,7 +273,7 @@ Partial Public Class frmMain
                     ' String tags are checked first because DirectCast to LawMenuEventType
                     ' would throw on them. A logout click is dropped once the login has just
                     ' happened.
-                    If If(e.Item.Tag.GetType.ToString = GetType(String).ToString, False, DirectCast(e.Item.Tag, LawMenuEventType) = LawMenuEventType.btnRegLawUserLogOut) Then
+                    If If(e.Item.Tag.GetType.ToString = GetType(String).ToString, False, DirectCast(e.Item.Tag, LawMenuEventType) = LawMenuEventType.TbarLogin) Then
                         Exit Sub
                     End If
                 End If
@@ -308,11 +308,11 @@ Partial Public Class frmMain
 
                     MenuProcess(Code__Menu_Call)
 
-                Case LawMenuEventType.btnFileNew, LawMenuEventType.btnLwDtMbrLawFileNew
+                Case LawMenuEventType.FileNew, LawMenuEventType.FileNewPG
 
                     Me.mainBackWorker.LawDataNew(Code__Menu_Call, False)
 
-                Case LawMenuEventType.btnLwDtMbrLawListHistroyFileRemoveAll
+                Case LawMenuEventType.FileOpenListDel
 
                     ' RealMaster workspaces keep their recent-file list separately, so a
                     ' different list is cleared.
@@ -322,11 +322,11 @@ Partial Public Class frmMain
                         LawEditorProgramInfo.LawRecentFiles.RecentFilesAllDel()
                     End If
 
-                Case LawMenuEventType.btnLwDtMbrLawListHistroyFileAllRemove
+                Case LawMenuEventType.FileOpenListNotExistDel
 
-                    MenuProcess(LawMenuEventType.btnLwDtMbrLawListHistroyFileAllRemove)
+                    MenuProcess(LawMenuEventType.FileOpenListNotExistDel)
 
-                Case LawMenuEventType.btnFileOpen
+                Case LawMenuEventType.FileOpenServerFileOpen
 
                     ' Opening from the server is refused for the user type "지방자치단체". It is
                     ' also refused when the save prompt is cancelled.
@@ -337,40 +337,40 @@ Partial Public Class frmMain
                     Dim Que_lawlistview As New frmLawListServer()
                     LawUtilCom.FormShow(Que_lawlistview, Me, False, False)
 
-                Case LawMenuEventType.btnSaveLocal
+                Case LawMenuEventType.FileSavePc
                     Me.mainBackWorker.saveLawFile(False)
-                Case LawMenuEventType.btnFileLocalSaveNm
+                Case LawMenuEventType.FileSaveAsPC
                     Me.mainBackWorker.saveLawFile(True)
-                Case LawMenuEventType.btnSaveToDB
+                Case LawMenuEventType.FileSaveServer_popSelect
                     Connect__Server_relative_work__.save(Me.mainBackWorker.m_req_file_path)
 
-                Case LawMenuEventType.btnFileDb 'Load 원법, 개정법
+                Case LawMenuEventType.FileSaveServer_main 'Load 원법, 개정법
                     Connect__Server_relative_work__.save(Me.mainBackWorker.m_req_file_path)
 
-                Case LawMenuEventType.btnLwDtMbrGetJomun
+                Case LawMenuEventType.RevisionToolNewJomun
 
                     UserIntentController.SetNewJomun(workspaceEditorTab.GetSelectedHwpControl())
 
-                Case LawMenuEventType.btnLwDtMbrGetHang
+                Case LawMenuEventType.RevisionToolNewHang
                     UserIntentController.SetNewHang(workspaceEditorTab.GetSelectedHwpControl())
 
                 Case LawMenuEventType.btnLwUpJomunDRevIns
 
-                Case LawMenuEventType.btnEditRevForceToAllDelStamped, LawMenuEventType.btnEditRevForceToFrontDelStamped, LawMenuEventType.btnEditRevForceToMidDelStamped, LawMenuEventType.btnEditRevForceToBackDelStamped, LawMenuEventType.btnEditRevForceMoveEtBeforeMove, LawMenuEventType.btnEditRevForceMoveEtDelteStamped, LawMenuEventType.btnEditRevForceMoveEtAfterMove 'Kick Event
+                Case LawMenuEventType.RevisionToolRangeJomun, LawMenuEventType.RevisionToolRangeIndex, LawMenuEventType.RevisionToolRangeBody, LawMenuEventType.RevisionToolRangeDanseo, LawMenuEventType.RevisionToolRangeIndexEach, LawMenuEventType.RevisionToolRangeIndexEtc, LawMenuEventType.RevisionToolRangeTitleEtc 'Kick Event
                     ' The same item codes appear in several popups. The owning popup's name
                     ' decides which revision is applied.
                     If e.Link.LinkedObject.Name = "pmForceToMove" Then
 
-                        updateToForceMove(LawMenuEventType.btnEditRevForceMoveSearchMove, Code__Menu_Call, "")
+                        updateToForceMove(LawMenuEventType.RevisionToolForceToMove, Code__Menu_Call, "")
 
                     ElseIf e.Link.LinkedObject.Name = "pmForceToExchange" Then
 
-                        updateToForceMove(LawMenuEventType.btnEditRevForceMoveSearchExchange, Code__Menu_Call, "")
+                        updateToForceMove(LawMenuEventType.RevisionToolForceToExchange, Code__Menu_Call, "")
 
                     ElseIf e.Link.LinkedObject.Name = "pmUpdateToMove" Then
 
                         ' The update-move branch also passes the clicked item's caption.
-                        updateToForceMove(LawMenuEventType.btnEditRevUpdateMoveSearchMove, Code__Menu_Call, e.Item.Caption)
+                        updateToForceMove(LawMenuEventType.RevisionToolUpdateToMove, Code__Menu_Call, e.Item.Caption)
 
                     ElseIf e.Link.LinkedObject.Name = "pmUpdateToDelete" Then
 
@@ -380,20 +380,20 @@ Partial Public Class frmMain
                         ' the captions the drop-down handler sets.
                         Select Case Text__Menu_reversed_name
                             Case "단서"
-                                forceUpdateToRevision(LawMenuEventType.btnEditRevForceToEndDelStamped, LawMenuEventType.btnEditRevForceToDanSueoDelStamped)
+                                forceUpdateToRevision(LawMenuEventType.RevisionToolUpdateToDelete, LawMenuEventType.RevisionToolUpdateToDeleteDanseo)
                             Case "후단"
 
-                                forceUpdateToRevision(LawMenuEventType.btnEditRevForceToEndDelStamped, LawMenuEventType.btnEditRevForceMoveEtAfterDelete)
+                                forceUpdateToRevision(LawMenuEventType.RevisionToolUpdateToDelete, LawMenuEventType.RevisionToolUpdateToDeletePost)
                             Case Else
-                                forceUpdateToRevision(LawMenuEventType.btnEditRevForceToEndDelStamped, Code__Menu_Call)
+                                forceUpdateToRevision(LawMenuEventType.RevisionToolUpdateToDelete, Code__Menu_Call)
                         End Select
 
                     ElseIf e.Link.LinkedObject.Name = "pmUpadateToAllRev" Then
-                        forceUpdateToRevision(LawMenuEventType.btnEditRevForceMoveSearchAllMove, Code__Menu_Call)
+                        forceUpdateToRevision(LawMenuEventType.RevisionToolUpdateToAllRev, Code__Menu_Call)
                     End If
 
 
-                Case LawMenuEventType.btnRegLawUserLogOut
+                Case LawMenuEventType.TbarLogin
                     If (LawDataSaveChk() = Windows.Forms.DialogResult.Cancel) Then
                         Exit Sub
                     End If
@@ -404,7 +404,7 @@ Partial Public Class frmMain
                     If (Not mainBackWorker.requestUserLogin(False, Nothing)) Then
 
                     End If
-                Case LawMenuEventType.btnLwInfoSearchMode
+                Case LawMenuEventType.TbarInfo
                     Dim Que_lwinfoSearch As New frmLwInfoCorrect(Me, workspaceDataList, -1)
                     LawUtilCom.FormShow(Que_lwinfoSearch, Me, False, False)
 
@@ -478,42 +478,42 @@ Partial Public Class frmMain
         ' BackDel and AfterDelete share area code 10.
         Select Case revAreaType
 
-            Case LawMenuEventType.btnEditRevForceToAllDelStamped
+            Case LawMenuEventType.RevisionToolRangeJomun
                 Select__current_No = LawPartType.SINGLE_CONTENTS
                 Revision__Area_ = 0
 
-            Case LawMenuEventType.btnEditRevForceToMidDelStamped
+            Case LawMenuEventType.RevisionToolRangeBody
                 Revision__Area_ = 8
 
-            Case LawMenuEventType.btnEditRevForceToBackDelStamped
+            Case LawMenuEventType.RevisionToolRangeDanseo
                 Revision__Area_ = 10
 
-            Case LawMenuEventType.btnEditRevForceToFrontDelStamped
+            Case LawMenuEventType.RevisionToolRangeIndex
 
                 Revision__Area_ = 0
                 If Select__current_No = LawPartType.SINGLE_CONTENTS Then
                     Select__current_No = LawPartType.HANG
                 End If
 
-            Case LawMenuEventType.btnEditRevForceMoveEtDelteStamped
+            Case LawMenuEventType.RevisionToolRangeIndexEtc
                 Revision__Area_ = 3
-            Case LawMenuEventType.btnEditRevForceMoveEtBeforeMove
+            Case LawMenuEventType.RevisionToolRangeIndexEach
                 Revision__Area_ = 6
 
-            Case LawMenuEventType.btnEditRevForceMoveEtAfterMove
+            Case LawMenuEventType.RevisionToolRangeTitleEtc
                 Revision__Area_ = 2
 
-            Case LawMenuEventType.btnEditRevForceToDanSueoDelStamped
+            Case LawMenuEventType.RevisionToolUpdateToDeleteDanseo
                 Revision__Area_ = 9
-            Case LawMenuEventType.btnEditRevForceMoveEtAfterDelete
+            Case LawMenuEventType.RevisionToolUpdateToDeletePost
                 Revision__Area_ = 10
 
         End Select
         ' Any other revisionEventType builds the controller but marks nothing.
-        If revisionEventType = LawMenuEventType.btnEditRevForceToEndDelStamped Then
+        If revisionEventType = LawMenuEventType.RevisionToolUpdateToDelete Then
             'mark that haven't revision yet when it's comes to target and setting area type of revision already
             editHwpController.setDeleteMark(Select__current_No, Revision__Area_)
-        ElseIf revisionEventType = LawMenuEventType.btnEditRevForceMoveSearchAllMove Then
+        ElseIf revisionEventType = LawMenuEventType.RevisionToolUpdateToAllRev Then
             'all mark in target area when it's not positioned yet and setting area tpe of revision already
             editHwpController.setAllRevMark(Select__current_No, Revision__Area_)
         End If

@@ -948,4 +948,9 @@ NextLine:
     End Sub
 
 
+    ''' <summary>The point clicked in the word list.</summary>
+    Private Sub GridControl1_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+        mMouseHitPoint = New Point(e.X, e.Y)
+    End Sub
+
 End Class

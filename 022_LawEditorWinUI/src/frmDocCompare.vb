@@ -29,7 +29,7 @@ Public Class frmDocCompare
         Me.targetHwpData = targetHwpData
 
         '2010.1.26 회색화 테스트
-        FrameWork.Com.LawUtilCom.LawFormInit(Me.Controls)
+        LawUtilCom.LawFormInit(Me.Controls)
 
     End Sub
 

@@ -171,7 +171,7 @@ Public Class frmEnDateWrite
 
     Private Sub LwEnDateWrite()
         Dim strADValue As String = RdoBasicEnDate.EditValue
-        Dim strLawType As String = LawUtilCom.getLawTypeAbbrDesc(workspaceDataList.LawViewMainLawDataList.LawTopType, workspaceDataList.LawViewMainLawDataList.LawType, workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName)
+        Dim strLawType As String = UtilContents.getLawTypeAbbrDesc(workspaceDataList.LawViewMainLawDataList.LawTopType, workspaceDataList.LawViewMainLawDataList.LawType, workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName)
 
         ' The format string is overwritten with its result. After the first call it holds no {0},
         ' so later calls keep the law type text from that first call.

@@ -471,4 +471,9 @@ Partial Public Class frmLawListServer
 #End Region
 
 
+    ''' <summary>A double click on a draft opens it, as the open button does.</summary>
+    Private Sub gd_lawServerList_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+        openFromServerSaved()
+    End Sub
+
 End Class

@@ -17,7 +17,6 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
     Implements IFrmMain
 
-    Public Property workspaceDataList As LawViewMainList
     Public Property mainLawRootData As RevCoreData
 
     Public IsSingleExec As Boolean = False
@@ -415,7 +414,7 @@ Partial Public Class frmMain
                     ' The invariant culture fixes the "yyyy-MM-dd" digits and separators.
                     ' Characters 5-6 are the month and 0-6 are the year-month, so the length check
                     ' always holds for this format.
-                    Dim todayYMD As String = Now.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)
+                    Dim todayYMD As String = Now.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
                     If todayYMD.Length >= 7 Then
                         '5월, 11월인 경우 알림창 띄우기
                         If todayYMD.Substring(5, 2) = "05" Or todayYMD.Substring(5, 2) = "11" Then

@@ -27,7 +27,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
                         ' bTabeob selects the analyzer direction: AFToBF when True, BFToAF
                         ' otherwise.
                         If workspaceEditorTab.bTabeob = True Then
-                            Dim AyzAft As New LawViewFileAnal.LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
+                            Dim AyzAft As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
                                                                               , workspaceEditorTab.LawEditorMain.LawViewMainLawData _
                                                                               , workspaceEditorTab.SelectLawViewType _
                                                                               , workspaceEditorTab.SelectlawWorkDetType)
@@ -36,7 +36,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                         Else
 
-                            Dim aryz As New LawViewFileAnal.LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
+                            Dim aryz As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
                                                                               , workspaceEditorTab.LawEditorMain.LawViewMainLawData _
                                                                               , workspaceEditorTab.SelectLawViewType _
                                                                               , workspaceEditorTab.SelectlawWorkDetType)
@@ -110,7 +110,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                     Case LawEditor.FrameWork.Com.LawMenuEventType.LawRevExecActToAct
 
-                        Dim aryz As New LawViewFileAnal.LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
+                        Dim aryz As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
                                                                                     , workspaceEditorTab.LawEditorMain.LawViewMainLawData _
                                                                                     , workspaceEditorTab.SelectLawViewType _
                                                                                     , workspaceEditorTab.SelectlawWorkDetType)
@@ -147,7 +147,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                         ' The promulgation analyzer always uses BF view and HwpPromulgation,
                         ' whatever view is selected.
-                        Dim aryz As New LawViewFileAnal.LawFileAnalyzerPG(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
+                        Dim aryz As New LawFileAnalyzerPG(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
                                                                            , workspaceEditorTab.LawEditorMain.LawViewMainLawData, LawViewType.BF, LawWorkDetType.HwpPromulgation)
 
                         aryz.AnalyzerWorkStart()

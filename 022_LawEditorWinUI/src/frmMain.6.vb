@@ -28,7 +28,7 @@ Partial Public Class frmMain
 
             ' After a fresh login, a logout command stops here; carrying on would run LawLogOut on
             ' the session just opened.
-            If LawMenuType = LawMenuEventType.cmdMainUserLogout Then
+            If LawMenuType = LawMenuEventType.TbarLogin Then
                 Exit Function
             End If
         End If
@@ -41,7 +41,7 @@ Partial Public Class frmMain
 
         Select Case CType(LawMenuType, Int32)
 
-            Case LawMenuEventType.menu_CmdMainLawHwpMode   'HWPMODE 전환
+            Case LawMenuEventType.ModeChange   'HWPMODE 전환
 
                 Me.mainBackWorker.LawModeChange()
 
@@ -49,11 +49,11 @@ Partial Public Class frmMain
 
                 Me.UMainMenu.btnHwpTool.ButtonStyle = DevExpress.XtraEditors.Controls.BorderStyles.UltraFlat
 
-            Case LawMenuEventType.menu_CmdMainLawNewPrev, LawMenuEventType.menu_CmdMainLawNewNext  '신구조문 만들기
+            Case LawMenuEventType.FileNew, LawMenuEventType.FileNewTest  '신구조문 만들기
 
                 Dim blnNext As Boolean = False
 
-                If LawMenuType = LawMenuEventType.menu_CmdMainLawNewNext Then
+                If LawMenuType = LawMenuEventType.FileNewTest Then
                     blnNext = True     '다음조문 미리만들기 여부
                 End If
 
@@ -61,9 +61,9 @@ Partial Public Class frmMain
 
                     Case LawMainDataWorkType.LAW     '법령
 
-                        ' Both menu items pass menu_CmdMainLawNewPrev here and differ only in
+                        ' Both menu items pass FileNew here and differ only in
                         ' blnNext. Everything below runs only when the dialog returns OK.
-                        If Me.mainBackWorker.LawDataNew(LawMenuEventType.menu_CmdMainLawNewPrev, blnNext) = Windows.Forms.DialogResult.OK Then
+                        If Me.mainBackWorker.LawDataNew(LawMenuEventType.FileNew, blnNext) = Windows.Forms.DialogResult.OK Then
 
                             Me.UMainMenu.menu_barLmStsOpen.Enabled = False
                             '제목보기 기능체크
@@ -117,19 +117,19 @@ Partial Public Class frmMain
 
                         ' For plans, the dialog result is not checked, and none of the law setup
                         ' above runs.
-                        Me.mainBackWorker.LawDataNew(LawMenuEventType.menu_CmdMainPlanNew, blnNext)
+                        Me.mainBackWorker.LawDataNew(LawMenuEventType.FileNewPG, blnNext)
 
                 End Select
 
-            Case LawMenuEventType.menu_lawstst_open  'LMST 열기
+            Case LawMenuEventType.openLmSts  'LMST 열기
 
                 Me.checkNOpenLmStstPop(True, False)
 
-            Case LawMenuEventType.menu_lawstst_LAWDIFF  'LMST비교
+            Case LawMenuEventType.CheckReferInfo  'LMST비교
 
                 Me.checkNOpenLmStstPop(True, True)
 
-            Case LawMenuEventType.cmdMainOpenFile  'FILE 
+            Case LawMenuEventType.FileOpen  'FILE 
 
                 Dim filename As String = ""
 
@@ -149,7 +149,7 @@ Partial Public Class frmMain
                     Me.mainBackWorker.LawLoadNew()
                 End If
 
-            Case LawMenuEventType.cmdMainSaveFile   'FILE
+            Case LawMenuEventType.FileSave   'FILE
 
                 ' Documents opened from the server save back through WorkspaceRelateToServer to
                 ' m_req_file_path; all others go through saveLawFile.
@@ -160,11 +160,11 @@ Partial Public Class frmMain
                     Me.mainBackWorker.saveLawFile(False)
                 End If
 
-            Case LawMenuEventType.cmdMainPGSave  'PGFile
+            Case LawMenuEventType.DocUpdatePGFiles  'PGFile
 
                 Me.mainBackWorker.updatePGFiles()
 
-            Case LawMenuEventType.cmdMainDocumentCare, LawMenuEventType.cmdMainContactInfo, LawMenuEventType.cmdMainLastReviseInfo, LawMenuEventType.cmdMainWebLinkInfo
+            Case LawMenuEventType.setLawInfo, LawMenuEventType.setUserInfo, LawMenuEventType.setFwPgInfo, LawMenuEventType.setCommandInfo
 
 
                 If LawEditorProgramInfo.LawLoginOn = True Then
@@ -173,13 +173,13 @@ Partial Public Class frmMain
                         ' LastReviseInfo 2, WebLinkInfo 3.
                         Dim menuIndex As Integer = 0
                         Select Case CType(LawMenuType, Int32)
-                            Case LawMenuEventType.cmdMainDocumentCare
+                            Case LawMenuEventType.setLawInfo
                                 menuIndex = 0
-                            Case LawMenuEventType.cmdMainContactInfo
+                            Case LawMenuEventType.setUserInfo
                                 menuIndex = 1
-                            Case LawMenuEventType.cmdMainLastReviseInfo
+                            Case LawMenuEventType.setFwPgInfo
                                 menuIndex = 2
-                            Case LawMenuEventType.cmdMainWebLinkInfo
+                            Case LawMenuEventType.setCommandInfo
                                 menuIndex = 3
                         End Select
                         Dim frmLwInfoCorrect As New frmLwInfoCorrect(Me, Me.workspaceDataList, menuIndex)
@@ -193,7 +193,7 @@ Partial Public Class frmMain
                     Me.mainBackWorker.requestUserLogin(False, Nothing)
                 End If
 
-            Case LawMenuEventType.cmdMainSpecialChr   '특수문자'
+            Case LawMenuEventType.SpecialChrSymbol   '특수문자'
 
                 Dim tlp As frmSpecialChr = New frmSpecialChr()
                 Dim CurObj As Object
@@ -222,23 +222,23 @@ Partial Public Class frmMain
                 tlp.Location = New Point(w_left, w_top)
                 LawUtilCom.FormShow(tlp, Me, False, False)
 
-            Case LawMenuEventType.cmdMainTable  '표 
+            Case LawMenuEventType.SpecialTableInsert  '표 
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.HwpRun("TableCreate")
 
-            Case LawMenuEventType.cmdMainPicture   '이미지추가'
+            Case LawMenuEventType.SpecialImgInsert   '이미지추가'
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.HwpRun("PictureInsertDialog")
 
-            Case LawMenuEventType.cmdMainEqu  '수식'
+            Case LawMenuEventType.SpecialEquationInsert  '수식'
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.HwpRun("EquationCreate")
 
-            Case LawMenuEventType.cmdParageHorizonList  '가로형 용지
+            Case LawMenuEventType.SpecialHorPaper  '가로형 용지
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.SetHwpPaperLandscape("1")
 
-            Case LawMenuEventType.cmdParageVerticalList  '세로형 용지
+            Case LawMenuEventType.SpecialVerPaper  '세로형 용지
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.SetHwpPaperLandscape("0")
 
@@ -268,7 +268,7 @@ Partial Public Class frmMain
 
             Case LawMenuEventType.cmdMainColor   '글자색'
 
-            Case LawMenuEventType.CmdMainSetStyle   '스타입적용
+            Case LawMenuEventType.OptStyling   '스타입적용
 
                 ' The tab's bTabeob flag is copied into the data and the editors are saved before
                 ' StyleFactory is built, so styling works on the current text.
@@ -318,33 +318,33 @@ Partial Public Class frmMain
 
                 Me.mainBackWorker.LawReviewTool(LawReviewType.DanGuSave, 0)
 
-            Case LawMenuEventType.CmdMainSpellingCheck  '맟춤법검사     
+            Case LawMenuEventType.OptionEtcSpellingCheck  '맟춤법검사     
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.HwpRun("SpellingCheck")
 
-            Case LawMenuEventType.CmdMainPastDayCalculoar
+            Case LawMenuEventType.pastDateCalculator
 
                 Dim pastDateCalPop As frmPastDateCalculoarPop = New frmPastDateCalculoarPop(Nothing, Nothing)
                 pastDateCalPop.ShowDialog(Me)
 
 
-            Case LawMenuEventType.CmdMainFind  '찾기  
+            Case LawMenuEventType.OptSchTool, LawMenuEventType.OptSchReplaceTool  '찾기  
 
                 Dim tlp As frmFindReplaceTool = Nothing
                 tlp = New frmFindReplaceTool(frmFindReplaceTool.FindType.Find, Me.workspaceEditorTab.GetSelectedHwpControl())
                 LawUtilCom.FormShow(tlp, Me, False, False)
 
-            Case LawMenuEventType.cmdMainRecentDocView   '최근 문서 보기
+            Case LawMenuEventType.OptHwpTool   '최근 문서 보기
 
                 Me.workspaceEditorTab.SetHwpTool()
 
-            Case LawMenuEventType.CmdMainATSort   '전체 조문 정렬
+            Case LawMenuEventType.reorderAttaches   '전체 조문 정렬
 
                 Me.workspaceEditorTab.LawEditorMain.UMainDocList.reorderATFMList()
 
             Case LawMenuEventType.CmdHistoryRafresh  '조정옵션 새로고침   
 
-            Case LawMenuEventType.cmdMainUserLogout
+            Case LawMenuEventType.TbarLogin
 
                 ' Cancel on the save prompt keeps the user logged in and returns False.
                 If Me.LawDataSaveChk() = Windows.Forms.DialogResult.Cancel Then
@@ -359,7 +359,7 @@ Partial Public Class frmMain
 
                 End If
 
-            Case LawMenuEventType.CmdVersionControl   '버전관리
+            Case LawMenuEventType.RevisionToolBatchChange   '버전관리
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -376,7 +376,7 @@ Partial Public Class frmMain
                     sizi.Close()
                 End If
 
-            Case LawMenuEventType.CmdMainAT_UJO  '조문관리 본문에 가져오기   
+            Case LawMenuEventType.RevisionToolRangeChange  '조문관리 본문에 가져오기   
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -404,7 +404,7 @@ Partial Public Class frmMain
                     Me.RevExec(LawMenuType)
                 End If
 
-            Case LawMenuEventType.cmdMainRevLow, LawMenuEventType.cmdMainRevPreview
+            Case LawMenuEventType.RevisionProProcess, LawMenuEventType.RevisionProProcessAll
 
                 ' This uses the same plan check as the current-law view, but without
                 ' LawDataScreenInit.
@@ -418,7 +418,7 @@ Partial Public Class frmMain
                     Me.RevExec(LawMenuType)
                 End If
 
-            Case LawMenuEventType.CmdMainFWView   'FW
+            Case LawMenuEventType.DocCreateFw   'FW
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -452,7 +452,7 @@ Partial Public Class frmMain
 
                 mainBackWorker.LogUsageHistory("FW")
 
-            Case LawMenuEventType.CmdMainPGView   'PG
+            Case LawMenuEventType.DocCreatePg   'PG
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -481,11 +481,11 @@ Partial Public Class frmMain
 
                 mainBackWorker.LogUsageHistory("PG")
 
-            Case LawMenuEventType.cmdMenuBatch  '일괄 작업   
+            Case LawMenuEventType.DocCreatePgBatch  '일괄 작업   
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
                 Me.RequestBatchGwanboLocal()
-            Case LawMenuEventType.cmdMainApplyRevisionToPlan   '계획서에 반영   
+            Case LawMenuEventType.DocCreateLaw   '계획서에 반영   
 
                 Me.mainBackWorker.applyRevionToPlan()
 
@@ -504,7 +504,7 @@ Partial Public Class frmMain
 
             Case LawMenuEventType.cmdMainEleAdMoveEleRev  '별표서식 정비 이관
 
-            Case LawMenuEventType.cmdMainADWrite   '첨부서식 일괄입력
+            Case LawMenuEventType.DocCreateAD   '첨부서식 일괄입력
 
                 Dim adTool As New LawUtilADTool(Me)
                 Me.workspaceEditorTab.SetEditorDataAllSave()
@@ -518,17 +518,17 @@ Partial Public Class frmMain
                     adTool.SetADWrite()
                 End If
 
-            Case LawMenuEventType.cmdMainADTabeob   '첨부서식 본문 행간처리
+            Case LawMenuEventType.ADEnDate   '첨부서식 본문 행간처리
 
                 Dim adTool As New LawUtilADTool(Me)
                 adTool.EnDate()
 
-            Case LawMenuEventType.cmdMainADTabeobRevision  '첨부서식 정비본문 행간처리
+            Case LawMenuEventType.ADTabeob_Revision  '첨부서식 정비본문 행간처리
 
                 Dim adTool As New LawUtilADTool(Me)
                 adTool.Tabeob_Revision()
 
-            Case LawMenuEventType.cmdMainADADDREFER, LawMenuEventType.cmdMainADADDREFERFROMNO
+            Case LawMenuEventType.ADPrevADRev, LawMenuEventType.ADPrevADRevAll
 
                 Dim adTool As New LawUtilADTool(Me)
                 LoadingHelper.ProgressBarPerformStep("")
@@ -554,7 +554,7 @@ Partial Public Class frmMain
 
                         ' Only the FROMNO variant passes "Y" as the second argument to
                         ' ADContentAdd; the other variant passes an empty string.
-                        If LawMenuType = LawMenuEventType.cmdMainADADDREFERFROMNO Then
+                        If LawMenuType = LawMenuEventType.ADPrevADRevAll Then
                             pgDataBody = "Y"
                         End If
 
@@ -619,19 +619,19 @@ Partial Public Class frmMain
 
                 End If
 
-            Case LawMenuEventType.cmdMainForceChangeUp, LawMenuEventType.cmdMainForceChangeLow, LawMenuEventType.cmdMainForceChangePreview
-                Me.updateToForceMove(LawMenuType, LawMenuEventType.menu_CmdMainLawNewPrev, "")
-            Case LawMenuEventType.cmdMainForceAddLast, LawMenuEventType.cmdMainForceAddAfter
-                Me.forceUpdateToRevision(LawMenuType, LawMenuEventType.menu_CmdMainLawNewPrev)
-            Case LawMenuEventType.cmdNewJoDataMakeNext  '다음조문 미리만들기
+            Case LawMenuEventType.RevisionToolForceToMove, LawMenuEventType.RevisionToolUpdateToMove, LawMenuEventType.RevisionToolForceToExchange
+                Me.updateToForceMove(LawMenuType, LawMenuEventType.FileNew, "")
+            Case LawMenuEventType.RevisionToolUpdateToDelete, LawMenuEventType.RevisionToolUpdateToAllRev
+                Me.forceUpdateToRevision(LawMenuType, LawMenuEventType.FileNew)
+            Case LawMenuEventType.ATFMAddMore  '다음조문 미리만들기
 
                 Me.mainBackWorker.ATFMNew(False)
 
-            Case LawMenuEventType.CmdNewJoModeChange  '현행서식    
+            Case LawMenuEventType.ATFMNew  '현행서식    
 
                 Me.mainBackWorker.ATFMNew(True)
 
-            Case LawMenuEventType.cmdMainAstDelete   '전체삭제 
+            Case LawMenuEventType.ATFMRemoveAll   '전체삭제 
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -640,7 +640,7 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.SetEditorDataAllReflesh(False)
 
-            Case LawMenuEventType.cmdMainAstDeleteSelect   '선택삭제
+            Case LawMenuEventType.ATFMRemove   '선택삭제
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -657,7 +657,7 @@ Partial Public Class frmMain
                 Me.workspaceEditorTab.SetEditorDataAllReflesh(False)
 
 
-            Case LawMenuEventType.cmdMainAstDelete_Del   '대상조문 본문이동
+            Case LawMenuEventType.ATFMDel   '대상조문 본문이동
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -671,7 +671,7 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.SetEditorDataAllReflesh(False)
 
-            Case LawMenuEventType.cmdMainAstMoveSelect   '선택이동
+            Case LawMenuEventType.ATFMMove   '선택이동
 
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
@@ -689,7 +689,7 @@ Partial Public Class frmMain
 
             Case LawMenuEventType.cmdMainAstMove_Del   '대상조문 본문이동'
 
-            Case LawMenuEventType.cmdMainAstMove_Restore  '본문원상복구  
+            Case LawMenuEventType.ATFMCancel  '본문원상복구  
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -703,7 +703,7 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.SetEditorDataAllReflesh(False)
 
-            Case LawMenuEventType.cmdMainAstALLModify   '전체수정'
+            Case LawMenuEventType.ATFMTotalRevision   '전체수정'
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -716,7 +716,7 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.SetEditorDataAllReflesh(False)
 
-            Case LawMenuEventType.cmdNewJoModeRefresh   '새로고침'
+            Case LawMenuEventType.ATFMRefresh   '새로고침'
 
                 ' This command does not call SetEditorDataAllSave first, unlike the other asterisk
                 ' commands.
@@ -752,7 +752,7 @@ Partial Public Class frmMain
                 Me.workspaceEditorTab.SetLawList(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData)
 
 
-            Case LawMenuEventType.cmdMainLawListRefresh   '목록새로고침
+            Case LawMenuEventType.FileOpenListNotExistDel   '목록새로고침
 
                 ' Plan and law documents keep separate recent lists. With no workspace data, the
                 ' law list is cleaned.
@@ -765,43 +765,52 @@ Partial Public Class frmMain
 
             Case LawMenuEventType.cmdMainSearch  '법령검색 
 
+            Case LawMenuEventType.CheckWord  '용어 검사: 용어검토 탭
 
-            Case LawMenuEventType.tabJoMunHeX, LawMenuEventType.tabJoMunHwp, LawMenuEventType.tabJoMunText, LawMenuEventType.tabJoMunATMoveWork, LawMenuEventType.tabJoMunModify
+                Me.mainBackWorker.LawReviewTool(LawReviewType.정보체계, 1)
 
-                'tabJoMunATMoveWork, tabJoMunModify
+            Case LawMenuEventType.OptAlbeobReview  '용어정비기준 검사
+
+                Me.mainBackWorker.LawReviewTool(LawReviewType.CHECK_EASY_STD, 0)
+
+            Case LawMenuEventType.MakingGuide, LawMenuEventType.CreateContents, LawMenuEventType.tabJoMunText, LawMenuEventType.tabJoMunATMoveWork, LawMenuEventType.CheckContents, LawMenuEventType.CheckReferList
+
+                'tabJoMunATMoveWork, CheckContents
                 Dim intMenuTabIndex As Integer = 0
 
                 ' tabJoMunText and tabJoMunATMoveWork have no case and keep index 0, the same as
-                ' tabJoMunHeX.
+                ' MakingGuide.
                 Select Case CType(LawMenuType, Int32)
 
-                    Case LawMenuEventType.tabJoMunHeX
+                    Case LawMenuEventType.MakingGuide
                         intMenuTabIndex = 0
-                    Case LawMenuEventType.tabJoMunHwp
+                    Case LawMenuEventType.CreateContents
                         intMenuTabIndex = 1
-                    Case LawMenuEventType.tabJoMunModify
+                    Case LawMenuEventType.CheckContents
                         intMenuTabIndex = 2
+                    Case LawMenuEventType.CheckReferList  '인용조문 검사
+                        intMenuTabIndex = 4
 
                 End Select
 
                 Me.mainBackWorker.LawReviewTool(LawReviewType.Asterisk, intMenuTabIndex)
 
-            Case LawMenuEventType.lbcFWJoAnd, LawMenuEventType.lbcFWJoBon, LawMenuEventType.lbcFWJoBy, LawMenuEventType.lbcFWByeBon, LawMenuEventType.cmdFWJoAll
-                'cmdFWJoAll
+            Case LawMenuEventType.sDocmentSch, LawMenuEventType.SearchDetail, LawMenuEventType.SearchAD, LawMenuEventType.SearchReason, LawMenuEventType.SearchCommand
+                'SearchCommand
 
                 Dim intMenuTabIndex As Integer = 0
 
                 Select Case CType(LawMenuType, Int32)
 
-                    Case LawMenuEventType.lbcFWJoAnd
+                    Case LawMenuEventType.sDocmentSch
                         intMenuTabIndex = 0
-                    Case LawMenuEventType.lbcFWJoBon
+                    Case LawMenuEventType.SearchDetail
                         intMenuTabIndex = 1
-                    Case LawMenuEventType.lbcFWJoBy
+                    Case LawMenuEventType.SearchAD
                         intMenuTabIndex = 2
-                    Case LawMenuEventType.lbcFWByeBon
+                    Case LawMenuEventType.SearchReason
                         intMenuTabIndex = 3
-                    Case LawMenuEventType.cmdFWJoAll
+                    Case LawMenuEventType.SearchCommand
                         intMenuTabIndex = 4
 
                 End Select
@@ -816,15 +825,15 @@ Partial Public Class frmMain
                 frmjofw = New frmDataSearchPop(Me, Me.workspaceDataList, intMenuTabIndex, jodoc.Trim)
                 LawUtilCom.FormShow(frmjofw, Me, False, True)
 
-            Case LawMenuEventType.lbcFWByeJoCom, LawMenuEventType.cmdFWByeAll
+            Case LawMenuEventType.CheckReferOtherLaw, LawMenuEventType.SearchBeReferOtherLaw
 
                 Dim intMenuTabIndex As Integer = 0
                 Select Case LawMenuType
 
-                    Case LawMenuEventType.lbcFWByeJoCom
+                    Case LawMenuEventType.CheckReferOtherLaw
                         intMenuTabIndex = 5
 
-                    Case LawMenuEventType.cmdFWByeAll
+                    Case LawMenuEventType.SearchBeReferOtherLaw
                         intMenuTabIndex = 6
 
                 End Select
@@ -837,12 +846,12 @@ Partial Public Class frmMain
                 LawUtilCom.FormShow(frmjofw, Me, False, True)
 
 
-            Case LawMenuEventType.lbcFWTaLaw, LawMenuEventType.lbcFWTaAddData
+            Case LawMenuEventType.RelTaIndexPop, LawMenuEventType.lbcFWTaAddData
                 Dim frmjofw As frmRelTaIndexPop
                 frmjofw = New frmRelTaIndexPop(Me)
                 LawUtilCom.FormShow(frmjofw, Me, False, True)
 
-            Case LawMenuEventType.cmdMainCheckDocument  '새문서비교
+            Case LawMenuEventType.DocCompare  '새문서비교
 
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
@@ -851,12 +860,12 @@ Partial Public Class frmMain
                 LawUtilCom.FormShow(frmcdpop, Me, False, False)
 
 
-            Case LawMenuEventType.cmdMainCheckOrder   '본문순서 검증
+            Case LawMenuEventType.CheckJoMunOrder   '본문순서 검증
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
                 Me.mainBackWorker.checkOrder()
 
-            Case LawMenuEventType.CmdMainQMarkCheck   '특수문자확인 
+            Case LawMenuEventType.CheckSpecialChr   '특수문자확인 
 
                 Dim chkobj As LawEditor.FrameWork.HwpControl.CheckQMark = New LawEditor.FrameWork.HwpControl.CheckQMark
                 Dim ncnt As Integer = 0
@@ -907,13 +916,13 @@ Partial Public Class frmMain
             Case LawMenuEventType.CmdMainDebugPrint
                 Me.mainBackWorker.LawReviewTool(LawReviewType.DanGu, 0)
 
-            Case LawMenuEventType.cmdMainPGAnalyzeResult
+            Case LawMenuEventType.LawPgAnalyzeInfo
 
                 Dim frmPGAnalyzeResultPop As New frmPGAnalyzeResultPop(Me, Me.workspaceDataList, False)
 
                 frmPGAnalyzeResultPop.ShowDialog()
 
-            Case LawMenuEventType.cmdFWLawView  '법령 목록 클릭
+            Case LawMenuEventType.LawPgEfList  '법령 목록 클릭
 
                 '계획서 데이터 로그인체크
                 Me.workspaceEditorTab.SetEditorDataAllSave()
@@ -939,7 +948,7 @@ Partial Public Class frmMain
                 End If
 
 
-            Case LawMenuEventType.cmdViewContactPG  '제개정문 담당자 
+            Case LawMenuEventType.InfoANC  '제개정문 담당자 
 
                 Dim frmPGLawEFListt As New frmContactInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData)
 
@@ -952,21 +961,21 @@ Partial Public Class frmMain
 
                 Dim frmPGLawEFListt As New frmContactInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData)
 
-            Case LawMenuEventType.cmdViewHisoryPG, LawMenuEventType.cmdCorrectHisoryPG  '제개정문 연혁 입력
+            Case LawMenuEventType.InfoModifiedLaw, LawMenuEventType.cmdCorrectHisoryPG  '제개정문 연혁 입력
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
                 Dim frmPGLawEFListt As New frmHistoryInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData)
                 LawUtilCom.FormShow(frmPGLawEFListt, Me, False, False)
 
-            Case LawMenuEventType.cmdCorrectWebLinkPG, LawMenuEventType.cmdViewWebLinkPG
+            Case LawMenuEventType.InfoLink, LawMenuEventType.cmdViewWebLinkPG
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
                 Dim frmPGViewLink As New frmWebLinkInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData, Me.mainLawRootData)
                 LawUtilCom.FormShow(frmPGViewLink, Me, False, False)
 
-            Case LawMenuEventType.cmdCorrectCommandStepPG
+            Case LawMenuEventType.InfoHistory
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -977,7 +986,7 @@ Partial Public Class frmMain
                 End If
 
 
-            Case LawMenuEventType.cmdCorrectHyperLinkPG   '개정이유 링크
+            Case LawMenuEventType.InfoLinkInsert   '개정이유 링크
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -989,7 +998,7 @@ Partial Public Class frmMain
 
                 End If
 
-            Case LawMenuEventType.cmdCorrectHyperLinkRemovePG
+            Case LawMenuEventType.InfoLinkDel
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -1002,7 +1011,7 @@ Partial Public Class frmMain
                 End If
 
 
-            Case LawMenuEventType.cmdMainOpenAndOpenAnalyze
+            Case LawMenuEventType.LawPgAnalyzer
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
@@ -1062,12 +1071,12 @@ Partial Public Class frmMain
 
                 End If
 
-            Case LawMenuEventType.cmdMainLawmaOpenWord, LawMenuEventType.cmdMainLawmaOpenHanchan, LawMenuEventType.cmdMainLawmaOpenCurrentlaw,
-                LawMenuEventType.cmdMainLawmaOpenNewLawmak, LawMenuEventType.cmdMainLawmaOpenadjunctForm, LawMenuEventType.cmdMainLawmakingPG
+            Case LawMenuEventType.DataAlbeobStan, LawMenuEventType.DataLawStan, LawMenuEventType.DataLawStan2,
+                LawMenuEventType.DataLawStan3, LawMenuEventType.DataLawStan4, LawMenuEventType.DataOrdinGuide
 
                 LawUtilCom.openLawmakingPDF(LawMenuType)
 
-            Case LawMenuEventType.CmdMainHyperDels '하이퍼링크 해제..
+            Case LawMenuEventType.HyperLinkDel '하이퍼링크 해제..
 
                 Me.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.APPLIED_DATA).UtilHwp.removeAllHyperlink()
                 ' After links are removed, underline is turned off across the whole document, not
@@ -1076,7 +1085,7 @@ Partial Public Class frmMain
                 Me.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.APPLIED_DATA).UtilHwp.setUnderLine(False, "", False)
                 Me.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.APPLIED_DATA).UtilHwp.Cancel()
 
-            Case LawMenuEventType.cmdMainCheckOtherLawHyperLink
+            Case LawMenuEventType.HyperLinkSet
 
                 Try
                     LoadingHelper.NowLoading("하이퍼링크 설정", "인용된 다른법령에 링크를 설정합니다.", False, False)
@@ -1128,19 +1137,19 @@ Partial Public Class frmMain
                     LoadingHelper.LoadingClose()
                 End Try
 
-            Case LawMenuEventType.CmdMainPlanRevPlanMITransfor0, LawMenuEventType.CmdMainPlanRevPlanMITransfor1, LawMenuEventType.CmdMainPlanRevPlanMITransfor2, LawMenuEventType.CmdMainPlanRevPlanMITransfor3  'In plan doc convert               
+            Case LawMenuEventType.PlanConvertToGov, LawMenuEventType.PlanConvertToAssG, LawMenuEventType.PlanConvertToAssC, LawMenuEventType.PlanConvertToCou  'In plan doc convert               
                 'In plan doc convert
 
                 Dim planRevType As LawContentPlanType
                 ' Menus 0 to 3 map to FULLPLAN, CHANGECOMPARE, PARTPLAN and PLANEXAMANNO.
                 Select Case LawMenuType
-                    Case LawMenuEventType.CmdMainPlanRevPlanMITransfor0
+                    Case LawMenuEventType.PlanConvertToGov
                         planRevType = LawContentPlanType.FULLPLAN
-                    Case LawMenuEventType.CmdMainPlanRevPlanMITransfor1
+                    Case LawMenuEventType.PlanConvertToAssG
                         planRevType = LawContentPlanType.CHANGECOMPARE
-                    Case LawMenuEventType.CmdMainPlanRevPlanMITransfor2
+                    Case LawMenuEventType.PlanConvertToAssC
                         planRevType = LawContentPlanType.PARTPLAN
-                    Case LawMenuEventType.CmdMainPlanRevPlanMITransfor3
+                    Case LawMenuEventType.PlanConvertToCou
                         planRevType = LawContentPlanType.PLANEXAMANNO
                 End Select
 
@@ -1163,13 +1172,13 @@ Partial Public Class frmMain
                 Me.mainBackWorker.LawContentButtons(False)
 
 
-            Case LawMenuEventType.cmdMainBatchJob  '일괄작업다이어로그
+            Case LawMenuEventType.BatchJob  '일괄작업다이어로그
 
                 Dim frmBatchJobPop As New frmBatchJobPop(Me, Me.workspaceDataList, 0)
 
                 LawUtilCom.FormShow(frmBatchJobPop, Me, False, False)
 
-            Case LawMenuEventType.cmdMainMakeErrorReport
+            Case LawMenuEventType.ErrorReport
 
                 frmErrorReportList.workspaceDataList = Me.workspaceDataList
 
@@ -1200,5 +1209,10 @@ Partial Public Class frmMain
 
 #End Region
 
+
+    ''' <summary>The article-list entries kept when the list is rebuilt: all but those of attached tables and forms, which are listed anew.</summary>
+    Private Function conditionControl(ByVal item As LawViewDataLawListItem) As Boolean
+        Return item.lawViewType <> LawViewType.BYELAW AndAlso item.lawViewType <> LawViewType.FORM
+    End Function
 
 End Class

@@ -33,7 +33,6 @@ Partial Public Class frmMakeEfDatePop
     Dim isUpdateSpecB As Boolean = False
     Dim isUpdateSpecD As Boolean = False
 
-    Private Property workspaceDataList As LawViewMainList
     Private Property checkMarksSelection As GridCheckMarksSelection
 
     Public Sub New(ByVal workspaceDataList As LawViewMainList, ByVal efDateContents As String)
@@ -208,7 +207,10 @@ Partial Public Class frmMakeEfDatePop
         End If
     End Sub
 
-    Public Sub updateDateComboD()
+    Public Sub updateDateComboD() Handles cmb_specDate_Y_D.SelectedIndexChanged, cmb_specDate_M_D.SelectedIndexChanged, cmb_specDate_D_D.SelectedIndexChanged
+        ' Rebuilding the day list changes the selection again; the flag keeps that from re-entering.
+        If isUpdateSpecD Then Exit Sub
+        isUpdateSpecD = True
         Dim day As Integer = Now.Day
         Dim year As Integer = Now.Year
         Dim month As Integer = Now.Month
@@ -227,10 +229,14 @@ Partial Public Class frmMakeEfDatePop
         If cmb_specDate_D_D.Properties.Items.Count < day Then
             day = cmb_specDate_D_D.Properties.Items.Count
         End If
+        cmb_specDate_D_D.SelectedIndex = day - 1
+        isUpdateSpecD = False
 
     End Sub
 
-    Public Sub updateDateComboB()
+    Public Sub updateDateComboB() Handles cmb_specDate_Y_B.SelectedIndexChanged, cmb_specDate_M_B.SelectedIndexChanged, cmb_specDate_D_B.SelectedIndexChanged
+        If isUpdateSpecB Then Exit Sub
+        isUpdateSpecB = True
         Dim day As Integer = Now.Day
         Dim year As Integer = Now.Year
         Dim month As Integer = Now.Month
@@ -247,6 +253,8 @@ Partial Public Class frmMakeEfDatePop
         If cmb_specDate_D_B.Properties.Items.Count < day Then
             day = cmb_specDate_D_B.Properties.Items.Count
         End If
+        cmb_specDate_D_B.SelectedIndex = day - 1
+        isUpdateSpecB = False
     End Sub
 
     Public Sub updateDateCombo(ByVal cmb_day As DevExpress.XtraEditors.ComboBoxEdit, ByVal year As Integer, ByVal month As Integer)

@@ -15,7 +15,6 @@ Partial Public Class frmPG
     Private gv_GZT_SEQ As String = ""
 
 
-    Private Property MainLawData As Biz.Structure.View.LawViewMainLawData
 
     Public Sub New(Optional ByVal MainLawData As Biz.Structure.View.LawViewMainLawData = Nothing)
         InitializeComponent()

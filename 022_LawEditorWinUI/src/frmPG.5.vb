@@ -12,7 +12,6 @@ Imports System.Web
 Partial Public Class frmPG
    Inherits DevExpress.XtraEditors.XtraForm
 
-   Private WithEvents MainLawData As LawViewMainLawData                         '법령 Data
 
    ''' <summary>
    ''' Only the first result row is used. With no rows, title and name keep the values the caller

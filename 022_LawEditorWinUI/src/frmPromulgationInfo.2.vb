@@ -30,7 +30,7 @@ Partial Public Class frmPromulgationInfo
 
         InitializeComponent()
 
-        FrameWork.Com.LawUtilCom.LawFormInit(Me.Controls)
+        LawUtilCom.LawFormInit(Me.Controls)
         Me.LawViewList = LawViewList
         Me.LawViewData = LawViewData
         Me.revCoreData = revCoreData

@@ -25,7 +25,7 @@ Partial Public Class frmRelRevisionList
         InitializeComponent()
         Me.workspaceDataList = workspaceDataList
         '전역적으로 사용되는 컨트롤러의 변수들을 정의
-        FrameWork.Com.LawUtilCom.LawFormInit(Me.Controls)
+        LawUtilCom.LawFormInit(Me.Controls)
         AddHandler GridView1.MouseDown, AddressOf GridView1_MouseDown
     End Sub
 
@@ -476,4 +476,9 @@ Partial Public Class frmRelRevisionList
         Me.Visible = False
 
     End Sub
+    ''' <summary>The point pressed, for the double click's hit test.</summary>
+    Private Sub GridView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        mMouseHitPoint = New Point(e.X, e.Y)
+    End Sub
+
 End Class

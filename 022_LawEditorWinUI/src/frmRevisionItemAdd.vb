@@ -21,8 +21,8 @@ Public Class frmRevisionItemAdd
         Me.workspaceDataList = workspaceDataList
 
         '2011.01.28 일괄폰트 변경
-        FrameWork.Com.LawUtilCom.LawFormInit(Controls)
-        FrameWork.Com.LawUtilCom.LawFormInit(Me)
+        LawUtilCom.LawFormInit(Controls)
+        LawUtilCom.LawFormInit(Me)
 
     End Sub
 

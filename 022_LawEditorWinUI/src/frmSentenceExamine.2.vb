@@ -37,7 +37,6 @@ Partial Public Class frmSentenceExamine
     Dim RowColorChk As Boolean = False
 
 
-    Public Property HwpData As String
     Dim x As New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
 #End Region
 #Region "생성자"

@@ -9,11 +9,9 @@ Partial Public Class uADDetailSearch
     Public rowCnt As Integer = 1
     Public tableRowCnt As Integer = 0 ' 표번호 조회
     Public NextPageCnt As Integer = 2
-    Public Property workspaceDataList() As Biz.Structure.View.LawViewMainList
 
     Public revCoreData As New Biz.Structure.RevCoreData(Nothing)
 
-    Public Property HwpData() As String
 
 #End Region
 

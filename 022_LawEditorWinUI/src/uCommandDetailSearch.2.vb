@@ -15,9 +15,7 @@ Partial Public Class uCommandDetailSearch
     Public rowCnt As Integer = 1
     Public tableRowCnt As Integer = 0
     Public NextPageCnt As Integer = 2
-    Public Property workspaceDataList As LawViewMainList
     Public revCoreData As RevCoreData = New RevCoreData(Nothing)
-    Public Property HwpData As String
 
     Public Sub uContentsDetailSearch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

@@ -9,7 +9,6 @@ Partial Public Class uCommandDetailSearch
     Public lawSubType As String
     '' 기존 컨트롤 내용
     Public strStartData As String
-    Public revCoreData As LawEditor.Biz.Structure.RevCoreData
 
     Public Property HwpData As String
 

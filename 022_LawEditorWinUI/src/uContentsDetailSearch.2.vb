@@ -151,32 +151,30 @@ Partial Public Class uContentsDetailSearch
     End Sub
 #End Region
 
-    Public Property HwpData As String
 
 
-    Dim referIndexDesc_gv As String = ""
+    Friend referIndexDesc_gv As String = ""
     ''' <summary>
     ''' Search flags are kept as "Y"/"N" strings, not Booleans.
     ''' </summary>
-    Dim is_selectBody_gv As String = "N"
-    Dim is_selectAD_gv As String = "N"
-    Dim is_selectAT_gv As String = "N"
-    Dim is_selectFM_gv As String = "N"
-    Dim is_selectMainDesc_gv As String = "N"
-    Dim is_selectReason_gv As String = "N"
-    Dim is_selectIncludeRvsCommand_gv As String = "N"
-    Dim is_selectIncludeRvsContents_gv As String = "N"
+    Friend is_selectBody_gv As String = "N"
+    Friend is_selectAD_gv As String = "N"
+    Friend is_selectAT_gv As String = "N"
+    Friend is_selectFM_gv As String = "N"
+    Friend is_selectMainDesc_gv As String = "N"
+    Friend is_selectReason_gv As String = "N"
+    Friend is_selectIncludeRvsCommand_gv As String = "N"
+    Friend is_selectIncludeRvsContents_gv As String = "N"
 
     '계획조문 비계획조문 조회여부에 따른 검색시간 조건 주가 변수 start
-    Dim is_incPlanJo_gv As String = "N"
-    Dim strStartDate As String = "19010101"
+    Friend is_incPlanJo_gv As String = "N"
+    Friend strStartDate As String = "19010101"
     '계획조문 비계획조문 조회여부에 따른 검색시간 조건 주가 변수 end
 
     Private has_message_alert As Boolean = False
     Private requestHttp As HttpWebHelper
-    Private reqHttpWebServer As HttpWebHelper.HttpWebServerType = HttpWebHelper.HttpWebServerType.Main
+    Friend reqHttpWebServer As HttpWebHelper.HttpWebServerType = HttpWebHelper.HttpWebServerType.Main
 
-    Public Property workspaceDataList As LawViewMainList
     Dim reqJobTitle_gv As String = "조문내용 검색"
     Private doForceToSearch As Boolean = False
 

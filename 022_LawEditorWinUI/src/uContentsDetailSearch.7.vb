@@ -16,7 +16,6 @@ Partial Public Class uContentsDetailSearch
 
 #Region "멤버변수|"   '멤버
 
-    Public revCoreData As LawEditor.Biz.Structure.RevCoreData
 
 #End Region
 
@@ -312,6 +311,5 @@ Partial Public Class uContentsDetailSearch
 
     Public Delegate Sub DGSetTotList(ByVal law_count As Integer, ByVal jo_count As Integer)
     Public Delegate Sub DgSearchPopShow(ByVal sData As String, ByVal fileName As String)
-    Private Delegate Sub setLabelVisableDelegate(ByVal visible As Boolean)
 
 End Class

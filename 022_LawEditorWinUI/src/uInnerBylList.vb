@@ -386,6 +386,10 @@ Public Class uInnerBylList
         setAtFmList(True)
     End Sub
 
+    Private Sub GridView2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridView2.MouseDown
+        mMouseHitPoint = New Point(e.X, e.Y)
+    End Sub
+
     Private Sub GridView2_DoubleClick(sender As System.Object, e As System.EventArgs) Handles GridView2.DoubleClick
         Grid_Download_Chk(0)
     End Sub

@@ -41,8 +41,6 @@ Partial Public Class uJobCreateStyleHwp
     Friend WithEvents btnTest As System.Windows.Forms.Button
     Friend WithEvents LayoutControlItem26 As DevExpress.XtraLayout.LayoutControlItem
 
-    ' WorkspaceData 객체 리스트
-    Private WithEvents _workspaceDataList As LawViewMainList               ' GridControl 에 바인딩될 데이타 소스
 
     ''' <summary>
     ''' At class level Dim declares a Private field, so this form reference is visible only within
@@ -61,11 +59,5 @@ Partial Public Class uJobCreateStyleHwp
     ''' assigns it.
     ''' </summary>
     Dim dt_styleLawDocList As DataTable
-    ''' <summary>
-    ''' Because this field is WithEvents, assigning a new selection object detaches the
-    ''' Handles-clause handlers from the old one and attaches them to the new one. Setting it to
-    ''' Nothing leaves no handlers attached.
-    ''' </summary>
-    Private WithEvents _gridCheckMarksSelection As GridCheckMarksSelection
 
 End Class

@@ -86,6 +86,10 @@ Partial Class uKlawSearchEdit
 
     End Sub
 
+    Private Sub GrdLwList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GrdLwList.MouseDown
+        mMouseHitPoint = New Point(e.X, e.Y)
+    End Sub
+
     ''' <summary>
     ''' The hit test uses the stored mMouseHitPoint, not the event arguments. Only a double click
     ''' inside a row starts a workspace.

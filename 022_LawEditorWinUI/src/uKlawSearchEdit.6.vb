@@ -11,7 +11,6 @@ Imports LawEditor.Util.Com
 Partial Public Class uKlawSearchEdit
   Inherits System.Windows.Forms.UserControl
 
-  Public Property workspaceDataList As LawViewMainList
 
   Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 

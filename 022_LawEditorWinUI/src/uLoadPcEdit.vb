@@ -176,11 +176,11 @@ Public Class uLoadPcEdit
                 Try
                     lawMainHwpEdit.UtilHwp.Open(newLawFilePath, OpenModeType.Readonly, False)
                     LoadingHelper.ProgressBarPerformStep(22)
-                    lawMainHwpEdit.UtilHwp.MovePos(MoveDirection.DocumentBegin)
+                    lawMainHwpEdit.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile)
                     ' Two paragraph breaks are inserted after the first line before the data is
                     ' captured, so every paragraph position found below is counted in this altered
                     ' text.
-                    lawMainHwpEdit.UtilHwp.MovePos(MoveDirection.MoveLineEnd)
+                    lawMainHwpEdit.UtilHwp.MovePos(MOVE_POS_E.moveEndOfLine)
                     lawMainHwpEdit.UtilHwp.InsertEnter(True)
                     lawMainHwpEdit.UtilHwp.InsertEnter(True)
                     lawMainDocHwpData = lawMainHwpEdit.UtilHwp.GetData()
@@ -216,7 +216,7 @@ Public Class uLoadPcEdit
                 Using byeoulpyoHwpEdit As New LEHwpEdit
                     Try
                         byeoulpyoHwpEdit.UtilHwp.SetData(lawMainDocHwpData)
-                        byeoulpyoHwpEdit.UtilHwp.MovePos(MoveDirection.DocumentBegin)
+                        byeoulpyoHwpEdit.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile)
                         Dim sP As Integer = 0
                         byeoulpyoHwpEdit.UtilHwp.GetPos(sP, lastPara, lastPos)
                         Dim attachedInfoString As String = ""

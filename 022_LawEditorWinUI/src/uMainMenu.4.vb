@@ -7,9 +7,11 @@ Partial Class uMainMenu
     ''' method twice would make each click run its command twice. Call it once per control instance.
     ''' </summary>
     Private Sub SetMenuType()
-        btnModeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefModify
+        btnModeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ModeChange
         '글 입력/수정 Tag지정
-        menu_barModeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefModify
+        menu_barModeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ModeChange
+        AddHandler btnModeChange.ItemClick, AddressOf btnBar_ItemClick
+        AddHandler menu_barModeChange.ItemClick, AddressOf btnBar_ItemClick
 
         ' These buttons have a drop-down part, and all of them open it through the same handler.
         ' Each one also gets a Click handler below, so the button face and the drop-down arrow go
@@ -29,14 +31,14 @@ Partial Class uMainMenu
         btnPmLawNew.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileNew
         btnPmPGNew.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileNewPG
         menu_barLawNewTest.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileNewTest
-        btnFileOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OpenDlg
-        btnPmOpenListDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OpenListDel
-        btnPmOpenListNotExistDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDelete
-        btnPmServerFileOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadDomain
-        btnFileSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SaveDlg
-        btnPmPcSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Save
-        btnPmPcSaveAs.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SaveAs
-        btnPmServerSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.oServerSave
+        btnFileOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpen
+        btnPmOpenListDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpenListDel
+        btnPmOpenListNotExistDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpenListNotExistDel
+        btnPmServerFileOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpenServerFileOpen
+        btnFileSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSave
+        btnPmPcSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSavePc
+        btnPmPcSaveAs.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSaveAsPC
+        btnPmServerSave.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSaveServer_popSelect
 
         ' Bar items raise ItemClick with a different event-argument type from the Click of editor
         ' buttons, so they go to btnBar_ItemClick and not btnMenu_Click. A new item must be wired
@@ -48,8 +50,8 @@ Partial Class uMainMenu
 
 
         '입력메뉴 버튼
-        btnSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialChr
-        btnTableInsert.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InsertTable
+        btnSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialChrSymbol
+        btnTableInsert.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialTableInsert
         ' These numbering and symbol popup items carry LawSpecialChrType values, not
         ' LawMenuEventType. Any code that reads Tag on these items must check which enum it holds
         ' before casting it.
@@ -77,22 +79,22 @@ Partial Class uMainMenu
         AddHandler btnTableInsert.Click, AddressOf btnMenu_Click
 
 
-        btnPmNewJomun.Tag = LawEditor.FrameWork.Com.LawMenuEventType.NewJomun
-        btnPmNewHang.Tag = LawEditor.FrameWork.Com.LawMenuEventType.NewHang
-        btnForceMoveTo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDelete_Refer
-        btnUpdateMoveFrom.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDone_Refer
-        btnForceExchange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sExchange
-        btnUpdateToDelete.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDone_Delete
-        btnUpdateToAllRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDone
-        btnPmRangeJomun.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeJo
-        btnPmRangeHang.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeHang
-        btnPmRangeBody.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeBody
-        btnPmRangeDanseo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeDanseo
-        btnPmRangeEach.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeEach
-        btnPmRangeIndexEtc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeIndexEtc
-        btnPmRangeTitleEtc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RefSetRangeTitleEtc
-        btnpdateAllChanges.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCorrection
-        btnRangeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sRangeChange
+        btnPmNewJomun.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolNewJomun
+        btnPmNewHang.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolNewHang
+        btnForceMoveTo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolForceToMove
+        btnUpdateMoveFrom.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolUpdateToMove
+        btnForceExchange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolForceToExchange
+        btnUpdateToDelete.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolUpdateToDelete
+        btnUpdateToAllRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolUpdateToAllRev
+        btnPmRangeJomun.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeJomun
+        btnPmRangeHang.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeIndex
+        btnPmRangeBody.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeBody
+        btnPmRangeDanseo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeDanseo
+        btnPmRangeEach.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeIndexEach
+        btnPmRangeIndexEtc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeIndexEtc
+        btnPmRangeTitleEtc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeTitleEtc
+        btnpdateAllChanges.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolBatchChange
+        btnRangeChange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionToolRangeChange
 
         AddHandler btnpdateAllChanges.Click, AddressOf btnMenu_Click
         AddHandler btnRangeChange.Click, AddressOf btnMenu_Click
@@ -104,41 +106,43 @@ Partial Class uMainMenu
 
         ''개정 메뉴버튼
         btnReorderAttaches.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ReorderAttaches
-        ' btnStyling2 and menu_barStyling share FormatSet.
-        btnStyling2.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FormatSet
-        btnHwpTool.Tag = LawEditor.FrameWork.Com.LawMenuEventType.HwpTask
+        ' btnStyling2 and menu_barStyling share OptStyling.
+        btnStyling2.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptStyling
+        btnHwpTool.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptHwpTool
 
         AddHandler btnReorderAttaches.Click, AddressOf btnMenu_Click
         AddHandler btnStyling2.Click, AddressOf btnMenu_Click
         AddHandler btnHwpTool.Click, AddressOf btnMenu_Click
 
-        ' The toolbar, PG and popup buttons share DiffProcess and DiffProcessALL, so each group
+        ' The toolbar, PG and popup buttons share RevisionProProcess and RevisionProProcessAll, so each group
         ' starts the same command from different places. Changing one enum value here affects only
         ' the one control it is assigned to.
-        btnDiffProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcess
-        btnProcessPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcess
-        btnDiffProcessALL.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcessALL
-        btnProcessPGAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcessALL
-        btnPmExec.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcess
-        btnPmExecAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcessALL
+        btnDiffProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcess
+        btnProcessPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcess
+        btnDiffProcessALL.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcessAll
+        btnProcessPGAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcessAll
+        btnPmExec.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcess
+        btnPmExecAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcessAll
         AddHandler btnDiffProcess.Click, AddressOf btnMenu_Click
         AddHandler btnProcessPG.Click, AddressOf btnMenu_Click
         AddHandler btnDiffProcessALL.Click, AddressOf btnMenu_Click
         AddHandler btnProcessPGAll.Click, AddressOf btnMenu_Click
+        AddHandler btnPmExec.ItemClick, AddressOf btnBar_ItemClick
+        AddHandler btnPmExecAll.ItemClick, AddressOf btnBar_ItemClick
 
-        btnFwDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FwDocCreate
-        btnPgDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PgDocCreate
-        btnPgDocBatch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchPgDocCreate
-        ' btnADDocCreate and btnBatchDocCreate carry the same BatchDocCreate value, as does
+        btnFwDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateFw
+        btnPgDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreatePg
+        btnPgDocBatch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreatePgBatch
+        ' btnADDocCreate and btnBatchDocCreate carry the same DocCreateAD value, as does
         ' mnuViewOtherCommand further down.
-        btnADDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchDocCreate
-        btnBatchDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchDocCreate
-        btnConvertPlanToCou.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ConvertPlanToCou
-        btnConvertPlanToGov.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ConvertPlanToGov
-        btnConvertPlanToAssG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ConvertPlanToFwGov
-        btnConvertPlanToAssC.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ConvertPlanToFwCou
-        btnUpdatePlanDoc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanDoc
-        btnSwitchWorksToPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.WorkConvertToPg
+        btnADDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateAD
+        btnBatchDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateAD
+        btnConvertPlanToCou.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanConvertToCou
+        btnConvertPlanToGov.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanConvertToGov
+        btnConvertPlanToAssG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanConvertToAssG
+        btnConvertPlanToAssC.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanConvertToAssC
+        btnUpdatePlanDoc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateLaw
+        btnSwitchWorksToPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawPgEfList
 
 
         AddHandler btnFwDocCreate.Click, AddressOf btnMenu_Click
@@ -157,50 +161,50 @@ Partial Class uMainMenu
         ' the Tag assignment inside this same method.
         AddHandler btnWorkBatchJob.Click, AddressOf btnMenu_Click
 
-        btnUpdatePGLawFiles.Tag = LawEditor.FrameWork.Com.LawMenuEventType.UpdatePgLawFiles
-        btnWorkBatchJob.Tag = LawEditor.FrameWork.Com.LawMenuEventType.WorkBatchJob
-        btnEnDate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.EnDate
-        btnTabeob_Revision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OpenNewAD
-        ' The toolbar button and the bar item both map to LoadADRecent. barBtnLoadADAll is the
-        ' only item in this method mapped to LoadADAll.
-        btnPrevADRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadADRecent
-        barBtnLoadADRecent.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadADRecent
-        barBtnLoadADAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadADAll
+        btnUpdatePGLawFiles.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocUpdatePGFiles
+        btnWorkBatchJob.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchJob
+        btnEnDate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADEnDate
+        btnTabeob_Revision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADTabeob_Revision
+        ' The toolbar button and the bar item both map to ADPrevADRev. barBtnLoadADAll is the
+        ' only item in this method mapped to ADPrevADRevAll.
+        btnPrevADRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADPrevADRev
+        barBtnLoadADRecent.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADPrevADRev
+        barBtnLoadADAll.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADPrevADRevAll
 
         AddHandler btnEnDate.Click, AddressOf btnMenu_Click
         AddHandler btnPrevADRev.Click, AddressOf btnMenu_Click
         AddHandler barBtnLoadADRecent.ItemClick, AddressOf btnBar_ItemClick
         AddHandler barBtnLoadADAll.ItemClick, AddressOf btnBar_ItemClick
         AddHandler btnTabeob_Revision.Click, AddressOf btnMenu_Click
-        btnSearchDetail.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDocmentSchD
-        btnSearchReferInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchReferInfo
-        btnSearchReason.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sSearchReSourceAll
-        btnCheckWord.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sAlbeobReview
-        btnJoCheckContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCreateJoContent
-        btnDocCompare.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCompOld
-        btnBarCheckJoMunOrder.Tag = LawEditor.FrameWork.Com.LawMenuEventType.JoMunOrder
-        btnBarCheckSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCheckSpecialChr
+        btnSearchDetail.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchDetail
+        btnSearchReferInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckReferInfo
+        btnSearchReason.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchReason
+        btnCheckWord.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptAlbeobReview
+        btnJoCheckContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckContents
+        btnDocCompare.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCompare
+        btnBarCheckJoMunOrder.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckJoMunOrder
+        btnBarCheckSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckSpecialChr
         ' btnCheckWord already got a Tag a few lines up. This later assignment replaces it, so
-        ' sCheckWord is the value the button holds after this method. Swapping the two lines
+        ' CheckWord is the value the button holds after this method. Swapping the two lines
         ' changes which command the button runs.
-        btnCheckWord.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCheckWord
+        btnCheckWord.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckWord
 
         btnInfoANC.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoANC
-        btnInfoModifiedLaw.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoBoCheck
+        btnInfoModifiedLaw.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoModifiedLaw
         btnInfoHistory.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoHistory
         btnInfolink.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoLink
-        btnInfolinkInsert.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Infolink_Insert
-        btnInfolinkDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Infolink_Del
-        btnLawPgAnalyzeInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.AnalysisLawSet
+        btnInfolinkInsert.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoLinkInsert
+        btnInfolinkDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InfoLinkDel
+        btnLawPgAnalyzeInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawPgAnalyzeInfo
 
-        ' Both analyzer buttons carry LmsToPg, so they start the same command.
-        btnAnalyzer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LmsToPg
-        btnAnalyzeAncPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LmsToPg
-        ' Login and logout both carry LoginStart, so the Tag alone does not tell the two buttons
+        ' Both analyzer buttons carry LawPgAnalyzer, so they start the same command.
+        btnAnalyzer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawPgAnalyzer
+        btnAnalyzeAncPG.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawPgAnalyzer
+        ' Login and logout both carry TbarLogin, so the Tag alone does not tell the two buttons
         ' apart.
-        btnLogin.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoginStart
-        btnLogout.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoginStart
-        btnErrorReport.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ErrorReportWrite
+        btnLogin.Tag = LawEditor.FrameWork.Com.LawMenuEventType.TbarLogin
+        btnLogout.Tag = LawEditor.FrameWork.Com.LawMenuEventType.TbarLogin
+        btnErrorReport.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ErrorReport
         AddHandler btnErrorReport.Click, AddressOf btnMenu_Click
 
         ' btnBarJomunReview and btnBarCheckRefer get a handler here but no Tag. Their Tag is
@@ -227,101 +231,101 @@ Partial Class uMainMenu
         AddHandler btnAnalyzeAncPG.Click, AddressOf btnMenu_Click
         AddHandler btnLawPgAnalyzeInfo.Click, AddressOf btnMenu_Click
 
-        btnLawInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawInfoPop
-        ' mnuUpdatePGLawFiles shares UpdatePgLawFiles with btnUpdatePGLawFiles above.
-        mnuUpdatePGLawFiles.Tag = LawEditor.FrameWork.Com.LawMenuEventType.UpdatePgLawFiles
+        btnLawInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.TbarInfo
+        ' mnuUpdatePGLawFiles shares DocUpdatePGFiles with btnUpdatePGLawFiles above.
+        mnuUpdatePGLawFiles.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocUpdatePGFiles
 
         menu_barLawSch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDocmentSch
-        ' menu_barDocSch shares sDocmentSchD with btnSearchDetail, while menu_barLawSch uses the
+        ' menu_barDocSch shares SearchDetail with btnSearchDetail, while menu_barLawSch uses the
         ' separate sDocmentSch.
-        menu_barDocSch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sDocmentSchD
-        menu_barSearchAD.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sSelectSource
-        menu_barSearchCommand.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sSelectCommand
+        menu_barDocSch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchDetail
+        menu_barSearchAD.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchAD
+        menu_barSearchCommand.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchCommand
         ' Same value as btnSearchReason, so the menu entry and the button run one command.
-        menu_barSearchReason.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sSearchReSourceAll
-        menu_barCheckReferOtherLaw.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCheckReferOtherLaw
+        menu_barSearchReason.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchReason
+        menu_barCheckReferOtherLaw.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckReferOtherLaw
         menu_barSearchBeReferOtherLaw.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SearchBeReferOtherLaw
-        menu_relTaIndexPop.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sRelTaIndex
+        menu_relTaIndexPop.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RelTaIndexPop
         menu_barMakingGuide.Tag = LawEditor.FrameWork.Com.LawMenuEventType.MakingGuide
-        menu_barCreateContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCreateContent
-        ' Both check-contents bar items map to sCreateJoContent, the same value as
+        menu_barCreateContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CreateContents
+        ' Both check-contents bar items map to CheckContents, the same value as
         ' btnJoCheckContents, so all three start one command.
-        menu_barCheckJoContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCreateJoContent
-        menu_barCheckContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCreateJoContent
-        menu_barCheckReferences.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sExtractReferInfo
-        menu_barHyperLinkDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RemoveHyperLink
-        menu_barHyperLinkSet.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SettingHyperLink
-        menu_barAlbeobReview.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sAlbeobReview
-        menu_barLmStsOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LmStsViewOpen
-        ' menu_barTermRefine maps to sCheckWord, the value btnCheckWord ends up with.
-        menu_barTermRefine.Tag = LawEditor.FrameWork.Com.LawMenuEventType.sCheckWord
+        menu_barCheckJoContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckContents
+        menu_barCheckContents.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckContents
+        menu_barCheckReferences.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckReferList
+        menu_barHyperLinkDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.HyperLinkDel
+        menu_barHyperLinkSet.Tag = LawEditor.FrameWork.Com.LawMenuEventType.HyperLinkSet
+        menu_barAlbeobReview.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptAlbeobReview
+        menu_barLmStsOpen.Tag = LawEditor.FrameWork.Com.LawMenuEventType.openLmSts
+        ' menu_barTermRefine maps to CheckWord, the value btnCheckWord ends up with.
+        menu_barTermRefine.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CheckWord
 
         'sTAG 설정 시작
-        mnuViewOtherCommand.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchDocCreate
-        mnuWorkBatchJob.Tag = LawEditor.FrameWork.Com.LawMenuEventType.WorkBatchJob
-        ' The File menu entries repeat the values of the matching popup buttons: OpenDlg,
-        ' LoadDomain, Save, SaveAs and oServerSave.
-        menu_barFileOpenPc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OpenDlg
-        menu_barFileOpenServer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadDomain
-        menu_barFileSavePc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Save
-        menu_barSaveAs.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SaveAs
-        menu_barFileSaveServer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.oServerSave
+        mnuViewOtherCommand.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateAD
+        mnuWorkBatchJob.Tag = LawEditor.FrameWork.Com.LawMenuEventType.BatchJob
+        ' The File menu entries repeat the values of the matching popup buttons: FileOpen,
+        ' FileOpenServerFileOpen, FileSavePc and FileSaveAsPC; the server save is FileSaveServer_main.
+        menu_barFileOpenPc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpen
+        menu_barFileOpenServer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileOpenServerFileOpen
+        menu_barFileSavePc.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSavePc
+        menu_barSaveAs.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSaveAsPC
+        menu_barFileSaveServer.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FileSaveServer_main
 
-        menu_barLawInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawInfo
-        menu_barUserInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.UserInfo
-        menu_barFwPgInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FwPgInfo
-        menu_barSetCommandInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.CommandInfo
-        menu_barLogin.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoginStart
+        menu_barLawInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.setLawInfo
+        menu_barUserInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.setUserInfo
+        menu_barFwPgInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.setFwPgInfo
+        menu_barSetCommandInfo.Tag = LawEditor.FrameWork.Com.LawMenuEventType.setCommandInfo
+        menu_barLogin.Tag = LawEditor.FrameWork.Com.LawMenuEventType.TbarLogin
 
-        menu_barOptSch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptionSch
-        menu_barSchReplace.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SchReplace
-        ' Same FormatSet value as btnStyling2, so the toolbar and the menu both start the
+        menu_barOptSch.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptSchTool
+        menu_barSchReplace.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptSchReplaceTool
+        ' Same OptStyling value as btnStyling2, so the toolbar and the menu both start the
         ' formatting command.
-        menu_barStyling.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FormatSet
-        menu_barConvertToHangul.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ConvertToHangul
+        menu_barStyling.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptStyling
+        menu_barConvertToHangul.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptionEtcConvertToHangul
 
-        ' menu_barInsertTable and menu_barInsertSpecialChr repeat the InsertTable and SpecialChr
+        ' menu_barInsertTable and menu_barInsertSpecialChr repeat the SpecialTableInsert and SpecialChrSymbol
         ' values of the input buttons above.
-        menu_barInsertTable.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InsertTable
-        menu_barInsertImg.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InsertImg
-        menu_barInsertFormula.Tag = LawEditor.FrameWork.Com.LawMenuEventType.InsertFormula
-        menu_barInsertSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialChr
-        menu_barHorPaper.Tag = LawEditor.FrameWork.Com.LawMenuEventType.HorPaper
-        menu_barVerPaper.Tag = LawEditor.FrameWork.Com.LawMenuEventType.VerPaper
+        menu_barInsertTable.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialTableInsert
+        menu_barInsertImg.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialImgInsert
+        menu_barInsertFormula.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialEquationInsert
+        menu_barInsertSpecialChr.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialChrSymbol
+        menu_barHorPaper.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialHorPaper
+        menu_barVerPaper.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpecialVerPaper
 
         ' The menu entries for the enforcement date and the attached-form revision use the same
         ' values as btnEnDate and btnTabeob_Revision.
-        menu_barEnDate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.EnDate
-        menu_barTabeob_Revision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OpenNewAD
+        menu_barEnDate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADEnDate
+        menu_barTabeob_Revision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADTabeob_Revision
 
-        menu_barPrevADRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LoadADRecent
-        menu_barATFMNew.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Tabeob_New
-        menu_barATFMDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Tabeob_Del
-        menu_barATFMTotalRevision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.TabeobAllRev
-        menu_barATFMMove.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Tabeob_Move
-        menu_barATFMMoveExchange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Tabeob_MoveExchange
-        ' menu_barProcess uses DiffProcess like the toolbar buttons, while menu_barBodyProcess
-        ' uses the separate Process value.
-        menu_barProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DiffProcess
-        menu_barBodyProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.Process
+        menu_barPrevADRev.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ADPrevADRev
+        menu_barATFMNew.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ATFMNew
+        menu_barATFMDel.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ATFMDel
+        menu_barATFMTotalRevision.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ATFMTotalRevision
+        menu_barATFMMove.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ATFMMove
+        menu_barATFMMoveExchange.Tag = LawEditor.FrameWork.Com.LawMenuEventType.ATFMMoveExchange
+        ' menu_barProcess uses RevisionProProcess like the toolbar buttons, while menu_barBodyProcess
+        ' uses the separate RevisionProProcess2 value.
+        menu_barProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcess
+        menu_barBodyProcess.Tag = LawEditor.FrameWork.Com.LawMenuEventType.RevisionProProcess2
 
-        menu_barLawDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PlanDoc
-        ' The FwDocCreate and PgDocCreate entries repeat the toolbar values. menu_barLawDocCreate
-        ' uses PlanDoc, the same value as btnUpdatePlanDoc.
-        menu_barFwDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.FwDocCreate
-        menu_barPgDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PgDocCreate
+        menu_barLawDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateLaw
+        ' The DocCreateFw and DocCreatePg entries repeat the toolbar values. menu_barLawDocCreate
+        ' uses DocCreateLaw, the same value as btnUpdatePlanDoc.
+        menu_barFwDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreateFw
+        menu_barPgDocCreate.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DocCreatePg
         ' menu_barAlbeobReview already received a Tag further up. This assignment runs later and
-        ' replaces it, so AlbeobReview is the value the item holds when btnBar_ItemClick is
+        ' replaces it, so OptAlbeobReview is the value the item holds when btnBar_ItemClick is
         ' reached.
-        menu_barAlbeobReview.Tag = LawEditor.FrameWork.Com.LawMenuEventType.AlbeobReview
-        menu_barPmSpellingCheck.Tag = LawEditor.FrameWork.Com.LawMenuEventType.SpellCheck
-        menu_pastDateCalculator.Tag = LawEditor.FrameWork.Com.LawMenuEventType.PastDate
-        menu_barAlbeobStan.Tag = LawEditor.FrameWork.Com.LawMenuEventType.AlbeobStan
-        menu_barLawStan.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawStan
-        menu_barLawStan2.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawStan2
-        menu_barLawStan3.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawStan3
-        menu_barLawStan4.Tag = LawEditor.FrameWork.Com.LawMenuEventType.LawStan4
-        menu_barOrdinGuide.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OrdinGuide
+        menu_barAlbeobReview.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptAlbeobReview
+        menu_barPmSpellingCheck.Tag = LawEditor.FrameWork.Com.LawMenuEventType.OptionEtcSpellingCheck
+        menu_pastDateCalculator.Tag = LawEditor.FrameWork.Com.LawMenuEventType.pastDateCalculator
+        menu_barAlbeobStan.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataAlbeobStan
+        menu_barLawStan.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataLawStan
+        menu_barLawStan2.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataLawStan2
+        menu_barLawStan3.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataLawStan3
+        menu_barLawStan4.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataLawStan4
+        menu_barOrdinGuide.Tag = LawEditor.FrameWork.Com.LawMenuEventType.DataOrdinGuide
         'sTAG 설정 종료
 
         AddHandler menu_barDocSch.ItemClick, AddressOf btnBar_ItemClick

@@ -100,7 +100,7 @@ Partial Public Class uMainMenu
         btnNewFolder.Name = "btnPmOpenListDel"
         btnNewFolder.Caption = "비우기"
         btnNewFolder.Appearance.Font = fnt
-        btnNewFolder.Tag = LawMenuEventType.RecentFilesDel
+        btnNewFolder.Tag = LawMenuEventType.FileOpenListDel
 
         ' A separator is added only when file entries exist above it.
         If pmOpen.ItemLinks.Count > 0 Then
@@ -113,7 +113,7 @@ Partial Public Class uMainMenu
         btnNewFolder2.Name = "btnPmOpenListNotExistDel"
         btnNewFolder2.Caption = "존재하지 않는 파일 지우기"
         btnNewFolder2.Appearance.Font = fnt
-        btnNewFolder2.Tag = LawMenuEventType.RecentFilesNotExistDel
+        btnNewFolder2.Tag = LawMenuEventType.FileOpenListNotExistDel
         pmOpen.AddItem(btnNewFolder2)
 
 
@@ -121,7 +121,7 @@ Partial Public Class uMainMenu
         btnServerOpen.Name = "btnPmServerFileOpen"
         btnServerOpen.Caption = "서버에서 불러오기"
         btnServerOpen.Appearance.Font = fnt
-        btnServerOpen.Tag = LawMenuEventType.ServerFileOpen
+        btnServerOpen.Tag = LawMenuEventType.FileOpenServerFileOpen
         pmOpen.AddItem(btnServerOpen)
 
     End Sub
@@ -222,7 +222,7 @@ Partial Public Class uMainMenu
     Public Sub SetBtnGrpConfig()
         If workspaceDataList Is Nothing Then Exit Sub
 
-        LawUtilCom.SuspendLayout(Me)
+        LawUtilCom.SuspendLayout(Me, True)
 
         Dim btnGrpList As List(Of String) = LawEditorProgramInfo.LawConfigBtnGrp
         Dim btnGrpExcept As List(Of String) = LawEditorProgramInfo.LawConfigBtnGrpExcept

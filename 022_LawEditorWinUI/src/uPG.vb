@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports LawEditor.FrameWork.Com.IGwanbo
 Imports LawEditor.FrameWork
 Imports LawEditor.FrameWork.Com
 

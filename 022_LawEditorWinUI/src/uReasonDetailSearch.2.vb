@@ -8,8 +8,6 @@ Partial Public Class uReasonDetailSearch
 #End Region
 
 #Region " 초기 구성 : 생성자, Form Load, 초기화 관련 Function"
-    Public Property workspaceDataList As Biz.Structure.View.LawViewMainList
-    Public Property HwpData As String
     Private rowCnt As Integer = 1
     Private tableRowCnt As Integer = 0
     Private NextPageCnt As Integer = 2

@@ -29,10 +29,10 @@ Partial Public Class uReferCheckOtherLaw
 
         ' This must also follow InitializeComponent, because gv_referList has to exist before the
         ' check-mark selection helper is attached to it.
-        gridCheckMarksSelection = New CheckRefer.GridCheckMarksSelection(gv_referList)
+        gridCheckMarksSelection = New GridCheckMarksSelection(gv_referList)
 
         '법령공통 UI
-        FrameWork.Com.LawUtilCom.LawFormInit(Me.Controls)
+        LawUtilCom.LawFormInit(Me.Controls)
 
         saveFD.Title = "인용조문 참조검사"
     End Sub

@@ -19,8 +19,6 @@ Partial Public Class uReferCheckOtherLaw
 
 
 #Region "인스턴스 변수 선언부"
-    Private workspaceDataList As LawEditor.Biz.Structure.View.LawViewMainList ' 화면단에서만 처리할 데이타 모음
-    Private gv_adPartList As List(Of LawEditor.Biz.Structure.LawPart)
 
 #End Region
 

@@ -134,7 +134,5 @@ Partial Public Class uReferCheckOtherLaw
     ''' </summary>
     Dim gv_atHwpDataList As List(Of String)
     Dim gv_fmHwpDataList As List(Of String)
-    Dim gv_bodyPartList As List(Of Biz.Structure.LawPart)
-    Dim gv_adPartList As List(Of Biz.Structure.LawPart)
     Dim gv_atfmInfoList As DataTable
 End Class

@@ -54,7 +54,7 @@ Partial Public Class uRelRevisionSampling
 
         ' Check-mark selection is attached only to the other-law grid, not to the word-change
         ' grid.
-        gridCheckMarksSelection = New LawEditor.FrameWork.Com.GridCheckMarksSelection(Me.gv_otherLawList)
+        gridCheckMarksSelection = New GridCheckMarksSelection(Me.gv_otherLawList)
 
         '바로 삭제하면 에러나서 일단 견디고~
         LawBtn1.Visible = False

@@ -12,9 +12,7 @@ Imports DevExpress.XtraGrid.Views.Grid.ViewInfo
 Partial Public Class uRelRevisionSampling
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Public Property workspaceDataList As LawViewMainList
 
-    Public Property LawIDNow As String
 
     Private Sub LawDataDown(ByVal DataItem As DataRow, ByVal bExec As Boolean)
         '다른 법령 이벤트 또는 클립보드
@@ -405,6 +403,10 @@ Partial Public Class uRelRevisionSampling
 
         MainLawDataTabeob.LawViewLawSubUtil(LawViewType.개정법령).LawDataAdd(LawName, "본문1", True, KlawDocParser.m_style_hwpd_ori, FILE_PATH, FILE_PATH)
 
+    End Sub
+
+    Private Sub gv_otherLawList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gv_otherLawList.MouseDown
+        mMouseHitPoint = New Point(e.X, e.Y)
     End Sub
 
     Private Sub GridView2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gv_otherLawList.DoubleClick

@@ -56,6 +56,14 @@ Partial Public Class uScheduleList
         End If
     End Sub
 
+    Private Sub btn_executeJob_Click(sender As Object, e As EventArgs) Handles btn_executeJob.Click
+        ' 지금실행: asks the server to run the chosen job command now, on the same parameters as the search.
+        Dim jobHelper As New FrameWork.Com.HttpWebHelper(FrameWork.Com.HttpWebHelper.HttpWebHelperType.createJobExecute, FrameWork.Com.HttpWebHelper.HttpWebServerType.ApiServer)
+        jobHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.SelectedText)
+        jobHelper.WebParameter.Add("TARGET_CHANNEL", "CLIENT")
+        jobHelper.HttpWebRequest()
+    End Sub
+
 #End Region
 
 End Class

@@ -19,10 +19,8 @@ Partial Public Class uSubCheckAndReplaceWords
 #End Region
 
 
-    Public WithEvents LawViewMainLawData As LawEditor.Biz.Structure.View.LawViewMainLawData '법편집 본문 뷰
 
 #Region "전역변수"
-    Private WithEvents EasyLawTable As DataTable
 #End Region
 
 #Region "전역함수"
@@ -386,7 +384,7 @@ Partial Public Class uSubCheckAndReplaceWords
         If e.KeyCode = Keys.Enter Then Call LbtnWordSearch_Click(sender, New EventArgs)
     End Sub
 
-    Private Sub getSelctRow()
+    Private Sub getSelctRow() Handles GridControl2.MouseClick
         ' A focused grid row is required. Column 5 holds the document ID and column 4 the position
         ' passed to SetPos.
         returnDr = Me.GridView2.GetFocusedDataRow

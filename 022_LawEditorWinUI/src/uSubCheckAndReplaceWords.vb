@@ -39,7 +39,6 @@ Partial Class uSubCheckAndReplaceWords
 
     Public LeHwpEditMain1 As LEHwpEdit
 
-    Friend WithEvents LawViewMainLawData As LawEditor.Biz.Structure.View.LawViewMainLawData
 
     ''' <summary>
     ''' This field is Public and stays Nothing until something assigns it. No instance is created

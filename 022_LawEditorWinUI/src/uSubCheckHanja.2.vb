@@ -22,7 +22,6 @@ Partial Public Class uSubCheckHanja
     Dim x As New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
     Dim bSetUnderline As Boolean = False
 
-    Public Property HwpData As String
 
 
     Public Sub New(ByVal MainHwpCtrl As LEHwpEdit)
@@ -233,6 +232,12 @@ Partial Public Class uSubCheckHanja
     Private Sub GridView4_CalcRowHeight(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles GridView4.CalcRowHeight
         e.RowHeight = 19
     End Sub
+    Private Sub GridControl3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridControl3.MouseClick
+        ' A click picks a word as the arrow keys do.
+        InsertSelectRow()
+        SelectChangeWords()
+    End Sub
+
     '단어 리스트에서 방향키 사용시
     Private Sub GridControl3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridControl3.KeyUp
 

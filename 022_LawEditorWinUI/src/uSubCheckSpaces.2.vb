@@ -4,7 +4,6 @@ Imports LawEditor.FrameWork.Com
 Partial Public Class uSubCheckSpaces
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Public Property HwpData As String
 
     Public Sub New(MainHwpCtrl As FrameWork.HwpControl.LEHwpEdit)
         ' 이 호출은 디자이너에 필요합니다.
@@ -243,6 +242,12 @@ Partial Public Class uSubCheckSpaces
     Private Sub GridView4_CalcRowHeight(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs)
         '' 행높이 조정
         e.RowHeight = 19
+    End Sub
+
+    Private Sub GridControl3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridControl3.MouseClick
+        ' A click picks a word as the arrow keys do.
+        InsertSelectRow()
+        SelectChangeWords()
     End Sub
 
     Private Sub GridControl3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridControl3.KeyUp

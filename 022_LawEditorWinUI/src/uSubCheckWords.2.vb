@@ -7,7 +7,6 @@ Imports DevExpress.XtraEditors.Repository
 Partial Public Class uSubCheckWords
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Public Property HwpData As String
 
     Dim table As DataTable = New DataTable()
     Dim table2 As DataTable = New DataTable()

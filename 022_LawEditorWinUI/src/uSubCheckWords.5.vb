@@ -254,6 +254,12 @@ Partial Public Class uSubCheckWords
         End Try
     End Sub
 
+    Private Sub GridControl3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridControl3.MouseClick
+        ' A click picks a word: its choices are listed and it is found in the document.
+        Call InsertSelectRow()
+        FindText(True)
+    End Sub
+
     Private Sub LbtnNextWord_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LbtnNextWord.Click
         Dim dt As DataTable = GridControl3.DataSource
 

@@ -6,7 +6,6 @@ Imports LawEditor.FrameWork
 Partial Public Class uSubCheckWordsNew
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Public Property HwpData As String
 
     Private table As New DataTable
     Private table2 As New DataTable
@@ -353,6 +352,12 @@ Partial Public Class uSubCheckWordsNew
 
     Private Sub GridView4_CalcRowHeight(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles GridView4.CalcRowHeight
         e.RowHeight = 19
+    End Sub
+
+    Private Sub GridControl3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridControl3.MouseClick
+        ' A click picks a word as the arrow keys do.
+        InsertSelectRow()
+        SelectChangeWords()
     End Sub
 
     Private Sub GridControl3_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridControl3.KeyUp

@@ -221,7 +221,7 @@ Partial Public Class uSubCheckWordsNew
 
             ElseIf chk = False Then
                 If MessageHelper.openMessageYesNo("알법검토가 끝났습니다 다시한번 검토하시겠습니까?") = Windows.Forms.DialogResult.No Then
-                    CType(ParentForm, frmMain).workspaceEditorTab.LawReviewView(LawReviewType.GNS, False) = False
+                    CType(ParentForm, frmMain).workspaceEditorTab(LawReviewType.GNS, 0) = False
                     Exit Sub
                 Else
                     EzLawTerm()

@@ -599,10 +599,10 @@ NextRow:
                         newRow.Item(1) = newRow.Item(1).ToString.Substring(1)
                         newRow.Item(2) = newRow.Item(1)
                         newRow.Item(11) = newRow.Item(11).ToString.Substring(1).Replace("/ (", "/ ")
-                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = Globalization.UnicodeCategory.OtherLetter Then
-                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = Globalization.UnicodeCategory.LowercaseLetter Then
-                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = Globalization.UnicodeCategory.UppercaseLetter Then
-                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = Globalization.UnicodeCategory.DecimalDigitNumber Then
+                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = System.Globalization.UnicodeCategory.OtherLetter Then
+                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = System.Globalization.UnicodeCategory.LowercaseLetter Then
+                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = System.Globalization.UnicodeCategory.UppercaseLetter Then
+                    ElseIf Char.GetUnicodeCategory(newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1)) = System.Globalization.UnicodeCategory.DecimalDigitNumber Then
                     ElseIf newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1) = "」" Or newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1) = "』" Or newRow.Item(1).ToString.ToLower.Trim.EndsWith("no.") Or newRow.Item(1).ToString.ToLower.Trim.EndsWith(").") Or newRow.Item(1).ToString.Trim.Chars(newRow.Item(1).ToString.Trim.Length - 1) = ")" Then
                     Else
                         newRow.Item(1) = newRow.Item(1).ToString.Substring(0, newRow.Item(1).ToString.Length - 1)

@@ -244,7 +244,7 @@ Partial Public Class uSubCheckWordsRep
             If chk = False Then
                 Dim result As Boolean = MessageHelper.openMessageYesNo("알법검토가 끝났습니다 다시한번 검토하시겠습니까?", MessageHelper.DialogType.Message) = Windows.Forms.DialogResult.No
                 If result Then
-                    DirectCast(Me.ParentForm, frmMain).workspaceEditorTab.DockingControl(LawReviewType.KnowLawReview, 0) = False
+                    DirectCast(Me.ParentForm, frmMain).workspaceEditorTab(LawReviewType.KnowLawReview, 0) = False
                     Exit Sub
                 End If
                 checkTargetWord()
@@ -394,6 +394,114 @@ Partial Public Class uSubCheckWordsRep
         End Try
 
 
+    End Sub
+
+    Private Sub btnCheck_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCheck.Click
+        ' 검토: rebuilds the term list for the chosen target.
+        checkTargetWord()
+    End Sub
+
+    Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSearch.Click
+        If gc_findWordList.DataSource Is Nothing Then
+            MessageHelper.openMessageBox("추출된 검토용어가 없습니다" & vbCrLf & "검토용어 추출 버튼을 누르세요")
+        Else
+            SearchWord()
+        End If
+    End Sub
+
+    Private Sub TxtSearchWord_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles TxtSearchWord.KeyUp
+        If e.KeyCode = Keys.Enter Then btnSearch_Click(sender, e)
+    End Sub
+
+    Private Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
+        If gv_findWordList.GetFocusedDataSourceRowIndex() < gv_findWordList.RowCount Then
+            gv_findWordList.FocusedRowHandle = gv_findWordList.FocusedRowHandle + 1
+            setChoiceWord()
+            SelectChangeWords()
+        End If
+    End Sub
+
+    Private Sub gc_findWordList_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles gc_findWordList.KeyUp
+        ' KeyUp comes after the grid moved its focus, so the choices follow the new row.
+        If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.PageDown Or e.KeyCode = Keys.PageUp Then
+            setChoiceWord()
+            SelectChangeWords()
+        End If
+    End Sub
+
+    Private Sub gc_findWordList_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles gc_findWordList.MouseClick
+        setChoiceWord()
+        SelectChangeWords()
+    End Sub
+
+    Private Sub gv_choiceWordList_CalcRowHeight(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles gv_choiceWordList.CalcRowHeight
+        e.RowHeight = 19
+    End Sub
+
+    Private Sub gv_choiceWordList_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles gv_choiceWordList.FocusedRowChanged
+        ' With one choice the replace handlers keep the word setChoiceWord read.
+        If gv_choiceWordList.RowCount > 1 Then
+            Replace_Word = CStr(gv_choiceWordList.GetRowCellValue(gv_choiceWordList.GetSelectedRows(0), "col_sub_repWord"))
+        End If
+    End Sub
+
+    Private Sub gv_choiceWordList_RowClick(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowClickEventArgs) Handles gv_choiceWordList.RowClick
+        ' Column 18 is the check mark; only the clicked choice keeps it.
+        For k As Integer = 0 To gv_choiceWordList.RowCount - 1
+            InsertSelectTable.Rows(k).Item(18) = (gv_choiceWordList.FocusedRowHandle = k)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the row's occurrence with the chosen word, marks the row 변경완료 and colours the new
+    ''' word (changed True), or puts the original word back and marks it 확인완료 (changed False).
+    ''' </summary>
+    Private Sub swapWord(ByVal dr As DataRow, ByVal changed As Boolean)
+        FindText(True, dr)
+        Dim hwp As UtilHwpCtrl = DirectCast(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.BasicLawClass).UtilHwp
+        If changed Then
+            hwp.ReplaceOneString(dr("val2").ToString.Trim(), Replace_Word.Trim)
+        Else
+            hwp.ReplaceOneString(dr("UserSelection").ToString, dr("val2").ToString.Trim)
+        End If
+        hwp.Cancel()
+        dr(15) = If(changed, "변경완료", "확인완료")
+        dr("UserSelection") = If(changed, Replace_Word, "")
+        btnReplaceWord.Enabled = Not changed
+        btnReplaceWordAll.Enabled = Not changed
+        gc_choiceWordList.Enabled = Not changed
+        btnRestoreWord.Enabled = changed
+        FindText(True, dr)
+        hwp.setFontColor(If(changed, ConsoleColor.Blue, ConsoleColor.Black), , False)
+    End Sub
+
+    Private Sub btnReplaceWord_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReplaceWord.Click
+        Try
+            swapWord(gv_findWordList.GetFocusedDataRow(), True)
+        Catch ex As Exception
+            MessageHelper.openMessageBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnReplaceWordAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReplaceWordAll.Click
+        Try
+            Dim dr As DataRow = gv_findWordList.GetFocusedDataRow()
+            swapWord(dr, True)
+            ' The other rows of the same term that are not yet changed get the same word.
+            For i As Integer = 0 To gv_findWordList.RowCount - 1
+                Dim other As DataRow = gv_findWordList.GetDataRow(i)
+                If other IsNot dr AndAlso other(1).ToString = dr(1).ToString AndAlso other(15).ToString <> "변경완료" Then
+                    swapWord(other, True)
+                End If
+            Next
+            FindText(True, dr)
+        Catch ex As Exception
+            MessageHelper.openMessageBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnRestoreWord_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRestoreWord.Click
+        swapWord(gv_findWordList.GetFocusedDataRow(), False)
     End Sub
 
     Private Sub gv_findWordList_RowStyle(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs) Handles gv_findWordList.RowStyle

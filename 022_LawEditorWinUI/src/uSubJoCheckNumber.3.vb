@@ -2,9 +2,7 @@ Partial Public Class uSubJoCheckNumber : Inherits UserControl
 
     Private workspaceDataList As Biz.Structure.View.LawViewMainList
 
-    Public revCoreData As Biz.Structure.RevCoreData
 
-    Private errorList_joContext As List(Of Biz.Structure.ErrorCollectData)
 
     ''' <summary>
     ''' Walks the body paragraphs of the loaded HWP text, pairs each with revCoreData's ModifiedPart

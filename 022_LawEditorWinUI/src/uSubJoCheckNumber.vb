@@ -86,7 +86,6 @@ Partial Public Class uSubJoCheckNumber
     ''' A Public field rather than a property, so outside code can replace or clear it at any time
     ''' without this control being notified.
     ''' </summary>
-    Public revCoreData As LawEditor.Biz.Structure.RevCoreData
 
     Private textCorrUtil As TextCorrectUtil
 

@@ -80,7 +80,7 @@ Partial Public Class uSubModifiedDocCheck
 
         '모든 폼 초기화(스킨 적용을 위한 작업)
 
-        LawEditor.FrameWork.Com.LawUtilCom.LawFormInit(Me.Controls)
+        LawUtilCom.LawFormInit(Me.Controls)
     End Sub
     ''' <summary>
     ''' Columns are added only to an empty table. col_order must stay first because the results are

@@ -93,6 +93,5 @@ Partial Class uTitleSearchNSave
 
     Public m_data_tble As DataTable
     Private m_grid_chkm As GridCheckMarksSelection
-    Private Property m_wspc_data_list As LawViewMainList
     Private ParentForm As System.Windows.Forms.Form
 End Class

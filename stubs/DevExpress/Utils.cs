@@ -7,14 +7,18 @@ using System.Windows.Forms;
 
 namespace DevExpress.Utils
 {
-    public enum HorzAlignment { Default, Near, Center }
-    public enum VertAlignment { Default, Center }
+    public enum HorzAlignment { Default, Near, Center, Far }
+    public enum VertAlignment { Default, Top, Center, Bottom }
     public enum Trimming { Default, Character }
 
     public class AppearanceOptions
     {
         public bool UseFont { get; set; }
         public bool UseBackColor { get; set; }
+        public bool UseForeColor { get; set; }
+        public bool UseBorderColor { get; set; }
+        public bool UseImage { get; set; }
+        public bool UseTextOptions { get; set; }
     }
 
     public class TextOptions
@@ -22,6 +26,7 @@ namespace DevExpress.Utils
         public HorzAlignment HAlignment { get; set; }
         public VertAlignment VAlignment { get; set; }
         public Trimming Trimming { get; set; }
+        public WordWrap WordWrap { get; set; }
     }
 
     /// <summary>Colours and font of a control; when it belongs to a control, they are set on it.</summary>
@@ -37,6 +42,22 @@ namespace DevExpress.Utils
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
         public Color ForeColor2 { get; set; }
+        public Color BackColor2 { get; set; }
+        public Color BorderColor { get; set; }
+        public Image Image { get; set; }
+
+        /// <summary>The font controls take when none is set.</summary>
+        public static Font DefaultFont { get; set; } = Control.DefaultFont;
+
+        /// <summary>Back to no settings of its own; the owner takes its parent's colours and font again.</summary>
+        public void Reset()
+        {
+            backColor = foreColor = BackColor2 = ForeColor2 = BorderColor = Color.Empty;
+            font = null;
+            Image = null;
+            Options.UseBackColor = Options.UseForeColor = Options.UseFont = Options.UseBorderColor = Options.UseImage = Options.UseTextOptions = false;
+            if (owner != null) { owner.ResetBackColor(); owner.ResetForeColor(); owner.ResetFont(); }
+        }
 
         public Color BackColor
         {
@@ -47,7 +68,7 @@ namespace DevExpress.Utils
         public Color ForeColor
         {
             get { return foreColor; }
-            set { foreColor = value; if (owner != null) owner.ForeColor = value; }
+            set { foreColor = value; Options.UseForeColor = true; if (owner != null) owner.ForeColor = value; }
         }
 
         public Font Font
@@ -78,6 +99,9 @@ namespace DevExpress.Utils
         readonly ImageList list = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
         ImageCollectionStreamer stream;
 
+        public ImageCollection() { }
+        public ImageCollection(IContainer container) { container?.Add(this); }
+
         public Size ImageSize
         {
             get { return list.ImageSize; }
@@ -96,6 +120,7 @@ namespace DevExpress.Utils
         }
 
         public ImageList.ImageCollection Images => list.Images;
+        internal ImageList List => list;
 
         public void BeginInit() { }
         public void EndInit() { }

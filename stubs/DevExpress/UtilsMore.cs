@@ -23,3 +23,9 @@ namespace DevExpress.Utils
 
     public class SerializableAppearanceObject : AppearanceObject { }
 }
+
+namespace DevExpress.Utils
+{
+    /// <summary>Thrown from an event handler to end the control's own handling of the event.</summary>
+    public class HideException : System.Exception { }
+}

@@ -45,6 +45,7 @@ namespace DevExpress.XtraEditors.Controls
     {
         public RadioGroupItem() { }
         public RadioGroupItem(object value, string description) { Value = value; Description = description; }
+        public RadioGroupItem(object value, string description, bool enabled) : this(value, description) { this.enabled = enabled; }
 
         internal Action Changed;
         bool enabled = true;
@@ -98,6 +99,9 @@ namespace DevExpress.XtraEditors.Controls
 
         public IEnumerator GetEnumerator() => list.GetEnumerator();
     }
+
+    /// <summary>The arguments of a hyperlink editor's OpenLink event.</summary>
+    public class OpenLinkEventArgs : EventArgs { }
 }
 
 namespace DevExpress.XtraEditors
@@ -488,4 +492,10 @@ namespace DevExpress.XtraEditors
     {
         public object ImageList { get; set; }
     }
+}
+
+namespace DevExpress.ZenmeRix.Controls.XtraEditors
+{
+    /// <summary>The group frame under the name some of the program's designers give it.</summary>
+    public class GroupControl : DevExpress.XtraEditors.GroupControl { }
 }

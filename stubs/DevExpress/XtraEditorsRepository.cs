@@ -14,26 +14,15 @@ namespace DevExpress.XtraEditors.Repository
         public void AddRange(RepositoryItem[] items) { base.AddRange(items); }
     }
 
-    /// <summary>The settings every editor here has; with an owner, the appearance and read-only state act on it.</summary>
+    /// <summary>The settings every editor here has; with an owner, the read-only state acts on it.</summary>
     public class RepositoryItemEditor : RepositoryItem
     {
         bool readOnly;
 
         public RepositoryItemEditor() : this(null) { }
 
-        public RepositoryItemEditor(Control owner)
-        {
-            Owner = owner;
-            Appearance = new AppearanceObject(owner);
-        }
+        public RepositoryItemEditor(Control owner) : base(owner) { }
 
-        internal Control Owner { get; }
-        public string Name { get; set; }
-        public AppearanceObject Appearance { get; }
-        public AppearanceObject AppearanceDisabled { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceFocused { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceReadOnly { get; } = new AppearanceObject();
-        public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public bool AutoHeight { get; set; } = true;
         public bool AllowFocused { get; set; } = true;
         public string NullText { get; set; } = "";

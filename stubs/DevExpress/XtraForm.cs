@@ -1,6 +1,7 @@
 // Stand-in for DevExpress.XtraEditors.XtraForm: a System.Windows.Forms.Form.
 using System.Drawing;
 using System.Windows.Forms;
+using DevExpress.LookAndFeel;
 using DevExpress.Utils;
 
 namespace DevExpress.XtraEditors
@@ -10,6 +11,7 @@ namespace DevExpress.XtraEditors
         public XtraForm() { Appearance = new AppearanceObject(this); }
 
         public AppearanceObject Appearance { get; }
+        public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
 
         public ImageLayout BackgroundImageLayoutStore
         {

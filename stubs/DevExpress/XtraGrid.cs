@@ -545,7 +545,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.CellValueChanged += (s, e) => { if (e.RowIndex >= 0) CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnAt(e.ColumnIndex), g[e.ColumnIndex, e.RowIndex].Value)); };
             g.CellBeginEdit += (s, e) => CustomRowCellEdit?.Invoke(this, new CustomRowCellEditEventArgs(e.RowIndex, ColumnAt(e.ColumnIndex), ColumnAt(e.ColumnIndex)?.ColumnEdit));
             g.EditingControlShowing += (s, e) => ShownEditor?.Invoke(this, EventArgs.Empty);
-            g.DoubleClick += (s, e) => DoubleClick?.Invoke(this, e);
+            g.DoubleClick += (s, e) => { try { DoubleClick?.Invoke(this, e); } catch (HideException) { } };
             g.MouseDown += (s, e) => MouseDown?.Invoke(this, e);
             g.Sorted += (s, e) => EndSorting?.Invoke(this, EventArgs.Empty);
             g.Scroll += (s, e) =>

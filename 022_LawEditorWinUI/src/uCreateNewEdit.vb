@@ -1,0 +1,89 @@
+Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.Com.LawTypeDataUtil
+Imports LawEditor.FrameWork.HwpControl
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' A new enactment (제정): the kind and name of the new law give a draft whose body starts with the
+''' name and its first article, and whose supplementary provisions are the basic ones.
+''' </summary>
+Public Class uCreateNewEdit
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Private ReadOnly cmbTopType As New ComboBox()
+    Private ReadOnly cmbLawType As New ComboBox()
+    Private ReadOnly txtLawName As New TextBox()
+
+    Private Class TypeItem
+        Public ReadOnly Value As Object
+        Public ReadOnly Name As String
+        Public Sub New(ByVal value As Object)
+            Me.Value = value
+            Me.Name = UtilLawTypeNameCode.GetLawTypeData(value, TypeStringType.명칭, True)
+        End Sub
+        Public Overrides Function ToString() As String
+            Return Name
+        End Function
+    End Class
+
+    Public Sub New()
+        cmbTopType.DropDownStyle = ComboBoxStyle.DropDownList
+        For Each value As LawTopType In New LawTopType() {LawTopType.Act, LawTopType.Enforcement, LawTopType.Rule, LawTopType.Etc}
+            cmbTopType.Items.Add(New TypeItem(value))
+        Next
+        cmbTopType.SelectedIndex = 0
+        cmbLawType.DropDownStyle = ComboBoxStyle.DropDownList
+        For Each value As LawType In New LawType() {LawType.MainLaw, LawType.President, LawType.OrderMinister, LawType.OrderDepartment,
+                                                    LawType.GuideLine, LawType.Royal, LawType.People, LawType.Constitution, LawType.Etc}
+            cmbLawType.Items.Add(New TypeItem(value))
+        Next
+        cmbLawType.SelectedIndex = 0
+
+        Dim table As TableLayoutPanel = NewRowTable(Me)
+        AddRow(table, "법령 구분", cmbTopType)
+        AddRow(table, "법령 종류", cmbLawType)
+        AddRow(table, "법령명", txtLawName)
+        Dim btnWrite As Button = AddRow(table, Nothing, New Button())
+        btnWrite.Text = "법령안 작성"
+        btnWrite.Dock = DockStyle.Right
+        btnWrite.AutoSize = True
+        AddHandler btnWrite.Click, AddressOf btnWrite_Click
+    End Sub
+
+    Private Sub btnWrite_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim lawName As String = txtLawName.Text.Trim
+        If lawName = "" Then
+            MessageHelper.openMessageBox("법령명을 입력해야 합니다.")
+            Return
+        End If
+        Try
+            Dim workspaceDataList As New LawViewMainList
+            Dim lawData As LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
+            lawData.LawLSID = String.Empty
+            lawData.LawTopType = CType(CType(cmbTopType.SelectedItem, TypeItem).Value, LawTopType)
+            lawData.LawType = CType(CType(cmbLawType.SelectedItem, TypeItem).Value, LawType)
+            lawData.LawRevType = LawRevType.Make
+            lawData.LawName = lawName
+            lawData.LawANCDate = String.Empty
+            lawData.LawEFDate = String.Empty
+            lawData.LawANCNO = String.Empty
+            lawData.LawCPTOFINM = String.Empty
+            lawData.LawinfoXmlString = LawUtilComWork.LawNewFileXmlCreate(lawData)
+
+            Using body As New LEHwpEdit
+                body.UtilHwp.InsertText(lawName & vbCrLf & vbCrLf & "제1조(목적) ")
+                lawData.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.LINE).HwpData = body.UtilHwp.GetData(False)
+            End Using
+            LawUtilCom.BasicADContent(workspaceDataList)
+            lawData.LawContentPlanType = LawContentPlanType.None
+
+            CType(ParentForm, frmMakingTypeSelect).workspaceDataList = workspaceDataList
+            ParentForm.DialogResult = DialogResult.OK
+        Catch ex As ExceptionLaw
+            MessageHelper.openMessageBox(ex.Message)
+        Catch ex As Exception
+            MessageHelper.openMessageBox(LawEditor.FrameWork.Resource.RError.ERR0001, ex)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,201 @@
+Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.HwpControl
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' The editor group of one law in the workspace: a page of editor panes for each work tab, the
+''' list of attached tables and forms, and the key of the document open in each view type. The data
+''' goes between the panes and the law through the LawEditorDataUtil of the view type.
+''' </summary>
+Public Class uDockBylOtherList
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Public Enum EventType
+        ADWrite
+    End Enum
+
+    Public Event OnEditorHwpEnter(ByVal SelectlawWorkDetType As LawWorkDetType)
+    Public Event OnHwpPreviewKeyDown(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs)
+
+    Private ReadOnly panes As New List(Of StLayoutGroupItem)
+    Public ReadOnly UMainDocList As uInnerBylList
+
+    Private ReadOnly pages As New List(Of Panel)
+    Private ReadOnly pnPages As Panel
+    Private ReadOnly lawKeys As New Dictionary(Of LawViewType, String)
+    Private _LawViewMainLawData As LawViewMainLawData
+    Private _SelectLawViewType As LawViewType
+    Private _SelectlawWorkDetType As LawWorkDetType
+
+    Public Sub New()
+        pnPages = New Panel()
+        pnPages.Dock = DockStyle.Fill
+        UMainDocList = New uInnerBylList()
+        UMainDocList.Dock = DockStyle.Left
+        UMainDocList.Visible = False
+        Me.Controls.Add(pnPages)
+        Me.Controls.Add(UMainDocList)
+    End Sub
+
+    Public Property LawViewMainLawData As LawViewMainLawData
+        Get
+            Return _LawViewMainLawData
+        End Get
+        Set(ByVal value As LawViewMainLawData)
+            _LawViewMainLawData = value
+            UMainDocList.LawViewMainLawData = value
+        End Set
+    End Property
+
+    ''' <summary>The view type shown; the attachment list shows beside the tables and forms.</summary>
+    Public Property SelectLawViewType As LawViewType
+        Get
+            Return _SelectLawViewType
+        End Get
+        Set(ByVal value As LawViewType)
+            _SelectLawViewType = value
+            UMainDocList.lawViewType = value
+            UMainDocList.Visible = (value = LawViewType.AT Or value = LawViewType.FM)
+        End Set
+    End Property
+
+    ''' <summary>The kind of work whose pane has the focus; setting it focuses that pane.</summary>
+    Public Property SelectlawWorkDetType As LawWorkDetType
+        Get
+            Return _SelectlawWorkDetType
+        End Get
+        Set(ByVal value As LawWorkDetType)
+            _SelectlawWorkDetType = value
+            Dim item As StLayoutGroupItem = LayoutGroupItem(value)
+            If item IsNot Nothing AndAlso item.LeHwpEdit.Visible Then item.LeHwpEdit.Focus()
+        End Set
+    End Property
+
+    ''' <summary>Every pane of every page.</summary>
+    Public ReadOnly Property LayoutGroupList As List(Of StLayoutGroupItem)
+        Get
+            Return panes
+        End Get
+    End Property
+
+    ''' <summary>The pane of a kind of work, or Nothing.</summary>
+    Public ReadOnly Property LayoutGroupItem(ByVal workDetType As LawWorkDetType) As StLayoutGroupItem
+        Get
+            Return LayoutGroupList.Find(Function(x) x.lawWorkDetType = workDetType)
+        End Get
+    End Property
+
+    ''' <summary>The key of the document open in a view type ("" when none).</summary>
+    Default Public Property Item(ByVal viewType As LawViewType, Optional ByVal bCurrent As Boolean = True) As String
+        Get
+            Dim key As String = ""
+            lawKeys.TryGetValue(viewType, key)
+            Return key
+        End Get
+        Set(ByVal value As String)
+            lawKeys(viewType) = If(value, "")
+        End Set
+    End Property
+
+    Public Function getLawViewData(ByVal viewType As LawViewType, Optional ByVal bCurrent As Boolean = True) As String
+        Return Item(viewType, bCurrent)
+    End Function
+
+    Public Function GetControlDocumentEdit(ByVal viewType As LawViewType, Optional ByVal bCurrent As Boolean = True) As String
+        Return Item(viewType, bCurrent)
+    End Function
+
+    ''' <summary>
+    ''' Builds a page of panes for each work tab: the panes of a tab stand side by side, one for each
+    ''' kind of work the tab lists, headed by its caption.
+    ''' </summary>
+    Public Sub SetEditorGroup(ByVal workTabs As List(Of Dictionary(Of LawWorkDetType, String)))
+        pnPages.Controls.Clear()
+        pages.Clear()
+        panes.Clear()
+        For Each tabConfig As Dictionary(Of LawWorkDetType, String) In workTabs
+            Dim page As New TableLayoutPanel()
+            page.Dock = DockStyle.Fill
+            page.Visible = False
+            page.RowCount = 1
+            page.ColumnCount = Math.Max(tabConfig.Count, 1)
+            For Each pane As KeyValuePair(Of LawWorkDetType, String) In tabConfig
+                page.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0F / page.ColumnCount))
+                Dim workControl As New uLawEditorSub()
+                workControl.Dock = DockStyle.Fill
+                Dim box As New GroupBox()
+                box.Text = pane.Value
+                box.Dock = DockStyle.Fill
+                box.Controls.Add(workControl)
+                page.Controls.Add(box)
+                AddPane(pane.Key, workControl)
+            Next
+            pages.Add(page)
+            pnPages.Controls.Add(page)
+        Next
+    End Sub
+
+    Private Sub AddPane(ByVal workDetType As LawWorkDetType, ByVal workControl As uLawEditorSub)
+        Dim item As New StLayoutGroupItem()
+        item.lawWorkDetType = workDetType
+        item.LawWorkControl = workControl
+        item.LeHwpEdit = workControl.LeHwpEditMain
+        panes.Add(item)
+        AddHandler workControl.btnPrev.Click, Sub(s, e) MoveDocument(LawEditorDataUtil.ATFMMoveType.Prev)
+        AddHandler workControl.btnNext.Click, Sub(s, e) MoveDocument(LawEditorDataUtil.ATFMMoveType.Next)
+        AddHandler workControl.LeHwpEditMain.HwpEnter, Sub(s, e)
+                                                           _SelectlawWorkDetType = workDetType
+                                                           RaiseEvent OnEditorHwpEnter(workDetType)
+                                                       End Sub
+        AddHandler workControl.LeHwpEditMain.HwpPreviewKeyDown, Sub(s, e) RaiseEvent OnHwpPreviewKeyDown(s, e)
+    End Sub
+
+    ''' <summary>Shows the page of a work tab.</summary>
+    Public Sub ShowPage(ByVal index As Integer)
+        For i As Integer = 0 To pages.Count - 1
+            pages(i).Visible = (i = index)
+        Next
+    End Sub
+
+    ''' <summary>Shows the document of the view type in the panes.</summary>
+    Public Sub SetEditorGroupData(ByVal viewType As LawViewType, ByVal isNew As Boolean)
+        SelectLawViewType = viewType
+        LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataLoad(isNew)
+    End Sub
+
+    ''' <summary>Takes the panes' text into the law.</summary>
+    Public Sub SetEditorDataSave()
+        If LawViewMainLawData Is Nothing Then Return
+        LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataSave()
+    End Sub
+
+    Private Sub MoveDocument(ByVal moveType As LawEditorDataUtil.ATFMMoveType)
+        Dim util As LawEditorDataUtil = LawEditorDataUtilFactory.LawEditorDataUtil(Me)
+        util.LawEditorDataSave()
+        util.LawEditorDataLoad(moveType, False)
+    End Sub
+
+    ''' <summary>Empties the panes and forgets the open documents.</summary>
+    Public Sub LawEditorDataClear()
+        For Each item As StLayoutGroupItem In LayoutGroupList
+            item.LeHwpEdit.UtilHwp.Clear()
+            item.LeHwpEdit.UtilHwp.IsModified = 0
+        Next
+        lawKeys.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Work a panel hands to the editor: ADWrite writes the amendment text the panel made into the
+    ''' pane of the given kind of work, at the caret.
+    ''' </summary>
+    Public Sub EventProcess(ByVal sender As Object, ByVal workDetType As LawWorkDetType, ByVal eventType As EventType)
+        Dim item As StLayoutGroupItem = LayoutGroupItem(workDetType)
+        If item Is Nothing Then Return
+        Select Case eventType
+            Case EventType.ADWrite
+                Dim sampling As uRelRevisionSampling = TryCast(sender, uRelRevisionSampling)
+                If sampling IsNot Nothing Then item.LeHwpEdit.InsertDocument(sampling.RevContentCreate())
+        End Select
+    End Sub
+
+End Class

@@ -1,0 +1,97 @@
+Imports LawEditor.FrameWork.Com
+
+''' <summary>
+''' The screen settings: which menu button groups are shown, and the editor's work tabs (each a list of
+''' panes: the kind of work and its caption). TabDataSave writes the changes into the settings and
+''' tells which of the two changed.
+''' </summary>
+Public Class uLawConfigTab
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    ''' <summary>The button groups changed in the last TabDataSave.</summary>
+    Public bgrbModify As Boolean
+    ''' <summary>The work tabs changed in the last TabDataSave.</summary>
+    Public btnModify As Boolean
+
+    Private ReadOnly lstGroups As New CheckedListBox()
+    Private ReadOnly grdTabs As New DataGridView()
+    Private ReadOnly tabTable As New DataTable()
+
+    Public Sub New()
+        lstGroups.Dock = DockStyle.Fill
+        lstGroups.CheckOnClick = True
+        tabTable.Columns.Add("탭", GetType(Integer))
+        tabTable.Columns.Add("작업", GetType(String))
+        tabTable.Columns.Add("제목", GetType(String))
+        grdTabs.Dock = DockStyle.Fill
+        grdTabs.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        grdTabs.DataSource = tabTable
+
+        Dim boxGroups As New GroupBox()
+        boxGroups.Text = "메뉴 버튼 그룹"
+        boxGroups.Dock = DockStyle.Top
+        boxGroups.Height = 160
+        boxGroups.Controls.Add(lstGroups)
+        Dim boxTabs As New GroupBox()
+        boxTabs.Text = "편집 탭 (탭 번호, 작업 종류, 제목)"
+        boxTabs.Dock = DockStyle.Fill
+        boxTabs.Controls.Add(grdTabs)
+        Me.Controls.Add(boxTabs)
+        Me.Controls.Add(boxGroups)
+        Me.Height = 420
+        LoadSettings()
+    End Sub
+
+    Private Sub LoadSettings()
+        lstGroups.Items.Clear()
+        For Each group As String In LawEditorProgramInfo.LawConfigBtnGrp
+            lstGroups.Items.Add(group, True)
+        Next
+        For Each group As String In LawEditorProgramInfo.LawConfigBtnGrpExcept
+            If Not lstGroups.Items.Contains(group) Then lstGroups.Items.Add(group, False)
+        Next
+        tabTable.Rows.Clear()
+        For i As Integer = 0 To LawEditorProgramInfo.LawConfigWorkTab.Count - 1
+            For Each pane As KeyValuePair(Of LawWorkDetType, String) In LawEditorProgramInfo.LawConfigWorkTab(i)
+                tabTable.Rows.Add(i, pane.Key.ToString(), pane.Value)
+            Next
+        Next
+        tabTable.AcceptChanges()
+    End Sub
+
+    Public Sub TabDataSave()
+        grdTabs.EndEdit()
+        Dim shown As New List(Of String)
+        Dim hidden As New List(Of String)
+        For i As Integer = 0 To lstGroups.Items.Count - 1
+            If lstGroups.GetItemChecked(i) Then shown.Add(CStr(lstGroups.Items(i))) Else hidden.Add(CStr(lstGroups.Items(i)))
+        Next
+        bgrbModify = Not shown.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrp) OrElse Not hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept)
+        If bgrbModify Then
+            LawEditorProgramInfo.LawConfigBtnGrp.Clear()
+            LawEditorProgramInfo.LawConfigBtnGrp.AddRange(shown)
+            LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
+            LawEditorProgramInfo.LawConfigBtnGrpExcept.AddRange(hidden)
+        End If
+
+        btnModify = tabTable.GetChanges() IsNot Nothing
+        If btnModify Then
+            Dim tabs As New SortedDictionary(Of Integer, Dictionary(Of LawWorkDetType, String))
+            For Each row As DataRow In tabTable.Rows
+                If row.RowState = DataRowState.Deleted OrElse row.IsNull("탭") Then Continue For
+                Dim workType As LawWorkDetType
+                If Not [Enum].TryParse(CStr(row("작업")), workType) Then
+                    MessageHelper.openMessageBox(String.Format("작업 종류 [{0}]를 알 수 없습니다.", row("작업")))
+                    btnModify = False
+                    Return
+                End If
+                If Not tabs.ContainsKey(CInt(row("탭"))) Then tabs(CInt(row("탭"))) = New Dictionary(Of LawWorkDetType, String)
+                tabs(CInt(row("탭")))(workType) = If(row.IsNull("제목"), "", CStr(row("제목")))
+            Next
+            LawEditorProgramInfo.LawConfigWorkTab.Clear()
+            LawEditorProgramInfo.LawConfigWorkTab.AddRange(tabs.Values)
+            tabTable.AcceptChanges()
+        End If
+    End Sub
+
+End Class

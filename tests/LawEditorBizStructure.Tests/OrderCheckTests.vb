@@ -1,0 +1,34 @@
+''' <summary>
+''' The article-number order check (조문번호 순서검사): ErrorDetector over the parts of a parsed body.
+''' </summary>
+Public Class OrderCheckTests
+    Inherits KoreanCulture
+
+    Private Shared Function Detect(ByVal ParamArray lines As String()) As List(Of ErrorCollectData)
+        Dim core As New RevCoreData()
+        core.m_rev_type = LawRevType.REVISION
+        ParseBody(core, LawWorkDetType.OriginalJoMun, lines)
+        Dim detector As New ErrorDetector()
+        detector.detect(core, Nothing, False, LawWorkDetType.OriginalJoMun, False)
+        Return detector.errorDataList
+    End Function
+
+    <Fact>
+    Public Sub SkippedArticleItemAndParagraphNumbersAreReportedAsMissing()
+        Dim errors As List(Of ErrorCollectData) = Detect(Title, Jo1,
+                                                         "제3조(정의) ① 이 법에서 쓰는 용어의 뜻은 다음과 같다.",
+                                                         Ho1, "3. 차도란 차가 다니는 길을 말한다.",
+                                                         "③ 그 밖의 용어는 대통령령으로 정한다.")
+
+        Assert.Equal({"제2조가 누락되었습니다.", "제2호가 누락되었습니다.", "제2항이 누락되었습니다."},
+                     errors.Select(Function(e) e.errorDesc))
+        Assert.True(errors.All(Function(e) e.errorType = IndexErrorType.OMITTED AndAlso e.errorTypedesc = "누락"))
+        Assert.Equal({"제3조", "3.", "③"}, errors.Select(Function(e) e.LawData.m_indx_symb))
+    End Sub
+
+    <Fact>
+    Public Sub NumbersInOrderGiveNoError()
+        Assert.Empty(Detect(Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3))
+    End Sub
+
+End Class

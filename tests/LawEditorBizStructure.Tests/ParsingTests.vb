@@ -1,0 +1,42 @@
+''' <summary>
+''' A law's text parsed into its parts: 조, 항 and 호 in a tree under the title, and 부칙 with its
+''' number, date and articles.
+''' </summary>
+Public Class ParsingTests
+    Inherits KoreanCulture
+
+    <Fact>
+    Public Sub ArticlesParagraphsAndItemsBecomeATree()
+        Dim core As New RevCoreData()
+        Dim parts As List(Of LawPart) = ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3)
+
+        Assert.Equal(Title, core.m_doc_name)
+        Dim articles As List(Of LawPart) = TopParts(parts).Where(Function(p) p.m_indx_type = LawPartType.JO).ToList()
+        Assert.Equal({1, 2, 3}, articles.Select(Function(p) p.m_item_mno))
+        Assert.Equal("제2조", articles(1).m_indx_symb)
+
+        ' 제2조's text after its title is its first paragraph; the items hang under it.
+        Dim paragraphs As List(Of LawPart) = articles(1).m_child_list
+        Assert.Equal({1, 2}, paragraphs.Select(Function(p) p.m_item_mno))
+        Assert.True(paragraphs.All(Function(p) p.m_indx_type = LawPartType.HA AndAlso p.m_pppp_lawi Is articles(1)))
+        Assert.Equal({"1.", "2."}, paragraphs(0).m_child_list.Select(Function(p) p.m_indx_symb))
+        Assert.True(paragraphs(0).m_child_list.All(Function(p) p.m_indx_type = LawPartType.HO AndAlso p.m_pppp_lawi Is paragraphs(0)))
+        ' 제1조 has no paragraph number, so its one paragraph is not printed with ①.
+        Assert.False(articles(0).m_child_list(0).m_is_indx_symb_prn)
+    End Sub
+
+    <Fact>
+    Public Sub AddendaHeadingGivesNumberAndDateAndTheArticlesUnderIt()
+        Dim core As New RevCoreData()
+        Dim addenda As New List(Of LawAD)
+        Dim parser As New ADDocumentParser(core, LawWorkDetType.OriginalJoMun, LawViewType.AD, False)
+        parser.toObject(HwpData("부칙 <제100호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(경과조치) 이 법 시행 전의 도로는 이 법에 따른 도로로 본다."), addenda)
+
+        Dim ad As LawAD = Assert.Single(addenda)
+        Assert.Equal("제100호", ad.m_pub_no)
+        Assert.Equal("20200101", ad.m_pub_date)
+        Assert.Equal({"제1조", "제2조"}, TopParts(ad.NowLawPartList).Select(Function(p) p.m_indx_symb))
+        Assert.Same(addenda, core.m_ad_docs)
+    End Sub
+
+End Class

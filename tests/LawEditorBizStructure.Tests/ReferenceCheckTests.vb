@@ -1,0 +1,38 @@
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' The reference check's local rules: references to this law's own articles and annexes, and the
+''' abbreviations a text defines.
+''' </summary>
+Public Class ReferenceCheckTests
+    Inherits KoreanCulture
+
+    <Fact>
+    Public Sub ReferencesToMissingArticlesAndAnnexesAreReported()
+        Dim core As New RevCoreData()
+        Dim parts As List(Of LawPart) = ParseBody(core, LawWorkDetType.ModifiedJoMun, Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3)
+        Dim references As New List(Of IndexReferData)
+        For Each target As String In {"제2조", "제2조제2항", "제5조", "별표 1"}
+            references.Add(New IndexReferData() With {.request_index = "제3조", .refer_index = target})
+        Next
+
+        Dim checker As New ReferenceContentsChecker(New LawViewMainLawData(), LawViewType.BODY)
+        checker.checkCurrntLawIndexError(parts, New List(Of LawViewMainLawDataSub), references, Nothing, False)
+
+        Assert.Equal({False, False, True, True}, references.Select(Function(r) r.has_error))
+        Assert.Equal("제5조가 존재하지 않습니다.", references(2).error_desc)
+        Assert.Equal("별표 1이 존재하지 않습니다.", references(3).error_desc)
+    End Sub
+
+    <Fact>
+    Public Sub AbbreviationsMapToTheLawNamedBeforeThem()
+        Dim duplicates As New List(Of String)
+        Dim abbreviations = ReferenceContentsChecker.makesAbbressiveDictionaries(
+            "「도로교통법」(이하 ""교통법""이라 한다) 및 같은 법 시행령(이하 ""영""이라 한다)에 따라 「도로교통법」(이하 ""교통법""이라 한다)을 적용한다.", duplicates)
+
+        Assert.Equal("도로교통법", abbreviations("교통법"))
+        Assert.Equal("같은 법 시행령", abbreviations("영"))
+        Assert.Equal({"교통법"}, duplicates)
+    End Sub
+
+End Class
