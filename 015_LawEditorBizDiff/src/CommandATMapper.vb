@@ -162,7 +162,7 @@ Public Class CommandATMapper
                                 ' versions compare like with like.
                                 Dim rcvCurrHwpPath As String = UtilHttpWeb.HttpKlawFileDownLoad(viewata.LawViewHwpData(LawWorkDetType.CURR_ORIGIN).LawViewHwpDataWebUrl, viewata.LawViewHwpData(LawWorkDetType.PREV_ORIGIN).LawViewHwpDataWebUrl, True, Nothing)
                                 If rcvCurrHwpPath IsNot Nothing AndAlso rcvCurrHwpPath.Length > 0 Then
-                                    raw_hwp_ctrl.UtilHwp.Open(rcvCurrHwpPath, FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.READONLY, False)
+                                    raw_hwp_ctrl.UtilHwp.Open(rcvCurrHwpPath, FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                                 End If
                                 ' If the download gives no path, the text read back is the current
                                 ' data already loaded by SetData.
@@ -177,7 +177,7 @@ Public Class CommandATMapper
                                 Dim rcvPrevHwpPath As String = UtilHttpWeb.HttpKlawFileDownLoad(viewata.LawViewHwpData(LawWorkDetType.PREV_ORIGIN).LawViewHwpDataWebUrl, viewata.LawViewHwpData(LawWorkDetType.CURR_ORIGIN).LawViewHwpDataWebUrl, True, Nothing)
 
                                 If rcvPrevHwpPath IsNot Nothing AndAlso rcvPrevHwpPath.Length > 0 Then
-                                    raw_hwp_ctrl.UtilHwp.Open(rcvPrevHwpPath, FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.READONLY, False)
+                                    raw_hwp_ctrl.UtilHwp.Open(rcvPrevHwpPath, FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                                 End If
                                 raw_hwp_ctrl.UtilHwp.Clear()
                                 Dim prev_cdata As String = raw_hwp_ctrl.UtilHwp.GetData(False)

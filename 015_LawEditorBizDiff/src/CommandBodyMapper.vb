@@ -693,7 +693,7 @@ Public Class CommandBodyMapper
                         If idx_cont_list.Count > 0 Then
                             indx_symb = idx_cont_list(idx_cont_list.Count - 1)
                             all_indx_type = indx_type_list(indx_type_list.Count - 1)
-                            ITEM_NO(indx_symb, all_indx_type, new_mno, new_sno)
+                            IndexParser.ITEM_NO(indx_symb, all_indx_type, new_mno, new_sno)
                             new_law_item.m_ctxt_type = LawCommonCd.ContextType.JO
                             DirectCast(new_law_item, LawPartDtl).m_indx_type = all_indx_type
                             DirectCast(new_law_item, LawPartDtl).m_item_mno = new_mno
@@ -1176,7 +1176,7 @@ Public Class CommandBodyMapper
             Dim idcs As List(Of String) = UtilString.getIndexPatternMatches(moveIndexDesc)
             Dim indx_type As LawPartType = getIndexLastType(idcs(idcs.Count - 1))
             Dim all_indx_mno, all_indx_sno As Integer
-            ITEM_NO(idcs(idcs.Count - 1), indx_type, all_indx_mno, all_indx_sno)
+            IndexParser.ITEM_NO(idcs(idcs.Count - 1), indx_type, all_indx_mno, all_indx_sno)
             Dim config_law As LawPart = Nothing
             If Not curLaw.m_conn_lawi Is Nothing Then
                 config_law = curLaw.m_conn_lawi

@@ -230,7 +230,7 @@ Public Class CommandFMMapper
                             ' The URL read before the download is written back, so the stored
                             ' URL is the one in place before the download call.
                             tmpLawViewHwpData.LawViewHwpDataWebUrl = saveCurrUrl
-                            hwpCtrl.UtilHwp.Open(currHwpDataFilePath, UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                            hwpCtrl.UtilHwp.Open(currHwpDataFilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                             Dim currHwpData As String = hwpCtrl.UtilHwp.GetData(False)
                             lawviewData.LawViewHwpData(LawWorkDetType.CURRENT).HwpData = currHwpData
                             ' The control is cleared before the proposed file is opened, so
@@ -246,7 +246,7 @@ Public Class CommandFMMapper
                                                                                                  Nothing)
 
                             tmpLawViewHwpData.LawViewHwpDataWebUrl = savePropUrl
-                            hwpCtrl.UtilHwp.Open(propHwpDataFilePath, UtilHwpCtrl.OpenModeType.ReadOnly, False)
+                            hwpCtrl.UtilHwp.Open(propHwpDataFilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                             Dim propHwpData As String = hwpCtrl.UtilHwp.GetData(False)
                             hwpCtrl.UtilHwp.Clear()
                             lawviewData.LawViewHwpData(LawWorkDetType.PROPOSED).HwpData = propHwpData

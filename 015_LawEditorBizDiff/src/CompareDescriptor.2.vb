@@ -275,7 +275,7 @@ Partial Public Class CompareDescriptor
 						End If
 						' The revised tail is appended after the label with its leading blanks
 						' trimmed.
-						revText &= " " & setMark(revTailData.m_cont_data.TrimLeft, RevMartType.Deleted, True, True)
+						revText &= " " & setMark(revTailData.m_cont_data.TrimStart, RevMartType.Deleted, True, True)
 					End If
 
 
@@ -487,9 +487,9 @@ Partial Public Class CompareDescriptor
 				If diffArea = LawRevPartArea.hang_sub_prov_text Then
 					' The label goes after the right-trimmed text; only a proviso deletion
 					' uses the "단서" label, and every other tail area uses "후단".
-					revCont = String.Concat(revCont.TrimRight, " ", setMark("<단서 삭제>", RevMartType.Deleted, True, True))
+					revCont = String.Concat(revCont.TrimEnd, " ", setMark("<단서 삭제>", RevMartType.Deleted, True, True))
 				Else
-					revCont = String.Concat(revCont.TrimRight, " ", setMark("<후단 삭제>", RevMartType.Deleted, True, True))
+					revCont = String.Concat(revCont.TrimEnd, " ", setMark("<후단 삭제>", RevMartType.Deleted, True, True))
 				End If
 
 				If CType(currLaw, LawPartDtl).m_indx_type = LawPartType.hmok_name And _

@@ -180,7 +180,7 @@ Partial Public Class CompareDescriptor
                     End If
                 End If
 
-                If (currLaw.hasDiffArea(LawRevPartArea.cont)) Then GoTo logicStep
+                If (hasDiffArea(currLaw, LawRevPartArea.cont)) Then GoTo logicStep
 
                 If currLaw.compare(pLaw, False) = 0 Then
                     bracket = False  '<==== but at the bracket, bool default 값은 TRUE이므로 4번에 걸쳐 설정가능성 존재함, 다만 FALSE는 한번만, 어디서건 하단 IF AND절 관점에서 영향오는 것에 주의
@@ -277,7 +277,7 @@ logicStep:
                     rev_comp_infoxy.m_rev_type = LawRevPartType.add_del_s
                     ' Checked again because setNoRevision above can add entries to
                     ' m_rev_comp_list.
-                    If (pLaw.m_is_diff = False Or pLaw.hasDiffArea(LawRevPartArea.cont)) And Not hasLawInCompare(pLaw) Then
+                    If (pLaw.m_is_diff = False Or hasDiffArea(pLaw, LawRevPartArea.cont)) And Not hasLawInCompare(pLaw) Then
                         m_rev_comp_list.Add(rev_comp_infoxy)
                     End If
                 End If
@@ -326,7 +326,7 @@ logicStep:
 
         ElseIf currLaw.m_ctxt_type = 2 Or currLaw.m_ctxt_type = 1 Then '현행과 같음 전체 일 경우
             If currLaw.m_pppp_lawi IsNot Nothing AndAlso currLaw.m_pppp_lawi.m_ctxt_type = 0 Then
-                If currLaw.m_pppp_lawi.hasDiffType(LawRevPartType.no_change_s) Then
+                If hasDiffType(currLaw.m_pppp_lawi, LawRevPartType.no_change_s) Then
                     If currLaw.m_ctxt_cont IsNot Nothing Then
                         If currLaw.m_conn_lawi IsNot Nothing Then
                             If currLaw.m_conn_lawi.m_ctxt_cont IsNot Nothing Then
@@ -377,8 +377,8 @@ logicStep:
             If innn_law_item.m_pppp_lawi IsNot Nothing Then
                 ' Continues only when the parent carries a no_change_s diff and either has no
                 ' alter_s diff or also has add_orgi or goto_orgi.
-                If innn_law_item.m_pppp_lawi.hasDiffType(LawRevPartType.no_change_s, LawRevPartArea.none, Nothing) And (Not innn_law_item.m_pppp_lawi.hasDiffType(LawRevPartType.alter_s) Or _
-                    innn_law_item.m_pppp_lawi.hasDiffType(LawRevPartType.add_orgi) Or innn_law_item.m_pppp_lawi.hasDiffType(LawRevPartType.goto_orgi)) Then
+                If hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.no_change_s, LawRevPartArea.none, Nothing) And (Not hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.alter_s) Or _
+                    hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.add_orgi) Or hasDiffType(innn_law_item.m_pppp_lawi, LawRevPartType.goto_orgi)) Then
                 Else
                     Return
                 End If

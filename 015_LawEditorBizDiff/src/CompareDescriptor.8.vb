@@ -102,16 +102,16 @@ Partial Public Class CompareDescriptor
         ' Splitting on the opening no-reflect tag leaves each later piece starting inside a
         ' no-reflect span. With O and C for the open and close tags, "aOxCb" gives "a" and
         ' "xCb", and the result is mark("a") & "OxC" & mark("b").
-        dummy_str_arr = UtilString.split(UtilString.TrimAll(inStr), RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMarkType.NO_REFLECT), 0), False)
+        dummy_str_arr = UtilString.split(UtilString.TrimAll(inStr), RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMartType.NO_REFLECT), 0), False)
         For st_idx As Integer = 0 To dummy_str_arr.Count - 1
             Dim ppiece As String = dummy_str_arr(st_idx)
-            If ppiece.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMarkType.NO_REFLECT), 1)) >= 0 Then
+            If ppiece.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMartType.NO_REFLECT), 1)) >= 0 Then
                 Dim idx As Integer = 0
-                idx = ppiece.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMarkType.NO_REFLECT), 1)) + RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMarkType.NO_REFLECT), 1).Length
+                idx = ppiece.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMartType.NO_REFLECT), 1)) + RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMartType.NO_REFLECT), 1).Length
                 ' The span up to and including the close tag is copied unmarked, with the open
                 ' tag that the split removed put back in front; only the text after it gets
                 ' the dash marker.
-                rev_desc &= RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMarkType.NO_REFLECT), 0) & ppiece.Substring(0, idx)
+                rev_desc &= RevisionResouce.REV_MARKTAG_PAIR(UtilModule.toIndex(RevMartType.NO_REFLECT), 0) & ppiece.Substring(0, idx)
                 ppiece = RevMarkerUtils.setMark(ppiece.Substring(idx, ppiece.Length - idx), RevMartType.DASH_MARKER, True, has_pure_text)
                 rev_desc &= ppiece
             ElseIf ppiece.Length > 0 Then

@@ -1,0 +1,338 @@
+Imports LawEditor.Biz.Structure
+Imports LawEditor.FrameWork.Com
+
+''' <summary>
+''' Compares the sentences of the current and the revised law, part by part, once the connectors
+''' have paired the two trees: it sets aside the articles left as they were, numbers parts of the
+''' same index, finds the changed words of each pair and records them as diffs, and tidies those
+''' diffs for the instruction builders. RevisionAnalyzer.CommonProcess drives it.
+''' </summary>
+Public Class SentencesController
+
+    Private m_rev_core_data As RevCoreData
+    Private m_curr_law_list As List(Of LawPart)
+    Private m_revv_law_list As List(Of LawPart)
+    Private m_view_type As LawViewType
+    Private m_is_doc_diff As Boolean
+
+    Public Sub New(ByVal revCoreData As RevCoreData, ByVal currLawList As List(Of LawPart), ByVal revvLawList As List(Of LawPart), _
+                   ByVal viewType As LawViewType, ByVal isDocDiff As Boolean)
+        m_rev_core_data = revCoreData
+        m_curr_law_list = currLawList
+        m_revv_law_list = revvLawList
+        m_view_type = viewType
+        m_is_doc_diff = isDocDiff
+    End Sub
+
+    ''' <summary>
+    ''' A top-level revised part whose index and whole text equal those of an unpaired current part
+    ''' is paired with it at rate 100, which keeps the pair out of the later pairing passes. With
+    ''' isComp both trees are also marked m_is_skip_comp, so the word comparison passes them over.
+    ''' </summary>
+    Public Sub removePlain(ByVal isComp As Boolean)
+        For Each revLaw As LawPart In m_revv_law_list
+            If revLaw.m_conn_lawi IsNot Nothing Then Continue For
+            Dim revText As String = ""
+            revLaw.getAllText(revText)
+            For Each currLaw As LawPart In m_curr_law_list
+                If currLaw.m_conn_lawi IsNot Nothing OrElse Not currLaw.sameIndexAs(revLaw) Then Continue For
+                Dim currText As String = ""
+                currLaw.getAllText(currText)
+                If Not currText.Equals(revText) Then Continue For
+                revLaw.m_conn_lawi = currLaw
+                currLaw.m_conn_lawi = revLaw
+                revLaw.m_has_conn = True
+                currLaw.m_has_conn = True
+                revLaw.m_accur_rate = 100
+                currLaw.m_accur_rate = 100
+                If isComp Then
+                    setSkip(revLaw)
+                    setSkip(currLaw)
+                End If
+                Exit For
+            Next
+        Next
+    End Sub
+
+    Private Sub setSkip(ByVal lawPart As LawPart)
+        lawPart.m_is_skip_comp = True
+        If lawPart.m_child_list Is Nothing Then Return
+        For Each child As LawPart In lawPart.m_child_list
+            setSkip(child)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Numbers siblings that share an index (context type, index type, number and sub-number) in
+    ''' their order, 0 for the first, in m_same_indx_ordr, through the whole tree.
+    ''' </summary>
+    Public Sub setIndexOrder(ByVal lawList As List(Of LawPart))
+        If lawList Is Nothing Then Return
+        For i As Integer = 0 To lawList.Count - 1
+            Dim lawPart As LawPart = lawList(i)
+            Dim ordr As Integer = 0
+            For j As Integer = 0 To i - 1
+                Dim prev As LawPart = lawList(j)
+                If prev.m_ctxt_type = lawPart.m_ctxt_type AndAlso prev.m_indx_type = lawPart.m_indx_type AndAlso _
+                    prev.m_item_mno = lawPart.m_item_mno AndAlso prev.m_item_sno = lawPart.m_item_sno Then
+                    ordr += 1
+                End If
+            Next
+            lawPart.m_same_indx_ordr = ordr
+            setIndexOrder(lawPart.m_child_list)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Compares the words of each revised part with those of its current partner. Equal words
+    ''' are linked, and each run of unlinked words between two links becomes one change group on
+    ''' both sides; a run found on one side only takes the next linked pair (or the one before it)
+    ''' into its group, so that both sides have text. The rate of changed words is kept on both.
+    ''' </summary>
+    Public Sub compareTo(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
+        If revvLawList Is Nothing Then Return
+        If wordChangeList Is Nothing Then wordChangeList = New List(Of WordChanges)
+        For Each revLaw As LawPart In revvLawList
+            If revLaw.m_is_skip_comp Then Continue For
+            Dim currLaw As LawPart = revLaw.m_conn_lawi
+            If currLaw IsNot Nothing AndAlso revLaw.m_word_prop_list IsNot Nothing AndAlso currLaw.m_word_prop_list IsNot Nothing Then
+                Dim revWords As List(Of WordProps) = revLaw.m_word_prop_list
+                Dim currWords As List(Of WordProps) = currLaw.m_word_prop_list
+                DiffUtils.initWordList(revWords)
+                DiffUtils.initWordList(currWords)
+                Dim words As New WordsController(m_rev_core_data, wordChangeList)
+                words.connectTo(revWords, 0, currWords, 0, 100)
+                groupUnlinked(revWords, currWords)
+                words.updateDiffRange4Leaner(revWords, currWords)
+                revLaw.m_word_diff_rate = words.calcDiffRate(revWords, currWords)
+                currLaw.m_word_diff_rate = revLaw.m_word_diff_rate
+            End If
+            compareTo(revLaw.m_child_list, wordChangeList)
+        Next
+    End Sub
+
+    Private Sub groupUnlinked(ByVal revWords As List(Of WordProps), ByVal currWords As List(Of WordProps))
+        Dim grp As Integer = -1
+        Dim i As Integer = 0
+        Dim j As Integer = 0
+        While i < revWords.Count Or j < currWords.Count
+            Dim ri As Integer = i
+            While ri < revWords.Count AndAlso revWords(ri).m_ref_word Is Nothing
+                ri += 1
+            End While
+            Dim cj As Integer = j
+            While cj < currWords.Count AndAlso currWords(cj).m_ref_word Is Nothing
+                cj += 1
+            End While
+            Dim linked As Boolean = ri < revWords.Count AndAlso cj < currWords.Count AndAlso revWords(ri).m_ref_word Is currWords(cj)
+            If ri > i Or cj > j Then
+                grp += 1
+                markGroup(revWords, i, ri, grp)
+                markGroup(currWords, j, cj, grp)
+                If ri = i Or cj = j Then
+                    ' One side only: the change takes the neighbouring equal pair with it.
+                    If linked Then
+                        markGroup(revWords, ri, ri + 1, grp)
+                        markGroup(currWords, cj, cj + 1, grp)
+                    ElseIf i > 0 AndAlso j > 0 Then
+                        markGroup(revWords, i - 1, i, grp)
+                        markGroup(currWords, j - 1, j, grp)
+                    End If
+                End If
+            End If
+            If linked Then
+                i = ri + 1
+                j = cj + 1
+            Else
+                ' Whatever is left past a link that does not match up is one more change.
+                If ri < revWords.Count Or cj < currWords.Count Then
+                    grp += 1
+                    markGroup(revWords, ri, revWords.Count, grp)
+                    markGroup(currWords, cj, currWords.Count, grp)
+                End If
+                Exit While
+            End If
+        End While
+    End Sub
+
+    Private Shared Sub markGroup(ByVal wordList As List(Of WordProps), ByVal fromIdx As Integer, ByVal toIdx As Integer, ByVal grp As Integer)
+        For k As Integer = fromIdx To toIdx - 1
+            wordList(k).m_is_diff = True
+            wordList(k).m_diff_grp = grp
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Turns the change groups found by compareTo into word-change diffs on each revised part:
+    ''' one for the head text, and one per tail area (단서, 후단, ...). The changes in
+    ''' wordChangeList that apply to the whole law are applied first, so they are not repeated.
+    ''' </summary>
+    Public Sub diffWord(ByVal wordChangeList As List(Of WordChanges))
+        diffWord(m_revv_law_list, wordChangeList)
+    End Sub
+
+    Private Sub diffWord(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
+        If revvLawList Is Nothing Then Return
+        For Each revLaw As LawPart In revvLawList
+            If Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso revLaw.m_word_prop_list IsNot Nothing Then
+                Dim headChanges As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw, True, wordChangeList, True)
+                If headChanges.Count > 0 Then
+                    Dim headArea As LawRevPartArea = LawRevPartArea.ALL
+                    If revLaw.m_hdtl_split Then headArea = revLaw.m_frhd_data.m_hdtl_type
+                    revLaw.addDiff(LawRevPartType.CHGW_REVT, headArea, headChanges)
+                End If
+                Dim tailChanges As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw, False, wordChangeList, True)
+                Dim areas As New List(Of LawRevPartArea)
+                For Each change As WordChanges In tailChanges
+                    If Not areas.Contains(change.m_rev_area) Then areas.Add(change.m_rev_area)
+                Next
+                For Each area As LawRevPartArea In areas
+                    Dim inArea As New List(Of WordChanges)
+                    For Each change As WordChanges In tailChanges
+                        If change.m_rev_area = area Then inArea.Add(change)
+                    Next
+                    revLaw.addDiff(LawRevPartType.CHGW_REVT, area, inArea)
+                Next
+                If revLaw.m_is_diff Then revLaw.updateParentDiffStatus()
+            End If
+            diffWord(revLaw.m_child_list, wordChangeList)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Before fixed instructions are merged, each word-change diff of a revised part is put in the
+    ''' area its changes lie in: the head area when they are all in the head text, the tail area
+    ''' when they are all in one tail.
+    ''' </summary>
+    Public Sub fixDiffArea(ByVal revvLawList As List(Of LawPart), ByVal viewType As LawViewType)
+        If revvLawList Is Nothing Then Return
+        For Each revLaw As LawPart In revvLawList
+            If revLaw.m_hdtl_split AndAlso revLaw.m_diff_prop_list IsNot Nothing Then
+                For Each diffProp As DiffProps In revLaw.m_diff_prop_list
+                    If diffProp.m_rev_type <> LawRevPartType.CHGW_REVT OrElse diffProp.wordChangeList Is Nothing _
+                        OrElse diffProp.wordChangeList.Count = 0 Then Continue For
+                    Dim area As LawRevPartArea = diffProp.wordChangeList(0).m_rev_area
+                    Dim oneArea As Boolean = True
+                    For Each change As WordChanges In diffProp.wordChangeList
+                        If change.m_rev_area <> area Then oneArea = False
+                    Next
+                    If oneArea Then diffProp.diffArea = area
+                Next
+            End If
+            fixDiffArea(revLaw.m_child_list, viewType)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Gives every part of both trees its enclosing 편, 장, 절 or 관 heading in m_pppp_pjjg: the
+    ''' last heading before it in its list, or its parent's. A moved article can then be told
+    ''' apart from one that stayed under the same heading.
+    ''' </summary>
+    Public Sub addPJJGMove(ByVal revvLawList As List(Of LawPart))
+        setHeading(revvLawList, Nothing)
+        setHeading(m_curr_law_list, Nothing)
+    End Sub
+
+    Private Shared Sub setHeading(ByVal lawList As List(Of LawPart), ByVal heading As LawPart)
+        If lawList Is Nothing Then Return
+        For Each lawPart As LawPart In lawList
+            Select Case lawPart.m_indx_type
+                Case LawPartType.PY, LawPartType.JA, LawPartType.JE, LawPartType.GW
+                    heading = lawPart
+                    lawPart.m_pppp_pjjg = Nothing
+                Case Else
+                    lawPart.m_pppp_pjjg = heading
+            End Select
+            setHeading(lawPart.m_child_list, lawPart.m_pppp_pjjg)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Drops word changes that differ only in blanks, and the word-change diffs left empty.
+    ''' </summary>
+    Public Sub RefineWord()
+        refineWord(m_revv_law_list)
+        refineWord(m_curr_law_list)
+    End Sub
+
+    Private Shared Sub refineWord(ByVal lawList As List(Of LawPart))
+        If lawList Is Nothing Then Return
+        For Each lawPart As LawPart In lawList
+            If lawPart.m_diff_prop_list IsNot Nothing Then
+                For p As Integer = lawPart.m_diff_prop_list.Count - 1 To 0 Step -1
+                    Dim diffProp As DiffProps = lawPart.m_diff_prop_list(p)
+                    If diffProp.m_rev_type <> LawRevPartType.CHGW_REVT OrElse diffProp.wordChangeList Is Nothing Then Continue For
+                    For w As Integer = diffProp.wordChangeList.Count - 1 To 0 Step -1
+                        Dim change As WordChanges = diffProp.wordChangeList(w)
+                        If noBlank(change.m_curr_data).Equals(noBlank(change.m_revv_data)) Then diffProp.wordChangeList.RemoveAt(w)
+                    Next
+                    If diffProp.wordChangeList.Count = 0 Then lawPart.m_diff_prop_list.RemoveAt(p)
+                Next
+                If lawPart.m_diff_prop_list.Count = 0 Then lawPart.m_is_diff = False
+            End If
+            refineWord(lawPart.m_child_list)
+        Next
+    End Sub
+
+    Private Shared Function noBlank(ByVal text As String) As String
+        If text Is Nothing Then Return ""
+        Return System.Text.RegularExpressions.Regex.Replace(text, "\s", "")
+    End Function
+
+    ''' <summary>
+    ''' Copies the diffs of each revised part to its current partner where the partner has no
+    ''' diff the same as it, so that both sides show what changed.
+    ''' </summary>
+    Public Sub copyDiffPropsTo()
+        copyDiffPropsTo(m_revv_law_list)
+    End Sub
+
+    Private Shared Sub copyDiffPropsTo(ByVal revvLawList As List(Of LawPart))
+        If revvLawList Is Nothing Then Return
+        For Each revLaw As LawPart In revvLawList
+            Dim currLaw As LawPart = revLaw.m_conn_lawi
+            If currLaw IsNot Nothing AndAlso revLaw.m_diff_prop_list IsNot Nothing AndAlso revLaw.m_diff_prop_list.Count > 0 Then
+                If currLaw.m_diff_prop_list Is Nothing Then currLaw.m_diff_prop_list = New List(Of DiffProps)
+                For Each diffProp As DiffProps In revLaw.m_diff_prop_list
+                    Dim found As Boolean = False
+                    For Each own As DiffProps In currLaw.m_diff_prop_list
+                        If own.sameAs(diffProp) Then found = True
+                    Next
+                    If Not found Then currLaw.m_diff_prop_list.Add(diffProp)
+                Next
+                currLaw.m_is_diff = True
+                currLaw.m_has_child_diff = currLaw.m_has_child_diff Or revLaw.m_has_child_diff
+            End If
+            copyDiffPropsTo(revLaw.m_child_list)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Takes out of the omitted parts (OmitModifiedLaw) those whose parent, or its partner, is
+    ''' wholly revised, added or deleted: the parent's instruction already covers them.
+    ''' </summary>
+    Public Sub removeParentRevisedOmmit(ByVal revCoreData As RevCoreData)
+        If revCoreData Is Nothing OrElse revCoreData.m_body_ctxt_data Is Nothing _
+            OrElse revCoreData.m_body_ctxt_data.OmitModifiedLaw Is Nothing Then Return
+        Dim omitList As List(Of LawPart) = revCoreData.m_body_ctxt_data.OmitModifiedLaw
+        For k As Integer = omitList.Count - 1 To 0 Step -1
+            Dim parent As LawPart = omitList(k).m_pppp_lawi
+            While parent IsNot Nothing
+                If isWhollyRevised(parent) OrElse isWhollyRevised(parent.m_conn_lawi) Then
+                    omitList.RemoveAt(k)
+                    Exit While
+                End If
+                parent = parent.m_pppp_lawi
+            End While
+        Next
+    End Sub
+
+    Private Shared Function isWhollyRevised(ByVal lawPart As LawPart) As Boolean
+        If lawPart Is Nothing OrElse lawPart.m_diff_prop_list Is Nothing Then Return False
+        For Each diffProp As DiffProps In lawPart.m_diff_prop_list
+            If (diffProp.m_rev_type = LawRevPartType.FULL_REVT Or diffProp.m_rev_type = LawRevPartType.NEW_REVT Or diffProp.m_rev_type = LawRevPartType.DEL_REVT) _
+                AndAlso (diffProp.diffArea = LawRevPartArea.ALL Or diffProp.diffArea = LawRevPartArea.PART_MAIN) Then Return True
+        Next
+        Return False
+    End Function
+End Class
