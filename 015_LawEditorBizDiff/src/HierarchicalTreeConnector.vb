@@ -1545,7 +1545,7 @@ Public Class HierarchicalTreeConnector
                 '追加項目や表の中で取消行となった場合も中段の罫線を消さない
                 If (deleteRowLaw.m_ctxt_type = LawCommonCd.ContextType.TYPE_CTXT_TABL AndAlso
                     TableCellUtils.isBlankCell(deleteRowLaw)) Or
-                    deleteRowLaw.hasParentAllRevisionArea(0) Then
+                    deleteRowLaw.hasParentAllRevisionArea(0) Or isDeleted(deleteRowLaw.m_pppp_lawi) Then
 
                 Else
                     ' When the parent or its partner carries a delete intent, the deletion is

@@ -281,7 +281,7 @@ Public Class SentencesController
 
     ''' <summary>
     ''' Copies the diffs of each revised part to its current partner where the partner has no
-    ''' diff the same as it, so that both sides show what changed.
+    ''' diff the same as it, so that both sides show what changed, up to their parents.
     ''' </summary>
     Public Sub copyDiffPropsTo()
         copyDiffPropsTo(m_revv_law_list)
@@ -302,6 +302,7 @@ Public Class SentencesController
                 Next
                 currLaw.m_is_diff = True
                 currLaw.m_has_child_diff = currLaw.m_has_child_diff Or revLaw.m_has_child_diff
+                currLaw.updateParentDiffStatus()
             End If
             copyDiffPropsTo(revLaw.m_child_list)
         Next

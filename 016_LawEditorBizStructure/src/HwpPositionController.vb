@@ -8,7 +8,7 @@ Imports LawEditor.FrameWork.HwpControl
 ''' paragraph with that head after the paragraph of the part's parent. A part runs from its
 ''' paragraph to the paragraph before the next part of the same or a higher level.
 ''' </summary>
-Public NotInheritable Class HwpPositionController
+Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' Finds the paragraph of lawPart. nList, nPara and nPos get its start and nContPos the offset
@@ -186,6 +186,33 @@ Public NotInheritable Class HwpPositionController
         Next
         Return contents.ToString()
     End Function
+
+    ''' <summary>
+    ''' Puts the caret at the first paragraph that begins with the index symbol indexDesc (e.g.
+    ''' "제3조", "①"), searched from the top of the document, or from the caret paragraph without
+    ''' fromTop; with toContents after the symbol. The caret stays when no paragraph begins so.
+    ''' </summary>
+    Public Shared Function movePosToIndex(ByVal hwpCtrl As LEHwpEdit, ByVal indexDesc As String, _
+                                          Optional ByVal fromTop As Boolean = True, Optional ByVal toContents As Boolean = False) As Boolean
+        Dim list, para, pos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, para, pos)
+        Dim head As String = If(indexDesc, "").Trim
+        If head.Length = 0 Then Return False
+        Dim found As Integer = findHeadPara(hwpCtrl, list, If(fromTop, 0, para), head)
+        If found < 0 Then Return False
+        hwpCtrl.UtilHwp.SetPos(list, found, If(toContents, headOffset(hwpCtrl.UtilHwp.GetParaText(list, found), head) + head.Length, 0))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Selects the part that starts at the caret paragraph, through its last paragraph.
+    ''' </summary>
+    Public Shared Sub blockCurrentIndex(ByVal hwpCtrl As LEHwpEdit)
+        Dim list, startPara, pos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, startPara, pos)
+        moveLastContents(hwpCtrl, IndexParser.ITEM_LIST_TYPE(hwpCtrl.UtilHwp.GetParaText(list, startPara)))
+        hwpCtrl.UtilHwp.SelectBlock(startPara, 0, hwpCtrl.UtilHwp.GetPara())
+    End Sub
 
     ''' <summary>
     ''' The next part after lawPart that is in the document (not deleted). With toUpper, when no

@@ -354,7 +354,7 @@ Partial Public Class IndexParser
             End If
             innn_desc = innn_desc.Trim
 
-            ' The BU_CHOO..BO_MOK range relies on the declaration order of LawPartType. Reordering
+            ' The PY..JO range relies on the declaration order of LawPartType. Reordering
             ' the enum changes which types take this path.
             If (item_type <= LawPartType.JO AndAlso item_type >= LawPartType.PY) _
                 OrElse item_type = LawPartType.HO _

@@ -28,6 +28,9 @@ Public Class LawCommonCd
         ''' Null is the member with value 7, not the default; an unset ContextType is IndexCode (0).
         ''' </summary>
         Null = 7
+        ' The 부칙 and the 별표/서식 are parts of the document, not kinds of text: no part has these.
+        [Addenda]
+        [Attach]
         ' Names the other parts use for the kinds above.
         [CTXT] = NoSymbolCode
         [CONTXT] = NoSymbolCode
@@ -75,11 +78,10 @@ Public Class LawCommonCd
         [JO_GYE] = IndexCode
         [첫항] = IndexCode
         [BAN_PARAGRAPH_CTXT] = IndexCode
-        [Addenda] = IndexCode
         [附則] = IndexCode
         [SUPPLY] = IndexCode
-        [BODY] = NoSymbolCode
-        [TYPE_CTXT_BODY] = NoSymbolCode
+        [BODY] = IndexCode
+        [TYPE_CTXT_BODY] = IndexCode
         [NORMAL_ELEMENT] = NoSymbolCode
         [OPTEXT_ELEMENT] = NoSymbolCode
         [conti] = NoSymbolCode
@@ -93,7 +95,7 @@ Public Class LawCommonCd
         [title] = NoSymbolCode
         [TITLE_STYLE] = NoSymbolCode
         [notTitle] = NoSymbolCode
-        [本則] = NoSymbolCode
+        [本則] = IndexCode
         [전문] = NoSymbolCode
         [DOC] = NoSymbolCode
         [DOC_NAME] = NoSymbolCode
@@ -103,7 +105,6 @@ Public Class LawCommonCd
         [TYPE_CTXT_ZENH] = NoSymbolCode
         [TYPE_CTXT_ZES1] = NoSymbolCode
         [TYPE_CTXT_ZES2] = NoSymbolCode
-        [Attach] = NoSymbolCode
         [付録] = NoSymbolCode
         [別記] = NoSymbolCode
         [様式] = NoSymbolCode
@@ -129,26 +130,28 @@ Public Class LawCommonCd
         FullCode = 3                '전체
         BiGoCode = 4                '비고
         UnitCode = 5                '단위
+        ' Kinds the other parts read or set that have no counterpart above: each its own value.
+        [類型なし]
+        [Cancel_Sign]
+        [Cancel_Text]
+        [TYPE_NO_SYMBOL_SPACE]
+        [TYPE_CONT]
+        [TABLE_NOSYMBOL_NULL]
+        [OPTEXT_SENT]
+        [NORMAL_SENT]
+        [conti]
+        [WORD]
+        [TYPE_NO_SYMBOL_NONE]
+        [SpecialChars]
+        [None_symbol]
+        [NOT_SAVE]
+        [MIJUNG]
+        [HaveIndex]
+        [BU_CHK]
+        [BODY]
+        [pplm]
+        ' Names for the kinds above.
         [NoSymbol] = Contents
-        [類型なし] = Contents
-        [Cancel_Sign] = Contents
-        [Cancel_Text] = Contents
-        [TYPE_NO_SYMBOL_SPACE] = Contents
-        [TYPE_CONT] = Contents
-        [TABLE_NOSYMBOL_NULL] = Contents
-        [OPTEXT_SENT] = Contents
-        [NORMAL_SENT] = Contents
-        [conti] = Contents
-        [WORD] = Contents
-        [TYPE_NO_SYMBOL_NONE] = Contents
-        [SpecialChars] = Contents
-        [None_symbol] = Contents
-        [NOT_SAVE] = Contents
-        [MIJUNG] = Contents
-        [HaveIndex] = Contents
-        [BU_CHK] = Contents
-        [BODY] = Contents
-        [pplm] = Contents
         [TITLE] = TitleCode
         [SUBTITLE] = SubTitleCode
 

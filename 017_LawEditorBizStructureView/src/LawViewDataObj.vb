@@ -419,6 +419,15 @@ Public Class LawViewMainLawData
         End Set
     End Property
 
+    ''' <summary>
+    ''' An other law (타법) goes into the 공포 work when its revision was run (LawIsExec).
+    ''' </summary>
+    Public ReadOnly Property TabeobIsPGWork As Boolean
+        Get
+            Return LawIsExec
+        End Get
+    End Property
+
     Public Property isTabeob As Boolean
         Get
             Return _isTabeob

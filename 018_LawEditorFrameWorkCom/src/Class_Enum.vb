@@ -128,6 +128,8 @@ Public Enum LawMainDataWorkType
 	[품질관리]
 	[현장설명]
 	[현행법령]
+	[Consult]
+	[ViewOther]
 	[PromulgationData] = PG
 	[PromulagtionData] = PG
 	[Promulgation] = PG
@@ -246,20 +248,14 @@ Public Enum LawType
 	[Area_rule_c]
 	[BU]
 	[BUBRYUNG]
-	[Bub]
 	[Bueng]
-	[CHONG_LI_RYUNG]
 	[CITY_GUN_GU_BIDDING_RULE]
 	[CITY_GUN_GU_ENFORCE_RULE]
 	[CITY_GUN_GU_ORG_RULE]
 	[CMD]
 	[COUNCIL]
 	[Commis]
-	[Const]
-	[Constitution]
 	[Contains]
-	[DAE_TONG_RYUNG]
-	[DECREE]
 	[DECREE_DEFAULT]
 	[DEDIGATION]
 	[DecreeOfDet]
@@ -281,17 +277,11 @@ Public Enum LawType
 	[Executive_Order]
 	[GOOK_BU_RYUNG]
 	[GOV_REG_CONT]
-	[GO_SI]
 	[GYU_CHUI]
-	[GuideLine]
 	[HEONBUP_GI_GWAN_GYU_CHUI]
-	[HEON_BEOP]
-	[HOON_RYEONG]
 	[HR]
 	[Instruct]
-	[JOR_LYE]
 	[Jocheaksin]
-	[KONG_GO]
 	[L]
 	[L000]
 	[L010]
@@ -301,8 +291,6 @@ Public Enum LawType
 	[LAWORDE]
 	[LAW_TYPE_05]
 	[LAW_TYPE_07]
-	[LOCAL_Ordinrance]
-	[LOCAL_Rule]
 	[Law]
 	[LawEVNEBEX]
 	[LawMOIS]
@@ -310,7 +298,6 @@ Public Enum LawType
 	[LocalGov]
 	[MUNIC]
 	[MainLaw]
-	[Ministerial]
 	[N]
 	[None]
 	[ORD]
@@ -318,13 +305,10 @@ Public Enum LawType
 	[OrderDepartment]
 	[OrderGeundaesik]
 	[OrderMinister]
-	[Ordinance]
 	[PE]
 	[People]
 	[President]
-	[Presidential_Decree]
 	[Private]
-	[PublicNoti]
 	[REG_LICENSE]
 	[REG_REGULATION]
 	[REVISION_DECREE]
@@ -349,33 +333,20 @@ Public Enum LawType
 	[Treaty]
 	[TrtRule]
 	[Undefine]
-	[YEA_GYU]
 	[list_AL000]
 	[list_DEFAULT_ORD]
 	[list_L000]
 	[list_L030]
 	[ruleType]
-	[감사원규칙]
-	[고시]
-	[공고]
 	[국가법령]
-	[국무총리훈령]
 	[국제조약]
 	[규칙]
-	[대법원규칙]
-	[대통령훈령]
-	[법]
 	[별표]
 	[별표서식]
 	[서식]
-	[시행령]
-	[예규]
 	[자치법규별지]
 	[자치법규별표]
 	[자치법규서식]
-	[조례]
-	[지침]
-	[훈령]
 	[훈령예규별표서식]
 	[법률] = ACT
 	[대통령령] = PD
@@ -384,6 +355,37 @@ Public Enum LawType
 	[행정규칙] = AL
 	[자치법규] = ADR
 	[기타] = ETC
+	[법] = ACT
+	[Bub] = ACT
+	[시행령] = PD
+	[DAE_TONG_RYUNG] = PD
+	[Presidential_Decree] = PD
+	[DECREE] = PD
+	[CHONG_LI_RYUNG] = OPM
+	[Ministerial] = OM
+	[대법원규칙] = CIR
+	[감사원규칙] = CIR
+	[훈령] = DT
+	[HOON_RYEONG] = DT
+	[대통령훈령] = PDDT
+	[국무총리훈령] = PMDDT
+	[예규] = RL
+	[YEA_GYU] = RL
+	[고시] = AM
+	[GO_SI] = AM
+	[공고] = NC
+	[KONG_GO] = NC
+	[PublicNoti] = NC
+	[지침] = GL
+	[GuideLine] = GL
+	[조례] = MO
+	[JOR_LYE] = MO
+	[Ordinance] = MO
+	[LOCAL_Ordinrance] = MO
+	[LOCAL_Rule] = MR
+	[HEON_BEOP] = CSD
+	[Constitution] = CSD
+	[Const] = CSD
 End Enum
 
 Public Enum LawOrgClassType
@@ -1008,29 +1010,30 @@ Public Enum RevMartType
 	TEXT
 	FILE
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ADD_MARK_ALL]
-	[ADV_REV_PART]
-	[Added]
-	[DELETE]
-	[Deleted]
-	[INSERT]
-	[ITEMS]
-	[LawRevMark]
-	[LawRevTagMark]
-	[Modified]
-	[NEW_REV_PART]
-	[PART_STATE]
-	[PREPROCESS_MODIFY_AFTER]
-	[PREPROCESS_MODIFY_BEFORE]
-	[REMOVE_MARK]
-	[Rev_Change]
-	[iCONT]
-	[iIDX]
-	[변경전]
-	[삭제]
-	[신설]
 	[DASH_MARKER] = DASH
 	[문자열] = TEXT
+	[ITEMS] = UNDER
+	[ADV_REV_PART] = UNDER
+	[Rev_Change] = UNDER
+	[iIDX] = UNDER
+	[iCONT] = UNDER
+	[NEW_REV_PART] = UNDER
+	[ADD_MARK_ALL] = UNDER
+	[LawRevMark] = UNDER
+	[Added] = UNDER
+	[Modified] = UNDER
+	[Deleted] = UNDER
+	[DELETE] = UNDER
+	[INSERT] = UNDER
+	[신설] = UNDER
+	[삭제] = UNDER
+	[변경전] = UNDER
+	[PREPROCESS_MODIFY_BEFORE] = UNDER
+	[PREPROCESS_MODIFY_AFTER] = UNDER
+	[LawRevTagMark] = BLANK
+	[PART_STATE] = BLANK
+	[REMOVE_MARK] = NONE
+    [NO_REFLECT] = TEXT
 End Enum
 
 Public Enum RevProcessType
@@ -1430,60 +1433,60 @@ Public Enum LawViewDataListType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AD]
 	[ALL]
-	[ARTICLE]
 	[BUNDLE_CTXT]
-	[CONNECT_INFOR]
 	[ChangeList]
-	[ComparingTablesBook]
 	[CurLawAmendment]
 	[Dae]
-	[EFFF_YD]
-	[EFF_DATE_DLG]
-	[EFList]
-	[EFYD]
-	[EffectDay]
-	[ErrorView]
-	[FORM_FOLDER]
-	[HISTORY_DATA]
 	[Head]
-	[HistoryDB]
-	[ItemDiffNoDelList]
-	[LAW_OLD_JO]
-	[LAW_REV]
-	[LH05]
-	[LawAnalyzeError]
-	[LawEFDate]
-	[LawLink]
-	[LawLinkageTable]
-	[LawPGDate]
 	[LawPGJomun]
-	[LawPGLinkList]
-	[LawRevs]
-	[LawValidDate]
 	[ListConstitutionResult]
-	[MODIFIED]
-	[MainTreeList]
-	[NONE]
-	[OtherLaw]
-	[OtherLawList]
 	[PGData]
-	[PHONE_DATA]
-	[RelRevLw]
 	[RelRevWord]
 	[RevWord]
-	[RevisionLawAdd]
 	[SubItemUnsang]
 	[TermUnitList]
 	[UserBundleRevision]
 	[fileExchanges]
-	[law_Contact]
 	[law_RFEMDDate]
-	[linkinfo]
-	[개정된시행일리스트]
 	[개정문]
-	[부칙별_기본정보_목록_및_시행일자_항목]
-	[참조_연결정보_목록]
 	[ItemDiff] = ErrorPopList
+	[ErrorView] = ErrorPopList
+	[LawAnalyzeError] = ErrorPopList
+	[ItemDiffNoDelList] = ErrorPopList
+	[MODIFIED] = ErrorPopList
+	[NONE] = ErrorPopList
+	[MainTreeList] = ErrorPopList
+	[OtherLaw] = LawTabeobList
+	[OtherLawList] = LawTabeobList
+	[RevisionLawAdd] = LawTabeobList
+	[RelRevLw] = LawTabeobList
+	[ComparingTablesBook] = LawTabeobList
+	[ARTICLE] = LawJoMunList
+	[LAW_OLD_JO] = LawJoMunList
+	[PHONE_DATA] = LawPGTelList
+	[law_Contact] = LawPGTelList
+	[HISTORY_DATA] = LawPGHistoryList
+	[HistoryDB] = LawPGHistoryList
+	[LawRevs] = LawPGHistoryList
+	[LawLink] = LawPGLink
+	[LawLinkageTable] = LawPGLink
+	[LawPGLinkList] = LawPGLink
+	[linkinfo] = LawPGLink
+	[CONNECT_INFOR] = LawPGLink
+	[참조_연결정보_목록] = LawPGLink
+	[EFYD] = LawPGEFDate
+	[EFFF_YD] = LawPGEFDate
+	[EFList] = LawPGEFDate
+	[EffectDay] = LawPGEFDate
+	[LawEFDate] = LawPGEFDate
+	[LawPGDate] = LawPGEFDate
+	[EFF_DATE_DLG] = LawPGEFDate
+	[개정된시행일리스트] = LawPGEFDate
+	[부칙별_기본정보_목록_및_시행일자_항목] = LawPGEFDate
+	[FORM_FOLDER] = LawPGEFDate
+	[LH05] = LawPGEFDate
+	[LawValidDate] = LawPGValidDate
+	[LAW_REV] = LawPGRevisionInfo
 End Enum
 
 
@@ -1659,7 +1662,6 @@ Public Enum LawPartType
     [APND_SPPL_GANA]
     [APPENDIX]
     [ARTC_TITL]
-    [ARTICLE_NO]
     [ATTACH]
     [ATTCH_FILE_TITL]
     [Addi]
@@ -1668,7 +1670,6 @@ Public Enum LawPartType
     [BL]
     [BOO_BY_PYO]
     [BO_MOK]
-    [BPART]
     [BU]
     [BUCHICK_MOK]
     [BUCHIK_ITEM]
@@ -1707,7 +1708,6 @@ Public Enum LawPartType
     [HANG_INDEX_PREFIX]
     [HEAD_FORE_MATR_NUMB]
     [HOBEE]
-    [HangTitle]
     [I]
     [INDEX_FIXMSG]
     [INDEX_ITEM_NO]
@@ -1757,8 +1757,6 @@ Public Enum LawPartType
     [L]
     [LAWCLAUSES]
     [LAW_CONTENT_SUB]
-    [LAW_INDEX_DD]
-    [LAW_INDEX_DT]
     [LAW_KibyoID]
     [LAW_AppdxItem]
     [LAW_Prov]
@@ -1769,7 +1767,6 @@ Public Enum LawPartType
     [MUN]
     [MaxItem]
     [MokList]
-    [MokTitle]
     [Moked]
     [NO_ITEM]
     [NULL_NULL_UNFL]
@@ -1809,6 +1806,7 @@ Public Enum LawPartType
     [PREM_HEAD_ARTI_INTR_NUMB]
     [PRGP_CIRCLE_NO]
     [PRGP_NO]
+    [ARTICLE_NO]
     [PRGP_S_BLANK]
     [PUNKT]
     [Paragraph1]
@@ -1826,7 +1824,6 @@ Public Enum LawPartType
     [SECT_HO_LIST]
     [SEQ_ITEM_LVL0]
     [SEQ_ITEM_LVL6]
-    [SINGLE_CONTENTS]
     [SPC_SUB]
     [SPLITE_VER_ARROW]
     [SPLITE_VER_HBAR]
@@ -2029,6 +2026,13 @@ Public Enum LawPartType
     [SUBSUBSUB_NO] = SSHO
     [SUBSUBSUB_ITEM] = SSMO
     [Whak] = SSMO
+    [LAW_INDEX_DT] = JO
+    [LAW_INDEX_DD] = HA
+    [SINGLE_CONTENTS] = JO
+    [INDEX_BOBY_CONT] = HO
+    [BPART] = SSMO
+    [HangTitle] = HA
+    [MokTitle] = MO
 End Enum
 
 ''' <summary>
@@ -2183,7 +2187,6 @@ Public Enum LawRevPartArea
     [Mix]
     [MokCode]
     [NO]
-    [NONE]
     [NONE_PART]
     [NORMAL]
     [NULL]
@@ -2296,7 +2299,6 @@ Public Enum LawRevPartArea
     [TITLE]
     [TITLE_ETC]
     [TITLE_PART]
-    [TOTAL]
     [TYPE_NONE]
     [TailTitle]
     [TailTitleAll]
@@ -2328,7 +2330,6 @@ Public Enum LawRevPartArea
     [hang_sub_prov_text]
     [hang_sub_suffix_text]
     [hang_subl_text]
-    [hang_text]
     [hdln]
     [hdyn]
     [hdyn_frhd_body]
@@ -2367,8 +2368,6 @@ Public Enum LawRevPartArea
     [別表]
     [別記]
     [参考様式]
-    [未定義]
-    [本則]
     [見出し]
     [附則]
     [附則別例]
@@ -2382,6 +2381,8 @@ Public Enum LawRevPartArea
     [조제목]
     [항번호]
     [호번호]
+
+    [ART_PARA]
     [AllArea] = ALL
     [Whole] = ALL
     [REVISION_ALL_AREA] = ALL
@@ -2393,6 +2394,15 @@ Public Enum LawRevPartArea
     [ROW] = TBL_ROW
     [TABLE_CELL] = TBL_CELL
     [CELL] = TBL_CELL
+    [LAWNAME] = NAME
+    [ART_HANG_NUMBER] = ITEM_NO
+    [ART_BODY_CONTENTS] = PART_MAIN
+    [ART_LAST_TITLE] = ITEM_NMNO
+    [本則] = ALL
+    [hang_text] = ALL
+    [NONE] = ALL
+    [未定義] = ALL
+    [TOTAL] = ALL
 End Enum
 
 
@@ -2429,7 +2439,6 @@ Public Enum LawRevPartType
 
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [AD]
-    [ADD]
     [ADDD_WORD_CHGS]
     [ADD_ALL]
     [ADD_ANDTR_INDX]
@@ -2456,15 +2465,12 @@ Public Enum LawRevPartType
     [AUTH_AEXT]
     [AUTH_REPE]
     [AddIndexSymbol]
-    [AddRow]
     [Added]
-    [Adjust]
     [AllModify]
     [Amdt]
     [Arise]
     [BUCHIK]
     [BYLA]
-    [Back_Part]
     [BundleRevision]
     [Byul1_Move]
     [Byul2_Move]
@@ -2478,7 +2484,6 @@ Public Enum LawRevPartType
     [CONTENTS]
     [CURR_NUMB]
     [Changed]
-    [ComeOn_NoChage]
     [Context]
     [Copy]
     [Creation_Basis]
@@ -2488,9 +2493,6 @@ Public Enum LawRevPartType
     [DEFINEFULL]
     [Delegation]
     [DeleteIndexSymbol]
-    [DeleteRow]
-    [DeleteSentence]
-    [ELSE_PART]
     [END_TITLE_DIFF]
     [ETC_REV]
     [EXT_ALL]
@@ -2500,12 +2502,9 @@ Public Enum LawRevPartType
     [EXT_PART]
     [Elements]
     [Etc]
-    [ExceptTitle_totalRevision]
     [FORMER_AD]
     [FREE]
     [Former]
-    [Front_Part]
-    [Index_ALLTITLE_REVISION]
     [InnerSelect]
     [InnerSelection]
     [ItemMoveCopy]
@@ -2543,18 +2542,14 @@ Public Enum LawRevPartType
     [MainLaw]
     [MainParts]
     [Modified]
-    [Modify]
     [ModifySentence]
     [Moum]
-    [MoveSentence]
-    [Move_Number]
     [MovementAJustText]
     [MovementAfterAjustText]
     [NEW_LAW]
     [NewDoc]
     [OLD]
     [ORG]
-    [OnlyTextRevision]
     [Original]
     [PART_ADD]
     [PART_DELT]
@@ -2580,14 +2575,7 @@ Public Enum LawRevPartType
     [REVT_DETH]
     [REVT_RPLC]
     [REVT_TPCH]
-    [REV_BACK_PART]
-    [REV_BODY_PART]
     [REV_CONTEXT]
-    [REV_ETSE_PART]
-    [REV_ETTT_PART]
-    [REV_EXACT_PART]
-    [REV_FRONT_PART]
-    [REV_INDX_PART]
     [REV_LABEL_TYPE]
     [REV_SYMB_DELETE_TYPE]
     [REV_SYMB_INSERT_TYPE]
@@ -2600,7 +2588,6 @@ Public Enum LawRevPartType
     [Remove]
     [RevPrev]
     [RevWord]
-    [Revise]
     [ReviseHangPresence]
     [ReviseItemExisted]
     [ReviseModifed]
@@ -2634,10 +2621,7 @@ Public Enum LawRevPartType
     [Tranposition_New_Create]
     [Transfer_Rest]
     [Transfer_To]
-    [Transposition]
     [Undifined_INDEX]
-    [UnfixedRevision]
-    [Update]
     [WORD_CHANGE]
     [add_del_s]
     [add_orgi]
@@ -2684,7 +2668,7 @@ Public Enum LawRevPartType
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
     [나1_FULL_REV] = FULL_REVT
-    [Content_total_revision] = FULL_REVT
+    [Content_total_revision] = MAIN_FULL
     [AllRev] = FULL_REVT
     [DEL] = DEL_REVT
     [DELETE] = DEL_REVT
@@ -2717,8 +2701,38 @@ Public Enum LawRevPartType
     [NONE] = NON_REVT
     [NO_REVISION] = NON_REVT
     [no_change_s] = NON_REVT
-    [一部改正] = PART_REVT
+    [一部改正] = CHGW_REVT
     [나4_PART_REV] = PART_REVT
+    [PARTITION_DELETION] = DEL_REVT
+    [PARTITION_INSERTION] = NEW_REVT
+    [PARTITION_PRESERVATION] = NON_REVT
+    [Front_Part] = FRNT_FULL
+    [Back_Part] = REAR_FULL
+    [Move_Number] = MOVE_REVT
+    [UnfixedRevision] = NON_REVT
+    [OnlyTextRevision] = PART_REVT
+    [REV_EXACT_PART] = FULL_REVT
+    [REV_FRONT_PART] = FRNT_FULL
+    [REV_BODY_PART] = MAIN_FULL
+    [REV_BACK_PART] = REAR_FULL
+    [REV_ETSE_PART] = ETC_FULL
+    [REV_ETTT_PART] = COND_FULL
+    [ExceptTitle_totalRevision] = COND_FULL
+    [REV_INDX_PART] = SUBL_REVT
+    [Index_ALLTITLE_REVISION] = SUBL_REVT
+    [ELSE_PART] = NON_REVT
+    [ComeOn_NoChage] = CHGW_REVT
+    [Modify] = FULL_REVT
+    [AddRow] = NEW_REVT
+    [DeleteSentence] = DEL_REVT
+    [DeleteRow] = DEL_REVT
+    [MoveSentence] = MOVE_REVT
+    [Transposition] = MOVE_REVT
+    [PARTITION_MODIFICATION] = CHGW_REVT
+    [Adjust] = CHGW_REVT
+    [Revise] = FULL_REVT
+    [Update] = CHGW_REVT
+    [Add] = NEW_REVT
 End Enum
 
 
@@ -2916,22 +2930,22 @@ Public Enum RevionPlanContextType
 	[조문내용체계도]
 	[표제부]
 	[표지부]
-	[신구조문대비표] = COMPARE
-	[COMPARE_TABLE] = COMPARE
-	[G_COMPARE_TABLE] = COMPARE
-	[부칙] = APPENDIX_CMD
-	[_부칙] = APPENDIX_CMD
-	[개정문] = COMMAND
-	[_제개정문] = COMMAND
-	[개정이유_및_주요내용] = BODY_REASON_PG
-	[제안이유] = BODY_REASON
-	[주요내용] = BODY_SUMMARY
-	[본문] = BODY
-	[ALL_CONTEXT] = ALL
-	[RC_ALL] = ALL
-	[_별표] = ATTACHED_TABLE
-	[관련서식] = ATTACHED_FORM
-	[CMD_Ent] = COMMAND_ENT
+	[신구조문대비표]
+	[COMPARE_TABLE]
+	[G_COMPARE_TABLE]
+	[부칙]
+	[_부칙]
+	[개정문]
+	[_제개정문]
+	[개정이유_및_주요내용]
+	[제안이유]
+	[주요내용]
+	[본문]
+	[ALL_CONTEXT]
+	[RC_ALL]
+	[_별표]
+	[관련서식]
+	[CMD_Ent]
 End Enum
 
 
@@ -2962,14 +2976,7 @@ Public Enum RevionCommandContextType
 	[Contents_Cmd]
 	[DOCUMENT_REVW_APPEND_CONTENT]
 	[DOCUMENT_REVW_APPEND_EXPLAIN]
-	[DOCUMENT_REVW_LAWPLAN]
-	[DOCUMENT_REVW_LAWPLAN_EXPLAIN]
-	[DOCUMENT_REVW_ORG]
-	[DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN]
-	[DOCUMENT_REVW_PROVISION]
-	[DOCUMENT_REVW_PROVISION_TITLECHANGE]
 	[DOCUMENT_REVW_PROV_LAWS]
-	[DOCUMENT_START]
 	[DOCU_SUBJE_COMMAND]
 	[JO_SUBJE_COMMAND]
 	[JUBCHICK_SUBJE_COMMAND]
@@ -2993,6 +3000,13 @@ Public Enum RevionCommandContextType
 	[ByeoLpyo] = ATTACHED_AT
 	[별지] = ATTACHED_FM
 	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
+	[DOCUMENT_START] = TITLE
+	[DOCUMENT_REVW_LAWPLAN] = HEADER
+	[DOCUMENT_REVW_LAWPLAN_EXPLAIN] = BODY_REV
+	[DOCUMENT_REVW_ORG] = ATTACHED
+	[DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN] = REV_REASON
+	[DOCUMENT_REVW_PROVISION] = AD_NEW
+	[DOCUMENT_REVW_PROVISION_TITLECHANGE] = AD_LIST
 End Enum
 
 Public Enum RevCommandDescType
@@ -3016,7 +3030,6 @@ Public Enum RevCommandDescType
 	[HWP]
 	[Index]
 	[JOMUN_DECL_NOLAW]
-	[LAW_REVISION]
 	[LAW_REV_NAME]
 	[LAW_REV_NOT]
 	[LawName]
@@ -3025,10 +3038,8 @@ Public Enum RevCommandDescType
 	[New_Designated]
 	[Normal]
 	[ONLY_DESC]
-	[ONLY_TAJUL_IDEOB]
 	[PROVISION]
 	[REPLACE_DELETE]
-	[REPLACE_TEXT]
 	[RESON]
 	[REVL_INDI_MAP]
 	[REVL_INDI_MOVE]
@@ -3045,6 +3056,9 @@ Public Enum RevCommandDescType
 	[전체개정]
 	[revCmdIsContent] = CONTENTS
 	[CommandDesc] = COMMAND
+	[LAW_REVISION] = COMMAND
+	[REPLACE_TEXT] = COMMAND
+	[ONLY_TAJUL_IDEOB] = HEAD
 End Enum
 
 Public Enum OutDocumentType

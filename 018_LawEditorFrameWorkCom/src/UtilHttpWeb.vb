@@ -97,7 +97,7 @@ Public Class UtilHttpWeb
                     ' ContentLength must be the UTF-8 byte count, not the character count:
                     ' "request=가" is 9 characters but 11 bytes.
                     req.ContentLength = bytes.Length
-                    result = req.BeginGetRequestStream(Nothing, Nothing)
+                    result = WithoutContext(Function() req.BeginGetRequestStream(Nothing, Nothing))
                     ' Fires once after UserHttpTimeOut ms if the handle is not yet signalled;
                     ' TimeoutCallback only sets bTimeOut.
                     Threading.ThreadPool.RegisterWaitForSingleObject(result.AsyncWaitHandle, AddressOf TimeoutCallback, req, UserHttpTimeOut, True)
@@ -133,7 +133,7 @@ Public Class UtilHttpWeb
 
         Try
             ' TimeOut Error 해결 방법 (특정 시간 사용하여 확인)
-            result = req.BeginGetResponse(Nothing, Nothing)
+            result = WithoutContext(Function() req.BeginGetResponse(Nothing, Nothing))
             Threading.ThreadPool.RegisterWaitForSingleObject(result.AsyncWaitHandle, AddressOf TimeoutCallback, req, UserHttpTimeOut, True)
             ResultCompleted(result)
             ' EndGetResponse throws WebException for error statuses, so those go to the retry
@@ -184,6 +184,21 @@ Public Class UtilHttpWeb
         Return sRes
     End Function
 
+
+    ''' <summary>
+    ''' Starts an asynchronous call with no SynchronizationContext. Mono's HttpWebRequest hands a Begin call's
+    ''' continuation to the caller's context; on a thread that holds a window (the program's UI thread) that is
+    ''' the message loop, which the ResultCompleted loop never lets run, so the request would never complete.
+    ''' </summary>
+    Private Shared Function WithoutContext(ByVal begin As Func(Of IAsyncResult)) As IAsyncResult
+        Dim context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            Return begin()
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(context)
+        End Try
+    End Function
 
     ' WebRequest Result Completed Check (TimeOut)
     Private Shared Sub ResultCompleted(ByVal result As IAsyncResult)

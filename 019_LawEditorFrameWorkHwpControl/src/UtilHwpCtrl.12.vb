@@ -262,7 +262,16 @@ Partial Public NotInheritable Class UtilHwpCtrl
         moveScrPos = 200
         moveScanPos = 201
         moveLineBegin = moveStartOfLine
+        EMOVE_TEMPLATE_FIELD_END = moveBottomOfFile
         moveScurPosRight = moveRightOfCell
+    End Enum
+
+    ''' <summary>
+    ''' The file-end moves of MOVE_POS_E under the names some callers use.
+    ''' </summary>
+    Enum MoveType
+        TopOfFile = MOVE_POS_E.moveTopOfFile
+        BottomOfFile = MOVE_POS_E.moveBottomOfFile
     End Enum
 
     Enum FieldType

@@ -753,9 +753,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
 
     ''' <summary>
     ''' The control's result is dropped here. The three-argument overload returns whether the move
-    ''' succeeded.
+    ''' succeeded. Without a position it moves to the main text.
     ''' </summary>
-    Public Sub MovePos(ByVal pos As Integer)
+    Public Sub MovePos(Optional ByVal pos As Integer = MOVE_POS_E.moveMain)
         AxHwpCtrl1.MovePos(pos, 0, 0)
     End Sub
 

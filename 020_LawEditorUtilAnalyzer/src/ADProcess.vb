@@ -93,7 +93,7 @@ Public Class ADProcess
             Dim work_type As LawWorkDetType
 
             work_type = LawWorkDetType.VersionNew
-            work_law_data = AzData.ViewMainLawData.LawViewLawSubUtil(work_type).GetLawData()
+            work_law_data = AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
             adcreate_util = New ADCreateUtil(AzData.revCoreData.workspaceDataList.LawViewMainLawDataList) '非表示の文字列を変換
             ' 更新法令条文の本体抽出
             Dim TmpUrlNewHwpData As String

@@ -161,14 +161,14 @@ Public Class ATProcess
 
 
             ' 문서의 마지막 위치를 가져온다.
-            hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.NORMAL_END, 0, 0)
+            hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
             ' The end position is read before moving to the start, because the selection below
             ' ends there.
             hwpTempCtrl.UtilHwp.GetPos(endPosCurPage, endPosYCurPage, endPosXCurPage)
 
             ' 문서의 시작 위치
             ' 현제 위치로 부터 시작 위치로 이동한다.
-            hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.START_OF_DOCUMENT, 0, 0)
+            hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             hwpTempCtrl.UtilHwp.GetPos(curPosPage, curPosY, curPosX)
 
             hwpTempCtrl.UtilHwp.GetPos(startPosCurPage, startPosYCurPage, startPosXCurPage)
@@ -201,7 +201,7 @@ Public Class ATProcess
                     UtilLog.DateLog(CStr(nType))
                 End If
 
-                hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.NEXT_INTER_PAGE, 0, 0)
+                hwpTempCtrl.UtilHwp.MovePos(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                 hwpTempCtrl.UtilHwp.GetPos(endPosNextPage, endPosYNextPage, endPosXNextPage)
 
                 beforePosCurPage = curPosY
@@ -511,7 +511,7 @@ Public Class ATProcess
                     isFirstPage = False
                 End If
                 isAtExist = True
-                If (allOrgtableHwpCtrl.UtilHwp.findText("신ㆍ구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.ALL_DOCUMENT, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")) Then
+                If (allOrgtableHwpCtrl.UtilHwp.findText("신ㆍ구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
                     isFirstPage = False
                 End If
                 Exit For
@@ -523,7 +523,7 @@ Public Class ATProcess
                     ' Before the first header, any remaining comparison title line is cleared.
                     allOrgtableHwpCtrl.UtilHwp.MovePos(2)
 
-                    If (allOrgtableHwpCtrl.UtilHwp.findText("신ㆍ구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.ALL_DOCUMENT, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")) Then
+                    If (allOrgtableHwpCtrl.UtilHwp.findText("신ㆍ구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")) Then
                         allOrgtableHwpCtrl.UtilHwp.GetPos(0, lastYPos, 0)
                         allOrgtableHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.LEFT, "")
                         allOrgtableHwpCtrl.UtilHwp.SelectBlock(lastYPos + 1, 0, lastYPos, 0)
@@ -588,8 +588,8 @@ Public Class ATProcess
                 hwpTempCtrl.UtilHwp.HwpRun("Cancel")
                 ' "구정원대비표" also matches the full title with its leading "신ㆍ". "별표" is searched
                 ' only when no comparison title exists.
-                If Not hwpTempCtrl.UtilHwp.findText("구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.ALL_DOCUMENT, UtilHwpCtrl.SEARCH_SCOPE.ALL, "") Then
-                    hwpTempCtrl.UtilHwp.findText("별표", UtilHwpCtrl.SEARCH_DIRECTION.ALL_DOCUMENT, UtilHwpCtrl.SEARCH_SCOPE.ALL, "")
+                If Not hwpTempCtrl.UtilHwp.findText("구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                    hwpTempCtrl.UtilHwp.findText("별표", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
                 End If
                 hwpTempCtrl.UtilHwp.GetPos(pageNum, currentLine, xPos)
 

@@ -224,7 +224,7 @@ Public Class BODYProcess
                         reHwpCtrl.UtilHwp.MoveFileTop()
                         ' Alignment and font are set before the insert so that the title takes
                         ' them.
-                        reHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignTypeCenter, "")
+                        reHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center, "")
                         reHwpCtrl.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
                         reHwpCtrl.UtilHwp.InsertText(AzData.revCoreData.m_doc_name)
                         '2011/08/23 追加改正の公布文タイトルが表示されない問題を修正
@@ -281,10 +281,10 @@ Public Class BODYProcess
             LaytxtData = reHwpCtrl.UtilHwp.GetText
             ' Nothing and whitespace-only text both fall back to the template.
             If LaytxtData Is Nothing Then
-                reHwpCtrl.UtilHwp.Open(tmptargetFilePath, UtilHwpCtrl.OpenModeType.DocOpenModeView, False)
+                reHwpCtrl.UtilHwp.Open(tmptargetFilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
             Else
                 If LaytxtData.Trim.Equals("") Then
-                    reHwpCtrl.UtilHwp.Open(tmptargetFilePath, UtilHwpCtrl.OpenModeType.DocOpenModeView, False)
+                    reHwpCtrl.UtilHwp.Open(tmptargetFilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                 End If
             End If
 
@@ -343,11 +343,11 @@ Public Class BODYProcess
 
                 '削除　-----------------------------------------------------------------------------
                 '1. 改正内容を経過規定.改正内容【対象】に設定する
-                reHwpCtrl.UtilHwp.SetData(revisedCommand.getNewRevContHwp(AzData.revCoreData))
+                reHwpCtrl.UtilHwp.SetData(revisedCommand.getNewRevContHwp(AzData.revCoreData, ""))
             Else
                 '「改め文制約」プロパティに従う（改正内容title_text）
                 '初期値は、末尾に追加する（DEFAULT_MOVE_TILE_LAST_OR_TOP = 0)
-                reHwpCtrl.UtilHwp.SetData(revisedCommand.getNewRevContHwp(AzData.revCoreData))
+                reHwpCtrl.UtilHwp.SetData(revisedCommand.getNewRevContHwp(AzData.revCoreData, ""))
                 ' The revised text goes after the top-level content instead of at the top.
                 reHwpCtrl.UtilHwp.MovePos(3)    'トップレベルの文章の最後尾へ移動
                 reHwpCtrl.UtilHwp.MoveParaEnd() '段落の末尾に移動する
@@ -400,7 +400,7 @@ Public Class BODYProcess
                 If reHwpCtrl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
                     '法令改題名（改め文書名）設定
 
-                    reHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.AlignTypeCenter)
+                    reHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center)
                 End If
             End If
 

@@ -205,7 +205,7 @@ Partial Public Class BackwardRevision
                 Dim HwpCtrlTmp As New FrameWork.HwpControl.LEHwpEdit
                 Dim HwpCtrlRevCont As New FrameWork.HwpControl.LEHwpEdit
                 Try
-                    HwpCtrlTmp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.보기)
+                    HwpCtrlTmp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_01), FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeReadOnly)
 
                     HwpCtrlTmp.UtilHwp.appendHwpData(AzData.HwpRevHwpData)
 
@@ -872,7 +872,7 @@ Partial Public Class BackwardRevision
                                     hwpCtrl.UtilHwp.SetPos(nStartList, nStartPara, nStartPos)
 
                                     If Not lawPart.m_pppp_lawi Is Nothing AndAlso DirectCast(lawPart.m_pppp_lawi, [Structure].LawPartDtl).m_ctxt_cont IsNot Nothing _
-                                        AndAlso lawPart.m_ctxt_type = LawCommonCd.ContextType.BodyContent _
+                                        AndAlso lawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode _
                                         AndAlso DirectCast(lawPart, [Structure].LawPartDtl).m_indx_type = LawPartType.J _
                                         AndAlso DirectCast(lawPart, [Structure].LawPartDtl).m_item_mno = 1 Then
 
@@ -898,7 +898,7 @@ Partial Public Class BackwardRevision
 
                                     End If
 
-                                    If hwpCtrl.UtilHwp.findText(strCurrText, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.현재위치부터) Then
+                                    If hwpCtrl.UtilHwp.findText(strCurrText, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.Top) Then
                                         hwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0))
                                     End If
 
@@ -916,7 +916,7 @@ Partial Public Class BackwardRevision
                                         Dim nEndSptPara As Integer
                                         Dim nEndSptPos As Integer
 
-                                        Do While (hwpCtrl.UtilHwp.findText(temp_part_rev.m_curr_data, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.현재위치부터))
+                                        Do While (hwpCtrl.UtilHwp.findText(temp_part_rev.m_curr_data, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.Top))
                                             hwpCtrl.UtilHwp.GetPos(nEndSptList, nEndSptPara, nEndSptPos)
 
                                             ' 같은 문단에서 앞으로 나아간 경우에만 글자 색깔 변경
@@ -945,7 +945,7 @@ Partial Public Class BackwardRevision
                                         hwpCtrl.UtilHwp.SetPos(currLaw.m_pos_list, currLaw.m_pos_para, currLaw.m_pos_posi)
 
                                         '조문번호까지 선택.
-                                        hwpCtrl.UtilHwp.findText(DirectCast(currLaw, [Structure].LawPartDtl).m_indx_symb, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.현재위치부터)
+                                        hwpCtrl.UtilHwp.findText(DirectCast(currLaw, [Structure].LawPartDtl).m_indx_symb, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DOWN, FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.Top)
 
                                         ' The index symbol found from the part's position is
                                         ' underlined and shaded light red.
@@ -998,7 +998,7 @@ Partial Public Class BackwardRevision
         hwpCtrl.UtilHwp.SetPos(beforeLaw.nHwpList, beforeLaw.nHwpPara, beforeLaw.nHwpPos)
 
         ''원문 조문내용의 해당 위치를 찾아서 붉은색 표시
-        hwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), DirectCast(inLawPart.m_conn_lawi, [Structure].LawPartDtl).m_frhd_data.m_cont_data.Trim())
+        hwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), inLawPart.m_conn_lawi.m_frhd_data.m_cont_data.Trim())
 
     End Sub
 

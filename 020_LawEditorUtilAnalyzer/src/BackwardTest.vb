@@ -44,7 +44,7 @@ Public Class BackwardTest
 
         ' Old ItemDiff rows are cleared first, so row numbers restart at 1 and rows from an
         ' earlier run cannot linger.
-        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.ItemDiff)
+        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.ItemDiff, ErrorType.오류)
 
         If testRevCoreData.m_revl_grp_list IsNot Nothing AndAlso testRevCoreData.m_revl_grp_list.Count > 0 Then
             Dim i As Integer = 1

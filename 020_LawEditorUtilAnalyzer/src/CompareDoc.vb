@@ -53,7 +53,7 @@ Public Class CompareDoc
 
     '구조 생성
     Friend Overrides Sub StructCreate()
-        UtilLog.DateLog()
+        UtilLog.DateLog("")
         UtilLog.DateLog("StructCreate() 시작")
         ' A ThreadAbortException is raised again by the runtime at the end of its Catch, so an
         ' abort still stops the thread. Other exceptions end the stage without colouring or
@@ -88,7 +88,7 @@ Public Class CompareDoc
 
     '구조 비교
     Friend Overrides Sub StructDataDiff()
-        UtilLog.DateLog()
+        UtilLog.DateLog("")
         UtilLog.DateLog("StructDataDiff() 시작")
         Try
             _MAKE_DIFF_DATA(m_anly_curd.bon_data, m_anly_revd.bon_data, m_d2_bon)
@@ -110,7 +110,7 @@ Public Class CompareDoc
 
     '구조 반영
     Friend Overrides Sub StructDataPrint()
-        UtilLog.DateLog()
+        UtilLog.DateLog("")
         UtilLog.DateLog("StructDataPrint() 시작")
         Try
             Dim strCaption As String = "문서비교"
@@ -146,7 +146,7 @@ Public Class CompareDoc
     Private Function _MAKE_DIFF_DATA(ByVal src_data As ID2List, _
                                      ByVal dst_data As ID2List, _
                                      ByRef save As ArrayList) As Boolean
-        UtilLog.DateLog()
+        UtilLog.DateLog("")
         UtilLog.DateLog("_MAKE_DIFF_DATA() 시작")
         Dim bRtn As Boolean = False
         Try
@@ -390,7 +390,7 @@ Public Class CompareDoc
                 d2s_dst.data.GET_D2_BLCK_DST(indx, dsts, dstd)
                 '같은 부분은 검정색으로 되돌린다
                 If kind = DefWrst.WRST_CUR And Not srcs Is Nothing Then
-                    If indx.d2_span = D2_SPAN_E.SAME Then
+                    If indx.d2_span = D2_SPAN_E.KEEP Then
                         Dim selo As UtilHwpCtrl.ocx_rnge_t
                         selo.list = line_src.posi.list
                         selo.para = line_src.posi.para
@@ -409,7 +409,7 @@ Public Class CompareDoc
                     End If
                 End If
                 If kind = DefWrst.WRST_REV And Not dsts Is Nothing Then
-                    If indx.d2_span = D2_SPAN_E.SAME Then
+                    If indx.d2_span = D2_SPAN_E.KEEP Then
                         Dim selo As UtilHwpCtrl.ocx_rnge_t
                         selo.list = line_dst.posi.list
                         selo.para = line_dst.posi.para
@@ -502,7 +502,7 @@ Public Class CompareDoc
                     docx.SetPos(srcx.posi)
                     '4. 변경문이 없어지면 기존에 대해서 붉은색 변환
                     Select Case indx.d2_span
-                        Case D2_SPAN_E.CHNP
+                        Case D2_SPAN_E.CHNG
                             If orgs Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -512,7 +512,7 @@ Public Class CompareDoc
                                 docx.SelectText(srcx.posi.para, 0, srcy.posi.para, orgs.posi_last)
                             End If
                             docx.setFontColor(RGB(255, 0, 0))
-                        Case D2_SPAN_E.DELS
+                        Case D2_SPAN_E.DELO
                             If orgs Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -531,14 +531,14 @@ Public Class CompareDoc
 
                     '1. 기존문보다 변경문이 새로 생기면 새로운 대상문에 대해서 파란색 변환
                     Select Case indx.d2_span
-                        Case D2_SPAN_E.INST
+                        Case D2_SPAN_E.ADDR
                             If orgs Is Nothing Then
                                 docx.SelectPara()
                             Else
                                 docx.SelectText(dstx.posi.para, 0, dsty.posi.para, orgs.posi_last)
                             End If
                             docx.setFontColor(RGB(0, 0, 255))
-                        Case D2_SPAN_E.CHNP
+                        Case D2_SPAN_E.CHNG
                             If orgs Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -602,7 +602,7 @@ Public Class CompareDoc
                         ' A changed paragraph is coloured red as a whole first.
                         ' _MARK_PARA_DATA then turns its unchanged characters back to black,
                         ' so this order must stay.
-                        Case D2_SPAN_E.CHNP
+                        Case D2_SPAN_E.CHNG
                             If orgx Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -612,7 +612,7 @@ Public Class CompareDoc
                             '스트링을 구조체로 바꾸어서 전색 변환
                             _MARK_PARA_DATA(docx, kind, src_data, dst_data, indx)
 
-                        Case D2_SPAN_E.DELS
+                        Case D2_SPAN_E.DELO
                             If orgx Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -635,7 +635,7 @@ Public Class CompareDoc
 
                     '1. 기존문보다 변경문이 새로 생기면 새로운 대상문에 대해서 파란색 변환
                     Select Case indx.d2_span
-                        Case D2_SPAN_E.INST
+                        Case D2_SPAN_E.ADDR
                             If orgy Is Nothing Then
                                 docx.SelectPara()
                             Else
@@ -644,7 +644,7 @@ Public Class CompareDoc
                             docx.setFontColor(RGB(0, 0, 255))
                         ' Same two-pass rule on the revised side: blue for the whole
                         ' paragraph, then black for the characters both lines share.
-                        Case D2_SPAN_E.CHNP
+                        Case D2_SPAN_E.CHNG
                             If orgy Is Nothing Then
                                 docx.SelectPara()
                             Else

@@ -599,7 +599,7 @@ Public Class D2PvsBData
             .posi_curr.posi = -1
         End With
         '
-        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.BOTTOM)
+        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.down)
         '
         Do While True
             vals_ok = docx.NEXT_FIND(LT_FIND_STUR, work_posi)
@@ -638,11 +638,11 @@ Public Class D2PvsBData
 
             'work
             docx.SetPos(LT_RNGE_BEGP)
-            ' keyTABLE followed by keyCANCEL moves the cursor from the heading, and the
+            ' A cell block (F5) then Cancel (Esc) moves the cursor from the heading, and the
             ' position reached becomes the anchor for both the reason and main-content
             ' sections. Both sections are cut from the lines of this one object.
-            docx.MovePos(LawEditor.FrameWork.HwpControl.hwp_cont.moveMENU._키보드.keyTABLE)
-            docx.MovePos(LawEditor.FrameWork.HwpControl.hwp_cont.moveMENU._키보드.keyCANCEL)
+            docx.TableCellBlock()
+            docx.Cancel()
             docx.GetPos(work_posi)
             '+
             '20170621 +
@@ -732,7 +732,7 @@ Public Class D2PvsBData
             .posi_curr.posi = -1
         End With
         '문서 끝에서 찾기
-        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.BOTTOM)
+        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.down)
         '
         Do While True
             '다음찾기
@@ -1013,7 +1013,7 @@ Public Class D2PvsBData
             .posi_curr.posi = -1
         End With
         '문서 끝에서 찾기
-        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.BOTTOM)
+        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.down)
         '다음찾기
         Do While Not (scnt < 0)
             ' scnt never drops below 0, so the loop ends only through Exit Do.
@@ -1087,7 +1087,7 @@ Public Class D2PvsBData
             .posi_curr.posi = -1
         End With
         '문서 끝에서 찾기
-        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.BOTTOM)
+        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.down)
         '다음찾기
         Do While True
             vals_ok = docx.NEXT_FIND(LT_FIND_STUR, LT_RNGE_BEGP)
@@ -1155,7 +1155,7 @@ Public Class D2PvsBData
             .posi_curr.posi = -1
         End With
         '문서 끝에서 찾기
-        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.BOTTOM)
+        vals_ok = docx.BEG_FIND(LT_FIND_STUR, UtilHwpCtrl.SEARCH_DIRECTION.down)
         '
         Do While True
             '다음찾기

@@ -42,9 +42,9 @@ Public Class DevidePlanDoc
             ' When the document is already saved on the file server, its data is reused for
             ' ORG and NEW without parsing.
             If AzData.workspaceDataList.LawViewMainLawDataList.IsHwpServerSaved Then
-                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpData = AzData.HwpRevHwpData
-                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEW).HwpData = AzData.HwpRevHwpData
-                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpDataORG = AzData.HwpRevHwpData
+                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpData = AzData.HwpRevHwpData
+                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEW).HwpData = AzData.HwpRevHwpData
+                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpDataORG = AzData.HwpRevHwpData
             Else
 
                 Dim lawPartList As New KlawDocParser(AzData.revCoreData, LawWorkDetType.ORG, LawViewType.MAIN, OutDocumentType.CLS, 0, 100)
@@ -55,8 +55,8 @@ Public Class DevidePlanDoc
                 ' unchanged.
                 If AzData.workspaceDataList.LawViewMainLawDataList.IsHwpServerSaved = False _
                     AndAlso UtilHwpCtrl.getHwpText(lawPartList.m_style_hwpd_ori).Trim.Length > 10 Then
-                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpData = lawPartList.m_style_hwpd_ori
-                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpDataORG = lawPartList.m_style_hwpd_ori
+                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpData = lawPartList.m_style_hwpd_ori
+                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpDataORG = lawPartList.m_style_hwpd_ori
 
                     ' Only BASIC and ADM_UPDATE upload the styled original. Other work types
                     ' keep it locally.
@@ -68,7 +68,7 @@ Public Class DevidePlanDoc
                 End If
 
                 If UtilHwpCtrl.getHwpText(lawPartList.m_style_hwpd_mod).Trim.Length > 10 Then
-                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEW).HwpData = lawPartList.m_style_hwpd_mod
+                    AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEW).HwpData = lawPartList.m_style_hwpd_mod
 
                     ' OriginalPart and ModifiedPart both start from the same parsed part list.
                     AzData.revCoreData.m_body_ctxt_data.OriginalPart.PartLawList = lawPartList.m_law_list
@@ -79,8 +79,8 @@ Public Class DevidePlanDoc
 
             ' ADM_UPDATE always leaves the NEW document empty, whichever branch ran above.
             If AzData.workspaceDataList.LawMainDataType = LawMainDataWorkType.ADM_UPDATE Then
-                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEW).HwpData = ""
-                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEW).HwpDataORG = ""
+                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEW).HwpData = ""
+                AzData.ViewMainLawData.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEW).HwpDataORG = ""
             End If
 
             If LoadingHelper.bFirstShow = -1 Then LoadingHelper.ProgressBarPerformStep(40)
@@ -115,8 +115,8 @@ Public Class DevidePlanDoc
 
                 If LoadingHelper.bFirstShow = -1 Then LoadingHelper.ProgressBarPerformStep(56)
 
-                AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.REVCONT).HwpData = AzData.HwpRevContHwpData
-                AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEWORG).HwpData = AzData.HwpNewOrgHwpData
+                AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.REVCONT).HwpData = AzData.HwpRevContHwpData
+                AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEWORG).HwpData = AzData.HwpNewOrgHwpData
                 If LoadingHelper.bFirstShow = -1 Then LoadingHelper.ProgressBarPerformStep(70)
                 Dim ra As New RevisionCommandUtil(AzData.workspaceDataList, AzData.workspaceDataList.LawViewMainLawDataList)
                 ra.DivisionAllRevisionCommand()
@@ -129,7 +129,7 @@ Public Class DevidePlanDoc
                 Dim OriginalOrg As String = lawViewData.LawViewHwpData(LawWorkDetType.ORG).HwpData
                 Dim selectDate As String = AzData.workspaceDataList.LawViewMainLawDataList.LawSelectEFDate
                 Dim lawViewDataCMPTAB As LawViewMainLawDataSub = AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData()
-                Dim CMPTABMOD As String = lawViewDataCMPTAB.LawViewHwpData.LawViewHwpData(LawWorkDetType.NEWCMP).HwpData
+                Dim CMPTABMOD As String = lawViewDataCMPTAB.LawViewHwpData(LawWorkDetType.NEWCMP).HwpData
                 Dim parser As DocumentParser = AzData.revCoreData.getDocumentParser(LawWorkDetType.REVCONT, LawViewType.MAIN, True)
                 parser.toObject(AzData.HwpRevContHwpData, False, True) 'document에서 필요한 text와 속성까지 parse한 뒤 줬던 데이타로 다시 return.
 
@@ -159,21 +159,21 @@ Public Class DevidePlanDoc
                 For i As Integer = 0 To dtMainLawDate.Rows.Count - 1
                     AzData.workspaceDataList.LawViewMainLawDataList.LawSelectEFDate = dtMainLawDate.Rows(i)("DATE")
                     AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.LawDataAdd(AzData.ViewMainLawData.LawName, "본문1", True, "", "", "", LawViewDataFileStateType.LAWSELF, LawViewDataFileType.CHANGE_PART, LawRevPartType.ORG, dtMainLawDate.Rows(i)("DATE"))
-                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEWCMP).HwpData = CMPTABMOD
+                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEWCMP).HwpData = CMPTABMOD
                     ' Only the first tab carries the original document. Later tabs get an
                     ' empty ORG, and every tab's NEW is cleared.
                     If i = 0 Then
-                        AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpData = OriginalOrg
+                        AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpData = OriginalOrg
                     Else
-                        AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.ORG).HwpData = ""
+                        AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.ORG).HwpData = ""
                     End If
-                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.NEW).HwpData = ""
+                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.NEW).HwpData = ""
 
                     ' The row count is passed so that updateRevisionCommand can tell a
                     ' single-date document from a split one.
                     Dim sNewRevContHwpData As String = updateRevisionCommand(AzData.HwpRevContHwpData, dtMainLawDate.Rows(i)("JOMUN"), sAllIndexDescList, dtMainLawDate.Rows.Count)
 
-                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData.LawViewHwpData(LawWorkDetType.REVCONT).HwpData = sNewRevContHwpData
+                    AzData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil.GetLawData().LawViewHwpData(LawWorkDetType.REVCONT).HwpData = sNewRevContHwpData
 
                     Dim cra As New RevisionCommandUtil(AzData.workspaceDataList, AzData.workspaceDataList.LawViewMainLawDataList)
                     cra.DivisionAllRevisionCommand()

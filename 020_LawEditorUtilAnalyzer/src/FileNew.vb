@@ -549,7 +549,7 @@ Public Class FileNew
 
                     If tmp_r.m_revl_indi_list Is Nothing OrElse tmp_r.m_revl_indi_list.Count = 0 Then
                         If (tmp_r.m_rev_indi_sbr.ToString.Trim.Length > 0) Then
-                            cmdOriginalHwp.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Justify, "")
+                            cmdOriginalHwp.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
                             cmdOriginalHwp.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
                             cmdOriginalHwp.UtilHwp.setFontSize(14, "")
                             cmdOriginalHwp.UtilHwp.setFontBold(False, "")
@@ -595,7 +595,7 @@ Public Class FileNew
                         End If
                     Else
                         ' 정비문이 존재하는 경우
-                        cmdOriginalHwp.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Justify, "")
+                        cmdOriginalHwp.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
                         cmdOriginalHwp.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
                         cmdOriginalHwp.UtilHwp.setFontSize(14, "")
                         cmdOriginalHwp.UtilHwp.setFontBold(False, "")
@@ -805,12 +805,12 @@ Public Class FileNew
             Using templateHwpEdit
                 Try
                     '개정문 서식
-                    templateHwpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.ImportSerial, False)
+                    templateHwpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
                     hwpCont = templateHwpEdit.UtilHwp.GetData(False)
                     AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.HISTORY, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.REV_CMD).HwpData = hwpCont
 
                     '의결일시 틀
-                    templateHwpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_ATFM), UtilHwpCtrl.OpenModeType.ImportSerial, False)
+                    templateHwpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_ATFM), UtilHwpCtrl.OpenModeType.modeEditMode, False)
                     hwpCont = templateHwpEdit.UtilHwp.GetData(False)
                     AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.MAIN, Nothing).GetLawData("").LawViewHwpDataRevisionCommand.HwpData = hwpCont
 

@@ -118,10 +118,10 @@ Public MustInherit Class ForwardManager
             End If
 
             ' This end position is the end of the range deleted at 175.
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.End_of_File, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
             hwpCtrl.UtilHwp.GetPos(iRow, iPara, idx) '마지막 포지션.
 
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.Begin_of_File, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveTopOfFile, 0, 0)
             hwpCtrl.UtilHwp.GetPos(iRowNext, iParaNext, idxNext) '전체 처음 포지션.
 
             hwpCtrl.UtilHwp.GetPos(iRowBegin, iParaBegin, idxBegin)
@@ -171,7 +171,7 @@ Public MustInherit Class ForwardManager
                         UtilLog.DateLog(CStr(curline))
                     End If
 
-                    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.Next_para, 0, 0)
+                    hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                     hwpCtrl.UtilHwp.GetPos(iRowBeginNext, iParaBeginNext, idxBeginNext)
                     iParaPrev = iParaNext
                     hwpCtrl.UtilHwp.GetPos(iRowNext, iParaNext, idxNext)
@@ -797,7 +797,7 @@ Public MustInherit Class ForwardManager
         Dim LawPartIns As New LawPart
         LawPartIns.m_indx_symb = rawFMData.Current
         LawPartIns.m_is_indx_symb_prn = True
-        LawPartIns.m_ctxt_type = LawCommonCd.ContextType.단문 '라인대로 사용
+        LawPartIns.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode '라인대로 사용
 
         If LawViewType = LawViewType.BY_LA Then
             LawPartIns.m_indx_type = LawPartType.별표

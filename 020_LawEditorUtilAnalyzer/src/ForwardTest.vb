@@ -42,7 +42,7 @@ Public Class ForwardTest
                            AzData.revCoreData.m_body_ctxt_data.m_rev_grp_list, _
                            curRevCoreData.m_body_ctxt_data.m_rev_grp_list)
 
-        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.ItemDiff)
+        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.ItemDiff, ErrorType.오류)
 
         If commandDiffReslt IsNot Nothing AndAlso commandDiffReslt.Count > 0 Then
             Dim i As Integer = 1

@@ -30,7 +30,7 @@ Public Class OtherLawUtil
         Using rfThis As New LEHwpEdit, rfSource As New LEHwpEdit
             Try
 
-                rfThis.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.Normal, False)
+                rfThis.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TMPT_01), UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
                 Dim listDatas As List(Of LawViewMainLawData) = workspaceDataList.LawViewMainDataListTabeob
                 Dim dtCompareTabeobFile As DataTable = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.ComparingTablesBook)
@@ -52,7 +52,7 @@ Public Class OtherLawUtil
 
                 ' An empty list yields Nothing, not an empty string.
                 If listDatas.Count > 0 Then
-                    rfSource.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TBL_02), UtilHwpCtrl.OpenModeType.Normal, False)
+                    rfSource.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TBL_02), UtilHwpCtrl.OpenModeType.modeEditMode, False)
 
                     For i As Integer = 0 To listDatas.Count - 1
                         Dim lawOtherData As LawViewMainLawData = listDatas(i)
@@ -79,8 +79,8 @@ Public Class OtherLawUtil
                                 ' one, since the test is only against Nothing.
                                 If Not sTableData Is Nothing Then
 
-                                    rvTable.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TBL_02), UtilHwpCtrl.OpenModeType.Normal, False)
-                                    rvTable.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Default, "")
+                                    rvTable.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), RFiles.COM_TBL_02), UtilHwpCtrl.OpenModeType.modeEditMode, False)
+                                    rvTable.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
                                     ' The base law data or its document data can be missing,
                                     ' in which case the table document stays empty.
                                     If lawOtherData.LawViewLawSubUtil(LawViewType.Base, Nothing).GetLawData("") IsNot Nothing AndAlso lawOtherData.LawViewLawSubUtil(LawViewType.Base, Nothing).GetLawData("").LawViewHwpData IsNot Nothing Then
@@ -103,7 +103,7 @@ Public Class OtherLawUtil
                                         ' apply to it alone. Cancel then drops the selection.
                                         rvTable.UtilHwp.HwpRun("Select")
                                         rvTable.UtilHwp.MoveParaEnd()
-                                        rvTable.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Default, "")
+                                        rvTable.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Both, "")
                                         rvTable.UtilHwp.setFontBold(True, "")
                                         rvTable.UtilHwp.setFontSize(16, "")
                                         rvTable.UtilHwp.Cancel()

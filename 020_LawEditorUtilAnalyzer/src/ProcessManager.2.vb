@@ -420,7 +420,7 @@ Public MustInherit Class ProcessManager
             End If
 
             HwpCtrlEvt.UtilHwp.MovePos(2)
-            HwpCtrlEvt.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.DOCUMENT, "")
+            HwpCtrlEvt.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
             HwpCtrlEvt.UtilHwp.GetPos(nPara, nList, nPos)
             ' Only when the found position reports a list id of 1 or more is the paragraph
             ' before it entered and one line break deleted.

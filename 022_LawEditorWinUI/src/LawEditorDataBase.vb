@@ -201,7 +201,7 @@ Public MustInherit Class LawEditorDataBase
     ''' </summary>
     Private Function DataSubViewCreate() As Biz.Structure.View.LawViewMainLawDataSub
         Dim LawDataSub As New Biz.Structure.View.LawViewMainLawDataSub
-        Dim LawDataSub_BODY As Biz.Structure.View.LawViewMainLawDataSub = Me.LawViewMainLawData.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData(Key:="")
+        Dim LawDataSub_BODY As Biz.Structure.View.LawViewMainLawDataSub = Me.LawViewMainLawData.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData(LawKey:="")
         LawDataSub.LawViewHwpData.Add(FrameWork.Com.LawWorkDetType.Ctrl, New Biz.Structure.View.LawViewHwpData("", FrameWork.Com.LawViewDataFileType.hwp, ""))
         LawDataSub.LawViewHwpData.Add(FrameWork.Com.LawWorkDetType.Sub, New Biz.Structure.View.LawViewHwpData("", FrameWork.Com.LawViewDataFileType.hwp, ""))
         If Not LawDataSub_BODY Is Nothing Then
@@ -216,7 +216,7 @@ Public MustInherit Class LawEditorDataBase
     ''' is missing, nothing is saved and the modified flags stay set.
     ''' </summary>
     Private Sub DataSubViewSave()
-        Dim LawDataSub_BODY As Biz.Structure.View.LawViewMainLawDataSub = Me.LawViewMainLawData.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData(Key:="")
+        Dim LawDataSub_BODY As Biz.Structure.View.LawViewMainLawDataSub = Me.LawViewMainLawData.LawViewLawSubUtil(FrameWork.Com.LawViewType.BODY, Nothing).GetLawData(LawKey:="")
         If LawDataSub_BODY Is Nothing Then
             Exit Sub
         End If

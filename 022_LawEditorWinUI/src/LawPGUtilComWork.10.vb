@@ -661,4 +661,14 @@ Partial Public Class LawPGUtilComWork
 
 #End Region
 
+    ''' <summary>as-is 개정명령 전처리 대상: as-is 개정명령(AS_IS_TOOL)이 든 별표/서식</summary>
+    Private Function TMP_SUNGWHAN_APPEND(ByVal item As LawViewMainLawDataSub) As Boolean
+        Dim data As LawViewHwpData = Nothing
+        Return item.LawViewHwpData IsNot Nothing AndAlso item.LawViewHwpData.TryGetValue(LawWorkDetType.AS_IS_TOOL, data) AndAlso Not String.IsNullOrEmpty(data.HwpData)
+    End Function
+
+    Private Function TMP_SUNGWHAN_AS_IS(ByVal item As LawViewMainLawDataSub) As Boolean
+        Return TMP_SUNGWHAN_APPEND(item)
+    End Function
+
 End Class

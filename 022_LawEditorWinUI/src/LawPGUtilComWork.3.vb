@@ -222,7 +222,7 @@ Partial Public Class LawPGUtilComWork
 
 
                 Dim resutLawParserListDetail As New Biz.Structure.StyleLawADImpl(workspaceDataList, LawViewType.DOCUMENT, LawWorkDetType.DOC_PROMULGATION, OutDocumentType.RESVIEW_COMPARE)
-                utilHwp.UtilHwp.SetData(CType(resutLawParserListDetail, Biz.Structure.IDocumentStyle).onStyleHwp(utilHwp.UtilHwp.GetData()))
+                utilHwp.UtilHwp.SetData(CType(resutLawParserListDetail, Biz.Structure.IDocumentStyle).onStyleHwp(utilHwp.UtilHwp.GetData(), LawWorkDetType.DOC_PROMULGATION))
 
                 ' 스타일 적용
                 workViewData.LawViewLawSubUtil(LawViewType.DOCUMENT).LawDataAdd("", "부칙", True, utilHwp.UtilHwp.GetData())

@@ -403,4 +403,9 @@ Partial Public Class LawPGUtilComWork
 
 
 
+    ''' <summary>결과저장 대상: 변경GLP 자리가 있는 별표/서식</summary>
+    Private Function conditionLevelEmpty(ByVal item As LawViewMainLawDataSub) As Boolean
+        Return item.LawViewHwpData IsNot Nothing AndAlso item.LawViewHwpData.ContainsKey(LawWorkDetType.변경GLP)
+    End Function
+
 End Class

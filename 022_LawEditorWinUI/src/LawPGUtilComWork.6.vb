@@ -178,7 +178,7 @@ Partial Public Class LawPGUtilComWork
                 outHwp.UtilHwp.MoveParaEnd()
                 outHwp.UtilHwp.InsertEnter(True)
                 outHwp.UtilHwp.MoveNextPara()
-                outHwp.UtilHwp.DeleteCrLf(, False)
+                outHwp.UtilHwp.DeleteCrLf(0, False)
 
                 outHwp.UtilHwp.SetAlignType(FrameWork.HwpControl.UtilHwpCtrl.AlignType.Left)
 

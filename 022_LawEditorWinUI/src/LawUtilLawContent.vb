@@ -86,15 +86,15 @@ Public Class LawUtilLawContent
                 ' The "F_법제처 심사" field takes precedence. "F_법무담당관 심사" is changed only when the
                 ' first field has no text, and neither is changed when both are empty.
                 If Not curHwp.UtilHwp.GetFieldText("F_법제처 심사").Length <= 0 Then
-                    curHwp.UtilHwp.ModifyFieldData("F_법제처 심사", "법제처 심사 전")
+                    curHwp.UtilHwp.ModifyFieldData("F_법제처 심사", "법제처 심사 전", False)
                 ElseIf Not curHwp.UtilHwp.GetFieldText("F_법무담당관 심사").Length <= 0 Then
-                    curHwp.UtilHwp.ModifyFieldData("F_법무담당관 심사", "법무담당관 심사 전")
+                    curHwp.UtilHwp.ModifyFieldData("F_법무담당관 심사", "법무담당관 심사 전", False)
                 End If
             ElseIf curBtnText.Contains("심사후") Then
                 If Not curHwp.UtilHwp.GetFieldText("F_법제처 심사").Length <= 0 Then
-                    curHwp.UtilHwp.ModifyFieldData("F_법제처 심사", "법제처 심사를 마침")
+                    curHwp.UtilHwp.ModifyFieldData("F_법제처 심사", "법제처 심사를 마침", False)
                 ElseIf Not curHwp.UtilHwp.GetFieldText("F_법무담당관 심사").Length <= 0 Then
-                    curHwp.UtilHwp.ModifyFieldData("F_법무담당관 심사", "법무담당관 심사를 마침")
+                    curHwp.UtilHwp.ModifyFieldData("F_법무담당관 심사", "법무담당관 심사를 마침", False)
                 End If
             ElseIf btn.AccessibleDescription.Length > 0 Then
 

@@ -853,7 +853,7 @@ Public Class PlanDocumentParser
             Dim paraEndPos As Integer
             plnHwpCtrl.UtilHwp.GetPos(0, paraEndPos, 0)
 
-            Dim planHwpData As HwpRevisedLawPlan = New HwpRevisedLawPlan(workspaceDataList.LawViewMainLawDataList.LawContentPlanType, lawName)
+            Dim planHwpData As HwpRevisedLawPlan = New HwpRevisedLawPlan(workspaceDataList.LawViewMainLawDataList.LawContentPlanType, lawName, Nothing, Nothing, Nothing, Nothing, Nothing)
             Dim contentStPara As Integer = -1
             Dim contentEndPara As Integer = -1
             Dim contentStRevPara As Integer = -1
@@ -2182,7 +2182,7 @@ Public Class PlanDocumentParser
         bTitleView = False
         Dim resultStrList As New List(Of String)
         Try
-            Dim workData As HwpRevisedLawPlan = New HwpRevisedLawPlan(LawContentPlanType.PLAN)
+            Dim workData As HwpRevisedLawPlan = New HwpRevisedLawPlan(LawContentPlanType.PLAN, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
 
             Dim resultList As List(Of RevionPlanContextType) = workData.calculagePlanIndicateList(sData, atCnt, fmCnt, Nothing, indicateParaList, Nothing)
 

@@ -20,7 +20,7 @@ Public MustInherit Class RevisionContentsUtil
         ' distinct original word.
         Dim resultList As List(Of WordChanges) = New List(Of WordChanges)
         Dim checkList As List(Of String) = New List(Of String)
-        Dim coreData As RevCoreData = New RevCoreData(Nothing)
+        Dim coreData As RevCoreData = New RevCoreData()
         Dim oRevGrpList As List(Of RevCommandGroup) = New List(Of RevCommandGroup)
         Dim oRevCommandParser As RevCommandParser = New RevCommandParser()
         Try
@@ -461,7 +461,7 @@ Public MustInherit Class RevisionContentsUtil
     Public Shared Function getRevCommand(ByVal workspaceDataList As LawViewMainList, Optional ByVal commandContents As Text.StringBuilder = Nothing) As List(Of RevCommandGroup)
 
         Dim revAnalyzer As New RevisionAnalyzer()
-        Dim coreData As New RevCoreData(Nothing)
+        Dim coreData As New RevCoreData()
         Dim resultList As New List(Of RevCommandGroup)
         Try
 

@@ -367,7 +367,7 @@ Public Class UserEzLawTerm
         LoadingHelper.ProgressBarInitSecond(0, table.Rows.Count, 1)
 
         ' 검토 정비부 본문 데이타 확인
-        Dim bodyCoreData = New RevCoreData(Nothing)
+        Dim bodyCoreData = New RevCoreData()
         Dim DP As DocumentParser = bodyCoreData.getDocumentParser(LawWorkDetType.HOGI_VIEW, LawViewType.HOGI_VIEW, True)
 
         ' 문서를 object로 변환
@@ -1102,7 +1102,7 @@ Public Class UserEzLawTerm
         ' Integer 순화용어 변환 갯수
         Dim val1cnt As Integer = PartVal.Length
 
-        Dim bodyCoreData = New RevCoreData(Nothing)
+        Dim bodyCoreData = New RevCoreData()
         Dim DP As DocumentParser = bodyCoreData.getDocumentParser(LawWorkDetType.HOGI_VIEW, LawViewType.HOGI_VIEW, True)
 
         ' 문서를 object로 변환

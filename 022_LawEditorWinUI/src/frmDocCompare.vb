@@ -423,6 +423,34 @@ Public Class frmDocCompare
         CompareHwp()
     End Sub
 
+    ''' <summary>
+    ''' 두 문서를 문단 단위로 맞대어(최장 공통 문단열) 다른 문단을 차이 목록에 올린다. 위치는 본문의 "list,para,pos".
+    ''' </summary>
+    Private Sub CompareHwp()
+        Dim ori As String() = LeHwpOriginal_FormFix.UtilHwp.GetTextNotrim().Replace(vbCrLf, vbLf).Split(CChar(vbLf))
+        Dim modi As String() = LeHwpModified_FormFix.UtilHwp.GetTextNotrim().Replace(vbCrLf, vbLf).Split(CChar(vbLf))
+        Dim lcs(ori.Length, modi.Length) As Integer
+        For i As Integer = ori.Length - 1 To 0 Step -1
+            For j As Integer = modi.Length - 1 To 0 Step -1
+                lcs(i, j) = If(ori(i).Trim = modi(j).Trim, lcs(i + 1, j + 1) + 1, Math.Max(lcs(i + 1, j), lcs(i, j + 1)))
+            Next
+        Next
+        Dim addRow = Sub(o As Integer, m As Integer) dt_diffList.Rows.Add(dt_diffList.Rows.Count + 1, If(o < 0, "", ori(Math.Max(o, 0))), If(m < 0, "", modi(Math.Max(m, 0))), If(o < 0, "", "0," & o & ",0"), If(m < 0, "", "0," & m & ",0"))
+        dt_diffList.Rows.Clear()
+        Dim a As Integer = 0, b As Integer = 0
+        Do While a < ori.Length OrElse b < modi.Length
+            If a < ori.Length AndAlso b < modi.Length AndAlso ori(a).Trim = modi(b).Trim Then
+                a += 1 : b += 1
+            ElseIf a < ori.Length AndAlso b < modi.Length AndAlso lcs(a + 1, b + 1) = lcs(a, b) Then
+                addRow(a, b) : a += 1 : b += 1
+            ElseIf b >= modi.Length OrElse (a < ori.Length AndAlso lcs(a + 1, b) >= lcs(a, b + 1)) Then
+                addRow(a, -1) : a += 1
+            Else
+                addRow(-1, b) : b += 1
+            End If
+        Loop
+    End Sub
+
     Private Sub btnViewCompareDoc_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Try

@@ -58,7 +58,7 @@ Public Class frmEnDateWrite
                     workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.개정된시행일리스트).Clear()
                     For i As Integer = 0 To list.Count - 1
                         LoadingHelper.ProgressBarPerformStep("")
-                        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawJoMunList(LawViewDataListType.개정된시행일리스트, False, list(i))
+                        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawJoMunList(LawViewDataListType.개정된시행일리스트, False, list(i), "")
                     Next
                 End If
                 LoadingHelper.LoadingClose()

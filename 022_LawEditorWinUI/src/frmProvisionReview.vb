@@ -11,7 +11,7 @@ Public Class frmProvisionReview
     ''' </summary>
     Dim frmMain As frmMain = CType(Owner, frmMain)
 
-    Public revCoreData As RevCoreData = New RevCoreData(Nothing)
+    Public revCoreData As RevCoreData = New RevCoreData()
 
     Public Property HwpData As String
 

@@ -135,7 +135,7 @@ Public Class frmWebLinkInfoPop
         '본문 파싱
         If revCoreData Is Nothing Then
             ' A parser context is created when none was passed to the constructor.
-            revCoreData = New RevCoreData(Nothing)
+            revCoreData = New RevCoreData()
         End If
 
         revCoreData.getDocumentParser(LawWorkDetType.LAW_NOM, LawViewType.NOMAL, True).toObject(content_body, False, True)
@@ -239,7 +239,7 @@ Public Class frmWebLinkInfoPop
 
             ' This local instance shadows the field, so each analysis starts from a fresh parser
             ' state and the field is left untouched.
-            Dim revCoreData As New RevCoreData(Nothing)
+            Dim revCoreData As New RevCoreData()
 
             Dim content_body As String = LawViewData.LawViewLawSubUtil(LawViewType.NOMAL, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.LAW_NOM).HwpData
 

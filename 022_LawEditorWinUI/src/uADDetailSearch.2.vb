@@ -10,7 +10,7 @@ Partial Public Class uADDetailSearch
     Public tableRowCnt As Integer = 0 ' 표번호 조회
     Public NextPageCnt As Integer = 2
 
-    Public revCoreData As New Biz.Structure.RevCoreData(Nothing)
+    Public revCoreData As New Biz.Structure.RevCoreData()
 
 
 #End Region

@@ -15,7 +15,7 @@ Partial Public Class uCommandDetailSearch
     Public rowCnt As Integer = 1
     Public tableRowCnt As Integer = 0
     Public NextPageCnt As Integer = 2
-    Public revCoreData As RevCoreData = New RevCoreData(Nothing)
+    Public revCoreData As RevCoreData = New RevCoreData()
 
     Public Sub uContentsDetailSearch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

@@ -16,7 +16,7 @@ Partial Public Class uContentsDetailSearch
     Public m_row_cnt As Integer = 1
     Public tableRowCnt As Integer = 0
     Public NextPageCnt As Integer = 2
-    Public revCoreData As New RevCoreData(Nothing)
+    Public revCoreData As New RevCoreData()
 
     Private UID As String = ""
 

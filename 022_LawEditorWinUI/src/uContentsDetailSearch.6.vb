@@ -271,7 +271,7 @@ Partial Public Class uContentsDetailSearch
                             Do While selectedRowHwpCtrl.UtilHwp.findText(searchWord, UtilHwpCtrl.SEARCH_DIRECTION.NormalSearch, UtilHwpCtrl.SEARCH_SCOPE.CurrentPosSearch)
                                 '현재위치 확인
                                 selectedRowHwpCtrl.UtilHwp.GetPos(iList, iPara, iPos)
-                                selectedRowHwpCtrl.UtilHwp.KeyIndicator(Nothing, Nothing, iEndLine)
+                                selectedRowHwpCtrl.UtilHwp.KeyIndicator(0, 0, 0, 0, iEndLine, 0, 0)
 
                                 If iEndLine > 1 Then
                                     selectedRowHwpCtrl.UtilHwp.rollOverSelection("SELECTION", RGB(0, 0, 0), RGB(255, 255, 0), False, False, True, "")

@@ -324,4 +324,25 @@ Partial Public Class uContentsDetailSearch
 
 
     End Sub
+    ''' <summary>
+    ''' 원문의 줄들을 에디터의 현재 위치에 한 문단씩 적는다. 표시쌍 5로 싼 말은 파란 글자로 강조하고, 다른 개정문 태그는 지운다.
+    ''' </summary>
+    Public Shared Sub updateHwpData(ByVal hwpCtrl As LEHwpEdit, ByVal doc_type As String, ByVal contents_desc_list As String(), ByVal bylurl_list As String)
+        If contents_desc_list Is Nothing Then Return
+        Dim markOpen As String = RevisionResouce.REV_MARKTAG_PAIR(5, 0), markClose As String = RevisionResouce.REV_MARKTAG_PAIR(5, 1)
+        For Each line As String In contents_desc_list
+            Dim rest As String = line
+            Do While rest.Contains(markOpen) AndAlso rest.IndexOf(markClose, rest.IndexOf(markOpen)) >= 0
+                Dim s As Integer = rest.IndexOf(markOpen), t As Integer = rest.IndexOf(markClose, s)
+                hwpCtrl.UtilHwp.InsertText(RevisionResouce.removeRevisionTag(rest.Substring(0, s)))
+                hwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
+                hwpCtrl.UtilHwp.InsertText(RevisionResouce.removeRevisionTag(rest.Substring(s + markOpen.Length, t - s - markOpen.Length)))
+                hwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 0), "", False)
+                rest = rest.Substring(t + markClose.Length)
+            Loop
+            hwpCtrl.UtilHwp.InsertText(RevisionResouce.removeRevisionTag(rest))
+            hwpCtrl.UtilHwp.InsertEnter(True)
+        Next
+    End Sub
+
 End Class

@@ -251,7 +251,7 @@ Public Class uLoadPcEdit
                                                 ' gv_adHwpData as it was.
                                                 buchickHwpEdit.UtilHwp.SelectBlock(StartLoc, EndLoc)
                                                 '액션수행
-                                                Dim adforstyle As StyleLawADImpl = New StyleLawADImpl(workspaceDataList)
+                                                Dim adforstyle As StyleLawADImpl = New StyleLawADImpl(workspaceDataList, LawViewType.AD, LawWorkDetType.LINE, OutDocumentType.HWP)
                                                 '받은 데이터로 부칙편집
                                                 gv_adHwpData = CType(adforstyle, IDocumentStyle).onStyleHwp(buchickHwpEdit.UtilHwp.GetSelectedData, LawWorkDetType.LINE)
 

@@ -353,7 +353,7 @@ Partial Public Class uReferCheckOtherLaw
 
             LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep(currentPercentUp + 50 * currentpercentAtoB, lawWorkDet & " " & "하이퍼링크를 적용하고 있습니다.")
 
-            referenceChecker.setOtherLawHyperLink(orgin_list_refernces, FrameWork.Com.UtilContents.getLawTopTypeDesc(revCoreData.workspaceDataList.LawViewMainLawDataList.LawTopType), select_law_name, , cb_selectSkipBlankLawName.Checked, Me.gv_bodyHwpData, currentPercentUp + 51 * currentpercentAtoB, currentPercentUp + 59 * currentpercentAtoB)
+            referenceChecker.setOtherLawHyperLink(orgin_list_refernces, FrameWork.Com.UtilContents.getLawTopTypeDesc(revCoreData.workspaceDataList.LawViewMainLawDataList.LawTopType), select_law_name, False, cb_selectSkipBlankLawName.Checked, Me.gv_bodyHwpData, currentPercentUp + 51 * currentpercentAtoB, currentPercentUp + 59 * currentpercentAtoB)
 
             LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep(currentPercentUp + 60 * currentpercentAtoB, lawWorkDet & " " & "참조 중인 다른 법령을 검사하고 있습니다.")
             ' The loop below reads has_error and is_moved on these entries after this check has

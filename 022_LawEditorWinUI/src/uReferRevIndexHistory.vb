@@ -525,7 +525,7 @@ Public Class uReferRevIndexHistory
 
                             '이력저장데이터구조준비========================================================================================
                             LawRev = New LawEditor.Biz.Diff.RevisionAnalyzer
-                            revCore = New RevCoreData(Nothing)
+                            revCore = New RevCoreData()
                             revCore.m_rev_type = LawRevType.DIFF_INT
                             revCore.m_view_type = LawViewType.NONE
                             revCore.m_body_ctxt_data = New bodyContextData

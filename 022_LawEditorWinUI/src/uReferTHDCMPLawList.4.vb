@@ -183,7 +183,7 @@ Partial Public Class uReferTHDCMPLawList
             referContentsisError = True
             tempReferList = referContentsChecker.getReferList(referList, IndexReferData.ReferLawType.BASE_VIEW)
         Else
-            tempReferList = referContentsChecker.getReferList(referList)
+            tempReferList = referContentsChecker.getReferList(referList, IndexReferData.ReferLawType.OtherLaw)
         End If
 
         For index As Integer = 0 To tempReferList.Count - 1 Step 1

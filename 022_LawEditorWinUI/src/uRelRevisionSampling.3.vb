@@ -584,4 +584,18 @@ Partial Public Class uRelRevisionSampling
         Dim li As frmRevisionLwAdd = New frmRevisionLwAdd(Me.workspaceDataList, -1)
         li.ShowDialog()
     End Sub
+    ''' <summary>
+    ''' 타법검색 결과(SEARCH_RESULT, 값은 encodeBase)로 다른 법령 목록(OtherLawList)을 새로 채운다.
+    ''' </summary>
+    Private Sub TableCreate(ByVal result_jarray As JArray, ByVal webresult As JObject)
+        Dim dt As DataTable = Me.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.OtherLawList)
+        Dim value = Function(item As JToken, key As String) If(item(key) Is Nothing, "", UtilString.decodeBase(item(key).ToString))
+        dt.Rows.Clear()
+        If result_jarray Is Nothing Then Return
+        For Each item As JToken In result_jarray
+            dt.Rows.Add(dt.Rows.Count + 1, value(item, "LS_NM"), "", value(item, "LS_CLS_NM"), value(item, "LS_ID"), value(item, "DOC_TYPE"), _
+                        value(item, "REV_CONT"), value(item, "FILE_PATH"), "대기", value(item, "BYL_LIST"), value(item, "STYLED_FILE_ID"))
+        Next
+    End Sub
+
 End Class

@@ -37,7 +37,7 @@ Partial Public Class uRelRevisionSampling
             If rownum < 0 Then Exit Sub
 
             If bExec = False Then
-                LoadingHelper.NowLoading(Caption:="다른 법령 불러오기", MSG:="다른 법령 파일을 다운로드하고 있습니다.", AllowCancel:=False, AllowMarquees:=True)
+                LoadingHelper.NowLoading("다른 법령 불러오기", "다른 법령 파일을 다운로드하고 있습니다.", False)
             End If
 
             '다운로드 성공했는지 여부
@@ -477,5 +477,27 @@ Partial Public Class uRelRevisionSampling
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' 다른 법령의 개정법령(교정지)에서 개정할 말(TermUnitList: 1열 전, 2열 후)을 바꾸고 붉게 칠한다. 새로 내려받은 법령이면
+    ''' 그 문서를 임시 HWP 파일로 저장해 경로를 돌려준다(서버에 올릴 스타일 파일). 아니면 "".
+    ''' </summary>
+    Private Function SetColoringHwp(ByVal main As frmMain, ByVal workspaceDataList As LawViewMainList, ByVal lawData As LawViewMainLawData, ByVal atFmName As DataTable, ByVal isFileDown As Boolean) As String
+        Dim lawSub As LawViewMainLawDataSub = lawData.LawViewLawSubUtil(LawViewType.개정법령).GetLawData()
+        If lawSub Is Nothing Then Return ""
+        Using hwp As New LEHwpEdit
+            Dim data As String = lawSub.LawViewHwpData(LawWorkDetType.교정지).HwpData
+            If data IsNot Nothing AndAlso IO.File.Exists(data) Then hwp.UtilHwp.Open(data) Else hwp.UtilHwp.SetData(data, False)
+            For Each row As DataRow In workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.TermUnitList).Rows
+                If row.RowState = DataRowState.Deleted OrElse CStr(row(1)).Length = 0 Then Continue For
+                hwp.UtilHwp.replaceAllText(CStr(row(1)), CStr(row(2)), True)
+                hwp.UtilHwp.replaceAllColor(CStr(row(2)), CStr(row(2)), RGB(255, 0, 0))
+            Next
+            lawSub.LawViewHwpData(LawWorkDetType.교정지).HwpData = hwp.UtilHwp.GetData(False)
+            If Not isFileDown Then Return ""
+            Dim filePath As String = IO.Path.Combine(IO.Path.GetTempPath(), lawData.LawLSID & ".hwp")
+            Return If(hwp.UtilHwp.SaveAs(filePath), filePath, "")
+        End Using
+    End Function
 
 End Class

@@ -66,4 +66,21 @@ Partial Public Class uScheduleList
 
 #End Region
 
+    ''' <summary>
+    ''' 작업 예약(분, 시, 일, 월, 요일, 년; "*"는 매번)을 읽을 글로 만든다. 요일이 정해지면 일 대신 요일을 쓴다.
+    ''' </summary>
+    Private Function calcPlanSchedule(ByVal minutes As String, ByVal hours As String, ByVal dayOfMonth As String, ByVal month As String, ByVal dayOfWeek As String, ByVal year As String) As String
+        Dim parts As New List(Of String)
+        parts.Add(If(year = "*", "매년", year & "년"))
+        parts.Add(If(month = "*", "매월", month & "월"))
+        If dayOfWeek <> "*" AndAlso dayOfWeek <> "?" Then
+            parts.Add("요일 " & dayOfWeek)
+        Else
+            parts.Add(If(dayOfMonth = "*" OrElse dayOfMonth = "?", "매일", dayOfMonth & "일"))
+        End If
+        parts.Add(If(hours = "*", "매시", hours & "시"))
+        parts.Add(If(minutes = "*", "매분", minutes & "분"))
+        Return String.Join(" ", parts)
+    End Function
+
 End Class

@@ -58,7 +58,7 @@ Partial Public Class uSubCheckHanja
             Exit Sub
         End If
 
-        If CboSearchMethod.Properties.Items.Count = 0 Then ComBoDataSet()
+        If CboSearchMethod.Properties.Items.Count = 0 Then uSubCheckWords.ComBoDataSet(CboSearchMethod, CboAppTarget, CboAppMethod)
         Me.LawBtnRun.BackgroundImage = My.Resources.버튼1_기본
         Me.LbtnNext.BackgroundImage = My.Resources.버튼1_기본
         Me.LbtnReplaceWord.BackgroundImage = My.Resources.버튼1_기본
@@ -333,9 +333,9 @@ Partial Public Class uSubCheckHanja
 #End Region
 
 #Region "데이터 셋 세팅"
-    Private Sub DataSet(ByRef table As DataTable, ByRef table2 As DataTable)
+    Friend Shared Sub DataSet(ByRef table As DataTable, ByRef table2 As DataTable, Optional ByVal HanjaData As String = Nothing)
 
-        Dim HanjaData As String = FrameWork.Com.LawEditorProgramInfo.wordAnalysisHanja
+        If HanjaData Is Nothing Then HanjaData = FrameWork.Com.LawEditorProgramInfo.wordAnalysisHanja
         Dim HelpData As String = FrameWork.Com.LawEditorProgramInfo.wordAnalysisNewHelp
 
         Try
@@ -400,7 +400,7 @@ Partial Public Class uSubCheckHanja
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub DataSet2(ByRef table As DataTable)
+    Friend Shared Sub DataSet2(ByRef table As DataTable)
 
         Dim ConvertArray() As String
         For i = 0 To table.Rows.Count - 1

@@ -211,7 +211,7 @@ Partial Public Class uSubCheckHanja
 
                                     ChangeWord = IndexParser.getFullIndexDesc(DirectCast(partPrint, LawPartDtl), False)
                                     row(13) = False
-                                    row(14) = ComboBasicValue(row(0), row(1))
+                                    row(14) = uSubCheckWords.ComboBasicValue(row(0), row(1), table2)
                                     row(15) = DirectCast(partPrint, LawPartDtl).m_ctxt_cont
 
 

@@ -22,7 +22,7 @@ Partial Public Class uSubCheckSpaces
     Private Sub uSubCheckSpaces_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Filling only when empty keeps repeated loads from duplicating the combo items.
-        If Me.CboSearchMethod.Properties.Items.Count = 0 Then ComBoDataSet()
+        If Me.CboSearchMethod.Properties.Items.Count = 0 Then uSubCheckWords.ComBoDataSet(CboSearchMethod, CboAppTarget, CboAppMethod)
         Me.LawBtnRun.BackgroundImage = My.Resources.버튼1_기본
         Me.LbtnNext.BackgroundImage = My.Resources.버튼1_기본
         Me.LbtnReplaceWord.BackgroundImage = My.Resources.버튼1_기본

@@ -27,7 +27,7 @@ Partial Public Class uSubCheckSpaces
                 LawEditor.FrameWork.Com.LoadingHelper.NowLoading("알법검토", "개정본문에서 검토해야할 용어를 추출하고 있습니다.")
                 LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep("")
                 Dim AzUtil As LawEditor.Util.Analyzer.ProcessBase
-                AzUtil = LawEditor.Util.Analyzer.ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.RevUtil, CType(Me.ParentForm, frmMain).workspaceDataList, CType(Me.ParentForm, frmMain).workspaceDataList.LawViewMainLawDataList)
+                AzUtil = LawEditor.Util.Analyzer.ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.RevUtil, CType(Me.ParentForm, frmMain).workspaceDataList, CType(Me.ParentForm, frmMain).workspaceDataList.LawViewMainLawDataList, LawViewType.RevMain, LawWorkDetType.Current)
 
                 LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep(40, "")
                 AzUtil.AnalyzerExec()
@@ -195,7 +195,7 @@ Partial Public Class uSubCheckSpaces
                                     tmpRow.Item(12) = IndexParser.getFullIndexDesc(partData, False) & "&" & goodText.IndexOf(tmpRow.Item(2))
                                     strTmp = IndexParser.getFullIndexDesc(partData, False)
                                     tmpRow.Item(13) = False
-                                    tmpRow.Item(14) = Me.ComboBasicValue(CType(tmpRow.Item(0), String), CType(tmpRow.Item(1), String))
+                                    tmpRow.Item(14) = uSubCheckWords.ComboBasicValue(CType(tmpRow.Item(0), String), CType(tmpRow.Item(1), String), table2)
 
                                     ' For several matches, column 15 holds a slice around this
                                     ' match: from the end of the previous match up to just before

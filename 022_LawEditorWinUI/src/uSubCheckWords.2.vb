@@ -36,7 +36,7 @@ Partial Public Class uSubCheckWords
     End Sub
 
     Private Sub uLawEditorSententceExamine_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ComBoDataSet()
+        ComBoDataSet(CboSearchMethod, CboAppTarget, CboAppMethod)
         LbtnReplaceWord.BackColor = Color.Gray
 
         ' Columns are added only here, on Load. A second call would throw on duplicate names, so

@@ -225,7 +225,7 @@ Partial Public Class uSubCheckWords
                                         dr(12) = IndexParser.getFullIndexDesc(lawPart, False) & "&" & lawPart.m_ctxt_cont.IndexOf(CStr(dr(2)))
                                         x = IndexParser.getFullIndexDesc(lawPart, False)
                                         dr(13) = False
-                                        dr(14) = ComboBasicValue(dr(0), dr(1))
+                                        dr(14) = ComboBasicValue(dr(0), dr(1), table2)
                                         ' If table3 rejects the row, it is dropped without notice
                                         ' and the scan goes on with the next match.
                                         Try
@@ -439,7 +439,7 @@ Partial Public Class uSubCheckWords
     ''' Rows are swapped only on a strict greater-than, so hits in the same paragraph keep their
     ''' order.
     ''' </summary>
-    Private Function CreateTable(ByVal table As DataTable) As DataTable
+    Friend Shared Function CreateTable(ByVal table As DataTable) As DataTable
         Dim rows() As DataRow = table.Select
         CreateTable = table.Copy
         CreateTable.Clear()
@@ -470,7 +470,7 @@ Partial Public Class uSubCheckWords
     ''' resolved, and every copy of that exact text is replaced. Given "&lt;은|는&gt;", an empty
     ''' result from getLastThirdHangul picks "는", otherwise "은".
     ''' </summary>
-    Private Sub ChoiceTwoWord(ByRef FinalAfterWord As String)
+    Friend Shared Sub ChoiceTwoWord(ByRef FinalAfterWord As String)
         Dim pFirst As String = FinalAfterWord.Substring(0, FinalAfterWord.IndexOf("<"))
         Dim firstStr As String = UtilString.getLastThirdHangul(pFirst)
         Dim CheckStr As String = FinalAfterWord.Substring(FinalAfterWord.IndexOf("<"), FinalAfterWord.IndexOf(">") - FinalAfterWord.IndexOf("<") + 1).Replace("<", "").Replace(">", "")

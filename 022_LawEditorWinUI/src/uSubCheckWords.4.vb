@@ -12,10 +12,10 @@ Partial Public Class uSubCheckWords
     ''' </summary>
     ''' <param name="key">키값</param>
     ''' <param name="keyVal">용어집에서 찾은 이전말</param>
-    Private Function ComboBasicValue(ByVal key As String, ByVal keyVal As String)
+    Friend Shared Function ComboBasicValue(ByVal key As String, ByVal keyVal As String, ByVal table2 As DataTable)
         ' Single quotes are doubled so that a key containing "'" still forms a valid
         ' DataTable.Select filter.
-        Dim dr() As DataRow = Me.table2.Select(String.Format("key = '{0}'", Replace(key, "'", "''")))
+        Dim dr() As DataRow = table2.Select(String.Format("key = '{0}'", Replace(key, "'", "''")))
         ' Column 1 of table2 holds the standard word list, separated by "/".
         Dim listVal As String = dr(0).Item(1).ToString '기본어 리스트값
         Dim listValArr As String() = listVal.Split("/") '폼에 발려올 인덱스의 기본어리스트
@@ -43,7 +43,7 @@ Partial Public Class uSubCheckWords
     ''' 과거,미래 검토 시 일치하는 행이 있는지 체크
     ''' 존재하면 체크해주고 newTable의 행을 리턴해준다.
     ''' </summary>
-    Private Function ChkFoundRow(ByVal table As DataTable, ByVal ParentPart As List(Of String)) As DataTable
+    Friend Shared Function ChkFoundRow(ByVal table As DataTable, ByVal ParentPart As List(Of String)) As DataTable
         Dim rows As DataRowCollection = table.Rows
         Dim row As DataRow
         For i As Integer = 0 To ParentPart.Count - 1
@@ -78,7 +78,7 @@ Partial Public Class uSubCheckWords
     ''' </summary>
     ''' <param name="BeforeAfterChk">전처리의 경우 true, 후처리의 경우 false</param>
     ''' <returns>정규식 만들어진 스트링과 치환해야될 정규식개수 리턴(스트링배열 리턴)</returns>
-    Private Function ConvertRegex(ByVal BeforeWord As String, ByVal BeforeAfterChk As Boolean) As String()
+    Friend Shared Function ConvertRegex(ByVal BeforeWord As String, ByVal BeforeAfterChk As Boolean) As String()
         ' QA-787 : 용어검토 체크 박스 클릭 후 우측 기준으로 검토가 소극적이라 규칙 변경 변경
         ' ex ) BeforeWord : 5년 이내의 자격정지
         '      FinalAfterWord : 5년 이상의 자격정지 이면 "필수 ( 5년(이상 로 변환되어야 함
@@ -212,7 +212,7 @@ Partial Public Class uSubCheckWords
     ''' occurs in matchinWord. Any exception is swallowed: FinalAfterWord keeps the replacements
     ''' already made, and WordArr stays unchanged because it is only reassigned at the end.
     ''' </summary>
-    Private Sub CreateFinalWord(ByVal tmpStr As String, ByVal resultStr As String, ByVal matchinWord As String, ByRef FinalAfterWord As String, ByVal WordArrIdx As Integer, ByRef WordArr As String())
+    Friend Shared Sub CreateFinalWord(ByVal tmpStr As String, ByVal resultStr As String, ByVal matchinWord As String, ByRef FinalAfterWord As String, ByVal WordArrIdx As Integer, ByRef WordArr As String())
         '후처리 변환된 단어의 정규식을 체크해서 최종 최종으로 바뀐 단어로 만들어준다.
         Try
             Dim isReplace As Boolean = False

@@ -313,7 +313,7 @@ Partial Public Class uSubCheckWords
     End Sub
 
 
-    Private Sub ComBoDataSet()
+    Friend Shared Sub ComBoDataSet(ByVal CboSearchMethod As ComboBoxEdit, ByVal CboAppTarget As ComboBoxEdit, ByVal CboAppMethod As ComboBoxEdit)
 
         CboAppTarget.Properties.Items.Clear()
         CboAppMethod.Properties.Items.Clear()

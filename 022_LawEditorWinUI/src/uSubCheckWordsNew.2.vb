@@ -53,7 +53,7 @@ Partial Public Class uSubCheckWordsNew
         End If
 
         If CboSearchMethod.Properties.Items.Count = 0 Then
-            ComBoDataSet()
+            uSubCheckWords.ComBoDataSet(CboSearchMethod, New DevExpress.XtraEditors.ComboBoxEdit, CboAppMethod)
         End If
 
 
@@ -84,7 +84,7 @@ Partial Public Class uSubCheckWordsNew
     ''' Code elsewhere reads rows by index (1, 11, 15), so the column order here is part of the
     ''' contract.
     ''' </summary>
-    Private Sub SetListColumn(ByRef table As DataTable, ByRef table2 As DataTable, ByRef table3 As DataTable, ByRef SubListTable As DataTable)
+    Friend Shared Sub SetListColumn(ByRef table As DataTable, ByRef table2 As DataTable, ByRef table3 As DataTable, ByRef SubListTable As DataTable)
 
         table.Columns.Add("key", GetType(String))
         table.Columns.Add("val1", GetType(String))

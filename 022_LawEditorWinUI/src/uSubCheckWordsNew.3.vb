@@ -274,7 +274,7 @@ Partial Public Class uSubCheckWordsNew
                         oldNum = String.Concat(IndexParser.getFullIndexDesc(partItem, False))
 
                         row(13) = False
-                        row(14) = ComboBasicValue(row(0), row(1))
+                        row(14) = uSubCheckWords.ComboBasicValue(row(0), row(1), table2)
                         row(15) = partItem.m_ctxt_cont
 
                         '크기가 2일 때 index확인, 범위 추가 : pCollection.Count > 1

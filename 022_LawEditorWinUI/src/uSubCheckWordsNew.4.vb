@@ -102,7 +102,7 @@ Partial Public Class uSubCheckWordsNew
                                 table3row(11) = 0                           '개정문만 있는원문열
                                 table3row(12) = row.LawItemName             '본칙 또는 부칙
                                 table3row(13) = False                       '본칙과 부칙에 일치하는 내용 있음
-                                table3row(14) = ComboBasicValue(table3row(0), table3row(1))      '색상변경 초기화
+                                table3row(14) = uSubCheckWords.ComboBasicValue(table3row(0), table3row(1), table2)      '색상변경 초기화
                                 table3row(15) = WorkListHwp                                      '본칙 부칙 조사
 
                                 Dim stSameContainedCh As Boolean = False

@@ -303,7 +303,7 @@ Partial Public Class uSubCheckWordsRep
                                         drTable(12) = IndexParser.getFullIndexDesc(part, False) & "&" & part.m_ctxt_cont.IndexOf(drTable(2))
                                         strPart = IndexParser.getFullIndexDesc(part, False)
                                         drTable(13) = False
-                                        drTable(14) = ComboBasicValue(drTable(0), drTable(1))
+                                        drTable(14) = uSubCheckWords.ComboBasicValue(drTable(0), drTable(1), table2)
                                         drTable(15) = part.m_ctxt_cont
                                         ' When a part has several matches, column 15 becomes a
                                         ' snippet and column 5 is recomputed inside it.

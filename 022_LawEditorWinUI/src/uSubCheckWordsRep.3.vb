@@ -102,7 +102,7 @@ Partial Public Class uSubCheckWordsRep : Inherits DevExpress.XtraEditors.XtraUse
                                 NewRow(11) = 0
                                 NewRow(12) = law.LawItemName
                                 NewRow(13) = False
-                                NewRow(14) = ComboBasicValue(NewRow(0), NewRow(1))
+                                NewRow(14) = uSubCheckWords.ComboBasicValue(NewRow(0), NewRow(1), table2)
                                 NewRow(15) = lawtext
 
                                 Dim AddFlag As Boolean = False

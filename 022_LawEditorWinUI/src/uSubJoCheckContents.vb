@@ -10,7 +10,7 @@ Imports LawEditor.Util.Com
 
 Public Class uSubJoCheckContents
     Dim workspaceDataList As LawViewMainList
-    Public revCoreData As RevCoreData = New RevCoreData(Nothing)
+    Public revCoreData As RevCoreData = New RevCoreData()
     Dim procTotalStep = 4
     Dim errorList_abbrWords As New List(Of ErrorCollectData)
     Dim errorList_titleOrder As New List(Of ErrorCollectData)

@@ -18,7 +18,7 @@ Partial Public Class uSubJoCheckNumber
     ''' <param name="inText"></param>
     ''' <param name="nextFindIdxType">어떤 레벨의 순서를 찾아야 하는지 리턴한다</param>
     ''' <remarks></remarks>
-    Public Sub getContainsIndex(ByVal inText As String _
+    Public Shared Sub getContainsIndex(ByVal inText As String _
                                 , ByRef nextFindIdxType As LawPartType _
                                 , ByRef nextFindIdxSymbol As String _
                                 , ByVal partType_queue As List(Of LawPartType) _

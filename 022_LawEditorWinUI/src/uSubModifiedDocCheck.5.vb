@@ -285,7 +285,7 @@ Partial Public Class uSubModifiedDocCheck
     ''' </summary>
     Sub getFirstContainsIndex(ByVal inText As String, ByRef nextFindIdxType As LawPartType, ByRef stPos As Integer, ByRef nextFindIdxSymbol As String, ByVal partType_queue As List(Of LawPartType), ByVal idxNo_queue As List(Of Integer), ByVal idxSn_queue As List(Of Integer))
         Try
-            getContainsIndex(inText, nextFindIdxType, nextFindIdxSymbol, partType_queue, idxNo_queue, idxSn_queue)
+            uSubJoCheckNumber.getContainsIndex(inText, nextFindIdxType, nextFindIdxSymbol, partType_queue, idxNo_queue, idxSn_queue)
             ' A symbol followed by "의" is a reference, not an item start, so such occurrences are
             ' masked before searching.
             inText = UtilString.replaceAll(inText, nextFindIdxSymbol & "의", "@")
@@ -320,7 +320,7 @@ Partial Public Class uSubModifiedDocCheck
                     If preText.Trim.Length = 0 Then
                         Exit Do
                     End If
-                    getContainsIndex(preText, preFindIdxType, preFindIdxSymbol, partType_queue, idxNo_queue, idxSn_queue)
+                    uSubJoCheckNumber.getContainsIndex(preText, preFindIdxType, preFindIdxSymbol, partType_queue, idxNo_queue, idxSn_queue)
                     If Not preText.Equals(preParsedText) AndAlso preFindIdxSymbol IsNot Nothing AndAlso preFindIdxSymbol.Trim.Length <> 0 Then
 
                     Else

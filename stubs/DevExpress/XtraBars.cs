@@ -376,7 +376,7 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>A menu of item links shown as a context menu.</summary>
-    public class PopupMenu : Component, ILinksOwner
+    public class PopupMenu : Component, ILinksOwner, ISupportInitialize
     {
         readonly ContextMenuStrip menu = new ContextMenuStrip();
 
@@ -410,5 +410,8 @@ namespace DevExpress.XtraBars
         /// <summary>Shows the menu at a point on the screen.</summary>
         public void ShowPopup(Point screenPoint) { menu.Show(screenPoint); }
         public void ShowPopup(BarManager manager, Point screenPoint) { ShowPopup(screenPoint); }
+
+        public void BeginInit() { }
+        public void EndInit() { }
     }
 }

@@ -154,8 +154,8 @@ namespace LawServer
     {
         public readonly string DataDir, StoreDir;
         public readonly List<Law> Laws;
-        public readonly Table Orgs, Users, Polls, Attachments;
-        public readonly Table Drafts, Reports, PollAnswers, Logins, Log, Links, OrgReps, Styled, Gwanbo;
+        public readonly Table Orgs, Users, Polls, Attachments, EasyWords, Dic, LmOpinions, Jobs;
+        public readonly Table Drafts, Reports, PollAnswers, Logins, Log, Links, OrgReps, Styled, Gwanbo, CheckCategories, CheckSamples, JobRuns;
 
         public Data(string dataDir, string storeDir)
         {
@@ -167,12 +167,23 @@ namespace LawServer
             Users = new Table(Path.Combine(dataDir, "users.tsv"));
             Polls = new Table(Path.Combine(dataDir, "polls.tsv"));
             Attachments = new Table(Path.Combine(dataDir, "attachments.tsv"));
+            EasyWords = new Table(Path.Combine(dataDir, "easy_words.tsv"));
+            Dic = new Table(Path.Combine(dataDir, "dic.tsv"));
+            LmOpinions = new Table(Path.Combine(dataDir, "lm_opinions.tsv"));
+            Jobs = new Table(Path.Combine(dataDir, "jobs.tsv"));
             Drafts = Store("drafts.tsv"); Reports = Store("error_reports.tsv"); PollAnswers = Store("poll_answers.tsv");
             Logins = Store("logins.tsv"); Log = Store("usage_log.tsv"); Links = Store("link_tokens.tsv");
             OrgReps = Store("org_rep_desc.tsv"); Styled = Store("styled.tsv"); Gwanbo = Store("gwanbo.tsv");
+            CheckCategories = Store("check_index_category.tsv"); CheckSamples = Store("check_index_sample.tsv"); JobRuns = Store("job_runs.tsv");
         }
 
-        Table Store(string name) { return new Table(Path.Combine(StoreDir, name)); }
+        /// <summary>A table the server writes; a data file of the same name is its first content.</summary>
+        Table Store(string name)
+        {
+            string file = Path.Combine(StoreDir, name), seed = Path.Combine(DataDir, name);
+            if (!File.Exists(file) && File.Exists(seed)) File.Copy(seed, file);
+            return new Table(file);
+        }
 
         public static string Today { get { return DateTime.Now.ToString("yyyyMMdd"); } }
 
@@ -240,6 +251,12 @@ namespace LawServer
         public string StoreFile(string path)
         {
             return Path.Combine(StoreDir, "files", path.Replace('\\', '/').TrimStart('/'));
+        }
+
+        /// <summary>The same path among the files the data set brings (data/files), which the store's own come before.</summary>
+        public string DataFile(string path)
+        {
+            return Path.Combine(DataDir, "files", path.Replace('\\', '/').TrimStart('/'));
         }
     }
 }

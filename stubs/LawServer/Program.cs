@@ -1,5 +1,5 @@
 // Stand-in for the law editor's remote servers, on 127.0.0.1: the editor API (/LE3/..., and /SCH/... for
-// the search server), the law-making server (/edtr/..., /govLm/..., /file/download/..., /sessionAuth/...),
+// the search server), the law-making server (/edtr/..., /govLm/..., /file/download/..., /sessionAuth/..., /sns/...),
 // the poll host (/SE/edtr/...: update list and network probes, /NL/PollRpl.do) and law.go.kr's
 // downloads (/DRF/lawService.do). Usage: LawServer.exe PORT [STORE_DIR]; the data set is data/ beside
 // the exe, the store (uploads, drafts, reports) defaults to store/ beside it.

@@ -51,7 +51,8 @@ namespace LawServer
                 editor["law/getADAncRevType" + k.Key] = r => T(Versions(r["LS_ID"]).Where(l => l["ANC_NO"] == r["ANC_NO"] || l["ANC_YD"] == r["ANC_YD"]).Take(1).Select(l => Row("RR_CLS_NM", l["RR_CLS_NM"])));
                 editor["law/update" + k.Key + "SytledHwp"] = r =>
                 {
-                    data.Styled.Add(new Dictionary<string, string> { ["LS_ID"] = r["LS_ID"], ["LSI_SEQ"] = r["LSI_SEQ"], ["EF_YD"] = r["EF_YD"], ["FIELD"] = r["UPDATE_FILED_NAME"], ["VALUE"] = r["UPDATE_VALUE"] });
+                    data.Styled.Add(new Dictionary<string, string> { ["LS_ID"] = r["LS_ID"], ["LSI_SEQ"] = r["LSI_SEQ"], ["EF_YD"] = r["EF_YD"], ["FIELD"] = r["UPDATE_FILED_NAME"], ["VALUE"] = r["UPDATE_VALUE"],
+                        ["REG_DATE"] = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") });
                     return T(Row("RESULT", "S"));
                 };
                 editor["law/selectBefore" + k.Key + "_downloadUrl"] = r => T(Versions(r["LS_ID"]).Where(l => string.CompareOrdinal(l["EF_YD"], r["ANC_YD"]) < 0).Take(1).Select(l => Row("DOWNLOAD_URL", l.FilePath)));

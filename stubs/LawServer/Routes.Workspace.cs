@@ -63,7 +63,10 @@ namespace LawServer
         {
             string name; byte[] content;
             if (!Wire.FilePart(r, out name, out content)) return new Reply { Status = 400 };
-            string dir = r["upload_target"] == "/relLawmk" ? "gli2007/tmp/" + r["file_path"] : r["upload_target"].TrimStart('/') + "/" + r["file_path"];
+            // /relLawmk is the law-making server's upload folder; /le3 (and no target) the editor server's own
+            // files, which file/download's paths (LE3_FILE_PATH=style/...) start from.
+            string target = r["upload_target"];
+            string dir = target == "/relLawmk" ? "gli2007/tmp/" + r["file_path"] : target.Equals("/le3", StringComparison.OrdinalIgnoreCase) ? r["file_path"] : target.TrimStart('/') + "/" + r["file_path"];
             string file = data.StoreFile(dir + "/" + Path.GetFileName(name));
             Directory.CreateDirectory(Path.GetDirectoryName(file));
             File.WriteAllBytes(file, content);
@@ -93,6 +96,9 @@ namespace LawServer
             }
             string stored = data.StoreFile(path);
             if (File.Exists(stored)) return File.ReadAllBytes(stored);
+            if (File.Exists(data.DataFile(path))) return File.ReadAllBytes(data.DataFile(path));
+            byte[] easy = EasyLawDocument(path);
+            if (easy != null) return easy;
             string[] parts = path.Replace('\\', '/').TrimStart('/').Split('/');
             if (parts.Length == 4 && parts[0] == "original" && parts[2] == "BODY" && parts[3].EndsWith(".xml"))
             {
@@ -108,13 +114,18 @@ namespace LawServer
             return null;
         }
 
-        /// <summary>test/getSubFileList: a folder of the store (FILE_PATH encoded twice).</summary>
+        /// <summary>test/getSubFileList: a folder of the store and of the data set's files (FILE_PATH encoded twice).</summary>
         Reply SubFileList(Req r)
         {
-            string dir = data.StoreFile(Wire.FromBase(r["FILE_PATH"]));
-            if (!Directory.Exists(dir)) return T();
-            return T(Directory.GetFileSystemEntries(dir).OrderBy(e => e).Select(e => new Dictionary<string, string>
+            return T(Entries(Wire.FromBase(r["FILE_PATH"])).Select(e => new Dictionary<string, string>
                 { ["IS_DIR"] = Directory.Exists(e) ? "Y" : "N", ["FILE_NAME"] = Path.GetFileName(e) }));
+        }
+
+        /// <summary>The entries of a server folder, the store's first, one per name, by name.</summary>
+        IEnumerable<string> Entries(string folder)
+        {
+            return new[] { data.StoreFile(folder), data.DataFile(folder) }.Where(Directory.Exists).SelectMany(Directory.GetFileSystemEntries)
+                .GroupBy(Path.GetFileName).Select(g => g.First()).OrderBy(e => Path.GetFileName(e), StringComparer.Ordinal);
         }
 
         // ---- drafts
@@ -194,6 +205,7 @@ namespace LawServer
                 case "/edtr/ordrulFl/insert": return Commit(Draft(r, "ordinSeq"), r["tmpFilePath"], null, "");
                 case "/edtr/ancLsFl/update": return Commit(Draft(r, "anclawCode"), r["tmpFilePath"], null, "");
                 case "/edtr/gwanbo/insert": return GwanboInsert(r);
+                case "/sns/el3/loginFrame": return SnsLoginFrame();
             }
             if (p.StartsWith("/govLm/ls/") && p.EndsWith("/lawjdg/update"))
             {

@@ -96,6 +96,7 @@ namespace LawServer
             };
             LawRoutes();
             WorkspaceRoutes();
+            CheckRoutes();
         }
 
         public Reply Handle(Req r)

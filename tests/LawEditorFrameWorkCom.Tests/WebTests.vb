@@ -63,6 +63,7 @@ Public Class WebTests
                         requests.Add(context.Request.Url)
                     End SyncLock
                     Dim body As Byte() = Encoding.UTF8.GetBytes(reply)
+                    context.Response.ContentLength64 = body.Length
                     context.Response.OutputStream.Write(body, 0, body.Length)
                     context.Response.Close()
                 Next
@@ -122,6 +123,43 @@ Public Class WebTests
         Finally
             UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RequestsFromAThreadThatHoldsAWindowComplete()
+        SignIn()
+        Dim requests As New List(Of Uri)
+        Dim reply As String = HttpUtility.UrlEncode("{""body"":[{""USR_SEQ"":""MTc=""}]}")
+        Dim found As String = HttpUtility.UrlEncode("{""body"":{""RESULT_STATUS"":""S""}}")
+        Dim address As String = Serve({reply, found}, requests)
+        Dim table As DataTable = Nothing
+        Dim body As JObject = Nothing
+        Dim failure As Exception = Nothing
+        ' Like the program's UI thread: a control gives the thread the Windows Forms context.
+        Dim ui As New Thread(
+            Sub()
+                Try
+                    Using window As New Control
+                        Dim helper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UserInfo)
+                        helper.targetServerAddress = address
+                        table = helper.HttpWebRequest()
+                        ' A GET and a form POST.
+                        helper = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.refIndex)
+                        helper.targetServerAddress = address
+                        body = helper.HttpWebRequestJObject(UtilHttpWeb.HttpWebMethodType.HttpPost)
+                    End Using
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        Assert.True(ui.Join(30000), "the requests never completed")
+        Assert.Null(failure)
+        Assert.Equal("17", table.Rows(0)("USR_SEQ"))
+        Assert.Equal("S", CStr(body("RESULT_STATUS")))
+        Assert.Equal({"/user/select", "/find/refIndex"}, requests.Select(Function(u) u.AbsolutePath))
     End Sub
 
 End Class

@@ -1,5 +1,6 @@
 Imports System.Net
 Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.HwpControl
 Imports LawEditor.Util.Com
 
 ''' <summary>
@@ -55,6 +56,23 @@ Public Class FileServerTests
         Finally
             If File.Exists(local) Then File.Delete(local)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AStyledBodyUploadedToTheFileServerComesBackFromIt()
+        Dim text As String = "제1조(목적) 이 법은 도서관 이용자의 개인정보를 보호함을 목적으로 한다."
+        Dim data As String
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(text)
+            data = editor.UtilHwp.GetData()
+        End Using
+        ' The editor on this thread gives it the Windows Forms context, as on the program's UI thread.
+        FileServerLoadUtil.uploadStyledHwpToServer(LawTopType.Law, "001001", "100102", "20230704", data)
+        Dim back As String = FileServerLoadUtil.downloadStyledHwpFromServer(LawTopType.Law, "001001", "100102", "20230704")
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.SetData(back, False)
+            Assert.Equal(text, editor.UtilHwp.GetText(False).Trim())
+        End Using
     End Sub
 
 End Class

@@ -1,0 +1,282 @@
+Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' The revision tools on the article or paragraph at the caret of an editor: move, exchange, and
+''' the move, delete and full-revision marks. Each writes the mark that the analyzer reads back
+''' as the user's intent (UserIntentController.setLawIntent, UserIntent.getIncludeIntentType):
+''' "[...]" on a line of its own after an article, "&lt;...&gt;" at the end of a lower part.
+''' </summary>
+Partial Public NotInheritable Class HwpPositionController
+
+    Private ReadOnly editHwp As LEHwpEdit
+
+    ''' <summary>The tools for an editor; the menu command that asks for them does not change them.</summary>
+    Public Sub New(ByVal hwpCtrl As LEHwpEdit, ByVal menuEventType As LawMenuEventType)
+        Me.editHwp = hwpCtrl
+    End Sub
+
+    ''' <summary>
+    ''' The number and branch number of the article (of the paragraph for HA) at the caret, and
+    ''' the message that forbids a move there ("" when it may move).
+    ''' </summary>
+    Public Function checkToMove(ByVal partType As LawPartType, ByRef curNo As Integer, ByRef curSubNo As Integer) As String
+        Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
+        If idx Is Nothing OrElse idx.HwpJoNo <= 0 Then Return "이동할 조문에 커서를 두고 실행하십시오."
+        curNo = If(partType = LawPartType.HA, Math.Max(idx.HwpHangNo, 1), idx.HwpJoNo)
+        curSubNo = If(partType = LawPartType.HA, 0, idx.HwpJoSubNo)
+        Return orderMessage(idx, LawRevPartType.MOVE_REVT)
+    End Function
+
+    ''' <summary>
+    ''' Marks the part at the caret as moved here from 제fromNo조(의fromSubNo), or from paragraph
+    ''' fromNo of its article for HA; any other level names the article itself.
+    ''' </summary>
+    Public Sub setMoveMark(ByVal partType As LawPartType, ByVal fromNo As Integer, ByVal fromSubNo As Integer)
+        Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
+        If idx Is Nothing OrElse idx.HwpJoNo <= 0 Then Exit Sub
+        Dim source As String
+        If partType = LawPartType.JO Then
+            source = IndexParser.getIndexStandardSymbol(LawPartType.JO, fromNo, fromSubNo)
+        Else
+            source = IndexParser.getIndexStandardSymbol(LawPartType.JO, idx.HwpJoNo, idx.HwpJoSubNo)
+            If partType = LawPartType.HA Then source &= String.Format("제{0}항", fromNo)
+        End If
+        writeMark(idx, partType = LawPartType.JO, "종전의 " & source & "에서 이동")
+    End Sub
+
+    ''' <summary>
+    ''' Moves the part at the caret to number toNo (branch toSubNo) of its level: it takes the
+    ''' place among its siblings that the number gives, is renumbered and marked as moved.
+    ''' </summary>
+    Public Sub setMove(ByVal partType As LawPartType, ByVal toNo As Integer, ByVal toSubNo As Integer)
+        Dim part As PartAtCaret = findPart(partType)
+        If part Is Nothing Then Exit Sub
+        Dim data As String = getPartData(part)
+        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+        editHwp.UtilHwp.Delete()
+        ' The emptied paragraph is joined with the next one.
+        editHwp.UtilHwp.Delete()
+        Dim target As Integer = siblingParaFor(part, toNo, toSubNo)
+        editHwp.UtilHwp.SetPos(part.List, target, 0)
+        If target > editHwp.UtilHwp.getLastPara() Then
+            editHwp.UtilHwp.MoveToEnd()
+            editHwp.UtilHwp.InsertEnter(True)
+        Else
+            editHwp.UtilHwp.InsertEnter(True)
+            editHwp.UtilHwp.SetPos(part.List, target, 0)
+        End If
+        pastePart(part, data, toNo, toSubNo, part.No, part.SubNo)
+    End Sub
+
+    ''' <summary>
+    ''' Exchanges the part at the caret with its sibling numbered toNo (branch toSubNo): each
+    ''' takes the other's place and number and is marked as moved from its old number.
+    ''' </summary>
+    Public Sub SetMoveExchange(ByVal partType As LawPartType, ByVal toNo As Integer, ByVal toSubNo As Integer)
+        Dim part As PartAtCaret = findPart(partType)
+        If part Is Nothing Then Exit Sub
+        Dim otherPara As Integer = findSiblingPara(part, toNo, toSubNo)
+        If otherPara < 0 Then Exit Sub
+        Dim other As PartAtCaret = partAt(part.List, otherPara, part.Level)
+        Dim partData As String = getPartData(part)
+        Dim otherData As String = getPartData(other)
+        ' The later of the two is replaced first, so the earlier one's paragraphs stay where they are.
+        Dim first As PartAtCaret = If(other.Para > part.Para, other, part)
+        Dim second As PartAtCaret = If(first Is other, part, other)
+        replacePart(first, If(first Is other, partData, otherData), second.No, second.SubNo)
+        replacePart(second, If(second Is other, partData, otherData), first.No, first.SubNo)
+    End Sub
+
+    ''' <summary>
+    ''' Marks the part at the caret as deleted: its text after the number becomes "삭제". Only the
+    ''' 단서 (area PART_COND) or the 후단 (PART_REAR) is marked "&lt;단서 삭제&gt;" or "&lt;후단 삭제&gt;".
+    ''' </summary>
+    Public Sub setDeleteMark(ByVal partType As LawPartType, ByVal area As LawRevPartArea)
+        Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
+        If idx Is Nothing OrElse UserIntentController.PreIntentChk(editHwp, idx, LawRevPartType.DEL_REVT) Then Exit Sub
+        If area = LawRevPartArea.PART_COND OrElse area = LawRevPartArea.PART_REAR Then
+            writeMark(idx, False, If(area = LawRevPartArea.PART_COND, "단서 삭제", "후단 삭제"))
+            Exit Sub
+        End If
+        Dim part As PartAtCaret = findPart(If(partType = LawPartType.JO, LawPartType.JO, idx.HwpIdxType))
+        If part Is Nothing Then Exit Sub
+        editHwp.UtilHwp.SetPos(part.List, part.Para, 0)
+        Dim head As String = IndexParser.getIndexSymbol(editHwp.UtilHwp.GetParaText(part.List, part.Para))
+        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(part.List, part.Para), head) + head.Length
+        editHwp.UtilHwp.SelectBlock(part.Para, offset, part.LastPara)
+        editHwp.UtilHwp.Delete()
+        editHwp.UtilHwp.InsertText(" 삭제")
+    End Sub
+
+    ''' <summary>
+    ''' Marks the part at the caret as revised in full, or only the area given: 본문 (PART_FRNT),
+    ''' 단서 (PART_COND), 후단 (PART_REAR), the part before its items (SUBL_ELSE) or the items
+    ''' (SUB_LIST).
+    ''' </summary>
+    Public Sub setAllRevMark(ByVal partType As LawPartType, ByVal area As LawRevPartArea)
+        Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
+        If idx Is Nothing OrElse UserIntentController.PreIntentChk(editHwp, idx, LawRevPartType.FULL_REVT) Then Exit Sub
+        Dim text As String
+        Select Case area
+            Case LawRevPartArea.PART_FRNT : text = "본문 전문개정"
+            Case LawRevPartArea.PART_COND : text = "단서 전문개정"
+            Case LawRevPartArea.PART_REAR : text = "후단 전문개정"
+            Case LawRevPartArea.SUBL_ELSE : text = "각 호 외 전문개정"
+            Case LawRevPartArea.SUB_LIST : text = "각 호 전문개정"
+            Case Else : text = "전문개정"
+        End Select
+        writeMark(idx, partType = LawPartType.JO AndAlso text = "전문개정", text)
+    End Sub
+
+#Region "the part at the caret"
+
+    ''' <summary>A part's level, numbers and paragraphs.</summary>
+    Private Class PartAtCaret
+        Public Level As LawPartType
+        Public No As Integer
+        Public SubNo As Integer
+        Public List As Integer
+        Public Para As Integer
+        Public LastPara As Integer
+        Public ParentPara As Integer
+        Public ParentLastPara As Integer
+    End Class
+
+    ''' <summary>The message that the intent order forbids the revision order here, else "".</summary>
+    Private Function orderMessage(ByVal idx As HwpLawIdx, ByVal order As LawRevPartType) As String
+        Dim level As String = "0"
+        Dim found As LawRevPartType = UserIntent.ChkRevOrder(idx, level, order)
+        If found = LawRevPartType.NON_REVT OrElse found = LawRevPartType.PART_REVT Then Return ""
+        Return UserIntentController.MakeRevOrderValidMsg(found, order, CInt(level))
+    End Function
+
+    ''' <summary>
+    ''' Writes a mark in blue: on an article on a line of its own after the article, otherwise at
+    ''' the end of the part's paragraph.
+    ''' </summary>
+    Private Sub writeMark(ByVal idx As HwpLawIdx, ByVal onArticle As Boolean, ByVal text As String)
+        editHwp.UtilHwp.SetPos(idx.nHwpList, idx.nHwpPara, 0)
+        If onArticle Then
+            moveLastContents(editHwp, LawPartType.JO)
+            editHwp.UtilHwp.InsertText(vbCrLf)
+            editHwp.UtilHwp.InsertColorText("  [" & text & "]", RGB(0, 0, 255))
+        Else
+            editHwp.UtilHwp.MoveParaEnd()
+            editHwp.UtilHwp.InsertColorText("  <" & text & ">", RGB(0, 0, 255))
+        End If
+    End Sub
+
+    ''' <summary>The part of level partType that holds the caret, Nothing when there is none.</summary>
+    Private Function findPart(ByVal partType As LawPartType) As PartAtCaret
+        Dim list, para, pos As Integer
+        editHwp.UtilHwp.GetPos(list, para, pos)
+        For p As Integer = para To 0 Step -1
+            Dim paraType As LawPartType = IndexParser.ITEM_LIST_TYPE(editHwp.UtilHwp.GetParaText(list, p))
+            If paraType = partType Then Return partAt(list, p, partType)
+            If isLevel(paraType) AndAlso paraType < partType Then Exit For
+        Next
+        Return Nothing
+    End Function
+
+    Private Function partAt(ByVal list As Integer, ByVal para As Integer, ByVal level As LawPartType) As PartAtCaret
+        Dim part As New PartAtCaret With {.Level = level, .List = list, .Para = para}
+        IndexParser.ITEM_NO(IndexParser.getIndexSymbol(editHwp.UtilHwp.GetParaText(list, para)), level, part.No, part.SubNo)
+        editHwp.UtilHwp.SetPos(list, para, 0)
+        moveLastContents(editHwp, level)
+        part.LastPara = editHwp.UtilHwp.GetPara()
+        ' The siblings lie between the parent's paragraph and the parent's end.
+        part.ParentPara = -1
+        For p As Integer = para - 1 To 0 Step -1
+            Dim paraType As LawPartType = IndexParser.ITEM_LIST_TYPE(editHwp.UtilHwp.GetParaText(list, p))
+            If isLevel(paraType) AndAlso paraType < level AndAlso paraType > LawPartType.NAME_AE Then part.ParentPara = p : Exit For
+        Next
+        part.ParentLastPara = editHwp.UtilHwp.getLastPara()
+        If part.ParentPara >= 0 AndAlso level > LawPartType.JO Then
+            editHwp.UtilHwp.SetPos(list, part.ParentPara, 0)
+            moveLastContents(editHwp, IndexParser.ITEM_LIST_TYPE(editHwp.UtilHwp.GetParaText(list, part.ParentPara)))
+            part.ParentLastPara = editHwp.UtilHwp.GetPara()
+        End If
+        Return part
+    End Function
+
+    ''' <summary>The paragraph of the sibling numbered no (branch subNo), -1 when there is none.</summary>
+    Private Function findSiblingPara(ByVal part As PartAtCaret, ByVal no As Integer, ByVal subNo As Integer) As Integer
+        For p As Integer = If(part.Level > LawPartType.JO, part.ParentPara + 1, 0) To part.ParentLastPara
+            Dim text As String = editHwp.UtilHwp.GetParaText(part.List, p)
+            If IndexParser.ITEM_LIST_TYPE(text) <> part.Level Then Continue For
+            Dim pNo, pSubNo As Integer
+            IndexParser.ITEM_NO(IndexParser.getIndexSymbol(text), part.Level, pNo, pSubNo)
+            If pNo = no AndAlso pSubNo = subNo Then Return p
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Where a sibling numbered no (branch subNo) belongs, after the part's removal: before the
+    ''' first sibling with a higher number, else after the last one.
+    ''' </summary>
+    Private Function siblingParaFor(ByVal part As PartAtCaret, ByVal no As Integer, ByVal subNo As Integer) As Integer
+        Dim lastPara As Integer = editHwp.UtilHwp.getLastPara()
+        Dim endPara As Integer = Math.Min(part.ParentLastPara - (part.LastPara - part.Para + 1), lastPara)
+        Dim afterLast As Integer = If(part.Level > LawPartType.JO, part.ParentPara + 1, 0)
+        For p As Integer = afterLast To endPara
+            Dim text As String = editHwp.UtilHwp.GetParaText(part.List, p)
+            If IndexParser.ITEM_LIST_TYPE(text) <> part.Level Then Continue For
+            Dim pNo, pSubNo As Integer
+            IndexParser.ITEM_NO(IndexParser.getIndexSymbol(text), part.Level, pNo, pSubNo)
+            If pNo > no OrElse (pNo = no AndAlso pSubNo > subNo) Then Return p
+            editHwp.UtilHwp.SetPos(part.List, p, 0)
+            moveLastContents(editHwp, part.Level)
+            afterLast = editHwp.UtilHwp.GetPara() + 1
+        Next
+        Return Math.Min(afterLast, lastPara + 1)
+    End Function
+
+    ''' <summary>The data of the part's paragraphs.</summary>
+    Private Function getPartData(ByVal part As PartAtCaret) As String
+        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+        Dim data As String = editHwp.UtilHwp.GetData(True)
+        editHwp.UtilHwp.Cancel()
+        Return data
+    End Function
+
+    ''' <summary>Puts the data of another part, numbered as this one, in place of this part.</summary>
+    Private Sub replacePart(ByVal part As PartAtCaret, ByVal data As String, ByVal fromNo As Integer, ByVal fromSubNo As Integer)
+        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+        editHwp.UtilHwp.Delete()
+        editHwp.UtilHwp.SetPos(part.List, part.Para, 0)
+        pastePart(part, data, part.No, part.SubNo, fromNo, fromSubNo)
+    End Sub
+
+    ''' <summary>
+    ''' Puts a part's data in the empty paragraph at the caret with its number changed from fromNo
+    ''' to toNo, and marks it as moved from its old number.
+    ''' </summary>
+    Private Sub pastePart(ByVal part As PartAtCaret, ByVal data As String, ByVal toNo As Integer, ByVal toSubNo As Integer, _
+                          ByVal fromNo As Integer, ByVal fromSubNo As Integer)
+        Dim list, para, pos As Integer
+        editHwp.UtilHwp.GetPos(list, para, pos)
+        editHwp.UtilHwp.InsertData(data)
+        Dim oldSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, fromNo, fromSubNo)
+        Dim newSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, toNo, toSubNo)
+        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(list, para), oldSymbol)
+        If offset >= 0 AndAlso oldSymbol <> newSymbol Then
+            editHwp.UtilHwp.SelectText(para, offset, para, offset + oldSymbol.Length)
+            editHwp.UtilHwp.Delete()
+            editHwp.UtilHwp.InsertText(newSymbol)
+        End If
+        Dim idx As New HwpLawIdx With {.nHwpList = list, .nHwpPara = para}
+        Dim source As String = oldSymbol
+        If part.Level = LawPartType.HA Then
+            Dim jo As PartAtCaret = Nothing
+            editHwp.UtilHwp.SetPos(list, para, 0)
+            jo = findPart(LawPartType.JO)
+            If jo IsNot Nothing Then source = IndexParser.getIndexStandardSymbol(LawPartType.JO, jo.No, jo.SubNo) & String.Format("제{0}항", fromNo)
+        End If
+        writeMark(idx, part.Level = LawPartType.JO, "종전의 " & source & "에서 이동")
+    End Sub
+
+#End Region
+
+End Class

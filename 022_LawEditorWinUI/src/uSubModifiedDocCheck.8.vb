@@ -1,0 +1,93 @@
+Imports LawEditor.Biz.Structure
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.Com
+
+Partial Public Class uSubModifiedDocCheck
+
+    ''' <summary>Adds an error of a check to one of the panel's lists, with the index of the part it was found in.</summary>
+    Private Sub addErrorToList(ByVal errorList As List(Of ErrorCollectData), ByVal reqPart As LawPart, ByVal processType As CheckProcessType, ByVal errorDesc As String, ByVal stPos As Integer, ByVal length As Integer, ByVal hasError As Boolean)
+        Dim newData As New ErrorCollectData
+        newData.chekProcessType = processType
+        newData.LawData = reqPart
+        newData.errorIndexDesc = IndexParser.getFullIndexDesc(reqPart, False)
+        newData.errorDesc = errorDesc
+        newData.stPos = Math.Max(stPos, 0)
+        newData.length = Math.Max(length, 0)
+        newData.has_error = hasError
+        errorList.Add(newData)
+    End Sub
+
+    ''' <summary>Checks the references of the body to this law's own articles, 별표 and 서식.</summary>
+    Private Sub checkBodyReference(ByVal revCoreData As RevCoreData, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
+        checkReferences(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, revCoreData, LawViewType.본문, check_type_cnt, check_type_index)
+    End Sub
+
+    ''' <summary>Checks the references of the 부칙 (as the check parsed them) to this law's own articles, 별표 and 서식.</summary>
+    Private Sub checkADReference(ByVal revCoreData As RevCoreData, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
+        Dim parts As New List(Of LawPart)
+        If revCoreData.m_ad_docs IsNot Nothing Then
+            For Each ad As LawAD In revCoreData.m_ad_docs
+                parts.AddRange(ad.NowLawPartList)
+            Next
+        End If
+        checkReferences(parts, revCoreData, LawViewType.부칙, check_type_cnt, check_type_index)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the references that some parts make: each in the list of all references; one that
+    ''' points nowhere in this law also in the result, and the others there only where the
+    ''' settings ask for them (본문인용 포함, 타법/본문 인용정보 출력).
+    ''' </summary>
+    Private Sub checkReferences(ByVal parts As List(Of LawPart), ByVal revCoreData As RevCoreData, ByVal viewType As LawViewType, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
+        Dim fromRate As Integer = CInt(100 * check_type_index / check_type_cnt)
+        Dim toRate As Integer = CInt(100 * (check_type_index + 1) / check_type_cnt)
+        Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
+        Dim references As New List(Of IndexReferData)
+        checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
+        Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.Current)
+        checker.checkCurrntLawIndexError(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, gv_atFmAttachList, ownReferences, Nothing, False)
+        For Each reference As IndexReferData In references
+            Dim data As New ErrorCollectData
+            data.chekProcessType = CheckProcessType.인용조문
+            data.viewType = viewType
+            data.errorIndexDesc = reference.request_index
+            data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
+            data.m_pos_list = reference.list
+            data.m_pos_para = reference.para
+            data.stPos = reference.pos
+            data.length = reference.contents.Length
+            data.has_error = reference.has_error
+            errorList_reference_all.Add(data)
+            If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Checks each 별표 or 서식 ("별표" or "서식") against the body: the articles that its title
+    ''' names as related ("(… 관련)") must exist and mention it.
+    ''' </summary>
+    Private Sub checkATFMReference(ByVal kind As String, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
+        Dim viewType As LawViewType = If(kind = "별표", LawViewType.AT, LawViewType.FM)
+        Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
+        For Each attached As LawViewMainLawDataSub In workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(viewType, Nothing).GetLawDataList()
+            Dim result As String
+            If viewType = LawViewType.AT Then
+                result = checker.checkATReferenceOnBody(attached.m_law_key)
+            Else
+                result = checker.checkFMReferenceOnBody(attached.m_law_key, attached.LawViewHwpData(LawWorkDetType.Current).HwpData)
+            End If
+            ' The checker answers "number#messages" for an attachment with errors.
+            If result Is Nothing OrElse result.IndexOf("#") < 0 Then Continue For
+            Dim data As New ErrorCollectData
+            data.chekProcessType = CheckProcessType.인용조문
+            data.viewType = If(viewType = LawViewType.AT, LawViewType.별표, LawViewType.별지서식)
+            data.documentType = kind
+            data.errorIndexDesc = attached.LawItemName
+            data.errorDesc = result.Substring(result.IndexOf("#") + 1)
+            data.has_error = True
+            errorList_reference.Add(data)
+            errorList_reference_all.Add(data)
+        Next
+    End Sub
+
+End Class

@@ -1,0 +1,24 @@
+// Stand-in for the vendor platform's parser-area logger (DevExpress.SolriNex.Diagnostics.Parser.Log):
+// writes through the same LogWriter as the other areas' loggers.
+using System;
+
+namespace DevExpress.SolriNex.Diagnostics.Parser
+{
+    public static class Log
+    {
+        public static void SendMsg(string format, params object[] args)
+        {
+            LogWriter.Write("Parser", "Message", format, args);
+        }
+
+        public static void SendException(Exception e)
+        {
+            LogWriter.WriteException("Parser", string.Empty, e);
+        }
+
+        public static void SendException(string message, Exception e)
+        {
+            LogWriter.WriteException("Parser", message, e);
+        }
+    }
+}

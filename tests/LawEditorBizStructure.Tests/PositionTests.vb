@@ -1,0 +1,70 @@
+''' <summary>
+''' Finding and selecting an article in an HWP document (HwpPositionController), as the program
+''' does when it deletes or copies an article by its number.
+''' </summary>
+Public Class PositionTests
+
+    <Fact>
+    Public Sub ArticleFoundByItsNumberIsSelectedThroughItsParagraphs()
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(목적) 이 법은 도로에 관한 사항을 정한다.",
+                                                        "제2조(정의) 이 법에서 쓰는 용어의 뜻은 다음과 같다.",
+                                                        "1. 도로란 사람과 차가 다니는 길을 말한다.",
+                                                        "제3조(적용) 이 법은 모든 도로에 적용한다."}))
+            hwp.UtilHwp.MoveToEnd()
+            Assert.True(HwpPositionController.movePosToIndex(hwp, "제2조", True, False))
+            Assert.Equal(1, hwp.UtilHwp.GetPara())
+            HwpPositionController.blockCurrentIndex(hwp)
+            Dim selected As String = hwp.UtilHwp.GetText(True)
+            Assert.Contains("1. 도로란", selected)
+            Assert.DoesNotContain("제3조", selected)
+            Assert.False(HwpPositionController.movePosToIndex(hwp, "제20조"))
+        End Using
+    End Sub
+
+    Private Shared Function ThreeArticles() As LEHwpEdit
+        Dim hwp As New LEHwpEdit
+        hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(목적) 목적을 정한다.", "제2조(정의) 뜻을 정한다.", "제3조(적용) 범위를 정한다."}))
+        hwp.UtilHwp.SetPos(0, 0, 3)
+        Return hwp
+    End Function
+
+    Private Shared Function Lines(ByVal hwp As LEHwpEdit) As String()
+        Return hwp.UtilHwp.GetText(False).Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub MovedArticleTakesItsNewPlaceAndNumberWithTheMoveMark()
+        Using hwp As LEHwpEdit = ThreeArticles()
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            Dim curNo, curSubNo As Integer
+            Assert.Equal("", tool.checkToMove(LawPartType.JO, curNo, curSubNo))
+            Assert.Equal(1, curNo)
+            tool.setMove(LawPartType.JO, 4, 0)
+            Assert.Equal({"제2조(정의) 뜻을 정한다.", "제3조(적용) 범위를 정한다.", "제4조(목적) 목적을 정한다.", "[종전의 제1조에서 이동]"}, Lines(hwp))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExchangedArticlesTakeEachOthersPlaceAndNumber()
+        Using hwp As LEHwpEdit = ThreeArticles()
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.SetMoveExchange(LawPartType.JO, 3, 0)
+            Assert.Equal({"제1조(적용) 범위를 정한다.", "[종전의 제3조에서 이동]", "제2조(정의) 뜻을 정한다.", "제3조(목적) 목적을 정한다.", "[종전의 제1조에서 이동]"}, Lines(hwp))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RevisionMarksAreTheOnesTheAnalyzerReadsBack()
+        Using hwp As LEHwpEdit = ThreeArticles()
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.setAllRevMark(LawPartType.JO, LawRevPartArea.ALL)
+            hwp.UtilHwp.SetPos(0, 2, 3)
+            tool.setDeleteMark(LawPartType.JO, LawRevPartArea.ALL)
+            Dim result As String() = Lines(hwp)
+            Assert.Equal({"제1조(목적) 목적을 정한다.", "[전문개정]", "제2조 삭제", "제3조(적용) 범위를 정한다."}, result)
+            Assert.Equal(LawRevPartType.FULL_REVT, UserIntent.getIncludeIntentType(result(1)))
+        End Using
+    End Sub
+
+End Class
