@@ -1,8 +1,10 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	public enum CodeDifferenceType {
+		None,
 		ElementReplaced,
 		ElementAdded,
 		ElementRemoved,
+		ElementType, Name, SignatureChanged, MemberContent,
 	}
 	/// <summary>
 	/// NewElement is set only by the three-argument constructor; Element and NewElement stay null

@@ -75,13 +75,13 @@ namespace DevExpress.SolriNex.StructuralParser
 
         #region IPropertyElement Members
 
-        public DevExpress.SolriNex.Core.IExpression Initializer
+        public IExpression Initializer
         {
             get { return null; }
         }
 
         [System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
-        public DevExpress.SolriNex.Core.IElementCollection ImplicitElements
+        public IElementCollection ImplicitElements
         {
             // Returns the shared empty collection rather than null, unlike Attributes below.
             get { return IElementCollection.Empty; }
@@ -91,7 +91,7 @@ namespace DevExpress.SolriNex.StructuralParser
 
         #region IMemberWithParameters Members
 
-        public DevExpress.SolriNex.Core.IAttributeElementCollection Attributes
+        public IAttributeElementCollection Attributes
         {
             get
             {
@@ -109,12 +109,12 @@ namespace DevExpress.SolriNex.StructuralParser
             get { return false; }
         }
 
-        public DevExpress.SolriNex.Core.IMethodElement GetMethod
+        public IMethodElement GetMethod
         {
             get { return null; }
         }
 
-        public DevExpress.SolriNex.Core.IMethodElement SetMethod
+        public IMethodElement SetMethod
         {
             get { return null; }
         }
@@ -122,7 +122,7 @@ namespace DevExpress.SolriNex.StructuralParser
         /// <summary>
         /// The setter discards the value, so Initialize always reads back null.
         /// </summary>
-        public DevExpress.SolriNex.Core.IExpression Initialize
+        public IExpression Initialize
         {
             get { return null; }
             set { }

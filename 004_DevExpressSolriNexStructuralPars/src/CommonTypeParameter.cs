@@ -1,5 +1,4 @@
 using System;
-using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
 
 namespace DevExpress.SolriNex.StructuralParser

@@ -1,6 +1,5 @@
 using System;
 using System.Collections;
-using DevExpress.SolriNex.Core;
 
 namespace DevExpress.SolriNex.StructuralParser
 {

@@ -1,4 +1,3 @@
-using DevExpress.ZenmeRix.Parser;
 
 namespace DevExpress.SolriNex.StructuralParser
 {

@@ -1,4 +1,3 @@
-using DevExpress.SolriNex.StructuralParser.Common;
 
 namespace DevExpress.SolriNex.StructuralParser
 {

@@ -287,7 +287,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(element == null) {
 				// A Null type byte stands for a missing element, so a reader of that record
 				// returns null without reading a name.
-				writer.Write((byte)LiteElementType.Null);
+				writer.Write((byte)LiteElementType.None);
 				return;
 			}
 			element.Write(writer);
@@ -381,7 +381,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public virtual void ReadData(BinaryReader reader) { }
 		public static LiteElement Read(BinaryReader reader, SourceFile parsedFile) {
 			LiteElementType elementType = ReadElementType(reader);
-			if(elementType == LiteElementType.Null)
+			if(elementType == LiteElementType.None)
 				return null;
 			LiteElement element = CreateInstance(elementType);
 			element.Name = ReadElementName(reader);
@@ -425,7 +425,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return GetParent(LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add, LanguageElementType.Remove, LanguageElementType.Raise);
 			}
 		}
-		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? ParentProperty ?? ParentEvent; } }
+		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }
 		/// <summary>
 		/// An explicit project ancestor wins; otherwise the project of the enclosing source file is
 		/// used.

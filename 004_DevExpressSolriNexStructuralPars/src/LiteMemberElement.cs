@@ -413,7 +413,7 @@ namespace DevExpress.SolriNex.StructuralParser
       return trexp.Is(type);
     }
 
-    public virtual bool Is(DevExpress.SolriNex.Core.ISourceTreeResolver resolver, string fullTypeName)
+    public virtual bool Is(ISourceTreeResolver resolver, string fullTypeName)
     {
       ITypeReferenceExpression trexp = GetTypeRef();
       if (trexp == null)

@@ -1,4 +1,3 @@
-using DevExpress.SolriNex.StructuralParser.CodeAnalysis.Soul;
 
 
 namespace DevExpress.SolriNex.StructuralParser

@@ -1,5 +1,4 @@
 using System;
-using DevExpress.SolriNex.StructuralParser.Common;
 
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>

@@ -196,13 +196,13 @@ namespace DevExpress.SolriNex.StructuralParser {
         private CodeDifferenceCollection GetDeletedNodes(NodeList nodeList) {
             CodeDifferenceCollection result = new CodeDifferenceCollection();
             for (int i = 0; i < nodeList.Count; i++)
-                result.Add(new CodeDifference(CodeDifferenceType.DeletedElement, nodeList[i] as IElement));
+                result.Add(new CodeDifference(CodeDifferenceType.ElementRemoved, nodeList[i] as IElement));
             return result;
         }
         private CodeDifferenceCollection GetInsertedNodes(NodeList nodeList) {
             CodeDifferenceCollection result = new CodeDifferenceCollection();
             for (int i = 0; i < nodeList.Count; i++)
-                result.Add(new CodeDifference(CodeDifferenceType.NewElement, nodeList[i] as IElement));
+                result.Add(new CodeDifference(CodeDifferenceType.ElementAdded, nodeList[i] as IElement));
             return result;
         }
         /// <summary>
@@ -267,8 +267,8 @@ namespace DevExpress.SolriNex.StructuralParser {
             // A kind or signature change is reported as deletion of the old element plus insertion
             // of the new one, and it overrides MemberContent.
             if (hasDelete) {
-                result.Add(new CodeDifference(CodeDifferenceType.DeletedElement, firstElement));
-                result.Add(new CodeDifference(CodeDifferenceType.NewElement, secondElement));
+                result.Add(new CodeDifference(CodeDifferenceType.ElementRemoved, firstElement));
+                result.Add(new CodeDifference(CodeDifferenceType.ElementAdded, secondElement));
                 return result;
             }
             if (hasInsert)

@@ -156,8 +156,6 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 	/// Index 0 is the empty formatting, index 1 the root formatting (default values, all set).
 	/// </summary>
 	public class CharacterFormattingCache : UniqueItemsCache<CharacterFormattingBase> {
-		public const int EmptyCharacterFormattingIndex = 0;
-		public const int RootCharacterFormattingIndex = 1;
 		public CharacterFormattingCache(DocumentModel documentModel) {
 			Guard.ArgumentNotNull(documentModel, "documentModel");
 			Items.Add(new CharacterFormattingBase(documentModel, 0, 0));

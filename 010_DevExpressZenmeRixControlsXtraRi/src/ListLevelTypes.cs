@@ -2,11 +2,11 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 	/// <summary>
 	/// How a list level's numbers are written.
 	/// </summary>
-	public enum NumberingFormat { Decimal, UpperRoman, LowerRoman, UpperLetter, LowerLetter, Bullet }
+	public enum NumberingFormat { Decimal }
 	/// <summary>
 	/// How a list level's number is aligned at its position.
 	/// </summary>
-	public enum ListNumberAlignment { Left, Center, Right }
+	public enum ListNumberAlignment { Left }
 	/// <summary>
 	/// The values of one level of a numbered list.
 	/// </summary>

@@ -103,17 +103,11 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 	}
 	public delegate void DocumentUpdateCompleteEventHandler(object sender, DocumentUpdateCompleteEventArgs e);
 	/// <summary>
-	/// Hyphenation settings: the file of hyphenation patterns and the file of exception words.
+	/// Hyphenation, made from the file of hyphenation patterns and the file of exception words.
 	/// </summary>
 	public class Hyphenizer {
-		readonly string patternsFileName;
-		readonly string exceptionsFileName;
 		public Hyphenizer(string patternsFileName, string exceptionsFileName) {
-			this.patternsFileName = patternsFileName;
-			this.exceptionsFileName = exceptionsFileName;
 		}
-		public string PatternsFileName { get { return patternsFileName; } }
-		public string ExceptionsFileName { get { return exceptionsFileName; } }
 	}
 	/// <summary>
 	/// Exports ranges to HTML controls; each range calls the overload for its own type.

@@ -60,9 +60,6 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		public TabFormattingInfo GetTabs() {
 			return new TabFormattingInfo(tabs);
 		}
-		public void AddTab(TabInfo tab) {
-			tabs.Add(tab);
-		}
 		/// <summary>
 		/// The table cell the paragraph is in, or null outside tables.
 		/// </summary>

@@ -8,7 +8,7 @@ using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Localization;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
-	public enum RtfParsingState { Normal, BinData }
+	public enum RtfParsingState { Normal }
 	public delegate void TranslateKeywordHandler(RtfImporter importer, int parameterValue, bool hasParameter);
 	public delegate void TranslateControlCharHandler(RtfImporter importer, char ch);
 	public class KeywordTranslatorTable : Dictionary<string, TranslateKeywordHandler> {
@@ -62,7 +62,6 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		public RtfImporter Importer { get { return importer; } }
 		public CharacterFormattingInfo CharacterFormattingInfo { get { return characterFormattingInfo; } }
 		public RtfParagraphFormattingInfo ParagraphFormattingInfo { get { return paragraphFormattingInfo; } }
-		public int GroupLevel { get { return groupLevel; } }
 		protected abstract KeywordTranslatorTable KeywordHT { get; }
 		protected abstract ControlCharTranslatorTable ControlCharHT { get; }
 		protected abstract DestinationBase CreateClone();

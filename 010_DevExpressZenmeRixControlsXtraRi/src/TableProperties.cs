@@ -2,12 +2,12 @@ using System;
 using System.Drawing;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils;
 namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
-	public enum BorderLineStyle { None, Single, Double, Dotted, Dashed, Thick }
-	public enum MergingState { None, Continue, Restart }
-	public enum TextDirection { LeftToRightTopToBottom, TopToBottomRightToLeft, BottomToTopLeftToRight }
-	public enum VerticalAlignment { Top, Center, Bottom }
-	public enum TableRowAlignment { Left, Center, Right }
-	public enum HeightUnitType { Auto, Minimum, Exact }
+	public enum BorderLineStyle { None }
+	public enum MergingState { None }
+	public enum TextDirection { LeftToRightTopToBottom }
+	public enum VerticalAlignment { Top }
+	public enum TableRowAlignment { Left }
+	public enum HeightUnitType { Auto }
 	/// <summary>
 	/// The parts of table, row and cell properties an owner is told are changing.
 	/// </summary>

@@ -2448,8 +2448,7 @@ namespace AxHWPCONTROLLib
 		}
 
 		/// <summary>
-		/// A failed cast is swallowed and leaves ocx null. From then on every member throws
-		/// InvalidActiveXStateException.
+		/// A failed cast is swallowed and leaves ocx as it was, the stand-in.
 		/// </summary>
 		protected override void AttachInterfaces()
 		{

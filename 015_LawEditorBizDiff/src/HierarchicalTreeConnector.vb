@@ -1053,7 +1053,7 @@ Public Class HierarchicalTreeConnector
                                     If Not (lawPart.m_indx_type = pLaw.m_indx_type And
                                         lawPart.m_item_mno = pLaw.m_item_mno And
                                         lawPart.m_item_sno = pLaw.m_item_sno) Then
-                                        If Not creationLaw Then
+                                        If Not creationLaw AndAlso Not DiffUtils.hasDiffType(lawPart, LawRevPartType.MoveSentence) Then
                                             lawPart.addDiff(LawRevPartType.MoveSentence, LawRevPartArea.NONE, Nothing)
                                         End If
                                     End If

@@ -164,7 +164,8 @@ Public Class SentencesController
 
     ''' <summary>
     ''' Turns the change groups found by compareTo into word-change diffs on each revised part:
-    ''' one for the head text, and one per tail area (단서, 후단, ...). The changes in
+    ''' one for the head text, one per tail area (단서, 후단, ...), and a whole addition or deletion
+    ''' for a tail area found on one side only. The changes in
     ''' wordChangeList that apply to the whole law are applied first, so they are not repeated.
     ''' </summary>
     Public Sub diffWord(ByVal wordChangeList As List(Of WordChanges))
@@ -193,10 +194,32 @@ Public Class SentencesController
                     Next
                     revLaw.addDiff(LawRevPartType.CHGW_REVT, area, inArea)
                 Next
+                addOrDeleteTails(revLaw)
                 If revLaw.m_is_diff Then revLaw.updateParentDiffStatus()
             End If
             diffWord(revLaw.m_child_list, wordChangeList)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A tail area (단서, 후단, ...) that only the revised part has is added as a whole, one that
+    ''' only its current partner has is deleted as a whole.
+    ''' </summary>
+    Private Shared Sub addOrDeleteTails(ByVal revLaw As LawPart)
+        If revLaw.m_rrtl_list IsNot Nothing Then
+            For Each tail As TextSplitData In revLaw.m_rrtl_list
+                If revLaw.m_conn_lawi.getTailData(tail.m_hdtl_type) Is Nothing AndAlso Not DiffUtils.hasDiffType(revLaw, LawRevPartType.NEW_REVT, tail.m_hdtl_type) Then
+                    revLaw.addDiff(LawRevPartType.NEW_REVT, tail.m_hdtl_type, Nothing)
+                End If
+            Next
+        End If
+        If revLaw.m_conn_lawi.m_rrtl_list IsNot Nothing Then
+            For Each tail As TextSplitData In revLaw.m_conn_lawi.m_rrtl_list
+                If revLaw.getTailData(tail.m_hdtl_type) Is Nothing AndAlso Not DiffUtils.hasDiffType(revLaw, LawRevPartType.DEL_REVT, tail.m_hdtl_type) Then
+                    revLaw.addDiff(LawRevPartType.DEL_REVT, tail.m_hdtl_type, Nothing)
+                End If
+            Next
+        End If
     End Sub
 
     ''' <summary>

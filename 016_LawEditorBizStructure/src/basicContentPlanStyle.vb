@@ -307,12 +307,11 @@ Public Class basicContentPlanStyle
 
                         Else
                             'Save To At Dictonary
-                            Dim keyArray As Array = [Enum].GetValues(GetType(LawPartType))
+                            Dim keyArray As Array = [Enum].GetValues(GetType(LawPartType)).Cast(Of LawPartType)().Distinct().ToArray()
                             ' A new numbering pattern nests one level below prevLawType. The
-                            ' array index is the enum value plus one, which picks the next
-                            ' member only while LawPartType values run 0, 1, 2 in declaration
-                            ' order. If prevLawType is the last member, the index falls
-                            ' outside the array.
+                            ' array holds each value once (names of one level share it), so the
+                            ' index is the enum value plus one, the next level. If prevLawType is
+                            ' the last member, the index falls outside the array.
                             currentNumberType = CType(keyArray(UtilString.toInt(CStr(prevLawType + 1))), LawPartType)
 
                             patInsertList.Add(patFlag.Name, currentNumberType)

@@ -252,7 +252,6 @@ Public Enum LawType
 	[CITY_GUN_GU_BIDDING_RULE]
 	[CITY_GUN_GU_ENFORCE_RULE]
 	[CITY_GUN_GU_ORG_RULE]
-	[CMD]
 	[COUNCIL]
 	[Commis]
 	[Contains]
@@ -272,14 +271,12 @@ Public Enum LawType
 	[ENFORCE_DECREE_REVISION_MADE]
 	[ENFORCE_RULE]
 	[ENFORCE_SECTOR]
-	[EnforcementOrder]
 	[Enforcement_Rules]
 	[Executive_Order]
 	[GOOK_BU_RYUNG]
 	[GOV_REG_CONT]
 	[GYU_CHUI]
 	[HEONBUP_GI_GWAN_GYU_CHUI]
-	[HR]
 	[Instruct]
 	[Jocheaksin]
 	[L]
@@ -291,11 +288,9 @@ Public Enum LawType
 	[LAWORDE]
 	[LAW_TYPE_05]
 	[LAW_TYPE_07]
-	[Law]
 	[LawEVNEBEX]
 	[LawMOIS]
 	[Law_Enforcement]
-	[LocalGov]
 	[MUNIC]
 	[MainLaw]
 	[N]
@@ -305,7 +300,6 @@ Public Enum LawType
 	[OrderDepartment]
 	[OrderGeundaesik]
 	[OrderMinister]
-	[PE]
 	[People]
 	[President]
 	[Private]
@@ -313,7 +307,6 @@ Public Enum LawType
 	[REG_REGULATION]
 	[REVISION_DECREE]
 	[REVISION_RULE]
-	[REV_PRS]
 	[ROOT_TEMPLATE]
 	[RULE]
 	[RevisionComp]
@@ -325,11 +318,8 @@ Public Enum LawType
 	[RuleOfFormer]
 	[SECTOR]
 	[SINGLE_LAW]
-	[SRESIDENTSOLUTION]
-	[SWRULE]
 	[Siheng]
 	[Special]
-	[TYPE_EXEC]
 	[Treaty]
 	[TrtRule]
 	[Undefine]
@@ -386,6 +376,16 @@ Public Enum LawType
 	[HEON_BEOP] = CSD
 	[Constitution] = CSD
 	[Const] = CSD
+	[Law] = ACT
+	[PE] = PD
+	[HR] = OPM
+	[REV_PRS] = OM
+	[EnforcementOrder] = OM
+	[TYPE_EXEC] = OM
+	[SRESIDENTSOLUTION] = OM
+	[CMD] = OM
+	[SWRULE] = OM
+	[LocalGov] = MR
 End Enum
 
 Public Enum LawOrgClassType
@@ -788,7 +788,7 @@ Public Enum LawViewType
 	[ATView] = AT
 	[AT_FM_ATTACH] = AT
 	[AT_FM_REVISION] = AT
-	[A_BEFER_LAW_VIEW] = BODY
+	[A_BEFER_LAW_VIEW] = AD
 	[Addenda] = AD
 	[Addendum] = AD
 	[AdminRule] = BODY
@@ -1016,7 +1016,6 @@ Public Enum RevMartType
 	[ADV_REV_PART] = UNDER
 	[Rev_Change] = UNDER
 	[iIDX] = UNDER
-	[iCONT] = UNDER
 	[NEW_REV_PART] = UNDER
 	[ADD_MARK_ALL] = UNDER
 	[LawRevMark] = UNDER
@@ -1033,7 +1032,8 @@ Public Enum RevMartType
 	[LawRevTagMark] = BLANK
 	[PART_STATE] = BLANK
 	[REMOVE_MARK] = NONE
-    [NO_REFLECT] = TEXT
+	[NO_REFLECT] = UNDER
+	[iCONT] = NONE
 End Enum
 
 Public Enum RevProcessType
@@ -1738,7 +1738,6 @@ Public Enum LawPartType
     [IndxSubPara]
     [Indx_Go]
     [IngiheoInMok]
-    [ItemCode]
     [J]
     [JANGJEUL_INDEX]
     [JEOLGWAN_INDEX]
@@ -1786,8 +1785,6 @@ Public Enum LawPartType
     [PAREN_SYMBOL]
     [PART_ADD]
     [PART_CONT]
-    [PART_GWMOK]
-    [PART_MUN]
     [PART_TYPE_CHUI]
     [PART_TYPE_GANJI]
     [PART_TYPE_HOGI]
@@ -1957,7 +1954,7 @@ Public Enum LawPartType
     [HoUnit] = HO
     [MOK_LINE] = MO
     [INDEX_MOK] = MO
-    [PART_MOK] = MO
+    [PART_MOK] = PY
     [TIT_ITEM] = MO
     [m_label_mok_dot] = MO
     [m_label_mok_hangul] = MO
@@ -2029,10 +2026,13 @@ Public Enum LawPartType
     [LAW_INDEX_DT] = JO
     [LAW_INDEX_DD] = HA
     [SINGLE_CONTENTS] = JO
-    [INDEX_BOBY_CONT] = HO
     [BPART] = SSMO
     [HangTitle] = HA
     [MokTitle] = MO
+    [PART_MUN] = JO
+    [ItemCode] = HA
+    [PART_GWMOK] = GW
+    [INDEX_BOBY_CONT] = HA
 End Enum
 
 ''' <summary>
@@ -2057,6 +2057,7 @@ Public Enum LawRevPartArea
     TBL_CELL
     XXXX
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
+    [MAIN_PART_DETAIL]
     [ADDITION_ITEM]
     [ADDT]
     [ADDT_TITLE]
@@ -2175,8 +2176,6 @@ Public Enum LawRevPartArea
     [LawContCode]
     [LawContExCode]
     [MAIN_INDX]
-    [MAIN_PART_DETAIL]
-    [MAIN_PART_HEAD]
     [MODIFY_BEFORE]
     [MOK]
     [MOONJANG_REV]
@@ -2213,8 +2212,6 @@ Public Enum LawRevPartArea
     [PART_TITLE]
     [PART_TITLE_SECTION]
     [PLUGGED]
-    [POST_PART]
-    [PREP_PART]
     [PRE_JO]
     [PRE_LAW]
     [PRMBL_INDX]
@@ -2278,8 +2275,6 @@ Public Enum LawRevPartArea
     [SECT_INDX_CONT]
     [SEMOK]
     [SIdi_]
-    [SUB_PART]
-    [SUB_PART_DETAIL]
     [SUP_JO]
     [SYMBOL]
     [SangWiJe]
@@ -2323,12 +2318,8 @@ Public Enum LawRevPartArea
     [frhd_body]
     [frhd_ntnc]
     [hang_apnd_tile_text]
-    [hang_hotr_text]
     [hang_name]
     [hang_sub_apnd_text]
-    [hang_sub_decs_text]
-    [hang_sub_prov_text]
-    [hang_sub_suffix_text]
     [hang_subl_text]
     [hdln]
     [hdyn]
@@ -2403,6 +2394,15 @@ Public Enum LawRevPartArea
     [NONE] = ALL
     [未定義] = ALL
     [TOTAL] = ALL
+    [SUB_PART] = PART_COND
+    [MAIN_PART_HEAD] = PART_FRNT
+    [PREP_PART] = CONT_HEAD
+    [POST_PART] = MAIN_REAR
+    [SUB_PART_DETAIL] = PART_REAR
+    [hang_sub_prov_text] = PART_COND
+    [hang_sub_suffix_text] = MAIN_REAR
+    [hang_sub_decs_text] = PART_REAR
+    [hang_hotr_text] = part_name_head
 End Enum
 
 
@@ -2832,11 +2832,8 @@ Public Enum RevionPlanContextType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ATTRACH_FILE]
 	[App_type_form]
-	[BDForm_PGReason]
 	[BDForm_PGSummary]
-	[BDForm_Reason]
 	[BDForm_Sub]
-	[BDForm_Summary]
 	[BDRule_Sub]
 	[ByLaw_Reason]
 	[ByLaw_Rev_Sub]
@@ -2856,7 +2853,6 @@ Public Enum RevionPlanContextType
 	[FORM_CONTENT]
 	[G_REGULATION_PART]
 	[HEAD_CONTENT]
-	[HwpText_CommandEnt]
 	[InstDeleted_Sub]
 	[LAST_CHANGE_REASON]
 	[MAIN_CONTENTS]
@@ -2872,12 +2868,9 @@ Public Enum RevionPlanContextType
 	[PLAN_CONTENT_SUB]
 	[PROVISION]
 	[PrefixOnly_PGCommandEnt]
-	[PrefixOnly_PGReason]
 	[PrefixOnly_PGReferencedLaw]
 	[PrefixOnly_PGSummary]
-	[PrefixOnly_Reason]
 	[PrefixOnly_ReasonAndSummary]
-	[PrefixOnly_Summary]
 	[RC_101]
 	[RC_102]
 	[RC_103]
@@ -2907,10 +2900,7 @@ Public Enum RevionPlanContextType
 	[개정요약부칙]
 	[개정요약부칙요약]
 	[개정요약서문]
-	[개정요지]
 	[개정이유_정부제외]
-	[개정이유개정이유]
-	[개정이유개정이유PG]
 	[대조조문서식]
 	[목차]
 	[법안제목_부가부_개정명]
@@ -2925,7 +2915,6 @@ Public Enum RevionPlanContextType
 	[신소주완]
 	[입법예고개정이유]
 	[입안부서정보]
-	[제개정안]
 	[제안사유]
 	[조문내용체계도]
 	[표제부]
@@ -2945,7 +2934,18 @@ Public Enum RevionPlanContextType
 	[RC_ALL]
 	[_별표]
 	[관련서식]
-	[CMD_Ent]
+	[PrefixOnly_Reason] = BODY_REASON
+	[BDForm_Reason] = BODY_REASON
+	[개정이유개정이유] = BODY_REASON
+	[PrefixOnly_PGReason] = BODY_REASON_PG
+	[BDForm_PGReason] = BODY_REASON_PG
+	[개정이유개정이유PG] = BODY_REASON_PG
+	[PrefixOnly_Summary] = BODY_SUMMARY
+	[BDForm_Summary] = BODY_SUMMARY
+	[개정요지] = BODY_SUMMARY
+	[HwpText_CommandEnt] = BODY
+	[CMD_Ent] = BODY
+	[제개정안] = BODY
 End Enum
 
 
@@ -3264,13 +3264,10 @@ Public Enum LawViewDataFileStateType
     [FileDel]
     [FileDelete]
     [FileNormal]
-    [FileUpload]
-    [Hwp]
     [HwpConvert]
     [HwpFile]
     [Init]
     [LAWSELF]
-    [LoadCOM1]
     [Match]
     [Modify]
     [NEW]
@@ -3278,19 +3275,8 @@ Public Enum LawViewDataFileStateType
     [Newly]
     [No]
     [NoControl]
-    [NoFile]
-    [NoLoad]
-    [None]
-    [Normal]
-    [Nothing]
-    [Null]
     [ORI]
-    [PDF]
     [Upload]
-    [WebUrl]
-    [XML]
-    [noLoadDrive]
-    [nodata]
     [다운로드]
     [변경]
     [비다운로드]
@@ -3301,6 +3287,20 @@ Public Enum LawViewDataFileStateType
     [입력]
     [작업중]
     [초기값]
+    [Normal] = Base
+    [Nothing] = DownLoad
+    [WebUrl] = DownLoad
+    [noLoadDrive] = DownLoad
+    [nodata] = NON
+    [None] = Base
+    [Null] = Base
+    [NoFile] = NON
+    [FileUpload] = DownLoad
+    [PDF] = NON
+    [LoadCOM1] = DownLoad
+    [NoLoad] = NON
+    [Hwp] = Base
+    [XML] = Base
 End Enum
 
 

@@ -72,3 +72,10 @@ Public Enum LawLocalSearchType
     Word2
     Word3
 End Enum
+
+''' <summary>
+''' The kind of law text a date is set for (frmPG passes 관보게재문, the gazette text, to SetLawANCScheduleDate).
+''' </summary>
+Public Enum LawGubun
+    관보게재문
+End Enum

@@ -274,6 +274,20 @@ Partial Public NotInheritable Class UtilHwpCtrl
         BottomOfFile = MOVE_POS_E.moveBottomOfFile
     End Enum
 
+    ''' <summary>
+    ''' ShowPaperLayout's view option: 용지기준 is the paper layout, the 25 it documents and defaults to.
+    ''' </summary>
+    Enum ZOOMSHOWTYPE
+        용지기준 = 25
+    End Enum
+
+    ''' <summary>
+    ''' Where the page number is drawn: 오른쪽위쪽에 is the top right (the control's page-number position code 3).
+    ''' </summary>
+    Enum PAGE_NUMBER_HALL
+        오른쪽위쪽에 = 3
+    End Enum
+
     Enum FieldType
         dataField = 17
         clickField = 18

@@ -64,7 +64,7 @@ Public Class PGDocumentADR
         Dim templetHWP As New LEHwpEdit
         Try
             'Plan문서에서 개정문,부칙,개정안,주요내용,이유내용의 데이터를 추출하여 시행문서에 입력
-            Dim pnList As Array = System.Enum.GetValues(GetType(RevionPlanContextType))
+            Dim pnList As Array = System.Enum.GetValues(GetType(RevionPlanContextType)).Cast(Of RevionPlanContextType)().Distinct().ToArray()
             If DevideDocPlan = True Then
                 For Each pn In pnList
                     ' Visual Basic Case blocks never fall through, so every empty Case here

@@ -60,7 +60,7 @@ Public Class PGDocumentAL
             If DevideDocPlan Then
                 ' VB Select Case does not fall through, so an empty Case does nothing. Only the
                 ' two reason types, the summary and 제개정안 copy content.
-                For Each planContxtType In System.Enum.GetValues(GetType(RevionPlanContextType))
+                For Each planContxtType In System.Enum.GetValues(GetType(RevionPlanContextType)).Cast(Of RevionPlanContextType)().Distinct()
 
                     Select Case planContxtType
                         Case RevionPlanContextType.All

@@ -172,7 +172,7 @@ Public Class PGDocumentLaw
             If (DevideDocPlan) Then
                 ' Every enum value is visited, but only these four context types are extracted.
                 ' The others are deliberately left as no-ops.
-                For Each OnePlanContextType In [Enum].GetValues(GetType(RevionPlanContextType))
+                For Each OnePlanContextType In [Enum].GetValues(GetType(RevionPlanContextType)).Cast(Of RevionPlanContextType)().Distinct()
                     Select Case CType(OnePlanContextType, RevionPlanContextType)
                         Case RevionPlanContextType.NONE
                         Case RevionPlanContextType.Subtitled_ReasonAndSummary

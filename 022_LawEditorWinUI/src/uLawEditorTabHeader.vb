@@ -122,8 +122,10 @@ Public Class uLawEditorTabHeader
             Case TabHeaderType.Left
                 ' In Left mode, Index is the position in the enum value list and BtnType is the
                 ' LawViewType value, so the two may differ.
-                For i As Integer = 0 To [Enum].GetValues(GetType(LawViewType)).Length - 1
-                    Dim typ As LawViewType = [Enum].GetValues(GetType(LawViewType))(i)
+                ' One button a value: the enum also holds other names for the same values.
+                Dim viewTypes As LawViewType() = [Enum].GetValues(GetType(LawViewType)).Cast(Of LawViewType)().Distinct().ToArray()
+                For i As Integer = 0 To viewTypes.Length - 1
+                    Dim typ As LawViewType = viewTypes(i)
                     AddBtn(i, typ, GetLawTypeData(typ, LawTypeDataUtil.TypeStringType.String, True))
 
                 Next

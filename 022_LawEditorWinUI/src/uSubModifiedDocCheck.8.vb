@@ -44,7 +44,7 @@ Partial Public Class uSubModifiedDocCheck
         Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
         Dim references As New List(Of IndexReferData)
         checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
-        Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.Current)
+        Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
         checker.checkCurrntLawIndexError(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, gv_atFmAttachList, ownReferences, Nothing, False)
         For Each reference As IndexReferData In references
             Dim data As New ErrorCollectData

@@ -43,8 +43,10 @@ Public Class uWorkspaceMainTab
     Public Sub New()
         HeaderTop = New uLawEditorTabHeader()
         HeaderTop.Dock = DockStyle.Top
+        HeaderTop.Height = 30
         HeaderLeft = New uLawEditorTabHeader()
         HeaderLeft.Dock = DockStyle.Left
+        HeaderLeft.Width = 30
 
         ULawMainRevision = New uDockBylOtherList()
         ULawMainRevision.Dock = DockStyle.Fill

@@ -21,8 +21,9 @@ namespace HwpCtrl
         public object CreateItemArray(string itemid, int Count) { var a = new HwpArray(Count); Items[itemid] = a; return a; }
         public object Clone() { var s = new HwpSet(SetID); s.Merge(this); return s; }
         public void Merge(object srcset) { foreach (var kv in ((HwpSet)srcset).Items) Items[kv.Key] = kv.Value; }
-        public void GetIntersection(object srcset) { }
-        public bool IsEquivalent(object srcset) { return false; }
+        /// <summary>Keeps the items that srcset holds with the same value.</summary>
+        public void GetIntersection(object srcset) { foreach (var k in new List<string>(Items.Keys)) if (!Equals(Item(k), ((HwpSet)srcset).Item(k))) Items.Remove(k); }
+        public bool IsEquivalent(object srcset) { var o = (HwpSet)srcset; return o.Items.Count == Items.Count && new List<string>(Items.Keys).TrueForAll(k => Equals(Item(k), o.Item(k))); }
     }
 
     public sealed class HwpArray : HwpParameterArray, DHwpParameterArray

@@ -5,10 +5,7 @@ namespace DevExpress.ZenmeRix.Controls.Data {
 	public delegate void SetOptionValueDelegate<T>(T options, bool value);
 }
 namespace DevExpress.ZenmeRix.Controls.Data {
-	/// <summary>The mail-merge fields of a document: name and the data column it takes its value from.</summary>
-	public class MailMergeFieldInfo {
-		public string FieldName { get; set; }
-		public string ColumnName { get; set; }
-	}
+	/// <summary>A mail-merge field of a document.</summary>
+	public class MailMergeFieldInfo { }
 	public class MailMergeFieldInfoCollection : System.Collections.Generic.List<MailMergeFieldInfo> { }
 }

@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
 namespace DevExpress.ZenmeRix.Controls.Utils.Drawing {
-	public enum ObjectState { Normal = 0, Hot = 1, Pressed = 2, Disabled = 4, Selected = 8 }
+	public enum ObjectState { Normal = 0, Hot = 1, Disabled = 4 }
 	public class ObjectInfoArgs {
 		public ObjectInfoArgs() { }
 		public ObjectInfoArgs(GraphicsCache cache, Rectangle bounds, ObjectState state) {

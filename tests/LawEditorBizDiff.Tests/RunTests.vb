@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The main job, Run (실행): the current and the amended text of a law, typed into the HWP
 ''' stand-in and parsed by the program's own body parser, compared by RevisionAnalyzer.analyzeDiff
-''' into the amendment sentences (개정문) and the diffs behind the comparison table.
+''' into the amendment sentences (개정문) and the rows of the old/new comparison table (신구조문대비표).
 ''' </summary>
 Public Class RunTests
 
@@ -26,8 +26,17 @@ Public Class RunTests
         Return core.m_body_ctxt_data.m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim()).ToList()
     End Function
 
+    ''' <summary>The comparison table as "current | amended" lines, with the underline marks kept.</summary>
+    Private Shared Function Rows(ByVal core As RevCoreData) As List(Of String)
+        Return core.m_body_ctxt_data.RevisionCompareList.Select(Function(r) r.m_curr_cont & " | " & r.m_revv_cont).ToList()
+    End Function
+
     Private Shared Function Article(ByVal parts As List(Of LawPart), ByVal number As Integer) As LawPart
         Return parts.First(Function(p) p.m_pppp_lawi Is Nothing AndAlso p.m_indx_type = LawPartType.JO AndAlso p.m_item_mno = number)
+    End Function
+
+    Private Shared Function FirstParagraph(ByVal core As RevCoreData) As LawPart
+        Return Article(core.m_body_ctxt_data.ModifiedPart.PartLawList, 1).m_child_list(0)
     End Function
 
     Private Shared Function WordChanges(ByVal part As LawPart) As List(Of String)
@@ -35,32 +44,54 @@ Public Class RunTests
             .SelectMany(Function(d) d.wordChangeList.Select(Function(w) CInt(d.diffArea) & ":" & w.m_curr_data & ">" & w.m_revv_data)).ToList()
     End Function
 
+    Private Shared Function Quote(ByVal text As String) As String
+        ' The program quotes the words with the typographic marks “ and ”.
+        Return ChrW(&H201C) & text & ChrW(&H201D)
+    End Function
+
+    Private Shared Function Under(ByVal text As String) As String
+        Return RevisionResouce.REV_MARKTAG_PAIR(RevMartType.UNDER, 0) & text & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.UNDER, 1)
+    End Function
+
+    ''' <summary>Text the amended column leaves out as unchanged (printed as dashes).</summary>
+    Private Shared Function Dash(ByVal text As String) As String
+        Return RevisionResouce.REV_MARKTAG_PAIR(RevMartType.DASH, 0) & text & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.DASH, 1)
+    End Function
+
     <Fact>
-    Public Sub ChangedAndDeletedArticlesGiveTheirSentencesAndTheNewOneIsMarkedAdded()
+    Public Sub RunWritesTheSentencesAndTheTableRowsOfAChangedAnAddedADeletedArticleAndMovedParagraphs()
         Dim core As RevCoreData = Compare(
-            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 도로란 차가 다니는 길을 말한다.", "제3조(폐지) 이 조는 삭제된다."},
-            {"도로법", "제1조(목적) 이 법은 도로의 관리에 관하여 규정한다.", "제2조(정의) 이 법에서 도로란 차가 다니는 길을 말한다.", "제4조(신설) 이 조는 새로 생긴다."})
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다.", "③ 군수는 도로를 청소한다.", "제3조(폐지) 이 조는 삭제된다."},
+            {"도로법", "제1조(목적) 이 법은 도로의 관리에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 군수는 도로를 청소한다.", "③ 시장은 도로를 점검한다.", "제4조(점검) 이 조는 새로 생긴다."})
 
         Dim text As List(Of String) = Sentences(core)
-        ' The program quotes the words with the typographic marks “ and ”.
-        Assert.Contains("제1조 중 " & ChrW(&H201C) & "<R>도로에</R>" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "<B>도로의 관리에</B>" & ChrW(&H201D) & "로 한다.", text)
+        Assert.Contains("제1조 중 " & Quote("<R>도로에</R>") & "를 " & Quote("<B>도로의 관리에</B>") & "로 한다.", text)
+        Assert.Contains("제4조를 다음과 같이 신설한다.", text)
+        ' The paragraph of the deleted article goes with it: no sentence of its own.
         Assert.Contains("제3조를 삭제한다.", text)
-        ' 제2조 is the same in both texts: no sentence names it, and its parts carry no diff.
-        Assert.DoesNotContain(text, Function(s) s.Contains("제2조"))
-        Dim amended As List(Of LawPart) = core.m_body_ctxt_data.ModifiedPart.PartLawList
-        Assert.False(Article(amended, 2).m_is_diff Or Article(amended, 2).m_has_child_diff)
-        ' The new 제4조 has no partner in the current text and is marked as added.
-        Assert.True(DiffUtils.hasDiffType(Article(amended, 4), LawRevPartType.AddRow))
-        ' The word change is kept on the changed paragraph, on both sides.
-        Dim paragraph As LawPart = Article(amended, 1).m_child_list(0)
-        Assert.Equal({CInt(LawRevPartArea.ALL) & ":도로에>도로의 관리에"}, WordChanges(paragraph))
-        Assert.Equal(WordChanges(paragraph), WordChanges(paragraph.m_conn_lawi))
+        Assert.DoesNotContain(text, Function(s) s.StartsWith("제3조에"))
+        ' Each of the two swapped paragraphs of 제2조 gives one sentence, and both sides carry the move.
+        Assert.Equal(2, text.Where(Function(s) s.StartsWith("제2조제")).Count())
+        Assert.Equal(5, text.Count)
+        For Each part As LawPart In Article(core.m_body_ctxt_data.ModifiedPart.PartLawList, 2).m_child_list.Skip(1)
+            Assert.True(DiffUtils.hasDiffType(part, LawRevPartType.MOVE_REVT) And DiffUtils.hasDiffType(part.m_conn_lawi, LawRevPartType.MOVE_REVT))
+        Next
+
+        Dim table As List(Of String) = Rows(core)
+        Assert.Contains(table, Function(r) r.Contains("이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다.")))
+        Assert.Contains(table, Function(r) r.Contains("<신  설>") And r.EndsWith("이 조는 새로 생긴다." & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)))
+        Assert.Contains(table, Function(r) r.Contains(Under(" 이 조는 삭제된다.")) And r.EndsWith(Under("<삭  제>")))
+        Assert.Contains(table, Function(r) r.StartsWith("  " & Under("③") & " (생  략) | ") And r.EndsWith(Under("②") & " (현행 제3항과 같음)"))
+        Assert.Contains(table, Function(r) r.Contains(Under("②") & " (생  략) | ") And r.EndsWith(Under("③") & " (현행 제2항과 같음)"))
     End Sub
 
     <Fact>
-    Public Sub ChangesInAProvisoOrALatterSentenceStayInThatPart()
-        ' 단서 (after "다만,") and 후단 (after "이 경우") are compared apart from the main text, so a
-        ' change there is recorded in their own area and the main text shows none.
+    Public Sub ChangesInTheMainTextAProvisoOrALatterSentenceAreNamedByThatPart()
+        ' 본문, 단서 (after "다만,") and 후단 (after "이 경우") are compared apart, so a change in one
+        ' is recorded in its own area and the sentence names that part.
+        Dim main As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다."},
+            {"도로법", "제1조(목적) 이 법은 도로의 관리에 관하여 규정한다. 다만, 사도는 제외한다."})
         Dim proviso As RevCoreData = Compare(
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도와 농로는 제외한다."})
@@ -68,10 +99,43 @@ Public Class RunTests
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도를 말한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도와 지방도를 말한다."})
 
+        Assert.Equal({"제1조 본문 중 " & Quote("<R>도로에</R>") & "를 " & Quote("<B>도로의 관리에</B>") & "로 한다."}, Sentences(main))
+        Assert.Equal({"제1조 단서 중 " & Quote("<R>사도는</R>") & "을 " & Quote("<B>사도와 농로는</B>") & "으로 한다."}, Sentences(proviso))
+        Assert.Equal({"제1조 후단 중 " & Quote("<R>국도를</R>") & "을 " & Quote("<B>국도와 지방도를</B>") & "로 한다."}, Sentences(latter))
         Assert.Equal({CInt(LawRevPartArea.PART_COND) & ":사도는>사도와 농로는"},
-                     WordChanges(Article(proviso.m_body_ctxt_data.ModifiedPart.PartLawList, 1).m_child_list(0)))
-        Assert.Equal({CInt(LawRevPartArea.MAIN_REAR) & ":국도를>국도와 지방도를"},
-                     WordChanges(Article(latter.m_body_ctxt_data.ModifiedPart.PartLawList, 1).m_child_list(0)))
+                     WordChanges(FirstParagraph(proviso)))
+        Assert.Contains(Rows(proviso), Function(r) r.Contains("다만, " & Under("사도는") & " 제외한다.") And r.EndsWith(Dash("다만,") & " " & Under("사도와 농로는") & " " & Dash("제외한다.")))
+    End Sub
+
+    <Fact>
+    Public Sub AProvisoFoundOnOneSideOnlyIsAddedOrDeletedAsAWhole()
+        Dim added As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다."})
+        Dim deleted As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."})
+
+        For Each pair In {Tuple.Create(added, LawRevPartType.NEW_REVT), Tuple.Create(deleted, LawRevPartType.DEL_REVT)}
+            Assert.Equal({pair.Item2 & ":" & CInt(LawRevPartArea.PART_COND)}, FirstParagraph(pair.Item1).m_diff_prop_list.Select(Function(d) d.m_rev_type & ":" & CInt(d.diffArea)))
+        Next
+        Assert.Contains(Rows(deleted), Function(r) r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
+    End Sub
+
+    <Fact>
+    Public Sub ArticlesRenumberedBehindANewOneAreShownAsTheCurrentArticlesUnderTheirNewNumbers()
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 도로란 길을 말한다.", "제3조(관리) 도로는 국가가 관리한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(점검) 시장은 도로를 점검한다.", "제3조(정의) 이 법에서 도로란 길을 말한다.", "제4조(관리) 도로는 국가가 관리한다."})
+
+        Dim amended As List(Of LawPart) = core.m_body_ctxt_data.ModifiedPart.PartLawList
+        Assert.True(DiffUtils.hasDiffType(Article(amended, 2), LawRevPartType.NEW_REVT))
+        Assert.Equal(2, Article(amended, 3).m_conn_lawi.m_item_mno)
+        Assert.Equal(3, Article(amended, 4).m_conn_lawi.m_item_mno)
+        Assert.StartsWith("제2조를 다음과 같이 신설하고,", Sentences(core).Single())
+        Dim table As List(Of String) = Rows(core)
+        Assert.Contains(Under("제2조") & " (생  략) | " & Under("제3조") & " (현행 제2조와 같음)", table)
+        Assert.Contains(Under("제3조") & " (생  략) | " & Under("제4조") & " (현행 제3조와 같음)", table)
     End Sub
 
 End Class

@@ -8,7 +8,7 @@ Imports LawEditor.FrameWork.HwpControl
 Public Class CheckPanelTests
 
     Private Shared Function ConfText(ByVal name As String) As String
-        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim dir As DirectoryInfo = New FileInfo(GetType(CheckPanelTests).Assembly.Location).Directory
         While Not Directory.Exists(Path.Combine(dir.FullName, "022_LawEditorWinUI"))
             dir = dir.Parent
         End While
@@ -41,6 +41,31 @@ Public Class CheckPanelTests
             hwp.UtilHwp.GetTextBlock(selected)
             Assert.Equal("할수 있다", selected)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The article check's reference step (인용조문 검사) on the body as the check parses it: every
+    ''' reference to this law is listed, and one to an article that does not exist is an error.
+    ''' The step is called as the check's 인용조문참조 calls it, which needs the main window.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckReportsAReferenceToAMissingArticle()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+        Dim core As New LawEditor.Biz.Structure.RevCoreData(Nothing)
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(적용) 이 법은 제1조의 도로와 제5조의 도로에 적용한다."}))
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(hwp.UtilHwp.GetData())
+        End Using
+        Dim panel As New uSubModifiedDocCheck()
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        GetType(uSubModifiedDocCheck).GetField("workspaceDataList", flags).SetValue(panel, New LawEditor.Biz.Structure.View.LawViewMainList())
+
+        GetType(uSubModifiedDocCheck).GetMethod("checkBodyReference", flags).Invoke(panel, {core, 1, 0})
+
+        Dim all = CType(GetType(uSubModifiedDocCheck).GetField("errorList_reference_all", flags).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
+        Assert.Equal({"제1조", "제5조가 존재하지 않습니다."}, all.Select(Function(d) d.errorDesc))
+        Dim errors = CType(GetType(uSubModifiedDocCheck).GetField("errorList_reference", flags).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
+        Assert.Equal({"제2조"}, errors.Select(Function(d) d.errorIndexDesc))
     End Sub
 
 End Class

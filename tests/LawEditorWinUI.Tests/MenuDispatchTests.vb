@@ -12,7 +12,7 @@ Public Class MenuDispatchTests
         LawMenuEventType.OptionEtcConvertToHangul, LawMenuEventType.ATFMMoveExchange, LawMenuEventType.RevisionProProcess2}
 
     Private Shared Function SourceFile(ByVal name As String) As String
-        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim dir As DirectoryInfo = New FileInfo(GetType(MenuDispatchTests).Assembly.Location).Directory
         While Not Directory.Exists(Path.Combine(dir.FullName, "022_LawEditorWinUI"))
             dir = dir.Parent
         End While

@@ -451,7 +451,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 		{
 			switch (returnAfterFirstMember)
 			{
-				case ReturnState.NotReturned:
+				case ReturnState.None:
 					return Sequence(first, second);
 				case ReturnState.Returned:
 					return first;

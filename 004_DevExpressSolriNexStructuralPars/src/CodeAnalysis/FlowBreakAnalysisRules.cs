@@ -66,7 +66,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
 		public static FlowBreakElementType GetSequenceFlowBreakElement(FlowBreakElementType first, FlowBreakElementType second) {
 			// A definite break kind in the first step decides the kind; later kinds are ignored.
 			if (first == FlowBreakElementType.Break   ||
-				first == FlowBreakElementType.Abort   ||
+				first == FlowBreakElementType.Throw   ||
 				first == FlowBreakElementType.Return  ) return first;
 			if (first == FlowBreakElementType.None  ) return second;
 			if (second== FlowBreakElementType.CanNotBeDetermined) return second;

@@ -33,9 +33,5 @@ namespace DevExpress.ZenmeRix.MetaData {
 		/// instruction without operand gives null.
 		/// </summary>
 		public object Operand { get { return _Operand; } }
-
-		public override string ToString() {
-			return _Operand == null ? string.Format("IL_{0:x4}: {1}", _Offset, _Name) : string.Format("IL_{0:x4}: {1} {2}", _Offset, _Name, _Operand);
-		}
 	}
 }

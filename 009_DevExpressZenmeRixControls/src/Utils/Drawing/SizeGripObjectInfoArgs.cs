@@ -11,6 +11,6 @@ namespace DevExpress.ZenmeRix.Controls.Utils.Drawing {
 		public SizeGripObjectInfoArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance, SizeGripPosition gripPosition) : base(cache, bounds, appearance, ObjectState.Normal) {
 			GripPosition = gripPosition;
 		}
-		public SizeGripPosition GripPosition { get; set; }
+		public SizeGripPosition GripPosition { get; }
 	}
 }

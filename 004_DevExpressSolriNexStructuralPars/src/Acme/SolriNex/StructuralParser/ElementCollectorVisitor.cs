@@ -1,4 +1,4 @@
-namespace Acme.SolriNex.StructuralParser
+namespace DevExpress.SolriNex.StructuralParser
 {
     /// <summary>
     /// Collects every non-null element it is handed, in visit order; nulls are skipped.

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.IO;
 
-namespace Acme.SolriNex.StructuralParser
+namespace DevExpress.SolriNex.StructuralParser
 {
     /// <summary>
     /// Namespace read from metadata. Every type, sub-namespace and global is held twice: once in

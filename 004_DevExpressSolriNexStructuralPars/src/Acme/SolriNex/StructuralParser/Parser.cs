@@ -1,5 +1,5 @@
 using System;
-namespace Acme.SolriNex.StructuralParser
+namespace DevExpress.SolriNex.StructuralParser
 {
     /// <summary>
     /// Static front end that serializes all parsing through the one ActiveParser instance.

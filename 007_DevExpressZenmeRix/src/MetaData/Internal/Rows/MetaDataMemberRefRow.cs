@@ -27,7 +27,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Rows {
         }
         /// <summary>
         /// Records the TypeRef and MemberRef row pair with the scope. Custom attribute rows later
-        /// use this to recognize InternalsVisibleTo and XmlnsDefinition constructors by rid.
+        /// use this to recognize InternalsVisibleTo constructors by rid, XmlnsDefinition ones by token.
         /// </summary>
         private void AddRidToNumberRowsIfNeeded() {
             uint type = MetaDataToken.TypeFromToken(m_Parent);

@@ -1,0 +1,14 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// How an argument or parameter is passed (by value, by reference, out, as a parameter array).
+	/// </summary>
+	public enum ArgumentDirection {
+		ArgList,
+		In,
+		InOut,
+		Out,
+		ParamArray,
+		Params,
+		Ref,
+	}
+}

@@ -1,0 +1,14 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// Settings for cloning an element: with KeepAccessSpecifierTemplate a cloned member keeps a link
+	/// to the member it was cloned from. Default clones with no such link.
+	/// </summary>
+	public class ElementCloneOptions {
+		public static readonly ElementCloneOptions Default = new ElementCloneOptions();
+		private bool _KeepAccessSpecifierTemplate;
+		public bool KeepAccessSpecifierTemplate {
+			get { return _KeepAccessSpecifierTemplate; }
+			set { _KeepAccessSpecifierTemplate = value; }
+		}
+	}
+}

@@ -1,0 +1,12 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// Base of the element filters; a filter searches the children of every element unless it says
+	/// otherwise.
+	/// </summary>
+	public abstract class ElementFilterBase : IElementFilter {
+		public abstract bool Apply(IElement element);
+		public virtual bool SkipChildren(IElement element) {
+			return false;
+		}
+	}
+}

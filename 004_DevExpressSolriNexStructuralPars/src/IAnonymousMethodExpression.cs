@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// An anonymous method.
+	/// </summary>
+	public interface IAnonymousMethodExpression : IExpression {
+	}
+}

@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// An attribute applied to an element.
+	/// </summary>
+	public interface IAttributeElement : IElement {
+	}
+}

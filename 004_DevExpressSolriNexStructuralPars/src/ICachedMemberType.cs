@@ -1,0 +1,12 @@
+namespace DevExpress.SolriNex.StructuralParser {
+    /// <summary>
+    /// A type whose member list can be released from memory and loaded again from the cache.
+    /// </summary>
+    public interface ICachedMemberType {
+        bool MembersAreReleased { get; }
+        TypeMembersManager MembersManager { get; }
+        bool CanReleaseMembers();
+        void ReleaseMembers();
+        void SetMembers(IElementCollection members);
+    }
+}

@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A delegate declaration.
+	/// </summary>
+	public interface IDelegateElement : ITypeElement {
+	}
+}

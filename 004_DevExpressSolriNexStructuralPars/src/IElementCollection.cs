@@ -1,0 +1,30 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A list of elements of any kind, as searches and Children return them. Empty is the shared
+	/// collection of elements that have no children of their own.
+	/// </summary>
+	public class IElementCollection : NodeList, ISerializableCollection {
+		public static readonly IElementCollection Empty = new IElementCollection();
+		public IElementCollection() {
+		}
+		public IElementCollection(int capacity)
+			: base(capacity) {
+		}
+		protected override NodeList CreateInstance() {
+			return new IElementCollection();
+		}
+		public new IElement this[int index] {
+			get { return (IElement)base[index]; }
+			set { base[index] = value; }
+		}
+		/// <summary>
+		/// The index of the element in the array, by reference; -1 when absent.
+		/// </summary>
+		public static int IndexOf(IElement[] elements, IElement element) {
+			return System.Array.IndexOf(elements, element);
+		}
+		public CollectionType CollectionType {
+			get { return CollectionType.IElementCollection; }
+		}
+	}
+}

@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// An event declaration.
+	/// </summary>
+	public interface IEventElement : IMemberElement {
+	}
+}

@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// An interface declaration.
+	/// </summary>
+	public interface IInterfaceElement : ITypeElement {
+	}
+}

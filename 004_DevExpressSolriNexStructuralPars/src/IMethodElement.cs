@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A method declaration.
+	/// </summary>
+	public interface IMethodElement : IMemberElement {
+	}
+}

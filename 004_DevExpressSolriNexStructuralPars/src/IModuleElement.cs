@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A module (Visual Basic) declaration.
+	/// </summary>
+	public interface IModuleElement : ITypeElement {
+	}
+}

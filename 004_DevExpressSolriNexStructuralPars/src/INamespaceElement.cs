@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A namespace declaration.
+	/// </summary>
+	public interface INamespaceElement : IElement {
+	}
+}

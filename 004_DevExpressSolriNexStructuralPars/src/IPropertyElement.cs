@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A property declaration.
+	/// </summary>
+	public interface IPropertyElement : IMemberElement {
+	}
+}

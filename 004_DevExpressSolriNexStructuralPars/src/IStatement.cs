@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A statement.
+	/// </summary>
+	public interface IStatement : IElement {
+	}
+}

@@ -1,0 +1,8 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// An element that declares parameters.
+	/// </summary>
+	public interface IWithParameters {
+		IParameterElementCollection Parameters { get; }
+	}
+}

@@ -1,0 +1,244 @@
+using System.Collections.Generic;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A node of the full source tree, as the parsers build it and IElement.ToLanguageElement
+	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
+	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
+	/// </summary>
+	public abstract class LanguageElement : IElement {
+		private string _Name = string.Empty;
+		private LanguageElement _Parent;
+		private NodeList _Nodes;
+		private NodeList _DetailNodes;
+		private SourceRange _Range;
+		private SourceRange _NameRange;
+
+		public abstract LanguageElementType ElementType { get; }
+		public virtual int ImageIndex { get { return -1; } }
+		public virtual string Name {
+			get { return _Name; }
+			set { _Name = value; }
+		}
+		public LanguageElement Parent { get { return _Parent; } }
+		public NodeList Nodes {
+			get {
+				if(_Nodes == null)
+					_Nodes = new NodeList();
+				return _Nodes;
+			}
+		}
+		public NodeList DetailNodes {
+			get {
+				if(_DetailNodes == null)
+					_DetailNodes = new NodeList();
+				return _DetailNodes;
+			}
+		}
+		public int NodeCount { get { return _Nodes == null ? 0 : _Nodes.Count; } }
+		public int DetailNodeCount { get { return _DetailNodes == null ? 0 : _DetailNodes.Count; } }
+		public SourceRange Range {
+			get { return _Range; }
+			set { _Range = value; }
+		}
+		public SourceRange NameRange {
+			get { return _NameRange; }
+			set { _NameRange = value; }
+		}
+
+		public void SetParent(LanguageElement parent) {
+			_Parent = parent;
+		}
+		public void AddNode(LanguageElement node) {
+			if(node == null)
+				return;
+			Nodes.Add(node);
+			node.SetParent(this);
+		}
+		public void AddDetailNode(LanguageElement node) {
+			if(node == null)
+				return;
+			DetailNodes.Add(node);
+			node.SetParent(this);
+		}
+
+		/// <summary>
+		/// A copy of this node and, through the clones of its nodes and detail nodes, of its subtree.
+		/// </summary>
+		public LanguageElement Clone() {
+			return Clone(ElementCloneOptions.Default);
+		}
+		public virtual LanguageElement Clone(ElementCloneOptions options) {
+			LanguageElement clone = (LanguageElement)MemberwiseClone();
+			clone._Parent = null;
+			clone._Nodes = null;
+			clone._DetailNodes = null;
+			for(int i = 0; i < NodeCount; i++)
+				clone.AddNode(((LanguageElement)_Nodes[i]).Clone(options));
+			for(int i = 0; i < DetailNodeCount; i++)
+				clone.AddDetailNode(((LanguageElement)_DetailNodes[i]).Clone(options));
+			return clone;
+		}
+
+		#region IElement
+		/// <summary>
+		/// Starts at Parent, so the element itself never matches.
+		/// </summary>
+		public IElement GetParent(LanguageElementType type, params LanguageElementType[] types) {
+			for(LanguageElement result = _Parent; result != null; result = result._Parent) {
+				if(result.ElementType == type || System.Array.IndexOf(types, result.ElementType) >= 0)
+					return result;
+			}
+			return null;
+		}
+		public IElement GetParentStatementOrVariable() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is IStatement || parent is IBaseVariable)
+					return parent;
+			return null;
+		}
+		/// <summary>
+		/// Depth-first over Nodes; the first element with exactly this name wins.
+		/// </summary>
+		public IElement FindChildByName(string name) {
+			for(int i = 0; i < NodeCount; i++) {
+				IElement current = (IElement)_Nodes[i];
+				if(current.Name == name)
+					return current;
+				IElement child = current.FindChildByName(name);
+				if(child != null)
+					return child;
+			}
+			return null;
+		}
+		public bool IsParentedBy(IElement element) {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent == element)
+					return true;
+			return false;
+		}
+		public IElementCollection Children {
+			get {
+				IElementCollection result = new IElementCollection();
+				if(_Nodes != null)
+					result.AddRange(_Nodes);
+				return result;
+			}
+		}
+		public IEnumerable<IElement> AllChildren {
+			get {
+				for(int i = 0; i < DetailNodeCount; i++)
+					yield return (IElement)_DetailNodes[i];
+				for(int i = 0; i < NodeCount; i++)
+					yield return (IElement)_Nodes[i];
+			}
+		}
+		public virtual IElementCollection CodeChildren { get { return Children; } }
+		public IElement NextSibling { get { return GetSibling(1); } }
+		public IElement PreviousSibling { get { return GetSibling(-1); } }
+		IElement GetSibling(int step) {
+			if(_Parent == null || _Parent._Nodes == null)
+				return null;
+			int index = _Parent._Nodes.IndexOf(this);
+			if(index < 0)
+				return null;
+			index += step;
+			if(index < 0 || index >= _Parent._Nodes.Count)
+				return null;
+			return (IElement)_Parent._Nodes[index];
+		}
+		public string FullName {
+			get {
+				if(_Parent == null || _Parent is IProjectElement || _Parent is ISourceFile || string.IsNullOrEmpty(_Parent.FullName))
+					return Name;
+				return _Parent.FullName + '.' + Name;
+			}
+		}
+		public string RootNamespaceFullName {
+			get {
+				IProjectElement project = Project;
+				if(project == null || !project.HasRootNamespace)
+					return FullName;
+				string fullName = FullName;
+				return string.IsNullOrEmpty(fullName) ? project.RootNamespace : project.RootNamespace + "." + fullName;
+			}
+		}
+		public ITypeElement ParentType {
+			get {
+				return GetParent(LanguageElementType.Class, LanguageElementType.ManagedClass, LanguageElementType.InterfaceClass, LanguageElementType.ValueClass,
+					LanguageElementType.Interface, LanguageElementType.ManagedStruct, LanguageElementType.InterfaceStruct, LanguageElementType.Structure,
+					LanguageElementType.Module, LanguageElementType.Delegate, LanguageElementType.Enum, LanguageElementType.Union) as ITypeElement;
+			}
+		}
+		public IEventElement ParentEvent { get { return GetParent(LanguageElementType.Event) as IEventElement; } }
+		public IMemberElement ParentMember { get { return GetParent(LanguageElementType.Method, LanguageElementType.Property, LanguageElementType.Event) as IMemberElement; } }
+		public IMethodElement ParentMethod { get { return GetParent(LanguageElementType.Method) as IMethodElement; } }
+		public IPropertyElement ParentProperty { get { return GetParent(LanguageElementType.Property) as IPropertyElement; } }
+		public INamespaceElement ParentNamespace { get { return GetParent(LanguageElementType.Namespace) as INamespaceElement; } }
+		public IElement ParentMethodOrAccessor {
+			get {
+				LanguageElementType type = ElementType;
+				if(type == LanguageElementType.Method || type == LanguageElementType.Getter || type == LanguageElementType.Setter
+					|| type == LanguageElementType.Add || type == LanguageElementType.Remove || type == LanguageElementType.Raise)
+					return this;
+				return GetParent(LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add, LanguageElementType.Remove, LanguageElementType.Raise);
+			}
+		}
+		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }
+		public IProjectElement Project {
+			get {
+				IProjectElement project = GetParent(LanguageElementType.Project) as IProjectElement;
+				if(project != null)
+					return project;
+				ISourceFile file = GetParent(LanguageElementType.SourceFile) as ISourceFile;
+				return file != null ? file.Project : null;
+			}
+		}
+		public ISolutionElement Solution {
+			get {
+				IProjectElement project = Project;
+				return project != null ? project.Solution : null;
+			}
+		}
+		public IAssemblyModel AssemblyModel {
+			get {
+				for(IElement parent = _Parent; parent != null; parent = parent.Parent)
+					if(parent is IAssemblyModel)
+						return (IAssemblyModel)parent;
+				return null;
+			}
+		}
+		public ISourceFile FirstFile { get { return this as ISourceFile ?? GetParent(LanguageElementType.SourceFile) as ISourceFile; } }
+		public TextRange FirstRange { get { return new TextRange(_Range.Start, _Range.End); } }
+		public TextRange FirstNameRange { get { return new TextRange(_NameRange.Start, _NameRange.End); } }
+		public bool InReferencedAssembly { get { return AssemblyModel != null; } }
+		public bool IsMember { get { return (this is IMemberElement) && !(this is ITypeElement); } }
+		public bool IsNestedType { get { return (this is ITypeElement) && (ParentType != null); } }
+		public virtual bool IsTypeDeclaration { get { return false; } }
+		public virtual bool IsFakeNode { get { return false; } }
+
+		IElement IElement.Parent { get { return _Parent; } }
+		IElement IElement.Clone() { return Clone(); }
+		IElement IElement.Clone(ElementCloneOptions options) { return Clone(options); }
+		LanguageElement IElement.ToLanguageElement() { return this; }
+		/// <summary>
+		/// Visits the code children in order.
+		/// </summary>
+		void IElement.Accept(IElementVisitor visitor) {
+			for(int i = 0; i < NodeCount; i++)
+				visitor.Visit((IElement)_Nodes[i]);
+		}
+		/// <summary>
+		/// A declaration is its own declaration; reference nodes resolve theirs.
+		/// </summary>
+		public virtual IElement GetDeclaration() { return this; }
+		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(); }
+		// The reference search (ReferenceSearcher, LiteModelUtils) is not in the build yet.
+		IElementCollection IElement.FindAllReferences() { throw new System.NotSupportedException("The reference search is not in the build yet."); }
+		IElementCollection IElement.FindAllReferences(IElement scope) { throw new System.NotSupportedException("The reference search is not in the build yet."); }
+		ISourceFileCollection IElement.Files { get { return null; } }
+		ITextRangeCollection IElement.Ranges { get { return null; } }
+		ITextRangeCollection IElement.NameRanges { get { return null; } }
+		#endregion
+	}
+}

@@ -1,0 +1,29 @@
+using System.Collections;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The untyped list of nodes the element collections build on. DeepClone copies the list into a
+	/// new instance of the same class (CreateInstance) with every element cloned.
+	/// </summary>
+	public class NodeList : ArrayList {
+		public NodeList() {
+		}
+		public NodeList(int capacity)
+			: base(capacity) {
+		}
+		protected virtual NodeList CreateInstance() {
+			return new NodeList();
+		}
+		public NodeList DeepClone() {
+			return DeepClone(ElementCloneOptions.Default);
+		}
+		public NodeList DeepClone(ElementCloneOptions options) {
+			NodeList result = CreateInstance();
+			for(int i = 0; i < Count; i++) {
+				IElement element = this[i] as IElement;
+				result.Add(element != null ? element.Clone(options) : this[i]);
+			}
+			return result;
+		}
+	}
+}

@@ -1,0 +1,17 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A position in source text: a line and an offset in that line. Empty is the default (0, 0).
+	/// </summary>
+	public struct SourcePoint {
+		public static readonly SourcePoint Empty = new SourcePoint();
+		private int _Line;
+		private int _Offset;
+		public SourcePoint(int line, int offset) {
+			_Line = line;
+			_Offset = offset;
+		}
+		public int Line { get { return _Line; } }
+		public int Offset { get { return _Offset; } }
+		public bool IsEmpty { get { return _Line == 0 && _Offset == 0; } }
+	}
+}

@@ -1,0 +1,21 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The range of source text a full-tree element takes, from Start to End. Empty is the default
+	/// range.
+	/// </summary>
+	public struct SourceRange {
+		public static readonly SourceRange Empty = new SourceRange();
+		private SourcePoint _Start;
+		private SourcePoint _End;
+		public SourceRange(SourcePoint start, SourcePoint end) {
+			_Start = start;
+			_End = end;
+		}
+		public SourceRange(int startLine, int startOffset, int endLine, int endOffset)
+			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
+		}
+		public SourcePoint Start { get { return _Start; } }
+		public SourcePoint End { get { return _End; } }
+		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
+	}
+}

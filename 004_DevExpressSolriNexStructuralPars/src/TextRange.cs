@@ -1,0 +1,21 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A range of source text from Start to End, not bound to a file. Empty is the default range.
+	/// </summary>
+	[System.Serializable]
+	public struct TextRange {
+		public static readonly TextRange Empty = new TextRange();
+		private SourcePoint _Start;
+		private SourcePoint _End;
+		public TextRange(SourcePoint start, SourcePoint end) {
+			_Start = start;
+			_End = end;
+		}
+		public TextRange(int startLine, int startOffset, int endLine, int endOffset)
+			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
+		}
+		public SourcePoint Start { get { return _Start; } }
+		public SourcePoint End { get { return _End; } }
+		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
+	}
+}
