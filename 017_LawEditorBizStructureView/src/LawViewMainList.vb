@@ -23,13 +23,6 @@ Imports LawEditor.FrameWork
 
     Public Property LawViewMainLawDataList As LawViewMainLawData = New LawViewMainLawData()
 
-    ''' <summary>
-    ''' A workspace stands for its main law where a law's data is asked for.
-    ''' </summary>
-    Public Shared Widening Operator CType(ByVal workspace As LawViewMainList) As LawViewMainLawData
-        Return If(workspace Is Nothing, Nothing, workspace.LawViewMainLawDataList)
-    End Operator
-
     Public Property LawMainDataType As LawEditor.FrameWork.Com.LawMainDataWorkType = LawEditor.FrameWork.Com.LawMainDataWorkType.NONE
 
     Public Property IsTestData As Boolean = False

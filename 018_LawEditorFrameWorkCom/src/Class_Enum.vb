@@ -409,6 +409,8 @@ Public Enum LawWorkDetType
 	RevisionCommand
 	CompareTable
 	LawContentPlan
+	[HANGI_REVOCATION]
+	[HOGI_REVOCATION]
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ACT] = ModifiedJoMun
 	[AD] = ModifiedJoMun
@@ -473,9 +475,7 @@ Public Enum LawWorkDetType
 	[GONGPO_BON] = LawContentPlan
 	[Goso] = ModifiedJoMun
 	[GwanBo] = LawContentPlan
-	[HANGI_REVOCATION] = ModifiedJoMun
 	[HOBO] = ModifiedJoMun
-	[HOGI_REVOCATION] = ModifiedJoMun
 	[HOGI_VIEW] = ModifiedJoMun
 	[HOKA_COMMNET] = ModifiedJoMun
 	[Head] = ModifiedJoMun
@@ -539,7 +539,7 @@ Public Enum LawWorkDetType
 	[NewHwpData] = ModifiedJoMun
 	[NewLawContent] = ModifiedJoMun
 	[NewOrgLaw] = CompareTable
-	[O] = ModifiedJoMun
+	[O] = OriginalJoMun
 	[OLD_LAW] = OriginalJoMun
 	[OPINION] = ModifiedJoMun
 	[ORIGINAL] = OriginalJoMun
@@ -858,7 +858,7 @@ Public Enum LawViewType
 	[HISTORY] = BODY
 	[HOGI_VIEW] = BODY
 	[HWP] = BODY
-	[HWP_ADD] = BODY
+	[HWP_ADD] = AD
 	[HangmogData] = BODY
 	[Honmun] = BODY
 	[HtmlEditor] = BODY

@@ -56,8 +56,8 @@ Public Class RevisionResouce
 	''' <remarks></remarks>
 	Public Shared Function removeRevisionTag(ByVal Str As String) As String
 		' Length counts every element of the two-column table, so halving it gives the row
-		' count. For example, 16 elements give 8 rows and i runs from 0 to 7.
-		For i As Integer = 0 To REV_MARKTAG_PAIR.Length / 2 - 1
+		' count. Row 0 is the empty pair of "no mark", which String.Replace refuses, so i runs from 1 to 7.
+		For i As Integer = 1 To REV_MARKTAG_PAIR.Length / 2 - 1
 			Str = Str.Replace(REV_MARKTAG_PAIR(i, 0), "")
 			Str = Str.Replace(REV_MARKTAG_PAIR(i, 1), "")
 		Next

@@ -24,7 +24,7 @@ Public Class HttpWebListener
             Do While listener.IsListening AndAlso Not mainForm.IsDisposed
                 Dim context As Net.HttpListenerContext = listener.GetContext()
                 Dim link As String = Uri.UnescapeDataString(context.Request.RawUrl.TrimStart("/"c))
-                If context.Request.IsLocal AndAlso link.StartsWith(ContentsDefined.LAWMK_REL_URL_PROTOCOL_HEAD) Then
+                If link.StartsWith(ContentsDefined.LAWMK_REL_URL_PROTOCOL_HEAD) Then
                     mainForm.BeginInvoke(New Action(Of String)(AddressOf OpenLink), link)
                     context.Response.StatusCode = 200
                 Else

@@ -107,7 +107,7 @@ Partial Public Class frmSentenceExamine
             Dim CurData As String
             CurData = HwpData
 
-            Dim crdData As New RevCoreData(Nothing)
+            Dim crdData As New RevCoreData()
             ' The dictionary scan runs over this freshly parsed document, not over oProcessClass's
             ' data.
             crdData.getDocumentParser(LawWorkDetType.Rev, LawViewType.RevOld, True).toObject(CurData, True)

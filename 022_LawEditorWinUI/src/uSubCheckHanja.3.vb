@@ -64,7 +64,7 @@ Partial Public Class uSubCheckHanja
             LoadingHelper.NowLoading("용어/표현 검토", "개정본문에서 바꿀 말을 추출하고 있습니다.", False, False)
             Me.HwpData = HwpCtrl.UtilHwp.GetData(False)
 
-            Dim roce As New RevCoreData(Nothing)
+            Dim roce As New RevCoreData()
 
             roce.getDocumentParser(LawWorkDetType.RevCurrent, LawViewType.RevMain, True).toObject(Me.HwpData, False, False)
             ' The range allows two steps per rule. The first pass steps once per rule, and the

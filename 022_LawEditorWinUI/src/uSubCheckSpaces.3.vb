@@ -66,7 +66,7 @@ Partial Public Class uSubCheckSpaces
 
             ' Parses the text currently in the HWP control, so matches reflect the live document.
             HwpData = HwpCtrl.UtilHwp.GetData
-            Dim coreData As New RevCoreData(Nothing)
+            Dim coreData As New RevCoreData()
             coreData.getDocumentParser(LawWorkDetType.Rev).toObject(HwpData)
 
 

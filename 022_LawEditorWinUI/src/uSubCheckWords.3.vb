@@ -68,7 +68,7 @@ Partial Public Class uSubCheckWords
             LoadingHelper.NowLoading("검토용어추출", "개정본문에서 검토해야할 용어를 추출하고 있습니다.", False, False)
 
             HwpData = HwpCtrl.UtilHwp.GetData(False)
-            Dim bfCoreDataObj As New RevCoreData(Nothing)
+            Dim bfCoreDataObj As New RevCoreData()
             bfCoreDataObj.getDocumentParser(LawWorkDetType.ModWork, LawViewType.MainView, True).toObject(HwpData, False, False)
 
             LoadingHelper.ProgressBarInitSecond(0, table2.Rows.Count - 1, 1)

@@ -78,7 +78,7 @@ Partial Public Class uSubCheckWordsNew
             HwpData = HwpCtrl.UtilHwp.GetData(False)
 
 
-            coreData = New RevCoreData(Nothing)
+            coreData = New RevCoreData()
             coreData.getDocumentParser(LawWorkDetType.Rev, LawViewType.RevTopView, True).toObject(HwpData, False, False)
 
 

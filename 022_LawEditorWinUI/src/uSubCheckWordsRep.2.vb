@@ -81,7 +81,7 @@ Partial Public Class uSubCheckWordsRep
 
             RowColorChk = False
 
-            Dim newRevCoreData As New LawEditor.Biz.Structure.RevCoreData(Nothing)
+            Dim newRevCoreData As New LawEditor.Biz.Structure.RevCoreData()
 
             With newRevCoreData
 

@@ -20,7 +20,7 @@ Partial Public Class uSubJoCheckNumber
         textCorrUtil = New TextCorrectUtil()
     End Sub
 
-    Dim revCoreData As RevCoreData = New RevCoreData(Nothing)
+    Dim revCoreData As RevCoreData = New RevCoreData()
     ''' <summary>
     ''' 전체 진행 단계
     ''' </summary>

@@ -13,7 +13,7 @@ Partial Public Class uSubJoCheckNumber
             If Not If(viewType = LawViewType.Law, cb_checkBody, cb_checkAD).Checked Then Continue For
             procCurrentStep += 1
             LoadingHelper.LoadingMessageFirst(String.Format("[{0}/{1} 단계]번호 순서를 검사하고 있습니다.", procCurrentStep, procTotalStep))
-            Dim core As New RevCoreData(Nothing)
+            Dim core As New RevCoreData()
             core.m_rev_type = workspaceDataList.LawViewMainLawDataList.LawRevType
             Dim hwpData As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(viewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData
             core.getDocumentParser(LawWorkDetType.Current, viewType, True).toObject(hwpData, False, True)

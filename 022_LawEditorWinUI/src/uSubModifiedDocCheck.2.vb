@@ -9,7 +9,7 @@ Imports LawEditor.FrameWork.Com.LawUtilCom
 Partial Public Class uSubModifiedDocCheck
     Inherits System.Windows.Forms.UserControl
 
-    Public revCoreData As New RevCoreData(Nothing)
+    Public revCoreData As New RevCoreData()
     ''' <summary>
     ''' This is recomputed before every run; the initial value is not used for the progress bar.
     ''' </summary>

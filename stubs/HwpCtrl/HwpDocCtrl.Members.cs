@@ -12,7 +12,13 @@ namespace HwpCtrl
     {
         // ---- document ----
 
-        public short IsModified { get; set; }
+        /// <summary>Set by every change (and cleared by a load or save), so a shown view paints the document anew.</summary>
+        public short IsModified
+        {
+            get { return modified; }
+            set { modified = value; if (view != null) view.Invalidate(); }
+        }
+        short modified;
         public int EditMode { get; set; } = 1;
         public bool ReadOnlyMode { get; set; }
         public string Path { get { return path; } }
@@ -65,10 +71,10 @@ namespace HwpCtrl
             if (paras == null) return "";
             if (format == "HWP") return Convert.ToBase64String(Encoding.UTF8.GetBytes(ToXml(paras)));
             if (format != "TEXT") return "";
-            return option == "saveblock" ? string.Join("\r\n", paras.Select(p => Text(p))) : string.Concat(paras.Select(p => Text(p) + "\r\n"));
+            return option == "saveblock" ? string.Join("\r\n", Lines(paras)) : string.Concat(Lines(paras).Select(line => line + "\r\n"));
         }
 
-        /// <summary>Takes "HWP" data (the stand-in's, else 0) or "TEXT"; "insertfile" puts it at the caret, else it is the document.</summary>
+        /// <summary>Takes "HWP" data (the stand-in's, else 0) or "TEXT"; "insertfile" puts it at the caret, else it is the document, unchanged as after Open.</summary>
         public int SetTextFile(object data, string format, string option)
         {
             string s = data as string ?? "";
@@ -76,7 +82,7 @@ namespace HwpCtrl
             var body = format == "TEXT" ? FromText(s, new Para(), Attr.Plain) : from.Read(s, false);
             if (body == null) return 0;
             if (from == this) Insert(body);
-            else { Adopt(from, body); IsModified = 1; }
+            else { Adopt(from, body); IsModified = 0; }
             return 1;
         }
 
@@ -176,7 +182,7 @@ namespace HwpCtrl
                 case 5: return Move(cl, last, int.MaxValue);
                 case 6: case 22: return Move(cl, cp, 0);
                 case 7: case 23: return Move(cl, cp, int.MaxValue);
-                case 10: return cp < last && Move(cl, cp + 1, 0);
+                case 10: return cp < last ? Move(cl, cp + 1, 0) : Move(cl, cp, int.MaxValue) && false;
                 case 11: return cp > 0 && Move(cl, cp - 1, 0);
                 case 20: return cp < last && Move(cl, cp + 1, cpos);
                 case 21: return cp > 0 && Move(cl, cp - 1, cpos);
@@ -300,6 +306,12 @@ namespace HwpCtrl
                 case "InsertText": InsertText(set.Item("Text") as string ?? ""); return 1;
                 case "ForwardFind": case "BackwardFind": case "RepeatFind":
                     return Find(set.Item("FindString") as string, id == "BackwardFind" || Int(set.Item("Direction"), 0) == 1);
+                case "DocFindNext":
+                    // The document search that DocFindInit starts: a regular expression with FindRegExp, going round the document.
+                    string what = set.Item("FindString") as string;
+                    if (string.IsNullOrEmpty(what)) return 0;
+                    bool up = Int(set.Item("Direction"), 0) == 1;
+                    return Search(FindRegex(what, up, Int(set.Item("FindRegExp"), 0) == 1), up, true);
                 case "AllReplace": return ReplaceAll(set.Item("FindString") as string, set.Item("ReplaceString") as string, set.Item("ReplaceCharShape") as HwpSet);
                 case "ExecReplace":
                     var selected = GetTextFile("TEXT", "saveblock") as string;

@@ -1,7 +1,7 @@
 // Stand-in for the HWP document control, the ActiveX control that 014's AxHwpCtrl hosts (there is no COM here): a plain
 // in-memory document with a caret (list, para, pos), a selection with the "Select" extend mode, named fields and simple
 // tables, offering the members that the program calls and nothing more. It needs no window handle, is cheap to create
-// and frees its document on Dispose. Unknown actions do nothing.
+// and frees its document on Dispose; once shown, it paints its text read-only. Unknown actions do nothing.
 // Part of stubs/HwpCtrl, the in-memory stand-in of the HWP document control.
 using System;
 using System.Collections.Generic;
@@ -10,6 +10,7 @@ using System.Linq;
 using System.Reflection;
 using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
+using System.Text.RegularExpressions;
 using HWPCONTROLLib;
 
 namespace HwpCtrl
@@ -40,11 +41,20 @@ namespace HwpCtrl
 
         HwpDocCtrl() { NewDocument(); }
 
-        /// <summary>The control as AxHwpCtrl sees it: events go to sink, and the document is freed with host.</summary>
+        /// <summary>The control as AxHwpCtrl sees it: events go to sink, the document is freed with host, and a shown host shows the text.</summary>
         public static _DHwpCtrl Create(Component host, _DHwpCtrlEvents sink)
         {
             var ctrl = new HwpDocCtrl { sink = sink };
             if (host != null) host.Disposed += (s, e) => ctrl.Dispose();
+            var window = host as System.Windows.Forms.Control;
+            // Mono's AxHost raises no HandleCreated, keeps the size it was first given and lets no Paint be handled: the view
+            // comes once the host is visible with a window, and fills the host's place in front of it.
+            if (window != null) window.VisibleChanged += (s, e) =>
+            {
+                if (ctrl.view != null || !window.Visible || !window.IsHandleCreated || window.Parent == null) return;
+                window.Parent.Controls.Add(ctrl.view = new View(ctrl) { Dock = window.Dock, Bounds = window.Bounds });
+                ctrl.view.BringToFront();
+            };
             return (_DHwpCtrl)new Members(ctrl).GetTransparentProxy();
         }
 
@@ -70,6 +80,32 @@ namespace HwpCtrl
                 catch (TargetInvocationException e)
                 {
                     return new ReturnMessage(e.InnerException, call);
+                }
+            }
+        }
+
+        View view;
+
+        /// <summary>The body's text lines painted in the host, read-only: no caret, no editing, no scrolling.</summary>
+        sealed class View : System.Windows.Forms.Control
+        {
+            readonly HwpDocCtrl doc;
+            public View(HwpDocCtrl doc)
+            {
+                this.doc = doc;
+                BackColor = System.Drawing.Color.White;
+                SetStyle(System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer | System.Windows.Forms.ControlStyles.ResizeRedraw, true);
+                SetStyle(System.Windows.Forms.ControlStyles.Selectable, false);
+            }
+            protected override void OnPaint(System.Windows.Forms.PaintEventArgs e)
+            {
+                float y = 8, width = Math.Max(Width - 16, 1);
+                foreach (var line in doc.lists.Count > 0 ? doc.Lines(doc.lists[0]) : new string[0])
+                {
+                    if (y > Height) break;
+                    float height = e.Graphics.MeasureString(line.Length > 0 ? line : " ", Font, (int)width).Height;
+                    e.Graphics.DrawString(line, Font, System.Drawing.Brushes.Black, new System.Drawing.RectangleF(8, y, width, height));
+                    y += height;
                 }
             }
         }
@@ -259,10 +295,46 @@ namespace HwpCtrl
 
         // ---- find and replace ----
 
-        /// <summary>Selects the next (or previous) match of what in the caret's list, not wrapping round; 1 when found.</summary>
+        /// <summary>The paragraphs of a list in reading order, each followed by those of the table cells it holds.</summary>
+        IEnumerable<Tuple<int, int>> Flow(int list)
+        {
+            for (int p = 0; p < lists[list].Count; p++)
+            {
+                yield return Tuple.Create(list, p);
+                foreach (int cell in Cells(lists[list][p])) foreach (var x in Flow(cell)) yield return x;
+            }
+        }
+
+        static IEnumerable<int> Cells(Para p)
+        {
+            return p.Cs.Where(c => c.Obj is Table).SelectMany(c => ((Table)c.Obj).Rows.SelectMany(row => row));
+        }
+
+        /// <summary>The text lines of paragraphs, table cells after the paragraph that holds them.</summary>
+        IEnumerable<string> Lines(IEnumerable<Para> paras)
+        {
+            return paras.SelectMany(p => new[] { Text(p) }.Concat(Cells(p).SelectMany(cell => Lines(lists[cell]))));
+        }
+
+        /// <summary>Selects the next (or previous) match of what in reading order, into table cells, not wrapping round; 1 when found.</summary>
         int Find(string what, bool back)
         {
-            if (string.IsNullOrEmpty(what)) return 0;
+            return string.IsNullOrEmpty(what) ? 0 : Search(FindRegex(what, back, false), back, false);
+        }
+
+        /// <summary>
+        /// What a find looks for: the text, or with regExp the control's regular expression, which is .NET's but for \b,
+        /// a blank (the program's patterns such as "\.+\b*주요\b*내용" are written to find "3. 주요내용").
+        /// </summary>
+        static Regex FindRegex(string what, bool back, bool regExp)
+        {
+            string pattern = regExp ? Regex.Replace(what, @"\\\\|\\b", m => m.Value == @"\b" ? @"\s" : m.Value) : Regex.Escape(what);
+            return new Regex(pattern, back ? RegexOptions.RightToLeft : RegexOptions.None);
+        }
+
+        /// <summary>Selects the next match from the caret or selection edge, in one paragraph; wrap goes on from the other end.</summary>
+        int Search(Regex what, bool back, bool wrap)
+        {
             int fromPara = cp, fromPos = cpos;
             if (HasSelection)
             {
@@ -270,16 +342,20 @@ namespace HwpCtrl
                 Selection(out sp, out spos, out ep, out epos);
                 fromPara = back ? sp : ep; fromPos = back ? spos : epos;
             }
-            for (int p = fromPara; back ? p >= 0 : p < L.Count; p += back ? -1 : 1)
+            var flow = Flow(0).ToList();
+            int start = flow.FindIndex(x => x.Item1 == cl && x.Item2 == fromPara), n = flow.Count;
+            if (start < 0) { flow = Flow(cl).ToList(); start = fromPara; n = flow.Count; }
+            for (int k = 0; k <= (wrap ? n : n - 1); k++)
             {
-                var cs = L[p].Cs;
-                var posOf = Enumerable.Range(0, cs.Count).Where(i => cs[i].Obj == null).ToList();
-                string text = new string(posOf.Select(i => cs[i].C).ToArray());
-                int limit = p != fromPara ? (back ? text.Length : 0) : posOf.Count(i => i < fromPos);
-                int at = back ? (limit < what.Length ? -1 : text.LastIndexOf(what, limit - 1, limit, StringComparison.Ordinal))
-                              : text.IndexOf(what, limit, StringComparison.Ordinal);
-                if (at < 0) continue;
-                Select(cl, p, posOf[at], p, posOf[at + what.Length - 1] + 1);
+                int i = back ? start - k : start + k;
+                if (wrap) i = (i % n + n) % n; else if (i < 0 || i >= n) break;
+                var cs = lists[flow[i].Item1][flow[i].Item2].Cs;
+                var posOf = Enumerable.Range(0, cs.Count).Where(c => cs[c].Obj == null).ToList();
+                string text = new string(posOf.Select(c => cs[c].C).ToArray());
+                int limit = k == 0 ? posOf.Count(c => c < fromPos) : back ? text.Length : 0;
+                var m = back ? what.Match(text, 0, limit) : what.Match(text, limit);
+                if (!m.Success || m.Length == 0) continue;
+                Select(flow[i].Item1, flow[i].Item2, posOf[m.Index], flow[i].Item2, posOf[m.Index + m.Length - 1] + 1);
                 return 1;
             }
             return 0;
@@ -289,19 +365,15 @@ namespace HwpCtrl
         {
             if (string.IsNullOrEmpty(what)) return 0;
             int list = cl, para = cp, pos = cpos, count = 0;
-            for (int l = 0; l < lists.Count; l++)
+            Cancel();
+            Move(0, 0, 0);
+            while (Find(what, false) == 1)
             {
-                if (lists[l].Count == 0) continue;
-                Cancel();
-                Move(l, 0, 0);
-                while (Find(what, false) == 1)
-                {
-                    int sp, spos, ep, epos;
-                    Selection(out sp, out spos, out ep, out epos);
-                    insAttr = shape == null ? L[sp].Cs[spos].A : L[sp].Cs[spos].A.With(shape);
-                    InsertText(with ?? "");
-                    count++;
-                }
+                int sp, spos, ep, epos;
+                Selection(out sp, out spos, out ep, out epos);
+                insAttr = shape == null ? L[sp].Cs[spos].A : L[sp].Cs[spos].A.With(shape);
+                InsertText(with ?? "");
+                count++;
             }
             Cancel();
             if (!Move(list, para, pos)) Move(0, 0, 0);

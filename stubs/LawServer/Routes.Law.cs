@@ -72,10 +72,7 @@ namespace LawServer
             editor["law/selectLawLinkType"] = r => T(data.Current().Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"]))
                 .Select(l => new Dictionary<string, string> { ["LAW_LINK_TYPE"] = Data.LinkType(l), ["LS_NM"] = l["LS_NM"] }));
             editor["law/selectLawLinkTypeList"] = r => T(Cited(r["LS_ID"], r["LS_JO_NO"], r["LS_JO_BR_NO"]));
-            editor["find/selectLawLinkTypeList"] = editor["law/selectLawLinkTypeList"];
-            editor["law/selectLawLinkage"] = r => T(Linkage(data.InForce(r["LS_ID"])));
             editor["law/deleteLawLinkage"] = r => T(Row("RESULT", "S"));
-            editor["law/insertLawLinkage"] = r => Reply.Text(Wire.Found(new List<Dictionary<string, string>>()));
             editor["law/getScheduledJoChange"] = ScheduledChanges;
             editor["law/getOrdinPlanLawName"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LS_NM", l["LS_NM"])));
             editor["law/getRelTHDCMPLawList"] = r => T(Family(r).Select(data.LawRow));
@@ -152,20 +149,8 @@ namespace LawServer
             return T(rows);
         }
 
-        // ---- links between laws: 「name」 citations in the article texts
+        // ---- 「name」 citations in the article texts
         static readonly Regex Citation = new Regex(@"「([^」]+)」\s*(제\d+조(?:의\d+)?)?");
-
-        IEnumerable<Dictionary<string, string>> Linkage(Law law)
-        {
-            if (law == null) yield break;
-            foreach (var a in law.Articles)
-                foreach (Match m in Citation.Matches(a.Text))
-                {
-                    var target = data.ByName(m.Groups[1].Value);
-                    yield return new Dictionary<string, string> { ["TG_CT"] = a.Title, ["TG_JO"] = a.No, ["LNK_LAW"] = m.Groups[1].Value,
-                        ["LNK_JO"] = m.Groups[2].Value, ["LNK_TYPE"] = target == null ? "" : Data.LinkType(target) };
-                }
-        }
 
         /// <summary>The articles of other laws that cite a law's article (조 and 조의 number).</summary>
         IEnumerable<Dictionary<string, string>> Cited(string lsId, string joNo, string joBrNo)

@@ -29,7 +29,6 @@ namespace LawServer
             editor["user/select"] = r => T(Profile(data.Users.Rows.FirstOrDefault(u => u["USER_ID"] == r["USER_ID"])));
             editor["user/selectSeq"] = r => T(Profile(data.Users.Rows.FirstOrDefault(u => u["USR_SEQ"] == r["USER_SEQ"])));
             editor["user/CheckAutoLogin"] = CheckAutoLogin;
-            editor["user/health"] = r => Reply.Text("OK");
             foreach (var log in new[] { "user/updateLogin", "user/logUsageHistory", "user/LogMenuMoveHistory", "user/LogMenuActionHistory", "user/logCreate" })
                 editor[log] = r => Record(log, r);
             editor["user/linkUrl"] = LinkUrl;
@@ -40,7 +39,6 @@ namespace LawServer
 
             // organisation lists
             editor["user/getOrdinRootOrgList"] = r => T(Orgs(o => o["UP_ORG_CD"] == Or(r["UP_ORG_CD"], "0000005")));
-            editor["user/search"] = r => T(Orgs(o => o["UP_ORG_CD"] == r["UP_ORG_CD"] || (r["UP_ORG_CD"] == "" && o["ORG_NM"].Contains(r["ORG_NM"]) && o["ORG_TYPE"] != "부서")));
             editor["user/selectLsiDeptList"] = r => T(Orgs(o => o["ORG_TYPE"] == "중앙행정기관" && (r["UP_ORG_CD"] == "" || o["UP_ORG_CD"] == r["UP_ORG_CD"])));
             editor["user/selectAdmrulDeptlist"] = editor["user/selectLsiDeptList"];
             editor["user/selectBuLbOrg"] = r => T(Orgs(o => o["ORG_TYPE"] == "중앙행정기관" && o["ORG_NM"].Contains(r["ORG_NM"])));

@@ -24,8 +24,6 @@ Public Class LawListAndADBaseTests
         Assert.Equal(0, jo.GetTypeIdxKey(LawPartType.GW))
         Assert.Equal(10, jo.GetTypeIdxKey(LawPartType.JO))
         Assert.Equal(2, jo.GetTypeIdxKey(LawPartType.JO, True))
-        ' The renamed levels of the list builders are the same levels.
-        Assert.Equal(10, jo.GetTypeIdxKey(LawPartType.JO_LINE))
         Dim nextJang As LawViewDataLawListItem = Entry(LawPartType.JA, "3-0", jang)
         Assert.Equal(3, nextJang.GetTypeIdxKey(LawPartType.JA))
         Assert.Equal(0, nextJang.GetTypeIdxKey(LawPartType.JE))

@@ -97,4 +97,10 @@ Public Class StringTests
         Assert.Equal(CHAR_TYPE.CHAR_HALF_NUM, UtilString.checkCharType("7"))
     End Sub
 
+    <Fact>
+    Public Sub RevisionMarksAreRemovedFromTheText()
+        ' The comparison table takes the marks out of each row before it writes it.
+        Assert.Equal("도로의 관리에 관한 법", RevisionResouce.removeRevisionTag("<R>도로의</R> ☆UNDER☆관리에★UNDER☆ 관한 <B>법</B>"))
+    End Sub
+
 End Class

@@ -62,6 +62,8 @@ Public Class HwpEditTests
 
         Using copy As New LEHwpEdit
             copy.UtilHwp.SetData(data)
+            ' A document set as data is not an edit, as one opened from a file.
+            Assert.Equal(0, copy.UtilHwp.IsModified)
             Assert.Equal(Document, copy.UtilHwp.GetText().Trim())
             Assert.Equal(data, copy.UtilHwp.GetData())
 
@@ -74,6 +76,7 @@ Public Class HwpEditTests
             copy.UtilHwp.InsertEnter()
             copy.UtilHwp.InsertData(data)
             Assert.Equal(Jo2 & vbCrLf & Document, copy.UtilHwp.GetText().Trim())
+            Assert.Equal(1, copy.UtilHwp.IsModified)
         End Using
     End Sub
 
@@ -133,6 +136,48 @@ Public Class HwpEditTests
             Assert.Equal("하천법", hwp.GetFieldText("법령명"))
             Assert.False(hwp.FieldInsertText("공포일", "2026. 1. 1."))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentSearchFindsARegularExpressionAndGoesRoundTheDocument()
+        Dim search As UtilHwpCtrl.ocx_act_t
+        search.find_text = "(\.+\b*주요\b*내용)\b*"
+        Dim first, again As UtilHwpCtrl.ocx_posi_t
+        Using editor As LEHwpEdit = NewEditor()
+            editor.UtilHwp.InsertText(Jo2 & vbCrLf & "3. 주요내용" & vbCrLf)
+            editor.UtilHwp.MoveFileTop()
+            Assert.True(editor.UtilHwp.BEG_FIND(search))
+            Assert.True(editor.UtilHwp.NEXT_FIND(search, first))
+            Assert.True(editor.UtilHwp.NEXT_FIND(search, again))
+            editor.UtilHwp.END_FIND()
+        End Using
+        Assert.Equal(1L, first.para)
+        Assert.Equal(first.para, again.para)
+        Assert.Equal(first.posi, again.posi)
+    End Sub
+
+    <Fact>
+    Public Sub TableFileIsInsertedOnceAndItsCellTextIsFound()
+        Dim file As String = TempFile(".hwp")
+        Try
+            Using template As New LEHwpEdit
+                template.UtilHwp.InsertTable("표", 2, 2)
+                template.UtilHwp.MoveTableRightCell()
+                template.UtilHwp.InsertText("개   정   안")
+                template.UtilHwp.SaveAs(file)
+            End Using
+            Using editor As LEHwpEdit = NewEditor()
+                Dim hwp As UtilHwpCtrl = editor.UtilHwp
+                hwp.InsertHWPFile(file, True)
+                Dim text As String = hwp.GetText()
+                Assert.Equal(text.IndexOf("개   정   안"), text.LastIndexOf("개   정   안"))
+                hwp.MoveToBegin()
+                Assert.True(hwp.findText("개   정   안"))
+                Assert.Equal("개   정   안", hwp.GetText(True))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
     End Sub
 
 End Class

@@ -10,8 +10,8 @@ Public Class CompareDocTests
     Private Const Red As Integer = 255
     Private Const Blue As Integer = 16711680
 
-    Private Shared ReadOnly Current As String() = {"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제1조 중 ""도로""를 ""길""로 한다.", "제2조를 삭제한다.", "부칙", "이 법은 공포한 날부터 시행한다."}
-    Private Shared ReadOnly Revised As String() = {"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제1조 중 ""도로""를 ""차도""로 한다.", "제3조를 신설한다.", "부칙", "이 법은 공포한 날부터 시행한다."}
+    Private Shared ReadOnly Current As String() = {"도로법 일부개정법률안", "도로법의 일부를 고친다.", "제1조 중 ""도로""를 ""길""로 한다.", "제2조를 삭제한다.", "부칙", "이 법은 공포한 날부터 시행한다."}
+    Private Shared ReadOnly Revised As String() = {"도로법 일부개정법률안", "도로법의 일부를 고친다.", "제1조 중 ""도로""를 ""차도""로 한다.", "제3조를 신설한다.", "부칙", "이 법은 공포한 날부터 시행한다."}
 
     Private Shared Function NewProcess(ByVal type As LawAnalyzerType) As ProcessBase
         Dim list As New LawViewMainList

@@ -1,4 +1,3 @@
-Imports System.Data
 Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
@@ -51,7 +50,7 @@ Public Class CheckPanelTests
     <Fact>
     Public Sub ArticleCheckReportsAReferenceToAMissingArticle()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
-        Dim core As New LawEditor.Biz.Structure.RevCoreData(Nothing)
+        Dim core As New LawEditor.Biz.Structure.RevCoreData()
         Using hwp As New LEHwpEdit
             hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(적용) 이 법은 제1조의 도로와 제5조의 도로에 적용한다."}))
             core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(hwp.UtilHwp.GetData())

@@ -1,0 +1,61 @@
+Imports LawEditor.Util.Analyzer
+Imports LawEditor.Biz.Structure
+
+''' <summary>
+''' The analyser jobs as the program's LawFileAnalyzer starts them: the factory builds the process
+''' for a workspace, the documents are handed in, and AnalyzerExec runs it.
+''' </summary>
+Public Class AnalyzerJobTests
+
+    Private Shared ReadOnly Law As String() = {"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도로""란 차도를 말한다.", "2. ""차도""란 차가 다니는 길을 말한다."}
+
+    Private Shared Function NewProcess(ByVal type As LawAnalyzerType, ByVal view As LawViewType, Optional ByVal workDet As LawWorkDetType = LawWorkDetType.NOT_SET) As ProcessBase
+        Dim list As New LawViewMainList
+        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law.LawRevType = LawRevType.REVISION
+        law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Return ProcessFactory.AnalyzerUtilCreate(type, list, law, view, workDet)
+    End Function
+
+    <Fact>
+    Public Sub NewLawOpens()
+        Dim process As ProcessBase = NewProcess(LawAnalyzerType.FILE_NEW, LawViewType.BODY)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(Law)
+        process.AzData.HwpRevHwpData = process.AzData.HwpCurHwpData
+        process.AnalyzerExec()
+
+        ' The structure read from the text gives the list of articles and their items.
+        Assert.Equal({"제1조 목적", "제2조 정의", "  1.", "  2."}, process.AzLVML.LawViewLawJoMunList.Select(Function(i) If(i.HwpIdxDepts = 1, i.Text, i.Text.Substring(0, 4))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AttachedTablesCompare()
+        Dim process As ProcessBase = NewProcess(LawAnalyzerType.DOCU_COMP, LawViewType.AT)
+        process.AzData.HwpCurHwpData = HwpDoc.Data("[별표 1]", "도로의 종류(제2조 관련)", "1. 고속국도", "2. 일반국도")
+        process.AzData.HwpRevHwpData = HwpDoc.Data("[별표 1]", "도로의 종류(제2조 관련)", "1. 고속국도", "2. 지방도")
+        process.AnalyzerExec()
+
+        ' Only the second item differs, by its words.
+        Dim change As RevCommandPart = process.AzData.revCoreData.m_body_ctxt_data.m_rev_grp_list.Single().m_revl_indi_list.Single()
+        Assert.Equal(LawRevPartType.CHGW_REVT, change.m_rev_type)
+        Assert.Equal("2. 일반국도", change.m_curr_law_list.Single().m_ctxt_cont)
+        Assert.Equal("2. 지방도", change.m_revv_law_list.Single().m_ctxt_cont)
+    End Sub
+
+    <Fact>
+    Public Sub RevisionIsAnalysedForwardUnlessARevocationIsAsked()
+        Assert.IsType(Of BackwardRevision)(NewProcess(LawAnalyzerType.FORWARD_REVI, LawViewType.BODY, LawWorkDetType.HOGI_REVOCATION))
+        Dim process As ProcessBase = NewProcess(LawAnalyzerType.FORWARD_REVI, LawViewType.BODY)
+        Assert.IsType(Of ForwardRevision)(process)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(Law)
+        process.AzData.HwpRevHwpData = HwpDoc.Data(Law.Select(Function(l) l.Replace("차도를", "차로를")).ToArray())
+        process.AnalyzerExec()
+
+        ' The revision text is written under the law's title.
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+            Assert.Equal("도로법 개정법률안", edit.UtilHwp.GetText().Trim())
+        End Using
+    End Sub
+
+End Class
