@@ -64,6 +64,21 @@ Public Class LawViewMainDataFileSaveTests
     End Sub
 
     <Fact>
+    Public Sub RecentFilesListSavedAtCloseLoadsAtStart()
+        ' frmMain saves LawRecentFiles.RecentFiles at close; Program loads it into the same field.
+        Dim closing As New LawRecentFiles()
+        closing.RecentFilesAdd("/home/user/a.law3x")
+        closing.RecentFilesAdd("/home/user/b.law3x")
+        Dim file As String = Path.Combine(folder, "LawFilelist.LawDat")
+        LawViewMainDataFileSave.Save(file, closing.RecentFiles)
+
+        Dim starting As New LawRecentFiles()
+        Assert.True(LawViewMainDataFileSave.Open(file, starting.RecentFiles))
+
+        Assert.Equal(New String() {"/home/user/a.law3x", "/home/user/b.law3x"}, starting.RecentFiles)
+    End Sub
+
+    <Fact>
     Public Sub OpenLeavesTheTargetAsItWasWhenThereIsNothingToRead()
         Dim recent As New LawRecentFiles()
         recent.RecentFilesAdd("/home/user/a.law3x")
