@@ -2007,9 +2007,10 @@ Done:
                     apnd_cont = apnd_cont.m_pppp_lawi
                 Loop
                 ' m_grp_indx is overwritten by every new part, so it reflects the latest part's
-                ' top ancestor. That is its main number in SIN_TAISYOU and its page position in
-                ' the other views.
-                If m_law_view_type = FrameWork.Com.LawViewType.SIN_TAISYOU Then
+                ' top ancestor. That is its main number in SIN_TAISYOU and in AD, where the top is
+                ' the addendum's root holding the number that ADDiffProcess.postProcess matches
+                ' with "제…호", and its page position in the other views.
+                If m_law_view_type = FrameWork.Com.LawViewType.SIN_TAISYOU OrElse m_law_view_type = FrameWork.Com.LawViewType.AD Then
                     m_rev_indi_grp.m_grp_indx = DirectCast(apnd_cont, LawPartDtl).m_item_mno
                 Else
                     m_rev_indi_grp.m_grp_indx = apnd_cont.m_pos_page

@@ -648,8 +648,9 @@ Partial Public Class IndexParser
         Try
             ' When the two parts belong to different sides (m_is_curr differs) and compLaw has a
             ' connected part, the connected part is used. This puts both parent chains on the same
-            ' side before they are compared.
-            If inLaw.m_is_curr <> compLaw.m_is_curr AndAlso compLaw.m_conn_lawi IsNot Nothing Then
+            ' side before they are compared. A moved part's counterpart stands at another index, so
+            ' it is never taken for the same part, here or in the loop below.
+            If inLaw.m_is_curr <> compLaw.m_is_curr AndAlso compLaw.m_conn_lawi IsNot Nothing AndAlso Not DiffUtils.hasDiffType(compLaw, LawRevPartType.MOVE_REVT) Then
                 compLaw = compLaw.m_conn_lawi
             End If
 
@@ -662,7 +663,7 @@ Partial Public Class IndexParser
 
                 '동일파트가 아니면 컨넥트파트 비교
                 If Not baseParts.Equals(targetPart) Then
-                    If targetPart.m_conn_lawi IsNot Nothing Then
+                    If targetPart.m_conn_lawi IsNot Nothing AndAlso Not DiffUtils.hasDiffType(targetPart, LawRevPartType.MOVE_REVT) Then
                         targetPart = targetPart.m_conn_lawi
                     End If
                     If Not baseParts.Equals(targetPart) Then

@@ -72,6 +72,9 @@ Public Class RunTests
         Assert.DoesNotContain(text, Function(s) s.StartsWith("제3조에"))
         ' Each of the two swapped paragraphs of 제2조 gives one sentence, and both sides carry the move.
         Assert.Equal(2, text.Where(Function(s) s.StartsWith("제2조제")).Count())
+        ' Each is named by its current index and put under the same article at its new one.
+        Assert.Contains(text, Function(s) s.StartsWith("제2조제3항을 같은 조 제2항"))
+        Assert.Contains(text, Function(s) s.StartsWith("제2조제2항을 같은 조 제3항"))
         Assert.Equal(5, text.Count)
         For Each part As LawPart In Article(core.m_body_ctxt_data.ModifiedPart.PartLawList, 2).m_child_list.Skip(1)
             Assert.True(DiffUtils.hasDiffType(part, LawRevPartType.MOVE_REVT) And DiffUtils.hasDiffType(part.m_conn_lawi, LawRevPartType.MOVE_REVT))
@@ -133,9 +136,24 @@ Public Class RunTests
         Assert.Equal(2, Article(amended, 3).m_conn_lawi.m_item_mno)
         Assert.Equal(3, Article(amended, 4).m_conn_lawi.m_item_mno)
         Assert.StartsWith("제2조를 다음과 같이 신설하고,", Sentences(core).Single())
+        Assert.Contains(", 제2조를 제3조", Sentences(core).Single())
         Dim table As List(Of String) = Rows(core)
         Assert.Contains(Under("제2조") & " (생  략) | " & Under("제3조") & " (현행 제2조와 같음)", table)
         Assert.Contains(Under("제3조") & " (생  략) | " & Under("제4조") & " (현행 제3조와 같음)", table)
+    End Sub
+
+    <Fact>
+    Public Sub RunOnTheAddendumViewHandsTheSentencesToTheAddendumOfTheirPublicationNumber()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.AD
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.AD, False).toObject(
+            HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다."}),
+            HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포 후 6개월이 경과한 날부터 시행한다."}))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+
+        Assert.Equal({"제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
+                     core.m_ad_docs.Single().m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim()))
     End Sub
 
 End Class
