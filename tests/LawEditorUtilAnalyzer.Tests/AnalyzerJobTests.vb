@@ -7,6 +7,11 @@ Imports LawEditor.Biz.Structure
 ''' </summary>
 Public Class AnalyzerJobTests
 
+    Public Sub New()
+        ' The program's start makes its tmp folder before any analysis runs (022 Program.LawStartFolderInit).
+        System.IO.Directory.CreateDirectory(System.Windows.Forms.Application.StartupPath & "\tmp")
+    End Sub
+
     Private Shared ReadOnly Law As String() = {"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도로""란 차도를 말한다.", "2. ""차도""란 차가 다니는 길을 말한다."}
 
     Private Shared Function NewProcess(ByVal type As LawAnalyzerType, ByVal view As LawViewType, Optional ByVal workDet As LawWorkDetType = LawWorkDetType.NOT_SET) As ProcessBase

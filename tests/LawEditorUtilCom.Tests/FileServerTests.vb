@@ -14,6 +14,8 @@ Public Class FileServerTests
     Private ReadOnly store As String = Path.Combine(Path.GetTempPath(), "lawserver021-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
+        ' The program's start makes its tmp folder before any download (022 Program.LawStartFolderInit).
+        Directory.CreateDirectory(Windows.Forms.Application.StartupPath & "\tmp")
         Dim root As String = Path.GetDirectoryName(GetType(FileServerTests).Assembly.Location)
         Do Until File.Exists(Path.Combine(root, "LawEditor.sln"))
             root = Path.GetDirectoryName(root)
