@@ -9,7 +9,7 @@ static class Program {
 			Console.Error.WriteLine("usage: MetaData.Example.exe ASSEMBLY.dll");
 			return 2;
 		}
-		IMetaDataScope scope = ScopeManager.FromFile(args[0], ScopeOptions.LoadInternalElements | ScopeOptions.LoadPrivateElements);
+		IMetaDataScope scope = ScopeManager.FromFile(args[0], ScopeOptions.LoadInternalElements | ScopeOptions.LoadPrivateElements | ScopeOptions.LoadAssemblyReferences);
 		Console.WriteLine(scope.Assembly != null ? scope.Assembly.FullName : scope.Module.Name);
 		foreach (ITypeInfo type in scope.Module.Types) {
 			Console.WriteLine(type.FullName);

@@ -13,6 +13,11 @@ namespace DevExpress.LookAndFeel
         public bool UseDefaultLookAndFeel { get; set; } = true;
         public bool UseWindowsXPTheme { get; set; }
 
+        public void SetSkinStyle(string skinName)
+        {
+            SkinName = skinName;
+        }
+
         public void SetStyle(LookAndFeelStyle style, bool useWindowsXPTheme, bool useDefaultLookAndFeel)
         {
             Style = style;

@@ -496,6 +496,33 @@ namespace DevExpress.XtraEditors
 
 namespace DevExpress.ZenmeRix.Controls.XtraEditors
 {
-    /// <summary>The group frame under the name some of the program's designers give it.</summary>
-    public class GroupControl : DevExpress.XtraEditors.GroupControl { }
+    /// <summary>The group frame under the name some of the program's designers and 009's about box give it: a panel
+    /// with a caption bar drawn from its Text.</summary>
+    public class GroupControl : Panel
+    {
+        public GroupControl()
+        {
+            Appearance = new AppearanceObject(this);
+        }
+
+        public AppearanceObject Appearance { get; }
+        public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
+        public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
+
+        Font CaptionFont { get { return AppearanceCaption.Options.UseFont ? AppearanceCaption.Font : Font; } }
+
+        public override Rectangle DisplayRectangle
+        {
+            get { Rectangle r = base.DisplayRectangle; int h = CaptionFont.Height + 4; r.Y += h; r.Height -= h; return r; }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            Rectangle caption = new Rectangle(0, 0, Width, CaptionFont.Height + 4);
+            e.Graphics.FillRectangle(SystemBrushes.ControlDark, caption);
+            TextRenderer.DrawText(e.Graphics, Text, CaptionFont, caption, SystemColors.ControlLightLight, TextFormatFlags.VerticalCenter);
+            ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid);
+        }
+    }
 }
