@@ -90,11 +90,15 @@ Public Class UtilString
     ''' <summary>
     ''' Picks the postposition of pair index in symbols (column 0 after a vowel, column 1 after a
     ''' final consonant) for the last character of str; "로" forms also follow a final ㄹ. A digit
-    ''' is read as its Korean numeral. When the last character is not a Hangul syllable,
-    ''' blnJosaAppend is set so the caller can look the word up.
+    ''' is read as its Korean numeral. A closing bracket group is read past: the particle follows
+    ''' the word before it ("제2항(종전의 제3항)으로"). When the last character is not a Hangul
+    ''' syllable, blnJosaAppend is set so the caller can look the word up.
     ''' </summary>
     Public Shared Function getPostPosition(ByVal str As String, ByVal symbols As String(,), ByVal index As Integer, ByRef blnJosaAppend As Boolean) As String
         Dim text As String = str.TrimEnd()
+        While text.EndsWith(")") AndAlso text.LastIndexOf("("c) > 0
+            text = text.Substring(0, text.LastIndexOf("("c)).TrimEnd()
+        End While
         Dim lastChar As Char = If(text.Length > 0, text(text.Length - 1), " "c)
         If Char.IsDigit(lastChar) AndAlso AscW(lastChar) < 128 Then
             blnJosaAppend = True

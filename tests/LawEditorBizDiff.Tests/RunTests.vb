@@ -72,9 +72,10 @@ Public Class RunTests
         Assert.DoesNotContain(text, Function(s) s.StartsWith("제3조에"))
         ' Each of the two swapped paragraphs of 제2조 gives one sentence, and both sides carry the move.
         Assert.Equal(2, text.Where(Function(s) s.StartsWith("제2조제")).Count())
-        ' Each is named by its current index and put under the same article at its new one.
-        Assert.Contains(text, Function(s) s.StartsWith("제2조제3항을 같은 조 제2항"))
-        Assert.Contains(text, Function(s) s.StartsWith("제2조제2항을 같은 조 제3항"))
+        ' Each is named by its current index and put under the same article at its new one; the
+        ' particle follows the word before the bracket (항: 으로).
+        Assert.Contains("제2조제3항을 같은 조 제2항(종전의 제3항)으로 한다.", text)
+        Assert.Contains("제2조제2항을 같은 조 제3항(종전의 제2항)으로 한다.", text)
         Assert.Equal(5, text.Count)
         For Each part As LawPart In Article(core.m_body_ctxt_data.ModifiedPart.PartLawList, 2).m_child_list.Skip(1)
             Assert.True(DiffUtils.hasDiffType(part, LawRevPartType.MOVE_REVT) And DiffUtils.hasDiffType(part.m_conn_lawi, LawRevPartType.MOVE_REVT))
