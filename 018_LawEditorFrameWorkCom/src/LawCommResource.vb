@@ -21,7 +21,7 @@ Public Class ProductData
 	''' changing it changes them all.
 	''' </summary>
 	Public Shared Property PRODUCT_NAME As String = "법령안편집기"
-	Public Shared Property LINK_LAW_GO_KR As String = UtilHttpWeb.ToServerBase("http://www.law.go.kr")
+	Public Shared Property LINK_LAW_GO_KR As String = "http://www.law.go.kr"
 	Public Shared Property LINK_LAWMAKING_GO_KR As String = UtilHttpWeb.ToServerBase("https://www.lawmaking.go.kr")
 	Public Shared Property LINK_POLLMAKING_GO_KR As String = UtilHttpWeb.ToServerBase("http://poll.lawmaking.go.kr")
 

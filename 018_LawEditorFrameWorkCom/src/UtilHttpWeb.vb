@@ -9,7 +9,8 @@ Imports System.Text
 Public Class UtilHttpWeb
     ''' <summary>
     ''' With [INFO] SERVER_BASE in the editor ini, LawEditor.ini (such as http://127.0.0.1:8080), url with that
-    ''' scheme, host and port in place of its own; without it, url as it is.
+    ''' scheme, host and port in place of its own; without it, url as it is. ProductData.LINK_LAW_GO_KR keeps
+    ''' its own host, which HttpKlawFileDownLoad decides by, and is rewritten where its requests go out.
     ''' </summary>
     Public Shared Function ToServerBase(ByVal url As String) As String
         Dim base As String = ""
@@ -429,7 +430,7 @@ Public Class UtilHttpWeb
                 End If
             End If
 
-            If Not IsDomainAlive(filePath_remote, ConnectTimeout) Then
+            If Not IsDomainAlive(ToServerBase(filePath_remote), ConnectTimeout) Then
                 Return ""
             End If
 
@@ -455,7 +456,7 @@ Public Class UtilHttpWeb
                 ' 기존 filePath 로 다운로드 시도
                 Dim validate As Boolean = True
                 Try
-                    fileDataBytes = client.DownloadData(filePath_remote)
+                    fileDataBytes = client.DownloadData(ToServerBase(filePath_remote))
                     If fileDataBytes Is Nothing Then Return ""
                     Dim sd As String = System.Text.Encoding.ASCII.GetString(fileDataBytes)
                     ' The bytes are decoded as ASCII, which turns every byte above 0x7F into "?",
@@ -510,7 +511,7 @@ Public Class UtilHttpWeb
                             fileDataBytes = HttpLEFileDownLoadContents(alter_lawmk_url, filePath_local)
                             useKlaw = False
                         Else
-                            fileDataBytes = client.DownloadData(alter_lawmk_url)
+                            fileDataBytes = client.DownloadData(ToServerBase(alter_lawmk_url))
                             useKlaw = True
                             filePath_local = "default_temp_file"
                         End If
@@ -617,7 +618,7 @@ Public Class UtilHttpWeb
             Dim bData() As Byte
             Dim validate As Boolean = True
             Try
-                bData = client.DownloadData(imageUrl)
+                bData = client.DownloadData(ToServerBase(imageUrl))
 
                 Dim contents As String = System.Text.Encoding.ASCII.GetString(bData)
                 If contents.StartsWith("<!DOCTYPE html") Or contents.StartsWith("???<!DOCTYPE html") Then validate = False

@@ -1,6 +1,6 @@
 // Stand-in for the law editor's remote servers: the data set (plain files in data/: laws with their
-// versions, texts, 부칙 and attachments; organisations; users; polls) and the store the server writes
-// (uploaded files, drafts, reports, poll answers, logs).
+// versions, texts, 부칙, attachments, reasons and amendment texts; organisations; users; polls; reference PDFs) and
+// the store the server writes (uploaded files, drafts, reports, poll answers, logs, law linkages).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -154,8 +154,8 @@ namespace LawServer
     {
         public readonly string DataDir, StoreDir;
         public readonly List<Law> Laws;
-        public readonly Table Orgs, Users, Polls, Attachments, EasyWords, Dic, LmOpinions, Jobs;
-        public readonly Table Drafts, Reports, PollAnswers, Logins, Log, Links, OrgReps, Styled, Gwanbo, CheckCategories, CheckSamples, JobRuns;
+        public readonly Table Orgs, Users, Polls, Attachments, EasyWords, Dic, LmOpinions, Jobs, Revisions, Guides;
+        public readonly Table Drafts, Reports, PollAnswers, Logins, Log, Links, OrgReps, Styled, Gwanbo, CheckCategories, CheckSamples, JobRuns, Linkages;
 
         public Data(string dataDir, string storeDir)
         {
@@ -171,10 +171,13 @@ namespace LawServer
             Dic = new Table(Path.Combine(dataDir, "dic.tsv"));
             LmOpinions = new Table(Path.Combine(dataDir, "lm_opinions.tsv"));
             Jobs = new Table(Path.Combine(dataDir, "jobs.tsv"));
+            Revisions = new Table(Path.Combine(dataDir, "revisions.tsv"));
+            Guides = new Table(Path.Combine(dataDir, "guides.tsv"));
             Drafts = Store("drafts.tsv"); Reports = Store("error_reports.tsv"); PollAnswers = Store("poll_answers.tsv");
             Logins = Store("logins.tsv"); Log = Store("usage_log.tsv"); Links = Store("link_tokens.tsv");
             OrgReps = Store("org_rep_desc.tsv"); Styled = Store("styled.tsv"); Gwanbo = Store("gwanbo.tsv");
             CheckCategories = Store("check_index_category.tsv"); CheckSamples = Store("check_index_sample.tsv"); JobRuns = Store("job_runs.tsv");
+            Linkages = Store("law_linkage.tsv");
         }
 
         /// <summary>A table the server writes; a data file of the same name is its first content.</summary>

@@ -64,17 +64,23 @@ namespace LawServer
                 reply = Reply.Text("ERROR");
                 reply.Status = 500;
             }
+            var rsp = ctx.Response;
             try
             {
-                var rsp = ctx.Response;
                 rsp.StatusCode = reply.Status;
                 rsp.ContentType = reply.ContentType;
-                if (reply.FileName != null) rsp.AddHeader("Content-Disposition", "attachment; filename=\"" + reply.FileName + "\"");
+                // A header holds ASCII only: the name goes percent-encoded (UTF-8), as the client keeps it for its file.
+                if (reply.FileName != null) rsp.AddHeader("Content-Disposition", "attachment; filename=\"" + Uri.EscapeDataString(reply.FileName) + "\"");
                 rsp.ContentLength64 = reply.Body.Length;
                 rsp.OutputStream.Write(reply.Body, 0, reply.Body.Length);
                 rsp.Close();
             }
-            catch (Exception ex) { Console.Error.WriteLine(ex.Message); }
+            catch (Exception ex)
+            {
+                // The client is not left waiting for its timeout: the connection ends.
+                Console.Error.WriteLine(ctx.Request.RawUrl + ": " + ex.Message);
+                rsp.Abort();
+            }
         }
     }
 }

@@ -2,6 +2,7 @@
 // (find/*), detail search (search/*) and law.go.kr's lawService.do, all computed over the data set.
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Text;
 using System.Text.RegularExpressions;
@@ -72,7 +73,12 @@ namespace LawServer
             editor["law/selectLawLinkType"] = r => T(data.Current().Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"]))
                 .Select(l => new Dictionary<string, string> { ["LAW_LINK_TYPE"] = Data.LinkType(l), ["LS_NM"] = l["LS_NM"] }));
             editor["law/selectLawLinkTypeList"] = r => T(Cited(r["LS_ID"], r["LS_JO_NO"], r["LS_JO_BR_NO"]));
-            editor["law/deleteLawLinkage"] = r => T(Row("RESULT", "S"));
+            editor["law/deleteLawLinkage"] = r =>
+            {
+                int n = data.Linkages.Rows.RemoveAll(k => k["LS_ID"] == r["LS_ID"]);
+                data.Linkages.Save();
+                return T(Row("DELETED", n.ToString()));
+            };
             editor["law/getScheduledJoChange"] = ScheduledChanges;
             editor["law/getOrdinPlanLawName"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LS_NM", l["LS_NM"])));
             editor["law/getRelTHDCMPLawList"] = r => T(Family(r).Select(data.LawRow));
@@ -216,34 +222,152 @@ namespace LawServer
             return Reply.Text(Wire.Found(items));
         }
 
-        // ---- detail search: words in the article texts, 부칙 and 별표 of the laws in force
-        IEnumerable<Law> SearchScope(Req r)
+        // ---- detail search (search/detail) over the laws in force (and those yet to be, with INC_PLAN_JO): their
+        // articles, 부칙 and attachments, and over every version's reasons, main content and amendment text (개정문)
+        bool InScope(Req r, Law l)
         {
             string cls = r["LS_CLS_NM"], up = r["UP_LS_CLS_NM"], org = r["RP_ORG_NM"], from = r["START_ANC_YD"].Replace("-", "").Replace(".", "");
-            return data.Current().Where(l => (cls == "" || cls == "전체" || cls.Split(',').Contains(l["LS_CLS_NM"]))
-                && (up == "" || up == Data.LinkType(l) || up == l["KIND"] || (up == "법령" && l["KIND"] == "lsi"))
-                && (org == "" || org == "전체" || data.Org(l["ORG_CD"])["ORG_NM"] == org)
-                && (from == "" || string.CompareOrdinal(l["ANC_YD"], from) >= 0));
+            var orgs = new[] { data.Org(l["ORG_CD"])["ORG_NM"], data.Org(data.Org(l["ORG_CD"])["UP_ORG_CD"])["ORG_NM"], data.Org(l["DPT_CD"])["ORG_NM"] };
+            // 총리령/부령 comes as LS_CLS_NM 부령 with LS_CLS_BU_NM 총리령; a local law's kind is its government.
+            var bu = r.Items("CLS_TYPE").Select(c => Cell(c, "LS_CLS_BU_NM")).Where(c => c != "" && c != "총리령").ToList();
+            return (cls == "" || cls == "전체" || cls.Split(',').Contains(l["LS_CLS_NM"]) || orgs.Contains(cls)
+                    || (cls == "부령" && (l["LS_CLS_NM"].EndsWith("부령") || l["LS_CLS_NM"] == "총리령")))
+                && (up == "" || up == Data.LinkType(l) || up == l["KIND"])
+                && (org == "" || org == "전체" || orgs.Contains(org))
+                && (bu.Count == 0 || bu.Any(c => c == l["ORG_CD"] || c == l["DPT_CD"] || c == data.Org(l["ORG_CD"])["UP_ORG_CD"]))
+                && (from == "" || string.CompareOrdinal(l["ANC_YD"], from) >= 0);
+        }
+
+        IEnumerable<Law> SearchScope(Req r) { return data.Current().Where(l => InScope(r, l)); }
+
+        /// <summary>A searchable piece of a law version: its kind as the list shows it, its document type, its key
+        /// among the version's INDEX_MAP_LIST, its title and its text.</summary>
+        class Part { public string Type, Code, Key, Title, Text; }
+
+        /// <summary>The pieces of a version in the areas asked for (area(name) is Y).</summary>
+        IEnumerable<Part> Parts(Law l, bool inForce, Func<string, bool> area)
+        {
+            if (inForce && area("AREA_Body"))
+                foreach (var a in l.Articles) yield return new Part { Type = "본문", Code = "BODY", Key = a.No, Title = a.Title, Text = a.Text };
+            if (inForce && area("AREA_AD"))
+                for (int i = 0; i < l.Addenda.Count; i++)
+                    yield return new Part { Type = "부칙", Code = "AD", Key = "부칙" + (i + 1), Title = l.Addenda[i].Split('\n')[0], Text = l.Addenda[i] };
+            foreach (var b in data.Attachments.Rows.Where(b => b["LSI_SEQ"] == l["LSI_SEQ"] && inForce && area(b["BYL_CLS_NM"] == "별표" ? "AREA_AT" : "AREA_FM")))
+            {
+                string file = Path.Combine(data.DataDir, "files", b["FILE_NAME"]);
+                yield return new Part { Type = b["BYL_CLS_NM"], Code = b["BYL_CLS_NM"] == "별표" ? "AT" : "FM", Key = b["BYL_CLS_NM"] + b["BYL_NO"],
+                    Title = b["BYL_CLS_NM"] + " " + b["BYL_NO"] + " " + b["BYL_NM"], Text = File.Exists(file) ? File.ReadAllText(file, Encoding.UTF8) : "" };
+            }
+            var rev = data.Revisions.Rows.FirstOrDefault(x => x["LSI_SEQ"] == l["LSI_SEQ"]);
+            if (rev == null) yield break;
+            string why = l["RR_CLS_NM"] == "제정" ? "제정이유" : "개정이유";
+            if (area("AREA_REASON")) yield return new Part { Type = "개정이유 및 주요내용", Code = "SCRIPT", Key = "REASON", Title = why, Text = rev["REASON"] };
+            if (area("AREA_MAINDESC")) yield return new Part { Type = "개정이유 및 주요내용", Code = "SCRIPT", Key = "MAINDESC", Title = "주요내용", Text = rev["MAIN_DESC"] };
+            if (area("AREA_RVS_COMMAND") && rev["RVS_COMMAND"] != "")
+            {
+                yield return new Part { Type = "개정문", Code = "SCRIPT", Key = "COMMAND", Title = "개정문", Text = rev["RVS_COMMAND"] };
+                // 법령내용 포함: the articles as the amendment made them.
+                if (area("AREA_RVS_CONTENTS"))
+                    yield return new Part { Type = "개정문", Code = "SCRIPT", Key = "CONTENTS", Title = "개정 조문", Text = string.Join("\n", ChangedArticles(l).Select(a => a.Text)) };
+            }
+        }
+
+        IEnumerable<Article> ChangedArticles(Law l)
+        {
+            var before = Versions(l["LS_ID"]).FirstOrDefault(v => string.CompareOrdinal(v["EF_YD"], l["EF_YD"]) < 0);
+            return l.Articles.Where(a => before == null || before.Find(a.No)?.Text != a.Text);
+        }
+
+        // The characters that 특수문자 포함 (INC_SPEC_CHARS=Y) keeps in the comparison; otherwise both sides go without them.
+        const string SpecialChars = ",ㆍ「」~'\"_-!#%&*^/\\()[]<>:;√◇";
+        static string Plain(string s, bool spec) { return spec ? s : new string(s.Where(c => SpecialChars.IndexOf(c) < 0).ToArray()); }
+
+        /// <summary>A search term as a pattern: ~ a word, # a number, ^ a space, (a|b) one of them; * joins terms that
+        /// must all be found. The other characters stand for themselves, a space for any spacing.</summary>
+        static List<Regex> Term(string term, bool spec)
+        {
+            var all = new List<Regex>();
+            foreach (string t in term.Split('*').Select(x => x.Trim()).Where(x => x != ""))
+            {
+                var sb = new StringBuilder();
+                foreach (char c in t)
+                {
+                    if (c == '~') sb.Append(@"\S*");
+                    else if (c == '#') sb.Append(@"\d+");
+                    else if (c == '^') sb.Append(@"\s");
+                    else if (c == ' ') sb.Append(@"\s*");
+                    else if (c == '(' || c == ')' || c == '|') sb.Append(c);
+                    else if (spec || SpecialChars.IndexOf(c) < 0) sb.Append(Regex.Escape(c.ToString()));
+                }
+                try { all.Add(new Regex(sb.ToString())); }
+                catch (ArgumentException) { all.Add(new Regex(Regex.Escape(Plain(t, spec)))); }
+            }
+            return all;
+        }
+
+        /// <summary>Terms given one by one (REV_WORD) or in one text split at + : any of them, each with all its parts.</summary>
+        static List<List<Regex>> Terms(IEnumerable<string> terms, bool spec)
+        {
+            return terms.SelectMany(t => t.Split('+')).Select(t => Term(t, spec)).Where(t => t.Count > 0).ToList();
+        }
+
+        static bool Found(List<List<Regex>> terms, string text) { return terms.Any(all => all.All(x => x.IsMatch(text))); }
+
+        static IEnumerable<string> Sentences(string text) { return Regex.Split(text, @"(?<=\.)\s+|\n").Where(s => s.Trim() != ""); }
+
+        static readonly Regex CitedArticles = new Regex(@"^\s*((?:제\d+조(?:의\d+)?(?:제\d+항)?(?:제\d+호)?(?:\s*(?:및|또는|부터|까지|ㆍ|,)\s*)?)+)");
+        static readonly Regex ArticleNo = new Regex(@"제\d+조(?:의\d+)?");
+
+        /// <summary>Whether a text names, right after a match of the terms (a law's name), one of the articles asked for.</summary>
+        static bool CitesArticle(List<List<Regex>> terms, string text, List<string> articles)
+        {
+            foreach (var m in terms.SelectMany(all => all).SelectMany(x => x.Matches(text).Cast<Match>()))
+            {
+                var chain = CitedArticles.Match(text.Substring(m.Index + m.Length));
+                if (chain.Success && ArticleNo.Matches(chain.Value).Cast<Match>().Any(a => articles.Contains(a.Value))) return true;
+            }
+            return false;
         }
 
         Reply DetailSearch(Req r)
         {
-            var words = r.List("REV_WORD").Where(w => w != "").ToList();
-            string except = r["EXCEPT_TEXT"];
-            if (words.Count == 0) return Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "F01"));
+            bool spec = r["INC_SPEC_CHARS"] == "Y", bySentence = r["SEARCH_WHOLE_INDEX"] == "N", skipSentence = r["EXCEPT_JO_CONTENTS_YN"] == "Y";
+            var words = r.Items("REV_WORD");
+            Func<string, List<List<Regex>>> typed = type => Terms(words.Where(w => Cell(w, "REV_TYPE") == type).Select(w => Cell(w, "REV_BEFORE_TEXT")), spec);
+            List<List<Regex>> names = typed("9"), titles = typed("8"), texts = typed("0"), except = Terms(new[] { r["EXCEPT_TEXT"] }, spec);
+            if (texts.Count == 0) return Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "F01"));
+            // 피인용조문: the articles (제3조, 제5조의2제1항 ...) that a citation of the law must name.
+            var cited = ArticleNo.Matches(r["REFER_INDEX_DESC"]).Cast<Match>().Select(m => m.Value).ToList();
+            Func<string, bool> area = a => r[a] == "Y";
+
+            var versions = data.Laws.Where(l => InScope(r, l) && (names.Count == 0 || Found(names, Plain(l["LS_NM"], spec))));
+            var current = new HashSet<Law>(data.Current());
             var items = new List<Dictionary<string, string>>();
-            foreach (var law in SearchScope(r))
+            foreach (var law in versions.OrderBy(l => l["LS_NM"]).ThenBy(l => l["EF_YD"]))
             {
-                var parts = new List<Tuple<string, string, string>>();   // kind, index, text
-                if (r["AREA_Body"] != "N") parts.AddRange(law.Articles.Select(a => Tuple.Create("본문", a.No, a.Text)));
-                if (r["AREA_AD"] == "Y") parts.AddRange(law.Addenda.Select((a, i) => Tuple.Create("부칙", "부칙" + (i + 1), a)));
-                foreach (var g in parts.Where(p => words.Any(w => p.Item3.Contains(w)) && (except == "" || !p.Item3.Contains(except))).GroupBy(p => p.Item1))
+                bool inForce = current.Contains(law) || (r["INC_PLAN_JO"] == "Y" && string.CompareOrdinal(law["EF_YD"], Data.Today) > 0);
+                var found = Parts(law, inForce, area).Where(p =>
+                {
+                    if (titles.Count > 0 && !Found(titles, Plain(p.Title, spec))) return false;
+                    var sentences = Sentences(p.Text).Select(s => Plain(s, spec)).ToList();
+                    if (except.Count > 0)
+                    {
+                        if (!skipSentence && sentences.Any(s => Found(except, s))) return false;
+                        sentences = sentences.Where(s => !Found(except, s)).ToList();
+                    }
+                    var units = bySentence ? sentences : new List<string> { string.Join("\n", sentences) };
+                    return units.Any(u => Found(texts, u) && (cited.Count == 0 || CitesArticle(texts, u, cited)));
+                });
+                // One row per kind of piece, one per 부칙; a 부칙 or 개정문 row is headed "부칙 <제N호, 2020. 3. 10.>".
+                string yd = law["ANC_YD"], anc = yd.Length < 8 ? "" : " <제" + law["ANC_NO"] + "호, " + int.Parse(yd.Substring(0, 4)) + ". " + int.Parse(yd.Substring(4, 2)) + ". " + int.Parse(yd.Substring(6, 2)) + ".>";
+                foreach (var g in found.GroupBy(p => p.Code == "AD" ? p.Key : p.Type))
                     items.Add(new Dictionary<string, string>
                     {
                         ["LS_NM"] = law["LS_NM"], ["LS_ID"] = law["LS_ID"], ["LSI_SEQ"] = law["LSI_SEQ"], ["LS_CLS_NM"] = law["LS_CLS_NM"],
-                        ["ANC_INFO"] = data.LawRow(law)["ANC_INFO"], ["EF_YD"] = law["EF_YD"], ["LS_TYPE_DESC"] = g.Key, ["DOC_TYPE_CODE"] = g.Key == "본문" ? "BODY" : "AD",
-                        ["JO_INDEX_TITLE_LIST"] = string.Join(",", g.Select(p => p.Item2)), ["INDEX_MAP_LIST"] = string.Join(",", g.Select(p => p.Item2)),
-                        ["RVS_JO_CONTENTS"] = string.Join("\n", g.Select(p => p.Item3)), ["RVS_JOMUN_DATA"] = string.Join("\n", g.Select(p => p.Item3))
+                        ["ANC_INFO"] = data.LawRow(law)["ANC_INFO"], ["EF_YD"] = law["EF_YD"], ["LS_TYPE_DESC"] = g.First().Type, ["DOC_TYPE_CODE"] = g.First().Code,
+                        ["JO_INDEX_TITLE_LIST"] = string.Join(",", g.Select(p => g.First().Code == "BODY" ? p.Key : p.Title)), ["INDEX_MAP_LIST"] = string.Join(",", g.Select(p => p.Key)),
+                        ["RVS_JO_CONTENTS"] = string.Join("\n", g.Select(p => p.Text)),
+                        ["RVS_JOMUN_DATA"] = g.First().Code == "AD" ? g.First().Title : g.First().Code == "SCRIPT" ? g.First().Type + anc : string.Join(",", g.Select(p => p.Title))
                     });
             }
             int page = int.TryParse(r["PAGE"], out int pg) && pg > 0 ? pg : 1;
@@ -256,7 +380,7 @@ namespace LawServer
         /// <summary>search/other|own|all: the articles where the words to revise stand, in laws of other, own or all organisations.</summary>
         Reply RevisionSearch(Req r, Func<Law, bool> whose)
         {
-            var words = r.List("REV_WORD").Where(w => w != "").ToList();
+            var words = r.Items("REV_WORD").Select(w => Cell(w, "REV_BEFORE_TEXT")).Where(w => w != "").ToList();
             var items = new List<Dictionary<string, string>>();
             foreach (var law in SearchScope(r).Where(whose).Where(l => l["LS_ID"] != r["LS_ID"]))
                 foreach (var a in law.Articles.Where(a => words.Any(w => a.Text.Contains(w))))
@@ -269,15 +393,16 @@ namespace LawServer
             return Reply.Text(Wire.Found(items));
         }
 
+        /// <summary>The pieces of a found row (its DOC_TYPE_CODE and INDEX_DESC_LIST, the row's INDEX_MAP_LIST), or all of that type.</summary>
         Reply IndexContents(Req r)
         {
             var law = data.Laws.FirstOrDefault(l => l["LSI_SEQ"] == r["LSI_SEQ"]) ?? data.InForce(r["LS_ID"]);
             if (law == null) return Reply.Text(Wire.Found(new List<Dictionary<string, string>>(), "F01"));
-            var found = Listed(law, r["INDEX_DESC_LIST"]).Where(a => (r["SEARCH_TITLE"] == "" || a.Title.Contains(r["SEARCH_TITLE"]))
-                && (r["SEARCH_TEXT"] == "" || a.Text.Contains(r["SEARCH_TEXT"])) && (r["EXCEPT_TEXT"] == "" || !a.Text.Contains(r["EXCEPT_TEXT"]))).ToList();
-            // One item: the texts of the found articles, one line each.
+            var keys = r["INDEX_DESC_LIST"].Split(',').Select(s => s.Trim()).Where(s => s != "").ToList();
+            var found = Parts(law, true, a => true).Where(p => p.Code == Or(r["DOC_TYPE_CODE"], "BODY") && (keys.Count == 0 || keys.Contains(p.Key))).ToList();
+            // One item: the texts of the found pieces, one line each.
             return Reply.Text(Wire.Found(new List<Dictionary<string, string>> { new Dictionary<string, string>
-                { ["INDEX_CONTENTS"] = string.Join("\n", found.Select(a => a.Text)), ["BYL_FILE_PATH"] = "" } }));
+                { ["INDEX_CONTENTS"] = string.Join("\n", found.Select(p => p.Text)), ["BYL_FILE_PATH"] = "" } }));
         }
 
         /// <summary>The articles an INDEX_DESC_LIST (제2조,제3조) names, or all of them when it is empty.</summary>

@@ -1,6 +1,6 @@
 // Stand-in for the law editor's remote servers: the file store (file/upload, file/download), drafts
 // on the law-making server (create, open as 법령안편집기 XML, commit an upload, list), promulgated-law
-// uploads and the gazette (관보) uploads.
+// uploads, the gazette (관보) uploads and the reference PDFs (guides.tsv).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -105,6 +105,14 @@ namespace LawServer
                 string[] key = Path.GetFileNameWithoutExtension(parts[3]).Split('_');
                 var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == parts[1] && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
                 return law == null ? null : Encoding.UTF8.GetBytes(law.ToXml());
+            }
+            // The styled document of a law in force (style/plan/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), as a text document of
+            // the HWP stand-in: its name, then its articles, a paragraph a line. One the program uploaded comes first (above).
+            if (parts.Length == 4 && parts[0] == "style" && parts[1] == "plan" && parts[3].EndsWith(".hwp"))
+            {
+                string[] key = Path.GetFileNameWithoutExtension(parts[3]).Split('_');
+                var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == parts[2] && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
+                return law == null ? null : Encoding.UTF8.GetBytes(law["LS_NM"] + "\n" + string.Join("\n", law.Articles.Select(a => a.Text)) + "\n");
             }
             if (parts.Length == 3 && parts[0] == "original" && parts[1] == "byl")
             {
@@ -215,6 +223,8 @@ namespace LawServer
                 data.Drafts.Save();
                 return Reply.Text("SUCCESS");
             }
+            var guide = data.Guides.Rows.FirstOrDefault(g => g["PATH"] == p || "/SE/edtr" + g["PATH"] == p);
+            if (guide != null) return new Reply { Body = Pdf(guide["TITLE"], p), ContentType = "application/pdf", FileName = Path.GetFileName(p) + ".pdf" };
             if (p.StartsWith("/file/download/"))
             {
                 byte[] b = FileBytes(p.Substring("/file/download/".Length));
@@ -326,6 +336,37 @@ namespace LawServer
                 ["CPT_OFI_ORG_NM"] = law == null ? "" : data.Org(law["ORG_CD"])["ORG_NM"]
             });
             return Reply.Text("SUCCESS");
+        }
+
+        /// <summary>A one-page PDF of the stand-in's own for a reference document: its title and the path it was asked by.
+        /// The text is in the Korean CID font every PDF reader knows (HYSMyeongJo-Medium, UCS-2 codes).</summary>
+        static byte[] Pdf(string title, string path)
+        {
+            Func<string, string> hex = t => "<" + BitConverter.ToString(Encoding.BigEndianUnicode.GetBytes(t)).Replace("-", "") + ">";
+            string text = "BT /F1 20 Tf 60 760 Td " + hex(title) + " Tj /F1 11 Tf 0 -40 Td " + hex("법령안편집기 시험 서버의 참고자료입니다.") + " Tj 0 -20 Td "
+                + hex(path) + " Tj ET";
+            var objects = new[]
+            {
+                "<< /Type /Catalog /Pages 2 0 R >>",
+                "<< /Type /Pages /Kids [3 0 R] /Count 1 >>",
+                "<< /Type /Page /Parent 2 0 R /MediaBox [0 0 595 842] /Resources << /Font << /F1 4 0 R >> >> /Contents 6 0 R >>",
+                "<< /Type /Font /Subtype /Type0 /BaseFont /HYSMyeongJo-Medium /Encoding /UniKS-UCS2-H /DescendantFonts [5 0 R] >>",
+                "<< /Type /Font /Subtype /CIDFontType0 /BaseFont /HYSMyeongJo-Medium /CIDSystemInfo << /Registry (Adobe) /Ordering (Korea1) /Supplement 1 >> /FontDescriptor 7 0 R >>",
+                "<< /Length " + text.Length + " >>\nstream\n" + text + "\nendstream",
+                "<< /Type /FontDescriptor /FontName /HYSMyeongJo-Medium /Flags 6 /FontBBox [0 -148 1001 880] /ItalicAngle 0 /Ascent 880 /Descent -120 /CapHeight 880 /StemV 93 >>"
+            };
+            var pdf = new StringBuilder("%PDF-1.4\n");
+            var offsets = new List<int>();
+            for (int i = 0; i < objects.Length; i++)
+            {
+                offsets.Add(pdf.Length);
+                pdf.Append(i + 1).Append(" 0 obj\n").Append(objects[i]).Append("\nendobj\n");
+            }
+            int xref = pdf.Length;
+            pdf.Append("xref\n0 ").Append(objects.Length + 1).Append("\n0000000000 65535 f \n");
+            foreach (int o in offsets) pdf.Append(o.ToString("D10")).Append(" 00000 n \n");
+            pdf.Append("trailer\n<< /Size ").Append(objects.Length + 1).Append(" /Root 1 0 R >>\nstartxref\n").Append(xref).Append("\n%%EOF\n");
+            return Encoding.ASCII.GetBytes(pdf.ToString());
         }
     }
 }

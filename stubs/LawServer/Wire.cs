@@ -76,6 +76,14 @@ namespace LawServer
             }
         }
 
+        /// <summary>A JSON array of objects (REV_WORD's {REV_TYPE, REV_BEFORE_TEXT, REV_AFTER_TEXT}), their values decoded.</summary>
+        public List<Dictionary<string, string>> Items(string key)
+        {
+            var a = Json[key] as JArray;
+            return a == null ? new List<Dictionary<string, string>>() : a.OfType<JObject>()
+                .Select(o => o.Properties().ToDictionary(p => p.Name, p => Wire.FromBase(p.Value.ToString()))).ToList();
+        }
+
         /// <summary>A JSON array of base64 strings, decoded.</summary>
         public List<string> List(string key)
         {

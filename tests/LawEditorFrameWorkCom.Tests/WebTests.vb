@@ -126,6 +126,26 @@ Public Class WebTests
     End Sub
 
     <Fact>
+    Public Sub TheLawServiceIsAskedDirectlyUnderTheServerBaseSetting()
+        SignIn()
+        Dim requests As New List(Of Uri)
+        ' A spare last reply: the server stops as soon as it has sent its last one.
+        Dim address As String = Serve({"<?xml version=""1.0"" encoding=""UTF-8""?><법령><기본정보/></법령>", ""}, requests)
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", address)
+        Dim local As String = ""
+        Try
+            ' A law.go.kr address takes the law service's branch, not the editor server's file download first.
+            Dim url As String = ProductData.LINK_LAW_GO_KR & "/DRF/lawService.do?OC=YOUR_OC_ID&target=eflawdown&MST=101101&efYd=20211021"
+            local = UtilHttpWeb.HttpKlawFileDownLoad(url, Nothing, True, Nothing)
+            Assert.Equal({"/DRF/lawService.do"}, requests.Select(Function(u) u.AbsolutePath))
+            Assert.Contains("<기본정보", File.ReadAllText(local))
+        Finally
+            UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
+            If File.Exists(local) Then File.Delete(local)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RequestsFromAThreadThatHoldsAWindowComplete()
         SignIn()
         Dim requests As New List(Of Uri)
