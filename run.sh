@@ -51,6 +51,9 @@ status=0
 if [ -n "$DISPLAY" ]; then
   mono "${app#*:}" "$@" || status=$?
 else
-  xvfb-run -a mono "${app#*:}" "$@" || status=$?
+  # On its own X server the program gets a plain window manager (Debian's openbox), which activates its windows as
+  # Windows does (a dialog places itself from the active form).
+  command -v openbox > /dev/null || { apt-get update; apt-get install -y --no-install-recommends openbox; }
+  xvfb-run -a sh -c 'openbox & exec mono "$0" "$@"' "${app#*:}" "$@" || status=$?
 fi
 exit "$status"

@@ -103,8 +103,10 @@ Partial Public NotInheritable Class HwpPositionController
         If part Is Nothing Then Exit Sub
         editHwp.UtilHwp.SetPos(part.List, part.Para, 0)
         Dim head As String = IndexParser.getIndexSymbol(editHwp.UtilHwp.GetParaText(part.List, part.Para))
-        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(part.List, part.Para), head) + head.Length
-        editHwp.UtilHwp.SelectBlock(part.Para, offset, part.LastPara)
+        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(part.List, part.Para), head)
+        ' A paragraph with no index head (the title) has no part to delete.
+        If offset < 0 Then Exit Sub
+        editHwp.UtilHwp.SelectBlock(part.Para, offset + head.Length, part.LastPara)
         editHwp.UtilHwp.Delete()
         editHwp.UtilHwp.InsertText(" 삭제")
     End Sub

@@ -61,14 +61,19 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' Moves the caret from the paragraph it is in to the end of the last paragraph before the next
-    ''' part of level partType or higher; with NULL, before the next part of any level.
+    ''' part of level partType or higher; with NULL, before the next part of any level. Blank
+    ''' paragraphs before the next part (as before a 부칙) are not the part's.
     ''' </summary>
     Public Shared Sub moveLastContents(ByVal hwpCtrl As LEHwpEdit, Optional ByVal partType As LawPartType = LawPartType.NULL)
         Dim list, para, pos As Integer
         hwpCtrl.UtilHwp.GetPos(list, para, pos)
+        Dim startPara As Integer = para
         Dim lastPara As Integer = hwpCtrl.UtilHwp.getLastPara()
         While para < lastPara AndAlso Not startsPart(hwpCtrl.UtilHwp.GetParaText(list, para + 1), partType)
             para += 1
+        End While
+        While para > startPara AndAlso hwpCtrl.UtilHwp.GetParaText(list, para).Trim.Length = 0
+            para -= 1
         End While
         hwpCtrl.UtilHwp.SetPos(list, para, 0)
         hwpCtrl.UtilHwp.MoveParaEnd()

@@ -1038,7 +1038,7 @@ Public Class LawUtil
                 isTitleCheck = True
                 hwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
             End If
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
             hwpCtrl.UtilHwp.GetPos(nextPos_list, nextPos_para, nextPos_posi)
             prevPara = curSrchPos_para
             hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
@@ -1287,8 +1287,8 @@ Public Class LawUtil
     ''' <param name="detType">문서 구분</param>
     ''' <returns></returns> 
     Public Shared Function FindHwpIdx(ByVal hwpCtrl As LEHwpEdit, Optional ByVal detType As LawWorkDetType = LawWorkDetType.OriginalJoMun) As HwpLawIdx
-        ' Works out which law part the caret belongs to. It reads paragraphs and moves with
-        ' MOVE_PARA_PREV until the paragraph number stops changing. The caret is moved and, in
+        ' Works out which law part the caret belongs to. It reads paragraphs and moves on to the next
+        ' paragraph until the paragraph number stops changing. The caret is moved and, in
         ' most branches, not restored. For attached tables the walk goes cell by cell and returns
         ' the last article row seen once it reaches the caret's list.
         Dim posList, posPara, posPos, curSrchPos_list, curSrchPos_para, curSrchPos_posi As Long
@@ -1482,7 +1482,7 @@ Public Class LawUtil
                     End If
                 End If
 
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                 hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
                 prevPosPara = posPara
                 hwpCtrl.UtilHwp.GetPos(posList, posPara, posPos)
@@ -1670,7 +1670,7 @@ Public Class LawUtil
                 End If
 
 
-                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
+                hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                 hwpCtrl.UtilHwp.GetPos(curSrchPos_list, curSrchPos_para, curSrchPos_posi)
                 prevPosPara = posPara
                 hwpCtrl.UtilHwp.GetPos(posList, posPara, posPos)
@@ -1742,10 +1742,10 @@ Public Class LawUtil
             ' A result strictly between 1 and the type's limit marks where the part ends. For
             ' HANG, with a limit of 13, results 2 to 12 count.
             If nComp > 1 And nComp < iEndVal Then
-                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell, 0, 0)
+                HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
                 ' Results below 10 move a second time.
                 If nComp < 10 Then
-                    HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell, 0, 0)
+                    HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
                 End If
 
 
@@ -1768,7 +1768,7 @@ Public Class LawUtil
             ElseIf nComp = 1 Then
                 inHwpLawIdx.CopyIdx(resHwpLawIdx)
             End If
-            HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
+            HwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
             HwpCtrl.UtilHwp.GetPos(resList, respara, respos)
             prevPara = sCurSrPo_para
             HwpCtrl.UtilHwp.GetPos(sCurSrPo_list, sCurSrPo_para, sCurSrPo_posi)
@@ -2994,12 +2994,12 @@ Public Class LawUtil
                 cmdHwpCtrl.UtilHwp.GetTextPara(row_text)
                 cmdHwpCtrl.UtilHwp.KeyIndicator(sellist, elepjml, selposi, eleList, eleRow, elepjpi, eleajql, sAdCont)
                 If selpara <> elepjml Then
-                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell)
+                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara)
                     Exit While
 
                 End If
                 nLastPara = eleRow
-                cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara)
+                cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara)
             End While
         End If
 
@@ -3043,9 +3043,9 @@ Public Class LawUtil
                     cmdHwpCtrl.UtilHwp.setFontBold(True)
                     cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Center)
 
-                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveRightOfCell)
-                    cmdHwpCtrl.UtilHwp.DeleteCrLf(0, True)
                     cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara)
+                    cmdHwpCtrl.UtilHwp.DeleteCrLf(0, True)
+                    cmdHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara)
                     cmdHwpCtrl.UtilHwp.DeleteCrLf(1, False)
                 End If
             End If
@@ -3147,7 +3147,7 @@ Public Class LawUtil
             End If
 
 
-            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.movePrevPara, 0, 0)
+            hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
 
             hwpCtrl.UtilHwp.GetPos(nextList, nextPara, nextPosi)
             cntIdx2 = cntIdx

@@ -682,25 +682,25 @@ Public Enum LawSpecialChrType
 	Dot
 	Wave
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[AEng]
-	[Akor]
-	[AlphaOrNumber]
-	[Eng]
-	[Kor]
-	[Number]
-	[OnlyKor]
-	[OtherCenter]
-	[OtherDot]
-	[OtherLeft]
-	[OtherRight]
-	[RoundEng]
-	[RoundFormula]
-	[RoundKor]
-	[RoundNumber]
-	[UnderOneSpace]
-	[UnderThreeSpace]
-	[UnderTwoSpace]
-	[UpperRoundNumber]
+	[AEng] = Number14
+	[Akor] = Number13
+	[AlphaOrNumber] = Number12
+	[Eng] = Number10
+	[Kor] = Number9
+	[Number] = Number1
+	[OnlyKor] = Number15
+	[OtherCenter] = SymbolBoth
+	[OtherDot] = Dot
+	[OtherLeft] = SymbolLeft
+	[OtherRight] = SymbolRight
+	[RoundEng] = Number7
+	[RoundFormula] = Number11
+	[RoundKor] = Number6
+	[RoundNumber] = Number5
+	[UnderOneSpace] = Number2
+	[UnderThreeSpace] = Number4
+	[UnderTwoSpace] = Number3
+	[UpperRoundNumber] = Number8
 End Enum
 
 Public Enum LawContentIndexType

@@ -125,6 +125,27 @@ Public Class LawTypeDataUtil
         LawTypeDataList.Add(New LawTypeDataBase(LawRevPartArea.SUBL_ELSE, "", "하위인덱스외", ""))
         LawTypeDataList.Add(New LawTypeDataBase(LawRevPartArea.SUB_LIST, "", "하위인덱스", ""))
 
+        'LawSpecialChrType: 번호/기호 넣기의 문자
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number1, "", "①", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number2, "", "②", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number3, "", "③", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number4, "", "④", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number5, "", "⑤", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number6, "", "⑥", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number7, "", "⑦", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number8, "", "⑧", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number9, "", "⑨", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number10, "", "⑩", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number11, "", "⑪", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number12, "", "⑫", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number13, "", "⑬", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number14, "", "⑭", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Number15, "", "⑮", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.SymbolLeft, "", "「", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.SymbolRight, "", "」", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.SymbolBoth, "", "「」", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawSpecialChrType.Dot, "", "ㆍ", ""))
+
     End Sub
 
 

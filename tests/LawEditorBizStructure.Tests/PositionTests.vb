@@ -67,4 +67,18 @@ Public Class PositionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NewArticleMarkGoesAfterTheArticleOfTheCaret()
+        ' 신설 with the caret in the second paragraph of 제2조 (UserIntentController finds the article
+        ' and its end by walking the paragraphs).
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(목적) 목적을 정한다.", "제2조(계획) ① 계획을 세운다.",
+                                                        "② 계획은 5년마다 세운다. 다만, 3년마다 세울 수 있다.", "제3조(적용) 범위를 정한다."}))
+            hwp.UtilHwp.SetPos(0, 2, 4)
+            UserIntentController.SetNewJomun(hwp)
+            Assert.Equal({"제1조(목적) 목적을 정한다.", "제2조(계획) ① 계획을 세운다.", "② 계획은 5년마다 세운다. 다만, 3년마다 세울 수 있다.",
+                          "[본조신설]", "제3조(적용) 범위를 정한다."}, Lines(hwp))
+        End Using
+    End Sub
+
 End Class

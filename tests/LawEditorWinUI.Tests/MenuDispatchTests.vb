@@ -124,4 +124,24 @@ Public Class MenuDispatchTests
         Assert.Empty(faults)
     End Sub
 
+    <Fact>
+    Public Sub NumberAndSymbolItemsInsertTheCharacterOfTheirCaption()
+        ' The drop-down dispatch inserts the name that 018's type list gives the item's Tag.
+        Dim menu As New uMainMenu()
+        Dim tags As New List(Of Object)
+        AddHandler menu.OnMenuShowDropDownItemClick, Sub(sender, e) tags.Add(e.Item.Tag)
+        Dim performClick As MethodInfo = GetType(DevExpress.XtraBars.BarItem).GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim names As New List(Of String) From {"btnPmSymbolLeft", "btnPmSymbolRight", "btnPmSymbolBoth", "btnPmDot"}
+        names.AddRange(Enumerable.Range(1, 15).Select(Function(n) "btnPm" & n & "Number"))
+        For Each name As String In names
+            Dim item As DevExpress.XtraBars.BarItem = Member(Of DevExpress.XtraBars.BarItem)(menu, name)
+            tags.Clear()
+            performClick.Invoke(item, {Nothing})
+            Using hwp As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                hwp.UtilHwp.InsertText(UtilLawTypeNameCode.GetLawTypeData(tags.Single(), LawTypeDataUtil.TypeStringType.Name, True))
+                Assert.Equal(item.Caption.Split(" "c)(0), hwp.UtilHwp.GetText(False).Trim())
+            End Using
+        Next
+    End Sub
+
 End Class
