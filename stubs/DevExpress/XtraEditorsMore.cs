@@ -498,12 +498,15 @@ namespace DevExpress.ZenmeRix.Controls.XtraEditors
 {
     /// <summary>The group frame under the name some of the program's designers and 009's about box give it: a panel
     /// with a caption bar drawn from its Text.</summary>
-    public class GroupControl : Panel
+    public class GroupControl : Panel, ISupportInitialize
     {
         public GroupControl()
         {
             Appearance = new AppearanceObject(this);
         }
+
+        public void BeginInit() { }
+        public void EndInit() { }
 
         public AppearanceObject Appearance { get; }
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
