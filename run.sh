@@ -22,6 +22,10 @@ export LANG=ko_KR.UTF-8 MONO_IOMAP=all
 # can't write there) by the stand-in itself.
 [ "$(id -u)" = 0 ] || export MONO_REGISTRY_PATH="${MONO_REGISTRY_PATH:-$HOME/.mono/machine-registry}"
 mono "${hwp#*:}" --install
+# The Windows version key that the error report (022 frmErrorReportNew) reads, HKLM SOFTWARE\Microsoft\Windows NT\
+# CurrentVersion, value ProductName: this machine's system name, in the same registry.
+product=$(. /etc/os-release 2>/dev/null; echo "${PRETTY_NAME:-$(uname -s)}")
+csharp -e "Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"SOFTWARE\Microsoft\Windows NT\CurrentVersion\").SetValue(\"ProductName\", \"$product\");"
 
 # The stand-in server on a free local port, until this script ends.
 port=$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')

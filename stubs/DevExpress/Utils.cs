@@ -62,7 +62,12 @@ namespace DevExpress.Utils
         public Color BackColor
         {
             get { return backColor; }
-            set { backColor = value; Options.UseBackColor = true; if (owner != null) owner.BackColor = value; }
+            set
+            {
+                backColor = value; Options.UseBackColor = true;
+                // A WinForms control that can't show a see-through back colour (most can't) keeps its own.
+                if (owner != null) try { owner.BackColor = value; } catch (System.ArgumentException) { }
+            }
         }
 
         public Color ForeColor

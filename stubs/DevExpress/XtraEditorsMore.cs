@@ -223,6 +223,8 @@ namespace DevExpress.XtraEditors
             Properties.Mask.Changed = ShowFormat;
             Format = DateTimePickerFormat.Custom;
             ShowFormat();
+            // Mono never raises CloseUp, only DropDown: an empty date takes the calendar's date once the user opens it.
+            DropDown += (s, e) => { if (empty) { empty = false; ShowFormat(); OnValueChanged(e); } };
         }
 
         public RepositoryItemDateEdit Properties { get; }
@@ -263,16 +265,11 @@ namespace DevExpress.XtraEditors
             EditValueChanged?.Invoke(this, EventArgs.Empty);
         }
 
-        protected override void OnCloseUp(EventArgs e)
-        {
-            base.OnCloseUp(e);
-            if (empty) { empty = false; ShowFormat(); OnValueChanged(e); }
-        }
-
         void ShowFormat()
         {
             var mask = Properties.Mask.EditMask;
             CustomFormat = empty ? " " : string.IsNullOrEmpty(mask) ? "yyyy-MM-dd" : mask;
+            Invalidate();  // Mono's picker does not repaint for a new format
         }
 
         public void BeginInit() { }

@@ -159,17 +159,18 @@ namespace DevExpress.XtraGrid
             foreach (var c in wanted)
             {
                 var shown = (DataGridViewColumn)Activator.CreateInstance(kind(c));
-                if (shown is DataGridViewLinkColumn link && c.ColumnEdit is RepositoryItemHyperLinkEdit edit && !string.IsNullOrEmpty(edit.Caption))
-                {
-                    link.Text = edit.Caption;
-                    link.UseColumnTextForLinkValue = true;
-                }
                 shown.Tag = c;
                 shown.Name = c.Name;
                 shown.DataPropertyName = c.FieldName;
                 c.Shown = shown;
                 c.Apply();
                 Columns.Add(shown);
+                // Mono's link column sets its text on the grid's rows: only once it is in the grid.
+                if (shown is DataGridViewLinkColumn link && c.ColumnEdit is RepositoryItemHyperLinkEdit edit && !string.IsNullOrEmpty(edit.Caption))
+                {
+                    link.Text = edit.Caption;
+                    link.UseColumnTextForLinkValue = true;
+                }
             }
         }
     }

@@ -125,7 +125,7 @@ namespace DevExpress.XtraTreeList.Nodes
 
         internal void Add(TreeListNode node) { nodes.Add(node); Shown.Add(node.Shown); }
 
-        public void Clear() { nodes.Clear(); Shown.Clear(); }
+        public void Clear() { nodes.Clear(); Shown.Clear(); if (owner == null) tree.ForgetFocused(); }
 
         public IEnumerator<TreeListNode> GetEnumerator() => nodes.GetEnumerator();
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => GetEnumerator();
@@ -275,6 +275,8 @@ namespace DevExpress.XtraTreeList
             set { View.SelectedNode = value?.Shown; SetFocused(value); }
         }
 
+        internal void ForgetFocused() { focused = null; }
+
         void SetFocused(TreeListNode node)
         {
             if (node == focused) return;
@@ -331,6 +333,7 @@ namespace DevExpress.XtraTreeList
             var node = new TreeListNode(this, parent, values, row);
             (parent == null ? Nodes : parent.Nodes).Add(node);
             if (unboundLoad == 0) ShowNode(node);
+            if (focused == null) FocusedNode = node;  // as the vendor's tree list, the first node takes the focus
             return node;
         }
 
