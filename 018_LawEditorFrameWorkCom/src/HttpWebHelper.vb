@@ -188,7 +188,7 @@ Public Class HttpWebHelper
         [SELECT_JO_STANDARD_SAMPLE_LIST] = getCheckIndexContentsList
         [GET_WORD_TITLE] = getCheckIndexDescList
         [SELECT_JO_STANDARD_INDEX_LIST] = getCheckIndexDescList
-        [SearchScheduleJob] = getClientJobCommandList
+        [SearchScheduleJob] = getJobExecuteResultList
         [Parameter_CT_EW_LIST_READ_STEP] = getEasyWordCategory
         [Parameter_CT_EW_LIST] = getEasyWordList
         [MainLineSV] = getErrorReport

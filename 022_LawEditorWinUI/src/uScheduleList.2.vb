@@ -7,6 +7,43 @@ Partial Public Class uScheduleList
 
 #End Region
 
+#Region "작업목록"
+
+    Private Sub uScheduleList_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' The history table takes the columns of gc_executeHistory, in the order btn_searchHistory_Click fills them.
+        dt_executeHistory = New DataTable
+        For Each name As String In New String() {"SEQ", "col_DJOB_COMMAND_TYPE", "col_DCOMMAND_DESC", "col_DPLAN_SCHEDULE", "col_DSTART_DATE", "col_DEND_DATE", "col_DSTATUS", "col_DJOB_REQUEST_CODE"}
+            dt_executeHistory.Columns.Add(name)
+        Next
+        searchJobCommandList()
+    End Sub
+
+    ''' <summary>The client's job commands from the server: the plan list (gc_scheduleList) and the commands to choose from.</summary>
+    Private Sub searchJobCommandList()
+        Dim commandHelper As New FrameWork.Com.HttpWebHelper(FrameWork.Com.HttpWebHelper.HttpWebHelperType.getClientJobCommandList, FrameWork.Com.HttpWebHelper.HttpWebServerType.ApiServer)
+        commandHelper.WebParameter.Add("TARGET_CHANNEL", "CLIENT")
+        Dim resultCommands As DataTable = commandHelper.HttpWebRequest()
+        If resultCommands Is Nothing Then Return
+
+        dt_JobCommandList = New DataTable
+        For Each name As String In New String() {"col_JOB_COMMAND_TYPE", "col_COMMAND_DESC", "col_PLAN_SCHEDULE", "col_NEXT_EXECUTE_DATE", "col_LAST_EXECUTE_DATE", "col_STATUS_DESC", "col_USE_YN", "col_STATUS"}
+            dt_JobCommandList.Columns.Add(name)
+        Next
+        cb_commandJobList.Properties.Items.Clear()
+        For Each eachRow As DataRow In resultCommands.Rows
+            dt_JobCommandList.Rows.Add(eachRow("JOB_COMMAND_TYPE"), eachRow("COMMAND_DESC"), calcPlanSchedule( _
+                CStr(eachRow("PLAN_SCHEDULE_MINUTES")), CStr(eachRow("PLAN_SCHEDULE_HOURS")), _
+                CStr(eachRow("PLAN_SCHEDULE_DAYOFMONTH")), CStr(eachRow("PLAN_SCHEDULE_MONTH")), _
+                CStr(eachRow("PLAN_SCHEDULE_DAYOFWEEK")), CStr(eachRow("PLAN_SCHEDULE_YEAR"))), _
+                eachRow("NEXT_EXECUTE_DATE"), eachRow("LAST_EXECUTE_DATE"), eachRow("STATUS_DESC"), eachRow("USE_YN"), eachRow("STATUS"))
+            cb_commandJobList.Properties.Items.Add(eachRow("JOB_COMMAND_TYPE"))
+        Next
+        lbl_scheduleListCount.Text = "  * 총 " + CStr(resultCommands.Rows.Count) + "개"
+        gc_scheduleList.DataSource = dt_JobCommandList
+    End Sub
+
+#End Region
+
 #Region "실행이력조회"
 
     Private Sub btn_searchHistory_Click(sender As Object, e As EventArgs) Handles btn_searchHistory.Click
@@ -57,11 +94,12 @@ Partial Public Class uScheduleList
     End Sub
 
     Private Sub btn_executeJob_Click(sender As Object, e As EventArgs) Handles btn_executeJob.Click
-        ' 지금실행: asks the server to run the chosen job command now, on the same parameters as the search.
+        ' 지금실행: asks the server to run the chosen job command now; the plan list then shows its last run.
         Dim jobHelper As New FrameWork.Com.HttpWebHelper(FrameWork.Com.HttpWebHelper.HttpWebHelperType.createJobExecute, FrameWork.Com.HttpWebHelper.HttpWebServerType.ApiServer)
-        jobHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.SelectedText)
+        jobHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.Text)
         jobHelper.WebParameter.Add("TARGET_CHANNEL", "CLIENT")
         jobHelper.HttpWebRequest()
+        searchJobCommandList()
     End Sub
 
 #End Region

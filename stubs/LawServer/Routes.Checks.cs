@@ -50,7 +50,8 @@ namespace LawServer
             };
             editor["law/getRelLawDocList"] = RelLawDocs;
             editor["job/getStyledLicLawList"] = StyledLawList;
-            editor["schedule/getClientJobCommandList"] = JobRunList;
+            editor["schedule/getClientJobCommandList"] = JobCommandList;
+            editor["schedule/getJobExecuteResultList"] = JobRunList;
             editor["schedule/createJobExecute"] = r =>
             {
                 var job = data.Jobs.Rows.FirstOrDefault(j => j["JOB_COMMAND_TYPE"] == r["JOB_COMMAND_TYPE"]);
@@ -221,6 +222,27 @@ namespace LawServer
         }
 
         // ---- the job schedule: commands (data/jobs.tsv) and their runs
+        /// <summary>The commands of a channel, each with its last run (date and status) and the next time its plan fires.</summary>
+        Reply JobCommandList(Req r)
+        {
+            return T(data.Jobs.Rows.Where(j => r["TARGET_CHANNEL"] == "" || j["TARGET_CHANNEL"] == r["TARGET_CHANNEL"]).Select(j =>
+            {
+                var last = data.JobRuns.Rows.Where(run => run["JOB_COMMAND_TYPE"] == j["JOB_COMMAND_TYPE"]).OrderByDescending(run => run["START_DATE"]).FirstOrDefault();
+                var row = new Dictionary<string, string>(j);
+                row["LAST_EXECUTE_DATE"] = last == null ? "" : last["START_DATE"];
+                row["STATUS"] = row["STATUS_DESC"] = last == null ? "" : last["STATUS"];
+                row["USE_YN"] = "Y";
+                row["NEXT_EXECUTE_DATE"] = "";
+                // A daily plan (a fixed hour and minute, every day of every month): today at that time, or tomorrow once it has passed.
+                if (int.TryParse(j["PLAN_SCHEDULE_HOURS"], out int h) && int.TryParse(j["PLAN_SCHEDULE_MINUTES"], out int m) && j["PLAN_SCHEDULE_DAYOFMONTH"] == "*" && j["PLAN_SCHEDULE_MONTH"] == "*")
+                {
+                    var next = DateTime.Today.AddHours(h).AddMinutes(m);
+                    row["NEXT_EXECUTE_DATE"] = (next <= DateTime.Now ? next.AddDays(1) : next).ToString("yyyy-MM-dd HH:mm:ss");
+                }
+                return row;
+            }));
+        }
+
         Reply JobRunList(Req r)
         {
             return T(data.JobRuns.Rows.Where(run => (r["JOB_COMMAND_TYPE"] == "" || run["JOB_COMMAND_TYPE"] == r["JOB_COMMAND_TYPE"])
