@@ -61,7 +61,7 @@ namespace LawServer
                 var row = Params(r);
                 row["NO_SEQ"] = data.Reports.NextSeq("NO_SEQ", 1).ToString();
                 row["REG_DATE"] = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss");
-                row["FIX_CONTENT"] = "";
+                row["FIX_CONTENT"] = row["UPDATE_DATE"] = "";  // the answer and its date (답변일), none yet
                 if (!row.ContainsKey("DS_STATUS") || row["DS_STATUS"] == "") row["DS_STATUS"] = "접수";
                 data.Reports.Add(row);
                 return T(Row("NO_SEQ", row["NO_SEQ"]));
@@ -75,6 +75,7 @@ namespace LawServer
                 var row = data.Reports.Rows.FirstOrDefault(x => x["NO_SEQ"] == r["NO_SEQ"]);
                 if (row == null) return T();
                 foreach (var kv in Params(r).Where(kv => kv.Key != "NO_SEQ")) row[kv.Key] = kv.Value;
+                row["UPDATE_DATE"] = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss");
                 data.Reports.Save();
                 return T(Row("NO_SEQ", row["NO_SEQ"]));
             };
