@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : IElement {
+	public abstract class LanguageElement : IElement, IElementModifier {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;
@@ -61,6 +61,127 @@ namespace DevExpress.SolriNex.StructuralParser {
 			DetailNodes.Add(node);
 			node.SetParent(this);
 		}
+		public void InsertNode(int index, LanguageElement node) {
+			if(node == null)
+				return;
+			Nodes.Insert(index, node);
+			node.SetParent(this);
+		}
+		public void InsertDetailNode(int index, LanguageElement node) {
+			if(node == null)
+				return;
+			DetailNodes.Insert(index, node);
+			node.SetParent(this);
+		}
+		public void RemoveNode(LanguageElement node) {
+			if(_Nodes != null && _Nodes.Contains(node)) {
+				_Nodes.Remove(node);
+				OnNodeReplaced(node, null);
+			}
+		}
+		public void RemoveDetailNode(LanguageElement node) {
+			if(_DetailNodes != null && _DetailNodes.Contains(node)) {
+				_DetailNodes.Remove(node);
+				OnNodeReplaced(node, null);
+			}
+		}
+		/// <summary>
+		/// Puts newNode where oldNode stands among the nodes; the properties that held oldNode hold
+		/// newNode (OnNodeReplaced).
+		/// </summary>
+		public void ReplaceNode(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceIn(_Nodes, oldNode, newNode);
+		}
+		public void ReplaceDetailNode(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceIn(_DetailNodes, oldNode, newNode);
+		}
+		/// <summary>
+		/// Puts all the elements of newNodes, in order, where oldNode stands among the detail nodes.
+		/// </summary>
+		public void ReplaceDetailNode(LanguageElement oldNode, NodeList newNodes) {
+			int index = _DetailNodes == null ? -1 : _DetailNodes.IndexOf(oldNode);
+			if(index < 0)
+				return;
+			RemoveDetailNode(oldNode);
+			for(int i = 0; i < newNodes.Count; i++)
+				InsertDetailNode(index + i, (LanguageElement)newNodes[i]);
+		}
+		/// <summary>
+		/// Puts all the elements of newNodes, in order, where oldNode stands among the nodes.
+		/// </summary>
+		public void ReplaceNodes(LanguageElement oldNode, NodeList newNodes) {
+			int index = _Nodes == null ? -1 : _Nodes.IndexOf(oldNode);
+			if(index < 0)
+				return;
+			RemoveNode(oldNode);
+			for(int i = 0; i < newNodes.Count; i++)
+				InsertNode(index + i, (LanguageElement)newNodes[i]);
+		}
+		void ReplaceIn(NodeList list, LanguageElement oldNode, LanguageElement newNode) {
+			int index = list == null ? -1 : list.IndexOf(oldNode);
+			if(index < 0)
+				return;
+			if(newNode == null)
+				list.RemoveAt(index);
+			else {
+				list[index] = newNode;
+				newNode.SetParent(this);
+			}
+			OnNodeReplaced(oldNode, newNode);
+		}
+		/// <summary>
+		/// Called when a node or detail node of this element is replaced (newNode null: removed) and
+		/// when a clone takes the copies of the original's nodes; the classes that keep a node in a
+		/// property of their own (a qualifier, an operand) point the property at newNode here.
+		/// </summary>
+		protected virtual void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+		}
+		/// <summary>
+		/// Called on a fresh clone: the classes that keep lists of their parts give the clone lists
+		/// of its own (CopyList), which OnNodeReplaced then points at the copied parts.
+		/// </summary>
+		protected virtual void CopyLists() {
+		}
+		protected static T CopyList<T>(T list) where T : NodeList, new() {
+			if(list == null)
+				return null;
+			T result = new T();
+			result.AddRange(list);
+			return result;
+		}
+		protected static T Replaced<T>(T part, LanguageElement oldNode, LanguageElement newNode) where T : LanguageElement {
+			return part == oldNode ? newNode as T : part;
+		}
+		protected static void ReplaceInList(NodeList list, LanguageElement oldNode, LanguageElement newNode) {
+			int index = list == null ? -1 : list.IndexOf(oldNode);
+			if(index < 0)
+				return;
+			if(newNode == null)
+				list.RemoveAt(index);
+			else
+				list[index] = newNode;
+		}
+		/// <summary>
+		/// Sets a part kept in a property (an operand, a clause) and makes it a detail node in the
+		/// place of the previous one.
+		/// </summary>
+		protected void SetDetail<T>(ref T part, T value) where T : LanguageElement {
+			T old = part;
+			part = value;
+			if(old != null && old != value && old.Parent == this)
+				RemoveDetailNode(old);
+			if(value != null && (_DetailNodes == null || !_DetailNodes.Contains(value)))
+				AddDetailNode(value);
+		}
+		public void SetRange(SourceRange range) {
+			_Range = range;
+		}
+		public bool IsDetailNode {
+			get { return _Parent != null && _Parent._DetailNodes != null && _Parent._DetailNodes.Contains(this); }
+		}
+		public LanguageElement LastDetail {
+			get { return DetailNodeCount == 0 ? null : (LanguageElement)_DetailNodes[_DetailNodes.Count - 1]; }
+		}
 
 		/// <summary>
 		/// A copy of this node and, through the clones of its nodes and detail nodes, of its subtree.
@@ -73,10 +194,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clone._Parent = null;
 			clone._Nodes = null;
 			clone._DetailNodes = null;
-			for(int i = 0; i < NodeCount; i++)
-				clone.AddNode(((LanguageElement)_Nodes[i]).Clone(options));
-			for(int i = 0; i < DetailNodeCount; i++)
-				clone.AddDetailNode(((LanguageElement)_DetailNodes[i]).Clone(options));
+			clone.CopyLists();
+			for(int i = 0; i < NodeCount; i++) {
+				LanguageElement node = (LanguageElement)_Nodes[i];
+				LanguageElement copy = node.Clone(options);
+				clone.AddNode(copy);
+				clone.OnNodeReplaced(node, copy);
+			}
+			for(int i = 0; i < DetailNodeCount; i++) {
+				LanguageElement node = (LanguageElement)_DetailNodes[i];
+				LanguageElement copy = node.Clone(options);
+				clone.AddDetailNode(copy);
+				clone.OnNodeReplaced(node, copy);
+			}
 			return clone;
 		}
 
@@ -100,12 +230,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// Depth-first over Nodes; the first element with exactly this name wins.
 		/// </summary>
-		public IElement FindChildByName(string name) {
+		public LanguageElement FindChildByName(string name) {
 			for(int i = 0; i < NodeCount; i++) {
-				IElement current = (IElement)_Nodes[i];
+				LanguageElement current = (LanguageElement)_Nodes[i];
 				if(current.Name == name)
 					return current;
-				IElement child = current.FindChildByName(name);
+				LanguageElement child = current.FindChildByName(name);
 				if(child != null)
 					return child;
 			}
@@ -236,9 +366,35 @@ namespace DevExpress.SolriNex.StructuralParser {
 		// The reference search (ReferenceSearcher, LiteModelUtils) is not in the build yet.
 		IElementCollection IElement.FindAllReferences() { throw new System.NotSupportedException("The reference search is not in the build yet."); }
 		IElementCollection IElement.FindAllReferences(IElement scope) { throw new System.NotSupportedException("The reference search is not in the build yet."); }
+		IElement IElement.FindChildByName(string name) { return FindChildByName(name); }
 		ISourceFileCollection IElement.Files { get { return null; } }
-		ITextRangeCollection IElement.Ranges { get { return null; } }
-		ITextRangeCollection IElement.NameRanges { get { return null; } }
+		/// <summary>
+		/// A full-tree element stands in one place: Ranges holds its Range, NameRanges its NameRange.
+		/// </summary>
+		public ITextRangeCollection Ranges { get { return ToCollection(FirstRange); } }
+		public ITextRangeCollection NameRanges { get { return ToCollection(FirstNameRange); } }
+		static TextRangeCollection ToCollection(TextRange range) {
+			TextRangeCollection result = new TextRangeCollection();
+			result.Add(range);
+			return result;
+		}
+		#endregion
+
+		#region IElementModifier
+		public void SetName(string name) {
+			Name = name;
+		}
+		void IElementModifier.InsertChild(int index, IElement child) {
+			InsertNode(index, (LanguageElement)child);
+		}
+		void IElementModifier.ReplaceChild(IElement oldNode, IElement newNode) {
+			ReplaceNode((LanguageElement)oldNode, (LanguageElement)newNode);
+		}
+		/// <summary>
+		/// Full-tree nodes are never fake; the flag belongs to the lite elements.
+		/// </summary>
+		void IElementModifier.SetFakeNode(bool isFakeNode) {
+		}
 		#endregion
 	}
 }

@@ -138,6 +138,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		DirectCastExp,
 		DirectCastExpression,
 		Directive,
+		DistinctExpression,
 		Do,
 		DoStatement,
 		DynamicElementReference,

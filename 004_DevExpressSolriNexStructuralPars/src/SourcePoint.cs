@@ -1,6 +1,7 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A position in source text: a line and an offset in that line. Empty is the default (0, 0).
+	/// Points compare by line, then by offset.
 	/// </summary>
 	public struct SourcePoint {
 		public static readonly SourcePoint Empty = new SourcePoint();
@@ -13,5 +14,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public int Line { get { return _Line; } }
 		public int Offset { get { return _Offset; } }
 		public bool IsEmpty { get { return _Line == 0 && _Offset == 0; } }
+		public static bool operator <(SourcePoint a, SourcePoint b) {
+			return a._Line < b._Line || (a._Line == b._Line && a._Offset < b._Offset);
+		}
+		public static bool operator >(SourcePoint a, SourcePoint b) {
+			return b < a;
+		}
 	}
 }

@@ -14,6 +14,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange(int startLine, int startOffset, int endLine, int endOffset)
 			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
 		}
+		/// <summary>
+		/// The empty range at one point (line, offset).
+		/// </summary>
+		public SourceRange(int line, int offset)
+			: this(new SourcePoint(line, offset), new SourcePoint(line, offset)) {
+		}
 		public SourcePoint Start { get { return _Start; } }
 		public SourcePoint End { get { return _End; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }

@@ -1,0 +1,39 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// Where a reference stands in a qualified chain: Root is the outermost reference (a.b.c: c),
+	/// Qualifier one that qualifies another (a and b).
+	/// </summary>
+	public enum ExpressionLevel {
+		Root,
+		Qualifier
+	}
+	/// <summary>
+	/// A full-tree expression.
+	/// </summary>
+	public abstract class Expression : LanguageElement {
+		public new Expression Clone() {
+			return (Expression)base.Clone();
+		}
+	}
+	/// <summary>
+	/// A list of expressions (arguments, in-expressions, initializers).
+	/// </summary>
+	public class ExpressionCollection : LanguageElementCollectionBase {
+		protected override NodeList CreateInstance() {
+			return new ExpressionCollection();
+		}
+		public new Expression this[int index] {
+			get { return (Expression)base[index]; }
+			set { base[index] = value; }
+		}
+	}
+	/// <summary>
+	/// A run of elements that stands for one: a rule that splits an element returns its parts in an
+	/// ElementList, and SourceTreeModifier puts them where the element stood.
+	/// </summary>
+	public class ElementList : LanguageElement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Unknown; }
+		}
+	}
+}

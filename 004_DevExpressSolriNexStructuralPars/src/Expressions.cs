@@ -1,0 +1,242 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A call: the method reference is its first node, the arguments follow it as nodes.
+	/// </summary>
+	public class MethodCallExpression : Expression {
+		private MethodReferenceExpression _Reference;
+		private ExpressionCollection _Arguments = new ExpressionCollection();
+		public MethodCallExpression(MethodReferenceExpression reference) {
+			_Reference = reference;
+			if(reference != null) {
+				Name = reference.Name;
+				NameRange = reference.NameRange;
+			}
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.MethodCallExpression; }
+		}
+		public MethodReferenceExpression Reference {
+			get { return _Reference; }
+		}
+		/// <summary>
+		/// The object the method is called on (numbers in numbers.Where(...)).
+		/// </summary>
+		public Expression Qualifier {
+			get { return _Reference == null ? null : _Reference.Qualifier; }
+		}
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public int ArgumentsCount {
+			get { return _Arguments.Count; }
+		}
+		public void AddArgument(Expression argument) {
+			if(argument == null)
+				return;
+			_Arguments.Add(argument);
+			AddNode(argument);
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Reference = Replaced(_Reference, oldNode, newNode);
+			ReplaceInList(_Arguments, oldNode, newNode);
+		}
+	}
+	public class ParenthesizedExpression : Expression {
+		private Expression _Expression;
+		public ParenthesizedExpression(Expression expression) {
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ParenthesizedExpression; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A literal: its text is its name.
+	/// </summary>
+	public class PrimitiveExpression : Expression {
+		private PrimitiveType _PrimitiveType;
+		public PrimitiveExpression(string value) {
+			Name = value;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.PrimitiveExpression; }
+		}
+		public PrimitiveType PrimitiveType {
+			get { return _PrimitiveType; }
+			set { _PrimitiveType = value; }
+		}
+	}
+	public enum RelationalOperator {
+		Equality,
+		Inequality,
+		LessThan,
+		LessOrEqual,
+		GreaterThan,
+		GreaterOrEqual
+	}
+	/// <summary>
+	/// An expression of two operands, kept as detail nodes.
+	/// </summary>
+	public abstract class BinaryOperatorExpression : Expression {
+		private Expression _LeftSide;
+		private Expression _RightSide;
+		protected BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
+			LeftSide = leftSide;
+			RightSide = rightSide;
+		}
+		public Expression LeftSide {
+			get { return _LeftSide; }
+			set { SetDetail(ref _LeftSide, value); }
+		}
+		public Expression RightSide {
+			get { return _RightSide; }
+			set { SetDetail(ref _RightSide, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_LeftSide = Replaced(_LeftSide, oldNode, newNode);
+			_RightSide = Replaced(_RightSide, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A comparison of two operands.
+	/// </summary>
+	public class RelationalOperation : BinaryOperatorExpression {
+		private RelationalOperator _Operator;
+		public RelationalOperation(Expression leftSide, RelationalOperator relationalOperator, Expression rightSide)
+			: base(leftSide, rightSide) {
+			_Operator = relationalOperator;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.RelationalOperation; }
+		}
+		public RelationalOperator RelationalOperator {
+			get { return _Operator; }
+		}
+	}
+	/// <summary>
+	/// The key comparison of a join (outer equals inner).
+	/// </summary>
+	public class EqualsExpression : BinaryOperatorExpression {
+		public EqualsExpression(Expression leftSide, Expression rightSide)
+			: base(leftSide, rightSide) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.EqualsExpression; }
+		}
+	}
+	/// <summary>
+	/// new Type(...) { initializers }; without a type it creates an anonymous object.
+	/// </summary>
+	public class ObjectCreationExpression : Expression {
+		private TypeReferenceExpression _ObjectType;
+		private ObjectInitializerExpression _ObjectInitializer;
+		public ObjectCreationExpression(TypeReferenceExpression objectType) {
+			ObjectType = objectType;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ObjectCreationExpression; }
+		}
+		public TypeReferenceExpression ObjectType {
+			get { return _ObjectType; }
+			set { SetDetail(ref _ObjectType, value); }
+		}
+		/// <summary>
+		/// Set without making it a node; the caller adds it (AddDetailNode).
+		/// </summary>
+		public ObjectInitializerExpression ObjectInitializer {
+			get { return _ObjectInitializer; }
+			set { _ObjectInitializer = value; }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_ObjectType = Replaced(_ObjectType, oldNode, newNode);
+			_ObjectInitializer = Replaced(_ObjectInitializer, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// The { a, b = c } part of an object creation.
+	/// </summary>
+	public class ObjectInitializerExpression : Expression {
+		private ExpressionCollection _Initializers = new ExpressionCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ObjectInitializerExpression; }
+		}
+		public ExpressionCollection Initializers {
+			get { return _Initializers; }
+		}
+		public void AddInitializer(Expression initializer) {
+			_Initializers.Add(initializer);
+			AddDetailNode(initializer);
+		}
+		protected override void CopyLists() {
+			_Initializers = CopyList(_Initializers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Initializers, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// Name = Value in an object initializer.
+	/// </summary>
+	public class MemberInitializerExpression : Expression {
+		private Expression _Value;
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.MemberInitializerExpression; }
+		}
+		public Expression Value {
+			get { return _Value; }
+			set { SetDetail(ref _Value, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Value = Replaced(_Value, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A lambda or anonymous method with its parameters.
+	/// </summary>
+	public interface ILambdaExpression : IElement {
+		IParameterElementCollection Parameters { get; }
+	}
+	/// <summary>
+	/// A lambda: the parameters are detail nodes, the body its nodes.
+	/// </summary>
+	public abstract class LambdaExpression : Expression, ILambdaExpression {
+		private ParameterCollection _Parameters = new ParameterCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.LambdaExpression; }
+		}
+		public ParameterCollection Parameters {
+			get { return _Parameters; }
+		}
+		IParameterElementCollection ILambdaExpression.Parameters {
+			get { return _Parameters; }
+		}
+		public int ParameterCount {
+			get { return _Parameters.Count; }
+		}
+		public void AddParameter(Param parameter) {
+			_Parameters.Add(parameter);
+			AddDetailNode(parameter);
+		}
+		protected override void CopyLists() {
+			_Parameters = CopyList(_Parameters);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Parameters, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A lambda with an expression body (x => x.Price).
+	/// </summary>
+	public class LambdaFunctionExpression : LambdaExpression {
+	}
+}
