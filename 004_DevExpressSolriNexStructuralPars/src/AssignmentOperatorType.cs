@@ -3,6 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The operator of an assignment (plain or compound).
 	/// </summary>
 	public enum AssignmentOperatorType {
+		Assign,
 		AddAssign,
 		And,
 		BitwiseAndAssign,

@@ -14,6 +14,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public new Expression Clone() {
 			return (Expression)base.Clone();
 		}
+		/// <summary>
+		/// The position of this expression among the arguments of the call it is passed to; -1
+		/// when it is not an argument.
+		/// </summary>
+		public int Index {
+			get {
+				MethodCallExpression callExpression = Parent as MethodCallExpression;
+				if(callExpression != null)
+					return callExpression.Arguments.IndexOf(this);
+				MethodCall call = Parent as MethodCall;
+				return call != null ? call.Arguments.IndexOf(this) : -1;
+			}
+		}
 	}
 	/// <summary>
 	/// A list of expressions (arguments, in-expressions, initializers).

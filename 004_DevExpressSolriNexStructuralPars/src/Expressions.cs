@@ -239,4 +239,106 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class LambdaFunctionExpression : LambdaExpression {
 	}
+	/// <summary>
+	/// Condition ? TrueExpression : FalseExpression: the three are the detail nodes, in that order.
+	/// </summary>
+	public class ConditionalExpression : Expression {
+		public ConditionalExpression(Expression condition, Expression trueExpression, Expression falseExpression) {
+			AddDetailNode(condition);
+			AddDetailNode(trueExpression);
+			AddDetailNode(falseExpression);
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ConditionalExpression; }
+		}
+	}
+	/// <summary>
+	/// LeftSide op= RightSide inside an expression.
+	/// </summary>
+	public class AssignmentExpression : BinaryOperatorExpression {
+		public AssignmentExpression(Expression leftSide, Expression rightSide)
+			: base(leftSide, rightSide) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AssignmentExpression; }
+		}
+	}
+	/// <summary>
+	/// An argument passed ref or out (ref x).
+	/// </summary>
+	public class ArgumentDirectionExpression : Expression {
+		private Expression _Expression;
+		private ArgumentDirection _Direction;
+		public ArgumentDirectionExpression(ArgumentDirection direction, Expression expression) {
+			_Direction = direction;
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ArgumentDirectionExpression; }
+		}
+		public ArgumentDirection Direction {
+			get { return _Direction; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// An operator applied to one operand (-x, !x, x++).
+	/// </summary>
+	public class UnaryOperatorExpression : Expression {
+		private Expression _Expression;
+		private UnaryOperatorType _UnaryOperator;
+		public UnaryOperatorExpression(Expression expression, UnaryOperatorType unaryOperator) {
+			Expression = expression;
+			_UnaryOperator = unaryOperator;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.UnaryOperatorExpression; }
+		}
+		public UnaryOperatorType UnaryOperator {
+			get { return _UnaryOperator; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// x++ or ++x.
+	/// </summary>
+	public class UnaryIncrement : UnaryOperatorExpression {
+		public UnaryIncrement(Expression expression)
+			: base(expression, UnaryOperatorType.Increment) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.UnaryIncrement; }
+		}
+	}
+	/// <summary>
+	/// x-- or --x.
+	/// </summary>
+	public class UnaryDecrement : UnaryOperatorExpression {
+		public UnaryDecrement(Expression expression)
+			: base(expression, UnaryOperatorType.Decrement) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.UnaryDecrement; }
+		}
+	}
+	/// <summary>
+	/// Name = Value among the arguments of an attribute.
+	/// </summary>
+	public class AttributeVariableInitializer : Expression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AttributeVariableInitializer; }
+		}
+	}
 }

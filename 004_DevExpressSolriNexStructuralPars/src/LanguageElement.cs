@@ -264,9 +264,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		public virtual IElementCollection CodeChildren { get { return Children; } }
-		public IElement NextSibling { get { return GetSibling(1); } }
-		public IElement PreviousSibling { get { return GetSibling(-1); } }
-		IElement GetSibling(int step) {
+		public LanguageElement NextSibling { get { return GetSibling(1); } }
+		public LanguageElement PreviousSibling { get { return GetSibling(-1); } }
+		IElement IElement.NextSibling { get { return NextSibling; } }
+		IElement IElement.PreviousSibling { get { return PreviousSibling; } }
+		/// <summary>
+		/// The next node of the same parent; the full tree holds only code nodes among them.
+		/// </summary>
+		public LanguageElement NextCodeSibling { get { return NextSibling; } }
+		/// <summary>
+		/// True for the parts that complete the statement before them (else, catch, finally).
+		/// </summary>
+		public virtual bool CompletesPrevious { get { return false; } }
+		LanguageElement GetSibling(int step) {
 			if(_Parent == null || _Parent._Nodes == null)
 				return null;
 			int index = _Parent._Nodes.IndexOf(this);
@@ -275,7 +285,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			index += step;
 			if(index < 0 || index >= _Parent._Nodes.Count)
 				return null;
-			return (IElement)_Parent._Nodes[index];
+			return (LanguageElement)_Parent._Nodes[index];
 		}
 		public string FullName {
 			get {

@@ -21,9 +21,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_MemberTypeReference = Replaced(_MemberTypeReference, oldNode, newNode);
 		}
 	}
-	public class Method : Member {
+	/// <summary>
+	/// A declaration with a parameter list (a method, a delegate, an indexer).
+	/// </summary>
+	public interface IHasParameters {
+		LanguageElementCollection Parameters { get; }
+	}
+	/// <summary>
+	/// A method: its parameters are detail nodes, its body its nodes.
+	/// </summary>
+	public class Method : Member, IHasParameters {
+		private LanguageElementCollection _Parameters = new LanguageElementCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Method; }
+		}
+		public LanguageElementCollection Parameters {
+			get { return _Parameters; }
+		}
+		public void AddParameter(Param parameter) {
+			_Parameters.Add(parameter);
+			AddDetailNode(parameter);
+		}
+		protected override void CopyLists() {
+			_Parameters = CopyList(_Parameters);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			ReplaceInList(_Parameters, oldNode, newNode);
 		}
 	}
 	public class TypeDeclaration : Member {
@@ -42,6 +66,29 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class Variable : BaseVariable {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Variable; }
+		}
+	}
+	/// <summary>
+	/// A variable declared with its initial value (int x = Expression).
+	/// </summary>
+	public abstract class InitializedValue : Variable {
+		private Expression _Expression;
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	public class InitializedVariable : InitializedValue {
+		public InitializedVariable(string name, Expression expression) {
+			Name = name;
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.InitializedVariable; }
 		}
 	}
 	/// <summary>
@@ -79,6 +126,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ArgumentDirection Direction {
 			get { return _Direction; }
 			set { _Direction = value; }
+		}
+		public bool IsOutParam { get { return _Direction == ArgumentDirection.Out; } }
+		public bool IsReferenceParam { get { return _Direction == ArgumentDirection.Ref; } }
+		/// <summary>
+		/// The method that declares this parameter; null for a lambda's.
+		/// </summary>
+		public Method GetParentMethod() {
+			return Parent as Method;
 		}
 		public bool IsOptional { get { return false; } }
 		public bool IsParamArray { get { return false; } }

@@ -23,5 +23,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourcePoint Start { get { return _Start; } }
 		public SourcePoint End { get { return _End; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
+		/// <summary>
+		/// True when range lies inside this range, ends included.
+		/// </summary>
+		public bool Contains(SourceRange range) {
+			return !(range.Start < _Start) && !(_End < range.End);
+		}
 	}
 }

@@ -1,0 +1,234 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A statement of a member body. A statement that heads a block (if, while, for, try, ...) keeps
+	/// its condition or header expression as its first detail node and the statements of its block
+	/// as its nodes.
+	/// </summary>
+	public abstract class Statement : LanguageElement, IStatement {
+	}
+	/// <summary>
+	/// The base of the statements that carry one expression (return x, throw x, lock (x), ...): the
+	/// expression is the first detail node.
+	/// </summary>
+	public abstract class StatementWithExpression : Statement {
+		private Expression _Expression;
+		public Expression Expression {
+			get { return _Expression; }
+			set {
+				Expression old = _Expression;
+				_Expression = value;
+				if(old != null && old.Parent == this)
+					ReplaceDetailNode(old, value);
+				else if(value != null)
+					InsertDetailNode(0, value);
+			}
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// { ... }
+	/// </summary>
+	public class Block : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Block; }
+		}
+	}
+	public class UnsafeStatement : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.UnsafeStatement; }
+		}
+	}
+	/// <summary>
+	/// if (Expression) { nodes }; an else that follows it is its next sibling.
+	/// </summary>
+	public class If : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.If; }
+		}
+	}
+	/// <summary>
+	/// else { nodes }: it completes the if before it.
+	/// </summary>
+	public class Else : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ElseStatement; }
+		}
+		public override bool CompletesPrevious {
+			get { return true; }
+		}
+	}
+	/// <summary>
+	/// switch (Expression) { cases }: the cases are its nodes.
+	/// </summary>
+	public class Switch : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Switch; }
+		}
+	}
+	/// <summary>
+	/// case Expression: nodes, or default: nodes (no expression).
+	/// </summary>
+	public class Case : StatementWithExpression {
+		private bool _IsDefault;
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Case; }
+		}
+		public bool IsDefault {
+			get { return _IsDefault; }
+			set { _IsDefault = value; }
+		}
+	}
+	public class While : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.While; }
+		}
+	}
+	/// <summary>
+	/// do { nodes } while (Expression).
+	/// </summary>
+	public class Do : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Do; }
+		}
+	}
+	/// <summary>
+	/// foreach (x in Expression) { nodes }.
+	/// </summary>
+	public class ForEach : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ForEach; }
+		}
+	}
+	public class UsingStatement : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.UsingStatement; }
+		}
+	}
+	public class Lock : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.LockStatement; }
+		}
+	}
+	/// <summary>
+	/// for (Initializers; Condition; Incrementors) { nodes }: the three parts are detail nodes.
+	/// </summary>
+	public class For : Statement {
+		private NodeList _Initializers = new NodeList();
+		private Expression _Condition;
+		private NodeList _Incrementors = new NodeList();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.For; }
+		}
+		public NodeList Initializers {
+			get { return _Initializers; }
+		}
+		public Expression Condition {
+			get { return _Condition; }
+			set { SetDetail(ref _Condition, value); }
+		}
+		public NodeList Incrementors {
+			get { return _Incrementors; }
+		}
+		protected override void CopyLists() {
+			_Initializers = CopyList(_Initializers);
+			_Incrementors = CopyList(_Incrementors);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Condition = Replaced(_Condition, oldNode, newNode);
+			ReplaceInList(_Initializers, oldNode, newNode);
+			ReplaceInList(_Incrementors, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// try { nodes }; its catch and finally blocks are the siblings that follow it.
+	/// </summary>
+	public class Try : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Try; }
+		}
+	}
+	public class Catch : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Catch; }
+		}
+		public override bool CompletesPrevious {
+			get { return true; }
+		}
+	}
+	public class Finally : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Finally; }
+		}
+		public override bool CompletesPrevious {
+			get { return true; }
+		}
+	}
+	public class Return : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Return; }
+		}
+	}
+	public class Throw : StatementWithExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Throw; }
+		}
+	}
+	public class Break : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Break; }
+		}
+	}
+	public class Continue : Statement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Continue; }
+		}
+	}
+	/// <summary>
+	/// LeftSide op= Expression as a statement.
+	/// </summary>
+	public class Assignment : StatementWithExpression {
+		private Expression _LeftSide;
+		private AssignmentOperatorType _AssignmentOperator;
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AssignmentStatement; }
+		}
+		public Expression LeftSide {
+			get { return _LeftSide; }
+			set { SetDetail(ref _LeftSide, value); }
+		}
+		public AssignmentOperatorType AssignmentOperator {
+			get { return _AssignmentOperator; }
+			set { _AssignmentOperator = value; }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_LeftSide = Replaced(_LeftSide, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A call as a statement: the method reference, then the arguments, as nodes.
+	/// </summary>
+	public class MethodCall : Statement {
+		private ExpressionCollection _Arguments = new ExpressionCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.MethodCall; }
+		}
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public void AddArgument(Expression argument) {
+			if(argument == null)
+				return;
+			_Arguments.Add(argument);
+			AddNode(argument);
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Arguments, oldNode, newNode);
+		}
+	}
+}
