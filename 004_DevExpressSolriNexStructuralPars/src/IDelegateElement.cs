@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A delegate declaration.
 	/// </summary>
-	public interface IDelegateElement : ITypeElement {
+	public interface IDelegateElement : ITypeElement, IWithParameters, IHasType {
 	}
 }

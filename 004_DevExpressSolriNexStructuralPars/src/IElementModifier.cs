@@ -4,6 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public interface IElementModifier {
 		void SetName(string name);
+		void SetParent(IElement parent);
 		void InsertChild(int index, IElement child);
 		void ReplaceChild(IElement oldNode, IElement newNode);
 		void SetFakeNode(bool isFakeNode);

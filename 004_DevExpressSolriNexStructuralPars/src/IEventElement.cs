@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// An event declaration.
 	/// </summary>
-	public interface IEventElement : IMemberElement {
+	public interface IEventElement : IMemberElement, IWithParameters, IHasType {
 	}
 }

@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A method declaration.
 	/// </summary>
-	public interface IMethodElement : IMemberElement {
+	public interface IMethodElement : IMemberElement, IWithParameters, IHasType, IGenericElement {
 	}
 }

@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A property declaration.
 	/// </summary>
-	public interface IPropertyElement : IMemberElement {
+	public interface IPropertyElement : IMemberElement, IWithParameters, IHasType {
 	}
 }

@@ -4,5 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// analyses hand it on to the rules that resolve references.
     /// </summary>
     public interface ISourceTreeResolver {
+        IElement ResolveType(ITypeReferenceExpression typeRef);
+        IElement ResolveType(IElement start, string typeName);
     }
 }

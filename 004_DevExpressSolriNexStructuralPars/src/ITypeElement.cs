@@ -4,7 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A type declaration: its ancestors, descendants and members.
 	/// </summary>
-	public interface ITypeElement : IMemberElement {
+	public interface ITypeElement : IMemberElement, IGenericElement {
 		ITypeReferenceExpression PrimaryAncestor { get; }
 		ITypeReferenceExpressionCollection SecondaryAncestors { get; }
 		IMemberElementCollection Members { get; }

@@ -394,6 +394,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void SetName(string name) {
 			Name = name;
 		}
+		void IElementModifier.SetParent(IElement parent) {
+			SetParent(parent as LanguageElement);
+		}
 		void IElementModifier.InsertChild(int index, IElement child) {
 			InsertNode(index, (LanguageElement)child);
 		}
