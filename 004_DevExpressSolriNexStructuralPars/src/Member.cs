@@ -1,0 +1,172 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A declaration with a type: a method, a type, a variable or a parameter. The type reference
+	/// is a detail node; MemberType is its name.
+	/// </summary>
+	public abstract class Member : LanguageElement {
+		private TypeReferenceExpression _MemberTypeReference;
+		public TypeReferenceExpression MemberTypeReference {
+			get { return _MemberTypeReference; }
+			set { SetDetail(ref _MemberTypeReference, value); }
+		}
+		/// <summary>
+		/// The name of the declared type; null when no type is given. Setting it sets the type
+		/// reference (null removes it).
+		/// </summary>
+		public string MemberType {
+			get { return _MemberTypeReference == null ? null : _MemberTypeReference.Name; }
+			set { MemberTypeReference = value == null ? null : new TypeReferenceExpression(value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_MemberTypeReference = Replaced(_MemberTypeReference, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A declaration with a parameter list (a method, a delegate, an indexer).
+	/// </summary>
+	public interface IHasParameters {
+		LanguageElementCollection Parameters { get; }
+	}
+	/// <summary>
+	/// A method: its parameters are detail nodes, its body its nodes.
+	/// </summary>
+	public class Method : Member, IHasParameters {
+		private LanguageElementCollection _Parameters = new LanguageElementCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Method; }
+		}
+		public LanguageElementCollection Parameters {
+			get { return _Parameters; }
+		}
+		public void AddParameter(Param parameter) {
+			_Parameters.Add(parameter);
+			AddDetailNode(parameter);
+		}
+		protected override void CopyLists() {
+			_Parameters = CopyList(_Parameters);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			ReplaceInList(_Parameters, oldNode, newNode);
+		}
+	}
+	public class TypeDeclaration : Member {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Type; }
+		}
+		public override bool IsTypeDeclaration {
+			get { return true; }
+		}
+	}
+	/// <summary>
+	/// A variable, field or parameter.
+	/// </summary>
+	public abstract class BaseVariable : Member, IBaseVariable {
+	}
+	public class Variable : BaseVariable {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Variable; }
+		}
+	}
+	/// <summary>
+	/// A variable declared with its initial value (int x = Expression).
+	/// </summary>
+	public abstract class InitializedValue : Variable {
+		private Expression _Expression;
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	public class InitializedVariable : InitializedValue {
+		public InitializedVariable(string name, Expression expression) {
+			Name = name;
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.InitializedVariable; }
+		}
+	}
+	/// <summary>
+	/// A variable whose type comes from its initializer (var x = Expression).
+	/// </summary>
+	public class ImplicitVariable : Variable {
+		private Expression _Expression;
+		public ImplicitVariable(string name, Expression expression) {
+			Name = name;
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ImplicitVariable; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A parameter; In unless Direction says otherwise.
+	/// </summary>
+	public class Param : BaseVariable, IParameterElement {
+		private ArgumentDirection _Direction = ArgumentDirection.In;
+		public Param(string name) {
+			Name = name;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Parameter; }
+		}
+		public ArgumentDirection Direction {
+			get { return _Direction; }
+			set { _Direction = value; }
+		}
+		public bool IsOutParam { get { return _Direction == ArgumentDirection.Out; } }
+		public bool IsReferenceParam { get { return _Direction == ArgumentDirection.Ref; } }
+		/// <summary>
+		/// The method that declares this parameter; null for a lambda's.
+		/// </summary>
+		public Method GetParentMethod() {
+			return Parent as Method;
+		}
+		public bool IsOptional { get { return false; } }
+		public bool IsParamArray { get { return false; } }
+		public bool IsArgList { get { return false; } }
+		public virtual bool IsImplicit { get { return false; } }
+		public bool IsReturnedValue { get { return false; } }
+		ITypeReferenceExpression IHasType.Type { get { return MemberTypeReference as ITypeReferenceExpression; } }
+		void IParameterModifier.SetType(ITypeReferenceExpression type) {
+			MemberTypeReference = type as TypeReferenceExpression;
+		}
+	}
+	/// <summary>
+	/// A lambda parameter given without a type (x => ...); its type may be set once inferred.
+	/// </summary>
+	public class LambdaImplicitlyTypedParam : Param {
+		public LambdaImplicitlyTypedParam(string name)
+			: base(name) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.LambdaImplicitlyTypedParam; }
+		}
+		public override bool IsImplicit { get { return true; } }
+	}
+	public class ParameterCollection : LanguageElementCollectionBase, IParameterElementCollection {
+		public new Param this[int index] {
+			get { return (Param)base[index]; }
+			set { base[index] = value; }
+		}
+		IParameterElement IParameterElementCollection.this[int index] {
+			get { return this[index]; }
+		}
+		int IParameterElementCollection.IndexOf(IParameterElement e) {
+			return IndexOf(e);
+		}
+	}
+}
