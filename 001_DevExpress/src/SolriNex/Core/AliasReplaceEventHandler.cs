@@ -1,12 +1,5 @@
 namespace DevExpress.SolriNex.Core
 {
-    public enum AliasReplaceOption
-    {
-        aroDiscard,
-        aroKeep,
-        aroThrowException
-    }
-
     /// <summary>
     /// The handler must assign value before it returns.
     /// </summary>

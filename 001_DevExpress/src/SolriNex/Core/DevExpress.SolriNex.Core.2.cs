@@ -138,12 +138,6 @@ namespace DevExpress.SolriNex.Core {
     public interface IActionControls {
         IEnumerable<Control> GetControls();
     }
-    public interface IAlias {
-        string Name { get; }
-        string Value { get; }
-        string Description { get; }
-        string[] Extras { get; }
-    }
     /// <summary>
     /// Every callback receives an ISynchronizeInvoke so a listener can marshal its work onto the
     /// thread that owns its UI. OnStop and OnAbort are separate endings: only OnStop delivers the

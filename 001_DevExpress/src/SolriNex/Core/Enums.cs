@@ -268,14 +268,6 @@ namespace DevExpress.SolriNex.Core
 		MultipleLines
 	}
 
-	public enum SelectionChangedReason
-	{
-		Unknown,
-		MouseClick,
-		TextChange,
-		KeyboardNavigation
-	}
-
 	internal enum SettingsFileType
 	{
 		BIN,
