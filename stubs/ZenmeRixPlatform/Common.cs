@@ -37,13 +37,50 @@ namespace DevExpress.SolriNex.Common
         }
     }
 
-    public static class ZenmeRixPaths
+    /// <summary>
+    /// The platform's folders: the user's (ZenmeRix under the application data folder) and the
+    /// installed one beside the platform's assembly; each has its Settings folder.
+    /// </summary>
+    public class ZenmeRixPaths
     {
+        private const string STR_Settings = "Settings";
         private static IDXInfoProvider _Provider;
+        private static readonly ZenmeRixPaths _Instance = new ZenmeRixPaths();
 
         public static void SetDXInfoProvider(IDXInfoProvider provider)
         {
             _Provider = provider;
+        }
+
+        public static ZenmeRixPaths GetInstance()
+        {
+            return _Instance;
+        }
+
+        /// <summary>
+        /// The user's file when it is there, else the installed one.
+        /// </summary>
+        public string GetSettingsReadPath(string fileName)
+        {
+            string userFile = GetSettingsWritePath(fileName);
+            if (System.IO.File.Exists(userFile))
+                return userFile;
+            return System.IO.Path.Combine(SettingsInstallPath, fileName);
+        }
+
+        public string GetSettingsWritePath(string fileName)
+        {
+            return System.IO.Path.Combine(System.IO.Path.Combine(UserPath, STR_Settings), fileName);
+        }
+
+        public string UserPath
+        {
+            get { return System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ZenmeRix"); }
+        }
+
+        public string SettingsInstallPath
+        {
+            get { return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(typeof(ZenmeRixPaths).Assembly.Location), STR_Settings); }
         }
     }
 

@@ -1,0 +1,84 @@
+// Stand-in for the vendor platform's common base types under the plug-in core (001): the causes
+// of starting and stopping, the disposable base, the platform exception, the settings-storage
+// contract and the color text of the settings files.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Runtime.Serialization;
+
+namespace DevExpress.SolriNex.Common
+{
+    public enum InitializeCause
+    {
+        HostStartup,
+        UserLoad,
+        Connection,
+        Load
+    }
+
+    public enum FinalizeCause
+    {
+        HostShutdown,
+        UserUnload,
+        Unload
+    }
+
+    /// <summary>
+    /// The dispose pattern: Dispose calls Dispose(true) once.
+    /// </summary>
+    public abstract class DisposableObject : IDisposable
+    {
+        private bool _IsDisposed;
+
+        protected virtual void Dispose(bool disposing)
+        {
+        }
+
+        public void Dispose()
+        {
+            if (_IsDisposed)
+                return;
+            Dispose(true);
+            _IsDisposed = true;
+            GC.SuppressFinalize(this);
+        }
+
+        public bool IsDisposed
+        {
+            get { return _IsDisposed; }
+        }
+    }
+
+    [Serializable]
+    public class ZenmeRixException : Exception
+    {
+        public ZenmeRixException() : base() { }
+        public ZenmeRixException(string message) : base(message) { }
+        public ZenmeRixException(string message, Exception innerException) : base(message, innerException) { }
+        protected ZenmeRixException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+    }
+
+    /// <summary>
+    /// A page of settings as the code model reads and writes it.
+    /// </summary>
+    public interface IDecoupledStorage
+    {
+        bool ReadBoolean(string section, string key, bool defaultValue);
+        void WriteBoolean(string section, string key, bool value);
+    }
+}
+
+namespace DevExpress.SolriNex.Drawing
+{
+    public static class GraphicUtilities
+    {
+        /// <summary>
+        /// The color's name when it has one, else its components, as System.Drawing's converter
+        /// writes and reads them.
+        /// </summary>
+        public static string ColorToString(Color color)
+        {
+            return TypeDescriptor.GetConverter(typeof(Color)).ConvertToString(color);
+        }
+    }
+}
