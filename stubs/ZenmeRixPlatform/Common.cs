@@ -10,7 +10,15 @@ namespace DevExpress.SolriNex.Common
     public enum ImageType
     {
         Ok,
-        Error
+        Error,
+        Warning,
+        Exclamation,
+        Active,
+        Cancel,
+        Confirmed,
+        Search,
+        Success,
+        TimerHourglass
     }
 
     public static class WarningDialog

@@ -60,7 +60,7 @@ namespace DevExpress.SolriNex.Diagnostics.Internal
 
 namespace DevExpress.SolriNex.Diagnostics.Core
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendMsg(DevExpress.SolriNex.Common.ImageType image, string format, params object[] args)
         {
@@ -81,7 +81,7 @@ namespace DevExpress.SolriNex.Diagnostics.Core
 
 namespace DevExpress.SolriNex.Diagnostics.Menus
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendErrorWithStackTrace(string format, params object[] args)
         {
