@@ -1,6 +1,6 @@
-// Stand-in for the vendor platform's common base types under the plug-in core (001): the causes
-// of starting and stopping, the disposable base, the platform exception, the settings-storage
-// contract and the color text of the settings files.
+// Stand-in for the vendor platform's common base types under the plug-in core (001): the
+// disposable base, the platform exception, the settings-storage contract and the color text of
+// the settings files.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -8,21 +8,6 @@ using System.Runtime.Serialization;
 
 namespace DevExpress.SolriNex.Common
 {
-    public enum InitializeCause
-    {
-        HostStartup,
-        UserLoad,
-        Connection,
-        Load
-    }
-
-    public enum FinalizeCause
-    {
-        HostShutdown,
-        UserUnload,
-        Unload
-    }
-
     /// <summary>
     /// The dispose pattern: Dispose calls Dispose(true) once.
     /// </summary>

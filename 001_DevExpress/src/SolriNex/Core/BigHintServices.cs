@@ -16,7 +16,7 @@ namespace DevExpress.SolriNex.Core {
     /// A failure while reading options or initializing the hint manager is logged and not rethrown,
     /// so the service still reports itself initialized; fields not yet read keep false.
     /// </summary>
-    protected internal override void InitializeService(DevExpress.SolriNex.Common.InitializeCause cause) {
+    protected internal override void InitializeService(InitializeCause cause) {
       try {
         using (DecoupledStorage storage = SolriNex.Options.GetStorage("Hinting", "Big Hints")) {
           Enabled = storage.ReadBoolean("Preferences", "Enabled", true);
@@ -30,7 +30,7 @@ namespace DevExpress.SolriNex.Core {
       }
       Log.SendMsg("BigHintsServices is initialized.");
     }
-    protected internal override void FinalizeService(DevExpress.SolriNex.Common.FinalizeCause cause) {
+    protected internal override void FinalizeService(FinalizeCause cause) {
       base.FinalizeService(cause);
       Log.SendMsg("BigHintsServices is finalized.");
     }

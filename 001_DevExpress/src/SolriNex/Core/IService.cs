@@ -1,5 +1,3 @@
-using DevExpress.SolriNex.Common;
-
 namespace DevExpress.SolriNex.Core
 {
     /// <summary>
