@@ -1,6 +1,5 @@
 // Stand-in for the vendor platform's common base types under the plug-in core (001): the
-// disposable base, the platform exception, the settings-storage contract and the color text of
-// the settings files.
+// disposable base, the platform exception and the color text of the settings files.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -41,15 +40,6 @@ namespace DevExpress.SolriNex.Common
         public ZenmeRixException(string message) : base(message) { }
         public ZenmeRixException(string message, Exception innerException) : base(message, innerException) { }
         protected ZenmeRixException(SerializationInfo info, StreamingContext context) : base(info, context) { }
-    }
-
-    /// <summary>
-    /// A page of settings as the code model reads and writes it.
-    /// </summary>
-    public interface IDecoupledStorage
-    {
-        bool ReadBoolean(string section, string key, bool defaultValue);
-        void WriteBoolean(string section, string key, bool value);
     }
 }
 

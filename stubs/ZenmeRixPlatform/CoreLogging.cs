@@ -11,31 +11,38 @@ namespace DevExpress.SolriNex.Diagnostics.Core
         {
             LogWriter.Write("Core", "Message", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Core", "Error", format, args);
         }
+
         public static void SendWarning(string format, params object[] args)
         {
             LogWriter.Write("Core", "Warning", format, args);
         }
+
         public static void SendWarningWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Core", "Warning", format, args);
         }
+
         public static void SendStackTrace(DevExpress.SolriNex.Common.ImageType image, string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Core", image.ToString(), format, args);
         }
+
         public static void SendExceptionSync(Exception e)
         {
             LogWriter.WriteException("Core", string.Empty, e);
         }
+
         public static void Enter(string format, params object[] args)
         {
             LogWriter.Write("Core", "Enter", format, args);
             Trace.Indent();
         }
+
         public static void Exit()
         {
             Trace.Unindent();
@@ -46,6 +53,7 @@ namespace DevExpress.SolriNex.Diagnostics.Core
             Trace.Unindent();
             LogWriter.Write("Core", "Exit", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Core", string.Empty, e);
@@ -55,21 +63,18 @@ namespace DevExpress.SolriNex.Diagnostics.Core
 
 namespace DevExpress.SolriNex.Diagnostics.General
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendErrorWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("General", "Error", format, args);
-        }
-        public static void SendException(Exception e)
-        {
-            LogWriter.WriteException("General", string.Empty, e);
         }
 
         public static void SendException(string message, Exception e)
         {
             LogWriter.WriteException("General", message, e);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("General", "Error", format, args);
@@ -85,6 +90,7 @@ namespace DevExpress.SolriNex.Diagnostics.Templates
         {
             LogWriter.WriteWithStackTrace("Templates", "Error", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Templates", string.Empty, e);
@@ -94,6 +100,7 @@ namespace DevExpress.SolriNex.Diagnostics.Templates
         {
             LogWriter.WriteException("Templates", message, e);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Templates", "Error", format, args);
@@ -109,18 +116,22 @@ namespace DevExpress.SolriNex.Diagnostics.Events
         {
             LogWriter.Write("Events", "Message", format, args);
         }
+
         public static void SendErrorWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Events", "Error", format, args);
         }
+
         public static void SendWarning(string format, params object[] args)
         {
             LogWriter.Write("Events", "Warning", format, args);
         }
+
         public static void SendWarningWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Events", "Warning", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Events", string.Empty, e);
@@ -130,11 +141,13 @@ namespace DevExpress.SolriNex.Diagnostics.Events
         {
             LogWriter.WriteException("Events", message, e);
         }
+
         public static void Enter(string format, params object[] args)
         {
             LogWriter.Write("Events", "Enter", format, args);
             Trace.Indent();
         }
+
         public static void Exit()
         {
             Trace.Unindent();
@@ -145,6 +158,7 @@ namespace DevExpress.SolriNex.Diagnostics.Events
             Trace.Unindent();
             LogWriter.Write("Events", "Exit", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Events", "Error", format, args);
@@ -165,15 +179,18 @@ namespace DevExpress.SolriNex.Diagnostics.Documents
         {
             LogWriter.WriteException("Documents", message, e);
         }
+
         public static void SendErrorWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Documents", "Error", format, args);
         }
+
         public static void Enter(string format, params object[] args)
         {
             LogWriter.Write("Documents", "Enter", format, args);
             Trace.Indent();
         }
+
         public static void Exit()
         {
             Trace.Unindent();
@@ -184,18 +201,22 @@ namespace DevExpress.SolriNex.Diagnostics.Documents
             Trace.Unindent();
             LogWriter.Write("Documents", "Exit", format, args);
         }
+
         public static void SendMsg(string format, params object[] args)
         {
             LogWriter.Write("Documents", "Message", format, args);
         }
+
         public static void SendWarning(string format, params object[] args)
         {
             LogWriter.Write("Documents", "Warning", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Documents", "Error", format, args);
         }
+
         public static void SendWarningWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Documents", "Warning", format, args);
@@ -211,6 +232,7 @@ namespace DevExpress.SolriNex.Diagnostics.Messages
         {
             LogWriter.WriteWithStackTrace("Messages", "Error", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Messages", string.Empty, e);
@@ -220,6 +242,7 @@ namespace DevExpress.SolriNex.Diagnostics.Messages
         {
             LogWriter.WriteException("Messages", message, e);
         }
+
         public static void SendStackTrace(DevExpress.SolriNex.Common.ImageType image, string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Messages", image.ToString(), format, args);
@@ -235,15 +258,18 @@ namespace DevExpress.SolriNex.Diagnostics.TextViews
         {
             LogWriter.WriteWithStackTrace("TextViews", "Error", format, args);
         }
+
         public static void SendMsg(string format, params object[] args)
         {
             LogWriter.Write("TextViews", "Message", format, args);
         }
+
         public static void Enter(string format, params object[] args)
         {
             LogWriter.Write("TextViews", "Enter", format, args);
             Trace.Indent();
         }
+
         public static void Exit()
         {
             Trace.Unindent();
@@ -254,14 +280,17 @@ namespace DevExpress.SolriNex.Diagnostics.TextViews
             Trace.Unindent();
             LogWriter.Write("TextViews", "Exit", format, args);
         }
+
         public static void SendWarning(string format, params object[] args)
         {
             LogWriter.Write("TextViews", "Warning", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("TextViews", "Error", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("TextViews", string.Empty, e);
@@ -282,14 +311,17 @@ namespace DevExpress.SolriNex.Diagnostics.Commands
         {
             LogWriter.Write("Commands", "Message", format, args);
         }
+
         public static void SendWarningWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("Commands", "Warning", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Commands", "Error", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Commands", string.Empty, e);
@@ -310,14 +342,17 @@ namespace DevExpress.SolriNex.Diagnostics.Wizards
         {
             LogWriter.Write("Wizards", "Warning", format, args);
         }
+
         public static void SendMsg(string format, params object[] args)
         {
             LogWriter.Write("Wizards", "Message", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("Wizards", "Error", format, args);
         }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Wizards", string.Empty, e);
@@ -356,19 +391,23 @@ namespace DevExpress.ZenmeRix.Diagnostics.TextBuffers
         {
             LogWriter.WriteWithStackTrace("TextBuffers", "Error", format, args);
         }
+
         public static void SendWarningWithStackTrace(string format, params object[] args)
         {
             LogWriter.WriteWithStackTrace("TextBuffers", "Warning", format, args);
         }
+
         public static void SendError(string format, params object[] args)
         {
             LogWriter.Write("TextBuffers", "Error", format, args);
         }
+
         public static void Enter(string format, params object[] args)
         {
             LogWriter.Write("TextBuffers", "Enter", format, args);
             Trace.Indent();
         }
+
         public static void Exit()
         {
             Trace.Unindent();
