@@ -1,0 +1,6 @@
+using System;
+
+namespace DevExpress.SolriNex.UserControls {
+	public class WebBrowserElementEventArgs : EventArgs {
+	}
+}
