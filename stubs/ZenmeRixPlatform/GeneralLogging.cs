@@ -4,7 +4,7 @@ using System;
 
 namespace DevExpress.SolriNex.Diagnostics.General
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendException(Exception e)
         {

@@ -1,0 +1,59 @@
+// Stand-in for the vendor platform's common base types under the plug-in core (001): the
+// disposable base, the platform exception and the color text of the settings files.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Runtime.Serialization;
+
+namespace DevExpress.SolriNex.Common
+{
+    /// <summary>
+    /// The dispose pattern: Dispose calls Dispose(true) once.
+    /// </summary>
+    public abstract class DisposableObject : IDisposable
+    {
+        private bool _IsDisposed;
+
+        protected virtual void Dispose(bool disposing)
+        {
+        }
+
+        public void Dispose()
+        {
+            if (_IsDisposed)
+                return;
+            Dispose(true);
+            _IsDisposed = true;
+            GC.SuppressFinalize(this);
+        }
+
+        public bool IsDisposed
+        {
+            get { return _IsDisposed; }
+        }
+    }
+
+    [Serializable]
+    public class ZenmeRixException : Exception
+    {
+        public ZenmeRixException() : base() { }
+        public ZenmeRixException(string message) : base(message) { }
+        public ZenmeRixException(string message, Exception innerException) : base(message, innerException) { }
+        protected ZenmeRixException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+    }
+}
+
+namespace DevExpress.SolriNex.Drawing
+{
+    public static class GraphicUtilities
+    {
+        /// <summary>
+        /// The color's name when it has one, else its components, as System.Drawing's converter
+        /// writes and reads them.
+        /// </summary>
+        public static string ColorToString(Color color)
+        {
+            return TypeDescriptor.GetConverter(typeof(Color)).ConvertToString(color);
+        }
+    }
+}
