@@ -8,6 +8,7 @@ using DevExpress.SolriNex.Menus;
 using DevExpress.SolriNex.Diagnostics.Commands;
 using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Core.Design;
+using TextEditor = DevExpress.SolriNex.Core.Design.TextEditor;
 using DevExpress.VisualStudio;
 using DevExpress.VisualStudio.Interop;
 using EnvDTE80;

@@ -17,6 +17,11 @@ namespace DevExpress.SolriNex.Core {
     using System.Windows.Forms;
     using System.Drawing;
     using EnvDTE;
+    // The parse tree's Expression, and the GDI values the painting members take.
+    using Expression = DevExpress.SolriNex.StructuralParser.Expression;
+    using Point = System.Drawing.Point;
+    using Color = System.Drawing.Color;
+    using Size = System.Drawing.Size;
 
     public delegate void FeatureInvokedEventHandler(FeatureInvokedEventArgs ea);
     public delegate void FileChangedEventHandler(FileChangedEventArgs ea);

@@ -6,6 +6,7 @@ namespace DevExpress.SolriNex.Core {
 	using System.ComponentModel;
 
 	using EnvDTE;
+	using Expression = DevExpress.SolriNex.StructuralParser.Expression;
 
 	using DevExpress.SolriNex.StructuralParser;
 	using DevExpress.SolriNex.PlugInCore;

@@ -12,6 +12,7 @@ using System.Globalization;
 using Microsoft.Win32;
 using VSDte = System.Object;
 using EnvDTE;
+using Expression = DevExpress.SolriNex.StructuralParser.Expression;
 using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Diagnostics.Core;
 using DevExpress.SolriNex.StructuralParser;

@@ -10,6 +10,7 @@ namespace DevExpress.SolriNex.Core {
     using Microsoft.VisualStudio.TextManager.Interop;
     using DevExpress.ZenmeRix.Platform;
     using EnvDTE;
+    using Expression = DevExpress.SolriNex.StructuralParser.Expression;
     using DevExpress.ZenmeRix.Threading;
     using DevExpress.ZenmeRix.Common;
     using System.ComponentModel;
