@@ -49,8 +49,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public static readonly Point Empty = new Point(double.NaN, double.NaN);
         public static readonly Point Zero = new Point(0, 0);
 
-        private readonly Coordinate _X;
-        private readonly Coordinate _Y;
+        private Coordinate _X;
+        private Coordinate _Y;
 
         public Point(Coordinate x, Coordinate y)
         {
@@ -84,6 +84,12 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
             double x = dx * cosinus + dy * sinus;
             double y = -dx * sinus + dy * cosinus;
             return new Point(x * multiplier + X, y * multiplier + Y);
+        }
+
+        public void Offset(Point delta)
+        {
+            _X = X + delta.X;
+            _Y = Y + delta.Y;
         }
 
         public Point Rotate(Point point, double deltaRotation)
