@@ -52,15 +52,14 @@ namespace DevExpress.ZenmeRix.Undo
 	}
 
 	/// <summary>
-	/// Undo or redo of the actions about to run; Cancel stops the host's command.
+	/// Undo or redo of some actions of an undo manager.
 	/// </summary>
-	public class UndoRedoActionExecutingEventArgs : EventArgs
+	public abstract class UndoRedoActionsEventArgs : EventArgs
 	{
 		private readonly IUndoManager _UndoManager;
 		private readonly IUndoRedoAction[] _Actions;
-		private bool _Cancel;
 
-		public UndoRedoActionExecutingEventArgs(IUndoManager undoManager, IUndoRedoAction[] actions)
+		protected UndoRedoActionsEventArgs(IUndoManager undoManager, IUndoRedoAction[] actions)
 		{
 			_UndoManager = undoManager;
 			_Actions = actions;
@@ -74,6 +73,19 @@ namespace DevExpress.ZenmeRix.Undo
 		public IUndoRedoAction[] Actions
 		{
 			get { return _Actions; }
+		}
+	}
+
+	/// <summary>
+	/// Undo or redo of the actions about to run; Cancel stops the host's command.
+	/// </summary>
+	public class UndoRedoActionExecutingEventArgs : UndoRedoActionsEventArgs
+	{
+		private bool _Cancel;
+
+		public UndoRedoActionExecutingEventArgs(IUndoManager undoManager, IUndoRedoAction[] actions)
+			: base(undoManager, actions)
+		{
 		}
 
 		public bool Cancel
@@ -86,25 +98,11 @@ namespace DevExpress.ZenmeRix.Undo
 	/// <summary>
 	/// Undo or redo of the actions that a handler cancelled.
 	/// </summary>
-	public class UndoRedoActionCancelledEventArgs : EventArgs
+	public class UndoRedoActionCancelledEventArgs : UndoRedoActionsEventArgs
 	{
-		private readonly IUndoManager _UndoManager;
-		private readonly IUndoRedoAction[] _Actions;
-
 		public UndoRedoActionCancelledEventArgs(IUndoManager undoManager, IUndoRedoAction[] actions)
+			: base(undoManager, actions)
 		{
-			_UndoManager = undoManager;
-			_Actions = actions;
-		}
-
-		public IUndoManager UndoManager
-		{
-			get { return _UndoManager; }
-		}
-
-		public IUndoRedoAction[] Actions
-		{
-			get { return _Actions; }
 		}
 	}
 
