@@ -35,15 +35,15 @@ Public Class IndexReferData
 		Current = 0		' 현행법령
 		Other = 1			' 삭제법령, 이력법령
 		' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-		[BASE_VIEW]
-		[LAW]
-		[ORHER_LAW]
-		[OtherLaw]
-		[THIS]
-		[fromOtherLaw]
-		[refer]
-		[request]
-		[시행법령]
+		[LAW]			' 다른 법령을 인용
+		[THIS]			' 이 법령을 인용
+		[BASE_VIEW] = THIS
+		[ORHER_LAW] = LAW
+		[OtherLaw] = LAW
+		[fromOtherLaw] = LAW
+		[refer] = LAW
+		[request] = THIS
+		[시행법령] = LAW
 	End Enum
 
 	''' <summary>

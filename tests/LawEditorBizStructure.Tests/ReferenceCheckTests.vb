@@ -25,6 +25,20 @@ Public Class ReferenceCheckTests
     End Sub
 
     <Fact>
+    Public Sub CitationsOfOtherLawsAreListedForTheCitingArticleSearch()
+        Dim core As New RevCoreData()
+        Dim parts As List(Of LawPart) = ParseBody(core, LawWorkDetType.ModifiedJoMun, Title, Jo1, "제2조(다른 법) 「도서관법」 제3조와 제1조에 따른다.")
+        Dim references As New List(Of IndexReferData)
+
+        Dim checker As New ReferenceContentsChecker(New LawViewMainLawData(), LawViewType.View)
+        checker.getReferContentsList(references, Title, parts, Nothing)
+        Dim cited = checker.getReferList(references, IndexReferData.ReferLawType.fromOtherLaw)
+
+        Assert.Equal({"도서관법"}, cited.Select(Function(r) r.law_name_ori))
+        Assert.Equal("「도서관법」 제3조", cited(0).refer_index)
+    End Sub
+
+    <Fact>
     Public Sub AbbreviationsMapToTheLawNamedBeforeThem()
         Dim duplicates As New List(Of String)
         Dim abbreviations = ReferenceContentsChecker.makesAbbressiveDictionaries(
