@@ -140,6 +140,9 @@ Partial Public Class uContentsDetailSearch
             Me.gv_noResultMessage.Font = New System.Drawing.Font("굴림", 14)
             Me.gv_noResultMessage.ForeColor = System.Drawing.Color.Red
             requestForm_gv.Controls.Add(Me.gv_noResultMessage)
+            ' Mono's InvokeRequired is False for a control without a handle: the hidden label gets
+            ' its handle with its host's, on the window's thread, for setLabelVisable to invoke on.
+            AddHandler requestForm_gv.HandleCreated, Sub(sender, e) Me.gv_noResultMessage.Handle.ToString()
             ' Keep the label above the grid on the host, hidden until a search returns no rows.
             Me.gv_noResultMessage.BringToFront()
             Me.gv_noResultMessage.Visible = False
