@@ -486,6 +486,7 @@ namespace DevExpress.XtraGrid.Views.Grid
     public class GridView : ColumnView
     {
         int lastFocused = GridControl.InvalidRowHandle, lastTop;
+        RichTextBox rtfReader;
         int rowHeight = -1, columnPanelRowHeight = -1;
         ScrollVisibility horzScroll = ScrollVisibility.Auto, vertScroll = ScrollVisibility.Auto;
 
@@ -605,6 +606,14 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
+            // A rich-text repository item shows the text of its RTF value.
+            if (e.RowIndex >= 0 && ColumnAt(e.ColumnIndex)?.ColumnEdit is RepositoryItemRichTextEdit && e.Value is string rtf && rtf.StartsWith("{\\rtf", StringComparison.Ordinal))
+            {
+                // Characters beyond ASCII go in as \uN escapes, which the WinForms RTF reader takes whatever its code page.
+                (rtfReader ??= new RichTextBox()).Rtf = System.Text.RegularExpressions.Regex.Replace(rtf, "[^\\x00-\\x7F]", m => "\\u" + (short)m.Value[0] + "?");
+                e.Value = rtfReader.Text.TrimEnd();
+                e.FormattingApplied = true;
+            }
             if (e.RowIndex < 0 || (RowStyle == null && RowCellStyle == null)) return;
             var look = new AppearanceObject();
             RowStyle?.Invoke(this, new RowStyleEventArgs(e.RowIndex, look));
