@@ -197,7 +197,7 @@ Class ITransUpdator
                         ' that case, as with a failed find, the insertion goes at the paragraph
                         ' end.
                         If tail_text.IndexOf(item.m_frhd_data.m_cont_data) > 0 Then
-                            If Me.inHwpCtrl.UtilHwp.findText(item.m_frhd_data.m_cont_data, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
+                            If Me.inHwpCtrl.UtilHwp.findText(item.m_frhd_data.m_cont_data, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") = True Then
                                 inHwpCtrl.UtilHwp.GetPos(revParaIndex, nParaIndex, nHeadIndex)
                                 inHwpCtrl.UtilHwp.MoveRight()
                                 inHwpCtrl.UtilHwp.MoveLeft()
@@ -291,7 +291,7 @@ Class ITransUpdator
                             ' findText searches forward from the paragraph start.
                             If cont_text.IndexOf(strTail) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
                                     inHwpCtrl.UtilHwp.Delete()
                                     Continue For
@@ -311,7 +311,7 @@ Class ITransUpdator
 
                             If cont_text.IndexOf(strTail) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
                                     inHwpCtrl.UtilHwp.Delete()
                                 End If
@@ -335,7 +335,7 @@ Class ITransUpdator
                             ' trimmed tail, but findText searches the untrimmed one.
                             If strTail.Trim.Length > 0 AndAlso cont_text.IndexOf(strTail.Trim) >= 0 Then
 
-                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                                If Me.inHwpCtrl.UtilHwp.findText(strTail, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
                                     inHwpCtrl.UtilHwp.Delete()
                                 End If
                             End If
@@ -777,7 +777,7 @@ PASS_jo_ho_di_hang:
 
                     Me.inHwpCtrl.UtilHwp.SetPos(nSameStartIndex, nFromParaIndex, nCurParaIndex)
 
-                    Do While Me.inHwpCtrl.UtilHwp.findText(curData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                    Do While Me.inHwpCtrl.UtilHwp.findText(curData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
                         nPrevIndex += 1
 
@@ -802,7 +802,7 @@ PASS_jo_ho_di_hang:
                             Me.inHwpCtrl.UtilHwp.InsertText(revData)
                             Me.inHwpCtrl.UtilHwp.SetPos(nLastNParaIndex, nFindParaIndex, nFindPosIndex)
 
-                            If Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                            If Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
                                 Me.inHwpCtrl.UtilHwp.setFontColor(LawComGlobal.cRevColorMod, "", False)
                             End If
 
@@ -834,7 +834,7 @@ PASS_jo_ho_di_hang:
                             ' nTxtOffset is the column just after the inserted text, e.g. a start
                             ' of 19 plus a 7-character revised text gives 26.
                             nTxtOffset = nFindPosIndex + revData.Length
-                            If Not Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+                            If Not Me.inHwpCtrl.UtilHwp.findText(revData, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
                                 Exit Do
                             End If
 
@@ -1259,7 +1259,7 @@ PASS_RTRNDATA:
                     revHwp.UtilHwp.MoveParaEnd()
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
-                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
                     revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
                 Else
 
@@ -1307,7 +1307,7 @@ PASS_RTRNDATA:
                     revHwp.UtilHwp.MoveParaEnd()
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
-                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                    revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
                     revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
 
                 End If
@@ -1379,24 +1379,24 @@ PASS_RTRNDATA:
 
         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
-        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
 
         '신구개정 비교표에서 호번호 개정  (호번호) (소제목) 한경우에 대한 처리 
-        If Not reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+        If Not reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
             reqHwpCtrl.UtilHwp.SetPos(ahead, apos, aposition)
             Dim cont_text As String = reqHwpCtrl.UtilHwp.GetParaText(-1)
 
             If RevPartArea = LawRevPartArea.ArticleHead OrElse RevPartArea = LawRevPartArea.ArticleHangHead Then
                 Dim headString As String = UtilString.splitForeTailText(cont_text, True)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
             ElseIf RevPartArea = LawRevPartArea.ArticleHangTail OrElse RevPartArea = LawRevPartArea.ArticleTail Or RevPartArea = LawRevPartArea.KryParaHangHead Or RevPartArea = LawRevPartArea.KryParaHangTail Then
 
                 Dim tailString As String = UtilString.splitForeTailText(cont_text, False)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
             End If
 
@@ -1435,7 +1435,7 @@ PASS_RTRNDATA:
 
         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
-        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+        bFind = reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
         If Not bFind Then
 
@@ -1445,13 +1445,13 @@ PASS_RTRNDATA:
             If RevPartArea = LawRevPartArea.ArticleHead OrElse RevPartArea = LawRevPartArea.ArticleHangHead Then
                 Dim headString As String = UtilString.splitForeTailText(cont_text, True)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(headString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
             ElseIf RevPartArea = LawRevPartArea.ArticleHangTail OrElse RevPartArea = LawRevPartArea.ArticleTail Or RevPartArea = LawRevPartArea.KryParaHangHead Or RevPartArea = LawRevPartArea.KryParaHangTail Then
 
                 Dim tailString As String = UtilString.splitForeTailText(cont_text, False)
 
-                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                bFind = reqHwpCtrl.UtilHwp.findText(tailString, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
 
             End If
 
@@ -1540,7 +1540,7 @@ PASS_RTRNDATA:
                     reqHwpCtrl.UtilHwp.MoveParaEnd()
                     reqHwpCtrl.UtilHwp.InsertText(insertText)
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
-                    reqHwpCtrl.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                    reqHwpCtrl.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
                     reqHwpCtrl.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
                     reqHwpCtrl.UtilHwp.SelectText(apos, aposition, apos, fc)
                 End If
@@ -1578,7 +1578,7 @@ PASS_RTRNDATA:
         End If
 
         If Not revPart.m_indx_symb Is Nothing AndAlso revPart.m_indx_symb.Length > 0 AndAlso revPart.m_is_indx_symb_prn = True _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
@@ -1603,7 +1603,7 @@ PASS_RTRNDATA:
                         End If
 
                     End If
-                    If reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") = True Then
+                    If reqHwpCtrl.UtilHwp.findText(revPart.m_indx_symb, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") = True Then
                         reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
                         reqHwpCtrl.UtilHwp.Cancel()
@@ -1627,14 +1627,14 @@ PASS_RTRNDATA:
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 
         ElseIf Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_conn_lawi.m_ctxt_cont Is Nothing AndAlso revPart.m_conn_lawi.m_ctxt_cont.Trim.Length > 0 _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
             reqHwpCtrl.UtilHwp.Delete()
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 
         ElseIf Not revPart.m_ctxt_cont Is Nothing AndAlso revPart.m_ctxt_cont.Trim.Length > 0 _
-            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+            AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_ctxt_cont.Trim, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
             reqHwpCtrl.UtilHwp.Delete()
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
@@ -1643,7 +1643,7 @@ PASS_RTRNDATA:
         ElseIf revPart.m_is_indx_symb_prn = False AndAlso revPart.m_indx_type = LawPartType.HA AndAlso revPart.m_item_mno = 1 Then
             Dim tailText As String = reqHwpCtrl.UtilHwp.GetParaText(-1)
 
-            If Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_indx_else Is Nothing AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_indx_else, UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "") Then
+            If Not revPart.m_conn_lawi Is Nothing AndAlso Not revPart.m_indx_else Is Nothing AndAlso reqHwpCtrl.UtilHwp.findText(revPart.m_conn_lawi.m_indx_else, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
 
             Else
                 ' ']' is tried before ')', then a space, each only past column 0, e.g. "[A] text"

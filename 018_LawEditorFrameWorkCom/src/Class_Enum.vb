@@ -79,25 +79,20 @@ Public Enum LawMainDataWorkType
 	[DeputyData]
 	[GOBUpdate]
 	[HYANGGYE]
-	[KLawWork]
 	[LAW]
 	[LAWDOCUMENT]
 	[LAW_BODY]
 	[LAW_ETC]
 	[Law3X]
 	[Main]
-	[MainData]
 	[Maintenance]
-	[Make_Ad_Optional]
 	[MeregeLawDoc]
 	[NewCompare]
 	[NewDoc]
-	[NewWork]
 	[No]
 	[Normal]
 	[ORIGIN]
 	[ORIGINAL]
-	[PCLoadWork]
 	[Proposer]
 	[REV_CMD]
 	[RealMaster]
@@ -144,6 +139,11 @@ Public Enum LawMainDataWorkType
 	[법령안] = Plan
 	[WorkTypeNewPLAN] = Plan
 	[LAW_FILE] = File
+	[KLawWork] = 0
+	[PCLoadWork] = 1
+	[NewWork] = 2
+	[MainData] = LAW
+	[Make_Ad_Optional] = LAW
 End Enum
 
 Public Enum LawTopType
@@ -198,8 +198,6 @@ Public Enum LawTopType
 	[자치법규] = ADR
 	[법률] = Law
 	[법률Val] = Law
-	[대통령령] = Law
-	[총리부령] = Law
 	[DECREE] = Law
 	[Act] = Law
 	[NATIONAL] = Law
@@ -212,8 +210,10 @@ Public Enum LawTopType
 	[LOCAL] = ADR
 	[LOCAL_LAW] = ADR
 	[LOCALREGULATION_2] = ADR
-	[orinance] = ADR
 	[RECALCD_3] = ETC
+	[대통령령] = 35
+	[총리부령] = 36
+	[orinance] = AL
 End Enum
 
 Public Enum LawType
@@ -427,7 +427,6 @@ Public Enum LawWorkDetType
 	[AUTO] = ModifiedJoMun
 	[AdType] = ModifiedJoMun
 	[AdminLaw] = ModifiedJoMun
-	[All] = ModifiedJoMun
 	[AttachedTable] = ModifiedJoMun
 	[AttachedTableDoc] = ModifiedJoMun
 	[BEFORE] = OriginalJoMun
@@ -453,10 +452,8 @@ Public Enum LawWorkDetType
 	[Change] = ModifiedJoMun
 	[CheckHwpData] = ModifiedJoMun
 	[CheckWord] = ModifiedJoMun
-	[CompareAnn] = CompareTable
 	[Context] = ModifiedJoMun
 	[ContextApplyStyle] = ModifiedJoMun
-	[Ctrl] = ModifiedJoMun
 	[CurLaw] = OriginalJoMun
 	[DETAIL] = ModifiedJoMun
 	[DOC_ADD_NEW] = ModifiedJoMun
@@ -496,13 +493,6 @@ Public Enum LawWorkDetType
 	[JUMUN_HTML] = ModifiedJoMun
 	[JUMUN_HWP] = ModifiedJoMun
 	[KD1] = ModifiedJoMun
-	[KaiseiAnn] = RevisionCommand
-	[KaiseiAnn2] = RevisionCommand
-	[KaiseiKijiAll] = RevisionCommand
-	[KaiseiKijiGou] = RevisionCommand
-	[KaiseiKijiJo] = RevisionCommand
-	[KaiseiKijiKou] = RevisionCommand
-	[Khm] = ModifiedJoMun
 	[LAW_BON] = ModifiedJoMun
 	[LAW_NOM] = ModifiedJoMun
 	[LINE] = ModifiedJoMun
@@ -513,7 +503,6 @@ Public Enum LawWorkDetType
 	[LawBon] = ModifiedJoMun
 	[LawExplain] = LawContentPlan
 	[LawModify] = ModifiedJoMun
-	[LawOriginal] = OriginalJoMun
 	[LawPureMiyong] = OriginalJoMun
 	[LawTotal] = ModifiedJoMun
 	[ListOrgHonbun] = OriginalJoMun
@@ -554,7 +543,6 @@ Public Enum LawWorkDetType
 	[OriginalView] = OriginalJoMun
 	[PAGE_REASON] = LawContentPlan
 	[PG_IP] = LawContentPlan
-	[PG_RE] = LawContentPlan
 	[PLAIN_DATA] = ModifiedJoMun
 	[PLAN_CON] = LawContentPlan
 	[PLAN_REV] = LawContentPlan
@@ -564,7 +552,6 @@ Public Enum LawWorkDetType
 	[PlainData] = ModifiedJoMun
 	[Plan] = LawContentPlan
 	[Promlgation] = LawContentPlan
-	[REV] = ModifiedJoMun
 	[REVCONT] = RevisionCommand
 	[REVISION_DATA] = ModifiedJoMun
 	[REVISION_LAW] = ModifiedJoMun
@@ -574,7 +561,6 @@ Public Enum LawWorkDetType
 	[RevContLaw] = RevisionCommand
 	[RevCurrent] = OriginalJoMun
 	[RevEtc] = ModifiedJoMun
-	[RevHistory] = ModifiedJoMun
 	[RevLaw] = ModifiedJoMun
 	[RevOrgData] = OriginalJoMun
 	[Revdat] = RevisionCommand
@@ -589,9 +575,6 @@ Public Enum LawWorkDetType
 	[SUBCMT] = ModifiedJoMun
 	[SUPPORT] = ModifiedJoMun
 	[Sentence] = ModifiedJoMun
-	[Split] = ModifiedJoMun
-	[Standard] = ModifiedJoMun
-	[Sub] = ModifiedJoMun
 	[TAB_GANJUP] = ModifiedJoMun
 	[TAB_JO_LIST] = ModifiedJoMun
 	[TARGET_LAW] = ModifiedJoMun
@@ -606,7 +589,6 @@ Public Enum LawWorkDetType
 	[WORKINGDATA] = ModifiedJoMun
 	[WorkEasyLaw] = ModifiedJoMun
 	[WorkNewHWP] = ModifiedJoMun
-	[aryNumChapter] = ModifiedJoMun
 	[content] = ModifiedJoMun
 	[lsb] = ModifiedJoMun
 	[orgData] = OriginalJoMun
@@ -619,9 +601,7 @@ Public Enum LawWorkDetType
 	[단연결장案] = ModifiedJoMun
 	[법편집] = ModifiedJoMun
 	[변경GLP] = ModifiedJoMun
-	[별표] = ModifiedJoMun
 	[본칙연혁案] = ModifiedJoMun
-	[부칙] = ModifiedJoMun
 	[신구조문대비표] = CompareTable
 	[연혁案] = ModifiedJoMun
 	[원문] = OriginalJoMun
@@ -630,10 +610,30 @@ Public Enum LawWorkDetType
 	[제개정이유案] = LawContentPlan
 	[조문] = ModifiedJoMun
 	[최초입법예고전문] = ModifiedJoMun
-	[표] = ModifiedJoMun
 	[현행] = OriginalJoMun
 	[현행법령] = OriginalJoMun
-	[화면전환] = ModifiedJoMun
+	[Ctrl] = OriginalJoMun
+	[Sub] = ModifiedJoMun
+	[Rev] = RevisionCommand
+	[Split] = CompareTable
+	[All] = LawContentPlan
+	[CompareAnn] = RevisionCommand
+	[KaiseiAnn] = 7
+	[KaiseiAnn2] = 8
+	[KaiseiKijiAll] = 9
+	[KaiseiKijiGou] = 10
+	[KaiseiKijiJo] = 11
+	[KaiseiKijiKou] = 12
+	[Khm] = 13
+	[aryNumChapter] = 14
+	[LawOriginal] = LawContentPlan
+	[RevHistory] = 15
+	[표] = CompareTable
+	[부칙] = 16
+	[별표] = 17
+	[화면전환] = 18
+	[Standard] = 19
+	[PG_RE] = 20
 End Enum
 
 Public Enum LawEditorType
@@ -1081,15 +1081,12 @@ Public Enum LawAnalyzerType
     [All]
     [AllChck]
     [AnalyzerAFToBF]
-    [AnalyzerBFToAF]
     [EasyLaw]
     [LAWDATA]
     [LAW_ARTICLE_GISUL_REV]
     [LawFile]
     [MainList]
-    [NEW_Input_DB_Main_timerMain_Sub]
     [NOMALMAL]
-    [NON]
     [PgFile]
     [RevDiffCopy]
     [RevUtil]
@@ -1136,6 +1133,9 @@ Public Enum LawAnalyzerType
     [MODIFY] = Revision
     [EDITOR] = Revision
     [autonomy] = Revision
+    [NON] = FileNew
+    [NEW_Input_DB_Main_timerMain_Sub] = FileNew
+    [AnalyzerBFToAF] = Revision
 End Enum
 
 
@@ -1437,7 +1437,6 @@ Public Enum LawViewDataListType
 	[ChangeList]
 	[CurLawAmendment]
 	[Dae]
-	[Head]
 	[LawPGJomun]
 	[ListConstitutionResult]
 	[PGData]
@@ -1445,7 +1444,6 @@ Public Enum LawViewDataListType
 	[RevWord]
 	[SubItemUnsang]
 	[TermUnitList]
-	[UserBundleRevision]
 	[fileExchanges]
 	[law_RFEMDDate]
 	[개정문]
@@ -1487,6 +1485,8 @@ Public Enum LawViewDataListType
 	[LH05] = LawPGEFDate
 	[LawValidDate] = LawPGValidDate
 	[LAW_REV] = LawPGRevisionInfo
+	[Head] = ErrorPopList
+	[UserBundleRevision] = BundleRevisionTermList
 End Enum
 
 

@@ -170,7 +170,6 @@ Public Class LawTypeDataUtil
         [String]
         [eToualTypeString]
         [sType0]
-        [명칭]
         [명칭약어]
         [법률안]
         [CodeString] = Code
@@ -181,6 +180,7 @@ Public Class LawTypeDataUtil
         [TypeNM] = Name
         [ShortName] = Name
         [ShortKorName] = Name
+        [명칭] = Name
     End Enum
 
 

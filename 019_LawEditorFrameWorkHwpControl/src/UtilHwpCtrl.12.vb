@@ -96,6 +96,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Bottom = 2
         ALL = Top
         BODY_SCOPE = Top
+        CUR_PARA_ONLY = Top
         DOCUMENT = Top
         DOCUMENT_SCOPE = Top
         FIND_ALL = Top
