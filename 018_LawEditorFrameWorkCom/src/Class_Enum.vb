@@ -176,7 +176,6 @@ Public Enum LawTopType
 	[OGWANBO]
 	[ORDINANCE_1]
 	[Org_Rule]
-	[RULE]
 	[Rules]
 	[SCHOOLRULE]
 	[STDREG]
@@ -214,6 +213,7 @@ Public Enum LawTopType
 	[대통령령] = 35
 	[총리부령] = 36
 	[orinance] = AL
+	[RULE] = AL
 End Enum
 
 Public Enum LawType
@@ -613,8 +613,8 @@ Public Enum LawWorkDetType
 	[현행] = OriginalJoMun
 	[현행법령] = OriginalJoMun
 	[Ctrl] = OriginalJoMun
-	[Sub] = ModifiedJoMun
-	[Rev] = RevisionCommand
+	[Sub] = RevisionCommand
+	[Rev] = ModifiedJoMun
 	[Split] = CompareTable
 	[All] = LawContentPlan
 	[CompareAnn] = RevisionCommand

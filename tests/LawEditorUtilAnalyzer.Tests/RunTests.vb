@@ -1,0 +1,31 @@
+Imports LawEditor.Util.Analyzer
+Imports LawEditor.Biz.Structure
+
+''' <summary>
+''' 실행 on a law draft, as the main window's RevExec hands it to LawFileAnalyzer: the work type of
+''' the draft (LAW, which RevExec reads as MainData) and the run from the current text to the
+''' amended one (AnalyzerBFToAF).
+''' </summary>
+Public Class RunTests
+
+    <Fact>
+    Public Sub RunOnALawDraftWritesItsAmendmentSentence()
+        Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) ""도로""란 차도를 말한다."}
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
+        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
+        data.LawRevType = LawRevType.REVISION
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Assert.Equal(LawMainDataWorkType.MainData, list.LawMainDataType)
+
+        Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(law)
+        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("차도를", "차로를")).ToArray())
+        process.AnalyzerExec()
+
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+            Assert.StartsWith("도로법 개정법률안", edit.UtilHwp.GetText())
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,68 @@
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' A law draft: the type dialog's choice of how to make it, and the editor showing a part of the
+''' draft that has no record of its own yet.
+''' </summary>
+Public Class LawDraftTests
+
+    ''' <summary>
+    ''' The dialog compares the chosen item's value (0, 1, 2 in its designer) with the work types
+    ''' KLawWork, PCLoadWork and NewWork; it opens on PC에서 불러오기.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTypeDialogShowsThePanelOfTheChosenWay()
+        Using dialog As New frmMakingTypeSelect
+            dialog.Show()
+            Dim content As Control = dialog.Controls.Find("PnSelectContent", True).Single()
+            Assert.IsType(Of uLoadPcEdit)(content.Controls.Cast(Of Control).Single())
+
+            CType(dialog.Controls.Find("RdoLwMethodSelect", True).Single(), DevExpress.XtraEditors.RadioGroup).SelectedIndex = 2
+            Assert.IsType(Of uCreateNewEdit)(content.Controls.Cast(Of Control).Single())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An attached table without a record of its own gets one made on the spot, one entry a pane
+    ''' (Ctrl, Sub, Rev, All, Split): its own panes (현행, 개정문) start empty, 개정 shows the body's
+    ''' applied command, and the comparison table and the plan are the body's.
+    ''' </summary>
+    <Fact>
+    Public Sub ATableWithoutARecordShowsEmptyOwnPanesAndTheBodysShared()
+        Dim list As New LawViewMainList
+        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+        Dim texts As New Dictionary(Of LawWorkDetType, String) From {
+            {LawWorkDetType.OriginalJoMun, "제1조 현행"}, {LawWorkDetType.ModifiedJoMun, "제1조 개정"},
+            {LawWorkDetType.CompareTable, "신ㆍ구조문대비표"}, {LawWorkDetType.LawContentPlan, "법령안"}}
+        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+            For Each t In texts
+                edit.UtilHwp.Clear()
+                edit.UtilHwp.InsertText(t.Value)
+                body.LawViewHwpData(t.Key) = New LawViewHwpData(edit.UtilHwp.GetData(False), LawViewDataFileType.hwp, "")
+            Next
+            edit.UtilHwp.Clear()
+            edit.UtilHwp.InsertText("도로법 일부를 다음과 같이 개정한다.")
+            body.LawViewHwpDataRevisionCommand = New LawViewHwpData(edit.UtilHwp.GetData(False), LawViewDataFileType.hwp, "")
+        End Using
+        Using editor As New uDockBylOtherList
+            editor.SetEditorGroup(New List(Of Dictionary(Of LawWorkDetType, String)) From {
+                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "개정"}},
+                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.RevisionCommand, "개정문"}, {LawWorkDetType.CompareTable, "대비표"}},
+                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.LawContentPlan, "법령안"}}})
+            editor.LawViewMainLawData = law
+            editor(LawViewType.AT, False) = "별표1"
+
+            editor.SetEditorGroupData(LawViewType.AT, False)
+
+            Dim shown = Function(kind As LawWorkDetType) editor.LayoutGroupItem(kind).LeHwpEdit.UtilHwp.GetText(False).Trim()
+            Assert.Equal("", shown(LawWorkDetType.OriginalJoMun))
+            Assert.Equal("", shown(LawWorkDetType.RevisionCommand))
+            Assert.Equal("도로법 일부를 다음과 같이 개정한다.", shown(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal("신ㆍ구조문대비표", shown(LawWorkDetType.CompareTable))
+            Assert.Equal("법령안", shown(LawWorkDetType.LawContentPlan))
+        End Using
+    End Sub
+
+End Class
