@@ -77,6 +77,7 @@ Public Class uCreateNewEdit
             LawUtilCom.BasicADContent(workspaceDataList)
             lawData.LawContentPlanType = LawContentPlanType.None
 
+            workspaceDataList.LawMainDataType = CType(ParentForm, frmMakingTypeSelect).MainDataWorkType
             CType(ParentForm, frmMakingTypeSelect).workspaceDataList = workspaceDataList
             ParentForm.DialogResult = DialogResult.OK
         Catch ex As ExceptionLaw

@@ -697,6 +697,7 @@ Public Class uLoadPcEdit
 
             ' ParentForm must be a frmMakingTypeSelect. Any other parent makes CType throw, and
             ' the generic handler reports it.
+            workspaceDataList.LawMainDataType = CType(ParentForm, frmMakingTypeSelect).MainDataWorkType
             CType(ParentForm, frmMakingTypeSelect).workspaceDataList = workspaceDataList
             LoadingHelper.ProgressBarPerformStep("별표/서식 문서를 입력하고 있습니다.")
 

@@ -29,7 +29,17 @@ Public Class uWorkspaceMainTab
     Public ReadOnly LawEditorDocList As uDockPlanIndexList
     Public uCheckRevisedContents As uTabCheckJomun
 
+    Private _workspaceDataList As LawViewMainList
+    ''' <summary>The open document; the revision group shows its main law, also when a new document reuses this tab.</summary>
     Public Property workspaceDataList As LawViewMainList
+        Get
+            Return _workspaceDataList
+        End Get
+        Set(ByVal value As LawViewMainList)
+            _workspaceDataList = value
+            If value IsNot Nothing Then ULawMainRevision.LawViewMainLawData = value.LawViewMainLawDataList
+        End Set
+    End Property
     Public Property IsSingleExec As Boolean
 
     Private ReadOnly cboLawList As ComboBoxEdit
