@@ -156,31 +156,31 @@ Public Class LawTypeDataUtil
         Code = 0
         Name = 1
         ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-        [Analyzer]
-        [Arc_OnlyName]
-        [Basic]
-        [Data1]
-        [Desc]
-        [FunctionName]
-        [LawDataNumeric]
-        [LawName]
-        [LawRevTypeString]
-        [LawRevType_Name]
-        [REV_CNT]
-        [String]
-        [eToualTypeString]
-        [sType0]
-        [명칭약어]
-        [법률안]
         [CodeString] = Code
         [NameString] = Name
         [NameStringData] = Name
         [KorName] = Name
-        [lawtypeName] = Name
         [TypeNM] = Name
         [ShortName] = Name
         [ShortKorName] = Name
         [명칭] = Name
+        [LawDataNumeric] = Code
+        [LawRevType_Name] = Name
+        [LawRevTypeString] = Name
+        [sType0] = Name
+        [LawName] = Name
+        [FunctionName] = Name
+        [Basic] = Name
+        [Arc_OnlyName] = Name
+        [Analyzer] = Name
+        [String] = Name
+        [REV_CNT] = Name
+        [LawTypeName] = Name
+        [Desc] = Name
+        [Data1] = Name
+        [eToualTypeString] = Name
+        [법률안] = Name
+        [명칭약어] = Name
     End Enum
 
 
