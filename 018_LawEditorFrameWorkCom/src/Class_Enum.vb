@@ -1956,8 +1956,6 @@ Public Enum LawPartType
     [INDEX_MOK] = MO
     [PART_MOK] = PY
     [TIT_ITEM] = MO
-    [m_label_mok_dot] = MO
-    [m_label_mok_hangul] = MO
     [PT목] = MO
     [목번] = MO
     [目] = MO
@@ -2033,6 +2031,8 @@ Public Enum LawPartType
     [ItemCode] = HA
     [PART_GWMOK] = GW
     [INDEX_BOBY_CONT] = HA
+    [m_label_mok_hangul] = 274
+    [m_label_mok_dot] = 275
 End Enum
 
 ''' <summary>
