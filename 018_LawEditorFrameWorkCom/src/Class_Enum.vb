@@ -552,6 +552,7 @@ Public Enum LawWorkDetType
 	[PlainData] = ModifiedJoMun
 	[Plan] = LawContentPlan
 	[Promlgation] = LawContentPlan
+	[REV] = ModifiedJoMun
 	[REVCONT] = RevisionCommand
 	[REVISION_DATA] = ModifiedJoMun
 	[REVISION_LAW] = ModifiedJoMun
@@ -614,7 +615,6 @@ Public Enum LawWorkDetType
 	[현행법령] = OriginalJoMun
 	[Ctrl] = OriginalJoMun
 	[Sub] = RevisionCommand
-	[Rev] = ModifiedJoMun
 	[Split] = CompareTable
 	[All] = LawContentPlan
 	[CompareAnn] = RevisionCommand
