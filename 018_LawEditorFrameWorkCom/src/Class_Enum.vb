@@ -120,8 +120,6 @@ Public Enum LawMainDataWorkType
 	[기본]
 	[법령초기배치]
 	[법률]
-	[품질관리]
-	[현장설명]
 	[현행법령]
 	[Consult]
 	[ViewOther]
@@ -144,6 +142,8 @@ Public Enum LawMainDataWorkType
 	[NewWork] = 2
 	[MainData] = LAW
 	[Make_Ad_Optional] = LAW
+	[품질관리] = LAW
+	[현장설명] = PG
 End Enum
 
 Public Enum LawTopType
@@ -172,9 +172,7 @@ Public Enum LawTopType
 	[LawsInfo]
 	[MAIN]
 	[MinistryOrg]
-	[None]
 	[OGWANBO]
-	[ORDINANCE_1]
 	[Org_Rule]
 	[Rules]
 	[SCHOOLRULE]
@@ -214,6 +212,8 @@ Public Enum LawTopType
 	[총리부령] = 36
 	[orinance] = AL
 	[RULE] = AL
+	[None] = Law
+	[ORDINANCE_1] = AL
 End Enum
 
 Public Enum LawType
