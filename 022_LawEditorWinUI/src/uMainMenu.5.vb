@@ -127,9 +127,9 @@ Partial Public Class uMainMenu
     End Sub
 
     Private Sub BarBtnExit_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menu_barBtnExit.ItemClick
-        ' If Application.Exit throws, only the current message loop is ended.
+        ' The main window is closed, so its closing steps run; if that throws, only the current message loop is ended.
         Try
-            Application.Exit()
+            ParentForm.Close()
         Catch
 
             Application.ExitThread()

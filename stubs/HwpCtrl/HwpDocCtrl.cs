@@ -11,6 +11,8 @@ using System.Reflection;
 using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
 using System.Text.RegularExpressions;
+using System.Drawing;
+using System.Windows.Forms;
 using HWPCONTROLLib;
 
 namespace HwpCtrl
@@ -48,11 +50,15 @@ namespace HwpCtrl
             if (host != null) host.Disposed += (s, e) => ctrl.Dispose();
             var window = host as System.Windows.Forms.Control;
             // Mono's AxHost raises no HandleCreated, keeps the size it was first given and lets no Paint be handled: the view
-            // comes once the host is visible with a window, and fills the host's place in front of it.
-            if (window != null) window.VisibleChanged += (s, e) =>
+            // comes once the host is visible with a window, and fills the host's place in front of it. The host takes no focus
+            // (Mono's AxHost throws on the keys and the focus leaving it): the view does.
+            if (window == null) return (_DHwpCtrl)new Members(ctrl).GetTransparentProxy();
+            typeof(Control).GetMethod("SetStyle", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(window, new object[] { ControlStyles.Selectable, false });
+            window.TabStop = false;
+            window.VisibleChanged += (s, e) =>
             {
                 if (ctrl.view != null || !window.Visible || !window.IsHandleCreated || window.Parent == null) return;
-                window.Parent.Controls.Add(ctrl.view = new View(ctrl) { Dock = window.Dock, Bounds = window.Bounds });
+                window.Parent.Controls.Add(ctrl.view = new View(ctrl, window) { Dock = window.Dock, Bounds = window.Bounds, TabIndex = window.TabIndex });
                 ctrl.view.BringToFront();
             };
             return (_DHwpCtrl)new Members(ctrl).GetTransparentProxy();
@@ -86,28 +92,209 @@ namespace HwpCtrl
 
         View view;
 
-        /// <summary>The body's text lines painted in the host, read-only: no caret, no editing, no scrolling.</summary>
-        sealed class View : System.Windows.Forms.Control
+        /// <summary>
+        /// The body and its table cells painted in the host in lines, with the selection and the caret. It takes the keys and
+        /// the mouse in the host's place (Mono's AxHost handles neither): typed text, Enter, Backspace and Delete edit at the
+        /// caret unless the document is read-only, arrows, Home, End and a click move the caret, shift or a drag select; the
+        /// host raises Enter, Leave and PreviewKeyDown for it.
+        /// </summary>
+        sealed class View : Control
         {
+            sealed class Line { public int List, Para, Start, End; public List<int> Cs = new List<int>(); public List<float> X = new List<float> { 8 }; public float Y; }
+
             readonly HwpDocCtrl doc;
-            public View(HwpDocCtrl doc)
+            readonly Control host;
+            readonly Dictionary<char, float> widths = new Dictionary<char, float>();
+            readonly StringFormat format = new StringFormat(StringFormat.GenericTypographic) { FormatFlags = StringFormatFlags.MeasureTrailingSpaces | StringFormatFlags.NoWrap };
+            readonly List<Line> lines = new List<Line>();
+            float top, lineHeight;
+
+            public View(HwpDocCtrl doc, Control host)
             {
                 this.doc = doc;
-                BackColor = System.Drawing.Color.White;
-                SetStyle(System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer | System.Windows.Forms.ControlStyles.ResizeRedraw, true);
-                SetStyle(System.Windows.Forms.ControlStyles.Selectable, false);
+                this.host = host;
+                BackColor = Color.White;
+                SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
+                Enter += (s, e) => Raise("OnEnter", e);
+                Leave += (s, e) => Raise("OnLeave", e);
+                PreviewKeyDown += (s, e) => Raise("OnPreviewKeyDown", e);
             }
-            protected override void OnPaint(System.Windows.Forms.PaintEventArgs e)
+
+            void Raise(string name, EventArgs e)
             {
-                float y = 8, width = Math.Max(Width - 16, 1);
-                foreach (var line in doc.lists.Count > 0 ? doc.Lines(doc.lists[0]) : new string[0])
+                typeof(Control).GetMethod(name, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(host, new object[] { e });
+            }
+
+            float CharWidth(Graphics g, char c)
+            {
+                float w;
+                if (!widths.TryGetValue(c, out w))
+                    widths[c] = w = c == '\t' ? 4 * CharWidth(g, ' ') : g.MeasureString(c.ToString(), Font, PointF.Empty, format).Width;
+                return w;
+            }
+
+            /// <summary>Breaks each paragraph, in reading order, into lines that fit the width; keeps the caret's line in sight.</summary>
+            void Layout(Graphics g)
+            {
+                lines.Clear();
+                lineHeight = Font.GetHeight(g);
+                float y = 8, right = Math.Max(Width - 8, 9);
+                foreach (var lp in doc.lists.Count > 0 ? doc.Flow(0) : Enumerable.Empty<Tuple<int, int>>())
                 {
-                    if (y > Height) break;
-                    float height = e.Graphics.MeasureString(line.Length > 0 ? line : " ", Font, (int)width).Height;
-                    e.Graphics.DrawString(line, Font, System.Drawing.Brushes.Black, new System.Drawing.RectangleF(8, y, width, height));
-                    y += height;
+                    var cs = doc.lists[lp.Item1][lp.Item2].Cs;
+                    var line = new Line { List = lp.Item1, Para = lp.Item2, Y = y };
+                    for (int i = 0; i < cs.Count; i++)
+                    {
+                        if (cs[i].Obj != null) continue;
+                        float w = CharWidth(g, cs[i].C);
+                        if (line.Cs.Count > 0 && line.X[line.Cs.Count] + w > right)
+                        {
+                            line.End = i;
+                            lines.Add(line);
+                            line = new Line { List = lp.Item1, Para = lp.Item2, Start = i, Y = y += lineHeight };
+                        }
+                        line.Cs.Add(i);
+                        line.X.Add(line.X[line.Cs.Count - 1] + w);
+                    }
+                    line.End = cs.Count;
+                    lines.Add(line);
+                    y += lineHeight;
+                }
+                var caret = CaretLine();
+                if (caret != null) top = Math.Min(Math.Max(top, caret.Y + lineHeight + 8 - Height), caret.Y - 8);
+            }
+
+            void Layout() { using (var g = CreateGraphics()) Layout(g); }
+
+            Line CaretLine() { return lines.LastOrDefault(l => l.List == doc.cl && l.Para == doc.cp && l.Start <= doc.cpos); }
+
+            static float X(Line line, int pos)
+            {
+                int i = line.Cs.FindIndex(c => c >= pos);
+                return line.X[i < 0 ? line.Cs.Count : i];
+            }
+
+            /// <summary>The position in a line nearest to x.</summary>
+            static int Pos(Line line, float x)
+            {
+                for (int i = 0; i < line.Cs.Count; i++) if (x < (line.X[i] + line.X[i + 1]) / 2) return line.Cs[i];
+                return line.End;
+            }
+
+            protected override void OnPaint(PaintEventArgs e)
+            {
+                Layout(e.Graphics);
+                int sp = 0, spos = 0, ep = 0, epos = 0;
+                bool selected = doc.HasSelection;
+                if (selected) doc.Selection(out sp, out spos, out ep, out epos);
+                foreach (var line in lines.Where(l => l.Y - top + lineHeight > 0 && l.Y - top < Height))
+                {
+                    var cs = doc.lists[line.List][line.Para].Cs;
+                    for (int i = 0; i < line.Cs.Count; i++)
+                    {
+                        int c = line.Cs[i];
+                        bool inSelection = selected && line.List == doc.cl && (line.Para > sp || (line.Para == sp && c >= spos)) && (line.Para < ep || (line.Para == ep && c < epos));
+                        if (inSelection) e.Graphics.FillRectangle(SystemBrushes.Highlight, line.X[i], line.Y - top, line.X[i + 1] - line.X[i], lineHeight);
+                        e.Graphics.DrawString(cs[c].C.ToString(), Font, inSelection ? SystemBrushes.HighlightText : Brushes.Black, line.X[i], line.Y - top, format);
+                    }
+                }
+                var caret = CaretLine();
+                if (caret != null && Focused)
+                {
+                    float x = X(caret, doc.cpos);
+                    e.Graphics.DrawLine(Pens.Black, x, caret.Y - top, x, caret.Y - top + lineHeight);
                 }
             }
+
+            /// <summary>Moves the caret; extend keeps or starts a selection from where the caret was.</summary>
+            void MoveCaret(int list, int para, int pos, bool extend)
+            {
+                if (!extend || list != doc.cl) doc.Cancel();
+                else if (doc.al != doc.cl) { doc.al = doc.cl; doc.ap = doc.cp; doc.apos = doc.cpos; }
+                bool mode = doc.selectMode;
+                doc.selectMode = extend;
+                doc.Move(list, para, pos);
+                doc.selectMode = mode;
+                Invalidate();
+            }
+
+            protected override bool IsInputKey(Keys keyData)
+            {
+                switch (keyData & Keys.KeyCode)
+                {
+                    case Keys.Left: case Keys.Right: case Keys.Up: case Keys.Down: case Keys.Home: case Keys.End: case Keys.Enter: return true;
+                    default: return base.IsInputKey(keyData);
+                }
+            }
+
+            protected override bool IsInputChar(char charCode) { return true; }
+
+            protected override void OnKeyDown(KeyEventArgs e)
+            {
+                base.OnKeyDown(e);
+                Layout();
+                var line = CaretLine();
+                bool edit = doc.EditMode != 0 && !doc.ReadOnlyMode;
+                var para = doc.L[doc.cp];
+                switch (e.KeyCode)
+                {
+                    case Keys.Left:
+                        if (doc.cpos > 0) MoveCaret(doc.cl, doc.cp, doc.cpos - 1, e.Shift);
+                        else if (doc.cp > 0) MoveCaret(doc.cl, doc.cp - 1, doc.L[doc.cp - 1].Cs.Count, e.Shift);
+                        break;
+                    case Keys.Right:
+                        if (doc.cpos < para.Cs.Count) MoveCaret(doc.cl, doc.cp, doc.cpos + 1, e.Shift);
+                        else if (doc.cp + 1 < doc.L.Count) MoveCaret(doc.cl, doc.cp + 1, 0, e.Shift);
+                        break;
+                    case Keys.Up:
+                    case Keys.Down:
+                        if (line == null) break;
+                        var to = e.KeyCode == Keys.Up ? lines.Take(lines.IndexOf(line)).LastOrDefault(l => l.List == doc.cl) : lines.Skip(lines.IndexOf(line) + 1).FirstOrDefault(l => l.List == doc.cl);
+                        if (to != null) MoveCaret(to.List, to.Para, Pos(to, X(line, doc.cpos)), e.Shift);
+                        break;
+                    case Keys.Home: if (line != null) MoveCaret(doc.cl, doc.cp, line.Start, e.Shift); break;
+                    case Keys.End: if (line != null) MoveCaret(doc.cl, doc.cp, line.End, e.Shift); break;
+                    case Keys.Back: if (edit) doc.DeleteChar(true); break;
+                    case Keys.Delete: if (edit) doc.DeleteChar(false); break;
+                    case Keys.Enter: if (edit) doc.InsertText("\r\n"); break;
+                    default: return;
+                }
+                e.Handled = true;
+                Invalidate();
+            }
+
+            protected override void OnKeyPress(KeyPressEventArgs e)
+            {
+                base.OnKeyPress(e);
+                if (char.IsControl(e.KeyChar) || doc.EditMode == 0 || doc.ReadOnlyMode) return;
+                doc.InsertText(e.KeyChar.ToString());
+                e.Handled = true;
+                Invalidate();
+            }
+
+            void MoveTo(Point p, bool extend)
+            {
+                Layout();
+                var line = lines.LastOrDefault(l => l.Y - top <= p.Y) ?? lines.FirstOrDefault();
+                if (line != null) MoveCaret(line.List, line.Para, Pos(line, p.X), extend);
+            }
+
+            protected override void OnMouseDown(MouseEventArgs e)
+            {
+                base.OnMouseDown(e);
+                Focus();
+                if (e.Button == MouseButtons.Left) MoveTo(e.Location, (ModifierKeys & Keys.Shift) != 0);
+            }
+
+            protected override void OnMouseMove(MouseEventArgs e)
+            {
+                base.OnMouseMove(e);
+                if (e.Button == MouseButtons.Left) MoveTo(e.Location, true);
+            }
+
+            protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Invalidate(); }
+
+            protected override void OnLostFocus(EventArgs e) { base.OnLostFocus(e); Invalidate(); }
         }
 
         static Action<System.Windows.Forms.Control> plainHandle;
