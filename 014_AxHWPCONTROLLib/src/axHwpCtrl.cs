@@ -2448,6 +2448,14 @@ namespace AxHWPCONTROLLib
 		}
 
 		/// <summary>
+		/// Mono's AxHost throws on a mnemonic (an Alt key anywhere in the window); off Windows the stand-in has none, its view takes the keys.
+		/// </summary>
+		protected override bool ProcessMnemonic(char charCode)
+		{
+			return System.Environment.OSVersion.Platform != System.PlatformID.Unix && base.ProcessMnemonic(charCode);
+		}
+
+		/// <summary>
 		/// A failed cast is swallowed and leaves ocx as it was, the stand-in.
 		/// </summary>
 		protected override void AttachInterfaces()

@@ -146,6 +146,7 @@ Partial Class uMainMenu
         Me.btnFileOpen.Appearance.Options.UseTextOptions = True
         Me.btnFileOpen.Appearance.TextOptions.VAlignment = DevExpress.Utils.VertAlignment.Bottom
         Me.btnFileOpen.ButtonStyle = DevExpress.XtraEditors.Controls.BorderStyles.UltraFlat
+        Me.btnFileOpen.DropDownControl = Me.pmOpen
         Me.btnFileOpen.ImageIndex = 18
         Me.btnFileOpen.ImageList = Me.Img24
         Me.btnFileOpen.ImageLocation = DevExpress.XtraEditors.ImageLocation.TopCenter

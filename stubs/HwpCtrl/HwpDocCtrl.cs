@@ -1,7 +1,7 @@
 // Stand-in for the HWP document control, the ActiveX control that 014's AxHwpCtrl hosts (there is no COM here): a plain
 // in-memory document with a caret (list, para, pos), a selection with the "Select" extend mode, named fields and simple
 // tables, offering the members that the program calls and nothing more. It needs no window handle, is cheap to create
-// and frees its document on Dispose; once shown, it paints its text read-only. Unknown actions do nothing.
+// and frees its document on Dispose; once shown, its view is edited with the keys and the mouse. Unknown actions do nothing.
 // Part of stubs/HwpCtrl, the in-memory stand-in of the HWP document control.
 using System;
 using System.Collections.Generic;

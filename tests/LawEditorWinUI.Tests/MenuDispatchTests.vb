@@ -98,6 +98,12 @@ Public Class MenuDispatchTests
         Next
         Assert.Contains(clicks, Function(c) c.Key = "btnFileSave")
         Assert.Contains(clicks, Function(c) c.Key = "menu_barFileSaveServer")
+        ' The ribbon's buttons to the PG work and the plan conversion are among the clicks.
+        For Each name In {"btnConvertPlanToGov", "btnConvertPlanToAssG", "btnConvertPlanToAssC", "btnConvertPlanToCou", "btnPgDocBatch", "btnDocCompare",
+                          "btnAnalyzer", "btnLawPgAnalyzeInfo", "btnProcessPG", "btnProcessPGAll", "btnSwitchWorksToPG", "btnInfoANC", "btnInfoHistory",
+                          "btnInfolink", "btnInfolinkInsert", "btnInfolinkDel"}
+            Assert.Contains(clicks, Function(c) c.Key = name)
+        Next
 
         Dim faults As New List(Of String)
         For Each click In clicks
