@@ -45,12 +45,13 @@ Public NotInheritable Class ContentsDefined
 End Class
 
 ''' <summary>
-''' The 정보체계 review's tabs: word search, term review, 한자 search and conversion.
+''' The 정보체계 review's tabs by their index: word search, term review, 한자 search and conversion
+''' (the spacing tab, 2, has no button of its own).
 ''' </summary>
 Public Enum LawEasyCheckType
     단어찾기
     용어검토
-    한자찾기변환
+    한자찾기변환 = 3
 End Enum
 
 ''' <summary>

@@ -87,7 +87,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         SEARCH_DOWN = down
         SEARCH_FORWARD = down
         BACKWARD = up
-        UpperLimit = up
+        UpperLimit = down
     End Enum
 
 

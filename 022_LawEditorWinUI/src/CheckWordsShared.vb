@@ -44,6 +44,17 @@ Friend Module CheckWordsShared
         Return ConvertRegex(condition, True)(0)
     End Function
 
+    ''' <summary>
+    ''' A rule word's [*name] (column 1), which ConvertRegex leaves in the pattern (column 2) as
+    ''' "(*name)", becomes the group of words that Abbreviation.txt lists under the name, as the
+    ''' panel's ChkAbbreviation gives it: 기타[*조사] is matched as 기타(은|는|...).
+    ''' </summary>
+    Sub ExpandAbbreviations(ByVal table As DataTable, ByVal chkAbbreviation As Func(Of String, String))
+        For Each row As DataRow In table.Rows
+            If row(1).ToString.Contains("[*") Then row(2) = Regex.Replace(row(2).ToString, "\(\*[^()]*\)", Function(m) chkAbbreviation("[" & m.Value.Substring(1, m.Length - 2) & "]"))
+        Next
+    End Sub
+
     Sub CreateFinalWord(ByVal tmpStr As String, ByVal resultStr As String, ByVal matchinWord As String, ByRef FinalAfterWord As String, ByVal WordArrIdx As Integer, ByRef WordArr As String())
         uSubCheckWords.CreateFinalWord(tmpStr, resultStr, matchinWord, FinalAfterWord, WordArrIdx, WordArr)
     End Sub

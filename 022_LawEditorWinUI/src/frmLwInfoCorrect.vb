@@ -2,7 +2,7 @@ Imports LawEditor.FrameWork.Com
 Imports LawEditor.Biz.Structure.View
 
 ''' <summary>
-''' The user's and the draft's information, in four tabs: the user (사용자), the law (법령정보), the
+''' The user's and the draft's information, in four tabs: the law (법령정보), the user (사용자), the
 ''' submitter (제출(공포)자) and the dates the amendment text uses (개정문 설정). Saving writes the user's
 ''' part to the user settings and the draft's part to the open draft.
 ''' </summary>
@@ -17,7 +17,7 @@ Public Class frmLwInfoCorrect
     Private ReadOnly tabInfo As New TabControl()
     Private ReadOnly fields As New List(Of KeyValuePair(Of TextBox, Action(Of String)))
 
-    ''' <param name="menuIndex">The tab shown first: 0 user, 1 law, 2 submitter, 3 amendment text; -1 the user.</param>
+    ''' <param name="menuIndex">The tab shown first: 0 law, 1 user, 2 submitter, 3 amendment text; -1 the user.</param>
     Public Sub New(ByVal mainForm As frmMain, ByVal workspaceDataList As LawViewMainList, ByVal menuIndex As Integer)
         Me.mainForm = mainForm
         Me.workspaceDataList = workspaceDataList
@@ -25,6 +25,7 @@ Public Class frmLwInfoCorrect
         tabInfo.Dock = DockStyle.Fill
         Me.Controls.Add(tabInfo)
 
+        Dim lawTab As TableLayoutPanel = AddTab("법령정보")
         Dim user As LawUserInfoData = LawEditorProgramInfo.LawUserInfo
         Dim userTab As TableLayoutPanel = AddTab("사용자")
         AddField(userTab, "성명", user.UserName, Sub(v) user.UserName = v)
@@ -37,7 +38,6 @@ Public Class frmLwInfoCorrect
 
         Dim lawData As LawViewMainLawData = Nothing
         If workspaceDataList IsNot Nothing Then lawData = workspaceDataList.LawViewMainLawDataList
-        Dim lawTab As TableLayoutPanel = AddTab("법령정보")
         Dim submitTab As TableLayoutPanel = AddTab("제출(공포)자")
         AddField(submitTab, "제출기관", user.EfThirdApparatus, Sub(v) user.EfThirdApparatus = v)
         AddField(submitTab, "직위", user.EfThirdSpot, Sub(v) user.EfThirdSpot = v)
@@ -55,7 +55,7 @@ Public Class frmLwInfoCorrect
             AddField(commandTab, "공포예정일", lawData.LawANCScheduleDate, Sub(v) lawData.LawANCScheduleDate = v)
             AddField(commandTab, "시행예정일", lawData.LawEFScheduleDate, Sub(v) lawData.LawEFScheduleDate = v)
         End If
-        tabInfo.SelectedIndex = Math.Max(0, Math.Min(menuIndex, tabInfo.TabCount - 1))
+        tabInfo.SelectedIndex = If(menuIndex < 0, 1, Math.Min(menuIndex, tabInfo.TabCount - 1))
 
         Dim buttons() As Button = AddButtonBar(Me, "닫기", "저장")
         AddHandler buttons(0).Click, Sub(s, e) Me.Close()
@@ -80,7 +80,7 @@ Public Class frmLwInfoCorrect
         For Each field As KeyValuePair(Of TextBox, Action(Of String)) In fields
             If field.Key.Text = CStr(field.Key.Tag) Then Continue For
             field.Value.Invoke(field.Key.Text.Trim)
-            If field.Key.Parent.Parent IsNot tabInfo.TabPages(0) AndAlso field.Key.Parent.Parent IsNot tabInfo.TabPages(2) Then lawChanged = True
+            If field.Key.Parent.Parent IsNot tabInfo.TabPages(1) AndAlso field.Key.Parent.Parent IsNot tabInfo.TabPages(2) Then lawChanged = True
             field.Key.Tag = field.Key.Text
         Next
         LawEditorProgramInfo.LawUserInfo.UserInfoSave()

@@ -10,6 +10,7 @@ Partial Public Class uSubCheckWordsNew
         table.Clear() : table2.Clear() : table3.Clear() : newTable.Clear()
         uSubCheckHanja.DataSet(table, table2, LawEditorProgramInfo.wordAnalysisNew)
         uSubCheckHanja.DataSet2(table)
+        ExpandAbbreviations(table, AddressOf ChkAbbreviation)
         DataSet3(table, table2, table3, newTable)
         DataSetATFM(table, table2, table3, newTable)
         FindText(True)

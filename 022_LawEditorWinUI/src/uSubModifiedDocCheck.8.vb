@@ -17,9 +17,9 @@ Partial Public Class uSubModifiedDocCheck
         errorList.Add(newData)
     End Sub
 
-    ''' <summary>Checks the references of the body to this law's own articles, 별표 and 서식.</summary>
+    ''' <summary>Checks the references of the body, as 인용조문참조 parsed it (LawWorkDetType.Current: OriginalPart), to this law's own articles, 별표 and 서식.</summary>
     Private Sub checkBodyReference(ByVal revCoreData As RevCoreData, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
-        checkReferences(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, revCoreData, LawViewType.본문, check_type_cnt, check_type_index)
+        checkReferences(revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, revCoreData, LawViewType.본문, check_type_cnt, check_type_index)
     End Sub
 
     ''' <summary>Checks the references of the 부칙 (as the check parsed them) to this law's own articles, 별표 and 서식.</summary>
@@ -45,7 +45,7 @@ Partial Public Class uSubModifiedDocCheck
         Dim references As New List(Of IndexReferData)
         checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
-        checker.checkCurrntLawIndexError(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, gv_atFmAttachList, ownReferences, Nothing, False)
+        checker.checkCurrntLawIndexError(revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, gv_atFmAttachList, ownReferences, Nothing, False)
         For Each reference As IndexReferData In references
             Dim data As New ErrorCollectData
             data.chekProcessType = CheckProcessType.인용조문

@@ -298,7 +298,7 @@ Public Class uWorkspaceMainTab
         Dim panel As Control = Nothing
         If reviewPanels.TryGetValue(reviewType, panel) Then Return panel
         Select Case reviewType
-            Case LawReviewType.reviewCheckJomun, LawReviewType.JoMunReview
+            Case LawReviewType.reviewCheckJomun, LawReviewType.JoMunReview, LawReviewType.Asterisk
                 If uCheckRevisedContents Is Nothing Then uCheckRevisedContents = New uTabCheckJomun()
                 panel = uCheckRevisedContents
             Case LawReviewType.CHECK_EASY_STD
@@ -315,9 +315,12 @@ Public Class uWorkspaceMainTab
                 panel = New UserEzLawTerm()
             Case LawReviewType.RevFormatType
                 panel = New uSubCheckHanja(GetSelectedHwpControl())
-            Case LawReviewType.Asterisk
-                panel = LawEditorMain.UMainDocList
-                Return panel
+            Case LawReviewType.정보체계
+                Dim words As New uSubCheckAndReplaceWords()
+                ' Its checks find in this editor what they replace in the one of HwpL.
+                words.LeHwpEditMain1 = GetSelectedHwpControl(LawWorkDetType.HwpL)
+                words.LawViewMainLawData = LawEditorMain.LawViewMainLawData
+                panel = words
             Case Else
                 Return Nothing
         End Select
@@ -340,16 +343,14 @@ Public Class uWorkspaceMainTab
             reviewShown(reviewType) = value
             Dim panel As Control = ReviewPanel(reviewType)
             If panel Is Nothing Then Return
-            If reviewType = LawReviewType.Asterisk Then
-                panel.Visible = value
-                Return
-            End If
             If value Then
                 pnReview.Controls.Clear()
                 pnReview.Controls.Add(panel)
+                ' Shown before its tab is chosen: a tab control that is not shown yet raises no page change.
+                pnReview.Visible = True
                 If panel Is uCheckRevisedContents Then uCheckRevisedContents.tab_checkRevisedContents.SelectedTabPageIndex = index
                 If TypeOf panel Is uTabCheckEasyLawWords Then CType(panel, uTabCheckEasyLawWords).tab_checkReplaceWord.SelectedTabPageIndex = index
-                pnReview.Visible = True
+                If TypeOf panel Is uSubCheckAndReplaceWords Then CType(panel, uSubCheckAndReplaceWords).XtraTabControl1.SelectedTabPageIndex = index
             ElseIf pnReview.Controls.Contains(panel) Then
                 pnReview.Visible = False
                 pnReview.Controls.Clear()

@@ -45,7 +45,7 @@ Public Class CheckPanelTests
     ''' <summary>
     ''' The article check's reference step (인용조문 검사) on the body as the check parses it: every
     ''' reference to this law is listed, and one to an article that does not exist is an error.
-    ''' The step is called as the check's 인용조문참조 calls it, which needs the main window.
+    ''' The body is parsed and the step called as the check's 인용조문참조 does, which needs the main window.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckReportsAReferenceToAMissingArticle()
@@ -53,7 +53,7 @@ Public Class CheckPanelTests
         Dim core As New LawEditor.Biz.Structure.RevCoreData()
         Using hwp As New LEHwpEdit
             hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(적용) 이 법은 제1조의 도로와 제5조의 도로에 적용한다."}))
-            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(hwp.UtilHwp.GetData())
+            core.getDocumentParser(LawWorkDetType.Current, LawViewType.HtmlEditor, True).toObject(hwp.UtilHwp.GetData(), False, True)
         End Using
         Dim panel As New uSubModifiedDocCheck()
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic

@@ -1,0 +1,157 @@
+Imports LawEditor.FrameWork.HwpControl
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' The review panels that the 검토/검사 and 법안정보 menus open, reached the way the menus reach
+''' them, and the word checks on a short draft typed into the HWP stand-in, with the word lists
+''' that ship in Conf.
+''' </summary>
+Public Class ReviewPanelTests
+
+    Private Const Draft As String = "도로법" & vbCrLf & "제1조(목적) 이 법은 도로에 관하여 규정한다." & vbCrLf & "제2조(위임) 기타는 당해 기관이 정한다."
+
+    ''' <summary>The main window that the panels look for, without its start-up work (log-in, server, documents).</summary>
+    Private Class HostMain
+        Inherits frmMain
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        End Sub
+    End Class
+
+    Private Shared Function ConfPath(ByVal name As String) As String
+        Dim dir As DirectoryInfo = New FileInfo(GetType(ReviewPanelTests).Assembly.Location).Directory
+        While Not Directory.Exists(Path.Combine(dir.FullName, "022_LawEditorWinUI"))
+            dir = dir.Parent
+        End While
+        Return Path.Combine(dir.FullName, "022_LawEditorWinUI", "src", "Conf", name)
+    End Function
+
+    Private Shared Function ConfText(ByVal name As String) As String
+        Return File.ReadAllText(ConfPath(name))
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal panel As Control, ByVal name As String) As T
+        Return CType(panel.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Return CType(owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), T)
+    End Function
+
+    Private Shared Sub LoadTermList()
+        LawEditorProgramInfo.wordAnalysisNew = ConfText("용어정비2.txt")
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        LawEditorProgramInfo.Abbr = ConfText("Abbreviation.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Sub
+
+    Private Shared Function Shown(ByVal workspace As uWorkspaceMainTab) As Control
+        Dim review As Panel = CType(GetType(uWorkspaceMainTab).GetField("pnReview", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(workspace), Panel)
+        Assert.True(review.Visible)
+        Return review.Controls.Cast(Of Control).Single()
+    End Function
+
+    ''' <summary>조문 검사, 입안·심사 기준 검색 and 조문 입법례 (MenuProcess: Asterisk with the tab) open the article check panel on that tab.</summary>
+    <Fact>
+    Public Sub ArticleCheckMenusOpenTheArticleCheckPanelOnTheirTab()
+        Using host As New HostMain(), workspace As New uWorkspaceMainTab()
+            host.workspaceEditorTab = workspace
+            host.Controls.Add(workspace)
+            host.Show()
+
+            workspace(LawReviewType.Asterisk, 2) = True
+
+            Dim panel As uTabCheckJomun = Assert.IsType(Of uTabCheckJomun)(Shown(workspace))
+            Dim tabs = Member(Of DevExpress.XtraTab.XtraTabControl)(panel, "tab_checkRevisedContents")
+            Assert.Equal(2, tabs.SelectedTabPageIndex)
+            Assert.True(tabs.SelectedTabPage.Contains(panel.sub_ModifiedDocCheck))
+            workspace(LawReviewType.Asterisk, 0) = True
+            Assert.Same(panel, Shown(workspace))
+            Assert.Equal(0, tabs.SelectedTabPageIndex)
+        End Using
+    End Sub
+
+    ''' <summary>The editor area as the program sets it up: the panes 현행 and 개정, the draft's data behind them.</summary>
+    Private Shared Function EditorArea(ByVal host As frmMain) As uWorkspaceMainTab
+        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "개정"}}}
+        Dim workspace As New uWorkspaceMainTab()
+        host.workspaceEditorTab = workspace
+        host.Controls.Add(workspace)
+        workspace.SetHeaderTop()
+        workspace.LawEditorMain.LawViewMainLawData = If(host.workspaceDataList, New LawViewMainList()).LawViewMainLawDataList
+        Return workspace
+    End Function
+
+    ''' <summary>법령 용어검토 (MenuProcess: 정보체계, tab 1) hosts the word panel, whose 용어검토 tab makes its term check on the draft's editor.</summary>
+    <Fact>
+    Public Sub TermReviewMenuHostsTheWordPanelOnItsTermTab()
+        LawEditorProgramInfo.EasyLawAnalysis = ConfText("알법검토.txt")
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+
+            workspace(LawReviewType.정보체계, 1) = True
+
+            Dim panel As uSubCheckAndReplaceWords = Assert.IsType(Of uSubCheckAndReplaceWords)(Shown(workspace))
+            Dim tabs = Member(Of DevExpress.XtraTab.XtraTabControl)(panel, "XtraTabControl1")
+            Assert.Equal({"단어찾기", "용어검토", "띄어쓰기", "한자찾기"}, tabs.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
+            Assert.Equal(1, tabs.SelectedTabPageIndex)
+            Dim terms As uSubCheckWordsNew = Assert.IsType(Of uSubCheckWordsNew)(Member(Of Control)(panel, "PanelControl2").Controls.Cast(Of Control).Single())
+            Dim editor As LEHwpEdit = workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            Assert.Same(editor, GetType(uSubCheckWordsNew).GetField("HwpCtrl", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(terms))
+        End Using
+    End Sub
+
+    ''' <summary>용어검토 → 검토/검사 finds the terms of 용어정비2.txt, 기타[*조사] through the 조사 of Abbreviation.txt.</summary>
+    <Fact>
+    Public Sub TermReviewListsTheListedTermsOfTheDraft()
+        LoadTermList()
+        Using hwp As New LEHwpEdit, host As New Form
+            hwp.UtilHwp.InsertText(Draft)
+            Dim panel As New uSubCheckWordsNew(hwp)
+            host.Controls.Add(panel)
+            host.Show()
+            Find(Of DevExpress.XtraEditors.ComboBoxEdit)(panel, "CboAppMethod").SelectedIndex = 0
+
+            Find(Of Button)(panel, "LawBtnRun").PerformClick()
+
+            Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource, DataTable)
+            Assert.Equal({"기타는", "당해"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim).OrderBy(Function(s) s))
+        End Using
+    End Sub
+
+    ''' <summary>알기 쉬운 법령 용어 검사 → 검토/검사 lists the terms of the draft's body in its grid.</summary>
+    <Fact>
+    Public Sub EasyTermCheckListsTheTermsOfTheDraft()
+        LoadTermList()
+        Dim main As New HostMain()
+        ' The start draft, its body holding the draft.
+        LawViewMainDataFileSave.Open(ConfPath("sample.law3"), main.workspaceDataList)
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(Draft)
+            main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Law, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HOBO).HwpData = hwp.UtilHwp.GetData()
+        End Using
+        EditorArea(main)
+        Dim tabs As New uTabCheckEasyLawWords()
+        main.Controls.Add(tabs)
+
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Find(Of Control)(tabs.sub_CheckWordsNew, "btnCheck"), {EventArgs.Empty})
+
+        Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(tabs.sub_CheckWordsNew, "gc_findWordList").DataSource, DataTable)
+        Assert.Equal({"기타는", "당해"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("col_matchWord").ToString.Trim).OrderBy(Function(s) s))
+        Assert.Equal("해당", found.Select("col_matchWord = '당해'").Single()("col_repFixWord"))
+    End Sub
+
+    ''' <summary>Each 법안정보 item (MenuProcess: 0 법령정보, 1 사용자, 2 제출(공포)자, 3 개정문 설정) and the login (-1) open their own tab.</summary>
+    <Fact>
+    Public Sub LawInfoItemsOpenTheirOwnTab()
+        If LawEditorProgramInfo.LawUserInfo Is Nothing Then LawEditorProgramInfo.LawUserInfo = New LawUserInfoData()
+        Dim expected() As String = {"사용자", "법령정보", "사용자", "제출(공포)자", "개정문 설정"}
+        For menuIndex As Integer = -1 To 3
+            Using form As New frmLwInfoCorrect(Nothing, New LawViewMainList(), menuIndex)
+                Dim tabs As TabControl = form.Controls.OfType(Of TabControl).Single()
+                Assert.Equal(expected(menuIndex + 1), tabs.SelectedTab.Text)
+            End Using
+        Next
+    End Sub
+
+End Class
