@@ -65,7 +65,11 @@ Public Class frmLwInfoCorrect
     Private Function AddTab(ByVal caption As String) As TableLayoutPanel
         Dim page As New TabPage(caption)
         tabInfo.TabPages.Add(page)
-        Return NewRowTable(page)
+        ' As tall as its rows, so that the last row does not take the rest of the page and its caption stays beside its box.
+        Dim table As TableLayoutPanel = NewRowTable(page)
+        table.Dock = DockStyle.Top
+        table.AutoSize = True
+        Return table
     End Function
 
     Private Sub AddField(ByVal table As TableLayoutPanel, ByVal caption As String, ByVal value As String, ByVal store As Action(Of String))
