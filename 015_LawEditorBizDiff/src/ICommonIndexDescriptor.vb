@@ -47,9 +47,10 @@ Public Class ICommonIndexDescriptor
         ' Set to True only when an original table cell is found in the NEW_OLD branch below. Any
         ' other path returns False.
         Dim hasChanged As Boolean = False
-        ' Wording is built only for deletions outside TITLE_PART. Every other input returns False
+        ' Wording is built only for creations (신설) outside TITLE_PART: the place the new part goes
+        ' in, followed by "에" ("제2조에 제3항을", "제1조에 단서를"). Every other input returns False
         ' and leaves indexDesc, pParentPart and sameDepth as they were.
-        If rev_type = LawRevPartType.DELETE And _
+        If rev_type = LawRevPartType.NEW_REVT And _
             rev_area <> LawRevPartArea.TITLE_PART Then
 
             ' With skipSameLawDesc set, nothing is added unless the view is NEW_OLD. In NEW_OLD
@@ -579,10 +580,11 @@ TrimIndexDesc:
             End If
 
 ApplyPartArea:
-            ' Deletions always get the area suffix. A part that is not current takes the split
-            ' flag from its connected part, when it has one.
+            ' Creations always get the area suffix, as the current partner has no such area to
+            ' split by. A part that is not current takes the split flag from its connected part,
+            ' when it has one.
             Dim hdtl_split As Boolean = pLaw.m_hdtl_split
-            If revision_type = LawRevPartType.DELETE Then
+            If revision_type = LawRevPartType.NEW_REVT Then
                 hdtl_split = True
             ElseIf Not pLaw.m_is_curr Then
                 If Not pLaw.m_conn_lawi Is Nothing Then
@@ -640,11 +642,11 @@ ApplyPartArea:
                     If hdtl_split Then
                         post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartPost)
                     End If
-                ' For the detail areas, a deletion uses PartPost in place of PartMainPost or
-                ' PartSubPost.
+                ' For the detail areas, a creation uses PartPost in place of PartMainPost or
+                ' PartSubPost ("본문에 후단", "단서에 후단").
                 Case LawRevPartArea.MAIN_PART_DETAIL
                     If hdtl_split Then
-                        If revision_type = LawRevPartType.DELETE Then
+                        If revision_type = LawRevPartType.NEW_REVT Then
                             post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartPost)
                         Else
                             post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartMainPost)
@@ -652,7 +654,7 @@ ApplyPartArea:
                     End If
                 Case LawRevPartArea.SUB_PART_DETAIL
                     If hdtl_split Then
-                        If revision_type = LawRevPartType.DELETE Then
+                        If revision_type = LawRevPartType.NEW_REVT Then
                             post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartPost)
                         Else
                             post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartSubPost)

@@ -203,7 +203,7 @@ Partial Public Class IndexParser
         LAW_CONT_DESC = "" : Dim sCont As String = ""
 
         If opt_rev_type = LawRevPartArea.ALL Then
-            If innn_law_item.m_indx_type = LawPartType.JO Then
+            If innn_law_item.m_indx_type = LawPartType.PREV Then
                 sCont = innn_law_item.m_indx_symb.Trim
             Else
                 sCont = innn_law_item.m_ctxt_cont
@@ -240,7 +240,7 @@ Partial Public Class IndexParser
             ' Supplementary, four otherwise.
             If innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                 innn_law_item.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
-                innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.JO Then
+                innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.PREV Then
                 sLawitem = Chr(32) & UtilString.TrimAll(sCont) & vbCrLf
             ElseIf innn_law_item.m_pppp_lawi IsNot Nothing AndAlso _
                      innn_law_item.m_pppp_lawi.m_indx_type = LawPartType.NAME_AD Then
@@ -510,7 +510,7 @@ Partial Public Class IndexParser
             Ret = "별지 제" & CStr(idxNo_)
             If idxSubno_ > 0 Then Ret = Ret & "호의" & CStr(idxSubno_) Else Ret = Ret & "호"
             Ret = Ret & "서식"
-        ElseIf idxType = LawPartType.JO Then
+        ElseIf idxType = LawPartType.PREV Then
             Ret = "전문"
         End If
         Return Ret

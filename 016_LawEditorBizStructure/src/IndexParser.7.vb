@@ -227,7 +227,7 @@ Partial Public Class IndexParser
                 ' index gets a placeholder. It gets the item-unit text when it had items, was not
                 ' inserted and its title area is unchanged. It gets nothing when its title area
                 ' did change, and the title placeholder in all other cases.
-                If Not pLawPart.m_is_indx_symb_prn AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_item_sno = 0 AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.DEL_REVT)) Then
+                If Not pLawPart.m_is_indx_symb_prn AndAlso pLawPart.m_item_mno = 1 AndAlso pLawPart.m_item_sno = 0 AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT, LawRevPartArea.ALL) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.DEL_REVT, LawRevPartArea.ALL)) Then
                     If hangCount > 0 AndAlso Not DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Then
 
                         If Not DiffUtils.hasDiffArea(pLawPart, LawRevPartArea.TITLE_ETC) Then

@@ -83,7 +83,7 @@ Public Class LawCommonCd
         [BODY] = IndexCode
         [TYPE_CTXT_BODY] = IndexCode
         [NORMAL_ELEMENT] = NoSymbolCode
-        [OPTEXT_ELEMENT] = NoSymbolCode
+        [OPTEXT_ELEMENT] = UnformalIndexCode
         [conti] = NoSymbolCode
         [nosy] = NoSymbolCode
         [NO_SYMB_RUL] = NoSymbolCode

@@ -82,7 +82,8 @@ Public Class RunTests
         Next
 
         Dim table As List(Of String) = Rows(core)
-        Assert.Contains(table, Function(r) r.Contains("이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다.")))
+        ' The current column names the article by its number and title too.
+        Assert.Contains(table, Function(r) r.StartsWith("제1조(목적) 이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다.")))
         Assert.Contains(table, Function(r) r.Contains("<신  설>") And r.EndsWith("이 조는 새로 생긴다." & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)))
         Assert.Contains(table, Function(r) r.Contains(Under(" 이 조는 삭제된다.")) And r.EndsWith(Under("<삭  제>")))
         Assert.Contains(table, Function(r) r.StartsWith("  " & Under("③") & " (생  략) | ") And r.EndsWith(Under("②") & " (현행 제3항과 같음)"))
@@ -123,6 +124,9 @@ Public Class RunTests
         For Each pair In {Tuple.Create(added, LawRevPartType.NEW_REVT), Tuple.Create(deleted, LawRevPartType.DEL_REVT)}
             Assert.Equal({pair.Item2 & ":" & CInt(LawRevPartArea.PART_COND)}, FirstParagraph(pair.Item1).m_diff_prop_list.Select(Function(d) d.m_rev_type & ":" & CInt(d.diffArea)))
         Next
+        ' A new 단서 goes "in" its article; a deleted one is named as the article's 단서.
+        Assert.Equal({"제1조에 단서를 다음과 같이 신설한다."}, Sentences(added))
+        Assert.Equal({"제1조 단서를 삭제한다."}, Sentences(deleted))
         Assert.Contains(Rows(deleted), Function(r) r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
     End Sub
 
@@ -148,12 +152,14 @@ Public Class RunTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
         Dim core As New RevCoreData()
         core.m_view_type = LawViewType.AD
+        core.m_doc_name = "도로법"
         core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.AD, False).toObject(
             HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다."}),
             HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포 후 6개월이 경과한 날부터 시행한다."}))
         Call New RevisionAnalyzer().analyzeDiff(core)
 
-        Assert.Equal({"제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
+        ' Each sentence is headed by the 부칙 it amends.
+        Assert.Equal({"법률 제1234호 도로법 부칙 제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
                      core.m_ad_docs.Single().m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim()))
     End Sub
 
