@@ -355,7 +355,7 @@ Partial Public Class IndexParser
             End If
 
             If str.Trim.Length > 0 Then
-                If printMoveIndex AndAlso Not pLawPart.m_is_curr AndAlso (Not (pLawPart.m_conn_lawi Is Nothing)) AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.MOVE_REVT)) Then
+                If printMoveIndex AndAlso Not pLawPart.m_is_curr AndAlso (Not (pLawPart.m_conn_lawi Is Nothing)) AndAlso (DiffUtils.hasDiffType(pLawPart, LawRevPartType.NEW_REVT, LawRevPartArea.ALL) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.Undifined_INDEX) Or DiffUtils.hasDiffType(pLawPart, LawRevPartType.MOVE_REVT)) Then
                     ' The recursive call passes printEtcPrintYN as True, so the connected part is
                     ' labelled as itself and not replaced by its parent. It leaves printMoveIndex
                     ' False, so the "(종전의 ...)" suffix is added at most once and the recursion

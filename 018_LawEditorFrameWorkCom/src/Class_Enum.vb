@@ -2302,7 +2302,7 @@ Public Enum LawRevPartArea
     [UNDEFINED]
     [UpperArt]
     [UpperBu]
-    [UpperDan]
+    [UpperDan] = PART_COND
     [UpperEtc]
     [UpperGan]
     [UpperHo]

@@ -124,9 +124,12 @@ Public Class RunTests
         For Each pair In {Tuple.Create(added, LawRevPartType.NEW_REVT), Tuple.Create(deleted, LawRevPartType.DEL_REVT)}
             Assert.Equal({pair.Item2 & ":" & CInt(LawRevPartArea.PART_COND)}, FirstParagraph(pair.Item1).m_diff_prop_list.Select(Function(d) d.m_rev_type & ":" & CInt(d.diffArea)))
         Next
-        ' A new 단서 goes "in" its article; a deleted one is named as the article's 단서.
+        ' A new 단서 goes "in" its article or paragraph; a deleted one is named as their 단서.
         Assert.Equal({"제1조에 단서를 다음과 같이 신설한다."}, Sentences(added))
         Assert.Equal({"제1조 단서를 삭제한다."}, Sentences(deleted))
+        Assert.Equal({"제1조제1항에 단서를 다음과 같이 신설한다."}, Sentences(Compare(
+            {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다.", "② 시장은 도로를 점검한다."},
+            {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "② 시장은 도로를 점검한다."})))
         Assert.Contains(Rows(deleted), Function(r) r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
     End Sub
 
