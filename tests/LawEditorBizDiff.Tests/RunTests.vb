@@ -130,7 +130,10 @@ Public Class RunTests
         Assert.Equal({"제1조제1항에 단서를 다음과 같이 신설한다."}, Sentences(Compare(
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다.", "② 시장은 도로를 점검한다."},
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "② 시장은 도로를 점검한다."})))
-        Assert.Contains(Rows(deleted), Function(r) r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
+        ' The rows show the article's text with the 단서 marked new or deleted.
+        Dim blank As Func(Of String, String) = Function(t) RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 0) & t & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)
+        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) ") And r.EndsWith(blank("다만, 사도는 제외한다.")))
+        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다.") And r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
     End Sub
 
     <Fact>
