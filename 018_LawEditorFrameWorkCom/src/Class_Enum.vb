@@ -2118,7 +2118,6 @@ Public Enum LawRevPartArea
     [DEL_CHILD]
     [DEL_ENTIRELY]
     [DEL_EXC_ONLY]
-    [DEL_INC_ONLY] = part_name_head
     [ELSE_LEFT_TEXT]
     [ETC_JO]
     [EXAMPLE]
@@ -2150,7 +2149,6 @@ Public Enum LawRevPartArea
     [INS_EXC_ONLY]
     [INS_INC_CONT_ONLY]
     [INS_INC_NOPERIOD_ONLY]
-    [INS_INC_ONLY] = PART_COND
     [IndexUnit]
     [Item]
     [JNM]
@@ -2248,7 +2246,6 @@ Public Enum LawRevPartArea
     [REV_INDEX_INTENT_TERM]
     [REV_LAW_ALL]
     [REV_LAW_PARA_CONTN_AP]
-    [REV_LAW_PARA_HEADER] = part_name_head
     [REV_LAW_PROV_CONTN]
     [REV_LAW_PROV_HEADER]
     [REV_LAW_TITLE]
@@ -2302,7 +2299,6 @@ Public Enum LawRevPartArea
     [UNDEFINED]
     [UpperArt]
     [UpperBu]
-    [UpperDan] = PART_COND
     [UpperEtc]
     [UpperGan]
     [UpperHo]
@@ -2403,6 +2399,10 @@ Public Enum LawRevPartArea
     [hang_sub_suffix_text] = MAIN_REAR
     [hang_sub_decs_text] = PART_REAR
     [hang_hotr_text] = part_name_head
+    [DEL_INC_ONLY] = part_name_head
+    [INS_INC_ONLY] = PART_COND
+    [REV_LAW_PARA_HEADER] = part_name_head
+    [UpperDan] = PART_COND
 End Enum
 
 
@@ -2457,7 +2457,6 @@ Public Enum LawRevPartType
     [ARCH]
     [AREA_ANNOTATION_TYPE]
     [AREA_DELETED_TYPE]
-    [AREA_INSERTED_TYPE] = NEW_REVT
     [AREA_MODIFIED_SECOND_TYPE]
     [AREA_MODIFIED_TYPE]
     [ARTP_JO]
@@ -2733,6 +2732,7 @@ Public Enum LawRevPartType
     [Revise] = FULL_REVT
     [Update] = CHGW_REVT
     [Add] = NEW_REVT
+    [AREA_INSERTED_TYPE] = NEW_REVT
 End Enum
 
 
