@@ -4,5 +4,7 @@ namespace DevExpress.SolriNex.Common
 {
     public interface IDecoupledStorage
     {
+        bool ReadBoolean(string section, string key, bool defaultValue);
+        void WriteBoolean(string section, string key, bool value);
     }
 }
