@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The host's searchers, registered with ParserServices.
+	/// </summary>
+	public interface ISearcherService {
+	}
+}

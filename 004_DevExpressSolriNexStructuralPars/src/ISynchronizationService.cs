@@ -1,0 +1,7 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// Runs calls on the host's main thread, registered with ParserServices.
+	/// </summary>
+	public interface ISynchronizationService {
+	}
+}
