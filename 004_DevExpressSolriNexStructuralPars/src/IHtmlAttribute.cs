@@ -1,0 +1,8 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A html attribute node of the source model; LiteHtmlAttribute is its lite form.
+	/// </summary>
+	public interface IHtmlAttribute : IXmlAttribute {
+		string Value { get; }
+	}
+}

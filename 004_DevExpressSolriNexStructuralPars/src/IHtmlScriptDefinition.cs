@@ -1,0 +1,8 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A html script definition node of the source model; LiteHtmlScriptDefinition is its lite form.
+	/// </summary>
+	public interface IHtmlScriptDefinition : IHtmlElement {
+		TextRange CodeRange { get; }
+	}
+}

@@ -1,0 +1,9 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A method call expression node of the source model; LiteMethodCallExpression is its lite form.
+	/// </summary>
+	public interface IMethodCallExpression : IExpression {
+		IExpressionCollection Arguments { get; }
+		IExpression Source { get; }
+	}
+}

@@ -1,0 +1,9 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The variables a statement declares (fixed, using).
+	/// </summary>
+	public interface IVariableDeclarationStatementCollection : System.Collections.IEnumerable {
+		int Count { get; }
+		IVariableDeclarationStatement this[int index] { get; }
+	}
+}
