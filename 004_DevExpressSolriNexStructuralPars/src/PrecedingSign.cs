@@ -1,0 +1,10 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The sign written before a CSS value.
+	/// </summary>
+	public enum PrecedingSign {
+		None,
+		Plus,
+		Minus,
+	}
+}
