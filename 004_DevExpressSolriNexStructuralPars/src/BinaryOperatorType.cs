@@ -26,5 +26,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Subtract,
 		ValueEquality,
 		ValueInequality,
+		BooleanAnd,
+		BooleanOr,
 	}
 }
