@@ -62,6 +62,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Catch,
 		CTypeExp,
 		CTypeExpression,
+		CaseClause,
 		CaseClausesList,
 		CastTargetExp,
 		CastTargetExpression,

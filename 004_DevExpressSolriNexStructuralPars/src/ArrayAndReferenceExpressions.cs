@@ -1,0 +1,242 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// this (Me in Visual Basic): the instance a member runs on.
+	/// </summary>
+	public class ThisReferenceExpression : ReferenceExpressionBase {
+		public ThisReferenceExpression()
+			: this("this") {
+		}
+		protected ThisReferenceExpression(string name)
+			: base(name, SourceRange.Empty) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ThisReferenceExpression; }
+		}
+	}
+	/// <summary>
+	/// MyClass (Visual Basic): this instance, seen as of the declaring class.
+	/// </summary>
+	public class MyClassExpression : ThisReferenceExpression {
+		public MyClassExpression()
+			: base("MyClass") {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.MyClassExpression; }
+		}
+	}
+	/// <summary>
+	/// base (MyBase in Visual Basic).
+	/// </summary>
+	public class BaseReferenceExpression : ReferenceExpressionBase {
+		public BaseReferenceExpression()
+			: base("base", SourceRange.Empty) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.BaseReferenceExpression; }
+		}
+	}
+	/// <summary>
+	/// Qualifier[Arguments].
+	/// </summary>
+	public class IndexerExpression : Expression {
+		private Expression _Qualifier;
+		private ExpressionCollection _Arguments = new ExpressionCollection();
+		public IndexerExpression(Expression qualifier) {
+			Qualifier = qualifier;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.IndexerExpression; }
+		}
+		public Expression Qualifier {
+			get { return _Qualifier; }
+			set { SetDetail(ref _Qualifier, value); }
+		}
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public void AddArguments(ExpressionCollection arguments) {
+			if(arguments == null)
+				return;
+			for(int i = 0; i < arguments.Count; i++) {
+				_Arguments.Add(arguments[i]);
+				AddDetailNode(arguments[i]);
+			}
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Qualifier = Replaced(_Qualifier, oldNode, newNode);
+			ReplaceInList(_Arguments, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// Expressions that stand together as one (a C++ comma expression).
+	/// </summary>
+	public class ComplexExpression : Expression {
+		private ExpressionCollection _Expressions = new ExpressionCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ComplexExpression; }
+		}
+		public ExpressionCollection Expressions {
+			get { return _Expressions; }
+		}
+		public void AddExpressions(ExpressionCollection expressions) {
+			if(expressions == null)
+				return;
+			for(int i = 0; i < expressions.Count; i++) {
+				_Expressions.Add(expressions[i]);
+				AddDetailNode(expressions[i]);
+			}
+		}
+		protected override void CopyLists() {
+			_Expressions = CopyList(_Expressions);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Expressions, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// { a, b, c } giving the elements of an array.
+	/// </summary>
+	public class ArrayInitializerExpression : Expression {
+		private ExpressionCollection _Initializers = new ExpressionCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ArrayInitializerExpression; }
+		}
+		public ExpressionCollection Initializers {
+			get { return _Initializers; }
+		}
+		public void AddInitializers(ExpressionCollection initializers) {
+			if(initializers == null)
+				return;
+			for(int i = 0; i < initializers.Count; i++) {
+				_Initializers.Add(initializers[i]);
+				AddDetailNode(initializers[i]);
+			}
+		}
+		protected override void CopyLists() {
+			_Initializers = CopyList(_Initializers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Initializers, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// new BaseType[Dimensions] Initializer.
+	/// </summary>
+	public class ArrayCreateExpression : Expression {
+		private TypeReferenceExpression _BaseType;
+		private ExpressionCollection _Dimensions = new ExpressionCollection();
+		private ArrayInitializerExpression _Initializer;
+		public ArrayCreateExpression(TypeReferenceExpression baseType, ExpressionCollection dimensions, ArrayInitializerExpression initializer) {
+			BaseType = baseType;
+			if(dimensions != null)
+				for(int i = 0; i < dimensions.Count; i++) {
+					_Dimensions.Add(dimensions[i]);
+					AddDetailNode(dimensions[i]);
+				}
+			Initializer = initializer;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ArrayCreateExpression; }
+		}
+		public TypeReferenceExpression BaseType {
+			get { return _BaseType; }
+			set { SetDetail(ref _BaseType, value); }
+		}
+		public ExpressionCollection Dimensions {
+			get { return _Dimensions; }
+		}
+		public ArrayInitializerExpression Initializer {
+			get { return _Initializer; }
+			set { SetDetail(ref _Initializer, value); }
+		}
+		protected override void CopyLists() {
+			_Dimensions = CopyList(_Dimensions);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_BaseType = Replaced(_BaseType, oldNode, newNode);
+			_Initializer = Replaced(_Initializer, oldNode, newNode);
+			ReplaceInList(_Dimensions, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// The (size, ...) after a variable's name that makes it an array (Dim a(5) As Integer).
+	/// </summary>
+	public class ArrayNameModifier : LanguageElement {
+		private int _Rank;
+		private ExpressionCollection _SizeInitializers = new ExpressionCollection();
+		public ArrayNameModifier(int rank, ExpressionCollection sizeInitializers) {
+			_Rank = rank;
+			if(sizeInitializers != null)
+				for(int i = 0; i < sizeInitializers.Count; i++) {
+					_SizeInitializers.Add(sizeInitializers[i]);
+					AddDetailNode(sizeInitializers[i]);
+				}
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ArrayNameModifier; }
+		}
+		public int Rank {
+			get { return _Rank; }
+		}
+		public ExpressionCollection SizeInitializers {
+			get { return _SizeInitializers; }
+		}
+		protected override void CopyLists() {
+			_SizeInitializers = CopyList(_SizeInitializers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_SizeInitializers, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// ReDim Expression(bounds) (Visual Basic): the new bounds are its modifiers.
+	/// </summary>
+	public class ReDimExpression : Expression {
+		private Expression _Expression;
+		private LanguageElementCollection _Modifiers = new LanguageElementCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ReDimExpression; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		public LanguageElementCollection Modifiers {
+			get { return _Modifiers; }
+		}
+		public void AddModifiers(LanguageElementCollection modifiers) {
+			if(modifiers == null)
+				return;
+			for(int i = 0; i < modifiers.Count; i++) {
+				_Modifiers.Add(modifiers[i]);
+				AddDetailNode(modifiers[i]);
+			}
+		}
+		protected override void CopyLists() {
+			_Modifiers = CopyList(_Modifiers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+			ReplaceInList(_Modifiers, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A collection initializer: new List { a, b }.
+	/// </summary>
+	public class ObjectCollectionInitializer : ObjectInitializerExpression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ObjectCollectionInitializer; }
+		}
+	}
+	/// <summary>
+	/// An XML literal (Visual Basic): its XML is its nodes.
+	/// </summary>
+	public class XmlExpression : Expression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.XmlExpression; }
+		}
+	}
+}
