@@ -3,8 +3,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A declaration with a type: a method, a type, a variable or a parameter. The type reference
 	/// is a detail node; MemberType is its name.
 	/// </summary>
-	public abstract class Member : LanguageElement {
+	public abstract class Member : AccessSpecifiedElement {
 		private TypeReferenceExpression _MemberTypeReference;
+		private ExpressionCollection _HandlesExpressions;
+		private ExpressionCollection _ImplementsExpressions;
 		public TypeReferenceExpression MemberTypeReference {
 			get { return _MemberTypeReference; }
 			set { SetDetail(ref _MemberTypeReference, value); }
@@ -17,8 +19,48 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _MemberTypeReference == null ? null : _MemberTypeReference.Name; }
 			set { MemberTypeReference = value == null ? null : new TypeReferenceExpression(value); }
 		}
+		/// <summary>
+		/// Where the declared type is written; empty when no type is given.
+		/// </summary>
+		public SourceRange TypeRange {
+			get { return _MemberTypeReference == null ? SourceRange.Empty : _MemberTypeReference.Range; }
+		}
+		/// <summary>
+		/// The events of a Handles clause (Visual Basic); null when there is none.
+		/// </summary>
+		public ExpressionCollection HandlesExpressions {
+			get { return _HandlesExpressions; }
+		}
+		/// <summary>
+		/// The interface members of an Implements clause (Visual Basic); null when there is none.
+		/// </summary>
+		public ExpressionCollection ImplementsExpressions {
+			get { return _ImplementsExpressions; }
+		}
+		public void AddHandlesExpression(Expression expression) {
+			AddClause(ref _HandlesExpressions, expression);
+		}
+		public void AddImplementsExpression(Expression expression) {
+			AddClause(ref _ImplementsExpressions, expression);
+		}
+		void AddClause(ref ExpressionCollection clause, Expression expression) {
+			if(expression == null)
+				return;
+			if(clause == null)
+				clause = new ExpressionCollection();
+			clause.Add(expression);
+			AddDetailNode(expression);
+		}
+		protected override void CopyLists() {
+			base.CopyLists();
+			_HandlesExpressions = CopyList(_HandlesExpressions);
+			_ImplementsExpressions = CopyList(_ImplementsExpressions);
+		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
 			_MemberTypeReference = Replaced(_MemberTypeReference, oldNode, newNode);
+			ReplaceInList(_HandlesExpressions, oldNode, newNode);
+			ReplaceInList(_ImplementsExpressions, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -43,6 +85,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			AddDetailNode(parameter);
 		}
 		protected override void CopyLists() {
+			base.CopyLists();
 			_Parameters = CopyList(_Parameters);
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {

@@ -1,0 +1,109 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A declaration that can carry attributes ([Serializable], &lt;Obsolete&gt;); the attributes
+	/// are detail nodes.
+	/// </summary>
+	public abstract class CodeElement : LanguageElement {
+		private LanguageElementCollection _Attributes = new LanguageElementCollection();
+		public LanguageElementCollection Attributes {
+			get { return _Attributes; }
+		}
+		/// <summary>
+		/// Puts the attributes in place of the ones the declaration had.
+		/// </summary>
+		public void SetAttributes(LanguageElementCollection attributes) {
+			for(int i = 0; i < _Attributes.Count; i++)
+				RemoveDetailNode(_Attributes[i]);
+			_Attributes = new LanguageElementCollection();
+			if(attributes == null)
+				return;
+			for(int i = 0; i < attributes.Count; i++) {
+				_Attributes.Add(attributes[i]);
+				AddDetailNode(attributes[i]);
+			}
+		}
+		protected override void CopyLists() {
+			_Attributes = CopyList(_Attributes);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Attributes, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A declaration with a visibility and modifiers (a type, a member, a variable). An explicit
+	/// interface member (void IList.Clear()) is one whose name has a qualifier.
+	/// </summary>
+	public abstract class AccessSpecifiedElement : CodeElement {
+		private AccessSpecifiers _AccessSpecifiers = new AccessSpecifiers();
+		private MemberVisibility _Visibility;
+		private bool _IsDefaultVisibility;
+		private bool _HasDelimitedBlock;
+		private Expression _NameQualifier;
+
+		public AccessSpecifiers AccessSpecifiers {
+			get { return _AccessSpecifiers; }
+		}
+		public void SetAccessSpecifiers(AccessSpecifiers accessSpecifiers) {
+			_AccessSpecifiers = accessSpecifiers ?? new AccessSpecifiers();
+		}
+		public MemberVisibility Visibility {
+			get { return _Visibility; }
+			set { _Visibility = value; }
+		}
+		public void SetVisibility(MemberVisibility visibility) {
+			_Visibility = visibility;
+		}
+		/// <summary>
+		/// No visibility is written: the declaration has its language's default one.
+		/// </summary>
+		public bool IsDefaultVisibility {
+			get { return _IsDefaultVisibility; }
+			set { _IsDefaultVisibility = value; }
+		}
+		/// <summary>
+		/// The body is written between delimiters of its own ({ } or End ...).
+		/// </summary>
+		public bool HasDelimitedBlock {
+			get { return _HasDelimitedBlock; }
+			set { _HasDelimitedBlock = value; }
+		}
+		/// <summary>
+		/// The qualifier before the declared name (IList in IList.Clear); not a node.
+		/// </summary>
+		public Expression NameQualifier {
+			get { return _NameQualifier; }
+			set { _NameQualifier = value; }
+		}
+		public bool IsExplicitInterfaceMember {
+			get { return _NameQualifier != null; }
+		}
+		public bool IsAbstract { get { return _AccessSpecifiers.IsAbstract; } set { _AccessSpecifiers.IsAbstract = value; } }
+		public bool IsConst { get { return _AccessSpecifiers.IsConst; } set { _AccessSpecifiers.IsConst = value; } }
+		public bool IsConstVolatile { get { return _AccessSpecifiers.IsConstVolatile; } set { _AccessSpecifiers.IsConstVolatile = value; } }
+		public bool IsExtern { get { return _AccessSpecifiers.IsExtern; } set { _AccessSpecifiers.IsExtern = value; } }
+		public bool IsNew { get { return _AccessSpecifiers.IsNew; } set { _AccessSpecifiers.IsNew = value; } }
+		public bool IsOverride { get { return _AccessSpecifiers.IsOverride; } set { _AccessSpecifiers.IsOverride = value; } }
+		public bool IsPartial { get { return _AccessSpecifiers.IsPartial; } set { _AccessSpecifiers.IsPartial = value; } }
+		public bool IsReadOnly { get { return _AccessSpecifiers.IsReadOnly; } set { _AccessSpecifiers.IsReadOnly = value; } }
+		public bool IsSealed { get { return _AccessSpecifiers.IsSealed; } set { _AccessSpecifiers.IsSealed = value; } }
+		public bool IsStatic { get { return _AccessSpecifiers.IsStatic; } set { _AccessSpecifiers.IsStatic = value; } }
+		public bool IsVirtual { get { return _AccessSpecifiers.IsVirtual; } set { _AccessSpecifiers.IsVirtual = value; } }
+		public bool IsVolatile { get { return _AccessSpecifiers.IsVolatile; } set { _AccessSpecifiers.IsVolatile = value; } }
+		public bool IsWithEvents { get { return _AccessSpecifiers.IsWithEvents; } set { _AccessSpecifiers.IsWithEvents = value; } }
+		/// <summary>
+		/// Removes the body: every node goes, the detail nodes (attributes, parameters, type)
+		/// stay.
+		/// </summary>
+		public void RemoveAllNodes() {
+			while(NodeCount > 0)
+				RemoveNode((LanguageElement)Nodes[NodeCount - 1]);
+		}
+		public override LanguageElement Clone(ElementCloneOptions options) {
+			AccessSpecifiedElement clone = (AccessSpecifiedElement)base.Clone(options);
+			AccessSpecifiers specifiers = new AccessSpecifiers();
+			specifiers.Flags = _AccessSpecifiers.Flags;
+			clone._AccessSpecifiers = specifiers;
+			return clone;
+		}
+	}
+}
