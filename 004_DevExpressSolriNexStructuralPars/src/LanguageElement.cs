@@ -55,6 +55,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			Nodes.Add(node);
 			node.SetParent(this);
 		}
+		public void AddNodes(NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++)
+				AddNode(nodes[i] as LanguageElement);
+		}
 		public void AddDetailNode(LanguageElement node) {
 			if(node == null)
 				return;

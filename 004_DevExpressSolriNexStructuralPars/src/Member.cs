@@ -94,6 +94,41 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class TypeDeclaration : Member {
+		private TypeReferenceExpression _PrimaryAncestorType;
+		private TypeReferenceExpressionCollection _SecondaryAncestorTypes = new TypeReferenceExpressionCollection();
+		public TypeDeclaration() {
+		}
+		public TypeDeclaration(string name) {
+			Name = name;
+		}
+		/// <summary>
+		/// The base class (or the first type of the base list); a detail node.
+		/// </summary>
+		public TypeReferenceExpression PrimaryAncestorType {
+			get { return _PrimaryAncestorType; }
+			set { SetDetail(ref _PrimaryAncestorType, value); }
+		}
+		/// <summary>
+		/// The other types of the base list (the interfaces), in source order.
+		/// </summary>
+		public TypeReferenceExpressionCollection SecondaryAncestorTypes {
+			get { return _SecondaryAncestorTypes; }
+		}
+		public void AddSecondaryAncestorType(TypeReferenceExpression type) {
+			if(type == null)
+				return;
+			_SecondaryAncestorTypes.Add(type);
+			AddDetailNode(type);
+		}
+		protected override void CopyLists() {
+			base.CopyLists();
+			_SecondaryAncestorTypes = CopyList(_SecondaryAncestorTypes);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_PrimaryAncestorType = Replaced(_PrimaryAncestorType, oldNode, newNode);
+			ReplaceInList(_SecondaryAncestorTypes, oldNode, newNode);
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Type; }
 		}
