@@ -55,12 +55,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Arguments; }
 		}
 		public void AddArguments(ExpressionCollection arguments) {
-			if(arguments == null)
-				return;
-			for(int i = 0; i < arguments.Count; i++) {
-				_Arguments.Add(arguments[i]);
-				AddDetailNode(arguments[i]);
-			}
+			AddDetailNodes(_Arguments, arguments);
 		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);
@@ -82,12 +77,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Expressions; }
 		}
 		public void AddExpressions(ExpressionCollection expressions) {
-			if(expressions == null)
-				return;
-			for(int i = 0; i < expressions.Count; i++) {
-				_Expressions.Add(expressions[i]);
-				AddDetailNode(expressions[i]);
-			}
+			AddDetailNodes(_Expressions, expressions);
 		}
 		protected override void CopyLists() {
 			_Expressions = CopyList(_Expressions);
@@ -108,12 +98,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Initializers; }
 		}
 		public void AddInitializers(ExpressionCollection initializers) {
-			if(initializers == null)
-				return;
-			for(int i = 0; i < initializers.Count; i++) {
-				_Initializers.Add(initializers[i]);
-				AddDetailNode(initializers[i]);
-			}
+			AddDetailNodes(_Initializers, initializers);
 		}
 		protected override void CopyLists() {
 			_Initializers = CopyList(_Initializers);
@@ -131,11 +116,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private ArrayInitializerExpression _Initializer;
 		public ArrayCreateExpression(TypeReferenceExpression baseType, ExpressionCollection dimensions, ArrayInitializerExpression initializer) {
 			BaseType = baseType;
-			if(dimensions != null)
-				for(int i = 0; i < dimensions.Count; i++) {
-					_Dimensions.Add(dimensions[i]);
-					AddDetailNode(dimensions[i]);
-				}
+			AddDetailNodes(_Dimensions, dimensions);
 			Initializer = initializer;
 		}
 		public override LanguageElementType ElementType {
@@ -169,11 +150,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private ExpressionCollection _SizeInitializers = new ExpressionCollection();
 		public ArrayNameModifier(int rank, ExpressionCollection sizeInitializers) {
 			_Rank = rank;
-			if(sizeInitializers != null)
-				for(int i = 0; i < sizeInitializers.Count; i++) {
-					_SizeInitializers.Add(sizeInitializers[i]);
-					AddDetailNode(sizeInitializers[i]);
-				}
+			AddDetailNodes(_SizeInitializers, sizeInitializers);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ArrayNameModifier; }
@@ -208,12 +185,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Modifiers; }
 		}
 		public void AddModifiers(LanguageElementCollection modifiers) {
-			if(modifiers == null)
-				return;
-			for(int i = 0; i < modifiers.Count; i++) {
-				_Modifiers.Add(modifiers[i]);
-				AddDetailNode(modifiers[i]);
-			}
+			AddDetailNodes(_Modifiers, modifiers);
 		}
 		protected override void CopyLists() {
 			_Modifiers = CopyList(_Modifiers);

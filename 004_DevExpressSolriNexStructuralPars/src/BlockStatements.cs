@@ -55,10 +55,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class Fixed : Statement {
 		public Fixed(LanguageElementCollection initializers) {
-			if(initializers == null)
-				return;
-			for(int i = 0; i < initializers.Count; i++)
-				AddDetailNode(initializers[i]);
+			AddDetailNodes(initializers);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.FixedStatement; }
@@ -134,12 +131,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class CaseClausesList : LanguageElement {
 		private LanguageElementCollection _Clauses = new LanguageElementCollection();
 		public CaseClausesList(LanguageElementCollection clauses) {
-			if(clauses == null)
-				return;
-			for(int i = 0; i < clauses.Count; i++) {
-				_Clauses.Add(clauses[i]);
-				AddDetailNode(clauses[i]);
-			}
+			AddDetailNodes(_Clauses, clauses);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.CaseClausesList; }

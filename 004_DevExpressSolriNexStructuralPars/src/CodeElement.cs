@@ -15,12 +15,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			for(int i = 0; i < _Attributes.Count; i++)
 				RemoveDetailNode(_Attributes[i]);
 			_Attributes = new LanguageElementCollection();
-			if(attributes == null)
-				return;
-			for(int i = 0; i < attributes.Count; i++) {
-				_Attributes.Add(attributes[i]);
-				AddDetailNode(attributes[i]);
-			}
+			AddDetailNodes(_Attributes, attributes);
 		}
 		protected override void CopyLists() {
 			_Attributes = CopyList(_Attributes);

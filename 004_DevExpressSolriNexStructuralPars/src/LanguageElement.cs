@@ -61,6 +61,24 @@ namespace DevExpress.SolriNex.StructuralParser {
 			for(int i = 0; i < nodes.Count; i++)
 				AddNode(nodes[i] as LanguageElement);
 		}
+		/// <summary>
+		/// Adds the elements to a list the node keeps of its parts (its arguments, ...) and makes
+		/// them detail nodes.
+		/// </summary>
+		protected void AddDetailNodes(NodeList list, NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++) {
+				list.Add(nodes[i]);
+				AddDetailNode(nodes[i] as LanguageElement);
+			}
+		}
+		public void AddDetailNodes(NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++)
+				AddDetailNode(nodes[i] as LanguageElement);
+		}
 		public void AddDetailNode(LanguageElement node) {
 			if(node == null)
 				return;

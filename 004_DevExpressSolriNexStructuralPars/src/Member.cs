@@ -70,19 +70,39 @@ namespace DevExpress.SolriNex.StructuralParser {
 		LanguageElementCollection Parameters { get; }
 	}
 	/// <summary>
-	/// A method: its parameters are detail nodes, its body its nodes.
+	/// A member with a parameter list (a method, a property with parameters, an event, an
+	/// accessor); the parameters are detail nodes.
 	/// </summary>
-	public class Method : Member, IHasParameters {
+	public abstract class MemberWithParameters : Member, IHasParameters {
 		private LanguageElementCollection _Parameters = new LanguageElementCollection();
-		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Method; }
-		}
 		public LanguageElementCollection Parameters {
 			get { return _Parameters; }
+		}
+		public int ParameterCount {
+			get { return _Parameters.Count; }
 		}
 		public void AddParameter(Param parameter) {
 			_Parameters.Add(parameter);
 			AddDetailNode(parameter);
+		}
+		/// <summary>
+		/// Takes the list as the parameters; the caller adds them as detail nodes (AddDetailNodes).
+		/// </summary>
+		public void SetParameters(LanguageElementCollection parameters) {
+			_Parameters = new LanguageElementCollection();
+			if(parameters != null)
+				_Parameters.AddRange(parameters);
+		}
+		/// <summary>
+		/// The first node of the kind (the get accessor of a property, ...); null when there is none.
+		/// </summary>
+		protected T FindNode<T>() where T : LanguageElement {
+			for(int i = 0; i < NodeCount; i++) {
+				T node = Nodes[i] as T;
+				if(node != null)
+					return node;
+			}
+			return null;
 		}
 		protected override void CopyLists() {
 			base.CopyLists();
@@ -91,6 +111,45 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			base.OnNodeReplaced(oldNode, newNode);
 			ReplaceInList(_Parameters, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// A method: its parameters are detail nodes, its body its nodes. A Visual Basic function has
+	/// an implicit variable of its own name that holds the value it returns.
+	/// </summary>
+	public class Method : MemberWithParameters {
+		public Method() {
+		}
+		public Method(string type, string name) {
+			Name = name;
+			if(!string.IsNullOrEmpty(type))
+				MemberType = type;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Method; }
+		}
+		public MethodTypeEnum MethodType { get; set; }
+		public bool IsConstructor {
+			get { return MethodType == MethodTypeEnum.Constructor; }
+		}
+		public bool IsDestructor {
+			get { return MethodType == MethodTypeEnum.Destructor; }
+		}
+		/// <summary>
+		/// A C++ member function declared const.
+		/// </summary>
+		public bool IsMemberFunctionConst { get; set; }
+		/// <summary>
+		/// The library and the entry point name of a Visual Basic Declare statement.
+		/// </summary>
+		public string Lib { get; set; }
+		public string Alias { get; set; }
+		public bool IsClassOperator { get; set; }
+		public bool IsImplicitCast { get; set; }
+		public bool IsExplicitCast { get; set; }
+		public BaseVariable ImplicitVariable { get; set; }
+		public bool HasImplicitVariable {
+			get { return ImplicitVariable != null; }
 		}
 	}
 	public class TypeDeclaration : Member {
@@ -142,6 +201,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public abstract class BaseVariable : Member, IBaseVariable {
 	}
 	public class Variable : BaseVariable {
+		public Variable() {
+		}
+		public Variable(string name) {
+			Name = name;
+		}
+		public Variable(string type, string name) {
+			Name = name;
+			if(!string.IsNullOrEmpty(type))
+				MemberType = type;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Variable; }
 		}
@@ -151,6 +220,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class InitializedValue : Variable {
 		private Expression _Expression;
+		protected InitializedValue() {
+		}
+		protected InitializedValue(string type, string name)
+			: base(type, name) {
+		}
 		public Expression Expression {
 			get { return _Expression; }
 			set { SetDetail(ref _Expression, value); }
@@ -163,6 +237,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class InitializedVariable : InitializedValue {
 		public InitializedVariable(string name, Expression expression) {
 			Name = name;
+			Expression = expression;
+		}
+		public InitializedVariable(string type, string name)
+			: base(type, name) {
+		}
+		public InitializedVariable(string type, string name, Expression expression)
+			: base(type, name) {
 			Expression = expression;
 		}
 		public override LanguageElementType ElementType {
@@ -198,6 +279,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public Param(string name) {
 			Name = name;
 		}
+		public Param(string type, string name) {
+			Name = name;
+			if(!string.IsNullOrEmpty(type))
+				MemberType = type;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Parameter; }
 		}
@@ -213,7 +299,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public Method GetParentMethod() {
 			return Parent as Method;
 		}
-		public bool IsOptional { get { return false; } }
+		public bool IsOptional { get; set; }
 		public bool IsParamArray { get { return false; } }
 		public bool IsArgList { get { return false; } }
 		public virtual bool IsImplicit { get { return false; } }

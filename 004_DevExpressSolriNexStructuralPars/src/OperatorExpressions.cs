@@ -1,14 +1,12 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
-	/// AddressOf Method (Visual Basic) or &amp;x (C++).
+	/// An expression made of one operand (AddressOf x, checked(x), ...): the operand is
+	/// Expression, a detail node.
 	/// </summary>
-	public class AddressOfExpression : Expression {
+	public abstract class ExpressionWithOperand : Expression {
 		private Expression _Expression;
-		public AddressOfExpression(Expression expression) {
+		protected ExpressionWithOperand(Expression expression) {
 			Expression = expression;
-		}
-		public override LanguageElementType ElementType {
-			get { return LanguageElementType.AddressOfExpression; }
 		}
 		public Expression Expression {
 			get { return _Expression; }
@@ -16,63 +14,50 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// AddressOf Method (Visual Basic) or &amp;x (C++).
+	/// </summary>
+	public class AddressOfExpression : ExpressionWithOperand {
+		public AddressOfExpression(Expression expression)
+			: base(expression) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AddressOfExpression; }
 		}
 	}
 	/// <summary>
 	/// delete x (C++).
 	/// </summary>
-	public class DeleteExpression : Expression {
-		private Expression _Expression;
-		public DeleteExpression(Expression expression) {
-			Expression = expression;
+	public class DeleteExpression : ExpressionWithOperand {
+		public DeleteExpression(Expression expression)
+			: base(expression) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.DeleteExpression; }
-		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			_Expression = Replaced(_Expression, oldNode, newNode);
 		}
 	}
 	/// <summary>
 	/// checked(x).
 	/// </summary>
-	public class CheckedExpression : Expression {
-		private Expression _Expression;
-		public CheckedExpression(Expression expression) {
-			Expression = expression;
+	public class CheckedExpression : ExpressionWithOperand {
+		public CheckedExpression(Expression expression)
+			: base(expression) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.CheckedExpression; }
-		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			_Expression = Replaced(_Expression, oldNode, newNode);
 		}
 	}
 	/// <summary>
 	/// unchecked(x).
 	/// </summary>
-	public class UncheckedExpression : Expression {
-		private Expression _Expression;
-		public UncheckedExpression(Expression expression) {
-			Expression = expression;
+	public class UncheckedExpression : ExpressionWithOperand {
+		public UncheckedExpression(Expression expression)
+			: base(expression) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UncheckedExpression; }
-		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			_Expression = Replaced(_Expression, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -220,23 +205,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// !x, Not x.
 	/// </summary>
-	public class LogicalInversion : Expression {
-		private Expression _Expression;
-		public LogicalInversion(Expression expression, bool isPostOperator) {
-			Expression = expression;
+	public class LogicalInversion : ExpressionWithOperand {
+		public LogicalInversion(Expression expression, bool isPostOperator)
+			: base(expression) {
 			IsPostOperator = isPostOperator;
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LogicalInversion; }
 		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
 		public bool IsPostOperator { get; set; }
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			_Expression = Replaced(_Expression, oldNode, newNode);
-		}
 	}
 	/// <summary>
 	/// If(x, y) (Visual Basic): x when it is not Nothing, else y.
