@@ -94,6 +94,51 @@ namespace DevExpress.SolriNex.StructuralParser {
 			LeftSide = leftSide;
 			RightSide = rightSide;
 		}
+		/// <summary>
+		/// The operator a type overloads for the binary operator; Unknown when it cannot.
+		/// </summary>
+		public static OperatorType GetOverloadableOperatorType(BinaryOperatorType binaryOperator) {
+			switch(binaryOperator) {
+				case BinaryOperatorType.Add:
+				case BinaryOperatorType.Plus:
+					return OperatorType.Addition;
+				case BinaryOperatorType.Subtract:
+					return OperatorType.Subtraction;
+				case BinaryOperatorType.Multiply:
+					return OperatorType.Multiply;
+				case BinaryOperatorType.Divide:
+					return OperatorType.Division;
+				case BinaryOperatorType.Modulus:
+					return OperatorType.Modulus;
+				case BinaryOperatorType.BitwiseAnd:
+					return OperatorType.BitwiseAnd;
+				case BinaryOperatorType.BitwiseOr:
+					return OperatorType.BitwiseOr;
+				case BinaryOperatorType.ExclusiveOr:
+					return OperatorType.ExclusiveOr;
+				case BinaryOperatorType.LeftShift:
+					return OperatorType.LeftShift;
+				case BinaryOperatorType.RightShift:
+					return OperatorType.RightShift;
+				case BinaryOperatorType.ValueEquality:
+					return OperatorType.Equality;
+				case BinaryOperatorType.ValueInequality:
+					return OperatorType.Inequality;
+				case BinaryOperatorType.LessThan:
+					return OperatorType.LessThan;
+				case BinaryOperatorType.GreaterThan:
+					return OperatorType.GreaterThan;
+				case BinaryOperatorType.LessThanOrEqual:
+					return OperatorType.LessThanOrEqual;
+				case BinaryOperatorType.GreaterThanOrEqual:
+					return OperatorType.GreaterThanOrEqual;
+				case BinaryOperatorType.Concat:
+				case BinaryOperatorType.Concatenate:
+					return OperatorType.Concatenate;
+				default:
+					return OperatorType.Unknown;
+			}
+		}
 		public Expression LeftSide {
 			get { return _LeftSide; }
 			set { SetDetail(ref _LeftSide, value); }
@@ -296,6 +341,30 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryOperatorExpression(Expression expression, UnaryOperatorType unaryOperator) {
 			Expression = expression;
 			_UnaryOperator = unaryOperator;
+		}
+		/// <summary>
+		/// The operator a type overloads for the unary operator; Unknown when it cannot.
+		/// </summary>
+		public static OperatorType GetOverloadableOperatorType(UnaryOperatorType unaryOperator) {
+			switch(unaryOperator) {
+				case UnaryOperatorType.Plus:
+				case UnaryOperatorType.Addition:
+					return OperatorType.UnaryPlus;
+				case UnaryOperatorType.Negate:
+				case UnaryOperatorType.Negation:
+				case UnaryOperatorType.Subtraction:
+					return OperatorType.UnaryNegation;
+				case UnaryOperatorType.Not:
+					return OperatorType.LogicalNot;
+				case UnaryOperatorType.BitwiseNot:
+					return OperatorType.OnesComplement;
+				case UnaryOperatorType.Increment:
+					return OperatorType.Increment;
+				case UnaryOperatorType.Decrement:
+					return OperatorType.Decrement;
+				default:
+					return OperatorType.Unknown;
+			}
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryOperatorExpression; }
