@@ -34,6 +34,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private bool _IsDefaultVisibility;
 		private bool _HasDelimitedBlock;
 		private Expression _NameQualifier;
+		private GenericModifier _GenericModifier;
 
 		public AccessSpecifiers AccessSpecifiers {
 			get { return _AccessSpecifiers; }
@@ -72,6 +73,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsExplicitInterfaceMember {
 			get { return _NameQualifier != null; }
 		}
+		/// <summary>
+		/// The type parameters of a generic declaration; a detail node, null when it has none.
+		/// </summary>
+		public GenericModifier GenericModifier {
+			get { return _GenericModifier; }
+			set { SetDetail(ref _GenericModifier, value); }
+		}
+		public bool IsGeneric {
+			get { return _GenericModifier != null && _GenericModifier.TypeParameters.Count > 0; }
+		}
 		public bool IsAbstract { get { return _AccessSpecifiers.IsAbstract; } set { _AccessSpecifiers.IsAbstract = value; } }
 		public bool IsConst { get { return _AccessSpecifiers.IsConst; } set { _AccessSpecifiers.IsConst = value; } }
 		public bool IsConstVolatile { get { return _AccessSpecifiers.IsConstVolatile; } set { _AccessSpecifiers.IsConstVolatile = value; } }
@@ -92,6 +103,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void RemoveAllNodes() {
 			while(NodeCount > 0)
 				RemoveNode((LanguageElement)Nodes[NodeCount - 1]);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_GenericModifier = Replaced(_GenericModifier, oldNode, newNode);
 		}
 		public override LanguageElement Clone(ElementCloneOptions options) {
 			AccessSpecifiedElement clone = (AccessSpecifiedElement)base.Clone(options);

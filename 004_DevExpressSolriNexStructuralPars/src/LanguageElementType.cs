@@ -182,6 +182,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		FromExpression,
 		FunctionPointerType,
 		FunctionPointerTypeReference,
+		GenericModifier,
 		GenericTypeReference,
 		Get,
 		GetIteratorExp,
