@@ -3,5 +3,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The model of a referenced assembly, built from its metadata.
 	/// </summary>
 	public interface IAssemblyModel : IElement {
+		string[] FriendAssemblyNames { get; }
+		IElement FindElementByFullName(string fullName, bool caseSensitive);
+		void CompleteElement(IElement element, bool full);
+		void CompleteElementIfNeeded(IElement element, string fullName);
 	}
 }

@@ -3,5 +3,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute applied to an element.
 	/// </summary>
 	public interface IAttributeElement : IElement {
+		IExpression Qualifier { get; }
+		IExpressionCollection Arguments { get; }
+		bool HasTargetNode { get; }
 	}
 }

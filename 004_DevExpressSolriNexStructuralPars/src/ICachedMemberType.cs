@@ -1,3 +1,5 @@
+using System.Collections.Generic;
+
 namespace DevExpress.SolriNex.StructuralParser {
     /// <summary>
     /// A type whose member list can be released from memory and loaded again from the cache.
@@ -8,5 +10,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         bool CanReleaseMembers();
         void ReleaseMembers();
         void SetMembers(IElementCollection members);
+        IMemberElementCollection Members { get; }
+        List<string> GetFiles();
+        ITextRangeCollection GetRangesInFile(string fileName);
     }
 }

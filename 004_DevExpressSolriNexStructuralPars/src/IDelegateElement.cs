@@ -3,5 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A delegate declaration.
 	/// </summary>
 	public interface IDelegateElement : ITypeElement, IWithParameters, IHasType {
+		IElementCollection DelegateMethods { get; }
 	}
 }

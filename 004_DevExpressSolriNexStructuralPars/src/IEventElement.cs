@@ -3,5 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An event declaration.
 	/// </summary>
 	public interface IEventElement : IMemberElement, IWithParameters, IHasType {
+		IExpression Initializer { get; }
+		IElementCollection ImplicitElements { get; }
 	}
 }

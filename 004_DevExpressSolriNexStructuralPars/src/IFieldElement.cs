@@ -3,5 +3,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A field (or constant) of a type.
 	/// </summary>
 	public interface IFieldElement : IMemberElement, IBaseVariable, IHasType {
+		IExpression Expression { get; }
+		bool IsConst { get; }
+		bool IsField { get; }
+		bool IsFixedSizeBuffer { get; }
+		bool IsTypeDef { get; }
+		bool IsAspxTag { get; }
+		IElement NodeLink { get; }
 	}
 }

@@ -3,5 +3,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A method declaration.
 	/// </summary>
 	public interface IMethodElement : IMemberElement, IWithParameters, IHasType, IGenericElement {
+		MethodTypeEnum MethodType { get; }
+		bool IsConstructor { get; }
+		bool IsDestructor { get; }
+		bool IsClassOperator { get; }
+		bool IsImplicitCast { get; }
+		bool IsExplicitCast { get; }
+		bool IsExtensionMethod();
+		IBaseVariable ImplicitVariable { get; }
+		bool HasImplicitVariable { get; }
+		IExpressionCollection ImplementsExpressions { get; }
 	}
 }

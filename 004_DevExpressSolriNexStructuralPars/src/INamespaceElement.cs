@@ -3,5 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A namespace declaration.
 	/// </summary>
 	public interface INamespaceElement : IElement {
+		INamespaceElementCollection Namespaces { get; }
+		ITypeElementCollection Types { get; }
 	}
 }

@@ -3,5 +3,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A property declaration.
 	/// </summary>
 	public interface IPropertyElement : IMemberElement, IWithParameters, IHasType {
+		IMethodElement GetMethod { get; }
+		IMethodElement SetMethod { get; }
+		bool IsIndexed { get; }
+		bool IsAutoImplemented { get; }
 	}
 }
