@@ -5,6 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class ReferenceExpressionBase : Expression {
 		private Expression _Qualifier;
+		private TypeReferenceExpressionCollection _TypeArguments = new TypeReferenceExpressionCollection();
 		protected ReferenceExpressionBase() {
 		}
 		protected ReferenceExpressionBase(string name, SourceRange nameRange) {
@@ -47,8 +48,55 @@ namespace DevExpress.SolriNex.StructuralParser {
 			result.SetRange(Range);
 			return result;
 		}
+		/// <summary>
+		/// The type arguments of a generic reference (List&lt;int&gt;); detail nodes.
+		/// </summary>
+		public TypeReferenceExpressionCollection TypeArguments {
+			get { return _TypeArguments; }
+			set {
+				for(int i = 0; i < _TypeArguments.Count; i++)
+					RemoveDetailNode(_TypeArguments[i]);
+				_TypeArguments = new TypeReferenceExpressionCollection();
+				AddDetailNodes(_TypeArguments, value);
+			}
+		}
+		public void AddTypeArgument(TypeReferenceExpression typeArgument) {
+			if(typeArgument == null)
+				return;
+			_TypeArguments.Add(typeArgument);
+			AddDetailNode(typeArgument);
+		}
+		public bool IsGeneric {
+			get { return _TypeArguments.Count > 0; }
+		}
+		/// <summary>
+		/// The qualifier written before the name where it is not the Qualifier node itself (a
+		/// member's interface in an explicit implementation); not a node.
+		/// </summary>
+		public Expression NameQualifier { get; set; }
+		/// <summary>
+		/// The name with its qualifiers and type arguments: System.Collections.Generic.List&lt;int&gt;.
+		/// </summary>
+		public string FullSignature {
+			get {
+				string result = Name;
+				ReferenceExpressionBase qualifier = Qualifier as ReferenceExpressionBase;
+				if(qualifier != null)
+					result = qualifier.FullSignature + "." + result;
+				if(!IsGeneric)
+					return result;
+				string[] arguments = new string[_TypeArguments.Count];
+				for(int i = 0; i < arguments.Length; i++)
+					arguments[i] = _TypeArguments[i].FullSignature;
+				return result + "<" + string.Join(",", arguments) + ">";
+			}
+		}
+		protected override void CopyLists() {
+			_TypeArguments = CopyList(_TypeArguments);
+		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Qualifier = Replaced(_Qualifier, oldNode, newNode);
+			ReplaceInList(_TypeArguments, oldNode, newNode);
 		}
 	}
 	public class ElementReferenceExpression : ReferenceExpressionBase {
@@ -81,33 +129,106 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The method a call names, with its qualifier and type arguments.
 	/// </summary>
 	public class MethodReferenceExpression : ReferenceExpressionBase {
-		private TypeReferenceExpressionCollection _TypeArguments = new TypeReferenceExpressionCollection();
 		public MethodReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
 			: base(qualifier, name, nameRange) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MethodReferenceExpression; }
 		}
-		public TypeReferenceExpressionCollection TypeArguments {
-			get { return _TypeArguments; }
-		}
-		protected override void CopyLists() {
-			_TypeArguments = CopyList(_TypeArguments);
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			base.OnNodeReplaced(oldNode, newNode);
-			ReplaceInList(_TypeArguments, oldNode, newNode);
-		}
 	}
 	/// <summary>
 	/// A reference to a type by its name.
 	/// </summary>
 	public class TypeReferenceExpression : ReferenceExpressionBase {
+		private TypeReferenceExpression _BaseType;
+		private ExpressionCollection _ArrayBounds = new ExpressionCollection();
 		public TypeReferenceExpression(string name)
 			: base(name, SourceRange.Empty) {
 		}
+		/// <summary>
+		/// An array of baseType with the rank given (int[,] for rank 2).
+		/// </summary>
+		public TypeReferenceExpression(TypeReferenceExpression baseType, int rank)
+			: this(baseType, TypeReferenceType.Array) {
+			Rank = rank;
+		}
+		/// <summary>
+		/// A type made from baseType: an array, a pointer (int*), ...
+		/// </summary>
+		public TypeReferenceExpression(TypeReferenceExpression baseType, TypeReferenceType typeReferenceType)
+			: base(baseType == null ? string.Empty : baseType.Name, SourceRange.Empty) {
+			BaseType = baseType;
+			TypeReferenceType = typeReferenceType;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.TypeReferenceExpression; }
+		}
+		/// <summary>
+		/// The type an array, pointer or nullable type is made of, or the outer type of a nested
+		/// one; a detail node.
+		/// </summary>
+		public TypeReferenceExpression BaseType {
+			get { return _BaseType; }
+			set { SetDetail(ref _BaseType, value); }
+		}
+		public void SetBaseTypeAfterCreation(TypeReferenceExpression baseType) {
+			BaseType = baseType;
+		}
+		public bool HasElementType {
+			get { return _BaseType != null; }
+		}
+		public TypeReferenceType TypeReferenceType { get; set; }
+		public int Rank { get; set; }
+		/// <summary>
+		/// The sizes written in an array type (int[5]); detail nodes.
+		/// </summary>
+		public ExpressionCollection ArrayBounds {
+			get { return _ArrayBounds; }
+		}
+		public void AddArrayBound(Expression bound) {
+			if(bound == null)
+				return;
+			_ArrayBounds.Add(bound);
+			AddDetailNode(bound);
+		}
+		public bool IsArrayType {
+			get { return TypeReferenceType == TypeReferenceType.Array; }
+		}
+		public bool IsPointerType {
+			get { return TypeReferenceType == TypeReferenceType.Pointer || TypeReferenceType == TypeReferenceType.PointerType; }
+		}
+		/// <summary>
+		/// A handle to a managed object (C++/CLI T^).
+		/// </summary>
+		public bool IsReferenceType {
+			get { return TypeReferenceType == TypeReferenceType.Managed; }
+		}
+		public bool IsNullable { get; set; }
+		public bool IsDynamic { get; set; }
+		/// <summary>
+		/// The number of type parameters an unbound generic type has (List&lt;&gt; has 1).
+		/// </summary>
+		public int TypeArity { get; set; }
+		/// <summary>
+		/// Takes the kind of reference, rank, nullability and arity of the type given.
+		/// </summary>
+		public void SetTypeProperties(ITypeReferenceExpression type) {
+			if(type == null)
+				return;
+			TypeReferenceType = type.TypeReferenceType;
+			Rank = type.Rank;
+			IsNullable = type.IsNullable;
+			IsDynamic = type.IsDynamic;
+			TypeArity = type.TypeArity;
+		}
+		protected override void CopyLists() {
+			base.CopyLists();
+			_ArrayBounds = CopyList(_ArrayBounds);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_BaseType = Replaced(_BaseType, oldNode, newNode);
+			ReplaceInList(_ArrayBounds, oldNode, newNode);
 		}
 	}
 	public class TypeReferenceExpressionCollection : LanguageElementCollectionBase {
