@@ -13,6 +13,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private NodeList _DetailNodes;
 		private SourceRange _Range;
 		private SourceRange _NameRange;
+		private bool _IsFakeNode;
 
 		public abstract LanguageElementType ElementType { get; }
 		public virtual int ImageIndex { get { return -1; } }
@@ -331,7 +332,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get {
 				return GetParent(LanguageElementType.Class, LanguageElementType.ManagedClass, LanguageElementType.InterfaceClass, LanguageElementType.ValueClass,
 					LanguageElementType.Interface, LanguageElementType.ManagedStruct, LanguageElementType.InterfaceStruct, LanguageElementType.Structure,
-					LanguageElementType.Module, LanguageElementType.Delegate, LanguageElementType.Enum, LanguageElementType.Union) as ITypeElement;
+					LanguageElementType.Struct, LanguageElementType.Module, LanguageElementType.Delegate, LanguageElementType.Enum, LanguageElementType.Enumeration,
+					LanguageElementType.Union) as ITypeElement;
 			}
 		}
 		public IEventElement ParentEvent { get { return GetParent(LanguageElementType.Event) as IEventElement; } }
@@ -379,7 +381,110 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsMember { get { return (this is IMemberElement) && !(this is ITypeElement); } }
 		public bool IsNestedType { get { return (this is ITypeElement) && (ParentType != null); } }
 		public virtual bool IsTypeDeclaration { get { return false; } }
-		public virtual bool IsFakeNode { get { return false; } }
+		public virtual bool IsFakeNode { get { return _IsFakeNode; } }
+		/// <summary>
+		/// Marks a node that the parser made up rather than read from the code.
+		/// </summary>
+		public void SetFakeFlag(bool isFake) {
+			_IsFakeNode = isFake;
+		}
+		/// <summary>
+		/// The file the node stands in; null for a node outside a file.
+		/// </summary>
+		public SourceFile FileNode {
+			get { return this as SourceFile ?? GetParent(LanguageElementType.SourceFile) as SourceFile; }
+		}
+		/// <summary>
+		/// The number of ancestors (0 for a root).
+		/// </summary>
+		public int LevelsDeep {
+			get {
+				int result = 0;
+				for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+					result++;
+				return result;
+			}
+		}
+		/// <summary>
+		/// True when this node is an ancestor of the element.
+		/// </summary>
+		public bool Parents(LanguageElement element) {
+			for(LanguageElement parent = element == null ? null : element._Parent; parent != null; parent = parent._Parent)
+				if(parent == this)
+					return true;
+			return false;
+		}
+		public bool IsSibling(LanguageElement element) {
+			return element != null && element != this && _Parent != null && element._Parent == _Parent;
+		}
+		public LanguageElement GetNextCodeElementSibling() {
+			return NextSibling;
+		}
+		public LanguageElement GetPreviousCodeElementSibling() {
+			return PreviousSibling;
+		}
+		/// <summary>
+		/// The type (class, interface, struct, module) the node stands in.
+		/// </summary>
+		public TypeDeclaration GetParentClassInterfaceStructOrModule() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is TypeDeclaration)
+					return (TypeDeclaration)parent;
+			return null;
+		}
+		public Method GetParentMethod() {
+			return GetParent(LanguageElementType.Method) as Method;
+		}
+		public Property GetParentProperty() {
+			return GetParent(LanguageElementType.Property) as Property;
+		}
+		public Event GetParentEvent() {
+			return GetParent(LanguageElementType.Event) as Event;
+		}
+		/// <summary>
+		/// The node among this node's nodes whose range holds the point; null when none does.
+		/// </summary>
+		public LanguageElement GetChildAt(SourcePoint point) {
+			for(int i = 0; i < NodeCount; i++) {
+				LanguageElement node = (LanguageElement)_Nodes[i];
+				if(node.Range.Contains(point))
+					return node;
+			}
+			return null;
+		}
+		/// <summary>
+		/// The innermost node of the subtree whose range holds the point: this node when none of
+		/// its parts does, null when the point is outside its range.
+		/// </summary>
+		public LanguageElement GetNodeAt(SourcePoint point) {
+			if(!Range.Contains(point))
+				return null;
+			LanguageElement result = GetNodeAt(_DetailNodes, point) ?? GetNodeAt(_Nodes, point);
+			return result ?? this;
+		}
+		static LanguageElement GetNodeAt(NodeList list, SourcePoint point) {
+			if(list == null)
+				return null;
+			for(int i = 0; i < list.Count; i++) {
+				LanguageElement node = ((LanguageElement)list[i]).GetNodeAt(point);
+				if(node != null)
+					return node;
+			}
+			return null;
+		}
+		/// <summary>
+		/// Takes the element out of its parent, from the nodes or the detail nodes.
+		/// </summary>
+		public static void RemoveChildElement(LanguageElement element) {
+			LanguageElement parent = element == null ? null : element._Parent;
+			if(parent == null)
+				return;
+			if(parent._Nodes != null && parent._Nodes.Contains(element))
+				parent.RemoveNode(element);
+			else
+				parent.RemoveDetailNode(element);
+			element._Parent = null;
+		}
 
 		IElement IElement.Parent { get { return _Parent; } }
 		IElement IElement.Clone() { return Clone(); }

@@ -29,5 +29,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(SourceRange range) {
 			return !(range.Start < _Start) && !(_End < range.End);
 		}
+		public bool Contains(SourcePoint point) {
+			return !(point < _Start) && !(_End < point);
+		}
 	}
 }
