@@ -1,3 +1,5 @@
+using System.Collections;
+
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A declaration with a type: a method, a type, a variable or a parameter. The type reference
@@ -199,6 +201,141 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A variable, field or parameter.
 	/// </summary>
 	public abstract class BaseVariable : Member, IBaseVariable {
+		private Expression _IterationExpression;
+		private LanguageElementCollection _ArrayNameModifiers;
+		public bool IsParameter {
+			get { return this is Param; }
+		}
+		/// <summary>
+		/// Declared in a type, outside its members.
+		/// </summary>
+		public bool IsField {
+			get { return Parent is TypeDeclaration; }
+		}
+		/// <summary>
+		/// Declared in the body of a method, accessor or lambda.
+		/// </summary>
+		public bool IsLocal {
+			get { return !IsParameter && !IsField && GetParentCodeBlock() != null; }
+		}
+		/// <summary>
+		/// The type is not written but taken from the initializer (var x = ...).
+		/// </summary>
+		public virtual bool IsImplicit {
+			get { return false; }
+		}
+		/// <summary>
+		/// The variable that holds the value a function returns (a Visual Basic function's name).
+		/// </summary>
+		public bool IsReturnedValue { get; set; }
+		/// <summary>
+		/// Declared As New (Visual Basic): it is initialized with a new object of its type.
+		/// </summary>
+		public bool IsObjectCreationInit { get; set; }
+		public bool IsFixedSizeBuffer { get; set; }
+		/// <summary>
+		/// A field made for a server control of an ASP.NET page (runat="server").
+		/// </summary>
+		public bool IsAspxTag { get; set; }
+		public bool IsRunAtServer { get; set; }
+		/// <summary>
+		/// The C++ storage and declaration specifiers.
+		/// </summary>
+		public bool IsAuto { get; set; }
+		public bool IsRegister { get; set; }
+		public bool IsMutable { get; set; }
+		public bool IsInline { get; set; }
+		public bool IsExplicit { get; set; }
+		public bool IsFriend { get; set; }
+		public bool IsTypeDef { get; set; }
+		/// <summary>
+		/// The collection a foreach variable runs over; a detail node.
+		/// </summary>
+		public Expression IterationExpression {
+			get { return _IterationExpression; }
+			set { SetDetail(ref _IterationExpression, value); }
+		}
+		/// <summary>
+		/// The (bounds) written after the name (Dim a(5) As Integer); detail nodes.
+		/// </summary>
+		public LanguageElementCollection ArrayNameModifiers {
+			get { return _ArrayNameModifiers; }
+		}
+		public void AddArrayNameModifier(ArrayNameModifier modifier) {
+			if(modifier == null)
+				return;
+			if(_ArrayNameModifiers == null)
+				_ArrayNameModifiers = new LanguageElementCollection();
+			_ArrayNameModifiers.Add(modifier);
+			AddDetailNode(modifier);
+		}
+		public string FullTypeName {
+			get { return MemberTypeReference == null ? MemberType : MemberTypeReference.FullSignature; }
+		}
+		public bool StartsAfter(SourcePoint point) {
+			return point < Range.Start;
+		}
+		public bool EndsBefore(SourcePoint point) {
+			return Range.End < point;
+		}
+		/// <summary>
+		/// The body the variable is declared in: its block statement, or the method, accessor or
+		/// lambda whose body holds it; null outside a body.
+		/// </summary>
+		public LanguageElement GetParentCodeBlock() {
+			for(LanguageElement parent = Parent; parent != null; parent = parent.Parent)
+				if(parent is Statement || parent is Method || parent is Accessor || parent is LambdaExpression)
+					return parent;
+			return null;
+		}
+		public LanguageElement GetParentMethodOrPropertyAccessor() {
+			for(LanguageElement parent = Parent; parent != null; parent = parent.Parent)
+				if(parent is Method || parent is Get || parent is Set)
+					return parent;
+			return null;
+		}
+		public LanguageElement GetParentMethodOrEventAccessor() {
+			for(LanguageElement parent = Parent; parent != null; parent = parent.Parent)
+				if(parent is Method || parent is EventAccessor)
+					return parent;
+			return null;
+		}
+		/// <summary>
+		/// The references to the variable by its name in the body it is declared in, after its
+		/// declaration.
+		/// </summary>
+		public ArrayList References {
+			get {
+				ArrayList result = new ArrayList();
+				LanguageElement scope = IsParameter ? Parent : GetParentCodeBlock();
+				if(scope != null)
+					CollectReferences(scope, result);
+				return result;
+			}
+		}
+		void CollectReferences(LanguageElement node, ArrayList result) {
+			ReferenceExpressionBase reference = node as ReferenceExpressionBase;
+			if(reference != null && reference.Qualifier == null && !(reference is TypeReferenceExpression)
+				&& reference.Name == Name && !StartsAfter(reference.Range.Start))
+				result.Add(reference);
+			foreach(IElement child in node.AllChildren) {
+				LanguageElement element = child as LanguageElement;
+				if(element != null && element != this)
+					CollectReferences(element, result);
+			}
+		}
+		public bool HasUsedReferences() {
+			return References.Count > 0;
+		}
+		protected override void CopyLists() {
+			base.CopyLists();
+			_ArrayNameModifiers = CopyList(_ArrayNameModifiers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_IterationExpression = Replaced(_IterationExpression, oldNode, newNode);
+			ReplaceInList(_ArrayNameModifiers, oldNode, newNode);
+		}
 	}
 	public class Variable : BaseVariable {
 		public Variable() {
@@ -213,6 +350,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Variable; }
+		}
+		/// <summary>
+		/// The variables declared with it in one statement (int a, b;), in order.
+		/// </summary>
+		public Variable PreviousVariable { get; private set; }
+		public Variable NextVariable { get; private set; }
+		public void SetPreviousVariable(Variable variable) {
+			PreviousVariable = variable;
+		}
+		public void SetNextVariable(Variable variable) {
+			NextVariable = variable;
 		}
 	}
 	/// <summary>
@@ -262,6 +410,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ImplicitVariable; }
 		}
+		public override bool IsImplicit {
+			get { return true; }
+		}
 		public Expression Expression {
 			get { return _Expression; }
 			set { SetDetail(ref _Expression, value); }
@@ -276,6 +427,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class Param : BaseVariable, IParameterElement {
 		private ArgumentDirection _Direction = ArgumentDirection.In;
+		private Expression _DefaultValueExpression;
 		public Param(string name) {
 			Name = name;
 		}
@@ -300,13 +452,28 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return Parent as Method;
 		}
 		public bool IsOptional { get; set; }
+		/// <summary>
+		/// The value an optional parameter takes when no argument is given; a detail node.
+		/// </summary>
+		public Expression DefaultValueExpression {
+			get { return _DefaultValueExpression; }
+			set { SetDetail(ref _DefaultValueExpression, value); }
+		}
 		public bool IsParamArray { get { return false; } }
 		public bool IsArgList { get { return false; } }
-		public virtual bool IsImplicit { get { return false; } }
-		public bool IsReturnedValue { get { return false; } }
+		/// <summary>
+		/// The name of the parameter's type.
+		/// </summary>
+		public string ParamType {
+			get { return MemberType; }
+		}
 		ITypeReferenceExpression IHasType.Type { get { return MemberTypeReference as ITypeReferenceExpression; } }
 		void IParameterModifier.SetType(ITypeReferenceExpression type) {
 			MemberTypeReference = type as TypeReferenceExpression;
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_DefaultValueExpression = Replaced(_DefaultValueExpression, oldNode, newNode);
 		}
 	}
 	/// <summary>
