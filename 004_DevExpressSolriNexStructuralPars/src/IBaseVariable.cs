@@ -3,5 +3,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A variable of any kind: a field, a local, a parameter or a constant.
 	/// </summary>
 	public interface IBaseVariable : IElement {
+		bool IsField { get; }
+		bool IsLocal { get; }
+		bool IsParameter { get; }
+		bool IsTypeDef { get; }
+		bool IsAspxTag { get; }
+		bool IsRunAtServer { get; }
 	}
 }
