@@ -14,9 +14,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ElseIfStatement; }
 		}
-		public Expression Condition {
-			get { return Expression; }
-		}
 	}
 	/// <summary>
 	/// yield return Expression.

@@ -222,6 +222,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Initializers.Add(initializer);
 			AddDetailNode(initializer);
 		}
+		public void AddInitializers(ExpressionCollection initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
 		protected override void CopyLists() {
 			_Initializers = CopyList(_Initializers);
 		}

@@ -47,6 +47,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.If; }
 		}
+		public Expression Condition {
+			get { return Expression; }
+		}
 	}
 	/// <summary>
 	/// else { nodes }: it completes the if before it.
@@ -102,8 +105,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class UsingStatement : StatementWithExpression {
+		private LanguageElementCollection _Initializers = new LanguageElementCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UsingStatement; }
+		}
+		/// <summary>
+		/// The variables the statement declares (using (var a = ..., b = ...)); detail nodes.
+		/// </summary>
+		public LanguageElementCollection Initializers {
+			get { return _Initializers; }
+		}
+		public void AddInitializers(LanguageElementCollection initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
+		protected override void CopyLists() {
+			_Initializers = CopyList(_Initializers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			ReplaceInList(_Initializers, oldNode, newNode);
 		}
 	}
 	public class Lock : StatementWithExpression {
@@ -118,6 +138,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private NodeList _Initializers = new NodeList();
 		private Expression _Condition;
 		private NodeList _Incrementors = new NodeList();
+		private NodeList _NextExpressionList = new NodeList();
+		private Expression _ToExpression;
+		private Expression _StepExpression;
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.For; }
 		}
@@ -131,14 +154,44 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public NodeList Incrementors {
 			get { return _Incrementors; }
 		}
+		/// <summary>
+		/// For i = 1 To ToExpression Step StepExpression (Visual Basic); detail nodes.
+		/// </summary>
+		public Expression ToExpression {
+			get { return _ToExpression; }
+			set { SetDetail(ref _ToExpression, value); }
+		}
+		public Expression StepExpression {
+			get { return _StepExpression; }
+			set { SetDetail(ref _StepExpression, value); }
+		}
+		/// <summary>
+		/// The variables named after Next (Visual Basic).
+		/// </summary>
+		public NodeList NextExpressionList {
+			get { return _NextExpressionList; }
+		}
+		public void AddInitializers(NodeList initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
+		public void AddIncrementors(NodeList incrementors) {
+			AddDetailNodes(_Incrementors, incrementors);
+		}
+		public void AddNextExpressions(NodeList nextExpressions) {
+			AddDetailNodes(_NextExpressionList, nextExpressions);
+		}
 		protected override void CopyLists() {
 			_Initializers = CopyList(_Initializers);
 			_Incrementors = CopyList(_Incrementors);
+			_NextExpressionList = CopyList(_NextExpressionList);
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Condition = Replaced(_Condition, oldNode, newNode);
+			_ToExpression = Replaced(_ToExpression, oldNode, newNode);
+			_StepExpression = Replaced(_StepExpression, oldNode, newNode);
 			ReplaceInList(_Initializers, oldNode, newNode);
 			ReplaceInList(_Incrementors, oldNode, newNode);
+			ReplaceInList(_NextExpressionList, oldNode, newNode);
 		}
 	}
 	/// <summary>
