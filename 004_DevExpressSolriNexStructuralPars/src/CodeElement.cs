@@ -108,7 +108,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			base.OnNodeReplaced(oldNode, newNode);
 			_GenericModifier = Replaced(_GenericModifier, oldNode, newNode);
 		}
-		public override LanguageElement Clone(ElementCloneOptions options) {
+		public override BaseElement Clone(ElementCloneOptions options) {
 			AccessSpecifiedElement clone = (AccessSpecifiedElement)base.Clone(options);
 			AccessSpecifiers specifiers = new AccessSpecifiers();
 			specifiers.Flags = _AccessSpecifiers.Flags;

@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : IElement, IElementModifier {
+	public abstract class LanguageElement : BaseElement, IElement, IElementModifier {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;
@@ -47,6 +47,40 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set { _NameRange = value; }
 		}
 
+		/// <summary>
+		/// Takes the name, ranges and fake flag of the source; a class that clones by creating a new
+		/// instance (ProjectElement) adds its own data.
+		/// </summary>
+		protected override void CloneDataFrom(BaseElement source, ElementCloneOptions options) {
+			LanguageElement element = source as LanguageElement;
+			if(element == null)
+				return;
+			_Name = element._Name;
+			_Range = element._Range;
+			_NameRange = element._NameRange;
+			_IsFakeNode = element._IsFakeNode;
+		}
+		/// <summary>
+		/// The name as stored, for the classes that set it without the Name setter.
+		/// </summary>
+		protected string InternalName {
+			get { return _Name; }
+			set { _Name = value; }
+		}
+		/// <summary>
+		/// The nodes; NodeList.Empty while there are none (PrepareNodeList makes the list).
+		/// </summary>
+		protected NodeList InnerNodes {
+			get { return _Nodes ?? NodeList.Empty; }
+		}
+		protected void PrepareNodeList() {
+			if(_Nodes == null)
+				_Nodes = new NodeList();
+		}
+		protected void PrepareDetailNodeList() {
+			if(_DetailNodes == null)
+				_DetailNodes = new NodeList();
+		}
 		public void SetParent(LanguageElement parent) {
 			_Parent = parent;
 		}
@@ -212,9 +246,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// A copy of this node and, through the clones of its nodes and detail nodes, of its subtree.
 		/// </summary>
 		public LanguageElement Clone() {
-			return Clone(ElementCloneOptions.Default);
+			return (LanguageElement)Clone(ElementCloneOptions.Default);
 		}
-		public virtual LanguageElement Clone(ElementCloneOptions options) {
+		public override BaseElement Clone(ElementCloneOptions options) {
 			LanguageElement clone = (LanguageElement)MemberwiseClone();
 			clone._Parent = null;
 			clone._Nodes = null;
@@ -222,13 +256,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clone.CopyLists();
 			for(int i = 0; i < NodeCount; i++) {
 				LanguageElement node = (LanguageElement)_Nodes[i];
-				LanguageElement copy = node.Clone(options);
+				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddNode(copy);
 				clone.OnNodeReplaced(node, copy);
 			}
 			for(int i = 0; i < DetailNodeCount; i++) {
 				LanguageElement node = (LanguageElement)_DetailNodes[i];
-				LanguageElement copy = node.Clone(options);
+				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddDetailNode(copy);
 				clone.OnNodeReplaced(node, copy);
 			}
@@ -488,7 +522,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		IElement IElement.Parent { get { return _Parent; } }
 		IElement IElement.Clone() { return Clone(); }
-		IElement IElement.Clone(ElementCloneOptions options) { return Clone(options); }
+		IElement IElement.Clone(ElementCloneOptions options) { return (IElement)Clone(options); }
 		LanguageElement IElement.ToLanguageElement() { return this; }
 		/// <summary>
 		/// Visits the code children in order.

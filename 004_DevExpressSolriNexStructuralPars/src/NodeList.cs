@@ -6,6 +6,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// new instance of the same class (CreateInstance) with every element cloned.
 	/// </summary>
 	public class NodeList : ArrayList {
+		/// <summary>
+		/// The shared list of an element without nodes; nothing is to be added to it.
+		/// </summary>
+		public static readonly NodeList Empty = new NodeList();
 		public NodeList() {
 		}
 		public NodeList(int capacity)

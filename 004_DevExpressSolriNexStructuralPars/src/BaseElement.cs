@@ -1,0 +1,12 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The root of the full tree's classes: what every node can do to be copied. LanguageElement
+	/// copies a node with its subtree; a class that holds more than its fields (a project, an
+	/// assembly reference) creates the copy and fills it with CloneDataFrom.
+	/// </summary>
+	public abstract class BaseElement {
+		public abstract BaseElement Clone(ElementCloneOptions options);
+		protected virtual void CloneDataFrom(BaseElement source, ElementCloneOptions options) {
+		}
+	}
+}
