@@ -451,6 +451,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsSibling(LanguageElement element) {
 			return element != null && element != this && _Parent != null && element._Parent == _Parent;
 		}
+		public LanguageElement FirstChild {
+			get { return NodeCount == 0 ? null : (LanguageElement)_Nodes[0]; }
+		}
+		/// <summary>
+		/// The first of the nodes of the element type; null when none is.
+		/// </summary>
+		public LanguageElement FindChildByElementType(LanguageElementType type) {
+			for(int i = 0; i < NodeCount; i++) {
+				LanguageElement node = (LanguageElement)_Nodes[i];
+				if(node.ElementType == type)
+					return node;
+			}
+			return null;
+		}
 		public LanguageElement GetNextCodeElementSibling() {
 			return NextSibling;
 		}
