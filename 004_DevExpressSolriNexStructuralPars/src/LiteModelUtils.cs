@@ -32,6 +32,34 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return string.Compare(first, second, !caseSensitive) == 0;
 		}
 		/// <summary>
+		/// The element's name as a signature tells it: with its type parameter or argument count
+		/// (List`1), and with the interface of an explicit implementation (IList::Clear).
+		/// </summary>
+		public static string GetSignaturePart(IElement element) {
+			if(element == null || element.Name == null)
+				return string.Empty;
+			string name = element.Name;
+			IMemberElement member = element as IMemberElement;
+			IReferenceExpression qualifier = member == null ? null : member.NameQualifier as IReferenceExpression;
+			if(qualifier != null)
+				name = qualifier.FullSignature + "::" + name;
+			int arity = 0;
+			if(element is IGenericElement && ((IGenericElement)element).TypeParameters != null)
+				arity = ((IGenericElement)element).TypeParameters.Count;
+			else if(element is IGenericExpression && ((IGenericExpression)element).TypeArguments != null)
+				arity = ((IGenericExpression)element).TypeArguments.Count;
+			return arity == 0 ? name : name + CHAR_GenericNameSeparator + arity;
+		}
+		/// <summary>
+		/// Compares the element's name, or with useTypeArguments its signature part (List`1), with
+		/// the name.
+		/// </summary>
+		public static bool NamesMatch(IElement element, string name, bool caseSensitive, bool useTypeArguments) {
+			if(element == null)
+				return false;
+			return NamesMatch(useTypeArguments ? GetSignaturePart(element) : element.Name, name, caseSensitive);
+		}
+		/// <summary>
 		/// The name carries its type parameter count (List`1).
 		/// </summary>
 		public static bool HasGenericNameSeparator(string name) {
