@@ -6,6 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		string[] FriendAssemblyNames { get; }
 		IElement FindElementByFullName(string fullName, bool caseSensitive);
 		void CompleteElement(IElement element, bool full);
+		void CompleteElementIfNeeded(IElement element);
 		void CompleteElementIfNeeded(IElement element, string fullName);
 	}
 }

@@ -36,13 +36,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// (List`1), and with the interface of an explicit implementation (IList::Clear).
 		/// </summary>
 		public static string GetSignaturePart(IElement element) {
+			return GetSignaturePart(element, true, true);
+		}
+		public static string GetSignaturePart(IElement element, bool useTypeArity) {
+			return GetSignaturePart(element, useTypeArity, true);
+		}
+		/// <summary>
+		/// Without useTypeArity the count is left out (an extension method is found by its bare
+		/// name); without useQualifier an explicit implementation gives its member name alone.
+		/// </summary>
+		public static string GetSignaturePart(IElement element, bool useTypeArity, bool useQualifier) {
 			if(element == null || element.Name == null)
 				return string.Empty;
 			string name = element.Name;
 			IMemberElement member = element as IMemberElement;
-			IReferenceExpression qualifier = member == null ? null : member.NameQualifier as IReferenceExpression;
+			IReferenceExpression qualifier = member == null || !useQualifier ? null : member.NameQualifier as IReferenceExpression;
 			if(qualifier != null)
 				name = qualifier.FullSignature + "::" + name;
+			if(!useTypeArity)
+				return name;
 			int arity = 0;
 			if(element is IGenericElement && ((IGenericElement)element).TypeParameters != null)
 				arity = ((IGenericElement)element).TypeParameters.Count;
