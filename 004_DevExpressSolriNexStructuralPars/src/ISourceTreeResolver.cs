@@ -9,6 +9,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         IElement ResolveType(ITypeReferenceExpression typeRef);
         IElement ResolveType(IElement start, string typeName);
         ISourceTreeResolverOptions Options { get; }
+        IResolvingCache GetResolvingCache();
         void BeginResolve();
         void EndResolve();
         IElementCollection FilterExplicitDeclarationsIfNeeded(IElementCollection declarations, IExpression active);
