@@ -16,5 +16,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static readonly INamespaceElementCollection EmptyINamespaceElementCollection = new LiteNamespaceElementCollection();
 		public static readonly ISourceFileCollection EmptyISourceFileCollection = new LiteSourceFileCollection();
 		public static readonly TextRangeCollection EmptyTextRangeCollection = new TextRangeCollection();
+		public static readonly ICaseClauseCollection EmptyICaseClauseCollection = new LiteCaseClauseCollection();
+		public static readonly ICaseStatementCollection EmptyICaseStatementCollection = new LiteCaseStatementCollection();
+		public static readonly IVariableDeclarationStatementCollection EmptyIVariableDeclarationStatementCollection = new LiteVariableDeclarationStatementCollection();
+		public static readonly IHtmlAttributeCollection EmptyIHtmlAttributeCollection = new LiteHtmlAttributeCollection();
+		public static readonly IXmlAttributeDeclarationCollection EmptyIXmlAttributeDeclarationCollection = new LiteXmlAttributeDeclarationCollection();
+		public static readonly IXmlContentParticleCollection EmptyIXmlContentParticleCollection = new LiteXmlContentParticleCollection();
 	}
 }

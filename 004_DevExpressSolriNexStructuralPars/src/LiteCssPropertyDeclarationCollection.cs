@@ -1,0 +1,21 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The property declarations of a lite style rule or page style. Stored with its CollectionType and copied as the same class by DeepClone.
+	/// </summary>
+	internal class LiteCssPropertyDeclarationCollection : NodeList, ICssPropertyDeclarationCollection, ISerializableCollection {
+		public LiteCssPropertyDeclarationCollection() {
+		}
+		public LiteCssPropertyDeclarationCollection(int capacity)
+			: base(capacity) {
+		}
+		protected override NodeList CreateInstance() {
+			return new LiteCssPropertyDeclarationCollection();
+		}
+		public new ICssPropertyDeclaration this[int index] {
+			get { return (ICssPropertyDeclaration)base[index]; }
+		}
+		public CollectionType CollectionType {
+			get { return CollectionType.LiteCssPropertyDeclarationCollection; }
+		}
+	}
+}
