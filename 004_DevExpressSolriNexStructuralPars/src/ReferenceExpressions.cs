@@ -49,6 +49,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return result;
 		}
 		/// <summary>
+		/// The reference is written to (an assignment's target, a ref argument).
+		/// </summary>
+		public bool IsModified { get; set; }
+		/// <summary>
+		/// The reference is the operand of a C++ * (dereference).
+		/// </summary>
+		public bool IsMulOperator { get; set; }
+		/// <summary>
 		/// The type arguments of a generic reference (List&lt;int&gt;); detail nodes.
 		/// </summary>
 		public TypeReferenceExpressionCollection TypeArguments {
@@ -129,6 +137,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The method a call names, with its qualifier and type arguments.
 	/// </summary>
 	public class MethodReferenceExpression : ReferenceExpressionBase {
+		public MethodReferenceExpression(Expression qualifier, string name)
+			: this(qualifier, name, SourceRange.Empty) {
+		}
 		public MethodReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
 			: base(qualifier, name, nameRange) {
 		}
@@ -251,6 +262,105 @@ namespace DevExpress.SolriNex.StructuralParser {
 				reference = element as ReferenceExpressionBase;
 			}
 			return element;
+		}
+	}
+	/// <summary>
+	/// Qualifier::Name (C++).
+	/// </summary>
+	public class CppQualifiedElementReference : QualifiedElementReference {
+		public CppQualifiedElementReference(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.CppQualifiedElementReference; }
+		}
+	}
+	/// <summary>
+	/// Qualifier-&gt;Name (C++).
+	/// </summary>
+	public class PointerElementReference : QualifiedElementReference {
+		public PointerElementReference(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.PointerElementReference; }
+		}
+	}
+	/// <summary>
+	/// A nested name reached through its outer type (C++ Outer::Inner).
+	/// </summary>
+	public class QualifiedNestedReference : QualifiedElementReference {
+		public QualifiedNestedReference(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.QualifiedNestedReference; }
+		}
+	}
+	/// <summary>
+	/// Qualifier.@name: an attribute of an XML value (Visual Basic).
+	/// </summary>
+	public class XmlAttributeReferenceExpression : QualifiedElementReference {
+		public XmlAttributeReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.XmlAttributeReferenceExpression; }
+		}
+	}
+	/// <summary>
+	/// Qualifier.&lt;name&gt;: the child elements of an XML value by name (Visual Basic).
+	/// </summary>
+	public class XmlElementReferenceExpression : QualifiedElementReference {
+		public XmlElementReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.XmlElementReferenceExpression; }
+		}
+	}
+	/// <summary>
+	/// A reference to the result of an Aggregate clause (Visual Basic queries).
+	/// </summary>
+	public class AggregateElementReferenceExpression : ElementReferenceExpression {
+		public AggregateElementReferenceExpression()
+			: base(string.Empty) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AggregateElementReferenceExpression; }
+		}
+	}
+	/// <summary>
+	/// A name with a type character (Visual Basic count%, name$).
+	/// </summary>
+	public class TypedElementReferenceExpression : ElementReferenceExpression {
+		public TypedElementReferenceExpression(string name, char typeCharacter, SourceRange nameRange)
+			: base(name, nameRange) {
+			TypeCharacter = typeCharacter;
+		}
+		public char TypeCharacter { get; private set; }
+	}
+	/// <summary>
+	/// alias::Name, global::Name (C#).
+	/// </summary>
+	public class QualifiedAliasExpression : ElementReferenceExpression {
+		public QualifiedAliasExpression(string name)
+			: base(name) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.QualifiedAliasExpression; }
+		}
+		/// <summary>
+		/// The alias is global::.
+		/// </summary>
+		public bool IsGlobal { get; set; }
+	}
+	/// <summary>
+	/// .Name inside a With block (Visual Basic): the member of the With expression.
+	/// </summary>
+	public class MemberAccessExpression : Expression {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.MemberAccessExpression; }
 		}
 	}
 }

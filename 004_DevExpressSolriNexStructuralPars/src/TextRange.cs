@@ -17,5 +17,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourcePoint Start { get { return _Start; } }
 		public SourcePoint End { get { return _End; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
+		/// <summary>
+		/// The same range as a range of a file's source (an element's name range).
+		/// </summary>
+		public static implicit operator SourceRange(TextRange range) {
+			return new SourceRange(range._Start, range._End);
+		}
 	}
 }
