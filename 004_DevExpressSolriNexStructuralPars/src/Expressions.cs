@@ -4,6 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class MethodCallExpression : Expression {
 		private MethodReferenceExpression _Reference;
+		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public MethodCallExpression(MethodReferenceExpression reference) {
 			_Reference = reference;
@@ -11,6 +12,24 @@ namespace DevExpress.SolriNex.StructuralParser {
 				Name = reference.Name;
 				NameRange = reference.NameRange;
 			}
+		}
+		/// <summary>
+		/// A call of what source stands for: a method reference, or another expression (a
+		/// delegate, an indexer's result).
+		/// </summary>
+		public MethodCallExpression(Expression source)
+			: this(source as MethodReferenceExpression) {
+			if(source is MethodReferenceExpression || source == null)
+				return;
+			_Source = source;
+			Name = source.Name;
+			NameRange = source.NameRange;
+		}
+		/// <summary>
+		/// What is called: the method reference, or the expression called when it is none.
+		/// </summary>
+		public Expression Source {
+			get { return (Expression)_Reference ?? _Source; }
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MethodCallExpression; }
@@ -41,6 +60,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Reference = Replaced(_Reference, oldNode, newNode);
+			_Source = Replaced(_Source, oldNode, newNode);
 			ReplaceInList(_Arguments, oldNode, newNode);
 		}
 	}
@@ -345,6 +365,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 			Expression = expression;
 			_UnaryOperator = unaryOperator;
 		}
+		public UnaryOperatorExpression(UnaryOperatorType unaryOperator, Expression expression, bool isPostOperator)
+			: this(expression, unaryOperator) {
+			IsPostOperator = isPostOperator;
+		}
+		/// <summary>
+		/// The operator follows its operand (x++).
+		/// </summary>
+		public bool IsPostOperator { get; set; }
+		/// <summary>
+		/// The operator as the language writes it (!, Not, ~, ...).
+		/// </summary>
+		public string OperatorText { get; set; }
 		/// <summary>
 		/// The operator a type overloads for the unary operator; Unknown when it cannot.
 		/// </summary>

@@ -351,4 +351,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_IntoTarget = Replaced(_IntoTarget, oldNode, newNode);
 		}
 	}
+	/// <summary>
+	/// The call an Aggregate clause makes of the query it holds (Visual Basic); the call is its
+	/// source.
+	/// </summary>
+	public class AggregateMethodCallExpression : MethodCallExpression {
+		public AggregateMethodCallExpression(MethodCallExpression source)
+			: base((Expression)source) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AggregateMethodCallExpression; }
+		}
+	}
 }
