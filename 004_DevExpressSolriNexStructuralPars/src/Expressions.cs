@@ -277,6 +277,27 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda: the parameters are detail nodes, the body its nodes.
 	/// </summary>
+	/// <summary>
+	/// delegate (parameters) { nodes }: the parameters are detail nodes, the body its nodes.
+	/// </summary>
+	public class AnonymousMethodExpression : Expression {
+		private LanguageElementCollection _Parameters = new LanguageElementCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AnonymousMethodExpression; }
+		}
+		public LanguageElementCollection Parameters {
+			get { return _Parameters; }
+		}
+		public void AddParameters(LanguageElementCollection parameters) {
+			AddDetailNodes(_Parameters, parameters);
+		}
+		protected override void CopyLists() {
+			_Parameters = CopyList(_Parameters);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Parameters, oldNode, newNode);
+		}
+	}
 	public abstract class LambdaExpression : Expression, ILambdaExpression {
 		private ParameterCollection _Parameters = new ParameterCollection();
 		public override LanguageElementType ElementType {

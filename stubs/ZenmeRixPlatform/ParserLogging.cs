@@ -11,6 +11,26 @@ namespace DevExpress.SolriNex.Diagnostics.Parser
             LogWriter.Write("Parser", "Message", format, args);
         }
 
+        public static void Send(string message)
+        {
+            LogWriter.Write("Parser", "Message", "{0}", new object[] { message });
+        }
+
+        public static void SendWarning(string message)
+        {
+            LogWriter.Write("Parser", "Warning", "{0}", new object[] { message });
+        }
+
+        public static void SendError(string message)
+        {
+            LogWriter.Write("Parser", "Error", "{0}", new object[] { message });
+        }
+
+        public static void SendErrorWithStackTrace(string message)
+        {
+            LogWriter.WriteWithStackTrace("Parser", "Error", "{0}", new object[] { message });
+        }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Parser", string.Empty, e);
