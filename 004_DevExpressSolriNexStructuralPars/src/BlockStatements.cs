@@ -34,7 +34,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// checked { nodes }.
 	/// </summary>
-	public class Checked : Statement {
+	public class Checked : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.CheckedStatement; }
 		}
@@ -42,7 +42,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// unchecked { nodes }.
 	/// </summary>
-	public class Unchecked : Statement {
+	public class Unchecked : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UncheckedStatement; }
 		}
@@ -50,7 +50,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// fixed (declarations) { nodes }: the declared variables are its detail nodes.
 	/// </summary>
-	public class Fixed : Statement {
+	public class Fixed : DelimiterCapableBlock {
 		public Fixed(LanguageElementCollection initializers) {
 			AddDetailNodes(initializers);
 		}

@@ -10,7 +10,30 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The base of the statements that carry one expression (return x, throw x, lock (x), ...): the
 	/// expression is the first detail node.
 	/// </summary>
-	public abstract class StatementWithExpression : Statement {
+	/// <summary>
+	/// A statement that holds statements (its nodes): a block, a loop, a conditional.
+	/// </summary>
+	public abstract class ParentingStatement : Statement {
+		/// <summary>
+		/// The statements are written between delimiters ({ }) rather than as one statement.
+		/// </summary>
+		public bool HasDelimitedBlock { get; set; }
+		/// <summary>
+		/// The block with its delimiters, and the code between them.
+		/// </summary>
+		public SourceRange BlockRange { get; set; }
+		public SourceRange BlockCodeRange { get; set; }
+		public LanguageElement LastNode {
+			get { return NodeCount == 0 ? null : (LanguageElement)Nodes[NodeCount - 1]; }
+		}
+	}
+	/// <summary>
+	/// A statement whose block may be delimited or not (if (x) { ... } or if (x) y;); the
+	/// editor's brace settings apply to it.
+	/// </summary>
+	public abstract class DelimiterCapableBlock : ParentingStatement {
+	}
+	public abstract class StatementWithExpression : DelimiterCapableBlock {
 		private Expression _Expression;
 		public Expression Expression {
 			get { return _Expression; }
@@ -30,12 +53,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// { ... }
 	/// </summary>
-	public class Block : Statement {
+	public class Block : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Block; }
 		}
 	}
-	public class UnsafeStatement : Statement {
+	public class UnsafeStatement : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnsafeStatement; }
 		}
@@ -54,7 +77,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// else { nodes }: it completes the if before it.
 	/// </summary>
-	public class Else : Statement {
+	public class Else : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ElseStatement; }
 		}
@@ -134,7 +157,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// for (Initializers; Condition; Incrementors) { nodes }: the three parts are detail nodes.
 	/// </summary>
-	public class For : Statement {
+	public class For : DelimiterCapableBlock {
 		private NodeList _Initializers = new NodeList();
 		private Expression _Condition;
 		private NodeList _Incrementors = new NodeList();
@@ -197,12 +220,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// try { nodes }; its catch and finally blocks are the siblings that follow it.
 	/// </summary>
-	public class Try : Statement {
+	public class Try : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Try; }
 		}
 	}
-	public class Catch : Statement {
+	public class Catch : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Catch; }
 		}
@@ -210,7 +233,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return true; }
 		}
 	}
-	public class Finally : Statement {
+	public class Finally : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Finally; }
 		}
