@@ -375,13 +375,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public IMethodElement ParentMethod { get { return GetParent(LanguageElementType.Method) as IMethodElement; } }
 		public IPropertyElement ParentProperty { get { return GetParent(LanguageElementType.Property) as IPropertyElement; } }
 		public INamespaceElement ParentNamespace { get { return GetParent(LanguageElementType.Namespace) as INamespaceElement; } }
+		static readonly LanguageElementType[] MethodOrAccessorTypes = {
+			LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add,
+			LanguageElementType.Remove, LanguageElementType.Raise, LanguageElementType.Get, LanguageElementType.Set,
+			LanguageElementType.EventAdd, LanguageElementType.EventRemove
+		};
 		public IElement ParentMethodOrAccessor {
 			get {
 				LanguageElementType type = ElementType;
-				if(type == LanguageElementType.Method || type == LanguageElementType.Getter || type == LanguageElementType.Setter
-					|| type == LanguageElementType.Add || type == LanguageElementType.Remove || type == LanguageElementType.Raise)
+				if(System.Array.IndexOf(MethodOrAccessorTypes, type) >= 0)
 					return this;
-				return GetParent(LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add, LanguageElementType.Remove, LanguageElementType.Raise);
+				return GetParent(MethodOrAccessorTypes[0], MethodOrAccessorTypes);
 			}
 		}
 		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }

@@ -289,6 +289,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		NamedTypeParameterConstraint,
 		Namespace,
 		NamespaceReference,
+		NestedMethod,
 		NestedTemplateParameter,
 		New,
 		NewArray,

@@ -54,12 +54,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	}
 	public class Get : Accessor {
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Getter; }
+			get { return LanguageElementType.Get; }
 		}
 	}
 	public class Set : Accessor {
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Setter; }
+			get { return LanguageElementType.Set; }
 		}
 	}
 	/// <summary>
@@ -69,12 +69,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	}
 	public class EventAdd : EventAccessor {
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Add; }
+			get { return LanguageElementType.EventAdd; }
 		}
 	}
 	public class EventRemove : EventAccessor {
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Remove; }
+			get { return LanguageElementType.EventRemove; }
 		}
 	}
 	public class EventRaise : EventAccessor {
