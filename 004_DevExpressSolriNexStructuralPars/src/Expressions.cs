@@ -88,6 +88,28 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public PrimitiveExpression(string value) {
 			Name = value;
 		}
+		/// <summary>
+		/// A literal written as value at range (its text is its name).
+		/// </summary>
+		public PrimitiveExpression(string value, SourceRange range)
+			: this(value) {
+			SetRange(range);
+		}
+		/// <summary>
+		/// The value the literal stands for (a number, a string, a char, true, ...); null for
+		/// null (Nothing).
+		/// </summary>
+		public object PrimitiveValue { get; set; }
+		/// <summary>
+		/// The literal is null (Nothing).
+		/// </summary>
+		public bool IsNullLiteral {
+			get { return PrimitiveType == PrimitiveType.Null; }
+		}
+		/// <summary>
+		/// A string written verbatim (@"...").
+		/// </summary>
+		public bool IsVerbatimStringLiteral { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
