@@ -1,5 +1,5 @@
 // Stand-in for the vendor platform's text library (DevExpress.SolriNex.Text): a piece of text
-// found at a character range of a larger text (a tag, a line terminator).
+// found at a character range of a larger text (a tag, a line terminator), and string helpers.
 namespace DevExpress.SolriNex.Text
 {
     public class TagText
@@ -14,5 +14,25 @@ namespace DevExpress.SolriNex.Text
         public int StartIndex { get; private set; }
         public int EndIndex { get; private set; }
         public string Text { get; private set; }
+    }
+
+    /// <summary>String helpers of the text library.</summary>
+    public static class StringUtils
+    {
+        public static bool IsNullOrEmpty(string value)
+        {
+            return string.IsNullOrEmpty(value);
+        }
+
+        /// <summary>A copy of the collection (null for null).</summary>
+        public static System.Collections.Specialized.StringCollection CloneStringCollection(System.Collections.Specialized.StringCollection strings)
+        {
+            if (strings == null)
+                return null;
+            System.Collections.Specialized.StringCollection result = new System.Collections.Specialized.StringCollection();
+            foreach (string s in strings)
+                result.Add(s);
+            return result;
+        }
     }
 }
