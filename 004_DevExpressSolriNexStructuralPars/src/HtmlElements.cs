@@ -75,10 +75,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType { get { return LanguageElementType.HtmlElement; } }
 		public HtmlAttributeCollection Attributes { get { return _Attributes; } }
 		public void AddAttribute(HtmlAttribute attribute) {
-			if(attribute == null)
-				return;
-			_Attributes.Add(attribute);
-			AddDetailNode(attribute);
+			AddDetailNodeTo(_Attributes, attribute);
 		}
 		/// <summary>
 		/// The element is closed by a tag of its own (&lt;/name&gt;), whose name stands at

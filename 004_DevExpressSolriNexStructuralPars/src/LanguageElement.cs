@@ -108,6 +108,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 				AddDetailNode(nodes[i] as LanguageElement);
 			}
 		}
+		/// <summary>
+		/// Adds the element to a list the node keeps of its parts and makes it a detail node.
+		/// </summary>
+		protected void AddDetailNodeTo(NodeList list, LanguageElement node) {
+			if(node == null)
+				return;
+			list.Add(node);
+			AddDetailNode(node);
+		}
 		public void AddDetailNodes(NodeList nodes) {
 			if(nodes == null)
 				return;

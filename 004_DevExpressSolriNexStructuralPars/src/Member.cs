@@ -176,10 +176,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _SecondaryAncestorTypes; }
 		}
 		public void AddSecondaryAncestorType(TypeReferenceExpression type) {
-			if(type == null)
-				return;
-			_SecondaryAncestorTypes.Add(type);
-			AddDetailNode(type);
+			AddDetailNodeTo(_SecondaryAncestorTypes, type);
 		}
 		protected override void CopyLists() {
 			base.CopyLists();

@@ -69,10 +69,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		public void AddTypeArgument(TypeReferenceExpression typeArgument) {
-			if(typeArgument == null)
-				return;
-			_TypeArguments.Add(typeArgument);
-			AddDetailNode(typeArgument);
+			AddDetailNodeTo(_TypeArguments, typeArgument);
 		}
 		public bool IsGeneric {
 			get { return _TypeArguments.Count > 0; }
@@ -197,10 +194,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _ArrayBounds; }
 		}
 		public void AddArrayBound(Expression bound) {
-			if(bound == null)
-				return;
-			_ArrayBounds.Add(bound);
-			AddDetailNode(bound);
+			AddDetailNodeTo(_ArrayBounds, bound);
 		}
 		public bool IsArrayType {
 			get { return TypeReferenceType == TypeReferenceType.Array; }

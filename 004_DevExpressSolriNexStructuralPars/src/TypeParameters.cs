@@ -16,10 +16,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Constraints; }
 		}
 		public void AddConstraint(TypeParameterConstraint constraint) {
-			if(constraint == null)
-				return;
-			_Constraints.Add(constraint);
-			AddDetailNode(constraint);
+			AddDetailNodeTo(_Constraints, constraint);
 		}
 		protected override void CopyLists() {
 			base.CopyLists();
@@ -109,10 +106,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _TypeParameters; }
 		}
 		public void AddTypeParameter(TypeParameter typeParameter) {
-			if(typeParameter == null)
-				return;
-			_TypeParameters.Add(typeParameter);
-			AddDetailNode(typeParameter);
+			AddDetailNodeTo(_TypeParameters, typeParameter);
 		}
 		protected override void CopyLists() {
 			_TypeParameters = CopyList(_TypeParameters);
@@ -137,10 +131,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Parameters.Count; }
 		}
 		public void AddParameter(LanguageElement parameter) {
-			if(parameter == null)
-				return;
-			_Parameters.Add(parameter);
-			AddDetailNode(parameter);
+			AddDetailNodeTo(_Parameters, parameter);
 		}
 		protected override void CopyLists() {
 			_Parameters = CopyList(_Parameters);
@@ -203,10 +194,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Parameters; }
 		}
 		public void AddParameter(TemplateParameter parameter) {
-			if(parameter == null)
-				return;
-			_Parameters.Add(parameter);
-			AddDetailNode(parameter);
+			AddDetailNodeTo(_Parameters, parameter);
 		}
 		protected override void CopyLists() {
 			_Parameters = CopyList(_Parameters);
