@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// Base of the element filters; a filter searches the children of every element unless it says
 	/// otherwise.
 	/// </summary>
-	public abstract class ElementFilterBase : IElementFilter {
+	public abstract class ElementFilterBase : IElementFilter, IElementCollectionFilter {
 		public abstract bool Apply(IElement element);
 		public virtual bool SkipChildren(IElement element) {
 			return false;
