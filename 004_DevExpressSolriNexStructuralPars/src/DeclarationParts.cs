@@ -48,7 +48,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// [target: attributes]: the attributes written in one pair of brackets, their nodes.
 	/// </summary>
-	public class AttributeSection : LanguageElement {
+	public class AttributeSection : LanguageElement, IAttributeSectionElement {
 		private AttributeCollection _AttributeCollection;
 		public AttributeSection() {
 			_AttributeCollection = new AttributeCollection(this);
@@ -66,6 +66,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool HasTargetNode {
 			get { return TargetNode != null; }
 		}
+		IAttributeElementCollection IAttributeSectionElement.Attributes {
+			get { return _AttributeCollection; }
+		}
 		public override BaseElement Clone(ElementCloneOptions options) {
 			AttributeSection clone = (AttributeSection)base.Clone(options);
 			AttributeCollection attributes = new AttributeCollection(clone);
@@ -79,7 +82,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// The attributes of a section; adding one makes it a node of the section.
 	/// </summary>
-	public class AttributeCollection : LanguageElementCollectionBase {
+	public class AttributeCollection : LanguageElementCollectionBase, IAttributeElementCollection {
 		private readonly AttributeSection _Section;
 		public AttributeCollection() {
 		}
@@ -101,6 +104,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		internal void AddWithoutParenting(Attribute attribute) {
 			base.Add(attribute);
+		}
+		IAttributeElement IAttributeElementCollection.this[int index] {
+			get { return this[index]; }
+		}
+		int IAttributeElementCollection.IndexOf(IAttributeElement attribute) {
+			return IndexOf(attribute);
 		}
 	}
 	/// <summary>
