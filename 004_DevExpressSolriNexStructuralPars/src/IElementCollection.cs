@@ -13,6 +13,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override NodeList CreateInstance() {
 			return new IElementCollection();
 		}
+		public new IElementCollection DeepClone() {
+			return (IElementCollection)base.DeepClone();
+		}
+		public new IElementCollection DeepClone(ElementCloneOptions options) {
+			return (IElementCollection)base.DeepClone(options);
+		}
 		public new IElement this[int index] {
 			get { return (IElement)base[index]; }
 			set { base[index] = value; }

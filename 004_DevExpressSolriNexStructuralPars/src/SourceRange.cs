@@ -29,6 +29,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(SourceRange range) {
 			return !(range.Start < _Start) && !(_End < range.End);
 		}
+		/// <summary>
+		/// The same range, not bound to the file (an element's location in lite form).
+		/// </summary>
+		public static implicit operator TextRange(SourceRange range) {
+			return new TextRange(range.Start, range.End);
+		}
 		public bool Contains(SourcePoint point) {
 			return !(point < _Start) && !(_End < point);
 		}
