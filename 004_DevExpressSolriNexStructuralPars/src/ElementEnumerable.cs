@@ -18,6 +18,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Filter = filter;
 			_Recursive = recursive;
 		}
+		/// <summary>
+		/// The elements of the element types given.
+		/// </summary>
+		public ElementEnumerable(LanguageElement start, LanguageElementType[] elementTypes, bool recursive)
+			: this(start, new ElementTypeFilter(elementTypes), recursive) {
+		}
+		public ElementEnumerable(LanguageElement start, LanguageElementType elementType, bool recursive)
+			: this(start, new LanguageElementType[] { elementType }, recursive) {
+		}
+		/// <summary>
+		/// The elements of the element type in the whole subtree.
+		/// </summary>
+		public ElementEnumerable(LanguageElement start, LanguageElementType elementType)
+			: this(start, elementType, true) {
+		}
 		public ElementEnumerable(LanguageElement start, Type[] types, bool recursive) {
 			_Start = start;
 			_Types = types;
