@@ -12,13 +12,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The elements of the collection the filter accepts, in order.
 		/// </summary>
 		public IElementCollection Apply(IElementCollection elements) {
-			IElementCollection result = new IElementCollection();
-			if(elements == null)
-				return result;
-			for(int i = 0; i < elements.Count; i++)
-				if(Apply(elements[i]))
-					result.Add(elements[i]);
-			return result;
+			return ElementCollector.Filter(elements, this);
 		}
 	}
 }
