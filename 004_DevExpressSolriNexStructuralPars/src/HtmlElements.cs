@@ -130,4 +130,32 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class AspCodeEmbedding : HtmlElement {
 		public override LanguageElementType ElementType { get { return LanguageElementType.AspCodeEmbedding; } }
 	}
+	/// <summary>
+	/// &lt;%@ Page ... %&gt;: the directive of an ASP.NET page (Language, Inherits, CodeFile, ...).
+	/// </summary>
+	public class PageDirective : AspDirective {
+		public override LanguageElementType ElementType { get { return LanguageElementType.PageDirective; } }
+	}
+	/// <summary>
+	/// A server control of a page (&lt;asp:Button runat="server"&gt;): its name is TagPrefix:TagName.
+	/// </summary>
+	public class ServerControlElement : HtmlElement {
+		public string TagPrefix { get; set; }
+		public string TagName { get; set; }
+		public SourceRange TagNameRange { get; set; }
+	}
+	/// <summary>
+	/// @model Type (Razor): the type of the page's model.
+	/// </summary>
+	public class RazorModelDirective : HtmlElement {
+		public override LanguageElementType ElementType { get { return LanguageElementType.RazorModel; } }
+		public string Model { get; set; }
+	}
+	/// <summary>
+	/// @inherits Type (Razor): the class the page derives from, in Model.
+	/// </summary>
+	public class RazorInheritsDirective : HtmlElement {
+		public override LanguageElementType ElementType { get { return LanguageElementType.RazorInherits; } }
+		public string Model { get; set; }
+	}
 }

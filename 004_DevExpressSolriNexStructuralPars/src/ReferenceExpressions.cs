@@ -153,6 +153,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public TypeReferenceExpression(string name)
 			: base(name, SourceRange.Empty) {
 		}
+		public TypeReferenceExpression(string name, SourceRange nameRange)
+			: base(name, nameRange) {
+		}
 		/// <summary>
 		/// An array of baseType with the rank given (int[,] for rank 2).
 		/// </summary>
