@@ -83,3 +83,17 @@ namespace DevExpress.SolriNex.Common
     {
     }
 }
+
+namespace DevExpress.SolriNex.Common.Processing
+{
+    /// <summary>
+    /// Shows the progress of a long search or parse: the host's progress window.
+    /// </summary>
+    public interface IProcessingViewer
+    {
+        bool ProcessingAborted { get; }
+        void ProcessingStarted(int total);
+        void ItemProcessed(object item, int total, int remaining);
+        void ProcessingFinished();
+    }
+}
