@@ -1,0 +1,27 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A document open in the host editor (the host's text document implements it): its file,
+	/// text and parsed file node, and the edits queued on it.
+	/// </summary>
+	public interface IDocument {
+		string FullName { get; }
+		string Text { get; }
+		LanguageElement FileNode { get; }
+		bool IsDisposed { get; }
+		bool IsDisposing { get; }
+		/// <summary>
+		/// The text differs from the file on disk.
+		/// </summary>
+		bool HasChangesInMemory();
+		/// <summary>
+		/// The files shown under this one in the project (a form's designer file, ...).
+		/// </summary>
+		string[] GetChildFilePaths();
+		IProjectElement GetProjectElement();
+		void ApplyQueuedEdits();
+		/// <summary>
+		/// The preprocessor symbols changed; the document is parsed again.
+		/// </summary>
+		void MacrosRedefined();
+	}
+}
