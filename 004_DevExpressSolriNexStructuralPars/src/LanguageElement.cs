@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : BaseElement, IElement, IElementModifier {
+	public abstract class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;
@@ -463,6 +463,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public bool IsSibling(LanguageElement element) {
 			return element != null && element != this && _Parent != null && element._Parent == _Parent;
+		}
+		/// <summary>
+		/// The node's range holds the range or point.
+		/// </summary>
+		public bool Contains(SourceRange range) {
+			return _Range.Contains(range);
+		}
+		public bool Contains(SourcePoint point) {
+			return _Range.Contains(point);
 		}
 		public LanguageElement FirstChild {
 			get { return NodeCount == 0 ? null : (LanguageElement)_Nodes[0]; }

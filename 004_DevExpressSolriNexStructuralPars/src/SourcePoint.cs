@@ -20,5 +20,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static bool operator >(SourcePoint a, SourcePoint b) {
 			return b < a;
 		}
+		public static bool operator ==(SourcePoint a, SourcePoint b) {
+			return a._Line == b._Line && a._Offset == b._Offset;
+		}
+		public static bool operator !=(SourcePoint a, SourcePoint b) {
+			return !(a == b);
+		}
+		public static bool operator <=(SourcePoint a, SourcePoint b) {
+			return !(b < a);
+		}
+		public static bool operator >=(SourcePoint a, SourcePoint b) {
+			return !(a < b);
+		}
+		public override bool Equals(object obj) {
+			return obj is SourcePoint && this == (SourcePoint)obj;
+		}
+		public override int GetHashCode() {
+			return _Line * 397 ^ _Offset;
+		}
 	}
 }

@@ -38,5 +38,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(SourcePoint point) {
 			return !(point < _Start) && !(_End < point);
 		}
+		public static bool operator ==(SourceRange a, SourceRange b) {
+			return a._Start == b._Start && a._End == b._End;
+		}
+		public static bool operator !=(SourceRange a, SourceRange b) {
+			return !(a == b);
+		}
+		public override bool Equals(object obj) {
+			return obj is SourceRange && this == (SourceRange)obj;
+		}
+		public override int GetHashCode() {
+			return _Start.GetHashCode() * 397 ^ _End.GetHashCode();
+		}
 	}
 }
