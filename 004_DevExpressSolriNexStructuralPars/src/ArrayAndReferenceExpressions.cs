@@ -211,4 +211,37 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return LanguageElementType.XmlExpression; }
 		}
 	}
+	/// <summary>
+	/// { a, b } initializing a variable without new (C++ aggregate, Visual Basic {1, 2}); the
+	/// values are detail nodes.
+	/// </summary>
+	public class ShortInitializeExpression : Expression {
+		private ExpressionCollection _Arguments = new ExpressionCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ShortInitializeExpression; }
+		}
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public void AddArguments(ExpressionCollection arguments) {
+			AddDetailNodes(_Arguments, arguments);
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Arguments, oldNode, newNode);
+		}
+	}
+	/// <summary>
+	/// gcnew Type(...) (C++/CLI): the creation of a managed object.
+	/// </summary>
+	public class ManagedObjectCreationExpression : ObjectCreationExpression {
+		public ManagedObjectCreationExpression(TypeReferenceExpression objectType)
+			: base(objectType) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ManagedObjectCreationExpression; }
+		}
+	}
 }
