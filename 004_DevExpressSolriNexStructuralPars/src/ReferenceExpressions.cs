@@ -360,4 +360,37 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return LanguageElementType.MemberAccessExpression; }
 		}
 	}
+	/// <summary>
+	/// Qualifier.Method named in a call.
+	/// </summary>
+	public class QualifiedMethodReference : MethodReferenceExpression {
+		public QualifiedMethodReference(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.QualifiedMethodReference; }
+		}
+	}
+	/// <summary>
+	/// Qualifier-&gt;Method named in a call (C++).
+	/// </summary>
+	public class PointerMethodReference : MethodReferenceExpression {
+		public PointerMethodReference(Expression qualifier, string name, SourceRange nameRange)
+			: base(qualifier, name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.PointerMethodReference; }
+		}
+	}
+	/// <summary>
+	/// A nested type named through its outer type (C++ Outer::Inner).
+	/// </summary>
+	public class QualifiedNestedTypeReference : TypeReferenceExpression {
+		public QualifiedNestedTypeReference(string name, SourceRange nameRange)
+			: base(name, nameRange) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.QualifiedNestedTypeReference; }
+		}
+	}
 }
