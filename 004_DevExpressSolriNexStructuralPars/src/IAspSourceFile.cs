@@ -1,0 +1,11 @@
+using System.Collections.Specialized;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A file as markup sees it: the style sheets it includes (&lt;link href&gt;); none for a file
+	/// that is not ASP.NET markup.
+	/// </summary>
+	public interface IAspSourceFile {
+		StringCollection IncludedStyleSheetFiles { get; }
+	}
+}
