@@ -5,8 +5,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class CodeElement : LanguageElement {
 		private LanguageElementCollection _Attributes = new LanguageElementCollection();
+		private CommentCollection _Comments = new CommentCollection();
 		public LanguageElementCollection Attributes {
 			get { return _Attributes; }
+		}
+		/// <summary>
+		/// The comments written at the declaration (before it, or at its end of line).
+		/// </summary>
+		public CommentCollection Comments {
+			get { return _Comments; }
 		}
 		/// <summary>
 		/// Puts the attributes in place of the ones the declaration had.
@@ -19,6 +26,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void CopyLists() {
 			_Attributes = CopyList(_Attributes);
+			_Comments = CopyList(_Comments);
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			ReplaceInList(_Attributes, oldNode, newNode);

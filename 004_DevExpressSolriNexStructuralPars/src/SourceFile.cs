@@ -13,6 +13,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private StringCollection _IncludedStyleSheetFiles = new StringCollection();
 		private SortedList _UsingList = new SortedList();
 		private SortedList _AssemblyList = new SortedList();
+		private CommentCollection _AllComments = new CommentCollection();
 		public SourceFile(string filePath) {
 			_FilePath = filePath;
 			Name = filePath;
@@ -74,6 +75,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The script and style sheet files a page includes (&lt;script src&gt;, &lt;link href&gt;).
 		/// </summary>
+		/// <summary>
+		/// Every comment of the file, in order.
+		/// </summary>
+		public CommentCollection AllComments {
+			get { return _AllComments; }
+		}
 		public StringCollection IncludedScriptFiles {
 			get { return _IncludedScriptFiles; }
 		}

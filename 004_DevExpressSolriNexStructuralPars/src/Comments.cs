@@ -1,0 +1,34 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A comment: its text is its name; StartPos and EndPos are its character positions in the
+	/// file, its range gives the lines and offsets.
+	/// </summary>
+	public class Comment : LanguageElement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Comment; }
+		}
+		public int StartPos { get; set; }
+		public int EndPos { get; set; }
+		public int StartLine { get { return Range.Start.Line; } }
+		public int StartOffset { get { return Range.Start.Offset; } }
+		public int EndLine { get { return Range.End.Line; } }
+		public int EndOffset { get { return Range.End.Offset; } }
+	}
+	/// <summary>
+	/// A documentation comment (/// or ''').
+	/// </summary>
+	public class XmlDocComment : Comment {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.XmlDocComment; }
+		}
+	}
+	public class CommentCollection : LanguageElementCollectionBase {
+		protected override NodeList CreateInstance() {
+			return new CommentCollection();
+		}
+		public new Comment this[int index] {
+			get { return (Comment)base[index]; }
+			set { base[index] = value; }
+		}
+	}
+}
