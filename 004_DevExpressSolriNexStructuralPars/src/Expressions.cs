@@ -4,6 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class MethodCallExpression : Expression {
 		private MethodReferenceExpression _Reference;
+		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public MethodCallExpression(MethodReferenceExpression reference) {
 			_Reference = reference;
@@ -11,6 +12,24 @@ namespace DevExpress.SolriNex.StructuralParser {
 				Name = reference.Name;
 				NameRange = reference.NameRange;
 			}
+		}
+		/// <summary>
+		/// A call of what source stands for: a method reference, or another expression (a
+		/// delegate, an indexer's result).
+		/// </summary>
+		public MethodCallExpression(Expression source)
+			: this(source as MethodReferenceExpression) {
+			if(source is MethodReferenceExpression || source == null)
+				return;
+			_Source = source;
+			Name = source.Name;
+			NameRange = source.NameRange;
+		}
+		/// <summary>
+		/// What is called: the method reference, or the expression called when it is none.
+		/// </summary>
+		public Expression Source {
+			get { return (Expression)_Reference ?? _Source; }
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MethodCallExpression; }
@@ -41,6 +60,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Reference = Replaced(_Reference, oldNode, newNode);
+			_Source = Replaced(_Source, oldNode, newNode);
 			ReplaceInList(_Arguments, oldNode, newNode);
 		}
 	}
@@ -68,6 +88,28 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public PrimitiveExpression(string value) {
 			Name = value;
 		}
+		/// <summary>
+		/// A literal written as value at range (its text is its name).
+		/// </summary>
+		public PrimitiveExpression(string value, SourceRange range)
+			: this(value) {
+			SetRange(range);
+		}
+		/// <summary>
+		/// The value the literal stands for (a number, a string, a char, true, ...); null for
+		/// null (Nothing).
+		/// </summary>
+		public object PrimitiveValue { get; set; }
+		/// <summary>
+		/// The literal is null (Nothing).
+		/// </summary>
+		public bool IsNullLiteral {
+			get { return PrimitiveType == PrimitiveType.Null; }
+		}
+		/// <summary>
+		/// A string written verbatim (@"...").
+		/// </summary>
+		public bool IsVerbatimStringLiteral { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
@@ -93,6 +135,51 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
 			LeftSide = leftSide;
 			RightSide = rightSide;
+		}
+		/// <summary>
+		/// The operator a type overloads for the binary operator; Unknown when it cannot.
+		/// </summary>
+		public static OperatorType GetOverloadableOperatorType(BinaryOperatorType binaryOperator) {
+			switch(binaryOperator) {
+				case BinaryOperatorType.Add:
+				case BinaryOperatorType.Plus:
+					return OperatorType.Addition;
+				case BinaryOperatorType.Subtract:
+					return OperatorType.Subtraction;
+				case BinaryOperatorType.Multiply:
+					return OperatorType.Multiply;
+				case BinaryOperatorType.Divide:
+					return OperatorType.Division;
+				case BinaryOperatorType.Modulus:
+					return OperatorType.Modulus;
+				case BinaryOperatorType.BitwiseAnd:
+					return OperatorType.BitwiseAnd;
+				case BinaryOperatorType.BitwiseOr:
+					return OperatorType.BitwiseOr;
+				case BinaryOperatorType.ExclusiveOr:
+					return OperatorType.ExclusiveOr;
+				case BinaryOperatorType.LeftShift:
+					return OperatorType.LeftShift;
+				case BinaryOperatorType.RightShift:
+					return OperatorType.RightShift;
+				case BinaryOperatorType.ValueEquality:
+					return OperatorType.Equality;
+				case BinaryOperatorType.ValueInequality:
+					return OperatorType.Inequality;
+				case BinaryOperatorType.LessThan:
+					return OperatorType.LessThan;
+				case BinaryOperatorType.GreaterThan:
+					return OperatorType.GreaterThan;
+				case BinaryOperatorType.LessThanOrEqual:
+					return OperatorType.LessThanOrEqual;
+				case BinaryOperatorType.GreaterThanOrEqual:
+					return OperatorType.GreaterThanOrEqual;
+				case BinaryOperatorType.Concat:
+				case BinaryOperatorType.Concatenate:
+					return OperatorType.Concatenate;
+				default:
+					return OperatorType.Unknown;
+			}
 		}
 		public Expression LeftSide {
 			get { return _LeftSide; }
@@ -177,6 +264,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Initializers.Add(initializer);
 			AddDetailNode(initializer);
 		}
+		public void AddInitializers(ExpressionCollection initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
 		protected override void CopyLists() {
 			_Initializers = CopyList(_Initializers);
 		}
@@ -209,6 +299,27 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda: the parameters are detail nodes, the body its nodes.
 	/// </summary>
+	/// <summary>
+	/// delegate (parameters) { nodes }: the parameters are detail nodes, the body its nodes.
+	/// </summary>
+	public class AnonymousMethodExpression : Expression {
+		private LanguageElementCollection _Parameters = new LanguageElementCollection();
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.AnonymousMethodExpression; }
+		}
+		public LanguageElementCollection Parameters {
+			get { return _Parameters; }
+		}
+		public void AddParameters(LanguageElementCollection parameters) {
+			AddDetailNodes(_Parameters, parameters);
+		}
+		protected override void CopyLists() {
+			_Parameters = CopyList(_Parameters);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			ReplaceInList(_Parameters, oldNode, newNode);
+		}
+	}
 	public abstract class LambdaExpression : Expression, ILambdaExpression {
 		private ParameterCollection _Parameters = new ParameterCollection();
 		public override LanguageElementType ElementType {
@@ -296,6 +407,42 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryOperatorExpression(Expression expression, UnaryOperatorType unaryOperator) {
 			Expression = expression;
 			_UnaryOperator = unaryOperator;
+		}
+		public UnaryOperatorExpression(UnaryOperatorType unaryOperator, Expression expression, bool isPostOperator)
+			: this(expression, unaryOperator) {
+			IsPostOperator = isPostOperator;
+		}
+		/// <summary>
+		/// The operator follows its operand (x++).
+		/// </summary>
+		public bool IsPostOperator { get; set; }
+		/// <summary>
+		/// The operator as the language writes it (!, Not, ~, ...).
+		/// </summary>
+		public string OperatorText { get; set; }
+		/// <summary>
+		/// The operator a type overloads for the unary operator; Unknown when it cannot.
+		/// </summary>
+		public static OperatorType GetOverloadableOperatorType(UnaryOperatorType unaryOperator) {
+			switch(unaryOperator) {
+				case UnaryOperatorType.Plus:
+				case UnaryOperatorType.Addition:
+					return OperatorType.UnaryPlus;
+				case UnaryOperatorType.Negate:
+				case UnaryOperatorType.Negation:
+				case UnaryOperatorType.Subtraction:
+					return OperatorType.UnaryNegation;
+				case UnaryOperatorType.Not:
+					return OperatorType.LogicalNot;
+				case UnaryOperatorType.BitwiseNot:
+					return OperatorType.OnesComplement;
+				case UnaryOperatorType.Increment:
+					return OperatorType.Increment;
+				case UnaryOperatorType.Decrement:
+					return OperatorType.Decrement;
+				default:
+					return OperatorType.Unknown;
+			}
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryOperatorExpression; }

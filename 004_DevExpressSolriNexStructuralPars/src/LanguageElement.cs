@@ -6,13 +6,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : IElement, IElementModifier {
+	public abstract class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;
 		private NodeList _DetailNodes;
 		private SourceRange _Range;
 		private SourceRange _NameRange;
+		private bool _IsFakeNode;
 
 		public abstract LanguageElementType ElementType { get; }
 		public virtual int ImageIndex { get { return -1; } }
@@ -46,6 +47,40 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set { _NameRange = value; }
 		}
 
+		/// <summary>
+		/// Takes the name, ranges and fake flag of the source; a class that clones by creating a new
+		/// instance (ProjectElement) adds its own data.
+		/// </summary>
+		protected override void CloneDataFrom(BaseElement source, ElementCloneOptions options) {
+			LanguageElement element = source as LanguageElement;
+			if(element == null)
+				return;
+			_Name = element._Name;
+			_Range = element._Range;
+			_NameRange = element._NameRange;
+			_IsFakeNode = element._IsFakeNode;
+		}
+		/// <summary>
+		/// The name as stored, for the classes that set it without the Name setter.
+		/// </summary>
+		protected string InternalName {
+			get { return _Name; }
+			set { _Name = value; }
+		}
+		/// <summary>
+		/// The nodes; NodeList.Empty while there are none (PrepareNodeList makes the list).
+		/// </summary>
+		protected NodeList InnerNodes {
+			get { return _Nodes ?? NodeList.Empty; }
+		}
+		protected void PrepareNodeList() {
+			if(_Nodes == null)
+				_Nodes = new NodeList();
+		}
+		protected void PrepareDetailNodeList() {
+			if(_DetailNodes == null)
+				_DetailNodes = new NodeList();
+		}
 		public void SetParent(LanguageElement parent) {
 			_Parent = parent;
 		}
@@ -54,6 +89,39 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return;
 			Nodes.Add(node);
 			node.SetParent(this);
+		}
+		public void AddNodes(NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++)
+				AddNode(nodes[i] as LanguageElement);
+		}
+		/// <summary>
+		/// Adds the elements to a list the node keeps of its parts (its arguments, ...) and makes
+		/// them detail nodes.
+		/// </summary>
+		protected void AddDetailNodes(NodeList list, NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++) {
+				list.Add(nodes[i]);
+				AddDetailNode(nodes[i] as LanguageElement);
+			}
+		}
+		/// <summary>
+		/// Adds the element to a list the node keeps of its parts and makes it a detail node.
+		/// </summary>
+		protected void AddDetailNodeTo(NodeList list, LanguageElement node) {
+			if(node == null)
+				return;
+			list.Add(node);
+			AddDetailNode(node);
+		}
+		public void AddDetailNodes(NodeList nodes) {
+			if(nodes == null)
+				return;
+			for(int i = 0; i < nodes.Count; i++)
+				AddDetailNode(nodes[i] as LanguageElement);
 		}
 		public void AddDetailNode(LanguageElement node) {
 			if(node == null)
@@ -187,9 +255,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// A copy of this node and, through the clones of its nodes and detail nodes, of its subtree.
 		/// </summary>
 		public LanguageElement Clone() {
-			return Clone(ElementCloneOptions.Default);
+			return (LanguageElement)Clone(ElementCloneOptions.Default);
 		}
-		public virtual LanguageElement Clone(ElementCloneOptions options) {
+		public override BaseElement Clone(ElementCloneOptions options) {
 			LanguageElement clone = (LanguageElement)MemberwiseClone();
 			clone._Parent = null;
 			clone._Nodes = null;
@@ -197,13 +265,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clone.CopyLists();
 			for(int i = 0; i < NodeCount; i++) {
 				LanguageElement node = (LanguageElement)_Nodes[i];
-				LanguageElement copy = node.Clone(options);
+				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddNode(copy);
 				clone.OnNodeReplaced(node, copy);
 			}
 			for(int i = 0; i < DetailNodeCount; i++) {
 				LanguageElement node = (LanguageElement)_DetailNodes[i];
-				LanguageElement copy = node.Clone(options);
+				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddDetailNode(copy);
 				clone.OnNodeReplaced(node, copy);
 			}
@@ -307,7 +375,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get {
 				return GetParent(LanguageElementType.Class, LanguageElementType.ManagedClass, LanguageElementType.InterfaceClass, LanguageElementType.ValueClass,
 					LanguageElementType.Interface, LanguageElementType.ManagedStruct, LanguageElementType.InterfaceStruct, LanguageElementType.Structure,
-					LanguageElementType.Module, LanguageElementType.Delegate, LanguageElementType.Enum, LanguageElementType.Union) as ITypeElement;
+					LanguageElementType.Struct, LanguageElementType.Module, LanguageElementType.Delegate, LanguageElementType.Enum, LanguageElementType.Enumeration,
+					LanguageElementType.Union) as ITypeElement;
 			}
 		}
 		public IEventElement ParentEvent { get { return GetParent(LanguageElementType.Event) as IEventElement; } }
@@ -315,13 +384,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public IMethodElement ParentMethod { get { return GetParent(LanguageElementType.Method) as IMethodElement; } }
 		public IPropertyElement ParentProperty { get { return GetParent(LanguageElementType.Property) as IPropertyElement; } }
 		public INamespaceElement ParentNamespace { get { return GetParent(LanguageElementType.Namespace) as INamespaceElement; } }
+		static readonly LanguageElementType[] MethodOrAccessorTypes = {
+			LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add,
+			LanguageElementType.Remove, LanguageElementType.Raise, LanguageElementType.Get, LanguageElementType.Set,
+			LanguageElementType.EventAdd, LanguageElementType.EventRemove
+		};
 		public IElement ParentMethodOrAccessor {
 			get {
 				LanguageElementType type = ElementType;
-				if(type == LanguageElementType.Method || type == LanguageElementType.Getter || type == LanguageElementType.Setter
-					|| type == LanguageElementType.Add || type == LanguageElementType.Remove || type == LanguageElementType.Raise)
+				if(System.Array.IndexOf(MethodOrAccessorTypes, type) >= 0)
 					return this;
-				return GetParent(LanguageElementType.Method, LanguageElementType.Getter, LanguageElementType.Setter, LanguageElementType.Add, LanguageElementType.Remove, LanguageElementType.Raise);
+				return GetParent(MethodOrAccessorTypes[0], MethodOrAccessorTypes);
 			}
 		}
 		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }
@@ -355,11 +428,137 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsMember { get { return (this is IMemberElement) && !(this is ITypeElement); } }
 		public bool IsNestedType { get { return (this is ITypeElement) && (ParentType != null); } }
 		public virtual bool IsTypeDeclaration { get { return false; } }
-		public virtual bool IsFakeNode { get { return false; } }
+		public virtual bool IsFakeNode { get { return _IsFakeNode; } }
+		/// <summary>
+		/// Marks a node that the parser made up rather than read from the code.
+		/// </summary>
+		public void SetFakeFlag(bool isFake) {
+			_IsFakeNode = isFake;
+		}
+		/// <summary>
+		/// The file the node stands in; null for a node outside a file.
+		/// </summary>
+		public SourceFile FileNode {
+			get { return this as SourceFile ?? GetParent(LanguageElementType.SourceFile) as SourceFile; }
+		}
+		/// <summary>
+		/// The number of ancestors (0 for a root).
+		/// </summary>
+		public int LevelsDeep {
+			get {
+				int result = 0;
+				for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+					result++;
+				return result;
+			}
+		}
+		/// <summary>
+		/// True when this node is an ancestor of the element.
+		/// </summary>
+		public bool Parents(LanguageElement element) {
+			for(LanguageElement parent = element == null ? null : element._Parent; parent != null; parent = parent._Parent)
+				if(parent == this)
+					return true;
+			return false;
+		}
+		public bool IsSibling(LanguageElement element) {
+			return element != null && element != this && _Parent != null && element._Parent == _Parent;
+		}
+		/// <summary>
+		/// The node's range holds the range or point.
+		/// </summary>
+		public bool Contains(SourceRange range) {
+			return _Range.Contains(range);
+		}
+		public bool Contains(SourcePoint point) {
+			return _Range.Contains(point);
+		}
+		public LanguageElement FirstChild {
+			get { return NodeCount == 0 ? null : (LanguageElement)_Nodes[0]; }
+		}
+		/// <summary>
+		/// The first of the nodes of the element type; null when none is.
+		/// </summary>
+		public LanguageElement FindChildByElementType(LanguageElementType type) {
+			for(int i = 0; i < NodeCount; i++) {
+				LanguageElement node = (LanguageElement)_Nodes[i];
+				if(node.ElementType == type)
+					return node;
+			}
+			return null;
+		}
+		public LanguageElement GetNextCodeElementSibling() {
+			return NextSibling;
+		}
+		public LanguageElement GetPreviousCodeElementSibling() {
+			return PreviousSibling;
+		}
+		/// <summary>
+		/// The type (class, interface, struct, module) the node stands in.
+		/// </summary>
+		public TypeDeclaration GetParentClassInterfaceStructOrModule() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is TypeDeclaration)
+					return (TypeDeclaration)parent;
+			return null;
+		}
+		public Method GetParentMethod() {
+			return GetParent(LanguageElementType.Method) as Method;
+		}
+		public Property GetParentProperty() {
+			return GetParent(LanguageElementType.Property) as Property;
+		}
+		public Event GetParentEvent() {
+			return GetParent(LanguageElementType.Event) as Event;
+		}
+		/// <summary>
+		/// The node among this node's nodes whose range holds the point; null when none does.
+		/// </summary>
+		public LanguageElement GetChildAt(SourcePoint point) {
+			for(int i = 0; i < NodeCount; i++) {
+				LanguageElement node = (LanguageElement)_Nodes[i];
+				if(node.Range.Contains(point))
+					return node;
+			}
+			return null;
+		}
+		/// <summary>
+		/// The innermost node of the subtree whose range holds the point: this node when none of
+		/// its parts does, null when the point is outside its range.
+		/// </summary>
+		public LanguageElement GetNodeAt(SourcePoint point) {
+			if(!Range.Contains(point))
+				return null;
+			LanguageElement result = GetNodeAt(_DetailNodes, point) ?? GetNodeAt(_Nodes, point);
+			return result ?? this;
+		}
+		static LanguageElement GetNodeAt(NodeList list, SourcePoint point) {
+			if(list == null)
+				return null;
+			for(int i = 0; i < list.Count; i++) {
+				LanguageElement node = ((LanguageElement)list[i]).GetNodeAt(point);
+				if(node != null)
+					return node;
+			}
+			return null;
+		}
+		/// <summary>
+		/// Takes the element out of its parent, from the nodes or the detail nodes.
+		/// </summary>
+		public static void RemoveChildElement(LanguageElement element) {
+			LanguageElement parent = element == null ? null : element._Parent;
+			if(parent == null)
+				return;
+			if(parent._Nodes != null && parent._Nodes.Contains(element))
+				parent.RemoveNode(element);
+			else
+				parent.RemoveDetailNode(element);
+			element._Parent = null;
+		}
 
 		IElement IElement.Parent { get { return _Parent; } }
 		IElement IElement.Clone() { return Clone(); }
-		IElement IElement.Clone(ElementCloneOptions options) { return Clone(options); }
+		IElement IElement.Clone(ElementCloneOptions options) { return (IElement)Clone(options); }
 		LanguageElement IElement.ToLanguageElement() { return this; }
 		/// <summary>
 		/// Visits the code children in order.

@@ -10,7 +10,30 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The base of the statements that carry one expression (return x, throw x, lock (x), ...): the
 	/// expression is the first detail node.
 	/// </summary>
-	public abstract class StatementWithExpression : Statement {
+	/// <summary>
+	/// A statement that holds statements (its nodes): a block, a loop, a conditional.
+	/// </summary>
+	public abstract class ParentingStatement : Statement {
+		/// <summary>
+		/// The statements are written between delimiters ({ }) rather than as one statement.
+		/// </summary>
+		public bool HasDelimitedBlock { get; set; }
+		/// <summary>
+		/// The block with its delimiters, and the code between them.
+		/// </summary>
+		public SourceRange BlockRange { get; set; }
+		public SourceRange BlockCodeRange { get; set; }
+		public LanguageElement LastNode {
+			get { return NodeCount == 0 ? null : (LanguageElement)Nodes[NodeCount - 1]; }
+		}
+	}
+	/// <summary>
+	/// A statement whose block may be delimited or not (if (x) { ... } or if (x) y;); the
+	/// editor's brace settings apply to it.
+	/// </summary>
+	public abstract class DelimiterCapableBlock : ParentingStatement {
+	}
+	public abstract class StatementWithExpression : DelimiterCapableBlock {
 		private Expression _Expression;
 		public Expression Expression {
 			get { return _Expression; }
@@ -30,12 +53,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// { ... }
 	/// </summary>
-	public class Block : Statement {
+	public class Block : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Block; }
 		}
 	}
-	public class UnsafeStatement : Statement {
+	public class UnsafeStatement : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnsafeStatement; }
 		}
@@ -47,11 +70,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.If; }
 		}
+		public Expression Condition {
+			get { return Expression; }
+		}
 	}
 	/// <summary>
 	/// else { nodes }: it completes the if before it.
 	/// </summary>
-	public class Else : Statement {
+	public class Else : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ElseStatement; }
 		}
@@ -102,8 +128,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class UsingStatement : StatementWithExpression {
+		private LanguageElementCollection _Initializers = new LanguageElementCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UsingStatement; }
+		}
+		/// <summary>
+		/// The variables the statement declares (using (var a = ..., b = ...)); detail nodes.
+		/// </summary>
+		public LanguageElementCollection Initializers {
+			get { return _Initializers; }
+		}
+		public void AddInitializers(LanguageElementCollection initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
+		protected override void CopyLists() {
+			_Initializers = CopyList(_Initializers);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			ReplaceInList(_Initializers, oldNode, newNode);
 		}
 	}
 	public class Lock : StatementWithExpression {
@@ -114,10 +157,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// for (Initializers; Condition; Incrementors) { nodes }: the three parts are detail nodes.
 	/// </summary>
-	public class For : Statement {
+	public class For : DelimiterCapableBlock {
 		private NodeList _Initializers = new NodeList();
 		private Expression _Condition;
 		private NodeList _Incrementors = new NodeList();
+		private NodeList _NextExpressionList = new NodeList();
+		private Expression _ToExpression;
+		private Expression _StepExpression;
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.For; }
 		}
@@ -131,25 +177,55 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public NodeList Incrementors {
 			get { return _Incrementors; }
 		}
+		/// <summary>
+		/// For i = 1 To ToExpression Step StepExpression (Visual Basic); detail nodes.
+		/// </summary>
+		public Expression ToExpression {
+			get { return _ToExpression; }
+			set { SetDetail(ref _ToExpression, value); }
+		}
+		public Expression StepExpression {
+			get { return _StepExpression; }
+			set { SetDetail(ref _StepExpression, value); }
+		}
+		/// <summary>
+		/// The variables named after Next (Visual Basic).
+		/// </summary>
+		public NodeList NextExpressionList {
+			get { return _NextExpressionList; }
+		}
+		public void AddInitializers(NodeList initializers) {
+			AddDetailNodes(_Initializers, initializers);
+		}
+		public void AddIncrementors(NodeList incrementors) {
+			AddDetailNodes(_Incrementors, incrementors);
+		}
+		public void AddNextExpressions(NodeList nextExpressions) {
+			AddDetailNodes(_NextExpressionList, nextExpressions);
+		}
 		protected override void CopyLists() {
 			_Initializers = CopyList(_Initializers);
 			_Incrementors = CopyList(_Incrementors);
+			_NextExpressionList = CopyList(_NextExpressionList);
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_Condition = Replaced(_Condition, oldNode, newNode);
+			_ToExpression = Replaced(_ToExpression, oldNode, newNode);
+			_StepExpression = Replaced(_StepExpression, oldNode, newNode);
 			ReplaceInList(_Initializers, oldNode, newNode);
 			ReplaceInList(_Incrementors, oldNode, newNode);
+			ReplaceInList(_NextExpressionList, oldNode, newNode);
 		}
 	}
 	/// <summary>
 	/// try { nodes }; its catch and finally blocks are the siblings that follow it.
 	/// </summary>
-	public class Try : Statement {
+	public class Try : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Try; }
 		}
 	}
-	public class Catch : Statement {
+	public class Catch : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Catch; }
 		}
@@ -157,7 +233,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return true; }
 		}
 	}
-	public class Finally : Statement {
+	public class Finally : DelimiterCapableBlock {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Finally; }
 		}

@@ -114,3 +114,31 @@ namespace DevExpress.SolriNex.Common.EventsArgs
         }
     }
 }
+
+namespace DevExpress.SolriNex.Common
+{
+    /// <summary>How a service item is loaded when first asked for (ILoaderService.Demand).</summary>
+    public enum DemandType
+    {
+        Lazy
+    }
+
+    /// <summary>A task being timed by the profiling service (StartTask ... EndTask).</summary>
+    public interface IProfilingTask
+    {
+    }
+}
+
+namespace DevExpress.SolriNex.Common.Processing
+{
+    /// <summary>
+    /// Shows the progress of a long search or parse: the host's progress window.
+    /// </summary>
+    public interface IProcessingViewer
+    {
+        bool ProcessingAborted { get; }
+        void ProcessingStarted(int total);
+        void ItemProcessed(object item, int total, int remaining);
+        void ProcessingFinished();
+    }
+}
