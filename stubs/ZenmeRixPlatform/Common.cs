@@ -117,12 +117,6 @@ namespace DevExpress.SolriNex.Common.EventsArgs
 
 namespace DevExpress.SolriNex.Common
 {
-    /// <summary>How a service item is loaded when first asked for (ILoaderService.Demand).</summary>
-    public enum DemandType
-    {
-        Lazy
-    }
-
     /// <summary>A task being timed by the profiling service (StartTask ... EndTask).</summary>
     public interface IProfilingTask
     {

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 
 using System.Reflection;
 using DevExpress.SolriNex.StructuralParser;
+using Attribute = System.Attribute;
 
 
 namespace DevExpress.SolriNex.Core.Testing
