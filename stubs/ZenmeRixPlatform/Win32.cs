@@ -39,6 +39,28 @@ namespace DevExpress.SolriNex.Win32
         {
             get { return _Handle; }
         }
+
+        public static readonly HWND Empty = new HWND(IntPtr.Zero);
+
+        /// <summary>
+        /// The window's class: here the type name of the Windows Forms control that owns the
+        /// handle, empty for a handle no control of this process owns.
+        /// </summary>
+        public string ClassName
+        {
+            get
+            {
+                System.Windows.Forms.Control control = System.Windows.Forms.Control.FromHandle(_Handle);
+                return control == null ? string.Empty : control.GetType().Name;
+            }
+        }
+
+        public static explicit operator HWND(IntPtr handle) { return new HWND(handle); }
+        public static implicit operator IntPtr(HWND hwnd) { return hwnd._Handle; }
+        public static bool operator ==(HWND a, HWND b) { return a._Handle == b._Handle; }
+        public static bool operator !=(HWND a, HWND b) { return a._Handle != b._Handle; }
+        public override bool Equals(object obj) { return obj is HWND && ((HWND)obj)._Handle == _Handle; }
+        public override int GetHashCode() { return _Handle.GetHashCode(); }
     }
 }
 
