@@ -4,7 +4,7 @@ using DevExpress.SolriNex.Diagnostics;
 using EnvDTE;
 using EnvDTE80;
 using DevExpress.SolriNex.Menus;
-using DevExpress.ZenmeRix.Interop.VisualStudioServices;
+using static DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using Microsoft.VisualStudio;
 using Microsoft.VisualStudio.Shell.Interop;
 

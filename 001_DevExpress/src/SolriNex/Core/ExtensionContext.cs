@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.Core {
 	using DevExpress.SolriNex.Common;
 	using DevExpress.SolriNex.Diagnostics.General;
 
-	using DevExpress.ZenmeRix.Interop.VisualStudioServices;
+	using static DevExpress.ZenmeRix.Interop.VisualStudioServices;
 
 	namespace Content {
 		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]

@@ -1,6 +1,6 @@
 using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
-using DevExpress.ZenmeRix.Interop.VisualStudioServices;
+using static DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.ZenmeRix.Win32;
 
 namespace DevExpress.ZenmeRix.TextBuffers
