@@ -39,6 +39,7 @@ namespace DevExpress.ZenmeRix.Interop
         public static IVsSolution VsSolution { get { return Query<SVsSolution, IVsSolution>(); } }
         public static IVsSolutionBuildManager2 VsSolutionBuildManager { get { return Query<SVsSolutionBuildManager, IVsSolutionBuildManager2>(); } }
         public static IVsTextManager VsTextManager { get { return Query<SVsTextManager, IVsTextManager>(); } }
+        public static IVsTextManager2 VsTextManager2 { get { return Query<SVsTextManager, IVsTextManager2>(); } }
         public static IVsToolboxClipboardCycler VsToolboxClipboardCycler { get { return Query<SVsToolbox, IVsToolboxClipboardCycler>(); } }
         public static IVsTrackProjectDocuments2 VsTrackProjectDocuments { get { return Query<SVsTrackProjectDocuments, IVsTrackProjectDocuments2>(); } }
         public static IVsUIShell VsUIShell { get { return Query<SVsUIShell, IVsUIShell>(); } }
