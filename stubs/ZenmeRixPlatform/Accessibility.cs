@@ -8,3 +8,10 @@ namespace DevExpress.ZenmeRix.Controls.Accessibility {
 		AccessibleRole AccessibleRole { get; }
 	}
 }
+
+// The platform's declaration of a window's accessible object (MSAA), which the host's menu events
+// hand to the core; the core passes it on and calls none of its members.
+namespace DevExpress.SolriNex.Win32.Interfaces {
+	public interface IAccessible {
+	}
+}
