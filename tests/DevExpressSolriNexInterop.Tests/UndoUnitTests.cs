@@ -78,5 +78,24 @@ namespace DevExpressSolriNexInterop.Tests
       Assert.Equal(new[] { "mark", "insert" }, log);
       Assert.Empty(noReverse.Added);
     }
+
+    [Fact]
+    public void AParentUndoesItsUnitsLastFirstAndANestedParentTakesTheUnitsWhileOpen()
+    {
+      var log = new List<string>();
+      var parent = (IOleParentUndoUnit)new ParentUndoUnit("Rename").UnitObject;
+      var nested = (IOleParentUndoUnit)new ParentUndoUnit("Nested").UnitObject;
+      parent.Add((IOleUndoUnit)new RecordingUnit(log, "a", null).UnitObject);
+      parent.Open(nested);
+      parent.Add((IOleUndoUnit)new RecordingUnit(log, "b", null).UnitObject);
+      parent.Add((IOleUndoUnit)new RecordingUnit(log, "c", null).UnitObject);
+      Assert.Equal(0, parent.Close(nested, 1));
+      Assert.Equal(1, parent.Close(nested, 1));
+      parent.Add((IOleUndoUnit)new RecordingUnit(log, "d", null).UnitObject);
+
+      parent.Do(null);
+
+      Assert.Equal(new[] { "d", "c", "b", "a" }, log);
+    }
   }
 }
