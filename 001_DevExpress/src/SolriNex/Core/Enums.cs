@@ -50,10 +50,14 @@ namespace DevExpress.SolriNex.Core
 	[Flags]
 	internal enum LineStateFlags : byte
 	{
+		None = 0,
 		InCollapsedRegion = 1,
 		InRegion = 2,
 		StartsRegion = 4,
-		EndsRegion = 8
+		EndsRegion = 8,
+		RegionExpanded = 16,
+		RegionStart = StartsRegion,
+		RegionEnd = EndsRegion
 	}
 
 	public enum LineStyle
