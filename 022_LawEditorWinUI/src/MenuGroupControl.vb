@@ -9,7 +9,7 @@ Public Class MenuGroupControl
         ''' <summary>
         ''' 법령
         ''' </summary>
-        Law = 0
+        Law = FrameWork.Com.LawMainDataWorkType.Law
         ''' <summary>
         ''' 법령(PG)
         ''' </summary>

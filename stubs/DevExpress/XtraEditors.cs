@@ -202,7 +202,7 @@ namespace DevExpress.XtraEditors
         object imageList;
         string toolTip = "";
 
-        public SimpleButton() { Appearance = new AppearanceObject(this); }
+        public SimpleButton() { Appearance = new AppearanceObject(this); ImageLocation = ImageLocation.Default; }
 
         public AppearanceObject Appearance { get; }
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
@@ -224,7 +224,7 @@ namespace DevExpress.XtraEditors
             }
         }
 
-        /// <summary>Where the image stands against the caption.</summary>
+        /// <summary>Where the image stands against the caption; by default at its left.</summary>
         public ImageLocation ImageLocation
         {
             get { return imageLocation; }
@@ -235,6 +235,7 @@ namespace DevExpress.XtraEditors
                 {
                     case ImageLocation.TopCenter: ImageAlign = ContentAlignment.TopCenter; TextImageRelation = TextImageRelation.ImageAboveText; break;
                     case ImageLocation.BottomCenter: ImageAlign = ContentAlignment.BottomCenter; TextImageRelation = TextImageRelation.TextAboveImage; break;
+                    case ImageLocation.Default:
                     case ImageLocation.MiddleLeft: ImageAlign = ContentAlignment.MiddleLeft; TextImageRelation = TextImageRelation.ImageBeforeText; break;
                     case ImageLocation.MiddleRight: ImageAlign = ContentAlignment.MiddleRight; TextImageRelation = TextImageRelation.TextBeforeImage; break;
                     default: ImageAlign = ContentAlignment.MiddleCenter; TextImageRelation = TextImageRelation.Overlay; break;

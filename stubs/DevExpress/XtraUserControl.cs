@@ -1,4 +1,5 @@
 // Stand-in for DevExpress.XtraEditors.XtraUserControl: a System.Windows.Forms.UserControl.
+using System.Drawing;
 using System.Windows.Forms;
 using DevExpress.LookAndFeel;
 using DevExpress.Utils;
@@ -11,5 +12,11 @@ namespace DevExpress.XtraEditors
 
         public AppearanceObject Appearance { get; }
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
+
+        /// <summary>A form's font scaling sizes the user controls on it, as Windows Forms does; Mono would only move them.</summary>
+        protected override void ScaleControl(SizeF factor, BoundsSpecified specified)
+        {
+            base.ScaleControl(factor, specified == BoundsSpecified.Location ? BoundsSpecified.All : specified);
+        }
     }
 }

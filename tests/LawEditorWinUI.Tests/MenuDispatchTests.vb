@@ -131,6 +131,21 @@ Public Class MenuDispatchTests
     End Sub
 
     <Fact>
+    Public Sub ALawDraftShowsTheLawGroupsOfTheRibbon()
+        ' The groups are picked by comparing their type with the draft's work type.
+        Dim menu As New uMainMenu()
+        Using form As New Form()
+            form.Controls.Add(menu)
+            form.Show()
+            Dim data As New MenuViewData(menu, New LawEditor.Biz.Structure.View.LawViewMainList With {.LawMainDataType = LawMainDataWorkType.Law}, LawViewType.BODY, LawWorkDetType.ModifiedJoMun, False)
+            Dim view As New MenuViewBODY(data) With {.MainDataWorkType = data.MainDataWorkType}
+            GetType(MenuViewBase).GetMethod("SetLawWorkGroupView", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(view, Nothing)
+            Assert.True(Member(Of Control)(menu, "mnuRevisionProcess").Visible)
+            Assert.False(Member(Of Control)(menu, "mnuLawInfo").Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NumberAndSymbolItemsInsertTheCharacterOfTheirCaption()
         ' The drop-down dispatch inserts the name that 018's type list gives the item's Tag.
         Dim menu As New uMainMenu()
