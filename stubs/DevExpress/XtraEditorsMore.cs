@@ -145,6 +145,18 @@ namespace DevExpress.XtraEditors
             set { showCaption = value; base.Text = value ? caption : ""; }
         }
 
+        /// <summary>Without its caption the group keeps no room for one and draws none; without a border, no frame.</summary>
+        public override Rectangle DisplayRectangle
+        {
+            get { return showCaption ? base.DisplayRectangle : ClientRectangle; }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            if (showCaption) base.OnPaint(e);
+            else if (BorderStyle != BorderStyles.NoBorder) ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid);
+        }
+
         public void BeginInit() { }
         public void EndInit() { }
     }
