@@ -256,7 +256,9 @@ namespace DevExpress.XtraEditors
             {
                 DateTime date;
                 if (value is DateTime d) date = d;
-                else if (value == null || value == DBNull.Value || !DateTime.TryParse(Convert.ToString(value).Replace(". ", "-").TrimEnd('.', ' '), out date)) { empty = true; ShowFormat(); OnValueChanged(EventArgs.Empty); return; }
+                else if (value == null || value == DBNull.Value || !DateTime.TryParse(Convert.ToString(value).Replace(". ", "-").TrimEnd('.', ' '), out date)) date = DateTime.MinValue;
+                // DevExpress's null date, DateTime.MinValue, as any date before the picker's range, leaves it empty.
+                if (date < MinDate) { empty = true; ShowFormat(); OnValueChanged(EventArgs.Empty); return; }
                 empty = false;
                 ShowFormat();
                 if (Value == date) OnValueChanged(EventArgs.Empty); else Value = date;
