@@ -145,6 +145,18 @@ namespace DevExpress.XtraEditors
             set { showCaption = value; base.Text = value ? caption : ""; }
         }
 
+        /// <summary>Without its caption the group keeps no room for one and draws none; without a border, no frame.</summary>
+        public override Rectangle DisplayRectangle
+        {
+            get { return showCaption ? base.DisplayRectangle : ClientRectangle; }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            if (showCaption) base.OnPaint(e);
+            else if (BorderStyle != BorderStyles.NoBorder) ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid);
+        }
+
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -244,7 +256,9 @@ namespace DevExpress.XtraEditors
             {
                 DateTime date;
                 if (value is DateTime d) date = d;
-                else if (value == null || value == DBNull.Value || !DateTime.TryParse(Convert.ToString(value).Replace(". ", "-").TrimEnd('.', ' '), out date)) { empty = true; ShowFormat(); OnValueChanged(EventArgs.Empty); return; }
+                else if (value == null || value == DBNull.Value || !DateTime.TryParse(Convert.ToString(value).Replace(". ", "-").TrimEnd('.', ' '), out date)) date = DateTime.MinValue;
+                // DevExpress's null date, DateTime.MinValue, as any date before the picker's range, leaves it empty.
+                if (date < MinDate) { empty = true; ShowFormat(); OnValueChanged(EventArgs.Empty); return; }
                 empty = false;
                 ShowFormat();
                 if (Value == date) OnValueChanged(EventArgs.Empty); else Value = date;
