@@ -429,7 +429,7 @@ Public Enum LawWorkDetType
 	[AdminLaw] = ModifiedJoMun
 	[AttachedTable] = ModifiedJoMun
 	[AttachedTableDoc] = ModifiedJoMun
-	[BEFORE] = OriginalJoMun
+	[BEFORE] = RevisionCommand
 	[BOTH] = ModifiedJoMun
 	[BasicLawClass] = ModifiedJoMun
 	[Body] = ModifiedJoMun
@@ -862,7 +862,7 @@ Public Enum LawViewType
 	[HangmogData] = BODY
 	[Honmun] = BODY
 	[HtmlEditor] = BODY
-	[InfoViewCode] = BODY
+	[InfoViewCode] = AD
 	[InitView] = BODY
 	[JO_VIEW] = BODY
 	[JUNGJIN] = BODY

@@ -25,6 +25,8 @@ Public Class RunTests
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
             Assert.StartsWith("도로법 개정법률안", edit.UtilHwp.GetText())
+            ' The changed article's sentence follows the title: the current text is compared, not the former 개정문.
+            Assert.Contains("제2조 중 " & ChrW(&H201C) & "차도를", edit.UtilHwp.GetText())
         End Using
     End Sub
 
