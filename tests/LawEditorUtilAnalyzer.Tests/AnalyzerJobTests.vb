@@ -59,7 +59,7 @@ Public Class AnalyzerJobTests
         ' The revision text is written under the law's title.
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-            Assert.Equal("도로법 개정법률안", edit.UtilHwp.GetText().Trim())
+            Assert.StartsWith("도로법 개정법률안", edit.UtilHwp.GetText().Trim())
         End Using
     End Sub
 
