@@ -791,7 +791,7 @@ Public Enum LawViewType
 	[A_BEFER_LAW_VIEW] = AD
 	[Addenda] = AD
 	[Addendum] = AD
-	[AdminRule] = BODY
+	[AdminRule] = AD
 	[All] = BODY
 	[ApView] = FM
 	[Append] = AT
