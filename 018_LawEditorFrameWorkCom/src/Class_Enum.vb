@@ -429,7 +429,7 @@ Public Enum LawWorkDetType
 	[AdminLaw] = ModifiedJoMun
 	[AttachedTable] = ModifiedJoMun
 	[AttachedTableDoc] = ModifiedJoMun
-	[BEFORE] = OriginalJoMun
+	[BEFORE] = RevisionCommand
 	[BOTH] = ModifiedJoMun
 	[BasicLawClass] = ModifiedJoMun
 	[Body] = ModifiedJoMun
@@ -791,7 +791,7 @@ Public Enum LawViewType
 	[A_BEFER_LAW_VIEW] = AD
 	[Addenda] = AD
 	[Addendum] = AD
-	[AdminRule] = BODY
+	[AdminRule] = AD
 	[All] = BODY
 	[ApView] = FM
 	[Append] = AT
@@ -862,7 +862,7 @@ Public Enum LawViewType
 	[HangmogData] = BODY
 	[Honmun] = BODY
 	[HtmlEditor] = BODY
-	[InfoViewCode] = BODY
+	[InfoViewCode] = AD
 	[InitView] = BODY
 	[JO_VIEW] = BODY
 	[JUNGJIN] = BODY
