@@ -108,6 +108,7 @@ namespace HwpCtrl
             readonly StringFormat format = new StringFormat(StringFormat.GenericTypographic) { FormatFlags = StringFormatFlags.MeasureTrailingSpaces | StringFormatFlags.NoWrap };
             readonly List<Line> lines = new List<Line>();
             float top, lineHeight;
+            static bool refocus;
 
             public View(HwpDocCtrl doc, Control host)
             {
@@ -116,7 +117,10 @@ namespace HwpCtrl
                 BackColor = Color.White;
                 SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
                 Enter += (s, e) => Raise("OnEnter", e);
-                Leave += (s, e) => Raise("OnLeave", e);
+                // Mono's form, activated again after a dialog, reselects its child container: the view, no longer focused, is
+                // left and the containers between lose their active control, so the focus falls on the first pane. The view
+                // left first takes it back.
+                Leave += (s, e) => { Raise("OnLeave", e); if (Focused || refocus) return; refocus = true; BeginInvoke(new Action(() => { refocus = false; Focus(); })); };
                 PreviewKeyDown += (s, e) => Raise("OnPreviewKeyDown", e);
             }
 
