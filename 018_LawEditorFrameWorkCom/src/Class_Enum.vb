@@ -1018,8 +1018,8 @@ Public Enum RevMartType
 	[iIDX] = UNDER
 	[NEW_REV_PART] = UNDER
 	[ADD_MARK_ALL] = UNDER
-	[LawRevMark] = UNDER
-	[Added] = UNDER
+	[LawRevMark] = DASH
+	[Added] = DASH
 	[Modified] = UNDER
 	[Deleted] = UNDER
 	[DELETE] = UNDER
@@ -1722,7 +1722,6 @@ Public Enum LawPartType
     [ADITEM_EUI_Han]
     [ITEM_LIST]
     [ITEM_LIST_PARA_NO]
-    [ITEM_SENTENCE]
     [IndexPart]
     [IndexPrevNote]
     [IndexSe]
@@ -1936,6 +1935,7 @@ Public Enum LawPartType
     [UNIT_ARTICLE] = JO
     [LAWITEM_LEVEL3_JO] = JO
     [Jumun] = JO
+    [ITEM_SENTENCE] = JO
     [HANG_LINE] = HA
     [INDEX_HANG] = HA
     [LAW_PART_HANG] = HA
@@ -2057,7 +2057,6 @@ Public Enum LawRevPartArea
     TBL_CELL
     XXXX
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-    [MAIN_PART_DETAIL]
     [ADDITION_ITEM]
     [ADDT]
     [ADDT_TITLE]
@@ -2146,7 +2145,6 @@ Public Enum LawRevPartArea
     [HeadTitleApndx]
     [Header]
     [INS_CHILD]
-    [INS_EXC_ONLY]
     [INS_INC_CONT_ONLY]
     [INS_INC_NOPERIOD_ONLY]
     [IndexUnit]
@@ -2403,6 +2401,8 @@ Public Enum LawRevPartArea
     [INS_INC_ONLY] = PART_COND
     [REV_LAW_PARA_HEADER] = part_name_head
     [UpperDan] = PART_COND
+    [MAIN_PART_DETAIL] = COND_REAR
+    [INS_EXC_ONLY] = MAIN_REAR
 End Enum
 
 

@@ -88,6 +88,8 @@ Public Class RunTests
         Assert.Contains(table, Function(r) r.Contains(Under(" 이 조는 삭제된다.")) And r.EndsWith(Under("<삭  제>")))
         Assert.Contains(table, Function(r) r.StartsWith("  " & Under("③") & " (생  략) | ") And r.EndsWith(Under("②") & " (현행 제3항과 같음)"))
         Assert.Contains(table, Function(r) r.Contains(Under("②") & " (생  략) | ") And r.EndsWith(Under("③") & " (현행 제2항과 같음)"))
+        ' An article is listed once: no second row of its title alone.
+        Assert.DoesNotContain("제2조(관리) | 제2조(관리)", table)
     End Sub
 
     <Fact>
@@ -103,10 +105,14 @@ Public Class RunTests
         Dim latter As RevCoreData = Compare(
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도를 말한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도와 지방도를 말한다."})
+        Dim mainLatter As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도를 말한다. 다만, 사도는 제외한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도와 지방도를 말한다. 다만, 사도는 제외한다."})
 
         Assert.Equal({"제1조 본문 중 " & Quote("<R>도로에</R>") & "를 " & Quote("<B>도로의 관리에</B>") & "로 한다."}, Sentences(main))
         Assert.Equal({"제1조 단서 중 " & Quote("<R>사도는</R>") & "을 " & Quote("<B>사도와 농로는</B>") & "으로 한다."}, Sentences(proviso))
         Assert.Equal({"제1조 후단 중 " & Quote("<R>국도를</R>") & "을 " & Quote("<B>국도와 지방도를</B>") & "로 한다."}, Sentences(latter))
+        Assert.Equal({"제1조 본문의 후단 중 " & Quote("<R>국도를</R>") & "을 " & Quote("<B>국도와 지방도를</B>") & "로 한다."}, Sentences(mainLatter))
         Assert.Equal({CInt(LawRevPartArea.PART_COND) & ":사도는>사도와 농로는"},
                      WordChanges(FirstParagraph(proviso)))
         Assert.Contains(Rows(proviso), Function(r) r.Contains("다만, " & Under("사도는") & " 제외한다.") And r.EndsWith(Dash("다만,") & " " & Under("사도와 농로는") & " " & Dash("제외한다.")))
@@ -132,8 +138,15 @@ Public Class RunTests
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "② 시장은 도로를 점검한다."})))
         ' The rows show the article's text with the 단서 marked new or deleted.
         Dim blank As Func(Of String, String) = Function(t) RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 0) & t & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)
-        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) ") And r.EndsWith(blank("다만, 사도는 제외한다.")))
-        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다.") And r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Under("<단서 삭제>")))
+        ' The amended column leaves the unchanged text out (dashes).
+        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.")) And r.EndsWith(blank("다만, 사도는 제외한다.")))
+        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다.") And r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("<단서 삭제>")))
+        ' A new 후단 (after "이 경우") the same way, in its article's row.
+        Dim latter As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 국도는 장관이 관리한다."})
+        Assert.Equal({"제1조에 후단을 다음과 같이 신설한다."}, Sentences(latter))
+        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & blank("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
     End Sub
 
     <Fact>
@@ -167,6 +180,9 @@ Public Class RunTests
         ' Each sentence is headed by the 부칙 it amends.
         Assert.Equal({"법률 제1234호 도로법 부칙 제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
                      core.m_ad_docs.Single().m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim()))
+        ' The table lists the 부칙's heading and its changed article once each.
+        Assert.Equal(2, Rows(core).Count)
+        Assert.Single(Rows(core), Function(r) r.StartsWith("제1조(시행일)"))
     End Sub
 
 End Class
