@@ -21,8 +21,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		FrameworkVersion TargetFramework { get; }
 		StringCollection ImportedNamespaces { get; }
 		string[] FriendAssemblyNames { get; }
+		IProjectSourceModelCache SourceModel { get; }
 
 		ISourceFileCollection GetAllFiles();
+		/// <summary>
+		/// The files on disk whose text holds the name (or one of the names), with the lines where it stands.
+		/// </summary>
+		FilteredSourceFile[] FilterDiskFiles(string name);
+		FilteredSourceFile[] FilterDiskFiles(StringCollection names);
 		ISourceFile FindDiskFile(string path);
 		ISourceFile FindDiskFile(ISourceFile file);
 		SourceFile SynchronizeDiskFile(string path, SourceFile file);
@@ -57,5 +63,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool IsBuiltInType(string name);
 		bool IsBuiltInType(IElement element, string name);
 		bool IsCaseSensitive(IElement element);
+		IElement GetParent(LanguageElementType languageElementType);
 	}
 }

@@ -3,5 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The solution, root of the source model.
 	/// </summary>
 	public interface ISolutionElement : IElement {
+		IProjectElementCollection Projects { get; }
 	}
 }

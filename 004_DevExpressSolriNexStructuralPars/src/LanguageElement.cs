@@ -398,7 +398,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }
-		public IProjectElement Project {
+		public virtual IProjectElement Project {
 			get {
 				IProjectElement project = GetParent(LanguageElementType.Project) as IProjectElement;
 				if(project != null)

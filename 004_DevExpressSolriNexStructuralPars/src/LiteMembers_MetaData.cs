@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using ZenmeRixParser = DevExpress.SolriNex.Core.Parser;
+using ZenmeRixParser = DevExpress.SolriNex.StructuralParser;
 using MetaParser = DevExpress.SolriNex.Core.MetaData;
 using System.ComponentModel;
 using System.IO;

@@ -6,9 +6,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The root node of a parsed file in the full source tree: the path it was read from and the
 	/// project it belongs to.
 	/// </summary>
-	public class SourceFile : LanguageElement, ISourceFile, IAspSourceFile {
+	public class SourceFile : VisualStudioDocument, ISourceFile, IAspSourceFile {
 		private string _FilePath;
-		private IProjectElement _Project;
 		private StringCollection _IncludedScriptFiles = new StringCollection();
 		private StringCollection _IncludedStyleSheetFiles = new StringCollection();
 		private SortedList _UsingList = new SortedList();
@@ -26,13 +25,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _FilePath; }
 		}
 		/// <summary>
-		/// The project the file was assigned to; otherwise the project it sits in.
+		/// The file was renamed or moved on disk.
 		/// </summary>
-		public new IProjectElement Project {
-			get { return _Project ?? base.Project; }
-		}
-		public void AssignProject(IProjectElement project) {
-			_Project = project;
+		public void SetFilePath(string filePath) {
+			_FilePath = filePath;
+			Name = filePath;
 		}
 		/// <summary>
 		/// The language of the code of an ASP.NET page; Unknown for other files.

@@ -94,3 +94,14 @@ namespace DevExpress.SolriNex.Diagnostics.Menus
         }
     }
 }
+
+namespace DevExpress.SolriNex.Diagnostics.UserInterface
+{
+    public static class Log
+    {
+        public static void SendError(string format, params object[] args)
+        {
+            LogWriter.Write("UserInterface", "Error", format, args);
+        }
+    }
+}

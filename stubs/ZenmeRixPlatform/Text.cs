@@ -1,5 +1,5 @@
 // Stand-in for the vendor platform's text library (DevExpress.SolriNex.Text): a piece of text
-// found at a character range of a larger text (a tag, a line terminator), and string helpers.
+// found at a character range of a larger text (a tag, a line terminator), string helpers, and a plain text search.
 namespace DevExpress.SolriNex.Text
 {
     public class TagText
@@ -33,6 +33,44 @@ namespace DevExpress.SolriNex.Text
             foreach (string s in strings)
                 result.Add(s);
             return result;
+        }
+    }
+
+    /// <summary>Finds where a piece of text stands in a text or in a file on disk.</summary>
+    public static class TextSearcher
+    {
+        /// <summary>The start positions of every occurrence of <paramref name="text"/> (ordinal), none for an empty text.</summary>
+        public static int[] SearchInText(string source, string text)
+        {
+            System.Collections.Generic.List<int> positions = new System.Collections.Generic.List<int>();
+            if (string.IsNullOrEmpty(source) || string.IsNullOrEmpty(text))
+                return positions.ToArray();
+            int index = source.IndexOf(text, System.StringComparison.Ordinal);
+            while (index >= 0)
+            {
+                positions.Add(index);
+                index = source.IndexOf(text, index + 1, System.StringComparison.Ordinal);
+            }
+            return positions.ToArray();
+        }
+
+        /// <summary>The occurrences in the file's text on disk; none when the file can't be read.</summary>
+        public static int[] Search(string fileName, string text)
+        {
+            if (string.IsNullOrEmpty(fileName) || !System.IO.File.Exists(fileName))
+                return new int[0];
+            try
+            {
+                return SearchInText(System.IO.File.ReadAllText(fileName), text);
+            }
+            catch (System.IO.IOException)
+            {
+                return new int[0];
+            }
+            catch (System.UnauthorizedAccessException)
+            {
+                return new int[0];
+            }
         }
     }
 }

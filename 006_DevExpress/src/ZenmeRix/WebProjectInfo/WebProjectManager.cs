@@ -5,5 +5,7 @@ namespace DevExpress.ZenmeRix.WebProjectInfo
     /// </summary>
     public abstract class WebProjectManager
     {
+        /// <summary>The web site information of a project (its assembly references); null for other projects.</summary>
+        public abstract WebProjectInfo CreateProjectInfo(EnvDTE.Project project);
     }
 }

@@ -113,7 +113,7 @@ namespace DevExpress.SolriNex.StructuralParser
             }
             catch (Exception e)
             {
-                Acme.SolriNex.Diagnostics.Parser.Log.SendException(e);
+                DevExpress.SolriNex.Diagnostics.Parser.Log.SendException(e);
                 result = false;
                 return null;
             }
@@ -143,7 +143,7 @@ namespace DevExpress.SolriNex.StructuralParser
             }
             catch(Exception e)
             {
-                Acme.SolriNex.Diagnostics.Parser.Log.SendException(e);
+                DevExpress.SolriNex.Diagnostics.Parser.Log.SendException(e);
                 result = false; 
                 return null;
             }

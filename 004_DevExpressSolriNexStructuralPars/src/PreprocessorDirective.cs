@@ -1,0 +1,46 @@
+using System.Collections.Generic;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A preprocessor directive of the full tree (#define, #if, ...); the macro a #define declares is searched
+	/// for through its name and name range.
+	/// </summary>
+	public class PreprocessorDirective : LanguageElement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Directive; }
+		}
+	}
+	/// <summary>
+	/// A use of a macro in a file: the range of the name where it is used, and the file and name range of the
+	/// #define that declares it.
+	/// </summary>
+	public class MacroInfo {
+		public MacroInfo(SourceRange macroNameRange, string macroDefinitionFilePath, SourceRange macroDefinitionNameRange) {
+			MacroNameRange = macroNameRange;
+			MacroDefinitionFilePath = macroDefinitionFilePath;
+			MacroDefinitionNameRange = macroDefinitionNameRange;
+		}
+		public SourceRange MacroNameRange { get; private set; }
+		public string MacroDefinitionFilePath { get; private set; }
+		public SourceRange MacroDefinitionNameRange { get; private set; }
+	}
+	/// <summary>
+	/// The macro uses of a file, by the range of each use.
+	/// </summary>
+	public class MacroInfoCollection : Dictionary<SourceRange, MacroInfo> {
+		public void Add(MacroInfo info) {
+			this[info.MacroNameRange] = info;
+		}
+	}
+	/// <summary>
+	/// A file that a text search kept, with the positions or lines where the searched names stand.
+	/// </summary>
+	public class FilteredSourceFile {
+		public FilteredSourceFile(SourceFile file, int[] lines) {
+			File = file;
+			Lines = lines ?? new int[0];
+		}
+		public SourceFile File { get; private set; }
+		public int[] Lines { get; private set; }
+	}
+}
