@@ -7,6 +7,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		string FullName { get; }
 		string Text { get; }
 		LanguageElement FileNode { get; }
+		/// <summary>
+		/// The parser of the document's language.
+		/// </summary>
+		ParserBase Parser { get; }
 		bool IsDisposed { get; }
 		bool IsDisposing { get; }
 		/// <summary>

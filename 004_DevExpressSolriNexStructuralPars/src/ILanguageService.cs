@@ -9,7 +9,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// code generation and parsing of pieces of code. ParserServices.LanguageService holds the
 	/// host's; a languageID names the language, otherwise the active one is meant.
 	/// </summary>
-	public interface ILanguageService {
+	public partial interface ILanguageService {
 		/// <summary>
 		/// The id of the active language ("CSharp", "Basic", "C/C++", ...).
 		/// </summary>

@@ -21,6 +21,7 @@ namespace DevExpress.SolriNex.StructuralParser.Lite { }
 namespace DevExpress.SolriNex.StructuralParser.MetaData { }
 namespace DevExpress.SolriNex.StructuralParser.Metadata.FrameworkItems { }
 namespace DevExpress.SolriNex.StructuralParser.Patterns { }
+namespace DevExpress.SolriNex.StructuralParser.PrimitiveElements { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.Cpp { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.Delphi { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.VS { }

@@ -16,7 +16,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private bool _IsFakeNode;
 
 		public abstract LanguageElementType ElementType { get; }
-		public virtual int ImageIndex { get { return -1; } }
+		public virtual int ImageIndex { get { return GetImageIndex(); } }
+		public virtual int GetImageIndex() {
+			return -1;
+		}
 		public virtual string Name {
 			get { return _Name; }
 			set { _Name = value; }

@@ -3,10 +3,63 @@ using System.IO;
 
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
-	/// The text a parser reads (a file on disk, a document's buffer, a piece of code); the language parsers take
-	/// it as it is handed to them.
+	/// The text a parser reads (a document's buffer, a piece of code) and the line and column where it starts in
+	/// its file; a part of it is read through a reader of its own.
 	/// </summary>
 	public interface ISourceReader {
+		int StartLine { get; }
+		int StartColumn { get; }
+		bool IsDocumentReader { get; }
+		bool IsDisposing { get; }
+		bool IsDisposed { get; }
+		TextReader GetStream();
+		ISourceReader GetSubStream(int startPosition, int length, int line, int column);
+	}
+	/// <summary>
+	/// A piece of code given as a string, starting at a line and column of its file (1, 1 by default).
+	/// </summary>
+	public class SourceStringReader : ISourceReader, IDisposable {
+		readonly string _Text;
+		readonly int _StartLine;
+		readonly int _StartColumn;
+		bool _IsDisposed;
+		public SourceStringReader(string text)
+			: this(text, 1, 1) {
+		}
+		public SourceStringReader(string text, int line, int column) {
+			_Text = text ?? string.Empty;
+			_StartLine = line;
+			_StartColumn = column;
+		}
+		public int StartLine {
+			get { return _StartLine; }
+		}
+		public int StartColumn {
+			get { return _StartColumn; }
+		}
+		public bool IsDocumentReader {
+			get { return false; }
+		}
+		public bool IsDisposing {
+			get { return false; }
+		}
+		public bool IsDisposed {
+			get { return _IsDisposed; }
+		}
+		public TextReader GetStream() {
+			return new StringReader(_Text);
+		}
+		/// <summary>
+		/// The part of the text from the position, at most length characters long.
+		/// </summary>
+		public ISourceReader GetSubStream(int startPosition, int length, int line, int column) {
+			int start = Math.Max(0, Math.Min(startPosition, _Text.Length));
+			int count = Math.Max(0, Math.Min(length, _Text.Length - start));
+			return new SourceStringReader(_Text.Substring(start, count), line, column);
+		}
+		public void Dispose() {
+			_IsDisposed = true;
+		}
 	}
 	/// <summary>
 	/// What one parse starts from: the element the parsed code goes into, the roots of the file's regions and
@@ -14,9 +67,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class ParserContext {
 		public LanguageElement Context { get; set; }
-		public LanguageElement RegionContext { get; set; }
-		public LanguageElementCollection TextStrings { get; set; }
-		public LanguageElement CompilerDirectiveContext { get; set; }
+		public RegionDirective RegionContext { get; set; }
+		public TextStringCollection TextStrings { get; set; }
+		public CompilerDirective CompilerDirectiveContext { get; set; }
 		public IDocument Document { get; set; }
 		/// <summary>
 		/// The file the context element belongs to (the context itself when it is a file).
@@ -35,9 +88,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_FileExtensions = fileExtensions ?? new string[0];
 		}
 		public LanguageElement Context { get; protected set; }
-		public LanguageElement RegionContext { get; protected set; }
-		public LanguageElementCollection TextStrings { get; protected set; }
-		public LanguageElement CompilerDirectiveContext { get; protected set; }
+		public RegionDirective RegionContext { get; protected set; }
+		public TextStringCollection TextStrings { get; protected set; }
+		public CompilerDirective CompilerDirectiveContext { get; protected set; }
 
 		public LanguageElement Parse(ParserContext context, ISourceReader reader) {
 			if(context != null) {
@@ -67,6 +120,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 					return true;
 			}
 			return false;
+		}
+		/// <summary>
+		/// The language's own inverter of conditions; null when the language has none (the default one is used).
+		/// </summary>
+		public virtual IExpressionInverter CreateExpressionInverter() {
+			return null;
 		}
 		/// <summary>
 		/// A new file node for the file the parser is to fill.

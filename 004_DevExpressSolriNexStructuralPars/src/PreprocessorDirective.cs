@@ -44,3 +44,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public int[] Lines { get; private set; }
 	}
 }
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A #region of the full tree; a file's regions hang under a root region.
+	/// </summary>
+	public class RegionDirective : PreprocessorDirective {
+	}
+	/// <summary>
+	/// A conditional compiler directive (#if, #else, ...); a file's directives hang under a root directive.
+	/// </summary>
+	public class CompilerDirective : PreprocessorDirective {
+	}
+	/// <summary>
+	/// The strings of a file's text.
+	/// </summary>
+	public class TextStringCollection : LanguageElementCollectionBase {
+		protected override NodeList CreateInstance() {
+			return new TextStringCollection();
+		}
+	}
+}

@@ -86,6 +86,17 @@ namespace DevExpress.SolriNex.Common
             get { return System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ZenmeRix"); }
         }
 
+        /// <summary>
+        /// The root folder of the disk caches (of parsed files and assemblies): Cache under the user's folder
+        /// unless set otherwise; empty leaves caching to the user's folder.
+        /// </summary>
+        public string CacheStorageRoot
+        {
+            get { return _CacheStorageRoot ?? System.IO.Path.Combine(UserPath, "Cache"); }
+            set { _CacheStorageRoot = value; }
+        }
+        private string _CacheStorageRoot;
+
         public string SettingsInstallPath
         {
             get { return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(typeof(ZenmeRixPaths).Assembly.Location), STR_Settings); }
