@@ -1,3 +1,4 @@
+using DevExpress.SolriNex.Common;
 using System.Collections.Specialized;
 
 namespace DevExpress.SolriNex.StructuralParser {

@@ -1,6 +1,6 @@
 // Stand-in for the vendor platform's host-version enum (DevExpress.ZenmeRix.Common), with the names
 // the structural parser compares against: the parser-version names, the short VSnnnn names and the
-// vnnnn names of the brace settings stand for the same host versions.
+// vnnnn names of the brace settings stand for the same host versions; and the host's version (VisualStudioManager).
 namespace DevExpress.ZenmeRix.Common
 {
     public enum VisualStudioVersion
@@ -15,5 +15,21 @@ namespace DevExpress.ZenmeRix.Common
         VisualStudio2008 = 5,
         v2008 = VisualStudio2008,
         VisualStudio2010 = 6
+    }
+}
+
+namespace DevExpress.SolriNex.Common
+{
+    /// <summary>
+    /// The version of the host the platform runs in, set by the host when it starts; Unknown outside a host.
+    /// </summary>
+    public static class VisualStudioManager
+    {
+        public static DevExpress.ZenmeRix.Common.VisualStudioVersion Version { get; set; }
+
+        public static bool VersionAtLeast(DevExpress.ZenmeRix.Common.VisualStudioVersion version)
+        {
+            return Version != DevExpress.ZenmeRix.Common.VisualStudioVersion.Unknown && Version >= version;
+        }
     }
 }
