@@ -370,6 +370,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		SizeOfExpression,
 		SkipExpression,
 		SkipWhileExpression,
+		SnippetExpression,
 		Solution,
 		SourceFile,
 		Statement,

@@ -15,6 +15,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public NodeList(int capacity)
 			: base(capacity) {
 		}
+		/// <summary>
+		/// A plain list of the nodes (empty for none).
+		/// </summary>
+		public static ArrayList ToArrayList(NodeList list) {
+			return list == null ? new ArrayList() : new ArrayList(list);
+		}
 		protected virtual NodeList CreateInstance() {
 			return new NodeList();
 		}

@@ -13,6 +13,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private StringCollection _IncludedStyleSheetFiles = new StringCollection();
 		private SortedList _UsingList = new SortedList();
 		private SortedList _AssemblyList = new SortedList();
+		private Hashtable _AliasHash = new Hashtable();
 		private CommentCollection _AllComments = new CommentCollection();
 		private MacroInfoCollection _MacroRanges = new MacroInfoCollection();
 		public SourceFile(string filePath) {
@@ -204,6 +205,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public SortedList AssemblyList {
 			get { return _AssemblyList; }
+		}
+		public Hashtable AliasHash {
+			get { return _AliasHash; }
 		}
 		/// <summary>
 		/// The namespaces declared in the file, nested ones included, in order.

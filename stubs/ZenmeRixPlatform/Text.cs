@@ -19,6 +19,14 @@ namespace DevExpress.SolriNex.Text
     /// <summary>String helpers of the text library.</summary>
     public static class StringUtils
     {
+        /// <summary>
+        /// The text marked as a type name (between the type tags the string services take off again).
+        /// </summary>
+        public static string AddTypeTagsToText(string text)
+        {
+            return "\u00AB\u00ABtype" + text + "type\u00BB\u00BB";
+        }
+
         public static bool IsNullOrEmpty(string value)
         {
             return string.IsNullOrEmpty(value);
