@@ -518,6 +518,13 @@ namespace DevExpress.SolriNex.StructuralParser {
       get { return this._Description; }
     }
 
+    /// <summary>
+    /// The referenced file as a local path (see PathUtils.GetLocalPath).
+    /// </summary>
+    public virtual string LocaPath {
+      get { return DevExpress.ZenmeRix.IO.PathUtils.GetLocalPath(FilePath); }
+    }
+
     public virtual string Culture {
       get { return this._Culture; }
     }

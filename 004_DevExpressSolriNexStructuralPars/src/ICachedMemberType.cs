@@ -6,6 +6,8 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// </summary>
     public interface ICachedMemberType {
         bool MembersAreReleased { get; }
+        string FullName { get; }
+        TextRange FirstRange { get; }
         TypeMembersManager MembersManager { get; }
         bool CanReleaseMembers();
         void ReleaseMembers();

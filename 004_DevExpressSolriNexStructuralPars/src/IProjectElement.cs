@@ -1,4 +1,3 @@
-using DevExpress.SolriNex.Common;
 using System.Collections.Specialized;
 
 namespace DevExpress.SolriNex.StructuralParser {

@@ -29,7 +29,6 @@ namespace DevExpress.SolriNex.StructuralParser.SourceNodes { }
 namespace DevExpress.SolriNex.StructuralParser.Utils { }
 namespace DevExpress.ZenmeRix.Base.Extensions { }
 namespace DevExpress.ZenmeRix.Elements { }
-namespace DevExpress.ZenmeRix.Helpers { }
 namespace DevExpress.ZenmeRix.Internal { }
 namespace DevExpress.ZenmeRix.MetaData.Microsoft { }
 namespace DevExpress.ZenmeRix.Misc { }

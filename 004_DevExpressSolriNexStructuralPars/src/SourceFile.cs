@@ -16,6 +16,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private Hashtable _AliasHash = new Hashtable();
 		private CommentCollection _AllComments = new CommentCollection();
 		private MacroInfoCollection _MacroRanges = new MacroInfoCollection();
+		/// <summary>
+		/// A node that stands for no file of its own (a project's source model, an assembly model).
+		/// </summary>
+		protected SourceFile()
+			: this(string.Empty) {
+		}
 		public SourceFile(string filePath) {
 			_FilePath = filePath;
 			Name = filePath;
@@ -202,9 +208,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public SortedList UsingList {
 			get { return _UsingList; }
+			set { _UsingList = value; }
 		}
 		public SortedList AssemblyList {
 			get { return _AssemblyList; }
+			set { _AssemblyList = value; }
 		}
 		public Hashtable AliasHash {
 			get { return _AliasHash; }

@@ -20,6 +20,11 @@ namespace DevExpress.SolriNex.Diagnostics
             }
         }
 
+        public static void SendLine(string logName, string format, params object[] args)
+        {
+            SendLine(logName, args == null || args.Length == 0 ? format : string.Format(format, args));
+        }
+
         public static void Flush(string logName)
         {
             List<string> lines;

@@ -1,10 +1,10 @@
-// Stand-in for the vendor platform's .NET Framework locator (DevExpress.SolriNex.Common.FrameworkHelper):
+// Stand-in for the vendor platform's .NET Framework locator (DevExpress.SolriNex.FrameworkHelper):
 // finds the framework folders of the runtime this process runs on, and the framework's assemblies in them.
 using System;
 using System.IO;
 using System.Runtime.InteropServices;
 
-namespace DevExpress.SolriNex.Common
+namespace DevExpress.SolriNex
 {
     /// <summary>
     /// The framework a project targets; Undefined until read, Unspecified when the project names none.

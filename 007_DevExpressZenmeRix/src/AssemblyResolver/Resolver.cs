@@ -9,7 +9,7 @@ namespace DevExpress.ZenmeRix.AssemblyResolver {
 	/// Finds the file of an assembly by name: in the runtime's directory and its Facades folder,
 	/// then in the global assembly cache beside it (gac/Name/Version_Culture_Token/Name.dll).
 	/// </summary>
-	internal sealed class Resolver {
+	public sealed class Resolver {
 		public static readonly Resolver Instance = new Resolver();
 
 		Resolver() {

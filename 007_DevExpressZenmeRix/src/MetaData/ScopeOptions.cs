@@ -15,9 +15,18 @@ namespace DevExpress.ZenmeRix.MetaData {
 		LoadInternalElements = 4,
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		LoadPrivateElements = 8,
+		/// <summary>
+		/// Array types are loaded even when they are not valid types.
+		/// </summary>
+		[EditorBrowsable(EditorBrowsableState.Never)]
+		AlwaysLoadArrayTypes = 16,
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		LoadInvalidTypes = 2 | LoadPrivateElements,
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		LoadMethodBodies = 32,
+		/// <summary>
+		/// The options an assembly is opened with when none are asked for: the basic metadata.
+		/// </summary>
+		Default = None,
 	}
 }
