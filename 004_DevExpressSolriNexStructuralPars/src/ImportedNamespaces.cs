@@ -16,7 +16,6 @@ namespace DevExpress.SolriNex.Serialization { }
 namespace DevExpress.SolriNex.StructuralParser.ActiveDocument { }
 namespace DevExpress.SolriNex.StructuralParser.BlockParsers { }
 namespace DevExpress.SolriNex.StructuralParser.DefaultSyntax { }
-namespace DevExpress.SolriNex.StructuralParser.Languages { }
 namespace DevExpress.SolriNex.StructuralParser.Lite { }
 namespace DevExpress.SolriNex.StructuralParser.MetaData { }
 namespace DevExpress.SolriNex.StructuralParser.Metadata.FrameworkItems { }
