@@ -410,7 +410,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return file != null ? file.Project : null;
 			}
 		}
-		public ISolutionElement Solution {
+		public virtual ISolutionElement Solution {
 			get {
 				IProjectElement project = Project;
 				return project != null ? project.Solution : null;
