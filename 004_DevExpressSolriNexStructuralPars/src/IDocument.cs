@@ -22,7 +22,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		string[] GetChildFilePaths();
 		IProjectElement GetProjectElement();
+		/// <summary>
+		/// Queues the replacement of the range's text; ApplyQueuedEdits applies the queued edits, last in the text
+		/// first.
+		/// </summary>
+		QueuedReplace QueueReplace(SourceRange range, string newCode);
 		void ApplyQueuedEdits();
+		/// <summary>
+		/// Replaces the text of the range; the range the new text takes.
+		/// </summary>
+		SourceRange SetText(SourceRange range, string text);
+		/// <summary>
+		/// Formats the code of the range after the language's rules; the range the formatted code takes.
+		/// </summary>
+		SourceRange Format(SourceRange range);
 		/// <summary>
 		/// The preprocessor symbols changed; the document is parsed again.
 		/// </summary>
