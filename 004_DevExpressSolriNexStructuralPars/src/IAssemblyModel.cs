@@ -4,6 +4,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public interface IAssemblyModel : IElement {
 		string[] FriendAssemblyNames { get; }
+		/// <summary>
+		/// The reference the model was read for.
+		/// </summary>
+		IAssemblyReference Assembly { get; }
 		IElement FindElementByFullName(string fullName, bool caseSensitive);
 		void CompleteElement(IElement element, bool full);
 		void CompleteElementIfNeeded(IElement element);
