@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class VisualStudioDocument : LanguageElement {
 		private IProjectElement _Project;
-		public new IProjectElement Project {
+		public override IProjectElement Project {
 			get { return _Project ?? base.Project; }
 		}
 		public void AssignProject(IProjectElement project) {
