@@ -39,17 +39,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		void ReadConfig(string path) {
 			if(string.IsNullOrEmpty(path) || !File.Exists(path))
 				return;
-			XmlDocument document = new XmlDocument();
+			System.Xml.XmlDocument document = new System.Xml.XmlDocument();
 			document.XmlResolver = null;
 			try {
 				document.Load(path);
-			} catch(XmlException) {
+			} catch(System.Xml.XmlException) {
 				return;
 			} catch(IOException) {
 				return;
 			}
-			XmlNodeList controls = document.SelectNodes("/configuration/system.web/pages/controls/add");
-			foreach(XmlNode add in controls) {
+			System.Xml.XmlNodeList controls = document.SelectNodes("/configuration/system.web/pages/controls/add");
+			foreach(System.Xml.XmlNode add in controls) {
 				string prefix = GetAttribute(add, "tagPrefix");
 				if(string.IsNullOrEmpty(prefix))
 					continue;
@@ -62,8 +62,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 				_TagPrefixes.AddTagPrefix(info);
 			}
 		}
-		static string GetAttribute(XmlNode node, string name) {
-			XmlAttribute attribute = node.Attributes[name];
+		static string GetAttribute(System.Xml.XmlNode node, string name) {
+			System.Xml.XmlAttribute attribute = node.Attributes[name];
 			return attribute != null ? attribute.Value : null;
 		}
 	}
