@@ -29,14 +29,14 @@ namespace DevExpress.SolriNex.StructuralParser {
             _References = new Dictionary<string, AssemblyReferenceInfo>();
         }
 
-        private void AddAttribute(XmlDocument doc, XmlElement parent, string name, string value) {
-            XmlAttribute attr = doc.CreateAttribute(name);
+        private void AddAttribute(System.Xml.XmlDocument doc, System.Xml.XmlElement parent, string name, string value) {
+            System.Xml.XmlAttribute attr = doc.CreateAttribute(name);
             attr.Value = value;
             parent.Attributes.Append(attr);
         }
 
-        private string GetAttributeValue(XmlElement element, string name) {
-            XmlAttribute attr = element.Attributes[name];
+        private string GetAttributeValue(System.Xml.XmlElement element, string name) {
+            System.Xml.XmlAttribute attr = element.Attributes[name];
             if (attr == null)
                 return string.Empty;
             else
@@ -47,7 +47,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         /// Throws if LastWriteTime or LastFileSize is missing or unparsable, or if the same Path
         /// appears twice, because Dictionary.Add rejects duplicate keys.
         /// </summary>
-        private void AddReferenceInfo(XmlElement element) {
+        private void AddReferenceInfo(System.Xml.XmlElement element) {
             if (element == null)
                 return;
 
@@ -61,19 +61,19 @@ namespace DevExpress.SolriNex.StructuralParser {
             _References.Add(path, new AssemblyReferenceInfo(path, guid, lastWriteTime, fileSize));
         }
 
-        private void AddReferences(XmlNode root) {
+        private void AddReferences(System.Xml.XmlNode root) {
             XmlNodeList nodeList = root.SelectNodes("References/Reference");
             if (nodeList == null)
                 return;
-            foreach (XmlElement element in nodeList)
+            foreach (System.Xml.XmlElement element in nodeList)
                 AddReferenceInfo(element);
         }
 
-        private void AddChildNodes(XmlDocument doc, XmlElement xmlRoot) {
-            XmlElement references = doc.CreateElement("References");
+        private void AddChildNodes(System.Xml.XmlDocument doc, System.Xml.XmlElement xmlRoot) {
+            System.Xml.XmlElement references = doc.CreateElement("References");
 
             foreach (AssemblyReferenceInfo info in _References.Values) {
-                XmlElement reference = doc.CreateElement("Reference");
+                System.Xml.XmlElement reference = doc.CreateElement("Reference");
                 AddAttribute(doc, reference, STR_PathAttr, info.Path);
                 AddAttribute(doc, reference, STR_GUIDAttr, info.Guid);
                 AddAttribute(doc, reference, STR_LastWriteTimeAttr, info.LastWriteTime.ToString());
@@ -83,21 +83,21 @@ namespace DevExpress.SolriNex.StructuralParser {
             xmlRoot.AppendChild(references);
         }
 
-        private void SaveVersionInfo(XmlDocument doc, XmlElement xmlRoot) {
-            XmlElement verInfo = doc.CreateElement(STR_VersionInfo);
+        private void SaveVersionInfo(System.Xml.XmlDocument doc, System.Xml.XmlElement xmlRoot) {
+            System.Xml.XmlElement verInfo = doc.CreateElement(STR_VersionInfo);
             AddAttribute(doc, verInfo, STR_Version, CacheUtils.INT_CacheVersion.ToString());
             xmlRoot.AppendChild(verInfo);
         }
 
-        private void LoadVersionInfo(XmlNode root) {
+        private void LoadVersionInfo(System.Xml.XmlNode root) {
             // -1 marks a missing or empty version, so CacheVersionIsValid fails instead of
             // matching by accident.
             _CacheVersion = -1;
 
-            XmlNode node = root.SelectSingleNode(STR_VersionInfo);
+            System.Xml.XmlNode node = root.SelectSingleNode(STR_VersionInfo);
             if (node == null)
                 return;
-            string verText = GetAttributeValue(node as XmlElement, STR_Version);
+            string verText = GetAttributeValue(node as System.Xml.XmlElement, STR_Version);
             if (string.IsNullOrEmpty(verText))
                 return;
             _CacheVersion = int.Parse(verText);
@@ -112,7 +112,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if (!File.Exists(path))
 				throw new InvalidOperationException("Cache table file doesn't exist.");
             
-            XmlDocument doc = new XmlDocument();
+            System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
             // A null resolver keeps the loader from fetching external DTDs or entities named in
             // the file.
             doc.XmlResolver = null;
@@ -121,7 +121,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             using (MemoryStream stream = new MemoryStream(data)) {
                 doc.Load(stream);
             }
-            XmlNode root = doc.SelectSingleNode("Root");
+            System.Xml.XmlNode root = doc.SelectSingleNode("Root");
 
             LoadVersionInfo(root);
             // The version is checked before any reference is read, so an outdated format never
@@ -135,8 +135,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         public void Save(string path) {
 			if (string.IsNullOrEmpty(path))
 				return;
-            XmlDocument doc = new XmlDocument();
-            XmlElement xmlRoot = doc.CreateElement("Root");
+            System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
+            System.Xml.XmlElement xmlRoot = doc.CreateElement("Root");
 
             // The version element is written before the references, the same order Load reads them
             // in.
