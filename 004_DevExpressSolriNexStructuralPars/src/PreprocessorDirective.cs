@@ -28,9 +28,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The macro uses of a file, by the range of each use.
 	/// </summary>
 	public class MacroInfoCollection : Dictionary<SourceRange, MacroInfo> {
-		public void Add(MacroInfo info) {
-			this[info.MacroNameRange] = info;
-		}
 	}
 	/// <summary>
 	/// A file that a text search kept, with the positions or lines where the searched names stand.
