@@ -370,6 +370,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		SizeOfExpression,
 		SkipExpression,
 		SkipWhileExpression,
+		SnippetExpression,
+		Solution,
 		SourceFile,
 		Statement,
 		StringToCharExp,
