@@ -7,6 +7,8 @@ namespace DevExpress.SolriNex.StructuralParser {
     public interface ICachedMemberType {
         bool MembersAreReleased { get; }
         TypeMembersManager MembersManager { get; }
+        TextRange FirstRange { get; }
+        string FullName { get; }
         bool CanReleaseMembers();
         void ReleaseMembers();
         void SetMembers(IElementCollection members);

@@ -3,5 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A css expression node of the source model; LiteCssExpression is its lite form.
 	/// </summary>
 	public interface ICssExpression : ICssElement {
+		ICssTerm PrimitiveValue { get; }
 	}
 }

@@ -3,5 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A css function reference node of the source model; LiteCssFunctionReference is its lite form.
 	/// </summary>
 	public interface ICssFunctionReference : ICssTerm {
+		ICssTermCollection Parameters { get; }
 	}
 }

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A field (or constant) of a type.
 	/// </summary>
-	public interface IFieldElement : IMemberElement, IBaseVariable, IHasType {
+	public interface IFieldElement : IMemberElement, IBaseVariable, IHasType, IHasArrayNameModifier {
 		IExpression Expression { get; }
 		bool IsConst { get; }
 		bool IsField { get; }

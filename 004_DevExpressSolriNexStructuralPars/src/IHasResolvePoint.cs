@@ -3,6 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An element resolved in the scope of another element (its resolve point) rather than where it stands.
 	/// </summary>
 	public interface IHasResolvePoint {
-		IElement ResolvePoint { get; }
+		IElement ResolvePoint { get; set; }
 	}
 }

@@ -3,5 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A html style definition node of the source model; LiteHtmlStyleDefinition is its lite form.
 	/// </summary>
 	public interface IHtmlStyleDefinition : IHtmlElement {
+		string StyleText { get; }
+		TextRange TextRange { get; }
 	}
 }

@@ -7,5 +7,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		IMethodElement SetMethod { get; }
 		bool IsIndexed { get; }
 		bool IsAutoImplemented { get; }
+		IExpression Initializer { get; }
 	}
 }

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A short initialize expression node of the source model; LiteShortInitializeExpression is its lite form.
 	/// </summary>
-	public interface IShortInitializeExpression : IExpression {
+	public interface IShortInitializeExpression : IExpression, IWithArguments {
 		IExpressionCollection Arguments { get; }
 	}
 }

@@ -1,9 +1,10 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
-	/// A with parameters modifier node of the source model; LiteIndexerPropertyElement is its lite form.
+	/// Changes the parameter list of a method, delegate, indexer, event or anonymous method in place.
 	/// </summary>
-	public interface IWithParametersModifier : IPropertyElement {
+	public interface IWithParametersModifier {
 		void AddParameter(IParameterElement parameter);
 		void RemoveParameter(IParameterElement parameter);
+		void InsertParameter(int index, IParameterElement parameter);
 	}
 }

@@ -8,7 +8,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// data.
 	/// </summary>
 	[Serializable]
-	class LiteDelegateElement : LiteTypeElement, IDelegateElement {
+	class LiteDelegateElement : LiteTypeElement, IDelegateElement, IWithParametersModifier {
 		LiteTypeReferenceExpression _Type;
 		LiteParameterElementCollection _ParametersList;
 		IElementCollection _DelegateMethods;

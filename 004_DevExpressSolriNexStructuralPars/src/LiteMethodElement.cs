@@ -8,7 +8,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// until first written, so every reader must check for null or go through the lazy accessors.
     /// </summary>
     [Serializable]
-    abstract class LiteMethodElement : LiteMemberElement, IMethodElement {
+    abstract class LiteMethodElement : LiteMemberElement, IMethodElement, IWithParametersModifier {
 		#region Fields
         LiteParameterElementCollection _ParametersList;
         LiteTypeParameterCollection _TypeParametersList;

@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	using DevExpress.SolriNex.StructuralParser.CodeAnalysis;
 
 	[Serializable]
-	internal abstract class LiteTypeReferenceExpression : LiteExpression, ITypeReferenceExpression {
+	internal abstract class LiteTypeReferenceExpression : LiteExpression, ITypeReferenceExpression, ITypeReferenceExpressionModifier {
 		private int _TypeArity;
 		private LiteExpression _NameQualifier;
 

@@ -22,6 +22,26 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set { MemberTypeReference = value == null ? null : new TypeReferenceExpression(value); }
 		}
 		/// <summary>
+		/// Whether the declared type is the given one (false when no type is given); a variable,
+		/// parameter or accessor answers IHasType with these.
+		/// </summary>
+		public bool Is(string fullTypeName) {
+			ITypeReferenceExpression type = MemberTypeReference as ITypeReferenceExpression;
+			return type != null && type.Is(fullTypeName);
+		}
+		public bool Is(ITypeElement typeElement) {
+			ITypeReferenceExpression type = MemberTypeReference as ITypeReferenceExpression;
+			return type != null && type.Is(typeElement);
+		}
+		public bool Is(System.Type systemType) {
+			ITypeReferenceExpression type = MemberTypeReference as ITypeReferenceExpression;
+			return type != null && type.Is(systemType);
+		}
+		public bool Is(ISourceTreeResolver resolver, string fullTypeName) {
+			ITypeReferenceExpression type = MemberTypeReference as ITypeReferenceExpression;
+			return type != null && type.Is(resolver, fullTypeName);
+		}
+		/// <summary>
 		/// Where the declared type is written; empty when no type is given.
 		/// </summary>
 		public SourceRange TypeRange {
