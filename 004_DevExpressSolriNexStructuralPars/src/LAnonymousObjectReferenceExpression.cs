@@ -8,8 +8,7 @@ using DevExpress.SolriNex.StructuralParser;
 using DevExpress.ZenmeRix.Parser;
 namespace DevExpress.SolriNex.StructuralParser {
 	// %LiteClass(Name="LiteQueryExpressionBase")
-	[Serializable]
-    abstract class LiteQueryExpressionBase : LiteExpression, IQueryExpressionBase
+    abstract partial class LiteQueryExpressionBase : LiteExpression, IQueryExpressionBase
 	{
 	}
 

@@ -8,7 +8,7 @@ namespace DevExpress.SolriNex.StructuralParser
 	#region LiteQueryExpressionBase
 	//======================================================
 	[Serializable]
-	internal abstract class LiteQueryExpressionBase : LiteExpression, IQueryExpressionBase
+	internal abstract partial class LiteQueryExpressionBase : LiteExpression, IQueryExpressionBase
 	{
 		/// <summary>
 		/// Abstract base for query clauses; it stores nothing, so it adds no bytes to the stream.
