@@ -11,7 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override NodeList CreateInstance() {
 			return new LiteCssPropertyDeclarationCollection();
 		}
-		public new ICssPropertyDeclaration this[int index] {
+		/// <summary>
+		/// The list's own indexer stays writable (a replaced child is set in place).
+		/// </summary>
+		ICssPropertyDeclaration ICssPropertyDeclarationCollection.this[int index] {
 			get { return (ICssPropertyDeclaration)base[index]; }
 		}
 		public CollectionType CollectionType {

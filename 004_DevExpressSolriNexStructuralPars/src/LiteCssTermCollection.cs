@@ -11,7 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override NodeList CreateInstance() {
 			return new LiteCssTermCollection();
 		}
-		public new ICssTerm this[int index] {
+		/// <summary>
+		/// The list's own indexer stays writable (a replaced child is set in place).
+		/// </summary>
+		ICssTerm ICssTermCollection.this[int index] {
 			get { return (ICssTerm)base[index]; }
 		}
 		public CollectionType CollectionType {
