@@ -7,7 +7,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// signatures, telling kinds of elements apart, and the names of CSS selectors and of the
 	/// HTML attributes that refer to them.
 	/// </summary>
-	public static class LiteModelUtils {
+	public static partial class LiteModelUtils {
 		const char CHAR_GenericNameSeparator = '`';
 		const char CHAR_NamespaceSeparator = '.';
 		const string STR_IdAttribute = "id";
