@@ -11,8 +11,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override NodeList CreateInstance() {
 			return new LiteCssElementCollection();
 		}
-		public new ICssElement this[int index] {
+		/// <summary>
+		/// The list's own indexer stays writable (a replaced child is set in place).
+		/// </summary>
+		ICssElement ICssElementCollection.this[int index] {
 			get { return (ICssElement)base[index]; }
+		}
+		/// <summary>
+		/// Enumerates the lite CSS elements as such (foreach over the style sheet's elements).
+		/// </summary>
+		public new System.Collections.Generic.IEnumerator<IElement> GetEnumerator() {
+			foreach(object element in (System.Collections.ArrayList)this)
+				yield return (IElement)element;
 		}
 		public CollectionType CollectionType {
 			get { return CollectionType.LiteCssElementCollection; }

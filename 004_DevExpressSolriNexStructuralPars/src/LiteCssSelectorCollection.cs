@@ -11,7 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override NodeList CreateInstance() {
 			return new LiteCssSelectorCollection();
 		}
-		public new ICssSelector this[int index] {
+		/// <summary>
+		/// The list's own indexer stays writable (a replaced child is set in place).
+		/// </summary>
+		ICssSelector ICssSelectorCollection.this[int index] {
 			get { return (ICssSelector)base[index]; }
 		}
 		public CollectionType CollectionType {

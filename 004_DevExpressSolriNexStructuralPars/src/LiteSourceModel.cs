@@ -274,6 +274,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		/// Zero again means no element, so a cleared byte maps to None.
 		/// </summary>
 		None = (byte)0,
+		Unknown = None,
 		NamespaceElement = 1,
 		ClassElement = 2,
 		TypeParameterElement = 3,

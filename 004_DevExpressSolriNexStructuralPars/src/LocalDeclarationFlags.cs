@@ -8,6 +8,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 	enum LocalDeclarationFlags : byte {
 		None		= 0x00,
 		Implicit	= 0x01,
-		ReturnValue = 0x02
+		ReturnValue = 0x02,
+		Return = ReturnValue,
+		ReturnedValue = ReturnValue
 	}
 }

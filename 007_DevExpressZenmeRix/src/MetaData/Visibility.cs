@@ -10,6 +10,10 @@ namespace DevExpress.ZenmeRix.MetaData {
 		Assembly = 2,
 		FamilyAndAssembly = 3,
 		FamilyOrAssembly = 4,
-		Public = 5
+		Public = 5,
+		// The names the lite metadata converter reads the levels by.
+		Protected = Family,
+		AFamily = FamilyAndAssembly,
+		APublic = FamilyOrAssembly
 	}
 }
