@@ -17,6 +17,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		#region Finding elements by name
 		/// <summary>
+		/// Whether two elements have one name, compared as the first one's language compares.
+		/// </summary>
+		public static bool NamesMatch(IElement first, IElement second) {
+			if(first == null || second == null)
+				return false;
+			return NamesMatch(first.Name, second.Name, IsCaseSensitive(first));
+		}
+		/// <summary>
 		/// The elements of a list whose name (or, with useTypeArguments, signature part such as
 		/// List`1) is the given one.
 		/// </summary>

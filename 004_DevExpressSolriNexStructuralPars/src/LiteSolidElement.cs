@@ -17,9 +17,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		#region Methods
 		void ClearLocation() {
-			// Clearing sets both ends to -1 rather than making the range empty.
-			_NameRange.Start.Set(-1, -1);
-			_NameRange.End.Set(-1, -1);
+			// Clearing sets both ends to -1 rather than making the range empty (the range is a
+			// value, so it is replaced as a whole).
+			_NameRange = new TextRange(-1, -1, -1, -1);
 		}
 		#endregion
 

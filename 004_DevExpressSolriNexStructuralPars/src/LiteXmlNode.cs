@@ -19,6 +19,13 @@ namespace DevExpress.SolriNex.StructuralParser {
         }
         #endregion
 
+        /// <summary>
+        /// Adds a child node or attribute to one of the node's lists, as this node's child.
+        /// </summary>
+        protected void AddElement(System.Collections.IList list, LiteElement element) {
+            LiteElementHelper.AddElement(this, list, element);
+        }
+
         #region IElement Members
         public override LanguageElementType ElementType { get { return LanguageElementType.XmlElement; } }
 

@@ -29,6 +29,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override bool Equals(object obj) {
 			return obj is TextRange && this == (TextRange)obj;
 		}
+		/// <summary>
+		/// A copy of the range (a range is a value: the copy shares nothing with it).
+		/// </summary>
+		public TextRange Clone() {
+			return new TextRange(_Start, _End);
+		}
 		public override int GetHashCode() {
 			return _Start.GetHashCode() ^ (_End.GetHashCode() << 1);
 		}
