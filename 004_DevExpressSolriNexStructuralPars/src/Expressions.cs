@@ -206,9 +206,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.RelationalOperation; }
 		}
-		public RelationalOperator RelationalOperator {
-			get { return _Operator; }
-		}
 		/// <summary>
 		/// The binary operator of the same comparison (a lite relational operation keeps that),
 		/// and back.
@@ -245,6 +242,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 				default:
 					return RelationalOperator.Equality;
 			}
+		}
+		public RelationalOperator RelationalOperator {
+			get { return _Operator; }
 		}
 	}
 	/// <summary>

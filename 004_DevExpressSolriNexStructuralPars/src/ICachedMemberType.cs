@@ -6,9 +6,9 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// </summary>
     public interface ICachedMemberType {
         bool MembersAreReleased { get; }
-        TypeMembersManager MembersManager { get; }
-        TextRange FirstRange { get; }
         string FullName { get; }
+        TextRange FirstRange { get; }
+        TypeMembersManager MembersManager { get; }
         bool CanReleaseMembers();
         void ReleaseMembers();
         void SetMembers(IElementCollection members);

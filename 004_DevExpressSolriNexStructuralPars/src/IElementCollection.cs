@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A list of elements of any kind, as searches and Children return them. Empty is the shared
 	/// collection of elements that have no children of their own.
 	/// </summary>
-	public class IElementCollection : NodeList, ISerializableCollection, System.Collections.Generic.IEnumerable<IElement> {
+	public class IElementCollection : NodeList, ISerializableCollection {
 		public static readonly IElementCollection Empty = new IElementCollection();
 		public IElementCollection() {
 		}
@@ -31,13 +31,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public CollectionType CollectionType {
 			get { return CollectionType.IElementCollection; }
-		}
-		/// <summary>
-		/// The elements as a sequence of elements (where an IEnumerable&lt;IElement&gt; is wanted).
-		/// </summary>
-		System.Collections.Generic.IEnumerator<IElement> System.Collections.Generic.IEnumerable<IElement>.GetEnumerator() {
-			foreach(object element in (System.Collections.ArrayList)this)
-				yield return (IElement)element;
 		}
 	}
 }

@@ -10,7 +10,7 @@ using System.ComponentModel;
 namespace DevExpress.SolriNex.StructuralParser {
 	#region LiteVariableDeclarationStatement
 	[Serializable]
-	class LiteVariableDeclarationStatement : LiteStatement, IVariableDeclarationStatement {
+	class LiteVariableDeclarationStatement : LiteStatement, IVariableDeclarationStatement, IHasArrayNameModifier {
 		string _Name;
 		LocalDeclarationFlags _DeclarationFlags;
 		LiteTypeReferenceExpression _Type;

@@ -18,25 +18,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourcePoint End { get { return _End; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
 		/// <summary>
-		/// Ranges compare by their points (the lite elements compare stored ranges so).
-		/// </summary>
-		public static bool operator ==(TextRange a, TextRange b) {
-			return a._Start == b._Start && a._End == b._End;
-		}
-		public static bool operator !=(TextRange a, TextRange b) {
-			return !(a == b);
-		}
-		public override bool Equals(object obj) {
-			return obj is TextRange && this == (TextRange)obj;
-		}
-		/// <summary>
 		/// A copy of the range (a range is a value: the copy shares nothing with it).
 		/// </summary>
 		public TextRange Clone() {
 			return new TextRange(_Start, _End);
-		}
-		public override int GetHashCode() {
-			return _Start.GetHashCode() ^ (_End.GetHashCode() << 1);
 		}
 		/// <summary>
 		/// The same range as a range of a file's source (an element's name range).

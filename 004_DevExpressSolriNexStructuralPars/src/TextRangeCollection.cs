@@ -19,5 +19,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public CollectionType CollectionType {
 			get { return CollectionType.TextRangeCollection; }
 		}
+		/// <summary>
+		/// The index of a range equal to the given one; -1 when there is none.
+		/// </summary>
+		public int IndexOf(TextRange range) {
+			return base.IndexOf(range);
+		}
 	}
 }
