@@ -16,14 +16,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return (TextRange)base[index]; }
 			set { base[index] = value; }
 		}
-		public CollectionType CollectionType {
-			get { return CollectionType.TextRangeCollection; }
-		}
 		/// <summary>
-		/// The index of a range equal to the given one; -1 when there is none.
+		/// The position of an equal range; -1 when there is none.
 		/// </summary>
 		public int IndexOf(TextRange range) {
 			return base.IndexOf(range);
+		}
+		public CollectionType CollectionType {
+			get { return CollectionType.TextRangeCollection; }
 		}
 	}
 }
