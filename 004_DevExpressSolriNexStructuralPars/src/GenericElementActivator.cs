@@ -131,6 +131,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return member;
 			return CreateElement((IGenericElement)member, inferred) ?? member;
 		}
+		public static IMemberElement ActivateMemberIfNeeded(ISourceTreeResolver resolver, IMemberElement member, IExpressionCollection arguments, ITypeReferenceExpressionCollection typeArguments, Hashtable argumentTypes) {
+			return ActivateMemberIfNeeded(resolver, (IElement)member, arguments, typeArguments, argumentTypes) as IMemberElement;
+		}
 		public static IElementCollection ActivateMembersIfNeeded(ISourceTreeResolver resolver, IElementCollection elements, IExpressionCollection arguments, ITypeReferenceExpressionCollection typeArguments, Hashtable argumentTypes) {
 			if(elements == null || elements.Count == 0)
 				return elements;

@@ -27,5 +27,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool ContainsTypeRef(IElement type);
 		ITypeReferenceExpression GetTypeRef(IElement type);
 		void AddTypeRef(IElement type, ITypeReferenceExpression typeReference);
+		SiblingHelper GetSiblingHelper(IElement element);
 	}
 }

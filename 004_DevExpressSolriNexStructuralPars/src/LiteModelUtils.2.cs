@@ -17,12 +17,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		#region Finding elements by name
 		/// <summary>
-		/// Whether two elements have one name, compared as the first one's language compares.
+		/// Whether two elements (a reference and a declaration) have one name, or with
+		/// useTypeArguments one signature part (List`1 for List&lt;T&gt; and List&lt;int&gt;).
 		/// </summary>
-		public static bool NamesMatch(IElement first, IElement second) {
+		public static bool NamesMatch(IElement first, IElement second, bool caseSensitive, bool useTypeArguments) {
 			if(first == null || second == null)
 				return false;
-			return NamesMatch(first.Name, second.Name, IsCaseSensitive(first));
+			if(!useTypeArguments)
+				return NamesMatch(first.Name, second.Name, caseSensitive);
+			return NamesMatch(GetSignaturePart(first, true, false), GetSignaturePart(second, true, false), caseSensitive);
+		}
+		public static bool NamesMatch(IElement first, IElement second, bool caseSensitive) {
+			return NamesMatch(first, second, caseSensitive, false);
+		}
+		/// <summary>
+		/// Compared as the first element's language compares names.
+		/// </summary>
+		public static bool NamesMatch(IElement first, IElement second) {
+			return first != null && NamesMatch(first, second, IsCaseSensitive(first), false);
+		}
+		/// <summary>
+		/// By signature part when the name carries type arguments (List`1).
+		/// </summary>
+		public static bool NamesMatch(IElement element, string name, bool caseSensitive) {
+			return NamesMatch(element, name, caseSensitive, HasGenericNameSeparator(name));
+		}
+		public static bool NamesMatch(IElement element, string name) {
+			return element != null && NamesMatch(element, name, IsCaseSensitive(element));
 		}
 		/// <summary>
 		/// The elements of a list whose name (or, with useTypeArguments, signature part such as
@@ -166,7 +187,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// namespaces and types built for an assembly), walking nested ones by the parts of the
 		/// name.
 		/// </summary>
-		public static IElement FindElementByFullName(IElementCollection collector, string fullName, bool caseSensitive) {
+		public static IElement FindElementByFullName(this IElementCollection collector, string fullName, bool caseSensitive) {
 			if(collector == null || string.IsNullOrEmpty(fullName))
 				return null;
 			foreach(IElement element in collector)
@@ -774,7 +795,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// by name and signature in an interface its type implements).
 		/// </summary>
 		public static bool IsInterfaceImplementedMember(IMemberElement member, out IMemberElement interfaceMember) {
-			interfaceMember = GetInterfaceImplementedMember(member, DefaultResolver) as IMemberElement;
+			interfaceMember = GetInterfaceImplementedMember(member, DefaultResolver);
 			return interfaceMember != null;
 		}
 		public static bool IsInterfaceImplementedMember(IMemberElement member) {
@@ -784,7 +805,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static bool IsInterfaceImplementedMember(IMemberElement member, ISourceTreeResolver resolver) {
 			return GetInterfaceImplementedMember(member, resolver) != null;
 		}
-		public static IElement GetInterfaceImplementedMember(IMemberElement member, ISourceTreeResolver resolver) {
+		public static IMemberElement GetInterfaceImplementedMember(IMemberElement member, ISourceTreeResolver resolver) {
 			if(member == null || resolver == null || member.IsStatic)
 				return null;
 			ITypeElement type = member.ParentType;
@@ -798,7 +819,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 					continue;
 				IElementCollection matching = resolver.FindMatchingMembers(ToElementCollection(baseType.Members), member, true);
 				if(matching != null && matching.Count > 0)
-					return matching[0];
+					return matching[0] as IMemberElement;
 			}
 			return null;
 		}
