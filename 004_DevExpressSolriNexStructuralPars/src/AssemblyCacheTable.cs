@@ -61,7 +61,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             _References.Add(path, new AssemblyReferenceInfo(path, guid, lastWriteTime, fileSize));
         }
 
-        private void AddReferences(XmlNode root) {
+        private void AddReferences(System.Xml.XmlNode root) {
             XmlNodeList nodeList = root.SelectNodes("References/Reference");
             if (nodeList == null)
                 return;
@@ -89,12 +89,12 @@ namespace DevExpress.SolriNex.StructuralParser {
             xmlRoot.AppendChild(verInfo);
         }
 
-        private void LoadVersionInfo(XmlNode root) {
+        private void LoadVersionInfo(System.Xml.XmlNode root) {
             // -1 marks a missing or empty version, so CacheVersionIsValid fails instead of
             // matching by accident.
             _CacheVersion = -1;
 
-            XmlNode node = root.SelectSingleNode(STR_VersionInfo);
+            System.Xml.XmlNode node = root.SelectSingleNode(STR_VersionInfo);
             if (node == null)
                 return;
             string verText = GetAttributeValue(node as XmlElement, STR_Version);
@@ -121,7 +121,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             using (MemoryStream stream = new MemoryStream(data)) {
                 doc.Load(stream);
             }
-            XmlNode root = doc.SelectSingleNode("Root");
+            System.Xml.XmlNode root = doc.SelectSingleNode("Root");
 
             LoadVersionInfo(root);
             // The version is checked before any reference is read, so an outdated format never

@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A comment: its text is its name; StartPos and EndPos are its character positions in the
 	/// file, its range gives the lines and offsets.
 	/// </summary>
-	public class Comment : LanguageElement {
+	public class Comment : SupportElement {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Comment; }
 		}

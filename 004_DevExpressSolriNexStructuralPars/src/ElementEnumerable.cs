@@ -33,6 +33,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ElementEnumerable(LanguageElement start, LanguageElementType elementType)
 			: this(start, elementType, true) {
 		}
+		public ElementEnumerable(LanguageElement start, Type type, bool recursive)
+			: this(start, new Type[] { type }, recursive) {
+		}
 		public ElementEnumerable(LanguageElement start, Type[] types, bool recursive) {
 			_Start = start;
 			_Types = types;

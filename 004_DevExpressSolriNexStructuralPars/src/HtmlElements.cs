@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute of an HTML or ASP.NET element: name="value". Code in the value (&lt;%= ... %&gt;,
 	/// an event handler's script) is parsed into InlineExpression or ScriptCode.
 	/// </summary>
-	public class HtmlAttribute : LanguageElement {
+	public class HtmlAttribute : XmlNode {
 		private Expression _InlineExpression;
 		private LanguageElementCollection _ScriptCode;
 		public HtmlAttribute() {
@@ -70,7 +70,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// An HTML, XAML or ASP.NET element: its attributes are detail nodes, its content its nodes.
 	/// </summary>
-	public class HtmlElement : LanguageElement {
+	public class HtmlElement : XmlNode {
 		private HtmlAttributeCollection _Attributes = new HtmlAttributeCollection();
 		public override LanguageElementType ElementType { get { return LanguageElementType.HtmlElement; } }
 		public HtmlAttributeCollection Attributes { get { return _Attributes; } }

@@ -7,7 +7,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The resolving cache of one resolve (SourceModelUtils.CreateResolvingCache). Elements and
 	/// expressions are keys by identity.
 	/// </summary>
-	public class ResolvingCache : IResolvingCache {
+	public partial class ResolvingCache : IResolvingCache {
 		sealed class IdentityComparer : IEqualityComparer<object> {
 			public static readonly IdentityComparer Instance = new IdentityComparer();
 			bool IEqualityComparer<object>.Equals(object x, object y) {

@@ -35,6 +35,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static implicit operator TextRange(SourceRange range) {
 			return new TextRange(range.Start, range.End);
 		}
+		/// <summary>
+		/// The range in the file's own lines and offsets; the tree maps no range from generated code
+		/// back to its source, so it is the range itself.
+		/// </summary>
+		public SourceRange LogicalRange { get { return this; } }
+		/// <summary>
+		/// This range ends before range starts (a range ending at its start does not).
+		/// </summary>
+		public bool EndsBefore(SourceRange range) {
+			return _End < range.Start;
+		}
+		public bool StartsAfter(SourceRange range) {
+			return range.End < _Start;
+		}
 		public bool Contains(SourcePoint point) {
 			return !(point < _Start) && !(_End < point);
 		}

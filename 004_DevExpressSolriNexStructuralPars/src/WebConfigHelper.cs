@@ -19,7 +19,7 @@ namespace DevExpress.SolriNex.StructuralParser
         /// An element with no children counts as empty, so callers stop descending when a section
         /// exists but has no content.
         /// </summary>
-        private static bool NodeIsNullOrEmpty(XmlNode node)
+        private static bool NodeIsNullOrEmpty(System.Xml.XmlNode node)
         {
             return (node == null || node.ChildNodes.Count == 0);
         }
@@ -28,7 +28,7 @@ namespace DevExpress.SolriNex.StructuralParser
         /// Returns the first direct child with an exactly matching, case-sensitive name; nested
         /// matches are not searched.
         /// </summary>
-        private static XmlNode FindChildByName(XmlNode root, string name)
+        private static System.Xml.XmlNode FindChildByName(System.Xml.XmlNode root, string name)
         {
             if (NodeIsNullOrEmpty(root))
                 return null;
@@ -38,40 +38,40 @@ namespace DevExpress.SolriNex.StructuralParser
             return null;
         }
 
-        private static XmlNode GetControlsFromConfig(XmlNode node)
+        private static System.Xml.XmlNode GetControlsFromConfig(System.Xml.XmlNode node)
         {
             if (NodeIsNullOrEmpty(node))
                 return null;
 
-            XmlNode root = FindChildByName(node, "configuration");
+            System.Xml.XmlNode root = FindChildByName(node, "configuration");
             if (NodeIsNullOrEmpty(root))
                 return null;
-            XmlNode system = FindChildByName(root, "system.web");
+            System.Xml.XmlNode system = FindChildByName(root, "system.web");
             if (NodeIsNullOrEmpty(system))
                 return null;
-            XmlNode pages = FindChildByName(system, "pages");
+            System.Xml.XmlNode pages = FindChildByName(system, "pages");
             if (NodeIsNullOrEmpty(pages))
                 return null;
-            XmlNode result = FindChildByName(pages, "controls");
+            System.Xml.XmlNode result = FindChildByName(pages, "controls");
 
             return result;
         }
 
-        private static XmlNode GetAssembliesFromConfig(XmlNode node)
+        private static System.Xml.XmlNode GetAssembliesFromConfig(System.Xml.XmlNode node)
         {
             if (NodeIsNullOrEmpty(node))
                 return null;
 
-            XmlNode root = FindChildByName(node, "configuration");
+            System.Xml.XmlNode root = FindChildByName(node, "configuration");
             if (NodeIsNullOrEmpty(root))
                 return null;
-            XmlNode system = FindChildByName(root, "system.web");
+            System.Xml.XmlNode system = FindChildByName(root, "system.web");
             if (NodeIsNullOrEmpty(system))
                 return null;
-            XmlNode compilation = FindChildByName(system, "compilation");
+            System.Xml.XmlNode compilation = FindChildByName(system, "compilation");
             if (NodeIsNullOrEmpty(compilation))
                 return null;
-            XmlNode result = FindChildByName(compilation, "assemblies");
+            System.Xml.XmlNode result = FindChildByName(compilation, "assemblies");
 
             return result;
         }
@@ -80,7 +80,7 @@ namespace DevExpress.SolriNex.StructuralParser
         /// Comments inside a group have no attributes, so they are skipped before reading
         /// "assembly".
         /// </summary>
-        private static XmlNode GetAssembly(string assemblyName, XmlNode node)
+        private static System.Xml.XmlNode GetAssembly(string assemblyName, System.Xml.XmlNode node)
         {
             if (node == null || String.IsNullOrEmpty(assemblyName) || node is XmlComment)
                 return null;
@@ -94,11 +94,11 @@ namespace DevExpress.SolriNex.StructuralParser
             return node;
         }
 
-        private static XmlNode GetAssemblyFromGroup(string assemblyName, XmlNode groupRoot)
+        private static System.Xml.XmlNode GetAssemblyFromGroup(string assemblyName, System.Xml.XmlNode groupRoot)
         {
             if(NodeIsNullOrEmpty(groupRoot))
                 return null;
-            XmlNode result = null;
+            System.Xml.XmlNode result = null;
             for(int i = 0; i < groupRoot.ChildNodes.Count; i++) {
                 result = GetAssembly(assemblyName, groupRoot.ChildNodes[i]);
                 if(result != null)
@@ -110,14 +110,14 @@ namespace DevExpress.SolriNex.StructuralParser
         /// Entries under pages/controls take precedence over compilation/assemblies in the same
         /// file.
         /// </summary>
-        private static XmlNode GetAssemblyDefinition(string assemblyName, bool isGlobalConfig)
+        private static System.Xml.XmlNode GetAssemblyDefinition(string assemblyName, bool isGlobalConfig)
         {
-            XmlNode doc = GetConfigDocument(isGlobalConfig);
+            System.Xml.XmlNode doc = GetConfigDocument(isGlobalConfig);
 
-            XmlNode controls = GetControlsFromConfig(doc);
-            XmlNode assemblies = GetAssembliesFromConfig(doc);
+            System.Xml.XmlNode controls = GetControlsFromConfig(doc);
+            System.Xml.XmlNode assemblies = GetAssembliesFromConfig(doc);
 
-            XmlNode resultControl = GetAssemblyFromGroup(assemblyName, controls);
+            System.Xml.XmlNode resultControl = GetAssemblyFromGroup(assemblyName, controls);
             if(resultControl == null)
                 return GetAssemblyFromGroup(assemblyName, assemblies);
             return resultControl;
@@ -158,7 +158,7 @@ namespace DevExpress.SolriNex.StructuralParser
             return result;
         }
 
-        private static bool HasAttribute(XmlNode node, string name, string value) {
+        private static bool HasAttribute(System.Xml.XmlNode node, string name, string value) {
             for(int i = 0; i < node.Attributes.Count; i++) {
                 XmlAttribute attr = node.Attributes[i];
                 // Both name and value compare case-insensitively, but the value must otherwise
@@ -168,7 +168,7 @@ namespace DevExpress.SolriNex.StructuralParser
             }
             return false;
         }
-        private static bool IsAjaxNode(XmlNode node) {
+        private static bool IsAjaxNode(System.Xml.XmlNode node) {
             if(node == null ||  String.Compare(node.Name, "add", true) != 0)
                 return false;
             return HasAttribute(node, "verb", "GET,HEAD") && HasAttribute(node, "path", "ScriptResource.axd");
@@ -284,11 +284,11 @@ namespace DevExpress.SolriNex.StructuralParser
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public static XmlNode GetAssemblyDefinition(string assemblyName)
+        public static System.Xml.XmlNode GetAssemblyDefinition(string assemblyName)
         {
             // The framework-wide configuration is searched first; the project's own file is
             // consulted only when nothing is found there.
-            XmlNode result = GetAssemblyDefinition(assemblyName, true);
+            System.Xml.XmlNode result = GetAssemblyDefinition(assemblyName, true);
             if (result == null)
                 return GetAssemblyDefinition(assemblyName, false);
             return result;
@@ -297,16 +297,16 @@ namespace DevExpress.SolriNex.StructuralParser
         public static bool ConfigContainsAjaxSection() {
             // Only the active project's top-level web.config is inspected, never the framework
             // file.
-            XmlNode configRoot = GetConfigDocument(false);
+            System.Xml.XmlNode configRoot = GetConfigDocument(false);
             if(NodeIsNullOrEmpty(configRoot))
                 return false;
-            XmlNode configuration = FindChildByName(configRoot, "configuration");
+            System.Xml.XmlNode configuration = FindChildByName(configRoot, "configuration");
             if(NodeIsNullOrEmpty(configuration))
                 return false;
-            XmlNode system = FindChildByName(configuration, "system.web");
+            System.Xml.XmlNode system = FindChildByName(configuration, "system.web");
             if(NodeIsNullOrEmpty(system))
                 return false;
-            XmlNode httpHandlers = FindChildByName(system, "httpHandlers");
+            System.Xml.XmlNode httpHandlers = FindChildByName(system, "httpHandlers");
             if(NodeIsNullOrEmpty(httpHandlers))
                 return false;
             // Stops at the first add element under system.web/httpHandlers that registers
@@ -344,15 +344,15 @@ namespace DevExpress.SolriNex.StructuralParser
             if (configDoc == null)
                 return String.Empty;
 
-            XmlNode configuration = FindChildByName(configDoc, "configuration");
+            System.Xml.XmlNode configuration = FindChildByName(configDoc, "configuration");
             // A missing section path returns null here, while a missing file or attribute returns
             // an empty string, so callers must handle both.
             if (NodeIsNullOrEmpty(configuration))
                 return null;
-            XmlNode webPages = FindChildByName(configuration, "system.web.webPages.razor");
+            System.Xml.XmlNode webPages = FindChildByName(configuration, "system.web.webPages.razor");
             if (NodeIsNullOrEmpty(webPages))
                 return null;
-            XmlNode pages = FindChildByName(webPages, "pages");
+            System.Xml.XmlNode pages = FindChildByName(webPages, "pages");
             if (NodeIsNullOrEmpty(pages))
                 return null;
 

@@ -1,0 +1,13 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// A range of source text in a given file (a change made, a reference found).
+	/// </summary>
+	public class FileSourceRange {
+		public FileSourceRange(SourceFile file, SourceRange range) {
+			File = file;
+			Range = range;
+		}
+		public SourceFile File { get; private set; }
+		public SourceRange Range { get; set; }
+	}
+}
