@@ -44,6 +44,17 @@ namespace DevExpress.SolriNex.StructuralParser
 
         #endregion
 
+        #region IBaseVariable Members
+
+        Boolean IBaseVariable.IsParameter { get { return true; } }
+        Boolean IBaseVariable.IsField { get { return false; } }
+        Boolean IBaseVariable.IsLocal { get { return false; } }
+        Boolean IBaseVariable.IsTypeDef { get { return false; } }
+        Boolean IBaseVariable.IsAspxTag { get { return false; } }
+        Boolean IBaseVariable.IsRunAtServer { get { return false; } }
+
+        #endregion
+
         #region IHasType Members
 
         /// <summary>

@@ -11,7 +11,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The elements of the collection the filter accepts, in order.
 		/// </summary>
-		public IElementCollection Apply(IElementCollection elements) {
+		public virtual IElementCollection Apply(IElementCollection elements) {
 			return ElementCollector.Filter(elements, this);
 		}
 	}

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// The model of a referenced assembly, built from its metadata.
 	/// </summary>
-	public interface IAssemblyModel : IElement {
+	public partial interface IAssemblyModel : IElement {
 		string[] FriendAssemblyNames { get; }
 		IElement FindElementByFullName(string fullName, bool caseSensitive);
 		void CompleteElement(IElement element, bool full);

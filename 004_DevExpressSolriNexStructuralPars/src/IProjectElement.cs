@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// elements by name in its sources, its namespaces and its referenced assemblies.
 	/// ProjectElement is its implementation.
 	/// </summary>
-	public interface IProjectElement : IElement {
+	public partial interface IProjectElement : IElement {
 		bool HasRootNamespace { get; }
 		string RootNamespace { get; }
 		ISolutionElement Solution { get; }
@@ -30,6 +30,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		void ReleaseAllDiskFiles();
 		StringCollection GetFileImportedNamespaces(ISourceFile file);
 
+		IElement GetParent(LanguageElementType languageElementType);
 		IElement FindElementByFullName(string fullName);
 		IElement FindElementByFullName(string fullName, bool caseSensitive);
 		IElement FindElementByFullName(string fullName, bool searchInAssemblies, bool cache);

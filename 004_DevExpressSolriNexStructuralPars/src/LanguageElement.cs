@@ -16,7 +16,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private bool _IsFakeNode;
 
 		public abstract LanguageElementType ElementType { get; }
-		public virtual int ImageIndex { get { return -1; } }
+		public virtual int ImageIndex { get { return GetImageIndex(); } }
+		/// <summary>
+		/// The index of the element's image in the editor's image list; -1 for none.
+		/// </summary>
+		public virtual int GetImageIndex() {
+			return -1;
+		}
 		public virtual string Name {
 			get { return _Name; }
 			set { _Name = value; }
@@ -398,7 +404,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		public IElement ParentMethodOrPropertyOrEvent { get { return (IElement)ParentMethod ?? (IElement)ParentProperty ?? ParentEvent; } }
-		public IProjectElement Project {
+		public virtual IProjectElement Project {
 			get {
 				IProjectElement project = GetParent(LanguageElementType.Project) as IProjectElement;
 				if(project != null)
@@ -407,7 +413,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return file != null ? file.Project : null;
 			}
 		}
-		public ISolutionElement Solution {
+		public virtual ISolutionElement Solution {
 			get {
 				IProjectElement project = Project;
 				return project != null ? project.Solution : null;

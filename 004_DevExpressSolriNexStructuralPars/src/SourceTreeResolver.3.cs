@@ -4,7 +4,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	using System.Collections;
 	using DevExpress.SolriNex.Common;
 	using Generic = System.Collections.Generic;
-	using ActiveDocument = DevExpress.SolriNex.StructuralParser.ActiveDocument;
 
 	using System.Security.Cryptography;
 

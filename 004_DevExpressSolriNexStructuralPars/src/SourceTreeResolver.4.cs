@@ -8,7 +8,6 @@ using DevExpress.ZenmeRix.Parser;
 using String = System.String;
 using DevExpress.ZenmeRix;
 using DevExpress.ZenmeRix.MetaData;
-using DevExpress.SolriNex.StructuralParser.ElementFilters;
 using System.IO;
 
 namespace DevExpress.SolriNex.StructuralParser {

@@ -1,13 +1,8 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
-using DevExpress.SolriNex.StructuralParser.SourceXmlDom;
 using DevExpress.SolriNex.Common;
-using DevExpress.SolriNex.StructuralParser.Utils;
 using DevExpress.SolriNex.StructuralParser.CodeAnalysis;
-using DevExpress.SolriNex.StructuralParser.SourceGraph.Delphi;
-using DevExpress.SolriNex.StructuralParser.SourceGraph.Cpp;
-using DevExpress.SolriNex.StructuralParser.SourceGraph.VS;
 
 namespace DevExpress.SolriNex.StructuralParser
 {
@@ -959,22 +954,6 @@ namespace DevExpress.SolriNex.StructuralParser
 			if (collection == null || collection.Count == 0)
 				return null;
 			return FilterExtensionMethods(collection, element, arguments, filterByArguments, resolveMethodGroup);
-		}
-
-		private IElementCollection FindExtensionMethodsInParentReferencedNamespaces(IProjectElement project, IExpression element, IExpressionCollection arguments, bool filterByArguments, string import, string name, bool isCaseSensitive, bool resolveMethodGroup)
-		{
-			INamespaceElement parentNs = GetParentNamespace(element);
-			while (parentNs != null)
-			{
-				// The import is tried relative to each enclosing namespace, innermost first, since
-				// an import there may be a partial name.
-				string parentName = GetFullName(new string[] { parentNs.FullName, import });
-				IElementCollection collection = FindExtensionMethodsInNamespace(element, project, parentName, name, arguments, isCaseSensitive, filterByArguments, resolveMethodGroup);
-				if (collection != null && collection.Count != 0)
-					return collection;
-				parentNs = GetParentNamespace(parentNs);
-			}
-			return null;
 		}
 	}
 }

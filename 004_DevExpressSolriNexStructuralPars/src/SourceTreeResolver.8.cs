@@ -11,11 +11,9 @@ using DevExpress.SolriNex.Diagnostics;
 using DevExpress.ZenmeRix.AssemblyResolver;
 using DevExpress.Xml;
 using DevExpress.ZenmeRix.MetaData.Microsoft;
-using DevExpress.SolriNex.StructuralParser.Lite;
 using System.Collections.Specialized;
 using System.Diagnostics.CodeAnalysis;
 using System.Xml.XPath;
-using DevExpress.SolriNex.StructuralParser.DefaultSyntax;
 
 namespace DevExpress.SolriNex.StructuralParser {
 	public partial class SourceTreeResolver : ISourceTreeResolver {

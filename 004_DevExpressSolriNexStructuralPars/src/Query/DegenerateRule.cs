@@ -1,4 +1,3 @@
-using DevExpress.SolriNex.StructuralParser.Utils;
 namespace DevExpress.SolriNex.StructuralParser.Query
 {
 	/// <summary>

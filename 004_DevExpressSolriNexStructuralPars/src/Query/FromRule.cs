@@ -1,5 +1,4 @@
 using System;
-using DevExpress.SolriNex.StructuralParser.Utils;
 namespace DevExpress.SolriNex.StructuralParser.Query
 {
 	/// <summary>

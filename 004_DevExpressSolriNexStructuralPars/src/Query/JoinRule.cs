@@ -1,5 +1,4 @@
 using System.Collections;
-using DevExpress.SolriNex.StructuralParser.Utils;
 namespace DevExpress.SolriNex.StructuralParser.Query
 {
 	/// <summary>
