@@ -10,7 +10,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A full-tree expression.
 	/// </summary>
-	public abstract class Expression : LanguageElement {
+	public abstract partial class Expression : LanguageElement {
 		public new Expression Clone() {
 			return (Expression)base.Clone();
 		}
@@ -31,7 +31,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A list of expressions (arguments, in-expressions, initializers).
 	/// </summary>
-	public class ExpressionCollection : LanguageElementCollectionBase {
+	public partial class ExpressionCollection : LanguageElementCollectionBase {
 		protected override NodeList CreateInstance() {
 			return new ExpressionCollection();
 		}

@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A list of elements of any kind, as searches and Children return them. Empty is the shared
 	/// collection of elements that have no children of their own.
 	/// </summary>
-	public class IElementCollection : NodeList, ISerializableCollection {
+	public class IElementCollection : NodeList, ISerializableCollection, System.Collections.Generic.IEnumerable<IElement> {
 		public static readonly IElementCollection Empty = new IElementCollection();
 		public IElementCollection() {
 		}
@@ -28,6 +28,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public static int IndexOf(IElement[] elements, IElement element) {
 			return System.Array.IndexOf(elements, element);
+		}
+		System.Collections.Generic.IEnumerator<IElement> System.Collections.Generic.IEnumerable<IElement>.GetEnumerator() {
+			for(int i = 0; i < Count; i++)
+				yield return this[i];
 		}
 		public CollectionType CollectionType {
 			get { return CollectionType.IElementCollection; }

@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A reference by name, qualified or not: the qualifier (a.b: a) is the first node when set
 	/// through Qualifier.
 	/// </summary>
-	public abstract class ReferenceExpressionBase : Expression {
+	public abstract partial class ReferenceExpressionBase : Expression {
 		private Expression _Qualifier;
 		private TypeReferenceExpressionCollection _TypeArguments = new TypeReferenceExpressionCollection();
 		protected ReferenceExpressionBase() {
@@ -122,6 +122,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public QualifiedElementReference(string name)
 			: base(name) {
 		}
+		public QualifiedElementReference(string name, SourceRange nameRange)
+			: base(name, nameRange) {
+		}
 		public QualifiedElementReference(Expression qualifier, string name, SourceRange nameRange)
 			: base(name, nameRange) {
 			Qualifier = qualifier;
@@ -137,6 +140,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public MethodReferenceExpression(Expression qualifier, string name)
 			: this(qualifier, name, SourceRange.Empty) {
 		}
+		public MethodReferenceExpression(string name, SourceRange nameRange)
+			: this(null, name, nameRange) {
+		}
 		public MethodReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
 			: base(qualifier, name, nameRange) {
 		}
@@ -147,7 +153,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A reference to a type by its name.
 	/// </summary>
-	public class TypeReferenceExpression : ReferenceExpressionBase {
+	public partial class TypeReferenceExpression : ReferenceExpressionBase {
 		private TypeReferenceExpression _BaseType;
 		private ExpressionCollection _ArrayBounds = new ExpressionCollection();
 		public TypeReferenceExpression(string name)
@@ -155,6 +161,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public TypeReferenceExpression(string name, SourceRange nameRange)
 			: base(name, nameRange) {
+		}
+		/// <summary>
+		/// A type reached through a qualifier (its namespace or outer type): qualifier.Name.
+		/// </summary>
+		public TypeReferenceExpression(string name, SourceRange nameRange, TypeReferenceExpression qualifier)
+			: base(name, nameRange) {
+			Qualifier = qualifier;
+		}
+		/// <summary>
+		/// A generic type with its type arguments: Name&lt;typeArguments&gt;.
+		/// </summary>
+		public TypeReferenceExpression(string name, TypeReferenceExpressionCollection typeArguments, SourceRange nameRange)
+			: base(name, nameRange) {
+			if(typeArguments != null)
+				TypeArguments = typeArguments;
 		}
 		/// <summary>
 		/// An array of baseType with the rank given (int[,] for rank 2).
@@ -239,7 +260,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_ArrayBounds, oldNode, newNode);
 		}
 	}
-	public class TypeReferenceExpressionCollection : LanguageElementCollectionBase {
+	public partial class TypeReferenceExpressionCollection : LanguageElementCollectionBase {
 		public new TypeReferenceExpression this[int index] {
 			get { return (TypeReferenceExpression)base[index]; }
 			set { base[index] = value; }

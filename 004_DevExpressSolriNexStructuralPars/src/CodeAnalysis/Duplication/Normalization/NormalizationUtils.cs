@@ -357,7 +357,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication.Normaliz
         /// A lite statement tree needs a statement conversion. Returns null for any other
         /// combination.
         /// </summary>
-        public static IElement ReduceToCommonType(IElement tree, IElement element) {
+        public static IElement ReduceToCommonType(this IElement tree, IElement element) {
             if (tree is LanguageElement) {
                 if (element is LanguageElement)
                     return element;
@@ -447,7 +447,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication.Normaliz
 	    /// Falls back to the name range when the first range is empty. A null element gives
 	    /// SourceRange.Empty.
 	    /// </summary>
-	    public static SourceRange GetLogicalRange(IElement element) {
+	    public static SourceRange GetLogicalRange(this IElement element) {
 		    if (element == null) 
 			    return SourceRange.Empty;
 		    TextRange range = element.FirstRange;
