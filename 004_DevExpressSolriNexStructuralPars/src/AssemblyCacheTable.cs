@@ -29,13 +29,13 @@ namespace DevExpress.SolriNex.StructuralParser {
             _References = new Dictionary<string, AssemblyReferenceInfo>();
         }
 
-        private void AddAttribute(XmlDocument doc, XmlElement parent, string name, string value) {
+        private void AddAttribute(XmlDocument doc, System.Xml.XmlElement parent, string name, string value) {
             XmlAttribute attr = doc.CreateAttribute(name);
             attr.Value = value;
             parent.Attributes.Append(attr);
         }
 
-        private string GetAttributeValue(XmlElement element, string name) {
+        private string GetAttributeValue(System.Xml.XmlElement element, string name) {
             XmlAttribute attr = element.Attributes[name];
             if (attr == null)
                 return string.Empty;
@@ -47,7 +47,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         /// Throws if LastWriteTime or LastFileSize is missing or unparsable, or if the same Path
         /// appears twice, because Dictionary.Add rejects duplicate keys.
         /// </summary>
-        private void AddReferenceInfo(XmlElement element) {
+        private void AddReferenceInfo(System.Xml.XmlElement element) {
             if (element == null)
                 return;
 
@@ -65,15 +65,15 @@ namespace DevExpress.SolriNex.StructuralParser {
             XmlNodeList nodeList = root.SelectNodes("References/Reference");
             if (nodeList == null)
                 return;
-            foreach (XmlElement element in nodeList)
+            foreach (System.Xml.XmlElement element in nodeList)
                 AddReferenceInfo(element);
         }
 
-        private void AddChildNodes(XmlDocument doc, XmlElement xmlRoot) {
-            XmlElement references = doc.CreateElement("References");
+        private void AddChildNodes(XmlDocument doc, System.Xml.XmlElement xmlRoot) {
+            System.Xml.XmlElement references = doc.CreateElement("References");
 
             foreach (AssemblyReferenceInfo info in _References.Values) {
-                XmlElement reference = doc.CreateElement("Reference");
+                System.Xml.XmlElement reference = doc.CreateElement("Reference");
                 AddAttribute(doc, reference, STR_PathAttr, info.Path);
                 AddAttribute(doc, reference, STR_GUIDAttr, info.Guid);
                 AddAttribute(doc, reference, STR_LastWriteTimeAttr, info.LastWriteTime.ToString());
@@ -83,8 +83,8 @@ namespace DevExpress.SolriNex.StructuralParser {
             xmlRoot.AppendChild(references);
         }
 
-        private void SaveVersionInfo(XmlDocument doc, XmlElement xmlRoot) {
-            XmlElement verInfo = doc.CreateElement(STR_VersionInfo);
+        private void SaveVersionInfo(XmlDocument doc, System.Xml.XmlElement xmlRoot) {
+            System.Xml.XmlElement verInfo = doc.CreateElement(STR_VersionInfo);
             AddAttribute(doc, verInfo, STR_Version, CacheUtils.INT_CacheVersion.ToString());
             xmlRoot.AppendChild(verInfo);
         }
@@ -97,7 +97,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             System.Xml.XmlNode node = root.SelectSingleNode(STR_VersionInfo);
             if (node == null)
                 return;
-            string verText = GetAttributeValue(node as XmlElement, STR_Version);
+            string verText = GetAttributeValue(node as System.Xml.XmlElement, STR_Version);
             if (string.IsNullOrEmpty(verText))
                 return;
             _CacheVersion = int.Parse(verText);
@@ -136,7 +136,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if (string.IsNullOrEmpty(path))
 				return;
             XmlDocument doc = new XmlDocument();
-            XmlElement xmlRoot = doc.CreateElement("Root");
+            System.Xml.XmlElement xmlRoot = doc.CreateElement("Root");
 
             // The version element is written before the references, the same order Load reads them
             // in.

@@ -21,6 +21,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.XmlDocComment; }
 		}
+		/// <summary>
+		/// The comment's elements and text, in order.
+		/// </summary>
+		public System.Collections.IEnumerator GetEnumerator() {
+			return Nodes.GetEnumerator();
+		}
 	}
 	public class CommentCollection : LanguageElementCollectionBase {
 		protected override NodeList CreateInstance() {

@@ -114,6 +114,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ElementReferenceExpression; }
 		}
+		/// <summary>
+		/// What the reference names is changed through it without being assigned: a member reached
+		/// through it is written to (x.Field = 1 changes x when x is a value).
+		/// </summary>
+		public bool IsIndirectlyModified {
+			get {
+				LanguageElement current = this;
+				for(ReferenceExpressionBase outer = Parent as ReferenceExpressionBase; outer != null && outer.Qualifier == current; outer = outer.Parent as ReferenceExpressionBase) {
+					if(outer.IsModified)
+						return true;
+					current = outer;
+				}
+				return false;
+			}
+		}
 	}
 	/// <summary>
 	/// A reference through a qualifier (qualifier.Name).

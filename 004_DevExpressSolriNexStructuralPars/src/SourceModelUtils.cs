@@ -11,7 +11,6 @@ namespace DevExpress.SolriNex.StructuralParser
     using DevExpress.SolriNex.Core;
     using DevExpress.SolriNex.PlugInCore;
     using DevExpress.SolriNex.StructuralParser.CodeAnalysis;
-    using DevExpress.SolriNex.StructuralParser.CodeAnalysis.Csharp;
     using ComponentModel = System.ComponentModel;
     using System.Xml.Serialization;
 

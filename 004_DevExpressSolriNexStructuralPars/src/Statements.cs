@@ -123,8 +123,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// foreach (x in Expression) { nodes }.
 	/// </summary>
 	public class ForEach : StatementWithExpression {
+		private BaseVariable _LoopVariable;
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ForEach; }
+		}
+		/// <summary>
+		/// The variable the loop declares (x); a detail node.
+		/// </summary>
+		public BaseVariable LoopVariable {
+			get { return _LoopVariable; }
+			set { SetDetail(ref _LoopVariable, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_LoopVariable = Replaced(_LoopVariable, oldNode, newNode);
 		}
 	}
 	public class UsingStatement : StatementWithExpression {
