@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// this (Me in Visual Basic): the instance a member runs on.
 	/// </summary>
-	public class ThisReferenceExpression : ReferenceExpressionBase {
+	public partial class ThisReferenceExpression : ReferenceExpressionBase {
 		public ThisReferenceExpression()
 			: this("this") {
 		}
@@ -91,6 +91,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class ArrayInitializerExpression : Expression {
 		private ExpressionCollection _Initializers = new ExpressionCollection();
+		public ArrayInitializerExpression() {
+		}
+		public ArrayInitializerExpression(ExpressionCollection initializers) {
+			AddInitializers(initializers);
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ArrayInitializerExpression; }
 		}

@@ -16,6 +16,24 @@ namespace DevExpress.SolriNex.StructuralParser {
 					result.Add(elements[i]);
 			return result;
 		}
+		/// <summary>
+		/// The members of the list the filter accepts, in order.
+		/// </summary>
+		public static IElementCollection Filter(IMemberElementCollection members, IElementFilter filter) {
+			IElementCollection elements = new IElementCollection();
+			foreach(IElement member in GetEnumerable(members))
+				elements.Add(member);
+			return Filter(elements, filter);
+		}
+		/// <summary>
+		/// The members of the list as elements, in order.
+		/// </summary>
+		public static System.Collections.Generic.IEnumerable<IElement> GetEnumerable(this IMemberElementCollection members) {
+			if(members == null)
+				yield break;
+			for(int i = 0; i < members.Count; i++)
+				yield return members[i];
+		}
 		public static IElementCollection CollectElements(IElementCollection elements, IElementFilter filter) {
 			return Filter(elements, filter);
 		}

@@ -74,6 +74,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsVolatile { get; set; }
 		public bool IsManaged { get; set; }
 		/// <summary>
+		/// How the type is reached in C++/CLI: by a handle to a managed object (T^, array&lt;T&gt;^)
+		/// or natively (None).
+		/// </summary>
+		public GCReferenceType GCType {
+			get { return IsManaged || TypeReferenceType == TypeReferenceType.Managed ? GCReferenceType.Handle : GCReferenceType.None; }
+		}
+		/// <summary>
 		/// A generic type named without its type arguments (typeof(List&lt;&gt;)).
 		/// </summary>
 		public bool IsUnbound {
@@ -96,6 +103,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public bool UsesTypeParameters(IGenericElement generic) {
 			return ArgumentsHelper.UsesTypeParameters(this, generic);
+		}
+	}
+	public partial class ThisReferenceExpression : IThisReferenceExpression {
+	}
+	/// <summary>
+	/// A lambda is an anonymous method written shorter.
+	/// </summary>
+	public partial interface ILambdaExpression : IAnonymousMethodExpression {
+	}
+	public abstract partial class LambdaExpression {
+		IParameterElementCollection IWithParameters.Parameters {
+			get { return _Parameters; }
 		}
 	}
 	public partial class TypeReferenceExpressionCollection : ITypeReferenceExpressionCollection {

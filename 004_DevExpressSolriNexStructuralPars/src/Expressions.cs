@@ -129,13 +129,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// An expression of two operands, kept as detail nodes.
 	/// </summary>
-	public abstract class BinaryOperatorExpression : Expression {
+	public class BinaryOperatorExpression : Expression {
 		private Expression _LeftSide;
 		private Expression _RightSide;
-		protected BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
+		public BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
 			LeftSide = leftSide;
 			RightSide = rightSide;
 		}
+		public BinaryOperatorExpression(Expression leftSide, BinaryOperatorType binaryOperator, Expression rightSide)
+			: this(leftSide, rightSide) {
+			BinaryOperator = binaryOperator;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.BinaryOperatorExpression; }
+		}
+		/// <summary>
+		/// The operator (a + b: Add); the kinds of operation that keep an operator of their own
+		/// (comparisons, logical operations) give the binary operator of the same meaning.
+		/// </summary>
+		public virtual BinaryOperatorType BinaryOperator { get; set; }
 		/// <summary>
 		/// The operator a type overloads for the binary operator; Unknown when it cannot.
 		/// </summary>
@@ -208,6 +220,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public RelationalOperator RelationalOperator {
 			get { return _Operator; }
+		}
+		public override BinaryOperatorType BinaryOperator {
+			get {
+				switch(_Operator) {
+					case RelationalOperator.Equality: return BinaryOperatorType.ValueEquality;
+					case RelationalOperator.Inequality: return BinaryOperatorType.ValueInequality;
+					case RelationalOperator.LessThan: return BinaryOperatorType.LessThan;
+					case RelationalOperator.LessOrEqual: return BinaryOperatorType.LessThanOrEqual;
+					case RelationalOperator.GreaterThan: return BinaryOperatorType.GreaterThan;
+					default: return BinaryOperatorType.GreaterThanOrEqual;
+				}
+			}
 		}
 	}
 	/// <summary>
@@ -293,7 +317,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda or anonymous method with its parameters.
 	/// </summary>
-	public interface ILambdaExpression : IElement {
+	public partial interface ILambdaExpression : IElement {
 		IParameterElementCollection Parameters { get; }
 	}
 	/// <summary>
@@ -320,7 +344,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_Parameters, oldNode, newNode);
 		}
 	}
-	public abstract class LambdaExpression : Expression, ILambdaExpression {
+	public abstract partial class LambdaExpression : Expression, ILambdaExpression {
 		private ParameterCollection _Parameters = new ParameterCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LambdaExpression; }

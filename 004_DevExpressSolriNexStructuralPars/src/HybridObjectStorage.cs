@@ -58,6 +58,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool ContainsKey(object key) {
 			return Contains(key);
 		}
+		/// <summary>
+		/// A name is stored, spelled as given or, ignoring case, otherwise.
+		/// </summary>
+		public bool Contains(string key, bool ignoreCase) {
+			if(key == null)
+				return false;
+			return ignoreCase ? IgnoreCaseItems.Contains(IgnoreCaseKey(key)) : _Items.ContainsKey(key);
+		}
 		public object Get(string key) {
 			return Get(key, false);
 		}

@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// An anonymous method.
 	/// </summary>
-	public interface IAnonymousMethodExpression : IExpression {
+	public interface IAnonymousMethodExpression : IExpression, IWithParameters {
 	}
 }

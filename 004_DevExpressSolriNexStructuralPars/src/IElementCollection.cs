@@ -33,6 +33,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			for(int i = 0; i < Count; i++)
 				yield return this[i];
 		}
+		/// <summary>
+		/// The elements of the list, typed as elements.
+		/// </summary>
+		public System.Collections.Generic.IEnumerable<IElement> GetEnumerable() {
+			return this;
+		}
 		public CollectionType CollectionType {
 			get { return CollectionType.IElementCollection; }
 		}

@@ -10,6 +10,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool IsImplicitCast { get; }
 		bool IsExplicitCast { get; }
 		bool IsExtensionMethod();
+		bool IsExtensionMethod(ISourceTreeResolver resolver);
 		IBaseVariable ImplicitVariable { get; }
 		bool HasImplicitVariable { get; }
 		IExpressionCollection ImplementsExpressions { get; }

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A reference to a type: its form (array, pointer, nullable, generic) and what it is built from.
 	/// </summary>
-	public interface ITypeReferenceExpression : IReferenceExpression {
+	public interface ITypeReferenceExpression : IReferenceExpression, IElementModifier {
 		IExpressionCollection ArrayBounds { get; }
 		ITypeReferenceExpression BaseType { get; }
 		bool HasElementType { get; }

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A variable declaration statement node of the source model; LiteVariableDeclarationStatement is its lite form.
 	/// </summary>
-	public interface IVariableDeclarationStatement : IStatement {
+	public interface IVariableDeclarationStatement : IStatement, ILocalDeclaration {
 		IExpression Expression { get; }
 		bool HasIterationExpression { get; }
 		bool IsConst { get; }

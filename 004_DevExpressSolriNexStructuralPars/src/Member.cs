@@ -13,6 +13,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _MemberTypeReference; }
 			set { SetDetail(ref _MemberTypeReference, value); }
 		}
+		public void SetMemberTypeReference(TypeReferenceExpression type) {
+			MemberTypeReference = type;
+		}
 		/// <summary>
 		/// The name of the declared type; null when no type is given. Setting it sets the type
 		/// reference (null removes it).

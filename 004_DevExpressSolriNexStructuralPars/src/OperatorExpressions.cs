@@ -313,6 +313,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public LogicalOperator LogicalOperator {
 			get { return _LogicalOperator; }
 		}
+		public override BinaryOperatorType BinaryOperator {
+			get { return GetBinaryOperatorType(_LogicalOperator); }
+		}
 		public static BinaryOperatorType GetBinaryOperatorType(LogicalOperator logicalOperator) {
 			switch(logicalOperator) {
 				case LogicalOperator.And:

@@ -296,6 +296,31 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 			return element;
 		}
+		/// <summary>
+		/// The chain is names only (a.b.c): every part is a plain element or type reference without
+		/// type arguments, with no call, indexer, this or base in it.
+		/// </summary>
+		public static bool HasCleanReferences(IElement element) {
+			if(element == null)
+				return false;
+			for(IElement current = element; current != null; ) {
+				ReferenceExpressionBase reference = current as ReferenceExpressionBase;
+				if(reference != null) {
+					if(!(reference is ElementReferenceExpression || reference is TypeReferenceExpression) || reference.IsGeneric)
+						return false;
+					current = reference.Qualifier;
+					continue;
+				}
+				if(!(current is IElementReferenceExpression || current is ITypeReferenceExpression))
+					return false;
+				IGenericExpression generic = current as IGenericExpression;
+				if(generic != null && generic.IsGeneric)
+					return false;
+				IWithSource withSource = current as IWithSource;
+				current = withSource == null ? null : withSource.Source;
+			}
+			return true;
+		}
 	}
 	/// <summary>
 	/// Qualifier::Name (C++).

@@ -26,7 +26,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                 return null;
             if (start.Files == null || start.Files.Count == 0)
                 return null;
-            IProjectElement project = SourceTreeResolver.GetProject(start);
+            IProjectElement project = GetProject(start);
             if (project == null)
                 return null;
             bool skipNamespaces = CheckSkipNamespaces(start);
@@ -56,7 +56,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             IElementCollection result = new IElementCollection();
 
             IElement element = null;
-            IProjectElement project = SourceTreeResolver.GetProject(start);
+            IProjectElement project = GetProject(start);
             // Built-in type keywords map to their full type name; if that type is not found the
             // result is null, and aliases and other types are not tried.
             if ((project != null) && project.IsBuiltInType(start, name)) {
@@ -113,7 +113,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         private IElementCollection FindMembersInImportedTypes(IElement start, IExpression expr, IExpressionCollection arguments, string name, bool resolveMethodGroup) {
             if (start == null || name == null || name == string.Empty)
                 return null;
-            IProjectElement project = SourceTreeResolver.GetProject(start);
+            IProjectElement project = GetProject(start);
             if (start.Files == null || start.Files.Count == 0)
                 return null;
             ISourceFile file = start.Files[0];
@@ -150,7 +150,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         private IElementCollection FindModuleMembersInReferencedNamespaces(IElement start, string name) {
             if (start == null || name == null || name == string.Empty)
                 return null;
-            IProjectElement project = SourceTreeResolver.GetProject(start);
+            IProjectElement project = GetProject(start);
             if (start.Files == null || start.Files.Count == 0)
                 return null;
             ISourceFile file = start.Files[0];

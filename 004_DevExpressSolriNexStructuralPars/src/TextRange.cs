@@ -23,5 +23,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static implicit operator SourceRange(TextRange range) {
 			return new SourceRange(range._Start, range._End);
 		}
+		public static bool operator ==(TextRange a, TextRange b) {
+			return a._Start == b._Start && a._End == b._End;
+		}
+		public static bool operator !=(TextRange a, TextRange b) {
+			return !(a == b);
+		}
+		public override bool Equals(object obj) {
+			return obj is TextRange && this == (TextRange)obj;
+		}
+		public override int GetHashCode() {
+			return _Start.GetHashCode() * 397 ^ _End.GetHashCode();
+		}
 	}
 }
