@@ -112,9 +112,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public partial interface ILambdaExpression : IAnonymousMethodExpression {
 	}
-	public abstract partial class LambdaExpression {
+	public partial class AnonymousMethodExpression : IAnonymousMethodExpression {
 		IParameterElementCollection IWithParameters.Parameters {
-			get { return _Parameters; }
+			get { return GetParameterElements(); }
 		}
 	}
 	public partial class TypeReferenceExpressionCollection : ITypeReferenceExpressionCollection {

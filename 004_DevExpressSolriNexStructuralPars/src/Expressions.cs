@@ -55,6 +55,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Arguments.Add(argument);
 			AddNode(argument);
 		}
+		public void AddArguments(ExpressionCollection arguments) {
+			if(arguments == null)
+				return;
+			foreach(Expression argument in arguments)
+				AddArgument(argument);
+		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);
 		}
@@ -251,8 +257,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class ObjectCreationExpression : Expression {
 		private TypeReferenceExpression _ObjectType;
 		private ObjectInitializerExpression _ObjectInitializer;
+		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public ObjectCreationExpression(TypeReferenceExpression objectType) {
 			ObjectType = objectType;
+		}
+		/// <summary>
+		/// The arguments passed to the constructor; detail nodes.
+		/// </summary>
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public void AddArguments(ExpressionCollection arguments) {
+			AddDetailNodes(_Arguments, arguments);
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ObjectCreationExpression; }
@@ -271,6 +290,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_ObjectType = Replaced(_ObjectType, oldNode, newNode);
 			_ObjectInitializer = Replaced(_ObjectInitializer, oldNode, newNode);
+			ReplaceInList(_Arguments, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -303,6 +323,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class MemberInitializerExpression : Expression {
 		private Expression _Value;
+		public MemberInitializerExpression() {
+		}
+		/// <summary>
+		/// Name = value in an object initializer.
+		/// </summary>
+		public MemberInitializerExpression(string name, Expression value) {
+			Name = name;
+			Value = value;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MemberInitializerExpression; }
 		}
@@ -326,8 +355,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// delegate (parameters) { nodes }: the parameters are detail nodes, the body its nodes.
 	/// </summary>
-	public class AnonymousMethodExpression : Expression {
+	public partial class AnonymousMethodExpression : Expression {
 		private LanguageElementCollection _Parameters = new LanguageElementCollection();
+		/// <summary>
+		/// The parameters as parameter elements.
+		/// </summary>
+		protected ParameterCollection GetParameterElements() {
+			ParameterCollection result = new ParameterCollection();
+			foreach(LanguageElement parameter in _Parameters)
+				if(parameter is Param)
+					result.Add(parameter);
+			return result;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AnonymousMethodExpression; }
 		}
@@ -344,35 +383,41 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_Parameters, oldNode, newNode);
 		}
 	}
-	public abstract partial class LambdaExpression : Expression, ILambdaExpression {
-		private ParameterCollection _Parameters = new ParameterCollection();
+	public partial class LambdaExpression : AnonymousMethodExpression, ILambdaExpression {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LambdaExpression; }
 		}
-		public ParameterCollection Parameters {
-			get { return _Parameters; }
-		}
 		IParameterElementCollection ILambdaExpression.Parameters {
-			get { return _Parameters; }
+			get { return GetParameterElements(); }
 		}
 		public int ParameterCount {
-			get { return _Parameters.Count; }
+			get { return Parameters.Count; }
 		}
 		public void AddParameter(Param parameter) {
-			_Parameters.Add(parameter);
-			AddDetailNode(parameter);
-		}
-		protected override void CopyLists() {
-			_Parameters = CopyList(_Parameters);
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			ReplaceInList(_Parameters, oldNode, newNode);
+			LanguageElementCollection parameters = new LanguageElementCollection();
+			parameters.Add(parameter);
+			AddParameters(parameters);
 		}
 	}
 	/// <summary>
-	/// A lambda with an expression body (x => x.Price).
+	/// A lambda with an expression body (x => x.Price), or a typed lambda function (Basic's
+	/// Function(x) x.Price As Decimal): the type is a detail node.
 	/// </summary>
 	public class LambdaFunctionExpression : LambdaExpression {
+		private TypeReferenceExpression _Type;
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.LambdaFunctionExpression; }
+		}
+		public TypeReferenceExpression Type {
+			get { return _Type; }
+		}
+		public void SetType(TypeReferenceExpression type) {
+			SetDetail(ref _Type, type);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Type = Replaced(_Type, oldNode, newNode);
+		}
 	}
 	/// <summary>
 	/// Condition ? TrueExpression : FalseExpression: the three are the detail nodes, in that order.
@@ -394,6 +439,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public AssignmentExpression(Expression leftSide, Expression rightSide)
 			: base(leftSide, rightSide) {
 		}
+		/// <summary>
+		/// LeftSide op RightSide with the operator as written (=, +=, ...); empty when the
+		/// operator is set as AssignmentOperator.
+		/// </summary>
+		public AssignmentExpression(Expression leftSide, string operatorText, Expression rightSide)
+			: base(leftSide, rightSide) {
+			OperatorText = operatorText;
+		}
+		public string OperatorText { get; set; }
+		public AssignmentOperatorType AssignmentOperator { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AssignmentExpression; }
 		}
@@ -489,6 +544,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryIncrement(Expression expression)
 			: base(expression, UnaryOperatorType.Increment) {
 		}
+		public UnaryIncrement(Expression expression, bool isPostOperator)
+			: base(UnaryOperatorType.Increment, expression, isPostOperator) {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryIncrement; }
 		}
@@ -500,6 +558,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryDecrement(Expression expression)
 			: base(expression, UnaryOperatorType.Decrement) {
 		}
+		public UnaryDecrement(Expression expression, bool isPostOperator)
+			: base(UnaryOperatorType.Decrement, expression, isPostOperator) {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryDecrement; }
 		}
@@ -508,8 +569,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// Name = Value among the arguments of an attribute.
 	/// </summary>
 	public class AttributeVariableInitializer : Expression {
+		private Expression _LeftSide;
+		private Expression _RightSide;
+		public AttributeVariableInitializer() {
+		}
+		/// <summary>
+		/// Name = value (Name := value in Basic) among an attribute's arguments.
+		/// </summary>
+		public AttributeVariableInitializer(Expression leftSide, string operatorText, Expression rightSide) {
+			LeftSide = leftSide;
+			OperatorText = operatorText;
+			RightSide = rightSide;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AttributeVariableInitializer; }
+		}
+		public Expression LeftSide {
+			get { return _LeftSide; }
+			set { SetDetail(ref _LeftSide, value); }
+		}
+		public Expression RightSide {
+			get { return _RightSide; }
+			set { SetDetail(ref _RightSide, value); }
+		}
+		public string OperatorText { get; set; }
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_LeftSide = Replaced(_LeftSide, oldNode, newNode);
+			_RightSide = Replaced(_RightSide, oldNode, newNode);
 		}
 	}
 }

@@ -222,8 +222,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The type is not written but taken from the initializer (var x = ...).
 		/// </summary>
 		public virtual bool IsImplicit {
-			get { return false; }
+			get { return _IsImplicit; }
+			set { _IsImplicit = value; }
 		}
+		private bool _IsImplicit;
 		/// <summary>
 		/// The variable that holds the value a function returns (a Visual Basic function's name).
 		/// </summary>

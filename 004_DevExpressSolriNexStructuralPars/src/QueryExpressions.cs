@@ -11,6 +11,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.QueryExpression; }
 		}
+		/// <summary>
+		/// The query as the calls it translates to (xs.Where(...).Select(...)); a tree of its own,
+		/// not a node of the query.
+		/// </summary>
+		public Expression Translation { get; set; }
+		/// <summary>
+		/// The query carries its translation.
+		/// </summary>
+		public bool IsTranslation { get; set; }
 	}
 	/// <summary>
 	/// A range variable (the x of from x in xs) or a let declaration (let y = Expression).
@@ -21,6 +30,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public QueryIdent(string name) {
 			Name = name;
+		}
+		/// <summary>
+		/// A range variable of a given type (from int x in ...; the type may be empty), with the
+		/// expression a let gives it.
+		/// </summary>
+		public QueryIdent(string type, string name, Expression expression)
+			: base(type, name) {
+			Expression = expression;
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.QueryIdent; }
@@ -48,6 +65,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private QueryIdent _QueryIdent;
 		private Expression _Expression;
 		private InExpressionType _InExpressionType;
+		public InExpression() {
+		}
+		public InExpression(QueryIdent queryIdent, Expression expression) {
+			QueryIdent = queryIdent;
+			Expression = expression;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.InExpression; }
 		}
@@ -91,6 +114,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void AddInExpression(InExpression inExpression) {
 			AddPart(_InExpressions, inExpression);
 		}
+		public void AddInExpressions(ExpressionCollection inExpressions) {
+			AddDetailNodes(_InExpressions, inExpressions);
+		}
 		protected override void CopyLists() {
 			_InExpressions = CopyList(_InExpressions);
 		}
@@ -111,6 +137,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public void AddDeclaration(QueryIdent declaration) {
 			AddPart(_Declarations, declaration);
+		}
+		public void AddDeclarations(LanguageElementCollection declarations) {
+			AddDetailNodes(_Declarations, declarations);
 		}
 		protected override void CopyLists() {
 			_Declarations = CopyList(_Declarations);
@@ -136,6 +165,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void AddReturnedExpression(Expression expression) {
 			AddReturnedElement(expression);
 		}
+		public void AddReturnedElements(LanguageElementCollection elements) {
+			AddDetailNodes(_ReturnedElements, elements);
+		}
 		protected override void CopyLists() {
 			_ReturnedElements = CopyList(_ReturnedElements);
 		}
@@ -148,6 +180,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class WhereExpression : QueryExpressionBase {
 		private Expression _WhereClause;
+		public WhereExpression() {
+		}
+		public WhereExpression(Expression whereClause) {
+			WhereClause = whereClause;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.WhereExpression; }
 		}
@@ -207,6 +244,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class OrderingExpression : QueryExpressionBase {
 		private Expression _Ordering;
 		private OrderingType _Order;
+		public OrderingExpression() {
+		}
+		public OrderingExpression(OrderingType order, Expression ordering) {
+			_Order = order;
+			Ordering = ordering;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.OrderingExpression; }
 		}
@@ -233,6 +276,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ExpressionCollection Orderings {
 			get { return _Orderings; }
 		}
+		public void AddOrderings(System.Collections.Generic.IEnumerable<IElement> orderings) {
+			if(orderings == null)
+				return;
+			foreach(IElement ordering in orderings)
+				if(ordering is Expression)
+					AddPart(_Orderings, (Expression)ordering);
+		}
 		protected override void CopyLists() {
 			_Orderings = CopyList(_Orderings);
 		}
@@ -253,6 +303,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public LanguageElementCollection GroupList { get { return _GroupList; } }
 		public LanguageElementCollection ByList { get { return _ByList; } }
 		public LanguageElementCollection IntoElements { get { return _IntoElements; } }
+		public void AddGroupElements(LanguageElementCollection elements) {
+			AddDetailNodes(_GroupList, elements);
+		}
+		public void AddByElements(LanguageElementCollection elements) {
+			AddDetailNodes(_ByList, elements);
+		}
+		public void AddIntoElements(LanguageElementCollection elements) {
+			AddDetailNodes(_IntoElements, elements);
+		}
 		protected override void CopyLists() {
 			_GroupList = CopyList(_GroupList);
 			_ByList = CopyList(_ByList);
@@ -277,6 +336,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ExpressionCollection InExpressions { get { return _InExpressions; } }
 		public LanguageElementCollection QueryOperators { get { return _QueryOperators; } }
 		public LanguageElementCollection IntoElements { get { return _IntoElements; } }
+		public void AddInExpressions(ExpressionCollection inExpressions) {
+			AddDetailNodes(_InExpressions, inExpressions);
+		}
+		public void AddQueryOperators(ExpressionCollection queryOperators) {
+			AddDetailNodes(_QueryOperators, queryOperators);
+		}
+		public void AddIntoElements(LanguageElementCollection elements) {
+			AddDetailNodes(_IntoElements, elements);
+		}
 		protected override void CopyLists() {
 			_InExpressions = CopyList(_InExpressions);
 			_QueryOperators = CopyList(_QueryOperators);
@@ -302,6 +370,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public ExpressionCollection JoinExpressions { get { return _JoinExpressions; } }
 		public ExpressionCollection EqualsExpressions { get { return _EqualsExpressions; } }
+		public void SetInExpression(InExpression inExpression) {
+			InExpression = inExpression;
+		}
+		public void AddJoinExpressions(ExpressionCollection joinExpressions) {
+			AddDetailNodes(_JoinExpressions, joinExpressions);
+		}
+		public void AddEqualsExpressions(ExpressionCollection equalsExpressions) {
+			AddDetailNodes(_EqualsExpressions, equalsExpressions);
+		}
 		protected override void CopyLists() {
 			_JoinExpressions = CopyList(_JoinExpressions);
 			_EqualsExpressions = CopyList(_EqualsExpressions);
@@ -326,6 +403,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return LanguageElementType.JoinIntoExpression; }
 		}
 		public LanguageElementCollection IntoElements { get { return _IntoElements; } }
+		public void AddIntoElements(LanguageElementCollection elements) {
+			AddDetailNodes(_IntoElements, elements);
+		}
 		protected override void CopyLists() {
 			base.CopyLists();
 			_IntoElements = CopyList(_IntoElements);
@@ -340,6 +420,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class IntoExpression : QueryExpressionBase {
 		private QueryIdent _IntoTarget;
+		public IntoExpression() {
+		}
+		public IntoExpression(QueryIdent intoTarget) {
+			IntoTarget = intoTarget;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.IntoExpression; }
 		}

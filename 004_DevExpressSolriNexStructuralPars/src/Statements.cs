@@ -5,6 +5,53 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// as its nodes.
 	/// </summary>
 	public abstract class Statement : LanguageElement, IStatement {
+		/// <summary>
+		/// The statement an expression written as a statement stands for: a call, an assignment, or
+		/// the expression itself (x++;). Null for null.
+		/// </summary>
+		public static Statement FromExpression(Expression expression) {
+			if(expression == null)
+				return null;
+			MethodCallExpression call = expression as MethodCallExpression;
+			if(call != null) {
+				MethodCall callStatement = new MethodCall(call.Source == null ? null : call.Source.Clone());
+				foreach(Expression argument in call.Arguments)
+					callStatement.AddArgument(argument.Clone());
+				callStatement.SetRange(call.Range);
+				return callStatement;
+			}
+			AssignmentExpression assignment = expression as AssignmentExpression;
+			if(assignment != null) {
+				Assignment assignmentStatement = new Assignment();
+				assignmentStatement.SetLeftSide(assignment.LeftSide == null ? null : assignment.LeftSide.Clone());
+				assignmentStatement.SetExpression(assignment.RightSide == null ? null : assignment.RightSide.Clone());
+				assignmentStatement.AssignmentOperator = assignment.AssignmentOperator;
+				assignmentStatement.SetRange(assignment.Range);
+				return assignmentStatement;
+			}
+			ExpressionStatement result = new ExpressionStatement(expression);
+			result.SetRange(expression.Range);
+			return result;
+		}
+	}
+	/// <summary>
+	/// An expression written as a statement of its own (x++;): the expression is its detail node.
+	/// </summary>
+	public class ExpressionStatement : Statement {
+		private Expression _Expression;
+		public ExpressionStatement(Expression expression) {
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ExpressionStatement; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
 	}
 	/// <summary>
 	/// The base of the statements that carry one expression (return x, throw x, lock (x), ...): the
@@ -92,6 +139,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Switch; }
 		}
+		public void AddCaseStatements(LanguageElementCollection cases) {
+			if(cases == null)
+				return;
+			foreach(LanguageElement caseStatement in cases)
+				AddNode(caseStatement);
+		}
 	}
 	/// <summary>
 	/// case Expression: nodes, or default: nodes (no expression).
@@ -105,18 +158,41 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _IsDefault; }
 			set { _IsDefault = value; }
 		}
+		/// <summary>
+		/// The clauses of Basic's Case (Case 1, 3 To 5, Is &gt; 9); a detail node.
+		/// </summary>
+		public CaseClausesList CaseClauses { get; private set; }
+		public void AddCaseClauses(CaseClausesList clauses) {
+			if(clauses == null)
+				return;
+			CaseClauses = clauses;
+			AddDetailNode(clauses);
+		}
 	}
 	public class While : StatementWithExpression {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.While; }
+		}
+		public Expression Condition {
+			get { return Expression; }
+			set { Expression = value; }
 		}
 	}
 	/// <summary>
 	/// do { nodes } while (Expression).
 	/// </summary>
 	public class Do : StatementWithExpression {
+		public Do() {
+		}
+		public Do(Expression condition) {
+			Expression = condition;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Do; }
+		}
+		public Expression Condition {
+			get { return Expression; }
+			set { Expression = value; }
 		}
 	}
 	/// <summary>
@@ -124,6 +200,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class ForEach : StatementWithExpression {
 		private BaseVariable _LoopVariable;
+		private Expression _NextExpression;
+		public ForEach() {
+		}
+		/// <summary>
+		/// foreach (loopVariable in expression); nextExpression is what Basic's Next names.
+		/// </summary>
+		public ForEach(BaseVariable loopVariable, Expression expression, Expression nextExpression) {
+			LoopVariable = loopVariable;
+			Expression = expression;
+			NextExpression = nextExpression;
+		}
+		public Expression NextExpression {
+			get { return _NextExpression; }
+			set { SetDetail(ref _NextExpression, value); }
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ForEach; }
 		}
@@ -137,6 +228,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			base.OnNodeReplaced(oldNode, newNode);
 			_LoopVariable = Replaced(_LoopVariable, oldNode, newNode);
+			_NextExpression = Replaced(_NextExpression, oldNode, newNode);
 		}
 	}
 	public class UsingStatement : StatementWithExpression {
@@ -162,6 +254,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Lock : StatementWithExpression {
+		public Lock() {
+		}
+		public Lock(Expression expression) {
+			Expression = expression;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LockStatement; }
 		}
@@ -238,6 +335,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Catch : DelimiterCapableBlock {
+		public Catch() {
+		}
+		/// <summary>
+		/// catch (exceptionVariable) when (condition): both are kept here, not made nodes; the
+		/// caller adds them where they belong.
+		/// </summary>
+		public Catch(LanguageElement exceptionVariable, LanguageElement condition) {
+			ExceptionVariable = exceptionVariable;
+			Condition = condition;
+		}
+		public LanguageElement ExceptionVariable { get; set; }
+		public LanguageElement Condition { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Catch; }
 		}
@@ -254,6 +363,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Return : StatementWithExpression {
+		public Return() {
+		}
+		public Return(Expression expression) {
+			Expression = expression;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Return; }
 		}
@@ -286,6 +400,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _LeftSide; }
 			set { SetDetail(ref _LeftSide, value); }
 		}
+		public void SetLeftSide(Expression leftSide) {
+			LeftSide = leftSide;
+		}
+		public void SetExpression(Expression expression) {
+			Expression = expression;
+		}
 		public AssignmentOperatorType AssignmentOperator {
 			get { return _AssignmentOperator; }
 			set { _AssignmentOperator = value; }
@@ -300,6 +420,26 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class MethodCall : Statement {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
+		private Expression _Source;
+		public MethodCall() {
+		}
+		public MethodCall(Expression source) {
+			Source = source;
+		}
+		/// <summary>
+		/// What is called (the method reference); the first node.
+		/// </summary>
+		public Expression Source {
+			get { return _Source; }
+			set {
+				Expression old = _Source;
+				_Source = value;
+				if(old != null && old.Parent == this)
+					ReplaceNode(old, value);
+				else if(value != null)
+					InsertNode(0, value);
+			}
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MethodCall; }
 		}
@@ -317,6 +457,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			ReplaceInList(_Arguments, oldNode, newNode);
+			_Source = Replaced(_Source, oldNode, newNode);
 		}
 	}
 }
