@@ -115,6 +115,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// new BaseType[Dimensions] Initializer.
 	/// </summary>
+	/// <summary>
+	/// gcnew array&lt;T&gt;(n) (C++/CLI): an array of the managed heap.
+	/// </summary>
+	public class ManagedArrayCreateExpression : ArrayCreateExpression {
+		public ManagedArrayCreateExpression(TypeReferenceExpression baseType, ExpressionCollection dimensions, ArrayInitializerExpression initializer)
+			: base(baseType, dimensions, initializer) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ManagedArrayCreateExpression; }
+		}
+	}
 	public class ArrayCreateExpression : Expression {
 		private TypeReferenceExpression _BaseType;
 		private ExpressionCollection _Dimensions = new ExpressionCollection();

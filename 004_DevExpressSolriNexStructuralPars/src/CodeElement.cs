@@ -31,6 +31,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			ReplaceInList(_Attributes, oldNode, newNode);
 		}
+		/// <summary>
+		/// A clone keeps lists of its own even where a derived class copies only its own lists:
+		/// the attributes are the clone's copies of the detail nodes they were.
+		/// </summary>
+		public override BaseElement Clone(ElementCloneOptions options) {
+			CodeElement clone = (CodeElement)base.Clone(options);
+			if(ReferenceEquals(clone._Attributes, _Attributes)) {
+				clone._Attributes = new LanguageElementCollection();
+				foreach(LanguageElement attribute in _Attributes) {
+					int index = DetailNodes.IndexOf(attribute);
+					clone._Attributes.Add(index >= 0 && index < clone.DetailNodeCount ? clone.DetailNodes[index] : attribute);
+				}
+			}
+			if(ReferenceEquals(clone._Comments, _Comments))
+				clone._Comments = CopyList(_Comments);
+			return clone;
+		}
 	}
 	/// <summary>
 	/// A declaration with a visibility and modifiers (a type, a member, a variable). An explicit

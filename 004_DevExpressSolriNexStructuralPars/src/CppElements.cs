@@ -86,9 +86,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A C++ elaborated type specifier (class Foo): the kind and the type it names
 	/// (SourceExpression, a detail node).
 	/// </summary>
-	public class ElaboratedTypeReference : CodeElement {
+	public class ElaboratedTypeReference : TypeReferenceExpression {
 		private Expression _SourceExpression;
-		public ElaboratedTypeReference(ElaboratedKind elaboratedKind, Expression sourceExpression) {
+		public ElaboratedTypeReference(ElaboratedKind elaboratedKind, Expression sourceExpression)
+			: base(sourceExpression == null ? string.Empty : sourceExpression.Name) {
 			ElaboratedKind = elaboratedKind;
 			SourceExpression = sourceExpression;
 		}

@@ -121,6 +121,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ConstructorInitializer(InitializerTarget target) {
 			Target = target;
 		}
+		protected ConstructorInitializer() {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ConstructorInitializer; }
 		}

@@ -10,7 +10,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A full-tree expression.
 	/// </summary>
-	public abstract partial class Expression : LanguageElement {
+	public abstract partial class Expression : CodeElement {
 		public new Expression Clone() {
 			return (Expression)base.Clone();
 		}

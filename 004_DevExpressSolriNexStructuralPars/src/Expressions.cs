@@ -107,6 +107,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public object PrimitiveValue { get; set; }
 		/// <summary>
+		/// The value the literal stands for, as tests on it read it (PrimitiveValue).
+		/// </summary>
+		public object TestValue {
+			get { return PrimitiveValue; }
+		}
+		/// <summary>
 		/// The literal is null (Nothing).
 		/// </summary>
 		public bool IsNullLiteral {
@@ -423,13 +429,27 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// Condition ? TrueExpression : FalseExpression: the three are the detail nodes, in that order.
 	/// </summary>
 	public class ConditionalExpression : Expression {
+		private Expression _Condition;
+		private Expression _TrueExpression;
+		private Expression _FalseExpression;
 		public ConditionalExpression(Expression condition, Expression trueExpression, Expression falseExpression) {
+			_Condition = condition;
+			_TrueExpression = trueExpression;
+			_FalseExpression = falseExpression;
 			AddDetailNode(condition);
 			AddDetailNode(trueExpression);
 			AddDetailNode(falseExpression);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ConditionalExpression; }
+		}
+		public Expression Condition { get { return _Condition; } }
+		public Expression TrueExpression { get { return _TrueExpression; } }
+		public Expression FalseExpression { get { return _FalseExpression; } }
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Condition = Replaced(_Condition, oldNode, newNode);
+			_TrueExpression = Replaced(_TrueExpression, oldNode, newNode);
+			_FalseExpression = Replaced(_FalseExpression, oldNode, newNode);
 		}
 	}
 	/// <summary>

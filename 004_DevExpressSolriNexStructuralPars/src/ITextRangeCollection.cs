@@ -5,5 +5,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public interface ITextRangeCollection : System.Collections.IEnumerable {
 		int Count { get; }
 		TextRange this[int index] { get; }
+		int IndexOf(TextRange range);
 	}
 }

@@ -156,6 +156,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool HasImplicitVariable {
 			get { return ImplicitVariable != null; }
 		}
+		private ConstructorInitializer _Initializer;
+		/// <summary>
+		/// A constructor's : base(...) or : this(...), or C++'s member initializer list
+		/// (ComplexConstructorInitializer); a detail node.
+		/// </summary>
+		public ConstructorInitializer Initializer {
+			get { return _Initializer; }
+			set { SetDetail(ref _Initializer, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Initializer = Replaced(_Initializer, oldNode, newNode);
+		}
 	}
 	public class TypeDeclaration : Member {
 		private TypeReferenceExpression _PrimaryAncestorType;
@@ -403,25 +416,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A variable whose type comes from its initializer (var x = Expression).
 	/// </summary>
-	public class ImplicitVariable : Variable {
-		private Expression _Expression;
-		public ImplicitVariable(string name, Expression expression) {
-			Name = name;
-			Expression = expression;
+	public class ImplicitVariable : InitializedVariable {
+		public ImplicitVariable(string name, Expression expression)
+			: base(name, expression) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ImplicitVariable; }
 		}
 		public override bool IsImplicit {
 			get { return true; }
-		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			base.OnNodeReplaced(oldNode, newNode);
-			_Expression = Replaced(_Expression, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -481,6 +484,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda parameter given without a type (x => ...); its type may be set once inferred.
 	/// </summary>
+	/// <summary>
+	/// The parameter an extension method extends its type by (this T x).
+	/// </summary>
+	public class ExtensionMethodParam : Param {
+		public ExtensionMethodParam(string type, string name)
+			: base(type, name) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ExtensionMethodParam; }
+		}
+	}
 	public class LambdaImplicitlyTypedParam : Param {
 		public LambdaImplicitlyTypedParam(string name)
 			: base(name) {

@@ -328,13 +328,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class AggregateExpression : QueryClause {
 		private ExpressionCollection _InExpressions = new ExpressionCollection();
-		private LanguageElementCollection _QueryOperators = new LanguageElementCollection();
+		private ExpressionCollection _QueryOperators = new ExpressionCollection();
 		private LanguageElementCollection _IntoElements = new LanguageElementCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AggregateExpression; }
 		}
 		public ExpressionCollection InExpressions { get { return _InExpressions; } }
-		public LanguageElementCollection QueryOperators { get { return _QueryOperators; } }
+		public ExpressionCollection QueryOperators { get { return _QueryOperators; } }
 		public LanguageElementCollection IntoElements { get { return _IntoElements; } }
 		public void AddInExpressions(ExpressionCollection inExpressions) {
 			AddDetailNodes(_InExpressions, inExpressions);

@@ -4,7 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// its condition or header expression as its first detail node and the statements of its block
 	/// as its nodes.
 	/// </summary>
-	public abstract class Statement : LanguageElement, IStatement {
+	public abstract class Statement : CodeElement, IStatement {
 		/// <summary>
 		/// The statement an expression written as a statement stands for: a call, an assignment, or
 		/// the expression itself (x++;). Null for null.
@@ -269,7 +269,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class For : DelimiterCapableBlock {
 		private NodeList _Initializers = new NodeList();
 		private Expression _Condition;
-		private NodeList _Incrementors = new NodeList();
+		private LanguageElementCollection _Incrementors = new LanguageElementCollection();
 		private NodeList _NextExpressionList = new NodeList();
 		private Expression _ToExpression;
 		private Expression _StepExpression;
@@ -283,7 +283,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Condition; }
 			set { SetDetail(ref _Condition, value); }
 		}
-		public NodeList Incrementors {
+		public LanguageElementCollection Incrementors {
 			get { return _Incrementors; }
 		}
 		/// <summary>
@@ -418,13 +418,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call as a statement: the method reference, then the arguments, as nodes.
 	/// </summary>
-	public class MethodCall : Statement {
+	public class MethodCall : DelimiterCapableBlock {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		private Expression _Source;
 		public MethodCall() {
 		}
 		public MethodCall(Expression source) {
 			Source = source;
+		}
+		/// <summary>
+		/// What is called (the method reference); the first node. Qualifier names it too.
+		/// </summary>
+		public Expression Qualifier {
+			get { return Source; }
 		}
 		/// <summary>
 		/// What is called (the method reference); the first node.

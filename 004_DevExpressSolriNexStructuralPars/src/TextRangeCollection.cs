@@ -16,6 +16,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return (TextRange)base[index]; }
 			set { base[index] = value; }
 		}
+		/// <summary>
+		/// The position of an equal range; -1 when there is none.
+		/// </summary>
+		public int IndexOf(TextRange range) {
+			return base.IndexOf(range);
+		}
 		public CollectionType CollectionType {
 			get { return CollectionType.TextRangeCollection; }
 		}
