@@ -6,6 +6,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class BaseElement {
 		public abstract BaseElement Clone(ElementCloneOptions options);
+		/// <summary>
+		/// The element's children, and the parts it is made of (its detail nodes).
+		/// </summary>
+		public abstract NodeList Nodes { get; }
+		public abstract NodeList DetailNodes { get; }
 		protected virtual void CloneDataFrom(BaseElement source, ElementCloneOptions options) {
 		}
 	}

@@ -82,6 +82,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set { _IsDefaultVisibility = value; }
 		}
 		/// <summary>
+		/// Declared Overloads (Visual Basic).
+		/// </summary>
+		public bool IsOverloads { get; set; }
+		/// <summary>
 		/// The body is written between delimiters of its own ({ } or End ...).
 		/// </summary>
 		public bool HasDelimitedBlock {

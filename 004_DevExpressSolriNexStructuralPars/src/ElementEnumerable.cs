@@ -24,6 +24,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ElementEnumerable(LanguageElement start, LanguageElementType[] elementTypes, bool recursive)
 			: this(start, new ElementTypeFilter(elementTypes), recursive) {
 		}
+		public ElementEnumerable(LanguageElement start, LanguageElementType firstType, LanguageElementType secondType, bool recursive)
+			: this(start, new LanguageElementType[] { firstType, secondType }, recursive) {
+		}
 		public ElementEnumerable(LanguageElement start, LanguageElementType elementType, bool recursive)
 			: this(start, new LanguageElementType[] { elementType }, recursive) {
 		}

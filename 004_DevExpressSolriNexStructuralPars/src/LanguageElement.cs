@@ -28,14 +28,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set { _Name = value; }
 		}
 		public LanguageElement Parent { get { return _Parent; } }
-		public NodeList Nodes {
+		public override NodeList Nodes {
 			get {
 				if(_Nodes == null)
 					_Nodes = new NodeList();
 				return _Nodes;
 			}
 		}
-		public NodeList DetailNodes {
+		public override NodeList DetailNodes {
 			get {
 				if(_DetailNodes == null)
 					_DetailNodes = new NodeList();
@@ -288,12 +288,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// Starts at Parent, so the element itself never matches.
 		/// </summary>
-		public IElement GetParent(LanguageElementType type, params LanguageElementType[] types) {
+		public LanguageElement GetParent(LanguageElementType type, params LanguageElementType[] types) {
 			for(LanguageElement result = _Parent; result != null; result = result._Parent) {
 				if(result.ElementType == type || System.Array.IndexOf(types, result.ElementType) >= 0)
 					return result;
 			}
 			return null;
+		}
+		IElement IElement.GetParent(LanguageElementType type, params LanguageElementType[] types) {
+			return GetParent(type, types);
 		}
 		public IElement GetParentStatementOrVariable() {
 			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
@@ -360,6 +363,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(index < 0 || index >= _Parent._Nodes.Count)
 				return null;
 			return (LanguageElement)_Parent._Nodes[index];
+		}
+		/// <summary>
+		/// Where the element is declared, as its full name gives it (Namespace.Type.Member).
+		/// </summary>
+		public string Location {
+			get { return FullName; }
 		}
 		public string FullName {
 			get {

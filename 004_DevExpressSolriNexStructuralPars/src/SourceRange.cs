@@ -20,8 +20,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange(int line, int offset)
 			: this(new SourcePoint(line, offset), new SourcePoint(line, offset)) {
 		}
-		public SourcePoint Start { get { return _Start; } }
-		public SourcePoint End { get { return _End; } }
+		public SourcePoint Start { get { return _Start; } set { _Start = value; } }
+		public SourcePoint End { get { return _End; } set { _End = value; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
 		/// <summary>
 		/// True when range lies inside this range, ends included.
