@@ -9,6 +9,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The element's children, and the parts it is made of (its detail nodes).
 		/// </summary>
+		public abstract string Name { get; set; }
 		public abstract NodeList Nodes { get; }
 		public abstract NodeList DetailNodes { get; }
 		protected virtual void CloneDataFrom(BaseElement source, ElementCloneOptions options) {

@@ -5,10 +5,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// Accepts the elements of a class or interface, or of the element types given.
 	/// </summary>
 	public class ElementTypeFilter : ElementFilterBase {
-		private readonly Type _Type;
+		private readonly Type[] _Types;
 		private readonly LanguageElementType[] _ElementTypes;
-		public ElementTypeFilter(Type type) {
-			_Type = type;
+		/// <summary>
+		/// The elements of any of the classes or interfaces given.
+		/// </summary>
+		public ElementTypeFilter(params Type[] types) {
+			_Types = types;
 		}
 		public ElementTypeFilter(params LanguageElementType[] elementTypes) {
 			_ElementTypes = elementTypes;
@@ -16,8 +19,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override bool Apply(IElement element) {
 			if(element == null)
 				return false;
-			if(_Type != null)
-				return _Type.IsInstanceOfType(element);
+			if(_Types != null) {
+				foreach(Type type in _Types)
+					if(type != null && type.IsInstanceOfType(element))
+						return true;
+				return false;
+			}
 			return _ElementTypes != null && Array.IndexOf(_ElementTypes, element.ElementType) >= 0;
 		}
 	}

@@ -23,7 +23,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public virtual int GetImageIndex() {
 			return -1;
 		}
-		public virtual string Name {
+		public override string Name {
 			get { return _Name; }
 			set { _Name = value; }
 		}

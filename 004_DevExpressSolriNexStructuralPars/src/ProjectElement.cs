@@ -2568,7 +2568,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return false;
 			}
 		}
-		private Property GetCLRSupportProperty() {
+		private EnvDTE.Property GetCLRSupportProperty() {
 			// The solution service is used whenever it exists, even when SupportsCLRSettings is
 			// false.
 			if(!this.SupportsCLRSettings && !ParserServices.HasSolutionService)
@@ -2600,7 +2600,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 					return null;
 
 				for(int i = 1; i <= properties.Count; i++) {
-					Property property = properties.Item(i);
+					EnvDTE.Property property = properties.Item(i);
 					if(property != null && property.Name == propertyName)
 						return property.Value as string;
 				}
@@ -2615,7 +2615,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		private void UpdateCLRSupportType() {
 			CLRSupportType type = CLRSupportType.None;
 
-			Property property = GetCLRSupportProperty();
+			EnvDTE.Property property = GetCLRSupportProperty();
 			if(property == null) {
 				this._CLRSupport = type;
 				return;
@@ -2631,7 +2631,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public CLRSupportType CLRSupport {
 			get { return this._CLRSupport; }
 			set {
-				Property property = GetCLRSupportProperty();
+				EnvDTE.Property property = GetCLRSupportProperty();
 				if(property == null)
 					return;
 

@@ -4,6 +4,18 @@ using DevExpress.SolriNex.StructuralParser.CodeAnalysis;
 namespace DevExpress.SolriNex.StructuralParser {
 	public partial class ResolvingCache {
 		readonly Dictionary<object, List<LambdaExpressionInfo>> _ActivatedLambdas = new Dictionary<object, List<LambdaExpressionInfo>>(IdentityComparer.Instance);
+		readonly Dictionary<object, IElement> _LambdaReturnTypes = new Dictionary<object, IElement>(IdentityComparer.Instance);
+
+		/// <summary>
+		/// The type a lambda's returned expression was resolved to in this resolve; null when it
+		/// was not resolved yet.
+		/// </summary>
+		public IElement GetLambdaReturnType(IExpression returnExpression) {
+			return Get(_LambdaReturnTypes, returnExpression);
+		}
+		public void AddLambdaReturnType(IExpression returnExpression, IElement type) {
+			Add(_LambdaReturnTypes, returnExpression, type);
+		}
 
 		/// <summary>
 		/// The lambda as activated before for the same parameter types; null when it was not.

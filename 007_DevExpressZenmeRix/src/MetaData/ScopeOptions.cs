@@ -19,5 +19,10 @@ namespace DevExpress.ZenmeRix.MetaData {
 		LoadInvalidTypes = 2 | LoadPrivateElements,
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		LoadMethodBodies = 32,
+		/// <summary>
+		/// Array types are loaded even where the scope would leave them to be made on demand.
+		/// </summary>
+		[EditorBrowsable(EditorBrowsableState.Never)]
+		AlwaysLoadArrayTypes = 64,
 	}
 }
