@@ -10,5 +10,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		ParamArray,
 		Params,
 		Ref,
+		/// <summary>
+		/// The direction of a parameter or argument that names none: by value.
+		/// </summary>
+		adDefault = In,
 	}
 }

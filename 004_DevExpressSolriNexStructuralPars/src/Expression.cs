@@ -15,6 +15,24 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return (Expression)base.Clone();
 		}
 		/// <summary>
+		/// This expression and every expression within it, outer ones first.
+		/// </summary>
+		public System.Collections.Generic.IEnumerable<Expression> AllExpressions {
+			get {
+				System.Collections.Generic.Stack<LanguageElement> pending = new System.Collections.Generic.Stack<LanguageElement>();
+				pending.Push(this);
+				while(pending.Count > 0) {
+					LanguageElement element = pending.Pop();
+					if(element is Expression)
+						yield return (Expression)element;
+					for(int i = element.NodeCount - 1; i >= 0; i--)
+						pending.Push((LanguageElement)element.Nodes[i]);
+					for(int i = element.DetailNodeCount - 1; i >= 0; i--)
+						pending.Push((LanguageElement)element.DetailNodes[i]);
+				}
+			}
+		}
+		/// <summary>
 		/// The position of this expression among the arguments of the call it is passed to; -1
 		/// when it is not an argument.
 		/// </summary>

@@ -234,15 +234,29 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Operator; }
 		}
 		public override BinaryOperatorType BinaryOperator {
-			get {
-				switch(_Operator) {
-					case RelationalOperator.Equality: return BinaryOperatorType.ValueEquality;
-					case RelationalOperator.Inequality: return BinaryOperatorType.ValueInequality;
-					case RelationalOperator.LessThan: return BinaryOperatorType.LessThan;
-					case RelationalOperator.LessOrEqual: return BinaryOperatorType.LessThanOrEqual;
-					case RelationalOperator.GreaterThan: return BinaryOperatorType.GreaterThan;
-					default: return BinaryOperatorType.GreaterThanOrEqual;
-				}
+			get { return GetBinaryOperatorType(_Operator); }
+		}
+		public static BinaryOperatorType GetBinaryOperatorType(RelationalOperator relationalOperator) {
+			switch(relationalOperator) {
+				case RelationalOperator.Equality: return BinaryOperatorType.ValueEquality;
+				case RelationalOperator.Inequality: return BinaryOperatorType.ValueInequality;
+				case RelationalOperator.LessThan: return BinaryOperatorType.LessThan;
+				case RelationalOperator.LessOrEqual: return BinaryOperatorType.LessThanOrEqual;
+				case RelationalOperator.GreaterThan: return BinaryOperatorType.GreaterThan;
+				default: return BinaryOperatorType.GreaterThanOrEqual;
+			}
+		}
+		/// <summary>
+		/// The comparison a binary operator makes; Equality for an operator that compares nothing.
+		/// </summary>
+		public static RelationalOperator GetRelationalOperatorType(BinaryOperatorType binaryOperator) {
+			switch(binaryOperator) {
+				case BinaryOperatorType.ValueInequality: return RelationalOperator.Inequality;
+				case BinaryOperatorType.LessThan: return RelationalOperator.LessThan;
+				case BinaryOperatorType.LessThanOrEqual: return RelationalOperator.LessOrEqual;
+				case BinaryOperatorType.GreaterThan: return RelationalOperator.GreaterThan;
+				case BinaryOperatorType.GreaterThanOrEqual: return RelationalOperator.GreaterOrEqual;
+				default: return RelationalOperator.Equality;
 			}
 		}
 	}

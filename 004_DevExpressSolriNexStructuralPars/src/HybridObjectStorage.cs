@@ -55,6 +55,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(object key) {
 			return key != null && _Items.ContainsKey(key);
 		}
+		/// <summary>
+		/// The values stored, in no order.
+		/// </summary>
+		public System.Collections.Generic.IEnumerable<object> GetValues() {
+			foreach(object value in _Items.Values)
+				yield return value;
+		}
 		public bool ContainsKey(object key) {
 			return Contains(key);
 		}

@@ -156,6 +156,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool HasImplicitVariable {
 			get { return ImplicitVariable != null; }
 		}
+		const string STR_ExtensionAttribute = "Extension";
+		/// <summary>
+		/// A method is an extension method when it is static and either its first parameter
+		/// extends a type (this T x) or it carries the Extension attribute (Basic's
+		/// &lt;Extension()&gt;). The resolver may be null: the attribute is then known by name.
+		/// </summary>
+		public static bool CheckExtensionMethod(ISourceTreeResolver resolver, IMethodElement method) {
+			if(method == null || !method.IsStatic || method.Parameters == null || method.Parameters.Count == 0)
+				return false;
+			if(method.Parameters[0] is IExtensionMethodParam)
+				return true;
+			IAttributeElementCollection attributes = method.Attributes;
+			if(attributes == null)
+				return false;
+			for(int i = 0; i < attributes.Count; i++) {
+				IAttributeElement attribute = attributes[i];
+				string name = attribute == null ? null : attribute.Name;
+				if(name == null)
+					continue;
+				int dot = name.LastIndexOf('.');
+				if(dot >= 0)
+					name = name.Substring(dot + 1);
+				if(name == STR_ExtensionAttribute || name == STR_ExtensionAttribute + "Attribute")
+					return true;
+			}
+			return false;
+		}
 		private ConstructorInitializer _Initializer;
 		/// <summary>
 		/// A constructor's : base(...) or : this(...), or C++'s member initializer list

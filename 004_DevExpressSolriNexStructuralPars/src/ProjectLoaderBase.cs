@@ -105,7 +105,7 @@ namespace DevExpress.SolriNex.StructuralParser{
                 if (projectProperties == null)
                     return;
 
-                Property property = projectProperties.Item("TargetFramework");
+                EnvDTE.Property property = projectProperties.Item("TargetFramework");
                 if (property == null)
                     return;
                 // The cast assumes the property holds a uint. Any other boxed type throws here,

@@ -7,10 +7,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ReferenceFilter(SourceRange range) {
 			_Range = range;
 		}
+		/// <summary>
+		/// A this or base reference was met in the range (the code there needs an instance).
+		/// </summary>
+		public bool HasThisOrBaseReferences { get; private set; }
 		public override bool Apply(IElement element) {
-			if (!(element is ReferenceExpressionBase || element is IReferenceExpression))
+			if (!(element is ReferenceExpressionBase || element is IReferenceExpression || element is IThisReferenceExpression || element is IBaseReferenceExpression))
 				return false;
-			return _Range.Contains((SourceRange)element.FirstRange);
+			if (!_Range.Contains((SourceRange)element.FirstRange))
+				return false;
+			if (element is ThisReferenceExpression || element is BaseReferenceExpression || element is IThisReferenceExpression || element is IBaseReferenceExpression)
+				HasThisOrBaseReferences = true;
+			return true;
 		}
 	}
 }

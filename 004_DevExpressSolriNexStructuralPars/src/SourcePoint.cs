@@ -11,6 +11,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Line = line;
 			_Offset = offset;
 		}
+		/// <summary>
+		/// Moves the point to the line and offset given.
+		/// </summary>
+		public void Set(int line, int offset) {
+			_Line = line;
+			_Offset = offset;
+		}
 		public int Line { get { return _Line; } }
 		public int Offset { get { return _Offset; } }
 		public bool IsEmpty { get { return _Line == 0 && _Offset == 0; } }

@@ -11,6 +11,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Start = start;
 			_End = end;
 		}
+		public SourceRange(SourceRange range)
+			: this(range.Start, range.End) {
+		}
 		public SourceRange(int startLine, int startOffset, int endLine, int endOffset)
 			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
 		}

@@ -20,6 +20,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The same range as a range of a file's source (an element's name range).
 		/// </summary>
+		public SourceRange ToSourceRange() {
+			return this;
+		}
+		public TextRange Clone() {
+			return new TextRange(_Start, _End);
+		}
 		public static implicit operator SourceRange(TextRange range) {
 			return new SourceRange(range._Start, range._End);
 		}

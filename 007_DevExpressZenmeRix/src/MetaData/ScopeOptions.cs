@@ -10,6 +10,10 @@ namespace DevExpress.ZenmeRix.MetaData {
 		/// None loads only the basic metadata.
 		/// </summary>
 		None = 0,
+		/// <summary>
+		/// Default is how a reference is opened when nothing else is asked: the basic metadata.
+		/// </summary>
+		Default = None,
 		LoadAssemblyReferences = 1,
 		OpenLocal = 2,
 		LoadInternalElements = 4,
