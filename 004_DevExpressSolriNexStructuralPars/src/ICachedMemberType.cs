@@ -4,7 +4,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// <summary>
     /// A type whose member list can be released from memory and loaded again from the cache.
     /// </summary>
-    public interface ICachedMemberType {
+    public interface ICachedMemberType : IElement {
         bool MembersAreReleased { get; }
         TypeMembersManager MembersManager { get; }
         bool CanReleaseMembers();

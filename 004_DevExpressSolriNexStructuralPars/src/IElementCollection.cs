@@ -39,6 +39,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public System.Collections.Generic.IEnumerable<IElement> GetEnumerable() {
 			return this;
 		}
+		/// <summary>
+		/// The first element of the list whose full name is the one given; null when none is.
+		/// </summary>
+		public IElement FindElementByFullName(string fullName, bool caseSensitive) {
+			if(fullName == null)
+				return null;
+			System.StringComparison comparison = caseSensitive ? System.StringComparison.Ordinal : System.StringComparison.OrdinalIgnoreCase;
+			for(int i = 0; i < Count; i++) {
+				IElement element = this[i];
+				if(element != null && string.Equals(element.FullName, fullName, comparison))
+					return element;
+			}
+			return null;
+		}
 		public CollectionType CollectionType {
 			get { return CollectionType.IElementCollection; }
 		}
