@@ -1,8 +1,5 @@
 using System;
 using System.Collections;
-using DevExpress.SolriNex.Serialization;
-using DevExpress.Parser.SymbolIndex;
-using DevExpress.Xml;
 
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>

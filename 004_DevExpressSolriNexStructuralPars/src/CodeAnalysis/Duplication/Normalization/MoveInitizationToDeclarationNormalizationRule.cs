@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using DevExpress.LanguageServices;
 using DevExpress.ZenmeRix.Common;
 
 namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication.Normalization {
