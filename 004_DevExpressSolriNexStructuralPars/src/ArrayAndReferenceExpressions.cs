@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// this (Me in Visual Basic): the instance a member runs on.
 	/// </summary>
-	public class ThisReferenceExpression : ReferenceExpressionBase {
+	public partial class ThisReferenceExpression : ReferenceExpressionBase {
 		public ThisReferenceExpression()
 			: this("this") {
 		}
@@ -91,6 +91,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class ArrayInitializerExpression : Expression {
 		private ExpressionCollection _Initializers = new ExpressionCollection();
+		public ArrayInitializerExpression() {
+		}
+		public ArrayInitializerExpression(ExpressionCollection initializers) {
+			AddInitializers(initializers);
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ArrayInitializerExpression; }
 		}
@@ -110,6 +115,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// new BaseType[Dimensions] Initializer.
 	/// </summary>
+	/// <summary>
+	/// gcnew array&lt;T&gt;(n) (C++/CLI): an array of the managed heap.
+	/// </summary>
+	public class ManagedArrayCreateExpression : ArrayCreateExpression {
+		public ManagedArrayCreateExpression(TypeReferenceExpression baseType, ExpressionCollection dimensions, ArrayInitializerExpression initializer)
+			: base(baseType, dimensions, initializer) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ManagedArrayCreateExpression; }
+		}
+	}
 	public class ArrayCreateExpression : Expression {
 		private TypeReferenceExpression _BaseType;
 		private ExpressionCollection _Dimensions = new ExpressionCollection();

@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A comment: its text is its name; StartPos and EndPos are its character positions in the
 	/// file, its range gives the lines and offsets.
 	/// </summary>
-	public class Comment : LanguageElement {
+	public class Comment : SupportElement {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Comment; }
 		}
@@ -20,6 +20,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class XmlDocComment : Comment {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.XmlDocComment; }
+		}
+		/// <summary>
+		/// The comment's elements and text, in order.
+		/// </summary>
+		public System.Collections.IEnumerator GetEnumerator() {
+			return Nodes.GetEnumerator();
 		}
 	}
 	public class CommentCollection : LanguageElementCollectionBase {

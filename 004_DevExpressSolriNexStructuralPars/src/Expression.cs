@@ -10,9 +10,27 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A full-tree expression.
 	/// </summary>
-	public abstract class Expression : LanguageElement {
+	public abstract partial class Expression : CodeElement {
 		public new Expression Clone() {
 			return (Expression)base.Clone();
+		}
+		/// <summary>
+		/// This expression and every expression within it, outer ones first.
+		/// </summary>
+		public System.Collections.Generic.IEnumerable<Expression> AllExpressions {
+			get {
+				System.Collections.Generic.Stack<LanguageElement> pending = new System.Collections.Generic.Stack<LanguageElement>();
+				pending.Push(this);
+				while(pending.Count > 0) {
+					LanguageElement element = pending.Pop();
+					if(element is Expression)
+						yield return (Expression)element;
+					for(int i = element.NodeCount - 1; i >= 0; i--)
+						pending.Push((LanguageElement)element.Nodes[i]);
+					for(int i = element.DetailNodeCount - 1; i >= 0; i--)
+						pending.Push((LanguageElement)element.DetailNodes[i]);
+				}
+			}
 		}
 		/// <summary>
 		/// The position of this expression among the arguments of the call it is passed to; -1
@@ -31,7 +49,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A list of expressions (arguments, in-expressions, initializers).
 	/// </summary>
-	public class ExpressionCollection : LanguageElementCollectionBase {
+	public partial class ExpressionCollection : LanguageElementCollectionBase {
 		protected override NodeList CreateInstance() {
 			return new ExpressionCollection();
 		}

@@ -55,6 +55,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Arguments.Add(argument);
 			AddNode(argument);
 		}
+		public void AddArguments(ExpressionCollection arguments) {
+			if(arguments == null)
+				return;
+			foreach(Expression argument in arguments)
+				AddArgument(argument);
+		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);
 		}
@@ -101,6 +107,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public object PrimitiveValue { get; set; }
 		/// <summary>
+		/// The value the literal stands for, as tests on it read it (PrimitiveValue).
+		/// </summary>
+		public object TestValue {
+			get { return PrimitiveValue; }
+		}
+		/// <summary>
 		/// The literal is null (Nothing).
 		/// </summary>
 		public bool IsNullLiteral {
@@ -129,13 +141,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// An expression of two operands, kept as detail nodes.
 	/// </summary>
-	public abstract class BinaryOperatorExpression : Expression {
+	public class BinaryOperatorExpression : Expression {
 		private Expression _LeftSide;
 		private Expression _RightSide;
-		protected BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
+		public BinaryOperatorExpression(Expression leftSide, Expression rightSide) {
 			LeftSide = leftSide;
 			RightSide = rightSide;
 		}
+		public BinaryOperatorExpression(Expression leftSide, BinaryOperatorType binaryOperator, Expression rightSide)
+			: this(leftSide, rightSide) {
+			BinaryOperator = binaryOperator;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.BinaryOperatorExpression; }
+		}
+		/// <summary>
+		/// The operator (a + b: Add); the kinds of operation that keep an operator of their own
+		/// (comparisons, logical operations) give the binary operator of the same meaning.
+		/// </summary>
+		public virtual BinaryOperatorType BinaryOperator { get; set; }
 		/// <summary>
 		/// The operator a type overloads for the binary operator; Unknown when it cannot.
 		/// </summary>
@@ -246,6 +270,32 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public RelationalOperator RelationalOperator {
 			get { return _Operator; }
 		}
+		public override BinaryOperatorType BinaryOperator {
+			get { return GetBinaryOperatorType(_Operator); }
+		}
+		public static BinaryOperatorType GetBinaryOperatorType(RelationalOperator relationalOperator) {
+			switch(relationalOperator) {
+				case RelationalOperator.Equality: return BinaryOperatorType.ValueEquality;
+				case RelationalOperator.Inequality: return BinaryOperatorType.ValueInequality;
+				case RelationalOperator.LessThan: return BinaryOperatorType.LessThan;
+				case RelationalOperator.LessOrEqual: return BinaryOperatorType.LessThanOrEqual;
+				case RelationalOperator.GreaterThan: return BinaryOperatorType.GreaterThan;
+				default: return BinaryOperatorType.GreaterThanOrEqual;
+			}
+		}
+		/// <summary>
+		/// The comparison a binary operator makes; Equality for an operator that compares nothing.
+		/// </summary>
+		public static RelationalOperator GetRelationalOperatorType(BinaryOperatorType binaryOperator) {
+			switch(binaryOperator) {
+				case BinaryOperatorType.ValueInequality: return RelationalOperator.Inequality;
+				case BinaryOperatorType.LessThan: return RelationalOperator.LessThan;
+				case BinaryOperatorType.LessThanOrEqual: return RelationalOperator.LessOrEqual;
+				case BinaryOperatorType.GreaterThan: return RelationalOperator.GreaterThan;
+				case BinaryOperatorType.GreaterThanOrEqual: return RelationalOperator.GreaterOrEqual;
+				default: return RelationalOperator.Equality;
+			}
+		}
 	}
 	/// <summary>
 	/// The key comparison of a join (outer equals inner).
@@ -264,8 +314,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class ObjectCreationExpression : Expression {
 		private TypeReferenceExpression _ObjectType;
 		private ObjectInitializerExpression _ObjectInitializer;
+		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public ObjectCreationExpression(TypeReferenceExpression objectType) {
 			ObjectType = objectType;
+		}
+		/// <summary>
+		/// The arguments passed to the constructor; detail nodes.
+		/// </summary>
+		public ExpressionCollection Arguments {
+			get { return _Arguments; }
+		}
+		public void AddArguments(ExpressionCollection arguments) {
+			AddDetailNodes(_Arguments, arguments);
+		}
+		protected override void CopyLists() {
+			_Arguments = CopyList(_Arguments);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ObjectCreationExpression; }
@@ -284,6 +347,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			_ObjectType = Replaced(_ObjectType, oldNode, newNode);
 			_ObjectInitializer = Replaced(_ObjectInitializer, oldNode, newNode);
+			ReplaceInList(_Arguments, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -316,6 +380,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public class MemberInitializerExpression : Expression {
 		private Expression _Value;
+		public MemberInitializerExpression() {
+		}
+		/// <summary>
+		/// Name = value in an object initializer.
+		/// </summary>
+		public MemberInitializerExpression(string name, Expression value) {
+			Name = name;
+			Value = value;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MemberInitializerExpression; }
 		}
@@ -330,7 +403,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda or anonymous method with its parameters.
 	/// </summary>
-	public interface ILambdaExpression : IElement {
+	public partial interface ILambdaExpression : IElement {
 		IParameterElementCollection Parameters { get; }
 	}
 	/// <summary>
@@ -339,8 +412,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// delegate (parameters) { nodes }: the parameters are detail nodes, the body its nodes.
 	/// </summary>
-	public class AnonymousMethodExpression : Expression {
+	public partial class AnonymousMethodExpression : Expression {
 		private LanguageElementCollection _Parameters = new LanguageElementCollection();
+		/// <summary>
+		/// The parameters as parameter elements.
+		/// </summary>
+		protected ParameterCollection GetParameterElements() {
+			ParameterCollection result = new ParameterCollection();
+			foreach(LanguageElement parameter in _Parameters)
+				if(parameter is Param)
+					result.Add(parameter);
+			return result;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AnonymousMethodExpression; }
 		}
@@ -357,47 +440,67 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_Parameters, oldNode, newNode);
 		}
 	}
-	public abstract class LambdaExpression : Expression, ILambdaExpression {
-		private ParameterCollection _Parameters = new ParameterCollection();
+	public partial class LambdaExpression : AnonymousMethodExpression, ILambdaExpression {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LambdaExpression; }
 		}
-		public ParameterCollection Parameters {
-			get { return _Parameters; }
-		}
 		IParameterElementCollection ILambdaExpression.Parameters {
-			get { return _Parameters; }
+			get { return GetParameterElements(); }
 		}
 		public int ParameterCount {
-			get { return _Parameters.Count; }
+			get { return Parameters.Count; }
 		}
 		public void AddParameter(Param parameter) {
-			_Parameters.Add(parameter);
-			AddDetailNode(parameter);
-		}
-		protected override void CopyLists() {
-			_Parameters = CopyList(_Parameters);
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			ReplaceInList(_Parameters, oldNode, newNode);
+			LanguageElementCollection parameters = new LanguageElementCollection();
+			parameters.Add(parameter);
+			AddParameters(parameters);
 		}
 	}
 	/// <summary>
-	/// A lambda with an expression body (x => x.Price).
+	/// A lambda with an expression body (x => x.Price), or a typed lambda function (Basic's
+	/// Function(x) x.Price As Decimal): the type is a detail node.
 	/// </summary>
 	public class LambdaFunctionExpression : LambdaExpression {
+		private TypeReferenceExpression _Type;
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.LambdaFunctionExpression; }
+		}
+		public TypeReferenceExpression Type {
+			get { return _Type; }
+		}
+		public void SetType(TypeReferenceExpression type) {
+			SetDetail(ref _Type, type);
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Type = Replaced(_Type, oldNode, newNode);
+		}
 	}
 	/// <summary>
 	/// Condition ? TrueExpression : FalseExpression: the three are the detail nodes, in that order.
 	/// </summary>
 	public class ConditionalExpression : Expression {
+		private Expression _Condition;
+		private Expression _TrueExpression;
+		private Expression _FalseExpression;
 		public ConditionalExpression(Expression condition, Expression trueExpression, Expression falseExpression) {
+			_Condition = condition;
+			_TrueExpression = trueExpression;
+			_FalseExpression = falseExpression;
 			AddDetailNode(condition);
 			AddDetailNode(trueExpression);
 			AddDetailNode(falseExpression);
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ConditionalExpression; }
+		}
+		public Expression Condition { get { return _Condition; } }
+		public Expression TrueExpression { get { return _TrueExpression; } }
+		public Expression FalseExpression { get { return _FalseExpression; } }
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Condition = Replaced(_Condition, oldNode, newNode);
+			_TrueExpression = Replaced(_TrueExpression, oldNode, newNode);
+			_FalseExpression = Replaced(_FalseExpression, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -407,6 +510,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public AssignmentExpression(Expression leftSide, Expression rightSide)
 			: base(leftSide, rightSide) {
 		}
+		/// <summary>
+		/// LeftSide op RightSide with the operator as written (=, +=, ...); empty when the
+		/// operator is set as AssignmentOperator.
+		/// </summary>
+		public AssignmentExpression(Expression leftSide, string operatorText, Expression rightSide)
+			: base(leftSide, rightSide) {
+			OperatorText = operatorText;
+		}
+		public string OperatorText { get; set; }
+		public AssignmentOperatorType AssignmentOperator { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AssignmentExpression; }
 		}
@@ -502,6 +615,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryIncrement(Expression expression)
 			: base(expression, UnaryOperatorType.Increment) {
 		}
+		public UnaryIncrement(Expression expression, bool isPostOperator)
+			: base(UnaryOperatorType.Increment, expression, isPostOperator) {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryIncrement; }
 		}
@@ -513,6 +629,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public UnaryDecrement(Expression expression)
 			: base(expression, UnaryOperatorType.Decrement) {
 		}
+		public UnaryDecrement(Expression expression, bool isPostOperator)
+			: base(UnaryOperatorType.Decrement, expression, isPostOperator) {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.UnaryDecrement; }
 		}
@@ -521,8 +640,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// Name = Value among the arguments of an attribute.
 	/// </summary>
 	public class AttributeVariableInitializer : Expression {
+		private Expression _LeftSide;
+		private Expression _RightSide;
+		public AttributeVariableInitializer() {
+		}
+		/// <summary>
+		/// Name = value (Name := value in Basic) among an attribute's arguments.
+		/// </summary>
+		public AttributeVariableInitializer(Expression leftSide, string operatorText, Expression rightSide) {
+			LeftSide = leftSide;
+			OperatorText = operatorText;
+			RightSide = rightSide;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.AttributeVariableInitializer; }
+		}
+		public Expression LeftSide {
+			get { return _LeftSide; }
+			set { SetDetail(ref _LeftSide, value); }
+		}
+		public Expression RightSide {
+			get { return _RightSide; }
+			set { SetDetail(ref _RightSide, value); }
+		}
+		public string OperatorText { get; set; }
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_LeftSide = Replaced(_LeftSide, oldNode, newNode);
+			_RightSide = Replaced(_RightSide, oldNode, newNode);
 		}
 	}
 }

@@ -55,8 +55,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(object key) {
 			return key != null && _Items.ContainsKey(key);
 		}
+		/// <summary>
+		/// The values stored, in no order.
+		/// </summary>
+		public System.Collections.Generic.IEnumerable<object> GetValues() {
+			foreach(object value in _Items.Values)
+				yield return value;
+		}
 		public bool ContainsKey(object key) {
 			return Contains(key);
+		}
+		/// <summary>
+		/// A name is stored, spelled as given or, ignoring case, otherwise.
+		/// </summary>
+		public bool Contains(string key, bool ignoreCase) {
+			if(key == null)
+				return false;
+			return ignoreCase ? IgnoreCaseItems.Contains(IgnoreCaseKey(key)) : _Items.ContainsKey(key);
 		}
 		public object Get(string key) {
 			return Get(key, false);

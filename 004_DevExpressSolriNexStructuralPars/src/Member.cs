@@ -13,6 +13,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _MemberTypeReference; }
 			set { SetDetail(ref _MemberTypeReference, value); }
 		}
+		public void SetMemberTypeReference(TypeReferenceExpression type) {
+			MemberTypeReference = type;
+		}
 		/// <summary>
 		/// The name of the declared type; null when no type is given. Setting it sets the type
 		/// reference (null removes it).
@@ -173,6 +176,46 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool HasImplicitVariable {
 			get { return ImplicitVariable != null; }
 		}
+		const string STR_ExtensionAttribute = "Extension";
+		/// <summary>
+		/// A method is an extension method when it is static and either its first parameter
+		/// extends a type (this T x) or it carries the Extension attribute (Basic's
+		/// &lt;Extension()&gt;). The resolver may be null: the attribute is then known by name.
+		/// </summary>
+		public static bool CheckExtensionMethod(ISourceTreeResolver resolver, IMethodElement method) {
+			if(method == null || !method.IsStatic || method.Parameters == null || method.Parameters.Count == 0)
+				return false;
+			if(method.Parameters[0] is IExtensionMethodParam)
+				return true;
+			IAttributeElementCollection attributes = method.Attributes;
+			if(attributes == null)
+				return false;
+			for(int i = 0; i < attributes.Count; i++) {
+				IAttributeElement attribute = attributes[i];
+				string name = attribute == null ? null : attribute.Name;
+				if(name == null)
+					continue;
+				int dot = name.LastIndexOf('.');
+				if(dot >= 0)
+					name = name.Substring(dot + 1);
+				if(name == STR_ExtensionAttribute || name == STR_ExtensionAttribute + "Attribute")
+					return true;
+			}
+			return false;
+		}
+		private ConstructorInitializer _Initializer;
+		/// <summary>
+		/// A constructor's : base(...) or : this(...), or C++'s member initializer list
+		/// (ComplexConstructorInitializer); a detail node.
+		/// </summary>
+		public ConstructorInitializer Initializer {
+			get { return _Initializer; }
+			set { SetDetail(ref _Initializer, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_Initializer = Replaced(_Initializer, oldNode, newNode);
+		}
 	}
 	public class TypeDeclaration : Member {
 		private TypeReferenceExpression _PrimaryAncestorType;
@@ -239,8 +282,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The type is not written but taken from the initializer (var x = ...).
 		/// </summary>
 		public virtual bool IsImplicit {
-			get { return false; }
+			get { return _IsImplicit; }
+			set { _IsImplicit = value; }
 		}
+		private bool _IsImplicit;
 		/// <summary>
 		/// The variable that holds the value a function returns (a Visual Basic function's name).
 		/// </summary>
@@ -418,25 +463,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A variable whose type comes from its initializer (var x = Expression).
 	/// </summary>
-	public class ImplicitVariable : Variable {
-		private Expression _Expression;
-		public ImplicitVariable(string name, Expression expression) {
-			Name = name;
-			Expression = expression;
+	public class ImplicitVariable : InitializedVariable {
+		public ImplicitVariable(string name, Expression expression)
+			: base(name, expression) {
 		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ImplicitVariable; }
 		}
 		public override bool IsImplicit {
 			get { return true; }
-		}
-		public Expression Expression {
-			get { return _Expression; }
-			set { SetDetail(ref _Expression, value); }
-		}
-		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
-			base.OnNodeReplaced(oldNode, newNode);
-			_Expression = Replaced(_Expression, oldNode, newNode);
 		}
 	}
 	/// <summary>
@@ -496,6 +531,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A lambda parameter given without a type (x => ...); its type may be set once inferred.
 	/// </summary>
+	/// <summary>
+	/// The parameter an extension method extends its type by (this T x).
+	/// </summary>
+	public class ExtensionMethodParam : Param {
+		public ExtensionMethodParam(string type, string name)
+			: base(type, name) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ExtensionMethodParam; }
+		}
+	}
 	public class LambdaImplicitlyTypedParam : Param {
 		public LambdaImplicitlyTypedParam(string name)
 			: base(name) {

@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A reference by name, qualified or not: the qualifier (a.b: a) is the first node when set
 	/// through Qualifier.
 	/// </summary>
-	public abstract class ReferenceExpressionBase : Expression {
+	public abstract partial class ReferenceExpressionBase : Expression {
 		private Expression _Qualifier;
 		private TypeReferenceExpressionCollection _TypeArguments = new TypeReferenceExpressionCollection();
 		protected ReferenceExpressionBase() {
@@ -114,6 +114,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ElementReferenceExpression; }
 		}
+		/// <summary>
+		/// What the reference names is changed through it without being assigned: a member reached
+		/// through it is written to (x.Field = 1 changes x when x is a value).
+		/// </summary>
+		public bool IsIndirectlyModified {
+			get {
+				LanguageElement current = this;
+				for(ReferenceExpressionBase outer = Parent as ReferenceExpressionBase; outer != null && outer.Qualifier == current; outer = outer.Parent as ReferenceExpressionBase) {
+					if(outer.IsModified)
+						return true;
+					current = outer;
+				}
+				return false;
+			}
+		}
 	}
 	/// <summary>
 	/// A reference through a qualifier (qualifier.Name).
@@ -121,6 +136,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class QualifiedElementReference : ElementReferenceExpression {
 		public QualifiedElementReference(string name)
 			: base(name) {
+		}
+		public QualifiedElementReference(string name, SourceRange nameRange)
+			: base(name, nameRange) {
 		}
 		public QualifiedElementReference(Expression qualifier, string name, SourceRange nameRange)
 			: base(name, nameRange) {
@@ -137,6 +155,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public MethodReferenceExpression(Expression qualifier, string name)
 			: this(qualifier, name, SourceRange.Empty) {
 		}
+		public MethodReferenceExpression(string name, SourceRange nameRange)
+			: this(null, name, nameRange) {
+		}
 		public MethodReferenceExpression(Expression qualifier, string name, SourceRange nameRange)
 			: base(qualifier, name, nameRange) {
 		}
@@ -147,7 +168,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A reference to a type by its name.
 	/// </summary>
-	public class TypeReferenceExpression : ReferenceExpressionBase {
+	public partial class TypeReferenceExpression : ReferenceExpressionBase {
 		private TypeReferenceExpression _BaseType;
 		private ExpressionCollection _ArrayBounds = new ExpressionCollection();
 		public TypeReferenceExpression(string name)
@@ -155,6 +176,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public TypeReferenceExpression(string name, SourceRange nameRange)
 			: base(name, nameRange) {
+		}
+		/// <summary>
+		/// A type reached through a qualifier (its namespace or outer type): qualifier.Name.
+		/// </summary>
+		public TypeReferenceExpression(string name, SourceRange nameRange, TypeReferenceExpression qualifier)
+			: base(name, nameRange) {
+			Qualifier = qualifier;
+		}
+		/// <summary>
+		/// A generic type with its type arguments: Name&lt;typeArguments&gt;.
+		/// </summary>
+		public TypeReferenceExpression(string name, TypeReferenceExpressionCollection typeArguments, SourceRange nameRange)
+			: base(name, nameRange) {
+			if(typeArguments != null)
+				TypeArguments = typeArguments;
 		}
 		/// <summary>
 		/// An array of baseType with the rank given (int[,] for rank 2).
@@ -239,7 +275,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_ArrayBounds, oldNode, newNode);
 		}
 	}
-	public class TypeReferenceExpressionCollection : LanguageElementCollectionBase {
+	public partial class TypeReferenceExpressionCollection : LanguageElementCollectionBase {
 		public new TypeReferenceExpression this[int index] {
 			get { return (TypeReferenceExpression)base[index]; }
 			set { base[index] = value; }
@@ -259,6 +295,31 @@ namespace DevExpress.SolriNex.StructuralParser {
 				reference = element as ReferenceExpressionBase;
 			}
 			return element;
+		}
+		/// <summary>
+		/// The chain is names only (a.b.c): every part is a plain element or type reference without
+		/// type arguments, with no call, indexer, this or base in it.
+		/// </summary>
+		public static bool HasCleanReferences(IElement element) {
+			if(element == null)
+				return false;
+			for(IElement current = element; current != null; ) {
+				ReferenceExpressionBase reference = current as ReferenceExpressionBase;
+				if(reference != null) {
+					if(!(reference is ElementReferenceExpression || reference is TypeReferenceExpression) || reference.IsGeneric)
+						return false;
+					current = reference.Qualifier;
+					continue;
+				}
+				if(!(current is IElementReferenceExpression || current is ITypeReferenceExpression))
+					return false;
+				IGenericExpression generic = current as IGenericExpression;
+				if(generic != null && generic.IsGeneric)
+					return false;
+				IWithSource withSource = current as IWithSource;
+				current = withSource == null ? null : withSource.Source;
+			}
+			return true;
 		}
 	}
 	/// <summary>

@@ -11,6 +11,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Start = start;
 			_End = end;
 		}
+		public SourceRange(SourceRange range)
+			: this(range.Start, range.End) {
+		}
 		public SourceRange(int startLine, int startOffset, int endLine, int endOffset)
 			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
 		}
@@ -26,8 +29,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange(int line, int offset)
 			: this(new SourcePoint(line, offset), new SourcePoint(line, offset)) {
 		}
-		public SourcePoint Start { get { return _Start; } }
-		public SourcePoint End { get { return _End; } }
+		public SourcePoint Start { get { return _Start; } set { _Start = value; } }
+		public SourcePoint End { get { return _End; } set { _End = value; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
 		/// <summary>
 		/// True when range lies inside this range, ends included.
@@ -40,6 +43,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public static implicit operator TextRange(SourceRange range) {
 			return new TextRange(range.Start, range.End);
+		}
+		/// <summary>
+		/// The range in the file's own lines and offsets; the tree maps no range from generated code
+		/// back to its source, so it is the range itself.
+		/// </summary>
+		public SourceRange LogicalRange { get { return this; } }
+		/// <summary>
+		/// This range ends before range starts (a range ending at its start does not).
+		/// </summary>
+		public bool EndsBefore(SourceRange range) {
+			return _End < range.Start;
+		}
+		public bool StartsAfter(SourceRange range) {
+			return range.End < _Start;
 		}
 		public bool Contains(SourcePoint point) {
 			return !(point < _Start) && !(_End < point);

@@ -4,7 +4,54 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// its condition or header expression as its first detail node and the statements of its block
 	/// as its nodes.
 	/// </summary>
-	public abstract class Statement : LanguageElement, IStatement {
+	public abstract class Statement : CodeElement, IStatement {
+		/// <summary>
+		/// The statement an expression written as a statement stands for: a call, an assignment, or
+		/// the expression itself (x++;). Null for null.
+		/// </summary>
+		public static Statement FromExpression(Expression expression) {
+			if(expression == null)
+				return null;
+			MethodCallExpression call = expression as MethodCallExpression;
+			if(call != null) {
+				MethodCall callStatement = new MethodCall(call.Source == null ? null : call.Source.Clone());
+				foreach(Expression argument in call.Arguments)
+					callStatement.AddArgument(argument.Clone());
+				callStatement.SetRange(call.Range);
+				return callStatement;
+			}
+			AssignmentExpression assignment = expression as AssignmentExpression;
+			if(assignment != null) {
+				Assignment assignmentStatement = new Assignment();
+				assignmentStatement.SetLeftSide(assignment.LeftSide == null ? null : assignment.LeftSide.Clone());
+				assignmentStatement.SetExpression(assignment.RightSide == null ? null : assignment.RightSide.Clone());
+				assignmentStatement.AssignmentOperator = assignment.AssignmentOperator;
+				assignmentStatement.SetRange(assignment.Range);
+				return assignmentStatement;
+			}
+			ExpressionStatement result = new ExpressionStatement(expression);
+			result.SetRange(expression.Range);
+			return result;
+		}
+	}
+	/// <summary>
+	/// An expression written as a statement of its own (x++;): the expression is its detail node.
+	/// </summary>
+	public class ExpressionStatement : Statement {
+		private Expression _Expression;
+		public ExpressionStatement(Expression expression) {
+			Expression = expression;
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.ExpressionStatement; }
+		}
+		public Expression Expression {
+			get { return _Expression; }
+			set { SetDetail(ref _Expression, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			_Expression = Replaced(_Expression, oldNode, newNode);
+		}
 	}
 	/// <summary>
 	/// The base of the statements that carry one expression (return x, throw x, lock (x), ...): the
@@ -92,6 +139,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Switch; }
 		}
+		public void AddCaseStatements(LanguageElementCollection cases) {
+			if(cases == null)
+				return;
+			foreach(LanguageElement caseStatement in cases)
+				AddNode(caseStatement);
+		}
 	}
 	/// <summary>
 	/// case Expression: nodes, or default: nodes (no expression).
@@ -105,26 +158,77 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _IsDefault; }
 			set { _IsDefault = value; }
 		}
+		/// <summary>
+		/// The clauses of Basic's Case (Case 1, 3 To 5, Is &gt; 9); a detail node.
+		/// </summary>
+		public CaseClausesList CaseClauses { get; private set; }
+		public void AddCaseClauses(CaseClausesList clauses) {
+			if(clauses == null)
+				return;
+			CaseClauses = clauses;
+			AddDetailNode(clauses);
+		}
 	}
 	public class While : StatementWithExpression {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.While; }
+		}
+		public Expression Condition {
+			get { return Expression; }
+			set { Expression = value; }
 		}
 	}
 	/// <summary>
 	/// do { nodes } while (Expression).
 	/// </summary>
 	public class Do : StatementWithExpression {
+		public Do() {
+		}
+		public Do(Expression condition) {
+			Expression = condition;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Do; }
+		}
+		public Expression Condition {
+			get { return Expression; }
+			set { Expression = value; }
 		}
 	}
 	/// <summary>
 	/// foreach (x in Expression) { nodes }.
 	/// </summary>
 	public class ForEach : StatementWithExpression {
+		private BaseVariable _LoopVariable;
+		private Expression _NextExpression;
+		public ForEach() {
+		}
+		/// <summary>
+		/// foreach (loopVariable in expression); nextExpression is what Basic's Next names.
+		/// </summary>
+		public ForEach(BaseVariable loopVariable, Expression expression, Expression nextExpression) {
+			LoopVariable = loopVariable;
+			Expression = expression;
+			NextExpression = nextExpression;
+		}
+		public Expression NextExpression {
+			get { return _NextExpression; }
+			set { SetDetail(ref _NextExpression, value); }
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ForEach; }
+		}
+		/// <summary>
+		/// The variable the loop declares (x); a detail node.
+		/// </summary>
+		public BaseVariable LoopVariable {
+			get { return _LoopVariable; }
+			set { SetDetail(ref _LoopVariable, value); }
+		}
+		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
+			base.OnNodeReplaced(oldNode, newNode);
+			_LoopVariable = Replaced(_LoopVariable, oldNode, newNode);
+			_NextExpression = Replaced(_NextExpression, oldNode, newNode);
 		}
 	}
 	public class UsingStatement : StatementWithExpression {
@@ -150,6 +254,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Lock : StatementWithExpression {
+		public Lock() {
+		}
+		public Lock(Expression expression) {
+			Expression = expression;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.LockStatement; }
 		}
@@ -160,7 +269,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class For : DelimiterCapableBlock {
 		private NodeList _Initializers = new NodeList();
 		private Expression _Condition;
-		private NodeList _Incrementors = new NodeList();
+		private LanguageElementCollection _Incrementors = new LanguageElementCollection();
 		private NodeList _NextExpressionList = new NodeList();
 		private Expression _ToExpression;
 		private Expression _StepExpression;
@@ -174,7 +283,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Condition; }
 			set { SetDetail(ref _Condition, value); }
 		}
-		public NodeList Incrementors {
+		public LanguageElementCollection Incrementors {
 			get { return _Incrementors; }
 		}
 		/// <summary>
@@ -226,6 +335,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Catch : DelimiterCapableBlock {
+		public Catch() {
+		}
+		/// <summary>
+		/// catch (exceptionVariable) when (condition): both are kept here, not made nodes; the
+		/// caller adds them where they belong.
+		/// </summary>
+		public Catch(LanguageElement exceptionVariable, LanguageElement condition) {
+			ExceptionVariable = exceptionVariable;
+			Condition = condition;
+		}
+		public LanguageElement ExceptionVariable { get; set; }
+		public LanguageElement Condition { get; set; }
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Catch; }
 		}
@@ -242,6 +363,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class Return : StatementWithExpression {
+		public Return() {
+		}
+		public Return(Expression expression) {
+			Expression = expression;
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Return; }
 		}
@@ -274,6 +400,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _LeftSide; }
 			set { SetDetail(ref _LeftSide, value); }
 		}
+		public void SetLeftSide(Expression leftSide) {
+			LeftSide = leftSide;
+		}
+		public void SetExpression(Expression expression) {
+			Expression = expression;
+		}
 		public AssignmentOperatorType AssignmentOperator {
 			get { return _AssignmentOperator; }
 			set { _AssignmentOperator = value; }
@@ -286,8 +418,34 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call as a statement: the method reference, then the arguments, as nodes.
 	/// </summary>
-	public class MethodCall : Statement {
+	public class MethodCall : DelimiterCapableBlock {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
+		private Expression _Source;
+		public MethodCall() {
+		}
+		public MethodCall(Expression source) {
+			Source = source;
+		}
+		/// <summary>
+		/// What is called (the method reference); the first node. Qualifier names it too.
+		/// </summary>
+		public Expression Qualifier {
+			get { return Source; }
+		}
+		/// <summary>
+		/// What is called (the method reference); the first node.
+		/// </summary>
+		public Expression Source {
+			get { return _Source; }
+			set {
+				Expression old = _Source;
+				_Source = value;
+				if(old != null && old.Parent == this)
+					ReplaceNode(old, value);
+				else if(value != null)
+					InsertNode(0, value);
+			}
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.MethodCall; }
 		}
@@ -305,6 +463,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			ReplaceInList(_Arguments, oldNode, newNode);
+			_Source = Replaced(_Source, oldNode, newNode);
 		}
 	}
 }
