@@ -11,7 +11,6 @@ using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Common.Processing;
 using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.Diagnostics;
-using DevExpress.SolriNex.Extensibility;
 using DevExpress.SolriNex.Interop.VSLangProj80;
 using DevExpress.SolriNex.Options;
 using DevExpress.SolriNex.StructuralParser;

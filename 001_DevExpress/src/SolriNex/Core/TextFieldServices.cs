@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.Core
 	/// <summary>
 	/// The text fields service the façade creates and registers (SolriNex.TextFields).
 	/// </summary>
-	public sealed class TextFieldServices : Service
+	public sealed partial class TextFieldServices : Service
 	{
 		internal TextFieldServices()
 		{

@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 using System.ComponentModel;
-using DevExpress.SolriNex.Core.Diagnostics;
 using DevExpress.ZenmeRix.TextBuffers;
 using DevExpress.SolriNex.StructuralParser;
 

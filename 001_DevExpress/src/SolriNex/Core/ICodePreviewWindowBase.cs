@@ -1,0 +1,13 @@
+namespace DevExpress.SolriNex.Core
+{
+	/// <summary>
+	/// A code preview window as the content service hands it out
+	/// (ContentServices.GetCodePreviewWindowInstance): code lines added, then shown or hidden.
+	/// </summary>
+	public interface ICodePreviewWindowBase
+	{
+		void AddCode(string text);
+		void ShowPreview();
+		void HidePreview();
+	}
+}
