@@ -43,6 +43,7 @@ namespace DevExpress.ZenmeRix.ErrorHandling { }
 namespace DevExpress.ZenmeRix.Legacy { }
 namespace DevExpress.ZenmeRix.Localization { }
 namespace DevExpress.ZenmeRix.PackageInfo { }
+namespace DevExpress.ZenmeRix.Parser { }
 namespace DevExpress.ZenmeRix.Platform.Forms { }
 namespace DevExpress.ZenmeRix.Platform.GraphicsDevice { }
 namespace DevExpress.ZenmeRix.Platform.SolriNex.Editor.Adornments { }
@@ -53,5 +54,4 @@ namespace DevExpress.ZenmeRix.Text { }
 namespace DevExpress.ZenmeRix.TextBuffers.Interop { }
 namespace DevExpress.ZenmeRix.Themes { }
 namespace DevExpress.ZenmeRix.Utils { }
-namespace DevExpress.ZenmeRix.XtraDialogs { }
 namespace DevExpress.ZenmeRix.ZenmeRixAddIn { }

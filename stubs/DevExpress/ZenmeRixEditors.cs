@@ -1,5 +1,5 @@
 // Stand-in for the vendor suite's editors under the name the tooling parts give them
-// (DevExpress.ZenmeRix.Controls.XtraEditors): the list box and button of DevExpress.XtraEditors,
+// (DevExpress.ZenmeRix.Controls.XtraEditors): the list box, button, label, memo and user control of DevExpress.XtraEditors,
 // a button editor (its buttons as plain buttons) and a popup container editor, which shows its
 // popup control in a borderless form below itself.
 using System;
@@ -109,6 +109,12 @@ namespace DevExpress.ZenmeRix.Controls.XtraEditors
     public enum PopupCloseMode { Normal, Cancel, Immediate, CloseUpKey, ButtonClick }
 
     public class SimpleButton : DevExpress.XtraEditors.SimpleButton { }
+
+    public class LabelControl : DevExpress.XtraEditors.LabelControl { }
+
+    public class MemoEdit : DevExpress.XtraEditors.MemoEdit { }
+
+    public class XtraUserControl : DevExpress.XtraEditors.XtraUserControl { }
 
     public class ListBoxControl : DevExpress.XtraEditors.ListBoxControl
     {

@@ -135,6 +135,16 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.ViewInfo
 
 namespace DevExpress.ZenmeRix.Controls.XtraTreeList
 {
+    /// <summary>The node a click was on.</summary>
+    public class NodeClickEventArgs : EventArgs
+    {
+        public NodeClickEventArgs(TreeListNode node) { Node = node; }
+
+        public TreeListNode Node { get; }
+    }
+
+    public delegate void NodeClickEventHandler(object sender, NodeClickEventArgs e);
+
     public class TreeList : Control
     {
         const int Indent = 16;

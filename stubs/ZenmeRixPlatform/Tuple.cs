@@ -15,6 +15,12 @@ namespace DevExpress.ZenmeRix.Common
         public T1 Value1 { get; private set; }
         public T2 Value2 { get; private set; }
 
+        public void GetValues(out T1 value1, out T2 value2)
+        {
+            value1 = Value1;
+            value2 = Value2;
+        }
+
         public override bool Equals(object obj)
         {
             Tuple<T1, T2> other = obj as Tuple<T1, T2>;

@@ -42,6 +42,23 @@ namespace DevExpress.SolriNex.Win32
 
         public static readonly HWND Empty = new HWND(IntPtr.Zero);
 
+        public bool IsEmpty
+        {
+            get { return _Handle == IntPtr.Zero; }
+        }
+
+        /// <summary>
+        /// The client area of the Windows Forms control that owns the handle (empty for none).
+        /// </summary>
+        public RECT ClientRect
+        {
+            get
+            {
+                System.Windows.Forms.Control control = System.Windows.Forms.Control.FromHandle(_Handle);
+                return control == null ? new RECT() : (RECT)control.ClientRectangle;
+            }
+        }
+
         /// <summary>
         /// The window's class: here the type name of the Windows Forms control that owns the
         /// handle, empty for a handle no control of this process owns.

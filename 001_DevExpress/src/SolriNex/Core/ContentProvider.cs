@@ -19,7 +19,6 @@ using DevExpress.ZenmeRix;
 using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Diagnostics.Core;
 using Thread = System.Threading.Thread;
-using IDxMenuItem = DevExpress.ZenmeRix.Platform.IMenuItem;
 using CR = DevExpress.SolriNex.Core;
 
 

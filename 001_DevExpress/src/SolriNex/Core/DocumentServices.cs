@@ -27,7 +27,6 @@ using DevExpress.ZenmeRix.Interop;
 using DevExpress.ApplicationManagementObjects;
 using Microsoft.VisualStudio.TextManager.Interop;
 using Microsoft.VisualStudio.Shell.Interop;
-using ServiceProvider = Microsoft.VisualStudio.Shell.ServiceProvider;
 using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Diagnostics;
 using DevExpress.ZenmeRix.Controls;

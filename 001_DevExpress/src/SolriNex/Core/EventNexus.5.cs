@@ -13,7 +13,6 @@ using DevExpress.SolriNex.Diagnostics.Logging;
 using DevExpress.SolriNex.Diagnostics.QA;
 using DevExpress.SolriNex.Diagnostics.QA.Events;
 using EventsArgs = DevExpress.SolriNex.Common.EventsArgs;
-using Win32Interop = DevExpress.ZenmeRix.Parser.Win32Interop;
 using VSLangProj = VSLangProj.VSProject;
 
 namespace DevExpress.SolriNex.Core {

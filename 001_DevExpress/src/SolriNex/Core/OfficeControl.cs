@@ -2,10 +2,11 @@ using System;
 using System.ComponentModel;
 
 using DevExpress.SolriNex.Common;
-using XtraBars = DevExpress.SolriNex.Menus;
 
 namespace DevExpress.SolriNex.Core
 {
+	// Inside the namespace, so that the alias comes before the DevExpress.XtraBars namespace.
+	using XtraBars = DevExpress.SolriNex.Menus;
     /// <summary>Obsolete - use DevExpress.SolriNex.Menus.MenuControl.</summary>
     [EditorBrowsable(EditorBrowsableState.Never)]
     [Obsolete("Use DevExpress.SolriNex.Menus.MenuControl")]

@@ -1,10 +1,11 @@
 using System;
 using System.ComponentModel;
 
-using XtraBars = DevExpress.SolriNex.Menus;
 
 namespace DevExpress.SolriNex.Core
 {
+	// Inside the namespace, so that the alias comes before the DevExpress.XtraBars namespace.
+	using XtraBars = DevExpress.SolriNex.Menus;
     /// <summary>Obsolete - use types in DevExpress.SolriNex.Menus.</summary>
     [EditorBrowsable(EditorBrowsableState.Never)]
     [Obsolete("Use types in DevExpress.SolriNex.Menus")]

@@ -1,5 +1,4 @@
 using DevExpress.ZenmeRix.Platform.Drawing;
-using Text = DevExpress.ZenmeRix.Platform.Drawing.Text;
 using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
 

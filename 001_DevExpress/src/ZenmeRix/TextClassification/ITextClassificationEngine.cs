@@ -1,5 +1,6 @@
 using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
+using DevExpress.SolriNex.TextMarkers;
 
 namespace DevExpress.ZenmeRix.TextClassification
 {

@@ -12,7 +12,6 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using VSCommon = Microsoft.VisualStudio.OLE.Interop;
 using VSShell = Microsoft.VisualStudio.Shell.Interop;
-using VSPackage = Microsoft.VisualStudio.Shell.Package;
 using IEnumOleUndoUnits = DevExpress.SolriNex.Interop.OLE.IEnumOleUndoUnits;
 using IOleUndoManager = DevExpress.SolriNex.Interop.OLE.IOleUndoManager;
 using IOleUndoUnit = Microsoft.VisualStudio.OLE.Interop.IOleUndoUnit;

@@ -4,7 +4,6 @@ using System.Collections.Generic;
 using System.IO;
 using DevExpress.SolriNex.StructuralParser;
 using DevExpress.SolriNex.Diagnostics.Messages;
-using Assert = DevExpress.SolriNex.Diagnostics.Core.Assert;
 
 namespace DevExpress.SolriNex.Core.Testing
 {
