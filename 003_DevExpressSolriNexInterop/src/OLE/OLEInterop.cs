@@ -45,6 +45,22 @@ namespace DevExpress.SolriNex.Interop.OLE
     public interface IOleUndoManager { }
 
     /// <summary>
+    /// An undo manager's list of undo or redo units, read a few at a time.
+    /// </summary>
+    [Guid("B3E7C340-EF97-11CE-9BC9-00AA00608E01"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
+    public interface IEnumOleUndoUnits
+    {
+        [PreserveSig]
+        int Next([In] uint cElt, [Out, MarshalAs(UnmanagedType.LPArray, SizeParamIndex = 0)] IntPtr[] rgElt, out uint pcEltFetched);
+        [PreserveSig]
+        int Skip([In] uint cElt);
+        [PreserveSig]
+        int Reset();
+        [PreserveSig]
+        int Clone([MarshalAs(UnmanagedType.Interface)] out IEnumOleUndoUnits ppEnum);
+    }
+
+    /// <summary>
     /// Interface identifiers that Services passes to QueryService.
     /// </summary>
     public sealed class Guids

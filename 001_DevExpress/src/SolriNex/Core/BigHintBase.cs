@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.ComponentModel;
 using System.Windows.Forms;
+using DevExpress.SolriNex.StructuralParser;
 
 namespace DevExpress.SolriNex.Core {
   [ToolboxItem(false)]

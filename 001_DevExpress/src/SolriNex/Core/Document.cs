@@ -23,6 +23,8 @@ using Window = EnvDTE.Window;
 using Project = DevExpress.SolriNex.Core.Project;
 
 namespace DevExpress.SolriNex.Core {
+	// Inside the namespace, so that it comes before the global Windows namespace of the host's shell package.
+	using Windows = EnvDTE.Windows;
 	/// <summary>
 	/// Wraps an IDE document together with its running-document-table cookie and document data.
 	/// </summary>
