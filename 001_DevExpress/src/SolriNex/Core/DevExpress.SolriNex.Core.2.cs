@@ -17,6 +17,7 @@ namespace DevExpress.SolriNex.Core {
     using System.Windows.Forms;
     using System.Drawing;
     using EnvDTE;
+    using TextPoint = EnvDTE.TextPoint;
     // The parse tree's Expression, and the GDI values the painting members take.
     using Expression = DevExpress.SolriNex.StructuralParser.Expression;
     using Point = System.Drawing.Point;

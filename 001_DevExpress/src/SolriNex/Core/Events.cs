@@ -4,6 +4,7 @@ using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Common.EventsArgs;
 using DevExpress.SolriNex.StructuralParser;
 using EnvDTE;
+using TextPoint = EnvDTE.TextPoint;
 
 namespace DevExpress.SolriNex.Core
 {

@@ -3,6 +3,7 @@ namespace DevExpress.SolriNex.Core {
 	using System.Runtime.InteropServices;
 	using System.Windows.Forms;
 	using EnvDTE;
+	using TextPoint = EnvDTE.TextPoint;
 	using DevExpress.SolriNex.StructuralParser;
 	using System.ComponentModel;
 

@@ -3295,7 +3295,7 @@ namespace DevExpress.SolriNex.Core
 			return SetText(range.Start.Line, range.Start.Offset, range.End.Line, range.End.Offset, text);
 		}
 
-		public void SetText(SourceRangeCollection ranges, string text)
+		public void SetText(DevExpress.SolriNex.StructuralParser.SourceRangeCollection ranges, string text)
 		{
 			if (ranges == null || text == null)
 				return;

@@ -19,6 +19,8 @@ using Microsoft.VisualStudio.TextManager.Interop;
 using Microsoft.VisualStudio.Shell.Interop;
 using Microsoft.VisualStudio.OLE.Interop;
 using EnvDTE;
+using TextPoint = EnvDTE.TextPoint;
+using POINT = Microsoft.VisualStudio.OLE.Interop.POINT;
 using EnvDTE80;
 
 using HResult = DevExpress.ZenmeRix.Win32.HResult;
