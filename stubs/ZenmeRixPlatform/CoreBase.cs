@@ -8,11 +8,12 @@ using System.Runtime.Serialization;
 namespace DevExpress.SolriNex.Common
 {
     /// <summary>
-    /// The dispose pattern: Dispose calls Dispose(true) once.
+    /// The dispose pattern: Dispose calls Dispose(true) once; IsDisposing is true while it runs.
     /// </summary>
     public abstract class DisposableObject : IDisposable
     {
         private bool _IsDisposed;
+        private bool _IsDisposing;
 
         protected virtual void Dispose(bool disposing)
         {
@@ -20,9 +21,17 @@ namespace DevExpress.SolriNex.Common
 
         public void Dispose()
         {
-            if (_IsDisposed)
+            if (_IsDisposed || _IsDisposing)
                 return;
-            Dispose(true);
+            _IsDisposing = true;
+            try
+            {
+                Dispose(true);
+            }
+            finally
+            {
+                _IsDisposing = false;
+            }
             _IsDisposed = true;
             GC.SuppressFinalize(this);
         }
@@ -30,6 +39,11 @@ namespace DevExpress.SolriNex.Common
         public bool IsDisposed
         {
             get { return _IsDisposed; }
+        }
+
+        public bool IsDisposing
+        {
+            get { return _IsDisposing; }
         }
     }
 

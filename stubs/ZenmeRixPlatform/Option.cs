@@ -19,6 +19,7 @@ namespace DevExpress.ZenmeRix.Common
         public static readonly Option<T> None = new Option<T>();
 
         public bool IsNone { get { return !_HasValue; } }
+        public bool IsSome { get { return _HasValue; } }
 
         /// <summary>
         /// Throws when there is no value.

@@ -32,8 +32,23 @@ namespace DevExpress.SolriNex.Win32
         public int Right;
         public int Bottom;
 
+        public RECT(POINT location, Size size)
+        {
+            Left = location.X;
+            Top = location.Y;
+            Right = location.X + size.Width;
+            Bottom = location.Y + size.Height;
+        }
+
         public POINT TopLeft { get { return new POINT(Left, Top); } }
         public Size Size { get { return new Size(Right - Left, Bottom - Top); } }
+        public int Width { get { return Right - Left; } }
+        public int Height { get { return Bottom - Top; } }
+
+        public Rectangle ToRectangle()
+        {
+            return Rectangle.FromLTRB(Left, Top, Right, Bottom);
+        }
 
         public static explicit operator RECT(Rectangle rect)
         {

@@ -820,11 +820,11 @@ namespace DevExpress.SolriNex.Core
         {            
             return SolriNex.StrUtil.GetLeadingWhiteSpace(GetLineAt(line));
         }
-        public void DeleteCharsRight(EditPoint aCursor, int aNumChars)
+        public void DeleteCharsRight(EnvDTE.EditPoint aCursor, int aNumChars)
         {
             aCursor.Delete(aNumChars);
         }
-        public void DeleteCharsLeft(EditPoint aCursor, int aNumChars)
+        public void DeleteCharsLeft(EnvDTE.EditPoint aCursor, int aNumChars)
         {
             // A negative count deletes to the left of the edit point.
             aCursor.Delete(-aNumChars);
@@ -958,7 +958,7 @@ namespace DevExpress.SolriNex.Core
                     if (topPoint == null || botPoint == null)
                         return;
 
-                    EditPoint ep1 = topPoint.CreateEditPoint();
+                    EnvDTE.EditPoint ep1 = topPoint.CreateEditPoint();
                     if (ep1 == null)
                         return;
                     // The edit point is moved to the start of the document, so the text covers the

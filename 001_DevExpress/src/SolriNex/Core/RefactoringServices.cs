@@ -20,7 +20,7 @@ namespace DevExpress.SolriNex.Core {
         static IRefactoringEngine _Engine;
         delegate bool AvailabilityCheck(RefactoringProviderBase provider);
         PickerBase _ActivePicker;
-        EditPoint _InsertionPoint;
+        EnvDTE.EditPoint _InsertionPoint;
         RefactoringProviderBase _ActiveRefactoring;
         int _ActivatedCount;
         bool _IsMenuActive;
@@ -1650,7 +1650,7 @@ namespace DevExpress.SolriNex.Core {
         /// </summary>
         [Obsolete("Use TextDocument.StoreInsertionPoint")]
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public void StoreInsertionPoint(EditPoint point) {
+        public void StoreInsertionPoint(EnvDTE.EditPoint point) {
             if(point == null) {
                 throw new ArgumentNullException("point");
             }
@@ -1664,7 +1664,7 @@ namespace DevExpress.SolriNex.Core {
         }
         [Obsolete("Use TextDocument.GetInsertionPoint")]
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public EditPoint GetInsertionPoint() {
+        public EnvDTE.EditPoint GetInsertionPoint() {
             return _InsertionPoint;
         }
         /// <summary>

@@ -12,6 +12,13 @@ namespace DevExpress.SolriNex.TextMarkers
 		void Release();
 		bool IsReleased { get; }
 		SourceRange Range { get; set; }
+		/// <summary>
+		/// The text of the tooltip over the marker; PreventToolTipShowing keeps it from showing.
+		/// </summary>
+		string TooltipText { get; set; }
+		bool PreventToolTipShowing { get; set; }
+		void Show();
+		void Hide();
 		event EventHandler Released;
 		event EventHandler Invalidated;
 		event EventHandler SpanReloaded;

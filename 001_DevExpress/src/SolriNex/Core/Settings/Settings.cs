@@ -10,7 +10,7 @@ namespace DevExpress.SolriNex.Core.Settings
     /// category to its file.
     /// </summary>
     [EditorBrowsable(EditorBrowsableState.Never)]
-    public class Settings
+    public partial class Settings
     {
         public const string STR_RootCategory = "*Root*";
         public const string STR_NeutralLanguage = "*Neutral*";

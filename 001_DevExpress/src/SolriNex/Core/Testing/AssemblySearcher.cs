@@ -37,7 +37,7 @@ namespace DevExpress.SolriNex.Core.Testing
 			return Environment.GetEnvironmentVariable("ProgramFiles");
 		}
 
-		private static Project GetProjectByName(string name)
+		private static EnvDTE.Project GetProjectByName(string name)
 		{
 			if (string.IsNullOrEmpty(name))
 				return null;
@@ -117,7 +117,7 @@ namespace DevExpress.SolriNex.Core.Testing
 			return Find(dllName, string.Empty);
 		}
 
-		public static string Find(Project project)
+		public static string Find(EnvDTE.Project project)
 		{
 			if (project == null || project.Properties == null)
 				return string.Empty;
