@@ -15,8 +15,6 @@ namespace DevExpress.SolriNex.Core.TileVisualSupport { }
 namespace DevExpress.SolriNex.Core.Undo { }
 namespace DevExpress.SolriNex.Diagnostics.Logging { }
 namespace DevExpress.SolriNex.Diagnostics.QA.Events { }
-namespace DevExpress.SolriNex.Diagnostics.RegEx { }
-namespace DevExpress.SolriNex.Diagnostics.ToolWindows { }
 namespace DevExpress.SolriNex.Interfaces { }
 namespace DevExpress.SolriNex.Interop.EnvDTE { }
 namespace DevExpress.SolriNex.Interop.VSLangProj80 { }

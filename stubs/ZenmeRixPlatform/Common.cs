@@ -88,7 +88,23 @@ namespace DevExpress.SolriNex.Common
 
         public string SettingsInstallPath
         {
-            get { return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(typeof(ZenmeRixPaths).Assembly.Location), STR_Settings); }
+            get { return System.IO.Path.Combine(InstallPath, STR_Settings); }
+        }
+
+        /// <summary>
+        /// The installed folder: the one of the platform's assembly.
+        /// </summary>
+        public string InstallPath
+        {
+            get { return System.IO.Path.GetDirectoryName(typeof(ZenmeRixPaths).Assembly.Location); }
+        }
+
+        /// <summary>
+        /// The platform's key under the registry's machine and user roots.
+        /// </summary>
+        public string RegistryRoot
+        {
+            get { return @"Software\ZenmeRix"; }
         }
     }
 
@@ -117,9 +133,10 @@ namespace DevExpress.SolriNex.Common.EventsArgs
 
 namespace DevExpress.SolriNex.Common
 {
-    /// <summary>A task being timed by the profiling service (StartTask ... EndTask).</summary>
+    /// <summary>A task being timed by the profiling service (StartTask ... EndTask, or its own End).</summary>
     public interface IProfilingTask
     {
+        void End();
     }
 }
 

@@ -168,7 +168,7 @@ namespace DevExpress.SolriNex.Diagnostics.Events
 
 namespace DevExpress.SolriNex.Diagnostics.Documents
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendException(Exception e)
         {
@@ -305,7 +305,7 @@ namespace DevExpress.SolriNex.Diagnostics.TextViews
 
 namespace DevExpress.SolriNex.Diagnostics.Commands
 {
-    public static class Log
+    public static partial class Log
     {
         public static void SendMsg(string format, params object[] args)
         {
@@ -381,42 +381,48 @@ namespace DevExpress.SolriNex.Diagnostics.Interop
     }
 }
 
-namespace DevExpress.ZenmeRix.Diagnostics.TextBuffers
+namespace DevExpress.ZenmeRix.Diagnostics
 {
     using DevExpress.SolriNex.Diagnostics;
 
-    public static class Log
+    /// <summary>
+    /// The text buffers' area: its logger is TextBuffers.Log.
+    /// </summary>
+    public static partial class TextBuffers
     {
-        public static void SendErrorWithStackTrace(string format, params object[] args)
+        public static partial class Log
         {
-            LogWriter.WriteWithStackTrace("TextBuffers", "Error", format, args);
-        }
+            public static void SendErrorWithStackTrace(string format, params object[] args)
+            {
+                LogWriter.WriteWithStackTrace("TextBuffers", "Error", format, args);
+            }
 
-        public static void SendWarningWithStackTrace(string format, params object[] args)
-        {
-            LogWriter.WriteWithStackTrace("TextBuffers", "Warning", format, args);
-        }
+            public static void SendWarningWithStackTrace(string format, params object[] args)
+            {
+                LogWriter.WriteWithStackTrace("TextBuffers", "Warning", format, args);
+            }
 
-        public static void SendError(string format, params object[] args)
-        {
-            LogWriter.Write("TextBuffers", "Error", format, args);
-        }
+            public static void SendError(string format, params object[] args)
+            {
+                LogWriter.Write("TextBuffers", "Error", format, args);
+            }
 
-        public static void Enter(string format, params object[] args)
-        {
-            LogWriter.Write("TextBuffers", "Enter", format, args);
-            Trace.Indent();
-        }
+            public static void Enter(string format, params object[] args)
+            {
+                LogWriter.Write("TextBuffers", "Enter", format, args);
+                Trace.Indent();
+            }
 
-        public static void Exit()
-        {
-            Trace.Unindent();
-        }
+            public static void Exit()
+            {
+                Trace.Unindent();
+            }
 
-        public static void Exit(string format, params object[] args)
-        {
-            Trace.Unindent();
-            LogWriter.Write("TextBuffers", "Exit", format, args);
+            public static void Exit(string format, params object[] args)
+            {
+                Trace.Unindent();
+                LogWriter.Write("TextBuffers", "Exit", format, args);
+            }
         }
     }
 }

@@ -11,9 +11,23 @@ namespace DevExpress.SolriNex.Text
             Text = text;
         }
 
+        /// <summary>
+        /// No tag: no text, ending before it starts.
+        /// </summary>
+        public static readonly TagText Empty = new TagText(0, -1, string.Empty);
+
         public int StartIndex { get; private set; }
         public int EndIndex { get; private set; }
         public string Text { get; private set; }
+        /// <summary>
+        /// The parameters written in the tag's parentheses; null when none were read.
+        /// </summary>
+        public string[] Parameters { get; private set; }
+
+        public void SetParameters(string[] parameters)
+        {
+            Parameters = parameters;
+        }
     }
 
     /// <summary>String helpers of the text library.</summary>

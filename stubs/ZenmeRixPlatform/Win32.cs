@@ -85,9 +85,31 @@ namespace DevExpress.ZenmeRix.Win32
 {
     public sealed class HResult
     {
+        public const int S_OK = 0;
+        public const int OK = S_OK;
+        public const int NOTIMPL = unchecked((int)0x80004001);
+
         public static bool Failed(int hr)
         {
             return hr < 0;
+        }
+
+        public static bool Succeeded(int hr)
+        {
+            return hr >= 0;
+        }
+
+        /// <summary>
+        /// The code as the log shows it: its name where it is one of the codes above, else its hex
+        /// value.
+        /// </summary>
+        public static string GetDisplayName(int hr)
+        {
+            if (hr == S_OK)
+                return "S_OK";
+            if (hr == NOTIMPL)
+                return "E_NOTIMPL";
+            return "0x" + hr.ToString("X8");
         }
     }
 }

@@ -41,8 +41,37 @@ namespace DevExpress.SolriNex.Interop.OLE
     [Guid("0000010E-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
     public interface IDataObject { }
 
+    /// <summary>
+    /// The host's undo manager: units are passed as their interface pointers.
+    /// </summary>
     [Guid("D001F200-EF97-11CE-9BC9-00AA00608E01"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
-    public interface IOleUndoManager { }
+    public interface IOleUndoManager
+    {
+        [PreserveSig]
+        int Open([In] IntPtr parentUnit);
+        [PreserveSig]
+        int Close([In] IntPtr parentUnit, [In] int commit);
+        [PreserveSig]
+        int Add([In] IntPtr unit);
+        [PreserveSig]
+        int GetOpenParentState(out uint state);
+        [PreserveSig]
+        int DiscardFrom([In] IntPtr unit);
+        [PreserveSig]
+        int UndoTo([In] IntPtr unit);
+        [PreserveSig]
+        int RedoTo([In] IntPtr unit);
+        [PreserveSig]
+        int EnumUndoable([MarshalAs(UnmanagedType.Interface)] out IEnumOleUndoUnits ppEnum);
+        [PreserveSig]
+        int EnumRedoable([MarshalAs(UnmanagedType.Interface)] out IEnumOleUndoUnits ppEnum);
+        [PreserveSig]
+        int GetLastUndoDescription([MarshalAs(UnmanagedType.BStr)] out string description);
+        [PreserveSig]
+        int GetLastRedoDescription([MarshalAs(UnmanagedType.BStr)] out string description);
+        [PreserveSig]
+        int Enable([In] int enable);
+    }
 
     /// <summary>
     /// An undo manager's list of undo or redo units, read a few at a time.

@@ -11,6 +11,7 @@ namespace DevExpress.ZenmeRix.TextBuffers
     using DevExpress.SolriNex.StructuralParser;
     using Microsoft.VisualStudio.TextManager.Interop;
     using Microsoft.VisualStudio.OLE.Interop;
+    using IOleUndoManager = Microsoft.VisualStudio.OLE.Interop.IOleUndoManager;
 #else
     using System;
     using Log = DevExpress.ZenmeRix.Diagnostics.TextBuffers.Log;
@@ -21,6 +22,7 @@ namespace DevExpress.ZenmeRix.TextBuffers
     using DevExpress.SolriNex.StructuralParser;
     using Microsoft.VisualStudio.TextManager.Interop;
     using Microsoft.VisualStudio.OLE.Interop;
+    using IOleUndoManager = Microsoft.VisualStudio.OLE.Interop.IOleUndoManager;
 
 #endif
     #endregion
