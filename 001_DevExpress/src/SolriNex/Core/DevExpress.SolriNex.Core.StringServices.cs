@@ -11,6 +11,14 @@ namespace DevExpress.SolriNex.Core {
     using System.Text.RegularExpressions;
 
     public sealed class StringServices : Service, IStringService {
+        // The line terminators, the tab and the space, as the methods below match and write them.
+        public const string CR_LF = "\r\n";
+        public const string CR = "\r";
+        public const string LF = "\n";
+        public const string LS = "\u2028";
+        public const string PS = "\u2029";
+        public const char CH_Tab = '\t';
+        public const char CH_Space = ' ';
         public const string DefaultStartTag = "««OpenTag";
         public const string DefaultEndTag = "CloseTag»»";
         public const string TypeStartTag = "««type";
