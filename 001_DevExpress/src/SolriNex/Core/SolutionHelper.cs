@@ -5,6 +5,7 @@ using System.IO;
 using System.Reflection;
 
 using EnvDTE;
+using EnvDTEConstants = EnvDTE.Constants;
 
 using VSLangProj;
 
