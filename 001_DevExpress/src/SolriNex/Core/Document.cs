@@ -15,6 +15,7 @@ using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
 using DevExpress.SolriNex.Common;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 
 using DevExpress.ZenmeRix.Win32;
 

@@ -22,6 +22,7 @@ using DevExpress.SolriNex.PlugInCore;
 using DevExpress.Xml;
 
 using EnvDTE;
+using TextPoint = EnvDTE.TextPoint;
 
 using DevExpress.ZenmeRix.Interop;
 using DevExpress.ApplicationManagementObjects;

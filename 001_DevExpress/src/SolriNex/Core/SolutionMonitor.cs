@@ -1,5 +1,6 @@
 using DevExpress.SolriNex.Diagnostics.Core;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.ZenmeRix.Win32;
 using Microsoft.VisualStudio;
 using Microsoft.VisualStudio.Shell.Interop;

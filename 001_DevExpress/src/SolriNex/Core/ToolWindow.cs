@@ -16,6 +16,7 @@ using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Diagnostics.ToolWindows;
 using DevExpress.SolriNex.Menus;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.ZenmeRix.Utils;
 using DevExpress.SolriNex.Win32;
 using Microsoft.VisualStudio;

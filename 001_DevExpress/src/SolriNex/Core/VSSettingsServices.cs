@@ -20,6 +20,7 @@ using DevExpress.ZenmeRix.Controls.XtraEditors;
 using DevExpress.SolriNex.Interop.EnvDTE;
 using DevExpress.SolriNex.StructuralParser;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.ZenmeRix.Platform;
 namespace DevExpress.SolriNex.Core {
 	public sealed class VSSettingsServices : Core.Service, DevExpress.SolriNex.StructuralParser.IVSSettingsService {

@@ -4,6 +4,7 @@ using Microsoft.VisualStudio.OLE.Interop;
 using Microsoft.VisualStudio.Shell.Interop;
 using Microsoft.VisualStudio.TextManager.Interop;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.ZenmeRix.Win32;
 using Microsoft.VisualStudio;
 using DevExpress.ZenmeRix.Base;

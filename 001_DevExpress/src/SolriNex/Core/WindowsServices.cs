@@ -5,6 +5,7 @@ using Microsoft.VisualStudio.TextManager.Interop;
 using Microsoft.VisualStudio.Shell.Interop;
 using DevExpress.SolriNex.Common;
 using DevExpress.ZenmeRix.Interop;
+using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 using DevExpress.SolriNex.Interop;
 using DevExpress.ZenmeRix.Win32;
 using DevExpress.SolriNex.Diagnostics.Core;

@@ -7,6 +7,7 @@ namespace DevExpress.ZenmeRix.TextBuffers {
 	using DevExpress.SolriNex.StructuralParser;
 	using DevExpress.ZenmeRix.Diagnostics;
 	using DevExpress.ZenmeRix.Interop;
+	using VisualStudioServices = DevExpress.ZenmeRix.Interop.VisualStudioServices;
 	using DevExpress.ZenmeRix.Win32;
 	
 	using Microsoft.VisualStudio;
