@@ -22,12 +22,12 @@ using DevExpress.SolriNex.PlugInCore;
 using DevExpress.Xml;
 
 using EnvDTE;
+using TextPoint = EnvDTE.TextPoint;
 
 using DevExpress.ZenmeRix.Interop;
 using DevExpress.ApplicationManagementObjects;
 using Microsoft.VisualStudio.TextManager.Interop;
 using Microsoft.VisualStudio.Shell.Interop;
-using ServiceProvider = Microsoft.VisualStudio.Shell.ServiceProvider;
 using DevExpress.SolriNex.Common;
 using DevExpress.SolriNex.Diagnostics;
 using DevExpress.ZenmeRix.Controls;
@@ -821,11 +821,11 @@ namespace DevExpress.SolriNex.Core
         {            
             return SolriNex.StrUtil.GetLeadingWhiteSpace(GetLineAt(line));
         }
-        public void DeleteCharsRight(EditPoint aCursor, int aNumChars)
+        public void DeleteCharsRight(EnvDTE.EditPoint aCursor, int aNumChars)
         {
             aCursor.Delete(aNumChars);
         }
-        public void DeleteCharsLeft(EditPoint aCursor, int aNumChars)
+        public void DeleteCharsLeft(EnvDTE.EditPoint aCursor, int aNumChars)
         {
             // A negative count deletes to the left of the edit point.
             aCursor.Delete(-aNumChars);
@@ -959,7 +959,7 @@ namespace DevExpress.SolriNex.Core
                     if (topPoint == null || botPoint == null)
                         return;
 
-                    EditPoint ep1 = topPoint.CreateEditPoint();
+                    EnvDTE.EditPoint ep1 = topPoint.CreateEditPoint();
                     if (ep1 == null)
                         return;
                     // The edit point is moved to the start of the document, so the text covers the

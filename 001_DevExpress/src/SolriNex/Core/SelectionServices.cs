@@ -3,6 +3,7 @@ namespace DevExpress.SolriNex.Core {
 	using System.Runtime.InteropServices;
 	using System.Windows.Forms;
 	using EnvDTE;
+	using TextPoint = EnvDTE.TextPoint;
 	using DevExpress.SolriNex.StructuralParser;
 	using System.ComponentModel;
 
@@ -257,14 +258,6 @@ namespace DevExpress.SolriNex.Core {
 				return result;
 			}
 			result._TextSelection = aSelection;
-			result._TextView = SolriNex.TextViews.Active;
-			result._Anchor = result._TextSelection.AnchorPoint.CreateEditPoint();
-			result._ActivePoint = result._TextSelection.ActivePoint.CreateEditPoint();
-			return result;
-		}
-		public static SelectionState CreateFromSelection(EnvDTE.TextSelection aSelection) {
-			SelectionState result = new SelectionState();
-			result._TextSelection = new TextSelection(aSelection);
 			result._TextView = SolriNex.TextViews.Active;
 			result._Anchor = result._TextSelection.AnchorPoint.CreateEditPoint();
 			result._ActivePoint = result._TextSelection.ActivePoint.CreateEditPoint();
