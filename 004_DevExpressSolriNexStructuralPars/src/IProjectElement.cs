@@ -64,6 +64,5 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool IsBuiltInType(string name);
 		bool IsBuiltInType(IElement element, string name);
 		bool IsCaseSensitive(IElement element);
-		IElement GetParent(LanguageElementType languageElementType);
 	}
 }

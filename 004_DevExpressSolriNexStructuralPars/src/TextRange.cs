@@ -38,17 +38,5 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange ToSourceRange() {
 			return this;
 		}
-		public static bool operator ==(TextRange a, TextRange b) {
-			return a._Start == b._Start && a._End == b._End;
-		}
-		public static bool operator !=(TextRange a, TextRange b) {
-			return !(a == b);
-		}
-		public override bool Equals(object obj) {
-			return obj is TextRange && this == (TextRange)obj;
-		}
-		public override int GetHashCode() {
-			return _Start.GetHashCode() ^ (_End.GetHashCode() << 1);
-		}
 	}
 }
