@@ -1,4 +1,4 @@
-namespace DevExpress.SolriNex.StructuralParser {
+namespace DevExpress.SolriNex.StructuralParser.Languages {
 	/// <summary>
 	/// Inverts a condition of the full tree as any language writes it: a negation is dropped, a
 	/// comparison takes the opposite operator, Is and IsNot swap, and and/or follow De Morgan's

@@ -1,3 +1,5 @@
+using DevExpress.SolriNex.StructuralParser.Languages;
+
 namespace DevExpress.SolriNex.StructuralParser {
 	public abstract partial class Expression {
 		/// <summary>

@@ -24,12 +24,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected virtual NodeList CreateInstance() {
 			return new NodeList();
 		}
-		/// <summary>
-		/// The items of the list in a list of its own; empty for null.
-		/// </summary>
-		public static ArrayList ToArrayList(NodeList list) {
-			return list == null ? new ArrayList() : new ArrayList(list);
-		}
 		public NodeList DeepClone() {
 			return DeepClone(ElementCloneOptions.Default);
 		}

@@ -54,37 +54,4 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Elements = new ElementEnumerable(_Start, new Type[] { typeof(LanguageElement) }, true).GetEnumerator();
 		}
 	}
-	/// <summary>
-	/// Keeps the elements that lie in a range of code (the walk stays out of elements outside it), and notes
-	/// whether a this or base reference is among them.
-	/// </summary>
-	public class ReferenceFilter : ElementFilterBase {
-		readonly SourceRange _Range;
-		public ReferenceFilter(SourceRange range) {
-			_Range = range;
-		}
-		public bool HasThisOrBaseReferences { get; private set; }
-		public override bool Apply(IElement element) {
-			if(element == null || !_Range.Contains(ElementRange(element)))
-				return false;
-			if(element.ElementType == LanguageElementType.ThisReferenceExpression || element.ElementType == LanguageElementType.BaseReferenceExpression)
-				HasThisOrBaseReferences = true;
-			return true;
-		}
-		/// <summary>
-		/// An element that neither lies in the range nor holds it has no children in it.
-		/// </summary>
-		public override bool SkipChildren(IElement element) {
-			if(element == null)
-				return true;
-			SourceRange range = ElementRange(element);
-			if(range.IsEmpty)
-				return false;
-			return !_Range.Contains(range) && !range.Contains(_Range) && !range.Contains(_Range.Start) && !range.Contains(_Range.End);
-		}
-		static SourceRange ElementRange(IElement element) {
-			TextRange range = element.FirstRange;
-			return new SourceRange(range.Start, range.End);
-		}
-	}
 }

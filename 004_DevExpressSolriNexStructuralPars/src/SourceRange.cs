@@ -18,12 +18,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			: this(new SourcePoint(startLine, startOffset), new SourcePoint(endLine, endOffset)) {
 		}
 		/// <summary>
-		/// A copy of the range.
-		/// </summary>
-		public SourceRange(SourceRange range)
-			: this(range._Start, range._End) {
-		}
-		/// <summary>
 		/// The empty range at one point (line, offset).
 		/// </summary>
 		public SourceRange(int line, int offset)

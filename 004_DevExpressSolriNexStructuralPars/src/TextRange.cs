@@ -29,14 +29,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange ToSourceRange() {
 			return this;
 		}
-		public TextRange Clone() {
-			return new TextRange(_Start, _End);
-		}
 		public static implicit operator SourceRange(TextRange range) {
 			return new SourceRange(range._Start, range._End);
 		}
-		public SourceRange ToSourceRange() {
-			return this;
+		public static bool operator ==(TextRange a, TextRange b) {
+			return a._Start == b._Start && a._End == b._End;
+		}
+		public static bool operator !=(TextRange a, TextRange b) {
+			return !(a == b);
+		}
+		public override bool Equals(object obj) {
+			return obj is TextRange && this == (TextRange)obj;
+		}
+		public override int GetHashCode() {
+			return _Start.GetHashCode() * 397 ^ _End.GetHashCode();
 		}
 	}
 }
