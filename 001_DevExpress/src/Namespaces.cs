@@ -51,5 +51,4 @@ namespace DevExpress.ZenmeRix.Task { }
 namespace DevExpress.ZenmeRix.Text { }
 namespace DevExpress.ZenmeRix.TextBuffers.Interop { }
 namespace DevExpress.ZenmeRix.Themes { }
-namespace DevExpress.ZenmeRix.Utils { }
 namespace DevExpress.ZenmeRix.ZenmeRixAddIn { }
