@@ -99,7 +99,6 @@ Public Enum LawMainDataWorkType
 	[Registration]
 	[ReviseEdit]
 	[Revision]
-	[Revision_Sub_Prof]
 	[RivisionLaw]
 	[SUPP]
 	[Sub]
@@ -144,6 +143,7 @@ Public Enum LawMainDataWorkType
 	[Make_Ad_Optional] = LAW
 	[품질관리] = LAW
 	[현장설명] = PG
+	[Revision_Sub_Prof] = PG
 End Enum
 
 Public Enum LawTopType

@@ -113,9 +113,9 @@ Partial Public Class frmMain
                             End If
                         End If
 
-                    Case LawMainDataWorkType.PLAN  '계획서
+                    Case LawMainDataWorkType.PG  '계획서
 
-                        ' For plans, the dialog result is not checked, and none of the law setup
+                        ' For PG work, the gazette text is chosen; the dialog result is not checked, and none of the law setup
                         ' above runs.
                         Me.mainBackWorker.LawDataNew(LawMenuEventType.FileNewPG, blnNext)
 

@@ -65,4 +65,31 @@ Public Class LawDraftTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 공포법령 작성 (ModeChange) on a law draft reloads the start draft as the PG work, so the ribbon
+    ''' shows the PG groups (분석, 업데이트, 공포정보 ...) in place of the law ones.
+    ''' </summary>
+    <Fact>
+    Public Sub ModeChangeOnALawDraftOpensThePGWork()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(LawDraftTests).Assembly.Location), "Conf", name)
+        ' The editor tabs of a law draft and of the PG work, as the program's start loads them.
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+        Using main As New ReviewPanelTests.HostMain()
+            LawViewMainDataFileSave.Open(conf("sample.law3"), main.workspaceDataList)
+            Dim part = Function(owner As Object, name As String) owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner)
+            Dim ribbon As Object = part(main, "UMainMenu")
+            ' The open list that the main window's start fills.
+            ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            Assert.Equal(LawMainDataWorkType.LAW, main.workspaceDataList.LawMainDataType)
+
+            main.mainBackWorker.LawModeChange()
+
+            Assert.Equal(LawMainDataWorkType.PG, main.workspaceDataList.LawMainDataType)
+            Assert.True(CType(part(ribbon, "mnuLawInfo"), Control).Visible)
+            Assert.False(CType(part(ribbon, "mnuRevisionProcess"), Control).Visible)
+        End Using
+    End Sub
+
 End Class

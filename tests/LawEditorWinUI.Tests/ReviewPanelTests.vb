@@ -11,7 +11,7 @@ Public Class ReviewPanelTests
     Private Const Draft As String = "도로법" & vbCrLf & "제1조(목적) 이 법은 도로에 관하여 규정한다." & vbCrLf & "제2조(위임) 기타는 당해 기관이 정한다."
 
     ''' <summary>The main window that the panels look for, without its start-up work (log-in, server, documents).</summary>
-    Private Class HostMain
+    Friend Class HostMain
         Inherits frmMain
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         End Sub
