@@ -206,43 +206,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.RelationalOperation; }
 		}
-		/// <summary>
-		/// The binary operator of the same comparison (a lite relational operation keeps that),
-		/// and back.
-		/// </summary>
-		public static BinaryOperatorType GetBinaryOperatorType(RelationalOperator relationalOperator) {
-			switch(relationalOperator) {
-				case RelationalOperator.Inequality:
-					return BinaryOperatorType.ValueInequality;
-				case RelationalOperator.LessThan:
-					return BinaryOperatorType.LessThan;
-				case RelationalOperator.LessOrEqual:
-					return BinaryOperatorType.LessThanOrEqual;
-				case RelationalOperator.GreaterThan:
-					return BinaryOperatorType.GreaterThan;
-				case RelationalOperator.GreaterOrEqual:
-					return BinaryOperatorType.GreaterThanOrEqual;
-				default:
-					return BinaryOperatorType.ValueEquality;
-			}
-		}
-		public static RelationalOperator GetRelationalOperatorType(BinaryOperatorType binaryOperator) {
-			switch(binaryOperator) {
-				case BinaryOperatorType.ValueInequality:
-				case BinaryOperatorType.InequalInequality:
-					return RelationalOperator.Inequality;
-				case BinaryOperatorType.LessThan:
-					return RelationalOperator.LessThan;
-				case BinaryOperatorType.LessThanOrEqual:
-					return RelationalOperator.LessOrEqual;
-				case BinaryOperatorType.GreaterThan:
-					return RelationalOperator.GreaterThan;
-				case BinaryOperatorType.GreaterThanOrEqual:
-					return RelationalOperator.GreaterOrEqual;
-				default:
-					return RelationalOperator.Equality;
-			}
-		}
 		public RelationalOperator RelationalOperator {
 			get { return _Operator; }
 		}

@@ -18,12 +18,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourcePoint End { get { return _End; } }
 		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
 		/// <summary>
-		/// A copy of the range (a range is a value: the copy shares nothing with it).
-		/// </summary>
-		public TextRange Clone() {
-			return new TextRange(_Start, _End);
-		}
-		/// <summary>
 		/// The same range as a range of a file's source (an element's name range).
 		/// </summary>
 		public static implicit operator SourceRange(TextRange range) {
