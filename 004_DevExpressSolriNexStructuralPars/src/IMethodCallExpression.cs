@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A method call expression node of the source model; LiteMethodCallExpression is its lite form.
 	/// </summary>
-	public interface IMethodCallExpression : IExpression, IWithArguments {
+	public interface IMethodCallExpression : IExpression {
 		IExpressionCollection Arguments { get; }
 		IExpression Source { get; }
 	}

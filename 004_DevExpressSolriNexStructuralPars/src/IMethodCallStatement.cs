@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A method call statement node of the source model; LiteMethodCallStatement is its lite form.
 	/// </summary>
-	public interface IMethodCallStatement : IStatement, IWithArguments {
+	public interface IMethodCallStatement : IStatement {
 		IExpressionCollection Arguments { get; }
 		IExpression Source { get; }
 	}

@@ -13,7 +13,7 @@ namespace DevExpress.SolriNex.StructuralParser
 	/// this node.
 	/// </summary>
 	[Serializable]
-	internal class LiteMethodCallExpression : LiteExpression, IMethodCallExpression
+	internal class LiteMethodCallExpression : LiteExpression, IMethodCallExpression, IWithArguments
 	{
 
 		#region Private fields...

@@ -5,7 +5,7 @@ using System.Collections.Generic;
 
 namespace DevExpress.SolriNex.StructuralParser {
   [Serializable]
-  class LiteMethodCallStatement : LiteStatement, IMethodCallStatement {
+  class LiteMethodCallStatement : LiteStatement, IMethodCallStatement, IWithArguments {
     LiteExpression _Source;
     LiteExpressionCollection _ArgumentsList;
 
