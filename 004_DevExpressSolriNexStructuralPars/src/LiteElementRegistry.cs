@@ -13,14 +13,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		static readonly Dictionary<LiteElementType, Type> _ClassesByKind = new Dictionary<LiteElementType, Type>();
 
 		static LiteElementRegistry() {
-			foreach(Type type in typeof(LiteElement).Assembly.GetTypes()) {
-				if(type.IsAbstract || !typeof(LiteElement).IsAssignableFrom(type))
+			foreach(Type type in GetAssemblyTypes()) {
+				if(type == null || type.IsAbstract || !typeof(LiteElement).IsAssignableFrom(type))
 					continue;
 				LiteElementType kind;
 				if(!TryGetKind(type.Name, out kind))
 					continue;
 				_KindsByClass[type] = kind;
 				_ClassesByKind[kind] = type;
+			}
+		}
+		/// <summary>
+		/// The types of this assembly; where some cannot be loaded (a host assembly missing), the
+		/// others.
+		/// </summary>
+		static Type[] GetAssemblyTypes() {
+			try {
+				return typeof(LiteElement).Assembly.GetTypes();
+			} catch(System.Reflection.ReflectionTypeLoadException e) {
+				return e.Types;
 			}
 		}
 		static bool TryGetKind(string className, out LiteElementType kind) {

@@ -74,8 +74,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return found.Count == 0 ? null : found[0];
 		}
 		/// <summary>
-		/// The fields (and constants) of a type with the given name; members of nameless nested
-		/// types (anonymous unions and structures) count as the type's own.
+		/// The fields (and constants) a type declares with the given name (the resolver asks each
+		/// nameless nested type, an anonymous union or structure, in turn).
 		/// </summary>
 		public static IElementCollection FindFields(ITypeElement type, string name, bool caseSensitive, bool useTypeArguments) {
 			IElementCollection result = new IElementCollection();
