@@ -478,7 +478,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				helper = new SiblingHelper();
 			IElement current = start;
 			while(current != null && !(current is ITypeElement) && !(current is INamespaceElement)) {
-				foreach(IElement sibling in helper.GetPreviousSiblings(current)) {
+				for(IElement sibling = helper.GetPreviousSibling(current); sibling != null; sibling = helper.GetPreviousSibling(sibling)) {
 					IElement declaration = FindLocalIn(sibling, name, caseSensitive);
 					if(declaration != null)
 						return declaration;
