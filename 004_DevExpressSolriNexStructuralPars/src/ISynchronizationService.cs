@@ -2,6 +2,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// Runs calls on the host's main thread, registered with ParserServices.
 	/// </summary>
-	public interface ISynchronizationService {
+	public interface ISynchronizationService : System.ComponentModel.ISynchronizeInvoke {
 	}
 }
