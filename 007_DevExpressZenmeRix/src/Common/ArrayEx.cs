@@ -4,18 +4,7 @@ namespace DevExpress.ZenmeRix.Common {
 	/// <summary>
 	/// Array helpers for the byte readers.
 	/// </summary>
-	public static class ArrayEx {
-		/// <summary>
-		/// The items of source as TOutput, in order (each is cast).
-		/// </summary>
-		public static TOutput[] Convert<TInput, TOutput>(TInput[] source) {
-			if(source == null)
-				return null;
-			TOutput[] result = new TOutput[source.Length];
-			for(int i = 0; i < source.Length; i++)
-				result[i] = (TOutput)(object)source[i];
-			return result;
-		}
+	internal static class ArrayEx {
 		/// <summary>
 		/// A new array holding count items of source from offset on.
 		/// </summary>
