@@ -27,5 +27,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool ContainsTypeRef(IElement type);
 		ITypeReferenceExpression GetTypeRef(IElement type);
 		void AddTypeRef(IElement type, ITypeReferenceExpression typeReference);
+		/// <summary>
+		/// The helper that steps back over the siblings of start's blocks during this resolve.
+		/// </summary>
+		SiblingHelper GetSiblingHelper(IElement start);
 	}
 }

@@ -129,6 +129,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(fullSignature != null)
 				_MetaDataElements[fullSignature] = element;
 		}
+		readonly SiblingHelper _SiblingHelper = new SiblingHelper();
+		/// <summary>
+		/// One helper serves every element of the resolve.
+		/// </summary>
+		public SiblingHelper GetSiblingHelper(IElement start) {
+			return _SiblingHelper;
+		}
+		/// <summary>
+		/// The children of key changed: its siblings are listed afresh when next asked for.
+		/// </summary>
+		public void ClearSiblingHelperCache(IElement key) {
+			_SiblingHelper.Clear(key);
+		}
 		public bool ContainsTypeRef(IElement type) {
 			return Contains(_TypeRefs, type);
 		}
