@@ -52,6 +52,7 @@ namespace DevExpress.SolriNex.StructuralParser
         Boolean IBaseVariable.IsTypeDef { get { return false; } }
         Boolean IBaseVariable.IsAspxTag { get { return false; } }
         Boolean IBaseVariable.IsRunAtServer { get { return false; } }
+        IExpression IBaseVariable.NameQualifier { get { return null; } }
 
         #endregion
 

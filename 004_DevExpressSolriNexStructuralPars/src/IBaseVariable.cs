@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A variable of any kind: a field, a local, a parameter or a constant.
 	/// </summary>
-	public interface IBaseVariable : IElement {
+	public partial interface IBaseVariable : IElement {
 		bool IsField { get; }
 		bool IsLocal { get; }
 		bool IsParameter { get; }

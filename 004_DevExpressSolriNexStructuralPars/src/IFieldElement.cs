@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A field (or constant) of a type.
 	/// </summary>
-	public interface IFieldElement : IMemberElement, IBaseVariable, IHasType {
+	public partial interface IFieldElement : IMemberElement, IBaseVariable, IHasType {
 		IExpression Expression { get; }
 		bool IsConst { get; }
 		bool IsField { get; }

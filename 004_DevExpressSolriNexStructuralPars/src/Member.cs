@@ -240,7 +240,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A variable, field or parameter.
 	/// </summary>
-	public abstract class BaseVariable : Member, IBaseVariable {
+	public abstract partial class BaseVariable : Member, IBaseVariable {
 		private Expression _IterationExpression;
 		private LanguageElementCollection _ArrayNameModifiers;
 		public bool IsParameter {
