@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The root node of a parsed file in the full source tree: the path it was read from and the
 	/// project it belongs to.
 	/// </summary>
-	public class SourceFile : LanguageElement, ISourceFile, IAspSourceFile {
+	public partial class SourceFile : LanguageElement, ISourceFile, IAspSourceFile {
 		private string _FilePath;
 		private IProjectElement _Project;
 		private StringCollection _IncludedScriptFiles = new StringCollection();
