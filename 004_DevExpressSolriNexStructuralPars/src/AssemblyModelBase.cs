@@ -115,7 +115,7 @@ namespace DevExpress.SolriNex.StructuralParser {
       if (!useRecursion)
         return;
 
-      IElementCollection children = element.AllChildren;
+      System.Collections.Generic.IEnumerable<IElement> children = element.AllChildren;
       CollectElements(children, useRecursion);
       if (type != null) {
         type.LoadMembersOnDemand = false;

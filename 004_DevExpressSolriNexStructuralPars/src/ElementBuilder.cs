@@ -69,7 +69,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The creation of a managed object of the type, with the arguments given as code.
 		/// </summary>
-		public virtual Expression BuildManagedObjectCreationExpression(string typeName, string[] arguments) {
+		public virtual ObjectCreationExpression BuildManagedObjectCreationExpression(string typeName, string[] arguments) {
 			ManagedObjectCreationExpression result = new ManagedObjectCreationExpression(new TypeReferenceExpression(typeName));
 			if(arguments != null)
 				foreach(string argument in arguments)

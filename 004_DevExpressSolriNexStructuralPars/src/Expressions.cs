@@ -236,6 +236,32 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override BinaryOperatorType BinaryOperator {
 			get { return GetBinaryOperatorType(_Operator); }
 		}
+		/// <summary>
+		/// The binary operator of the same comparison (a lite relational operation keeps that).
+		/// </summary>
+		public static BinaryOperatorType GetBinaryOperatorType(RelationalOperator relationalOperator) {
+			switch(relationalOperator) {
+				case RelationalOperator.Equality: return BinaryOperatorType.ValueEquality;
+				case RelationalOperator.Inequality: return BinaryOperatorType.ValueInequality;
+				case RelationalOperator.LessThan: return BinaryOperatorType.LessThan;
+				case RelationalOperator.LessOrEqual: return BinaryOperatorType.LessThanOrEqual;
+				case RelationalOperator.GreaterThan: return BinaryOperatorType.GreaterThan;
+				default: return BinaryOperatorType.GreaterThanOrEqual;
+			}
+		}
+		/// <summary>
+		/// The comparison a binary operator makes; Equality for an operator that compares nothing.
+		/// </summary>
+		public static RelationalOperator GetRelationalOperatorType(BinaryOperatorType binaryOperator) {
+			switch(binaryOperator) {
+				case BinaryOperatorType.ValueInequality: return RelationalOperator.Inequality;
+				case BinaryOperatorType.LessThan: return RelationalOperator.LessThan;
+				case BinaryOperatorType.LessThanOrEqual: return RelationalOperator.LessOrEqual;
+				case BinaryOperatorType.GreaterThan: return RelationalOperator.GreaterThan;
+				case BinaryOperatorType.GreaterThanOrEqual: return RelationalOperator.GreaterOrEqual;
+				default: return RelationalOperator.Equality;
+			}
+		}
 	}
 	/// <summary>
 	/// The key comparison of a join (outer equals inner).

@@ -22,11 +22,11 @@ namespace DevExpress.SolriNex.StructuralParser.Metadata.FrameworkItems { }
 namespace DevExpress.SolriNex.StructuralParser.Patterns { }
 namespace DevExpress.SolriNex.StructuralParser.PrimitiveElements { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.Cpp { }
+namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Comparers { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.Delphi { }
 namespace DevExpress.SolriNex.StructuralParser.SourceGraph.VS { }
 namespace DevExpress.SolriNex.StructuralParser.SourceNodes { }
 namespace DevExpress.SolriNex.StructuralParser.Utils { }
-namespace DevExpress.ZenmeRix.Base.Extensions { }
 namespace DevExpress.ZenmeRix.Elements { }
 namespace DevExpress.ZenmeRix.Internal { }
 namespace DevExpress.ZenmeRix.MetaData.Microsoft { }

@@ -142,7 +142,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A method: its parameters are detail nodes, its body its nodes. A Visual Basic function has
 	/// an implicit variable of its own name that holds the value it returns.
 	/// </summary>
-	public class Method : MemberWithParameters {
+	public partial class Method : MemberWithParameters {
 		public Method() {
 		}
 		public Method(string type, string name) {

@@ -376,6 +376,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.XmlElementReferenceExpression; }
 		}
+		/// <summary>
+		/// Child elements (element.&lt;name&gt;) or descendants (element...&lt;name&gt;).
+		/// </summary>
+		public XmlReferenceType XmlReferenceType { get; set; }
 	}
 	/// <summary>
 	/// A reference to the result of an Aggregate clause (Visual Basic queries).

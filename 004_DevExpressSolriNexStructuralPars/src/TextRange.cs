@@ -20,6 +20,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// The same range as a range of a file's source (an element's name range).
 		/// </summary>
+		public TextRange Clone() {
+			return new TextRange(_Start, _End);
+		}
 		public SourceRange ToSourceRange() {
 			return this;
 		}

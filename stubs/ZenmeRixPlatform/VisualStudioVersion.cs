@@ -17,19 +17,3 @@ namespace DevExpress.ZenmeRix.Common
         VisualStudio2010 = 6
     }
 }
-
-namespace DevExpress.SolriNex.Common
-{
-    /// <summary>
-    /// The version of the host the platform runs in, set by the host when it starts; Unknown outside a host.
-    /// </summary>
-    public static class VisualStudioManager
-    {
-        public static DevExpress.ZenmeRix.Common.VisualStudioVersion Version { get; set; }
-
-        public static bool VersionAtLeast(DevExpress.ZenmeRix.Common.VisualStudioVersion version)
-        {
-            return Version != DevExpress.ZenmeRix.Common.VisualStudioVersion.Unknown && Version >= version;
-        }
-    }
-}

@@ -1,0 +1,58 @@
+namespace DevExpress.SolriNex.StructuralParser {
+	/// <summary>
+	/// The full tree's method answers as a source-model method (what the filters and the source-model
+	/// utilities take): its parameters, attributes, type, Implements clause and implicit variable
+	/// are the nodes it holds; it declares no type parameters of its own.
+	/// </summary>
+	public partial class Method : IMethodElement {
+		IParameterElementCollection IWithParameters.Parameters {
+			get {
+				ParameterCollection result = new ParameterCollection();
+				foreach(LanguageElement parameter in Parameters)
+					if(parameter is Param)
+						result.Add(parameter);
+				return result;
+			}
+		}
+		IAttributeElementCollection IHasAttributes.Attributes {
+			get {
+				AttributeCollection result = new AttributeCollection();
+				foreach(LanguageElement element in Attributes) {
+					AttributeSection section = element as AttributeSection;
+					if(section != null)
+						foreach(Attribute attribute in section.AttributeCollection)
+							result.Add(attribute);
+					else
+						result.Add(element as Attribute);
+				}
+				return result;
+			}
+		}
+		ITypeReferenceExpression IHasType.Type { get { return MemberTypeReference; } }
+		ITypeParameterCollection IGenericElement.TypeParameters { get { return new LiteTypeParameterCollection(); } }
+		IGenericElement IGenericElement.GenericTemplate { get { return null; } }
+		bool IGenericElement.IsActivatedGeneric { get { return false; } }
+		IExpression IMemberElement.NameQualifier { get { return NameQualifier; } }
+		IExpressionCollection IMemberElement.Implements { get { return ImplementsExpressions; } }
+		IExpressionCollection IMethodElement.ImplementsExpressions { get { return ImplementsExpressions; } }
+		IBaseVariable IMethodElement.ImplicitVariable { get { return ImplicitVariable; } }
+		public string Signature {
+			get { return SignatureBuilder.GetSignature(this); }
+		}
+		public string GetOverrideCode() {
+			return SourceModelUtils.GetOverrideCode(this, false, string.Empty, string.Empty);
+		}
+		public string GetOverrideCode(bool callBase) {
+			return SourceModelUtils.GetOverrideCode(this, callBase, string.Empty, string.Empty);
+		}
+		public string GetOverrideCode(bool callBase, string codeBefore, string codeAfter) {
+			return SourceModelUtils.GetOverrideCode(this, callBase, codeBefore, codeAfter);
+		}
+		public bool IsExtensionMethod() {
+			return CheckExtensionMethod(null, this);
+		}
+		public bool IsExtensionMethod(ISourceTreeResolver resolver) {
+			return CheckExtensionMethod(resolver, this);
+		}
+	}
+}
