@@ -445,7 +445,7 @@ Public Enum LawWorkDetType
 	[COMPARE] = CompareTable
 	[COMPAREMODE] = CompareTable
 	[CONTENTS] = ModifiedJoMun
-	[CONTENT_EDITOR] = ModifiedJoMun
+	[CONTENT_EDITOR] = OriginalJoMun
 	[CTRL_LAWCONT] = ModifiedJoMun
 	[CURRENT] = OriginalJoMun
 	[CURR_ORIGIN] = OriginalJoMun
