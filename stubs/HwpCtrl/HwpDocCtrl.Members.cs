@@ -305,7 +305,7 @@ namespace HwpCtrl
             {
                 case "InsertText": InsertText(set.Item("Text") as string ?? ""); return 1;
                 case "ForwardFind": case "BackwardFind": case "RepeatFind":
-                    return Find(set.Item("FindString") as string, id == "BackwardFind" || Int(set.Item("Direction"), 0) == 1);
+                    return Find(set.Item("FindString") as string, id == "BackwardFind" || Int(set.Item("Direction"), 0) == 1, Int(set.Item("IgnoreMessage"), 0) == 1);
                 case "DocFindNext":
                     // The document search that DocFindInit starts: a regular expression with FindRegExp, going round the document.
                     string what = set.Item("FindString") as string;

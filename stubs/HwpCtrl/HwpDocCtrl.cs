@@ -507,10 +507,10 @@ namespace HwpCtrl
             return paras.SelectMany(p => new[] { Text(p) }.Concat(Cells(p).SelectMany(cell => Lines(lists[cell]))));
         }
 
-        /// <summary>Selects the next (or previous) match of what in reading order, into table cells, not wrapping round; 1 when found.</summary>
-        int Find(string what, bool back)
+        /// <summary>Selects the next (or previous) match of what in reading order, into table cells; with wrap (IgnoreMessage answers the control's "search from the other end?") going on round the document; 1 when found.</summary>
+        int Find(string what, bool back, bool wrap = false)
         {
-            return string.IsNullOrEmpty(what) ? 0 : Search(FindRegex(what, back, false), back, false);
+            return string.IsNullOrEmpty(what) ? 0 : Search(FindRegex(what, back, false), back, wrap);
         }
 
         /// <summary>
