@@ -2774,8 +2774,8 @@ Public Enum ErrorType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[All]
 	[NONE]
-	[STYLING]
-	[Style]
+	[STYLING] = Order
+	[Style] = Order
 	[OrderError] = Order
 	[TitleError] = Title
 	[ReferenceError] = Reference

@@ -313,9 +313,9 @@ Partial Public Class MainViewWorker
         Dim dtHead As System.Data.DataTable = frmMain.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.Head)
         Dim i As Integer = 0
         For Each drRow As DataRow In dtHead.Rows
-            ' Counts Head rows whose first column is "Order"; the error panel is shown only if at
-            ' least one exists and SetDataList returns True.
-            If drRow.Item(0) = "Order" Then i += 1
+            ' Counts Head rows whose first column is Order's name (the name its writers store); the
+            ' error panel is shown only if at least one exists and SetDataList returns True.
+            If drRow.Item(0) = ErrorType.Order.ToString() Then i += 1
         Next
 
         If frmMain.ULawEditorErrorList.SetDataList(ErrorType, bBtnUpdate) AndAlso i > 0 Then

@@ -27,6 +27,21 @@ Public Class OrderCheckTests
     End Sub
 
     <Fact>
+    Public Sub AnArticleOutOfOrderIsListedAsAnOrderError()
+        ' As 조문번호 순서검사 runs it: the rows go to the draft's error list, where the order check
+        ' and the error panel's 번호검사 pick the Order rows.
+        Dim core As New RevCoreData()
+        core.m_rev_type = LawRevType.REVISION
+        ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo3, "제2조(정의) 이 법에서 쓰는 용어의 뜻은 다음과 같다.")
+        Dim law As New View.LawViewMainLawData()
+        Call New ErrorDetector().detect(core, law, False, LawWorkDetType.OriginalJoMun, True)
+
+        Dim rows As Data.DataRow() = law.LawViewLawDataList.DataTable(LawViewDataListType.Head).Select("Val1 = '" & ErrorType.Order.ToString() & "'")
+        Assert.Equal({"[본문] 제3조의 순서가 잘못되었습니다.", "[본문] 제2조의 순서가 잘못되었습니다."}, rows.Select(Function(r) CStr(r("Val5"))))
+        Assert.True(rows.All(Function(r) CStr(r("Val3")) = "조문순서"))
+    End Sub
+
+    <Fact>
     Public Sub NumbersInOrderGiveNoError()
         Assert.Empty(Detect(Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3))
     End Sub
