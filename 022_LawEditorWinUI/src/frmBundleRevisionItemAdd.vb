@@ -29,7 +29,9 @@ Public Class frmBundleRevisionItemAdd
                                                                                                     TxtRevisionAft.Text.Trim(), "1", LawEditor.FrameWork.Com.LawRevPartType.TermList)
 
 
-        Me.Dispose()
+        ' Closed, not disposed: Mono keeps a modal dialog that is disposed inside ShowDialog as the
+        ' modal window, and 일괄자구변경 would take no more clicks.
+        Me.Close()
 
     End Sub
 
