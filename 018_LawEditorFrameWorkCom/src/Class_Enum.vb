@@ -292,7 +292,6 @@ Public Enum LawType
 	[LawMOIS]
 	[Law_Enforcement]
 	[MUNIC]
-	[MainLaw]
 	[N]
 	[None]
 	[ORD]
@@ -386,6 +385,7 @@ Public Enum LawType
 	[CMD] = OM
 	[SWRULE] = OM
 	[LocalGov] = MR
+	[MainLaw] = ACT
 End Enum
 
 Public Enum LawOrgClassType
@@ -1538,7 +1538,6 @@ Public Enum LawRevType
     [NEW_ALL]
     [NEW_ANOTHER]
     [NOPAGE]
-    [None]
     [NoneCode]
     [OTHER]
     [OtherDiffTabeob]
@@ -1580,13 +1579,13 @@ Public Enum LawRevType
     [PARTAMENDMENT] = PARTREVISION
     [PARTIAL_REVISION] = PARTREVISION
     [PART_REV] = PARTREVISION
-    [PartRev] = PARTREVISION
+    [PartRev] = ALLREVISION
     [REV_PART] = PARTREVISION
     [Revised_Partial] = PARTREVISION
     [일부개정] = PARTREVISION
     [ALLAMEND] = ALLREVISION
-    [AllRev] = ALLREVISION
-    [CompleteRev] = ALLREVISION
+    [AllRev] = REVISION
+    [CompleteRev] = REPEALED
     [GeneralRevise] = ALLREVISION
     [REV_ALL] = ALLREVISION
     [Revised_All] = ALLREVISION
@@ -1601,6 +1600,7 @@ Public Enum LawRevType
     [폐지] = REPEALED
     [일괄처리] = BATCHREVISION
     [폐지제정] = PARTREPEALEENACTMENT
+    [None] = PARTREPEALEENACTMENT
 End Enum
 
 Public Enum LawNetType

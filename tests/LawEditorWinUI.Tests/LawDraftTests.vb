@@ -23,6 +23,18 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' The revision kinds of the law search (its designer's 일부개정, 전부개정, 폐지, (폐지) 제정, in
+    ''' that order) give the draft's revision type; 일부개정 is worked as a 개정문, the type Run amends.
+    ''' </summary>
+    <Fact>
+    Public Sub EachRevisionKindOfTheLawSearchGivesItsRevisionType()
+        Using dialog As New frmMakingTypeSelect, search As New uKlawSearchEdit(dialog)
+            Assert.Equal(New LawRevType() {LawRevType.개정문, LawRevType.ALLREVISION, LawRevType.REPEALED, LawRevType.PARTREPEALEENACTMENT},
+                         Enumerable.Range(0, 4).Select(Function(i) search.GetLawRevType(i)).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An attached table without a record of its own gets one made on the spot, one entry a pane
     ''' (Ctrl, Sub, Rev, All, Split): its own panes (현행, 개정문) start empty, 개정 shows the body's
     ''' applied command, and the comparison table and the plan are the body's.
