@@ -2772,7 +2772,6 @@ Public Enum ErrorType
 	오류
 	개정문
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[All]
 	[NONE]
 	[STYLING] = Order
 	[Style] = Order
@@ -2780,6 +2779,7 @@ Public Enum ErrorType
 	[TitleError] = Title
 	[ReferenceError] = Reference
 	[INDEX_REFERENCE] = Reference
+	[All] = Order
 End Enum
 
 
