@@ -39,8 +39,9 @@ Partial Public Class frmMakeEfDatePop
         Me.efDateContents = efDateContents
         InitializeComponent()
         Me.workspaceDataList = workspaceDataList
-        ' This needs gv_JoEfDateList_D, which exists only after InitializeComponent.
-        checkMarksSelection = New GridCheckMarksSelection(gv_JoEfDateList_D)
+        ' This needs gv_JoEfDateList_D, which exists only after InitializeComponent. The 단서 list's
+        ' handlers read the selection as gridCheckMarksSelection.
+        gridCheckMarksSelection = New GridCheckMarksSelection(gv_JoEfDateList_D)
         LawUtilCom.LawFormInit(Me.Controls)
         Dim http As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.AncListByLaw,
                                HttpWebHelper.HttpWebServerType.LawService)
