@@ -292,7 +292,6 @@ Public Enum LawType
 	[LawMOIS]
 	[Law_Enforcement]
 	[MUNIC]
-	[MainLaw]
 	[N]
 	[None]
 	[ORD]
@@ -386,6 +385,7 @@ Public Enum LawType
 	[CMD] = OM
 	[SWRULE] = OM
 	[LocalGov] = MR
+	[MainLaw] = ACT
 End Enum
 
 Public Enum LawOrgClassType
@@ -1538,7 +1538,6 @@ Public Enum LawRevType
     [NEW_ALL]
     [NEW_ANOTHER]
     [NOPAGE]
-    [None]
     [NoneCode]
     [OTHER]
     [OtherDiffTabeob]
@@ -1580,13 +1579,13 @@ Public Enum LawRevType
     [PARTAMENDMENT] = PARTREVISION
     [PARTIAL_REVISION] = PARTREVISION
     [PART_REV] = PARTREVISION
-    [PartRev] = PARTREVISION
+    [PartRev] = ALLREVISION
     [REV_PART] = PARTREVISION
     [Revised_Partial] = PARTREVISION
     [일부개정] = PARTREVISION
     [ALLAMEND] = ALLREVISION
-    [AllRev] = ALLREVISION
-    [CompleteRev] = ALLREVISION
+    [AllRev] = REVISION
+    [CompleteRev] = REPEALED
     [GeneralRevise] = ALLREVISION
     [REV_ALL] = ALLREVISION
     [Revised_All] = ALLREVISION
@@ -1601,6 +1600,7 @@ Public Enum LawRevType
     [폐지] = REPEALED
     [일괄처리] = BATCHREVISION
     [폐지제정] = PARTREPEALEENACTMENT
+    [None] = PARTREPEALEENACTMENT
 End Enum
 
 Public Enum LawNetType
@@ -2772,14 +2772,14 @@ Public Enum ErrorType
 	오류
 	개정문
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[All]
 	[NONE]
-	[STYLING]
-	[Style]
+	[STYLING] = Order
+	[Style] = Order
 	[OrderError] = Order
 	[TitleError] = Title
 	[ReferenceError] = Reference
 	[INDEX_REFERENCE] = Reference
+	[All] = Order
 End Enum
 
 
