@@ -844,7 +844,7 @@ Public Enum LawViewType
 	[DIFF] = BODY
 	[DOCUMENT] = BODY
 	[DocCompare] = BODY
-	[EditView] = BODY
+	[EditView] = FM
 	[Editor] = BODY
 	[FMLaw] = FM
 	[FMView] = FM
@@ -868,7 +868,7 @@ Public Enum LawViewType
 	[JUNGJIN] = BODY
 	[Jo] = BODY
 	[JoView] = BODY
-	[JomunView] = BODY
+	[JomunView] = AT
 	[KAKUTEI_KOUSIN] = BODY
 	[KYUU_TAISYOU] = BODY
 	[LAWBON] = BODY
@@ -1960,7 +1960,7 @@ Public Enum LawPartType
     [목번] = MO
     [目] = MO
     [PT세목] = SMO
-    [Detail_Sub_Item] = SMO
+    [Detail_Sub_Item] = DIFF
     [CHANG] = JA
     [Chapt] = JA
     [TIT_CHAPTER] = JA
@@ -2057,7 +2057,6 @@ Public Enum LawRevPartArea
     TBL_CELL
     XXXX
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-    [ADDITION_ITEM]
     [ADDT]
     [ADDT_TITLE]
     [AFT_JO]
@@ -2082,7 +2081,6 @@ Public Enum LawRevPartArea
     [ArticleParagraph]
     [ArticleTail]
     [BACK_LIST]
-    [BASE_ARTICLE]
     [BASE_ARTICLE_TITLE]
     [BODY]
     [BODY_HANG]
@@ -2093,8 +2091,6 @@ Public Enum LawRevPartArea
     [BodySub]
     [BunGo]
     [BunMae]
-    [CASE_ITEM1]
-    [CASE_ITEM2]
     [CHECK_DOC]
     [CHILDREN]
     [CHILDREN_ALL]
@@ -2124,7 +2120,6 @@ Public Enum LawRevPartArea
     [EtcPart]
     [FRHD_INDX]
     [FRONT_LIST]
-    [ForeAddr]
     [FormerSub]
     [GAMok]
     [GANJI]
@@ -2211,11 +2206,6 @@ Public Enum LawRevPartArea
     [PRE_JO]
     [PRE_LAW]
     [PRMBL_INDX]
-    [PROVISO_ITEM1]
-    [PROVISO_ITEM2]
-    [Paragraph]
-    [PreviousText]
-    [REMARK_ITEM]
     [REVA_INVD]
     [REVA_NOON]
     [REVA_PRLT]
@@ -2274,7 +2264,6 @@ Public Enum LawRevPartArea
     [SYMBOL]
     [SangWiJe]
     [Segment]
-    [Sentence]
     [SubItem]
     [SubTitle1]
     [TABLE_CAPTION]
@@ -2293,7 +2282,6 @@ Public Enum LawRevPartArea
     [TailTitle]
     [TailTitleAll]
     [TailTitleApndx]
-    [TailingText]
     [UNDEFINED]
     [UpperArt]
     [UpperBu]
@@ -2403,6 +2391,18 @@ Public Enum LawRevPartArea
     [UpperDan] = PART_COND
     [MAIN_PART_DETAIL] = COND_REAR
     [INS_EXC_ONLY] = MAIN_REAR
+    [BASE_ARTICLE] = ALL
+    [CASE_ITEM1] = PART_COND
+    [CASE_ITEM2] = PART_REAR
+    [ADDITION_ITEM] = MAIN_REAR
+    [REMARK_ITEM] = COND_REAR
+    [PROVISO_ITEM1] = PART_MAIN
+    [PROVISO_ITEM2] = PART_FRNT
+    [Paragraph] = ALL
+    [Sentence] = PART_COND
+    [TailingText] = PART_REAR
+    [PreviousText] = MAIN_REAR
+    [ForeAddr] = COND_REAR
 End Enum
 
 
@@ -2454,7 +2454,6 @@ Public Enum LawRevPartType
     [ANNOTATION_TYPE]
     [APPEND]
     [APPEND_PART]
-    [ARCH]
     [AREA_ANNOTATION_TYPE]
     [AREA_DELETED_TYPE]
     [AREA_MODIFIED_SECOND_TYPE]
@@ -2582,7 +2581,6 @@ Public Enum LawRevPartType
     [REV_TYPE_ADD_JOMOON]
     [RE_TABLE_CODE]
     [RNM]
-    [RVSN_BEFR]
     [RVSN_CONT]
     [Remove]
     [RevPrev]
@@ -2733,6 +2731,8 @@ Public Enum LawRevPartType
     [Update] = CHGW_REVT
     [Add] = NEW_REVT
     [AREA_INSERTED_TYPE] = NEW_REVT
+    [ARCH] = NEW_REVT
+    [RVSN_BEFR] = FULL_REVT
 End Enum
 
 
@@ -2974,11 +2974,6 @@ Public Enum RevionCommandContextType
 	[AD_SUBJE_COMMAND]
 	[CTXT_FORM]
 	[Contents_Cmd]
-	[DOCUMENT_REVW_APPEND_CONTENT]
-	[DOCUMENT_REVW_APPEND_EXPLAIN]
-	[DOCUMENT_REVW_PROV_LAWS]
-	[DOCU_SUBJE_COMMAND]
-	[JO_SUBJE_COMMAND]
 	[JUBCHICK_SUBJE_COMMAND]
 	[PLAN_AD]
 	[REV_CMD_CTX_TYPE_ADDENDUM]
@@ -3002,11 +2997,16 @@ Public Enum RevionCommandContextType
 	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
 	[DOCUMENT_START] = TITLE
 	[DOCUMENT_REVW_LAWPLAN] = HEADER
-	[DOCUMENT_REVW_LAWPLAN_EXPLAIN] = BODY_REV
+	[DOCUMENT_REVW_LAWPLAN_EXPLAIN] = FM_REV
 	[DOCUMENT_REVW_ORG] = ATTACHED
 	[DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN] = REV_REASON
 	[DOCUMENT_REVW_PROVISION] = AD_NEW
 	[DOCUMENT_REVW_PROVISION_TITLECHANGE] = AD_LIST
+	[DOCUMENT_REVW_PROV_LAWS] = BODY_REV
+	[DOCUMENT_REVW_APPEND_CONTENT] = AT_REV
+	[DOCUMENT_REVW_APPEND_EXPLAIN] = ALLPART_REV
+	[DOCU_SUBJE_COMMAND] = BODY_REV
+	[JO_SUBJE_COMMAND] = BODY_REV
 End Enum
 
 Public Enum RevCommandDescType

@@ -498,10 +498,10 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' True when str starts with one of the words.
+    ''' True when str, past its leading blanks, starts with one of the words.
     ''' </summary>
     Public Shared Function startsWith(ByVal str As String, ByVal words As IEnumerable(Of String)) As Boolean
-        Return getStartsChar(str, words).Length > 0
+        Return getStartsChar(str?.TrimStart(), words).Length > 0
     End Function
 
     ''' <summary>
@@ -790,13 +790,13 @@ Public Class UtilString
 
     ''' <summary>
     ''' Splits a paragraph at its first sentence end (a period after a Hangul syllable, followed
-    ''' by white space): isFore gives the first sentence with the blank after it, else the rest
-    ''' (a proviso such as "다만, ..." or a later sentence), "" when there is one sentence only.
+    ''' by white space): isFore gives the first sentence, else the rest with the blank before it
+    ''' (a proviso such as " 다만, ..." or a later sentence), "" when there is one sentence only.
     ''' The two parts make up the whole text.
     ''' </summary>
     Public Shared Function splitForeTailText(ByVal str As String, ByVal isFore As Boolean) As String
         If str Is Nothing Then Return ""
-        Dim m As Match = Regex.Match(str, "[가-힣]\.\s+(?=\S)")
+        Dim m As Match = Regex.Match(str, "[가-힣]\.(?=\s+\S)")
         Dim cut As Integer = If(m.Success, m.Index + m.Length, str.Length)
         Return If(isFore, str.Substring(0, cut), str.Substring(cut))
     End Function

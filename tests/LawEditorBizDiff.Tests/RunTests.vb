@@ -31,6 +31,14 @@ Public Class RunTests
         Return core.m_body_ctxt_data.RevisionCompareList.Select(Function(r) r.m_curr_cont & " | " & r.m_revv_cont).ToList()
     End Function
 
+    ''' <summary>The 개정문 as the body Run writes it (its sentences, each with the new text it brings).</summary>
+    Private Shared Function Written(ByVal core As RevCoreData) As String
+        Using editor As New LEHwpEdit
+            Call New HwpRevisedCommand("도로법", LawTopType.Act, LawType.ACT, Nothing, LawRevType.PARTREVISION, Nothing).getJoRevContHwp(core.m_body_ctxt_data.m_rev_grp_list, LawMainDataWorkType.Law, editor)
+            Return editor.UtilHwp.GetText().Replace(vbCrLf, vbLf)
+        End Using
+    End Function
+
     Private Shared Function Article(ByVal parts As List(Of LawPart), ByVal number As Integer) As LawPart
         Return parts.First(Function(p) p.m_pppp_lawi Is Nothing AndAlso p.m_indx_type = LawPartType.JO AndAlso p.m_item_mno = number)
     End Function
@@ -67,6 +75,17 @@ Public Class RunTests
         Dim text As List(Of String) = Sentences(core)
         Assert.Contains("제1조 중 " & Quote("<R>도로에</R>") & "를 " & Quote("<B>도로의 관리에</B>") & "로 한다.", text)
         Assert.Contains("제4조를 다음과 같이 신설한다.", text)
+        ' The new article's text follows its sentence in the 개정문.
+        Dim document As String = Written(core)
+        Assert.Matches("제4조를 다음과 같이 신설한다\.\n제4조\(점검\)\n\s*이 조는 새로 생긴다\.", document)
+        ' A later Run finds the whole block it wrote (from the title to the 부칙) to put the new one in its place.
+        Dim lines As List(Of String) = {"도로법 일부개정법률안", "", "도로법 일부를 다음과 같이 개정한다."}.Concat(document.Trim().Split(ChrW(10))).Concat({"", "부칙", "이 법은 공포한 날부터 시행한다."}).ToList()
+        Using previous As New LEHwpEdit
+            previous.UtilHwp.InsertText(String.Join(vbCrLf, lines))
+            Dim first, last, list As Integer
+            Assert.True(New HwpRevisedCommand("도로법", LawTopType.Act, LawType.ACT, Nothing, LawRevType.PARTREVISION, Nothing).findCommandPara(previous, LawViewType.BODY, "법률", list, first, list, last, New List(Of String)))
+            Assert.Equal({0, lines.IndexOf("부칙") - 1}, {first, last})
+        End Using
         ' The paragraph of the deleted article goes with it: no sentence of its own.
         Assert.Contains("제3조를 삭제한다.", text)
         Assert.DoesNotContain(text, Function(s) s.StartsWith("제3조에"))
@@ -139,14 +158,16 @@ Public Class RunTests
         ' The rows show the article's text with the 단서 marked new or deleted.
         Dim blank As Func(Of String, String) = Function(t) RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 0) & t & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)
         ' The amended column leaves the unchanged text out (dashes).
-        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.")) And r.EndsWith(blank("다만, 사도는 제외한다.")))
-        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다.") And r.Contains(Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("<단서 삭제>")))
+        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & blank("다만, 사도는 제외한다.")))
+        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("<단서 삭제>")))
+        ' The 개정문 brings the new 단서's text after its sentence.
+        Assert.Matches("제1조에 단서를 다음과 같이 신설한다\.\n\s*다만, 사도는 제외한다\.", Written(added))
         ' A new 후단 (after "이 경우") the same way, in its article's row.
         Dim latter As RevCoreData = Compare(
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 국도는 장관이 관리한다."})
         Assert.Equal({"제1조에 후단을 다음과 같이 신설한다."}, Sentences(latter))
-        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & blank("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
+        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & blank("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
     End Sub
 
     <Fact>

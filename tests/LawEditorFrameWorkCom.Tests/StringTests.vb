@@ -28,8 +28,8 @@ Public Class StringTests
         Dim text As String = "① 허가를 받아야 한다. 다만, 2012. 6. 7. 이전에 신고한 자는 그러하지 아니하다."
         Dim fore As String = UtilString.splitForeTailText(text, True)
         Dim tail As String = UtilString.splitForeTailText(text, False)
-        Assert.Equal("① 허가를 받아야 한다. ", fore)
-        Assert.Equal("다만, 2012. 6. 7. 이전에 신고한 자는 그러하지 아니하다.", tail)
+        Assert.Equal("① 허가를 받아야 한다.", fore)
+        Assert.Equal(" 다만, 2012. 6. 7. 이전에 신고한 자는 그러하지 아니하다.", tail)
         Assert.True(UtilString.startsWith(tail, PatternDefined.DAN_START_WORDS))
         ' One sentence: the whole text is the head and there is no tail.
         Assert.Equal("", UtilString.splitForeTailText("이 법은 공포한 날부터 시행한다.", False))
