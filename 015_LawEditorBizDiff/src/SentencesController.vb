@@ -182,17 +182,13 @@ Public Class SentencesController
                     If revLaw.m_hdtl_split Then headArea = revLaw.m_frhd_data.m_hdtl_type
                     revLaw.addDiff(LawRevPartType.CHGW_REVT, headArea, headChanges)
                 End If
-                Dim tailChanges As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw, False, wordChangeList, True)
-                Dim areas As New List(Of LawRevPartArea)
-                For Each change As WordChanges In tailChanges
-                    If Not areas.Contains(change.m_rev_area) Then areas.Add(change.m_rev_area)
-                Next
-                For Each area As LawRevPartArea In areas
-                    Dim inArea As New List(Of WordChanges)
-                    For Each change As WordChanges In tailChanges
-                        If change.m_rev_area = area Then inArea.Add(change)
-                    Next
-                    revLaw.addDiff(LawRevPartType.CHGW_REVT, area, inArea)
+                ' Each tail is compared with its partner's tail of the same area, so a change is
+                ' credited to the tail it is in (the 후단 after a 단서 apart from the 단서).
+                For Each tail As TextSplitData In revLaw.m_rrtl_list
+                    Dim inArea As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw.m_conn_lawi.getTailData(tail.m_hdtl_type), tail, wordChangeList, True)
+                    If inArea Is Nothing OrElse inArea.Count = 0 Then Continue For
+                    inArea.ForEach(Sub(change) change.m_rev_area = tail.m_hdtl_type)
+                    revLaw.addDiff(LawRevPartType.CHGW_REVT, tail.m_hdtl_type, inArea)
                 Next
                 addOrDeleteTails(revLaw)
                 If revLaw.m_is_diff Then revLaw.updateParentDiffStatus()

@@ -132,6 +132,10 @@ Public Class RunTests
         Assert.Equal({"제1조 단서 중 " & Quote("<R>사도는</R>") & "을 " & Quote("<B>사도와 농로는</B>") & "으로 한다."}, Sentences(proviso))
         Assert.Equal({"제1조 후단 중 " & Quote("<R>국도를</R>") & "을 " & Quote("<B>국도와 지방도를</B>") & "로 한다."}, Sentences(latter))
         Assert.Equal({"제1조 본문의 후단 중 " & Quote("<R>국도를</R>") & "을 " & Quote("<B>국도와 지방도를</B>") & "로 한다."}, Sentences(mainLatter))
+        ' A change in the 후단 after a 단서 is that 후단's, not the 단서's.
+        Assert.Equal({"제1조 단서의 후단 중 " & Quote("<R>길을</R>") & "을 " & Quote("<B>소유 길을</B>") & "로 한다."}, Sentences(Compare(
+            {"도로법", "제1조(정의) 도로란 길을 말한다. 다만, 사도는 제외한다. 이 경우 사도는 개인 길을 말한다."},
+            {"도로법", "제1조(정의) 도로란 길을 말한다. 다만, 사도는 제외한다. 이 경우 사도는 개인 소유 길을 말한다."})))
         Assert.Equal({CInt(LawRevPartArea.PART_COND) & ":사도는>사도와 농로는"},
                      WordChanges(FirstParagraph(proviso)))
         Assert.Contains(Rows(proviso), Function(r) r.Contains("다만, " & Under("사도는") & " 제외한다.") And r.EndsWith(Dash("다만,") & " " & Under("사도와 농로는") & " " & Dash("제외한다.")))
