@@ -475,7 +475,7 @@ Public Enum LawWorkDetType
 	[HOBO] = ModifiedJoMun
 	[HOGI_VIEW] = ModifiedJoMun
 	[HOKA_COMMNET] = ModifiedJoMun
-	[Head] = ModifiedJoMun
+	[Head] = LawContentPlan
 	[HeiseiKaiseiBefor] = OriginalJoMun
 	[History] = ModifiedJoMun
 	[HistoryPre] = ModifiedJoMun
@@ -586,7 +586,7 @@ Public Enum LawWorkDetType
 	[Title] = ModifiedJoMun
 	[VersionNew] = ModifiedJoMun
 	[VersionOrg] = OriginalJoMun
-	[WORKDATA] = ModifiedJoMun
+	[WORKDATA] = RevisionCommand
 	[WORKINGDATA] = ModifiedJoMun
 	[WorkEasyLaw] = ModifiedJoMun
 	[WorkNewHWP] = ModifiedJoMun
