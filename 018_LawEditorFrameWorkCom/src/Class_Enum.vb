@@ -536,7 +536,7 @@ Public Enum LawWorkDetType
 	[ORIGINAL_LEFT] = OriginalJoMun
 	[ORIGINAL_RIGHT] = ModifiedJoMun
 	[ORIGIN_DATA] = OriginalJoMun
-	[Official] = LawContentPlan
+	[Official] = OriginalJoMun
 	[OldHwpData] = OriginalJoMun
 	[One] = ModifiedJoMun
 	[Org] = OriginalJoMun
@@ -544,7 +544,7 @@ Public Enum LawWorkDetType
 	[PAGE_REASON] = LawContentPlan
 	[PG_IP] = LawContentPlan
 	[PLAIN_DATA] = ModifiedJoMun
-	[PLAN_CON] = LawContentPlan
+	[PLAN_CON] = ModifiedJoMun
 	[PLAN_REV] = LawContentPlan
 	[PREV_ORIGIN] = OriginalJoMun
 	[PROPOSED] = LawContentPlan
@@ -2976,11 +2976,9 @@ Public Enum RevionCommandContextType
 	[Contents_Cmd]
 	[DOCUMENT_REVW_APPEND_CONTENT]
 	[DOCUMENT_REVW_APPEND_EXPLAIN]
-	[DOCUMENT_REVW_PROV_LAWS]
 	[DOCU_SUBJE_COMMAND]
 	[JO_SUBJE_COMMAND]
 	[JUBCHICK_SUBJE_COMMAND]
-	[PLAN_AD]
 	[REV_CMD_CTX_TYPE_ADDENDUM]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS_PRE]
@@ -3007,6 +3005,8 @@ Public Enum RevionCommandContextType
 	[DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN] = REV_REASON
 	[DOCUMENT_REVW_PROVISION] = AD_NEW
 	[DOCUMENT_REVW_PROVISION_TITLECHANGE] = AD_LIST
+	[DOCUMENT_REVW_PROV_LAWS] = AD_NEW	' getContPosHwp reads the law's articles before the 부칙 (its object check spans PROV_LAWS to PROVISION)
+	[PLAN_AD] = AD_LIST	' the 부칙 title of a 공포문, found by getContPosHwp's PROVISION_TITLECHANGE branch
 End Enum
 
 Public Enum RevCommandDescType

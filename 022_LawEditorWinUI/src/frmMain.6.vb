@@ -391,7 +391,7 @@ Partial Public Class frmMain
 
                 ' For plans, readPlanText must succeed before anything is reset. If it returns
                 ' False, the command does nothing.
-                If Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PLAN Then
+                If Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PG Then
                     Me.workspaceEditorTab.SetEditorDataAllSave()
                     Dim planLawChange As New LawPGUtilComWork()
                     If planLawChange.readPlanText(Me) Then
@@ -408,7 +408,7 @@ Partial Public Class frmMain
 
                 ' This uses the same plan check as the current-law view, but without
                 ' LawDataScreenInit.
-                If Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PLAN Then
+                If Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PG Then
                     Me.workspaceEditorTab.SetEditorDataAllSave()
                     Dim planLawChange As New LawPGUtilComWork()
                     If planLawChange.readPlanText(Me) Then
@@ -756,7 +756,7 @@ Partial Public Class frmMain
 
                 ' Plan and law documents keep separate recent lists. With no workspace data, the
                 ' law list is cleaned.
-                If (Me.workspaceDataList IsNot Nothing) AndAlso Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PLAN Then
+                If (Me.workspaceDataList IsNot Nothing) AndAlso Me.workspaceDataList.LawMainDataType = LawMainDataWorkType.PG Then
                     '계획서의 목록새로고침과 법령안의 목록새로고침이 다르다.
                     LawEditorProgramInfo.LawRecentFiles.RecentFilesPGExistDel()
                 Else
