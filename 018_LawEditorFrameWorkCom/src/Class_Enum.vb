@@ -1087,7 +1087,6 @@ Public Enum LawAnalyzerType
     [LawFile]
     [MainList]
     [NOMALMAL]
-    [PgFile]
     [RevDiffCopy]
     [RevUtil]
     [SakuseiHantei]
@@ -1136,6 +1135,7 @@ Public Enum LawAnalyzerType
     [NON] = FileNew
     [NEW_Input_DB_Main_timerMain_Sub] = FileNew
     [AnalyzerBFToAF] = Revision
+    [PgFile] = FileNew    ' the 공포문 that 분석 divided, opened as a new PG draft (AnalyzerPGUtilCreate's FILE_NEW)
 End Enum
 
 
