@@ -61,7 +61,7 @@ namespace LawServer
             }
             editor["law/selectLawInfo"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1).Select(data.LawRow));
             editor["law/getLawLicFilePath"] = r => T(data.Laws.Where(l => l["LSI_SEQ"] == r["LSI_SEQ"]).Select(l => Row("FILE_PATH", l.FilePath)));
-            editor["law/selectLawHistory"] = r => T(Versions(r["LS_ID"]).Select(data.LawRow));
+            editor["law/selectLawHistory"] = r => T(Versions(r["LS_ID"]).Select(l => { var row = data.LawRow(l); row["LAW_LS_CLS_NM"] = l["LS_CLS_NM"]; return row; }));
             editor["law/getLsiAllAncList"] = r => T(Versions(r["LS_ID"]).Select(l => Row("ANC_NO", l["ANC_NO"])));
             editor["law/getPlanARAncNoList"] = editor["law/getLsiAllAncList"];
             editor["law/findLawTypeInLsid"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LAW_TYPE", l["KIND"])));
