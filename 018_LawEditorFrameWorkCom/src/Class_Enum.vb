@@ -536,7 +536,7 @@ Public Enum LawWorkDetType
 	[ORIGINAL_LEFT] = OriginalJoMun
 	[ORIGINAL_RIGHT] = ModifiedJoMun
 	[ORIGIN_DATA] = OriginalJoMun
-	[Official] = LawContentPlan
+	[Official] = OriginalJoMun
 	[OldHwpData] = OriginalJoMun
 	[One] = ModifiedJoMun
 	[Org] = OriginalJoMun
@@ -544,7 +544,7 @@ Public Enum LawWorkDetType
 	[PAGE_REASON] = LawContentPlan
 	[PG_IP] = LawContentPlan
 	[PLAIN_DATA] = ModifiedJoMun
-	[PLAN_CON] = LawContentPlan
+	[PLAN_CON] = ModifiedJoMun
 	[PLAN_REV] = LawContentPlan
 	[PREV_ORIGIN] = OriginalJoMun
 	[PROPOSED] = LawContentPlan
@@ -1087,7 +1087,6 @@ Public Enum LawAnalyzerType
     [LawFile]
     [MainList]
     [NOMALMAL]
-    [PgFile]
     [RevDiffCopy]
     [RevUtil]
     [SakuseiHantei]
@@ -1136,6 +1135,7 @@ Public Enum LawAnalyzerType
     [NON] = FileNew
     [NEW_Input_DB_Main_timerMain_Sub] = FileNew
     [AnalyzerBFToAF] = Revision
+    [PgFile] = FileNew    ' the 공포문 that 분석 divided, opened as a new PG draft (AnalyzerPGUtilCreate's FILE_NEW)
 End Enum
 
 
@@ -2975,7 +2975,6 @@ Public Enum RevionCommandContextType
 	[CTXT_FORM]
 	[Contents_Cmd]
 	[JUBCHICK_SUBJE_COMMAND]
-	[PLAN_AD]
 	[REV_CMD_CTX_TYPE_ADDENDUM]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS_PRE]
@@ -3007,6 +3006,7 @@ Public Enum RevionCommandContextType
 	[DOCUMENT_REVW_APPEND_EXPLAIN] = ALLPART_REV
 	[DOCU_SUBJE_COMMAND] = BODY_REV
 	[JO_SUBJE_COMMAND] = BODY_REV
+	[PLAN_AD] = AD_LIST	' the 부칙 title of a 공포문, found by getContPosHwp's PROVISION_TITLECHANGE branch
 End Enum
 
 Public Enum RevCommandDescType
