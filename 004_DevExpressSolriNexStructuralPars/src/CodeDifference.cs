@@ -5,6 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		ElementAdded,
 		ElementRemoved,
 		ElementType, Name, SignatureChanged, MemberContent,
+		NodeAdded, NodeRemoved, InsideMember, NodeRelatedChanges, PositionalChanges,
 	}
 	/// <summary>
 	/// NewElement is set only by the three-argument constructor; Element and NewElement stay null

@@ -1,7 +1,9 @@
 // Stand-in for the vendor suite's tree list under the name the tooling parts give them
 // (DevExpress.ZenmeRix.Controls.XtraTreeList): a control that paints its expanded nodes one row
-// each (indented by level, the values of the columns side by side) in the client area its view
-// info works out; a click focuses the node of its row.
+// each (indented by level, its state image first, the values of the visible columns side by side,
+// sorted by the column given a sort order) in the client area its view info works out; a click
+// on a state image raises StateImageClick, elsewhere focuses the node of its row. The option
+// groups are kept as set.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -18,7 +20,19 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Columns
     {
         public string FieldName { get; set; }
         public string Caption { get; set; }
+        public string Name { get; set; }
         public int Width { get; set; } = 100;
+        public int MinWidth { get; set; }
+        public bool Visible { get; set; } = true;
+        public int VisibleIndex { get; set; }
+        public SortOrder SortOrder { get; set; }
+        public Data.UnboundColumnType UnboundType { get; set; }
+        public TreeListOptionsColumn OptionsColumn { get; } = new TreeListOptionsColumn();
+    }
+
+    public class TreeListOptionsColumn
+    {
+        public bool AllowEdit { get; set; } = true;
     }
 
     public class TreeListColumnCollection : List<TreeListColumn>
@@ -30,6 +44,11 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Columns
             return column;
         }
     }
+}
+
+namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Data
+{
+    public enum UnboundColumnType { Bound, Integer, Decimal, DateTime, String, Boolean, Object }
 }
 
 namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Nodes
@@ -54,6 +73,19 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Nodes
         public bool Expanded { get; set; } = true;
         public int Level { get { return ParentNode == null ? 0 : ParentNode.Level + 1; } }
         public TreeListNode FirstNode { get { return Nodes.Count > 0 ? Nodes[0] : null; } }
+        /// <summary>The image of the tree's state image list drawn before the node (-1: none).</summary>
+        public int StateImageIndex
+        {
+            get { return _StateImageIndex; }
+            set { _StateImageIndex = value; TreeList.Invalidate(); }
+        }
+        int _StateImageIndex = -1;
+        /// <summary>A selected node is the tree's focused one.</summary>
+        public bool Selected
+        {
+            get { return TreeList.FocusedNode == this; }
+            set { if (value) TreeList.SetFocusedNode(this); else if (Selected) TreeList.SetFocusedNode(null); }
+        }
 
         /// <summary>The value in the column of the field name (null when there is none).</summary>
         public object GetValue(string fieldName)
@@ -84,6 +116,13 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.Nodes
             _Nodes.Add(node);
             _TreeList.Invalidate();
             return node;
+        }
+
+        public void Clear()
+        {
+            _Nodes.Clear();
+            _TreeList.SetFocusedNode(null);
+            _TreeList.Invalidate();
         }
 
         public IEnumerator<TreeListNode> GetEnumerator() { return _Nodes.GetEnumerator(); }
@@ -145,6 +184,33 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
 
     public delegate void NodeClickEventHandler(object sender, NodeClickEventArgs e);
 
+    public class TreeListOptionsBehavior
+    {
+        public bool Editable { get; set; } = true;
+        public bool ImmediateEditor { get; set; } = true;
+        public bool KeepSelectedOnClick { get; set; } = true;
+        public bool MoveOnEdit { get; set; } = true;
+    }
+
+    public class TreeListOptionsMenu
+    {
+        public bool EnableColumnMenu { get; set; } = true;
+        public bool EnableFooterMenu { get; set; } = true;
+    }
+
+    public class TreeListOptionsSelection
+    {
+        public bool EnableAppearanceFocusedCell { get; set; } = true;
+    }
+
+    public class TreeListOptionsView
+    {
+        public bool ShowButtons { get; set; } = true;
+        public bool ShowFocusedFrame { get; set; } = true;
+        public bool ShowIndicator { get; set; } = true;
+        public bool ShowVertLines { get; set; } = true;
+    }
+
     public class TreeList : Control
     {
         const int Indent = 16;
@@ -162,8 +228,15 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
         public TreeListNodes Nodes { get; }
         public TreeListNode FocusedNode { get; private set; }
         public int RowHeight { get { return Font.Height + 2; } }
+        public TreeListOptionsBehavior OptionsBehavior { get; } = new TreeListOptionsBehavior();
+        public TreeListOptionsMenu OptionsMenu { get; } = new TreeListOptionsMenu();
+        public TreeListOptionsSelection OptionsSelection { get; } = new TreeListOptionsSelection();
+        public TreeListOptionsView OptionsView { get; } = new TreeListOptionsView();
+        public ImageList StateImageList { get; set; }
 
         public event EventHandler FocusedNodeChanged;
+        public event NodeClickEventHandler StateImageClick;
+        int _UnboundLoadCount;
 
         protected TreeListViewInfo ViewInfo
         {
@@ -180,6 +253,29 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
             return (parentNode == null ? Nodes : parentNode.Nodes).Add(values);
         }
 
+        /// <summary>The parent given by its index among the root nodes (-1: a root node).</summary>
+        public TreeListNode AppendNode(object[] values, int parentNodeId)
+        {
+            return AppendNode(values, parentNodeId < 0 ? null : Nodes[parentNodeId]);
+        }
+
+        /// <summary>A load of nodes: the tree is drawn again when the outermost load ends.</summary>
+        public void BeginUnboundLoad()
+        {
+            _UnboundLoadCount++;
+        }
+
+        public void EndUnboundLoad()
+        {
+            if (_UnboundLoadCount > 0 && --_UnboundLoadCount == 0)
+                Invalidate();
+        }
+
+        IEnumerable<TreeListColumn> VisibleColumns
+        {
+            get { return Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex); }
+        }
+
         public void SetFocusedNode(TreeListNode node)
         {
             if (FocusedNode == node) return;
@@ -194,9 +290,16 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
             return Visible(Nodes);
         }
 
-        static IEnumerable<TreeListNode> Visible(TreeListNodes nodes)
+        IEnumerable<TreeListNode> Visible(TreeListNodes nodes)
         {
-            foreach (TreeListNode node in nodes)
+            TreeListColumn sortColumn = Columns.FirstOrDefault(c => c.SortOrder != SortOrder.None);
+            IEnumerable<TreeListNode> ordered = nodes;
+            if (sortColumn != null)
+            {
+                Func<TreeListNode, string> key = n => Convert.ToString(n.GetValue(sortColumn.FieldName));
+                ordered = sortColumn.SortOrder == SortOrder.Ascending ? nodes.OrderBy(key, StringComparer.CurrentCulture) : nodes.OrderByDescending(key, StringComparer.CurrentCulture);
+            }
+            foreach (TreeListNode node in ordered)
             {
                 yield return node;
                 if (node.Expanded)
@@ -219,6 +322,15 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
             base.OnMouseDown(e);
             Focus();
             TreeListNode node = CalcHitNode(e.Location);
+            if (node != null && StateImageList != null && node.StateImageIndex >= 0 && StateImageClick != null)
+            {
+                int imageLeft = ViewInfo.ViewRects.Client.X + node.Level * Indent;
+                if (e.X >= imageLeft && e.X < imageLeft + StateImageList.ImageSize.Width)
+                {
+                    StateImageClick(this, new NodeClickEventArgs(node));
+                    return;
+                }
+            }
             if (node != null) SetFocusedNode(node);
         }
 
@@ -236,7 +348,13 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
                 bool focused = node == FocusedNode;
                 if (focused) e.Graphics.FillRectangle(SystemBrushes.Highlight, row);
                 int x = row.X + node.Level * Indent, indent = node.Level * Indent;
-                foreach (TreeListColumn column in Columns)
+                if (StateImageList != null && node.StateImageIndex >= 0 && node.StateImageIndex < StateImageList.Images.Count)
+                {
+                    e.Graphics.DrawImage(StateImageList.Images[node.StateImageIndex], x, y + (RowHeight - StateImageList.ImageSize.Height) / 2);
+                    x += StateImageList.ImageSize.Width;
+                    indent += StateImageList.ImageSize.Width;
+                }
+                foreach (TreeListColumn column in VisibleColumns)
                 {
                     // The first column gives up the indent of the node's level.
                     var cell = new Rectangle(x, y, Math.Max(0, column.Width - indent), RowHeight);

@@ -54,6 +54,12 @@ namespace DevExpress.SolriNex.Diagnostics.Core
             LogWriter.Write("Core", "Exit", format, args);
         }
 
+        public static void Exit(DevExpress.SolriNex.Common.ImageType image, string format, params object[] args)
+        {
+            Trace.Unindent();
+            LogWriter.Write("Core", image.ToString(), format, args);
+        }
+
         public static void SendException(Exception e)
         {
             LogWriter.WriteException("Core", string.Empty, e);

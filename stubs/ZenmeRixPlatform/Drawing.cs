@@ -86,10 +86,15 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
             return new Point(x * multiplier + X, y * multiplier + Y);
         }
 
-        public void Offset(Point delta)
+        /// <summary>The point moved by the delta (this one stays).</summary>
+        public Point Offset(Point delta)
         {
-            _X = X + delta.X;
-            _Y = Y + delta.Y;
+            return new Point(X + delta.X, Y + delta.Y);
+        }
+
+        public Point Offset(Coordinate dx, Coordinate dy)
+        {
+            return new Point(X + dx, Y + dy);
         }
 
         public Point Rotate(Point point, double deltaRotation)
@@ -302,6 +307,12 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
             return new Color((byte)a, (byte)r, (byte)g, (byte)b, true);
         }
 
+        /// <summary>The color with another alpha.</summary>
+        public static Color FromArgb(int a, Color color)
+        {
+            return FromArgb(a, color.R, color.G, color.B);
+        }
+
         public static Color FromRgb(int r, int g, int b)
         {
             return FromArgb(255, r, g, b);
@@ -344,20 +355,27 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
     }
 
     /// <summary>
-    /// A color as a settable property of a painter.
+    /// A color as a settable property of a painter or an adornment; a color stands where its
+    /// property is asked for.
     /// </summary>
-    public class ColorProperty
+    public class ColorProperty : DevExpress.ZenmeRix.Property
     {
-        private readonly Color _Value;
-
         public ColorProperty(Color value)
         {
-            _Value = value;
+            Value = value;
         }
 
-        public Color Value
+        public Color Value { get; set; }
+
+        public override object ObjValue
         {
-            get { return _Value; }
+            get { return Value; }
+            set { Value = (Color)value; }
+        }
+
+        public static implicit operator ColorProperty(Color color)
+        {
+            return new ColorProperty(color);
         }
     }
 
@@ -394,5 +412,21 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         void DrawBezierLine(ColorProperty color, IEnumerable<Point> points, double width);
         void DrawRectangle(Color fill, Color outline, Rect bounds);
         void DrawString(string text, string fontName, float fontSize, Color color, Point location);
+    }
+}
+
+namespace DevExpress.ZenmeRix
+{
+    /// <summary>
+    /// A named value of an adornment, read and set as an object. The platform's values here are
+    /// held by the property itself: no provider supplies them, so there is none to detach.
+    /// </summary>
+    public abstract class Property
+    {
+        public abstract object ObjValue { get; set; }
+
+        public virtual void UnregisterProviders()
+        {
+        }
     }
 }

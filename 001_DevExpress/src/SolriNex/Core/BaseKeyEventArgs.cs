@@ -146,7 +146,7 @@ namespace DevExpress.SolriNex.Core
 		/// </summary>
 		public uint VirtualKey
 		{
-			get { return DevExpress.SolriNex.SolriNex.Key.MapVirtual(ScanCode); }
+			get { return SolriNex.Key.MapVirtual(ScanCode); }
 		}
 
 		/// <summary>
@@ -154,7 +154,7 @@ namespace DevExpress.SolriNex.Core
 		/// </summary>
 		public uint VirtualKeyLeftRight
 		{
-			get { return DevExpress.SolriNex.SolriNex.Key.MapVirtualLeftRight(ScanCode); }
+			get { return SolriNex.Key.MapVirtualLeftRight(ScanCode); }
 		}
 
 		/// <summary>

@@ -301,7 +301,7 @@ namespace DevExpress.SolriNex.Core {
 				/// The idle timer is paused while closing handlers run; finally resumes it even
 				/// when a handler throws.
 				/// </summary>
-				private void ehDocumentClosing(Document document) {
+				private void ehDocumentClosing(EnvDTE.Document document) {
 					SolriNex.EditorIdleMonitor.DisableIdleTimer();
 					try {
 						EventNexus.FireHandler(EventKey.DocumentClosing, document);
@@ -309,13 +309,13 @@ namespace DevExpress.SolriNex.Core {
 						SolriNex.EditorIdleMonitor.ResumeIdleTimer();
 					}
 				}
-				private void ehDocumentOpened(Document document) {
+				private void ehDocumentOpened(EnvDTE.Document document) {
 					EventNexus.FireHandler(EventKey.DocumentOpened, document);
 				}
 				private void ehDocumentOpening(string documentPath, bool readOnly) {
 					EventNexus.FireHandler(EventKey.DocumentOpening, documentPath, readOnly);
 				}
-				private void ehDocumentSaved(Document document) {
+				private void ehDocumentSaved(EnvDTE.Document document) {
 					EventNexus.FireHandler(EventKey.DocumentSaved, document);
 				}
 			}
@@ -416,13 +416,13 @@ namespace DevExpress.SolriNex.Core {
 				private void ehOpened() {
 					EventNexus.FireHandler(EventKey.SolutionOpened, null);
 				}
-				private void ehProjectAdded(Project project) {
+				private void ehProjectAdded(EnvDTE.Project project) {
 					EventNexus.FireHandler(EventKey.SolutionProjectAdded, project);
 				}
-				private void ehProjectRemoved(Project project) {
+				private void ehProjectRemoved(EnvDTE.Project project) {
 					EventNexus.FireHandler(EventKey.SolutionProjectRemoved, project);
 				}
-				private void ehProjectRenamed(Project project, string oldName) {
+				private void ehProjectRenamed(EnvDTE.Project project, string oldName) {
 					EventNexus.FireHandler(EventKey.SolutionProjectRenamed, project, oldName);
 				}
 				/// <summary>
