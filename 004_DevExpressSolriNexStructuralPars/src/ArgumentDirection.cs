@@ -3,6 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// How an argument or parameter is passed (by value, by reference, out, as a parameter array).
 	/// </summary>
 	public enum ArgumentDirection {
+		None,
 		ArgList,
 		In,
 		InOut,

@@ -38,7 +38,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// Qualifier[Arguments].
 	/// </summary>
-	public class IndexerExpression : Expression {
+	public class IndexerExpression : Expression, IHasArguments {
 		private Expression _Qualifier;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public IndexerExpression(Expression qualifier) {
@@ -231,7 +231,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// { a, b } initializing a variable without new (C++ aggregate, Visual Basic {1, 2}); the
 	/// values are detail nodes.
 	/// </summary>
-	public class ShortInitializeExpression : Expression {
+	public class ShortInitializeExpression : Expression, IHasArguments {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.ShortInitializeExpression; }

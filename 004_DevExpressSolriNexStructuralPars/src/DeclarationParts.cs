@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute ([Serializable], &lt;Obsolete("...")&gt;): its qualifier and arguments are
 	/// detail nodes. It stands in an AttributeSection.
 	/// </summary>
-	public class Attribute : LanguageElement, IAttributeElement {
+	public class Attribute : LanguageElement, IAttributeElement, IHasArguments {
 		private Expression _Qualifier;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public override LanguageElementType ElementType {
@@ -116,7 +116,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// : base(Arguments) or : this(Arguments) after a constructor's parameters; the arguments are
 	/// detail nodes.
 	/// </summary>
-	public class ConstructorInitializer : LanguageElement {
+	public class ConstructorInitializer : LanguageElement, IHasArguments {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public ConstructorInitializer(InitializerTarget target) {
 			Target = target;

@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call: the method reference is its first node, the arguments follow it as nodes.
 	/// </summary>
-	public class MethodCallExpression : Expression {
+	public class MethodCallExpression : Expression, IHasArguments {
 		private MethodReferenceExpression _Reference;
 		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
@@ -277,7 +277,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// new Type(...) { initializers }; without a type it creates an anonymous object.
 	/// </summary>
-	public class ObjectCreationExpression : Expression {
+	public class ObjectCreationExpression : Expression, IHasArguments {
 		private TypeReferenceExpression _ObjectType;
 		private ObjectInitializerExpression _ObjectInitializer;
 		private ExpressionCollection _Arguments = new ExpressionCollection();

@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
+	public abstract partial class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;

@@ -21,5 +21,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		PublicMember,
 		PublishedMember,
 		Unspecified,
+		None,
+		Local,
 	}
 }

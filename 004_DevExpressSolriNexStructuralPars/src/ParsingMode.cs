@@ -6,5 +6,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public enum ParsingMode {
 		OpenedFile,
 		SkipNoEvents,
+		/// <summary>
+		/// Flags read with a bit test: keep the user's formatting, keep comments as tree nodes.
+		/// </summary>
+		FormatCodeDuringParse = 2,
+		AllowCommentsInParseTree = 4,
+		DefaultMode = OpenedFile,
 	}
 }

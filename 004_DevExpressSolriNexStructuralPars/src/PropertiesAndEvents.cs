@@ -52,12 +52,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return MemberTypeReference as ITypeReferenceExpression; }
 		}
 	}
-	public class Get : Accessor {
+	public class Get : PropertyAccessor {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Get; }
 		}
 	}
-	public class Set : Accessor {
+	public class Set : PropertyAccessor {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Set; }
 		}

@@ -11,7 +11,11 @@ namespace DevExpress.SolriNex.StructuralParser
 	{
 		Renaming = 1,
 		DeclarationChange = 2,
-		Navigation = 3
+		Navigation = 3,
+		References = 4,
+		Declaration = 8,
+		Other = 16,
+		All = Navigation | References | Declaration | Other
 	}
 
 	/// <summary>

@@ -7,7 +7,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The root node of a parsed file in the full source tree: the path it was read from and the
 	/// project it belongs to.
 	/// </summary>
-	public partial class SourceFile : VisualStudioDocument, ISourceFile, IAspSourceFile {
+	public partial class SourceFile : VisualStudioDocument, ISourceFile, IAspSourceFile, ITextStrings {
 		private string _FilePath;
 		private StringCollection _IncludedScriptFiles = new StringCollection();
 		private StringCollection _IncludedStyleSheetFiles = new StringCollection();

@@ -11,6 +11,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Line = line;
 			_Offset = offset;
 		}
+		public SourcePoint(SourcePoint point)
+			: this(point.Line, point.Offset) {
+		}
+		/// <summary>
+		/// The point moved by the given lines and offset.
+		/// </summary>
+		public SourcePoint OffsetPoint(int lineDelta, int offsetDelta) {
+			return new SourcePoint(_Line + lineDelta, _Offset + offsetDelta);
+		}
 		/// <summary>
 		/// Moves the point to the line and offset given.
 		/// </summary>

@@ -55,6 +55,38 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool Contains(SourcePoint point) {
 			return !(point < _Start) && !(_End < point);
 		}
+		/// <summary>
+		/// The earlier of the two ends (a range may be given end first, as a selection made backwards).
+		/// </summary>
+		public SourcePoint Top { get { return _End < _Start ? _End : _Start; } }
+		/// <summary>
+		/// The later of the two ends.
+		/// </summary>
+		public SourcePoint Bottom { get { return _End < _Start ? _Start : _End; } }
+		/// <summary>
+		/// The number of lines the range touches (1 for a range inside one line).
+		/// </summary>
+		public int Height { get { return Bottom.Line - Top.Line + 1; } }
+		public int LineCount { get { return Height; } }
+		/// <summary>
+		/// True when the range starts where it ends.
+		/// </summary>
+		public bool IsPoint { get { return _Start == _End; } }
+		public bool Contains(int line, int offset) {
+			return Contains(new SourcePoint(line, offset));
+		}
+		public bool EndsBefore(int line, int offset) {
+			return _End < new SourcePoint(line, offset);
+		}
+		public bool StartsAfter(int line, int offset) {
+			return new SourcePoint(line, offset) < _Start;
+		}
+		/// <summary>
+		/// True when the two ranges share a point (touching ends included).
+		/// </summary>
+		public bool IntersectsWith(SourceRange range) {
+			return !(range.Bottom < Top) && !(Bottom < range.Top);
+		}
 		public static bool operator ==(SourceRange a, SourceRange b) {
 			return a._Start == b._Start && a._End == b._End;
 		}

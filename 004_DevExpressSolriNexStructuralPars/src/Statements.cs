@@ -60,7 +60,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A statement that holds statements (its nodes): a block, a loop, a conditional.
 	/// </summary>
-	public abstract class ParentingStatement : Statement {
+	public abstract class ParentingStatement : Statement, IHasBlock {
 		/// <summary>
 		/// The statements are written between delimiters ({ }) rather than as one statement.
 		/// </summary>
@@ -418,7 +418,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call as a statement: the method reference, then the arguments, as nodes.
 	/// </summary>
-	public class MethodCall : DelimiterCapableBlock {
+	public class MethodCall : DelimiterCapableBlock, IHasArguments {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		private Expression _Source;
 		public MethodCall() {

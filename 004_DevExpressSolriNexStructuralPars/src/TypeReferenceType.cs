@@ -17,5 +17,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Unsafe,
 		UnsafeArray,
 		Value,
+		BaseReference,
 	}
 }

@@ -40,5 +40,34 @@ namespace DevExpress.SolriNex.Diagnostics.Parser
         {
             LogWriter.WriteException("Parser", message, e);
         }
+
+        public static void SendError(string format, params object[] args)
+        {
+            LogWriter.Write("Parser", "Error", format, args);
+        }
+
+        public static void SendStackTrace(ImageType image, string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Parser", image.ToString(), format, args);
+        }
+
+        public static void Enter(string format, params object[] args)
+        {
+            LogWriter.Write("Parser", "Enter", format, args);
+            System.Diagnostics.Trace.Indent();
+        }
+
+        public static void Exit()
+        {
+            System.Diagnostics.Trace.Unindent();
+        }
+    }
+
+    /// <summary>
+    /// The kinds of message the parser area's log marks an entry with.
+    /// </summary>
+    public enum ImageType
+    {
+        Warning
     }
 }

@@ -5,6 +5,7 @@ namespace DevExpress.SolriNex.Core
         /// <summary>
         /// There are two in-sync states and three out-of-sync or waiting states.
         /// </summary>
+        None,
         InSyncFromFullParse,
         InSyncFromIncrementalParse,
         OutOfSyncDueToUncommittedTextChanges, 
