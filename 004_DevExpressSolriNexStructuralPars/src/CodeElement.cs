@@ -16,6 +16,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return _Comments; }
 		}
 		/// <summary>
+		/// The documentation comment among the declaration's comments; null when it has none.
+		/// </summary>
+		public XmlDocComment DocComment {
+			get {
+				for(int i = 0; i < _Comments.Count; i++)
+					if(_Comments[i] is XmlDocComment)
+						return (XmlDocComment)_Comments[i];
+				return null;
+			}
+		}
+		/// <summary>
 		/// Puts the attributes in place of the ones the declaration had.
 		/// </summary>
 		public void SetAttributes(LanguageElementCollection attributes) {
@@ -77,6 +88,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// No visibility is written: the declaration has its language's default one.
 		/// </summary>
+		/// <summary>
+		/// The range of the written visibility keyword; empty when none is written.
+		/// </summary>
+		public SourceRange VisibilityRange { get; set; }
+		/// <summary>
+		/// The visibility the declaration has when none is written: public in an interface or an enum, private in
+		/// another type, internal outside types.
+		/// </summary>
+		public MemberVisibility GetDefaultVisibility() {
+			if(Parent is Interface || Parent is Enumeration)
+				return MemberVisibility.Public;
+			if(Parent is TypeDeclaration)
+				return MemberVisibility.Private;
+			return MemberVisibility.Internal;
+		}
 		public bool IsDefaultVisibility {
 			get { return _IsDefaultVisibility; }
 			set { _IsDefaultVisibility = value; }

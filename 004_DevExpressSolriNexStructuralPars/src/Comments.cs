@@ -7,12 +7,29 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Comment; }
 		}
+		/// <summary>
+		/// Written as a single-line comment (// or ') or as a comment block (/* */).
+		/// </summary>
+		public CommentType CommentType { get; set; }
 		public int StartPos { get; set; }
 		public int EndPos { get; set; }
-		public int StartLine { get { return Range.Start.Line; } }
-		public int StartOffset { get { return Range.Start.Offset; } }
+		/// <summary>
+		/// The element the comment is written for: the next sibling that is not a comment, else its parent.
+		/// </summary>
+		public LanguageElement TargetNode {
+			get {
+				LanguageElement node = NextSibling;
+				while(node is Comment)
+					node = node.NextSibling;
+				return node ?? Parent;
+			}
+		}
 		public int EndLine { get { return Range.End.Line; } }
 		public int EndOffset { get { return Range.End.Offset; } }
+	}
+	public enum CommentType {
+		Single,
+		MultiLine,
 	}
 	/// <summary>
 	/// A documentation comment (/// or ''').

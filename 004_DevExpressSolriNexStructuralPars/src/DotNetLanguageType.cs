@@ -6,5 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Unknown,
 		CSharp,
 		VB,
+		JScript,
+		JScriptSetup,
 	}
 }

@@ -1,16 +1,38 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
-	/// Where a reference stands in a qualified chain: Root is the outermost reference (a.b.c: c),
-	/// Qualifier one that qualifies another (a and b).
+	/// The levels of a qualified chain, counted from its start: Root is the start (a in a.b.c, level 1).
 	/// </summary>
-	public enum ExpressionLevel {
-		Root,
-		Qualifier
+	public static class ExpressionLevel {
+		public const int Root = 1;
 	}
 	/// <summary>
 	/// A full-tree expression.
 	/// </summary>
 	public abstract partial class Expression : CodeElement {
+		/// <summary>
+		/// The place in the qualified chain, counted from its start: Foo is 1, this.Foo 2, this.Foo() 3.
+		/// </summary>
+		public int Level {
+			get {
+				Expression previous = PreviousInChain;
+				return previous == null ? ExpressionLevel.Root : previous.Level + 1;
+			}
+		}
+		/// <summary>
+		/// What this expression goes on from in its chain (a reference's qualifier, a call's method); null at the start.
+		/// </summary>
+		protected virtual Expression PreviousInChain {
+			get { return null; }
+		}
+		/// <summary>
+		/// The expression of the chain at the level; null when the chain is shorter.
+		/// </summary>
+		public Expression GetByLevel(int level) {
+			Expression expression = this;
+			while(expression != null && expression.Level > level)
+				expression = expression.PreviousInChain;
+			return expression;
+		}
 		public new Expression Clone() {
 			return (Expression)base.Clone();
 		}

@@ -37,6 +37,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public MethodReferenceExpression Reference {
 			get { return _Reference; }
 		}
+		protected override Expression PreviousInChain {
+			get { return Source; }
+		}
 		/// <summary>
 		/// The object the method is called on (numbers in numbers.Where(...)).
 		/// </summary>
@@ -125,6 +128,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
+		public bool IsStringLiteral {
+			get { return PrimitiveType == PrimitiveType.String; }
+		}
 		public PrimitiveType PrimitiveType {
 			get { return _PrimitiveType; }
 			set { _PrimitiveType = value; }
@@ -132,6 +138,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	}
 	public enum RelationalOperator {
 		Equality,
+		Equal = Equality,
 		Inequality,
 		LessThan,
 		LessOrEqual,

@@ -9,5 +9,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public SourceFile File { get; private set; }
 		public SourceRange Range { get; set; }
+		/// <summary>
+		/// What a search keeps with the range (the ranges it changed, a linked identifier's affix).
+		/// </summary>
+		public object Data { get; set; }
 	}
 }

@@ -28,6 +28,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			lock(_Strings)
 				return InternIn(_Strings, value);
 		}
+		/// <summary>
+		/// Empties the strings shared by the whole process.
+		/// </summary>
+		public static void Clear() {
+			lock(_Global)
+				_Global.Clear();
+		}
 		public void ClearStrings() {
 			lock(_Strings)
 				_Strings.Clear();

@@ -7,5 +7,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public interface IAspSourceFile {
 		StringCollection IncludedStyleSheetFiles { get; }
+		/// <summary>
+		/// The code of the page (its server-side code node).
+		/// </summary>
+		LanguageElement Code { get; }
 	}
 }

@@ -12,6 +12,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		ParserBase Parser { get; }
 		bool IsDisposed { get; }
+		/// <summary>
+		/// A reader of the document's text, whole or of a range.
+		/// </summary>
+		ISourceReader GetSourceReader();
+		ISourceReader GetSourceReader(SourceRange range);
 		bool IsDisposing { get; }
 		/// <summary>
 		/// The text differs from the file on disk.

@@ -11,6 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public partial interface ILanguageService {
 		/// <summary>
+		/// The language has macros (#define with a body) that its parser expands.
+		/// </summary>
+		bool SupportsMacroses(string language);
+		/// <summary>
 		/// The id of the active language ("CSharp", "Basic", "C/C++", ...).
 		/// </summary>
 		string Active { get; }

@@ -17,6 +17,61 @@ namespace DevExpress.SolriNex.StructuralParser {
 			Member member = this as Member;
 			return member == null || member.MemberType == null ? string.Empty : member.MemberType;
 		}
+		/// <summary>
+		/// The parse found errors in the node's code.
+		/// </summary>
+		public bool HasErrors { get; set; }
+		public void SetEnd(SourcePoint end) {
+			_Range = new SourceRange(_Range.Start, end);
+		}
+		/// <summary>
+		/// The document the node stands in: itself when it is one, else its nearest parent document.
+		/// </summary>
+		public VisualStudioDocument GetParentDocument() {
+			return GetSelfOrParent<VisualStudioDocument>();
+		}
+		/// <summary>
+		/// The roots of the regions and compiler directives and the strings of the node's file; null outside a file.
+		/// </summary>
+		public void GetSourceFileSupportLists(out RegionDirective regions, out TextStringCollection strings, out CompilerDirective directives) {
+			SourceFile file = FileNode;
+			regions = file == null ? null : file.RegionRootNode;
+			strings = file == null ? null : file.TextStrings;
+			directives = file == null ? null : file.CompilerDirectiveRootNode;
+		}
+		/// <summary>
+		/// The place of the node among its parent's nodes; -1 without a parent.
+		/// </summary>
+		public int Index {
+			get { return _Parent == null || _Parent._Nodes == null ? -1 : _Parent._Nodes.IndexOf(this); }
+		}
+		/// <summary>
+		/// A type, or a member of a type or of a namespace, takes a documentation comment.
+		/// </summary>
+		public bool CanBeDocumented {
+			get { return this is Member && (_Parent is TypeDeclaration || _Parent is Namespace || _Parent is SourceFile); }
+		}
+		public LanguageElement GetElementThatCanBeDocumented() {
+			for(LanguageElement element = this; element != null; element = element._Parent)
+				if(element.CanBeDocumented)
+					return element;
+			return null;
+		}
+		/// <summary>
+		/// The nearest parent method or property accessor; the nearest method, property or event.
+		/// </summary>
+		public LanguageElement GetParentMethodOrPropertyAccessor() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is Method || parent is PropertyAccessor)
+					return parent;
+			return null;
+		}
+		public LanguageElement GetParentMethodOrPropertyOrEvent() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is Method || parent is Property || parent is Event)
+					return parent;
+			return null;
+		}
 		public int StartLine { get { return _Range.Start.Line; } }
 		public int StartOffset { get { return _Range.Start.Offset; } }
 		/// <summary>

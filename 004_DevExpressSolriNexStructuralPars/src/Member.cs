@@ -93,6 +93,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public interface IHasParameters {
 		LanguageElementCollection Parameters { get; }
+		int ParameterCount { get; }
 	}
 	/// <summary>
 	/// A member with a parameter list (a method, a property with parameters, an event, an

@@ -15,5 +15,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Other,
 		Procedure,
 		Void,
+		DestructorCln,
+		DestructorPascal,
 	}
 }

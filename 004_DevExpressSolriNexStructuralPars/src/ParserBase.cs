@@ -71,11 +71,45 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public TextStringCollection TextStrings { get; set; }
 		public CompilerDirective CompilerDirectiveContext { get; set; }
 		public IDocument Document { get; set; }
+		SourceFile _SourceFile;
 		/// <summary>
-		/// The file the context element belongs to (the context itself when it is a file).
+		/// The file the context element belongs to (the context itself when it is a file), unless one is set.
 		/// </summary>
 		public SourceFile SourceFile {
-			get { return Context != null ? Context.FileNode : null; }
+			get { return _SourceFile ?? (Context != null ? Context.FileNode : null); }
+			set { _SourceFile = value; }
+		}
+		/// <summary>
+		/// The range of the document a ranged parse reads.
+		/// </summary>
+		public SourceRange ParseRange { get; set; }
+		/// <summary>
+		/// Keep the user's formatting in the tree; keep comments as nodes of the tree.
+		/// </summary>
+		public bool SaveUserFormat { get; set; }
+		public bool AllowCommentsInParseTree { get; set; }
+		/// <summary>
+		/// The comments the parse read.
+		/// </summary>
+		public CommentCollection Comments { get; set; }
+		/// <summary>
+		/// Takes the region and directive roots and the strings that were not given from the context's file.
+		/// </summary>
+		public void AutoSetValues() {
+			if(Context == null)
+				return;
+			RegionDirective regions;
+			TextStringCollection strings;
+			CompilerDirective directives;
+			Context.GetSourceFileSupportLists(out regions, out strings, out directives);
+			if(RegionContext == null)
+				RegionContext = regions;
+			if(TextStrings == null)
+				TextStrings = strings;
+			if(CompilerDirectiveContext == null)
+				CompilerDirectiveContext = directives;
+			if(Comments == null)
+				Comments = new CommentCollection();
 		}
 	}
 	/// <summary>
@@ -87,6 +121,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected ParserBase(params string[] fileExtensions) {
 			_FileExtensions = fileExtensions ?? new string[0];
 		}
+		/// <summary>
+		/// The language the parser reads (its language ID), and its parser of lone expressions.
+		/// </summary>
+		public string Language { get; protected set; }
+		public ExpressionParserBase ExpressionParser { get; protected set; }
 		public LanguageElement Context { get; protected set; }
 		public RegionDirective RegionContext { get; protected set; }
 		public TextStringCollection TextStrings { get; protected set; }
@@ -107,6 +146,50 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public abstract LanguageElement ParseFile(string path);
 
+		/// <summary>
+		/// A file read with the encoding given, parsed into its file node.
+		/// </summary>
+		public LanguageElement ParseFile(string path, System.Text.Encoding encoding) {
+			ParserContext context = new ParserContext();
+			context.Context = GetSourceFile(path);
+			using(SourceStringReader reader = new SourceStringReader(File.ReadAllText(path, encoding ?? System.Text.Encoding.Default)))
+				return Parse(context, reader);
+		}
+		/// <summary>
+		/// A file that belongs to no project (a miscellaneous file), parsed as the context gives it.
+		/// </summary>
+		public virtual LanguageElement ParseMiskFile(ParserContext context, ISourceReader reader) {
+			return Parse(context, reader);
+		}
+		/// <summary>
+		/// A piece of code parsed into a file node of its own.
+		/// </summary>
+		public LanguageElement ParseString(string code) {
+			ParserContext context = new ParserContext();
+			context.Context = GetSourceFile(string.Empty);
+			using(SourceStringReader reader = new SourceStringReader(code))
+				return Parse(context, reader);
+		}
+		/// <summary>
+		/// Puts each comment into the tree: into the innermost node whose range holds it, before the first of that
+		/// node's nodes that starts after it.
+		/// </summary>
+		public virtual void IntroduceComments(LanguageElement context, CommentCollection comments) {
+			if(context == null || comments == null)
+				return;
+			for(int i = 0; i < comments.Count; i++) {
+				Comment comment = comments[i];
+				if(comment == null || comment.Parent != null)
+					continue;
+				LanguageElement holder = context;
+				for(LanguageElement inner = holder.GetChildAt(comment.Range.Start); inner != null && inner.Contains(comment.Range); inner = holder.GetChildAt(comment.Range.Start))
+					holder = inner;
+				int index = 0;
+				while(index < holder.NodeCount && !(comment.Range.Start < ((LanguageElement)holder.Nodes[index]).Range.Start))
+					index++;
+				holder.InsertNode(index, comment);
+			}
+		}
 		/// <summary>
 		/// The parser reads files of the extension (with or without its dot, any case).
 		/// </summary>

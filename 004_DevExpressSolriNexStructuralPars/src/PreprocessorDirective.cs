@@ -9,6 +9,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Directive; }
 		}
+		public int EndLine {
+			get { return Range.End.Line; }
+		}
 	}
 	/// <summary>
 	/// A use of a macro in a file: the range of the name where it is used, and the file and name range of the
@@ -28,6 +31,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The macro uses of a file, by the range of each use.
 	/// </summary>
 	public class MacroInfoCollection : Dictionary<SourceRange, MacroInfo> {
+		/// <summary>
+		/// True when a macro use takes the whole range.
+		/// </summary>
+		public bool ContainsFullRange(SourceRange range) {
+			foreach(SourceRange use in Keys)
+				if(use.Contains(range))
+					return true;
+			return false;
+		}
 	}
 	/// <summary>
 	/// A file that a text search kept, with the positions or lines where the searched names stand.

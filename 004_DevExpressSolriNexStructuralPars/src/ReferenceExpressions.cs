@@ -30,14 +30,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 					InsertNode(0, value);
 			}
 		}
-		/// <summary>
-		/// Root unless this reference qualifies the reference it stands in.
-		/// </summary>
-		public ExpressionLevel Level {
-			get {
-				ReferenceExpressionBase parent = Parent as ReferenceExpressionBase;
-				return parent != null && parent.Qualifier == this ? ExpressionLevel.Qualifier : ExpressionLevel.Root;
-			}
+		protected override Expression PreviousInChain {
+			get { return Qualifier; }
 		}
 		/// <summary>
 		/// A qualified reference to the same name, without a qualifier yet.

@@ -114,6 +114,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public SourceFileBuildAction LoadBuildAction { get; set; }
 		public OptionStrict OptionStrict { get; set; }
+		public OptionExplicit OptionExplicit { get; set; }
+		public OptionInfer OptionInfer { get; set; }
 		/// <summary>
 		/// The names of the macros the file uses (C++): a change of one of them invalidates the file.
 		/// </summary>
@@ -155,6 +157,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			CompilerDirectiveRootNode = file.CompilerDirectiveRootNode;
 			TextStrings = file.TextStrings;
 			OptionStrict = file.OptionStrict;
+			OptionExplicit = file.OptionExplicit;
+			OptionInfer = file.OptionInfer;
 			MacrosCalls = file.MacrosCalls;
 			_MacroRanges = file._MacroRanges;
 			_AllComments = file._AllComments;

@@ -65,6 +65,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The statements are written between delimiters ({ }) rather than as one statement.
 		/// </summary>
 		public bool HasDelimitedBlock { get; set; }
+		public bool HasBlock {
+			get { return HasDelimitedBlock; }
+		}
 		/// <summary>
 		/// The block with its delimiters, and the code between them.
 		/// </summary>

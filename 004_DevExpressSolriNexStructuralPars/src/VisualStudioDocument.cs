@@ -11,5 +11,28 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void AssignProject(IProjectElement project) {
 			_Project = project;
 		}
+		/// <summary>
+		/// The range a ranged parse is reading again, empty when none is.
+		/// </summary>
+		public SourceRange InvalidatedRange { get; private set; }
+		/// <summary>
+		/// A ranged parse starts: the nodes inside the range are dropped, the parse puts new ones in their place.
+		/// </summary>
+		public void InvalidateRange(SourceRange range) {
+			InvalidatedRange = range;
+			for(int i = NodeCount - 1; i >= 0; i--) {
+				LanguageElement node = (LanguageElement)Nodes[i];
+				if(range.Contains(node.Range))
+					RemoveNode(node);
+			}
+		}
+		/// <summary>
+		/// A ranged parse ended; the document's range reaches the end of what it read.
+		/// </summary>
+		public void RangedParseComplete(SourceRange range, LanguageElement parsed) {
+			InvalidatedRange = SourceRange.Empty;
+			if(parsed != null && parsed != this && Range.End < parsed.Range.End)
+				SetEnd(parsed.Range.End);
+		}
 	}
 }

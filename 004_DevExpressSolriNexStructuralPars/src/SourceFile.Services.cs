@@ -1,0 +1,62 @@
+using System.Collections.Generic;
+
+namespace DevExpress.SolriNex.StructuralParser {
+	public partial class SourceFile {
+		Dictionary<string, object> _Data;
+		/// <summary>
+		/// Values that services keep with the file under a key (the code issues found in it, ...).
+		/// </summary>
+		public bool HasData(string key) {
+			return _Data != null && _Data.ContainsKey(key);
+		}
+		public T GetData<T>(string key) {
+			object value;
+			if(_Data == null || !_Data.TryGetValue(key, out value) || !(value is T))
+				return default(T);
+			return (T)value;
+		}
+		public void SetData(string key, object value) {
+			if(_Data == null)
+				_Data = new Dictionary<string, object>();
+			_Data[key] = value;
+		}
+		/// <summary>
+		/// The file's conditional compiler directives in the order they stand, nested ones after their parent.
+		/// </summary>
+		public CompilerDirectiveCollection CompilerDirectives {
+			get {
+				CompilerDirectiveCollection result = new CompilerDirectiveCollection();
+				if(CompilerDirectiveRootNode != null)
+					AddDirectives(CompilerDirectiveRootNode, result);
+				return result;
+			}
+		}
+		static void AddDirectives(LanguageElement parent, CompilerDirectiveCollection result) {
+			for(int i = 0; i < parent.NodeCount; i++) {
+				CompilerDirective directive = parent.Nodes[i] as CompilerDirective;
+				if(directive == null)
+					continue;
+				result.Add(directive);
+				AddDirectives(directive, result);
+			}
+		}
+		/// <summary>
+		/// The documentation comments among the file's comments.
+		/// </summary>
+		public CommentCollection AllXmlDocComments {
+			get {
+				CommentCollection result = new CommentCollection();
+				for(int i = 0; i < AllComments.Count; i++)
+					if(AllComments[i] is XmlDocComment)
+						result.Add(AllComments[i]);
+				return result;
+			}
+		}
+		/// <summary>
+		/// After a full parse, the file's regions, directives and strings read the document they were parsed from.
+		/// </summary>
+		public void BindAdditionalElementsToCode(IDocument document) {
+			SetDocument(document);
+		}
+	}
+}
