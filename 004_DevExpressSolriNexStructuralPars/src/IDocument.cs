@@ -40,5 +40,26 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The preprocessor symbols changed; the document is parsed again.
 		/// </summary>
 		void MacrosRedefined();
+		/// <summary>
+		/// The foldable part of the text that the region or range covers (in the view given, else in the active
+		/// view).
+		/// </summary>
+		ICollapsibleRegion GetCollapsibleRegion(RegionDirective region);
+		ICollapsibleRegion GetCollapsibleRegion(SourceRange range);
+		ICollapsibleRegion GetCollapsibleRegion(RegionDirective region, IDXCoreTextView textView);
+		ICollapsibleRegion GetCollapsibleRegion(SourceRange range, IDXCoreTextView textView);
+		/// <summary>
+		/// The range is about to be parsed again, between the nodes given, under the parent; the nodes it held
+		/// are invalidated.
+		/// </summary>
+		void OnBeforeParse(SourceRange range, LanguageElement parent, LanguageElement nodeBefore, LanguageElement nodeAfter, LanguageElementCollection invalidatedNodes);
+		void OnAfterParse(SourceRange range, LanguageElement parent, LanguageElement nodeBefore, LanguageElement nodeAfter, LanguageElementCollection invalidatedNodes, LanguageElement result);
+		/// <summary>
+		/// Parses the document's text (or the part the context names) in its language.
+		/// </summary>
+		LanguageElement Parse(ParserContext context);
+		IDXCoreTextView ActiveView { get; }
+		IDXCoreTextView InactiveView { get; }
+		IProjectElement ProjectElement { get; }
 	}
 }

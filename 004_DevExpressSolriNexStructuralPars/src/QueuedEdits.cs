@@ -78,10 +78,61 @@ namespace DevExpress.SolriNex.StructuralParser {
 			: base(range) {
 			NewCode = newCode ?? string.Empty;
 		}
+		public QueuedReplace(LanguageElement element, string newCode)
+			: this(element.Range, newCode) {
+		}
+		/// <summary>
+		/// The replacement of the siblings from the first to the last, with what stands between them.
+		/// </summary>
+		public QueuedReplace(LanguageElement firstSibling, LanguageElement lastSibling, string newCode)
+			: this(new SourceRange(firstSibling.Range.Start, lastSibling.Range.End), newCode) {
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Unknown; }
 		}
 		public string NewCode { get; private set; }
+		protected override SourceRange ApplyEdit(IDocument document) {
+			return document.SetText(Range, NewCode);
+		}
+	}
+	/// <summary>
+	/// The deletion of a range's text.
+	/// </summary>
+	public class QueuedDelete : QueuedEdit {
+		public QueuedDelete(SourceRange range)
+			: base(range) {
+		}
+		public QueuedDelete(LanguageElement element)
+			: this(element.Range) {
+		}
+		public QueuedDelete(LanguageElement firstSibling, LanguageElement lastSibling)
+			: this(new SourceRange(firstSibling.Range.Start, lastSibling.Range.End)) {
+		}
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Unknown; }
+		}
+		protected override SourceRange ApplyEdit(IDocument document) {
+			return document.SetText(Range, string.Empty);
+		}
+	}
+	/// <summary>
+	/// The insertion of new code at a point.
+	/// </summary>
+	public class QueuedInsert : QueuedEdit {
+		public QueuedInsert(SourcePoint insertionPoint, string newCode)
+			: base(new SourceRange(insertionPoint, insertionPoint)) {
+			NewCode = newCode ?? string.Empty;
+		}
+		public string NewCode { get; private set; }
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Unknown; }
+		}
+		/// <summary>
+		/// Moves the insertion point (to the start of a queued delete that holds it).
+		/// </summary>
+		public void SetStart(SourcePoint point) {
+			Range = new SourceRange(point, point);
+		}
 		protected override SourceRange ApplyEdit(IDocument document) {
 			return document.SetText(Range, NewCode);
 		}

@@ -56,6 +56,37 @@ namespace DevExpress.SolriNex.Text
                 result.Add(s);
             return result;
         }
+
+        /// <summary>The word (letters, digits and underscores) the text starts with, after its leading white space.</summary>
+        public static string ExtractStartingWord(string s)
+        {
+            if (string.IsNullOrEmpty(s))
+                return string.Empty;
+            int start = GetLeadingWhiteSpaceCharCount(s);
+            int end = start;
+            while (end < s.Length && (char.IsLetterOrDigit(s[end]) || s[end] == '_'))
+                end++;
+            return s.Substring(start, end - start);
+        }
+
+        /// <summary>The number of white-space characters the text starts with.</summary>
+        public static int GetLeadingWhiteSpaceCharCount(string text)
+        {
+            if (text == null)
+                return 0;
+            int count = 0;
+            while (count < text.Length && char.IsWhiteSpace(text[count]))
+                count++;
+            return count;
+        }
+
+        /// <summary>The text with the characters from start on, count of them, in upper case.</summary>
+        public static string SubstringToUpper(string s, int start, int count)
+        {
+            if (string.IsNullOrEmpty(s))
+                return s;
+            return s.Substring(0, start) + s.Substring(start, count).ToUpper() + s.Substring(start + count);
+        }
     }
 
     /// <summary>Finds where a piece of text stands in a text or in a file on disk.</summary>

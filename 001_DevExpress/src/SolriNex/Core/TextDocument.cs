@@ -3435,7 +3435,7 @@ namespace DevExpress.SolriNex.Core
 		}
 		public DevExpress.SolriNex.StructuralParser.SourceRange InsertLines(int lineNumber, string[] lines)
 		{
-			string text = SolriNex.StrUtil.JoinLines(lines, DevExpress.SolriNex.StructuralParser.LineTerminator.CarriageReturnLineFeed, true);
+			string text = SolriNex.StrUtil.JoinLines(lines, DevExpress.SolriNex.StructuralParser.LineTerminator.CarriageReturnPlusNewLine, true);
 			return InsertText(lineNumber, 1, text);
 		}
 		#endregion
