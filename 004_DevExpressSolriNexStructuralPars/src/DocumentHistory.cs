@@ -54,18 +54,35 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange[] UpdateRanges(SourceRange[] ranges, int[] lengths) {
 			if (ranges == null || lengths == null)
 				return null;
-			int count = Math.Min(ranges.Length, lengths.Length);
+			SourceRange[] newRanges = new SourceRange[Math.Min(ranges.Length, lengths.Length)];
+			for (int i = 0; i < newRanges.Length; i++)
+				newRanges[i] = new SourceRange(ranges[i].Start, new SourcePoint(ranges[i].Start.Line, ranges[i].Start.Offset + lengths[i]));
+			return UpdateRanges(ranges, newRanges);
+		}
+		/// <summary>
+		/// Where the new texts stand once all are in: each new range is where its text went when it replaced its old
+		/// range (both in the positions before the replacements that come earlier in the text).
+		/// </summary>
+		public SourceRange[] UpdateRanges(SourceRange[] oldRanges, SourceRange[] newRanges) {
+			if (oldRanges == null || newRanges == null)
+				return null;
+			int count = Math.Min(oldRanges.Length, newRanges.Length);
 			int[] order = new int[count];
 			for (int i = 0; i < count; i++)
 				order[i] = i;
-			Array.Sort(order, (a, b) => ranges[a].Start == ranges[b].Start ? a - b : ranges[a].Start < ranges[b].Start ? -1 : 1);
+			Array.Sort(order, (a, b) => oldRanges[a].Start == oldRanges[b].Start ? a - b : oldRanges[a].Start < oldRanges[b].Start ? -1 : 1);
 			SourceRange[] result = new SourceRange[count];
 			int firstChange = _Changes.Count;
 			foreach (int i in order) {
-				SourcePoint start = UpdatePoint(ranges[i].Start, _Generation, firstChange);
-				SourcePoint end = UpdatePoint(ranges[i].End, _Generation, firstChange);
+				SourcePoint start = UpdatePoint(oldRanges[i].Start, _Generation, firstChange);
+				SourcePoint end = UpdatePoint(oldRanges[i].End, _Generation, firstChange);
 				Delete(new SourceRange(start, end));
-				SourceRange inserted = new SourceRange(start, new SourcePoint(start.Line, start.Offset + lengths[i]));
+				SourceRange newRange = newRanges[i];
+				int lines = newRange.End.Line - newRange.Start.Line;
+				SourcePoint newEnd = lines == 0
+					? new SourcePoint(start.Line, start.Offset + newRange.End.Offset - newRange.Start.Offset)
+					: new SourcePoint(start.Line + lines, newRange.End.Offset);
+				SourceRange inserted = new SourceRange(start, newEnd);
 				Insert(inserted);
 				result[i] = inserted;
 			}

@@ -9,5 +9,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public SourceFile File { get; private set; }
 		public SourceRange Range { get; set; }
+		/// <summary>
+		/// What the change that made the range hands on to be done once the buffer has changed (the ranges of its
+		/// links).
+		/// </summary>
+		public object Data { get; set; }
 	}
 }

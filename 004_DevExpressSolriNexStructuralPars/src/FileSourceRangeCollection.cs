@@ -10,5 +10,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public FileSourceRange this[int index] {
 			get { return (FileSourceRange)List[index]; }
 		}
+		/// <summary>
+		/// Adds the file ranges of the collection given (another file range collection, a list of them).
+		/// </summary>
+		public void AddRange(ICollection ranges) {
+			foreach (FileSourceRange range in ranges)
+				Add(range);
+		}
+		/// <summary>
+		/// The ranges, in order, without their files.
+		/// </summary>
+		public SourceRange[] Ranges {
+			get {
+				SourceRange[] result = new SourceRange[Count];
+				for (int i = 0; i < Count; i++)
+					result[i] = this[i].Range;
+				return result;
+			}
+		}
 	}
 }
