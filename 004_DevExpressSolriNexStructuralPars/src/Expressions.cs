@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call: the method reference is its first node, the arguments follow it as nodes.
 	/// </summary>
-	public class MethodCallExpression : Expression {
+	public class MethodCallExpression : Expression, IHasArguments {
 		private MethodReferenceExpression _Reference;
 		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
@@ -36,6 +36,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public MethodReferenceExpression Reference {
 			get { return _Reference; }
+		}
+		protected override Expression PreviousInChain {
+			get { return Source; }
 		}
 		/// <summary>
 		/// The object the method is called on (numbers in numbers.Where(...)).
@@ -125,6 +128,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
+		public bool IsStringLiteral {
+			get { return PrimitiveType == PrimitiveType.String; }
+		}
 		public PrimitiveType PrimitiveType {
 			get { return _PrimitiveType; }
 			set { _PrimitiveType = value; }
@@ -132,6 +138,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	}
 	public enum RelationalOperator {
 		Equality,
+		Equal = Equality,
 		Inequality,
 		LessThan,
 		LessOrEqual,
@@ -277,7 +284,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// new Type(...) { initializers }; without a type it creates an anonymous object.
 	/// </summary>
-	public class ObjectCreationExpression : Expression {
+	public class ObjectCreationExpression : Expression, IHasArguments {
 		private TypeReferenceExpression _ObjectType;
 		private ObjectInitializerExpression _ObjectInitializer;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
