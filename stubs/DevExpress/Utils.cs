@@ -70,6 +70,19 @@ namespace DevExpress.Utils
             }
         }
 
+        /// <summary>Where the image stands in the owner (a label or button shows it there).</summary>
+        public ContentAlignment ImageAlign
+        {
+            get { return imageAlign; }
+            set
+            {
+                imageAlign = value;
+                if (owner is Label) ((Label)owner).ImageAlign = value;
+                else if (owner is ButtonBase) ((ButtonBase)owner).ImageAlign = value;
+            }
+        }
+        ContentAlignment imageAlign = ContentAlignment.MiddleCenter;
+
         public Color ForeColor
         {
             get { return foreColor; }

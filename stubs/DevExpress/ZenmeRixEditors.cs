@@ -108,9 +108,86 @@ namespace DevExpress.ZenmeRix.Controls.XtraEditors
 {
     public enum PopupCloseMode { Normal, Cancel, Immediate, CloseUpKey, ButtonClick }
 
-    public class SimpleButton : DevExpress.XtraEditors.SimpleButton { }
+    public enum ImageLocation { Default, MiddleCenter, MiddleBeforeText }
 
-    public class LabelControl : DevExpress.XtraEditors.LabelControl { }
+    public enum ImageAlignToText { None, LeftTop, LeftCenter }
+
+    public enum LabelAutoSizeMode { Default, None, Horizontal, Vertical }
+
+    /// <summary>The button under these names: the border styles are the same list; the image before
+    /// the text stands at its left.</summary>
+    public class SimpleButton : DevExpress.XtraEditors.SimpleButton
+    {
+        ImageLocation imageLocation;
+
+        public new BorderStyles ButtonStyle
+        {
+            get { return (BorderStyles)(int)base.ButtonStyle; }
+            set { base.ButtonStyle = (DevExpress.XtraEditors.Controls.BorderStyles)(int)value; }
+        }
+
+        public new ImageLocation ImageLocation
+        {
+            get { return imageLocation; }
+            set
+            {
+                imageLocation = value;
+                base.ImageLocation = value == ImageLocation.MiddleCenter ? DevExpress.XtraEditors.ImageLocation.MiddleCenter : DevExpress.XtraEditors.ImageLocation.MiddleLeft;
+            }
+        }
+    }
+
+    /// <summary>The label under these names: Horizontal sizes it to its text; with an image aligned to
+    /// the text the image stands before it. Its view info tells where the text is drawn.</summary>
+    public class LabelControl : DevExpress.XtraEditors.LabelControl
+    {
+        ImageAlignToText imageAlignToText;
+        LabelAutoSizeMode autoSizeMode;
+
+        public LabelControl()
+        {
+            ViewInfo = new LabelControlViewInfo(this);
+        }
+
+        protected LabelControlViewInfo ViewInfo { get; }
+
+        public ImageAlignToText ImageAlignToText
+        {
+            get { return imageAlignToText; }
+            set
+            {
+                imageAlignToText = value;
+                if (value != ImageAlignToText.None) { ImageAlign = value == ImageAlignToText.LeftTop ? ContentAlignment.TopLeft : ContentAlignment.MiddleLeft; TextAlign = ContentAlignment.TopRight; }
+            }
+        }
+
+        public new LabelAutoSizeMode AutoSizeMode
+        {
+            get { return autoSizeMode; }
+            set { autoSizeMode = value; AutoSize = value == LabelAutoSizeMode.Default || value == LabelAutoSizeMode.Horizontal; }
+        }
+    }
+
+    /// <summary>The rectangle the label's text takes: inside the padding, after an image aligned to the text.</summary>
+    public class LabelControlViewInfo
+    {
+        readonly LabelControl owner;
+
+        public LabelControlViewInfo(LabelControl owner) { this.owner = owner; }
+
+        public Rectangle TextRect
+        {
+            get
+            {
+                Rectangle client = owner.ClientRectangle;
+                int left = client.Left + owner.Padding.Left;
+                if (owner.Image != null && owner.ImageAlignToText != ImageAlignToText.None)
+                    left += owner.Image.Width;
+                Size text = TextRenderer.MeasureText(owner.Text, owner.Font);
+                return new Rectangle(left, client.Top + owner.Padding.Top, Math.Min(text.Width, Math.Max(0, client.Right - owner.Padding.Right - left)), text.Height);
+            }
+        }
+    }
 
     public class MemoEdit : DevExpress.XtraEditors.MemoEdit { }
 

@@ -92,6 +92,34 @@ namespace DevExpress.SolriNex.Core {
 		public class VSGenerateProperty : VSCodeGenFeature {
 			public override string CommandName { get { return "Edit.GenerateProperty"; } }
 		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorRename : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.Rename"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorExtractMethod : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.ExtractMethod"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorEncapsulateField : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.EncapsulateField"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorExtractInterface : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.ExtractInterface"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorPromoteLocalVariable : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.PromoteLocalVariabletoParameter"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorRemoveParameters : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.RemoveParameters"; } }
+		}
+		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
+		public class VSRefactorReorderParameters : VSCodeGenFeature {
+			public override string CommandName { get { return "Refactor.ReorderParameters"; } }
+		}
 		/// <summary>
 		/// Every property access creates a new wrapper; no instance is shared between callers.
 		/// </summary>
