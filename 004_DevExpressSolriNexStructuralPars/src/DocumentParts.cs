@@ -56,6 +56,51 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public interface IIncludeDirectiveList {
 		SortedList IncludeDirectiveList { get; }
 	}
-	public partial class SourceFile : IUsingList {
+	/// <summary>
+	/// A file node that keeps the #regions of its file, under a root region.
+	/// </summary>
+	public interface IRegions {
+		RegionDirectiveCollection Regions { get; }
+		RegionDirective RegionRootNode { get; }
+	}
+	/// <summary>
+	/// A file node that keeps the conditional compiler directives of its file, under a root directive.
+	/// </summary>
+	public interface ICompilerDirectives {
+		CompilerDirectiveCollection CompilerDirectives { get; }
+		CompilerDirective CompilerDirectiveRootNode { get; }
+	}
+	public partial class SourceFile : IUsingList, IRegions, ICompilerDirectives {
+		/// <summary>
+		/// Every #region of the file, outer ones before those they hold.
+		/// </summary>
+		public RegionDirectiveCollection Regions {
+			get {
+				RegionDirectiveCollection result = new RegionDirectiveCollection();
+				AddDescendants(RegionRootNode, result);
+				return result;
+			}
+		}
+		/// <summary>
+		/// Every conditional directive of the file, outer ones before those they hold.
+		/// </summary>
+		public CompilerDirectiveCollection CompilerDirectives {
+			get {
+				CompilerDirectiveCollection result = new CompilerDirectiveCollection();
+				AddDescendants(CompilerDirectiveRootNode, result);
+				return result;
+			}
+		}
+		static void AddDescendants(LanguageElement root, NodeList result) {
+			if (root == null)
+				return;
+			foreach (object node in root.Nodes) {
+				LanguageElement element = node as LanguageElement;
+				if (element == null)
+					continue;
+				result.Add(element);
+				AddDescendants(element, result);
+			}
+		}
 	}
 }
