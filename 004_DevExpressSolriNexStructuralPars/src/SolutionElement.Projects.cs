@@ -17,6 +17,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		/// <summary>
+		/// The parsed file of the path in whichever project holds it; null when none does.
+		/// </summary>
+		public SourceFile FindSourceFile(string fullName) {
+			foreach(ProjectElement project in ProjectElements) {
+				SourceFile file = project.FindSourceFile(fullName);
+				if(file != null)
+					return file;
+			}
+			return null;
+		}
+		/// <summary>
 		/// The project of the project file (the path without regard to case); null when the solution has none.
 		/// </summary>
 		public ProjectElement GetProjectByFullName(string fullName) {

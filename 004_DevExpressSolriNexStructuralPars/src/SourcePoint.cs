@@ -48,6 +48,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static bool operator >=(SourcePoint a, SourcePoint b) {
 			return !(a < b);
 		}
+		/// <summary>
+		/// Less than zero when this point comes before the other, zero when they are the same, more when after.
+		/// </summary>
+		public int CompareTo(SourcePoint point) {
+			if (this == point)
+				return 0;
+			return this < point ? -1 : 1;
+		}
 		public override bool Equals(object obj) {
 			return obj is SourcePoint && this == (SourcePoint)obj;
 		}

@@ -21,6 +21,40 @@ namespace DevExpress.SolriNex.Win32
         {
             return hr < 0;
         }
+
+        private readonly int _Value;
+
+        private HRESULT(int value)
+        {
+            _Value = value;
+        }
+
+        public static explicit operator HRESULT(int hr)
+        {
+            return new HRESULT(hr);
+        }
+
+        public bool IsOK
+        {
+            get { return Succeeded(_Value); }
+        }
+
+        public bool IsError
+        {
+            get { return Failed(_Value); }
+        }
+
+        /// <summary>Throws the exception the failure code stands for; a success code does nothing.</summary>
+        public void ThrowOnError()
+        {
+            ThrowOnError(_Value);
+        }
+
+        public static void ThrowOnError(int hr)
+        {
+            if (Failed(hr))
+                System.Runtime.InteropServices.Marshal.ThrowExceptionForHR(hr);
+        }
     }
 
     /// <summary>

@@ -113,7 +113,7 @@ namespace DevExpress.SolriNex.Core {
     /// case-sensitive whole-word search.
     /// </summary>
     [Flags()]
-    public enum FindTextFlags { Backwards = 1, MatchCase = 2, WholeWord = 4, RegEx = 8, }
+    public enum FindTextFlags { Nothing = 0, Backwards = 1, MatchCase = 2, WholeWord = 4, RegEx = 8, }
     public enum FormatResult { Success, Failure }
     public enum FormatStyle { Default, Format, None }
     public enum GetWordResult { Success, Failure }

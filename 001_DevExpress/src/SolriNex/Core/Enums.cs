@@ -16,6 +16,7 @@ namespace DevExpress.SolriNex.Core
 		/// <summary>
 		/// Flags can be combined, so 3 means both Pushable and Anchorable.
 		/// </summary>
+		None = 0,
 		Pushable = 1,
 		Anchorable = 2
 	}

@@ -916,7 +916,7 @@ namespace DevExpress.SolriNex.Core
 			spans[0].iEndLine = range.End.Line - 1;
 			spans[0].iEndIndex = range.End.Offset - 1;
 			IVsEnumHiddenRegions enumHiddenRegions;
-			hr = session.EnumHiddenRegions((uint)flags, 0, spans, out enumHiddenRegions);
+			hr = session.EnumHiddenRegions((uint)flags, System.IntPtr.Zero, spans, out enumHiddenRegions);
 			if (HResult.Failed(hr))
 				return new CollapsibleRegion[0];
 
@@ -1649,7 +1649,7 @@ namespace DevExpress.SolriNex.Core
 				return EolType.Unknown;
 			try
 			{
-				return allData[0].iEolType;
+				return (EolType)allData[0].iEolType;
 			}
 			finally
 			{
@@ -2312,7 +2312,7 @@ namespace DevExpress.SolriNex.Core
 
 		public void RefreshViews()
 		{
-			Log.SendMsg("Refreshing views for {0}", Path.GetFileName(FullName));
+			Log.SendMsg("Refreshing views for {0}", System.IO.Path.GetFileName(FullName));
 			var textViews = GetTextViews();
 			foreach (var v in textViews)
 				v.Invalidate();
@@ -4037,7 +4037,7 @@ namespace DevExpress.SolriNex.Core
 				// result is not cached, so both lookups run again on the next access.
 				if (_Parser == null)
 				{
-					string fileType = Path.GetExtension(FullName);
+					string fileType = System.IO.Path.GetExtension(FullName);
 					_Parser = SolriNex.Language.GetParserFromFileExt(fileType);
 				}
 				if (_Parser == null)

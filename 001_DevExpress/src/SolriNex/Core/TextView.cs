@@ -1177,7 +1177,7 @@ namespace DevExpress.SolriNex.Core
 			Option<EOLTYPE> eolType = TextBufferUtils.GetEolType(GetBuffer(), lineNumber - 1);
 			if (eolType.IsNone)
 				return EolType.Unknown;
-			return eolType.Value;
+			return (EolType)eolType.Value;
 		}
 
 		/// <summary>

@@ -211,6 +211,10 @@ namespace DevExpress.SolriNex.Core
 		{
 			MoveTo(point.Line, point.Offset, extend);
 		}
+		public void MoveTo(SourcePoint point)
+		{
+			MoveTo(point, false);
+		}
 		/// <summary>Moves to a position counted in characters from the start of the text, from 1.</summary>
 		public void MoveTo(int position, bool extend)
 		{

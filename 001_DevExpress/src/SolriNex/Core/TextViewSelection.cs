@@ -896,11 +896,11 @@ namespace DevExpress.SolriNex.Core
 		{
 			get
 			{
-				return this.TextView.VsTextView.GetSelectionMode();
+				return (TextSelectionMode)this.TextView.VsTextView.GetSelectionMode();
 			}
 			set
 			{
-				this.TextView.VsTextView.SetSelectionMode(value);
+				this.TextView.VsTextView.SetSelectionMode((TextSelMode)value);
 			}
 		}
 		public String Text

@@ -291,7 +291,7 @@ namespace DevExpress.SolriNex.Core
 			spans[0].iEndIndex = lastIndex;
 
 			IVsEnumHiddenRegions regionEnum;
-			hr = session.EnumHiddenRegions(256u, 0, spans, out regionEnum);
+			hr = session.EnumHiddenRegions(256u, System.IntPtr.Zero, spans, out regionEnum);
 			if (HResult.Failed(hr))
 				return;
 
