@@ -18,6 +18,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 				Add(range);
 		}
 		/// <summary>
+		/// The ranges by their file: each file (SourceFile) to a collection of its ranges, in the order added.
+		/// </summary>
+		public Hashtable GroupByFile() {
+			Hashtable result = new Hashtable();
+			foreach (FileSourceRange range in this) {
+				if (range == null || range.File == null)
+					continue;
+				FileSourceRangeCollection fileRanges = result[range.File] as FileSourceRangeCollection;
+				if (fileRanges == null) {
+					fileRanges = new FileSourceRangeCollection();
+					result[range.File] = fileRanges;
+				}
+				fileRanges.Add(range);
+			}
+			return result;
+		}
+		/// <summary>
 		/// The ranges, in order, without their files.
 		/// </summary>
 		public SourceRange[] Ranges {
