@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute of an HTML or ASP.NET element: name="value". Code in the value (&lt;%= ... %&gt;,
 	/// an event handler's script) is parsed into InlineExpression or ScriptCode.
 	/// </summary>
-	public class HtmlAttribute : XmlNode {
+	public class HtmlAttribute : XmlAttribute {
 		private Expression _InlineExpression;
 		private LanguageElementCollection _ScriptCode;
 		public HtmlAttribute() {
@@ -15,8 +15,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			Value = value;
 		}
 		public override LanguageElementType ElementType { get { return LanguageElementType.HtmlAttribute; } }
-		public string Value { get; set; }
-		public SourceRange ValueRange { get; set; }
 		public Expression InlineExpression {
 			get { return _InlineExpression; }
 			set { SetDetail(ref _InlineExpression, value); }
@@ -73,6 +71,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class HtmlElement : XmlNode {
 		private HtmlAttributeCollection _Attributes = new HtmlAttributeCollection();
 		public override LanguageElementType ElementType { get { return LanguageElementType.HtmlElement; } }
+		/// <summary>
+		/// The tag the element's name stands for (case ignored); Other for any tag not listed.
+		/// </summary>
+		public HtmlElementType HtmlElementType {
+			get {
+				HtmlElementType result;
+				if(Name != null && Enum.TryParse(Name, true, out result))
+					return result;
+				return HtmlElementType.Other;
+			}
+		}
 		public HtmlAttributeCollection Attributes { get { return _Attributes; } }
 		public void AddAttribute(HtmlAttribute attribute) {
 			AddDetailNodeTo(_Attributes, attribute);
@@ -89,6 +98,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			ReplaceInList(_Attributes, oldNode, newNode);
 		}
+	}
+	/// <summary>
+	/// The HTML tags that tools look for.
+	/// </summary>
+	public enum HtmlElementType {
+		Other,
+		Html,
 	}
 	/// <summary>
 	/// &lt;script&gt;: the code it holds, in Language, is parsed into its nodes.

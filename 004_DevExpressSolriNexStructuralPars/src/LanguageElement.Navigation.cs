@@ -72,6 +72,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 					return parent;
 			return null;
 		}
+		/// <summary>
+		/// The node's nodes, in order.
+		/// </summary>
+		public System.Collections.IEnumerator GetEnumerator() {
+			return InnerNodes.GetEnumerator();
+		}
 		public int StartLine { get { return _Range.Start.Line; } }
 		public int StartOffset { get { return _Range.Start.Offset; } }
 		/// <summary>

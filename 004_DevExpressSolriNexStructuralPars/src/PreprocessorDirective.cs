@@ -5,12 +5,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A preprocessor directive of the full tree (#define, #if, ...); the macro a #define declares is searched
 	/// for through its name and name range.
 	/// </summary>
-	public class PreprocessorDirective : LanguageElement {
+	public class PreprocessorDirective : DocumentElement {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Directive; }
-		}
-		public int EndLine {
-			get { return Range.End.Line; }
 		}
 	}
 	/// <summary>
@@ -63,6 +60,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A conditional compiler directive (#if, #else, ...); a file's directives hang under a root directive.
 	/// </summary>
 	public class CompilerDirective : PreprocessorDirective {
+	}
+	/// <summary>
+	/// #include "file": its name is the file included.
+	/// </summary>
+	public class IncludeDirective : CompilerDirective {
+	}
+	/// <summary>
+	/// An option directive that stands at the top of a file (Option Strict, #pragma once, ...).
+	/// </summary>
+	public class OptionDirective : CompilerDirective {
+	}
+	/// <summary>
+	/// An element of the document's own text that is no code: a directive; its lines are those its range takes.
+	/// </summary>
+	public abstract class DocumentElement : LanguageElement {
+		public int EndLine {
+			get { return Range.End.Line; }
+		}
+	}
+	/// <summary>
+	/// An ASP.NET page's &lt;%@ Import Namespace="..." %&gt;.
+	/// </summary>
+	public class AspImportDirective : DocumentElement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Directive; }
+		}
+		public string Namespace { get; set; }
 	}
 	/// <summary>
 	/// The strings of a file's text.

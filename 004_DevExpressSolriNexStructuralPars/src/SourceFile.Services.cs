@@ -15,7 +15,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return default(T);
 			return (T)value;
 		}
-		public void SetData(string key, object value) {
+		public void SetData<T>(string key, T value) {
 			if(_Data == null)
 				_Data = new Dictionary<string, object>();
 			_Data[key] = value;
@@ -51,6 +51,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 						result.Add(AllComments[i]);
 				return result;
 			}
+		}
+		/// <summary>
+		/// The place in the document's history the tree was parsed at; ranges read from it are moved through it.
+		/// </summary>
+		public DocumentHistorySlice History { get; private set; }
+		public void SetHistory(DocumentHistorySlice history) {
+			History = history;
 		}
 		/// <summary>
 		/// After a full parse, the file's regions, directives and strings read the document they were parsed from.

@@ -5,4 +5,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract class XmlNode : LanguageElement {
 	}
+	/// <summary>
+	/// An attribute of a markup element (name="value"); ValueRange is the value's range with its quotes.
+	/// </summary>
+	public class XmlAttribute : XmlNode {
+		public override LanguageElementType ElementType { get { return LanguageElementType.XmlAttribute; } }
+		public string Value { get; set; }
+		public SourceRange ValueRange { get; set; }
+	}
 }

@@ -6,6 +6,8 @@ using System.Collections.Specialized;
 using System.ComponentModel;
 
 using DevExpress.SolriNex.StructuralParser;
+using XmlNode = System.Xml.XmlNode;
+using XmlAttribute = System.Xml.XmlAttribute;
 
 namespace DevExpress.SolriNex.Core {
 	[EditorBrowsable(EditorBrowsableState.Never)]
@@ -319,6 +321,18 @@ namespace DevExpress.SolriNex.Core {
 		}
 		#endregion
 		#region support methods
+		/// <summary>
+		/// The kinds of element that stand at a file's root: namespace references and line directives, then the
+		/// namespaces and types.
+		/// </summary>
+		static LanguageElementType[] GetFileRootFilter()
+		{
+			return new LanguageElementType[] {
+				LanguageElementType.Declare, LanguageElementType.NamespaceReference, LanguageElementType.LineDirective,
+				LanguageElementType.Namespace, LanguageElementType.Class, LanguageElementType.Struct,
+				LanguageElementType.Interface, LanguageElementType.Enum, LanguageElementType.Delegate,
+				LanguageElementType.Module, LanguageElementType.Union };
+		}
 		static bool DirectiveShouldBeFirst(CompilerDirective directive)
 		{
 			return directive is OptionDirective || directive is IncludeDirective;
