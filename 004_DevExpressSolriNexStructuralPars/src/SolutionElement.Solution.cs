@@ -80,17 +80,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			IsBuilding = false;
 			ClearResolvingCache();
 		}
-		/// <summary>
-		/// The file of the path in any project; null when none holds it.
-		/// </summary>
-		public SourceFile FindSourceFile(string fullName) {
-			foreach(ProjectElement project in ProjectElements) {
-				SourceFile file = project.FindSourceFile(fullName);
-				if(file != null)
-					return file;
-			}
-			return null;
-		}
 		public IEnumerable AllProjects {
 			get { return ProjectElements; }
 		}

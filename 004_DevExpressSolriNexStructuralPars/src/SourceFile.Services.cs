@@ -21,26 +21,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Data[key] = value;
 		}
 		/// <summary>
-		/// The file's conditional compiler directives in the order they stand, nested ones after their parent.
-		/// </summary>
-		public CompilerDirectiveCollection CompilerDirectives {
-			get {
-				CompilerDirectiveCollection result = new CompilerDirectiveCollection();
-				if(CompilerDirectiveRootNode != null)
-					AddDirectives(CompilerDirectiveRootNode, result);
-				return result;
-			}
-		}
-		static void AddDirectives(LanguageElement parent, CompilerDirectiveCollection result) {
-			for(int i = 0; i < parent.NodeCount; i++) {
-				CompilerDirective directive = parent.Nodes[i] as CompilerDirective;
-				if(directive == null)
-					continue;
-				result.Add(directive);
-				AddDirectives(directive, result);
-			}
-		}
-		/// <summary>
 		/// The documentation comments among the file's comments.
 		/// </summary>
 		public CommentCollection AllXmlDocComments {
