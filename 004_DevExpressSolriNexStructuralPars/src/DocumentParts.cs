@@ -81,6 +81,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return result;
 			}
 		}
+		/// <summary>
+		/// Every conditional directive of the file, outer ones before those they hold.
+		/// </summary>
+		public CompilerDirectiveCollection CompilerDirectives {
+			get {
+				CompilerDirectiveCollection result = new CompilerDirectiveCollection();
+				AddDescendants(CompilerDirectiveRootNode, result);
+				return result;
+			}
+		}
 		static void AddDescendants(LanguageElement root, NodeList result) {
 			if (root == null)
 				return;
