@@ -69,5 +69,19 @@ namespace DevExpress.SolriNex.Drawing
         {
             return TypeDescriptor.GetConverter(typeof(Color)).ConvertToString(color);
         }
+
+        public delegate void ColorFilterHandler(Color oldColor, out Color newColor);
+
+        /// <summary>Every pixel of the bitmap replaced, in place, by the colour the filter gives for it.</summary>
+        public static void FilterColors(Bitmap image, ColorFilterHandler filter)
+        {
+            for (int y = 0; y < image.Height; y++)
+                for (int x = 0; x < image.Width; x++)
+                {
+                    Color newColor;
+                    filter(image.GetPixel(x, y), out newColor);
+                    image.SetPixel(x, y, newColor);
+                }
+        }
     }
 }

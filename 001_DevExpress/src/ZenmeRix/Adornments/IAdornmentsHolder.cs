@@ -16,6 +16,7 @@ namespace DevExpress.ZenmeRix.Adornments
     void BeginUpdate();
     void EndUpdate();
     void ResetUpdate();
+    void Clear();
     event NamedDataDictionaryChangedEventHandler<TextViewAdornment> Changed;
   }
 
