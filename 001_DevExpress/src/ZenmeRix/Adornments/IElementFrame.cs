@@ -38,7 +38,7 @@ namespace DevExpress.ZenmeRix.Adornments
     /// The geometry of a frame: the rectangles of its start and end (one character wide, one line
     /// high for a block), the point it is offset to, and the bounds around both rectangles.
     /// </summary>
-    public struct ElementFrameGeometry
+    public class ElementFrameGeometry
     {
         public static readonly ElementFrameGeometry Zero = new ElementFrameGeometry(Point.Zero, Rect.Empty, Point.Zero, Rect.Empty);
 
@@ -92,14 +92,15 @@ namespace DevExpress.ZenmeRix.Adornments
             return Bounds.IntersectsWith(geometry.Bounds);
         }
 
+        /// <summary>Equal geometries, or both null (a frame with no geometry).</summary>
         public static bool operator ==(ElementFrameGeometry a, ElementFrameGeometry b)
         {
-            return a.Equals(b);
+            return ReferenceEquals(a, b) || (!ReferenceEquals(a, null) && a.Equals(b));
         }
 
         public static bool operator !=(ElementFrameGeometry a, ElementFrameGeometry b)
         {
-            return !a.Equals(b);
+            return !(a == b);
         }
 
         public override bool Equals(object obj)
