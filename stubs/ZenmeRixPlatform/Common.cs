@@ -119,8 +119,18 @@ namespace DevExpress.SolriNex.Common
         }
     }
 
+}
+
+namespace DevExpress.SolriNex
+{
+    /// <summary>
+    /// The host's extension manager (which extensions are installed and enabled); the host hands
+    /// one in, none stands here.
+    /// </summary>
     public interface IExtensionManager
     {
+        bool IsExtensionEnabled(string name, string identifier, string author);
+        bool IsExtensionInstalled(string name, string identifier, string author);
     }
 }
 
