@@ -11,5 +11,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return (LanguageElement)base[index]; }
 			set { base[index] = value; }
 		}
+		/// <summary>
+		/// Puts the elements in reverse order of where they start: the last in the text first.
+		/// </summary>
+		public void SortReverse() {
+			Sort(new ReverseStartComparer());
+		}
+		class ReverseStartComparer : System.Collections.IComparer {
+			public int Compare(object x, object y) {
+				SourcePoint startX = ((LanguageElement)x).Range.Start;
+				SourcePoint startY = ((LanguageElement)y).Range.Start;
+				return startY.CompareTo(startX);
+			}
+		}
 	}
 }

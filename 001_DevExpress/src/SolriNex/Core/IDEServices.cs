@@ -7,7 +7,7 @@ namespace DevExpress.SolriNex.Core
 	/// The state of the IDE itself (SolriNex.IDE): its main window, whether it is active, shows a
 	/// menu or a modal window, and whether it is shutting down.
 	/// </summary>
-	public sealed class IDEServices : Service
+	public sealed class IDEServices : Service, System.Windows.Forms.IWin32Window
 	{
 		bool _ShuttingDown;
 
@@ -34,6 +34,8 @@ namespace DevExpress.SolriNex.Core
 
 		/// <summary>The IDE's main window.</summary>
 		public HWND Handle { get { return new HWND(IDEMonitor.MainWindowHandle); } }
+		/// <summary>The IDE's main window, as the owner of the dialogs shown over it.</summary>
+		System.IntPtr System.Windows.Forms.IWin32Window.Handle { get { return Handle.Handle; } }
 		public bool IsActive { get { return SolriNex.IDEMonitor == null || SolriNex.IDEMonitor.IsActive; } }
 		public bool IsMenuActive { get { return SolriNex.IDEMonitor != null && SolriNex.IDEMonitor.IsMenuActive; } }
 		public bool IsSysMenuActive { get { return SolriNex.IDEMonitor != null && SolriNex.IDEMonitor.IsSysMenuActive; } }

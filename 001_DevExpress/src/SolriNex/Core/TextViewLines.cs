@@ -21,6 +21,20 @@ namespace DevExpress.SolriNex.Core
 			get { return _TextView; }
 		}
 
+		/// <summary>The host's buffer of the view; null when it has none.</summary>
+		protected Microsoft.VisualStudio.TextManager.Interop.IVsTextLines GetBuffer()
+		{
+			DevExpress.ZenmeRix.Common.Option<Microsoft.VisualStudio.TextManager.Interop.IVsTextLines> buffer = DevExpress.ZenmeRix.Interop.TextViewUtils.GetBuffer(_TextView.VsTextView);
+			return buffer.IsNone ? null : buffer.Value;
+		}
+
+		/// <summary>The view's top text layer (what the view shows, with its collapsed regions); null when it has none.</summary>
+		protected Microsoft.VisualStudio.TextManager.Interop.IVsTextLayer GetTopLayer()
+		{
+			DevExpress.ZenmeRix.Common.Option<Microsoft.VisualStudio.TextManager.Interop.IVsTextLayer> layer = DevExpress.ZenmeRix.Interop.TextViewUtils.GetTopLayer(_TextView.VsTextView);
+			return layer.IsNone ? null : layer.Value;
+		}
+
 		/// <summary>How many lines the view's document holds.</summary>
 		public int Count
 		{
