@@ -128,7 +128,7 @@ namespace DevExpress.SolriNex.Core {
 				if(window.Object is TextWindow)
 					isOkToAccess = true;
 				else if(window.Object is HTMLWindow)
-					isOkToAccess = ((HTMLWindow)window.Object).CurrentTab == vsHTMLTabs.vsHTMLTabsHTMLSource;
+					isOkToAccess = ((HTMLWindow)window.Object).CurrentTab == vsHTMLTabs.vsHTMLTabsSource;
 				if(!isOkToAccess)
 					return null;
 				try {
@@ -233,8 +233,8 @@ namespace DevExpress.SolriNex.Core {
 	[EditorBrowsable(EditorBrowsableState.Never)]
 	[Obsolete("Use TextView.Selection.Save()")]
 	public class SelectionState {
-		private EditPoint _Anchor;
-		private EditPoint _ActivePoint;
+		private EnvDTE.EditPoint _Anchor;
+		private EnvDTE.EditPoint _ActivePoint;
 		private TextSelection _TextSelection;
 		private TextView _TextView;
 		#region Codebase

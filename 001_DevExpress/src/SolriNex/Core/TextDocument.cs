@@ -1904,7 +1904,7 @@ namespace DevExpress.SolriNex.Core
 		public DevExpress.SolriNex.StructuralParser.ProjectElement GetProjectElement()
 		{
 			string projectName = null;
-			EnvDTE.Project fileProject = Project;
+			Project fileProject = Project;
 			if (fileProject != null)
 				projectName = fileProject.FullName;
 			if (projectName == null)
