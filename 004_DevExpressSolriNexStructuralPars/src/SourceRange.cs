@@ -44,6 +44,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public SourceRange LogicalRange { get { return this; } }
 		/// <summary>
+		/// The range, read in a text that starts at line 1, offset 1, moved to where that text stands in the
+		/// document (from the point given).
+		/// </summary>
+		public SourceRange RestoreToDocument(SourcePoint point) {
+			return new SourceRange(RestoreToDocument(_Start, point), RestoreToDocument(_End, point));
+		}
+		static SourcePoint RestoreToDocument(SourcePoint relative, SourcePoint point) {
+			if (relative.Line <= 1)
+				return new SourcePoint(point.Line, point.Offset + relative.Offset - 1);
+			return new SourcePoint(point.Line + relative.Line - 1, relative.Offset);
+		}
+		/// <summary>
 		/// This range ends before range starts (a range ending at its start does not).
 		/// </summary>
 		public bool EndsBefore(SourceRange range) {
