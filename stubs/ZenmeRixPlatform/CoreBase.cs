@@ -53,6 +53,7 @@ namespace DevExpress.SolriNex.Common
         public ZenmeRixException() : base() { }
         public ZenmeRixException(string message) : base(message) { }
         public ZenmeRixException(string message, Exception innerException) : base(message, innerException) { }
+        public ZenmeRixException(string format, object[] args) : base(string.Format(format, args)) { }
         protected ZenmeRixException(SerializationInfo info, StreamingContext context) : base(info, context) { }
     }
 }

@@ -92,6 +92,11 @@ namespace DevExpress.SolriNex.Diagnostics.Menus
         {
             LogWriter.WriteException("Menus", message, e);
         }
+
+        public static void SendException(Exception e)
+        {
+            LogWriter.WriteException("Menus", string.Empty, e);
+        }
     }
 }
 
