@@ -57,6 +57,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void AddArguments(ExpressionCollection arguments) {
 			AddDetailNodes(_Arguments, arguments);
 		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
+		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);
 		}
@@ -241,6 +244,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public void AddArguments(ExpressionCollection arguments) {
 			AddDetailNodes(_Arguments, arguments);
+		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
 		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);

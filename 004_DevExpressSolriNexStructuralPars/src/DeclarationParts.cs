@@ -22,6 +22,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 				AddDetailNodes(_Arguments, value);
 			}
 		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
+		}
 		/// <summary>
 		/// The section the attribute stands in names a target (assembly:, return:).
 		/// </summary>
@@ -132,6 +135,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public void AddArguments(ExpressionCollection arguments) {
 			AddDetailNodes(_Arguments, arguments);
+		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
 		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);

@@ -57,6 +57,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(!string.IsNullOrEmpty(afterCallBase))
 				member.AddNode(new SnippetExpression(afterCallBase));
 		}
+		public virtual SnippetExpression BuildSnippetExpression(string code) {
+			return new SnippetExpression(code);
+		}
+		/// <summary>
+		/// name op value: an assignment to the element of the name.
+		/// </summary>
+		public virtual AssignmentExpression BuildAssignmentExpression(string name, Expression value, AssignmentOperatorType operatorType) {
+			AssignmentExpression result = new AssignmentExpression(new ElementReferenceExpression(name), value);
+			result.AssignmentOperator = operatorType;
+			return result;
+		}
 		/// <summary>
 		/// qualifier.member, or qualifier-&gt;member for the arrow operator.
 		/// </summary>

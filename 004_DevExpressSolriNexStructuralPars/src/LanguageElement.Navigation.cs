@@ -93,6 +93,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return new SourceRange(_Range.Start, statement.BlockRange.End);
 			return _Range;
 		}
+		/// <summary>
+		/// The element's range lies in this node's range.
+		/// </summary>
+		public bool Contains(LanguageElement element) {
+			return element != null && Contains(element.Range);
+		}
 		public bool Contains(int line, int offset) {
 			return Contains(new SourcePoint(line, offset));
 		}

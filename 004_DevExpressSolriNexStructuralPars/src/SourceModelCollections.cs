@@ -121,6 +121,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public interface IHasArguments {
 		ExpressionCollection Arguments { get; }
+		void AddArgument(Expression argument);
 	}
 	/// <summary>
 	/// A node whose body is a block, so that its code starts at its range's start.

@@ -87,6 +87,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IntersectsWith(SourceRange range) {
 			return !(range.Bottom < Top) && !(Bottom < range.Top);
 		}
+		/// <summary>
+		/// The range from the earlier start to the later end of the two.
+		/// </summary>
+		public static SourceRange Union(SourceRange a, SourceRange b) {
+			return new SourceRange(a.Top < b.Top ? a.Top : b.Top, b.Bottom < a.Bottom ? a.Bottom : b.Bottom);
+		}
 		public static bool operator ==(SourceRange a, SourceRange b) {
 			return a._Start == b._Start && a._End == b._End;
 		}
