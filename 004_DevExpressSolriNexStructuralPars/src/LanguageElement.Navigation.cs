@@ -72,6 +72,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 					return parent;
 			return null;
 		}
+		/// <summary>
+		/// The node's nodes, in order.
+		/// </summary>
+		public System.Collections.IEnumerator GetEnumerator() {
+			return InnerNodes.GetEnumerator();
+		}
 		public int StartLine { get { return _Range.Start.Line; } }
 		public int StartOffset { get { return _Range.Start.Offset; } }
 		/// <summary>
@@ -86,6 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(statement != null && !statement.BlockRange.IsEmpty && _Range.End < statement.BlockRange.End)
 				return new SourceRange(_Range.Start, statement.BlockRange.End);
 			return _Range;
+		}
+		/// <summary>
+		/// The element's range lies in this node's range.
+		/// </summary>
+		public bool Contains(LanguageElement element) {
+			return element != null && Contains(element.Range);
 		}
 		public bool Contains(int line, int offset) {
 			return Contains(new SourcePoint(line, offset));

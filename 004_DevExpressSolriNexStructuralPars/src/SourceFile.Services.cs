@@ -15,30 +15,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return default(T);
 			return (T)value;
 		}
-		public void SetData(string key, object value) {
+		public void SetData<T>(string key, T value) {
 			if(_Data == null)
 				_Data = new Dictionary<string, object>();
 			_Data[key] = value;
-		}
-		/// <summary>
-		/// The file's conditional compiler directives in the order they stand, nested ones after their parent.
-		/// </summary>
-		public CompilerDirectiveCollection CompilerDirectives {
-			get {
-				CompilerDirectiveCollection result = new CompilerDirectiveCollection();
-				if(CompilerDirectiveRootNode != null)
-					AddDirectives(CompilerDirectiveRootNode, result);
-				return result;
-			}
-		}
-		static void AddDirectives(LanguageElement parent, CompilerDirectiveCollection result) {
-			for(int i = 0; i < parent.NodeCount; i++) {
-				CompilerDirective directive = parent.Nodes[i] as CompilerDirective;
-				if(directive == null)
-					continue;
-				result.Add(directive);
-				AddDirectives(directive, result);
-			}
 		}
 		/// <summary>
 		/// The documentation comments among the file's comments.
@@ -51,6 +31,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 						result.Add(AllComments[i]);
 				return result;
 			}
+		}
+		/// <summary>
+		/// The place in the document's history the tree was parsed at; ranges read from it are moved through it.
+		/// </summary>
+		public DocumentHistorySlice History { get; private set; }
+		public void SetHistory(DocumentHistorySlice history) {
+			History = history;
 		}
 		/// <summary>
 		/// After a full parse, the file's regions, directives and strings read the document they were parsed from.
