@@ -527,6 +527,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return GetParent(LanguageElementType.Event) as Event;
 		}
 		/// <summary>
+		/// The event accessor (add, remove) the node stands in.
+		/// </summary>
+		public Accessor GetParentEventAccessor() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is EventAccessor)
+					return (Accessor)parent;
+			return null;
+		}
+		/// <summary>
 		/// The node among this node's nodes whose range holds the point; null when none does.
 		/// </summary>
 		public LanguageElement GetChildAt(SourcePoint point) {

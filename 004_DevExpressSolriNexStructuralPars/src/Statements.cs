@@ -76,6 +76,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public LanguageElement LastNode {
 			get { return NodeCount == 0 ? null : (LanguageElement)Nodes[NodeCount - 1]; }
 		}
+		/// <summary>
+		/// The point lies among the statement's own nodes (from the first one's start to the last one's end), not in
+		/// its condition or other parts.
+		/// </summary>
+		public bool PointInNodes(SourcePoint point) {
+			if(NodeCount == 0)
+				return false;
+			LanguageElement first = (LanguageElement)Nodes[0];
+			return new SourceRange(first.Range.Start, LastNode.Range.End).Contains(point);
+		}
+		/// <summary>
+		/// The parenting statement that holds this one; null when none does.
+		/// </summary>
+		public ParentingStatement GetParentParentingStatement() {
+			for(LanguageElement parent = Parent; parent != null; parent = parent.Parent)
+				if(parent is ParentingStatement)
+					return (ParentingStatement)parent;
+			return null;
+		}
 	}
 	/// <summary>
 	/// A statement whose block may be delimited or not (if (x) { ... } or if (x) y;); the
