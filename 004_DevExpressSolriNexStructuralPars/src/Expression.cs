@@ -10,6 +10,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public abstract partial class Expression : CodeElement {
 		/// <summary>
+		/// The full name of the type of the expression's value as the expression itself gives it (a literal's
+		/// type); empty when only resolving could tell it.
+		/// </summary>
+		public virtual string ExpressionTypeName {
+			get { return string.Empty; }
+		}
+		/// <summary>
 		/// The place in the qualified chain, counted from its start: Foo is 1, this.Foo 2, this.Foo() 3.
 		/// </summary>
 		public int Level {

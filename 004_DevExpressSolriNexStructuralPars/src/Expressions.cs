@@ -128,6 +128,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
+		/// <summary>
+		/// The literal's type; null (Nothing) has none, System.Void.
+		/// </summary>
+		public override string ExpressionTypeName {
+			get {
+				if(PrimitiveType == PrimitiveType.Null)
+					return typeof(void).FullName;
+				return PrimitiveTypeUtils.GetFullTypeName(PrimitiveType) ?? string.Empty;
+			}
+		}
 		public bool IsStringLiteral {
 			get { return PrimitiveType == PrimitiveType.String; }
 		}

@@ -181,8 +181,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// (long for uint with a signed type), else int. Unknown when either is not numeric.
 		/// </summary>
 		public static PrimitiveType PromoteTypes(IElement firstType, IElement secondType) {
-			PrimitiveType first = ToPrimitiveType(firstType);
-			PrimitiveType second = ToPrimitiveType(secondType);
+			return PromoteTypes(ToPrimitiveType(firstType), ToPrimitiveType(secondType));
+		}
+		public static PrimitiveType PromoteTypes(PrimitiveType first, PrimitiveType second) {
 			if(!IsNumeric(first) || !IsNumeric(second))
 				return PrimitiveType.Unknown;
 			if(first == PrimitiveType.Decimal || second == PrimitiveType.Decimal)
@@ -246,7 +247,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// that is not primitive.
 		/// </summary>
 		public static object GetDefaultValue(string fullName) {
-			switch(ToPrimitiveType(fullName)) {
+			return GetDefaultValue(ToPrimitiveType(fullName));
+		}
+		public static object GetDefaultValue(PrimitiveType type) {
+			switch(type) {
 				case PrimitiveType.Boolean: return false;
 				case PrimitiveType.Char: return '\0';
 				case PrimitiveType.DateTime: return DateTime.MinValue;
