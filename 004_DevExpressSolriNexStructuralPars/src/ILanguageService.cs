@@ -92,8 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool SupportsTypes(string languageID, bool skipLanguageMapping);
 		bool SupportsRootNamespace(string language);
 		bool SupportsImplicitImplementationRename(string languageName);
-		bool SupportsFileBuildAction(SourceFile file);
-		bool SupportsPopulatingAnArrayWithInitialValues(IArrayInitializerExpression arrayInitializer);
+		bool SupportsFileBuildAction(ISourceFile file);
+		bool SupportsPopulatingAnArrayWithInitialValues(IElement arrayInitializer);
+		/// <summary>
+		/// Takes the parsers the languages bring.
+		/// </summary>
+		void RegisterParsers(ParserBase[] parsers);
 
 		string GenerateElement(LanguageElement element);
 		string GenerateElement(LanguageElement element, int precedingWhiteSpaceCount);
