@@ -250,6 +250,29 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
             _Y = Y + y;
         }
 
+        public static bool operator ==(Rect a, Rect b)
+        {
+            return a.Equals(b);
+        }
+
+        public static bool operator !=(Rect a, Rect b)
+        {
+            return !a.Equals(b);
+        }
+
+        public override bool Equals(object obj)
+        {
+            if (!(obj is Rect))
+                return false;
+            Rect other = (Rect)obj;
+            return X.Value == other.X.Value && Y.Value == other.Y.Value && Width.Value == other.Width.Value && Height.Value == other.Height.Value;
+        }
+
+        public override int GetHashCode()
+        {
+            return X.Value.GetHashCode() ^ Y.Value.GetHashCode() ^ Width.Value.GetHashCode() ^ Height.Value.GetHashCode();
+        }
+
         public override string ToString()
         {
             return string.Format("{0}, {1}, {2}, {3}", X, Y, Width, Height);

@@ -168,7 +168,7 @@ namespace DevExpress.SolriNex.Core {
 			}
 		}
 		IElementCollection FindReferences() {
-			if (ChangeType == ChangeDescriptorType.Delete)
+			if (ChangeType == ChangeDescriptorType.DeletedMember)
 				return FindDeletedMemberReferences();
 			else return FindNewMemberReferences();
 		}

@@ -553,7 +553,7 @@ namespace DevExpress.SolriNex.Core {
 			// The last row gets the lower-right shadow colour through the default branch, and
 			// group separators get their own colour.
 			switch (shortcutsHintRow.RowStyle) {
-				case RowStyle.Simple:
+				case RowStyle.Normal:
 					pen = HorizontalLinePen;
 					break;
 				case RowStyle.GroupSeparator:
