@@ -595,7 +595,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// A declaration is its own declaration; reference nodes resolve theirs.
 		/// </summary>
 		public virtual IElement GetDeclaration() { return this; }
-		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(); }
+		/// <summary>
+		/// The declaration; with restore a lite declaration (from the symbol cache) is given as the full-tree node it
+		/// was built from, as LiteModelUtils.GetDeclaration gives it.
+		/// </summary>
+		public IElement GetDeclaration(bool restore) {
+			IElement declaration = GetDeclaration();
+			if(restore && declaration is LiteElement && !declaration.InReferencedAssembly) {
+				IElement restored = declaration.ToLanguageElement();
+				if(restored != null)
+					return restored;
+			}
+			return declaration;
+		}
+		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(restore); }
 		// The reference search (ReferenceSearcher, LiteModelUtils) is not in the build yet.
 		IElementCollection IElement.FindAllReferences() { throw new System.NotSupportedException("The reference search is not in the build yet."); }
 		IElementCollection IElement.FindAllReferences(IElement scope) { throw new System.NotSupportedException("The reference search is not in the build yet."); }
