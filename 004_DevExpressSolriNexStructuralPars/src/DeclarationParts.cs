@@ -3,7 +3,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute ([Serializable], &lt;Obsolete("...")&gt;): its qualifier and arguments are
 	/// detail nodes. It stands in an AttributeSection.
 	/// </summary>
-	public class Attribute : LanguageElement, IAttributeElement {
+	public class Attribute : LanguageElement, IAttributeElement, IHasArguments {
 		private Expression _Qualifier;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public override LanguageElementType ElementType {
@@ -21,6 +21,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 				_Arguments = new ExpressionCollection();
 				AddDetailNodes(_Arguments, value);
 			}
+		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
 		}
 		/// <summary>
 		/// The section the attribute stands in names a target (assembly:, return:).
@@ -116,7 +119,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// : base(Arguments) or : this(Arguments) after a constructor's parameters; the arguments are
 	/// detail nodes.
 	/// </summary>
-	public class ConstructorInitializer : LanguageElement {
+	public class ConstructorInitializer : LanguageElement, IHasArguments {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		public ConstructorInitializer(InitializerTarget target) {
 			Target = target;
@@ -132,6 +135,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public void AddArguments(ExpressionCollection arguments) {
 			AddDetailNodes(_Arguments, arguments);
+		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
 		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);

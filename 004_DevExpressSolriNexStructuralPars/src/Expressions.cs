@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call: the method reference is its first node, the arguments follow it as nodes.
 	/// </summary>
-	public class MethodCallExpression : Expression {
+	public class MethodCallExpression : Expression, IHasArguments {
 		private MethodReferenceExpression _Reference;
 		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
@@ -36,6 +36,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public MethodReferenceExpression Reference {
 			get { return _Reference; }
+		}
+		protected override Expression PreviousInChain {
+			get { return Source; }
 		}
 		/// <summary>
 		/// The object the method is called on (numbers in numbers.Where(...)).
@@ -125,6 +128,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.PrimitiveExpression; }
 		}
+		/// <summary>
+		/// The literal's type; null (Nothing) has none, System.Void.
+		/// </summary>
+		public override string ExpressionTypeName {
+			get {
+				if(PrimitiveType == PrimitiveType.Null)
+					return typeof(void).FullName;
+				return PrimitiveTypeUtils.GetFullTypeName(PrimitiveType) ?? string.Empty;
+			}
+		}
+		public bool IsStringLiteral {
+			get { return PrimitiveType == PrimitiveType.String; }
+		}
 		public PrimitiveType PrimitiveType {
 			get { return _PrimitiveType; }
 			set { _PrimitiveType = value; }
@@ -132,6 +148,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	}
 	public enum RelationalOperator {
 		Equality,
+		Equal = Equality,
 		Inequality,
 		LessThan,
 		LessOrEqual,
@@ -277,7 +294,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// new Type(...) { initializers }; without a type it creates an anonymous object.
 	/// </summary>
-	public class ObjectCreationExpression : Expression {
+	public class ObjectCreationExpression : Expression, IHasArguments {
 		private TypeReferenceExpression _ObjectType;
 		private ObjectInitializerExpression _ObjectInitializer;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
@@ -292,6 +309,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public void AddArguments(ExpressionCollection arguments) {
 			AddDetailNodes(_Arguments, arguments);
+		}
+		public void AddArgument(Expression argument) {
+			AddDetailNodeTo(_Arguments, argument);
 		}
 		protected override void CopyLists() {
 			_Arguments = CopyList(_Arguments);

@@ -11,6 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public partial interface ILanguageService {
 		/// <summary>
+		/// The language has macros (#define with a body) that its parser expands.
+		/// </summary>
+		bool SupportsMacroses(string language);
+		/// <summary>
 		/// The id of the active language ("CSharp", "Basic", "C/C++", ...).
 		/// </summary>
 		string Active { get; }
@@ -88,8 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool SupportsTypes(string languageID, bool skipLanguageMapping);
 		bool SupportsRootNamespace(string language);
 		bool SupportsImplicitImplementationRename(string languageName);
-		bool SupportsFileBuildAction(SourceFile file);
-		bool SupportsPopulatingAnArrayWithInitialValues(IArrayInitializerExpression arrayInitializer);
+		bool SupportsFileBuildAction(ISourceFile file);
+		bool SupportsPopulatingAnArrayWithInitialValues(IElement arrayInitializer);
+		/// <summary>
+		/// Takes the parsers the languages bring.
+		/// </summary>
+		void RegisterParsers(ParserBase[] parsers);
 
 		string GenerateElement(LanguageElement element);
 		string GenerateElement(LanguageElement element, int precedingWhiteSpaceCount);

@@ -6,7 +6,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// restores it. Nodes holds the code children in order; DetailNodes holds the parts of the
 	/// declaration itself (attributes, parameters, type arguments). Both are parented to this node.
 	/// </summary>
-	public abstract class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
+	public abstract partial class LanguageElement : BaseElement, IElement, IElementModifier, IDocumentElement {
 		private string _Name = string.Empty;
 		private LanguageElement _Parent;
 		private NodeList _Nodes;
@@ -527,6 +527,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return GetParent(LanguageElementType.Event) as Event;
 		}
 		/// <summary>
+		/// The event accessor (add, remove) the node stands in.
+		/// </summary>
+		public Accessor GetParentEventAccessor() {
+			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
+				if(parent is EventAccessor)
+					return (Accessor)parent;
+			return null;
+		}
+		/// <summary>
 		/// The node among this node's nodes whose range holds the point; null when none does.
 		/// </summary>
 		public LanguageElement GetChildAt(SourcePoint point) {
@@ -586,7 +595,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// A declaration is its own declaration; reference nodes resolve theirs.
 		/// </summary>
 		public virtual IElement GetDeclaration() { return this; }
-		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(); }
+		/// <summary>
+		/// The declaration; with restore a lite declaration (from the symbol cache) is given as the full-tree node it
+		/// was built from, as LiteModelUtils.GetDeclaration gives it.
+		/// </summary>
+		public IElement GetDeclaration(bool restore) {
+			IElement declaration = GetDeclaration();
+			if(restore && declaration is LiteElement && !declaration.InReferencedAssembly) {
+				IElement restored = declaration.ToLanguageElement();
+				if(restored != null)
+					return restored;
+			}
+			return declaration;
+		}
+		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(restore); }
 		// The reference search (ReferenceSearcher, LiteModelUtils) is not in the build yet.
 		IElementCollection IElement.FindAllReferences() { throw new System.NotSupportedException("The reference search is not in the build yet."); }
 		IElementCollection IElement.FindAllReferences(IElement scope) { throw new System.NotSupportedException("The reference search is not in the build yet."); }

@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A preprocessor directive of the full tree (#define, #if, ...); the macro a #define declares is searched
 	/// for through its name and name range.
 	/// </summary>
-	public class PreprocessorDirective : LanguageElement {
+	public class PreprocessorDirective : DocumentElement {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Directive; }
 		}
@@ -28,6 +28,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The macro uses of a file, by the range of each use.
 	/// </summary>
 	public class MacroInfoCollection : Dictionary<SourceRange, MacroInfo> {
+		/// <summary>
+		/// True when a macro use takes the whole range.
+		/// </summary>
+		public bool ContainsFullRange(SourceRange range) {
+			foreach(SourceRange use in Keys)
+				if(use.Contains(range))
+					return true;
+			return false;
+		}
 	}
 	/// <summary>
 	/// A file that a text search kept, with the positions or lines where the searched names stand.
@@ -51,6 +60,33 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A conditional compiler directive (#if, #else, ...); a file's directives hang under a root directive.
 	/// </summary>
 	public class CompilerDirective : PreprocessorDirective {
+	}
+	/// <summary>
+	/// #include "file": its name is the file included.
+	/// </summary>
+	public class IncludeDirective : CompilerDirective {
+	}
+	/// <summary>
+	/// An option directive that stands at the top of a file (Option Strict, #pragma once, ...).
+	/// </summary>
+	public class OptionDirective : CompilerDirective {
+	}
+	/// <summary>
+	/// An element of the document's own text that is no code: a directive; its lines are those its range takes.
+	/// </summary>
+	public abstract class DocumentElement : LanguageElement {
+		public int EndLine {
+			get { return Range.End.Line; }
+		}
+	}
+	/// <summary>
+	/// An ASP.NET page's &lt;%@ Import Namespace="..." %&gt;.
+	/// </summary>
+	public class AspImportDirective : DocumentElement {
+		public override LanguageElementType ElementType {
+			get { return LanguageElementType.Directive; }
+		}
+		public string Namespace { get; set; }
 	}
 	/// <summary>
 	/// The strings of a file's text.

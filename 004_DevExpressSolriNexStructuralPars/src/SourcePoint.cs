@@ -11,6 +11,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Line = line;
 			_Offset = offset;
 		}
+		public SourcePoint(SourcePoint point)
+			: this(point.Line, point.Offset) {
+		}
+		/// <summary>
+		/// The point moved by the given lines and offset.
+		/// </summary>
+		public SourcePoint OffsetPoint(int lineDelta, int offsetDelta) {
+			return new SourcePoint(_Line + lineDelta, _Offset + offsetDelta);
+		}
 		/// <summary>
 		/// Moves the point to the line and offset given.
 		/// </summary>
@@ -38,6 +47,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public static bool operator >=(SourcePoint a, SourcePoint b) {
 			return !(a < b);
+		}
+		/// <summary>
+		/// Less than zero when this point comes before the other, zero when they are the same, more when after.
+		/// </summary>
+		public int CompareTo(SourcePoint point) {
+			if (this == point)
+				return 0;
+			return this < point ? -1 : 1;
 		}
 		public override bool Equals(object obj) {
 			return obj is SourcePoint && this == (SourcePoint)obj;

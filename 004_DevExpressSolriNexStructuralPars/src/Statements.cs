@@ -60,11 +60,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A statement that holds statements (its nodes): a block, a loop, a conditional.
 	/// </summary>
-	public abstract class ParentingStatement : Statement {
+	public abstract class ParentingStatement : Statement, IHasBlock {
 		/// <summary>
 		/// The statements are written between delimiters ({ }) rather than as one statement.
 		/// </summary>
 		public bool HasDelimitedBlock { get; set; }
+		public bool HasBlock {
+			get { return HasDelimitedBlock; }
+		}
 		/// <summary>
 		/// The block with its delimiters, and the code between them.
 		/// </summary>
@@ -72,6 +75,25 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange BlockCodeRange { get; set; }
 		public LanguageElement LastNode {
 			get { return NodeCount == 0 ? null : (LanguageElement)Nodes[NodeCount - 1]; }
+		}
+		/// <summary>
+		/// The point lies among the statement's own nodes (from the first one's start to the last one's end), not in
+		/// its condition or other parts.
+		/// </summary>
+		public bool PointInNodes(SourcePoint point) {
+			if(NodeCount == 0)
+				return false;
+			LanguageElement first = (LanguageElement)Nodes[0];
+			return new SourceRange(first.Range.Start, LastNode.Range.End).Contains(point);
+		}
+		/// <summary>
+		/// The parenting statement that holds this one; null when none does.
+		/// </summary>
+		public ParentingStatement GetParentParentingStatement() {
+			for(LanguageElement parent = Parent; parent != null; parent = parent.Parent)
+				if(parent is ParentingStatement)
+					return (ParentingStatement)parent;
+			return null;
 		}
 	}
 	/// <summary>
@@ -418,7 +440,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call as a statement: the method reference, then the arguments, as nodes.
 	/// </summary>
-	public class MethodCall : DelimiterCapableBlock {
+	public class MethodCall : DelimiterCapableBlock, IHasArguments {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		private Expression _Source;
 		public MethodCall() {

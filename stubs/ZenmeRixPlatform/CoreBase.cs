@@ -53,6 +53,7 @@ namespace DevExpress.SolriNex.Common
         public ZenmeRixException() : base() { }
         public ZenmeRixException(string message) : base(message) { }
         public ZenmeRixException(string message, Exception innerException) : base(message, innerException) { }
+        public ZenmeRixException(string format, object[] args) : base(string.Format(format, args)) { }
         protected ZenmeRixException(SerializationInfo info, StreamingContext context) : base(info, context) { }
     }
 }
@@ -68,6 +69,20 @@ namespace DevExpress.SolriNex.Drawing
         public static string ColorToString(Color color)
         {
             return TypeDescriptor.GetConverter(typeof(Color)).ConvertToString(color);
+        }
+
+        public delegate void ColorFilterHandler(Color oldColor, out Color newColor);
+
+        /// <summary>Every pixel of the bitmap replaced, in place, by the colour the filter gives for it.</summary>
+        public static void FilterColors(Bitmap image, ColorFilterHandler filter)
+        {
+            for (int y = 0; y < image.Height; y++)
+                for (int x = 0; x < image.Width; x++)
+                {
+                    Color newColor;
+                    filter(image.GetPixel(x, y), out newColor);
+                    image.SetPixel(x, y, newColor);
+                }
         }
     }
 }

@@ -916,7 +916,7 @@ namespace DevExpress.SolriNex.Core
 			spans[0].iEndLine = range.End.Line - 1;
 			spans[0].iEndIndex = range.End.Offset - 1;
 			IVsEnumHiddenRegions enumHiddenRegions;
-			hr = session.EnumHiddenRegions((uint)flags, 0, spans, out enumHiddenRegions);
+			hr = session.EnumHiddenRegions((uint)flags, System.IntPtr.Zero, spans, out enumHiddenRegions);
 			if (HResult.Failed(hr))
 				return new CollapsibleRegion[0];
 
@@ -1649,7 +1649,7 @@ namespace DevExpress.SolriNex.Core
 				return EolType.Unknown;
 			try
 			{
-				return allData[0].iEolType;
+				return (EolType)allData[0].iEolType;
 			}
 			finally
 			{
@@ -1904,7 +1904,7 @@ namespace DevExpress.SolriNex.Core
 		public DevExpress.SolriNex.StructuralParser.ProjectElement GetProjectElement()
 		{
 			string projectName = null;
-			EnvDTE.Project fileProject = Project;
+			Project fileProject = Project;
 			if (fileProject != null)
 				projectName = fileProject.FullName;
 			if (projectName == null)
@@ -2312,7 +2312,7 @@ namespace DevExpress.SolriNex.Core
 
 		public void RefreshViews()
 		{
-			Log.SendMsg("Refreshing views for {0}", Path.GetFileName(FullName));
+			Log.SendMsg("Refreshing views for {0}", System.IO.Path.GetFileName(FullName));
 			var textViews = GetTextViews();
 			foreach (var v in textViews)
 				v.Invalidate();
@@ -3435,7 +3435,7 @@ namespace DevExpress.SolriNex.Core
 		}
 		public DevExpress.SolriNex.StructuralParser.SourceRange InsertLines(int lineNumber, string[] lines)
 		{
-			string text = SolriNex.StrUtil.JoinLines(lines, DevExpress.SolriNex.StructuralParser.LineTerminator.CarriageReturnLineFeed, true);
+			string text = SolriNex.StrUtil.JoinLines(lines, DevExpress.SolriNex.StructuralParser.LineTerminator.CarriageReturnPlusNewLine, true);
 			return InsertText(lineNumber, 1, text);
 		}
 		#endregion
@@ -4037,7 +4037,7 @@ namespace DevExpress.SolriNex.Core
 				// result is not cached, so both lookups run again on the next access.
 				if (_Parser == null)
 				{
-					string fileType = Path.GetExtension(FullName);
+					string fileType = System.IO.Path.GetExtension(FullName);
 					_Parser = SolriNex.Language.GetParserFromFileExt(fileType);
 				}
 				if (_Parser == null)
