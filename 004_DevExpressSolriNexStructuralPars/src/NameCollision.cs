@@ -23,6 +23,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			CollectNames(scope, names, delegate(LanguageElement element) { return element.DeclaresIdentifier; });
 			return MakeUnique(names, name);
 		}
+		/// <summary>
+		/// Free among the names declared in the scope (a lite one read as its full-tree node), case not counting (as
+		/// the refactoring service's default).
+		/// </summary>
+		public static string GetUniqueNameInsideScope(IElement scope, string name) {
+			return GetUniqueNameInsideScope(scope == null ? null : scope.ToLanguageElement(), name, false);
+		}
 		static void CollectNames(LanguageElement element, HashSet<string> names, Predicate<LanguageElement> match) {
 			if(element == null)
 				return;
