@@ -110,7 +110,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Expression GetTypeParameterInitializer(string name);
 		Expression GetNullCheck(string valueName);
 		Expression GetNullReferenceExpression();
-		IBraceSettings LoadBraceSettings();
+		BraceSettings LoadBraceSettings();
 		CodeDomProvider GetActiveCodeDomProvider();
 		StringCollection GetDefaultAssemblyReferences(string language);
 	}

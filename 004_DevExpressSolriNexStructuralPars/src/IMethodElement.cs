@@ -14,5 +14,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		IBaseVariable ImplicitVariable { get; }
 		bool HasImplicitVariable { get; }
 		IExpressionCollection ImplementsExpressions { get; }
+		IExpressionCollection HandlesExpressions { get; }
+		bool IsMainProcedure();
+		bool IsInitializeComponent();
 	}
 }

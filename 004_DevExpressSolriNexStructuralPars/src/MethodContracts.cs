@@ -36,6 +36,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		IExpressionCollection IMemberElement.Implements { get { return ImplementsExpressions; } }
 		IExpressionCollection IMethodElement.ImplementsExpressions { get { return ImplementsExpressions; } }
 		IBaseVariable IMethodElement.ImplicitVariable { get { return ImplicitVariable; } }
+		IExpressionCollection IMethodElement.HandlesExpressions { get { return HandlesExpressions; } }
+		public bool IsMainProcedure() {
+			return new StructuralParserServices().IsMainProcedure(this);
+		}
+		public bool IsInitializeComponent() {
+			return SourceModelUtils.IsInitializeComponent(this);
+		}
 		public string Signature {
 			get { return SignatureBuilder.GetSignature(this); }
 		}

@@ -873,7 +873,7 @@ namespace DevExpress.SolriNex.Core {
                 Log.SendException(ex);
             }
         }
-        protected internal virtual void OnCheckProject(Project project, ref bool result) {
+        protected internal virtual void OnCheckProject(EnvDTE.Project project, ref bool result) {
             if (CheckProject == null)
                 return;
             try {

@@ -300,7 +300,7 @@ namespace DevExpress.SolriNex.Core {
 
 			Log.SendWarning("Can't parse {0} range of {1} because there is no parser for {2}", range.ToString(), Path.GetFileName(doc.FullName), doc.Language);
 		}
-        ProjectElement LoadMiscProject(Project project) {
+        ProjectElement LoadMiscProject(EnvDTE.Project project) {
             if (project == null)
                 return null;
             var loader = new ProjectLoaderBase();
@@ -334,8 +334,8 @@ namespace DevExpress.SolriNex.Core {
 		}
 		BraceSettings GetBraceSettingsFromVS() {
 			VisualStudioVersion version = SolriNex.VSSettings.VisualStudioVersion;
-            _DTE dte = SolriNex.ApplicationObject;
-            BraceSettings settings = new BraceSettings(version, dte);
+            DTE dte = SolriNex.ApplicationObject;
+            BraceSettings settings = new BraceSettings((DevExpress.ZenmeRix.Common.VisualStudioVersion)version, dte);
 			return settings;
 		}
 	
@@ -1646,7 +1646,7 @@ namespace DevExpress.SolriNex.Core {
 		}
         public bool CheckBaseMemberVirtualModifier(LanguageExtensionBase language) { return (language != null) && language.CheckBaseMemberVirtualModifier; }
 		public bool HasManagedPointers() {
-			return ParserServices.VSSettingsService.VersionGreaterThan(VisualStudioVersion.VS2002);
+			return ParserServices.VSSettingsService.VersionGreaterThan(DevExpress.ZenmeRix.Common.VisualStudioVersion.VS2002);
 		}
         public bool DeclaresTypeBeforeName() { return this.DeclaresTypeBeforeName(this.Active); }
         public bool DeclaresTypeBeforeName(string language) {
@@ -2586,7 +2586,7 @@ namespace DevExpress.SolriNex.Core {
 		/// Known languages are probed in their sorted order, and the first extension that claims
 		/// the project wins. An empty string means no language claimed it.
 		/// </summary>
-		public string GetProjectLanguageID(Project project) {
+		public string GetProjectLanguageID(EnvDTE.Project project) {
 			if (project == null)
 				return string.Empty;
 
@@ -2608,7 +2608,7 @@ namespace DevExpress.SolriNex.Core {
 
 			return string.Empty;
 		}
-		public ProjectLoaderBase GetProjectLoader(Project project) {
+		public ProjectLoaderBase GetProjectLoader(EnvDTE.Project project) {
 			string projectLangID = this.GetProjectLanguageID(project);
 			LanguageExtensionBase ext = this.GetLanguageExtension(projectLangID);
 			return this.GetProjectLoader(ext);
@@ -2630,7 +2630,7 @@ namespace DevExpress.SolriNex.Core {
 			if (project == null)
 				return;
 
-			Project envDTEProject = GetActiveEnvDTEProject(project);
+			EnvDTE.Project envDTEProject = GetActiveEnvDTEProject(project);
 			if (envDTEProject == null)
 				return;
 			ProjectLoaderBase loader = this.GetProjectLoader(envDTEProject);
@@ -2640,7 +2640,7 @@ namespace DevExpress.SolriNex.Core {
 			loader.ReloadOptions(project, envDTEProject);
 		}
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public static Project GetActiveEnvDTEProject(ProjectElement project) {
+        public static EnvDTE.Project GetActiveEnvDTEProject(ProjectElement project) {
             Solution envDTEActiveSolution = ((_DTE)SolriNex.ApplicationObject).Solution;
             if (envDTEActiveSolution == null)
                 return null;
@@ -2652,7 +2652,7 @@ namespace DevExpress.SolriNex.Core {
 			int count = mappedProjects.Count;
 			string fileName = project.FullName;
 			for (int i = 0; i < count; i++) {
-				Project proj = mappedProjects[i] as Project;
+				EnvDTE.Project proj = mappedProjects[i] as EnvDTE.Project;
 				if (proj != null) {
 					string currentPath = proj.FullName;
 					if (currentPath == fileName)
@@ -2665,7 +2665,7 @@ namespace DevExpress.SolriNex.Core {
 		/// Miscellaneous projects bypass language detection. Other projects fall back to the base
 		/// loader when no language loader exists. A loader exception is logged and yields null.
 		/// </summary>
-		public ProjectElement LoadProject(Project project) {
+		public ProjectElement LoadProject(EnvDTE.Project project) {
 			if (project == null)
 				return null;
 			if (EnvDTEUtils.IsMiscProject(project))

@@ -406,7 +406,7 @@ namespace DevExpress.SolriNex.Core
 
             // Only projects whose automation object is a VSProject are handled; other project
             // kinds are silently ignored.
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItem(project, path);
@@ -427,11 +427,11 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             // The type check above already guarantees a non-null VSProject here.
-            VSLangProj.VSProject vsProject = (VSProject)project.Object;
+            VSLangProj.VSProject vsProject = (VSLangProj.VSProject)project.Object;
             if (vsProject == null)
                 return;
 
@@ -452,7 +452,7 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             // Adds the existing file as a link in place; the file is not copied into the project
@@ -473,7 +473,7 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItem(project, path);
@@ -494,10 +494,10 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
-            VSLangProj.VSProject vsProject = (VSProject)project.Object;
+            VSLangProj.VSProject vsProject = (VSLangProj.VSProject)project.Object;
             if (vsProject == null)
                 return;
 
@@ -519,7 +519,7 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItem(project, path);
@@ -542,7 +542,7 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItemByName(project, name);
@@ -616,7 +616,7 @@ namespace DevExpress.SolriNex.Core
             if (project == null)
                 return;
 
-            if (!(project.Object is VSProject))
+            if (!(project.Object is VSLangProj.VSProject))
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItem(project, path);

@@ -122,7 +122,7 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
         if(members == null)
             return false;
         foreach(IMemberElement member in members) {
-            if(CodeAnalysis.DefaultValueGenerator.MemberCanBeDefault(member))
+            if(StructuralParser.CodeAnalysis.DefaultValueGenerator.MemberCanBeDefault(member))
                 return true;
         }
         return false;

@@ -100,7 +100,7 @@ namespace DevExpress.SolriNex.Core
 		}
 		public override ReferenceType Type
 		{
-			get { return _ReferenceObject.Type; }
+			get { return (ReferenceType)_ReferenceObject.Type; }
 		}
 		public override string Version
 		{
