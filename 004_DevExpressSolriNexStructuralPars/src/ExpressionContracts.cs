@@ -43,7 +43,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return base.IndexOf(expression);
 		}
 	}
-	public abstract partial class ReferenceExpressionBase : IReferenceExpression {
+	public abstract partial class ReferenceExpressionBase : IReferenceExpression, IHasQualifier {
 		IExpression IReferenceExpression.NameQualifier {
 			get { return NameQualifier; }
 		}

@@ -92,8 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A literal: its text is its name.
 	/// </summary>
-	public class PrimitiveExpression : Expression {
+	public class PrimitiveExpression : Expression, IHasQualifier {
 		private PrimitiveType _PrimitiveType;
+		/// <summary>
+		/// A value written out has no qualifier.
+		/// </summary>
+		Expression IHasQualifier.Qualifier { get { return null; } }
 		public PrimitiveExpression(string value) {
 			Name = value;
 		}

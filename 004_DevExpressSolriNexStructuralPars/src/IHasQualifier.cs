@@ -3,6 +3,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A reference that may be written with a qualifier (qualifier.Name).
 	/// </summary>
 	public interface IHasQualifier {
-		IExpression Qualifier { get; }
+		Expression Qualifier { get; }
 	}
 }

@@ -165,6 +165,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public partial class TypeReferenceExpression : ReferenceExpressionBase {
 		private TypeReferenceExpression _BaseType;
 		private ExpressionCollection _ArrayBounds = new ExpressionCollection();
+		/// <summary>
+		/// The reference is a type argument of a generic reference (the int of List&lt;int&gt;).
+		/// </summary>
+		public bool IsTypeArgument {
+			get {
+				ReferenceExpressionBase generic = Parent as ReferenceExpressionBase;
+				return generic != null && generic.TypeArguments.Contains(this);
+			}
+		}
 		public TypeReferenceExpression(string name)
 			: base(name, SourceRange.Empty) {
 		}

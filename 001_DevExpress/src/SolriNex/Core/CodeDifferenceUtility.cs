@@ -94,6 +94,29 @@ namespace DevExpress.SolriNex.Core
 			: base(CodeChangeKind.Add, addedLine, -1, addedCode, string.Empty) { }
 	}
 	/// <summary>
+	/// A source line deleted at a line of the new code; the deleted text is both its source and
+	/// the text its marker shows.
+	/// </summary>
+	public class DeleteRec : ChangeRec
+	{
+		public DeleteRec(int modifiedLine, int sourceLine, string deletedCode)
+			: base(CodeChangeKind.Delete, modifiedLine, sourceLine, deletedCode, deletedCode) { }
+	}
+	/// <summary>
+	/// A deleted line and the added line that replaces it, taken as one changed line, with the
+	/// symbol-level changes between the two.
+	/// </summary>
+	public class ModifyRec : ChangeRec
+	{
+		private CodeChangeCollection _SymbolChanges;
+		public ModifyRec(int modifiedLine, int sourceLine, string modifiedCode, string sourceCode, CodeChangeCollection symbolChanges)
+			: base(CodeChangeKind.Modify, modifiedLine, sourceLine, modifiedCode, sourceCode)
+		{
+			_SymbolChanges = symbolChanges;
+		}
+		public CodeChangeCollection SymbolChanges { get { return _SymbolChanges; } }
+	}
+	/// <summary>
 	/// Ordered list of changes. The same instance is never added twice.
 	/// </summary>
 	public class CodeChangeCollection : CollectionBase

@@ -768,7 +768,7 @@ namespace DevExpress.SolriNex.Core
 				return;
 
 			Point featurePoint = Point.Empty;
-			if (ea.SlideType == ShortcutsHintSlideType.Normal)
+			if (ea.SlideType == SlideType.SlideDown)
 			{
 				var sLocation = frmShortcutsHint.Location;
 				featurePoint = new Point(sLocation.X + frmShortcutsHint.Width - _FeatureActionsHint.Width, frmShortcutsHint.Location.Y + frmShortcutsHint.Height);

@@ -13,6 +13,7 @@ namespace DevExpress.SolriNex.Core {
     using Expression = DevExpress.SolriNex.StructuralParser.Expression;
     using DevExpress.ZenmeRix.Threading;
     using DevExpress.ZenmeRix.Common;
+    using DevExpress.ZenmeRix.Base.Extensions;
     using System.ComponentModel;
 
     public partial class RefactoringServices : Service, IRefactoringService, IRefactoringEngine{

@@ -31,6 +31,8 @@ namespace DevExpress.SolriNex.Menus
         void Remove(IMenuControl control);
         void RemoveAt(int index);
         int Count { get; }
+        bool IsEmpty { get; }
+        IMenuControl this[int index] { get; }
     }
 
     public interface IMenuPopup : IMenuControl, IMenuContainer
