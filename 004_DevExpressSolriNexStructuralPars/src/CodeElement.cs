@@ -27,6 +27,21 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		/// <summary>
+		/// The attribute sections ([...], &lt;...&gt;) among the attributes.
+		/// </summary>
+		public LanguageElementCollection AttributeSections {
+			get {
+				LanguageElementCollection result = new LanguageElementCollection();
+				for(int i = 0; i < _Attributes.Count; i++)
+					if(_Attributes[i] is AttributeSection)
+						result.Add(_Attributes[i]);
+				return result;
+			}
+		}
+		public void AddAttributeSection(AttributeSection section) {
+			AddDetailNodeTo(_Attributes, section);
+		}
+		/// <summary>
 		/// Puts the attributes in place of the ones the declaration had.
 		/// </summary>
 		public void SetAttributes(LanguageElementCollection attributes) {
@@ -151,14 +166,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsVirtual { get { return _AccessSpecifiers.IsVirtual; } set { _AccessSpecifiers.IsVirtual = value; } }
 		public bool IsVolatile { get { return _AccessSpecifiers.IsVolatile; } set { _AccessSpecifiers.IsVolatile = value; } }
 		public bool IsWithEvents { get { return _AccessSpecifiers.IsWithEvents; } set { _AccessSpecifiers.IsWithEvents = value; } }
-		/// <summary>
-		/// Removes the body: every node goes, the detail nodes (attributes, parameters, type)
-		/// stay.
-		/// </summary>
-		public void RemoveAllNodes() {
-			while(NodeCount > 0)
-				RemoveNode((LanguageElement)Nodes[NodeCount - 1]);
-		}
 		protected override void OnNodeReplaced(LanguageElement oldNode, LanguageElement newNode) {
 			base.OnNodeReplaced(oldNode, newNode);
 			_GenericModifier = Replaced(_GenericModifier, oldNode, newNode);

@@ -30,6 +30,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A position in a document that moves with the text until it is disposed.
 	/// </summary>
 	public interface IDisposableEditPoint : IDisposable {
+		int Line { get; }
+		int Offset { get; }
+		/// <summary>
+		/// Text inserted right at the point pushes it on.
+		/// </summary>
+		bool IsPushable { get; set; }
 	}
 	/// <summary>
 	/// Makes edit points in a document (the host's text document).

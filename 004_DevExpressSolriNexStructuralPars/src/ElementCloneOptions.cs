@@ -6,6 +6,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public class ElementCloneOptions {
 		public static readonly ElementCloneOptions Default = new ElementCloneOptions();
 		private bool _KeepAccessSpecifierTemplate;
+		private bool _CloneNodes = true;
+		/// <summary>
+		/// False copies an element without its nodes (its detail nodes are copied still).
+		/// </summary>
+		public bool CloneNodes {
+			get { return _CloneNodes; }
+			set { _CloneNodes = value; }
+		}
 		public bool KeepAccessSpecifierTemplate {
 			get { return _KeepAccessSpecifierTemplate; }
 			set { _KeepAccessSpecifierTemplate = value; }

@@ -633,9 +633,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// Name = value (Name := value in Basic) among an attribute's arguments.
 		/// </summary>
-		public AttributeVariableInitializer(Expression leftSide, string operatorText, Expression rightSide) {
+		public AttributeVariableInitializer(Expression leftSide, Token operatorToken, Expression rightSide) {
 			LeftSide = leftSide;
-			OperatorText = operatorText;
+			OperatorText = operatorToken == null ? null : operatorToken.Value;
 			RightSide = rightSide;
 		}
 		public override LanguageElementType ElementType {

@@ -26,6 +26,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         IElement FindLocalDeclaration(IElement element);
         IElement FindLocalDeclaration(IElement start, string name);
         IElementCollection FindMatchingMembers(IElementCollection members, IMemberElement member);
+        IElement FindMatchingMember(IElementCollection members, IMemberElement member);
         IElementCollection FindMatchingMembers(IElementCollection members, IMemberElement member, bool ignoreInterfaceName);
         IElementCollection FindMatchingMembers(IElementCollection members, IMemberElement member, bool ignoreInterfaceName, bool checkExplicitMembers);
         IElementCollection FindMatchingMembers(IElementCollection members, IMemberElement member, string implementedMemberName, bool ignoreInterfaceName, bool checkExplicitMembers);

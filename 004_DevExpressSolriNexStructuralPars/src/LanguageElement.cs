@@ -147,6 +147,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 			DetailNodes.Insert(index, node);
 			node.SetParent(this);
 		}
+		/// <summary>
+		/// Removes the body: every node goes, the detail nodes (attributes, parameters, type)
+		/// stay.
+		/// </summary>
+		public void RemoveAllNodes() {
+			while(NodeCount > 0)
+				RemoveNode((LanguageElement)Nodes[NodeCount - 1]);
+		}
 		public void RemoveNode(LanguageElement node) {
 			if(_Nodes != null && _Nodes.Contains(node)) {
 				_Nodes.Remove(node);
@@ -269,7 +277,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clone._Nodes = null;
 			clone._DetailNodes = null;
 			clone.CopyLists();
-			for(int i = 0; i < NodeCount; i++) {
+			for(int i = 0; options.CloneNodes && i < NodeCount; i++) {
 				LanguageElement node = (LanguageElement)_Nodes[i];
 				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddNode(copy);
@@ -298,7 +306,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		IElement IElement.GetParent(LanguageElementType type, params LanguageElementType[] types) {
 			return GetParent(type, types);
 		}
-		public IElement GetParentStatementOrVariable() {
+		IElement IElement.GetParentStatementOrVariable() {
+			return GetParentStatementOrVariable();
+		}
+		public LanguageElement GetParentStatementOrVariable() {
 			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
 				if(parent is IStatement || parent is IBaseVariable)
 					return parent;
@@ -440,7 +451,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public TextRange FirstRange { get { return new TextRange(_Range.Start, _Range.End); } }
 		public TextRange FirstNameRange { get { return new TextRange(_NameRange.Start, _NameRange.End); } }
 		public bool InReferencedAssembly { get { return AssemblyModel != null; } }
-		public bool IsMember { get { return (this is IMemberElement) && !(this is ITypeElement); } }
+		public bool IsMember() { return (this is IMemberElement) && !(this is ITypeElement); }
+		bool IElement.IsMember { get { return IsMember(); } }
+		public bool IsTypeOrNamespace() { return ElementFilters.IsTypeOrNamespace(this); }
 		public bool IsNestedType { get { return (this is ITypeElement) && (ParentType != null); } }
 		public virtual bool IsTypeDeclaration { get { return false; } }
 		public virtual bool IsFakeNode { get { return _IsFakeNode; } }

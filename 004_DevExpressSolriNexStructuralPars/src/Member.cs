@@ -17,6 +17,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			MemberTypeReference = type;
 		}
 		/// <summary>
+		/// The variables declared in the member: its parameters and locals, nested ones included.
+		/// </summary>
+		public IEnumerable AllVariables {
+			get { return new ElementEnumerable(this, typeof(BaseVariable), true); }
+		}
+		/// <summary>
 		/// The name of the declared type; null when no type is given. Setting it sets the type
 		/// reference (null removes it).
 		/// </summary>
@@ -106,6 +112,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public int ParameterCount {
 			get { return _Parameters.Count; }
+		}
+		/// <summary>
+		/// The parameter at the index, in order of declaration.
+		/// </summary>
+		public Param GetParameter(int index) {
+			return _Parameters[index] as Param;
 		}
 		public void AddParameter(Param parameter) {
 			_Parameters.Add(parameter);
@@ -460,6 +472,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.InitializedVariable; }
 		}
+		/// <summary>
+		/// The variable is initialized by a bare constructor call that names no type (As New T(...), new(...)).
+		/// </summary>
+		public bool IsShortInitialize {
+			get { return Expression is IShortInitializeExpression; }
+		}
 	}
 	/// <summary>
 	/// A variable whose type comes from its initializer (var x = Expression).
@@ -511,6 +529,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public Expression DefaultValueExpression {
 			get { return _DefaultValueExpression; }
 			set { SetDetail(ref _DefaultValueExpression, value); }
+		}
+		/// <summary>
+		/// The code of the default value as the active language writes it; null when there is none.
+		/// </summary>
+		public string DefaultValue {
+			get { return _DefaultValueExpression == null ? null : ParserServices.GenerateElement(_DefaultValueExpression); }
 		}
 		public bool IsParamArray { get { return false; } }
 		public bool IsArgList { get { return false; } }

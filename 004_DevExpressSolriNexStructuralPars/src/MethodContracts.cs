@@ -4,7 +4,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// utilities take): its parameters, attributes, type, Implements clause and implicit variable
 	/// are the nodes it holds; it declares no type parameters of its own.
 	/// </summary>
-	public partial class Method : IMethodElement {
+	/// <summary>
+	/// What a method is besides its kind (MethodTypeEnum), as Method.HasCharacteristics asks.
+	/// </summary>
+	[System.Flags]
+	public enum MethodCharacteristics {
+		None = 0,
+		Extension = 1,
+	}
+	public partial class Method : IMethodElement, IHasParens {
 		IParameterElementCollection IWithParameters.Parameters {
 			get {
 				ParameterCollection result = new ParameterCollection();
@@ -50,6 +58,18 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public bool IsExtensionMethod() {
 			return CheckExtensionMethod(null, this);
+		}
+		/// <summary>
+		/// Where the parentheses of the parameter list stand (the parser sets it).
+		/// </summary>
+		public SourceRange ParensRange { get; set; }
+		/// <summary>
+		/// The method has every one of the characteristics given.
+		/// </summary>
+		public bool HasCharacteristics(MethodCharacteristics characteristics) {
+			if ((characteristics & MethodCharacteristics.Extension) != 0 && !IsExtensionMethod())
+				return false;
+			return true;
 		}
 		public bool IsExtensionMethod(ISourceTreeResolver resolver) {
 			return CheckExtensionMethod(resolver, this);

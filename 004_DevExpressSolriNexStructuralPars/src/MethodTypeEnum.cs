@@ -17,5 +17,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Void,
 		DestructorCln,
 		DestructorPascal,
+		GenericFunction,
 	}
 }

@@ -5,11 +5,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// </summary>
 	public struct SourceRange {
 		public static readonly SourceRange Empty = new SourceRange();
-		private SourcePoint _Start;
-		private SourcePoint _End;
+		/// <summary>
+		/// The ends are fields, so that a caller moves an end of its own range in place (range.End.Offset += n).
+		/// </summary>
+		public SourcePoint Start;
+		public SourcePoint End;
 		public SourceRange(SourcePoint start, SourcePoint end) {
-			_Start = start;
-			_End = end;
+			Start = start;
+			End = end;
 		}
 		public SourceRange(SourceRange range)
 			: this(range.Start, range.End) {
@@ -23,14 +26,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public SourceRange(int line, int offset)
 			: this(new SourcePoint(line, offset), new SourcePoint(line, offset)) {
 		}
-		public SourcePoint Start { get { return _Start; } set { _Start = value; } }
-		public SourcePoint End { get { return _End; } set { _End = value; } }
-		public bool IsEmpty { get { return _Start.IsEmpty && _End.IsEmpty; } }
+		public bool IsEmpty { get { return Start.IsEmpty && End.IsEmpty; } }
 		/// <summary>
 		/// True when range lies inside this range, ends included.
 		/// </summary>
 		public bool Contains(SourceRange range) {
-			return !(range.Start < _Start) && !(_End < range.End);
+			return !(range.Start < Start) && !(End < range.End);
 		}
 		/// <summary>
 		/// The same range, not bound to the file (an element's location in lite form).
@@ -48,7 +49,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// document (from the point given).
 		/// </summary>
 		public SourceRange RestoreToDocument(SourcePoint point) {
-			return new SourceRange(RestoreToDocument(_Start, point), RestoreToDocument(_End, point));
+			return new SourceRange(RestoreToDocument(Start, point), RestoreToDocument(End, point));
 		}
 		static SourcePoint RestoreToDocument(SourcePoint relative, SourcePoint point) {
 			if (relative.Line <= 1)
@@ -59,22 +60,22 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// This range ends before range starts (a range ending at its start does not).
 		/// </summary>
 		public bool EndsBefore(SourceRange range) {
-			return _End < range.Start;
+			return End < range.Start;
 		}
 		public bool StartsAfter(SourceRange range) {
-			return range.End < _Start;
+			return range.End < Start;
 		}
 		public bool Contains(SourcePoint point) {
-			return !(point < _Start) && !(_End < point);
+			return !(point < Start) && !(End < point);
 		}
 		/// <summary>
 		/// The earlier of the two ends (a range may be given end first, as a selection made backwards).
 		/// </summary>
-		public SourcePoint Top { get { return _End < _Start ? _End : _Start; } }
+		public SourcePoint Top { get { return End < Start ? End : Start; } }
 		/// <summary>
 		/// The later of the two ends.
 		/// </summary>
-		public SourcePoint Bottom { get { return _End < _Start ? _Start : _End; } }
+		public SourcePoint Bottom { get { return End < Start ? Start : End; } }
 		/// <summary>
 		/// The number of lines the range touches (1 for a range inside one line).
 		/// </summary>
@@ -83,15 +84,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// True when the range starts where it ends.
 		/// </summary>
-		public bool IsPoint { get { return _Start == _End; } }
+		public bool IsPoint { get { return Start == End; } }
 		public bool Contains(int line, int offset) {
 			return Contains(new SourcePoint(line, offset));
 		}
 		public bool EndsBefore(int line, int offset) {
-			return _End < new SourcePoint(line, offset);
+			return End < new SourcePoint(line, offset);
 		}
 		public bool StartsAfter(int line, int offset) {
-			return new SourcePoint(line, offset) < _Start;
+			return new SourcePoint(line, offset) < Start;
 		}
 		/// <summary>
 		/// True when the two ranges share a point (touching ends included).
@@ -105,8 +106,26 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static SourceRange Union(SourceRange a, SourceRange b) {
 			return new SourceRange(a.Top < b.Top ? a.Top : b.Top, b.Bottom < a.Bottom ? a.Bottom : b.Bottom);
 		}
+		/// <summary>
+		/// Binds both ends to the document: until the binding is removed they follow the edits made there.
+		/// </summary>
+		public void BindToCode(IDisposableEditPointFactory document) {
+			Start.BindToCode(document);
+			End.BindToCode(document);
+		}
+		public bool IsBoundToCode { get { return Start.IsBoundToCode || End.IsBoundToCode; } }
+		/// <summary>
+		/// The ends keep where the edits moved them and follow the document no longer.
+		/// </summary>
+		public void RemoveBinding() {
+			Start.RemoveBinding();
+			End.RemoveBinding();
+		}
+		public void RemoveAllBindings() {
+			RemoveBinding();
+		}
 		public static bool operator ==(SourceRange a, SourceRange b) {
-			return a._Start == b._Start && a._End == b._End;
+			return a.Start == b.Start && a.End == b.End;
 		}
 		public static bool operator !=(SourceRange a, SourceRange b) {
 			return !(a == b);
@@ -115,7 +134,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return obj is SourceRange && this == (SourceRange)obj;
 		}
 		public override int GetHashCode() {
-			return _Start.GetHashCode() * 397 ^ _End.GetHashCode();
+			return Start.GetHashCode() * 397 ^ End.GetHashCode();
 		}
 	}
 }

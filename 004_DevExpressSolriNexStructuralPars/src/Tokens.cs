@@ -15,6 +15,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			Type = type;
 			Value = value;
 		}
+		/// <summary>
+		/// A token made up rather than read (no positions in a text).
+		/// </summary>
+		public Token(int startLine, int startOffset, int endLine, int endOffset, int type, string value)
+			: this(0, 0, startLine, startOffset, endLine, endOffset, type, value) {
+		}
 		public int StartPosition { get; private set; }
 		public int EndPosition { get; private set; }
 		public int StartLine { get; private set; }

@@ -27,6 +27,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return LanguageElementType.XmlElement; }
 		}
 		/// <summary>
+		/// The attribute of that name among the detail nodes; null when there is none.
+		/// </summary>
+		public XmlAttribute GetAttribute(string name) {
+			for (int i = 0; i < DetailNodeCount; i++) {
+				XmlAttribute attribute = DetailNodes[i] as XmlAttribute;
+				if (attribute != null && attribute.Name == name)
+					return attribute;
+			}
+			return null;
+		}
+		/// <summary>
 		/// The tag the element's name stands for (case ignored); Other for any tag not listed.
 		/// </summary>
 		public XmlElementType XmlElementType {

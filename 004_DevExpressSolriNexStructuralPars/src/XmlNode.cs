@@ -9,6 +9,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// An attribute of a markup element (name="value"); ValueRange is the value's range with its quotes.
 	/// </summary>
 	public class XmlAttribute : XmlNode {
+		public XmlAttribute() {
+		}
+		public XmlAttribute(string name) {
+			Name = name;
+		}
 		public override LanguageElementType ElementType { get { return LanguageElementType.XmlAttribute; } }
 		public string Value { get; set; }
 		public SourceRange ValueRange { get; set; }

@@ -207,7 +207,8 @@ namespace DevExpress.SolriNex.Core
 	{
 		Always,
 		Weak,
-		Never
+		Never,
+		Escalation
 	}
 
 	[Browsable(false)]

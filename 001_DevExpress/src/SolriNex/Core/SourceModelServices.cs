@@ -1475,6 +1475,15 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
 
         return element.GetTypeName();
     }
+    /// <summary>
+    /// The type name of the local the identifier names where the caret is (as DeclaresLocal finds it);
+    /// empty when there is none.
+    /// </summary>
+    public string GetTypeName(string identifier) {
+        if(SolriNex.StrUtil.IsNullOrEmpty(identifier))
+            return "";
+        return GetTypeName(SolriNex.Refactoring.FindLocalDeclaration(GetActiveOrNodeBeforeCaret(), identifier));
+    }
     public TextString GetStringAt(int line, int column) {
         TextDocument document = SolriNex.Documents.ActiveTextDocument;
         if(document == null)

@@ -211,6 +211,10 @@ namespace DevExpress.SolriNex.Core
 		{
 			MoveTo(point.Line, point.Offset, extend);
 		}
+		public void MoveTo(int line, int column)
+		{
+			MoveTo(line, column, false);
+		}
 		public void MoveTo(SourcePoint point)
 		{
 			MoveTo(point, false);

@@ -357,6 +357,15 @@ namespace DevExpress.SolriNex.Core.Replacement {
 				return typeSource;
 			return StructuralParser.CodeAnalysis.DefaultValueGenerator.GetDefaultInitializerForType("System.Object");
 		}
+		/// <summary>
+		/// Every name the expression starts a reference with resolves from the start element.
+		/// </summary>
+		private bool CanUseAsDefaultValue(StructuralParser.SourceTreeResolver resolver, StructuralParser.IElement start, StructuralParser.Expression expression) {
+			foreach (StructuralParser.ReferenceExpressionBase reference in new StructuralParser.ElementEnumerable(expression, typeof(StructuralParser.ReferenceExpressionBase), true))
+				if (reference.Qualifier == null && resolver.ResolveFirst(start, reference.Name) == null)
+					return false;
+			return true;
+		}
 		private bool ArgumentIsNamed(StructuralParser.IExpression arg) {
 			if (arg == null)
 				return false;

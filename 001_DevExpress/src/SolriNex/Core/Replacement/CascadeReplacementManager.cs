@@ -497,7 +497,7 @@ namespace DevExpress.SolriNex.Core.Replacement {
 		bool GetCascadeAvailability(IElement scope, Member member, IEnumerable<IElementAnalyzeInstruction> instructions) {
 			if((scope is LanguageElement) == false)
 				return false;
-			IMemberElement[] nodeDeclarations = GetAllDeclarations(scope as LanguageElement, member, SearchTarget.All);
+			IMemberElement[] nodeDeclarations = GetAllDeclarations(scope as LanguageElement, member as IMemberElement, SearchTarget.All);
 			if(nodeDeclarations == null)
 				return true;
 			Hashtable referencesHash = new Hashtable();
@@ -717,7 +717,7 @@ namespace DevExpress.SolriNex.Core.Replacement {
 			if(searchScope == null)
 				return result;
 			bool created;
-			CollectCascadeDeclararionReplacements(result, searchScope, member, instructions, considerActive, out created);
+			CollectCascadeDeclararionReplacements(result, searchScope, member as IMemberElement, instructions, considerActive, out created);
 			return result;
 		}
 		bool IsMethodReference(LanguageElement expr) {
