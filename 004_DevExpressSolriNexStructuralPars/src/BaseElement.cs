@@ -14,5 +14,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public abstract NodeList DetailNodes { get; }
 		protected virtual void CloneDataFrom(BaseElement source, ElementCloneOptions options) {
 		}
+		/// <summary>
+		/// Lets go of what the element holds of a tree that is being discarded (LanguageElement: its
+		/// subtree's links), so that a part of it still held elsewhere keeps no more of it alive.
+		/// </summary>
+		public virtual void CleanUpOwnedReferences() {
+		}
 	}
 }

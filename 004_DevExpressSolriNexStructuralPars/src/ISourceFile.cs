@@ -15,6 +15,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// The aliases the file's using directives declare, by alias name.
 		/// </summary>
 		Hashtable AliasHash { get; }
+		System.Collections.Specialized.NameValueCollection AliasList { get; }
 		string AspPageBaseType { get; }
 	}
 }

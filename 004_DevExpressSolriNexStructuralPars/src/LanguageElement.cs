@@ -44,6 +44,22 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public int NodeCount { get { return _Nodes == null ? 0 : _Nodes.Count; } }
 		public int DetailNodeCount { get { return _DetailNodes == null ? 0 : _DetailNodes.Count; } }
+		/// <summary>
+		/// The nodes and detail nodes, through the whole subtree, forget their parent and the element
+		/// forgets them.
+		/// </summary>
+		public override void CleanUpOwnedReferences() {
+			NodeList[] lists = { _Nodes, _DetailNodes };
+			foreach(NodeList list in lists)
+				if(list != null)
+					foreach(LanguageElement node in list) {
+						node.CleanUpOwnedReferences();
+						if(node._Parent == this)
+							node._Parent = null;
+					}
+			_Nodes = null;
+			_DetailNodes = null;
+		}
 		public SourceRange Range {
 			get { return _Range; }
 			set { _Range = value; }
@@ -468,6 +484,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public SourceFile FileNode {
 			get { return this as SourceFile ?? GetParent(LanguageElementType.SourceFile) as SourceFile; }
+		}
+		/// <summary>
+		/// The document the node's file is open in; null when it isn't open.
+		/// </summary>
+		public IDocument Document {
+			get {
+				SourceFile file = FileNode;
+				return file == null ? null : file.Document;
+			}
 		}
 		/// <summary>
 		/// The number of ancestors (0 for a root).

@@ -8,7 +8,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// its name, with the namespace name it stands for.
 	/// </summary>
 	[Serializable]
-	class LiteXmlNamespaceReference : LiteNamespaceReference {
+	class LiteXmlNamespaceReference : LiteNamespaceReference, IXmlNamespaceReference {
 		string _NamespaceName;
 
 		public LiteXmlNamespaceReference() {

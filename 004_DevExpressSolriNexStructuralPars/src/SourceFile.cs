@@ -7,7 +7,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// The root node of a parsed file in the full source tree: the path it was read from and the
 	/// project it belongs to.
 	/// </summary>
-	public partial class SourceFile : VisualStudioDocument, ISourceFile, IAspSourceFile, ITextStrings {
+	public partial class SourceFile : VisualStudioDocument, ISourceFile, IAspSourceFile, ITextStrings, IAliasList {
 		private string _FilePath;
 		private StringCollection _IncludedScriptFiles = new StringCollection();
 		private StringCollection _IncludedStyleSheetFiles = new StringCollection();
@@ -220,6 +220,17 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public Hashtable AliasHash {
 			get { return _AliasHash; }
+		}
+		/// <summary>
+		/// The aliases of AliasHash as names: each alias name with the name it stands for.
+		/// </summary>
+		public NameValueCollection AliasList {
+			get {
+				NameValueCollection result = new NameValueCollection();
+				foreach(DictionaryEntry alias in _AliasHash)
+					result.Add(System.Convert.ToString(alias.Key), System.Convert.ToString(alias.Value));
+				return result;
+			}
 		}
 		/// <summary>
 		/// The namespaces declared in the file, nested ones included, in order.

@@ -253,6 +253,11 @@ namespace DevExpress.SolriNex.Diagnostics.Messages
         {
             LogWriter.WriteWithStackTrace("Messages", image.ToString(), format, args);
         }
+
+        public static void SendStackTrace(string format, params object[] args)
+        {
+            LogWriter.WriteWithStackTrace("Messages", "Message", format, args);
+        }
     }
 }
 

@@ -830,6 +830,10 @@ namespace DevExpress.SolriNex.Core
             // A negative count deletes to the left of the edit point.
             aCursor.Delete(-aNumChars);
         }
+        public void DeleteCharsLeft(EditPoint aCursor, int aNumChars)
+        {
+            aCursor.DeleteLeft(aNumChars);
+        }
         public string GetText(string filePath){return GetText(filePath, false);}
         public string GetText(string filePath, bool useDTE)
         {

@@ -209,7 +209,7 @@ namespace DevExpress.SolriNex.Core {
 	public class CodeDependencyBuilder {
 		private CodeDependencyBuilder() { }
 		static void BuildLocalDependenciesFromNodes(Hashtable table, NodeList nodes, LanguageElement element, CodeDependencyTargets target, CodeDependency parent) {
-			SourceTreeResolver resolver = ParserServices.SourceTreeResolver;
+			ISourceTreeResolver resolver = ParserServices.SourceTreeResolver;
 			for (int i = 0; i < nodes.Count; i++) {
 				LanguageElement node = nodes[i] as LanguageElement;
 				// References to the traced name itself are skipped, so that an assignment like x =

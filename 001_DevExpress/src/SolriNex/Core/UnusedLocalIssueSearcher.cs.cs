@@ -70,7 +70,7 @@ namespace DevExpress.SolriNex.Core {
             IForStatement forStatement = declaration.Parent as IForStatement;
             if (forStatement == null)
                 return false;
-            IExpressionCollection iterators = forStatement.Initializers;
+            IElementCollection iterators = forStatement.Initializers;
             if (iterators == null)
                 return false;
             return iterators.Contains(declaration);

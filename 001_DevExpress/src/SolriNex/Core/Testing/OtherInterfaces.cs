@@ -290,7 +290,7 @@ namespace DevExpress.SolriNex.Core.Testing
                         return false;
                     if (encounteredTypes.Contains(type))
                     {
-                        Messages.Log.SendStackTrace("Type name: {0}. Possible parsetree corruption.", type.Name);                        
+                        Log.SendStackTrace("Type name: {0}. Possible parsetree corruption.", type.Name);                        
                         return false; // Possible infinite loop in parse tree
                     }
                     encounteredTypes.Add(type, type);
