@@ -1646,7 +1646,7 @@ namespace DevExpress.SolriNex.Core {
 		}
         public bool CheckBaseMemberVirtualModifier(LanguageExtensionBase language) { return (language != null) && language.CheckBaseMemberVirtualModifier; }
 		public bool HasManagedPointers() {
-			return ParserServices.VSSettingsService.VersionGreaterThan(DevExpress.ZenmeRix.Common.VisualStudioVersion.VS2002);
+			return ParserServices.VSSettingsService.VersionGreaterThan((DevExpress.ZenmeRix.Common.VisualStudioVersion)VisualStudioVersion.VS2002);
 		}
         public bool DeclaresTypeBeforeName() { return this.DeclaresTypeBeforeName(this.Active); }
         public bool DeclaresTypeBeforeName(string language) {

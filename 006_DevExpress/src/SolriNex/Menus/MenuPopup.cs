@@ -31,14 +31,14 @@ namespace DevExpress.SolriNex.Menus
         void Remove(IMenuControl control);
         void RemoveAt(int index);
         int Count { get; }
-        bool IsEmpty { get; }
-        IMenuControl this[int index] { get; }
     }
 
     public interface IMenuPopup : IMenuControl, IMenuContainer
     {
         MenuBar Bar { get; }
         OLEMenuGroup OLEMenuGroup { get; set; }
+        bool IsEmpty { get; }
+        IMenuControl this[int index] { get; }
     }
 
     /// <summary>
