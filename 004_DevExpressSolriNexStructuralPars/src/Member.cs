@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A declaration with a type: a method, a type, a variable or a parameter. The type reference
 	/// is a detail node; MemberType is its name.
 	/// </summary>
-	public abstract class Member : AccessSpecifiedElement {
+	public abstract partial class Member : AccessSpecifiedElement {
 		private TypeReferenceExpression _MemberTypeReference;
 		private ExpressionCollection _HandlesExpressions;
 		private ExpressionCollection _ImplementsExpressions;
@@ -230,7 +230,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			_Initializer = Replaced(_Initializer, oldNode, newNode);
 		}
 	}
-	public class TypeDeclaration : Member {
+	public partial class TypeDeclaration : Member {
 		private TypeReferenceExpression _PrimaryAncestorType;
 		private TypeReferenceExpressionCollection _SecondaryAncestorTypes = new TypeReferenceExpressionCollection();
 		public TypeDeclaration() {

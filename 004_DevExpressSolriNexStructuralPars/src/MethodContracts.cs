@@ -22,26 +22,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return result;
 			}
 		}
-		IAttributeElementCollection IHasAttributes.Attributes {
-			get {
-				AttributeCollection result = new AttributeCollection();
-				foreach(LanguageElement element in Attributes) {
-					AttributeSection section = element as AttributeSection;
-					if(section != null)
-						foreach(Attribute attribute in section.AttributeCollection)
-							result.Add(attribute);
-					else
-						result.Add(element as Attribute);
-				}
-				return result;
-			}
-		}
 		ITypeReferenceExpression IHasType.Type { get { return MemberTypeReference; } }
 		ITypeParameterCollection IGenericElement.TypeParameters { get { return new LiteTypeParameterCollection(); } }
 		IGenericElement IGenericElement.GenericTemplate { get { return null; } }
 		bool IGenericElement.IsActivatedGeneric { get { return false; } }
-		IExpression IMemberElement.NameQualifier { get { return NameQualifier; } }
-		IExpressionCollection IMemberElement.Implements { get { return ImplementsExpressions; } }
 		IExpressionCollection IMethodElement.ImplementsExpressions { get { return ImplementsExpressions; } }
 		IBaseVariable IMethodElement.ImplicitVariable { get { return ImplicitVariable; } }
 		IExpressionCollection IMethodElement.HandlesExpressions { get { return HandlesExpressions; } }
@@ -50,18 +34,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public bool IsInitializeComponent() {
 			return SourceModelUtils.IsInitializeComponent(this);
-		}
-		public string Signature {
-			get { return SignatureBuilder.GetSignature(this); }
-		}
-		public string GetOverrideCode() {
-			return SourceModelUtils.GetOverrideCode(this, false, string.Empty, string.Empty);
-		}
-		public string GetOverrideCode(bool callBase) {
-			return SourceModelUtils.GetOverrideCode(this, callBase, string.Empty, string.Empty);
-		}
-		public string GetOverrideCode(bool callBase, string codeBefore, string codeAfter) {
-			return SourceModelUtils.GetOverrideCode(this, callBase, codeBefore, codeAfter);
 		}
 		public bool IsExtensionMethod() {
 			return CheckExtensionMethod(null, this);
