@@ -27,6 +27,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		/// <summary>
+		/// Where the whole block of the declaration starts and ends: its range, widened to the attributes and
+		/// comments written at it as far as the parts asked for go.
+		/// </summary>
+		public override void GetFullBlockCoordinates(out int startLine, out int startOffset, out int endLine, out int endOffset, BlockElements elements) {
+			SourceRange block = Range;
+			if((elements & BlockElements.Attributes) != 0)
+				for(int i = 0; i < _Attributes.Count; i++)
+					block = SourceRange.Union(block, _Attributes[i].Range);
+			if((elements & BlockElements.Comments) != 0)
+				for(int i = 0; i < _Comments.Count; i++)
+					block = SourceRange.Union(block, _Comments[i].Range);
+			startLine = block.Top.Line;
+			startOffset = block.Top.Offset;
+			endLine = block.Bottom.Line;
+			endOffset = block.Bottom.Offset;
+		}
+		/// <summary>
 		/// The attribute sections ([...], &lt;...&gt;) among the attributes.
 		/// </summary>
 		public LanguageElementCollection AttributeSections {

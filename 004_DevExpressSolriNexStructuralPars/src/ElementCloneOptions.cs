@@ -1,5 +1,14 @@
 namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
+	/// The parts around a declaration that its whole block takes in (LanguageElement.GetFullBlockCoordinates).
+	/// </summary>
+	[System.Flags]
+	public enum BlockElements {
+		Attributes = 1,
+		Comments = 2,
+		Default = Attributes | Comments,
+	}
+	/// <summary>
 	/// Settings for cloning an element: with KeepAccessSpecifierTemplate a cloned member keeps a link
 	/// to the member it was cloned from. Default clones with no such link.
 	/// </summary>

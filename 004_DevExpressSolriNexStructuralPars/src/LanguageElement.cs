@@ -148,6 +148,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 			node.SetParent(this);
 		}
 		/// <summary>
+		/// Where the whole block of the element starts and ends (a declaration's widens to what it carries).
+		/// </summary>
+		public virtual void GetFullBlockCoordinates(out int startLine, out int startOffset, out int endLine, out int endOffset, BlockElements elements) {
+			startLine = _Range.Top.Line;
+			startOffset = _Range.Top.Offset;
+			endLine = _Range.Bottom.Line;
+			endOffset = _Range.Bottom.Offset;
+		}
+		/// <summary>
 		/// Removes the body: every node goes, the detail nodes (attributes, parameters, type)
 		/// stay.
 		/// </summary>

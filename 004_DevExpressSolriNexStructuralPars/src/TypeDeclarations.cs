@@ -7,6 +7,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public Namespace(string name) {
 			Name = name;
 		}
+		/// <summary>
+		/// The document that held the namespace closes: the namespace leaves its parent.
+		/// </summary>
+		public void Dispose() {
+			if(Parent != null)
+				Parent.RemoveNode(this);
+		}
+		/// <summary>
+		/// Drops the types and namespaces it holds, so that they keep no closed document's tree alive.
+		/// </summary>
+		public void CleanUpOwnedReferences() {
+			RemoveAllNodes();
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Namespace; }
 		}

@@ -3087,7 +3087,7 @@ namespace DevExpress.SolriNex.Core
 			object options;
 			// If no debug state applies, the strict source control option decides. Any failure or
 			// non-boolean value results in false.
-			if (HResult.Succeeded(DevExpress.ZenmeRix.Interop.VisualStudioServices.VsSccToolsOptions.GetSccToolsOption(Microsoft.VisualStudio.Shell.Interop.SccToolsOptionsEnum.SCC_StrictSCC, out options)))
+			if (HResult.Succeeded(DevExpress.ZenmeRix.Interop.VisualStudioServices.VsSccToolsOptions.GetSccToolsOption(DevExpress.ZenmeRix.HostNames.SccToolsOptionsEnum.SCC_StrictSCC, out options)))
 				if (options is bool)
 					return (bool)options;
 			#endregion

@@ -6,9 +6,9 @@ namespace DevExpress.SolriNex.Core
 	/// A part of a text view (its selection, its caret): the view it belongs to, that view's
 	/// document and the editor's view under it.
 	/// </summary>
-	public abstract class TextViewObject
+	public abstract class TextViewObject : System.IDisposable
 	{
-		private readonly TextView _TextView;
+		private TextView _TextView;
 
 		protected TextViewObject(TextView view)
 		{
@@ -18,6 +18,14 @@ namespace DevExpress.SolriNex.Core
 		public TextView TextView
 		{
 			get { return _TextView; }
+		}
+
+		/// <summary>
+		/// The view disposes its parts as it closes: a part holds nothing of its own, it lets the view go.
+		/// </summary>
+		void System.IDisposable.Dispose()
+		{
+			_TextView = null;
 		}
 
 		public TextDocument TextDocument

@@ -12,6 +12,7 @@ namespace DevExpress.ZenmeRix.TextBuffers
     using Microsoft.VisualStudio.TextManager.Interop;
     using Microsoft.VisualStudio.OLE.Interop;
     using IOleUndoManager = Microsoft.VisualStudio.OLE.Interop.IOleUndoManager;
+    using UASFLAGS = DevExpress.SolriNex.Interop.OLE.UASFLAGS;
 #else
     using System;
     using Log = DevExpress.ZenmeRix.Diagnostics.TextBuffers.Log;
@@ -23,6 +24,7 @@ namespace DevExpress.ZenmeRix.TextBuffers
     using Microsoft.VisualStudio.TextManager.Interop;
     using Microsoft.VisualStudio.OLE.Interop;
     using IOleUndoManager = Microsoft.VisualStudio.OLE.Interop.IOleUndoManager;
+    using UASFLAGS = DevExpress.SolriNex.Interop.OLE.UASFLAGS;
 
 #endif
     #endregion
