@@ -14,12 +14,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(Parent != null)
 				Parent.RemoveNode(this);
 		}
-		/// <summary>
-		/// Drops the types and namespaces it holds, so that they keep no closed document's tree alive.
-		/// </summary>
-		public void CleanUpOwnedReferences() {
-			RemoveAllNodes();
-		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Namespace; }
 		}
