@@ -7,6 +7,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public Namespace(string name) {
 			Name = name;
 		}
+		/// <summary>
+		/// The document that held the namespace closes: the namespace leaves its parent.
+		/// </summary>
+		public void Dispose() {
+			if(Parent != null)
+				Parent.RemoveNode(this);
+		}
 		public override LanguageElementType ElementType {
 			get { return LanguageElementType.Namespace; }
 		}
