@@ -16,8 +16,8 @@ namespace DevExpress.SolriNex.Core.Undo { }
 namespace DevExpress.SolriNex.Diagnostics.Logging { }
 namespace DevExpress.SolriNex.Diagnostics.QA.Events { }
 namespace DevExpress.SolriNex.Interfaces { }
-namespace DevExpress.SolriNex.Interop.EnvDTE { }
 namespace DevExpress.SolriNex.Interop.VSLangProj80 { }
+namespace DevExpress.SolriNex.StructuralParser.Cache { }
 namespace DevExpress.SolriNex.Options.ExtensionsManager { }
 namespace DevExpress.SolriNex.Options.Grids { }
 namespace DevExpress.SolriNex.Options.Tree { }

@@ -445,6 +445,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public virtual bool IsTypeDeclaration { get { return false; } }
 		public virtual bool IsFakeNode { get { return _IsFakeNode; } }
 		/// <summary>
+		/// Whether the editor's outlining shows the element expanded; until it says so, the editor's collapsed
+		/// regions decide whether the element's lines show.
+		/// </summary>
+		public bool Expanded { get; set; }
+		/// <summary>
 		/// Marks a node that the parser made up rather than read from the code.
 		/// </summary>
 		public void SetFakeFlag(bool isFake) {

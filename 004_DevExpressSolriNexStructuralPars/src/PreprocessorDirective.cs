@@ -55,6 +55,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// A #region of the full tree; a file's regions hang under a root region.
 	/// </summary>
 	public class RegionDirective : PreprocessorDirective {
+		/// <summary>
+		/// The length of the token that closes the region (#endregion, #End Region), which ends the region's
+		/// range; the parser that reads the region sets it.
+		/// </summary>
+		public int EndTokenLength { get; set; }
 	}
 	/// <summary>
 	/// A conditional compiler directive (#if, #else, ...); a file's directives hang under a root directive.
@@ -77,6 +82,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 	public abstract class DocumentElement : LanguageElement {
 		public int EndLine {
 			get { return Range.End.Line; }
+		}
+		public int EndOffset {
+			get { return Range.End.Offset; }
 		}
 	}
 	/// <summary>

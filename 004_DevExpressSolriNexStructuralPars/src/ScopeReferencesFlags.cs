@@ -11,6 +11,10 @@ namespace DevExpress.SolriNex.StructuralParser
     {
         None,
         ResolveLocals = 0x0001,
-        ResolveTypes = 0x0002
+        ResolveTypes = 0x0002,
+        /// <summary>
+        /// Asks for the scope's nested nodes too; the resolver's walk always descends into them.
+        /// </summary>
+        Recursive = 0x0004
     }
 }

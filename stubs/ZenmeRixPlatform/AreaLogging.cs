@@ -1,5 +1,5 @@
 // Stand-in for more of the vendor platform's diagnostics loggers of the plug-in core's areas (001):
-// the tool windows' and regular expressions' loggers, and what the core, documents, commands and
+// the tool windows', regular expressions', contexts' and profiling's loggers, and what the core, documents, commands and
 // text buffers loggers send beyond CoreLogging.cs; all write to System.Diagnostics.Trace through
 // LogWriter. GetExecutingPlugIn names the plug-in whose code is running: the first assembly on the
 // call stack that is not the core's, the platform's or the framework's.
@@ -106,6 +106,34 @@ namespace DevExpress.SolriNex.Diagnostics.RegEx
         public static void Exit()
         {
             Trace.Unindent();
+        }
+    }
+}
+
+namespace DevExpress.SolriNex.Diagnostics
+{
+    /// <summary>
+    /// The profiling area's log (Profiling.Log), where the profiler's task reports go.
+    /// </summary>
+    public static class Profiling
+    {
+        public static class Log
+        {
+            public static void SendMsgData(string title, string data)
+            {
+                LogWriter.Write("Profiling", "Message", "{0}: {1}", new object[] { title, data });
+            }
+        }
+    }
+}
+
+namespace DevExpress.SolriNex.Diagnostics.Context
+{
+    public static class Log
+    {
+        public static void SendError(string format, params object[] args)
+        {
+            LogWriter.Write("Context", "Error", format, args);
         }
     }
 }

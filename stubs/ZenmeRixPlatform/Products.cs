@@ -1,7 +1,8 @@
 // Stand-in for the vendor platform's list of its installed product modules (DevExpress.SolriNex.Common),
 // which the plug-in core's menu service asks when it sorts the host's menu entries by product. As
 // for the licence information (About.cs), nothing of the vendor's is installed or registered here,
-// so the list is empty and the vendor's menu stays hidden; the module's version is this assembly's.
+// so the list is empty and the vendor's menu stays hidden; the module's version is this assembly's. The
+// licence check before an action or extension loads always refuses.
 namespace DevExpress.SolriNex.Common
 {
     public class ProductModule { }
@@ -20,6 +21,15 @@ namespace DevExpress.SolriNex.Common
         public static bool HidesMenu
         {
             get { return ProductModules.Length == 0; }
+        }
+
+        /// <summary>
+        /// The licence check an action or extension passes before it is registered: with no licensed product
+        /// installed here, it always refuses.
+        /// </summary>
+        public static bool CanLoadExtension(System.Reflection.Assembly callingAssembly, object extension, string name)
+        {
+            return false;
         }
     }
 

@@ -1,7 +1,9 @@
 // Stand-in for more of the vendor platform's Win32 wrappers under the plug-in core (001): the
 // window messages, hit-test codes and scroll bars it tells apart (their Win32 values) and a device
-// context handle.
+// context handle; copying a block of pixels between two device contexts (BitBlt, which Mono serves
+// from libgdiplus for the device contexts of its Graphics).
 using System;
+using System.Runtime.InteropServices;
 
 namespace DevExpress.SolriNex.Win32
 {
@@ -48,6 +50,22 @@ namespace DevExpress.SolriNex.Win32
         public IntPtr Handle
         {
             get { return _Handle; }
+        }
+    }
+
+    public static partial class NativeMethods
+    {
+        const uint SRCCOPY = 0x00CC0020;
+
+        [DllImport("gdi32.dll", EntryPoint = "BitBlt")]
+        static extern bool BitBlt(IntPtr hdcDest, int xDest, int yDest, int width, int height, IntPtr hdcSrc, int xSrc, int ySrc, uint rop);
+
+        /// <summary>
+        /// Copies the block of the source's pixels at (xSrc, ySrc) to (xDest, yDest) of the destination.
+        /// </summary>
+        public static bool BitBlt(HDC hdcDest, int xDest, int yDest, int width, int height, HDC hdcSrc, int xSrc, int ySrc)
+        {
+            return BitBlt(hdcDest.Handle, xDest, yDest, width, height, hdcSrc.Handle, xSrc, ySrc, SRCCOPY);
         }
     }
 }

@@ -1,6 +1,6 @@
 // Stand-in for the vendor platform's native point and rectangle and its window-handle list
 // (DevExpress.SolriNex.Win32), with the conversions the plug-in core (001) makes between them and
-// System.Drawing's, and the client-to-screen mapping done by the Windows Forms control that owns
+// System.Drawing's, and the client-to-screen mapping (and back) done by the Windows Forms control that owns
 // the handle.
 using System.Collections;
 using System.Drawing;
@@ -20,8 +20,18 @@ namespace DevExpress.SolriNex.Win32
             Y = y;
         }
 
-        public static explicit operator Point(POINT point) { return new Point(point.X, point.Y); }
-        public static explicit operator POINT(Point point) { return new POINT(point.X, point.Y); }
+        public static implicit operator Point(POINT point) { return new Point(point.X, point.Y); }
+        public static implicit operator POINT(Point point) { return new POINT(point.X, point.Y); }
+
+        /// <summary>
+        /// This screen point in the window's client area; unchanged when no control of this process owns the
+        /// window.
+        /// </summary>
+        public POINT ScreenToClient(System.Windows.Forms.IWin32Window window)
+        {
+            System.Windows.Forms.Control control = System.Windows.Forms.Control.FromHandle(window.Handle);
+            return control == null ? this : (POINT)control.PointToClient((Point)this);
+        }
     }
 
     [StructLayout(LayoutKind.Sequential)]

@@ -555,7 +555,7 @@ namespace DevExpress.SolriNex.Core {
 					case vsCommandExecOption.vsCommandExecOptionPromptUser:
 						promptOption = ActionPromptOption.PromptUser;
 						break;
-					case vsCommandExecOption.vsCommandExecOptionDoNotPromptUser:
+					case vsCommandExecOption.vsCommandExecOptionDoPromptUser:
 						promptOption = ActionPromptOption.DoNotPrompt;
 						break;
 				}

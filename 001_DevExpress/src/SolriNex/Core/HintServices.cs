@@ -754,7 +754,7 @@ namespace DevExpress.SolriNex.Core
 
 		/// <summary>
 		/// Keeps the feature actions hint attached to the shortcuts hint on every slide step, right
-		/// edges aligned. A Normal slide puts it directly below the shortcuts hint, and any other
+		/// edges aligned. A normal slide (down) puts it directly below the shortcuts hint, and any other
 		/// slide type puts it directly above. Location is assigned only when it differs, which
 		/// avoids redundant moves.
 		/// </summary>
@@ -768,7 +768,7 @@ namespace DevExpress.SolriNex.Core
 				return;
 
 			Point featurePoint = Point.Empty;
-			if (ea.SlideType == ShortcutsHintSlideType.Normal)
+			if (ea.SlideType == SlideType.SlideDown)
 			{
 				var sLocation = frmShortcutsHint.Location;
 				featurePoint = new Point(sLocation.X + frmShortcutsHint.Width - _FeatureActionsHint.Width, frmShortcutsHint.Location.Y + frmShortcutsHint.Height);

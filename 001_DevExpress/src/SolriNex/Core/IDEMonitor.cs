@@ -57,7 +57,7 @@ namespace DevExpress.SolriNex.Core
 			{
 				if (SolriNex.ApplicationObject == null || SolriNex.ApplicationObject.MainWindow == null)
 					return IntPtr.Zero;
-				return new IntPtr(SolriNex.ApplicationObject.MainWindow.HWnd);
+				return SolriNex.ApplicationObject.MainWindow.HWnd;
 			}
 		}
 

@@ -39,13 +39,13 @@ namespace DevExpress.SolriNex.Core
 		{
             // aPosition is one-based while Insert takes a zero-based index, so position 1 inserts
             // at index 0.
-            return OfficeControl.GetControl(_Bar.Insert(aPosition - 1, aType));
+            return OfficeControl.GetControl(_Bar.Insert(aPosition - 1, OfficeControl.ToControlType(aType)));
 		}
 
 		/// <summary>Obsolete - use DevExpress.SolriNex.Menus.OfficeBar.</summary>
         public OfficeControl Add(OfficeControlType aType)
 		{
-            return OfficeControl.GetControl(_Bar.Add(aType));
+            return OfficeControl.GetControl(_Bar.Add(OfficeControl.ToControlType(aType)));
 		}
 
 		/// <summary>Obsolete - use DevExpress.SolriNex.Menus.OfficeBar.</summary>

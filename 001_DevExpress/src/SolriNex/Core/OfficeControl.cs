@@ -105,7 +105,40 @@ namespace DevExpress.SolriNex.Core
         /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>
         public OfficeControlType Type
         {
-            get { return Control.Type; }
+            get { return ToOfficeControlType(Control.Type); }
+        }
+
+        /// <summary>
+        /// The menu control type of an Office control type, matched by name.
+        /// </summary>
+        internal static XtraBars.ControlType ToControlType(OfficeControlType type)
+        {
+            switch (type)
+            {
+                case OfficeControlType.Button: return XtraBars.ControlType.Button;
+                case OfficeControlType.ComboBox: return XtraBars.ControlType.ComboBox;
+                case OfficeControlType.DropDown: return XtraBars.ControlType.Dropdown;
+                case OfficeControlType.Edit: return XtraBars.ControlType.Edit;
+                default: return XtraBars.ControlType.Popup;
+            }
+        }
+
+        /// <summary>
+        /// The Office control type of a menu control type, matched by name; every kind of popup is a Popup,
+        /// and an unknown control has no Office type (0).
+        /// </summary>
+        internal static OfficeControlType ToOfficeControlType(XtraBars.ControlType type)
+        {
+            switch (type)
+            {
+                case XtraBars.ControlType.Button: return OfficeControlType.Button;
+                case XtraBars.ControlType.ComboBox: return OfficeControlType.ComboBox;
+                case XtraBars.ControlType.Dropdown: return OfficeControlType.DropDown;
+                case XtraBars.ControlType.Edit: return OfficeControlType.Edit;
+                case XtraBars.ControlType.Unknown:
+                case XtraBars.ControlType.None: return default(OfficeControlType);
+                default: return OfficeControlType.Popup;
+            }
         }
 
         /// <summary>Obsolete - use properties on DevExpress.SolriNex.Menus.MenuControl.</summary>

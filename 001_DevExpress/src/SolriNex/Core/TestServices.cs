@@ -11,9 +11,24 @@ namespace DevExpress.SolriNex.Core
 	public sealed class TestServices : Service
 	{
 		private TestInfo _RunningTest;
+		static ITestRunnerEngine _TestRunnerEngine;
 
 		internal TestServices()
 		{
+		}
+
+		/// <summary>
+		/// The test runner the host registers (set once; null clears it).
+		/// </summary>
+		internal static ITestRunnerEngine TestRunnerEngine
+		{
+			get { return _TestRunnerEngine; }
+			set
+			{
+				if (_TestRunnerEngine != null && value != null)
+					throw new InvalidOperationException("TestServices.TestRunnerEngine is already set.");
+				_TestRunnerEngine = value;
+			}
 		}
 
 		protected internal override string Name

@@ -91,7 +91,7 @@ namespace DevExpress.SolriNex.Core {
 			var stopwatch = DevExpress.ZenmeRix.Win32.HighResolutionTimer.StartNew();
 			InitializeCachedCategories();
 			stopwatch.Stop();
-			DevExpress.SolriNex.Diagnostics.Core.Log.SendMsg(DevExpress.SolriNex.Diagnostics.Core.ImageType.TimerHourglass, "Text Editor font and colors loaded in {0}.", stopwatch);
+			DevExpress.SolriNex.Diagnostics.Core.Log.SendMsg(DevExpress.SolriNex.Common.ImageType.TimerHourglass, "Text Editor font and colors loaded in {0}.", stopwatch);
 			EventNexus.ZenmeRixLoaded += ehZenmeRixLoaded;
 			EventNexus.ZenmeRixUnloading += ehZenmeRixUnloading;
 			ParserServices.RegisterVSSettingsService(this);
@@ -496,19 +496,19 @@ namespace DevExpress.SolriNex.Core {
 			EventNexus.OnFontAndColorPrefsChanged(EventArgs.Empty);
 		}
 		public bool VersionAtLeast(VisualStudioVersion version) {
-			return VisualStudioManager.VersionAtLeast(version);
+			return VisualStudioManager.VersionAtLeast((DevExpress.ZenmeRix.Common.VisualStudioVersion)version);
 		}
 		public bool VersionAtMost(VisualStudioVersion version) {
-			return VisualStudioManager.VersionAtMost(version);
+			return VisualStudioManager.VersionAtMost((DevExpress.ZenmeRix.Common.VisualStudioVersion)version);
 		}
 		public bool VersionLessThan(VisualStudioVersion version) {
-			return VisualStudioManager.VersionLessThan(version);
+			return VisualStudioManager.VersionLessThan((DevExpress.ZenmeRix.Common.VisualStudioVersion)version);
 		}
 		public bool VersionGreaterThan(VisualStudioVersion version) {
-			return VisualStudioManager.VersionGreaterThan(version);
+			return VisualStudioManager.VersionGreaterThan((DevExpress.ZenmeRix.Common.VisualStudioVersion)version);
 		}
 		public bool VersionIs(VisualStudioVersion version) {
-			return VisualStudioManager.VersionIs(version);
+			return VisualStudioManager.VersionIs((DevExpress.ZenmeRix.Common.VisualStudioVersion)version);
 		}
 		public bool HasBreakingFormatting { get { return false; } }
 		public bool HasTextChangedEventsQueue { get { return VersionAtLeast(VisualStudioVersion.VS2010); } }
@@ -544,7 +544,7 @@ namespace DevExpress.SolriNex.Core {
 		}
 		public VisualStudioVersion VisualStudioVersion {
 			get {
-				return VisualStudioManager.Version;
+				return (VisualStudioVersion)VisualStudioManager.Version;
 			}
 		}
 		public Color BackgroundColor {

@@ -224,7 +224,7 @@ namespace DevExpress.SolriNex.Core
       return windowValue as Window;
     }
 
-    internal Document GetDocumentFromWindow(Window window)
+    internal EnvDTE.Document GetDocumentFromWindow(Window window)
     {
       if (window == null)
         return null;

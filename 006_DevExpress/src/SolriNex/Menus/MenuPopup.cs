@@ -37,6 +37,8 @@ namespace DevExpress.SolriNex.Menus
     {
         MenuBar Bar { get; }
         OLEMenuGroup OLEMenuGroup { get; set; }
+        bool IsEmpty { get; }
+        IMenuControl this[int index] { get; }
     }
 
     /// <summary>
