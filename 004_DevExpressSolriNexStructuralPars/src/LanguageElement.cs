@@ -44,6 +44,22 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public int NodeCount { get { return _Nodes == null ? 0 : _Nodes.Count; } }
 		public int DetailNodeCount { get { return _DetailNodes == null ? 0 : _DetailNodes.Count; } }
+		/// <summary>
+		/// The nodes and detail nodes, through the whole subtree, forget their parent and the element
+		/// forgets them.
+		/// </summary>
+		public override void CleanUpOwnedReferences() {
+			NodeList[] lists = { _Nodes, _DetailNodes };
+			foreach(NodeList list in lists)
+				if(list != null)
+					foreach(LanguageElement node in list) {
+						node.CleanUpOwnedReferences();
+						if(node._Parent == this)
+							node._Parent = null;
+					}
+			_Nodes = null;
+			_DetailNodes = null;
+		}
 		public SourceRange Range {
 			get { return _Range; }
 			set { _Range = value; }
@@ -146,6 +162,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return;
 			DetailNodes.Insert(index, node);
 			node.SetParent(this);
+		}
+		/// <summary>
+		/// Removes the body: every node goes, the detail nodes (attributes, parameters, type)
+		/// stay.
+		/// </summary>
+		public void RemoveAllNodes() {
+			while(NodeCount > 0)
+				RemoveNode((LanguageElement)Nodes[NodeCount - 1]);
 		}
 		public void RemoveNode(LanguageElement node) {
 			if(_Nodes != null && _Nodes.Contains(node)) {
@@ -269,7 +293,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clone._Nodes = null;
 			clone._DetailNodes = null;
 			clone.CopyLists();
-			for(int i = 0; i < NodeCount; i++) {
+			for(int i = 0; options.CloneNodes && i < NodeCount; i++) {
 				LanguageElement node = (LanguageElement)_Nodes[i];
 				LanguageElement copy = (LanguageElement)node.Clone(options);
 				clone.AddNode(copy);
@@ -298,7 +322,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		IElement IElement.GetParent(LanguageElementType type, params LanguageElementType[] types) {
 			return GetParent(type, types);
 		}
-		public IElement GetParentStatementOrVariable() {
+		IElement IElement.GetParentStatementOrVariable() {
+			return GetParentStatementOrVariable();
+		}
+		public LanguageElement GetParentStatementOrVariable() {
 			for(LanguageElement parent = _Parent; parent != null; parent = parent._Parent)
 				if(parent is IStatement || parent is IBaseVariable)
 					return parent;
@@ -440,7 +467,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public TextRange FirstRange { get { return new TextRange(_Range.Start, _Range.End); } }
 		public TextRange FirstNameRange { get { return new TextRange(_NameRange.Start, _NameRange.End); } }
 		public bool InReferencedAssembly { get { return AssemblyModel != null; } }
-		public bool IsMember { get { return (this is IMemberElement) && !(this is ITypeElement); } }
+		public bool IsMember() { return (this is IMemberElement) && !(this is ITypeElement); }
+		bool IElement.IsMember { get { return IsMember(); } }
+		public bool IsTypeOrNamespace() { return ElementFilters.IsTypeOrNamespace(this); }
 		public bool IsNestedType { get { return (this is ITypeElement) && (ParentType != null); } }
 		public virtual bool IsTypeDeclaration { get { return false; } }
 		public virtual bool IsFakeNode { get { return _IsFakeNode; } }
@@ -460,6 +489,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// </summary>
 		public SourceFile FileNode {
 			get { return this as SourceFile ?? GetParent(LanguageElementType.SourceFile) as SourceFile; }
+		}
+		/// <summary>
+		/// The document the node's file is open in; null when it isn't open.
+		/// </summary>
+		public IDocument Document {
+			get {
+				SourceFile file = FileNode;
+				return file == null ? null : file.Document;
+			}
 		}
 		/// <summary>
 		/// The number of ancestors (0 for a root).
