@@ -1,5 +1,6 @@
 using DevExpress.SolriNex.Core;
 using Xunit;
+using Assert = Xunit.Assert;
 
 namespace SolriNexCore.Tests
 {
