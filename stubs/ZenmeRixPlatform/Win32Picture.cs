@@ -1,7 +1,7 @@
 // Stand-in for the vendor platform's OLE picture loading (DevExpress.SolriNex.Win32.NativeMethods.OleLoadPictureFile,
 // OleLoadPictureFile of the Windows OLE automation library, which this machine doesn't have): the picture is the
-// image file read into a bitmap, answering the host's picture contract (its bitmap handle, size in HIMETRIC units
-// and drawing into a device context); and an HFONT's face name and point size.
+// image file read into a bitmap, answering the host's picture contract with its kind and size in HIMETRIC units
+// (its handle and drawing need 32-bit GDI handles, which Mono doesn't give); and an HFONT's face name and point size.
 using System;
 using System.Drawing;
 
@@ -41,44 +41,36 @@ namespace DevExpress.SolriNex.Win32
             }
         }
 
+        /// <summary>
+        /// The picture keeps the image and answers its kind and size. Its handle and drawing would need the 32-bit
+        /// GDI handles of an OLE picture, which Mono's graphics (64-bit native pointers) don't give: those throw.
+        /// </summary>
         sealed class BitmapPicture : stdole.IPictureDisp
         {
             const short PICTYPE_BITMAP = 1;
-            const int HimetricPerInch = 2540;
+            const float HimetricPerInch = 2540;
+            const float DefaultDpi = 96;
             readonly Bitmap _Bitmap;
-            IntPtr _Handle;
 
             public BitmapPicture(Bitmap bitmap)
             {
                 _Bitmap = bitmap;
             }
 
-            public int Handle
+            static int ToHimetric(int pixels, float dpi)
             {
-                get
-                {
-                    if (_Handle == IntPtr.Zero)
-                        _Handle = _Bitmap.GetHbitmap();
-                    return _Handle.ToInt32();
-                }
+                return (int)Math.Round(pixels * HimetricPerInch / (dpi > 0 ? dpi : DefaultDpi));
             }
+
+            public int Handle { get { throw new NotSupportedException("No 32-bit GDI handle for a picture here."); } }
             public int hPal { get { return 0; } set { } }
             public short Type { get { return PICTYPE_BITMAP; } }
-            public int Width { get { return (int)Math.Round(_Bitmap.Width * HimetricPerInch / _Bitmap.HorizontalResolution); } }
-            public int Height { get { return (int)Math.Round(_Bitmap.Height * HimetricPerInch / _Bitmap.VerticalResolution); } }
+            public int Width { get { return ToHimetric(_Bitmap.Width, _Bitmap.HorizontalResolution); } }
+            public int Height { get { return ToHimetric(_Bitmap.Height, _Bitmap.VerticalResolution); } }
 
-            /// <summary>
-            /// Draws the part of the picture given in HIMETRIC units (from its bottom-left corner, as OLE counts
-            /// them) into the rectangle of the device context.
-            /// </summary>
             public void Render(int hdc, int x, int y, int cx, int cy, int xSrc, int ySrc, int cxSrc, int cySrc, IntPtr prcWBounds)
             {
-                float toPixelsX = _Bitmap.HorizontalResolution / HimetricPerInch;
-                float toPixelsY = _Bitmap.VerticalResolution / HimetricPerInch;
-                RectangleF source = new RectangleF(xSrc * toPixelsX, _Bitmap.Height - ySrc * toPixelsY,
-                    cxSrc * toPixelsX, -cySrc * toPixelsY);
-                using (Graphics graphics = Graphics.FromHdc(new IntPtr(hdc)))
-                    graphics.DrawImage(_Bitmap, new RectangleF(x, y, cx, cy), source, GraphicsUnit.Pixel);
+                throw new NotSupportedException("No 32-bit GDI device context to draw a picture into here.");
             }
         }
     }
