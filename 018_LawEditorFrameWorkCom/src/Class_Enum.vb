@@ -97,7 +97,6 @@ Public Enum LawMainDataWorkType
 	[REV_CMD]
 	[RealMaster]
 	[Registration]
-	[ReviseEdit]
 	[Revision]
 	[RivisionLaw]
 	[SUPP]
@@ -144,6 +143,7 @@ Public Enum LawMainDataWorkType
 	[품질관리] = LAW
 	[현장설명] = PG
 	[Revision_Sub_Prof] = PG
+	[ReviseEdit] = PG
 End Enum
 
 Public Enum LawTopType
@@ -551,7 +551,7 @@ Public Enum LawWorkDetType
 	[Part] = ModifiedJoMun
 	[PlainData] = ModifiedJoMun
 	[Plan] = LawContentPlan
-	[Promlgation] = LawContentPlan
+	[Promlgation] = ModifiedJoMun
 	[REV] = ModifiedJoMun
 	[REVCONT] = RevisionCommand
 	[REVISION_DATA] = ModifiedJoMun
@@ -1437,7 +1437,6 @@ Public Enum LawViewDataListType
 	[ChangeList]
 	[CurLawAmendment]
 	[Dae]
-	[LawPGJomun]
 	[ListConstitutionResult]
 	[PGData]
 	[RelRevWord]
@@ -1478,6 +1477,7 @@ Public Enum LawViewDataListType
 	[EffectDay] = LawPGEFDate
 	[LawEFDate] = LawPGEFDate
 	[LawPGDate] = LawPGEFDate
+	[LawPGJomun] = LawPGEFDate
 	[EFF_DATE_DLG] = LawPGEFDate
 	[개정된시행일리스트] = LawPGEFDate
 	[부칙별_기본정보_목록_및_시행일자_항목] = LawPGEFDate
