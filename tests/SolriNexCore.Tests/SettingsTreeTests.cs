@@ -10,30 +10,8 @@ namespace SolriNexCore.Tests
     /// read back by a fresh tree, which loads each page from its file when first reached.
     /// </summary>
     [Collection("settings folder")]
-    public class SettingsTreeTests : IDisposable
+    public class SettingsTreeTests : SettingsFolderTests
     {
-        private readonly string _Home;
-        private readonly string _OldConfigHome;
-
-        public SettingsTreeTests()
-        {
-            _Home = Path.Combine(Path.GetTempPath(), "solrinex-settings-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(_Home);
-            _OldConfigHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME");
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _Home);
-        }
-
-        public void Dispose()
-        {
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _OldConfigHome);
-            Directory.Delete(_Home, true);
-        }
-
-        private string SettingsFolder
-        {
-            get { return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ZenmeRix", "Settings"); }
-        }
-
         [Fact]
         public void ValuesWrittenAndSavedAreReadBackFromThePageFileByLanguageAndSection()
         {
