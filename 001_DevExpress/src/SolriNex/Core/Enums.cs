@@ -122,7 +122,8 @@ namespace DevExpress.SolriNex.Core
 	{
 		Types,
 		Members,
-		Default
+		Default,
+		LowestValue
 	}
 
 	[Obsolete("Use types in DevExpress.SolriNex.Menus.ControlType")]
