@@ -39,8 +39,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public class MemberFilter : ElementFilterBase {
-		public override bool Apply(IElement element) {
+		public static bool IsMember(IElement element) {
 			return ElementFilters.IsMember(element);
+		}
+		public override bool Apply(IElement element) {
+			return IsMember(element);
 		}
 	}
 	public class TypeDeclarationFilter : ElementFilterBase {

@@ -23,5 +23,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Unspecified,
 		None,
 		Local,
+		Unknown,
 	}
 }

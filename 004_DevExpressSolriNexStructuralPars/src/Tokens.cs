@@ -23,6 +23,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public int EndOffset { get; private set; }
 		public int Type { get; private set; }
 		public string Value { get; private set; }
+		/// <summary>The columns (from 1) the token starts and ends at, and the length of its text.</summary>
+		public int Column { get { return StartOffset; } }
+		public int EndColumn { get { return EndOffset; } }
+		public int Length { get { return Value == null ? 0 : Value.Length; } }
 	}
 	/// <summary>
 	/// The tokens of a text, in order.

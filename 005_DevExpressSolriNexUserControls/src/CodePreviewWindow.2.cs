@@ -17,6 +17,7 @@ using Size = System.Drawing.Size;
 using Rectangle = System.Drawing.Rectangle;
 
 namespace DevExpress.SolriNex.UserControls {
+	using SolriNex = DevExpress.SolriNex.Core.SolriNex;
 	class CodePreviewWindowHint : MessageHintBase {
 		const int INT_HintHorzOffset = -4;
 

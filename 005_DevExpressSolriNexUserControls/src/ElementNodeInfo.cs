@@ -10,6 +10,7 @@ using DevExpress.SolriNex.StructuralParser;
 
 namespace DevExpress.SolriNex.UserControls
 {
+	using SolriNex = DevExpress.SolriNex.Core.SolriNex;
 	public class ElementNodeInfo : INodeInfo
 	{
 		IElement _Element;

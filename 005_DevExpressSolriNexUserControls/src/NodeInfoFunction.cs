@@ -11,7 +11,7 @@ namespace DevExpress.SolriNex.UserControls
     /// </summary>
     public enum NodeType { Project, File, Namespace, Type, Member, Reference, ReferenceType, Unknown }
     public enum LineEseldavo { Normal, Mixed, LowContrast }
-    public enum ScopeOptions { Solution, Project, File }
+    public enum ScopeOptions { Solution, Project, File, None }
     public enum CodeEseldavo { IncreaseEseldavo, DecreaseEseldavo, Normal }
     public enum TextLayer { None, Background, Foreground }
     public enum EseldavoStyle { None, UseContrast, Highlight }

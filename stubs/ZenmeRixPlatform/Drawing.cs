@@ -15,6 +15,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
     {
         private readonly double _Value;
 
+        public static readonly Coordinate Zero = new Coordinate(0);
+
         public Coordinate(double value)
         {
             _Value = value;
@@ -185,6 +187,7 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
     public struct Rect
     {
         public static readonly Rect Empty = new Rect(0, 0, 0, 0);
+        public static readonly Rect Zero = new Rect(0, 0, 0, 0);
 
         private Coordinate _X;
         private Coordinate _Y;
@@ -288,6 +291,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public Coordinate Bottom { get { return _Y + _Height; } }
         public Point Location { get { return new Point(_X, _Y); } }
         public Point BottomRight { get { return new Point(Right, Bottom); } }
+        public Point TopLeft { get { return new Point(Left, Top); } }
+        public Point BottomLeft { get { return new Point(Left, Bottom); } }
         public Size Size { get { return new Size(_Width, _Height); } }
 
         public bool IsEmpty
@@ -328,6 +333,11 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public static Color FromArgb(int a, int r, int g, int b)
         {
             return new Color((byte)a, (byte)r, (byte)g, (byte)b, true);
+        }
+
+        public static Color FromArgb(int r, int g, int b)
+        {
+            return FromArgb(255, r, g, b);
         }
 
         /// <summary>The color with another alpha.</summary>
@@ -375,6 +385,11 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public static readonly Color White = Color.White;
         public static readonly Color Gray = Color.Gray;
         public static readonly Color Red = Color.Red;
+        public static readonly Color Blue = Color.Blue;
+        public static readonly Color Transparent = Color.Transparent;
+        public static readonly Color SteelBlue = Color.FromArgb(70, 130, 180);
+        public static readonly Color DodgerBlue = Color.FromArgb(30, 144, 255);
+        public static readonly Color AliceBlue = Color.FromArgb(240, 248, 255);
     }
 
     /// <summary>

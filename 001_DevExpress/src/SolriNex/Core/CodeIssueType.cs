@@ -11,6 +11,7 @@ namespace DevExpress.SolriNex.Core
         Warning = 3,
         DeadCode = 4,
         Error = 5,
-        CodeSmell = 6
+        CodeSmell = 6,
+        Suggestion = 7
     }
 }

@@ -115,7 +115,14 @@ namespace DevExpress.SolriNex.Core
 		Assembly,
 		FamilyOrAssembly,
 		Public,
-		MatchParentScope
+		MatchParentScope,
+		Unknown,
+		Protected = Family,
+		Internal = Assembly,
+		Friend = Assembly,
+		ProtectedInternal = FamilyOrAssembly,
+		ProtectedFriend = FamilyOrAssembly,
+		MatchExpansionScope = MatchParentScope
 	}
 
 	public enum MetricGoal
