@@ -39,6 +39,22 @@ namespace DevExpress.SolriNex.StructuralParser {
 			LanguageElement found = FindElement(root.Nodes, nameRange, elementType);
 			return found ?? FindElement(root.DetailNodes, nameRange, elementType);
 		}
+		/// <summary>
+		/// The innermost node under root (root included) whose range holds the range; with
+		/// exactRange only one whose range is the range itself. Null when there is none.
+		/// </summary>
+		public static LanguageElement FindElement(LanguageElement root, SourceRange range, bool exactRange) {
+			if(root == null || !root.Range.Contains(range))
+				return null;
+			foreach(NodeList nodes in new[] { root.Nodes, root.DetailNodes })
+				if(nodes != null)
+					foreach(object node in nodes) {
+						LanguageElement found = FindElement(node as LanguageElement, range, exactRange);
+						if(found != null)
+							return found;
+					}
+			return !exactRange || root.Range == range ? root : null;
+		}
 		static LanguageElement FindElement(NodeList nodes, TextRange nameRange, LanguageElementType elementType) {
 			if(nodes == null)
 				return null;

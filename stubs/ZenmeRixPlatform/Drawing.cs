@@ -450,6 +450,12 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         void DrawBezierLine(ColorProperty color, IEnumerable<Point> points, double width);
         void DrawRectangle(Color fill, Color outline, Rect bounds);
         void DrawString(string text, string fontName, float fontSize, Color color, Point location);
+        void DrawBezierLineWithArrowCap(ColorProperty color, IEnumerable<Point> points);
+        void DrawPolygon(ColorProperty fill, ColorProperty outline, IEnumerable<Point> points);
+        void DrawPolygon(ColorProperty fill, ColorProperty outline, double outlineWidth, IEnumerable<Point> points);
+        void DrawLine(ColorProperty color, Point start, Point end, float transparence);
+        void DrawPixel(ColorProperty color, Point point, float transparence);
+        void DrawRectangle(ColorProperty fill, ColorProperty outline, ColorProperty border, float transparence, double borderWidth, Rect bounds, double cornerRadius);
     }
 }
 

@@ -94,6 +94,19 @@ namespace DevExpress.SolriNex.Win32
         }
 
         /// <summary>
+        /// The window's bounds on the screen: those of the Windows Forms control that owns the
+        /// handle (empty for none).
+        /// </summary>
+        public System.Drawing.Rectangle WindowRect
+        {
+            get
+            {
+                System.Windows.Forms.Control control = System.Windows.Forms.Control.FromHandle(_Handle);
+                return control == null ? System.Drawing.Rectangle.Empty : control.RectangleToScreen(new System.Drawing.Rectangle(System.Drawing.Point.Empty, control.Size));
+            }
+        }
+
+        /// <summary>
         /// The window's class: here the type name of the Windows Forms control that owns the
         /// handle, empty for a handle no control of this process owns.
         /// </summary>

@@ -127,6 +127,12 @@ namespace DevExpress.ZenmeRix.Adornments
             get { return _StartRect; }
         }
 
+        /// <summary>Where the frame starts: the top left corner of its start rectangle.</summary>
+        public Point StartPoint
+        {
+            get { return _StartRect.TopLeft; }
+        }
+
         public Rect EndRect
         {
             get { return _EndRect; }
