@@ -92,8 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A literal: its text is its name.
 	/// </summary>
-	public class PrimitiveExpression : Expression {
+	public class PrimitiveExpression : Expression, IHasQualifier {
 		private PrimitiveType _PrimitiveType;
+		/// <summary>
+		/// A value written out has no qualifier.
+		/// </summary>
+		Expression IHasQualifier.Qualifier { get { return null; } }
 		public PrimitiveExpression(string value) {
 			Name = value;
 		}
@@ -633,9 +637,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// Name = value (Name := value in Basic) among an attribute's arguments.
 		/// </summary>
-		public AttributeVariableInitializer(Expression leftSide, string operatorText, Expression rightSide) {
+		public AttributeVariableInitializer(Expression leftSide, Token operatorToken, Expression rightSide) {
 			LeftSide = leftSide;
-			OperatorText = operatorText;
+			OperatorText = operatorToken == null ? null : operatorToken.Value;
 			RightSide = rightSide;
 		}
 		public override LanguageElementType ElementType {

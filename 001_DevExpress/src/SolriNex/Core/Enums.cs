@@ -215,7 +215,8 @@ namespace DevExpress.SolriNex.Core
 	{
 		Always,
 		Weak,
-		Never
+		Never,
+		Escalation
 	}
 
 	[Browsable(false)]

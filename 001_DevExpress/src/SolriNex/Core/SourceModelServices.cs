@@ -122,7 +122,7 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
         if(members == null)
             return false;
         foreach(IMemberElement member in members) {
-            if(CodeAnalysis.DefaultValueGenerator.MemberCanBeDefault(member))
+            if(StructuralParser.CodeAnalysis.DefaultValueGenerator.MemberCanBeDefault(member))
                 return true;
         }
         return false;
@@ -1474,6 +1474,15 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
             return "";
 
         return element.GetTypeName();
+    }
+    /// <summary>
+    /// The type name of the local the identifier names where the caret is (as DeclaresLocal finds it);
+    /// empty when there is none.
+    /// </summary>
+    public string GetTypeName(string identifier) {
+        if(SolriNex.StrUtil.IsNullOrEmpty(identifier))
+            return "";
+        return GetTypeName(SolriNex.Refactoring.FindLocalDeclaration(GetActiveOrNodeBeforeCaret(), identifier));
     }
     public TextString GetStringAt(int line, int column) {
         TextDocument document = SolriNex.Documents.ActiveTextDocument;
