@@ -207,10 +207,6 @@ namespace DevExpress.SolriNex.Core
 			VsTextView.SetCaretPos(line - 1, column - 1);
 			SolriNex.NavigationMonitor.CheckNavigation();
 		}
-		public void MoveTo(int line, int column)
-		{
-			MoveTo(line, column, false);
-		}
 		public void MoveTo(SourcePoint point, bool extend)
 		{
 			MoveTo(point.Line, point.Offset, extend);
