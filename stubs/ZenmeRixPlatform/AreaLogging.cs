@@ -153,6 +153,11 @@ namespace DevExpress.SolriNex.Diagnostics.ToolWindows
             LogWriter.Write("ToolWindows", "Error", format, args);
         }
 
+        public static void SendMsg(ImageType image, string format, params object[] args)
+        {
+            LogWriter.Write("ToolWindows", image.ToString(), format, args);
+        }
+
         /// <summary>
         /// A title and its lines, one message.
         /// </summary>

@@ -18,7 +18,8 @@ namespace DevExpress.SolriNex.Common
         Confirmed,
         Search,
         Success,
-        TimerHourglass
+        TimerHourglass,
+        ToolWindow
     }
 
     public static class WarningDialog

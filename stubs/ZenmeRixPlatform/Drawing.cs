@@ -377,6 +377,26 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         {
             get { return _IsSet && _A == 0 && _R == 0 && _G == 0 && _B == 0; }
         }
+
+        public static bool operator ==(Color a, Color b)
+        {
+            return a._IsSet == b._IsSet && a._A == b._A && a._R == b._R && a._G == b._G && a._B == b._B;
+        }
+
+        public static bool operator !=(Color a, Color b)
+        {
+            return !(a == b);
+        }
+
+        public override bool Equals(object obj)
+        {
+            return obj is Color && (Color)obj == this;
+        }
+
+        public override int GetHashCode()
+        {
+            return (_A << 24) | (_R << 16) | (_G << 8) | _B;
+        }
     }
 
     public static class Colors
@@ -456,6 +476,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         void DrawLine(ColorProperty color, Point start, Point end, float transparence);
         void DrawPixel(ColorProperty color, Point point, float transparence);
         void DrawRectangle(ColorProperty fill, ColorProperty outline, ColorProperty border, float transparence, double borderWidth, Rect bounds, double cornerRadius);
+        void DrawSelectionBar(CornerDirection direction, ColorProperty color, DoubleProperty thickness, DoubleProperty offset, DoubleProperty length, PointProperty corner);
+        void DrawArrow(ColorProperty fill, ColorProperty border, double fillOpacity, double borderOpacity, PointProperty start, double sideLength, double angle);
     }
 }
 
