@@ -485,5 +485,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		XmlDocElement,
 		XmlDocString,
 		XmlDocTag,
+		Inherits,
+		Root,
+		EnumDeclaration = Enumeration,
+		UsingAlias = AliasNamespace,
 	}
 }

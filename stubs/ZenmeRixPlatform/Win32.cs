@@ -119,6 +119,17 @@ namespace DevExpress.SolriNex.Win32
             }
         }
 
+        /// <summary>Whether the Windows Forms control that owns the handle is shown (false for none).</summary>
+        public bool IsVisible
+        {
+            get
+            {
+                System.Windows.Forms.Control control = System.Windows.Forms.Control.FromHandle(_Handle);
+                return control != null && control.Visible;
+            }
+        }
+
+        public int ToInt32() { return _Handle.ToInt32(); }
         public static explicit operator HWND(IntPtr handle) { return new HWND(handle); }
         public static implicit operator IntPtr(HWND hwnd) { return hwnd._Handle; }
         public static bool operator ==(HWND a, HWND b) { return a._Handle == b._Handle; }

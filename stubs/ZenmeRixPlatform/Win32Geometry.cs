@@ -50,6 +50,11 @@ namespace DevExpress.SolriNex.Win32
             return Rectangle.FromLTRB(Left, Top, Right, Bottom);
         }
 
+        public static explicit operator Rectangle(RECT rect)
+        {
+            return rect.ToRectangle();
+        }
+
         public static explicit operator RECT(Rectangle rect)
         {
             RECT result;

@@ -67,6 +67,12 @@ namespace DevExpress.SolriNex.Core
 		[Category("SolriNex")]
 		public event DrawIconEventHandler DrawIcon;
 
+		/// <summary>Shows the hint in its sliding window.</summary>
+		public void Show()
+		{
+			SolriNex.Hints.ShowShortcutsHint(this);
+		}
+
 		internal bool HasCalcRowSizeHandlers { get { return CalcRowSize != null; } }
 		internal bool HasCalcIconSizeHandlers { get { return CalcIconSize != null; } }
 		internal bool HasDrawRowHandlers { get { return DrawRow != null; } }
