@@ -7,6 +7,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Attributes = 1,
 		Comments = 2,
 		Default = Attributes | Comments,
+		Braces = 4,
+		BeginBlock = 8,
+		EndBlock = 16,
+		SemiColon = 32,
 	}
 	/// <summary>
 	/// Settings for cloning an element: with KeepAccessSpecifierTemplate a cloned member keeps a link

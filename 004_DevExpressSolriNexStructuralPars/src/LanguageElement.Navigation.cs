@@ -94,6 +94,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return _Range;
 		}
 		/// <summary>
+		/// The range of the node with its whole block, for the block parts named; the tree keeps
+		/// no range of those parts apart from the block's.
+		/// </summary>
+		public SourceRange GetFullBlockRange(BlockElements elements) {
+			return GetFullBlockRange();
+		}
+		/// <summary>
 		/// The element's range lies in this node's range.
 		/// </summary>
 		public bool Contains(LanguageElement element) {

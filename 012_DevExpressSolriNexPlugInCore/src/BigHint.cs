@@ -560,7 +560,7 @@ namespace DevExpress.SolriNex.PlugInCore
             // again. Only the main IDE window's handle is matched.
             if (!IsHintStuck || _HintIsHidden)
                 return;
-            if (window.HWnd == SolriNex.IDE.Handle.ToInt32())
+            if ((int)window.HWnd == SolriNex.IDE.Handle.ToInt32())
                 RefreshHint(RefreshAction.TextViewMoved);
         }
         private void crEvents_WindowActivated(Window gotFocusWindow, Window lostFocusWindow)

@@ -25,6 +25,11 @@ namespace DevExpress.SolriNex.Core
 			get { return _Selection.ActivePoint; }
 		}
 
+		public TextPoint TopPoint
+		{
+			get { return _Selection.TopPoint; }
+		}
+
 		public void MoveToPoint(TextPoint point)
 		{
 			MoveToPoint(point, false);
