@@ -9,3 +9,4 @@ namespace DevExpress.ZenmeRix.Controls.Rendering { }
 namespace DevExpress.ZenmeRix.Controls.Utils.UserHints { }
 namespace DevExpress.ZenmeRix.Controls.XtraPopup { }
 namespace DevExpress.ZenmeRix.Platform.Drawing.Geometry { }
+namespace DevExpress.ZenmeRix.Parser { }
