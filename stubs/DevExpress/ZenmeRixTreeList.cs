@@ -463,7 +463,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
         public bool ShowColumns { get; set; } = true;
     }
 
-    public class TreeList : Control
+    public class TreeList : Control, System.ComponentModel.ISupportInitialize
     {
         const int Indent = 16;
         const int IndicatorWidth = 12;
@@ -598,6 +598,17 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList
         {
             if (_UpdateCount > 0 && --_UpdateCount == 0)
                 LayoutChanged();
+        }
+
+        /// <summary>Set-up by a designer: drawn once it ends.</summary>
+        public void BeginInit()
+        {
+            BeginUpdate();
+        }
+
+        public void EndInit()
+        {
+            EndUpdate();
         }
 
         /// <summary>A load of nodes: the tree is drawn again when the outermost load ends.</summary>
