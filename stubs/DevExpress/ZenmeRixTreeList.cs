@@ -250,8 +250,9 @@ namespace DevExpress.ZenmeRix.Controls.XtraTreeList.ViewInfo
             foreach (TreeListNode node in TreeList.GetVisibleNodes().Skip(TreeList.TopVisibleNodeIndex))
             {
                 if (y >= client.Bottom) break;
-                RowsInfo.Rows.Add(TreeList.CalcRow(node, new Rectangle(client.X, y, ViewRects.ColumnTotalWidth, TreeList.GetNodeHeight(node))));
-                y += TreeList.GetNodeHeight(node);
+                int height = TreeList.GetNodeHeight(node);
+                RowsInfo.Rows.Add(TreeList.CalcRow(node, new Rectangle(client.X, y, ViewRects.ColumnTotalWidth, height)));
+                y += height;
             }
             EmptyArea = Rectangle.FromLTRB(client.X, Math.Min(y, client.Bottom), client.Right, client.Bottom);
             IsValid = true;
