@@ -15,6 +15,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
     {
         private readonly double _Value;
 
+        public static readonly Coordinate Zero = new Coordinate(0);
+
         public Coordinate(double value)
         {
             _Value = value;
@@ -185,6 +187,7 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
     public struct Rect
     {
         public static readonly Rect Empty = new Rect(0, 0, 0, 0);
+        public static readonly Rect Zero = new Rect(0, 0, 0, 0);
 
         private Coordinate _X;
         private Coordinate _Y;
@@ -288,6 +291,8 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public Coordinate Bottom { get { return _Y + _Height; } }
         public Point Location { get { return new Point(_X, _Y); } }
         public Point BottomRight { get { return new Point(Right, Bottom); } }
+        public Point TopLeft { get { return new Point(Left, Top); } }
+        public Point BottomLeft { get { return new Point(Left, Bottom); } }
         public Size Size { get { return new Size(_Width, _Height); } }
 
         public bool IsEmpty
@@ -330,6 +335,11 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
             return new Color((byte)a, (byte)r, (byte)g, (byte)b, true);
         }
 
+        public static Color FromArgb(int r, int g, int b)
+        {
+            return FromArgb(255, r, g, b);
+        }
+
         /// <summary>The color with another alpha.</summary>
         public static Color FromArgb(int a, Color color)
         {
@@ -367,6 +377,26 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         {
             get { return _IsSet && _A == 0 && _R == 0 && _G == 0 && _B == 0; }
         }
+
+        public static bool operator ==(Color a, Color b)
+        {
+            return a._IsSet == b._IsSet && a._A == b._A && a._R == b._R && a._G == b._G && a._B == b._B;
+        }
+
+        public static bool operator !=(Color a, Color b)
+        {
+            return !(a == b);
+        }
+
+        public override bool Equals(object obj)
+        {
+            return obj is Color && (Color)obj == this;
+        }
+
+        public override int GetHashCode()
+        {
+            return (_A << 24) | (_R << 16) | (_G << 8) | _B;
+        }
     }
 
     public static class Colors
@@ -375,6 +405,11 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         public static readonly Color White = Color.White;
         public static readonly Color Gray = Color.Gray;
         public static readonly Color Red = Color.Red;
+        public static readonly Color Blue = Color.Blue;
+        public static readonly Color Transparent = Color.Transparent;
+        public static readonly Color SteelBlue = Color.FromArgb(70, 130, 180);
+        public static readonly Color DodgerBlue = Color.FromArgb(30, 144, 255);
+        public static readonly Color AliceBlue = Color.FromArgb(240, 248, 255);
     }
 
     /// <summary>
@@ -435,6 +470,14 @@ namespace DevExpress.ZenmeRix.Platform.Drawing
         void DrawBezierLine(ColorProperty color, IEnumerable<Point> points, double width);
         void DrawRectangle(Color fill, Color outline, Rect bounds);
         void DrawString(string text, string fontName, float fontSize, Color color, Point location);
+        void DrawBezierLineWithArrowCap(ColorProperty color, IEnumerable<Point> points);
+        void DrawPolygon(ColorProperty fill, ColorProperty outline, IEnumerable<Point> points);
+        void DrawPolygon(ColorProperty fill, ColorProperty outline, double outlineWidth, IEnumerable<Point> points);
+        void DrawLine(ColorProperty color, Point start, Point end, float transparence);
+        void DrawPixel(ColorProperty color, Point point, float transparence);
+        void DrawRectangle(ColorProperty fill, ColorProperty outline, ColorProperty border, float transparence, double borderWidth, Rect bounds, double cornerRadius);
+        void DrawSelectionBar(CornerDirection direction, ColorProperty color, DoubleProperty thickness, DoubleProperty offset, DoubleProperty length, PointProperty corner);
+        void DrawArrow(ColorProperty fill, ColorProperty border, double fillOpacity, double borderOpacity, PointProperty start, double sideLength, double angle);
     }
 }
 

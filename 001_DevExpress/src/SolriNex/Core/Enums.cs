@@ -115,14 +115,22 @@ namespace DevExpress.SolriNex.Core
 		Assembly,
 		FamilyOrAssembly,
 		Public,
-		MatchParentScope
+		MatchParentScope,
+		Unknown,
+		Protected = Family,
+		Internal = Assembly,
+		Friend = Assembly,
+		ProtectedInternal = FamilyOrAssembly,
+		ProtectedFriend = FamilyOrAssembly,
+		MatchExpansionScope = MatchParentScope
 	}
 
 	public enum MetricGoal
 	{
 		Types,
 		Members,
-		Default
+		Default,
+		LowestValue
 	}
 
 	[Obsolete("Use types in DevExpress.SolriNex.Menus.ControlType")]
