@@ -2363,7 +2363,7 @@ Public Class HwpRevisedLawPlan
                 If (UtilString.isMatches(chk_text_para, begin_idx, chk_pos)) Then
                     m_cont_para_beg = cur_para
                     todo_end_check = True
-                    begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.NAME)
+                    begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.Title_Law)
                 Else
 
                     ' In 국회안 and 정부안 layouts, reaching a 제안이유 or 주요내용 heading (spaces ignored)
@@ -2376,7 +2376,7 @@ Public Class HwpRevisedLawPlan
                     ' A paragraph with the same kind of index as the heading closes the range. If
                     ' it is the heading paragraph itself, the range is that single paragraph.
                     If (begin_code IsNot Nothing) Then
-                        Dim chk_code As LawPart = IndexParser.PARSE_ITEM_CONT(chk_text_para.Trim, LawPartType.NAME)
+                        Dim chk_code As LawPart = IndexParser.PARSE_ITEM_CONT(chk_text_para.Trim, LawPartType.Title_Law)
                         If (begin_code.m_ctxt_type = chk_code.m_ctxt_type) Then
                             If (begin_code.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode) OrElse ((chk_code.m_ctxt_type = LawCommonCd.ContextType.IndexCode) AndAlso (chk_code.m_indx_type = begin_code.m_indx_type)) Then
                                 If (m_cont_para_beg = cur_para) Then
@@ -2424,7 +2424,7 @@ Public Class HwpRevisedLawPlan
                     (prev_text.Trim.Length > 0) AndAlso
                     (prev_text.IndexOf("일부개정") >= 0) Then
 
-                    Dim prev_code As LawPart = IndexParser.PARSE_ITEM_CONT(prev_text, LawPartType.NAME)
+                    Dim prev_code As LawPart = IndexParser.PARSE_ITEM_CONT(prev_text, LawPartType.Title_Law)
                     If (prev_code.m_ctxt_type <> LawCommonCd.ContextType.IndexCode) Then
                         m_cont_para_end = m_cont_para_end - 1
                     End If
@@ -2496,7 +2496,7 @@ Public Class HwpRevisedLawPlan
                         If (ansi_chk) Then
                             m_cont_para_beg = cur_para
                             todo_end_check = True
-                            begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.NAME)
+                            begin_code = IndexParser.PARSE_ITEM_CONT(chk_text_para, LawPartType.Title_Law)
                         ElseIf (cur_para > 1) AndAlso ((docContentsType = RevionPlanContextType.TITLE) Or (docContentsType = RevionPlanContextType.목차) Or (docContentsType = RevionPlanContextType.법안제목_시행일자_개정명) Or (docContentsType = RevionPlanContextType.BODY)) AndAlso (chk_text_para.Trim.EndsWith("안")) AndAlso (m_doc_name.Trim.Length > 0) Then
 
                             ' Handles a title wrapped over several paragraphs. Up to six earlier
@@ -2523,7 +2523,7 @@ Public Class HwpRevisedLawPlan
                                     If (ver_find_txt.IndexOf(doc_name_text) = 0) Then
                                         m_cont_para_beg = cur_para
                                         todo_end_check = True
-                                        begin_code = IndexParser.PARSE_ITEM_CONT(law_name_ver, LawPartType.NAME)
+                                        begin_code = IndexParser.PARSE_ITEM_CONT(law_name_ver, LawPartType.Title_Law)
                                         Exit While
                                     End If
                                 End If

@@ -2033,6 +2033,7 @@ Public Enum LawPartType
     [INDEX_BOBY_CONT] = HA
     [m_label_mok_hangul] = 274
     [m_label_mok_dot] = 275
+    [Title_Law] = NULL
 End Enum
 
 ''' <summary>

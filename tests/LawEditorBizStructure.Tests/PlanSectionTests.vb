@@ -1,0 +1,28 @@
+''' <summary>
+''' The sections of a draft plan (법령안) as HwpRevisedLawPlan reads them: the gazette text
+''' (관보게재문) takes the amendment from the plan's law-text section.
+''' </summary>
+Public Class PlanSectionTests
+    Inherits KoreanCulture
+
+    <Fact>
+    Public Sub ASectionRunsToTheNextHeadingOfItsKindAndTheLawTextFromItsNumberLineToTheAddenda()
+        ' A cover page (40 paragraphs of the stand-in's layout), the reason and main content, then
+        ' the law text from its number line.
+        Dim cover As New List(Of String) From {"도로법 일부개정법률안"}
+        cover.AddRange(Enumerable.Repeat("", 39))
+        Dim plan As String = HwpData(cover.Concat({"1. 제안이유", "도로의 뜻을 고치려는 것임.", "2. 주요내용", "가. 도로의 뜻을 고침.",
+                                                   "법률 제   호", "도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.",
+                                                   "제2조제1항 중 ""길""을 ""통로""로 한다.", "부칙", "이 법은 공포한 날부터 시행한다."}).ToArray())
+        Dim reader As New HwpRevisedLawPlan(LawContentPlanType.PlanTypeGov, Title, LawTopType.Law, LawType.ACT, "", LawRevType.PARTREVISION, "")
+
+        Assert.Equal("도로의 뜻을 고치려는 것임.", reader.getContentsText(plan, RevionPlanContextType.제안이유))
+
+        Using body As New LEHwpEdit
+            body.UtilHwp.SetData(reader.getContentsData(plan, RevionPlanContextType.HwpText_CommandEnt, 11, True), False)
+            Assert.Equal({"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제2조제1항 중 ""길""을 ""통로""로 한다."},
+                         body.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+        End Using
+    End Sub
+
+End Class
