@@ -64,7 +64,7 @@ Public Class ErrorDetector
             Else
                 ' With AUTO, any revision type other than NORMAL_REV becomes ALL. In the body
                 ' view, ALL ends in the final Else below without any check.
-                If (inLawWorkDetType = LawWorkDetType.AUTO) And revCoreData.m_rev_type <> LawRevType.REVISION Then
+                If (inLawWorkDetType = LawWorkDetType.AUTO) And revCoreData.m_rev_type <> LawRevType.NORMAL_REV Then
                     inLawWorkDetType = LawWorkDetType.ALL
                 End If
             End If
@@ -688,7 +688,7 @@ Public Class ErrorDetector
                         If pLaw.m_item_mno = prevAdiIndx.m_item_mno _
                         And (prevAdiIndx.m_item_sno > 0 Or pLaw.m_item_sno > 2) _
                         And (pLaw.m_item_sno > (prevAdiIndx.m_item_sno + 1)) _
-                        And revisionType = LawRevType.REVISION Then
+                        And revisionType = LawRevType.NORMAL_REV Then
 
                             errorData = New ErrorCollectData()
                             errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
@@ -986,7 +986,7 @@ Public Class ErrorDetector
                     ' view set to ASSEMBLY, three things are errors: branch numbers under a
                     ' new or fully revised ancestor, a 삭제 text, and any remaining diff
                     ' properties.
-                    If Not revisionType = LawRevType.REVISION Then
+                    If Not revisionType = LawRevType.NORMAL_REV Then
                         If pLaw.m_item_sno > 0 Then
 
                             If Not p_parent_trash Is Nothing OrElse Not parentTrash Is Nothing Then
@@ -1172,7 +1172,7 @@ Public Class ErrorDetector
 
                 ' In NORMAL_REV revisions, the part that follows a sibling with branch 1 is
                 ' reported.
-                If Not prevAdiIndx Is Nothing AndAlso (prevAdiIndx.m_item_sno = 1) AndAlso revisionType = LawRevType.REVISION Then
+                If Not prevAdiIndx Is Nothing AndAlso (prevAdiIndx.m_item_sno = 1) AndAlso revisionType = LawRevType.NORMAL_REV Then
                     errorData = New ErrorCollectData()
                     errorData.errorType = IndexErrorType.INDEX_ORDER
                     errorData.LawData = pLaw
@@ -1216,7 +1216,7 @@ Public Class ErrorDetector
                     If pLaw.m_item_mno = prevAdiIndx.m_item_mno _
                     And (prevAdiIndx.m_item_sno > 0) _
                     And (pLaw.m_item_sno > (prevAdiIndx.m_item_sno + 1)) _
-                    And revisionType = LawRevType.REVISION Then
+                    And revisionType = LawRevType.NORMAL_REV Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK
 
@@ -1404,7 +1404,7 @@ Public Class ErrorDetector
 
                 ' In this variant, any branch number is an error in non-normal revisions,
                 ' whatever the ancestors are.
-                If Not revisionType = LawRevType.REVISION Then
+                If Not revisionType = LawRevType.NORMAL_REV Then
                     If pLaw.m_item_sno > 0 Then
                         errorData = New ErrorCollectData()
                         errorData.WorkDocumentDetType = LawWorkDetType.ERROR_CHECK

@@ -1506,7 +1506,6 @@ Public Enum LawRevType
     [ALLNEW]
     [ARCHIV]
     [ASSEMBLY]
-    [AllAdd]
     [CANCELLATION]
     [CHAPPEND]
     [CMT_BOMUN]
@@ -1574,17 +1573,18 @@ Public Enum LawRevType
     [Legislation] = ENACTMENT
     [SHINKI] = ENACTMENT
     [New_Act] = ENACTMENT
-    [REV] = REVISION
-    [개정문] = REVISION
+    [REV] = PARTREVISION
+    [개정문] = PARTREVISION
     [PARTAMENDMENT] = PARTREVISION
     [PARTIAL_REVISION] = PARTREVISION
     [PART_REV] = PARTREVISION
-    [PartRev] = ALLREVISION
+    [PartRev] = PARTREVISION
     [REV_PART] = PARTREVISION
     [Revised_Partial] = PARTREVISION
     [일부개정] = PARTREVISION
+    [NORMAL_REV] = PARTREVISION
     [ALLAMEND] = ALLREVISION
-    [AllRev] = REVISION
+    [AllRev] = ALLREVISION
     [CompleteRev] = REPEALED
     [GeneralRevise] = ALLREVISION
     [REV_ALL] = ALLREVISION
@@ -1598,6 +1598,7 @@ Public Enum LawRevType
     [HAISHI] = REPEALED
     [Repeal_Act] = REPEALED
     [폐지] = REPEALED
+    [AllAdd] = REPEALED
     [일괄처리] = BATCHREVISION
     [폐지제정] = PARTREPEALEENACTMENT
     [None] = PARTREPEALEENACTMENT

@@ -6,7 +6,7 @@ Public Class OrderCheckTests
 
     Private Shared Function Detect(ByVal ParamArray lines As String()) As List(Of ErrorCollectData)
         Dim core As New RevCoreData()
-        core.m_rev_type = LawRevType.REVISION
+        core.m_rev_type = LawRevType.PARTREVISION
         ParseBody(core, LawWorkDetType.OriginalJoMun, lines)
         Dim detector As New ErrorDetector()
         detector.detect(core, Nothing, False, LawWorkDetType.OriginalJoMun, False)
@@ -31,7 +31,7 @@ Public Class OrderCheckTests
         ' As 조문번호 순서검사 runs it: the rows go to the draft's error list, where the order check
         ' and the error panel's 번호검사 pick the Order rows.
         Dim core As New RevCoreData()
-        core.m_rev_type = LawRevType.REVISION
+        core.m_rev_type = LawRevType.PARTREVISION
         ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo3, "제2조(정의) 이 법에서 쓰는 용어의 뜻은 다음과 같다.")
         Dim law As New View.LawViewMainLawData()
         Call New ErrorDetector().detect(core, law, False, LawWorkDetType.OriginalJoMun, True)

@@ -17,7 +17,7 @@ Public Class AnalyzerJobTests
     Private Shared Function NewProcess(ByVal type As LawAnalyzerType, ByVal view As LawViewType, Optional ByVal workDet As LawWorkDetType = LawWorkDetType.NOT_SET) As ProcessBase
         Dim list As New LawViewMainList
         Dim law As LawViewMainLawData = list.LawViewMainLawDataList
-        law.LawRevType = LawRevType.REVISION
+        law.LawRevType = LawRevType.PARTREVISION
         law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Return ProcessFactory.AnalyzerUtilCreate(type, list, law, view, workDet)
     End Function
@@ -59,7 +59,7 @@ Public Class AnalyzerJobTests
         ' The revision text is written under the law's title.
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-            Assert.StartsWith("도로법 개정법률안", edit.UtilHwp.GetText().Trim())
+            Assert.StartsWith("도로법 일부개정법률안", edit.UtilHwp.GetText().Trim())
         End Using
     End Sub
 

@@ -13,7 +13,7 @@ Public Class RunTests
         Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) ""도로""란 차도를 말한다."}
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
         Dim data As LawViewMainLawData = list.LawViewMainLawDataList
-        data.LawRevType = LawRevType.REVISION
+        data.LawRevType = LawRevType.PARTREVISION
         data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Assert.Equal(LawMainDataWorkType.MainData, list.LawMainDataType)
 
@@ -24,7 +24,7 @@ Public Class RunTests
 
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-            Assert.StartsWith("도로법 개정법률안", edit.UtilHwp.GetText())
+            Assert.StartsWith("도로법 일부개정법률안", edit.UtilHwp.GetText())
             ' The changed article's sentence follows the title: the current text is compared, not the former 개정문.
             Assert.Contains("제2조 중 " & ChrW(&H201C) & "차도를", edit.UtilHwp.GetText())
         End Using

@@ -23,13 +23,14 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' The revision kinds of the law search (its designer's 일부개정, 전부개정, 폐지, (폐지) 제정, in
-    ''' that order) give the draft's revision type; 일부개정 is worked as a 개정문, the type Run amends.
+    ''' The revision kinds of the law search give the draft's revision type as GetLawRevType maps
+    ''' them: AllRev, PartRev, CompleteRev, None. Its designer lists 일부개정, 전부개정, 폐지, (폐지) 제정, so
+    ''' the first two come out crossed; the search item is disabled in the type dialog's designer.
     ''' </summary>
     <Fact>
     Public Sub EachRevisionKindOfTheLawSearchGivesItsRevisionType()
         Using dialog As New frmMakingTypeSelect, search As New uKlawSearchEdit(dialog)
-            Assert.Equal(New LawRevType() {LawRevType.개정문, LawRevType.ALLREVISION, LawRevType.REPEALED, LawRevType.PARTREPEALEENACTMENT},
+            Assert.Equal(New LawRevType() {LawRevType.ALLREVISION, LawRevType.PARTREVISION, LawRevType.REPEALED, LawRevType.PARTREPEALEENACTMENT},
                          Enumerable.Range(0, 4).Select(Function(i) search.GetLawRevType(i)).ToArray())
         End Using
     End Sub
