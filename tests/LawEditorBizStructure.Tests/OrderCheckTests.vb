@@ -46,4 +46,17 @@ Public Class OrderCheckTests
         Assert.Empty(Detect(Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3))
     End Sub
 
+    <Fact>
+    Public Sub TheCheckOnOpeningRunsForAPartialRevisionOnly()
+        ' AUTO, as a draft is opened: a 일부개정 draft (NORMAL_REV) gets its current text checked, a 전부개정 one none.
+        For Each revType As LawRevType In {LawRevType.PARTREVISION, LawRevType.ALLREVISION}
+            Dim core As New RevCoreData()
+            core.m_rev_type = revType
+            ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo3)
+            Dim detector As New ErrorDetector()
+            detector.detect(core, Nothing, False, LawWorkDetType.AUTO, False)
+            Assert.Equal(If(revType = LawRevType.PARTREVISION, {"제2조가 누락되었습니다."}, {}), detector.errorDataList.Select(Function(e) e.errorDesc))
+        Next
+    End Sub
+
 End Class
