@@ -6,7 +6,7 @@ Public Class OrderCheckTests
 
     Private Shared Function Detect(ByVal ParamArray lines As String()) As List(Of ErrorCollectData)
         Dim core As New RevCoreData()
-        core.m_rev_type = LawRevType.REVISION
+        core.m_rev_type = LawRevType.PARTREVISION
         ParseBody(core, LawWorkDetType.OriginalJoMun, lines)
         Dim detector As New ErrorDetector()
         detector.detect(core, Nothing, False, LawWorkDetType.OriginalJoMun, False)
@@ -31,7 +31,7 @@ Public Class OrderCheckTests
         ' As 조문번호 순서검사 runs it: the rows go to the draft's error list, where the order check
         ' and the error panel's 번호검사 pick the Order rows.
         Dim core As New RevCoreData()
-        core.m_rev_type = LawRevType.REVISION
+        core.m_rev_type = LawRevType.PARTREVISION
         ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo3, "제2조(정의) 이 법에서 쓰는 용어의 뜻은 다음과 같다.")
         Dim law As New View.LawViewMainLawData()
         Call New ErrorDetector().detect(core, law, False, LawWorkDetType.OriginalJoMun, True)
@@ -44,6 +44,19 @@ Public Class OrderCheckTests
     <Fact>
     Public Sub NumbersInOrderGiveNoError()
         Assert.Empty(Detect(Title, Jo1, Jo2, Ho1, Ho2, Hang2, Jo3))
+    End Sub
+
+    <Fact>
+    Public Sub TheCheckOnOpeningRunsForAPartialRevisionOnly()
+        ' AUTO, as a draft is opened: a 일부개정 draft (NORMAL_REV) gets its current text checked, a 전부개정 one none.
+        For Each revType As LawRevType In {LawRevType.PARTREVISION, LawRevType.ALLREVISION}
+            Dim core As New RevCoreData()
+            core.m_rev_type = revType
+            ParseBody(core, LawWorkDetType.OriginalJoMun, Title, Jo1, Jo3)
+            Dim detector As New ErrorDetector()
+            detector.detect(core, Nothing, False, LawWorkDetType.AUTO, False)
+            Assert.Equal(If(revType = LawRevType.PARTREVISION, {"제2조가 누락되었습니다."}, {}), detector.errorDataList.Select(Function(e) e.errorDesc))
+        Next
     End Sub
 
 End Class
