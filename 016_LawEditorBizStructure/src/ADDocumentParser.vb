@@ -350,6 +350,9 @@ Public Class ADDocumentParser : Inherits DocumentParser
                             If article Is Nothing Then
                                 Continue While
                             End If
+                            ' Unnumbered text right after a 부칙 heading is that 부칙's text, not the document's title
+                            ' that NEW_CTXT_ITEM takes a line with no item before it for.
+                            If lawObject Is Nothing Then article.m_cont_type = LawCommonCd.NoSymbolType.Contents
 
                             '인덱스 : 번호 있는 항목
                             If (article.m_indx_type = LawPartType.NULL) AndAlso nText.Trim.EndsWith("생략") AndAlso UtilString.hasMatches(nText, PatternDefined.PTTN_CTXT_INDX_CONJECTION) Then

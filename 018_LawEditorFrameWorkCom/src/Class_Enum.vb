@@ -460,7 +460,7 @@ Public Enum LawWorkDetType
 	[DOC_ORIGIN_MODIFY] = ModifiedJoMun
 	[DOC_PROMULGATION] = LawContentPlan
 	[DOC_RAW_DATA] = OriginalJoMun
-	[Dae] = ModifiedJoMun
+	[Dae] = OriginalJoMun
 	[Default] = ModifiedJoMun
 	[ERROR_CHECK] = ModifiedJoMun
 	[Edit] = ModifiedJoMun
@@ -505,7 +505,7 @@ Public Enum LawWorkDetType
 	[LawModify] = ModifiedJoMun
 	[LawPureMiyong] = OriginalJoMun
 	[LawTotal] = ModifiedJoMun
-	[ListOrgHonbun] = OriginalJoMun
+	[ListOrgHonbun] = CompareTable
 	[M] = ModifiedJoMun
 	[MODIFIED] = ModifiedJoMun
 	[MODIFIEDMODE] = ModifiedJoMun
@@ -913,7 +913,7 @@ Public Enum LawViewType
 	[OldLaw] = BODY
 	[OldNewCompare] = BODY
 	[One] = BODY
-	[OriginalView] = BODY
+	[OriginalView] = AD
 	[PGALLVIEW_PG] = BODY
 	[Plan] = BODY
 	[PresentDB] = BODY

@@ -43,14 +43,14 @@ Public Class ADProcess
             ' 新旧構造本体
             Dim work_type As LawWorkDetType = LawWorkDetType.VersionOrg
             Dim work_parse_ori As DocumentParser
-            work_parse_ori = CType(AzData.revCoreData.getDocumentParser(work_type, LawViewType.Base, True), DocumentParser)
+            work_parse_ori = CType(AzData.revCoreData.getDocumentParser(work_type, LawViewType.AD, True), DocumentParser)
             ' The original version uses the current data for both arguments. The new version below
             ' pairs the current data with the revised data.
             work_parse_ori.toObject(AzData.HwpCurHwpData, AzData.HwpCurHwpData)
 
             work_type = LawWorkDetType.VersionNew
             Dim work_parse_new As DocumentParser
-            work_parse_new = CType(AzData.revCoreData.getDocumentParser(work_type, LawViewType.Base, True), DocumentParser)
+            work_parse_new = CType(AzData.revCoreData.getDocumentParser(work_type, LawViewType.AD, True), DocumentParser)
             work_parse_new.toObject(AzData.HwpCurHwpData, AzData.HwpRevHwpData)
 
         Catch ex As Threading.ThreadAbortException

@@ -194,20 +194,27 @@ Public Class RunTests
     <Fact>
     Public Sub RunOnTheAddendumViewHandsTheSentencesToTheAddendumOfTheirPublicationNumber()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
-        Dim core As New RevCoreData()
-        core.m_view_type = LawViewType.AD
-        core.m_doc_name = "도로법"
-        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.AD, False).toObject(
-            HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다."}),
-            HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포 후 6개월이 경과한 날부터 시행한다."}))
-        Call New RevisionAnalyzer().analyzeDiff(core)
+        Dim compareAddenda As Func(Of String, String, RevCoreData) =
+            Function(current, amended)
+                Dim core As New RevCoreData()
+                core.m_view_type = LawViewType.AD
+                core.m_doc_name = "도로법"
+                core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.AD, False).toObject(
+                    HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", current}), HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", amended}))
+                Call New RevisionAnalyzer().analyzeDiff(core)
+                Return core
+            End Function
+        Dim adSentences = Function(core As RevCoreData) core.m_ad_docs.Single().m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim())
+        Dim articled As RevCoreData = compareAddenda("제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제1조(시행일) 이 법은 공포 후 6개월이 경과한 날부터 시행한다.")
 
         ' Each sentence is headed by the 부칙 it amends.
-        Assert.Equal({"법률 제1234호 도로법 부칙 제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
-                     core.m_ad_docs.Single().m_rev_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim()))
+        Assert.Equal({"법률 제1234호 도로법 부칙 제1조 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."}, adSentences(articled))
         ' The table lists the 부칙's heading and its changed article once each.
-        Assert.Equal(2, Rows(core).Count)
-        Assert.Single(Rows(core), Function(r) r.StartsWith("제1조(시행일)"))
+        Assert.Equal(2, Rows(articled).Count)
+        Assert.Single(Rows(articled), Function(r) r.StartsWith("제1조(시행일)"))
+        ' A 부칙 of a single sentence is named by its heading alone: that sentence is its text, not a title (제목).
+        Assert.Equal({"법률 제1234호 도로법 부칙 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
+                     adSentences(compareAddenda("이 법은 공포한 날부터 시행한다.", "이 법은 공포 후 6개월이 경과한 날부터 시행한다.")))
     End Sub
 
 End Class

@@ -28,6 +28,15 @@ Public Class RunTests
             ' The changed article's sentence follows the title: the current text is compared, not the former 개정문.
             Assert.Contains("제2조 중 " & ChrW(&H201C) & "차도를", edit.UtilHwp.GetText())
         End Using
+
+        ' On the 부칙 view, Run compares that view's own panes (현행, 개정) and heads the sentence by the 부칙 it amends.
+        data.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, HwpDoc.Data("부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포 후 6개월이 경과한 날부터 시행한다."), "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        data.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpDoc.Data("부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포한 날부터 시행한다.")
+        ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.AD, LawWorkDetType.NOT_SET).AnalyzerExec()
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+            Assert.Contains("법률 제1234호 도로법 부칙 중 " & ChrW(&H201C) & "공포한", edit.UtilHwp.GetText())
+        End Using
     End Sub
 
 End Class

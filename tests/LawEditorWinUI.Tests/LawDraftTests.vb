@@ -78,6 +78,29 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' The 부칙 split off a law loaded from the PC (법령안 작성 hands it to BasicADContent) is the 부칙 view's
+    ''' 현행 text; its 개정 text is that 부칙 followed by the base of the new 부칙.
+    ''' </summary>
+    <Fact>
+    Public Sub TheAddendumSplitOffALoadedLawIsTheCurrentTextOfTheAddendumView()
+        Dim list As New LawViewMainList
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+            edit.UtilHwp.InsertText("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
+            LawUtilCom.BasicADContent(list, edit.UtilHwp.GetData())
+
+            Dim addendum As LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+            Dim shown = Function(kind As LawWorkDetType) As String
+                            edit.UtilHwp.SetData(addendum.LawViewHwpData(kind).HwpData)
+                            Return edit.UtilHwp.GetText(False).Trim()
+                        End Function
+            Assert.Equal("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.", shown(LawWorkDetType.OriginalJoMun))
+            Assert.StartsWith("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.", shown(LawWorkDetType.ModifiedJoMun))
+            Assert.Contains(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, shown(LawWorkDetType.ModifiedJoMun))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 공포법령 작성 (ModeChange) on a law draft reloads the start draft as the PG work, so the ribbon
     ''' shows the PG groups (분석, 업데이트, 공포정보 ...) in place of the law ones.
     ''' </summary>
