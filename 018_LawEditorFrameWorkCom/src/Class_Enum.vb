@@ -558,7 +558,7 @@ Public Enum LawWorkDetType
 	[REVISION_LAW] = ModifiedJoMun
 	[REV_CMD] = RevisionCommand
 	[REV_CONT] = RevisionCommand
-	[REV_ORI] = OriginalJoMun
+	[REV_ORI] = ModifiedJoMun
 	[RevContLaw] = RevisionCommand
 	[RevCurrent] = OriginalJoMun
 	[RevEtc] = ModifiedJoMun

@@ -25,12 +25,23 @@ Public Class AnalyzerJobTests
     <Fact>
     Public Sub NewLawOpens()
         Dim process As ProcessBase = NewProcess(LawAnalyzerType.FILE_NEW, LawViewType.BODY)
-        process.AzData.HwpCurHwpData = HwpDoc.Data(Law)
+        ' A law loaded from the PC keeps its 부칙 in the text handed in.
+        process.AzData.HwpCurHwpData = HwpDoc.Data(Law.Concat({"부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포한 날부터 시행한다."}).ToArray())
         process.AzData.HwpRevHwpData = process.AzData.HwpCurHwpData
         process.AnalyzerExec()
 
         ' The structure read from the text gives the list of articles and their items.
         Assert.Equal({"제1조 목적", "제2조 정의", "  1.", "  2."}, process.AzLVML.LawViewLawJoMunList.Select(Function(i) If(i.HwpIdxDepts = 1, i.Text, i.Text.Substring(0, 4))).ToArray())
+        ' The body's 현행 and 개정 panes both show the law as read, without the 부칙 (the 부칙 view's).
+        Using edit As New LEHwpEdit
+            Dim pane = Function(kind As LawWorkDetType) As String
+                           edit.UtilHwp.SetData(process.AzLVML.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(kind).HwpData)
+                           Return edit.UtilHwp.GetText().Trim()
+                       End Function
+            Assert.StartsWith("도로법", pane(LawWorkDetType.ModifiedJoMun))
+            Assert.DoesNotContain("부칙", pane(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal(pane(LawWorkDetType.OriginalJoMun), pane(LawWorkDetType.ModifiedJoMun))
+        End Using
     End Sub
 
     <Fact>
