@@ -458,8 +458,10 @@ Public Class HWPADDocParser
 								Exit For
 							Else
 								If indx_parts(int_p_iter).m_child_list.Count > 0 Then
-									int_p_iter += 1
+									' The whole line is written for the part it matched: an article's own text is its child,
+									' not a next part, so the article may be the last part of the list.
 									addContents(lawContents, prev_ctxt_stl_type, indx_parts(int_p_iter))
+									int_p_iter += 1
 
 									For kii = int_p_iter + 1 To indx_parts.Count - 1
 										updateHwpData(indx_parts(kii), prev_ctxt_stl_type)

@@ -78,24 +78,27 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' The 부칙 split off a law loaded from the PC (법령안 작성 hands it to BasicADContent) is the 부칙 view's
-    ''' 현행 text; its 개정 text is that 부칙 followed by the base of the new 부칙.
+    ''' The 부칙 split off a law loaded from the PC (uLoadPcEdit styles the 부칙 block, 법령안 작성 hands it to
+    ''' BasicADContent) is the 부칙 view's 현행 text, its articles included; its 개정 text is that 부칙 followed
+    ''' by the base of the new 부칙.
     ''' </summary>
     <Fact>
     Public Sub TheAddendumSplitOffALoadedLawIsTheCurrentTextOfTheAddendumView()
         Dim list As New LawViewMainList
         list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim addendum As String = "부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제2조(경과조치) 종전의 도로는 이 법에 따른 도로로 본다."
         Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-            edit.UtilHwp.InsertText("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
-            LawUtilCom.BasicADContent(list, edit.UtilHwp.GetData())
+            edit.UtilHwp.InsertText(addendum)
+            Dim styler As New LawEditor.Biz.Structure.StyleLawADImpl(list, LawViewType.AD, LawWorkDetType.LINE, OutDocumentType.HWP)
+            LawUtilCom.BasicADContent(list, CType(styler, LawEditor.Biz.Structure.IDocumentStyle).onStyleHwp(edit.UtilHwp.GetData(), LawWorkDetType.LINE))
 
-            Dim addendum As LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+            Dim view As LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
             Dim shown = Function(kind As LawWorkDetType) As String
-                            edit.UtilHwp.SetData(addendum.LawViewHwpData(kind).HwpData)
+                            edit.UtilHwp.SetData(view.LawViewHwpData(kind).HwpData)
                             Return edit.UtilHwp.GetText(False).Trim()
                         End Function
-            Assert.Equal("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.", shown(LawWorkDetType.OriginalJoMun))
-            Assert.StartsWith("부칙 <법률 제1234호, 2020. 1. 1.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.", shown(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal(addendum, shown(LawWorkDetType.OriginalJoMun))
+            Assert.StartsWith(addendum, shown(LawWorkDetType.ModifiedJoMun))
             Assert.Contains(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE, shown(LawWorkDetType.ModifiedJoMun))
         End Using
     End Sub
