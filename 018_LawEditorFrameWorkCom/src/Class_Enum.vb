@@ -112,8 +112,6 @@ Public Enum LawMainDataWorkType
 	[WorkTypeOLD]
 	[Work_Temp]
 	[Write]
-	[lawTitle]
-	[modifyContent]
 	[subsid]
 	[기본]
 	[법령초기배치]
@@ -144,6 +142,8 @@ Public Enum LawMainDataWorkType
 	[현장설명] = PG
 	[Revision_Sub_Prof] = PG
 	[ReviseEdit] = PG
+	[lawTitle] = PG
+	[modifyContent] = PG
 End Enum
 
 Public Enum LawTopType
@@ -477,7 +477,7 @@ Public Enum LawWorkDetType
 	[HOKA_COMMNET] = ModifiedJoMun
 	[Head] = LawContentPlan
 	[HeiseiKaiseiBefor] = OriginalJoMun
-	[History] = ModifiedJoMun
+	[History] = RevisionCommand
 	[HistoryPre] = ModifiedJoMun
 	[Hwp] = ModifiedJoMun
 	[HwpData] = ModifiedJoMun
@@ -487,7 +487,7 @@ Public Enum LawWorkDetType
 	[HwpL] = ModifiedJoMun
 	[HwpPromulgation] = LawContentPlan
 	[INSERT] = ModifiedJoMun
-	[ImportLaw] = ModifiedJoMun
+	[ImportLaw] = LawContentPlan
 	[IndexGenerating] = ModifiedJoMun
 	[JUMUN_CMP_HWP] = CompareTable
 	[JUMUN_HTML] = ModifiedJoMun
@@ -496,7 +496,7 @@ Public Enum LawWorkDetType
 	[LAW_BON] = ModifiedJoMun
 	[LAW_NOM] = ModifiedJoMun
 	[LINE] = ModifiedJoMun
-	[LIST] = ModifiedJoMun
+	[LIST] = CompareTable
 	[LWDT_WORK] = ModifiedJoMun
 	[Law] = ModifiedJoMun
 	[LawANCDoc] = LawContentPlan
@@ -510,7 +510,7 @@ Public Enum LawWorkDetType
 	[MODIFIED] = ModifiedJoMun
 	[MODIFIEDMODE] = ModifiedJoMun
 	[MOD_LAW] = ModifiedJoMun
-	[Main] = ModifiedJoMun
+	[Main] = OriginalJoMun
 	[ModData] = ModifiedJoMun
 	[ModWork] = ModifiedJoMun
 	[Modify] = ModifiedJoMun
@@ -544,8 +544,8 @@ Public Enum LawWorkDetType
 	[PAGE_REASON] = LawContentPlan
 	[PG_IP] = LawContentPlan
 	[PLAIN_DATA] = ModifiedJoMun
-	[PLAN_CON] = ModifiedJoMun
-	[PLAN_REV] = LawContentPlan
+	[PLAN_CON] = LawContentPlan
+	[PLAN_REV] = RevisionCommand
 	[PREV_ORIGIN] = OriginalJoMun
 	[PROPOSED] = LawContentPlan
 	[Part] = ModifiedJoMun
@@ -558,7 +558,7 @@ Public Enum LawWorkDetType
 	[REVISION_LAW] = ModifiedJoMun
 	[REV_CMD] = RevisionCommand
 	[REV_CONT] = RevisionCommand
-	[REV_ORI] = OriginalJoMun
+	[REV_ORI] = ModifiedJoMun
 	[RevContLaw] = RevisionCommand
 	[RevCurrent] = OriginalJoMun
 	[RevEtc] = ModifiedJoMun

@@ -574,7 +574,8 @@ Public Class LawFileAnalyzer
     End Sub
 
     ''' <summary>
-    ''' For an analysis run; the editor's current text is saved first so the run sees it.
+    ''' For an analysis run; the editor's current text is saved first so the run sees it, except
+    ''' for a new draft (NON), whose panes still show the draft it replaces.
     ''' </summary>
     Public Sub New(ByVal frmMain As frmMain,
                    ByVal LawAnalyzerType As LawAnalyzerType,
@@ -585,7 +586,7 @@ Public Class LawFileAnalyzer
 
         Me.frmMain = frmMain
 
-        If Not frmMain.workspaceEditorTab Is Nothing Then
+        If Not frmMain.workspaceEditorTab Is Nothing AndAlso LawAnalyzerType <> LawAnalyzerType.NON Then
             frmMain.workspaceEditorTab.SetEditorDataAllSave()
         End If
 

@@ -234,7 +234,7 @@ namespace LawServer
                 ["CPT_DPT_CD"] = l["DPT_CD"], ["CPT_DPT_NM"] = dpt["ORG_NM"], ["FILE_PATH"] = l.FilePath,
                 ["ANC_INFO"] = string.Format("{0} 제{1}호,{2},{3}", l["LS_CLS_NM"], l["ANC_NO"], View(l["ANC_YD"]), l["RR_CLS_NM"]),
                 ["STYLED_PLAN_SAVE_YN"] = styled ?? "N", ["LAW_TYPE"] = l["KIND"],
-                ["STYLED_PG_SAVE_YN"] = Styled.Rows.Where(s => s["LSI_SEQ"] == l["LSI_SEQ"] && s["FIELD"] == "STYLED_PG_SAVE_YN").Select(s => s["VALUE"]).LastOrDefault() ?? "N"
+                ["STYLED_PG_SAVE_YN"] = Styled.Rows.Where(s => s["LSI_SEQ"] == l["LSI_SEQ"] && s["FIELD"] == "STYLED_PG_SAVE_YN").Select(s => s["VALUE"]).LastOrDefault() ?? "Y"
             };
         }
 
