@@ -241,7 +241,7 @@ namespace HwpCtrl
                     if (cellTable.ContainsKey(cl)) { var a = Anchor(cellTable[cl]); Select(a.Item2, a.Item3, a.Item4, a.Item3, a.Item4 + 1); }
                     break;
                 case "Delete": DeleteChar(false); break;
-                case "DeleteBack": case "Backspace": DeleteChar(true); break;
+                case "DeleteBack": DeleteChar(true); break;
                 case "DeleteLine":
                     Cancel();
                     if (L.Count > 1) L.RemoveAt(cp); else P.Cs.Clear();

@@ -25,4 +25,17 @@ Public Class PlanSectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnAmendmentWithoutAddendaTakesTheDraftsAddendaAfterABlankLineOfItsOwn()
+        ' 법령안 작성 joins the draft's 부칙 to a 개정문 that has none (LawUtil.getCurAdContHwp).
+        Dim amendment As String() = {"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제2조제1항 중 ""길""을 ""통로""로 한다."}
+        Using command As New LEHwpEdit, addenda As New LEHwpEdit
+            command.UtilHwp.SetData(HwpData(amendment), False)
+            addenda.UtilHwp.SetData(HwpData("부      칙", "이 법은 공포한 날부터 시행한다."), False)
+            LawUtil.getCurAdContHwp(command, addenda)
+            Assert.Equal(amendment.Concat({"", "부      칙", "이 법은 공포한 날부터 시행한다."}),
+                         command.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.None).Take(6))
+        End Using
+    End Sub
+
 End Class
