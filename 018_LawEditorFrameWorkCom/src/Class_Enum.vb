@@ -3349,10 +3349,6 @@ Public Enum CommandDocumentType
 	[JOSEON_1]
 	[Jo]
 	[LAW]
-	[LAW_DOC_ADDITION]
-	[LAW_DOC_ATTACHMENT]
-	[LAW_DOC_BODY]
-	[LAW_DOC_FORM]
 	[MainForm_Rev_Detail]
 	[NAS]
 	[None]
@@ -3362,6 +3358,10 @@ Public Enum CommandDocumentType
 	[SubsidiaryLaw]
 	[TABLE]
 	[Tabel]
+	[LAW_DOC_BODY] = BODY_REV
+	[LAW_DOC_ADDITION] = AD_REV
+	[LAW_DOC_ATTACHMENT] = AT_REV
+	[LAW_DOC_FORM] = FM_REV
 End Enum
 
 ''' <summary>

@@ -26,7 +26,7 @@ Partial Public Class PGRevision
 
 
         ''>> 개정문 구조체를 입력하고 
-        Dim parser As DocumentParser = AzData.revCoreData.getDocumentParser(LawWorkDetType.Revise, LawViewType.Law, True)
+        Dim parser As DocumentParser = AzData.revCoreData.getDocumentParser(LawWorkDetType.RevisionCommand, LawViewType.Law, True)
         ' The revision text is parsed only after it has been preprocessed and styled, because
         ' the parser reads that styled form.
         parser.toObject(AzData.HwpRevContHwpData, False, True)
@@ -301,7 +301,7 @@ Partial Public Class PGRevision
 
         AzData.revCoreData.workspaceDataList.LawMainDataType = LawMainDataWorkType.ReviseEdit '수정문개정문인 경우
 
-        Dim rev_parser As DocumentParser = task_revCoreData.getDocumentParser(LawWorkDetType.Revise, LawViewType.Law, True)
+        Dim rev_parser As DocumentParser = task_revCoreData.getDocumentParser(LawWorkDetType.RevisionCommand, LawViewType.Law, True)
         rev_parser.toObject(AzData.HwpRevContHwpData, False, True)
 
         task_revCoreData.m_revl_grp_list = New System.Collections.Generic.List(Of RevCommandGroup)

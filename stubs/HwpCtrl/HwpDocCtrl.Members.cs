@@ -67,7 +67,7 @@ namespace HwpCtrl
 
         public object GetTextFile(string format, string option)
         {
-            var paras = option == "saveblock" ? SelectedParas() : lists[0];
+            var paras = option == "saveblock" ? SelectedParas() ?? Extract(cl, cp, cpos, cp, cpos) : lists[0];
             if (paras == null) return "";
             if (format == "HWP") return Convert.ToBase64String(Encoding.UTF8.GetBytes(ToXml(paras)));
             if (format != "TEXT") return "";
