@@ -2474,7 +2474,6 @@ Public Enum LawRevPartType
     [BundleRevision]
     [Byul1_Move]
     [Byul2_Move]
-    [CHANGE]
     [CHANGE_BODY_TYPE]
     [CHANGE_CONTENTS]
     [CHANGE_PART]
@@ -2735,6 +2734,7 @@ Public Enum LawRevPartType
     [LAW_IDU_DELETE] = DEL_REVT
     [LAW_IDU_MOVE] = MOVE_REVT
     [LAW_IDU_POS_UPDATE_APPEND_SWING] = CHGW_REVT
+    [CHANGE] = CHGW_REVT
 End Enum
 
 
