@@ -2066,7 +2066,6 @@ Public Enum LawRevPartArea
     [ANDTR_INDX]
     [APPENDIX]
     [AREA_ADSP]
-    [ART]
     [ART_HANG]
     [ART_TITLE_SECTION]
     [ATTACHED]
@@ -2405,6 +2404,7 @@ Public Enum LawRevPartArea
     [TailingText] = PART_REAR
     [PreviousText] = MAIN_REAR
     [ForeAddr] = COND_REAR
+    [ART] = ALL
 End Enum
 
 
