@@ -642,9 +642,9 @@ Public Enum LawEditorType
     SE_EDITOR
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [Hybride]
-    [LawContent]
-    [LawReview]
     [Legacy]
+    [LawContent] = DS_EDITOR
+    [LawReview] = SS_EDITOR
 End Enum
 
 Public Enum QMarkType
@@ -1085,7 +1085,6 @@ Public Enum LawAnalyzerType
     [LAWDATA]
     [LAW_ARTICLE_GISUL_REV]
     [LawFile]
-    [MainList]
     [NOMALMAL]
     [RevDiffCopy]
     [RevUtil]
@@ -1117,6 +1116,7 @@ Public Enum LawAnalyzerType
     [DICTIONARY] = COMP_DOC2
     [문서비교취소] = COMP_DOC2
     [FILE_NEW] = FileNew
+    [MainList] = FileNew
     [FORWARD_REVI] = Revision
     [ALL_REVI] = RevisionAll
     [OTHER_REVI] = RevisionTabeob

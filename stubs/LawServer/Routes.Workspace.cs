@@ -106,12 +106,15 @@ namespace LawServer
                 var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == parts[1] && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
                 return law == null ? null : Encoding.UTF8.GetBytes(law.ToXml());
             }
-            // The styled document of a law in force (style/plan or style/pg/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), as a text document
-            // of the HWP stand-in: its name, then its articles, a paragraph a line. One the program uploaded comes first (above).
-            if (parts.Length == 4 && parts[0] == "style" && (parts[1] == "plan" || parts[1] == "pg") && parts[3].EndsWith(".hwp"))
+            // The styled document of a law in force (style/plan or style/pg/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), and its original HWP
+            // body (original/{kind}/BODY/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), as a text document of the HWP stand-in: its name, then its
+            // articles, a paragraph a line. One the program uploaded comes first (above).
+            bool styled = parts.Length == 4 && parts[0] == "style" && (parts[1] == "plan" || parts[1] == "pg");
+            if (parts.Length == 4 && (styled || parts[0] == "original" && parts[2] == "BODY") && parts[3].EndsWith(".hwp"))
             {
                 string[] key = Path.GetFileNameWithoutExtension(parts[3]).Split('_');
-                var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == parts[2] && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
+                string kind = styled ? parts[2] : parts[1];
+                var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == kind && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
                 return law == null ? null : Encoding.UTF8.GetBytes(law["LS_NM"] + "\n" + string.Join("\n", law.Articles.Select(a => a.Text)) + "\n");
             }
             if (parts.Length == 3 && parts[0] == "original" && parts[1] == "byl")

@@ -23,4 +23,11 @@ Public Class ContentsTests
         Assert.Contains("A&lt;B &amp; &#39;&#51064;&#50857;&#39;", text)
     End Sub
 
+    <Fact>
+    Public Sub ServerDraftEditorCodesAreTheTypesTheServerOpenReads()
+        ' A draft of the drafting editor (DS) is read as a 법령안, one of the review editor (SS) as a 심사안.
+        Assert.Equal(CType(LawEditorType.LawContent, Object), UtilLawTypeNameCode.GetLawTypeDataCodeToType(GetType(LawEditorType), "DS"))
+        Assert.Equal(CType(LawEditorType.LawReview, Object), UtilLawTypeNameCode.GetLawTypeDataCodeToType(GetType(LawEditorType), "SS"))
+    End Sub
+
 End Class

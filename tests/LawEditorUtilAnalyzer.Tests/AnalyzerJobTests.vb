@@ -24,6 +24,8 @@ Public Class AnalyzerJobTests
 
     <Fact>
     Public Sub NewLawOpens()
+        ' A draft opened from the server (022 openLawDataFromServer) is read the same way, as a new law.
+        Assert.IsType(Of FileNew)(NewProcess(LawAnalyzerType.MainList, LawViewType.Con, LawWorkDetType.None))
         Dim process As ProcessBase = NewProcess(LawAnalyzerType.FILE_NEW, LawViewType.BODY)
         ' A law loaded from the PC keeps its 부칙 in the text handed in.
         process.AzData.HwpCurHwpData = HwpDoc.Data(Law.Concat({"부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포한 날부터 시행한다."}).ToArray())
