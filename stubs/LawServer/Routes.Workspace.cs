@@ -106,11 +106,11 @@ namespace LawServer
                 var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == parts[1] && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
                 return law == null ? null : Encoding.UTF8.GetBytes(law.ToXml());
             }
-            // The styled document of a law in force (style/plan or style/pg/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), and its original HWP
-            // body (original/{kind}/BODY/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), as a text document of the HWP stand-in: its name, then its
-            // articles, a paragraph a line. One the program uploaded comes first (above).
+            // The styled document of a law in force (style/plan or style/pg/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), and a statute's
+            // original HWP body (original/lsi/BODY/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp; the other kinds have their XML body only), as a text
+            // document of the HWP stand-in: its name, then its articles, a paragraph a line. One the program uploaded comes first (above).
             bool styled = parts.Length == 4 && parts[0] == "style" && (parts[1] == "plan" || parts[1] == "pg");
-            if (parts.Length == 4 && (styled || parts[0] == "original" && parts[2] == "BODY") && parts[3].EndsWith(".hwp"))
+            if (parts.Length == 4 && (styled || parts[0] == "original" && parts[1] == "lsi" && parts[2] == "BODY") && parts[3].EndsWith(".hwp"))
             {
                 string[] key = Path.GetFileNameWithoutExtension(parts[3]).Split('_');
                 string kind = styled ? parts[2] : parts[1];
