@@ -130,7 +130,7 @@ Public MustInherit Class ITransBase
                                             reqPartUpdator.create(cmdGrp, revCmdPart)
                                         Case LawRevPartType.AllRev
                                             reqPartUpdator.allRev(cmdGrp, revCmdPart)
-                                        Case LawRevPartType.PART_REVT
+                                        Case LawRevPartType.CHGW_REVT
                                             reqPartUpdator.partRev(revCmdPart)
                                         Case LawRevPartType.DEL_REVT
                                             reqPartUpdator.delete(revCmdPart, updateMove)
@@ -208,7 +208,7 @@ Public MustInherit Class ITransBase
                                         reqPartUpdator.create(cmdGrp, revCmdPart)
                                     Case LawRevPartType.AllRev
                                         reqPartUpdator.allRev(cmdGrp, revCmdPart)
-                                    Case LawRevPartType.PART_REVT
+                                    Case LawRevPartType.CHGW_REVT
                                         reqPartUpdator.partRev(revCmdPart)
                                     Case LawRevPartType.DEL_REVT
                                         ' This path has a single pass, so each delete runs its
@@ -335,7 +335,7 @@ Public MustInherit Class ITransBase
                             ' Only partial revisions not yet marked multi, with both old and
                             ' new text, are checked. A part already marked multi keeps that
                             ' flag.
-                            If revCmdPart.m_rev_type = LawRevPartType.PART_REVT AndAlso _
+                            If revCmdPart.m_rev_type = LawRevPartType.CHGW_REVT AndAlso _
                                 Not revCmdPart.m_is_multi AndAlso revCmdPart.m_curr_data IsNot Nothing AndAlso _
                                 revCmdPart.m_curr_data.Length > 0 AndAlso revCmdPart.m_revv_data IsNot Nothing Then
 
@@ -350,7 +350,7 @@ Public MustInherit Class ITransBase
                                     ' changes "A" into "C". The earlier text contains "A" but
                                     ' not "C", so this part is marked multi, and TransPartRev
                                     ' keeps replacing past the first hit instead of stopping.
-                                    If revChkPart.m_rev_type = LawRevPartType.PART_REVT AndAlso _
+                                    If revChkPart.m_rev_type = LawRevPartType.CHGW_REVT AndAlso _
                                        revChkPart.m_curr_data IsNot Nothing AndAlso revChkPart.m_curr_data.Length > 0 AndAlso _
                                        revChkPart.m_curr_data.IndexOf(revCmdPart.m_curr_data) >= 0 AndAlso _
                                        revChkPart.m_curr_data.IndexOf(revCmdPart.m_revv_data) < 0 Then
@@ -426,7 +426,7 @@ Public MustInherit Class ITransBase
                                             lawData.LawTitle = AllRevCmdGrp.Header.ToString
                                         End If
                                     End If
-                                Case LawRevPartType.PART_REVT
+                                Case LawRevPartType.CHGW_REVT
                                 Case LawRevPartType.DEL_REVT
                                     If revCmdPart.m_map_key IsNot Nothing AndAlso revCmdPart.m_map_key.Trim.Length > 0 Then
 
@@ -529,7 +529,7 @@ Public MustInherit Class ITransBase
                                             TransNewContent(newHwpCtrl, AllRevCmdGrp, revCmdPart, False)
                                         Case LawRevPartType.AllRev
                                             TransAllRev(newHwpCtrl, AllRevCmdGrp, revCmdPart, False)
-                                        Case LawRevPartType.PART_REVT
+                                        Case LawRevPartType.CHGW_REVT
                                             TransPartRev(newHwpCtrl, revCmdPart, LawViewType.FM, False)
                                         Case LawRevPartType.DEL_REVT
                                             TransDel(newHwpCtrl, revCmdPart, False)
@@ -565,7 +565,7 @@ Public MustInherit Class ITransBase
                                                 ' A created part has nothing in the original to
                                                 ' mark.
                                                 Case LawRevPartType.NEW_REVT
-                                                Case LawRevPartType.PART_REVT
+                                                Case LawRevPartType.CHGW_REVT
                                                     If Not oldHwpCtrl.UtilHwp.findText(revCmdPart.m_curr_data) Then
                                                         Continue For
                                                     End If
