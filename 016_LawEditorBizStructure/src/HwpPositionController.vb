@@ -36,19 +36,24 @@ Partial Public NotInheritable Class HwpPositionController
         ElseIf searchDocument AndAlso head.Length > 0 Then
             Dim fromPara As Integer = 0
             Dim parentList, parentPara As Integer
+            Dim inline As Integer = -1
             If lawPart.m_pppp_lawi IsNot Nothing AndAlso _
                 findIndexPosition(hwpCtrl, lawPart.m_pppp_lawi, parentList, parentPara, 0, 0, False, True) Then
                 list = parentList
                 fromPara = parentPara
+                ' The first paragraph (항) of an article stands in the article's own paragraph: 제3조(보관) ① ...
+                inline = hwpCtrl.UtilHwp.GetParaText(list, parentPara).IndexOf(" " & head & " ")
             End If
-            para = findHeadPara(hwpCtrl, list, fromPara, head)
+            para = If(inline >= 0, parentPara, findHeadPara(hwpCtrl, list, fromPara, head))
         End If
 
         If para >= 0 Then
             nList = list
             nPara = para
             nPos = 0
-            nContPos = headOffset(hwpCtrl.UtilHwp.GetParaText(list, para), head) + head.Length
+            Dim offset As Integer = headOffset(hwpCtrl.UtilHwp.GetParaText(list, para), head)
+            If offset < 0 Then offset = hwpCtrl.UtilHwp.GetParaText(list, para).IndexOf(" " & head & " ") + 1
+            nContPos = offset + head.Length
         End If
 
         If para >= 0 AndAlso moveCaret Then

@@ -3333,8 +3333,6 @@ Public Enum CommandDocumentType
 	[ATTACHED_TABLE]
 	[Attach]
 	[BONMUN]
-	[BYUL_1]
-	[BYUL_3]
 	[Body]
 	[ByelpyoUnit]
 	[Byla_CmdParts]
@@ -3348,7 +3346,6 @@ Public Enum CommandDocumentType
 	[JONGGEON_2]
 	[JOSEON_1]
 	[Jo]
-	[LAW]
 	[MainForm_Rev_Detail]
 	[NAS]
 	[None]
@@ -3362,6 +3359,9 @@ Public Enum CommandDocumentType
 	[LAW_DOC_ADDITION] = AD_REV
 	[LAW_DOC_ATTACHMENT] = AT_REV
 	[LAW_DOC_FORM] = FM_REV
+	[LAW] = BODY_REV
+	[BYUL_1] = AT_REV
+	[BYUL_3] = FM_REV
 End Enum
 
 ''' <summary>
