@@ -475,7 +475,7 @@ Partial Public Class PGRevision
                                                                                                     RevMarkerUtils.removeMark(cont_mark, -1), _
                                                                                                     RevMarkerUtils.removeMark(err_grp.m_revl_diff_desc, -1), _
                                                                                                     err_grp.m_ori_revl_part.m_pos_para, _
-                                                                                                    LawWorkDetType.Revise, _
+                                                                                                    LawWorkDetType.RevisionCommand, _
                                                                                                     err_grp.m_ori_revl_part.m_rev_indi)
                             old_ref = err_grp.m_ori_revl_part.m_rev_indi
                             old_item = err_grp.m_item_desc
