@@ -1517,7 +1517,6 @@ Public Enum LawRevType
     [DELETE]
     [DIFF]
     [DIFF_INT]
-    [Del]
     [ENFD]
     [ET_IK]
     [FormOriSa]
@@ -1550,7 +1549,6 @@ Public Enum LawRevType
     [REV_REPEAL]
     [REV_TYPE_00]
     [REV_TYPE_MOD]
-    [Reg]
     [Resolution]
     [RevTabeob]
     [SHINKYUU_TAISHOU_HYOU]
@@ -1568,6 +1566,7 @@ Public Enum LawRevType
     [알수없음]
     [제개정문]
     [ENACT] = ENACTMENT
+    [Reg] = ENACTMENT
     [NEWENACTMENT] = ENACTMENT
     [제정] = ENACTMENT
     [Legislation] = ENACTMENT
@@ -1598,6 +1597,7 @@ Public Enum LawRevType
     [HAISHI] = REPEALED
     [Repeal_Act] = REPEALED
     [폐지] = REPEALED
+    [Del] = REPEALED
     [AllAdd] = REPEALED
     [일괄처리] = BATCHREVISION
     [폐지제정] = PARTREPEALEENACTMENT

@@ -23,6 +23,23 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' PC에서 불러오기 offers five revision kinds for a 법령 (Reg, Rev, Del, AllRev, None), each shown by
+    ''' its name in the name table and giving that kind to the draft; the first is preselected.
+    ''' </summary>
+    <Fact>
+    Public Sub EachRevisionKindOfThePcLoadHasItsNameAndKind()
+        Using dialog As New frmMakingTypeSelect
+            dialog.Show()
+            CType(dialog.Controls.Find("RadioGroup1", True).Single(), DevExpress.XtraEditors.RadioGroup).SelectedIndex = 0
+            Dim kinds As DevExpress.XtraEditors.RadioGroup = CType(dialog.Controls.Find("RadioGroup3", True).Single(), DevExpress.XtraEditors.RadioGroup)
+            Assert.Equal({"제정", "일부개정", "폐지", "전부개정", "(폐지)제정"}, kinds.Properties.Items.Select(Function(i) i.Description))
+            Assert.Equal(New Object() {LawRevType.ENACTMENT, LawRevType.PARTREVISION, LawRevType.REPEALED, LawRevType.ALLREVISION, LawRevType.PARTREPEALEENACTMENT},
+                         kinds.Properties.Items.Select(Function(i) i.Value))
+            Assert.Equal(LawRevType.ENACTMENT, CType(kinds.EditValue, LawRevType))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The revision kinds of the law search give the draft's revision type as GetLawRevType maps
     ''' them: AllRev, PartRev, CompleteRev, None. Its designer lists 일부개정, 전부개정, 폐지, (폐지) 제정, so
     ''' the first two come out crossed; the search item is disabled in the type dialog's designer.
