@@ -475,11 +475,11 @@ Public Class KlawDocParser
                 innn_prev_law = add_item
 
                 innn_sort += 1
-                ' A Mok item's children are appended flat right after it. Only the last child gets
-                ' the sort index, level and positions, and it becomes the previous item for the
-                ' next line. Example: with sort 5 the Mok item gets 5, the last child 6, and the
-                ' next line starts at 7.
-                If add_item.m_indx_type = LawPartType.MO Then
+                ' An article's children (its first 항, written on the article's line) are appended flat after
+                ' it. Only the last child gets the sort index, level and positions, and it becomes the
+                ' previous item for the next line. Example: with sort 5 the article gets 5, the last
+                ' child 6, and the next line starts at 7.
+                If add_item.m_indx_type = LawPartType.JO Then
                     '항목을 한칸 내려서 추가한다.
                     If add_item.m_child_list IsNot Nothing AndAlso add_item.m_child_list.Count > 0 Then
                         innn_law_list.AddRange(add_item.m_child_list)
@@ -489,10 +489,10 @@ Public Class KlawDocParser
                         innn_prev_law.m_pos_list = innn_pos_list
                         innn_prev_law.m_pos_para = innn_pos_para
 
-                        ' For a first Ho child, the text offset is taken from the first list
+                        ' For a first 항 child, the text offset is taken from the first list
                         ' symbol if present, otherwise from the first ")" or the first space. If
                         ' none of these appear, m_pos_posi is left as it was.
-                        If innn_prev_law.m_indx_type = LawPartType.Ho AndAlso innn_prev_law.m_item_mno = 1 Then
+                        If innn_prev_law.m_indx_type = LawPartType.HA AndAlso innn_prev_law.m_item_mno = 1 Then
                             '계속 후속 문장이 있으면 첫번째 문제를 설정한다.
                             If in_cont.Contains(PatternDefined.INDEX_GIHO_LIST_HANG(0)) Then
                                 innn_prev_law.m_pos_posi = in_cont.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0))

@@ -47,6 +47,21 @@ Public Class OrderCheckTests
     End Sub
 
     <Fact>
+    Public Sub AnArticleWithItsFirstParagraphOnItsHeadingLineHasBothParagraphsOnOpening()
+        ' As a law loaded from the PC is read on opening: the new-law parser gives the current text's parts.
+        Dim core As New RevCoreData()
+        core.m_rev_type = LawRevType.PARTREVISION
+        Dim parser As New KlawDocParser(core, LawWorkDetType.ORG, LawViewType.MAIN, OutDocumentType.HWP, 0, 100)
+        parser.parseDocument(HwpData(Title, Jo1, Jo2, Hang2, Jo3), True)
+        core.m_body_ctxt_data.OriginalPart = New bodyPartContexts With {.PartLawList = parser.m_law_list}
+        Dim article As LawPart = parser.m_law_list.Single(Function(p) p.m_indx_symb = "제2조")
+        Assert.Equal({"①", "②"}, article.m_child_list.Select(Function(p) p.m_indx_symb))
+        Dim detector As New ErrorDetector()
+        detector.detect(core, Nothing, False, LawWorkDetType.OriginalJoMun, False)
+        Assert.Empty(detector.errorDataList)
+    End Sub
+
+    <Fact>
     Public Sub TheCheckOnOpeningRunsForAPartialRevisionOnly()
         ' AUTO, as a draft is opened: a 일부개정 draft (NORMAL_REV) gets its current text checked, a 전부개정 one none.
         For Each revType As LawRevType In {LawRevType.PARTREVISION, LawRevType.ALLREVISION}

@@ -30,8 +30,10 @@ Public Class AnalyzerJobTests
         process.AzData.HwpRevHwpData = process.AzData.HwpCurHwpData
         process.AnalyzerExec()
 
-        ' The structure read from the text gives the list of articles and their items.
-        Assert.Equal({"제1조 목적", "제2조 정의", "  1.", "  2."}, process.AzLVML.LawViewLawJoMunList.Select(Function(i) If(i.HwpIdxDepts = 1, i.Text, i.Text.Substring(0, 4))).ToArray())
+        ' The structure read from the text gives the list of articles, their paragraphs (written on the
+        ' article's line) and the paragraphs' items.
+        Assert.Equal({"1 제1조 목적", "2 이 법은 도로에 관하여 규정한다.", "1 제2조 정의", "2 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "3 1.", "3 2."},
+                     process.AzLVML.LawViewLawJoMunList.Select(Function(i) i.HwpIdxDepts & " " & If(i.HwpIdxDepts < 3, i.Text.Trim(), i.Text.Trim().Substring(0, 2))).ToArray())
         ' The body's 현행 and 개정 panes both show the law as read, without the 부칙 (the 부칙 view's).
         Using edit As New LEHwpEdit
             Dim pane = Function(kind As LawWorkDetType) As String
