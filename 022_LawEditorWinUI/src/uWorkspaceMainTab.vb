@@ -208,6 +208,11 @@ Public Class uWorkspaceMainTab
     End Sub
 
     Public Sub SetSelectedTabPageTop(ByVal index As Integer, Optional ByVal bVisible As Boolean = False)
+        ' A review panel stands on a work page of its own beside the editor: going to a work tab
+        ' leaves it (조문 검사, 법령 용어검토 and 알기 쉬운 법령 close so, going to tab 1).
+        For Each shown As LawReviewType In reviewShown.Keys.ToList()
+            Me(shown, 0) = False
+        Next
         If bVisible Then SetVisibleTabPageTop(index, True)
         HeaderTop.SelectIndex = index
     End Sub

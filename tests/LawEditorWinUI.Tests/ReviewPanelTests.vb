@@ -69,6 +69,20 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>The article check panel's 닫기 goes back to the work tabs and closes the panel.</summary>
+    <Fact>
+    Public Sub TheArticleCheckPanelsCloseButtonClosesIt()
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.reviewCheckJomun, 2) = True
+            Find(Of Button)(Shown(workspace), "btn_close").PerformClick()
+            Dim review As Panel = CType(GetType(uWorkspaceMainTab).GetField("pnReview", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(workspace), Panel)
+            Assert.False(review.Visible)
+            Assert.False(workspace(LawReviewType.reviewCheckJomun, 2))
+        End Using
+    End Sub
+
     ''' <summary>The editor area as the program sets it up: the panes 현행 and 개정, the draft's data behind them.</summary>
     Private Shared Function EditorArea(ByVal host As frmMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
