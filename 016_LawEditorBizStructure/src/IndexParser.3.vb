@@ -494,9 +494,9 @@ Partial Public Class IndexParser
                     innn_pre_law_item.m_indx_type <> 0 Then
 
                 ' Applies when r has the same context type as the previous item and the
-                ' previous type is not 0. Types from Jeal up to, but not including, Jo get no
-                ' parent reference.
-                If r.m_indx_type < LawPartType.Jo AndAlso r.m_indx_type >= LawPartType.JE Then
+                ' previous type is not 0. The headings (편, 장, 절, 관: types from PY up to, but not
+                ' including, Jo) get no parent reference.
+                If r.m_indx_type < LawPartType.Jo AndAlso r.m_indx_type >= LawPartType.PY Then
                     r.m_pppp_lawi = Nothing
                     If r.m_pppp_lawi IsNot Nothing Then
                         If r.m_pppp_lawi.m_child_list.Contains(r) Then

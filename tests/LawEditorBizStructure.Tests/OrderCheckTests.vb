@@ -47,15 +47,17 @@ Public Class OrderCheckTests
     End Sub
 
     <Fact>
-    Public Sub AnArticleWithItsFirstParagraphOnItsHeadingLineHasBothParagraphsOnOpening()
+    Public Sub AnArticleWithItsFirstParagraphOnItsHeadingLineAndChaptersAreReadRightOnOpening()
         ' As a law loaded from the PC is read on opening: the new-law parser gives the current text's parts.
         Dim core As New RevCoreData()
         core.m_rev_type = LawRevType.PARTREVISION
         Dim parser As New KlawDocParser(core, LawWorkDetType.ORG, LawViewType.MAIN, OutDocumentType.HWP, 0, 100)
-        parser.parseDocument(HwpData(Title, Jo1, Jo2, Hang2, Jo3), True)
+        parser.parseDocument(HwpData(Title, "제1장 총칙", Jo1, Jo2, Hang2, "제2장 도로", Jo3), True)
         core.m_body_ctxt_data.OriginalPart = New bodyPartContexts With {.PartLawList = parser.m_law_list}
         Dim article As LawPart = parser.m_law_list.Single(Function(p) p.m_indx_symb = "제2조")
         Assert.Equal({"①", "②"}, article.m_child_list.Select(Function(p) p.m_indx_symb))
+        ' A chapter heads the articles after it; it is no part of the paragraph before it.
+        Assert.Null(parser.m_law_list.Single(Function(p) p.m_indx_symb = "제2장").m_pppp_lawi)
         Dim detector As New ErrorDetector()
         detector.detect(core, Nothing, False, LawWorkDetType.OriginalJoMun, False)
         Assert.Empty(detector.errorDataList)
