@@ -1464,7 +1464,7 @@ Public Enum LawViewDataListType
 	[law_Contact] = LawPGTelList
 	[HISTORY_DATA] = LawPGHistoryList
 	[HistoryDB] = LawPGHistoryList
-	[LawRevs] = LawPGHistoryList
+	[LawRevs] = LawPGEFDate
 	[LawLink] = LawPGLink
 	[LawLinkageTable] = LawPGLink
 	[LawPGLinkList] = LawPGLink
