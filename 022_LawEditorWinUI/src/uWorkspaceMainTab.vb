@@ -195,14 +195,20 @@ Public Class uWorkspaceMainTab
 
 #Region "tabs"
 
-    ''' <summary>Builds the work tabs from the tab settings of the kind of work open.</summary>
+    ''' <summary>Builds the work tabs from the tab settings of the kind of work open: the content tab is the one that holds
+    ''' the law content (법령안, or the 공포문 in PG work); the settings hold no review or new-article tab.</summary>
     Public Sub SetHeaderTop()
         Dim workTabs As List(Of Dictionary(Of LawWorkDetType, String)) = LawEditorProgramInfo.LawConfigWorkTab
+        HeaderTop.MainDataWorkType = LawMainDataWorkType.법령안
         If workspaceDataList IsNot Nothing AndAlso workspaceDataList.LawMainDataType = LawMainDataWorkType.PGWork Then
             workTabs = LawEditorProgramInfo.LawConfigWorkTabPG
+            HeaderTop.MainDataWorkType = LawMainDataWorkType.공포문
         End If
         ULawMainRevision.SetEditorGroup(workTabs)
         ULawMainTabeob.SetEditorGroup(workTabs)
+        HeaderTop.LawContentIndex = workTabs.FindIndex(Function(tab) tab.ContainsKey(LawWorkDetType.LawContentPlan))
+        HeaderTop.ReviewToolIndex = -1
+        HeaderTop.NewJoMunIndex = -1
         HeaderTop.LawConfigWorkTab = workTabs
         HeaderTop.LawTabHeaderType = uLawEditorTabHeader.TabHeaderType.Top
     End Sub

@@ -106,7 +106,8 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' 공포법령 작성 (ModeChange) on a law draft reloads the start draft as the PG work, so the ribbon
-    ''' shows the PG groups (분석, 업데이트, 공포정보 ...) in place of the law ones.
+    ''' shows the PG groups (분석, 업데이트, 공포정보 ...) in place of the law ones, and the editor opens on
+    ''' the 공포문 tab, where 신규 puts the gazette, with every work tab there to click.
     ''' </summary>
     <Fact>
     Public Sub ModeChangeOnALawDraftOpensThePGWork()
@@ -128,6 +129,9 @@ Public Class LawDraftTests
             Assert.Equal(LawMainDataWorkType.PG, main.workspaceDataList.LawMainDataType)
             Assert.True(CType(part(ribbon, "mnuLawInfo"), Control).Visible)
             Assert.False(CType(part(ribbon, "mnuRevisionProcess"), Control).Visible)
+            Dim tabs As uWorkspaceMainTab = main.workspaceEditorTab
+            Assert.True(LawEditorProgramInfo.LawConfigWorkTabPG(tabs.HeaderTop.SelectIndex).ContainsKey(LawWorkDetType.LawContentPlan))
+            Assert.Equal(LawEditorProgramInfo.LawConfigWorkTabPG.Count, tabs.HeaderTop.HeaderCount)
         End Using
     End Sub
 
