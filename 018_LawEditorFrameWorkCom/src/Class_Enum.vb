@@ -79,7 +79,6 @@ Public Enum LawMainDataWorkType
 	[DeputyData]
 	[GOBUpdate]
 	[HYANGGYE]
-	[LAW]
 	[LAWDOCUMENT]
 	[LAW_BODY]
 	[LAW_ETC]
@@ -132,6 +131,7 @@ Public Enum LawMainDataWorkType
 	[anc_law] = PG
 	[법령안] = Plan
 	[WorkTypeNewPLAN] = Plan
+	[LAW] = Plan
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1

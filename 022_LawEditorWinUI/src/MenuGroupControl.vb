@@ -9,7 +9,7 @@ Public Class MenuGroupControl
         ''' <summary>
         ''' 법령
         ''' </summary>
-        Law = FrameWork.Com.LawMainDataWorkType.Law
+        Law = 0
         ''' <summary>
         ''' 법령(PG)
         ''' </summary>
