@@ -1682,8 +1682,6 @@ Public Enum LawPartType
     [BY_AGO_BY_AGO_HANG]
     [BY_AGO_CHUK]
     [BY_CHUNAGEHANG]
-    [BuChikJomun_cont]
-    [BuChikSubJomun_cont]
     [BuChikSubJomun_cont_HANG]
     [Bu_Sub]
     [Byul]
@@ -1751,7 +1749,6 @@ Public Enum LawPartType
     [Jeolgabeul]
     [JoItem]
     [JoSub]
-    [JomunDae_cont]
     [KryPara]
     [L]
     [LAWCLAUSES]
@@ -1855,7 +1852,6 @@ Public Enum LawPartType
     [SubItem3]
     [SubItem4]
     [SubItem8]
-    [SubJomun_cont]
     [SubTitle1]
     [SubTitle2]
     [TB_ETC]
@@ -1931,6 +1927,10 @@ Public Enum LawPartType
     [JOMUN] = JO
     [JO_LINE] = JO
     [LPT_JO] = JO
+    [JomunDae_cont] = JO
+    [SubJomun_cont] = JO
+    [BuChikJomun_cont] = JO
+    [BuChikSubJomun_cont] = JO
     [TYPE_STR_JOU] = JO
     [Jou] = JO
     [UNIT_ARTICLE] = JO
