@@ -1,7 +1,9 @@
 Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
-''' 수정 (the promulgation info of a PG draft): its law list shows the effective dates that 분석 recorded.
+''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
+''' links of the article at the caret out of the link list.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -17,6 +19,33 @@ Public Class PromulgationInfoTests
             Assert.Equal(1, rows.Rows.Count)
             Assert.Equal("기본시행일", rows.Rows(0)("Val2"))
             Assert.Equal("도서관이용자보호법", rows.Rows(0)("Val3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
+        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Using host As New ReviewPanelTests.HostMain()
+            Dim workspace As New uWorkspaceMainTab()
+            host.workspaceDataList = New LawViewMainList()
+            host.workspaceEditorTab = workspace
+            host.Controls.Add(workspace)
+            workspace.SetHeaderTop()
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            workspace.LawEditorMain.LawViewMainLawData = law
+            host.Show()
+            law.LawViewLawDataList.AddRowLawPGLink(1, "「도서관법」", "제2조", "도서관법", "", "AUTO", "", "", "")
+            law.LawViewLawDataList.AddRowLawPGLink(2, "제1항", "제3조제2항", "본문내", "제1항", "AUTO", "", "", "")
+            workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            Dim pane As LEHwpEdit = workspace.GetSelectedHwpControl()
+            pane.UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "1. ""도서관""이란 「도서관법」에 따른 도서관을 말한다." & vbCrLf &
+                                    "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf & "② 제1항에 따른 정보는 파기한다.")
+            pane.UtilHwp.MovePos(0, 1, 0)
+
+            Call New LawPGUtilComWork().removePGHyperLinkPara(workspace)
+
+            Assert.Equal({"제3조제2항"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
         End Using
     End Sub
 
