@@ -79,7 +79,6 @@ Public Enum LawMainDataWorkType
 	[DeputyData]
 	[GOBUpdate]
 	[HYANGGYE]
-	[LAW]
 	[LAWDOCUMENT]
 	[LAW_BODY]
 	[LAW_ETC]
@@ -132,6 +131,7 @@ Public Enum LawMainDataWorkType
 	[anc_law] = PG
 	[법령안] = Plan
 	[WorkTypeNewPLAN] = Plan
+	[LAW] = Plan
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1
@@ -1464,7 +1464,7 @@ Public Enum LawViewDataListType
 	[law_Contact] = LawPGTelList
 	[HISTORY_DATA] = LawPGHistoryList
 	[HistoryDB] = LawPGHistoryList
-	[LawRevs] = LawPGHistoryList
+	[LawRevs] = LawPGEFDate
 	[LawLink] = LawPGLink
 	[LawLinkageTable] = LawPGLink
 	[LawPGLinkList] = LawPGLink
@@ -1682,8 +1682,6 @@ Public Enum LawPartType
     [BY_AGO_BY_AGO_HANG]
     [BY_AGO_CHUK]
     [BY_CHUNAGEHANG]
-    [BuChikJomun_cont]
-    [BuChikSubJomun_cont]
     [BuChikSubJomun_cont_HANG]
     [Bu_Sub]
     [Byul]
@@ -1751,7 +1749,6 @@ Public Enum LawPartType
     [Jeolgabeul]
     [JoItem]
     [JoSub]
-    [JomunDae_cont]
     [KryPara]
     [L]
     [LAWCLAUSES]
@@ -1855,7 +1852,6 @@ Public Enum LawPartType
     [SubItem3]
     [SubItem4]
     [SubItem8]
-    [SubJomun_cont]
     [SubTitle1]
     [SubTitle2]
     [TB_ETC]
@@ -1931,6 +1927,10 @@ Public Enum LawPartType
     [JOMUN] = JO
     [JO_LINE] = JO
     [LPT_JO] = JO
+    [JomunDae_cont] = JO
+    [SubJomun_cont] = JO
+    [BuChikJomun_cont] = JO
+    [BuChikSubJomun_cont] = JO
     [TYPE_STR_JOU] = JO
     [Jou] = JO
     [UNIT_ARTICLE] = JO

@@ -1,0 +1,52 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
+''' links of the article at the caret out of the link list.
+''' </summary>
+Public Class PromulgationInfoTests
+
+    <Fact>
+    Public Sub TheLawListShowsTheEffectiveDatesTheAnalysisRecorded()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        list.LawViewMainLawDataList.LawName = "도서관이용자보호법"
+        list.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGEFDate("기본", "20261215", "Y", "ANC", "", "")
+        Using main As New ReviewPanelTests.HostMain(), info As New frmPGAnalyzeResultPop(main, list, False)
+            info.Show()
+            Dim grid As Object = info.uSubAncList.GetType().GetProperty("grd_ancList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(info.uSubAncList)
+            Dim rows As DataTable = CType(CType(grid, DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Assert.Equal(1, rows.Rows.Count)
+            Assert.Equal("기본시행일", rows.Rows(0)("Val2"))
+            Assert.Equal("도서관이용자보호법", rows.Rows(0)("Val3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
+        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Using host As New ReviewPanelTests.HostMain()
+            Dim workspace As New uWorkspaceMainTab()
+            host.workspaceDataList = New LawViewMainList()
+            host.workspaceEditorTab = workspace
+            host.Controls.Add(workspace)
+            workspace.SetHeaderTop()
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            workspace.LawEditorMain.LawViewMainLawData = law
+            host.Show()
+            law.LawViewLawDataList.AddRowLawPGLink(1, "「도서관법」", "제2조", "도서관법", "", "AUTO", "", "", "")
+            law.LawViewLawDataList.AddRowLawPGLink(2, "제1항", "제3조제2항", "본문내", "제1항", "AUTO", "", "", "")
+            workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            Dim pane As LEHwpEdit = workspace.GetSelectedHwpControl()
+            pane.UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "1. ""도서관""이란 「도서관법」에 따른 도서관을 말한다." & vbCrLf &
+                                    "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf & "② 제1항에 따른 정보는 파기한다.")
+            pane.UtilHwp.MovePos(0, 1, 0)
+
+            Call New LawPGUtilComWork().removePGHyperLinkPara(workspace)
+
+            Assert.Equal({"제3조제2항"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
+        End Using
+    End Sub
+
+End Class
