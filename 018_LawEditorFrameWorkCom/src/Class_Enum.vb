@@ -764,6 +764,8 @@ Public Enum LawViewType
 	AT
 	FM
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
+	' The structuring view of 016 KlawDocParser (a law built anew, with no pane of its own): no body parse is it.
+	[Structure]
 	[별표] = AT
 	[본문] = BODY
 	[부칙] = AD
@@ -944,7 +946,6 @@ Public Enum LawViewType
 	[SUB_ATTACHED_TABLE] = AT
 	[Sihang] = FM
 	[SplitRevContSubCode] = BODY
-	[Structure] = BODY
 	[SubEtc] = BODY
 	[SubLaw] = BODY
 	[SubMain] = BODY

@@ -122,8 +122,9 @@ Public Class uLawEditorTabHeader
             Case TabHeaderType.Left
                 ' In Left mode, Index is the position in the enum value list and BtnType is the
                 ' LawViewType value, so the two may differ.
-                ' One button a value: the enum also holds other names for the same values.
-                Dim viewTypes As LawViewType() = [Enum].GetValues(GetType(LawViewType)).Cast(Of LawViewType)().Distinct().ToArray()
+                ' One button a value: the enum also holds other names for the same values, and the
+                ' structuring view, which is no pane.
+                Dim viewTypes As LawViewType() = [Enum].GetValues(GetType(LawViewType)).Cast(Of LawViewType)().Distinct().Where(Function(t) t <> LawViewType.Structure).ToArray()
                 For i As Integer = 0 To viewTypes.Length - 1
                     Dim typ As LawViewType = viewTypes(i)
                     AddBtn(i, typ, GetLawTypeData(typ, LawTypeDataUtil.TypeStringType.String, True))
