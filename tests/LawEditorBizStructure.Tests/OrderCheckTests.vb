@@ -64,6 +64,25 @@ Public Class OrderCheckTests
     End Sub
 
     <Fact>
+    Public Sub AnEnactedOrWhollyRevisedLawLoadedFromThePcIsReadOnOpening()
+        ' As a 제정 or 전부개정 draft loaded from the PC is opened: the new-law parser reads its text into
+        ' parts (the structuring view, which starts a new law from a blank template, is not its view).
+        For Each revType As LawRevType In {LawRevType.ENACTMENT, LawRevType.ALLREVISION}
+            Dim core As New RevCoreData()
+            core.m_rev_type = revType
+            Dim parser As New KlawDocParser(core, LawWorkDetType.ORG, LawViewType.MAIN, OutDocumentType.HWP, 0, 100)
+            parser.parseDocument(HwpData(Title, Jo1, Jo3), True)
+            Assert.Equal({"제1조", "제3조"}, TopParts(parser.m_law_list).Where(Function(p) p.m_indx_type = LawPartType.JO).Select(Function(p) p.m_indx_symb))
+            Assert.Contains(Jo3, UtilHwpCtrl.getHwpText(parser.m_style_hwpd_ori))
+            core.m_body_ctxt_data.OriginalPart = New bodyPartContexts With {.PartLawList = parser.m_law_list}
+            core.m_body_ctxt_data.ModifiedPart = New bodyPartContexts With {.PartLawList = LawPart.copyPartList(parser.m_law_list)}
+            Dim detector As New ErrorDetector()
+            detector.detect(core, Nothing, False, LawWorkDetType.AUTO, False)
+            Assert.Empty(detector.errorDataList)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheCheckOnOpeningRunsForAPartialRevisionOnly()
         ' AUTO, as a draft is opened: a 일부개정 draft (NORMAL_REV) gets its current text checked, a 전부개정 one none.
         For Each revType As LawRevType In {LawRevType.PARTREVISION, LawRevType.ALLREVISION}
