@@ -296,7 +296,6 @@ Public Enum LawType
 	[None]
 	[ORD]
 	[OrderBusiness]
-	[OrderDepartment]
 	[OrderGeundaesik]
 	[OrderMinister]
 	[People]
@@ -352,6 +351,7 @@ Public Enum LawType
 	[DECREE] = PD
 	[CHONG_LI_RYUNG] = OPM
 	[Ministerial] = OM
+	[OrderDepartment] = OM
 	[대법원규칙] = CIR
 	[감사원규칙] = CIR
 	[훈령] = DT

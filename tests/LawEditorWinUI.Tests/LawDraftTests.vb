@@ -24,7 +24,8 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' PC에서 불러오기 offers five revision kinds for a 법령 (Reg, Rev, Del, AllRev, None), each shown by
-    ''' its name in the name table and giving that kind to the draft; the first is preselected.
+    ''' its name in the name table and giving that kind to the draft; the first is preselected. Of its
+    ''' law kinds, OrderDepartment is 부령.
     ''' </summary>
     <Fact>
     Public Sub EachRevisionKindOfThePcLoadHasItsNameAndKind()
@@ -36,6 +37,9 @@ Public Class LawDraftTests
             Assert.Equal(New Object() {LawRevType.ENACTMENT, LawRevType.PARTREVISION, LawRevType.REPEALED, LawRevType.ALLREVISION, LawRevType.PARTREPEALEENACTMENT},
                          kinds.Properties.Items.Select(Function(i) i.Value))
             Assert.Equal(LawRevType.ENACTMENT, CType(kinds.EditValue, LawRevType))
+            Dim lawKind As DevExpress.XtraEditors.Controls.RadioGroupItem = CType(dialog.Controls.Find("RadioGroup2", True).Single(), DevExpress.XtraEditors.RadioGroup).Properties.Items(2)
+            Assert.Equal("부령", lawKind.Description)
+            Assert.Equal(LawType.OM, CType(lawKind.Value, LawType))
         End Using
     End Sub
 
