@@ -109,6 +109,7 @@ Partial Public Class MainViewWorker
          frmMain.workspaceDataList = CType(newworkspaceList, LawViewMainList)
          frmMain.workspaceDataList.LawViewMainLawDataList.LawCommandLine = rsp_serv_info
          frmMain.workspaceDataList.LawViewMainLawDataList.LawinfoXmlString = rsp_serv_info.LawinfoXmlString
+         frmMain.workspaceDataList.LawMainDataType = LawMainDataWorkType.MainData
 
          rsp_lawf_anly = New LawFileAnalyzer(frmMain, LawAnalyzerType.MainList, frmMain.workspaceDataList, frmMain.workspaceDataList.LawViewMainLawDataList, LawViewType.Con, LawWorkDetType.None)
          rsp_lawf_anly.AnalyzerWorkStart()

@@ -1,0 +1,79 @@
+Imports System.Diagnostics
+Imports System.Net
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' A draft opened from the server (불러오기(센터), or the law-making site's link), against the stand-in
+''' server (stubs/LawServer) that the editor ini's SERVER_BASE points the program at.
+''' </summary>
+Public Class ServerDraftTests
+    Implements IDisposable
+
+    Private ReadOnly server As Process
+    Private ReadOnly store As String = Path.Combine(Path.GetTempPath(), "lawserver022-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        ' The program's start makes its tmp folder before any download (022 Program.LawStartFolderInit).
+        Directory.CreateDirectory(Application.StartupPath & "\tmp")
+        Dim root As String = Path.GetDirectoryName(GetType(ServerDraftTests).Assembly.Location)
+        Do Until File.Exists(Path.Combine(root, "LawEditor.sln"))
+            root = Path.GetDirectoryName(root)
+        Loop
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        server = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""", Path.Combine(root, "stubs/LawServer/bin/Debug/net48/LawServer.exe"), port, store)) With {.UseShellExecute = False})
+        Dim address As String = "http://127.0.0.1:" & port
+        For tries As Integer = 1 To 100
+            Try
+                Using client As New WebClient
+                    client.DownloadString(address & "/SE/edtr/check.txt")
+                End Using
+                Exit For
+            Catch ex As WebException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", address)
+        LawComGlobal.LawNetType = LawNetType.INNER
+        LawComGlobal.encKey = "0123456789abcdef"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
+        server.Kill()
+        server.WaitForExit()
+        If Directory.Exists(store) Then Directory.Delete(store, True)
+    End Sub
+
+    ''' <summary>
+    ''' The draft from the server is a law draft like one made from a law loaded from the PC, so 실행 on
+    ''' an amendment typed into its 개정 pane writes the 개정문.
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnADraftOpenedFromTheServerWritesItsAmendmentSentence()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftTests).Assembly.Location), "Conf", name)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        ' The program's Conf folder: the template of a new draft's information card and the start draft.
+        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
+        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        Using main As New ReviewPanelTests.HostMain()
+            ' The open list that the main window's start fills.
+            Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+            ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            ' The start draft is open when 불러오기(센터) is chosen.
+            main.mainBackWorker.LawLoadNew()
+            ' A draft of the server's data set, by the law-making site's link form that 불러오기(센터) also hands on.
+            Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+
+            Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+            pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Contains("제3조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다.", pane(LawWorkDetType.RevisionCommand).GetText(False))
+        End Using
+    End Sub
+
+End Class
