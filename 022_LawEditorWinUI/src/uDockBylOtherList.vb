@@ -26,6 +26,8 @@ Public Class uDockBylOtherList
     Private _LawViewMainLawData As LawViewMainLawData
     Private _SelectLawViewType As LawViewType
     Private _SelectlawWorkDetType As LawWorkDetType
+    ' True once the panes show the law's document: only then does saving take their text into the law.
+    Private lawShown As Boolean
 
     Public Sub New()
         pnPages = New Panel()
@@ -43,6 +45,7 @@ Public Class uDockBylOtherList
         End Get
         Set(ByVal value As LawViewMainLawData)
             _LawViewMainLawData = value
+            lawShown = False
             UMainDocList.LawViewMainLawData = value
         End Set
     End Property
@@ -161,11 +164,12 @@ Public Class uDockBylOtherList
     Public Sub SetEditorGroupData(ByVal viewType As LawViewType, ByVal isNew As Boolean)
         SelectLawViewType = viewType
         LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataLoad(isNew)
+        lawShown = True
     End Sub
 
-    ''' <summary>Takes the panes' text into the law.</summary>
+    ''' <summary>Takes the panes' text into the law they show.</summary>
     Public Sub SetEditorDataSave()
-        If LawViewMainLawData Is Nothing Then Return
+        If LawViewMainLawData Is Nothing OrElse Not lawShown Then Return
         LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataSave()
     End Sub
 
@@ -182,6 +186,7 @@ Public Class uDockBylOtherList
             item.LeHwpEdit.UtilHwp.IsModified = 0
         Next
         lawKeys.Clear()
+        lawShown = False
     End Sub
 
     ''' <summary>
