@@ -194,7 +194,7 @@ Public Enum LawTopType
 	[법령] = Law
 	[자치법규] = ADR
 	[법률] = Law
-	[법률Val] = Law
+	[법률Val] = ETC
 	[DECREE] = Law
 	[Act] = Law
 	[NATIONAL] = Law

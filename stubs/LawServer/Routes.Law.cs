@@ -47,7 +47,9 @@ namespace LawServer
                     if (r["FETCH_ALL_YN"] != "Y") adds = adds.Skip(Math.Max(0, law.Addenda.Count - 1));
                     return T(adds.Select(a => new Dictionary<string, string> { ["AR_CTS"] = a, ["LS_CLS_NM"] = law["LS_CLS_NM"], ["RR_CLS_NM"] = law["RR_CLS_NM"], ["LS_ID"] = law["LS_ID"] }));
                 };
-                editor["law/SelectAR" + k.Key + "List"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Select(Addendum));
+                // Every 부칙 of the version asked for (its text holds them all), as ArBodyList with FETCH_ALL_YN gives them.
+                editor["law/SelectAR" + k.Key + "List"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1)
+                    .SelectMany(l => l.Addenda.Select(a => Addendum(l, a))));
                 editor["law/selectAR" + k.Key + "_one"] = r => T(Versions(r["LS_ID"]).Where(l => l["ANC_NO"] == r["ANC_NO"] || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1).Select(Addendum));
                 editor["law/getADAncRevType" + k.Key] = r => T(Versions(r["LS_ID"]).Where(l => l["ANC_NO"] == r["ANC_NO"] || l["ANC_YD"] == r["ANC_YD"]).Take(1).Select(l => Row("RR_CLS_NM", l["RR_CLS_NM"])));
                 editor["law/update" + k.Key + "SytledHwp"] = r =>
@@ -114,9 +116,11 @@ namespace LawServer
             return user == null ? "" : user["ORG_CD"];
         }
 
-        static Dictionary<string, string> Addendum(Law l)
+        static Dictionary<string, string> Addendum(Law l) { return Addendum(l, l.Addenda.LastOrDefault() ?? ""); }
+
+        static Dictionary<string, string> Addendum(Law l, string text)
         {
-            return new Dictionary<string, string> { ["AR_CTS"] = l.Addenda.LastOrDefault() ?? "", ["ANC_NO"] = l["ANC_NO"], ["ANC_YD"] = l["ANC_YD"], ["LSI_SEQ"] = l["LSI_SEQ"] };
+            return new Dictionary<string, string> { ["AR_CTS"] = text, ["ANC_NO"] = l["ANC_NO"], ["ANC_YD"] = l["ANC_YD"], ["LSI_SEQ"] = l["LSI_SEQ"] };
         }
 
         IEnumerable<Dictionary<string, string>> Search(Req r, string kind)

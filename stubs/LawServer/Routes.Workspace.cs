@@ -285,16 +285,23 @@ namespace LawServer
             string home = "/gli2007/" + d["KIND"] + "/" + d["LBIC_ID"] + "/" + guid + "/";
             Directory.CreateDirectory(Path.GetDirectoryName(data.StoreFile(home).TrimEnd('/', '\\')));
             Directory.Move(tmp, data.StoreFile(home));
+            // The system file (the draft itself) is kept under a name of its own with no extension, and the XML points
+            // there: the program stores such a download as a .law file, the draft file it opens (022 LawServerDataOpen).
+            Func<string, bool> isSystem = n => n.StartsWith("system", StringComparison.OrdinalIgnoreCase) || n.EndsWith(".law");
+            string system = Directory.GetFiles(data.StoreFile(home)).Select(Path.GetFileName).FirstOrDefault(isSystem);
+            if (system != null) File.Move(data.StoreFile(home + system), data.StoreFile(home + Path.GetFileNameWithoutExtension(system)));
             foreach (var f in Directory.GetFiles(data.StoreFile(home)))
             {
                 string name = Path.GetFileName(f), server = home + name;
                 if (name.EndsWith(".xml"))
                 {
-                    File.WriteAllText(f, File.ReadAllText(f, Encoding.UTF8).Replace(tmpFilePath.TrimEnd('/') + "/", home), new UTF8Encoding(false));
+                    string xml = File.ReadAllText(f, Encoding.UTF8).Replace(tmpFilePath.TrimEnd('/') + "/", home);
+                    if (system != null) xml = xml.Replace(home + system, home + Path.GetFileNameWithoutExtension(system));
+                    File.WriteAllText(f, xml, new UTF8Encoding(false));
                     d["INFO_XML_PATH"] = server;
                     TakeNames(d, f);
                 }
-                else if (name.StartsWith("system", StringComparison.OrdinalIgnoreCase) || name.EndsWith(".law")) d["SYS_FILE_PATH"] = server;
+                else if (isSystem(name) || name == Path.GetFileNameWithoutExtension(system)) d["SYS_FILE_PATH"] = server;
                 else d["LAW_FILE_PATH"] = server;
             }
             if (editType != null && d["KIND"] == "lsi")

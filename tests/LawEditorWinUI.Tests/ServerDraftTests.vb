@@ -45,6 +45,58 @@ Public Class ServerDraftTests
         End Using
     End Sub
 
+    ''' <summary>The main window shown as its start leaves it (the open list filled), opening the draft of the link.</summary>
+    Private Shared Sub OpenTheLinkAtTheStart(ByVal main As frmMain)
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+    End Sub
+
+    ''' <summary>
+    ''' A draft saved to the center (저장, a draft from the server) and opened again from the server shows the
+    ''' edit: the stand-in hands back the draft file the program uploaded, which it opens as a .law file.
+    ''' </summary>
+    <Fact>
+    Public Sub ADraftSavedToTheCenterComesBackWithItsEdit()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenTheLinkAtTheStart(main)
+            Dim pane = Function() main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp
+            pane().ReplaceString("3년", "5년")
+            main.MenuProcess(LawMenuEventType.FileSave)
+
+            main.mainBackWorker.LawLoadNew()
+            Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+
+            Assert.Contains("5년 동안", pane().GetText(False))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The law search's panels load the kinds of administrative rules and the local governments with the
+    ''' central ministries (법률Val, the value that loads all three lists), so 행정규칙 and 자치법규 have their lists.
+    ''' </summary>
+    <Fact>
+    Public Sub TheLawSearchLoadsTheListsOfAllThreeKinds()
+        Using main As New ReviewPanelTests.HostMain()
+            main.updateCentralOrgList("", LawTopType.법률Val)
+            Assert.NotEmpty(main.gv_centralOrgList)
+            Assert.NotEmpty(main.gv_admrulTypeList)
+            Assert.NotEmpty(main.gv_OrdingOrgList)
+        End Using
+    End Sub
+
+    ''' <summary>The title search's 부칙(전체) asks the addenda of a version (LS_ID, LSI_SEQ) and gets each of them.</summary>
+    <Fact>
+    Public Sub TheAddendaListOfAVersionHoldsEachAddendum()
+        Dim request As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.BuchikList_Statue)
+        request.WebParameter.Add("LS_ID", "001001")
+        request.WebParameter.Add("LSI_SEQ", "100102")
+        request.WebParameter.Add("ANC_NO", "")
+        Dim addenda As DataTable = request.HttpWebRequest()
+        Assert.Equal({"<제17001호", "<제19105호"}, addenda.Rows.Cast(Of DataRow).Select(Function(r) Regex.Match(CStr(r("AR_CTS")), "<제\d+호").Value))
+    End Sub
+
     ''' <summary>
     ''' The law-making site's link at the start opens the draft before any other, so that opening makes
     ''' the editor panes: they show the law's text, which nothing saves them over while still empty.
@@ -52,10 +104,7 @@ Public Class ServerDraftTests
     <Fact>
     Public Sub ALinkOpenedAtTheStartShowsTheDraftInItsPanes()
         Using main As New ReviewPanelTests.HostMain()
-            Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
-            ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-            main.Show()
-            Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+            OpenTheLinkAtTheStart(main)
 
             Assert.Contains("3년 동안", main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.GetText(False))
         End Using
