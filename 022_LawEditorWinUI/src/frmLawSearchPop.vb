@@ -33,9 +33,19 @@ Public Class frmLawSearchPop
 
         SetUpWindow(Me, "frmLawSearchPop", "법령 선택", 640, 480)
 
+        ' The grid shows the columns the user reads, under their captions; the law's ids stay in the row for selectLaw.
+        Dim captions As New Dictionary(Of String, String) From {{"lawTitle", "법령명"}, {"lsClsNm", "종류"}, {"ANC_INFO", "공포정보"}, {"EF_YD_ORI", "시행일자"}}
+        grdLawList.AutoGenerateColumns = False
         For Each column As String In New String() {"lawTitle", "lsClsNm", "ANC_INFO", "lsId", "lsiSeq", "promulgationDate", "ALLREV_YD", "EF_YD_ORI"}
             lawTable.Columns.Add(column, GetType(String))
+            If captions.ContainsKey(column) Then
+                Dim gridColumn As New DataGridViewTextBoxColumn()
+                gridColumn.DataPropertyName = column
+                gridColumn.HeaderText = captions(column)
+                grdLawList.Columns.Add(gridColumn)
+            End If
         Next
+        grdLawList.Columns(0).FillWeight = 250
         cmbLawType.DropDownStyle = ComboBoxStyle.DropDownList
         cmbLawType.Items.AddRange(New Object() {"현행법령", "행정규칙", "자치법규"})
         cmbLawType.SelectedIndex = Math.Min(Me.lawTypeIdx, 2)

@@ -2,6 +2,7 @@ Imports LawEditor.FrameWork.Com
 Imports LawEditor.FrameWork.Com.LawTypeDataUtil
 Imports LawEditor.FrameWork.HwpControl
 Imports LawEditor.Biz.Structure.View
+Imports LawEditor.Util.Analyzer
 
 ''' <summary>
 ''' A new enactment (제정): the kind and name of the new law give a draft whose body starts with the
@@ -62,7 +63,7 @@ Public Class uCreateNewEdit
             lawData.LawLSID = String.Empty
             lawData.LawTopType = CType(CType(cmbTopType.SelectedItem, TypeItem).Value, LawTopType)
             lawData.LawType = CType(CType(cmbLawType.SelectedItem, TypeItem).Value, LawType)
-            lawData.LawRevType = LawRevType.Make
+            lawData.LawRevType = LawRevType.제정
             lawData.LawName = lawName
             lawData.LawANCDate = String.Empty
             lawData.LawEFDate = String.Empty
@@ -70,10 +71,16 @@ Public Class uCreateNewEdit
             lawData.LawCPTOFINM = String.Empty
             lawData.LawinfoXmlString = LawUtilComWork.LawNewFileXmlCreate(lawData)
 
+            Dim bodyHwpData As String
             Using body As New LEHwpEdit
                 body.UtilHwp.InsertText(lawName & vbCrLf & vbCrLf & "제1조(목적) ")
-                lawData.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.LINE).HwpData = body.UtilHwp.GetData(False)
+                bodyHwpData = body.UtilHwp.GetData(False)
             End Using
+            ' The body is added and parsed as uLoadPcEdit adds a law loaded from the PC.
+            lawData.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).LawDataAdd(lawName, "본문1", True, bodyHwpData, "", "", LawViewDataFileStateType.HWP, LawViewDataFileType.HWP, LawRevPartType.MainParts, "")
+            Dim analyzer As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.DocumentForms, workspaceDataList, lawData, LawViewType.MainLaw, LawWorkDetType.LINE)
+            analyzer.AzData.HwpRevHwpData = bodyHwpData
+            analyzer.AzData.revCoreData.getDocumentParser(LawWorkDetType.LINE, LawViewType.MainLaw, True).toObject(bodyHwpData)
             LawUtilCom.BasicADContent(workspaceDataList)
             lawData.LawContentPlanType = LawContentPlanType.None
 

@@ -25,6 +25,19 @@ Public Class uLawConfigTab
         tabTable.Columns.Add("제목", GetType(String))
         grdTabs.Dock = DockStyle.Fill
         grdTabs.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        grdTabs.AutoGenerateColumns = False
+        ' The kind of work is picked from the kinds the tabs already show.
+        Dim workColumn As New DataGridViewComboBoxColumn()
+        For Each tab As Dictionary(Of LawWorkDetType, String) In LawEditorProgramInfo.LawConfigWorkTab
+            For Each workType As LawWorkDetType In tab.Keys
+                If Not workColumn.Items.Contains(workType.ToString()) Then workColumn.Items.Add(workType.ToString())
+            Next
+        Next
+        For Each column As DataGridViewColumn In New DataGridViewColumn() {New DataGridViewTextBoxColumn(), workColumn, New DataGridViewTextBoxColumn()}
+            column.DataPropertyName = tabTable.Columns(grdTabs.Columns.Count).ColumnName
+            column.HeaderText = column.DataPropertyName
+            grdTabs.Columns.Add(column)
+        Next
         grdTabs.DataSource = tabTable
 
         Dim boxGroups As New GroupBox()
@@ -42,14 +55,38 @@ Public Class uLawConfigTab
         LoadSettings()
     End Sub
 
+    ''' <summary>A button group of the main menu: its caption shown, its name kept in the settings.</summary>
+    Private Class GroupItem
+        Public ReadOnly Name As String
+        Public ReadOnly Caption As String
+        Public Sub New(ByVal group As MenuGroupControl)
+            Name = group.Name
+            Caption = group.Text.Trim
+        End Sub
+        Public Overrides Function ToString() As String
+            Return Caption
+        End Function
+    End Class
+
+    ''' <summary>The settings list of the shown groups for the work type frmConfig saves them for.</summary>
+    Private Function ShownGroups() As List(Of String)
+        If CType(ParentForm, frmConfig).LawMainDataType = LawMainDataWorkType.현장설명 Then Return LawEditorProgramInfo.LawConfigBtnGrpPG
+        Return LawEditorProgramInfo.LawConfigBtnGrp
+    End Function
+
+    ''' <summary>
+    ''' The main menu's groups of the work type, ticked as uMainMenu.SetBtnGrpConfig reads the settings:
+    ''' an empty list shows every group, and only a group in the except list is hidden.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        Dim shown As List(Of String) = ShownGroups()
+        For Each group As MenuGroupControl In DirectCast(ParentForm.Owner, frmMain).UMainMenu.GetMenuGroupList(CType(ParentForm, frmConfig).LawMainDataType)
+            lstGroups.Items.Add(New GroupItem(group), shown.Contains(group.Name) OrElse Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name))
+        Next
+    End Sub
+
     Private Sub LoadSettings()
-        lstGroups.Items.Clear()
-        For Each group As String In LawEditorProgramInfo.LawConfigBtnGrp
-            lstGroups.Items.Add(group, True)
-        Next
-        For Each group As String In LawEditorProgramInfo.LawConfigBtnGrpExcept
-            If Not lstGroups.Items.Contains(group) Then lstGroups.Items.Add(group, False)
-        Next
         tabTable.Rows.Clear()
         For i As Integer = 0 To LawEditorProgramInfo.LawConfigWorkTab.Count - 1
             For Each pane As KeyValuePair(Of LawWorkDetType, String) In LawEditorProgramInfo.LawConfigWorkTab(i)
@@ -64,12 +101,13 @@ Public Class uLawConfigTab
         Dim shown As New List(Of String)
         Dim hidden As New List(Of String)
         For i As Integer = 0 To lstGroups.Items.Count - 1
-            If lstGroups.GetItemChecked(i) Then shown.Add(CStr(lstGroups.Items(i))) Else hidden.Add(CStr(lstGroups.Items(i)))
+            Dim name As String = CType(lstGroups.Items(i), GroupItem).Name
+            If lstGroups.GetItemChecked(i) Then shown.Add(name) Else hidden.Add(name)
         Next
-        bgrbModify = Not shown.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrp) OrElse Not hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept)
+        bgrbModify = Not shown.SequenceEqual(ShownGroups()) OrElse Not hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept)
         If bgrbModify Then
-            LawEditorProgramInfo.LawConfigBtnGrp.Clear()
-            LawEditorProgramInfo.LawConfigBtnGrp.AddRange(shown)
+            ShownGroups().Clear()
+            ShownGroups().AddRange(shown)
             LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
             LawEditorProgramInfo.LawConfigBtnGrpExcept.AddRange(hidden)
         End If

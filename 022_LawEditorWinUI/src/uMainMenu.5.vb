@@ -117,12 +117,8 @@ Partial Public Class uMainMenu
         pmOpen.AddItem(btnNewFolder2)
 
 
-        Dim btnServerOpen As New BarButtonItem()
-        btnServerOpen.Name = "btnPmServerFileOpen"
-        btnServerOpen.Caption = "서버에서 불러오기"
-        btnServerOpen.Appearance.Font = fnt
-        btnServerOpen.Tag = LawMenuEventType.FileOpenServerFileOpen
-        pmOpen.AddItem(btnServerOpen)
+        ' The server open entry is the menu's own item, which SetMenuServer enables for a signed-in user.
+        pmOpen.AddItem(btnPmServerFileOpen)
 
     End Sub
 

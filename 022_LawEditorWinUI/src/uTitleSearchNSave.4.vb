@@ -83,8 +83,8 @@ Partial Public Class uTitleSearchNSave
             Catch ex2 As System.Threading.ThreadAbortException
                 Return
             Catch ex As Exception
+                ' Logged as HwpSave logs its error: the list is written before the file is opened, and the panel goes on.
                 UtilLog.DateLog(ex)
-                Throw ex
             Finally
                 LoadingHelper.ProgressBarPerformStepAdd(100, "")
                 LoadingHelper.LoadingClose()

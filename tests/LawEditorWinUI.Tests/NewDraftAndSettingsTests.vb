@@ -1,0 +1,117 @@
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' A new law made by name, the open menu's server entry, the screen settings' button groups and the law pick
+''' popup, worked on the main window as the program sets it up.
+''' </summary>
+Public Class NewDraftAndSettingsTests
+
+    Public Sub New()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(NewDraftAndSettingsTests).Assembly.Location), "Conf", name)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
+        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+    End Sub
+
+    Private Shared Function All(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, All(Of T)(c)))
+    End Function
+
+    Private Shared Function Ribbon(ByVal main As frmMain) As uMainMenu
+        Return CType(GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), uMainMenu)
+    End Function
+
+    ''' <summary>
+    ''' 신규작성(제정) with a name gives a draft whose body is the blank law, read into parts as a law loaded
+    ''' from the PC; opened as 신규 opens it, it shows that law and 실행 writes its 제정 sentence.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewLawByNameOpensWithItsBlankLawAndRunWritesItsEnactment()
+        Dim draft As LawViewMainList
+        Using dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            dialog.Show()
+            CType(dialog.Controls.Find("RdoLwMethodSelect", True).Single(), DevExpress.XtraEditors.RadioGroup).SelectedIndex = 2
+            Dim panel As uCreateNewEdit = All(Of uCreateNewEdit)(dialog).Single()
+            All(Of TextBox)(panel).Single().Text = "데이터기본법"
+            All(Of Button)(panel).Single().PerformClick()
+            Assert.Equal(DialogResult.OK, dialog.DialogResult)
+            draft = dialog.workspaceDataList
+        End Using
+        Using main As New ReviewPanelTests.HostMain()
+            Ribbon(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            ' As LawDataNew hands the dialog's draft to the main window.
+            Call New LawFileAnalyzer(main, LawAnalyzerType.NEW_Input_DB_Main_timerMain_Sub, draft, draft.LawViewMainLawDataList, LawViewType.TYPE_EDITOR, LawWorkDetType.NOT_SET).AnalyzerWorkStart()
+            Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+            Assert.Contains("제1조(목적)", pane(LawWorkDetType.ModifiedJoMun).GetText(False))
+
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Contains("데이터기본법 제정법률안", pane(LawWorkDetType.RevisionCommand).GetText(False))
+        End Using
+    End Sub
+
+    ''' <summary>The open menu rebuilt with the recent files keeps its server entry as SetMenuServer left it.</summary>
+    <Fact>
+    Public Sub TheOpenMenusServerEntryKeepsItsStateWhenTheListIsRebuilt()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim menu As uMainMenu = Ribbon(main)
+            Dim openMenu = CType(GetType(uMainMenu).GetProperty("pmOpen", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(menu), DevExpress.XtraBars.PopupMenu)
+            Dim serverOpen = Function() openMenu.ItemLinks.Cast(Of DevExpress.XtraBars.BarItemLink).Select(Function(l) l.Item).Single(Function(i) i.Caption = "서버에서 불러오기")
+            menu.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            For Each signedIn As Boolean In {False, True}
+                menu.SetMenuServer(signedIn, signedIn)
+                menu.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+                Assert.Equal(signedIn, serverOpen().Enabled)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 설정's 메뉴 버튼 그룹 lists the main menu's groups of the work type, all ticked while the settings are
+    ''' empty; a group unticked and saved is hidden from the menu.
+    ''' </summary>
+    <Fact>
+    Public Sub AButtonGroupUntickedInTheSettingsIsHiddenAfterSaving()
+        LawEditorProgramInfo.LawConfigBtnGrp.Clear()
+        LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim menu As uMainMenu = Ribbon(main)
+            menu.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            Dim groups As List(Of MenuGroupControl) = menu.GetMenuGroupList(main.workspaceDataList.LawMainDataType)
+            Using config As New frmConfig With {.LawMainDataType = main.workspaceDataList.LawMainDataType}
+                config.Show(main)
+                Dim settings As uLawConfigTab = All(Of uLawConfigTab)(config).Single()
+                settings.Visible = True
+                Dim list As CheckedListBox = All(Of CheckedListBox)(settings).Single()
+                Assert.Equal(groups.Select(Function(g) g.Text.Trim), list.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+                Assert.Equal(groups.Count, list.CheckedItems.Count)
+
+                list.SetItemChecked(groups.FindIndex(Function(g) g.Name = "mnuRevisionToolEtc"), False)
+                All(Of Button)(config).Single(Function(b) b.Name = "btnSave").PerformClick()
+                Assert.True(config.grbReLoad)
+            End Using
+            ' As the 설정 button applies a saved change.
+            menu.SetBtnGrpConfig()
+            menu.SetMenuView(main.workspaceDataList, main.workspaceEditorTab.LawEditorMain.SelectLawViewType, main.workspaceEditorTab.SelectlawWorkDetType, main.workspaceEditorTab.bTabeob)
+
+            Assert.False(groups.Single(Function(g) g.Name = "mnuRevisionToolEtc").Visible)
+            Assert.True(groups.Single(Function(g) g.Name = "mnuRevisionTool").Visible)
+        End Using
+        LawEditorProgramInfo.LawConfigBtnGrp.Clear()
+        LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
+    End Sub
+
+    ''' <summary>The 법령 선택 popup shows the columns the user reads under their captions.</summary>
+    <Fact>
+    Public Sub TheLawPickPopupCaptionsItsColumns()
+        Using popup As New frmLawSearchPop(New LawViewMainList, Nothing, Nothing, "", 0, 0, "")
+            Dim grid As DataGridView = All(Of DataGridView)(popup).Single()
+            Assert.Equal({"법령명", "종류", "공포정보", "시행일자"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+        End Using
+    End Sub
+
+End Class
