@@ -421,7 +421,7 @@ Public Enum LawWorkDetType
 	[APPLIED_DATA] = ModifiedJoMun
 	[AS_IS] = OriginalJoMun
 	[AS_IS_TOOL] = OriginalJoMun
-	[ATFRW] = ModifiedJoMun
+	[ATFRW] = CompareTable    ' the 신ㆍ구조문대비표 that 실행 keeps on the body (신구조문대비표), which 법령안작성 puts into the plan
 	[ATTACHED] = ModifiedJoMun
 	[ATTACHED_TABLE] = ModifiedJoMun
 	[AUTO] = ModifiedJoMun
@@ -1081,7 +1081,6 @@ Public Enum LawAnalyzerType
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [All]
     [AllChck]
-    [AnalyzerAFToBF]
     [EasyLaw]
     [LAWDATA]
     [LAW_ARTICLE_GISUL_REV]
@@ -1098,7 +1097,6 @@ Public Enum LawAnalyzerType
     [TSourceHirohITemonoHantei]
     [TSourceTaseiHantei]
     [TotalApp]
-    [TotalPost]
     [_2ndAnalyze]
     [_3rdAnalyze]
     [개정문]
@@ -1136,6 +1134,8 @@ Public Enum LawAnalyzerType
     [NON] = FileNew
     [NEW_Input_DB_Main_timerMain_Sub] = FileNew
     [AnalyzerBFToAF] = Revision
+    [AnalyzerAFToBF] = RevisionAll    ' 전체실행 (RevExec's LawRevExecActToAct): the whole draft's revision, ALL_REVI
+    [TotalPost] = Revision    ' 실행: the first of the runs whose workspace AnalyzerWorkStart saves (TotalPost to Sinsuldae)
     [PgFile] = FileNew    ' the 공포문 that 분석 divided, opened as a new PG draft (AnalyzerPGUtilCreate's FILE_NEW)
 End Enum
 

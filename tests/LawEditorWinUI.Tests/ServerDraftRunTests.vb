@@ -1,0 +1,92 @@
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' The jobs beside 실행 on a draft opened from the stand-in server with one word changed in its 개정
+''' pane (제3조제1항, "3년" to "5년"): 전체실행, the copy the crash recovery offers, the draft plan
+''' (법령안작성) and the pre-announcement notice (입법예고문), each reached as its menu reaches it.
+''' </summary>
+Public Class ServerDraftRunTests
+    Implements IDisposable
+
+    Private ReadOnly server As New StandInServer
+    Private ReadOnly main As New ReviewPanelTests.HostMain()
+    Private Const Sentence As String = "제3조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다."
+
+    Public Sub New()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "Conf", name)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
+        ' The program's templates (DOC), in the folder beside the running exe where it reads them.
+        Directory.CreateDirectory(UtilFolder.GetDocFolder())
+        For Each template As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "DOC"))
+            File.Copy(template, Path.Combine(UtilFolder.GetDocFolder(), Path.GetFileName(template)), True)
+        Next
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        main.Dispose()
+        server.Dispose()
+    End Sub
+
+    Private Function Pane(ByVal kind As LawWorkDetType) As LawEditor.FrameWork.HwpControl.UtilHwpCtrl
+        Return main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+    End Function
+
+    ''' <summary>실행, then 법령안작성 with Yes answered to its question (a message box) once it is up.</summary>
+    Private Sub MakePlan()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each form As Form In Application.OpenForms
+                    If form.Modal Then timer.Dispose() : form.DialogResult = DialogResult.Yes : Exit For
+                Next
+            End Sub
+        timer.Start()
+        main.MenuProcess(LawMenuEventType.DocCreateLaw)
+    End Sub
+
+    <Fact>
+    Public Sub RunAllWritesTheSentenceOfRun()
+        main.MenuProcess(LawMenuEventType.RevisionProProcessAll)
+        Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
+    End Sub
+
+    ''' <summary>실행 keeps the draft in the user folder, which a start after a crash offers to recover.</summary>
+    <Fact>
+    Public Sub RunKeepsTheDraftForTheRecovery()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Dim recovery As New LawFileException()
+        Assert.True(recovery.IsRecovery(""))
+        Assert.Equal(main.workspaceDataList.LawViewMainLawDataList.LawName, recovery.workspaceDataList.LawViewMainLawDataList.LawName)
+    End Sub
+
+    ''' <summary>법령안작성 puts the 개정문 and the 신ㆍ구조문대비표 that 실행 wrote into the plan.</summary>
+    <Fact>
+    Public Sub ThePlanHoldsTheAmendmentAndItsComparisonTable()
+        MakePlan()
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Contains(Sentence, plan)
+        Assert.Contains(ContentsDefined.DOCUMENT_COMMAND_COMPARETABLE_TITLE, plan.Substring(plan.IndexOf(Sentence)))
+        Assert.Contains("개   정   안", plan)
+    End Sub
+
+    ''' <summary>입법예고문 shows the notice of the draft: its title, then the 개정문 taken from the plan.</summary>
+    <Fact>
+    Public Sub TheNoticeShowsTheDraftsAmendment()
+        MakePlan()
+        main.MenuProcess(LawMenuEventType.DocCreateFw)
+        Using notice As frmFWN = Application.OpenForms.OfType(Of frmFWN)().Single()
+            Dim text As String = CType(notice.Controls.Find("fw_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Contains(main.workspaceDataList.LawViewMainLawDataList.LawName & " 일부개정(안) 입법예고", text)
+            Assert.Contains(Sentence, text)
+        End Using
+    End Sub
+
+End Class
