@@ -778,7 +778,7 @@ Public Enum LawViewType
 	[ALL_VIEW] = BODY
 	[ANNEXDOC] = AT
 	[ANNEXTABLE] = AT
-	[APPENDIX] = AT
+	[APPENDIX] = AD
 	[AS_IS] = BODY
 	[ATFM] = AT
 	[ATFMView] = AT
@@ -875,7 +875,7 @@ Public Enum LawViewType
 	[KYUU_TAISYOU] = BODY
 	[LAWBON] = BODY
 	[LAWDATA] = BODY
-	[LAWTMPT] = BODY
+	[LAWTMPT] = AD
 	[LAWVIEW_ATTACHED] = AT
 	[LAW_HONBUN] = BODY
 	[LAW_VIEWTYPE_ATTACHED] = FM
@@ -1907,6 +1907,7 @@ Public Enum LawPartType
     [전]
     [카나하위]
     [항목]
+    [SPECIAL]
     [Gwan] = GW
     [HANG] = HA
     [JANG] = JA
@@ -1978,7 +1979,6 @@ Public Enum LawPartType
     [INIT] = NULL
     [invalid_part_type] = NULL
     [nope] = NULL
-    [SPECIAL] = NULL
     [JEMOK] = NAME
     [Title] = NAME
     [ATTACHED_TABLE] = NAME_AT
@@ -2470,7 +2470,6 @@ Public Enum LawRevPartType
     [AllModify]
     [Amdt]
     [Arise]
-    [BUCHIK]
     [BYLA]
     [BundleRevision]
     [Byul1_Move]
@@ -2489,7 +2488,6 @@ Public Enum LawRevPartType
     [Creation_Basis]
     [Currnet]
     [CurrnetModify]
-    [DAE]
     [DEFINEFULL]
     [Delegation]
     [DeleteIndexSymbol]
@@ -2736,6 +2734,8 @@ Public Enum LawRevPartType
     [LAW_IDU_MOVE] = MOVE_REVT
     [LAW_IDU_POS_UPDATE_APPEND_SWING] = CHGW_REVT
     [CHANGE] = CHGW_REVT
+    [BUCHIK] = CHGW_REVT
+    [DAE] = PART_REVT
 End Enum
 
 
@@ -3028,7 +3028,6 @@ Public Enum RevCommandDescType
 	[CMD_BODY]
 	[CMD_DEL]
 	[ETC_COMMAND]
-	[FORE_SCHEDULED]
 	[GWAN]
 	[HWP]
 	[Index]
@@ -3058,6 +3057,7 @@ Public Enum RevCommandDescType
 	[現在の改正情報]
 	[전체개정]
 	[revCmdIsContent] = CONTENTS
+	[FORE_SCHEDULED] = COMMAND
 	[CommandDesc] = COMMAND
 	[LAW_REVISION] = COMMAND
 	[REPLACE_TEXT] = COMMAND

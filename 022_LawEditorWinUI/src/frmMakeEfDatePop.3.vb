@@ -427,7 +427,7 @@ Partial Public Class frmMakeEfDatePop
                 hwpEditor.UtilHwp.InsertText(addendaTextConv)
                 ' The text is passed through the HWP control and read back, and the formatted
                 ' result is what gets applied.
-                Dim addendaTextFormatted As String = hwpEditor.UtilHwp.GetText(False)
+                Dim addendaTextFormatted As String = hwpEditor.UtilHwp.GetData(False)
 
                 workspaceDataList.LawViewMainLawDataList.EndateTable = grd_JoEfDateList_D.DataSource
 

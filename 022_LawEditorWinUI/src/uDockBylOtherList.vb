@@ -28,6 +28,9 @@ Public Class uDockBylOtherList
     Private _SelectlawWorkDetType As LawWorkDetType
     ' True once the panes show the law's document: only then does saving take their text into the law.
     Private lawShown As Boolean
+    ' The law's text of each pane when the panes last showed or saved it: text the program has written into the law
+    ' since (부칙에 반영 before it goes to the 부칙's 현행/개정 tab) is newer than the pane's, and saving keeps it.
+    Private ReadOnly shownTexts As New Dictionary(Of LawWorkDetType, String)
 
     Public Sub New()
         pnPages = New Panel()
@@ -165,12 +168,35 @@ Public Class uDockBylOtherList
         SelectLawViewType = viewType
         LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataLoad(isNew)
         lawShown = True
+        KeepShownTexts()
     End Sub
 
-    ''' <summary>Takes the panes' text into the law they show.</summary>
+    ''' <summary>Takes the panes' text into the law they show, but for text the program wrote into the law since.</summary>
     Public Sub SetEditorDataSave()
         If LawViewMainLawData Is Nothing OrElse Not lawShown Then Return
+        Dim law As LawViewMainLawDataSub = ShownLaw()
+        Dim newer As New Dictionary(Of LawWorkDetType, String)
+        For Each kept As KeyValuePair(Of LawWorkDetType, String) In shownTexts
+            If law IsNot Nothing AndAlso law.LawViewHwpData(kept.Key).HwpData <> kept.Value Then newer(kept.Key) = law.LawViewHwpData(kept.Key).HwpData
+        Next
         LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataSave()
+        For Each text As KeyValuePair(Of LawWorkDetType, String) In newer
+            law.LawViewHwpData(text.Key).HwpData = text.Value
+        Next
+        KeepShownTexts()
+    End Sub
+
+    Private Function ShownLaw() As LawViewMainLawDataSub
+        Return LawViewMainLawData.LawViewLawSubUtil(SelectLawViewType, Nothing).GetLawData(Item(SelectLawViewType))
+    End Function
+
+    Private Sub KeepShownTexts()
+        shownTexts.Clear()
+        Dim law As LawViewMainLawDataSub = If(LawViewMainLawData Is Nothing, Nothing, ShownLaw())
+        If law Is Nothing Then Return
+        For Each item As StLayoutGroupItem In panes
+            shownTexts(item.lawWorkDetType) = law.LawViewHwpData(item.lawWorkDetType).HwpData
+        Next
     End Sub
 
     Private Sub MoveDocument(ByVal moveType As LawEditorDataUtil.ATFMMoveType)

@@ -1,0 +1,88 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' The 부칙 jobs (시행일, 종전부칙, 타법개정) on a draft opened by the law-making site's link from the
+''' stand-in server (도서관이용자보호법, whose 부칙 are <제17001호> and <제19105호>).
+''' </summary>
+Public Class AddendumJobTests
+    Implements IDisposable
+
+    Private ReadOnly server As New StandInServer
+    Private ReadOnly main As New ReviewPanelTests.HostMain()
+
+    Public Sub New()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(AddendumJobTests).Assembly.Location), "Conf", name)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        main.Dispose()
+        server.Dispose()
+    End Sub
+
+    Private Function Pane(ByVal kind As LawWorkDetType) As UtilHwpCtrl
+        Return main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+    End Function
+
+    Private Function AddendumText(ByVal kind As LawWorkDetType) As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(kind).HwpData)
+            Return edit.UtilHwp.GetText(False)
+        End Using
+    End Function
+
+    ''' <summary>시행일's 개정문 분석 lists the articles whose amendment the 개정문 gives.</summary>
+    <Fact>
+    Public Sub TheEffectiveDateListsTheArticlesTheAmendmentSentenceChanges()
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Using pop As New frmMakeEfDatePop(main.workspaceDataList, "")
+            pop.LoadTableColumn()
+            Dim listed = main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.LAW_OLD_JO).Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray)
+            Assert.Contains("제3조제1항", listed.Select(Function(v) v.ToString()))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 부칙에 반영 puts the 시행일 sentence in place of the new 부칙's base one in the 부칙 view's 개정 pane,
+    ''' and 실행 on the 부칙 view writes it into the 개정문.
+    ''' </summary>
+    <Fact>
+    Public Sub TheEffectiveDateSentenceGoesIntoTheAddendumAndItsAmendmentSentence()
+        ' On the 부칙 view's 법령안 tab, whose panes stay behind that of 현행/개정, where the job goes.
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        main.workspaceEditorTab.SetSelectedTabPageTop(main.workspaceEditorTab.LawContentIndex)
+        Using pop As New frmMakeEfDatePop(main.workspaceDataList, "")
+            pop.Owner = main
+            pop.Controls.Find("rtb_ADEfDateContent", True).Single().Text = "제1조(시행일) 이 법은 2027년 7월 1일부터 시행한다."
+            pop.applyToAD()
+        End Using
+
+        Assert.Contains("이 법은 2027년 7월 1일부터 시행한다.", AddendumText(LawWorkDetType.ModifiedJoMun))
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.Contains("2027년 7월 1일부터 시행한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False))
+    End Sub
+
+    ''' <summary>종전부칙 최근 adds the law's last 부칙 from the server to the 부칙 view, 전체 all of them.</summary>
+    <Fact>
+    Public Sub EarlierAddendaFillTheAddendumView()
+        Dim count = Function(text As String, part As String) (text.Length - text.Replace(part, "").Length) \ part.Length
+        Dim before As String = AddendumText(LawWorkDetType.ModifiedJoMun)
+
+        main.MenuProcess(LawMenuEventType.ADPrevADRev)
+        Dim recent As String = AddendumText(LawWorkDetType.ModifiedJoMun)
+        Assert.Equal(count(before, "제19105호") + 1, count(recent, "제19105호"))
+        Assert.Equal(count(before, "제17001호"), count(recent, "제17001호"))
+
+        main.MenuProcess(LawMenuEventType.ADPrevADRevAll)
+        Assert.Equal(count(recent, "제17001호") + 1, count(AddendumText(LawWorkDetType.ModifiedJoMun), "제17001호"))
+    End Sub
+
+End Class
