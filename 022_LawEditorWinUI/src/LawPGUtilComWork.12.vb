@@ -212,6 +212,11 @@ Public Class LawUtilADTool
         Me.frmMain.workspaceEditorTab.SetEditorDataAllSave()
 
         Me.frmMain.mainBackWorker.LawADTabeobSet(True)
+        ' The list of the other laws the 부칙 amends (타법개정 법령목록), kept by the main window while it is
+        ' hidden: 추가 adds a law, a double click opens it in the 타법개정 tab, 부칙에반영 reads the list.
+        Dim relRevList As frmRelRevisionList = Me.frmMain.OwnedForms.OfType(Of frmRelRevisionList)().FirstOrDefault(Function(f) f.workspaceDataList Is Me.frmMain.workspaceDataList)
+        If relRevList Is Nothing Then relRevList = New frmRelRevisionList(Me.frmMain.workspaceDataList) With {.Owner = Me.frmMain}
+        relRevList.Show()
     End Sub
 
     Public Function ADContentAdd(ByVal LS_ID As String, ByVal fetchAllYN As String, Optional ByVal doLoading As Boolean = True) As String

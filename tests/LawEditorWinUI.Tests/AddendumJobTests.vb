@@ -85,4 +85,17 @@ Public Class AddendumJobTests
         Assert.Equal(count(recent, "제17001호") + 1, count(AddendumText(LawWorkDetType.ModifiedJoMun), "제17001호"))
     End Sub
 
+    ''' <summary>
+    ''' 타법개정 goes to the editor group of the other laws and opens their list (타법개정 법령목록), the
+    ''' same window again when asked twice.
+    ''' </summary>
+    <Fact>
+    Public Sub OtherLawAmendmentOpensTheListOfTheOtherLaws()
+        main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
+        main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
+
+        Assert.True(main.OwnedForms.OfType(Of frmRelRevisionList)().Single().Visible)
+        Assert.True(main.workspaceEditorTab.bTabeob)
+    End Sub
+
 End Class
