@@ -661,11 +661,20 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return declaration;
 		}
 		IElement IElement.GetDeclaration(bool restore) { return GetDeclaration(restore); }
-		// The reference search (ReferenceSearcher, LiteModelUtils) is not in the build yet.
-		IElementCollection IElement.FindAllReferences() { throw new System.NotSupportedException("The reference search is not in the build yet."); }
-		IElementCollection IElement.FindAllReferences(IElement scope) { throw new System.NotSupportedException("The reference search is not in the build yet."); }
+		IElementCollection IElement.FindAllReferences() { return LiteModelUtils.FindAllReferences(this); }
+		IElementCollection IElement.FindAllReferences(IElement scope) { return LiteModelUtils.FindAllReferences(scope, this); }
 		IElement IElement.FindChildByName(string name) { return FindChildByName(name); }
-		ISourceFileCollection IElement.Files { get { return null; } }
+		/// <summary>
+		/// The file the node stands in (none for a node outside a file).
+		/// </summary>
+		ISourceFileCollection IElement.Files {
+			get {
+				LiteSourceFileCollection files = new LiteSourceFileCollection();
+				if(FileNode != null)
+					files.Add(FileNode);
+				return files;
+			}
+		}
 		/// <summary>
 		/// A full-tree element stands in one place: Ranges holds its Range, NameRanges its NameRange.
 		/// </summary>

@@ -536,8 +536,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public string DefaultValue {
 			get { return _DefaultValueExpression == null ? null : ParserServices.GenerateElement(_DefaultValueExpression); }
 		}
-		public bool IsParamArray { get { return false; } }
-		public bool IsArgList { get { return false; } }
+		public bool IsParamArray { get { return _Direction == ArgumentDirection.ParamArray; } }
+		public bool IsArgList { get { return _Direction == ArgumentDirection.ArgList; } }
 		/// <summary>
 		/// The name of the parameter's type.
 		/// </summary>

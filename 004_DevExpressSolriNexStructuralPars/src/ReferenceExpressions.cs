@@ -98,7 +98,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ReplaceInList(_TypeArguments, oldNode, newNode);
 		}
 	}
-	public class ElementReferenceExpression : ReferenceExpressionBase {
+	public class ElementReferenceExpression : ReferenceExpressionBase, IElementReferenceExpression {
 		public ElementReferenceExpression(string name)
 			: this(name, SourceRange.Empty) {
 		}
@@ -145,7 +145,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// The method a call names, with its qualifier and type arguments.
 	/// </summary>
-	public class MethodReferenceExpression : ReferenceExpressionBase {
+	public class MethodReferenceExpression : ReferenceExpressionBase, IMethodReferenceExpression {
 		public MethodReferenceExpression(Expression qualifier, string name)
 			: this(qualifier, name, SourceRange.Empty) {
 		}

@@ -266,6 +266,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			result.Add("emdash", (importer, value, has) => importer.Destination.ProcessChar('\u2014'));
 			result.Add("endash", (importer, value, has) => importer.Destination.ProcessChar('\u2013'));
 			result.Add("u", (importer, value, has) => importer.OnUnicodeKeyword(value));
+			result.Add("ansicpg", (importer, value, has) => importer.OnCodePageKeyword(value));
 			result.Add("intbl", (importer, value, has) => importer.Destination.ParagraphFormattingInfo.InTableParagraph = true);
 			result.Add("itap", (importer, value, has) => {
 				importer.Destination.ParagraphFormattingInfo.NestingLevel = value;
@@ -345,7 +346,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			RtfParagraphFormattingInfo info = importer.Destination.ParagraphFormattingInfo;
 			Paragraph paragraph = importer.DocumentModel.PieceTable.Paragraphs[importer.Position.ParagraphIndex];
 			paragraph.Alignment = info.Alignment;
-			paragraph.LeftIndent = info.LeftIndent;
+			// The inverse of the exporter's: a hanging indent is written with the left indent grown by it.
+			paragraph.LeftIndent = info.FirstLineIndent < 0 ? info.LeftIndent + info.FirstLineIndent : info.LeftIndent;
 			paragraph.RightIndent = info.RightIndent;
 			paragraph.FirstLineIndentType = info.FirstLineIndent < 0 ? ParagraphFirstLineIndent.Hanging : info.FirstLineIndent > 0 ? ParagraphFirstLineIndent.Indented : ParagraphFirstLineIndent.None;
 			paragraph.FirstLineIndent = Math.Abs(info.FirstLineIndent);
@@ -375,6 +377,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		string rtf;
 		int index;
 		int skipCount;
+		Decoder decoder = Encoding.GetEncoding(1252).GetDecoder();
 		public RtfImporter(DocumentModel documentModel) {
 			Guard.ArgumentNotNull(documentModel, "documentModel");
 			this.documentModel = documentModel;
@@ -435,7 +438,10 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				if (ch == '\\' || ch == '{' || ch == '}')
 					ProcessChar(ch);
 				else if (ch == '\'' && index + 2 <= rtf.Length) {
-					ProcessChar(Encoding.GetEncoding(1252).GetChars(new byte[] { byte.Parse(rtf.Substring(index, 2), NumberStyles.HexNumber) })[0]);
+					char[] chars = new char[2];
+					int count = decoder.GetChars(new byte[] { byte.Parse(rtf.Substring(index, 2), NumberStyles.HexNumber) }, 0, 1, chars, 0);
+					for (int i = 0; i < count; i++)
+						ProcessChar(chars[i]);
 					index += 2;
 				}
 				else if (ch == '\r' || ch == '\n')
@@ -466,6 +472,13 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		internal void OnUnicodeKeyword(int value) {
 			Destination.ProcessChar((char)(value < 0 ? value + 65536 : value));
 			skipCount = 1;
+		}
+		/// <summary>
+		/// \ansicpgN: the code page of the \'hh bytes; a lead byte of a double-byte page waits
+		/// for its trail byte.
+		/// </summary>
+		internal void OnCodePageKeyword(int codePage) {
+			decoder = Encoding.GetEncoding(codePage).GetDecoder();
 		}
 		internal void SkipBinaryData(int count) {
 			index = Math.Min(rtf.Length, index + count);

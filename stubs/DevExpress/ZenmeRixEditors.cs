@@ -198,6 +198,14 @@ namespace DevExpress.ZenmeRix.Controls.XtraEditors
         public new ListBoxItemCollection Items { get { return (ListBoxItemCollection)base.Items; } }
         public int ItemCount { get { return Items.Count; } }
         protected override ObjectCollection CreateItemCollection() { return new ListBoxItemCollection(this); }
+
+        /// <summary>As the vendor's list, a list shown filled has its first item selected.</summary>
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            if (SelectedIndex < 0 && Items.Count > 0)
+                SelectedIndex = 0;
+        }
     }
 
     /// <summary>The panel a popup editor shows as its popup.</summary>

@@ -25,6 +25,17 @@ public class RtfImportTests {
 	}
 
 	[Fact]
+	public void HangingIndentAndKoreanCodePageBytesComeBackUnchanged() {
+		// 제1조 in code page 949: each syllable a lead byte and a trail byte.
+		string rtf = "{\\rtf1\\ansi\\ansicpg949{\\fonttbl{\\f0 Gulim;}}\\pard\\li720\\fi-360 \\'c1\\'a61\\'c1\\'b6\\par}";
+		// Each import ends with an empty last paragraph after the final \par; the first one comes back as it went.
+		string paragraph = "{\\pard\\plain\\ql\\fi-360\\li720\\lin720{\\cf1 \\u-14308?1\\u-14224?}\\par";
+		string exported = new RtfExporter(Import(rtf), new ExportHelper()).Export();
+		Assert.StartsWith(paragraph, exported);
+		Assert.StartsWith(paragraph, new RtfExporter(Import(exported), new ExportHelper()).Export());
+	}
+
+	[Fact]
 	public void TableRowCellsGetTheirParagraphs() {
 		DocumentModel model = new DocumentModel();
 		RtfImporter importer = new RtfImporter(model);

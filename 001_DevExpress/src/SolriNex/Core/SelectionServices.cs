@@ -263,6 +263,14 @@ namespace DevExpress.SolriNex.Core {
 			result._ActivePoint = result._TextSelection.ActivePoint.CreateEditPoint();
 			return result;
 		}
+		public static SelectionState CreateFromSelection(EnvDTE.TextSelection aSelection) {
+			SelectionState result = new SelectionState();
+			result._TextSelection = new TextSelection(aSelection);
+			result._TextView = SolriNex.TextViews.Active;
+			result._Anchor = result._TextSelection.AnchorPoint.CreateEditPoint();
+			result._ActivePoint = result._TextSelection.ActivePoint.CreateEditPoint();
+			return result;
+		}
 		public void Restore() {
 			if (_TextSelection == null) {
 				return;
