@@ -322,6 +322,10 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.HwpRun("SpellingCheck")
 
+            Case LawMenuEventType.OptionEtcConvertToHangul  '한글로 바꾸기
+
+                Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.ConvertToHangul()
+
             Case LawMenuEventType.pastDateCalculator
 
                 Dim pastDateCalPop As frmPastDateCalculoarPop = New frmPastDateCalculoarPop(Nothing, Nothing)

@@ -9,7 +9,7 @@ Public Class MenuDispatchTests
 
     ''' <summary>Menu entries for which the program has no code: their click is dropped.</summary>
     Private Shared ReadOnly NoCode As LawMenuEventType() = {
-        LawMenuEventType.OptionEtcConvertToHangul, LawMenuEventType.ATFMMoveExchange, LawMenuEventType.RevisionProProcess2}
+        LawMenuEventType.ATFMMoveExchange, LawMenuEventType.RevisionProProcess2}
 
     Private Shared Function SourceFile(ByVal name As String) As String
         Dim dir As DirectoryInfo = New FileInfo(GetType(MenuDispatchTests).Assembly.Location).Directory
