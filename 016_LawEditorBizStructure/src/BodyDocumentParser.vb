@@ -246,6 +246,15 @@ Public Class BodyDocumentParser
             ' ********************** 구조체별로 child-node를 지정한다. ***************************
             Me.setChildNode(inPartLawList)
             '******************************************************************************************
+            ' Each part is linked to the one before it under the same parent (m_prev_lawi, m_next_lawi), the top parts among themselves.
+            Dim siblingLists As New List(Of List(Of LawPart)) From {inPartLawList.FindAll(Function(part) part.m_pppp_lawi Is Nothing)}
+            siblingLists.AddRange(From part In inPartLawList Where part.m_child_list IsNot Nothing Select part.m_child_list)
+            For Each siblings As List(Of LawPart) In siblingLists
+                For i As Integer = 1 To siblings.Count - 1
+                    siblings(i - 1).m_next_lawi = siblings(i)
+                    siblings(i).m_prev_lawi = siblings(i - 1)
+                Next
+            Next
 
             Dim lastLawCont As bodyPartContexts = Nothing
             ' A new container replaces the old one, so any title set earlier is dropped. toObject

@@ -267,7 +267,7 @@ Partial Public Class HwpRevisedCommand
                                     ' Add and delete parts in the three table-based areas are not
                                     ' written here. They are handled in the addenda block below
                                     ' after the clipboard is cleared.
-                                    If rev_indi.m_rev_type = LawRevPartType.DEL_REVT OrElse rev_indi.m_rev_type = LawRevPartType.NEW_REVT Then
+                                    If rev_indi.m_rev_type = LawRevPartType.DeleteLawPart OrElse rev_indi.m_rev_type = LawRevPartType.NEW_REVT Then
 
                                         If rev_indi.m_rev_area <> LawRevPartArea.RevisedForeTailWord AndAlso _
                                             rev_indi.m_rev_area <> LawRevPartArea.RevisedForeTailText AndAlso _
@@ -580,7 +580,7 @@ Partial Public Class HwpRevisedCommand
                                             End If
                                         End If
 
-                                    ElseIf rev_indi.m_rev_type = LawRevPartType.DEL_REVT AndAlso v_LawPart.m_indx_type >= LawPartType.JO Then
+                                    ElseIf rev_indi.m_rev_type = LawRevPartType.DeleteParagraph AndAlso v_LawPart.m_indx_type >= LawPartType.JO Then
                                         cmdHwpCtrl.UtilHwp.MoveParaEnd()
                                         cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
 
@@ -609,7 +609,7 @@ Partial Public Class HwpRevisedCommand
                                     ' their own calls fill it.
                                     Call LawEditor.FrameWork.Com.UtilContents.ClipboardClearData()
                                     '附則の部分
-                                    If rev_indi.m_rev_type = LawRevPartType.NEW_REVT OrElse rev_indi.m_rev_type = LawRevPartType.DEL_REVT Then
+                                    If rev_indi.m_rev_type = LawRevPartType.NEW_REVT OrElse rev_indi.m_rev_type = LawRevPartType.DeleteLawPart Then
 
                                         ' The clone is searched below, so the part in the group
                                         ' list is never read through this copy.

@@ -891,7 +891,7 @@ Public Enum LawViewType
 	[MAIN_LAW_VIEW] = BODY
 	[MAPDY] = BODY
 	[MODIFIED] = BODY
-	[MOD_NEW] = BODY
+	[MOD_NEW] = FM
 	[MOD_ORI] = BODY
 	[Main] = BODY
 	[MainForm] = BODY
@@ -900,7 +900,7 @@ Public Enum LawViewType
 	[MainView] = BODY
 	[NEW_LAW] = BODY
 	[NEW_LAW_VIEW] = BODY
-	[NEW_OLD] = BODY
+	[NEW_OLD] = AT
 	[NOLAW] = BODY
 	[NOMAL] = BODY
 	[NONE_TYPE] = BODY
@@ -1680,7 +1680,6 @@ Public Enum LawPartType
     [BYLAW_SUB_TITLE]
     [BYULDO]
     [BYULGEUP]
-    [BY_AGO_BY_AGO_HANG]
     [BY_AGO_CHUK]
     [BY_CHUNAGEHANG]
     [BuChikSubJomun_cont_HANG]
@@ -1833,7 +1832,6 @@ Public Enum LawPartType
     [SUB_HO_LIST]
     [SUB_ITEM]
     [SUB_ITEM1]
-    [PROVISO]
     [SUB_ITEM9]
     [Sentence]
     [Sntn]
@@ -1954,6 +1952,8 @@ Public Enum LawPartType
     [LAW_SUB_PARAGRAPH] = HO
     [m_label_ho] = HO
     [HoUnit] = HO
+    [BY_AGO_BY_AGO_HANG] = HO
+    [PROVISO] = JO
     [MOK_LINE] = MO
     [INDEX_MOK] = MO
     [PART_MOK] = PY
@@ -2659,6 +2659,9 @@ Public Enum LawRevPartType
     [타법개정]
     [타이틀삭제]
     [합쳐짐]
+    ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
+    [DeleteLawPart]
+    [DeleteParagraph]
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
     [나1_FULL_REV] = FULL_REVT

@@ -184,7 +184,7 @@ namespace HwpCtrl
                 case 7: case 23: return Move(cl, cp, int.MaxValue);
                 case 10: return cp < last ? Move(cl, cp + 1, 0) : Move(cl, cp, int.MaxValue) && false;
                 case 11: return cp > 0 && Move(cl, cp - 1, 0);
-                case 20: return cp < last && Move(cl, cp + 1, cpos);
+                case 20: return cp < last ? Move(cl, cp + 1, cpos) : MoveCell((t, r, c) => Cell(r + 1, c));
                 case 21: return cp > 0 && Move(cl, cp - 1, cpos);
                 case 12: case 14:
                     if (id == 14 && cpos < P.Cs.Count && P.Cs[cpos].Obj is Table) return Move(((Table)P.Cs[cpos].Obj).Rows[0][0], 0, 0);
@@ -255,13 +255,18 @@ namespace HwpCtrl
                 case "TableLeftCell": MoveCell((t, r, c) => NextCell(t, r, c, -1)); break;
                 case "TableLowerCell": MovePos(103, null, null); break;
                 case "TableUpperCell": MovePos(102, null, null); break;
-                case "TableColBegin": case "TableColPageUp": MovePos(106, null, null); break;
-                case "TableColEnd": case "TableColPageDown": MovePos(107, null, null); break;
+                // TableColBegin and TableColEnd go to the first and the last cell of the caret's row, the page moves up and down its column.
+                case "TableColBegin": MoveCell((t, r, c) => Cell(r, 0)); break;
+                case "TableColEnd": MoveCell((t, r, c) => Cell(r, t.Rows[r].Count - 1)); break;
+                case "TableColPageUp": MovePos(106, null, null); break;
+                case "TableColPageDown": MovePos(107, null, null); break;
                 case "TableRightCellAppend":
                     if (!MoveCell((t, r, c) => NextCell(t, r, c, 1)) && TableEdit((t, r, c) => t.Rows.Add(NewRow(t, t.Rows[r].Count))))
                         MoveCell((t, r, c) => NextCell(t, r, c, 1));
                     break;
-                case "TableAppendRow": TableEdit((t, r, c) => t.Rows.Add(NewRow(t, t.Rows[r].Count))); break;
+                case "TableAppendRow":
+                    if (TableEdit((t, r, c) => t.Rows.Add(NewRow(t, t.Rows[r].Count)))) MoveCell((t, r, c) => Cell(t.Rows.Count - 1, c));
+                    break;
                 case "TableInsertLowerRow": TableEdit((t, r, c) => t.Rows.Insert(r + 1, NewRow(t, t.Rows[r].Count))); break;
                 case "TableInsertUpperRow": TableEdit((t, r, c) => t.Rows.Insert(r, NewRow(t, t.Rows[r].Count))); break;
                 case "TableInsertLeftColumn": TableEdit((t, r, c) => t.Rows.ForEach(row => row.Insert(Math.Min(c, row.Count), NewRow(t, 1)[0]))); break;

@@ -187,8 +187,8 @@ Public Class RunTests
         Assert.StartsWith("제2조를 다음과 같이 신설하고,", Sentences(core).Single())
         Assert.Contains(", 제2조를 제3조", Sentences(core).Single())
         Dim table As List(Of String) = Rows(core)
-        Assert.Contains(Under("제2조") & " (생  략) | " & Under("제3조") & " (현행 제2조와 같음)", table)
-        Assert.Contains(Under("제3조") & " (생  략) | " & Under("제4조") & " (현행 제3조와 같음)", table)
+        ' Articles next to each other share a row.
+        Assert.Contains(Under("제2조") & "ㆍ" & Under("제3조") & " (생  략) | " & Under("제3조") & "ㆍ" & Under("제4조") & " (현행 제2조 및 제3조와 같음)", table)
     End Sub
 
     <Fact>
@@ -215,6 +215,38 @@ Public Class RunTests
         ' A 부칙 of a single sentence is named by its heading alone: that sentence is its text, not a title (제목).
         Assert.Equal({"법률 제1234호 도로법 부칙 중 " & Quote("<R>공포한</R>") & "을 " & Quote("<B>공포 후 6개월이 경과한</B>") & "으로 한다."},
                      adSentences(compareAddenda("이 법은 공포한 날부터 시행한다.", "이 법은 공포 후 6개월이 경과한 날부터 시행한다.")))
+    End Sub
+
+    <Fact>
+    Public Sub RunNamesTheItemsInArticleOrderAndWritesTheTableARowAnEntry()
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. 도로란 길을 말한다.", "2. 사도란 개인 길을 말한다.", "3. 국도란 국가 길을 말한다.",
+             "제3조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호를 점검한다.", "1. 포장", "2. 배수", "제4조(폐지) 이 조는 삭제된다.", "제5조(벌칙) 도로를 훼손한 자는 처벌한다."},
+            {"도로법", "제1조(목적) 이 법은 도로의 관리에 관하여 규정한다.", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. 도로란 길을 말한다.", "2. 국도란 국가 길을 말한다.",
+             "제3조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호를 점검한다.", "1. 포장", "2. 배수", "3. 조명", "제3조의2(과태료) 과태료를 부과한다.", "제5조(벌칙) 도로를 훼손한 자는 처벌한다."})
+
+        ' A 호 is named by its number under its article (the 항 of an article without numbered 항 is left out),
+        ' and the sentences follow the articles, the new last one included.
+        Assert.Equal({"제1조 중 " & Quote("<R>도로에</R>") & "를 " & Quote("<B>도로의 관리에</B>") & "로 한다.", "제2조제2호를 삭제한다.",
+                      "제2조제3호를 같은 조 제2호(종전의 제3호)로 한다.", "제3조제2항에 제3호를 다음과 같이 신설한다.", "제3조의2를 다음과 같이 신설하고, 제4조를 삭제한다."}, Sentences(core))
+        ' Only what is added brings its text; a deleted part's text does not follow its sentence.
+        Dim document As String = Written(core)
+        Assert.Contains("제2조제2호를 삭제한다." & vbLf & "제2조제3호를", document)
+        Assert.Matches("신설한다\.\n\s*3\. 조명\n제3조의2를 다음과 같이 신설하고, 제4조를 삭제한다\.\n제3조의2\(과태료\)\n\s*과태료를 부과한다\.$", document.TrimEnd())
+
+        ' The table: under the headings 현행 and 개정안, one row an entry, its current text on the left.
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(RunTests).Assembly.Location), "DOC", "COM_TBL_02.hwp"), UtilFolder.GetDocFolder() & "\COM_TBL_02.hwp", True)
+        Dim cells As String()
+        Using table As New LEHwpEdit
+            table.UtilHwp.SetData(New HwpRevisedCompareTable().makesCompareTableDocs(core, False, ""), False)
+            cells = table.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+        Dim entries As List(Of RevCompInfo) = core.m_body_ctxt_data.RevisionCompareList
+        Assert.Equal(2 + 2 * entries.Count, cells.Length)
+        Assert.Equal({"현        행", "개   정   안"}, cells.Take(2))
+        Assert.Equal(entries.Select(Function(r) UtilString.removeCompareTag(r.m_curr_cont)), cells.Where(Function(c, i) i >= 2 And i Mod 2 = 0))
+        Dim amended As String() = cells.Where(Function(c, i) i >= 2 And i Mod 2 = 1).ToArray()
+        Assert.Equal({"  <삭  제>", "  3.조명", "제3조의2(과태료) 과태료를 부과한다.", "  <삭  제>"}, {amended(2), amended(5), amended(6), amended(7)})
     End Sub
 
 End Class
