@@ -163,6 +163,12 @@ namespace HwpCtrl
             prnpageno = cp / ParasPerPage + 1;
             line = cp % ParasPerPage + 1;
             pos = cpos + 1;
+            if (cellTable.ContainsKey(cl))
+            {
+                // A table cell wraps its paragraphs at CellLineChars characters: the line counts the lines before the caret in the cell.
+                line = L.Take(cp).Sum(p => p.Cs.Count / CellLineChars + 1) + cpos / CellLineChars + 1;
+                pos = cpos % CellLineChars + 1;
+            }
             over = 0;
             ctrlname = cellTable.ContainsKey(cl) ? "표" : "";
             return true;

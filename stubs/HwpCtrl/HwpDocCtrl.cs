@@ -20,6 +20,8 @@ namespace HwpCtrl
     public sealed partial class HwpDocCtrl : _DHwpCtrlEvents_Event, IDisposable
     {
         const int ParasPerPage = 40;
+        /// <summary>The characters a line of a table cell holds (a column of a two-column table on a page), where KeyIndicator wraps them.</summary>
+        const int CellLineChars = 30;
         static string clipboard;
 
         readonly List<List<Para>> lists = new List<List<Para>>();
