@@ -241,6 +241,9 @@ Public Class RunTests
             table.UtilHwp.SetData(New HwpRevisedCompareTable().makesCompareTableDocs(core, False, ""), False)
             cells = table.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
         End Using
+        ' The template's title stands above the table.
+        Assert.Equal("신ㆍ구조문대비표", cells(0))
+        cells = cells.Skip(1).ToArray()
         Dim entries As List(Of RevCompInfo) = core.m_body_ctxt_data.RevisionCompareList
         Assert.Equal(2 + 2 * entries.Count, cells.Length)
         Assert.Equal({"현        행", "개   정   안"}, cells.Take(2))
