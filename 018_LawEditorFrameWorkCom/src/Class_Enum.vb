@@ -427,7 +427,7 @@ Public Enum LawWorkDetType
 	[AUTO] = ModifiedJoMun
 	[AdType] = ModifiedJoMun
 	[AdminLaw] = ModifiedJoMun
-	[AttachedTable] = ModifiedJoMun
+	[AttachedTable] = OriginalJoMun
 	[AttachedTableDoc] = ModifiedJoMun
 	[BEFORE] = RevisionCommand
 	[BOTH] = ModifiedJoMun
@@ -1669,7 +1669,6 @@ Public Enum LawPartType
     [Addi]
     [BAEGYUNG_INDEX]
     [BAN_PARAGRAPH]
-    [BL]
     [BOO_BY_PYO]
     [BO_MOK]
     [BU]
@@ -1701,7 +1700,6 @@ Public Enum LawPartType
     [DetailGiho]
     [Detail_Sub_Y_Item]
     [Document]
-    [FM_GO]
     [GMOK]
     [Gan]
     [GiheoInMok]
@@ -1988,6 +1986,7 @@ Public Enum LawPartType
     [別表] = NAME_AT
     [TYPE_STR_BETUHYOU] = NAME_AT
     [tabel] = NAME_AT
+    [BL] = NAME_AT
     [Addendum] = NAME_AD
     [附則] = NAME_AD
     [SUPL] = NAME_AD
@@ -1999,6 +1998,7 @@ Public Enum LawPartType
     [TYPE_FM] = NAME_FM
     [서식] = NAME_FM
     [별지] = NAME_FM
+    [FM_GO] = NAME_FM
     [BodyItem] = PY
     [PART_TYPE_CONT] = PCTX
     [LEVEL_5] = NAME_AE
@@ -2994,7 +2994,7 @@ Public Enum RevionCommandContextType
 	[주석_서식]
 	[BuChick] = AD_REV
 	[BuChik] = AD_REV
-	[ByeoLpyo] = ATTACHED_AT
+	[ByeoLpyo] = ATTACHED
 	[별지] = ATTACHED_FM
 	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
 	[DOCUMENT_START] = TITLE

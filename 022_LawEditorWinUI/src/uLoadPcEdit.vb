@@ -216,7 +216,7 @@ Public Class uLoadPcEdit
                 Using byeoulpyoHwpEdit As New LEHwpEdit
                     Try
                         byeoulpyoHwpEdit.UtilHwp.SetData(lawMainDocHwpData)
-                        byeoulpyoHwpEdit.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile)
+                        byeoulpyoHwpEdit.UtilHwp.MovePos(MOVE_POS_E.moveBottomOfFile)
                         Dim sP As Integer = 0
                         byeoulpyoHwpEdit.UtilHwp.GetPos(sP, lastPara, lastPos)
                         Dim attachedInfoString As String = ""

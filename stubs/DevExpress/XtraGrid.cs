@@ -544,6 +544,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.CellFormatting += OnCellFormatting;
             g.DataBindingComplete += (s, e) => { CalcRowHeights(); RaiseFocusedRowChanged(); };
             g.CurrentCellDirtyStateChanged += OnDirtyStateChanged;
+            g.CellContentClick += OnContentClick;
             g.CellValueChanged += (s, e) => { if (e.RowIndex >= 0) CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnAt(e.ColumnIndex), g[e.ColumnIndex, e.RowIndex].Value)); };
             g.CellBeginEdit += (s, e) => CustomRowCellEdit?.Invoke(this, new CustomRowCellEditEventArgs(e.RowIndex, ColumnAt(e.ColumnIndex), ColumnAt(e.ColumnIndex)?.ColumnEdit));
             g.EditingControlShowing += (s, e) => ShownEditor?.Invoke(this, EventArgs.Empty);
@@ -629,7 +630,18 @@ namespace DevExpress.XtraGrid.Views.Grid
             var cell = Grid.CurrentCell;
             if (cell == null || !Grid.IsCurrentCellDirty) return;
             CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(cell.RowIndex, ColumnAt(cell.ColumnIndex), cell.EditedFormattedValue));
-            if (!(cell is DataGridViewCheckBoxCell)) return;
+            if (cell is DataGridViewCheckBoxCell) CommitCheck(cell);
+        }
+
+        /// <summary>Mono's check box cell toggles its edited value on a click without marking the cell dirty.</summary>
+        void OnContentClick(object sender, DataGridViewCellEventArgs e)
+        {
+            var cell = Grid.CurrentCell;
+            if (cell is DataGridViewCheckBoxCell && Grid.IsCurrentCellInEditMode && !Grid.IsCurrentCellDirty && !Equals(cell.EditedFormattedValue, cell.FormattedValue)) CommitCheck(cell);
+        }
+
+        void CommitCheck(DataGridViewCell cell)
+        {
             Grid.CommitEdit(DataGridViewDataErrorContexts.Commit);
             (ColumnAt(cell.ColumnIndex)?.ColumnEdit as RepositoryItemCheckEdit)?.OnCheckedChanged(this);
         }
