@@ -783,7 +783,7 @@ Public Enum LawViewType
 	[ATFM] = AT
 	[ATFMView] = AT
 	[ATFM_NEW] = AT
-	[ATFM_ORG] = AT
+	[ATFM_ORG] = FM
 	[ATLaw] = AT
 	[ATT_CONTEXT_VIEW] = AT
 	[ATT_FORM_VIEW] = FM
@@ -2650,7 +2650,6 @@ Public Enum LawRevPartType
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
     [다4_PART_DEL]
-    [단순개정]
     [별표除외]
     [별표서식]
     [별표을변경]
@@ -2697,6 +2696,7 @@ Public Enum LawRevPartType
     [no_change_s] = NON_REVT
     [一部改正] = CHGW_REVT
     [나4_PART_REV] = PART_REVT
+    [단순개정] = PART_REVT
     [PARTITION_DELETION] = DEL_REVT
     [PARTITION_INSERTION] = NEW_REVT
     [PARTITION_PRESERVATION] = NON_REVT
@@ -3280,7 +3280,6 @@ Public Enum LawViewDataFileStateType
     [NoControl]
     [ORI]
     [Upload]
-    [다운로드]
     [변경]
     [비다운로드]
     [수정]
@@ -3291,6 +3290,7 @@ Public Enum LawViewDataFileStateType
     [작업중]
     [초기값]
     [Normal] = Base
+    [다운로드] = Base
     [Nothing] = DownLoad
     [WebUrl] = DownLoad
     [noLoadDrive] = DownLoad

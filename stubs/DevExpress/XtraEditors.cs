@@ -86,8 +86,9 @@ namespace DevExpress.XtraEditors.Repository
             set { bar.ForeColor = value; }
         }
 
-        public int Minimum { get { return bar.Minimum; } set { bar.Minimum = value; } }
-        public int Maximum { get { return bar.Maximum; } set { bar.Maximum = value; } }
+        // The WinForms bar takes no negative bounds, which the item's range may have (an empty list's 0 to -1).
+        public int Minimum { get { return bar.Minimum; } set { bar.Minimum = Math.Max(0, value); } }
+        public int Maximum { get { return bar.Maximum; } set { bar.Maximum = Math.Max(0, value); } }
         public int Step { get { return bar.Step; } set { bar.Step = value; } }
     }
 }

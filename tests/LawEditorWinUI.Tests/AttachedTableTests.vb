@@ -1,0 +1,178 @@
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>
+''' The 별표 jobs of a law draft: PC load splitting the 별표 off, new 별표 numbered after 별표 1, a ticked 별표
+''' revised whole (전문개정) and 실행 on the 별표 view.
+''' </summary>
+Public Class AttachedTableTests
+
+    Private Const Table1 As String = "[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원" & vbCrLf & "2. 변경 수수료: 500원"
+
+    ''' <summary>Runs the action while a timer hands each modal window that comes up to the first answer that takes it.</summary>
+    Private Shared Sub Answering(ByVal action As Action, ByVal ParamArray answers As Func(Of Form, Boolean)())
+        Dim answered As New HashSet(Of Form)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If form.Modal AndAlso form.Visible AndAlso Not answered.Contains(form) AndAlso answers.Any(Function(a) a(form)) Then answered.Add(form)
+                    Next
+                End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
+    ''' <summary>Clicks the window's button of that caption, as Mono's message box and file dialog have them.</summary>
+    Private Shared Function Press(ByVal form As Form, ByVal caption As String) As Boolean
+        Dim button As Button = AllControls(form).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = caption)
+        If button Is Nothing Then Return False
+        button.PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The 별표 추가 dialog: its number and title typed, then 확인.</summary>
+    Private Shared Function AddTable(ByVal number As String, ByVal title As String) As Func(Of Form, Boolean)
+        Return Function(form)
+                   If Not TypeOf form Is frmAttachedTableListCreate Then Return False
+                   Dim boxes As TextBox() = AllControls(form).OfType(Of TextBox).ToArray()
+                   boxes(0).Text = number
+                   boxes(1).Text = title
+                   Return Press(form, "확인")
+               End Function
+    End Function
+
+    Private Shared Function Text(ByVal hwpData As String) As String
+        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+            edit.UtilHwp.SetData(hwpData)
+            Return edit.UtilHwp.GetText(False).Trim()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' PC에서 불러오기 of a law whose 별표 starts a page after its dated 부칙 offers to split both off; Yes
+    ''' puts 별표 1 in the 별표 list and takes it out of the law's text.
+    ''' </summary>
+    <Fact>
+    Public Sub PcLoadSplitsTheAttachedTableOffTheLaw()
+        Dim lines As New List(Of String) From {"수수료법", "제1조(목적) 이 법은 수수료에 관하여 규정한다.", "제4조(금액) 수수료의 금액은 별표 1과 같다.", "",
+            "부칙 <제1234호, 2020. 1. 1.>", "이 법은 공포한 날부터 시행한다."}
+        ' PC load puts two paragraphs after the first line; the 별표 heads the second page of 40 paragraphs.
+        lines.AddRange(Enumerable.Repeat("", 38 - lines.Count))
+        lines.Add(Table1)
+        Dim file As String = Path.Combine(Path.GetTempPath(), "수수료법.hwp")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, lines))
+        Using host As New Form, pc As New uLoadPcEdit
+            host.Controls.Add(pc)
+            host.Show()
+            Dim find As Control = pc.Controls.Find("btn_findLawFile", True).Single()
+            Answering(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(find, {EventArgs.Empty}),
+                      Function(form)
+                          If form.Text <> "열기" Then Return False
+                          AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                          Return Press(form, "Open")
+                      End Function,
+                      Function(form) Press(form, "Yes"))
+
+            Dim tables As DataTable = CType(pc.Controls.Find("grd_atAttList", True).Single(), DevExpress.XtraGrid.GridControl).DataSource
+            Assert.Equal({"별표 1", "수수료(제4조 관련)"}, {tables.Rows(0)("Val1"), tables.Rows(0)("Val2")})
+            Assert.DoesNotContain("[별표 1]", Text(pc.lawMainDocHwpData))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The start draft in the main window, with 별表 1 as a law loaded from the PC brings it (법령안 작성), on the 별표 view.
+    ''' </summary>
+    Private Shared Function OpenDraftOnTheTableView(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "Conf", name)
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
+        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        main.mainBackWorker.LawLoadNew()
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        ' The 일부개정 of a named law, as PC에서 불러오기 makes it.
+        law.LawName = "수수료법"
+        law.LawRevType = LawRevType.PARTREVISION
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "DOC", LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02), Path.Combine(UtilFolder.GetDocFolder(), LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02), True)
+        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+            edit.UtilHwp.InsertText(Table1)
+            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+        End Using
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        Return law
+    End Function
+
+    ''' <summary>Ticks the first row of the 별표 list with a click on its check box.</summary>
+    Private Shared Sub Tick(ByVal main As ReviewPanelTests.HostMain)
+        Dim grid As DataGridView = main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "chk").Index, 0, False)
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+        For Each handler As String In {"OnMouseDown", "OnClick", "OnMouseClick", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {click})
+        Next
+    End Sub
+
+    Private Shared Function Pane(ByVal main As ReviewPanelTests.HostMain, ByVal kind As LawWorkDetType) As LawEditor.FrameWork.HwpControl.UtilHwpCtrl
+        Return main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+    End Function
+
+    ''' <summary>
+    ''' 별표 추가 after 별표 1 takes 별표 2 and the branch number 별표 1의2; each new 별표 is 신설, with no 현행 text and
+    ''' its heading and title in 개정.
+    ''' </summary>
+    <Fact>
+    Public Sub NewTablesAfterTable1TakeTheirNumbersAndHeadings()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            For Each table In {({"2", "벌칙"}), ({"1의2", "감면"})}
+                Dim filled As Boolean = False
+                ' A number taken already brings a message and the dialog again, which is then cancelled.
+                Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew),
+                          Function(form)
+                              If filled OrElse Not AddTable(table(0), table(1))(form) Then Return False
+                              filled = True
+                              Return True
+                          End Function,
+                          Function(form) TypeOf form Is frmAttachedTableListCreate AndAlso Press(form, "취소"),
+                          Function(form) Press(form, "OK"))
+            Next
+
+            Dim tables As List(Of LawViewMainLawDataSub) = law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()
+            Assert.Equal({"별표 1", "별표 1의2", "별표 2"}, tables.Select(Function(t) t.LawItemName))
+            Assert.Equal("", Text(tables(1).LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+            Assert.Equal("[별표 1의2] <신 설>" & vbCrLf & "감면", Text(tables(1).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
+    ''' <summary>A 별표 ticked in the list is the one 전문개정 marks: its heading in 개정 gets "&lt;전문개정&gt;".</summary>
+    <Fact>
+    Public Sub TheTickedTableIsTheOneRevisedWhole()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Tick(main)
+            main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
+
+            Assert.StartsWith("[별표 1] <전문개정>", Text(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
+    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, puts the amended 별표 into its 개정문.</summary>
+    <Fact>
+    Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            Assert.Contains("2. 변경 수수료: 700원", Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
+        End Using
+    End Sub
+
+End Class
