@@ -85,7 +85,7 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
-    ''' The start draft in the main window, with 별表 1 as a law loaded from the PC brings it (법령안 작성), on the 별표 view.
+    ''' The start draft in the main window with 별표 1 added as 법령안 작성 adds a 별표 loaded from the PC, on the 별표 view.
     ''' </summary>
     Private Shared Function OpenDraftOnTheTableView(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
         Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "Conf", name)
@@ -171,6 +171,7 @@ Public Class AttachedTableTests
             Tick(main)
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
             Assert.Contains("2. 변경 수수료: 700원", Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
         End Using
     End Sub
