@@ -427,7 +427,7 @@ Public Enum LawWorkDetType
 	[AUTO] = ModifiedJoMun
 	[AdType] = ModifiedJoMun
 	[AdminLaw] = ModifiedJoMun
-	[AttachedTable] = ModifiedJoMun
+	[AttachedTable] = OriginalJoMun
 	[AttachedTableDoc] = ModifiedJoMun
 	[BEFORE] = RevisionCommand
 	[BOTH] = ModifiedJoMun
@@ -783,7 +783,7 @@ Public Enum LawViewType
 	[ATFM] = AT
 	[ATFMView] = AT
 	[ATFM_NEW] = AT
-	[ATFM_ORG] = AT
+	[ATFM_ORG] = FM
 	[ATLaw] = AT
 	[ATT_CONTEXT_VIEW] = AT
 	[ATT_FORM_VIEW] = FM
@@ -1669,7 +1669,6 @@ Public Enum LawPartType
     [Addi]
     [BAEGYUNG_INDEX]
     [BAN_PARAGRAPH]
-    [BL]
     [BOO_BY_PYO]
     [BO_MOK]
     [BU]
@@ -1700,7 +1699,6 @@ Public Enum LawPartType
     [DetailGiho]
     [Detail_Sub_Y_Item]
     [Document]
-    [FM_GO]
     [GMOK]
     [Gan]
     [GiheoInMok]
@@ -1988,6 +1986,7 @@ Public Enum LawPartType
     [別表] = NAME_AT
     [TYPE_STR_BETUHYOU] = NAME_AT
     [tabel] = NAME_AT
+    [BL] = NAME_AT
     [Addendum] = NAME_AD
     [附則] = NAME_AD
     [SUPL] = NAME_AD
@@ -1999,6 +1998,7 @@ Public Enum LawPartType
     [TYPE_FM] = NAME_FM
     [서식] = NAME_FM
     [별지] = NAME_FM
+    [FM_GO] = NAME_FM
     [BodyItem] = PY
     [PART_TYPE_CONT] = PCTX
     [LEVEL_5] = NAME_AE
@@ -2648,7 +2648,6 @@ Public Enum LawRevPartType
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
     [다4_PART_DEL]
-    [단순개정]
     [별표除외]
     [별표서식]
     [별표을변경]
@@ -2698,6 +2697,7 @@ Public Enum LawRevPartType
     [no_change_s] = NON_REVT
     [一部改正] = CHGW_REVT
     [나4_PART_REV] = PART_REVT
+    [단순개정] = PART_REVT
     [PARTITION_DELETION] = DEL_REVT
     [PARTITION_INSERTION] = NEW_REVT
     [PARTITION_PRESERVATION] = NON_REVT
@@ -2997,7 +2997,7 @@ Public Enum RevionCommandContextType
 	[주석_서식]
 	[BuChick] = AD_REV
 	[BuChik] = AD_REV
-	[ByeoLpyo] = ATTACHED_AT
+	[ByeoLpyo] = ATTACHED
 	[별지] = ATTACHED_FM
 	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
 	[DOCUMENT_START] = TITLE
@@ -3283,7 +3283,6 @@ Public Enum LawViewDataFileStateType
     [NoControl]
     [ORI]
     [Upload]
-    [다운로드]
     [변경]
     [비다운로드]
     [수정]
@@ -3294,6 +3293,7 @@ Public Enum LawViewDataFileStateType
     [작업중]
     [초기값]
     [Normal] = Base
+    [다운로드] = Base
     [Nothing] = DownLoad
     [WebUrl] = DownLoad
     [noLoadDrive] = DownLoad
