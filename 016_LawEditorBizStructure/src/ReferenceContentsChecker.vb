@@ -470,7 +470,7 @@ Public Class ReferenceContentsChecker
                                 nError += 1
                                 referData.has_error = True
                                 referData.error_desc = errorExp
-                                MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData.request_index, errorExp,
+                                MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp,
                                                                                      referData.para, LawWorkDetType.OriginalJoMun, True)
                             End If
                         End If
@@ -528,7 +528,7 @@ Public Class ReferenceContentsChecker
                         referData.has_error = True
                         referData.error_desc = errorExp
                         nError += 1
-                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.OriginalJoMun, True)
+                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.OriginalJoMun, True)
                     End If
 
                 End If
@@ -686,7 +686,7 @@ Public Class ReferenceContentsChecker
                                                 referData_z.error_desc = String.Format("{0}{1}{2} 삭제 되었습니다.", law_nm, refer_j, UtilString.getPostPosition(refer_j))
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
-                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
+                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
                                                                                                          referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
                                                 End If
 
@@ -696,7 +696,7 @@ Public Class ReferenceContentsChecker
                                                 referData_z.error_desc = String.Format("{0}{1}{2} 존재하지 않습니다.", law_nm, refer_j, UtilString.getPostPosition(refer_j))
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
-                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Order, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
+                                                    MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
                                                                                                          referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
                                                 End If
                                             End If

@@ -110,6 +110,8 @@ Public Class TextCorrectUtil
                     ElseIf doc_text.IndexOf(UtilString.gv_specCharsList(idx)(depth_idx)) > 0 Then  '문서내에 깨진 문자가 존재하면
                         reqHwpCtrl.UtilHwp.MoveFileTop()
                         reqHwpCtrl.UtilHwp.replaceAllText(UtilString.gv_specCharsList(idx)(depth_idx), UtilString.gv_specCharsList(idx)(0), True)
+                        specCount += 1
+                        No += 1
                     End If
                 Next
                 ' This branch lists characters only while foundCountList is still empty. Otherwise

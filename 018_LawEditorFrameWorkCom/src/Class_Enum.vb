@@ -560,7 +560,7 @@ Public Enum LawWorkDetType
 	[REV_CONT] = RevisionCommand
 	[REV_ORI] = ModifiedJoMun
 	[RevContLaw] = RevisionCommand
-	[RevCurrent] = OriginalJoMun
+	[RevCurrent] = ModifiedJoMun
 	[RevEtc] = ModifiedJoMun
 	[RevLaw] = ModifiedJoMun
 	[RevOrgData] = OriginalJoMun
@@ -2776,6 +2776,7 @@ Public Enum ErrorType
 	개정문
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[NONE]
+	[INPROPER_ORDER_MSG]
 	[STYLING] = Order
 	[Style] = Order
 	[OrderError] = Order

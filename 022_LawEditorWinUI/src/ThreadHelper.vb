@@ -1,5 +1,6 @@
 Imports System.Threading
 Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.Resource
 
 ''' <summary>
 ''' Runs a piece of work on a thread of its own. With IsThreadWait the caller waits for it while its
@@ -50,7 +51,7 @@ Public Class ThreadHelper
                 Application.DoEvents()
             Loop
             If ownerForm IsNot Nothing Then ownerForm.Cursor = oldCursor
-            If workError IsNot Nothing Then Throw workError
+            If workError IsNot Nothing Then MessageHelper.openMessageBox(RError.ERR0001, workError)
         End If
     End Sub
 

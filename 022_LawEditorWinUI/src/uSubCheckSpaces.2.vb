@@ -232,7 +232,7 @@ Partial Public Class uSubCheckSpaces
     Private x As New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
     Dim bSetUnderline As Boolean = False
 
-    Private Sub GridView4_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs)
+    Private Sub GridView4_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView4.FocusedRowChanged
         ' With a single suggestion, the replace handler sets Replace_Word itself.
         If GridView4.RowCount > 1 Then
             Replace_Word = GridView4.GetRowCellValue(Me.GridView4.GetSelectedRows(0), "ReplaceWord")

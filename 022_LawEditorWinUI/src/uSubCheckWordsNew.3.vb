@@ -160,6 +160,7 @@ Partial Public Class uSubCheckWordsNew
                     ' and part pair.
                     pcnt = 0
                     iIndex = 0
+                    oldNum = ""
 
                     For j = 0 To pCollection.Count - 1
                         Select Case itemValue.ID

@@ -54,13 +54,23 @@ Partial Public Class uSubModifiedDocCheck
             data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
-            data.stPos = reference.pos
+            data.stPos = paragraphOffset(parts, reference)
             data.length = reference.contents.Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
             If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
         Next
     End Sub
+
+    ''' <summary>
+    ''' The offset in its paragraph of a reference that the checker placed within the text of its part: the paragraph's
+    ''' text is that of the parts on it (an article's title, then its first paragraph's text), so the double-click selects it.
+    ''' </summary>
+    Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As Integer
+        Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
+        Dim offset As Integer = If(reference.pos >= 0 AndAlso reference.pos <= paragraph.Length, paragraph.IndexOf(reference.contents, reference.pos, StringComparison.Ordinal), -1)
+        Return If(offset < 0, reference.pos, offset)
+    End Function
 
     ''' <summary>
     ''' Checks each 별표 or 서식 ("별표" or "서식") against the body: the articles that its title

@@ -602,6 +602,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (e.ColumnIndex < 0) return;
             RowCellClick?.Invoke(this, new RowCellClickEventArgs(me, e.RowIndex, ColumnAt(e.ColumnIndex), Grid[e.ColumnIndex, e.RowIndex].Value));
             (ColumnAt(e.ColumnIndex)?.ColumnEdit as RepositoryItemHyperLinkEdit)?.OnClick(this);
+            (ColumnAt(e.ColumnIndex)?.ColumnEdit as RepositoryItemRadioGroup)?.OnClick(this);
         }
 
         void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)

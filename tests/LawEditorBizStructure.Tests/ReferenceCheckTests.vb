@@ -16,12 +16,17 @@ Public Class ReferenceCheckTests
             references.Add(New IndexReferData() With {.request_index = "제3조", .refer_index = target})
         Next
 
-        Dim checker As New ReferenceContentsChecker(New LawViewMainLawData(), LawViewType.BODY)
+        Dim law As New LawViewMainLawData()
+        Dim checker As New ReferenceContentsChecker(law, LawViewType.BODY)
         checker.checkCurrntLawIndexError(parts, New List(Of LawViewMainLawDataSub), references, Nothing, False)
 
         Assert.Equal({False, False, True, True}, references.Select(Function(r) r.has_error))
         Assert.Equal("제5조가 존재하지 않습니다.", references(2).error_desc)
         Assert.Equal("별표 1이 존재하지 않습니다.", references(3).error_desc)
+        ' They go to the draft's error list, but not among its order errors (조문번호 순서검사 counts those).
+        Dim listed As Data.DataTable = law.LawViewLawDataList.DataTable(LawViewDataListType.Head)
+        Assert.Equal(2, listed.Rows.Count)
+        Assert.Empty(listed.Select("Val1 = '" & ErrorType.Order.ToString() & "'"))
     End Sub
 
     <Fact>

@@ -67,4 +67,32 @@ Public Class CheckPanelTests
         Assert.Equal({"제2조"}, errors.Select(Function(d) d.errorIndexDesc))
     End Sub
 
+    ''' <summary>
+    ''' A check that a window runs on a worker while it waits (조문 검사) and that fails is reported
+    ''' as the program's other handlers report theirs, and the window goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub AFailingWorkerIsReportedAndTheWindowGoesOn()
+        Dim reported As Boolean = False
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each form As Form In Application.OpenForms
+                    If form.Visible AndAlso form.Text = ProductData.PRODUCT_NAME Then
+                        timer.Stop()
+                        reported = True
+                        form.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Using host As New Form
+            Dim worker As New ThreadHelper(host, Sub() Throw New ArgumentOutOfRangeException("length")) With {.IsThreadWait = True}
+            worker.AnalyzerWorkStart()
+        End Using
+        timer.Dispose()
+        Assert.True(reported)
+    End Sub
+
 End Class

@@ -115,21 +115,38 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>A word panel's 검토/검사 over all its words (its first way of matching), in a shown window: the words it found.</summary>
+    Private Shared Function Run(ByVal host As Form, ByVal panel As Control) As DataTable
+        host.Controls.Add(panel)
+        host.Show()
+        Find(Of DevExpress.XtraEditors.ComboBoxEdit)(panel, "CboAppMethod").SelectedIndex = 0
+        Find(Of Button)(panel, "LawBtnRun").PerformClick()
+        Return CType(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource, DataTable)
+    End Function
+
     ''' <summary>용어검토 → 검토/검사 finds the terms of 용어정비2.txt, 기타[*조사] through the 조사 of Abbreviation.txt.</summary>
     <Fact>
     Public Sub TermReviewListsTheListedTermsOfTheDraft()
         LoadTermList()
         Using hwp As New LEHwpEdit, host As New Form
             hwp.UtilHwp.InsertText(Draft)
-            Dim panel As New uSubCheckWordsNew(hwp)
-            host.Controls.Add(panel)
-            host.Show()
-            Find(Of DevExpress.XtraEditors.ComboBoxEdit)(panel, "CboAppMethod").SelectedIndex = 0
-
-            Find(Of Button)(panel, "LawBtnRun").PerformClick()
-
-            Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource, DataTable)
+            Dim found As DataTable = Run(host, New uSubCheckWordsNew(hwp))
             Assert.Equal({"기타는", "당해"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim).OrderBy(Function(s) s))
+            ' Each term is placed where it stands in its part, also after another rule's term in the same part (바꾸기 and 취소 work there).
+            Assert.All(found.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CStr(r("Part")).IndexOf(r("val2").ToString.Trim), CInt(r("nPos"))))
+        End Using
+    End Sub
+
+    ''' <summary>한자찾기 → 검토/검사 lists the words of the Hanja list in the draft's text, as it parses it (its 개정 text).</summary>
+    <Fact>
+    Public Sub HanjaCheckListsTheListedWordsOfTheDraft()
+        LawEditorProgramInfo.wordAnalysisHanja = ConfText("틀리기 쉬운 단어 및 한자.txt")
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        Using host As New HostMain()
+            Dim hwp As LEHwpEdit = EditorArea(host).GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            hwp.UtilHwp.InsertText("도로법" & vbCrLf & "제1조(조사) 관리청은 매 년도 도로의 갯수를 조사한다.")
+            Dim found As DataTable = Run(host, New uSubCheckHanja(hwp))
+            Assert.Equal({"갯수", "년도"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim).OrderBy(Function(s) s))
         End Using
     End Sub
 
