@@ -772,16 +772,14 @@ Public MustInherit Class ProcessManager
             End Try
 
 
-            ' Error detection runs only outside 공포문서 work and only for the 현행 view. Re-parsing
-            ' the current HWP is skipped on a new-law open because the structure was just
-            ' built above.
+            ' Error detection runs only outside 공포문서 work and only for the 현행 view, on the current
+            ' HWP as it is stored (a new-law open too: the structure built above counts its paragraphs in
+            ' the text as loaded, which has paragraphs that its stored form leaves out).
             If Not inAzData.revCoreData.workspaceDataList.LawMainDataType = LawMainDataWorkType.공포문서 Then
                 ' 공포단계나 공포안, 법률단계나 법률안을 작성하는 단계가 아닐 경우 
                 If inAzData.revCoreData.m_view_type = LawViewType.현행 Then
-                    If (inAzData.analyzerType <> LawAnalyzerType.신규법령오픈) Then
-                        inAzData.revCoreData.getDocumentParser(LawWorkDetType.현행, LawViewType.현행, True).toObject(
-                            inAzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.현행, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.현행).HwpData, False, True)
-                    End If
+                    inAzData.revCoreData.getDocumentParser(LawWorkDetType.현행, LawViewType.현행, True).toObject(
+                        inAzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.현행, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.현행).HwpData, False, True)
                     Dim objChk As New ErrorDetector
                     objChk.detect(inAzData.revCoreData, inAzData.ViewMainLawData, False, LawWorkDetType.현행, True)
                 End If
