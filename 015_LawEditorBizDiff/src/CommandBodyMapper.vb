@@ -741,7 +741,7 @@ Public Class CommandBodyMapper
                     ' Below paragraph level, the parent is found by dropping the last element of
                     ' the index path. If no parent is found, the method returns without recording
                     ' the new item on the command.
-                    If DirectCast(new_law_item, LawPartDtl).m_indx_type > INDEX_HANG Then ' 법률 제4879호 부칙 부터 조번호보다 항/호/목이 변경될 경우발생.
+                    If DirectCast(new_law_item, LawPartDtl).m_indx_type >= INDEX_HANG Then ' 법률 제4879호 부칙 부터 조번호보다 항/호/목이 변경될 경우발생.
                         '조문이 신설될 경우 조문의 존재유무를 확인하여 설정해준다.
                         Dim pre_law_item As LawPart = Nothing
                         Dim pre_cont_list As List(Of String) = UtilString.getIndexPatternMatches(innn_revl_item.m_indx_desc_list(innn_mem_indx))

@@ -1234,8 +1234,10 @@ NEXT_REV_INDX:
                     If innn_indx_list.Count = 0 Then Exit While
                     ' An unprinted first paragraph is looked through when the path does not end in
                     ' a paragraph label ("항"). A leading "제1항" or "제0항" is dropped if more labels
-                    ' follow, and the result of searching its children is final for this list.
-                    If up_ctxt_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
+                    ' follow, and the result of searching its children is final for this list. Only
+                    ' the list's first part is such a paragraph: in an article's child list; in the
+                    ' flat list of a whole law the first article's unprinted paragraph is not it.
+                    If indx = 0 AndAlso up_ctxt_law.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
                        up_ctxt_law.m_indx_type = LawPartType.HA AndAlso _
                        up_ctxt_law.m_item_mno = 1 AndAlso Not up_ctxt_law.m_is_indx_symb_prn AndAlso _
                        Not innn_indx_list(innn_indx_list.Count - 1).EndsWith("항") Then
@@ -1428,7 +1430,9 @@ NEXT_REV_INDX:
                     End If
                     ' An unprinted first paragraph is searched through getLawPart with the
                     ' remaining labels.
-                    If show_lawp.m_indx_type = LawPartType.HA AndAlso show_lawp.m_item_mno = 1 AndAlso Not show_lawp.m_is_indx_symb_prn Then
+                    ' An unprinted first paragraph is looked through as getLawPart does: only as the
+                    ' list's first part (an article's child list), not within a whole law's flat list.
+                    If show_lawp Is rnge_law_list(0) AndAlso show_lawp.m_indx_type = LawPartType.HA AndAlso show_lawp.m_item_mno = 1 AndAlso Not show_lawp.m_is_indx_symb_prn Then
                         disp_law = getLawPart(show_lawp.m_child_list, item_desc_list, True, False, False)
                         is_find_next = True
                     Else

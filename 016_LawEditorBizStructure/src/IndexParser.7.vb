@@ -169,7 +169,7 @@ Partial Public Class IndexParser
                 End If
 
 
-            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode And (pLawPart.m_indx_type = LawPartType.JO Or pLawPart.m_indx_type = LawPartType.BY_AGO_BY_AGO_HANG) Then
+            ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode And (pLawPart.m_indx_type = LawPartType.JO_SYMBOL Or pLawPart.m_indx_type = LawPartType.BY_AGO_BY_AGO_HANG) Then
                 ' Ino 표시
                 str = "제" & pLawPart.m_item_mno & ITEM_TYPE_ABBR_DESC(pLawPart)
                 If pLawPart.m_item_sno > 0 Then

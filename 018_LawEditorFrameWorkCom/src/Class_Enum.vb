@@ -1743,8 +1743,8 @@ Public Enum LawPartType
     [JMOK_DOT_INDEX]
     [JOMUN_TITLE_SUB]
     [JO_SUB_TITLE]
-    [JO_SYMBOL]
-    [JUN_BOO_CHICK]
+    [JO_SYMBOL] = HO
+    [JUN_BOO_CHICK] = 106
     [JUP_RULE]
     [Jang_SubL_type]
     [Jeolgabeul]
@@ -1978,7 +1978,7 @@ Public Enum LawPartType
     [INIT] = NULL
     [invalid_part_type] = NULL
     [nope] = NULL
-    [SPECIAL] = NULL
+    [SPECIAL] = HA
     [JEMOK] = NAME
     [Title] = NAME
     [ATTACHED_TABLE] = NAME_AT
@@ -2208,8 +2208,8 @@ Public Enum LawRevPartArea
     [PRE_JO]
     [PRE_LAW]
     [PRMBL_INDX]
-    [REVA_INVD]
-    [REVA_NOON]
+    [REVA_INVD] = ALL
+    [REVA_NOON] = 166
     [REVA_PRLT]
     [REVA_PRNT]
     [REVA_PTLT]
@@ -2470,8 +2470,8 @@ Public Enum LawRevPartType
     [AllModify]
     [Amdt]
     [Arise]
-    [BUCHIK]
-    [BYLA]
+    [BUCHIK] = CHGW_REVT
+    [BYLA] = 54
     [BundleRevision]
     [Byul1_Move]
     [Byul2_Move]
@@ -3057,7 +3057,7 @@ Public Enum RevCommandDescType
 	[revCmdByContent]
 	[現在の改正情報]
 	[전체개정]
-	[revCmdIsContent] = CONTENTS
+	[revCmdIsContent] = COMMAND
 	[CommandDesc] = COMMAND
 	[LAW_REVISION] = COMMAND
 	[REPLACE_TEXT] = COMMAND

@@ -458,13 +458,14 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' Of the first match of pattern (case ignored), group iSubMatch + 1 (iSubMatch counts from 0),
-    ''' or with nMode False the whole match; "" when there is no match.
+    ''' The text of the first match of pattern (case ignored); "" when there is no match. Every caller
+    ''' (all with iSubMatch 0) reads the matched text itself: a 공포번호 "법률 제19999호" or a date that
+    ''' must end its line, "3조의2" after a lookbehind, a symbol's length test.
     ''' </summary>
     Public Shared Function RegExpReturnSubMatch(ByVal pattern As String, ByVal value As String, ByVal iSubMatch As Integer, Optional ByVal nMode As Boolean = True) As String
         Dim m As Match = Regex.Match(If(value, ""), pattern, RegexOptions.IgnoreCase)
         If Not m.Success Then Return ""
-        Return If(nMode, m.Groups(iSubMatch + 1).Value, m.Value)
+        Return m.Value
     End Function
 
     ''' <summary>
@@ -735,7 +736,8 @@ Public Class UtilString
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
         Dim spans As IEnumerable(Of String) = patterns
-        If keepQuoted Then spans = spans.Concat({"""[^""]*"""})
+        ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
+        If keepQuoted Then spans = spans.Concat({"""[^""]*""", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
         For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next

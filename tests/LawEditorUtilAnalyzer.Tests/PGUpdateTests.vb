@@ -2,9 +2,14 @@ Imports LawEditor.Util.Analyzer
 
 ''' <summary>
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
-''' the gazette is applied to the current text, and the 공포 pane gets the revised text.
+''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
+''' in a 항 and in an article without ①, a 호 deleted, a 항 added.
 ''' </summary>
 Public Class PGUpdateTests
+
+    Private Shared Function Q(ByVal word As String) As String
+        Return ChrW(&H201C) & word & ChrW(&H201D)
+    End Function
 
     <Fact>
     Public Sub UpdateWritesTheRevisedArticleIntoThePromulgatedText()
@@ -17,15 +22,27 @@ Public Class PGUpdateTests
         law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
         body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpDoc.Data("도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
-                                                                              "제2조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 보관 기간이 지난 정보는 파기한다.")
+                                                                              "제2조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 보관 기간이 지난 정보는 파기한다.",
+                                                                              "제3조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. " & Q("도서관") & "이란 도서관을 말한다.", "2. " & Q("자료") & "란 책을 말한다.",
+                                                                              "제4조(제공) 도서관의 장은 이용자 정보를 제3자에게 제공하여서는 아니 된다.")
         body.LawViewHwpDataRevisionCommand.HwpData = HwpDoc.Data("도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
-                                                                  "제2조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2년" & ChrW(&H201D) & "으로 한다.")
+                                                                  "제2조제1항 중 " & Q("3년") & "을 " & Q("2년") & "으로 한다.",
+                                                                  "제3조제2호를 삭제한다.",
+                                                                  "제4조 중 " & Q("제3자에게") & "를 " & Q("다른 사람에게") & "로 한다.",
+                                                                  "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.")
+        ' 업데이트 styles the current text first, as the main window asks before it (frmMain.RevExec).
+        Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
+        If Not styler.hasStyled Then styler.onStyle()
 
         ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation).AnalyzerExec()
 
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Contains("제2조(보관) ① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", edit.UtilHwp.GetText())
+            Dim text As String = edit.UtilHwp.GetText()
+            Assert.Contains("① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", text)
+            Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
+            Assert.DoesNotContain(Q("자료") & "란 책을 말한다.", text)
+            Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
         End Using
     End Sub
 
