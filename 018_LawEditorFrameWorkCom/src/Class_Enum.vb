@@ -1444,8 +1444,8 @@ Public Enum LawViewDataListType
 	[RevWord]
 	[SubItemUnsang]
 	[TermUnitList]
-	[fileExchanges]
-	[law_RFEMDDate]
+	[fileExchanges] = LawPGEFDate
+	[law_RFEMDDate] = 26
 	[개정문]
 	[ItemDiff] = ErrorPopList
 	[ErrorView] = ErrorPopList
@@ -1958,10 +1958,10 @@ Public Enum LawPartType
     [INDEX_MOK] = MO
     [PART_MOK] = PY
     [TIT_ITEM] = MO
-    [PT목] = MO
+    [PT목] = JO
     [목번] = MO
     [目] = MO
-    [PT세목] = SMO
+    [PT세목] = JO
     [Detail_Sub_Item] = DIFF
     [CHANG] = JA
     [Chapt] = JA

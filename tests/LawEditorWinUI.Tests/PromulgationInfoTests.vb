@@ -3,7 +3,7 @@ Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
-''' links of the article at the caret out of the link list.
+''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -46,6 +46,29 @@ Public Class PromulgationInfoTests
             Call New LawPGUtilComWork().removePGHyperLinkPara(workspace)
 
             Assert.Equal({"제3조제2항"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddingALinkOffersTheArticlesThatCiteTheWord()
+        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Using host As New ReviewPanelTests.HostMain()
+            Dim workspace As New uWorkspaceMainTab()
+            host.workspaceDataList = New LawViewMainList()
+            host.workspaceEditorTab = workspace
+            host.Controls.Add(workspace)
+            workspace.SetHeaderTop()
+            workspace.LawEditorMain.LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            host.Show()
+            workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            workspace.GetSelectedHwpControl().UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf &
+                                                                "② 보관 방법은 대통령령으로 정한다." & vbCrLf & "제4조(위임) 그 밖에 필요한 사항은 대통령령으로 정한다.")
+            Using add As New frmAddLinkagePop(workspace)
+                add.updateIndexList("대통령령")
+                Dim combo As Object = add.GetType().GetProperty("cmb_sourceIndex", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(add)
+                Assert.Equal({"제3조", "제4조"}, CType(combo, DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            End Using
         End Using
     End Sub
 
