@@ -22,19 +22,25 @@ Public Class PromulgationInfoTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
+    ''' <summary>The editor tabs of a PG draft (현행, 공포) shown in the host, as the main window holds them.</summary>
+    Private Shared Function PGWorkspace(ByVal host As ReviewPanelTests.HostMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
             New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Dim workspace As New uWorkspaceMainTab()
+        host.workspaceDataList = New LawViewMainList()
+        host.workspaceEditorTab = workspace
+        host.Controls.Add(workspace)
+        workspace.SetHeaderTop()
+        workspace.LawEditorMain.LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+        host.Show()
+        Return workspace
+    End Function
+
+    <Fact>
+    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
         Using host As New ReviewPanelTests.HostMain()
-            Dim workspace As New uWorkspaceMainTab()
-            host.workspaceDataList = New LawViewMainList()
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
-            workspace.SetHeaderTop()
+            Dim workspace As uWorkspaceMainTab = PGWorkspace(host)
             Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            workspace.LawEditorMain.LawViewMainLawData = law
-            host.Show()
             law.LawViewLawDataList.AddRowLawPGLink(1, "「도서관법」", "제2조", "도서관법", "", "AUTO", "", "", "")
             law.LawViewLawDataList.AddRowLawPGLink(2, "제1항", "제3조제2항", "본문내", "제1항", "AUTO", "", "", "")
             workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
@@ -51,16 +57,8 @@ Public Class PromulgationInfoTests
 
     <Fact>
     Public Sub AddingALinkOffersTheArticlesThatCiteTheWord()
-        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
-            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
         Using host As New ReviewPanelTests.HostMain()
-            Dim workspace As New uWorkspaceMainTab()
-            host.workspaceDataList = New LawViewMainList()
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
-            workspace.SetHeaderTop()
-            workspace.LawEditorMain.LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            host.Show()
+            Dim workspace As uWorkspaceMainTab = PGWorkspace(host)
             workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
             workspace.GetSelectedHwpControl().UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf &
                                                                 "② 보관 방법은 대통령령으로 정한다." & vbCrLf & "제4조(위임) 그 밖에 필요한 사항은 대통령령으로 정한다.")
