@@ -22,6 +22,17 @@ Public Class frmHistoryInfoPop
         AddHandler buttons(0).Click, Sub(s, e) Me.Close()
         AddHandler buttons(1).Click, AddressOf btnDelete_Click
         AddHandler grdHistory.CellValueChanged, Sub(s, e) LawViewData.LawFileModify = True
+        AddHandler grdHistory.DataBindingComplete, AddressOf grdHistory_DataBindingComplete
+    End Sub
+
+    ''' <summary>
+    ''' The history rows' columns (Val1..Val7) captioned as 결과저장 writes them to 연혁.txt (LawPGUtilComWork.savePGSubFiles).
+    ''' </summary>
+    Private Sub grdHistory_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs)
+        Dim captions() As String = {"번호", "법령명", "공포번호", "공포일자", "시행일자", "개정구분", "법령종류"}
+        For i As Integer = 0 To Math.Min(captions.Length, grdHistory.Columns.Count) - 1
+            grdHistory.Columns(i).HeaderText = captions(i)
+        Next
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As EventArgs)

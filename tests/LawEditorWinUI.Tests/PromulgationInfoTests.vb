@@ -70,4 +70,16 @@ Public Class PromulgationInfoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheHistoryWindowCaptionsItsColumns()
+        Dim law As New LawViewMainList()
+        law.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGHistoryList(1, "도서관이용자보호법", "제17001호", "2020. 3. 10.", "2020. 9. 11.", "제정", "법률")
+        Using history As New frmHistoryInfoPop(law.LawViewMainLawDataList)
+            history.Show()
+            Dim grid As DataGridView = history.Controls.OfType(Of DataGridView)().Single()
+            Assert.Equal({"번호", "법령명", "공포번호", "공포일자", "시행일자", "개정구분", "법령종류"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+            Assert.Equal("제17001호", grid.Rows(0).Cells(2).Value)
+        End Using
+    End Sub
+
 End Class
