@@ -3,7 +3,8 @@ Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
-''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word.
+''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word; 분석 reads
+''' the gazette's 공포번호 and date.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -80,6 +81,24 @@ Public Class PromulgationInfoTests
             Assert.Equal({"번호", "법령명", "공포번호", "공포일자", "시행일자", "개정구분", "법령종류"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
             Assert.Equal("제17001호", grid.Rows(0).Cells(2).Value)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheAnalysisReadsTheGazettesNumberAndDate()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim gazette As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, "국회에서 의결된 도서관법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 12월 1일",
+                                                "법률 제19999호", "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                                "제2조제1항 중 ""3년""을 ""2년""으로 한다.", "부칙", "이 법은 공포한 날부터 시행한다."))
+            gazette = edit.UtilHwp.GetData()
+        End Using
+        Dim revision As String = "", addenda As String = ""
+
+        Assert.True(CBool(New PlanDocumentParser(list).analyzePGDoc(gazette, list, revision, addenda)))
+
+        Assert.Equal("19999", list.LawViewMainLawDataList.LawANCNO)
+        Assert.Equal("2026. 12. 1.", list.LawViewMainLawDataList.LawANCDate)
     End Sub
 
 End Class
