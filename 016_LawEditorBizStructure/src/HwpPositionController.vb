@@ -23,6 +23,10 @@ Partial Public NotInheritable Class HwpPositionController
                                              Optional ByVal moveCaret As Boolean = False, _
                                              Optional ByVal searchDocument As Boolean = True) As Boolean
         If hwpCtrl Is Nothing OrElse lawPart Is Nothing Then Return False
+        ' An unprinted paragraph (the 항 of an article without ①) stands in its article's paragraph.
+        If Not lawPart.m_is_indx_symb_prn AndAlso lawPart.m_indx_type = LawPartType.HA AndAlso lawPart.m_pppp_lawi IsNot Nothing Then
+            Return findIndexPosition(hwpCtrl, lawPart.m_pppp_lawi, nList, nPara, nPos, nContPos, moveCaret, searchDocument)
+        End If
 
         Dim curList, curPara, curPos As Integer
         hwpCtrl.UtilHwp.GetPos(curList, curPara, curPos)

@@ -455,7 +455,7 @@ Public Class ICommandAnalyzer
         If RevPartArea = LawRevPartArea.REVA_TPCH Or RevPartArea = LawRevPartArea.REVA_UPPR Then
         ElseIf RevPartArea = LawRevPartArea.REVA_PRNT Or RevPartArea = LawRevPartArea.PART_MAIN Then
             RevPartType = LawRevPartType.PART_REVT
-        ElseIf RevPartArea = LawRevPartArea.REVA_PRLT Or RevPartArea = LawRevPartArea.SUB_LIST Or RevPartArea = LawRevPartArea.REVA_SUBP Or RevPartArea = LawRevPartArea.REVA_PTLT Then
+        ElseIf RevPartArea = LawRevPartArea.REVA_PRLT Or RevPartArea = LawRevPartArea.PART_COND Or RevPartArea = LawRevPartArea.REVA_SUBP Or RevPartArea = LawRevPartArea.REVA_PTLT Then
             RevPartType = LawRevPartType.PART_REVT
         ElseIf RevPartArea = LawRevPartArea.PART_FRNT Then
         ElseIf RevPartArea = LawRevPartArea.REVA_SBLT Or RevPartArea = LawRevPartArea.ALL Then
@@ -486,7 +486,7 @@ Public Class ICommandAnalyzer
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim()) Then
             rsp_rnge = LawRevPartArea.REVA_PRNT
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartSub.Trim()) Then
-            rsp_rnge = LawRevPartArea.SUB_LIST
+            rsp_rnge = LawRevPartArea.PART_COND
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPost.Trim()) Then
             rsp_rnge = LawRevPartArea.REVA_PRLT
         ElseIf indi_text.StartsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.InsertConnect.Trim()) Then

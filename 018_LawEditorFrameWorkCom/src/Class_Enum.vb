@@ -2078,8 +2078,8 @@ Public Enum LawRevPartArea
     [AppendixName]
     [AppendixTitle]
     [ArticleHangHead]
-    [ArticleHangTail]
-    [ArticleHead]
+    [ArticleHangTail] = PART_COND
+    [ArticleHead] = 36
     [ArticleParagraph]
     [ArticleTail]
     [BACK_LIST]
@@ -2159,8 +2159,8 @@ Public Enum LawRevPartArea
     [KryParaHangHead]
     [KryParaHangTail]
     [LAST_REVISE_SECTION]
-    [LAST_TITLE_SECTION]
-    [LAW_CONT]
+    [LAST_TITLE_SECTION] = PART_COND
+    [LAW_CONT] = 117
     [LAW_PART_ALL]
     [LAW_PART_CNTNT]
     [LAW_PART_NONE]

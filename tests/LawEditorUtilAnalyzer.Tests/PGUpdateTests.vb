@@ -3,7 +3,7 @@ Imports LawEditor.Util.Analyzer
 ''' <summary>
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
-''' in a 항 and in an article without ①, a 호 deleted, a 항 added.
+''' in a 항 and in an article without ①, a 호 deleted, a 항 added, a 단서 added.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -29,7 +29,8 @@ Public Class PGUpdateTests
                                                                   "제2조제1항 중 " & Q("3년") & "을 " & Q("2년") & "으로 한다.",
                                                                   "제3조제2호를 삭제한다.",
                                                                   "제4조 중 " & Q("제3자에게") & "를 " & Q("다른 사람에게") & "로 한다.",
-                                                                  "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.")
+                                                                  "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.",
+                                                                  "제4조에 단서를 다음과 같이 신설한다.", "다만, 본인이 동의한 경우에는 그러하지 아니하다.")
         ' 업데이트 styles the current text first, as the main window asks before it (frmMain.RevExec).
         Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
         If Not styler.hasStyled Then styler.onStyle()
@@ -43,6 +44,7 @@ Public Class PGUpdateTests
             Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
             Assert.DoesNotContain(Q("자료") & "란 책을 말한다.", text)
             Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
+            Assert.Matches("제공하여서는 아니 된다\.\s?다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
         End Using
     End Sub
 
