@@ -192,8 +192,9 @@ Public Class frmAddLinkagePop
             Throw ex
         Finally
             ' This Finally also runs after the early Exit Sub paths, so a validation message
-            ' closes the popup as well.
-            Dispose()
+            ' closes the popup as well. Closed, not disposed: Mono keeps a modal dialog that is
+            ' disposed inside ShowDialog as the modal window, and the main window took no more clicks.
+            Close()
         End Try
     End Sub
 
