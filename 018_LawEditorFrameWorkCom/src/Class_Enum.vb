@@ -1444,8 +1444,8 @@ Public Enum LawViewDataListType
 	[RevWord]
 	[SubItemUnsang]
 	[TermUnitList]
-	[fileExchanges]
-	[law_RFEMDDate]
+	[fileExchanges] = LawPGEFDate
+	[law_RFEMDDate] = 26
 	[개정문]
 	[ItemDiff] = ErrorPopList
 	[ErrorView] = ErrorPopList
@@ -1740,8 +1740,8 @@ Public Enum LawPartType
     [JMOK_DOT_INDEX]
     [JOMUN_TITLE_SUB]
     [JO_SUB_TITLE]
-    [JO_SYMBOL]
-    [JUN_BOO_CHICK]
+    [JO_SYMBOL] = HO
+    [JUN_BOO_CHICK] = 106
     [JUP_RULE]
     [Jang_SubL_type]
     [Jeolgabeul]
@@ -1903,7 +1903,6 @@ Public Enum LawPartType
     [전]
     [카나하위]
     [항목]
-    [SPECIAL]
     [Gwan] = GW
     [HANG] = HA
     [JANG] = JA
@@ -1957,10 +1956,10 @@ Public Enum LawPartType
     [INDEX_MOK] = MO
     [PART_MOK] = PY
     [TIT_ITEM] = MO
-    [PT목] = MO
+    [PT목] = JO
     [목번] = MO
     [目] = MO
-    [PT세목] = SMO
+    [PT세목] = JO
     [Detail_Sub_Item] = DIFF
     [CHANG] = JA
     [Chapt] = JA
@@ -1977,6 +1976,7 @@ Public Enum LawPartType
     [INIT] = NULL
     [invalid_part_type] = NULL
     [nope] = NULL
+    [SPECIAL] = HA
     [JEMOK] = NAME
     [Title] = NAME
     [ATTACHED_TABLE] = NAME_AT
@@ -2078,8 +2078,8 @@ Public Enum LawRevPartArea
     [AppendixName]
     [AppendixTitle]
     [ArticleHangHead]
-    [ArticleHangTail]
-    [ArticleHead]
+    [ArticleHangTail] = PART_COND
+    [ArticleHead] = 36
     [ArticleParagraph]
     [ArticleTail]
     [BACK_LIST]
@@ -2159,8 +2159,8 @@ Public Enum LawRevPartArea
     [KryParaHangHead]
     [KryParaHangTail]
     [LAST_REVISE_SECTION]
-    [LAST_TITLE_SECTION]
-    [LAW_CONT]
+    [LAST_TITLE_SECTION] = PART_COND
+    [LAW_CONT] = 117
     [LAW_PART_ALL]
     [LAW_PART_CNTNT]
     [LAW_PART_NONE]
@@ -2208,8 +2208,8 @@ Public Enum LawRevPartArea
     [PRE_JO]
     [PRE_LAW]
     [PRMBL_INDX]
-    [REVA_INVD]
-    [REVA_NOON]
+    [REVA_INVD] = ALL
+    [REVA_NOON] = 166
     [REVA_PRLT]
     [REVA_PRNT]
     [REVA_PTLT]
@@ -3060,7 +3060,7 @@ Public Enum RevCommandDescType
 	[revCmdByContent]
 	[現在の改正情報]
 	[전체개정]
-	[revCmdIsContent] = CONTENTS
+	[revCmdIsContent] = COMMAND
 	[FORE_SCHEDULED] = COMMAND
 	[CommandDesc] = COMMAND
 	[LAW_REVISION] = COMMAND

@@ -3,7 +3,8 @@ Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
-''' links of the article at the caret out of the link list.
+''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word; 분석 reads
+''' the gazette's 공포번호 and date.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -22,19 +23,25 @@ Public Class PromulgationInfoTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
+    ''' <summary>The editor tabs of a PG draft (현행, 공포) shown in the host, as the main window holds them.</summary>
+    Private Shared Function PGWorkspace(ByVal host As ReviewPanelTests.HostMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
             New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Dim workspace As New uWorkspaceMainTab()
+        host.workspaceDataList = New LawViewMainList()
+        host.workspaceEditorTab = workspace
+        host.Controls.Add(workspace)
+        workspace.SetHeaderTop()
+        workspace.LawEditorMain.LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+        host.Show()
+        Return workspace
+    End Function
+
+    <Fact>
+    Public Sub RemovingLinksTakesThoseOfTheArticleAtTheCaret()
         Using host As New ReviewPanelTests.HostMain()
-            Dim workspace As New uWorkspaceMainTab()
-            host.workspaceDataList = New LawViewMainList()
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
-            workspace.SetHeaderTop()
+            Dim workspace As uWorkspaceMainTab = PGWorkspace(host)
             Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            workspace.LawEditorMain.LawViewMainLawData = law
-            host.Show()
             law.LawViewLawDataList.AddRowLawPGLink(1, "「도서관법」", "제2조", "도서관법", "", "AUTO", "", "", "")
             law.LawViewLawDataList.AddRowLawPGLink(2, "제1항", "제3조제2항", "본문내", "제1항", "AUTO", "", "", "")
             workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
@@ -47,6 +54,51 @@ Public Class PromulgationInfoTests
 
             Assert.Equal({"제3조제2항"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddingALinkOffersTheArticlesThatCiteTheWord()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim workspace As uWorkspaceMainTab = PGWorkspace(host)
+            workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            workspace.GetSelectedHwpControl().UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf &
+                                                                "② 보관 방법은 대통령령으로 정한다." & vbCrLf & "제4조(위임) 그 밖에 필요한 사항은 대통령령으로 정한다.")
+            Using add As New frmAddLinkagePop(workspace)
+                add.updateIndexList("대통령령")
+                Dim combo As Object = add.GetType().GetProperty("cmb_sourceIndex", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(add)
+                Assert.Equal({"제3조", "제4조"}, CType(combo, DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheHistoryWindowCaptionsItsColumns()
+        Dim law As New LawViewMainList()
+        law.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGHistoryList(1, "도서관이용자보호법", "제17001호", "2020. 3. 10.", "2020. 9. 11.", "제정", "법률")
+        Using history As New frmHistoryInfoPop(law.LawViewMainLawDataList)
+            history.Show()
+            Dim grid As DataGridView = history.Controls.OfType(Of DataGridView)().Single()
+            Assert.Equal({"번호", "법령명", "공포번호", "공포일자", "시행일자", "개정구분", "법령종류"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+            Assert.Equal("제17001호", grid.Rows(0).Cells(2).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheAnalysisReadsTheGazettesNumberAndDate()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim gazette As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, "국회에서 의결된 도서관법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 12월 1일",
+                                                "법률 제19999호", "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                                "제2조제1항 중 ""3년""을 ""2년""으로 한다.", "부칙", "이 법은 공포한 날부터 시행한다."))
+            gazette = edit.UtilHwp.GetData()
+        End Using
+        Dim revision As String = "", addenda As String = ""
+
+        Assert.True(CBool(New PlanDocumentParser(list).analyzePGDoc(gazette, list, revision, addenda)))
+
+        Assert.Equal("19999", list.LawViewMainLawDataList.LawANCNO)
+        Assert.Equal("2026. 12. 1.", list.LawViewMainLawDataList.LawANCDate)
     End Sub
 
 End Class
