@@ -92,7 +92,7 @@ Public Class LawCommonCd
         [TYPE_CONM] = NoSymbolCode
         [TYPE_NOTE] = NoSymbolCode
         [AdNote] = NoSymbolCode
-        [title] = NoSymbolCode
+        [title] = IndexCode
         [TITLE_STYLE] = NoSymbolCode
         [notTitle] = NoSymbolCode
         [本則] = IndexCode

@@ -2612,8 +2612,9 @@ Public Enum LawRevPartType
     [TextCont]
     [Tranposition_New_Create]
     [Transfer_Rest]
-    [Transfer_To]
-    [Undifined_INDEX]
+    ' A 별표 amended with no marker (단순개정) is written whole: "별표 1을 별지와 같이 한다."
+    [Transfer_To] = PART_REVT
+    [Undifined_INDEX] = Transfer_Rest + 2
     [WORD_CHANGE]
     [add_del_s]
     [add_orgi]

@@ -163,7 +163,7 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
-    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, puts the amended 별표 into its 개정문.</summary>
+    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, puts the amended 별표 into its 개정문 after its sentence.</summary>
     <Fact>
     Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
         Using main As New ReviewPanelTests.HostMain()
@@ -172,7 +172,9 @@ Public Class AttachedTableTests
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
-            Assert.Contains("2. 변경 수수료: 700원", Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Contains("별표 1을 별지와 같이 한다.", amendment)
+            Assert.Contains("2. 변경 수수료: 700원", amendment)
         End Using
     End Sub
 
