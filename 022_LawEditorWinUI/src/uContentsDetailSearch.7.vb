@@ -252,7 +252,8 @@ Partial Public Class uContentsDetailSearch
             Catch tEx As ThreadAbortException
                 'NULL LOG
             Catch ex As Exception
-                Throw ex
+                ' Logged as the title search's 목록 저장 logs its error: the list is written before the file is opened.
+                UtilLog.DateLog(ex)
             Finally
                 LoadingHelper.ProgressBarPerformStepAdd(100, "")
                 LoadingHelper.LoadingClose()
