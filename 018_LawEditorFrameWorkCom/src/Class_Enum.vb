@@ -1432,8 +1432,8 @@ Public Enum LawViewDataListType
 	LawPGValidDate
 	LawPGRevisionInfo
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[AD]
-	[ALL]
+	[AD] = LawPGEFDate
+	[ALL] = 14
 	[BUNDLE_CTXT]
 	[ChangeList]
 	[CurLawAmendment]
@@ -1485,7 +1485,7 @@ Public Enum LawViewDataListType
 	[FORM_FOLDER] = LawPGEFDate
 	[LH05] = LawPGEFDate
 	[LawValidDate] = LawPGValidDate
-	[LAW_REV] = LawPGRevisionInfo
+	[LAW_REV] = LawPGTelList
 	[Head] = ErrorPopList
 	[UserBundleRevision] = BundleRevisionTermList
 End Enum

@@ -4,7 +4,7 @@ Imports LawEditor.FrameWork.HwpControl
 ''' <summary>
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
 ''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word; 분석 reads
-''' the gazette's 공포번호 and date.
+''' the gazette's 공포번호 and date, and its effective date from the 부칙; 결과저장 writes the law text with its contacts.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -99,6 +99,48 @@ Public Class PromulgationInfoTests
 
         Assert.Equal("19999", list.LawViewMainLawDataList.LawANCNO)
         Assert.Equal("2026. 12. 1.", list.LawViewMainLawDataList.LawANCDate)
+    End Sub
+
+    <Fact>
+    Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim addenda As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
+            addenda = edit.UtilHwp.GetData()
+        End Using
+
+        Call New LawPGUtilComWork().ADParse(addenda, "20261215", list, New List(Of String))
+
+        ' PlanDocumentParser keys the law text by the AD table's first date, and 결과저장 writes one folder per row.
+        Assert.Equal({"20261215"}, list.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.AD).Rows.Cast(Of DataRow).Select(Function(r) r("DATE").ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub SavingWritesTheLawTextUnderItsContacts()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PGWORK}
+        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law.LawName = "도서관이용자보호법" : law.LawANCNO = "19999" : law.LawANCDate = "2026. 12. 1." : law.LawEFDate = "2026. 12. 15."
+        law.LawSelectEFDate = "20261215" : law.LawRevType = LawRevType.PARTREVISION
+        law.LawViewLawDataList.AddRowLawPGEFDate("기본", "20261215", "Y", "ANC", "", "")
+        law.LawViewLawDataList.AddRowLawPGTelList(1, "제3조", "문화체육관광부 도서관정책과", "044-203-2601", "20261215")
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("도서관이용자보호법" & vbCrLf & "제1조(목적) 이 법은 이용자를 보호한다.")
+            law.LawViewLawSubUtil(LawViewType.LAW, Nothing).LawDataAdd(law.LawName, "본문1", True, "", "", "", LawViewDataFileStateType.ORI, LawViewDataFileType.HWP, LawRevPartType.TITLE, law.LawSelectEFDate)
+            law.LawViewLawSubUtil(LawViewType.REVISION_MAIN_DATA, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.WORKINGDATA).HwpData = edit.UtilHwp.GetData()
+        End Using
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+
+        Call New LawPGUtilComWork().savePG(list, folder & "\결과")
+
+        Dim bodies As String() = IO.Directory.GetFiles(folder, "개정법령 본문.hwp", IO.SearchOption.AllDirectories)
+        Assert.Single(bodies)
+        Using saved As New LEHwpEdit
+            saved.UtilHwp.Open(bodies(0))
+            Assert.Contains("문화체육관광부 도서관정책과, 044-203-2601", saved.UtilHwp.GetText())
+        End Using
+        IO.Directory.Delete(folder, True)
     End Sub
 
 End Class
