@@ -481,7 +481,8 @@ Partial Public Class LawPGUtilComWork
                         Case LawPartType.JomunDae_cont, LawPartType.BuChikJomun_cont, LawPartType.SubJomun_cont, LawPartType.BuChikSubJomun_cont, LawPartType.BuChikSubJomun_cont_HANG
                             Dim gumunStr As String = pst.Trim
                             lastPara = IndexParser.getIndexSymbol(gumunStr).Trim
-                            drArr = dt.Select("Val3 = '" & lastPara & "'", "Val3 ASC")
+                            ' The article's own rows and those of its 항 (본문 분석 names them 제3조제2항).
+                            drArr = dt.Select("Val3 = '" & lastPara & "' OR Val3 LIKE '" & lastPara & "제*'", "Val3 ASC")
                             If drArr.Length > 0 Then
                                 Dim nowPara As Integer
                                 Dim loopPara As Integer = hlp.UtilHwp.getLastPara()

@@ -48,11 +48,11 @@ Public Class PromulgationInfoTests
             Dim pane As LEHwpEdit = workspace.GetSelectedHwpControl()
             pane.UtilHwp.InsertText("제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다." & vbCrLf & "1. ""도서관""이란 「도서관법」에 따른 도서관을 말한다." & vbCrLf &
                                     "제3조(보관) ① 도서관의 장은 정보를 보관할 수 있다." & vbCrLf & "② 제1항에 따른 정보는 파기한다.")
-            pane.UtilHwp.MovePos(0, 1, 0)
+            pane.UtilHwp.MovePos(0, 3, 0)
 
             Call New LawPGUtilComWork().removePGHyperLinkPara(workspace)
 
-            Assert.Equal({"제3조제2항"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
+            Assert.Equal({"제2조"}, law.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString()))
         End Using
     End Sub
 
