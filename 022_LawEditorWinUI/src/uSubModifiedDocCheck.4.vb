@@ -176,15 +176,17 @@ Partial Public Class uSubModifiedDocCheck
                                 Dim idx_word As Integer
                                 For idx_word = 0 To wordList.Length - 1
                                     Dim word As String = wordList(idx_word)
-                                    ' The IndexOf("(") < IndexOf(")") test keeps the Substring
+                                    ' The IndexOf("("c) < IndexOf(")"c) test keeps the Substring
                                     ' length below from going negative. Without it, a word like
-                                    ' "a)b(c" would throw ArgumentOutOfRangeException.
-                                    If word.Contains("(") AndAlso word.Contains(")") AndAlso word.IndexOf("(") < word.IndexOf(")") Then
-                                        abbress_symbol = word.Substring(0, word.IndexOf("("))
+                                    ' "a)b(c" would throw ArgumentOutOfRangeException. The brackets
+                                    ' are looked up as characters (ordinal): a culture's string
+                                    ' search can miss a "(" that a Hanja follows, as in "법령(規則)은".
+                                    If word.Contains("(") AndAlso word.Contains(")") AndAlso word.IndexOf("("c) < word.IndexOf(")"c) Then
+                                        abbress_symbol = word.Substring(0, word.IndexOf("("c))
                                         ' Example: for the word "法令(법령)의", "(" is at 2 and ")" at
                                         ' 5, so the symbol is "法令" and the desc is Substring(3, 2)
                                         ' = "법령". Text after ")" is ignored.
-                                        abbress_desc = word.Substring(word.IndexOf("(") + 1, word.IndexOf(")") - (word.IndexOf("(") + 1))
+                                        abbress_desc = word.Substring(word.IndexOf("("c) + 1, word.IndexOf(")"c) - (word.IndexOf("("c) + 1))
 
                                         If (abbress_symbol.Length = 1 And abbress_desc.Length = 1) Then
                                             Continue For

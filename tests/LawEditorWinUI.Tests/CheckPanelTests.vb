@@ -68,6 +68,30 @@ Public Class CheckPanelTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 단축용어 step on a body parsed into the modified text it reads, in the Korean culture the
+    ''' program runs in: a bracketed Hanja word ("법령(規則)은") is read through, and a reading given
+    ''' twice ("規則(규칙)") is reported where it was first given.
+    ''' </summary>
+    <Fact>
+    Public Sub AbbreviationCheckReadsThroughABracketedHanjaWord()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+        Using host As New ReviewPanelTests.HostMain(), workspace As New uWorkspaceMainTab(), panel As New uSubModifiedDocCheck()
+            host.workspaceEditorTab = workspace
+            workspace.SelectLawViewType = LawViewType.HtmlEditor
+            host.Controls.Add(panel)
+            Using hwp As New LEHwpEdit
+                hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(위임) 법령(規則)은 規則(규칙)으로 정한다.", "제3조(준용) 規則(규칙)을 따른다."}))
+                panel.revCoreData.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.bodyJo, True).toObject(hwp.UtilHwp.GetData(False), True, False)
+            End Using
+
+            panel.단축용어()
+
+            Dim found = CType(GetType(uSubModifiedDocCheck).GetField("errorList_abbrWords", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
+            Assert.Matches("^한글/한자 ""規則\(규칙\)"". 이미 제2조에서 기술되었습니다.$", Assert.Single(found).errorDesc)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A check that a window runs on a worker while it waits (조문 검사) and that fails is reported
     ''' as the program's other handlers report theirs, and the window goes on.
     ''' </summary>

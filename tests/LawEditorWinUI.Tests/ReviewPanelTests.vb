@@ -115,6 +115,31 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>단어찾기 (the word panel's tab 0): a click on a word row opens its category's guide (HWP\easyLaw_N_0.hwp.tmp) at the word's paragraph, which 알법검토.txt gives after its "&amp;".</summary>
+    <Fact>
+    Public Sub WordSearchRowClickGoesToTheWordInItsGuide()
+        LawEditorProgramInfo.EasyLawAnalysis = ConfText("알법검토.txt")
+        For Each guide As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(ConfPath("알법검토.txt")), "..", "HWP"))
+            File.Copy(guide, Path.Combine(UtilFolder.GetHWPFolder(), Path.GetFileName(guide)), True)
+        Next
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.정보체계, 0) = True
+
+            Dim panel As Control = Shown(workspace)
+            Dim grid = Member(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl2")
+            Dim rows As DataTable = CType(grid.DataSource, DataTable)
+            Member(Of DevExpress.XtraGrid.Views.Grid.GridView)(panel, "GridView2").FocusedRowHandle = rows.Rows.IndexOf(rows.Select("third = '수개의'").Single())
+            GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+
+            Dim guideView As LEHwpEdit = Member(Of LEHwpEdit)(panel, "LeHwpEditMain")
+            Dim para As Integer
+            guideView.UtilHwp.GetPos(0, para, 0)
+            Assert.StartsWith("수개의:", guideView.UtilHwp.GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.None)(para))
+        End Using
+    End Sub
+
     ''' <summary>A word panel's 검토/검사 over all its words (its first way of matching), in a shown window: the words it found.</summary>
     Private Shared Function Run(ByVal host As Form, ByVal panel As Control) As DataTable
         host.Controls.Add(panel)
