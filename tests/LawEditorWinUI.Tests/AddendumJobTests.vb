@@ -12,11 +12,7 @@ Public Class AddendumJobTests
     Private ReadOnly main As New ReviewPanelTests.HostMain()
 
     Public Sub New()
-        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(AddendumJobTests).Assembly.Location), "Conf", name)
-        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        ' The program's Conf folder: the template of a new draft's information card and the start draft.
-        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
-        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        ServerDraftTests.PutConfInPlace()
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
         main.Show()

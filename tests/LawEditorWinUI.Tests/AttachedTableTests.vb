@@ -88,10 +88,7 @@ Public Class AttachedTableTests
     ''' The start draft in the main window with 별표 1 added as 법령안 작성 adds a 별표 loaded from the PC, on the 별표 view.
     ''' </summary>
     Private Shared Function OpenDraftOnTheTableView(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
-        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "Conf", name)
-        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
-        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        ServerDraftTests.PutConfInPlace()
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
         main.Show()

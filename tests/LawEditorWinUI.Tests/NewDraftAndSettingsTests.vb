@@ -7,10 +7,7 @@ Imports LawEditor.Biz.Structure.View
 Public Class NewDraftAndSettingsTests
 
     Public Sub New()
-        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(NewDraftAndSettingsTests).Assembly.Location), "Conf", name)
-        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
-        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        ServerDraftTests.PutConfInPlace()
     End Sub
 
     Private Shared Function All(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)

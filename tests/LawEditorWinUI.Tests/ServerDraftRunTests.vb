@@ -13,9 +13,7 @@ Public Class ServerDraftRunTests
     Private Const Sentence As String = "제3조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다."
 
     Public Sub New()
-        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "Conf", name)
-        LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
+        ServerDraftTests.PutConfInPlace()
         ' The program's templates (DOC), in the folder beside the running exe where it reads them.
         Directory.CreateDirectory(UtilFolder.GetDocFolder())
         For Each template As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "DOC"))

@@ -10,9 +10,15 @@ Public Class ServerDraftTests
     Private ReadOnly server As New StandInServer
 
     Public Sub New()
+        PutConfInPlace()
+    End Sub
+
+    ''' <summary>
+    ''' The program's Conf folder: the work tabs' settings, the template of a new draft's information card and the start draft.
+    ''' </summary>
+    Friend Shared Sub PutConfInPlace()
         Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftTests).Assembly.Location), "Conf", name)
         LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        ' The program's Conf folder: the template of a new draft's information card and the start draft.
         File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
         File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
     End Sub
