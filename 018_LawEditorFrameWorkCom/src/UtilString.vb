@@ -323,10 +323,11 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' The whole number a value holds (text, number or database cell); 0 when it holds none.
+    ''' The whole number a value holds (text, number, enum value or database cell); 0 when it holds none.
     ''' </summary>
     Public Shared Function parseInt(ByVal value As Object) As Integer
         Dim result As Integer = 0
+        If TypeOf value Is [Enum] Then Return Convert.ToInt32(value)
         Integer.TryParse(nvl(value).Trim, result)
         Return result
     End Function

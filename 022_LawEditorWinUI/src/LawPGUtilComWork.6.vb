@@ -139,10 +139,9 @@ Partial Public Class LawPGUtilComWork
                 strAnc = "제" & strAnc & "호"
 
                 Dim LawRevTypeArray As Array = System.Enum.GetValues(GetType(LawRevType))
-                ' The stored revision type is used as a position in the GetValues array, which is
-                ' ordered by underlying value, not as the enum value itself; a position past the
-                ' last member throws.
-                Dim intRevCnt As LawRevType = LawRevTypeArray(UtilString.toInt(lawData.LawRevType))
+                ' The stored revision type is the enum value itself: GetValues holds every other name
+                ' of a value too, so a position in it would name another type.
+                Dim intRevCnt As LawRevType = CType(UtilString.toInt(lawData.LawRevType), LawRevType)
                 ' IIf evaluates both branches, so GetLawTypeData is called even for REV_0.
                 Dim strRevType As String = IIf(intRevCnt = LawRevType.REV_0, "", UtilLawTypeNameCode.GetLawTypeData(intRevCnt, LawTypeDataUtil.TypeStringType.REV_CNT, True))
 

@@ -243,8 +243,8 @@ Public Class PlanDocumentParser
             ' 별표, 서식정보 파싱
             '==================================================================
             Dim censorCode As New List(Of String)
-            ' ancDate is today until the confirmed promulgation date is known.
-            Dim ancDate As Date = lawPGUtilComWork.makeDateFormat(Today.ToString("yyyyMMdd"))
+            ' ancDate is the promulgation date 분석 read from the gazette, today when it printed none.
+            Dim ancDate As Date = lawPGUtilComWork.makeDateFormat(If(resultWorkspaceDataList.LawViewMainLawDataList.LawANCDate = "", Today.ToString("yyyyMMdd"), resultWorkspaceDataList.LawViewMainLawDataList.LawANCDate))
             If resultWorkspaceDataList.LawMainDataType = LawMainDataWorkType.PG_WRITE Then
                 ' PG분석의 경우 부칙처리가 실행
                 If parseAdContents <> "" Then

@@ -139,6 +139,8 @@ Public Class PromulgationInfoTests
         Using saved As New LEHwpEdit
             saved.UtilHwp.Open(bodies(0))
             Assert.Contains("문화체육관광부 도서관정책과, 044-203-2601", saved.UtilHwp.GetText())
+            ' The header names the revision type the 분석 dialog confirmed.
+            Assert.Contains("[법률 제19999호, 2026. 12. 1., 일부개정]", saved.UtilHwp.GetText())
         End Using
         IO.Directory.Delete(folder, True)
     End Sub
