@@ -2928,7 +2928,7 @@ Public Enum RevionPlanContextType
 	[표제부]
 	[표지부]
 	[신구조문대비표]
-	[COMPARE_TABLE]
+	[COMPARE_TABLE] = COMPARE    ' the 신ㆍ구조문대비표 that analyzePlanDoc moves to (PlanDocumentParser), searched as COMPARE
 	[G_COMPARE_TABLE]
 	[부칙]
 	[_부칙]

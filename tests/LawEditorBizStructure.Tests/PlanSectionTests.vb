@@ -38,4 +38,20 @@ Public Class PlanSectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APlansComparisonTableIsFoundAsThePGWorkSeeksIt()
+        ' 분석 of a 공포안 fills the PG 대비표 from the plan's 신ㆍ구조문대비표, sought as COMPARE_TABLE
+        ' (PlanDocumentParser.analyzePlanDoc); the heading counts from the third page (80 paragraphs on).
+        Dim lines As New List(Of String) From {"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "부칙", "이 법은 공포한 날부터 시행한다."}
+        lines.AddRange(Enumerable.Repeat("", 80))
+        lines.AddRange({"신ㆍ구조문대비표", "현 행" & vbTab & "개 정 안"})
+        Dim reader As New HwpRevisedLawPlan(LawContentPlanType.PlanTypeGov, Title, LawTopType.Law, LawType.ACT, "", LawRevType.PARTREVISION, "")
+        Using plan As New LEHwpEdit
+            plan.UtilHwp.SetData(HwpData(lines.ToArray()), False)
+            Dim line As Integer = -1, para As Integer = -1
+            reader.moveContents(plan, RevionPlanContextType.COMPARE_TABLE, line, para)
+            Assert.Equal(84, reader.m_cont_para_beg)
+        End Using
+    End Sub
+
 End Class
