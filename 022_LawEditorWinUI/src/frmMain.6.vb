@@ -969,7 +969,7 @@ Partial Public Class frmMain
 
                 Me.workspaceEditorTab.SetEditorDataAllSave()
 
-                Dim frmPGLawEFListt As New frmHistoryInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData)
+                Dim frmPGLawEFListt As New frmHistoryInfoPop(Me.workspaceEditorTab.LawEditorMain.LawViewMainLawData, Me.workspaceEditorTab)
                 LawUtilCom.FormShow(frmPGLawEFListt, Me, False, False)
 
             Case LawMenuEventType.InfoLink, LawMenuEventType.cmdViewWebLinkPG

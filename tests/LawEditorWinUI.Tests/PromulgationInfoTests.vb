@@ -24,7 +24,7 @@ Public Class PromulgationInfoTests
     End Sub
 
     ''' <summary>The editor tabs of a PG draft (현행, 공포) shown in the host, as the main window holds them.</summary>
-    Private Shared Function PGWorkspace(ByVal host As ReviewPanelTests.HostMain) As uWorkspaceMainTab
+    Friend Shared Function PGWorkspace(ByVal host As ReviewPanelTests.HostMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
             New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
         Dim workspace As New uWorkspaceMainTab()
