@@ -1,7 +1,7 @@
 Imports LawEditor.Biz.Structure.View
 
 ''' <summary>
-''' 조문이력 (frmHistoryInfoPop, as MenuProcess opens it with the workspace): the history of the article at the caret of
+''' 조문이력 (frmHistoryInfoPop, opened by MenuProcess): the history of the article at the caret of
 ''' the 공포 pane, the 공포 just analysed first.
 ''' </summary>
 Public Class ArticleHistoryTests
@@ -21,8 +21,9 @@ Public Class ArticleHistoryTests
                                     "제4조(제한) 정보를 제3자에게 제공할 수 없다. 〈개정 2023. 1. 3.〉")
             pane.UtilHwp.MovePos(0, 1, 0)
 
-            Using history As New frmHistoryInfoPop(law, workspace)
-                history.Show()
+            host.MenuProcess(LawMenuEventType.InfoModifiedLaw)
+
+            Using history As Form = Application.OpenForms("frmHistoryInfoPop")
                 Dim grid As DataGridView = history.Controls.OfType(Of DataGridView)().Single()
                 Assert.Equal({"제19999호|2026. 12. 1.|일부개정", "제17001호|2020. 3. 10.|제정"},
                              grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value & "|" & r.Cells(3).Value & "|" & r.Cells(5).Value))
