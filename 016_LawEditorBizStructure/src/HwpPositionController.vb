@@ -111,23 +111,27 @@ Partial Public NotInheritable Class HwpPositionController
     End Sub
 
     ''' <summary>
-    ''' Deletes the paragraphs of a part. With keepPara one empty paragraph stays in their place, so
-    ''' that content can be inserted there.
+    ''' Deletes the paragraphs of a part. With leaveDeleted the part's symbol stays in their place
+    ''' with "삭제" ("3. 삭제", "제5조 삭제"), as a deleted 조, 항 or 호 stays in the law text.
     ''' </summary>
     Public Shared Sub deleteIndexPart(ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, _
-                                      ByVal keepPara As Boolean, ByVal searchDocument As Boolean)
-        Dim list, startPara, pos As Integer
-        If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, 0, True, searchDocument) Then Exit Sub
+                                      ByVal leaveDeleted As Boolean, ByVal searchDocument As Boolean)
+        Dim list, startPara, pos, contPos As Integer
+        If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, contPos, True, searchDocument) Then Exit Sub
 
         moveLastContents(hwpCtrl, lawPart.m_indx_type)
         Dim endPara As Integer = hwpCtrl.UtilHwp.GetPara()
 
+        If leaveDeleted Then
+            hwpCtrl.UtilHwp.SelectBlock(startPara, contPos, endPara)
+            hwpCtrl.UtilHwp.Delete()
+            hwpCtrl.UtilHwp.InsertText(" 삭제")
+            Exit Sub
+        End If
         hwpCtrl.UtilHwp.SelectBlock(startPara, 0, endPara)
         hwpCtrl.UtilHwp.Delete()
-        If Not keepPara Then
-            ' The emptied paragraph is joined with the next one.
-            hwpCtrl.UtilHwp.Delete()
-        End If
+        ' The emptied paragraph is joined with the next one.
+        hwpCtrl.UtilHwp.Delete()
     End Sub
 
     ''' <summary>

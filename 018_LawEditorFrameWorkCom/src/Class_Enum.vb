@@ -1855,8 +1855,7 @@ Public Enum LawPartType
     [TEMP_TEXT]
     [TITLE_ETC]
     [TIT_TITLE]
-    [AttachStatement]
-    [TYPE_IMG_TOU]
+    [TYPE_IMG_TOU] = 221
     [TYPE_STR_DAI]
     [TYPE_IMG_SYOU]
     [TYPE_SYJM]
@@ -1952,6 +1951,7 @@ Public Enum LawPartType
     [HoUnit] = HO
     [BY_AGO_BY_AGO_HANG] = HO
     [PROVISO] = JO
+    [AttachStatement] = JO
     [MOK_LINE] = MO
     [INDEX_MOK] = MO
     [PART_MOK] = PY
@@ -2084,8 +2084,7 @@ Public Enum LawRevPartArea
     [ArticleTail]
     [BACK_LIST]
     [BASE_ARTICLE_TITLE]
-    [BODY]
-    [BODY_HANG]
+    [BODY_HANG] = 42
     [BODY_JO]
     [Before_Line_Delete]
     [Before_Paragraph_Change]
@@ -2359,6 +2358,7 @@ Public Enum LawRevPartArea
 
     [ART_PARA]
     [AllArea] = ALL
+    [BODY] = ALL
     [Whole] = ALL
     [REVISION_ALL_AREA] = ALL
     [조번호] = ITEM_NO
