@@ -3,7 +3,7 @@ Imports LawEditor.Util.Analyzer
 ''' <summary>
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
-''' in a 항 and in an article without ①, a 호 deleted, a 항 added, a 단서 added.
+''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -42,7 +42,7 @@ Public Class PGUpdateTests
             Dim text As String = edit.UtilHwp.GetText()
             Assert.Contains("① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", text)
             Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
-            Assert.DoesNotContain(Q("자료") & "란 책을 말한다.", text)
+            Assert.Matches("도서관을 말한다\.\s+2\. 삭제\s+제4조", text)
             Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
             Assert.Matches("제공하여서는 아니 된다\.\s?다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
         End Using

@@ -1,0 +1,60 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+Imports LawEditor.Util.Analyzer
+
+''' <summary>
+''' 연혁관리 on the PG work after 업데이트, as the main window runs it (RevCommandStep with the analysis 업데이트 left):
+''' each part of the 공포 text that the gazette changed gets its history note with the gazette's date, and a deleted
+''' 호 stays as "2. 삭제" with its date.
+''' </summary>
+Public Class PGHistoryTests
+
+    Private Shared Function Text(ByVal ParamArray lines As String()) As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, lines))
+            Return edit.UtilHwp.GetData()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub HistoryManagementNotesEachChangedPartOfThePromulgatedText()
+        System.IO.Directory.CreateDirectory(Application.StartupPath & "\tmp")
+        Using host As New ReviewPanelTests.HostMain()
+            LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+            Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+            Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+            law.LawRevType = LawRevType.PARTREVISION
+            law.LawSelectEFDate = "20261201"
+            law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관법", "도서관법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
+            Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
+            body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = Text("도서관법", "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
+                                                                           "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다.")
+            body.LawViewHwpDataRevisionCommand.HwpData = Text("도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제2조제2호를 삭제한다.")
+            ' 업데이트 styles the current text and applies the gazette (frmMain.RevExec), then 연혁관리 runs on its analysis.
+            Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
+            If Not styler.hasStyled Then styler.onStyle()
+            Dim update As ProcessBase = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation)
+            update.AnalyzerExec()
+            Dim workspace As New uWorkspaceMainTab()
+            host.workspaceDataList = list
+            host.workspaceEditorTab = workspace
+            host.Controls.Add(workspace)
+            workspace.SetHeaderTop()
+            workspace.LawEditorMain.LawViewMainLawData = law
+            host.Show()
+
+            Call New LawPGUtilComWork().RevCommandStep(workspace, update.AzData.revCoreData)
+
+            Using edit As New LEHwpEdit
+                edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+                Dim result As String = edit.UtilHwp.GetText()
+                Assert.Contains("① 도서관의 장은 정보를 2년 동안 보관할 수 있다.  <개정 2026. 12. 1.>", result)
+                Assert.Matches("도서관을 말한다\.\s+2\. 삭제  <2026\. 12\. 1\.>\s+3\. ", result)
+            End Using
+        End Using
+    End Sub
+
+End Class
