@@ -3,7 +3,8 @@ Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
 ''' 작성, a gazette dated 2026. 12. 1. (not today) in the 공포문 pane as 신규 puts it there, 분석 with its dialog confirmed,
-''' then 업데이트 with the styling agreed: the notes on the amended paragraphs carry the gazette's date.
+''' then 업데이트 with the styling agreed: the notes on the amended paragraphs carry the gazette's date, joined to an
+''' earlier note of the paragraph.
 ''' </summary>
 Public Class PGNoteDateTests
 
@@ -44,7 +45,7 @@ Public Class PGNoteDateTests
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
             Dim text As String = UtilHwpCtrl.getHwpText(main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Contains("대출이 끝난 날부터 1년 동안 보관할 수 있다.  <개정 2026. 12. 1.>", text)
+            Assert.Contains("대출이 끝난 날부터 1년 동안 보관할 수 있다.  <개정 2023. 1. 3., 2026. 12. 1.>", text)
             Assert.Contains("다른 사람에게 제공하여서는 아니 된다.  <개정 2026. 12. 1.>", text)
         End Using
     End Sub
