@@ -165,7 +165,8 @@ Public Class SentencesController
     ''' <summary>
     ''' Turns the change groups found by compareTo into word-change diffs on each revised part:
     ''' one for the head text, one per tail area (단서, 후단, ...), and a whole addition or deletion
-    ''' for a tail area found on one side only. The changes in
+    ''' for a tail area found on one side only. A part left as "삭제" (the DeleteRow intent the connector gives it)
+    ''' is deleted as a whole. The changes in
     ''' wordChangeList that apply to the whole law are applied first, so they are not repeated.
     ''' </summary>
     Public Sub diffWord(ByVal wordChangeList As List(Of WordChanges))
@@ -175,7 +176,10 @@ Public Class SentencesController
     Private Sub diffWord(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
         If revvLawList Is Nothing Then Return
         For Each revLaw As LawPart In revvLawList
-            If Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso revLaw.m_word_prop_list IsNot Nothing Then
+            If Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso IntentParser.hasIntent(revLaw, LawRevPartType.DeleteRow) Then
+                revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
+                revLaw.updateParentDiffStatus()
+            ElseIf Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso revLaw.m_word_prop_list IsNot Nothing Then
                 Dim headChanges As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw, True, wordChangeList, True)
                 If headChanges.Count > 0 Then
                     Dim headArea As LawRevPartArea = LawRevPartArea.ALL

@@ -153,6 +153,8 @@ Class ITransUpdator
                             End If
                         End While
 
+                        ' The tail follows its sentence after one space; before trailing notes the caret already stands after a blank.
+                        If ncount = 0 AndAlso Not tail_text.TrimEnd(ControlChars.Cr, ControlChars.Lf).EndsWith(" ") Then inHwpCtrl.UtilHwp.InsertText(" ")
                         inHwpCtrl.UtilHwp.InsertData(hwp_data)
 
                     Case LawRevPartArea.KryParaHangHead

@@ -20,7 +20,8 @@ Public Enum CommandProcessType
 	[BACKWARD]
 	[FORWARD]
 	[NONE]
-	[source_remove]
+	' The text with its revision notes taken off (UserIntentController.hasDeleteIntent: "삭제 <2026. 12. 1.>" is "삭제").
+	[source_remove] = BACKWARD
 End Enum
 
 ''' <summary>
@@ -41,7 +42,6 @@ Public Enum CommandRevisionType
 	[NONMODIFY]
 	[NotModified]
 	[NothingWord]
-	[정상]
 	[조문내용]
 	[참조]
 	[Add] = Addition
@@ -51,6 +51,8 @@ Public Enum CommandRevisionType
 	[Move] = Movement
 	[이동] = Movement
 	[없음] = NONE
+	' A command the new text gives again (RevisionAnalyzer.compareCommand) is no error of the PG check (PGRevision).
+	[정상] = NONMODIFY
 End Enum
 
 ''' <summary>

@@ -3,7 +3,8 @@ Imports LawEditor.Util.Analyzer
 ''' <summary>
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
-''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added.
+''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added after
+''' its sentence.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -37,6 +38,11 @@ Public Class PGUpdateTests
 
         ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation).AnalyzerExec()
 
+        ' The check after it (PGRevision) finds each command again in the new text, the deleted 호 too: no 공포문서 row.
+        For Each row As System.Data.DataRow In law.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows
+            Assert.DoesNotContain("공포문서", CStr(row.Item(4)))
+        Next
+
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
             Dim text As String = edit.UtilHwp.GetText()
@@ -44,7 +50,7 @@ Public Class PGUpdateTests
             Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
             Assert.Matches("도서관을 말한다\.\s+2\. 삭제\s+제4조", text)
             Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
-            Assert.Matches("제공하여서는 아니 된다\.\s?다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
+            Assert.Matches("제공하여서는 아니 된다\. 다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
         End Using
     End Sub
 
