@@ -1520,17 +1520,14 @@ Public Enum LawRevType
     [DELETE]
     [DIFF]
     [DIFF_INT]
-    [ENFD]
     [ET_IK]
     [FormOriSa]
     [Frame]
     [INIT]
     [JAE_GAEJEONG_PART_ALL]
-    [LAW]
     [LAW_REV_TYPE_ADDENDUM]
     [LAW_REV_TYPE_ENFORCEMENT_DECREE_REV]
     [LawRevTypeLib]
-    [MINMOV]
     [MODIFY]
     [Make]
     [MocCode]
@@ -1540,7 +1537,6 @@ Public Enum LawRevType
     [NEW_ANOTHER]
     [NOPAGE]
     [NoneCode]
-    [OTHER]
     [OtherDiffTabeob]
     [OtherRev]
     [Pro]
@@ -1587,6 +1583,7 @@ Public Enum LawRevType
     [NORMAL_REV] = PARTREVISION
     [ALLAMEND] = ALLREVISION
     [AllRev] = ALLREVISION
+    [LAW] = ALLREVISION
     [CompleteRev] = REPEALED
     [GeneralRevise] = ALLREVISION
     [REV_ALL] = ALLREVISION
@@ -1603,8 +1600,11 @@ Public Enum LawRevType
     [Del] = REPEALED
     [AllAdd] = REPEALED
     [일괄처리] = BATCHREVISION
+    [ENFD] = BATCHREVISION
+    [MINMOV] = BATCHREPEALED
     [폐지제정] = PARTREPEALEENACTMENT
     [None] = PARTREPEALEENACTMENT
+    [OTHER] = PARTREPEALEENACTMENT
 End Enum
 
 Public Enum LawNetType

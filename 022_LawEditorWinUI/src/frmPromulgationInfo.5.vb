@@ -98,9 +98,9 @@ Partial Public Class frmPromulgationInfo
                 Dim ANCDate As String = FisrtANC.ToString("yyyy. M. d.")
                 Dim EFDate As Date = PGUtil.makeDateFormat(row("DATE"))
                 Dim EFDateView As String = EFDate.ToString("yyyy. M. d.")
-                ' The stored LawRevType is used as an index into the enum's value list, so it must
-                ' fall within that list's range; 0 shows as a blank type.
-                Dim RevType As LawRevType = [Enum].GetValues(GetType(LawRevType))(UtilString.toInt(CStr(LawViewData.LawRevType)))
+                ' The stored LawRevType is the enum value itself (GetValues holds every other name of a
+                ' value too, so a position in it would name another type); 0 shows as a blank type.
+                Dim RevType As LawRevType = CType(UtilString.toInt(CStr(LawViewData.LawRevType)), LawRevType)
                 Dim RevTypeView As String = IIf(RevType = 0, "", UtilLawTypeNameCode.GetLawTypeData(RevType, LawTypeDataUtil.TypeStringType.ShortKorName, True))
                 Dim RevTypeConvertName As String = RevTypeView
                 Dim LawSub As String = UtilContents.getLawSubTypeFullDesc(LawViewData.LawType, LawViewData.LawCPTOFINM, LawViewData.LawLawTypeEtcName)
