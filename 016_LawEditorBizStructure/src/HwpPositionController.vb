@@ -89,11 +89,52 @@ Partial Public NotInheritable Class HwpPositionController
     End Sub
 
     ''' <summary>
-    ''' Inserts the document data of a new part after the previous part that is in the document,
-    ''' or before the next one when there is no previous part.
+    ''' Inserts the document data of a new part in the place of its number where that stands as
+    ''' "삭제" ("제5조 삭제"), else after the previous part that is in the document, or before the next
+    ''' one when there is no previous part. A moved part goes among the parts of its level under its
+    ''' parent in the document, before the first one of the same or a higher number, or after the
+    ''' last one.
     ''' </summary>
     Public Shared Sub insertIndexPart(ByVal revGroup As RevCommandGroup, ByVal commandPart As RevCommandPart, _
                                       ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, ByVal hwpData As String)
+        Dim isMove As Boolean = lawPart.m_conn_lawi IsNot Nothing AndAlso (commandPart.m_rev_type = LawRevPartType.MOVE_REVT OrElse _
+            commandPart.m_rev_type = LawRevPartType.MVNW_REVT OrElse commandPart.m_rev_type = LawRevPartType.MVDL_REVT)
+        Dim list, fromPara As Integer
+        Dim parent As LawPart = If(isMove, lawPart.m_conn_lawi.m_pppp_lawi, lawPart.m_pppp_lawi)
+        Dim inParent As Boolean = parent IsNot Nothing AndAlso findIndexPosition(hwpCtrl, parent, list, fromPara, 0, 0, False, True)
+        Dim lastPara As Integer = -1
+        For p As Integer = If(inParent, fromPara + 1, 0) To hwpCtrl.UtilHwp.getLastPara()
+            Dim partType As LawPartType = Nothing
+            Dim itemNo, itemSubNo As Integer
+            Dim text As String = hwpCtrl.UtilHwp.GetParaText(list, p).Trim
+            Dim symbol As String = IndexParser.getIndexSymbol(text, partType, itemNo, itemSubNo)
+            If isLevel(partType) AndAlso partType < lawPart.m_indx_type AndAlso (inParent OrElse lastPara >= 0) Then Exit For
+            If partType <> lawPart.m_indx_type Then Continue For
+            Dim order As Integer = (itemNo * 100 + itemSubNo).CompareTo(lawPart.m_item_mno * 100 + lawPart.m_item_sno)
+            If order < 0 Then
+                lastPara = p
+                Continue For
+            End If
+            hwpCtrl.UtilHwp.SetPos(list, p, 0)
+            If order = 0 AndAlso text.StartsWith(symbol) AndAlso text.Substring(symbol.Length).Trim.StartsWith("삭제") Then
+                moveLastContents(hwpCtrl, partType)
+                hwpCtrl.UtilHwp.SelectBlock(p, 0, hwpCtrl.UtilHwp.GetPara())
+                hwpCtrl.UtilHwp.Delete()
+                hwpCtrl.UtilHwp.InsertData(hwpData)
+                Exit Sub
+            End If
+            If Not isMove Then Exit For
+            hwpCtrl.UtilHwp.InsertData(hwpData)
+            hwpCtrl.UtilHwp.InsertEnter(True)
+            Exit Sub
+        Next
+        If isMove AndAlso lastPara >= 0 Then
+            hwpCtrl.UtilHwp.SetPos(list, lastPara, 0)
+            moveLastContents(hwpCtrl, lawPart.m_indx_type)
+            hwpCtrl.UtilHwp.InsertEnter(True)
+            hwpCtrl.UtilHwp.InsertData(hwpData)
+            Exit Sub
+        End If
         Dim prevPart As LawPart = getValidPrevPhyPart(lawPart, True)
         If prevPart IsNot Nothing AndAlso findIndexPosition(hwpCtrl, prevPart, , , , , True, True) Then
             moveLastContents(hwpCtrl, If(prevPart Is lawPart.m_pppp_lawi, lawPart.m_indx_type, prevPart.m_indx_type))
@@ -135,15 +176,24 @@ Partial Public NotInheritable Class HwpPositionController
     End Sub
 
     ''' <summary>
-    ''' The document data of the part that starts at the caret, through its last paragraph. Without
-    ''' isPrint the part's index symbol is left out. The caret goes back afterwards.
+    ''' The document data of the part that starts at the caret, through its last paragraph. With
+    ''' isPrint it begins with the symbol of indexType, itemNo and itemSubNo in place of the one it
+    ''' has (a moved part takes its new number), without it the part's index symbol is left out.
+    ''' The caret goes back afterwards.
     ''' </summary>
     Public Shared Function getHwpDataOnselected(ByVal hwpCtrl As LEHwpEdit, ByVal indexType As LawPartType, _
                                                 ByVal itemNo As Integer, ByVal itemSubNo As Integer, ByVal isPrint As Boolean) As String
         Dim list, startPara, startPos As Integer
         hwpCtrl.UtilHwp.GetPos(list, startPara, startPos)
 
-        If Not isPrint Then
+        Dim text As String = hwpCtrl.UtilHwp.GetParaText(list, startPara)
+        Dim oldSymbol As String = IndexParser.getIndexSymbol(text)
+        Dim oldOffset As Integer = headOffset(text, oldSymbol)
+        Dim newHead As String = ""
+        If isPrint AndAlso oldSymbol.Length > 0 AndAlso oldOffset >= 0 Then
+            startPos = oldOffset + oldSymbol.Length
+            newHead = text.Substring(0, oldOffset) & IndexParser.getIndexStandardSymbol(indexType, itemNo, itemSubNo)
+        ElseIf Not isPrint Then
             Dim symbol As String = IndexParser.getIndexStandardSymbol(indexType, itemNo, itemSubNo)
             Dim offset As Integer = headOffset(hwpCtrl.UtilHwp.GetParaText(list, startPara), symbol)
             If symbol.Length > 0 AndAlso offset >= 0 Then startPos = offset + symbol.Length
@@ -156,6 +206,14 @@ Partial Public NotInheritable Class HwpPositionController
         Dim data As String = hwpCtrl.UtilHwp.GetData(True)
         hwpCtrl.UtilHwp.Cancel()
         hwpCtrl.UtilHwp.SetPos(list, startPara, 0)
+        If newHead.Length > 0 Then
+            Using part As New LEHwpEdit
+                part.UtilHwp.SetData(data)
+                part.UtilHwp.MoveFileTop()
+                part.UtilHwp.InsertText(newHead)
+                data = part.UtilHwp.GetData()
+            End Using
+        End If
         Return data
     End Function
 

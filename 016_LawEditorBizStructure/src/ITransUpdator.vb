@@ -88,7 +88,8 @@ Class ITransUpdator
                 Select Case commandPart.m_rev_area
 
                     Case LawRevPartArea.All
-                        If item Is Nothing Then
+                        ' A part the command moves (its number taken by this new one) is written by the move.
+                        If item Is Nothing OrElse DiffUtils.hasDiffType(item, LawRevPartType.MOVE_REVT) Then
                             Continue For
                         End If
 

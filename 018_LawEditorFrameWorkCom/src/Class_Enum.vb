@@ -2503,13 +2503,11 @@ Public Enum LawRevPartType
     [Elements]
     [Etc]
     [FORMER_AD]
-    [FREE]
-    [Former]
+    [Former] = 85
     [InnerSelect]
     [InnerSelection]
     [ItemMoveCopy]
-    [JANG]
-    [Jo]
+    [Jo] = 90
     [Jomun]
     [LAW_IDU_PREV_ETC_TO_ITM]
     [LAW_IDU_PREV_ITM_TO_ETC]
@@ -2586,8 +2584,7 @@ Public Enum LawRevPartType
     [ReviseItemExisted]
     [ReviseModifed]
     [Revision_etc]
-    [SECTION]
-    [SOJAE_DELETE]
+    [SOJAE_DELETE] = 168
     [ST_ATAG_DEL]
     [ST_ETAG_NEW]
     [ST_ETAG_OLD]
@@ -2742,6 +2739,10 @@ Public Enum LawRevPartType
     [CHANGE] = CHGW_REVT
     [BUCHIK] = CHGW_REVT
     [DAE] = PART_REVT
+    ' A command line's moves, the parts that have both a source and a target index (RevCommandParser.getCommandType).
+    [JANG] = MOVE_REVT
+    [SECTION] = MVNW_REVT
+    [FREE] = MVDL_REVT
 End Enum
 
 

@@ -12,46 +12,57 @@ Public Class PGUpdateTests
         Return ChrW(&H201C) & word & ChrW(&H201D)
     End Function
 
-    <Fact>
-    Public Sub UpdateWritesTheRevisedArticleIntoThePromulgatedText()
+    ''' <summary>
+    ''' The 공포 text after 업데이트 of a gazette of the given paragraphs on a law of the given
+    ''' paragraphs; law gets the work's data.
+    ''' </summary>
+    Friend Shared Function UpdatedText(ByVal lawParas() As String, ByVal gazetteParas() As String, Optional ByRef law As LawViewMainLawData = Nothing) As String
         ' The program's start makes its tmp folder before any analysis runs (022 Program.LawStartFolderInit).
         System.IO.Directory.CreateDirectory(System.Windows.Forms.Application.StartupPath & "\tmp")
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
-        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law = list.LawViewMainLawDataList
         law.LawRevType = LawRevType.PARTREVISION
         law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관법", "도서관법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
-        body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpDoc.Data("도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
-                                                                              "제2조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 보관 기간이 지난 정보는 파기한다.",
-                                                                              "제3조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. " & Q("도서관") & "이란 도서관을 말한다.", "2. " & Q("자료") & "란 책을 말한다.",
-                                                                              "제4조(제공) 도서관의 장은 이용자 정보를 제3자에게 제공하여서는 아니 된다.")
-        body.LawViewHwpDataRevisionCommand.HwpData = HwpDoc.Data("도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
-                                                                  "제2조제1항 중 " & Q("3년") & "을 " & Q("2년") & "으로 한다.",
-                                                                  "제3조제2호를 삭제한다.",
-                                                                  "제4조 중 " & Q("제3자에게") & "를 " & Q("다른 사람에게") & "로 한다.",
-                                                                  "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.",
-                                                                  "제4조에 단서를 다음과 같이 신설한다.", "다만, 본인이 동의한 경우에는 그러하지 아니하다.")
+        body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpDoc.Data(lawParas)
+        body.LawViewHwpDataRevisionCommand.HwpData = HwpDoc.Data(gazetteParas)
         ' 업데이트 styles the current text first, as the main window asks before it (frmMain.RevExec).
         Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
         If Not styler.hasStyled Then styler.onStyle()
 
         ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation).AnalyzerExec()
 
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Return edit.UtilHwp.GetText()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub UpdateWritesTheRevisedArticleIntoThePromulgatedText()
+        Dim law As LawViewMainLawData = Nothing
+        Dim text As String = UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
+                                          "제2조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 보관 기간이 지난 정보는 파기한다.",
+                                          "제3조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. " & Q("도서관") & "이란 도서관을 말한다.", "2. " & Q("자료") & "란 책을 말한다.",
+                                          "제4조(제공) 도서관의 장은 이용자 정보를 제3자에게 제공하여서는 아니 된다."},
+                                         {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                          "제2조제1항 중 " & Q("3년") & "을 " & Q("2년") & "으로 한다.",
+                                          "제3조제2호를 삭제한다.",
+                                          "제4조 중 " & Q("제3자에게") & "를 " & Q("다른 사람에게") & "로 한다.",
+                                          "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.",
+                                          "제4조에 단서를 다음과 같이 신설한다.", "다만, 본인이 동의한 경우에는 그러하지 아니하다."}, law)
+
         ' The check after it (PGRevision) finds each command again in the new text, the deleted 호 too: no 공포문서 row.
         For Each row As System.Data.DataRow In law.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows
             Assert.DoesNotContain("공포문서", CStr(row.Item(4)))
         Next
 
-        Using edit As New LEHwpEdit
-            edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Dim text As String = edit.UtilHwp.GetText()
-            Assert.Contains("① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", text)
-            Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
-            Assert.Matches("도서관을 말한다\.\s+2\. 삭제\s+제4조", text)
-            Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
-            Assert.Matches("제공하여서는 아니 된다\. 다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
-        End Using
+        Assert.Contains("① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", text)
+        Assert.Contains("제4조(제공) 도서관의 장은 이용자 정보를 다른 사람에게 제공하여서는", text)
+        Assert.Matches("도서관을 말한다\.\s+2\. 삭제\s+제4조", text)
+        Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
+        Assert.Matches("제공하여서는 아니 된다\. 다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
     End Sub
 
 End Class
