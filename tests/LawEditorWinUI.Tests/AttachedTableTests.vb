@@ -46,13 +46,6 @@ Public Class AttachedTableTests
                End Function
     End Function
 
-    Private Shared Function Text(ByVal hwpData As String) As String
-        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-            edit.UtilHwp.SetData(hwpData)
-            Return edit.UtilHwp.GetText(False).Trim()
-        End Using
-    End Function
-
     ''' <summary>
     ''' PC에서 불러오기 of a law whose 별표 starts a page after its dated 부칙 offers to split both off; Yes
     ''' puts 별표 1 in the 별표 list and takes it out of the law's text.
@@ -80,7 +73,7 @@ Public Class AttachedTableTests
 
             Dim tables As DataTable = CType(pc.Controls.Find("grd_atAttList", True).Single(), DevExpress.XtraGrid.GridControl).DataSource
             Assert.Equal({"별표 1", "수수료(제4조 관련)"}, {tables.Rows(0)("Val1"), tables.Rows(0)("Val2")})
-            Assert.DoesNotContain("[별표 1]", Text(pc.lawMainDocHwpData))
+            Assert.DoesNotContain("[별표 1]", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(pc.lawMainDocHwpData).Trim())
         End Using
     End Sub
 
@@ -143,8 +136,8 @@ Public Class AttachedTableTests
 
             Dim tables As List(Of LawViewMainLawDataSub) = law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()
             Assert.Equal({"별표 1", "별표 1의2", "별표 2"}, tables.Select(Function(t) t.LawItemName))
-            Assert.Equal("", Text(tables(1).LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
-            Assert.Equal("[별표 1의2] <신 설>" & vbCrLf & "감면", Text(tables(1).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Assert.Equal("", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(tables(1).LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData).Trim())
+            Assert.Equal("[별표 1의2] <신 설>" & vbCrLf & "감면", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(tables(1).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
         End Using
     End Sub
 
@@ -156,7 +149,7 @@ Public Class AttachedTableTests
             Tick(main)
             main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
 
-            Assert.StartsWith("[별표 1] <전문개정>", Text(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Assert.StartsWith("[별표 1] <전문개정>", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
         End Using
     End Sub
 

@@ -9,13 +9,6 @@ Imports LawEditor.Util.Analyzer
 ''' </summary>
 Public Class PGHistoryTests
 
-    Private Shared Function Text(ByVal ParamArray lines As String()) As String
-        Using edit As New LEHwpEdit
-            edit.UtilHwp.InsertText(String.Join(vbCrLf, lines))
-            Return edit.UtilHwp.GetData()
-        End Using
-    End Function
-
     <Fact>
     Public Sub HistoryManagementNotesEachChangedPartOfThePromulgatedText()
         System.IO.Directory.CreateDirectory(Application.StartupPath & "\tmp")
@@ -29,10 +22,10 @@ Public Class PGHistoryTests
             law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관법", "도서관법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
             law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
             Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
-            body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = Text("도서관법", "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
-                                                                           "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다.")
-            body.LawViewHwpDataRevisionCommand.HwpData = Text("도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
-                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제2조제2호를 삭제한다.")
+            body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법", "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
+                                                                           "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다."))
+            body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제2조제2호를 삭제한다."))
             ' 업데이트 styles the current text and applies the gazette (frmMain.RevExec), then 연혁관리 runs on its analysis.
             Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
             If Not styler.hasStyled Then styler.onStyle()
