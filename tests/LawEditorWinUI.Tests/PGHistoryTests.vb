@@ -11,7 +11,6 @@ Public Class PGHistoryTests
 
     <Fact>
     Public Sub HistoryManagementNotesEachChangedPartOfThePromulgatedText()
-        System.IO.Directory.CreateDirectory(Application.StartupPath & "\tmp")
         Using host As New ReviewPanelTests.HostMain()
             LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
                 New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}

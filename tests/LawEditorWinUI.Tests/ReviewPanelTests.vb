@@ -13,6 +13,10 @@ Public Class ReviewPanelTests
     ''' <summary>The main window that the panels look for, without its start-up work (log-in, server, documents).</summary>
     Friend Class HostMain
         Inherits frmMain
+        ''' <summary>The program's start makes its tmp folder beside the exe (Program.LawStartFolderInit); the analyzers write there.</summary>
+        Public Sub New()
+            Directory.CreateDirectory(Application.StartupPath & "\tmp")
+        End Sub
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         End Sub
     End Class

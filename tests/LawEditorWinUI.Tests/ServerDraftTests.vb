@@ -14,9 +14,12 @@ Public Class ServerDraftTests
     End Sub
 
     ''' <summary>
-    ''' The program's Conf folder: the work tabs' settings, the template of a new draft's information card and the start draft.
+    ''' The program's Conf folder: the work tabs' settings, the template of a new draft's information card and the start draft;
+    ''' and no 공포문 work open, as at the program's start (a 공포문 test before leaves its kind in LawComGlobal, which turns
+    ''' a server open to the 공포법령 download).
     ''' </summary>
     Friend Shared Sub PutConfInPlace()
+        LawComGlobal.LawMainDataWorkType = LawMainDataWorkType.Plan
         Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftTests).Assembly.Location), "Conf", name)
         LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
         File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
