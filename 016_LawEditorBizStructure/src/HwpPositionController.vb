@@ -131,6 +131,7 @@ Partial Public NotInheritable Class HwpPositionController
         If isMove AndAlso lastPara >= 0 Then
             hwpCtrl.UtilHwp.SetPos(list, lastPara, 0)
             moveLastContents(hwpCtrl, lawPart.m_indx_type)
+            moveBeforeNotes(hwpCtrl, lawPart.m_indx_type)
             hwpCtrl.UtilHwp.InsertEnter(True)
             hwpCtrl.UtilHwp.InsertData(hwpData)
             Exit Sub
@@ -138,6 +139,7 @@ Partial Public NotInheritable Class HwpPositionController
         Dim prevPart As LawPart = getValidPrevPhyPart(lawPart, True)
         If prevPart IsNot Nothing AndAlso findIndexPosition(hwpCtrl, prevPart, , , , , True, True) Then
             moveLastContents(hwpCtrl, If(prevPart Is lawPart.m_pppp_lawi, lawPart.m_indx_type, prevPart.m_indx_type))
+            moveBeforeNotes(hwpCtrl, lawPart.m_indx_type)
             hwpCtrl.UtilHwp.InsertEnter(True)
             hwpCtrl.UtilHwp.InsertData(hwpData)
             Exit Sub
@@ -149,6 +151,21 @@ Partial Public NotInheritable Class HwpPositionController
             hwpCtrl.UtilHwp.InsertData(hwpData)
             hwpCtrl.UtilHwp.InsertEnter(True)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A part below an article goes before the article's notes ("[본조신설 …]", "[제4조에서 이동 …]"), which stay
+    ''' its last lines: the caret steps back from the end of such note paragraphs to the end of the one before them.
+    ''' </summary>
+    Private Shared Sub moveBeforeNotes(ByVal hwpCtrl As LEHwpEdit, ByVal partType As LawPartType)
+        If partType <= LawPartType.JO Then Exit Sub
+        Dim list, para, pos As Integer
+        hwpCtrl.UtilHwp.GetPos(list, para, pos)
+        While para > 0 AndAlso hwpCtrl.UtilHwp.GetParaText(list, para).Trim.StartsWith("[")
+            para -= 1
+        End While
+        hwpCtrl.UtilHwp.SetPos(list, para, 0)
+        hwpCtrl.UtilHwp.MoveParaEnd()
     End Sub
 
     ''' <summary>

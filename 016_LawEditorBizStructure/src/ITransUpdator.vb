@@ -1831,8 +1831,8 @@ PASS_RTRNDATA:
     ''' <summary>
     ''' Adds an intent label to attach statements only. The label is "[전문개정]" for full revisions
     ''' outside appendix contents and title, or the insert intent string of the connected part. It
-    ''' is skipped when the paragraph already contains it. An empty paragraph gets it inline after
-    ''' two spaces; otherwise it goes on a new line.
+    ''' is skipped when the article's last paragraph already contains it. An empty paragraph gets it
+    ''' inline after two spaces; otherwise it goes on a new line after the article's last paragraph.
     ''' </summary>
     Public Sub updateUserIntents(ByVal commandPart As RevCommandPart)
         Dim intentText As String
@@ -1871,7 +1871,9 @@ PASS_RTRNDATA:
 
                 If HwpPositionController.findIndexPosition(Me.inHwpCtrl, revLawPart, 0, ahead, apos, aposition, True, True) Then
 
-                    Me.inHwpCtrl.UtilHwp.SetPos(0, aposition, 0)
+                    ' The label is the article's last line.
+                    Me.inHwpCtrl.UtilHwp.SetPos(0, ahead, 0)
+                    HwpPositionController.moveLastContents(Me.inHwpCtrl, revLawPart.m_indx_type)
 
                     Dim headText As String = Me.inHwpCtrl.UtilHwp.GetParaText(-1).Trim
 

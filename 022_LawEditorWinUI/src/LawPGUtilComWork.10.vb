@@ -402,9 +402,9 @@ Partial Public Class LawPGUtilComWork
 
         If revCmd = Nothing OrElse UtilString.TrimAll(revCmd).Length = 0 Then Return ""
 
-        ' 본조신설 markers are returned verbatim.
+        ' 본조신설 markers are returned verbatim, without the blanks before them (the caller puts its own).
         If revCmd.Contains("본조신설") Then
-            Return revCmd
+            Return revCmd.Trim
         End If
 
         ' Brackets around a bare date are removed first. This keeps the date in the same item as

@@ -287,6 +287,13 @@ Partial Public Class LawPGUtilComWork
 
                         End If
 
+                        ' A note already on the article's note line (연혁관리 run again after 업데이트) is not
+                        ' written again, nor the 개정 of a new article whose 본조신설 carries this date.
+                        commandDesc = joRevCommandDesc.Item(ptcnt)
+                        If isbodyTitle <> -1 AndAlso (paraString.Contains("[" + commandDesc + "]") OrElse paraString.Contains("[본조신설 " + revDateDesc + "]")) Then
+                            Continue For
+                        End If
+
                         Dim tmpInsString As String = ""
 
                         If jopartLaw Is Nothing = False Then
@@ -478,7 +485,12 @@ Partial Public Class LawPGUtilComWork
                                         ' A, B>".
                                         biWhaBody.UtilHwp.SetPos(0, selectionStartCtrlPara + isbodyTitle, lastPosition)
 
-                                        If paraString.Contains("본조신설") Then
+                                        If paraString.Contains("[본조신설]") Then
+                                            ' 업데이트's label of a new article (ITransUpdator.updateUserIntents) takes
+                                            ' this 공포's date: the article's own note.
+                                            biWhaBody.UtilHwp.SetPos(0, selectionStartCtrlPara + isbodyTitle, paraString.IndexOf("[본조신설]") + 5)
+                                            biWhaBody.UtilHwp.InsertText(" " + revDateDesc)
+                                        ElseIf paraString.Contains("본조신설") Then
                                             ' If text follows the bracket that holds "본조신설", the
                                             ' change joins the last bracket with a comma.
                                             ' Otherwise it starts a separate bracket at the end of
