@@ -2,7 +2,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call: the method reference is its first node, the arguments follow it as nodes.
 	/// </summary>
-	public class MethodCallExpression : Expression, IHasArguments {
+	public class MethodCallExpression : Expression, IHasArguments, IMethodCallExpression {
 		private MethodReferenceExpression _Reference;
 		private Expression _Source;
 		private ExpressionCollection _Arguments = new ExpressionCollection();
@@ -51,6 +51,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public int ArgumentsCount {
 			get { return _Arguments.Count; }
+		}
+		IExpressionCollection IMethodCallExpression.Arguments {
+			get { return _Arguments; }
+		}
+		IExpression IMethodCallExpression.Source {
+			get { return Source; }
+		}
+		IExpression IWithSource.Source {
+			get { return Source; }
 		}
 		public void AddArgument(Expression argument) {
 			if(argument == null)

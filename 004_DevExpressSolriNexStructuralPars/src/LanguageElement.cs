@@ -458,9 +458,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return file != null ? file.Project : null;
 			}
 		}
+		/// <summary>
+		/// A project's solution is its parent (null when it has none); any other element's is its project's.
+		/// </summary>
 		public virtual ISolutionElement Solution {
 			get {
 				IProjectElement project = Project;
+				if(project == this)
+					return _Parent as ISolutionElement;
 				return project != null ? project.Solution : null;
 			}
 		}

@@ -136,5 +136,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public override int GetHashCode() {
 			return Start.GetHashCode() * 397 ^ End.GetHashCode();
 		}
+		/// <summary>
+		/// The ends as (line,offset)-(line,offset): the search tells references apart by it.
+		/// </summary>
+		public override string ToString() {
+			return string.Format("({0},{1})-({2},{3})", Start.Line, Start.Offset, End.Line, End.Offset);
+		}
 	}
 }

@@ -440,7 +440,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 	/// <summary>
 	/// A call as a statement: the method reference, then the arguments, as nodes.
 	/// </summary>
-	public class MethodCall : DelimiterCapableBlock, IHasArguments {
+	public class MethodCall : DelimiterCapableBlock, IHasArguments, IMethodCallStatement {
 		private ExpressionCollection _Arguments = new ExpressionCollection();
 		private Expression _Source;
 		public MethodCall() {
@@ -473,6 +473,15 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public ExpressionCollection Arguments {
 			get { return _Arguments; }
+		}
+		IExpressionCollection IMethodCallStatement.Arguments {
+			get { return _Arguments; }
+		}
+		IExpression IMethodCallStatement.Source {
+			get { return Source; }
+		}
+		IExpression IWithSource.Source {
+			get { return Source; }
 		}
 		public void AddArgument(Expression argument) {
 			if(argument == null)
