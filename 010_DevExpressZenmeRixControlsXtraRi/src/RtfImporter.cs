@@ -309,9 +309,11 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				ProcessChar('-');
 		}
 		public override void ProcessChar(char ch) {
+			Importer.InsertPendingParagraphMark();
 			Importer.DocumentModel.PieceTable.AppendText(Importer.Position, ch);
 		}
 		public void InsertImage(RtfImporter importer, RtfImageInfo imageInfo) {
+			importer.InsertPendingParagraphMark();
 			if (imageInfo != null && imageInfo.Image != null)
 				importer.DocumentModel.PieceTable.AppendImage(importer.Position, imageInfo.Image);
 		}
@@ -323,15 +325,17 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			info.NestingLevel = 1;
 		}
 		/// <summary>
-		/// Ends the current paragraph: its formatting is applied, the table reader is told, then
-		/// its mark goes in.
+		/// Ends the current paragraph: its formatting is applied, the table reader is told; its mark
+		/// goes in when anything follows (the importer's pending mark).
 		/// </summary>
 		public void InsertParagraph(RtfImporter importer) {
+			importer.InsertPendingParagraphMark();
 			ApplyParagraphFormatting(importer);
 			importer.TableReader.OnEndParagraph();
-			InsertParagraphMark(importer);
+			importer.SetPendingParagraphMark();
 		}
 		void EndCell(RtfImporter importer, bool nested) {
+			importer.InsertPendingParagraphMark();
 			ApplyParagraphFormatting(importer);
 			if (nested)
 				importer.TableReader.OnEndNestedCell();
@@ -377,6 +381,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		string rtf;
 		int index;
 		int skipCount;
+		CharacterFormattingInfo pendingParagraphMark;
 		Decoder decoder = Encoding.GetEncoding(1252).GetDecoder();
 		public RtfImporter(DocumentModel documentModel) {
 			Guard.ArgumentNotNull(documentModel, "documentModel");
@@ -402,6 +407,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			this.rtf = rtf;
 			position.LogPosition = documentModel.PieceTable.DocumentStartLogPosition;
 			position.ParagraphIndex = new ParagraphIndex(0);
+			pendingParagraphMark = null;
 			documentModel.BeginUpdate();
 			try {
 				for (index = 0; index < rtf.Length; ) {
@@ -479,6 +485,23 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		/// </summary>
 		internal void OnCodePageKeyword(int codePage) {
 			decoder = Encoding.GetEncoding(codePage).GetDecoder();
+		}
+		/// <summary>
+		/// The exporter ends every paragraph with \par, the document's last one too: the mark of a \par goes in
+		/// only when something follows it, with the character formatting it had, so the last \par opens no
+		/// new paragraph.
+		/// </summary>
+		internal void SetPendingParagraphMark() {
+			pendingParagraphMark = position.CharacterFormattingInfo.Clone();
+		}
+		internal void InsertPendingParagraphMark() {
+			if (pendingParagraphMark == null)
+				return;
+			CharacterFormattingInfo current = position.CharacterFormattingInfo;
+			position.CharacterFormattingInfo = pendingParagraphMark;
+			pendingParagraphMark = null;
+			documentModel.PieceTable.InsertParagraphCore(position);
+			position.CharacterFormattingInfo = current;
 		}
 		internal void SkipBinaryData(int count) {
 			index = Math.Min(rtf.Length, index + count);
