@@ -11,7 +11,7 @@ namespace DevExpressSolriNexStructuralPars.Tests
     public class ParameterTests
     {
         // The host's services, answering each call with its type's default (no solution open, C#-like).
-        class Host : RealProxy
+        internal class Host : RealProxy
         {
             public Host(Type type) : base(type) { }
 
