@@ -447,7 +447,7 @@ Public Enum LawWorkDetType
 	[COMPARE] = CompareTable
 	[COMPAREMODE] = CompareTable
 	[CONTENTS] = ModifiedJoMun
-	[CONTENT_EDITOR] = OriginalJoMun
+	[CONTENT_EDITOR] = ModifiedJoMun
 	[CTRL_LAWCONT] = ModifiedJoMun
 	[CURRENT] = OriginalJoMun
 	[CURR_ORIGIN] = OriginalJoMun
@@ -594,7 +594,7 @@ Public Enum LawWorkDetType
 	[WorkNewHWP] = ModifiedJoMun
 	[content] = ModifiedJoMun
 	[lsb] = ModifiedJoMun
-	[orgData] = OriginalJoMun
+	[orgData] = ModifiedJoMun
 	[syncAll] = ModifiedJoMun
 	[syncBody] = ModifiedJoMun
 	[word] = ModifiedJoMun

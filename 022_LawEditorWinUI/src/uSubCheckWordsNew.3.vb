@@ -306,6 +306,8 @@ Partial Public Class uSubCheckWordsNew
 
                             row(5) = UtilString.toInt(row(15).IndexOf(pCollection(j).Value))
                         End If
+                        ' FindText looks for the word from this position in the paragraph, which holds the parts before this one (an article's title).
+                        row(5) = CInt(row(5)) + uSubModifiedDocCheck.partStart(coreData.m_body_ctxt_data.ModifiedPart.PartLawList, partItem)
 
 
                         ' A hit is dropped when an earlier row has the same index, list and

@@ -111,8 +111,8 @@ Partial Public Class uSubModifiedDocCheck
                     Loop
 
                     ' txt is trimmed, so offsets found in it are added to this base to point into
-                    ' the untrimmed text.
-                    Dim baseInVal As Integer = UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
+                    ' the untrimmed text, where the part starts in its paragraph.
+                    Dim baseInVal As Integer = partStart(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw) + UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
 
                     '1. 문장내에 2개 이상의 공백 확인
                     If txt.IndexOf("  ") > 0 And Not (partLaw.m_indx_type = LawPartType.NUMBER_MUN_LIST_OR_HANG And partLaw.m_item_mno = 1 And partLaw.m_item_sno = 0) Then

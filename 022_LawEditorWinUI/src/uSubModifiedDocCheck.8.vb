@@ -72,6 +72,11 @@ Partial Public Class uSubModifiedDocCheck
         Return If(offset < 0, reference.pos, offset)
     End Function
 
+    ''' <summary>Where a part's text starts in its paragraph: after the text of the parts before it on that paragraph.</summary>
+    Friend Shared Function partStart(ByVal parts As List(Of LawPart), ByVal part As LawPart) As Integer
+        Return String.Concat(parts.TakeWhile(Function(p) p IsNot part).Where(Function(p) p.m_pos_list = part.m_pos_list AndAlso p.m_pos_para = part.m_pos_para).Select(Function(p) p.m_ctxt_cont)).Length
+    End Function
+
     ''' <summary>
     ''' Checks each 별표 or 서식 ("별표" or "서식") against the body: the articles that its title
     ''' names as related ("(… 관련)") must exist and mention it.
