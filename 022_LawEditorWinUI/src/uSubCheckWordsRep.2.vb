@@ -342,6 +342,8 @@ Partial Public Class uSubCheckWordsRep
                                             ' values as they are.
                                             drTable(5) = UtilString.toInt(drTable(15).IndexOf(findCols(RowCnt).Value))
                                         End If
+                                        ' FindText looks for the word from this position in the paragraph, which holds the parts before this one (an article's title).
+                                        drTable(5) = CInt(drTable(5)) + uSubModifiedDocCheck.partStart(.m_body_ctxt_data.ModifiedPart.PartLawList, part)
                                         ' A candidate is dropped if an existing row has the
                                         ' same index text before "&", the same m_pos_list and
                                         ' the same m_pos_para, and either matched text

@@ -33,7 +33,7 @@ Public Class ReviewPanelTests
         Return File.ReadAllText(ConfPath(name))
     End Function
 
-    Private Shared Function Find(Of T As Control)(ByVal panel As Control, ByVal name As String) As T
+    Friend Shared Function Find(Of T As Control)(ByVal panel As Control, ByVal name As String) As T
         Return CType(panel.Controls.Find(name, True).Single(), T)
     End Function
 
@@ -41,7 +41,7 @@ Public Class ReviewPanelTests
         Return CType(owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), T)
     End Function
 
-    Private Shared Sub LoadTermList()
+    Friend Shared Sub LoadTermList()
         LawEditorProgramInfo.wordAnalysisNew = ConfText("용어정비2.txt")
         LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
         LawEditorProgramInfo.Abbr = ConfText("Abbreviation.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -88,7 +88,7 @@ Public Class ReviewPanelTests
     End Sub
 
     ''' <summary>The editor area as the program sets it up: the panes 현행 and 개정, the draft's data behind them.</summary>
-    Private Shared Function EditorArea(ByVal host As frmMain) As uWorkspaceMainTab
+    Friend Shared Function EditorArea(ByVal host As frmMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
             New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "개정"}}}
         Dim workspace As New uWorkspaceMainTab()
@@ -145,7 +145,7 @@ Public Class ReviewPanelTests
     End Sub
 
     ''' <summary>A word panel's 검토/검사 over all its words (its first way of matching), in a shown window: the words it found.</summary>
-    Private Shared Function Run(ByVal host As Form, ByVal panel As Control) As DataTable
+    Friend Shared Function Run(ByVal host As Form, ByVal panel As Control) As DataTable
         host.Controls.Add(panel)
         host.Show()
         Find(Of DevExpress.XtraEditors.ComboBoxEdit)(panel, "CboAppMethod").SelectedIndex = 0
@@ -161,8 +161,9 @@ Public Class ReviewPanelTests
             hwp.UtilHwp.InsertText(Draft)
             Dim found As DataTable = Run(host, New uSubCheckWordsNew(hwp))
             Assert.Equal({"기타는", "당해"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim).OrderBy(Function(s) s))
-            ' Each term is placed where it stands in its part, also after another rule's term in the same part (바꾸기 and 취소 work there).
-            Assert.All(found.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CStr(r("Part")).IndexOf(r("val2").ToString.Trim), CInt(r("nPos"))))
+            ' Each term is placed where it stands in its paragraph, also after another rule's term in the same part (바꾸기 and 취소 work there).
+            Dim paragraphs() As String = hwp.UtilHwp.GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.None)
+            Assert.All(found.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(paragraphs(CInt(r("nPara"))).IndexOf(r("val2").ToString.Trim), CInt(r("nPos"))))
         End Using
     End Sub
 
