@@ -131,7 +131,11 @@ Partial Public Class LawFileException
         Dim mainForm As frmMain = CType(state, frmMain)
         Try
             Do
-                System.Threading.Thread.Sleep(SaveInterval)
+                ' In one-second sleeps: on Mono a thread suspended and resumed (frmMain's change of draft) is not woken by
+                ' WorkStop's Interrupt from the sleep it is in, only at the next one.
+                For slept As Integer = 0 To SaveInterval - 1 Step 1000
+                    System.Threading.Thread.Sleep(1000)
+                Next
                 If mainForm.IsDisposed Then Exit Do
                 If mainForm.workspaceDataList IsNot Nothing AndAlso mainForm.workspaceDataList.LawViewMainLawDataList IsNot Nothing _
                     AndAlso mainForm.workspaceDataList.LawViewMainLawDataList.LawFileModify Then
