@@ -437,7 +437,7 @@ Public Enum LawWorkDetType
 	[Body] = ModifiedJoMun
 	[Bulchik] = ModifiedJoMun
 	[ByUnit] = ModifiedJoMun
-	[Byulpyo] = ModifiedJoMun
+	[Byulpyo] = LawContentPlan    ' the plan (법령안) that 저장하기(센터) uploads and reads its title, reasons and page counts from
 	[CABINET] = ModifiedJoMun
 	[CHA_CHA] = ModifiedJoMun
 	[CHA_TO_BE] = ModifiedJoMun
