@@ -203,6 +203,7 @@ Public Class HttpWebHelper
         [CORE_6_LOADER_LAW_FILE_BY_PARAM] = getOrdinPlanLawName
         [NE_CTN_GET_ORG_LIST] = getOrdinRootOrgList
         [ORDING_ORG_05_WEB_SERVICE] = getOrdinRootOrgList
+        [LawOrgList] = getOrdinRootOrgList    ' 법령검색's 소속기관 of a 자치법규 government: the organisations under UP_ORG_CD
         [DEPARTMENT_RELATION_LIST] = getRelLawDocList
         [GET_FILE_LINK_LAW_INFO] = getRelLawDocList
         [GET_FILE_LINK_LAW_INFO_EXCEL] = getRelLawDocList
@@ -284,7 +285,6 @@ Public Class HttpWebHelper
         [SEARCH_ADMR_INFO_LIST] = SelectAdmrulLawEFYD
         [행정규칙] = SelectAdmrulLawEFYD
         [ADMRUL_TYPE_02_WEB_SERVICE] = selectAdmrulLsClsTypeList
-        [LawOrgList] = selectAdmrulLsClsTypeList
         [AdminRuleSearchList] = selectAdmrulServerSavedList
         [TitleRuleList] = selectAdmrulTelList
         [PGSettingDeptRelOrgList] = selectAllOrgRelList

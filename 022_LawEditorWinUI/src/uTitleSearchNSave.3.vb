@@ -469,7 +469,7 @@ Partial Public Class uTitleSearchNSave
             ElseIf cb_LawType.SelectedIndex = "1" Then '국회규칙
                 httpHelper = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LawKukhoiGroundOrgList, HttpWebHelper.HttpWebServerType.SERVER_JOINKOR)
                 cboDatas.Add(New ComboBoxData("", "- 소속기관 -", Nothing))
-            ElseIf cb_LawType.SelectedIndex = "2" Then '행정규칙
+            ElseIf cb_LawType.SelectedIndex = "2" Then '자치법규
                 httpHelper = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LawOrgList, HttpWebHelper.HttpWebServerType.SERVER_JOINKOR)
                 cboDatas.Add(New ComboBoxData(orgCode, orgName, Nothing))
             End If

@@ -128,7 +128,7 @@ namespace LawServer
             int page = int.TryParse(r["PAGE"], out int p) && p > 0 ? p : 1;
             return data.Current(kind)
                 .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LAW_TYPE2"] == "" || l["LS_CLS_NM"] == r["LAW_TYPE2"])
-                    && (r["ORG_CD"] == "" || l["ORG_CD"] == r["ORG_CD"]))
+                    && (r["ORG_CD"] == "" || l["ORG_CD"] == r["ORG_CD"] || l["DPT_CD"] == r["ORG_CD"]))
                 .OrderBy(l => l["LS_NM"]).Skip((page - 1) * PageSize).Take(PageSize).Select(data.LawRow);
         }
 
