@@ -20,6 +20,7 @@ Public Class uLawConfigTab
     Public Sub New()
         lstGroups.Dock = DockStyle.Fill
         lstGroups.CheckOnClick = True
+        AddHandler lstGroups.ItemCheck, Sub(sender, e) If CType(lstGroups.Items(e.Index), GroupItem).Required Then e.NewValue = CheckState.Checked
         tabTable.Columns.Add("탭", GetType(Integer))
         tabTable.Columns.Add("작업", GetType(String))
         tabTable.Columns.Add("제목", GetType(String))
@@ -55,14 +56,23 @@ Public Class uLawConfigTab
         LoadSettings()
     End Sub
 
-    ''' <summary>A button group of the main menu: its caption shown, its name kept in the settings.</summary>
+    ''' <summary>
+    ''' A button group of the main menu: its caption shown, the names of the menu's groups of that caption kept in
+    ''' the settings.
+    ''' </summary>
     Private Class GroupItem
-        Public ReadOnly Name As String
+        Public ReadOnly Names As New List(Of String)
         Public ReadOnly Caption As String
         Public Sub New(ByVal group As MenuGroupControl)
-            Name = group.Name
+            Names.Add(group.Name)
             Caption = group.Text.Trim
         End Sub
+        ''' <summary>A group whose caption marks it "(필수)" stays shown.</summary>
+        Public ReadOnly Property Required As Boolean
+            Get
+                Return Caption.Contains("(필수)")
+            End Get
+        End Property
         Public Overrides Function ToString() As String
             Return Caption
         End Function
@@ -82,7 +92,10 @@ Public Class uLawConfigTab
         MyBase.OnLoad(e)
         Dim shown As List(Of String) = ShownGroups()
         For Each group As MenuGroupControl In DirectCast(ParentForm.Owner, frmMain).UMainMenu.GetMenuGroupList(CType(ParentForm, frmConfig).LawMainDataType)
-            lstGroups.Items.Add(New GroupItem(group), shown.Contains(group.Name) OrElse Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name))
+            Dim item As GroupItem = lstGroups.Items.OfType(Of GroupItem)().FirstOrDefault(Function(i) i.Caption = group.Text.Trim)
+            If item IsNot Nothing Then item.Names.Add(group.Name) : Continue For
+            item = New GroupItem(group)
+            lstGroups.Items.Add(item, item.Required OrElse shown.Contains(group.Name) OrElse Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name))
         Next
     End Sub
 
@@ -101,8 +114,9 @@ Public Class uLawConfigTab
         Dim shown As New List(Of String)
         Dim hidden As New List(Of String)
         For i As Integer = 0 To lstGroups.Items.Count - 1
-            Dim name As String = CType(lstGroups.Items(i), GroupItem).Name
-            If lstGroups.GetItemChecked(i) Then shown.Add(name) Else hidden.Add(name)
+            For Each name As String In CType(lstGroups.Items(i), GroupItem).Names
+                If lstGroups.GetItemChecked(i) Then shown.Add(name) Else hidden.Add(name)
+            Next
         Next
         bgrbModify = Not shown.SequenceEqual(ShownGroups()) OrElse Not hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept)
         If bgrbModify Then
