@@ -67,7 +67,7 @@ Public Class NewDraftAndSettingsTests
 
     ''' <summary>
     ''' 설정's 메뉴 버튼 그룹 lists the main menu's groups of the work type, all ticked while the settings are
-    ''' empty; a group unticked and saved is hidden from the menu.
+    ''' empty; a group unticked and saved is hidden from the menu, one marked (필수) can't be unticked.
     ''' </summary>
     <Fact>
     Public Sub AButtonGroupUntickedInTheSettingsIsHiddenAfterSaving()
@@ -84,10 +84,13 @@ Public Class NewDraftAndSettingsTests
                 Dim settings As uLawConfigTab = All(Of uLawConfigTab)(config).Single()
                 settings.Visible = True
                 Dim list As CheckedListBox = All(Of CheckedListBox)(settings).Single()
-                Assert.Equal(groups.Select(Function(g) g.Text.Trim), list.Items.Cast(Of Object).Select(Function(i) i.ToString()))
-                Assert.Equal(groups.Count, list.CheckedItems.Count)
+                ' Each caption once (the menu's two 일괄업무 groups are one row).
+                Assert.Equal(groups.Select(Function(g) g.Text.Trim).Distinct(), list.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+                Assert.Equal(list.Items.Count, list.CheckedItems.Count)
 
                 list.SetItemChecked(groups.FindIndex(Function(g) g.Name = "mnuRevisionToolEtc"), False)
+                ' A group its caption marks (필수) can't be unticked.
+                list.SetItemChecked(groups.FindIndex(Function(g) g.Name = "mnuFile"), False)
                 All(Of Button)(config).Single(Function(b) b.Name = "btnSave").PerformClick()
                 Assert.True(config.grbReLoad)
             End Using
@@ -97,6 +100,7 @@ Public Class NewDraftAndSettingsTests
 
             Assert.False(groups.Single(Function(g) g.Name = "mnuRevisionToolEtc").Visible)
             Assert.True(groups.Single(Function(g) g.Name = "mnuRevisionTool").Visible)
+            Assert.True(groups.Single(Function(g) g.Name = "mnuFile").Visible)
         End Using
         LawEditorProgramInfo.LawConfigBtnGrp.Clear()
         LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()

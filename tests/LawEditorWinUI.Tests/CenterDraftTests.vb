@@ -1,10 +1,10 @@
 Imports System.Threading.Tasks
 
 ''' <summary>
-''' 종료 after 실행 and a change of draft: the autosave watcher that 실행 starts (LawFileException), suspended
-''' and resumed by the change of draft, ends as soon as the main window's close (WorkStop) asks.
+''' A draft opened by the law-making site's link: 저장하기(센터) keeps its law's name, and 종료 after 실행 and a
+''' change of draft does not wait for the autosave watcher.
 ''' </summary>
-Public Class AutosaveWatcherTests
+Public Class CenterDraftTests
     Implements IDisposable
 
     Private ReadOnly server As New StandInServer
@@ -15,6 +15,7 @@ Public Class AutosaveWatcherTests
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
         main.Show()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -23,9 +24,18 @@ Public Class AutosaveWatcherTests
         server.Dispose()
     End Sub
 
+    ''' <summary>The name is read from the draft's plan (법령안), whose title line names the law.</summary>
+    <Fact>
+    Public Sub SavingToTheCenterKeepsTheLawsName()
+        Dim lawData As LawEditor.Biz.Structure.View.LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        Dim name As String = lawData.LawName
+        Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
+        Assert.Equal(name, lawData.LawName)
+    End Sub
+
+    ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
     <Fact>
     Public Sub TheWatcherEndsWhenStoppedAfterAChangeOfDraft()
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Assert.True(main.fileException.Worker.IsAlive)
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000001#editorType=DS#usrSeq=1001"))
