@@ -1,0 +1,46 @@
+Imports System.Threading.Tasks
+
+''' <summary>
+''' A draft opened by the law-making site's link: 저장하기(센터) keeps its law's name, and 종료 after 실행 and a
+''' change of draft does not wait for the autosave watcher.
+''' </summary>
+Public Class CenterDraftTests
+    Implements IDisposable
+
+    Private ReadOnly server As New StandInServer
+    Private ReadOnly main As New ReviewPanelTests.HostMain()
+
+    Public Sub New()
+        ServerDraftTests.PutConfInPlace()
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If main.fileException IsNot Nothing Then main.fileException.Delete()
+        main.Dispose()
+        server.Dispose()
+    End Sub
+
+    ''' <summary>The name is read from the draft's plan (법령안), whose title line names the law.</summary>
+    <Fact>
+    Public Sub SavingToTheCenterKeepsTheLawsName()
+        Dim lawData As LawEditor.Biz.Structure.View.LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        Dim name As String = lawData.LawName
+        Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
+        Assert.Equal(name, lawData.LawName)
+    End Sub
+
+    ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
+    <Fact>
+    Public Sub TheWatcherEndsWhenStoppedAfterAChangeOfDraft()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.True(main.fileException.Worker.IsAlive)
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000001#editorType=DS#usrSeq=1001"))
+        Dim stopping As Task = Task.Run(AddressOf main.fileException.WorkStop)
+        Assert.True(stopping.Wait(5000), "WorkStop still waits for the watcher")
+    End Sub
+
+End Class
