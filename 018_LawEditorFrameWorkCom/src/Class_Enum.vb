@@ -1442,7 +1442,6 @@ Public Enum LawViewDataListType
 	[Dae]
 	[ListConstitutionResult]
 	[PGData]
-	[RelRevWord]
 	[RevWord]
 	[SubItemUnsang]
 	[TermUnitList]
@@ -1490,6 +1489,7 @@ Public Enum LawViewDataListType
 	[LAW_REV] = LawPGTelList
 	[Head] = ErrorPopList
 	[UserBundleRevision] = BundleRevisionTermList
+	[RelRevWord] = BundleRevisionTermList    ' the terms 일괄변경 changes, which 타법개정 marks and replaces in the other law
 End Enum
 
 

@@ -197,6 +197,8 @@ Public Class AnalyzerData
     ''' 【参照】全ての文字列をHWPファイルTreatAsCharで保存
     ''' </summary>
     Public Sub SetImgTreatAsCharAll(ByVal reqHwpCtrl As LawEditor.FrameWork.HwpControl.LEHwpEdit, ByRef sHwpData As String)
+        ' A law's XML body (a downloaded other law's) is no HWP document: it stays as it is, for the XML parser.
+        If sHwpData IsNot Nothing AndAlso sHwpData.StartsWith("<?xml") Then Return
         '文書のデータをセットする
         reqHwpCtrl.UtilHwp.Clear()
         ' Clear first, because one editor is reused for several documents in GetHwpData.

@@ -261,7 +261,7 @@ Partial Public Class frmRelRevisionList
                     LoadingHelper.ProgressBarPerformStep("개정문을 작성하고 있습니다.")
 
                     ' The amendment text is stored on the entry before LawTabeobDataSet runs.
-                    MainLawDataTabeob.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Rev).HwpData = RevContentCreate()
+                    MainLawDataTabeob.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData = RevContentCreate()
 
 
                     ' Owner must be the frmMain instance. With any other owner, or none, this line
@@ -288,14 +288,14 @@ Partial Public Class frmRelRevisionList
                     GridView1.RefreshData()
                     ' The amendment editor is rewritten only when it already holds text. An empty
                     ' editor stays empty in both revision types.
-                    If DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.Rev).UtilHwp.GetText(False) = "" Then
+                    If DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.RevisionCommand).UtilHwp.GetText(False) = "" Then
                         If MainLawDataTabeob.LawRevType <> LawRevType.lngjob Then
                             LoadingHelper.ProgressBarPerformStep("")
                             LoadingHelper.loadingClose()
                             Exit Sub
                         End If
                     Else
-                        DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.Rev).UtilHwp.SetData(RevContentCreate(), False)
+                        DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.RevisionCommand).UtilHwp.SetData(RevContentCreate(), False)
                     End If
 
                     LoadingHelper.ProgressBarPerformStep("")
@@ -466,7 +466,7 @@ Partial Public Class frmRelRevisionList
     End Function
 
     Private Sub BtnRevConSampling_Click(sender As Object, e As EventArgs) Handles BtnRevConSampling.Click
-        DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.Rev).UtilHwp.SetData(RevContentCreate(), False)
+        DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.RevisionCommand).UtilHwp.SetData(RevContentCreate(), False)
     End Sub
 
     Private Sub BtnClose_Click(sender As Object, e As EventArgs) Handles BtnClose.Click

@@ -119,6 +119,13 @@ namespace DevExpress.XtraGrid
             Load?.Invoke(this, EventArgs.Empty);
         }
 
+        /// <summary>A double-click handler may close and dispose the grid's form; the grid then does no more with the click.</summary>
+        protected override void OnDoubleClick(EventArgs e)
+        {
+            try { base.OnDoubleClick(e); }
+            catch (ObjectDisposedException) when (IsDisposed) { }
+        }
+
         public void BeginUpdate() { updating++; SuspendLayout(); }
 
         public void EndUpdate()

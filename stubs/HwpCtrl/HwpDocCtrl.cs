@@ -201,7 +201,10 @@ namespace HwpCtrl
                         int c = line.Cs[i];
                         bool inSelection = selected && line.List == doc.cl && (line.Para > sp || (line.Para == sp && c >= spos)) && (line.Para < ep || (line.Para == ep && c < epos));
                         if (inSelection) e.Graphics.FillRectangle(SystemBrushes.Highlight, line.X[i], line.Y - top, line.X[i + 1] - line.X[i], lineHeight);
-                        e.Graphics.DrawString(cs[c].C.ToString(), Font, inSelection ? SystemBrushes.HighlightText : Brushes.Black, line.X[i], line.Y - top, format);
+                        // A character is drawn in its own colour (TextColor, a Windows RGB value), black without one.
+                        object rgb;
+                        using (var ink = new SolidBrush(cs[c].A.Items.TryGetValue("TextColor", out rgb) ? ColorTranslator.FromWin32(Convert.ToInt32(rgb)) : Color.Black))
+                            e.Graphics.DrawString(cs[c].C.ToString(), Font, inSelection ? SystemBrushes.HighlightText : ink, line.X[i], line.Y - top, format);
                     }
                 }
                 var caret = CaretLine();
