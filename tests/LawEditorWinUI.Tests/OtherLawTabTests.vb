@@ -1,0 +1,70 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' 타법개정 on a draft opened by the law-making site's link (도서관이용자보호법) whose 일괄변경 changes
+''' "이용자 정보" to "이용자 개인정보", a term that 공공데이터활용촉진법 of the stand-in server uses (제3조제2항).
+''' </summary>
+Public Class OtherLawTabTests
+    Implements IDisposable
+
+    Private ReadOnly server As New StandInServer
+    Private ReadOnly main As New ReviewPanelTests.HostMain()
+
+    Public Sub New()
+        ServerDraftTests.PutConfInPlace()
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        main.mainBackWorker.LawLoadNew()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        main.Dispose()
+        server.Dispose()
+    End Sub
+
+    Private Shared Sub Handle(ByVal form As Form, ByVal handler As String)
+        form.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {Nothing, EventArgs.Empty})
+    End Sub
+
+    Private Function Pane(ByVal kind As LawWorkDetType) As UtilHwpCtrl
+        Return main.workspaceEditorTab.ULawMainTabeob.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+    End Function
+
+    ''' <summary>
+    ''' The law found by 추가 and opened by a double-click in the list shows in the 타법개정 tab: its text with the old
+    ''' term in blue, its amended text with the new term in red, and the 개정문 RevContentCreate builds.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOtherLawsTabShowsItsTextTheChangedTermAndItsAmendmentSentence()
+        main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemBundleRevisionTermList("이용자 정보", "이용자 개인정보", "0", LawRevPartType.BundleRevision)
+        main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
+        Dim list As frmRelRevisionList = main.OwnedForms.OfType(Of frmRelRevisionList)().Single()
+        Using add As New frmRevisionLwAdd(main.workspaceDataList, -1)
+            add.Show()
+            add.Controls.Find("TxtLwName", True).Single().Text = "공공데이터활용촉진법"
+            Handle(add, "LawBtn1_Click")
+            Dim found As DataGridView = CType(add.Controls.Find("GrdLwList", True).Single(), DataGridView)
+            found.CurrentCell = found.Rows(0).Cells(0)
+            Handle(add, "BtnSelect_Click")
+        End Using
+        Dim grid As DataGridView = CType(list.Controls.Find("GrdRelvisionLwList", True).Single(), DataGridView)
+        grid.CurrentCell = grid.Rows(0).Cells(0)
+        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
+        GetType(frmRelRevisionList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
+
+        Handle(list, "GridView1_DoubleClick")
+
+        Dim current As HwpDoc.Paragraph = HwpDoc.Colours(Pane(LawWorkDetType.OriginalJoMun).GetData(False)).Single(Function(p) p.Text.Contains("제공하여서는"))
+        Assert.Contains("「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다.", current.Text)
+        Assert.Equal("이용자 정보", current.Coloured(RGB(0, 0, 255)))
+        Dim amended As HwpDoc.Paragraph = HwpDoc.Colours(Pane(LawWorkDetType.ModifiedJoMun).GetData(False)).Single(Function(p) p.Text.Contains("제공하여서는"))
+        Assert.Contains("「도서관이용자보호법」 제3조에 따른 이용자 개인정보를 제공하여서는 아니 된다.", amended.Text)
+        Assert.Equal("이용자 개인정보", amended.Coloured(RGB(255, 0, 0)))
+        Assert.Equal("(「공공데이터활용촉진법」의 개정) 공공데이터활용촉진법 일부를 다음과 같이 개정한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
+        Assert.Equal(UtilHwpCtrl.getHwpText(list.RevContentCreate()).Trim(), Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
+    End Sub
+
+End Class
