@@ -58,10 +58,10 @@ Public Class OtherLawTabTests
         Handle(list, "GridView1_DoubleClick")
 
         Dim current As HwpDoc.Paragraph = HwpDoc.Colours(Pane(LawWorkDetType.OriginalJoMun).GetData(False)).Single(Function(p) p.Text.Contains("제공하여서는"))
-        Assert.Contains("「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다.", current.Text)
+        Assert.EndsWith("공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다.", current.Text.Trim())
         Assert.Equal("이용자 정보", current.Coloured(RGB(0, 0, 255)))
         Dim amended As HwpDoc.Paragraph = HwpDoc.Colours(Pane(LawWorkDetType.ModifiedJoMun).GetData(False)).Single(Function(p) p.Text.Contains("제공하여서는"))
-        Assert.Contains("「도서관이용자보호법」 제3조에 따른 이용자 개인정보를 제공하여서는 아니 된다.", amended.Text)
+        Assert.EndsWith("공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 개인정보를 제공하여서는 아니 된다.", amended.Text.Trim())
         Assert.Equal("이용자 개인정보", amended.Coloured(RGB(255, 0, 0)))
         Assert.Equal("(「공공데이터활용촉진법」의 개정) 공공데이터활용촉진법 일부를 다음과 같이 개정한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
         Assert.Equal(UtilHwpCtrl.getHwpText(list.RevContentCreate()).Trim(), Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
