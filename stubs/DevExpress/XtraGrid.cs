@@ -126,6 +126,14 @@ namespace DevExpress.XtraGrid
             catch (ObjectDisposedException) when (IsDisposed) { }
         }
 
+        /// <summary>A click handler may delete the clicked row (a 삭제 link); the grid then does no more with the click.</summary>
+        protected override void OnMouseClick(MouseEventArgs e)
+        {
+            int rows = RowCount;
+            try { base.OnMouseClick(e); }
+            catch (ArgumentOutOfRangeException) when (RowCount < rows) { }
+        }
+
         public void BeginUpdate() { updating++; SuspendLayout(); }
 
         public void EndUpdate()
