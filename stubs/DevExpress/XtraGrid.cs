@@ -119,6 +119,21 @@ namespace DevExpress.XtraGrid
             Load?.Invoke(this, EventArgs.Empty);
         }
 
+        /// <summary>A double-click handler may close and dispose the grid's form; the grid then does no more with the click.</summary>
+        protected override void OnDoubleClick(EventArgs e)
+        {
+            try { base.OnDoubleClick(e); }
+            catch (ObjectDisposedException) when (IsDisposed) { }
+        }
+
+        /// <summary>A click handler may delete the clicked row (a 삭제 link); the grid then does no more with the click.</summary>
+        protected override void OnMouseClick(MouseEventArgs e)
+        {
+            int rows = RowCount;
+            try { base.OnMouseClick(e); }
+            catch (ArgumentOutOfRangeException) when (RowCount < rows) { }
+        }
+
         public void BeginUpdate() { updating++; SuspendLayout(); }
 
         public void EndUpdate()
