@@ -83,7 +83,7 @@ namespace HwpCtrl
                 var args = call.Args.Select(a => a == Missing.Value ? null : a).ToArray();
                 try
                 {
-                    return new ReturnMessage(m.Invoke(ctrl, args), args, args.Length, call.LogicalCallContext, call);
+                    return new ReturnMessage(ctrl.Call(() => m.Invoke(ctrl, args)), args, args.Length, call.LogicalCallContext, call);
                 }
                 catch (TargetInvocationException e)
                 {
@@ -93,6 +93,23 @@ namespace HwpCtrl
         }
 
         View view;
+
+        /// <summary>
+        /// Runs a call of the program on the document as the control's own thread runs them, one at a time, so that a paint of
+        /// the view (from the UI thread while a worker edits) never meets a document in the middle of a change; a paint that
+        /// met the call comes after it.
+        /// </summary>
+        internal T Call<T>(Func<T> call)
+        {
+            try
+            {
+                lock (this) return call();
+            }
+            finally
+            {
+                if (view != null && view.Missed) { view.Missed = false; view.Invalidate(); }
+            }
+        }
 
         /// <summary>
         /// The body and its table cells painted in the host in lines, with the selection and the caret. It takes the keys and
@@ -111,6 +128,7 @@ namespace HwpCtrl
             readonly List<Line> lines = new List<Line>();
             float top, lineHeight;
             static bool refocus;
+            internal volatile bool Missed;
 
             public View(HwpDocCtrl doc, Control host)
             {
@@ -187,7 +205,18 @@ namespace HwpCtrl
                 return line.End;
             }
 
-            protected override void OnPaint(PaintEventArgs e)
+            /// <summary>Runs the view's access to the document unless a call of the program is in it (HwpDocCtrl.Call); a key or click then is lost, a paint comes after the call.</summary>
+            void WithDoc(Action access)
+            {
+                Missed = true;
+                if (!System.Threading.Monitor.TryEnter(doc)) return;
+                try { Missed = false; access(); }
+                finally { System.Threading.Monitor.Exit(doc); }
+            }
+
+            protected override void OnPaint(PaintEventArgs e) { WithDoc(() => PaintDoc(e)); }
+
+            void PaintDoc(PaintEventArgs e)
             {
                 Layout(e.Graphics);
                 int sp = 0, spos = 0, ep = 0, epos = 0;
@@ -238,6 +267,11 @@ namespace HwpCtrl
             protected override void OnKeyDown(KeyEventArgs e)
             {
                 base.OnKeyDown(e);
+                WithDoc(() => EditKey(e));
+            }
+
+            void EditKey(KeyEventArgs e)
+            {
                 Layout();
                 var line = CaretLine();
                 bool edit = doc.EditMode != 0 && !doc.ReadOnlyMode;
@@ -273,16 +307,19 @@ namespace HwpCtrl
             {
                 base.OnKeyPress(e);
                 if (char.IsControl(e.KeyChar) || doc.EditMode == 0 || doc.ReadOnlyMode) return;
-                doc.InsertText(e.KeyChar.ToString());
+                WithDoc(() => doc.InsertText(e.KeyChar.ToString()));
                 e.Handled = true;
                 Invalidate();
             }
 
             void MoveTo(Point p, bool extend)
             {
-                Layout();
-                var line = lines.LastOrDefault(l => l.Y - top <= p.Y) ?? lines.FirstOrDefault();
-                if (line != null) MoveCaret(line.List, line.Para, Pos(line, p.X), extend);
+                WithDoc(() =>
+                {
+                    Layout();
+                    var line = lines.LastOrDefault(l => l.Y - top <= p.Y) ?? lines.FirstOrDefault();
+                    if (line != null) MoveCaret(line.List, line.Para, Pos(line, p.X), extend);
+                });
             }
 
             protected override void OnMouseDown(MouseEventArgs e)

@@ -43,10 +43,10 @@ namespace HwpCtrl
         readonly string id;
         internal HwpActionObj(HwpDocCtrl ctrl, string id) { this.ctrl = ctrl; this.id = id; }
         public object CreateSet() { return new HwpSet(id); }
-        public int GetDefault(object param) { return ctrl.GetDefault(id, (HwpSet)param); }
-        public int Execute(object param) { return ctrl.Execute(id, (HwpSet)param); }
+        public int GetDefault(object param) { return ctrl.Call(() => ctrl.GetDefault(id, (HwpSet)param)); }
+        public int Execute(object param) { return ctrl.Call(() => ctrl.Execute(id, (HwpSet)param)); }
         public int PopupDialog(object param) { return 0; }
-        public void Run() { ctrl.Execute(id, new HwpSet(id)); }
+        public void Run() { ctrl.Call(() => ctrl.Execute(id, new HwpSet(id))); }
     }
 
     /// <summary>A control in the text (a table): its id, its neighbours in the body and where it stands.</summary>
@@ -59,8 +59,8 @@ namespace HwpCtrl
         public int CtrlCh { get { return 11; } }
         public string UserDesc { get { return "표"; } }
         public object Properties { get { return Table.Props; } set { Table.Props = (HwpSet)value; } }
-        public object Next { get { return ctrl.NeighbourCtrl(Table, 1); } }
-        public object Prev { get { return ctrl.NeighbourCtrl(Table, -1); } }
-        public object GetAnchorPos(int type) { return ctrl.AnchorPos(Table); }
+        public object Next { get { return ctrl.Call(() => ctrl.NeighbourCtrl(Table, 1)); } }
+        public object Prev { get { return ctrl.Call(() => ctrl.NeighbourCtrl(Table, -1)); } }
+        public object GetAnchorPos(int type) { return ctrl.Call(() => ctrl.AnchorPos(Table)); }
     }
 }
