@@ -16,7 +16,7 @@ namespace HwpCtrl
         public short IsModified
         {
             get { return modified; }
-            set { modified = value; if (view != null) view.Invalidate(); }
+            set { modified = value; if (view != null) view.Repaint(); }
         }
         short modified;
         public int EditMode { get; set; } = 1;
@@ -212,7 +212,7 @@ namespace HwpCtrl
                 case 105: return MoveCell((t, r, c) => Cell(t.Rows.Count - 1, t.Rows[t.Rows.Count - 1].Count - 1));
                 case 106: return MoveCell((t, r, c) => Cell(0, c));
                 case 107: return MoveCell((t, r, c) => Cell(t.Rows.Count - 1, c));
-                case 27: view?.Invalidate(); return true; // moveCurrentCaret: the view repainted scrolls to the caret
+                case 27: view?.Repaint(); return true; // moveCurrentCaret: the view repainted scrolls to the caret
                 case 200: case 201: return true;
                 default: return false;
             }

@@ -107,7 +107,7 @@ namespace HwpCtrl
             }
             finally
             {
-                if (view != null && view.Missed) { view.Missed = false; view.Invalidate(); }
+                if (view != null && view.Missed) { view.Missed = false; view.Repaint(); }
             }
         }
 
@@ -129,6 +129,7 @@ namespace HwpCtrl
             float top, lineHeight;
             static bool refocus;
             internal volatile bool Missed;
+            volatile bool repaintPending;
 
             public View(HwpDocCtrl doc, Control host)
             {
@@ -215,6 +216,15 @@ namespace HwpCtrl
             }
 
             protected override void OnPaint(PaintEventArgs e) { WithDoc(() => PaintDoc(e)); }
+
+            /// <summary>Invalidates the view from any thread: from a worker's call it is handed to the UI thread (Mono's view keeps its invalid region unguarded).</summary>
+            internal void Repaint()
+            {
+                if (!InvokeRequired) { Invalidate(); return; }
+                if (repaintPending || !IsHandleCreated) return;
+                repaintPending = true;
+                BeginInvoke(new Action(() => { repaintPending = false; Invalidate(); }));
+            }
 
             void PaintDoc(PaintEventArgs e)
             {
