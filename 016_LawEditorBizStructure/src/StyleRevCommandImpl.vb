@@ -729,6 +729,14 @@ Public Class StyleRevCommandImpl
 			Case Else
 		End Select
 
+		' A command styler keeps each line the parsers hand it, in a paragraph of its own.
+		If inText Is Nothing OrElse inText.Trim.Length = 0 Then Return False
+		If HwpCtl.UtilHwp.GetParaText().Trim.Length > 0 Then
+			HwpCtl.UtilHwp.MoveParaEnd()
+			HwpCtl.UtilHwp.InsertEnter()
+		End If
+		HwpCtl.UtilHwp.InsertText(inText.Trim)
+
 		Return False
 	End Function
 

@@ -457,7 +457,7 @@ Public Enum LawWorkDetType
 	[Context] = ModifiedJoMun
 	[ContextApplyStyle] = ModifiedJoMun
 	[CurLaw] = OriginalJoMun
-	[DETAIL] = ModifiedJoMun
+	[DETAIL] = RevisionCommand    ' 결과저장's 제개정문 (LawWriteREV) starts from the body's 개정문, the one 분석 keeps as PLAN_REV
 	[DOC_ADD_NEW] = ModifiedJoMun
 	[DOC_ORIGIN_MODIFY] = ModifiedJoMun
 	[DOC_PROMULGATION] = LawContentPlan
@@ -924,7 +924,7 @@ Public Enum LawViewType
 	[REVISIONDATA] = AD
 	[REVISION_MAIN_DATA] = BODY
 	[REVISION_STATE] = BODY
-	[REVISION_SUB_DATA] = BODY
+	[REVISION_SUB_DATA] = AD    ' 결과저장's 부칙 (savePG): the 부칙 that 분석 keeps under AD
 	[REV_CREATE] = BODY
 	[REV_VIEW] = BODY
 	[RefJo] = BODY

@@ -1,0 +1,67 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+
+''' <summary>
+''' The PG work as a user runs it (신규's gazette or 공포안 in the 공포문 pane, 분석 confirmed, 업데이트 with the styling
+''' agreed), then 결과저장: the files it writes, read back.
+''' </summary>
+Public Class PGResultFileTests
+
+    ''' <summary>분석 and 업데이트 of the given document in the program's PG work; the main window is returned shown.</summary>
+    Friend Shared Sub AnalyseAndUpdate(ByVal main As ReviewPanelTests.HostMain, ByVal lines As String())
+        ServerDraftTests.PutConfInPlace()
+        LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGResultFileTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        main.mainBackWorker.LawLoadNew()
+        main.MenuProcess(LawMenuEventType.ModeChange)
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, lines))
+            main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW).GetLawData("").LawViewHwpData(LawWorkDetType.PLAN_CON).HwpData = edit.UtilHwp.GetData()
+        End Using
+        main.workspaceEditorTab.SetEditorDataAllReflesh(False)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        Dim confirm As Control = form.Controls.Find("btnSave", True).FirstOrDefault()
+                        If TypeOf form Is frmPGAnalyzeResultPop Then
+                            If confirm IsNot Nothing AndAlso confirm.Visible Then CType(confirm, Button).PerformClick()
+                        ElseIf form.Modal AndAlso form.Visible Then
+                            form.DialogResult = DialogResult.Yes
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            main.MenuProcess(LawMenuEventType.LawPgAnalyzer)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavingWritesTheGazettesAddendaAndAmendment()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                    "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
+                                    "부칙", "이 법은 공포한 날부터 시행한다."})
+            Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+            Directory.CreateDirectory(folder)
+            Try
+                Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
+
+                Dim saved As Func(Of String, String) = Function(name) UtilHwpCtrl.getHwpText(File.ReadAllText(Directory.GetFiles(folder, name, SearchOption.AllDirectories).Single()))
+                Dim addenda As String = saved("부칙.hwp"), amendment As String = saved("제개정문.hwp")
+                Assert.Contains("이 법은 공포한 날부터 시행한다.", addenda)
+                Assert.DoesNotContain("제1조(목적)", addenda)
+                Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
+                Assert.Matches("제3조제1항 중 .3년.을 .2년.으로 한다\.", amendment)
+                Assert.DoesNotContain("제1조(목적)", amendment)
+            Finally
+                Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
+End Class
