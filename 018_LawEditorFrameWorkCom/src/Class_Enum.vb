@@ -2841,7 +2841,6 @@ Public Enum RevionPlanContextType
 	ASS_TAIL	'담당자.
 	NONE
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ATTRACH_FILE]
 	[App_type_form]
 	[BDForm_PGSummary]
 	[BDForm_Sub]
@@ -2862,7 +2861,6 @@ Public Enum RevionPlanContextType
 	[DIFF_DOC_CONTENT]
 	[DIFF_GARDEN_CONTENT]
 	[FORM_CONTENT]
-	[G_REGULATION_PART]
 	[HEAD_CONTENT]
 	[InstDeleted_Sub]
 	[LAST_CHANGE_REASON]
@@ -2875,9 +2873,6 @@ Public Enum RevionPlanContextType
 	[Overtitled_Reason]
 	[Overtitled_Summary]
 	[PART_REV_COND]
-	[PLAN_CONTENT]
-	[PLAN_CONTENT_SUB]
-	[PROVISION]
 	[PrefixOnly_PGCommandEnt]
 	[PrefixOnly_PGReferencedLaw]
 	[PrefixOnly_PGSummary]
@@ -2957,6 +2952,12 @@ Public Enum RevionPlanContextType
 	[HwpText_CommandEnt] = BODY
 	[CMD_Ent] = BODY
 	[제개정안] = BODY
+	' The sections analyzePlanDoc (PlanDocumentParser) takes from a 공포안, sought with the headings that getSrchList gives them:
+	[PLAN_CONTENT] = BODY    ' the law text, from its number line to the 부칙
+	[PLAN_CONTENT_SUB] = TITLE    ' the same from the law's name, where no 제안이유 comes before it
+	[PROVISION] = APPENDIX_CMD    ' the 부칙
+	[ATTRACH_FILE] = 별표서식    ' the 별표 and 별지
+	[G_REGULATION_PART] = 입안부서정보    ' the 〈 의안 소관 부서명 block at its end
 End Enum
 
 

@@ -64,4 +64,27 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UpdatingAfterAPlansAnalysisAppliesItsAmendment()
+        ' A 공포안: its cover page (40 paragraphs of the stand-in), the reason, the law text, its 부칙 and, from the third
+        ' page, its 신ㆍ구조문대비표.
+        Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
+        plan.AddRange(Enumerable.Repeat("", 39))
+        plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "2. 주요내용", "가. 보관 기간을 2년으로 줄임(안 제3조제1항).",
+                       "법률 제20481호", "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                       "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포한 날부터 시행한다."})
+        plan.AddRange(Enumerable.Repeat("", 84 - plan.Count))
+        plan.AddRange({"신ㆍ구조문대비표", "현 행" & vbTab & "개 정 안"})
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, plan.ToArray())
+
+            Dim body As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+            Assert.Contains("대출이 끝난 날부터 2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            ' The 개정문 pane holds the plan's 개정문, not its cover and reason.
+            Dim amendment As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+            Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
+            Assert.DoesNotContain("제안이유", amendment)
+        End Using
+    End Sub
+
 End Class
