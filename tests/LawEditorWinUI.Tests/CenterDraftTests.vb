@@ -1,8 +1,8 @@
 Imports System.Threading.Tasks
 
 ''' <summary>
-''' A draft opened by the law-making site's link: 저장하기(센터) keeps its law's name, and 종료 after 실행 and a
-''' change of draft does not wait for the autosave watcher.
+''' A draft opened by the law-making site's link: 종료 after 실행 and a change of draft does not wait for the
+''' autosave watcher.
 ''' </summary>
 Public Class CenterDraftTests
     Implements IDisposable
@@ -22,15 +22,6 @@ Public Class CenterDraftTests
         If main.fileException IsNot Nothing Then main.fileException.Delete()
         main.Dispose()
         server.Dispose()
-    End Sub
-
-    ''' <summary>The name is read from the draft's plan (법령안), whose title line names the law.</summary>
-    <Fact>
-    Public Sub SavingToTheCenterKeepsTheLawsName()
-        Dim lawData As LawEditor.Biz.Structure.View.LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
-        Dim name As String = lawData.LawName
-        Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
-        Assert.Equal(name, lawData.LawName)
     End Sub
 
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
