@@ -422,7 +422,7 @@ Partial Public Class uSubModifiedDocCheck
                 Dim hwpdata As String
 
 
-                lvdsd = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(viewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current)
+                lvdsd = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(viewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.orgData)
 
                 hwpdata = lvdsd.HwpData
 

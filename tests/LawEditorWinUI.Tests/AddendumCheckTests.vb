@@ -1,0 +1,38 @@
+Imports LawEditor.Biz.Structure
+Imports LawEditor.Biz.Structure.View
+
+''' <summary>조문 검사 on the 부칙 of a new amendment: the base 부칙 in the 개정 pane, nothing in the 현행 pane.</summary>
+Public Class AddendumCheckTests
+
+    ''' <summary>
+    ''' With 번호검사, 제목순서 and the 부칙 as a target, 번호검사 reads the 부칙 being drafted, so 제목순서 checks its titles:
+    ''' 제10조(⟶ 폐지에 따른 경과조치) stands after the 개정 and 관계 articles that it should precede.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfTheAddendumChecksTheTitlesOfTheDraftedAddendum()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            host.workspaceDataList = New LawViewMainList()
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
+            workspace.SetEditorDataAllReflesh(False)
+            For Each pane As LawWorkDetType In {LawWorkDetType.OriginalJoMun, LawWorkDetType.ModifiedJoMun}
+                workspace.GetSelectedHwpControl(pane).UtilHwp.InsertText("시험법" & vbCrLf & "제1조(목적) 이 법은 시험을 정한다.")
+            Next
+            workspace.SetEditorDataAllSave()
+            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = New ADEditorBase(law).ADBaseDocContentLoad()
+            host.Controls.Add(panel)
+            host.Show()
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkTitleOrder").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+
+            panel.process()
+
+            Dim rows = CType(GetType(uSubModifiedDocCheck).GetField("errorList_titleOrder", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of ErrorCollectData))
+            Assert.Contains(rows, Function(r) r.documentType = "부칙" AndAlso r.errorDesc.StartsWith("제10조(⟶ 폐지에 따른 경과조치)의 조문제목 순서를 확인하세요."))
+        End Using
+    End Sub
+
+End Class
