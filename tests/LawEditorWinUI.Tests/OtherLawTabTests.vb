@@ -12,12 +12,7 @@ Public Class OtherLawTabTests
     Private ReadOnly main As New ReviewPanelTests.HostMain()
 
     Public Sub New()
-        ServerDraftTests.PutConfInPlace()
-        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
-        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-        main.Show()
-        main.mainBackWorker.LawLoadNew()
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+        AddendumJobTests.OpenByLink(main)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -26,19 +26,9 @@ Public Class PGHistoryTests
             body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
                                                               "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제2조제2호를 삭제한다."))
             ' 업데이트 styles the current text and applies the gazette (frmMain.RevExec), then 연혁관리 runs on its analysis.
-            Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
-            If Not styler.hasStyled Then styler.onStyle()
-            Dim update As ProcessBase = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation)
-            update.AnalyzerExec()
-            Dim workspace As New uWorkspaceMainTab()
-            host.workspaceDataList = list
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
-            workspace.SetHeaderTop()
-            workspace.LawEditorMain.LawViewMainLawData = law
-            host.Show()
+            Dim update As ProcessBase = UpdateInHost(host, list, law)
 
-            Call New LawPGUtilComWork().RevCommandStep(workspace, update.AzData.revCoreData)
+            Call New LawPGUtilComWork().RevCommandStep(host.workspaceEditorTab, update.AzData.revCoreData)
 
             Using edit As New LEHwpEdit
                 edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
@@ -48,5 +38,21 @@ Public Class PGHistoryTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>업데이트 as frmMain.RevExec runs it (the current text styled, the gazette applied), the main window showing the law.</summary>
+    Friend Shared Function UpdateInHost(ByVal host As ReviewPanelTests.HostMain, ByVal list As LawViewMainList, ByVal law As LawViewMainLawData) As ProcessBase
+        Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
+        If Not styler.hasStyled Then styler.onStyle()
+        Dim update As ProcessBase = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation)
+        update.AnalyzerExec()
+        Dim workspace As New uWorkspaceMainTab()
+        host.workspaceDataList = list
+        host.workspaceEditorTab = workspace
+        host.Controls.Add(workspace)
+        workspace.SetHeaderTop()
+        workspace.LawEditorMain.LawViewMainLawData = law
+        host.Show()
+        Return update
+    End Function
 
 End Class

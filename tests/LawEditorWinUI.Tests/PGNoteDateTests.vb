@@ -10,39 +10,11 @@ Public Class PGNoteDateTests
 
     <Fact>
     Public Sub UpdateNotesCarryTheGazettesDate()
-        ServerDraftTests.PutConfInPlace()
-        ' The PG work tabs (현행, 공포), as the program's start reads them.
-        LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGNoteDateTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
-        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), timer As New Timer With {.Interval = 100}
-            Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
-            ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-            main.Show()
-            main.mainBackWorker.LawLoadNew()
-            main.MenuProcess(LawMenuEventType.ModeChange)
-            Using edit As New LEHwpEdit
-                edit.UtilHwp.InsertText(String.Join(vbCrLf, "국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 12월 1일",
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            PGResultFileTests.AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 12월 1일",
                                                     "국무총리 김철수", "문화체육관광부장관 이영희", "법률 제19999호", "도서관이용자보호법 일부개정법률",
                                                     "도서관이용자보호법 일부를 다음과 같이 개정한다.", "제3조제1항 중 ""3년""을 ""1년""으로 한다.",
-                                                    "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.", "부칙", "이 법은 공포한 날부터 시행한다."))
-                main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW).GetLawData("").LawViewHwpData(LawWorkDetType.PLAN_CON).HwpData = edit.UtilHwp.GetData()
-            End Using
-            main.workspaceEditorTab.SetEditorDataAllReflesh(False)
-            ' The 분석 dialog is confirmed with its 확인, the styling question answered Yes.
-            AddHandler timer.Tick,
-                Sub()
-                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        Dim confirm As Control = form.Controls.Find("btnSave", True).FirstOrDefault()
-                        If TypeOf form Is frmPGAnalyzeResultPop Then
-                            If confirm IsNot Nothing AndAlso confirm.Visible Then CType(confirm, Button).PerformClick()
-                        ElseIf form.Modal AndAlso form.Visible Then
-                            form.DialogResult = DialogResult.Yes
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-
-            main.MenuProcess(LawMenuEventType.LawPgAnalyzer)
-            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+                                                    "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.", "부칙", "이 법은 공포한 날부터 시행한다."})
 
             Dim text As String = UtilHwpCtrl.getHwpText(main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
             Assert.Contains("대출이 끝난 날부터 1년 동안 보관할 수 있다.  <개정 2023. 1. 3., 2026. 12. 1.>", text)

@@ -34,23 +34,13 @@ Public Class PGNotePlacementTests
                 "제3조의2를 다음과 같이 신설한다.", "제3조의2(열람 기록의 보호) 도서관의 장은 열람 기록을 공개하여서는 아니 된다.",
                 "제4조를 제5조로 한다.",
                 "제6조에 제3항을 다음과 같이 신설한다.", "③ 과태료의 부과 기준은 대통령령으로 정한다."))
-            Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.PromulgationStyle, False)
-            If Not styler.hasStyled Then styler.onStyle()
-            Dim update As ProcessBase = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, law, LawViewType.BF, LawWorkDetType.HwpPromulgation)
-            update.AnalyzerExec()
-            Dim workspace As New uWorkspaceMainTab()
-            host.workspaceDataList = list
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
-            workspace.SetHeaderTop()
-            workspace.LawEditorMain.LawViewMainLawData = law
-            host.Show()
+            Dim update As ProcessBase = PGHistoryTests.UpdateInHost(host, list, law)
 
             Dim texts As New List(Of String)
             Call New LawPGUtilComWork().appendRevHistoryToIndex(list, law, update.AzData.revCoreData)
             texts.Add(UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
             For run As Integer = 1 To 2
-                Call New LawPGUtilComWork().RevCommandStep(workspace, update.AzData.revCoreData)
+                Call New LawPGUtilComWork().RevCommandStep(host.workspaceEditorTab, update.AzData.revCoreData)
                 texts.Add(UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
             Next
             Return texts.ToArray()
