@@ -274,7 +274,7 @@ Partial Public Class uSubModifiedDocCheck
             workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.MainTreeList, ErrorType.INDEX_REFERENCE)
 
             Try
-                Dim current_hwpData As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.HtmlEditor, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Current).HwpData
+                Dim current_hwpData As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.HtmlEditor, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.orgData).HwpData
 
                 '// 첨부님 조문
                 revCoreData.workspaceDataList = DirectCast(Me.ParentForm, frmMain).workspaceEditorTab.workspaceDataList

@@ -16,32 +16,53 @@ Public Class DraftTextCheckTests
     <Fact>
     Public Sub ArticleCheckReportsTheDoubleSpacesOfTheTextAsItStands()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            host.workspaceDataList = New LawViewMainList()
-            host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
-            Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
-            workspace.SetEditorDataAllReflesh(False)
-            workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText("시험법" & vbCrLf & "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & Article)
-            Dim draft As LEHwpEdit = workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
-            draft.UtilHwp.InsertText("시험법" & vbCrLf & "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & Article.Replace("기타는 ", "기타는  "))
-            host.Controls.Add(panel)
-            host.Show()
-            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = False
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & Article, "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & Article.Replace("기타는 ", "기타는  "))
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
 
-            Assert.Equal({"제6조 16"}, Check(workspace, panel))
+            Assert.Equal({"제6조 16"}, Check(workspace, panel, "errorList_blank").Select(Function(r) r.errorIndexDesc & " " & r.stPos))
 
-            draft.UtilHwp.Clear()
-            draft.UtilHwp.InsertText("시험법" & vbCrLf & "제1조(목적) 이 법은  시험을 정한다." & vbCrLf & Article)
-            Assert.Equal({"제1조 12"}, Check(workspace, panel))
+            Dim draftPane As LEHwpEdit = workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            draftPane.UtilHwp.Clear()
+            draftPane.UtilHwp.InsertText("시험법" & vbCrLf & "제1조(목적) 이 법은  시험을 정한다." & vbCrLf & Article)
+            Assert.Equal({"제1조 12"}, Check(workspace, panel, "errorList_blank").Select(Function(r) r.errorIndexDesc & " " & r.stPos))
         End Using
     End Sub
 
-    ''' <summary>The check as 검사 runs it (the panes saved, then the work): each 띄어쓰기 row's article and offset in its paragraph.</summary>
-    Private Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck) As IEnumerable(Of String)
+    ''' <summary>
+    ''' 조문 검사's 인용조문 (spacing off) reads the 개정 pane, as the run's other checks do: its citation of an article it
+    ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckReportsTheCitationsOfTheDraft()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim cites As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(절차) 제1조의 시험은 제7조에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, cites, cites.Replace("제7조", "제9조"))
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제2조 제9조가 존재하지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
+    ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법, and the check panel on it (조문번호 off).</summary>
+    Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String) As uWorkspaceMainTab
+        host.workspaceDataList = New LawViewMainList()
+        host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
+        workspace.SetEditorDataAllReflesh(False)
+        workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText("시험법" & vbCrLf & current)
+        workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun).UtilHwp.InsertText("시험법" & vbCrLf & draftText)
+        host.Controls.Add(panel)
+        host.Show()
+        ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = False
+        Return workspace
+    End Function
+
+    ''' <summary>The check as 검사 runs it (the panes saved, the list of attachments taken, then the work): the rows of one of its lists.</summary>
+    Private Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)
         workspace.SetEditorDataAllSave()
+        GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, New List(Of LawViewMainLawDataSub))
         panel.process()
-        Dim rows = CType(GetType(uSubModifiedDocCheck).GetField("errorList_blank", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
-        Return rows.Select(Function(r) r.errorIndexDesc & " " & r.stPos).ToList()
+        Return CType(GetType(uSubModifiedDocCheck).GetField(list, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
     End Function
 
     ''' <summary>용어검토's 바꾸기 then 취소 on a word whose replacement the article's title holds: the text comes back, the title stays.</summary>
