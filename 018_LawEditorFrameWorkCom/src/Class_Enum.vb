@@ -3338,7 +3338,6 @@ Public Enum CommandDocumentType
 	AT_ATT
 	FM_ATT
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[APPEND]
 	[ATTACHED_FORM]
 	[ATTACHED_TABLE]
 	[Attach]
@@ -3370,6 +3369,8 @@ Public Enum CommandDocumentType
 	[LAW_DOC_ATTACHMENT] = AT_REV
 	[LAW_DOC_FORM] = FM_REV
 	[LAW] = BODY_REV
+	' The body's parts, whose notes LawPGUtilComWork.makeRevString labels by their kind (신설, 본조신설, 전문개정, 개정).
+	[APPEND] = BODY_REV
 	[BYUL_1] = AT_REV
 	[BYUL_3] = FM_REV
 End Enum

@@ -76,8 +76,8 @@ Partial Public Class LawPGUtilComWork
 
         ElseIf revPart.m_rev_area = LawRevPartArea.BODY Then
 
-            ' "신설" is used only for an insert with a root revision in the two listed document
-            ' types. Other inserts fall through to the addendum label or "개정".
+            ' "신설" is used for an insert with a root revision in the two listed document types.
+            ' The body's parts (APPEND) get the label of their kind, other parts "개정".
             If ((revPart.m_doc_type = CommandDocumentType.JOSEON_1 Or revPart.m_doc_type = CommandDocumentType.JONGGEON_2) And revPart.m_rev_type = LawRevPartType.INSERT) AndAlso (revPart.m_has_root_rev) Then
                 resultHistory = "신설"
             ElseIf revPart.m_rev_type = LawRevPartType.DELETE Then

@@ -49,7 +49,7 @@ Public Class PGNotePlacementTests
 
     <Fact>
     Public Sub ANewParagraphStandsBeforeTheArticlesNote()
-        Assert.Matches("② 과태료는 문화체육관광부장관이 부과한다\.\s+③ 과태료의 부과 기준은 대통령령으로 정한다\.  <개정 2026\. 11\. 24\.>\s+\[본조신설 2023\. 1\. 3\.\]\s*$", Texts.Value(0))
+        Assert.Matches("② 과태료는 문화체육관광부장관이 부과한다\.\s+③ 과태료의 부과 기준은 대통령령으로 정한다\.  <신설 2026\. 11\. 24\.>\s+\[본조신설 2023\. 1\. 3\.\]\s*$", Texts.Value(0))
     End Sub
 
     <Fact>
