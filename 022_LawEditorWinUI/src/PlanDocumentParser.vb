@@ -963,8 +963,8 @@ Public Class PlanDocumentParser
                 End If
 
                 ' Paragraphs above the title line are deleted from the extract, so the title
-                ' becomes its first line.
-                If removePara > -1 Then
+                ' becomes its first line; with none above, nothing is (Delete would take a character).
+                If removePara > removeFinPara Then
                     tempHwpCtrl.UtilHwp.SelectBlock(removeFinPara, removePara - 1)
                     tempHwpCtrl.UtilHwp.Delete()
                 End If

@@ -102,6 +102,21 @@ Public Class PromulgationInfoTests
     End Sub
 
     <Fact>
+    Public Sub APlanWithoutItsNumberKeepsItsTitleWhole()
+        ' A 공포안 before promulgation: its number line has no number, so the number is sought in the whole plan.
+        Dim plan As New List(Of String) From {"도서관법 일부개정법률안"}
+        plan.AddRange(Enumerable.Repeat("", 39))
+        plan.AddRange({"1. 제안이유", "기간을 줄이려는 것임.", "법률 제   호", "도서관법 일부개정법률안", "도서관법 일부를 다음과 같이 개정한다.",
+                       "제2조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포한 날부터 시행한다."})
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim revision As String = "", addenda As String = "", compare As String = ""
+
+        Assert.True(New PlanDocumentParser(list).analyzePlanDoc(UtilHwpCtrl.getHwpData(String.Join(vbCrLf, plan)), list, revision, addenda, compare))
+
+        Assert.Contains("법률 제   호" & vbCrLf & "도서관법 일부개정법률안" & vbCrLf, UtilHwpCtrl.getHwpText(revision))
+    End Sub
+
+    <Fact>
     Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows()
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
         Dim addenda As String
