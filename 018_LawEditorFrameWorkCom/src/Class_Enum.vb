@@ -1098,7 +1098,6 @@ Public Enum LawAnalyzerType
     [TSourceDisplayIdo]
     [TSourceHirohITemonoHantei]
     [TSourceTaseiHantei]
-    [TotalApp]
     [_2ndAnalyze]
     [_3rdAnalyze]
     [개정문]
@@ -1138,6 +1137,7 @@ Public Enum LawAnalyzerType
     [AnalyzerBFToAF] = Revision
     [AnalyzerAFToBF] = RevisionAll    ' 전체실행 (RevExec's LawRevExecActToAct): the whole draft's revision, ALL_REVI
     [TotalPost] = Revision    ' 실행: the first of the runs whose workspace AnalyzerWorkStart saves (TotalPost to Sinsuldae)
+    [TotalApp] = RevisionAll    ' RevExec's AnalyzerAFToBF (실행 in the 타법개정 tab, 전체실행): marks the law run (LawIsExec) for 부칙에반영
     [PgFile] = FileNew    ' the 공포문 that 분석 divided, opened as a new PG draft (AnalyzerPGUtilCreate's FILE_NEW)
 End Enum
 
@@ -1467,7 +1467,7 @@ Public Enum LawViewDataListType
 	[HISTORY_DATA] = LawPGHistoryList
 	[HistoryDB] = LawPGHistoryList
 	[LawRevs] = LawPGEFDate
-	[LawLink] = LawPGLink
+	[LawLink] = LawTabeobList    ' the 타법개정 법령목록 (RelRevLw), whose row (Val5 = LSID) a 타법's run marks 완료 in Val9
 	[LawLinkageTable] = LawPGLink
 	[LawPGLinkList] = LawPGLink
 	[linkinfo] = LawPGLink

@@ -28,12 +28,8 @@ Public Class OtherLawTabTests
         Return main.workspaceEditorTab.ULawMainTabeob.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
     End Function
 
-    ''' <summary>
-    ''' The law found by 추가 and opened by a double-click in the list shows in the 타법개정 tab: its text with the old
-    ''' term in blue, its amended text with the new term in red, and the 개정문 RevContentCreate builds.
-    ''' </summary>
-    <Fact>
-    Public Sub TheOtherLawsTabShowsItsTextTheChangedTermAndItsAmendmentSentence()
+    ''' <summary>일괄변경's term, 추가 of the law that uses it, and a double-click on it in the list.</summary>
+    Private Function OpenTheOtherLaw() As frmRelRevisionList
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemBundleRevisionTermList("이용자 정보", "이용자 개인정보", "0", LawRevPartType.BundleRevision)
         main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
         Dim list As frmRelRevisionList = main.OwnedForms.OfType(Of frmRelRevisionList)().Single()
@@ -51,6 +47,16 @@ Public Class OtherLawTabTests
         GetType(frmRelRevisionList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
 
         Handle(list, "GridView1_DoubleClick")
+        Return list
+    End Function
+
+    ''' <summary>
+    ''' The law found by 추가 and opened by a double-click in the list shows in the 타법개정 tab: its text with the old
+    ''' term in blue, its amended text with the new term in red, and the 개정문 RevContentCreate builds.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOtherLawsTabShowsItsTextTheChangedTermAndItsAmendmentSentence()
+        Dim list As frmRelRevisionList = OpenTheOtherLaw()
 
         Dim current As HwpDoc.Paragraph = HwpDoc.Colours(Pane(LawWorkDetType.OriginalJoMun).GetData(False)).Single(Function(p) p.Text.Contains("제공하여서는"))
         Assert.EndsWith("공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다.", current.Text.Trim())
@@ -60,6 +66,22 @@ Public Class OtherLawTabTests
         Assert.Equal("이용자 개인정보", amended.Coloured(RGB(255, 0, 0)))
         Assert.Equal("(「공공데이터활용촉진법」의 개정) 공공데이터활용촉진법 일부를 다음과 같이 개정한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
         Assert.Equal(UtilHwpCtrl.getHwpText(list.RevContentCreate()).Trim(), Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
+    End Sub
+
+    ''' <summary>
+    ''' 실행 in the 타법개정 tab runs the other law's revision (RevExec's AnalyzerAFToBF) and marks it run, as 부칙에반영
+    ''' (TabeobRevContentCreate) needs, and its row of the list 완료.
+    ''' </summary>
+    <Fact>
+    Public Sub RunningTheOtherLawMarksItRun()
+        OpenTheOtherLaw()
+        Dim other As LawViewMainLawData = main.workspaceDataList.LawViewMainDataListTabeob.Single()
+        Assert.False(other.LawIsExec)
+
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Assert.True(other.LawIsExec)
+        Assert.Equal("완료", main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows(0)("Val9"))
     End Sub
 
 End Class
