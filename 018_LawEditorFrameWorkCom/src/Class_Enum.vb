@@ -1552,7 +1552,6 @@ Public Enum LawRevType
     [RevTabeob]
     [SHINKYUU_TAISHOU_HYOU]
     [ScattCode]
-    [TABEOB]
     [TAISYOHOU]
     [TILT]
     [UnknownCode]
@@ -1581,6 +1580,7 @@ Public Enum LawRevType
     [Revised_Partial] = PARTREVISION
     [일부개정] = PARTREVISION
     [NORMAL_REV] = PARTREVISION
+    [TABEOB] = PARTREVISION    ' 타법개정 추가 (frmRevisionLwAdd): the other law's part revision, run as 개정문 (ForwardManager), "일부를 다음과 같이 개정한다"
     [ALLAMEND] = ALLREVISION
     [AllRev] = ALLREVISION
     [LAW] = ALLREVISION
