@@ -241,6 +241,8 @@ Partial Public Class frmRelRevisionList
                             End If
                         End If
 
+                        ' 부칙이없는경우추가: the other law's 수정문 (REVISIONDATA) that 부칙에반영 reads, as the PG 타법 gets it
+                        MainLawDataTabeob.LawViewLawSubUtil(LawViewType.BuChick, Nothing).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.Upload, LawViewDataFileType.Hwp)
                         LoadingHelper.ProgressBarPerformStep("")
                         Dim hpp As FrameWork.Com.HttpWebHelper = New FrameWork.Com.HttpWebHelper(HttpWebHelper.HttpWebHelperType.BylKindView, HttpWebHelper.HttpWebServerType.KLawAPI)
                         hpp.WebParameter.Add("LS_ID", tmpstr2)
