@@ -69,8 +69,8 @@ Public Class OtherLawTabTests
     End Sub
 
     ''' <summary>
-    ''' 실행 in the 타법개정 tab runs the other law's revision (RevExec's AnalyzerAFToBF) and marks it run, as 부칙에반영
-    ''' (TabeobRevContentCreate) needs, and its row of the list 완료.
+    ''' 실행 in the 타법개정 tab runs the other law's revision (RevExec's AnalyzerAFToBF): its 개정문 command, the law
+    ''' marked run, as 부칙에반영 (TabeobRevContentCreate) needs, and its row of the list 완료.
     ''' </summary>
     <Fact>
     Public Sub RunningTheOtherLawMarksItRun()
@@ -82,6 +82,12 @@ Public Class OtherLawTabTests
 
         Assert.True(other.LawIsExec)
         Assert.Equal("완료", main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows(0)("Val9"))
+        ' A part revision: its 개정문 holds the command, not the whole amended text.
+        Dim command As String = UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+        Assert.Contains("제3조제2항 중", command)
+        Assert.DoesNotContain("제1조(목적)", command)
+        ' 부칙에반영's text is built without an error (which left its loading window open).
+        Assert.StartsWith("(다른 법령의 개정)", UtilHwpCtrl.getHwpText(New LawEditor.Util.Analyzer.OtherLawUtil(main.workspaceDataList).TabeobRevContentCreate()).Trim())
     End Sub
 
 End Class
