@@ -84,7 +84,7 @@ Public Class OtherLawTabTests
         Assert.Equal("완료", main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows(0)("Val9"))
         ' A part revision: its 개정문 holds the command, not the whole amended text.
         Dim command As String = UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-        Assert.Contains("제3조제2항 중", command)
+        Assert.Matches("제3조제2항 중 .정보를.을 .개인정보를.로 한다\.", command)
         Assert.DoesNotContain("제1조(목적)", command)
         ' 부칙에반영's text is built without an error (which left its loading window open).
         Assert.StartsWith("(다른 법령의 개정)", UtilHwpCtrl.getHwpText(New LawEditor.Util.Analyzer.OtherLawUtil(main.workspaceDataList).TabeobRevContentCreate()).Trim())
