@@ -3032,7 +3032,6 @@ Public Enum RevCommandDescType
 	[ARTICLE]
 	[ARTICLE_COMMAND]
 	[ATTACHED_CONTENT]
-	[Args]
 	[CHANGE_PHRASE]
 	[CMD_BODY]
 	[CMD_DEL]
@@ -3071,6 +3070,7 @@ Public Enum RevCommandDescType
 	[LAW_REVISION] = COMMAND
 	[REPLACE_TEXT] = COMMAND
 	[ONLY_TAJUL_IDEOB] = HEAD
+	[Args] = TITLE	' the title group getJoRevContHwp writes as the centred heading at the top (setRevlTitleContents makes it TITLE)
 End Enum
 
 Public Enum OutDocumentType

@@ -666,12 +666,13 @@ LOOP_PARA:
 
         ' 개정문에 조문이 존재 했다.
         If bDelete Then
+            Dim matchPara As Integer = _p2
             HwpCtl.UtilHwp.MovePrevPara()
 
             HwpCtl.UtilHwp.GetPos(_p1, _p2, _p3)
             ' Only the paragraphs before the matched one are removed. When the match is the first
             ' paragraph nothing is deleted.
-            If _p2 > 0 Then
+            If matchPara > 0 Then
                 HwpCtl.UtilHwp.SelectBlock(0, _p2)
                 '기존 개정문 조문 데이터 삭제
                 HwpCtl.UtilHwp.Delete()

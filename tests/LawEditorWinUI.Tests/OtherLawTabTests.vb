@@ -86,8 +86,8 @@ Public Class OtherLawTabTests
         Dim command As String = UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
         Assert.Matches("제3조제2항 중 .정보를.을 .개인정보를.로 한다\.", command)
         Assert.DoesNotContain("제1조(목적)", command)
-        ' 부칙에반영's text is built without an error (which left its loading window open).
-        Assert.StartsWith("(다른 법령의 개정)", UtilHwpCtrl.getHwpText(New LawEditor.Util.Analyzer.OtherLawUtil(main.workspaceDataList).TabeobRevContentCreate()).Trim())
+        ' 부칙에반영's text is built without an error (which left its loading window open): the 개정문's header and command, not its title.
+        Assert.Matches("^\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.$", UtilHwpCtrl.getHwpText(New LawEditor.Util.Analyzer.OtherLawUtil(main.workspaceDataList).TabeobRevContentCreate()).Trim())
     End Sub
 
 End Class
