@@ -1098,7 +1098,6 @@ Public Enum LawAnalyzerType
     [TSourceDisplayIdo]
     [TSourceHirohITemonoHantei]
     [TSourceTaseiHantei]
-    [TotalApp]
     [_2ndAnalyze]
     [_3rdAnalyze]
     [개정문]
@@ -1138,6 +1137,7 @@ Public Enum LawAnalyzerType
     [AnalyzerBFToAF] = Revision
     [AnalyzerAFToBF] = RevisionAll    ' 전체실행 (RevExec's LawRevExecActToAct): the whole draft's revision, ALL_REVI
     [TotalPost] = Revision    ' 실행: the first of the runs whose workspace AnalyzerWorkStart saves (TotalPost to Sinsuldae)
+    [TotalApp] = RevisionAll    ' RevExec's AnalyzerAFToBF (실행 in the 타법개정 tab, 전체실행): marks the law run (LawIsExec) for 부칙에반영
     [PgFile] = FileNew    ' the 공포문 that 분석 divided, opened as a new PG draft (AnalyzerPGUtilCreate's FILE_NEW)
 End Enum
 
@@ -1467,7 +1467,7 @@ Public Enum LawViewDataListType
 	[HISTORY_DATA] = LawPGHistoryList
 	[HistoryDB] = LawPGHistoryList
 	[LawRevs] = LawPGEFDate
-	[LawLink] = LawPGLink
+	[LawLink] = LawTabeobList    ' the 타법개정 법령목록 (RelRevLw), whose row (Val5 = LSID) a 타법's run marks 완료 in Val9
 	[LawLinkageTable] = LawPGLink
 	[LawPGLinkList] = LawPGLink
 	[linkinfo] = LawPGLink
@@ -1552,7 +1552,6 @@ Public Enum LawRevType
     [RevTabeob]
     [SHINKYUU_TAISHOU_HYOU]
     [ScattCode]
-    [TABEOB]
     [TAISYOHOU]
     [TILT]
     [UnknownCode]
@@ -1581,6 +1580,7 @@ Public Enum LawRevType
     [Revised_Partial] = PARTREVISION
     [일부개정] = PARTREVISION
     [NORMAL_REV] = PARTREVISION
+    [TABEOB] = PARTREVISION    ' 타법개정 추가 (frmRevisionLwAdd): the other law's part revision, run as 개정문 (ForwardManager), "일부를 다음과 같이 개정한다"
     [ALLAMEND] = ALLREVISION
     [AllRev] = ALLREVISION
     [LAW] = ALLREVISION
@@ -3032,7 +3032,6 @@ Public Enum RevCommandDescType
 	[ARTICLE]
 	[ARTICLE_COMMAND]
 	[ATTACHED_CONTENT]
-	[Args]
 	[CHANGE_PHRASE]
 	[CMD_BODY]
 	[CMD_DEL]
@@ -3071,6 +3070,7 @@ Public Enum RevCommandDescType
 	[LAW_REVISION] = COMMAND
 	[REPLACE_TEXT] = COMMAND
 	[ONLY_TAJUL_IDEOB] = HEAD
+	[Args] = TITLE	' the title group getJoRevContHwp writes as the centred heading at the top (setRevlTitleContents makes it TITLE)
 End Enum
 
 Public Enum OutDocumentType
