@@ -1775,7 +1775,6 @@ Public Enum LawPartType
     [OPEN_JO_BODY]
     [CLOSE_MOK_DESC]
     [ORIGIN_DEFAULT]
-    [OTHERCONTENT]
     [PAREN_GIHO]
     [PAREN_START_GIHO]
     [PAREN_START_SYMBOL]
@@ -1978,6 +1977,7 @@ Public Enum LawPartType
     [INIT] = NULL
     [invalid_part_type] = NULL
     [nope] = NULL
+    [OTHERCONTENT] = NULL    ' applyADContents' level before the 부칙's first item: the type ITEM_LIST_TYPE gives a line that is no item
     [SPECIAL] = HA
     [JEMOK] = NAME
     [Title] = NAME

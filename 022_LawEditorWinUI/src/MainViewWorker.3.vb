@@ -136,8 +136,8 @@ Partial Public Class MainViewWorker
                         FindItemLevel = LawEditor.Biz.Structure.IndexParser.ITEM_LIST_TYPE(paraText)
 
                         ' The title paragraph starting with 부칙 (spaces ignored) is skipped. The
-                        ' first non-blank paragraph after it sets ADItemLevel, the level every
-                        ' later item is compared with.
+                        ' first item after it sets ADItemLevel, the level every later item is
+                        ' compared with; a line that is no item (such as the number line) leaves it.
                         If LawEditor.FrameWork.Com.UtilString.removeBlank(paraText).Trim().IndexOf("부칙") = 0 Then
 
                         ElseIf ADItemLevel = LawEditor.FrameWork.Com.LawPartType.OTHERCONTENT Then

@@ -69,7 +69,7 @@ namespace HwpCtrl
         {
             var paras = option == "saveblock" ? SelectedParas() ?? Extract(cl, cp, cpos, cp, cpos) : lists[0];
             if (paras == null) return "";
-            if (format == "HWP") return Convert.ToBase64String(Encoding.UTF8.GetBytes(ToXml(paras)));
+            if (format == "HWP") return Convert.ToBase64String(Encoding.UTF8.GetBytes(ToXml(paras)).Concat(BinaryTail).ToArray());
             if (format != "TEXT") return "";
             return option == "saveblock" ? string.Join("\r\n", Lines(paras)) : string.Concat(Lines(paras).Select(line => line + "\r\n"));
         }

@@ -1,6 +1,7 @@
 // Stand-in for the HWP document control's document: paragraphs of text with a style index, paragraph shape items and
 // character runs, named fields and simple tables (a list of paragraphs per cell), kept in memory. Its file format is a
-// small XML of its own (<hwpstub>), written the same way each time; "HWP" data strings are that XML in base64.
+// small XML of its own (<hwpstub>), written the same way each time; "HWP" data strings are that XML in base64, after it
+// a tail of zero and 0xFF bytes as binary HWP data holds: the program tells data from text by their runs of A and /.
 // Part of stubs/HwpCtrl, the in-memory stand-in of the HWP document control.
 using System;
 using System.Collections.Generic;
@@ -17,6 +18,7 @@ namespace HwpCtrl
         internal sealed class Table { public List<List<int>> Rows = new List<List<int>>(); public HwpSet Props = new HwpSet("Table"); }
         sealed class FieldMark { public string Name; }
         static readonly object FieldEnd = new object();
+        static readonly byte[] BinaryTail = new byte[18].Concat(Enumerable.Repeat((byte)0xFF, 12)).ToArray();
 
         /// <summary>A character; a marker (field start or end, table) has Obj set and shows no text.</summary>
         struct Ch { public char C; public Attr A; public object Obj; }
@@ -233,7 +235,9 @@ namespace HwpCtrl
             if (data.TrimStart().StartsWith("<hwpstub")) return FromXml(data);
             try
             {
-                string xml = Encoding.UTF8.GetString(Convert.FromBase64String(data.Trim()));
+                byte[] bytes = Convert.FromBase64String(data.Trim());
+                int end = Array.IndexOf(bytes, (byte)0);
+                string xml = Encoding.UTF8.GetString(bytes, 0, end < 0 ? bytes.Length : end);
                 if (xml.StartsWith("<hwpstub")) return FromXml(xml);
             }
             catch (FormatException)

@@ -31,7 +31,7 @@ Friend Module HwpDoc
 
     Friend Function Colours(ByVal hwpData As String, Optional ByVal item As String = "TextColor") As List(Of Paragraph)
         Dim doc As New XmlDocument
-        doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(hwpData)))
+        doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(hwpData)).Split(ChrW(0))(0))
         Dim paras As New List(Of Paragraph)
         For Each p As XmlElement In doc.DocumentElement.SelectNodes("p")
             Dim para As New Paragraph

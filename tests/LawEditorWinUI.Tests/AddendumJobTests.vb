@@ -70,7 +70,7 @@ Public Class AddendumJobTests
             pop.applyToAD()
         End Using
 
-        Assert.Contains("이 법은 2027년 7월 1일부터 시행한다.", AddendumText(LawWorkDetType.ModifiedJoMun))
+        Assert.Contains("제1조(시행일) 이 법은 2027년 7월 1일부터 시행한다." & vbCrLf & "제2조(유효기간)", AddendumText(LawWorkDetType.ModifiedJoMun))
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Assert.Contains("2027년 7월 1일부터 시행한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False))

@@ -86,8 +86,12 @@ Public Class OtherLawTabTests
         Dim command As String = UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
         Assert.Matches("제3조제2항 중 .정보를.을 .개인정보를.로 한다\.", command)
         Assert.DoesNotContain("제1조(목적)", command)
-        ' 부칙에반영's text is built without an error (which left its loading window open): the 개정문's header and command, not its title.
-        Assert.Matches("^\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.$", UtilHwpCtrl.getHwpText(New LawEditor.Util.Analyzer.OtherLawUtil(main.workspaceDataList).TabeobRevContentCreate()).Trim())
+        ' 부칙에반영 puts the 개정문's header and command, not its title, in place of the new 부칙's 제6조(다른 법의 개정).
+        main.MenuProcess(LawMenuEventType.DocCreateAD)
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Matches("\r\n제5조\(⟶에 관한 경과조치\) ⟶\r\n제6조\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.\r\n제7조\(다른 법령과의 관계\)", edit.UtilHwp.GetText(False))
+        End Using
     End Sub
 
 End Class
