@@ -22,8 +22,12 @@ Public Class ServerDraftTests
         LawComGlobal.LawMainDataWorkType = LawMainDataWorkType.Plan
         Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(ServerDraftTests).Assembly.Location), "Conf", name)
         LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
-        File.Copy(conf("lawinfo.xml"), LawEditorProgramInfo.LawFilePathLawinfo, True)
-        File.Copy(conf("sample.law3"), Path.Combine(UtilFolder.GetConfigFolder(), "sample.law3"), True)
+        ' The Conf folder is the test host's, shared by every test run on the machine: a file is written only when it differs, as
+        ' its rewrite leaves it empty for a moment to another run's link start (lawinfo.xml: "Root element is missing").
+        For Each name As String In {"lawinfo.xml", "sample.law3"}
+            Dim target As String = Path.Combine(UtilFolder.GetConfigFolder(), name)
+            If Not File.Exists(target) OrElse Not File.ReadAllBytes(target).SequenceEqual(File.ReadAllBytes(conf(name))) Then File.Copy(conf(name), target, True)
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
