@@ -2663,7 +2663,8 @@ Public Enum LawRevPartType
     [whole_revision] = FULL_REVT
     [나1_FULL_REV] = FULL_REVT
     [Content_total_revision] = MAIN_FULL
-    [AllRev] = FULL_REVT
+    ' The updaters' (016 ITransBase) kind of a part written "다음과 같이 한다", which the analysers (renewRevPart) type PART_REVT.
+    [AllRev] = PART_REVT
     [DEL] = DEL_REVT
     [DELETE] = DEL_REVT
     [Deleted] = DEL_REVT

@@ -4,8 +4,8 @@ Imports LawEditor.Util.Analyzer
 
 ''' <summary>
 ''' 연혁관리 on the PG work after 업데이트, as the main window runs it (RevCommandStep with the analysis 업데이트 left):
-''' each part of the 공포 text that the gazette changed gets its history note with the gazette's date, and a deleted
-''' 호 stays as "2. 삭제" with its date.
+''' each part of the 공포 text that the gazette changed (a word, a 항 written anew) gets its history note with the
+''' gazette's date, and a deleted 호 stays as "2. 삭제" with its date.
 ''' </summary>
 Public Class PGHistoryTests
 
@@ -24,7 +24,8 @@ Public Class PGHistoryTests
             body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법", "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
                                                                            "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다."))
             body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
-                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제2조제2호를 삭제한다."))
+                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제1조제2항을 다음과 같이 한다.", "② 기간이 지난 정보는 즉시 파기하여야 한다.",
+                                                              "제2조제2호를 삭제한다."))
             ' 업데이트 styles the current text and applies the gazette (frmMain.RevExec), then 연혁관리 runs on its analysis.
             Dim update As ProcessBase = UpdateInHost(host, list, law)
 
@@ -34,6 +35,8 @@ Public Class PGHistoryTests
                 edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
                 Dim result As String = edit.UtilHwp.GetText()
                 Assert.Contains("① 도서관의 장은 정보를 2년 동안 보관할 수 있다.  <개정 2026. 12. 1.>", result)
+                Assert.Contains("② 기간이 지난 정보는 즉시 파기하여야 한다.  <개정 2026. 12. 1.>", result)
+                Assert.DoesNotContain("② 기간이 지난 정보는 파기한다.", result)
                 Assert.Matches("도서관을 말한다\.\s+2\. 삭제  <2026\. 12\. 1\.>\s+3\. ", result)
             End Using
         End Using
