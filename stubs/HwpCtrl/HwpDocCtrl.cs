@@ -240,10 +240,14 @@ namespace HwpCtrl
                         int c = line.Cs[i];
                         bool inSelection = selected && line.List == doc.cl && (line.Para > sp || (line.Para == sp && c >= spos)) && (line.Para < ep || (line.Para == ep && c < epos));
                         if (inSelection) e.Graphics.FillRectangle(SystemBrushes.Highlight, line.X[i], line.Y - top, line.X[i + 1] - line.X[i], lineHeight);
-                        // A character is drawn in its own colour (TextColor, a Windows RGB value), black without one.
-                        object rgb;
+                        // A character is drawn in its own colour (TextColor, a Windows RGB value), black without one, and underlined with UnderlineType.
+                        object rgb, ul;
                         using (var ink = new SolidBrush(cs[c].A.Items.TryGetValue("TextColor", out rgb) ? ColorTranslator.FromWin32(Convert.ToInt32(rgb)) : Color.Black))
+                        {
                             e.Graphics.DrawString(cs[c].C.ToString(), Font, inSelection ? SystemBrushes.HighlightText : ink, line.X[i], line.Y - top, format);
+                            if (cs[c].A.Items.TryGetValue("UnderlineType", out ul) && Convert.ToInt32(ul) != 0)
+                                using (var pen = new Pen(ink)) e.Graphics.DrawLine(pen, line.X[i], line.Y - top + lineHeight - 1, line.X[i + 1], line.Y - top + lineHeight - 1);
+                        }
                     }
                 }
                 var caret = CaretLine();

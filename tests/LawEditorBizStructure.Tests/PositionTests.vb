@@ -81,4 +81,19 @@ Public Class PositionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ResetRangeUnderlinesTheSelectedWords()
+        ' 자구재설정 (LawViewMainUtilRangeChange) makes the selected words of a paragraph the changed range, underlined.
+        Using hwp As LEHwpEdit = ThreeArticles()
+            Dim data As New LawEditor.Biz.Structure.View.LawViewMainLawData
+            hwp.UtilHwp.SelectText(1, 8, 1, 10)
+            Call New LawViewMainUtilRangeChange(data).SetRangeChange(LawViewType.Normal, hwp, False)
+            Assert.Equal("뜻을", data.LawViewUserIntent.Single().revText)
+            hwp.UtilHwp.SelectText(1, 8, 1, 10)
+            Assert.Equal(1, CInt(hwp.AxHwpCtrl1.CharShape.Item("UnderlineType")))
+            hwp.UtilHwp.SelectText(1, 11, 1, 12)
+            Assert.Equal(0, CInt(hwp.AxHwpCtrl1.CharShape.Item("UnderlineType")))
+        End Using
+    End Sub
+
 End Class
