@@ -2931,7 +2931,6 @@ Public Enum RevionPlanContextType
 	[G_COMPARE_TABLE]
 	[부칙]
 	[_부칙]
-	[개정문]
 	[_제개정문]
 	[개정이유_및_주요내용]
 	[제안이유]
@@ -2959,6 +2958,7 @@ Public Enum RevionPlanContextType
 	[PROVISION] = APPENDIX_CMD    ' the 부칙
 	[ATTRACH_FILE] = 별표서식    ' the 별표 and 별지
 	[G_REGULATION_PART] = 입안부서정보    ' the 〈 의안 소관 부서명 block at its end
+	[개정문] = BODY    ' the same law text, that the gazette (frmPG) and the notice (frmFW) put in place of *^개정문^*
 End Enum
 
 

@@ -87,4 +87,15 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 in place of *^개정문^*.</summary>
+    <Fact>
+    Public Sub TheBatchGazetteHoldsThePlansAmendment()
+        MakePlan()
+        Dim core As New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList) With {.cptOfiNm = "문화체육관광부"}
+        Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
+            gazette.setMetaData(core)
+            Assert.Contains(Sentence, CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False))
+        End Using
+    End Sub
+
 End Class
