@@ -274,7 +274,8 @@ namespace DevExpress.XtraEditors
 
         public override string Text
         {
-            get { return empty ? "" : base.Text; }
+            // The shown date even before the picker has a window, as the batch's unshown gazette (frmPG) reads it; Mono's picker gives "" until then.
+            get { return empty ? "" : Value.ToString(CustomFormat); }
             set { EditValue = value; }
         }
 

@@ -87,14 +87,16 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
-    ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 in place of *^개정문^*.</summary>
+    ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 in place of *^개정문^*, dated with the 공포일 given.</summary>
     <Fact>
     Public Sub TheBatchGazetteHoldsThePlansAmendment()
         MakePlan()
         Dim core As New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList) With {.cptOfiNm = "문화체육관광부"}
         Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
-            gazette.setMetaData(core)
-            Assert.Contains(Sentence, CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False))
+            gazette.setMetaData(core, "", "2030.12.15.")
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Contains(Sentence, text)
+            Assert.Contains("2030년 12월 15일", text)
         End Using
     End Sub
 
