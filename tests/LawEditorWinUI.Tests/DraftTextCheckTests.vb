@@ -43,6 +43,24 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 조문 검사's 조문번호 on its first run already reads the draft as the 일부개정 it is: an article deleted by an
+    ''' earlier amendment (제2조 삭제) is no error of its numbers.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfAPartialRevisionTakesADeletedArticleAsNoError()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조 삭제 <2023. 1. 3.>" & vbCrLf & "제3조(절차) 절차는 조례로 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            host.workspaceDataList.LawViewMainLawDataList.LawRevType = LawRevType.PARTREVISION
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
+
+            Assert.Empty(Check(workspace, panel, "errorList_IndexOrder"))
+        End Using
+    End Sub
+
     ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법, and the check panel on it (조문번호 off).</summary>
     Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String) As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()
