@@ -172,7 +172,7 @@ Public MustInherit Class LawViewDataBase
                                 dataRow("Val1") = lawData.LawItemEtc
                             End If
                             dataRow("Val2") = "<전문개정>" & lawData.LawTitle
-                        Case LawRevPartType.PART_REVT
+                        Case LawRevPartType.PART_REVT, LawRevPartType.MOVE_REVT
                             If Not lawData.LawItemEtc Is Nothing Then dataRow("Val1") = lawData.LawItemEtc
                     End Select
             End Select

@@ -95,7 +95,7 @@ Public Class LawViewDataUtilFM
 
         LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.RevisionCommand) = LawDataFromBODY.LawViewHwpDataRevisionCommand
         LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.LawContentPlan)
-        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.OriginalJoMun)
+        LawViewMainLawDataSub.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable) = LawDataFromBODY.LawViewHwpData(LawEditor.FrameWork.Com.LawWorkDetType.CompareTable)
 
         Return LawViewMainLawDataSub
     End Function

@@ -2471,8 +2471,7 @@ Public Enum LawRevPartType
     [AUTH_REPE]
     [AddIndexSymbol]
     [Added]
-    [AllModify]
-    [Amdt]
+    [Amdt] = 51
     [Arise]
     [BYLA]
     [BundleRevision]
@@ -2661,6 +2660,8 @@ Public Enum LawRevPartType
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
     [DeleteLawPart]
     [DeleteParagraph]
+    ' The 별표 전문개정 of the list (022 AsterriskList_AllModify), which the list shows as <전문개정>.
+    [AllModify] = FULL_REVT
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
     [나1_FULL_REV] = FULL_REVT

@@ -141,15 +141,48 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
-    ''' <summary>A 별표 ticked in the list is the one 전문개정 marks: its heading in 개정 gets "&lt;전문개정&gt;".</summary>
-    <Fact>
-    Public Sub TheTickedTableIsTheOneRevisedWhole()
+    ''' <summary>The command on the ticked 별표 1, its dialogs answered: then its row in the list (개정, 제목, 개정구분) and its heading in 개정.</summary>
+    Private Shared Function TickedTableAfter(ByVal command As LawMenuEventType, ByVal ParamArray answers As Func(Of Form, Boolean)()) As String()
         Using main As New ReviewPanelTests.HostMain()
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
             Tick(main)
-            main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
+            Answering(Sub() main.MenuProcess(command), answers)
+            Dim row As DataRow = CType(main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single().DataSource, DataTable).Rows(0)
+            Return {row("Val1"), row("Val2"), row("Val3"), LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim().Split(vbCr)(0)}
+        End Using
+    End Function
 
-            Assert.StartsWith("[별표 1] <전문개정>", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
+    ''' <summary>A 별표 ticked in the list is the one 전문개정 marks: its heading in 개정 gets "&lt;전문개정&gt;", and so do its title and kind in the list.</summary>
+    <Fact>
+    Public Sub TheTickedTableIsTheOneRevisedWhole()
+        Assert.Equal({"별표 1", "<전문개정>수수료(제4조 관련)", "전문개정", "[별표 1] <전문개정>"}, TickedTableAfter(LawMenuEventType.ATFMTotalRevision))
+    End Sub
+
+    ''' <summary>별표 이동 of the ticked 별표 1 to 3: its heading in 개정 and its row in the list take the new number.</summary>
+    <Fact>
+    Public Sub AMovedTableTakesItsNewNumberInTheList()
+        Assert.Equal({"별표 3", "수수료(제4조 관련)", "이동", "[별표 3] <종전의 별표 1에서 이동>"},
+                     TickedTableAfter(LawMenuEventType.ATFMMove,
+                                      Function(form)
+                                          If Not TypeOf form Is frmAttachedTableListMove Then Return False
+                                          AllControls(form).OfType(Of TextBox).Single().Text = "3"
+                                          Return Press(form, "확인")
+                                      End Function))
+    End Sub
+
+    ''' <summary>A 서식 beside the 별표 shows its own text in the 현행 pane of the 서식 view, not the law's.</summary>
+    <Fact>
+    Public Sub AFormShowsItsOwnTextAsItsCurrentText()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "등록 신청서")
+                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("등록 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            End Using
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Tick(main)
+
+            Assert.StartsWith("[별지 제1호서식]", Pane(main, LawWorkDetType.OriginalJoMun).GetText(False).Trim())
         End Using
     End Sub
 
