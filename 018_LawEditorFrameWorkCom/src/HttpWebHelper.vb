@@ -277,7 +277,7 @@ Public Class HttpWebHelper
         [LAW_JONGJEON_ADDITION_LIST2] = selectAdmrulArBodyList
         [SchoolRule_Content] = selectAdmrulArBodyList
         [GetRevInfo] = SelectAdmrulByName
-        [SendAdmrulName] = SelectAdmrulByName
+        [SendAdmrulName] = SelectAdmrulLawEFYD
         [anc_subm] = SelectAdmrulLaw_lsnm
         [PG_SRCH_ADMRUL_CPTOFI_NM] = SelectAdmrulLaw_lsnm
         [SelectRuleInfoByLsNm] = SelectAdmrulLaw_lsnm
@@ -303,7 +303,7 @@ Public Class HttpWebHelper
         [GET_ATCH_FROM_INFO_NON_TEST] = SelectLawByl
         [LawAtFmList] = SelectLawByl
         [GetLawInfo] = SelectLawByName
-        [SendLawFileName] = SelectLawByName
+        [SendLawFileName] = SelectLsiLawEFYD
         [MINISTRY_VIEW_LAW_LIST] = selectLawEtcServerSavedList
         [GetLawSTypeHistory] = SelectLawHistory
         [LAW_HISTORY_LIST] = SelectLawHistory
@@ -335,7 +335,7 @@ Public Class HttpWebHelper
         [LAW_JONGJEON_ADDITION_LIST3] = selectOrdinArBodyList
         [Ordinance_Content] = selectOrdinArBodyList
         [GetLocLawInfo] = SelectOrdinByName
-        [SendOrdinName] = SelectOrdinByName
+        [SendOrdinName] = SelectOrdinLawEFYD
         [anc_subm_chg] = SelectOrdinLaw_lsnm
         [PG_SRCH_STDREG_CPTOFI_NM] = SelectOrdinLaw_lsnm
         [SelectOrdinInfoByLsNm] = SelectOrdinLaw_lsnm

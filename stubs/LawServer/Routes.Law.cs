@@ -27,8 +27,9 @@ namespace LawServer
             foreach (var k in KindOf)
             {
                 string kind = k.Value;
+                // the laws whose name holds the words asked for (타법개정 추가's search)
                 editor["law/select" + k.Key + "ByName"] = r => T(data.Current(kind)
-                    .Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LAW_NAME"]) && (r["LS_ID"] == "" || l["LS_ID"] == r["LS_ID"])
+                    .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LS_ID"] == "" || l["LS_ID"] == r["LS_ID"])
                         && (r["LS_CLS_NM"] == "" || l["LS_CLS_NM"] == r["LS_CLS_NM"])).Select(data.LawRow));
                 editor["law/select" + k.Key + "Law_lsnm"] = r => T(data.Current(kind).Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"])).Select(data.LawRow));
                 editor["law/select" + k.Key + "Law_efyd"] = r =>

@@ -28,14 +28,14 @@ Public Class OtherLawTabTests
         Return main.workspaceEditorTab.ULawMainTabeob.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
     End Function
 
-    ''' <summary>일괄변경's term, 추가 of the law that uses it, and a double-click on it in the list.</summary>
+    ''' <summary>일괄변경's term, 추가 of the law that uses it (found by a part of its name), and a double-click on it in the list.</summary>
     Private Function OpenTheOtherLaw() As frmRelRevisionList
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemBundleRevisionTermList("이용자 정보", "이용자 개인정보", "0", LawRevPartType.BundleRevision)
         main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
         Dim list As frmRelRevisionList = main.OwnedForms.OfType(Of frmRelRevisionList)().Single()
         Using add As New frmRevisionLwAdd(main.workspaceDataList, -1)
             add.Show()
-            add.Controls.Find("TxtLwName", True).Single().Text = "공공데이터활용촉진법"
+            add.Controls.Find("TxtLwName", True).Single().Text = "공공데이터"
             Handle(add, "LawBtn1_Click")
             Dim found As DataGridView = CType(add.Controls.Find("GrdLwList", True).Single(), DataGridView)
             found.CurrentCell = found.Rows(0).Cells(0)
