@@ -38,33 +38,53 @@ Partial Public NotInheritable Class HwpPositionController
         Dim source As String
         If partType = LawPartType.JO Then
             source = IndexParser.getIndexStandardSymbol(LawPartType.JO, fromNo, fromSubNo)
+        ElseIf partType = LawPartType.HA Then
+            source = IndexParser.getIndexDesc(LawPartType.HA, fromNo, fromSubNo)
         Else
             source = IndexParser.getIndexStandardSymbol(LawPartType.JO, idx.HwpJoNo, idx.HwpJoSubNo)
-            If partType = LawPartType.HA Then source &= String.Format("제{0}항", fromNo)
         End If
         writeMark(idx, partType = LawPartType.JO, "종전의 " & source & "에서 이동")
     End Sub
 
     ''' <summary>
     ''' Moves the part at the caret to number toNo (branch toSubNo) of its level: it takes the
-    ''' place among its siblings that the number gives, is renumbered and marked as moved.
+    ''' place among its siblings that the number gives, is renumbered and marked as moved. A 항
+    ''' that lands at 1 joins its article's line, from which a 제1항 there goes to a line of its own.
     ''' </summary>
     Public Sub setMove(ByVal partType As LawPartType, ByVal toNo As Integer, ByVal toSubNo As Integer)
-        Dim part As PartAtCaret = findPart(partType)
+        Dim part As PartAtCaret = findMovingPart(partType)
         If part Is Nothing Then Exit Sub
         Dim data As String = getPartData(part)
-        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
-        editHwp.UtilHwp.Delete()
-        ' The emptied paragraph is joined with the next one.
-        editHwp.UtilHwp.Delete()
-        Dim target As Integer = siblingParaFor(part, toNo, toSubNo)
-        editHwp.UtilHwp.SetPos(part.List, target, 0)
-        If target > editHwp.UtilHwp.getLastPara() Then
-            editHwp.UtilHwp.MoveToEnd()
-            editHwp.UtilHwp.InsertEnter(True)
+        If part.Offset > 0 Then
+            ' The article's line keeps its head; the blank before the 항 goes with it.
+            editHwp.UtilHwp.SelectBlock(part.Para, part.Offset - 1, part.LastPara)
+            editHwp.UtilHwp.Delete()
         Else
-            editHwp.UtilHwp.InsertEnter(True)
+            editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+            editHwp.UtilHwp.Delete()
+            ' The emptied paragraph is joined with the next one.
+            editHwp.UtilHwp.Delete()
+        End If
+        If part.Level = LawPartType.HA AndAlso toNo = 1 AndAlso toSubNo = 0 AndAlso part.ParentPara >= 0 Then
+            Dim first As PartAtCaret = firstOnArticleLine(part.List, part.ParentPara, part.ParentPara)
+            If first IsNot Nothing Then
+                editHwp.UtilHwp.SelectText(first.Para, first.Offset - 1, first.Para, first.Offset)
+                editHwp.UtilHwp.Delete()
+                editHwp.UtilHwp.InsertEnter(True)
+            End If
+            editHwp.UtilHwp.SetPos(part.List, part.ParentPara, 0)
+            editHwp.UtilHwp.MoveParaEnd()
+            editHwp.UtilHwp.InsertText(" ")
+        Else
+            Dim target As Integer = siblingParaFor(part, toNo, toSubNo)
             editHwp.UtilHwp.SetPos(part.List, target, 0)
+            If target > editHwp.UtilHwp.getLastPara() Then
+                editHwp.UtilHwp.MoveToEnd()
+                editHwp.UtilHwp.InsertEnter(True)
+            Else
+                editHwp.UtilHwp.InsertEnter(True)
+                editHwp.UtilHwp.SetPos(part.List, target, 0)
+            End If
         End If
         pastePart(part, data, toNo, toSubNo, part.No, part.SubNo)
     End Sub
@@ -74,11 +94,15 @@ Partial Public NotInheritable Class HwpPositionController
     ''' takes the other's place and number and is marked as moved from its old number.
     ''' </summary>
     Public Sub SetMoveExchange(ByVal partType As LawPartType, ByVal toNo As Integer, ByVal toSubNo As Integer)
-        Dim part As PartAtCaret = findPart(partType)
+        Dim part As PartAtCaret = findMovingPart(partType)
         If part Is Nothing Then Exit Sub
-        Dim otherPara As Integer = findSiblingPara(part, toNo, toSubNo)
-        If otherPara < 0 Then Exit Sub
-        Dim other As PartAtCaret = partAt(part.List, otherPara, part.Level)
+        Dim other As PartAtCaret = Nothing
+        If part.Level = LawPartType.HA AndAlso toNo = 1 AndAlso toSubNo = 0 Then other = firstOnArticleLine(part.List, part.ParentPara, part.ParentLastPara)
+        If other Is Nothing Then
+            Dim otherPara As Integer = findSiblingPara(part, toNo, toSubNo)
+            If otherPara < 0 Then Exit Sub
+            other = partAt(part.List, otherPara, part.Level)
+        End If
         Dim partData As String = getPartData(part)
         Dim otherData As String = getPartData(other)
         ' The later of the two is replaced first, so the earlier one's paragraphs stay where they are.
@@ -143,6 +167,8 @@ Partial Public NotInheritable Class HwpPositionController
         Public LastPara As Integer
         Public ParentPara As Integer
         Public ParentLastPara As Integer
+        ''' <summary>Where the part's symbol stands in its paragraph: past 0 for the 제1항 on its article's line.</summary>
+        Public Offset As Integer
     End Class
 
     ''' <summary>The message that the intent order forbids the revision order here, else "".</summary>
@@ -179,6 +205,32 @@ Partial Public NotInheritable Class HwpPositionController
             If isLevel(paraType) AndAlso paraType < partType Then Exit For
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The part of level partType that a move or exchange takes from the caret: for a 항, the
+    ''' 제1항 on its article's line ("제3조(보관) ① …") where the caret is on that line or below it.
+    ''' </summary>
+    Private Function findMovingPart(ByVal partType As LawPartType) As PartAtCaret
+        Dim part As PartAtCaret = findPart(partType)
+        If part IsNot Nothing OrElse partType <> LawPartType.HA Then Return part
+        Dim jo As PartAtCaret = findPart(LawPartType.JO)
+        If jo Is Nothing Then Return Nothing
+        Return firstOnArticleLine(jo.List, jo.Para, jo.LastPara)
+    End Function
+
+    ''' <summary>The 제1항 on the article's line at joPara, that ends by joLastPara; Nothing when the line holds none.</summary>
+    Private Function firstOnArticleLine(ByVal list As Integer, ByVal joPara As Integer, ByVal joLastPara As Integer) As PartAtCaret
+        If joPara < 0 Then Return Nothing
+        Dim symbol As String = IndexParser.getIndexStandardSymbol(LawPartType.HA, 1, 0)
+        Dim inline As Integer = editHwp.UtilHwp.GetParaText(list, joPara).IndexOf(" " & symbol & " ")
+        If inline < 0 Then Return Nothing
+        Dim part As New PartAtCaret With {.Level = LawPartType.HA, .No = 1, .List = list, .Para = joPara, .Offset = inline + 1, _
+                                          .ParentPara = joPara, .ParentLastPara = joLastPara}
+        editHwp.UtilHwp.SetPos(list, joPara, 0)
+        moveLastContents(editHwp, LawPartType.HA)
+        part.LastPara = editHwp.UtilHwp.GetPara()
+        Return part
     End Function
 
     Private Function partAt(ByVal list As Integer, ByVal para As Integer, ByVal level As LawPartType) As PartAtCaret
@@ -220,7 +272,7 @@ Partial Public NotInheritable Class HwpPositionController
     ''' </summary>
     Private Function siblingParaFor(ByVal part As PartAtCaret, ByVal no As Integer, ByVal subNo As Integer) As Integer
         Dim lastPara As Integer = editHwp.UtilHwp.getLastPara()
-        Dim endPara As Integer = Math.Min(part.ParentLastPara - (part.LastPara - part.Para + 1), lastPara)
+        Dim endPara As Integer = Math.Min(part.ParentLastPara - (part.LastPara - part.Para + If(part.Offset > 0, 0, 1)), lastPara)
         Dim afterLast As Integer = If(part.Level > LawPartType.JO, part.ParentPara + 1, 0)
         For p As Integer = afterLast To endPara
             Dim text As String = editHwp.UtilHwp.GetParaText(part.List, p)
@@ -237,7 +289,7 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>The data of the part's paragraphs.</summary>
     Private Function getPartData(ByVal part As PartAtCaret) As String
-        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+        editHwp.UtilHwp.SelectBlock(part.Para, part.Offset, part.LastPara)
         Dim data As String = editHwp.UtilHwp.GetData(True)
         editHwp.UtilHwp.Cancel()
         Return data
@@ -245,38 +297,38 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>Puts the data of another part, numbered as this one, in place of this part.</summary>
     Private Sub replacePart(ByVal part As PartAtCaret, ByVal data As String, ByVal fromNo As Integer, ByVal fromSubNo As Integer)
-        editHwp.UtilHwp.SelectBlock(part.Para, 0, part.LastPara)
+        editHwp.UtilHwp.SelectBlock(part.Para, part.Offset, part.LastPara)
         editHwp.UtilHwp.Delete()
-        editHwp.UtilHwp.SetPos(part.List, part.Para, 0)
+        editHwp.UtilHwp.SetPos(part.List, part.Para, part.Offset)
         pastePart(part, data, part.No, part.SubNo, fromNo, fromSubNo)
     End Sub
 
     ''' <summary>
-    ''' Puts a part's data in the empty paragraph at the caret with its number changed from fromNo
-    ''' to toNo, and marks it as moved from its old number.
+    ''' Puts a part's data in the empty paragraph at the caret, or after the head of its article's
+    ''' line, with its number changed from fromNo to toNo, and marks it as moved from its old number.
     ''' </summary>
     Private Sub pastePart(ByVal part As PartAtCaret, ByVal data As String, ByVal toNo As Integer, ByVal toSubNo As Integer, _
                           ByVal fromNo As Integer, ByVal fromSubNo As Integer)
         Dim list, para, pos As Integer
         editHwp.UtilHwp.GetPos(list, para, pos)
         editHwp.UtilHwp.InsertData(data)
+        Dim pasted As String = editHwp.UtilHwp.GetParaText(list, para).Substring(pos)
+        If pos > 0 AndAlso pasted.Length > pasted.TrimStart().Length Then
+            ' On the article's line the 항 keeps none of the blanks that began its own line.
+            editHwp.UtilHwp.SelectText(para, pos, para, pos + pasted.Length - pasted.TrimStart().Length)
+            editHwp.UtilHwp.Delete()
+        End If
         Dim oldSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, fromNo, fromSubNo)
         Dim newSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, toNo, toSubNo)
-        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(list, para), oldSymbol)
+        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(list, para).Substring(pos), oldSymbol)
+        If offset >= 0 Then offset += pos
         If offset >= 0 AndAlso oldSymbol <> newSymbol Then
             editHwp.UtilHwp.SelectText(para, offset, para, offset + oldSymbol.Length)
             editHwp.UtilHwp.Delete()
             editHwp.UtilHwp.InsertText(newSymbol)
         End If
         Dim idx As New HwpLawIdx With {.nHwpList = list, .nHwpPara = para}
-        Dim source As String = oldSymbol
-        If part.Level = LawPartType.HA Then
-            Dim jo As PartAtCaret = Nothing
-            editHwp.UtilHwp.SetPos(list, para, 0)
-            jo = findPart(LawPartType.JO)
-            If jo IsNot Nothing Then source = IndexParser.getIndexStandardSymbol(LawPartType.JO, jo.No, jo.SubNo) & String.Format("제{0}항", fromNo)
-        End If
-        writeMark(idx, part.Level = LawPartType.JO, "종전의 " & source & "에서 이동")
+        writeMark(idx, part.Level = LawPartType.JO, "종전의 " & IndexParser.getIndexDesc(part.Level, fromNo, fromSubNo) & "에서 이동")
     End Sub
 
 #End Region

@@ -112,6 +112,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ParagraphsExchangedByTheToolAreNamedByTheirMoveMarks()
+        ' 맞교환 (HwpPositionController) marks each 항 "<종전의 제N항에서 이동>", which IntentParser reads as its source.
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다.", "③ 군수는 도로를 청소한다."}
+        Dim exchanged = Function(caretPara As Integer, caretPos As Integer, toNo As Integer)
+                            Using editor As New LEHwpEdit
+                                editor.UtilHwp.InsertText(String.Join(vbCrLf, current))
+                                editor.UtilHwp.SetPos(0, caretPara, caretPos)
+                                Call New HwpPositionController(editor, Nothing).SetMoveExchange(LawPartType.HA, toNo, 0)
+                                Return Sentences(Compare(current, editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)))
+                            End Using
+                        End Function
+        Assert.Equal({"제2조제2항을 같은 조 제3항(종전의 제2항)으로 한다.", "제2조제3항을 같은 조 제2항(종전의 제3항)으로 한다."}, exchanged(3, 0, 3))
+        ' 제1항, on its article's line, the same way.
+        Assert.Equal({"제2조제1항을 같은 조 제2항(종전의 제1항)으로 한다.", "제2조제2항을 같은 조 제1항(종전의 제2항)으로 한다."}, exchanged(2, 10, 2))
+    End Sub
+
+    <Fact>
     Public Sub ChangesInTheMainTextAProvisoOrALatterSentenceAreNamedByThatPart()
         ' 본문, 단서 (after "다만,") and 후단 (after "이 경우") are compared apart, so a change in one
         ' is recorded in its own area and the sentence names that part.

@@ -55,6 +55,31 @@ Public Class PositionTests
     End Sub
 
     <Fact>
+    Public Sub TheFirstParagraphOnItsArticlesLineMovesAndExchangesLikeAnyOther()
+        ' The caret past the article line's ① takes 제1항 (frmMain.updateToForceMove).
+        Using hwp As New LEHwpEdit
+            ' The PC load begins a 항's or 호's own line with a blank.
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(목적) 목적을 정한다.", "제2조(관리) ① 국가가 관리한다.", " 1. 국도", " ② 시장이 점검한다.",
+                                                        " ③ 군수가 청소한다.", "제3조(적용) 범위를 정한다."}))
+            hwp.UtilHwp.SetPos(0, 1, 10)
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.SetMoveExchange(LawPartType.HA, 2, 0)
+            Assert.Equal({"제1조(목적) 목적을 정한다.", "제2조(관리) ① 시장이 점검한다.  <종전의 제2항에서 이동>", "② 국가가 관리한다.  <종전의 제1항에서 이동>", "1. 국도",
+                          "③ 군수가 청소한다.", "제3조(적용) 범위를 정한다."}, Lines(hwp))
+            ' A 항 that lands at 1 joins the article's line; the ① there goes to a line of its own.
+            hwp.UtilHwp.SetPos(0, 4, 0)
+            tool.setMove(LawPartType.HA, 1, 0)
+            Assert.Equal({"제1조(목적) 목적을 정한다.", "제2조(관리) ① 군수가 청소한다.  <종전의 제3항에서 이동>", "① 시장이 점검한다.  <종전의 제2항에서 이동>",
+                          "② 국가가 관리한다.  <종전의 제1항에서 이동>", "1. 국도", "제3조(적용) 범위를 정한다."}, Lines(hwp))
+            ' And one that leaves it takes its place among the others.
+            hwp.UtilHwp.SetPos(0, 1, 10)
+            tool.setMove(LawPartType.HA, 3, 0)
+            Assert.Equal({"제1조(목적) 목적을 정한다.", "제2조(관리)", "① 시장이 점검한다.  <종전의 제2항에서 이동>", "② 국가가 관리한다.  <종전의 제1항에서 이동>",
+                          "1. 국도", "③ 군수가 청소한다.  <종전의 제3항에서 이동>  <종전의 제1항에서 이동>", "제3조(적용) 범위를 정한다."}, Lines(hwp))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RevisionMarksAreTheOnesTheAnalyzerReadsBack()
         Using hwp As LEHwpEdit = ThreeArticles()
             Dim tool As New HwpPositionController(hwp, Nothing)
