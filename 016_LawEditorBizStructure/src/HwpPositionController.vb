@@ -4,7 +4,8 @@ Imports LawEditor.FrameWork.HwpControl
 ''' <summary>
 ''' Places the caret on law parts in an HWP document and edits whole parts there. A part's
 ''' paragraph is its stored position (m_pos_list, m_pos_para) while that paragraph still begins
-''' with the part's head (its index symbol, or the start of its text). Otherwise it is the first
+''' with the part's head (its index symbol, or the start of its text) and lies within the paragraphs
+''' of the part's parent as found in the document. Otherwise it is the first
 ''' paragraph with that head after the paragraph of the part's parent. A part runs from its
 ''' paragraph to the paragraph before the next part of the same or a higher level.
 ''' </summary>
@@ -35,9 +36,8 @@ Partial Public NotInheritable Class HwpPositionController
         Dim list As Integer = lawPart.m_pos_list
         Dim para As Integer = -1
 
-        If head.Length > 0 AndAlso headOffset(hwpCtrl.UtilHwp.GetParaText(list, lawPart.m_pos_para), head) >= 0 Then
-            para = lawPart.m_pos_para
-        ElseIf searchDocument AndAlso head.Length > 0 Then
+        Dim stored As Boolean = head.Length > 0 AndAlso headOffset(hwpCtrl.UtilHwp.GetParaText(list, lawPart.m_pos_para), head) >= 0
+        If searchDocument AndAlso head.Length > 0 Then
             Dim fromPara As Integer = 0
             Dim parentList, parentPara As Integer
             Dim inline As Integer = -1
@@ -47,8 +47,17 @@ Partial Public NotInheritable Class HwpPositionController
                 fromPara = parentPara
                 ' The first paragraph (항) of an article stands in the article's own paragraph: 제3조(보관) ① ...
                 inline = hwpCtrl.UtilHwp.GetParaText(list, parentPara).IndexOf(" " & head & " ")
+                ' The stored paragraph is taken only inside the parent found: earlier edits of this run may
+                ' have moved the part and left another part's paragraph (제6조②) at its stored place.
+                Dim parentType As LawPartType = lawPart.m_pppp_lawi.m_indx_type
+                If lawPart.m_pos_para < parentPara OrElse lawPart.m_pos_list <> list Then stored = False
+                For p As Integer = parentPara + 1 To lawPart.m_pos_para
+                    If stored AndAlso isLevel(parentType) AndAlso startsPart(hwpCtrl.UtilHwp.GetParaText(list, p), parentType) Then stored = False
+                Next
             End If
-            para = If(inline >= 0, parentPara, findHeadPara(hwpCtrl, list, fromPara, head))
+            para = If(stored, lawPart.m_pos_para, If(inline >= 0, parentPara, findHeadPara(hwpCtrl, list, fromPara, head)))
+        ElseIf stored Then
+            para = lawPart.m_pos_para
         End If
 
         If para >= 0 Then

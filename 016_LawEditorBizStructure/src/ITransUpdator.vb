@@ -1853,7 +1853,8 @@ PASS_RTRNDATA:
 
             intentText = ""
 
-            If commandPart.m_rev_type = LawRevPartType.FULL_REVT And commandPart.m_rev_area <> LawRevPartArea.AppendixContents And commandPart.m_rev_area <> LawRevPartArea.AppendixTitle Then
+            ' A part given anew ("제4조를 다음과 같이 한다.") is of the kind the analysers give it (renewRevPart), AllRev.
+            If commandPart.m_rev_type = LawRevPartType.AllRev And commandPart.m_rev_area <> LawRevPartArea.AppendixContents And commandPart.m_rev_area <> LawRevPartArea.AppendixTitle Then
                 intentText = "[전문개정]"
             ElseIf commandPart.m_rev_type = LawRevPartType.NEW_REVT AndAlso Not revLawPart.m_conn_lawi Is Nothing Then
 

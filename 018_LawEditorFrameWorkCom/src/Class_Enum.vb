@@ -2625,7 +2625,6 @@ Public Enum LawRevPartType
     [at_klaw_doc]
     [c_doc]
     [delete_line]
-    [delete_set]
     [dispapp]
     [goto_orgi]
     [insert_line]
@@ -2633,7 +2632,6 @@ Public Enum LawRevPartType
     [new_revision]
     [refresh]
     [reg]
-    [renewal_revision]
     [rreg]
     [sentence]
     [step_current]
@@ -2663,6 +2661,9 @@ Public Enum LawRevPartType
     [DeleteParagraph]
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
+    ' getRevPartTypeString's kinds (022 LawPGUtilComWork.7), at the values its comments give them.
+    [renewal_revision] = PART_REVT
+    [delete_set] = ETC_FULL
     [나1_FULL_REV] = FULL_REVT
     [Content_total_revision] = MAIN_FULL
     ' The updaters' (016 ITransBase) kind of a part written "다음과 같이 한다", which the analysers (renewRevPart) type PART_REVT.
@@ -2960,7 +2961,7 @@ Public Enum RevionPlanContextType
 	[PROVISION] = APPENDIX_CMD    ' the 부칙
 	[ATTRACH_FILE] = 별표서식    ' the 별표 and 별지
 	[G_REGULATION_PART] = 입안부서정보    ' the 〈 의안 소관 부서명 block at its end
-	[개정문] = BODY    ' the same law text, that the gazette (frmPG) and the notice (frmFW) put in place of *^개정문^*
+	[개정문] = 법안제목_시행일자_개정명    ' the law text with its 부칙 and attachments, that the gazette (frmPG) and the notice (frmFW) put in place of *^개정문^*
 End Enum
 
 

@@ -485,10 +485,11 @@ Partial Public Class LawPGUtilComWork
                                         ' A, B>".
                                         biWhaBody.UtilHwp.SetPos(0, selectionStartCtrlPara + isbodyTitle, lastPosition)
 
-                                        If paraString.Contains("[본조신설]") Then
-                                            ' 업데이트's label of a new article (ITransUpdator.updateUserIntents) takes
-                                            ' this 공포's date: the article's own note.
-                                            biWhaBody.UtilHwp.SetPos(0, selectionStartCtrlPara + isbodyTitle, paraString.IndexOf("[본조신설]") + 5)
+                                        Dim label As String = If(paraString.Contains("[본조신설]"), "[본조신설]", "[전문개정]")
+                                        If paraString.Contains(label) Then
+                                            ' 업데이트's label of a new article or of one given anew (ITransUpdator.updateUserIntents)
+                                            ' takes this 공포's date: the article's own note.
+                                            biWhaBody.UtilHwp.SetPos(0, selectionStartCtrlPara + isbodyTitle, paraString.IndexOf(label) + 5)
                                             biWhaBody.UtilHwp.InsertText(" " + revDateDesc)
                                         ElseIf paraString.Contains("본조신설") Then
                                             ' If text follows the bracket that holds "본조신설", the

@@ -867,13 +867,10 @@ Public Class PlanDocumentParser
             planHwpData.moveContents(plnHwpCtrl, RevionPlanContextType.PROVISION, contentStRevPara, contentRevEndPara)
 
             ' The addenda block is taken only when its begin is above paragraph 0, and it
-            ' starts one paragraph before that begin.
+            ' starts at that begin, the 부칙 heading (the paragraph before it is the 개정문's last).
             If planHwpData.m_cont_para_beg > 0 Then
                 contentStPara = planHwpData.m_cont_para_beg
                 contentEndPara = planHwpData.m_cont_para_end
-                If contentStPara > 0 Then
-                    contentStPara -= 1
-                End If
                 If contentStPara > contentEndPara Then
                     contentEndPara = contentStPara
                 End If

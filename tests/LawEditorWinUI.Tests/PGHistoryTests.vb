@@ -12,22 +12,14 @@ Public Class PGHistoryTests
     <Fact>
     Public Sub HistoryManagementNotesEachChangedPartOfThePromulgatedText()
         Using host As New ReviewPanelTests.HostMain()
-            LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
-                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
-            Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
-            Dim law As LawViewMainLawData = list.LawViewMainLawDataList
-            law.LawRevType = LawRevType.PARTREVISION
-            law.LawSelectEFDate = "20261201"
-            law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관법", "도서관법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
-            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
-            Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
-            body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법", "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
-                                                                           "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다."))
-            body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
-                                                              "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제1조제2항을 다음과 같이 한다.", "② 기간이 지난 정보는 즉시 파기하여야 한다.",
-                                                              "제2조제2호를 삭제한다."))
+            Dim update As ProcessBase = Nothing
             ' 업데이트 styles the current text and applies the gazette (frmMain.RevExec), then 연혁관리 runs on its analysis.
-            Dim update As ProcessBase = UpdateInHost(host, list, law)
+            Dim body As LawViewMainLawDataSub = UpdateLaw(host, "20261201", {"도서관법",
+                "제1조(보관) ① 도서관의 장은 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 정보는 파기한다.",
+                "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""자료""란 책을 말한다.", "3. ""이용자""란 도서관을 이용하는 사람을 말한다."},
+                {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                "제1조제1항 중 ""3년""을 ""2년""으로 한다.", "제1조제2항을 다음과 같이 한다.", "② 기간이 지난 정보는 즉시 파기하여야 한다.",
+                "제2조제2호를 삭제한다."}, update)
 
             Call New LawPGUtilComWork().RevCommandStep(host.workspaceEditorTab, update.AzData.revCoreData)
 
@@ -41,6 +33,24 @@ Public Class PGHistoryTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>업데이트 in a shown main window of a PG law (its 현행 text lines, its name first) by a gazette's commands, in force
+    ''' from efDate; gives the law's body and the update run.</summary>
+    Friend Shared Function UpdateLaw(ByVal host As ReviewPanelTests.HostMain, ByVal efDate As String, ByVal current As String(), ByVal commands As String(), ByRef update As ProcessBase) As LawViewMainLawDataSub
+        LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
+            New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law.LawRevType = LawRevType.PARTREVISION
+        law.LawSelectEFDate = efDate
+        law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(current(0), current(0), True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
+        law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
+        Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
+        body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, current))
+        body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, commands))
+        update = UpdateInHost(host, list, law)
+        Return body
+    End Function
 
     ''' <summary>업데이트 as frmMain.RevExec runs it (the current text styled, the gazette applied), the main window showing the law.</summary>
     Friend Shared Function UpdateInHost(ByVal host As ReviewPanelTests.HostMain, ByVal list As LawViewMainList, ByVal law As LawViewMainLawData) As ProcessBase

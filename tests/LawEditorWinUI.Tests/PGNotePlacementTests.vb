@@ -14,27 +14,20 @@ Public Class PGNotePlacementTests
 
     Private Shared Function UpdateAndManageHistoryTwice() As String()
         Using host As New ReviewPanelTests.HostMain()
-            LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
-                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "공포"}}}
-            Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
-            Dim law As LawViewMainLawData = list.LawViewMainLawDataList
-            law.LawRevType = LawRevType.PARTREVISION
-            law.LawSelectEFDate = "20261124"
-            law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관이용자보호법", "도서관이용자보호법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
-            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE, LawRevPartType.NON_REVT, law.LawSelectEFDate)
-            Dim body As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
-            body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관이용자보호법",
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = PGHistoryTests.UpdateLaw(host, "20261124", {"도서관이용자보호법",
                 "제1조(목적) 이 법은 도서관 이용자를 보호함을 목적으로 한다.",
                 "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. ""도서관""이란 도서관을 말한다.", "2. ""전자도서관""이란 전자 도서관을 말한다. <신설 2023. 1. 3.>",
                 "제3조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 기간이 지난 이용자 정보는 파기하여야 한다.",
                 "제4조(제공의 제한) 도서관의 장은 이용자 정보를 제3자에게 제공하여서는 아니 된다.",
                 "제5조 삭제 <2023. 1. 3.>",
-                "제6조(과태료) ① 제4조를 위반한 자에게는 과태료를 부과한다.", "② 과태료는 문화체육관광부장관이 부과한다.", "[본조신설 2023. 1. 3.]"))
-            body.LawViewHwpDataRevisionCommand.HwpData = UtilHwpCtrl.getHwpData(String.Join(vbCrLf, "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                "제6조(과태료) ① 제4조를 위반한 자에게는 과태료를 부과한다.", "② 과태료는 문화체육관광부장관이 부과한다.", "[본조신설 2023. 1. 3.]"},
+                {"도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
                 "제3조의2를 다음과 같이 신설한다.", "제3조의2(열람 기록의 보호) 도서관의 장은 열람 기록을 공개하여서는 아니 된다.",
                 "제4조를 제5조로 한다.",
-                "제6조에 제3항을 다음과 같이 신설한다.", "③ 과태료의 부과 기준은 대통령령으로 정한다."))
-            Dim update As ProcessBase = PGHistoryTests.UpdateInHost(host, list, law)
+                "제6조에 제3항을 다음과 같이 신설한다.", "③ 과태료의 부과 기준은 대통령령으로 정한다."}, update)
+            Dim list As LawViewMainList = host.workspaceDataList
+            Dim law As LawViewMainLawData = list.LawViewMainLawDataList
 
             Dim texts As New List(Of String)
             Call New LawPGUtilComWork().appendRevHistoryToIndex(list, law, update.AzData.revCoreData)

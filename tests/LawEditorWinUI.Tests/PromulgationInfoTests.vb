@@ -117,6 +117,22 @@ Public Class PromulgationInfoTests
     End Sub
 
     <Fact>
+    Public Sub APlansAddendaStartAtTheirHeading()
+        ' The 개정문's last command line stands right above the 부칙 (issue 59).
+        Dim plan As New List(Of String) From {"도서관법 일부개정법률안"}
+        plan.AddRange(Enumerable.Repeat("", 39))
+        plan.AddRange({"1. 제안이유", "기준을 정하려는 것임.", "법률 제   호", "도서관법 일부개정법률안", "도서관법 일부를 다음과 같이 개정한다.",
+                       "제2조에 제3항을 다음과 같이 신설한다.", "③ 제1항에 따른 과태료의 부과 기준은 대통령령으로 정한다.", "부칙", "이 법은 공포한 날부터 시행한다."})
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim revision As String = "", addenda As String = "", compare As String = ""
+
+        Assert.True(New PlanDocumentParser(list).analyzePlanDoc(UtilHwpCtrl.getHwpData(String.Join(vbCrLf, plan)), list, revision, addenda, compare))
+
+        Assert.StartsWith("부칙", UtilHwpCtrl.getHwpText(addenda).Trim())
+        Assert.Single(Regex.Matches(UtilHwpCtrl.getHwpText(revision), "③ 제1항에 따른"))
+    End Sub
+
+    <Fact>
     Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows()
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
         Dim addenda As String

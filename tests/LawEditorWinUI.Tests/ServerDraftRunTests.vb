@@ -87,7 +87,7 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
-    ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 in place of *^개정문^*, dated with the 공포일 given.</summary>
+    ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 and 부칙 in place of *^개정문^*, dated with the 공포일 given.</summary>
     <Fact>
     Public Sub TheBatchGazetteHoldsThePlansAmendment()
         MakePlan()
@@ -97,6 +97,10 @@ Public Class ServerDraftRunTests
             Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
             Assert.Contains(Sentence, text)
             Assert.Contains("2030년 12월 15일", text)
+            ' As a gazette prints it: the title (not the plan's "…법률안"), the 개정문, then its 부칙 (issue 59).
+            Assert.Matches("제\s*호\s+도서관이용자보호법 일부개정법률\s+도서관이용자보호법 일부를 다음과 같이 개정한다\.", text)
+            Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+", text)
+            Assert.DoesNotContain("법률안", text)
         End Using
     End Sub
 
