@@ -41,10 +41,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return Source; }
 		}
 		/// <summary>
-		/// The object the method is called on (numbers in numbers.Where(...)).
+		/// What is called (the method reference), as a call statement's Qualifier.
 		/// </summary>
 		public Expression Qualifier {
-			get { return _Reference == null ? null : _Reference.Qualifier; }
+			get { return Source; }
 		}
 		public ExpressionCollection Arguments {
 			get { return _Arguments; }

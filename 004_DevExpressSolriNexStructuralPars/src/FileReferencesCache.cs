@@ -82,6 +82,9 @@ namespace DevExpress.SolriNex.StructuralParser
                 case LanguageElementType.Template:
                 case LanguageElementType.TemplateParameter:
                 case LanguageElementType.ReferenceExpression:
+                case LanguageElementType.ElementReferenceExpression:
+                case LanguageElementType.MethodReferenceExpression:
+                case LanguageElementType.QualifiedMethodReference:
                 case LanguageElementType.BaseVariable:
                 case LanguageElementType.LoopVariable:
                 case LanguageElementType.CatchVariable:

@@ -25,7 +25,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Hashtable IgnoreCaseItems {
 			get {
 				if(_IgnoreCaseItems == null) {
-					_IgnoreCaseItems = new Hashtable(_Items.Count);
+					_IgnoreCaseItems = new Hashtable(_Items.Count, StringComparer.OrdinalIgnoreCase);
 					// The first name added under a spelling wins when two differ only in case.
 					foreach(DictionaryEntry entry in _Items) {
 						string key = IgnoreCaseKey(entry.Key);
@@ -95,7 +95,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return result;
 		}
 		/// <summary>
-		/// The table behind the lookups: exact names, or upper-case names when case is ignored.
+		/// The table behind the lookups: exact names, or, when case is ignored, upper-case names that any
+		/// spelling finds.
 		/// </summary>
 		public Hashtable GetHashTable(bool isCaseSensitive) {
 			return isCaseSensitive ? _Items : IgnoreCaseItems;

@@ -273,7 +273,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		MethodCall,
 		MethodCallExp,
 		MethodCallExpression,
-		MethodCallStatement,
 		MethodCheckExp,
 		MethodDef,
 		MethodGroup,
@@ -408,7 +407,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 		TypeParameterReferenceConstraint,
 		TypeParameterValueConstraint,
 		TypeRef,
-		TypeReference,
 		TypeReferenceExpression,
 		UnaryDecExp,
 		UnaryDecrement,
@@ -489,5 +487,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		Root,
 		EnumDeclaration = Enumeration,
 		UsingAlias = AliasNamespace,
+		TypeReference = TypeReferenceExpression,
+		MethodCallStatement = MethodCall,
 	}
 }

@@ -137,7 +137,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return null; }
 		}
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Field; }
+			get { return LanguageElementType.Variable; }
 		}
 		public override int ImageIndex {
 			get { return 19; }

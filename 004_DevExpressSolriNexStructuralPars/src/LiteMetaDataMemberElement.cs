@@ -101,7 +101,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		protected override IEnumerable<IElement> GetAllChildren() {
 			if(_AttributeList != null)
-				foreach(LiteAttributeElement attr in _AttributeList)
+				foreach(IElement attr in _AttributeList)
 					yield return attr;
 		}
 		/// <summary>

@@ -1108,6 +1108,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
 		public void AddSourceFile(SourceFile file) {
 			AddVisualStudioDocument(file);
+			// A file new to the project becomes one of its files, its symbols built at the next sync.
+			if(file != null && FindDiskFile(file) == null && DiskFilesManager.AddDiskFile(file) == file)
+				InvalidateProjectSymbols(file);
 		}
 		[System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)]
 		public void AddVisualStudioDocument(VisualStudioDocument document) {

@@ -138,9 +138,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 			: base(name, nameRange) {
 			Qualifier = qualifier;
 		}
-		public override LanguageElementType ElementType {
-			get { return LanguageElementType.QualifiedElementReferenceExpression; }
-		}
 	}
 	/// <summary>
 	/// The method a call names, with its qualifier and type arguments.

@@ -1037,7 +1037,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		private IElementFilter GetMemberVisibilityFilter(IElement element, IExpression expr)
 		{			
 			List<MemberVisibility> availableVisibilities = new List<MemberVisibility>();
-			availableVisibilities.Add(MemberVisibility.Public);
+			availableVisibilities.Add(MemberVisibility.Private);
 
 			bool inSameTypeOrDerived = false;
 			bool internalsAreVisible = true;
@@ -1082,7 +1082,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				availableVisibilities.Add(MemberVisibility.Internal);
 
 			// The visibilities collected here are the ones to reject, so the filter is wrapped in
-			// an InversionFilter to keep everything else; Public is always in the list and so is
+			// an InversionFilter to keep everything else; Private is always in the list and so is
 			// always rejected.
 			MemberVisibilityFilter inversionFilter = new MemberVisibilityFilter(availableVisibilities);
 			return new InversionFilter(inversionFilter);

@@ -10,7 +10,7 @@ namespace DevExpress.ZenmeRix.IO
         // prefixes) when it does not exist yet.
         public static void CreateDirectoryIfNecessary(string path)
         {
-            string folder = Path.GetDirectoryName(path);
+            string folder = string.IsNullOrEmpty(path) ? null : Path.GetDirectoryName(path);
             if (!string.IsNullOrEmpty(folder) && !Directory.Exists(folder))
                 Directory.CreateDirectory(folder);
         }

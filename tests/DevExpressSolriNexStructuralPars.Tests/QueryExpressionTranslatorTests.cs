@@ -60,7 +60,7 @@ namespace DevExpressSolriNexStructuralPars.Tests
         {
             MethodCallExpression call = Assert.IsType<MethodCallExpression>(element);
             Assert.Equal(name, call.Name);
-            qualifier = Assert.IsType<ParenthesizedExpression>(call.Qualifier).Expression;
+            qualifier = Assert.IsType<ParenthesizedExpression>(call.Reference.Qualifier).Expression;
             LambdaExpression lambda = Assert.IsAssignableFrom<LambdaExpression>(Assert.Single(call.Arguments));
             Assert.Equal("n", lambda.Parameters[0].Name);
             Assert.Equal(1, lambda.ParameterCount);

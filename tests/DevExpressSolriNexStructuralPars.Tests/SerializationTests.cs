@@ -9,7 +9,8 @@ namespace DevExpressSolriNexStructuralPars.Tests
     // LighterElementSerializer.
     public class SerializationTests
     {
-        // class Invoice { public T Total<T>(decimal rate) {} bool Archived; }
+        // class Invoice { public T Total<T>(decimal rate) {} bool Archived = false; } (a field the lighter
+        // serializer takes as one: the lite initialized field is a Field, a plain one a Variable)
         static IElement LiteInvoice()
         {
             Method total = new Method("int", "Total");
@@ -18,7 +19,7 @@ namespace DevExpressSolriNexStructuralPars.Tests
             total.AddParameter(new Param("decimal", "rate"));
             total.GenericModifier = new GenericModifier();
             total.GenericModifier.AddTypeParameter(new TypeParameter("T"));
-            Variable archived = new Variable("bool", "Archived");
+            InitializedVariable archived = new InitializedVariable("bool", "Archived", new PrimitiveExpression("false"));
             archived.Visibility = MemberVisibility.Private;
             Class invoice = new Class("Invoice");
             invoice.AddNode(total);
