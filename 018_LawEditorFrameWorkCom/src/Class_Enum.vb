@@ -491,7 +491,7 @@ Public Enum LawWorkDetType
 	[INSERT] = ModifiedJoMun
 	[ImportLaw] = LawContentPlan
 	[IndexGenerating] = ModifiedJoMun
-	[JUMUN_CMP_HWP] = CompareTable
+	[JUMUN_CMP_HWP] = ModifiedJoMun    ' the text in the 개정 pane: 시행일 reads the 부칙's 시행일 article from it, as 부칙에 반영 writes it there
 	[JUMUN_HTML] = ModifiedJoMun
 	[JUMUN_HWP] = ModifiedJoMun
 	[KD1] = ModifiedJoMun

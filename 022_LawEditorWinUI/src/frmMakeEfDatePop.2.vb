@@ -141,8 +141,11 @@ Partial Public Class frmMakeEfDatePop
         ' below stays what the user sees.
         LwEnDateWrite(True)
 
+        ' The 부칙's 시행일 sentence comes without its heading (EnDate cuts it off); it is shown, and so
+        ' written back in place of the 부칙's first article, under the heading of sBacisText, as the
+        ' sentence the dialog writes itself.
         If Not efDateContents Is Nothing AndAlso efDateContents.Trim.Length > 0 Then
-            rtb_ADEfDateContent.Text = efDateContents
+            rtb_ADEfDateContent.Text = sBacisText.Substring(0, sBacisText.IndexOf(")") + 1) & Space(1) & efDateContents
         End If
 
 

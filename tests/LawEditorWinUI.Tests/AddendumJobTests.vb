@@ -76,6 +76,47 @@ Public Class AddendumJobTests
         Assert.Contains("2027년 7월 1일부터 시행한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False))
     End Sub
 
+    ''' <summary>
+    ''' 시행일 (the menu's EnDate) with its dialog worked as a user works it: 경과한 날 with the given number of months
+    ''' (Nothing leaves the dialog as it opens), then 부칙에 반영. Gives the sentence the dialog opened with.
+    ''' </summary>
+    Friend Shared Function ApplyTheEffectiveDate(ByVal main As frmMain, ByVal months As String) As String
+        Dim shown As String = Nothing
+        Dim poll As New Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  Dim pop As frmMakeEfDatePop = Application.OpenForms.OfType(Of frmMakeEfDatePop)().FirstOrDefault()
+                                  If pop Is Nothing Then Return
+                                  poll.Stop()
+                                  shown = pop.Controls.Find("rtb_ADEfDateContent", True).Single().Text
+                                  If months IsNot Nothing Then
+                                      CType(pop.Controls.Find("rd_EfType_B", True).Single(), DevExpress.XtraEditors.RadioGroup).EditValue = "2"
+                                      pop.Controls.Find("txt_dateDegree_B", True).Single().Text = months
+                                  End If
+                                  pop.applyToAD()
+                              End Sub
+        poll.Start()
+        main.MenuProcess(LawMenuEventType.ADEnDate)
+        poll.Dispose()
+        Return shown
+    End Function
+
+    ''' <summary>
+    ''' 시행일 applied again opens with the 부칙's 시행일 article as the 개정 pane holds it, and each pass puts it in place
+    ''' of the first article under its heading: three passes leave one 제1조(시행일) with the last values, and the
+    ''' other articles.
+    ''' </summary>
+    <Fact>
+    Public Sub TheEffectiveDateAppliedAgainKeepsItsHeadingAndTheOtherArticles()
+        Assert.Equal("제1조(시행일) 이 법은 ⟶부터 시행한다.", ApplyTheEffectiveDate(main, "3"))
+        Assert.Equal("제1조(시행일) 이 법은 공포 후 3개월이 경과한 날부터 시행한다.", ApplyTheEffectiveDate(main, Nothing))
+        ApplyTheEffectiveDate(main, "6")
+
+        Dim addendum As String = AddendumText(LawWorkDetType.ModifiedJoMun)
+        Assert.Contains("<법 제 호, 0000. 0. 0.>" & vbCrLf & "제1조(시행일) 이 법은 공포 후 6개월이 경과한 날부터 시행한다." & vbCrLf & "제2조(유효기간) 이 법은 ⟶까지 효력을 가진다.", addendum)
+        Assert.Single(Regex.Matches(addendum, "시행한다\."))
+        Assert.Contains("제11조(⟶) ⟶", addendum)
+    End Sub
+
     ''' <summary>종전부칙 최근 adds the law's last 부칙 from the server to the 부칙 view, 전체 all of them.</summary>
     <Fact>
     Public Sub EarlierAddendaFillTheAddendumView()
