@@ -105,12 +105,13 @@ Public MustInherit Class LawFileAnalyzerBase
         LoadingBarInit()
 
         ' NON starts a new draft, so the current root data is dropped. Otherwise the current
-        ' root replaces revCoreData, after taking over revCoreData's view type so that setting
-        ' is kept.
+        ' root of the same law replaces revCoreData, after taking over revCoreData's view type so
+        ' that setting is kept; a run of another law (the 타법개정 tab's, or the draft's after it)
+        ' starts from its own.
         If AzUtil.AzData.analyzerType = LawAnalyzerType.NON Then
             frmMain.mainLawRootData = Nothing
         Else
-            If Not (AzUtil.AzData.analyzerType = LawAnalyzerType.NON Or frmMain.mainLawRootData Is Nothing) Then
+            If Not (AzUtil.AzData.analyzerType = LawAnalyzerType.NON Or frmMain.mainLawRootData Is Nothing) AndAlso frmMain.mainLawRootData.LawId = AzUtil.AzData.revCoreData.LawId Then
                 frmMain.mainLawRootData.m_view_type = AzUtil.AzData.revCoreData.m_view_type
                 AzUtil.AzData.revCoreData = frmMain.mainLawRootData
             End If

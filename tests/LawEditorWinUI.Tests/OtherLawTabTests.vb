@@ -94,4 +94,17 @@ Public Class OtherLawTabTests
         End Using
     End Sub
 
+    ''' <summary>시행일 after 실행 in the 타법개정 tab runs on the draft's own law: its 부칙's 개정문 is the draft's.</summary>
+    <Fact>
+    Public Sub TheEffectiveDateAfterTheOtherLawsRunIsTheDraftsAmendment()
+        OpenTheOtherLaw()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        AddendumJobTests.ApplyTheEffectiveDate(main, "3")
+
+        Dim command As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+        Assert.StartsWith("도서관이용자보호법 일부개정법률안" & vbCrLf & "도서관이용자보호법 일부를 다음과 같이 개정한다.", command)
+        Assert.Contains("이 법은 공포 후 3개월이 경과한 날부터 시행한다.", command)
+    End Sub
+
 End Class
