@@ -146,9 +146,10 @@ Public Class IntentParser
                         ' The emptiness test uses Trim, while the stored text keeps any
                         ' leading spaces and loses only the trailing ones.
                         If rev_ctxt_without_intent.Trim().Length = 0 Then
-                            ' The part leaves the list but is still trimmed, stripped of
-                            ' revision history and has its children parsed below.
+                            ' The part leaves the list (and its parent's children) but is still
+                            ' trimmed, stripped of revision history and has its children parsed below.
                             revContextList.Remove(croot)
+                            If croot.m_pppp_lawi IsNot Nothing Then croot.m_pppp_lawi.m_child_list.Remove(croot)
                         End If
                         CType(croot, LawPartDtl).m_ctxt_cont = UtilString.TrimRight(rev_ctxt_without_intent)
                         CType(croot, LawPartDtl).m_indx_else = UtilString.TrimRight(rev_indx_desc_without_intent)
@@ -156,7 +157,10 @@ Public Class IntentParser
 
                         rev_ctxt_without_intent = removeIntents(CType(croot, LawPartDtl).m_ctxt_cont)
                         If rev_ctxt_without_intent.Trim().Length = 0 Then
+                            ' A line that is only the user's mark ("[전문개정]") leaves the text: the list
+                            ' walked here is flat, and the part stays no child of the part it follows.
                             revContextList.Remove(croot)
+                            If croot.m_pppp_lawi IsNot Nothing Then croot.m_pppp_lawi.m_child_list.Remove(croot)
                         End If
                         CType(croot, LawPartDtl).m_ctxt_cont = UtilString.TrimRight(rev_ctxt_without_intent)
 

@@ -176,6 +176,24 @@ Public Class SentencesController
     Private Sub diffWord(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
         If revvLawList Is Nothing Then Return
         For Each revLaw As LawPart In revvLawList
+            If isDeletedArticle(revLaw) Then
+                revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
+                revLaw.updateParentDiffStatus()
+                Continue For
+            End If
+            ' A part the user marked 전문개정 ("[전문개정]" under an article, "<전문개정>" after a 항) is
+            ' given anew as a whole, with no sentence of its own for what it holds.
+            Dim givenAnew As LawPart = revLaw
+            While givenAnew IsNot Nothing AndAlso Not IntentParser.hasIntent(givenAnew, LawRevPartType.FULL_REVT)
+                givenAnew = givenAnew.m_pppp_lawi
+            End While
+            If givenAnew IsNot Nothing Then
+                If givenAnew Is revLaw AndAlso Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing Then
+                    revLaw.addDiff(LawRevPartType.FULL_REVT, LawRevPartArea.ALL, Nothing)
+                    revLaw.updateParentDiffStatus()
+                End If
+                Continue For
+            End If
             If Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso IntentParser.hasIntent(revLaw, LawRevPartType.DeleteRow) Then
                 revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
                 revLaw.updateParentDiffStatus()
@@ -200,6 +218,17 @@ Public Class SentencesController
             diffWord(revLaw.m_child_list, wordChangeList)
         Next
     End Sub
+
+    ''' <summary>
+    ''' An article left as "제8조 삭제" (its one unnumbered paragraph "삭제", which the connector gives
+    ''' the DeleteRow intent) is deleted as a whole, as one whose lines are taken out.
+    ''' </summary>
+    Private Shared Function isDeletedArticle(ByVal revLaw As LawPart) As Boolean
+        If revLaw.m_is_skip_comp OrElse revLaw.m_conn_lawi Is Nothing OrElse revLaw.m_indx_type <> LawPartType.JO _
+            OrElse revLaw.m_child_list Is Nothing OrElse revLaw.m_child_list.Count <> 1 Then Return False
+        Dim paragraph As LawPart = revLaw.m_child_list(0)
+        Return Not CType(paragraph, LawPartDtl).m_is_indx_symb_prn AndAlso IntentParser.hasIntent(paragraph, LawRevPartType.DeleteRow)
+    End Function
 
     ''' <summary>
     ''' A tail area (단서, 후단, ...) that only the revised part has is added as a whole, one that

@@ -90,13 +90,20 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' Marks the part at the caret as deleted: its text after the number becomes "삭제". Only the
-    ''' 단서 (area PART_COND) or the 후단 (PART_REAR) is marked "&lt;단서 삭제&gt;" or "&lt;후단 삭제&gt;".
+    ''' 단서 (area PART_COND, from "다만," on) or the 후단 (PART_REAR, from "이 경우" up to a 단서) goes
+    ''' from its paragraph, as deleting it by hand does.
     ''' </summary>
     Public Sub setDeleteMark(ByVal partType As LawPartType, ByVal area As LawRevPartArea)
         Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
         If idx Is Nothing OrElse UserIntentController.PreIntentChk(editHwp, idx, LawRevPartType.DEL_REVT) Then Exit Sub
         If area = LawRevPartArea.PART_COND OrElse area = LawRevPartArea.PART_REAR Then
-            writeMark(idx, False, If(area = LawRevPartArea.PART_COND, "단서 삭제", "후단 삭제"))
+            Dim proviso As String = "\s+(" & String.Join("|", DAN_START_WORDS) & ")"
+            Dim found As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(editHwp.UtilHwp.GetParaText(idx.nHwpList, idx.nHwpPara).TrimEnd(),
+                If(area = LawRevPartArea.PART_COND, proviso & ".*$", "\s+이 경우.*?(?=" & proviso & "|$)"))
+            If Not found.Success Then Exit Sub
+            editHwp.UtilHwp.SetPos(idx.nHwpList, idx.nHwpPara, 0)
+            editHwp.UtilHwp.SelectBlock(idx.nHwpPara, found.Index, idx.nHwpPara, found.Index + found.Length)
+            editHwp.UtilHwp.Delete()
             Exit Sub
         End If
         Dim part As PartAtCaret = findPart(If(partType = LawPartType.JO, LawPartType.JO, idx.HwpIdxType))

@@ -2237,7 +2237,6 @@ Public Enum LawRevPartArea
     [REV_ETSE_PART]
     [REV_FRONT_PART]
     [REV_INDEX_INTENT_TERM]
-    [REV_LAW_ALL]
     [REV_LAW_PARA_CONTN_AP]
     [REV_LAW_PROV_CONTN]
     [REV_LAW_PROV_HEADER]
@@ -2282,7 +2281,6 @@ Public Enum LawRevPartArea
     [TAIL_CONT]
     [TITLE]
     [TITLE_ETC]
-    [TITLE_PART]
     [TYPE_NONE]
     [TailTitle]
     [TailTitleAll]
@@ -2374,6 +2372,10 @@ Public Enum LawRevPartArea
     [TABLE_CELL] = TBL_CELL
     [CELL] = TBL_CELL
     [LAWNAME] = NAME
+    ' The title of an article, written "제3조의 제목" (016 ICommonIndexDescriptor): the area of a changed title.
+    [TITLE_PART] = NAME
+    ' The whole text of a part in the 대비표 (015 CompareDescriptor getPartRevision): its head and tails together.
+    [REV_LAW_ALL] = ALL
     [ART_HANG_NUMBER] = ITEM_NO
     [ART_BODY_CONTENTS] = PART_MAIN
     [ART_LAST_TITLE] = ITEM_NMNO

@@ -91,7 +91,8 @@ Public Class UtilString
     ''' Picks the postposition of pair index in symbols (column 0 after a vowel, column 1 after a
     ''' final consonant) for the last character of str; "로" forms also follow a final ㄹ. A digit
     ''' is read as its Korean numeral. A closing bracket group is read past: the particle follows
-    ''' the word before it ("제2항(종전의 제3항)으로"). When the last character is not a Hangul
+    ''' the word before it ("제2항(종전의 제3항)으로"), and a text that is one bracket group follows its
+    ''' last word ("(보험가입)을"). When the last character is not a Hangul
     ''' syllable, blnJosaAppend is set so the caller can look the word up.
     ''' </summary>
     Public Shared Function getPostPosition(ByVal str As String, ByVal symbols As String(,), ByVal index As Integer, ByRef blnJosaAppend As Boolean) As String
@@ -99,6 +100,8 @@ Public Class UtilString
         While text.EndsWith(")") AndAlso text.LastIndexOf("("c) > 0
             text = text.Substring(0, text.LastIndexOf("("c)).TrimEnd()
         End While
+        ' A text that is one bracket group ("(보험가입)") is read inside it.
+        text = text.TrimEnd(")"c).TrimEnd()
         Dim lastChar As Char = If(text.Length > 0, text(text.Length - 1), " "c)
         If Char.IsDigit(lastChar) AndAlso AscW(lastChar) < 128 Then
             blnJosaAppend = True
@@ -915,7 +918,8 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' The line without its revision history notes.
+    ''' The line without its revision history notes. A mark of the user's intent ("[전문개정]",
+    ''' "[본조신설]", "&lt;종전의 제3항에서 이동&gt;"), which carries no date, stays for the intent test.
     ''' </summary>
     Public Shared Function removeRevisionHistory(ByVal str As String) As String
         If String.IsNullOrEmpty(str) Then Return If(str, "")
@@ -929,7 +933,7 @@ Public Class UtilString
         Dim found As New List(Of Match)
         For Each pattern As String In PatternDefined.REVISION_HISTORY_CONTENTS_OPTION
             For Each m As Match In Regex.Matches(str, pattern)
-                If m.Length > 0 AndAlso Not found.Any(Function(f) m.Index < f.Index + f.Length AndAlso f.Index < m.Index + m.Length) Then found.Add(m)
+                If m.Length > 0 AndAlso Not isMatches(m.Value, PatternDefined.INTENT_PATTERN_USER_FORCED_LIST) AndAlso Not found.Any(Function(f) m.Index < f.Index + f.Length AndAlso f.Index < m.Index + m.Length) Then found.Add(m)
             Next
         Next
         Return found.OrderBy(Function(m) m.Index).ToList

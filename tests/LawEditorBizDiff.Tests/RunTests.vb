@@ -39,6 +39,16 @@ Public Class RunTests
         End Using
     End Function
 
+    ''' <summary>The lines of a text after a 개정도구 mark made by HwpPositionController with the caret on line caretLine.</summary>
+    Private Shared Function Marked(ByVal lines As String(), ByVal caretLine As Integer, ByVal mark As Action(Of HwpPositionController)) As String()
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, lines))
+            editor.UtilHwp.SetPos(0, caretLine, 2)
+            mark(New HwpPositionController(editor, LawMenuEventType.RevisionToolUpdateToDelete))
+            Return editor.UtilHwp.GetText().Replace(vbCrLf, vbLf).TrimEnd(ChrW(10)).Split(ChrW(10))
+        End Using
+    End Function
+
     Private Shared Function Article(ByVal parts As List(Of LawPart), ByVal number As Integer) As LawPart
         Return parts.First(Function(p) p.m_pppp_lawi Is Nothing AndAlso p.m_indx_type = LawPartType.JO AndAlso p.m_item_mno = number)
     End Function
@@ -250,6 +260,47 @@ Public Class RunTests
         Assert.Equal(entries.Select(Function(r) UtilString.removeCompareTag(r.m_curr_cont)), cells.Where(Function(c, i) i >= 2 And i Mod 2 = 0))
         Dim amended As String() = cells.Where(Function(c, i) i >= 2 And i Mod 2 = 1).ToArray()
         Assert.Equal({"  <삭  제>", "  3.조명", "제3조의2(과태료) 과태료를 부과한다.", "  <삭  제>"}, {amended(2), amended(5), amended(6), amended(7)})
+    End Sub
+
+    <Fact>
+    Public Sub TheFullRevisionMarkGivesTheArticleOrTheParagraphAnew()
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다."}
+        ' On an article the mark is "[전문개정]" on a line under it; its changed words go with it.
+        Dim article As String() = Marked(current.Select(Function(l) l.Replace("도로에", "국도에")).ToArray(), 1, Sub(tools) tools.setAllRevMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL))
+        Assert.Equal("[전문개정]", article(2).Trim())
+        Assert.Equal({"제1조를 다음과 같이 한다."}, Sentences(Compare(current, article)))
+        ' On a 항 it is "<전문개정>" at the end of its line.
+        Dim paragraph As String() = Marked(current, 3, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.ALL))
+        Assert.EndsWith("<전문개정>", paragraph(3))
+        Assert.Equal({"제2조제2항을 다음과 같이 한다."}, Sentences(Compare(current, paragraph)))
+    End Sub
+
+    <Fact>
+    Public Sub TheDeleteMarkOnAProvisoOrAnArticleGivesWhatDeletingItByHandGives()
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "제2조(폐지) 이 조는 삭제된다.", "제3조(관리) 도로는 국가가 관리한다."}
+        Dim proviso As String() = Marked(current, 1, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.PART_COND))
+        Assert.Equal("제1조(목적) 이 법은 도로에 관하여 규정한다.", proviso(1))
+        Assert.Equal({"제1조 단서를 삭제한다."}, Sentences(Compare(current, proviso)))
+        ' The article's text becomes "삭제", and the article is deleted as one whose lines are taken out.
+        Dim article As String() = Marked(current, 2, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL))
+        Assert.Equal("제2조 삭제", article(2).Trim())
+        Assert.Equal({"제2조를 삭제한다."}, Sentences(Compare(current, article)))
+        Assert.Equal(Sentences(Compare(current, current.Where(Function(l, i) i <> 2).ToArray())), Sentences(Compare(current, article)))
+    End Sub
+
+    <Fact>
+    Public Sub AChangedTitleAndAChangeBeforeAProvisoAreWordedAndShownAsTheirPart()
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(관리자의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험가입) 관리자는 보험에 가입한다.", "제3조(위험) 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."},
+            {"도로법", "제1조(관리자 등의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험의 가입) 관리자는 보험에 가입한다.", "제3조(위험) 중대한 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."})
+
+        ' The title of an article with 항 is the article's title, not a part beside its 항.
+        Assert.Contains(Sentences(core), Function(s) s.StartsWith("제1조의 제목 중 "))
+        ' A particle after a bracketed title follows its last syllable (입: 을, 으로).
+        Assert.Contains("제2조의 제목 " & Quote("<R>(보험가입)</R>") & "을 " & Quote("<B>(보험의 가입)</B>") & "으로 한다.", Sentences(core))
+        Assert.Contains("제3조 본문 중 " & Quote("<R>위험이</R>") & "를 " & Quote("<B>중대한 위험이</B>") & "로 한다.", Sentences(core))
+        ' The row of a change in the 본문 holds the whole text, its 단서 with it.
+        Assert.Contains(Rows(core), Function(r) r.StartsWith("제3조(위험) " & Under("위험이") & " 있으면 알린다. 다만, 경미한 경우는 제외한다. | 제3조(위험) " & Under("중대한 위험이")))
     End Sub
 
 End Class
