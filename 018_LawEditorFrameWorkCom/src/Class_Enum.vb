@@ -2661,12 +2661,13 @@ Public Enum LawRevPartType
     [타이틀삭제]
     [합쳐짐]
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
-    [DeleteLawPart]
     [DeleteParagraph]
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
     [나1_FULL_REV] = FULL_REVT
     [Content_total_revision] = MAIN_FULL
+    ' The writer brings the text of a part given anew ("제9조를 다음과 같이 한다.") with that of a new one (NEW_REVT).
+    [DeleteLawPart] = FULL_REVT
     ' The updaters' (016 ITransBase) kind of a part written "다음과 같이 한다", which the analysers (renewRevPart) type PART_REVT.
     [AllRev] = PART_REVT
     [DEL] = DEL_REVT

@@ -268,7 +268,10 @@ Public Class RunTests
         ' On an article the mark is "[전문개정]" on a line under it; its changed words go with it.
         Dim article As String() = Marked(current.Select(Function(l) l.Replace("도로에", "국도에")).ToArray(), 1, Sub(tools) tools.setAllRevMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL))
         Assert.Equal("[전문개정]", article(2).Trim())
-        Assert.Equal({"제1조를 다음과 같이 한다."}, Sentences(Compare(current, article)))
+        Dim core As RevCoreData = Compare(current, article)
+        Assert.Equal({"제1조를 다음과 같이 한다."}, Sentences(core))
+        ' The article's new text follows its sentence in the 개정문.
+        Assert.Matches("제1조를 다음과 같이 한다\.\n제1조\(목적\)\n\s*이 법은 국도에 관하여 규정한다\.", Written(core))
         ' On a 항 it is "<전문개정>" at the end of its line.
         Dim paragraph As String() = Marked(current, 3, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.ALL))
         Assert.EndsWith("<전문개정>", paragraph(3))
