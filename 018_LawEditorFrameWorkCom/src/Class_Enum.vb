@@ -2237,7 +2237,7 @@ Public Enum LawRevPartArea
     [REV_ETSE_PART]
     [REV_FRONT_PART]
     [REV_INDEX_INTENT_TERM]
-    [REV_LAW_PARA_CONTN_AP]
+    [REV_LAW_PARA_CONTN_AP] = REV_INDEX_INTENT_TERM + 2
     [REV_LAW_PROV_CONTN]
     [REV_LAW_PROV_HEADER]
     [REV_LAW_TITLE]
@@ -2281,7 +2281,7 @@ Public Enum LawRevPartArea
     [TAIL_CONT]
     [TITLE]
     [TITLE_ETC]
-    [TYPE_NONE]
+    [TYPE_NONE] = TITLE_ETC + 2
     [TailTitle]
     [TailTitleAll]
     [TailTitleApndx]
