@@ -2237,8 +2237,7 @@ Public Enum LawRevPartArea
     [REV_ETSE_PART]
     [REV_FRONT_PART]
     [REV_INDEX_INTENT_TERM]
-    [REV_LAW_ALL]
-    [REV_LAW_PARA_CONTN_AP]
+    [REV_LAW_PARA_CONTN_AP] = REV_INDEX_INTENT_TERM + 2
     [REV_LAW_PROV_CONTN]
     [REV_LAW_PROV_HEADER]
     [REV_LAW_TITLE]
@@ -2282,8 +2281,7 @@ Public Enum LawRevPartArea
     [TAIL_CONT]
     [TITLE]
     [TITLE_ETC]
-    [TITLE_PART]
-    [TYPE_NONE]
+    [TYPE_NONE] = TITLE_ETC + 2
     [TailTitle]
     [TailTitleAll]
     [TailTitleApndx]
@@ -2374,6 +2372,10 @@ Public Enum LawRevPartArea
     [TABLE_CELL] = TBL_CELL
     [CELL] = TBL_CELL
     [LAWNAME] = NAME
+    ' The title of an article, written "제3조의 제목" (016 ICommonIndexDescriptor): the area of a changed title.
+    [TITLE_PART] = NAME
+    ' The whole text of a part in the 대비표 (015 CompareDescriptor getPartRevision): its head and tails together.
+    [REV_LAW_ALL] = ALL
     [ART_HANG_NUMBER] = ITEM_NO
     [ART_BODY_CONTENTS] = PART_MAIN
     [ART_LAST_TITLE] = ITEM_NMNO
@@ -2656,7 +2658,6 @@ Public Enum LawRevPartType
     [타이틀삭제]
     [합쳐짐]
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
-    [DeleteLawPart]
     [DeleteParagraph]
     ' The 별표 전문개정 of the list (022 AsterriskList_AllModify), which the list shows as <전문개정>.
     [AllModify] = FULL_REVT
@@ -2667,6 +2668,8 @@ Public Enum LawRevPartType
     [delete_set] = ETC_FULL
     [나1_FULL_REV] = FULL_REVT
     [Content_total_revision] = MAIN_FULL
+    ' The writer brings the text of a part given anew ("제9조를 다음과 같이 한다.") with that of a new one (NEW_REVT).
+    [DeleteLawPart] = FULL_REVT
     ' The updaters' (016 ITransBase) kind of a part written "다음과 같이 한다", which the analysers (renewRevPart) type PART_REVT.
     [AllRev] = PART_REVT
     [DEL] = DEL_REVT
