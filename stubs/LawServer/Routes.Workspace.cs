@@ -251,7 +251,9 @@ namespace LawServer
                 new XElement("법종구분", new XAttribute("법종구분코드", d["LS_CLS_CD"]), d["LS_CLS_NM"]));
             var plan = new XElement("법령안", new XAttribute("파일경로", d["LAW_FILE_PATH"]), new XAttribute("법령안명", d["LS_NM_KO"]),
                 new XElement("법령안시스템파일명", new XAttribute("파일경로", d["SYS_FILE_PATH"])),
-                el("제안이유", Or(d["PROPOSAL_REASON"], "-")), el("주요내용", Or(d["MAIN_CONTENTS"], "-")), card);
+                // The free-text fields as CDATA: an empty one keeps its text node, through the program's own save (which sets
+                // the node's text) and the copy stored from it.
+                new XElement("제안이유", new XCData(d["PROPOSAL_REASON"])), new XElement("주요내용", new XCData(d["MAIN_CONTENTS"])), card);
             if (d["KIND"] == "laws") plan.Add(el("법령ID", d["LS_ID"]), el("법령SEQ", d["LSI_SEQ"]), el("제개정구분", d["RR_FR_CD_NM"]));
             switch (d["KIND"])
             {

@@ -1,8 +1,8 @@
 Imports System.Threading.Tasks
 
 ''' <summary>
-''' A draft opened by the law-making site's link: 종료 after 실행 and a change of draft does not wait for the
-''' autosave watcher.
+''' A draft opened by the law-making site's link: 저장하기(센터) uploads it each time, and 종료 after 실행 and a
+''' change of draft does not wait for the autosave watcher.
 ''' </summary>
 Public Class CenterDraftTests
     Implements IDisposable
@@ -18,6 +18,23 @@ Public Class CenterDraftTests
         If main.fileException IsNot Nothing Then main.fileException.Delete()
         main.Dispose()
         server.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' 저장하기(센터) again and again, the draft opened anew from the center between saves, uploads each edit: the save
+    ''' sets the text node of 제안이유 and 주요내용 (empty here: the link-opened plan has none), which must stay for
+    ''' the next save and in the stored copy.
+    ''' </summary>
+    <Fact>
+    Public Sub EachSaveToTheCenterUploadsTheEdit()
+        Dim pane = Function() main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp
+        For Each edit As String In {"첫째 수정", "둘째 수정", "셋째 수정"}
+            pane().MoveListEnd()
+            pane().InsertText(vbCrLf & edit)
+            Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
+            Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+            Assert.Contains(edit, pane().GetText(False))
+        Next
     End Sub
 
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
