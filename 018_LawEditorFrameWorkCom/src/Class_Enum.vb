@@ -299,9 +299,6 @@ Public Enum LawType
 	[ORD]
 	[OrderBusiness]
 	[OrderGeundaesik]
-	[OrderMinister]
-	[People]
-	[President]
 	[Private]
 	[REG_LICENSE]
 	[REG_REGULATION]
@@ -388,6 +385,10 @@ Public Enum LawType
 	[SWRULE] = OM
 	[LocalGov] = MR
 	[MainLaw] = ACT
+	' Kinds that PC에서 불러오기 (022 uLoadPcEdit) offers by these names: 대통령령, 총리령, and 국회규칙 (its comment there), a 헌법기관규칙
+	[President] = PD
+	[OrderMinister] = OPM
+	[People] = CIR
 End Enum
 
 Public Enum LawOrgClassType

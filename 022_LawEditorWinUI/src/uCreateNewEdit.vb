@@ -11,7 +11,6 @@ Imports LawEditor.Util.Analyzer
 Public Class uCreateNewEdit
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Private ReadOnly cmbTopType As New ComboBox()
     Private ReadOnly cmbLawType As New ComboBox()
     Private ReadOnly txtLawName As New TextBox()
 
@@ -28,20 +27,14 @@ Public Class uCreateNewEdit
     End Class
 
     Public Sub New()
-        cmbTopType.DropDownStyle = ComboBoxStyle.DropDownList
-        For Each value As LawTopType In New LawTopType() {LawTopType.Act, LawTopType.Enforcement, LawTopType.Rule, LawTopType.Etc}
-            cmbTopType.Items.Add(New TypeItem(value))
-        Next
-        cmbTopType.SelectedIndex = 0
         cmbLawType.DropDownStyle = ComboBoxStyle.DropDownList
         For Each value As LawType In New LawType() {LawType.MainLaw, LawType.President, LawType.OrderMinister, LawType.OrderDepartment,
-                                                    LawType.GuideLine, LawType.Royal, LawType.People, LawType.Constitution, LawType.Etc}
+                                                    LawType.GuideLine, LawType.People, LawType.Constitution, LawType.Etc}
             cmbLawType.Items.Add(New TypeItem(value))
         Next
         cmbLawType.SelectedIndex = 0
 
         Dim table As TableLayoutPanel = NewRowTable(Me)
-        AddRow(table, "법령 구분", cmbTopType)
         AddRow(table, "법령 종류", cmbLawType)
         AddRow(table, "법령명", txtLawName)
         Dim btnWrite As Button = AddRow(table, Nothing, New Button())
@@ -61,8 +54,9 @@ Public Class uCreateNewEdit
             Dim workspaceDataList As New LawViewMainList
             Dim lawData As LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
             lawData.LawLSID = String.Empty
-            lawData.LawTopType = CType(CType(cmbTopType.SelectedItem, TypeItem).Value, LawTopType)
             lawData.LawType = CType(CType(cmbLawType.SelectedItem, TypeItem).Value, LawType)
+            ' Its 법령구분 is its kind's, as PC에서 불러오기 gives it.
+            lawData.LawTopType = UtilContents.getLawTopType(lawData.LawType)
             lawData.LawRevType = LawRevType.제정
             lawData.LawName = lawName
             lawData.LawANCDate = String.Empty

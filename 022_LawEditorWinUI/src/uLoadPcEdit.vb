@@ -539,7 +539,9 @@ Public Class uLoadPcEdit
                 workspaceDataList.LawViewMainLawDataList.LawRevType = RadioGroup3.EditValue
 
             Else
-                workspaceDataList.LawViewMainLawDataList.LawTopType = RadioGroup1.EditValue
+                ' The draft's 법령구분 is its kind's (as a draft made from a kind elsewhere gets it): the groups above
+                ' only list the kinds, 총리령 among 행정 and 대통령령 under 시행.
+                workspaceDataList.LawViewMainLawDataList.LawTopType = UtilContents.getLawTopType(RadioGroup2.EditValue)
                 workspaceDataList.LawViewMainLawDataList.LawType = RadioGroup2.EditValue
                 workspaceDataList.LawViewMainLawDataList.LawRevType = RadioGroup3.EditValue
             End If

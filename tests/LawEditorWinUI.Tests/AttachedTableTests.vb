@@ -9,7 +9,7 @@ Public Class AttachedTableTests
     Private Const Table1 As String = "[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원" & vbCrLf & "2. 변경 수수료: 500원"
 
     ''' <summary>Runs the action while a timer hands each modal window that comes up to the first answer that takes it.</summary>
-    Private Shared Sub Answering(ByVal action As Action, ByVal ParamArray answers As Func(Of Form, Boolean)())
+    Friend Shared Sub Answering(ByVal action As Action, ByVal ParamArray answers As Func(Of Form, Boolean)())
         Dim answered As New HashSet(Of Form)
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick,
@@ -24,15 +24,24 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>Clicks the window's button of that caption, as Mono's message box and file dialog have them.</summary>
-    Private Shared Function Press(ByVal form As Form, ByVal caption As String) As Boolean
+    Friend Shared Function Press(ByVal form As Form, ByVal caption As String) As Boolean
         Dim button As Button = AllControls(form).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = caption)
         If button Is Nothing Then Return False
         button.PerformClick()
         Return True
     End Function
 
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+    Friend Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The file dialog (열기): the file's path typed, then Open.</summary>
+    Friend Shared Function OpenFile(ByVal file As String) As Func(Of Form, Boolean)
+        Return Function(form)
+                   If form.Text <> "열기" Then Return False
+                   AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   Return Press(form, "Open")
+               End Function
     End Function
 
     ''' <summary>The 별표 추가 dialog: its number and title typed, then 확인.</summary>
@@ -64,12 +73,7 @@ Public Class AttachedTableTests
             host.Show()
             Dim find As Control = pc.Controls.Find("btn_findLawFile", True).Single()
             Answering(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(find, {EventArgs.Empty}),
-                      Function(form)
-                          If form.Text <> "열기" Then Return False
-                          AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                          Return Press(form, "Open")
-                      End Function,
-                      Function(form) Press(form, "Yes"))
+                      OpenFile(file), Function(form) Press(form, "Yes"))
 
             Dim tables As DataTable = CType(pc.Controls.Find("grd_atAttList", True).Single(), DevExpress.XtraGrid.GridControl).DataSource
             Assert.Equal({"별표 1", "수수료(제4조 관련)"}, {tables.Rows(0)("Val1"), tables.Rows(0)("Val2")})

@@ -44,6 +44,32 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' PC에서 불러오기 of a 시행령 taken under the second 법령구분 (시행) as 대통령령, 전부개정, gives a 대통령령 of the 법령,
+    ''' named as its plan and save question name it: "… 시행령 전부개정령안".
+    ''' </summary>
+    <Fact>
+    Public Sub APcLoadedEnforcementDecreeIsAPresidentialDecree()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "하천관리법 시행령.txt")
+        IO.File.WriteAllText(file, "하천관리법 시행령" & vbCrLf & "제1조(목적) 이 영은 하천관리법의 시행에 필요한 사항을 규정한다.")
+        Using dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            dialog.Show()
+            Dim click = Sub(name As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog.Controls.Find(name, True).Single(), {EventArgs.Empty})
+            Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
+            AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file))
+            group("RadioGroup1").SelectedIndex = 1
+            Dim kinds As DevExpress.XtraEditors.RadioGroup = group("RadioGroup2")
+            kinds.SelectedIndex = kinds.Properties.Items.Cast(Of DevExpress.XtraEditors.Controls.RadioGroupItem).ToList().FindIndex(Function(i) i.Description = "대통령령")
+            group("RadioGroup3").EditValue = LawRevType.ALLREVISION
+            click("BtnLwWrite")
+
+            Dim draft As LawViewMainLawData = dialog.workspaceDataList.LawViewMainLawDataList
+            Assert.Equal(LawTopType.Law, draft.LawTopType)
+            Assert.Equal(LawType.PD, draft.LawType)
+            Assert.Equal("하천관리법 시행령 전부개정령안", UtilContents.getRevDocTitle(draft.LawName, draft.LawTopType, draft.LawType, draft.LawLawTypeEtcName, draft.LawRevType))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The revision kinds of the law search give the draft's revision type as GetLawRevType maps
     ''' them: AllRev, PartRev, CompleteRev, None. Its designer lists 일부개정, 전부개정, 폐지, (폐지) 제정, so
     ''' the first two come out crossed; the search item is disabled in the type dialog's designer.
