@@ -688,7 +688,8 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         public int FocusedRowHandle
         {
-            get { return Grid?.CurrentCell != null ? Grid.CurrentCell.RowIndex : Grid != null && Grid.Rows.Count > 0 && Grid.CurrentRow != null ? Grid.CurrentRow.Index : GridControl.InvalidRowHandle; }
+            // Rows loaded with no row made current: the first row has the focus, as the grid gives it on loading its data.
+            get { return Grid?.CurrentCell != null ? Grid.CurrentCell.RowIndex : Grid != null && Grid.CurrentRow != null ? Grid.CurrentRow.Index : Grid != null && Grid.Rows.Count > 0 ? 0 : GridControl.InvalidRowHandle; }
             set
             {
                 var row = RowAt(value);
