@@ -163,6 +163,20 @@ Public Class uDockBylOtherList
         Next
     End Sub
 
+    ''' <summary>The index of the page that holds the pane of a kind of work.</summary>
+    Public Function PageIndex(ByVal workDetType As LawWorkDetType) As Integer
+        Return pages.IndexOf(CType(LayoutGroupItem(workDetType).LawWorkControl.Parent.Parent, TableLayoutPanel))
+    End Function
+
+    ''' <summary>Gives the pane of a kind of work the whole width of its page (True), or shares the page again (False); a page's panes stand in its columns in order.</summary>
+    Public Sub SetPaneAlone(ByVal workDetType As LawWorkDetType, ByVal alone As Boolean)
+        Dim box As Control = LayoutGroupItem(workDetType).LawWorkControl.Parent
+        Dim page As TableLayoutPanel = CType(box.Parent, TableLayoutPanel)
+        For column As Integer = 0 To page.Controls.Count - 1
+            page.ColumnStyles(column).Width = If(Not alone, 100.0F / page.ColumnCount, If(page.Controls(column) Is box, 100.0F, 0.0F))
+        Next
+    End Sub
+
     ''' <summary>Shows the document of the view type in the panes.</summary>
     Public Sub SetEditorGroupData(ByVal viewType As LawViewType, ByVal isNew As Boolean)
         SelectLawViewType = viewType

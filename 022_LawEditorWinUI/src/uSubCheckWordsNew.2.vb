@@ -355,7 +355,8 @@ Partial Public Class uSubCheckWordsNew
     End Sub
 
     Private Sub GridControl3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridControl3.MouseClick
-        ' A click picks a word as the arrow keys do.
+        ' A click picks a word as the arrow keys do, when the grid has one (before a 검토 it has none).
+        If GridView3.RowCount = 0 Then Return
         InsertSelectRow()
         SelectChangeWords()
     End Sub

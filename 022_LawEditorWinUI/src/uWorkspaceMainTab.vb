@@ -7,7 +7,7 @@ Imports LawEditor.Biz.Structure.View
 ''' The editor area of the main window: the work tabs along the top (each a set of editor panes,
 ''' from the tab settings), the view types (body, supplementary provisions, tables, forms) down the
 ''' left, the editor groups of the law and of the other law being amended, the list of the plan's
-''' documents, the article list, and the review panels that open below the editors.
+''' documents, the article list, and the review panels that open beside the 개정 editor.
 ''' </summary>
 Public Class uWorkspaceMainTab
     Inherits DevExpress.XtraEditors.XtraUserControl
@@ -43,7 +43,6 @@ Public Class uWorkspaceMainTab
     Public Property IsSingleExec As Boolean
 
     Private ReadOnly cboLawList As ComboBoxEdit
-    Private ReadOnly pnReview As Panel
     Private ReadOnly reviewPanels As New Dictionary(Of LawReviewType, Control)
     Private ReadOnly reviewShown As New Dictionary(Of LawReviewType, Boolean)
     Private ReadOnly popupReviews As New HashSet(Of LawReviewType)
@@ -72,19 +71,10 @@ Public Class uWorkspaceMainTab
         cboLawList.Dock = DockStyle.Top
         cboLawList.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor
 
-        pnReview = New Panel()
-        pnReview.Dock = DockStyle.Bottom
-        pnReview.Height = 260
-        pnReview.Visible = False
-        Dim reviewSplitter As New Splitter()
-        reviewSplitter.Dock = DockStyle.Bottom
-
         Dim pnEditors As New Panel()
         pnEditors.Dock = DockStyle.Fill
         pnEditors.Controls.Add(ULawMainRevision)
         pnEditors.Controls.Add(ULawMainTabeob)
-        pnEditors.Controls.Add(reviewSplitter)
-        pnEditors.Controls.Add(pnReview)
         pnEditors.Controls.Add(cboLawList)
 
         Me.Controls.Add(pnEditors)
@@ -351,8 +341,10 @@ Public Class uWorkspaceMainTab
     End Function
 
     ''' <summary>
-    ''' Shows (True) or closes (False) the review panel of a kind below the editors; index picks the
-    ''' panel's own tab where it has tabs.
+    ''' Shows (True) or closes (False) the review panel of a kind in the left panel of the 개정 pane, which then has
+    ''' its page to itself: the panel half the editor's width (창확대 two thirds), the editor beside it. The panes'
+    ''' text is taken into the law first, so that the panel checks it as it stands. index picks the panel's own
+    ''' tab where it has tabs.
     ''' </summary>
     Default Public Property Item(ByVal reviewType As LawReviewType, ByVal index As Integer) As Boolean
         Get
@@ -363,23 +355,30 @@ Public Class uWorkspaceMainTab
         Set(ByVal value As Boolean)
             reviewShown(reviewType) = value
             Dim panel As Control = ReviewPanel(reviewType)
-            If panel Is Nothing Then Return
+            Dim host As StLayoutGroupItem = LawEditorMain.LayoutGroupItem(LawWorkDetType.법편집)
+            If panel Is Nothing OrElse host Is Nothing Then Return
+            Dim pnLeft As PanelControl = host.LawWorkControl.pnLeft
             If value Then
-                pnReview.Controls.Clear()
-                pnReview.Controls.Add(panel)
+                SetEditorDataAllSave()
+                Dim page As Integer = LawEditorMain.PageIndex(LawWorkDetType.법편집)
+                If bTabeob Then LawEditorMain.ShowPage(page) Else HeaderTop.SelectIndex = page
+                LawEditorMain.SetPaneAlone(LawWorkDetType.법편집, True)
+                pnLeft.Controls.Clear()
+                pnLeft.Controls.Add(panel)
+                pnLeft.Width = CInt(LawEditorMain.Width / 2)
                 ' Shown before its tab is chosen: a tab control that is not shown yet raises no page change.
-                pnReview.Visible = True
                 If panel Is uCheckRevisedContents Then uCheckRevisedContents.tab_checkRevisedContents.SelectedTabPageIndex = index
                 If TypeOf panel Is uTabCheckEasyLawWords Then CType(panel, uTabCheckEasyLawWords).tab_checkReplaceWord.SelectedTabPageIndex = index
                 If TypeOf panel Is uSubCheckAndReplaceWords Then CType(panel, uSubCheckAndReplaceWords).XtraTabControl1.SelectedTabPageIndex = index
-            ElseIf pnReview.Controls.Contains(panel) Then
-                pnReview.Visible = False
-                pnReview.Controls.Clear()
+            ElseIf pnLeft.Controls.Contains(panel) Then
+                pnLeft.Controls.Clear()
+                pnLeft.Width = 0
+                LawEditorMain.SetPaneAlone(LawWorkDetType.법편집, False)
             End If
         End Set
     End Property
 
-    ''' <summary>Whether the review of the kind opens in a window of its own rather than below the editors.</summary>
+    ''' <summary>Whether the review of the kind opens in a window of its own rather than beside the 개정 editor.</summary>
     Public Property isDangunewOnPopup(ByVal reviewType As LawReviewType, ByVal index As Integer) As Boolean
         Get
             Return popupReviews.Contains(reviewType)

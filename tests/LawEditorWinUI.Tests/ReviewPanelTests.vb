@@ -47,18 +47,19 @@ Public Class ReviewPanelTests
         LawEditorProgramInfo.Abbr = ConfText("Abbreviation.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Sub
 
+    ''' <summary>The panel in the left panel of the 개정 pane, half the editor's width; the pane has its page to itself.</summary>
     Private Shared Function Shown(ByVal workspace As uWorkspaceMainTab) As Control
-        Dim review As Panel = CType(GetType(uWorkspaceMainTab).GetField("pnReview", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(workspace), Panel)
-        Assert.True(review.Visible)
-        Return review.Controls.Cast(Of Control).Single()
+        Dim pane As uLawEditorSub = workspace.LawEditorMain.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LawWorkControl
+        Assert.Equal(CInt(workspace.LawEditorMain.Width / 2), pane.pnLeft.Width)
+        Assert.Equal({0.0F, 100.0F}, CType(pane.Parent.Parent, TableLayoutPanel).ColumnStyles.Cast(Of ColumnStyle).Select(Function(c) c.Width))
+        Return pane.pnLeft.Controls.Cast(Of Control).Single()
     End Function
 
     ''' <summary>조문 검사, 입안·심사 기준 검색 and 조문 입법례 (MenuProcess: Asterisk with the tab) open the article check panel on that tab.</summary>
     <Fact>
     Public Sub ArticleCheckMenusOpenTheArticleCheckPanelOnTheirTab()
-        Using host As New HostMain(), workspace As New uWorkspaceMainTab()
-            host.workspaceEditorTab = workspace
-            host.Controls.Add(workspace)
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
             host.Show()
 
             workspace(LawReviewType.Asterisk, 2) = True
@@ -73,7 +74,7 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
-    ''' <summary>The article check panel's 닫기 goes back to the work tabs and closes the panel.</summary>
+    ''' <summary>The article check panel's 닫기 goes back to the work tabs and closes the panel: the 현행 pane stands again beside the 개정 pane.</summary>
     <Fact>
     Public Sub TheArticleCheckPanelsCloseButtonClosesIt()
         Using host As New HostMain()
@@ -81,8 +82,9 @@ Public Class ReviewPanelTests
             host.Show()
             workspace(LawReviewType.reviewCheckJomun, 2) = True
             Find(Of Button)(Shown(workspace), "btn_close").PerformClick()
-            Dim review As Panel = CType(GetType(uWorkspaceMainTab).GetField("pnReview", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(workspace), Panel)
-            Assert.False(review.Visible)
+            Dim pane As uLawEditorSub = workspace.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LawWorkControl
+            Assert.Equal(0, pane.pnLeft.Controls.Count + pane.pnLeft.Width)
+            Assert.Equal({50.0F, 50.0F}, CType(pane.Parent.Parent, TableLayoutPanel).ColumnStyles.Cast(Of ColumnStyle).Select(Function(c) c.Width))
             Assert.False(workspace(LawReviewType.reviewCheckJomun, 2))
         End Using
     End Sub
@@ -93,6 +95,7 @@ Public Class ReviewPanelTests
             New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "개정"}}}
         Dim workspace As New uWorkspaceMainTab()
         host.workspaceEditorTab = workspace
+        workspace.Dock = DockStyle.Fill
         host.Controls.Add(workspace)
         workspace.SetHeaderTop()
         workspace.LawEditorMain.LawViewMainLawData = If(host.workspaceDataList, New LawViewMainList()).LawViewMainLawDataList
@@ -200,6 +203,45 @@ Public Class ReviewPanelTests
         Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(tabs.sub_CheckWordsNew, "gc_findWordList").DataSource, DataTable)
         Assert.Equal({"기타는", "당해"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("col_matchWord").ToString.Trim).OrderBy(Function(s) s))
         Assert.Equal("해당", found.Select("col_matchWord = '당해'").Single()("col_repFixWord"))
+    End Sub
+
+    ''' <summary>알기 쉬운 법령 용어 검사, its panel shown again after an edit of the 개정 pane, checks the text as it stands.</summary>
+    <Fact>
+    Public Sub EasyTermCheckReadsTheDraftAsItStandsWhenItsPanelIsShownAgain()
+        LoadTermList()
+        Using host As New HostMain()
+            LawViewMainDataFileSave.Open(ConfPath("sample.law3"), host.workspaceDataList)
+            ' Started: the panel's first Load saves the panes as well.
+            host.IsCompleteLoading = True
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            workspace.SetEditorDataAllReflesh(False)
+            host.Show()
+            Dim draftPane As LEHwpEdit = workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            draftPane.UtilHwp.Clear()
+            draftPane.UtilHwp.InsertText("도로법" & vbCrLf & "제1조(목적) 이 법은 도로에 관하여 규정한다. 기타는 조례로 정한다.")
+            Dim found = Function() As IEnumerable(Of String)
+                            workspace(LawReviewType.CHECK_EASY_STD, 1) = True
+                            Dim words As uSubCheckWordsRep = CType(Shown(workspace), uTabCheckEasyLawWords).sub_CheckWordsNew
+                            GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Find(Of Control)(words, "btnCheck"), {EventArgs.Empty})
+                            workspace(LawReviewType.CHECK_EASY_STD, 1) = False
+                            Return CType(Find(Of DevExpress.XtraGrid.GridControl)(words, "gc_findWordList").DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("col_matchWord").ToString.Trim).OrderBy(Function(w) w).ToList()
+                        End Function
+            Assert.Equal({"기타는"}, found())
+
+            draftPane.UtilHwp.InsertText(" 당해 도로도 같다.")
+            Assert.Equal({"기타는", "당해"}, found())
+        End Using
+    End Sub
+
+    ''' <summary>A click on 용어검토's word grid before any 검토, while it has no word, does nothing.</summary>
+    <Fact>
+    Public Sub TermReviewClickOnTheEmptyWordGridDoesNothing()
+        Using hwp As New LEHwpEdit, host As New Form, panel As New uSubCheckWordsNew(hwp)
+            host.Controls.Add(panel)
+            host.Show()
+            GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Find(Of Control)(panel, "GridControl3"), {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.Null(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource)
+        End Using
     End Sub
 
     ''' <summary>Each 법안정보 item (MenuProcess: 0 법령정보, 1 사용자, 2 제출(공포)자, 3 개정문 설정) and the login (-1) open their own tab.</summary>
