@@ -126,9 +126,11 @@ namespace DevExpress.XtraBars
     {
         public LinkPersistInfo(BarItem item) : this(item, false) { }
         public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
-        public LinkPersistInfo(BarLinkUserDefines userDefine, bool userFlag, BarItem item, bool beginGroup) : this(item, beginGroup) { }
+        /// <summary>A link that the designer gives its own visibility (False: the link is not shown).</summary>
+        public LinkPersistInfo(BarLinkUserDefines userDefine, bool visible, BarItem item, bool beginGroup) : this(item, beginGroup) { Visible = visible; }
         public BarItem Item { get; }
         public bool BeginGroup { get; }
+        public bool Visible { get; } = true;
     }
 
     /// <summary>Adds a link for each item of the infos to the links.</summary>
@@ -140,7 +142,7 @@ namespace DevExpress.XtraBars
         public void AddRange(LinkPersistInfo[] infos)
         {
             base.AddRange(infos);
-            foreach (var info in infos) if (info.Item != null) links.Add(info.Item, info.BeginGroup);
+            foreach (var info in infos) if (info.Item != null) links.Add(info.Item, info.BeginGroup).Visible = info.Visible;
         }
     }
 

@@ -215,7 +215,6 @@ Public Class ReviewPanelTests
             host.IsCompleteLoading = True
             Dim workspace As uWorkspaceMainTab = EditorArea(host)
             workspace.SetEditorDataAllReflesh(False)
-            host.Show()
             Dim draftPane As LEHwpEdit = workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
             draftPane.UtilHwp.Clear()
             draftPane.UtilHwp.InsertText("도로법" & vbCrLf & "제1조(목적) 이 법은 도로에 관하여 규정한다. 기타는 조례로 정한다.")
