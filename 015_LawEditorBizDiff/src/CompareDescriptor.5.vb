@@ -28,12 +28,7 @@ Partial Public Class CompareDescriptor
             Dim out As String = ""
             Dim out_after As String = ""
 
-            ' NONE still runs the omission step and registers the parts. An unchanged article can
-            ' therefore come out holding only the two markers.
-            If diffArea = LawRevPartArea.NONE Then
-                GoTo goto_out
-            End If
-
+            ' NONE is ALL (018 LawRevPartArea): a part given anew shows whole on each side.
             If diffArea = LawRevPartArea.ALL Or diffArea = LawRevPartArea.VIEW_HD Then
                 Dim ret2 As Boolean = False
                 Dim ret As Boolean = True

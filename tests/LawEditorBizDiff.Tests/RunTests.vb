@@ -289,10 +289,14 @@ Public Class RunTests
         Assert.Equal({"제1조를 다음과 같이 한다."}, Sentences(core))
         ' The article's new text follows its sentence in the 개정문.
         Assert.Matches("제1조를 다음과 같이 한다\.\n제1조\(목적\)\n\s*이 법은 국도에 관하여 규정한다\.", Written(core))
+        ' Its 대비표 row holds the whole article on each side: the current text and the new one.
+        Assert.Equal({Under("제1조(목적)") & Under(" 이 법은 도로에 관하여 규정한다.") & " | " & Under("제1조(목적)") & Under(" 이 법은 국도에 관하여 규정한다.")}, Rows(core))
         ' On a 항 it is "<전문개정>" at the end of its line.
         Dim paragraph As String() = Marked(current, 3, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.ALL))
         Assert.EndsWith("<전문개정>", paragraph(3))
-        Assert.Equal({"제2조제2항을 다음과 같이 한다."}, Sentences(Compare(current, paragraph)))
+        core = Compare(current, paragraph)
+        Assert.Equal({"제2조제2항을 다음과 같이 한다."}, Sentences(core))
+        Assert.Equal({"제2조(관리) " & Under("②시장은 도로를 점검한다.") & " | 제2조(관리) " & Under("②시장은 도로를 점검한다.")}, Rows(core))
     End Sub
 
     <Fact>
