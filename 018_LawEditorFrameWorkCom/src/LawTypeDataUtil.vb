@@ -76,6 +76,7 @@ Public Class LawTypeDataUtil
         LawTypeDataList.Add(New LawTypeDataBase(LawTopType.AL, "", "행정규칙", ""))
         LawTypeDataList.Add(New LawTypeDataBase(LawTopType.ADR, "", "자치법규", ""))
         LawTypeDataList.Add(New LawTypeDataBase(LawTopType.ETC, "", "기타", ""))
+        LawTypeDataList.Add(New LawTypeDataBase(LawTopType.Enforcement, "", "시행", ""))
 
         'Plan ContentsPlanType 하위
         LawTypeDataList.Add(New LawTypeDataBase(LawType.CSD, "500901", "헌법", ""))
