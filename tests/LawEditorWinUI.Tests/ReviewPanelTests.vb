@@ -211,7 +211,7 @@ Public Class ReviewPanelTests
         LoadTermList()
         Using host As New HostMain()
             LawViewMainDataFileSave.Open(ConfPath("sample.law3"), host.workspaceDataList)
-            ' Started: the panel's first Load saves the panes as well.
+            ' Started, the host unshown: each show of the panel saves the panes into the law.
             host.IsCompleteLoading = True
             Dim workspace As uWorkspaceMainTab = EditorArea(host)
             workspace.SetEditorDataAllReflesh(False)
