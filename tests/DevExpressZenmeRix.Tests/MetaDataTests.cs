@@ -169,6 +169,18 @@ namespace DevExpressZenmeRix.Tests {
 		}
 
 		[Fact]
+		public void AReferencedLibraryBesideTheAssemblyIsFoundInItsFolder() {
+			// 007's own library references ZenmeRixPlatform, which lies beside it (in the build's folder, not
+			// in the runner's shadow copy) and in no runtime folder.
+			string library = new Uri(typeof(ScopeManager).Assembly.CodeBase).LocalPath;
+			IMetaDataScope scope = ScopeManager.FromFile(library, ScopeOptions.LoadAssemblyReferences);
+			IAssemblyReferenceInfo platform = scope.Module.AssemblyReferences.Single(r => r.Name == "ZenmeRixPlatform");
+			Assert.NotNull(platform.Resolve().GetType("DevExpress.ZenmeRix.Common.Tuple`2"));
+			string beside = Path.Combine(Path.GetDirectoryName(library), "ZenmeRixPlatform.dll");
+			Assert.Contains(ScopeManager.All, s => s.Location == beside);
+		}
+
+		[Fact]
 		public void BadInputIsRefused() {
 			Assert.Throws<FileNotFoundException>(() => ScopeManager.FromFile(Path.Combine(Path.GetTempPath(), "no-such-assembly.dll")));
 			Exception unresolved = Record.Exception(() => ScopeManager.FromName("NoSuchAssembly, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null"));

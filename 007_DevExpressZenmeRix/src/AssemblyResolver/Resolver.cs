@@ -3,11 +3,14 @@ using System.Collections.Generic;
 using System.IO;
 using System.Reflection;
 using System.Runtime.InteropServices;
+using DevExpress.ZenmeRix.MetaData;
 
 namespace DevExpress.ZenmeRix.AssemblyResolver {
 	/// <summary>
 	/// Finds the file of an assembly by name: in the runtime's directory and its Facades folder,
-	/// then in the global assembly cache beside it (gac/Name/Version_Culture_Token/Name.dll).
+	/// then in the global assembly cache beside it (gac/Name/Version_Culture_Token/Name.dll), then
+	/// in the folders of the assemblies being read (the scopes ScopeManager holds), where the
+	/// libraries they reference lie beside them.
 	/// </summary>
 	public sealed class Resolver {
 		public static readonly Resolver Instance = new Resolver();
@@ -44,12 +47,24 @@ namespace DevExpress.ZenmeRix.AssemblyResolver {
 					yield return path;
 			}
 			string gacDir = Path.Combine(Path.Combine(Path.GetDirectoryName(runtimeDir.TrimEnd(Path.DirectorySeparatorChar)), "gac"), name);
-			if (!Directory.Exists(gacDir))
-				yield break;
-			foreach (string versionDir in Directory.GetDirectories(gacDir)) {
-				string path = Path.Combine(versionDir, name + ".dll");
-				if (File.Exists(path))
-					yield return path;
+			if (Directory.Exists(gacDir)) {
+				foreach (string versionDir in Directory.GetDirectories(gacDir)) {
+					string path = Path.Combine(versionDir, name + ".dll");
+					if (File.Exists(path))
+						yield return path;
+				}
+			}
+			List<string> readDirs = new List<string>();
+			foreach (IMetaDataScope scope in ScopeManager.All) {
+				string dir = string.IsNullOrEmpty(scope.Location) ? null : Path.GetDirectoryName(Path.GetFullPath(scope.Location));
+				if (dir == null || readDirs.Contains(dir))
+					continue;
+				readDirs.Add(dir);
+				foreach (string extension in new string[] { ".dll", ".exe" }) {
+					string path = Path.Combine(dir, name + extension);
+					if (File.Exists(path))
+						yield return path;
+				}
 			}
 		}
 	}
