@@ -290,7 +290,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			return (DefaultDestination)importer.Destination;
 		}
 		static int TwipsToDocuments(int twips) {
-			return twips * Units.DocumentsPerInch / 1440;
+			return (int)Math.Round(twips * (double)Units.DocumentsPerInch / 1440);
 		}
 		static void Reset(CharacterFormattingInfo info) {
 			info.CopyFrom(new CharacterFormattingInfo());

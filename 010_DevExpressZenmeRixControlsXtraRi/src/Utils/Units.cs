@@ -8,7 +8,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Utils {
 	public static class Units {
 		public const int DocumentsPerInch = 300;
 		public static int DocumentsToTwips(int value) {
-			return value * 1440 / DocumentsPerInch;
+			return (int)System.Math.Round(value * 1440.0 / DocumentsPerInch);
 		}
 		public static int PixelsToDocuments(int value, float dpi) {
 			return (int)System.Math.Round(value * DocumentsPerInch / dpi);
