@@ -5,7 +5,7 @@ Imports LawEditor.Biz.Structure.View
 
 ''' <summary>
 ''' 조문이력: the amendment history (연혁) of the article at the caret of the 공포 pane, the law's history rows whose
-''' 공포일자 the article's 〈개정 …〉/〈신설 …〉 notes carry (the 제정 row for an article not [본조신설]), with the 공포 just
+''' 공포일자 or 시행일자 the article's 〈개정 …〉/〈신설 …〉 notes carry (the 제정 row for an article not [본조신설]), with the 공포 just
 ''' analysed first, as frmPromulgationInfo's 연혁정보 lists it. Without an article at the caret, the law's whole history,
 ''' its rows edited in place in the law's data (연혁 입력).
 ''' </summary>
@@ -36,7 +36,9 @@ Public Class frmHistoryInfoPop
                 End If
                 Dim article As String = HwpPositionController.getIndexContents(LawEditorMainTab.GetSelectedHwpControl(), New List(Of String) From {indexDescList(jo)})
                 For Each row As DataRow In history.Select()
-                    If Not article.Contains(CStr(row("Val4"))) AndAlso (CStr(row("Val6")) <> "제정" OrElse article.Contains("본조신설")) Then row.Delete()
+                    ' 업데이트's notes carry the 시행일 (LawPGUtilComWork.appendRevHistoryToIndex), the law's own the 공포일.
+                    Dim efDate As String = row("Val5").ToString()
+                    If Not article.Contains(CStr(row("Val4"))) AndAlso (efDate = "" OrElse Not article.Contains(efDate)) AndAlso (CStr(row("Val6")) <> "제정" OrElse article.Contains("본조신설")) Then row.Delete()
                 Next
                 history.AcceptChanges()
                 Me.Text = "조문이력 - " & indexDescList(jo)
