@@ -1485,7 +1485,7 @@ Public Enum LawViewDataListType
 	[LawPGJomun] = LawPGEFDate
 	[EFF_DATE_DLG] = LawPGEFDate
 	[개정된시행일리스트] = LawPGEFDate
-	[부칙별_기본정보_목록_및_시행일자_항목] = LawPGEFDate
+	[부칙별_기본정보_목록_및_시행일자_항목] = LawPGValidDate
 	[FORM_FOLDER] = LawPGEFDate
 	[LH05] = LawPGEFDate
 	[LawValidDate] = LawPGValidDate

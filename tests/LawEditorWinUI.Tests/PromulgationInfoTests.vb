@@ -2,9 +2,10 @@ Imports LawEditor.Biz.Structure.View
 Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
-''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded; 삭제 takes the
-''' links of the article at the caret out of the link list; 추가 offers the articles that cite the word; 분석 reads
-''' the gazette's 공포번호 and date, and its effective date from the 부칙; 결과저장 writes the law text with its contacts.
+''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded, and its 유효기간
+''' list the 부칙's validity rows with their 시행일; 삭제 takes the links of the article at the caret out of the link
+''' list; 추가 offers the articles that cite the word; 분석 reads the gazette's 공포번호 and date, and its effective date
+''' from the 부칙; 결과저장 writes the law text with its contacts.
 ''' </summary>
 Public Class PromulgationInfoTests
 
@@ -20,6 +21,28 @@ Public Class PromulgationInfoTests
             Assert.Equal(1, rows.Rows.Count)
             Assert.Equal("기본시행일", rows.Rows(0)("Val2"))
             Assert.Equal("도서관이용자보호법", rows.Rows(0)("Val3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditingShowsTheEffectiveDateAndTheValidityRowsAsTheAnalysisDid()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        list.LawViewMainLawDataList.LawName = "도서관이용자보호법" : list.LawViewMainLawDataList.LawANCDate = "2026. 11. 24."
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, "부칙", "제1조(시행일) 이 법은 공포 후 3개월이 경과한 날부터 시행한다.",
+                                                "제2조(유효기간) 제3조제1항 및 제2항의 개정규정은 2029년 12월 31일까지 효력을 가진다."))
+            Call New LawPGUtilComWork().ADParse(edit.UtilHwp.GetData(), "20261124", list, New List(Of String))
+        End Using
+        Using main As New ReviewPanelTests.HostMain()
+            ' 분석's dialog, then 수정's on the same lists.
+            For Each isNew As Boolean In {True, False}
+                Using info As New frmPGAnalyzeResultPop(main, list, isNew)
+                    info.Show()
+                    Dim grid As Func(Of Object, String, DataTable) = Function(panel, name) CType(CType(panel.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                    Assert.Equal("2027. 2. 24.", grid(info.uSubAncList, "grd_ancList").Rows(0)("Val4"))
+                    Assert.Equal({"2027. 2. 24.|제2항|2029. 12. 31."}, grid(info.uSubValidDate, "grd_validDate").Rows.Cast(Of DataRow).Select(Function(r) r("Val2") & "|" & r("Val3") & "|" & r("Val5")))
+                End Using
+            Next
         End Using
     End Sub
 
