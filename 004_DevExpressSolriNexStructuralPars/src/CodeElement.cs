@@ -170,7 +170,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public bool IsGeneric {
 			get { return _GenericModifier != null && _GenericModifier.TypeParameters.Count > 0; }
 		}
-		public bool IsAbstract { get { return _AccessSpecifiers.IsAbstract; } set { _AccessSpecifiers.IsAbstract = value; } }
+		/// <summary>
+		/// A member of an interface is abstract, as the metadata of a compiled interface marks it.
+		/// </summary>
+		public bool IsAbstract {
+			get { return _AccessSpecifiers.IsAbstract || Parent is Interface && !(this is TypeDeclaration); }
+			set { _AccessSpecifiers.IsAbstract = value; }
+		}
 		public bool IsConst { get { return _AccessSpecifiers.IsConst; } set { _AccessSpecifiers.IsConst = value; } }
 		public bool IsConstVolatile { get { return _AccessSpecifiers.IsConstVolatile; } set { _AccessSpecifiers.IsConstVolatile = value; } }
 		public bool IsExtern { get { return _AccessSpecifiers.IsExtern; } set { _AccessSpecifiers.IsExtern = value; } }

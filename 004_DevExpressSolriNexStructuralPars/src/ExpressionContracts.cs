@@ -61,6 +61,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 	}
 	public partial class TypeReferenceExpression : ITypeReferenceExpression {
+		/// <summary>
+		/// Resolved as a type reference (a base-list name gives its type).
+		/// </summary>
+		public override IElement Resolve(ISourceTreeResolver resolver) {
+			return resolver == null ? null : resolver.Resolve((ITypeReferenceExpression)this);
+		}
 		IExpressionCollection ITypeReferenceExpression.ArrayBounds {
 			get { return ArrayBounds; }
 		}

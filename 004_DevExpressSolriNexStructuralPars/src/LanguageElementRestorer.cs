@@ -34,7 +34,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static LanguageElement FindElement(LanguageElement root, TextRange nameRange, LanguageElementType elementType) {
 			if(root == null || nameRange.IsEmpty)
 				return null;
-			if(root.ElementType == elementType && root.FirstNameRange == nameRange)
+			if(IsOfKind(root, elementType) && root.FirstNameRange == nameRange)
 				return root;
 			LanguageElement found = FindElement(root.Nodes, nameRange, elementType);
 			return found ?? FindElement(root.DetailNodes, nameRange, elementType);
@@ -54,6 +54,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 							return found;
 					}
 			return !exactRange || root.Range == range ? root : null;
+		}
+		/// <summary>
+		/// A lite field (Field) is a Variable or an InitializedVariable of the full tree.
+		/// </summary>
+		static bool IsOfKind(LanguageElement node, LanguageElementType elementType) {
+			BaseVariable variable = node as BaseVariable;
+			return node.ElementType == elementType || elementType == LanguageElementType.Field && variable != null && variable.IsField;
 		}
 		static LanguageElement FindElement(NodeList nodes, TextRange nameRange, LanguageElementType elementType) {
 			if(nodes == null)

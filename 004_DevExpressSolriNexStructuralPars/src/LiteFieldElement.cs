@@ -137,7 +137,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			get { return null; }
 		}
 		public override LanguageElementType ElementType {
-			get { return LanguageElementType.Variable; }
+			get { return LanguageElementType.Field; }
 		}
 		public override int ImageIndex {
 			get { return 19; }

@@ -293,11 +293,23 @@ namespace DevExpress.SolriNex.StructuralParser {
 			IMemberElement firstMember = first as IMemberElement;
 			IMemberElement secondMember = second as IMemberElement;
 			if(firstMember != null && secondMember != null)
-				return first.ElementType == second.ElementType && firstMember.Signature == secondMember.Signature
+				return SameKind(first, second) && firstMember.Signature == secondMember.Signature
 					&& SameParent(first.ParentType, second.ParentType);
 			// Locals and parameters: the same name declared at the same place of the same member.
 			return first.Name == second.Name && first.FirstRange == second.FirstRange
 				&& SameParent(first.ParentMember, second.ParentMember);
+		}
+		/// <summary>
+		/// A field is a Field in the lite tree and a Variable or InitializedVariable in the full tree.
+		/// </summary>
+		static bool SameKind(IElement first, IElement second) {
+			return first.ElementType == second.ElementType || IsFieldKind(first) && IsFieldKind(second);
+		}
+		static bool IsFieldKind(IElement element) {
+			LanguageElementType kind = element.ElementType;
+			IBaseVariable variable = element as IBaseVariable;
+			return variable != null && variable.IsField
+				&& (kind == LanguageElementType.Field || kind == LanguageElementType.Variable || kind == LanguageElementType.InitializedVariable);
 		}
 		static bool SameParent(IElement first, IElement second) {
 			if(first == null || second == null)

@@ -1,4 +1,6 @@
 using System;
+using System.Runtime.Remoting.Messaging;
+using MethodCall = DevExpress.SolriNex.StructuralParser.MethodCall;
 using DevExpress.SolriNex.StructuralParser;
 using Xunit;
 using Host = DevExpressSolriNexStructuralPars.Tests.ParameterTests.Host;
@@ -92,6 +94,102 @@ namespace DevExpressSolriNexStructuralPars.Tests
             IElementCollection calls = ((IElement)add).FindAllReferences();
             Assert.Equal(2, calls.Count);
             Assert.All(calls, call => Assert.True(call.IsParentedBy(file)));
+        }
+
+        // An initialized field (public int cups = 2) used in its class and through a qualifier in another file; its
+        // declaration as the use resolves it (the lite field, restored to the full tree's node) finds them too.
+        [Fact]
+        public void AnInitializedFieldsUsesAreFound()
+        {
+            InitializedVariable cups = new InitializedVariable("int", "cups", new PrimitiveExpression("2"));
+            cups.Visibility = MemberVisibility.Public;
+            cups.NameRange = At(2, 13, "cups");
+            total.Parent.AddNode(cups);
+            add.AddNode(new Return(new ElementReferenceExpression("cups", At(9, 10, "cups"))));
+            SourceFile till = new SourceFile("Till.cs");
+            Method ring = Procedure("Ring", new Param("Cart", "basket"));
+            QualifiedElementReference use = new QualifiedElementReference(new ElementReferenceExpression("basket", At(3, 10, "basket")), "cups", At(3, 17, "cups"));
+            ring.AddNode(new Return(use));
+            till.AddNode(Type(new Class("Till"), ring));
+            InSolution(file, till);
+
+            IElementCollection references = ((IElement)cups).FindAllReferences();
+            Assert.Equal(2, references.Count);
+            Assert.Single(references, reference => reference.IsParentedBy(till));
+            Assert.Equal(2, new SourceTreeResolver().GetDeclaration(use).FindAllReferences().Count);
+        }
+
+        // Kettle : IHeater; heater.Heat(70), heater an IHeater, calls Kettle.Heat too. The interface's member is its
+        // implementation's base, matched by the parameter types a C# host and the project's core assembly give.
+        [Fact]
+        public void ACallThroughAnInterfaceIsAReferenceOfTheImplementingMethod()
+        {
+            ParserServices.RegisterLanguageService((ILanguageService)new CSharpHost().GetTransparentProxy());
+            ParserServices.RegisterSourceTreeResolver(new SourceTreeResolver());
+            try
+            {
+                SourceFile iheater = new SourceFile("IHeater.cs");
+                iheater.AddNode(Type(new Interface("IHeater"), Procedure("Heat", new Param("int", "degrees"))));
+                SourceFile kettle = new SourceFile("Kettle.cs");
+                Method heat = Procedure("Heat", new Param("int", "degrees"));
+                heat.Visibility = MemberVisibility.Public;
+                Class type = Type(new Class("Kettle"), heat);
+                type.PrimaryAncestorType = new TypeReferenceExpression("IHeater", At(1, 16, "IHeater"));
+                kettle.AddNode(type);
+                SourceFile cook = new SourceFile("Cook.cs");
+                MethodCall call = new MethodCall(new MethodReferenceExpression(new ElementReferenceExpression("heater", At(3, 5, "heater")), "Heat", At(3, 12, "Heat")));
+                call.NameRange = At(3, 12, "Heat");
+                call.AddArgument(new PrimitiveExpression("70"));
+                Method make = Procedure("Make", new Param("IHeater", "heater"));
+                make.AddNode(call);
+                cook.AddNode(Type(new Class("Cook"), make));
+                InSolution(iheater, kettle, cook).SourceModel.CoreAssembly.AssemblyModel.LoadIfNeeded();
+
+                Assert.Same(call, Assert.Single(((IElement)heat).FindAllReferences()));
+            }
+            finally
+            {
+                ParserServices.UnregisterSourceTreeResolver();
+            }
+        }
+
+        static Method Procedure(string name, Param parameter)
+        {
+            Method method = new Method("void", name);
+            method.MethodType = MethodTypeEnum.Procedure;
+            method.AddParameter(parameter);
+            return method;
+        }
+
+        static T Type<T>(T type, Method method) where T : TypeDeclaration
+        {
+            type.AddNode(method);
+            return type;
+        }
+
+        static ProjectElement InSolution(params SourceFile[] files)
+        {
+            ProjectElement project = new ProjectElement("Kitchen");
+            foreach (SourceFile file in files)
+                project.AddSourceFile(file);
+            new SolutionElement().AddNode(project);
+            return project;
+        }
+
+        // The language service of a C# host: its language, managed types (no native pointers) and int as System.Int32.
+        class CSharpHost : Host
+        {
+            public CSharpHost() : base(typeof(ILanguageService)) { }
+
+            public override IMessage Invoke(IMessage message)
+            {
+                IMethodCallMessage call = (IMethodCallMessage)message;
+                object value = call.MethodName == "GetLanguageID" ? "CSharp"
+                    : call.MethodName == "SupportsImplicitPointers" ? (object)true
+                    : call.MethodName == "GetFullTypeName" ? ((string)call.Args[0] == "int" ? "System.Int32" : call.Args[0])
+                    : null;
+                return value == null ? base.Invoke(message) : new ReturnMessage(value, null, 0, call.LogicalCallContext, call);
+            }
         }
 
         // A call through an interface matches the implementing method by parameter types, that the project's core

@@ -9,8 +9,8 @@ namespace DevExpressSolriNexStructuralPars.Tests
     // LighterElementSerializer.
     public class SerializationTests
     {
-        // class Invoice { public T Total<T>(decimal rate) {} bool Archived = false; } (a field the lighter
-        // serializer takes as one: the lite initialized field is a Field, a plain one a Variable)
+        // class Invoice { public T Total<T>(decimal rate) {} bool Archived; } (a plain field: its lite form is a
+        // Field, the kind the lighter serializer writes with its type and visibility)
         static IElement LiteInvoice()
         {
             Method total = new Method("int", "Total");
@@ -19,7 +19,7 @@ namespace DevExpressSolriNexStructuralPars.Tests
             total.AddParameter(new Param("decimal", "rate"));
             total.GenericModifier = new GenericModifier();
             total.GenericModifier.AddTypeParameter(new TypeParameter("T"));
-            InitializedVariable archived = new InitializedVariable("bool", "Archived", new PrimitiveExpression("false"));
+            Variable archived = new Variable("bool", "Archived");
             archived.Visibility = MemberVisibility.Private;
             Class invoice = new Class("Invoice");
             invoice.AddNode(total);
