@@ -1168,6 +1168,7 @@ Public Class CommandDescriptor
         Dim result_Sbr As System.Text.StringBuilder = Nothing
         result_Sbr = New System.Text.StringBuilder
         Dim rev_text As String = ""
+        dropUnpairedMarks(before_text, after_text)
 
         rev_text = ChrW(&H201C) & RevisionResouce.REV_MARKTAG_PAIR(4, 0) & UtilString.TrimAll(before_text) & RevisionResouce.REV_MARKTAG_PAIR(4, 1) & ChrW(&H201D)
         result_Sbr.Append(rev_text)
@@ -1188,6 +1189,25 @@ Public Class CommandDescriptor
 
         Return result_Sbr
     End Function
+
+    ''' <summary>
+    ''' A bracket or quote mark at the start or the end of both changed pieces whose pair stands
+    ''' outside them is left out of their quotation: “책무”, not “책무)”, for "(운영자의 책무)".
+    ''' </summary>
+    Private Shared Sub dropUnpairedMarks(ByRef before_text As String, ByRef after_text As String)
+        For indx As Integer = 0 To SymbolDefined.BRACE_PAIR_SINGLE_OPEN.Length - 1
+            Dim open As String = SymbolDefined.BRACE_PAIR_SINGLE_OPEN(indx), close As String = SymbolDefined.BRACE_PAIR_SINGLE_CLOSE(indx)
+            Dim before As String = before_text.Trim, after As String = after_text.Trim
+            Dim surplus = Function(text As String, mark As String, other As String) text.Length > 1 AndAlso text.Split(mark).Length > text.Split(other).Length
+            If before.StartsWith(open) AndAlso after.StartsWith(open) AndAlso surplus(before, open, close) AndAlso surplus(after, open, close) Then
+                before_text = before.Substring(open.Length)
+                after_text = after.Substring(open.Length)
+            ElseIf before.EndsWith(close) AndAlso after.EndsWith(close) AndAlso surplus(before, close, open) AndAlso surplus(after, close, open) Then
+                before_text = before.Substring(0, before.Length - close.Length)
+                after_text = after.Substring(0, after.Length - close.Length)
+            End If
+        Next
+    End Sub
 
     ''' <summary>
     ''' Closes the previous sentence first, then writes "&lt;index description&gt;의 ". A

@@ -14,6 +14,7 @@ Public Class SentencesController
     Private m_revv_law_list As List(Of LawPart)
     Private m_view_type As LawViewType
     Private m_is_doc_diff As Boolean
+    Private m_word_diffed As New HashSet(Of LawPart)
 
     Public Sub New(ByVal revCoreData As RevCoreData, ByVal currLawList As List(Of LawPart), ByVal revvLawList As List(Of LawPart), _
                    ByVal viewType As LawViewType, ByVal isDocDiff As Boolean)
@@ -176,6 +177,9 @@ Public Class SentencesController
     Private Sub diffWord(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
         If revvLawList Is Nothing Then Return
         For Each revLaw As LawPart In revvLawList
+            ' The list holds the 항 beside their articles too: a part met again is not compared twice
+            ' (its change, counted twice, was worded as a change made in several places: "각각").
+            If Not m_word_diffed.Add(revLaw) Then Continue For
             If isDeletedArticle(revLaw) Then
                 revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
                 revLaw.updateParentDiffStatus()
@@ -202,6 +206,9 @@ Public Class SentencesController
                 If headChanges.Count > 0 Then
                     Dim headArea As LawRevPartArea = LawRevPartArea.ALL
                     If revLaw.m_hdtl_split Then headArea = revLaw.m_frhd_data.m_hdtl_type
+                    ' The head of an article or of a 편, 장, 절 or 관 is its title ("제3조의 제목"); that
+                    ' of a 항 with 호 is its 각 호 외의 부분, the area LawPart.addDiff gives it.
+                    If revLaw.m_indx_type >= LawPartType.PY AndAlso revLaw.m_indx_type <= LawPartType.JO Then headArea = LawRevPartArea.TITLE_PART
                     revLaw.addDiff(LawRevPartType.CHGW_REVT, headArea, headChanges)
                 End If
                 ' Each tail is compared with its partner's tail of the same area, so a change is

@@ -71,6 +71,7 @@ Partial Public NotInheritable Class HwpPositionController
                 editHwp.UtilHwp.SelectText(first.Para, first.Offset - 1, first.Para, first.Offset)
                 editHwp.UtilHwp.Delete()
                 editHwp.UtilHwp.InsertEnter(True)
+                editHwp.UtilHwp.InsertText(siblingBlanks(part.List, first.Para + 1, LawPartType.HA))
             End If
             editHwp.UtilHwp.SetPos(part.List, part.ParentPara, 0)
             editHwp.UtilHwp.MoveParaEnd()
@@ -294,6 +295,21 @@ Partial Public NotInheritable Class HwpPositionController
         Return Math.Min(afterLast, lastPara + 1)
     End Function
 
+    ''' <summary>The blanks that begin the nearest other paragraph of the level under the same parent.</summary>
+    Private Function siblingBlanks(ByVal list As Integer, ByVal para As Integer, ByVal level As LawPartType) As String
+        For Each direction As Integer In {1, -1}
+            Dim p As Integer = para + direction
+            While p >= 0 AndAlso p <= editHwp.UtilHwp.getLastPara()
+                Dim text As String = editHwp.UtilHwp.GetParaText(list, p)
+                Dim paraType As LawPartType = IndexParser.ITEM_LIST_TYPE(text)
+                If paraType = level Then Return text.Substring(0, text.Length - text.TrimStart().Length)
+                If isLevel(paraType) AndAlso paraType < level Then Exit While
+                p += direction
+            End While
+        Next
+        Return ""
+    End Function
+
     ''' <summary>The data of the part's paragraphs.</summary>
     Private Function getPartData(ByVal part As PartAtCaret) As String
         editHwp.UtilHwp.SelectBlock(part.Para, part.Offset, part.LastPara)
@@ -324,6 +340,10 @@ Partial Public NotInheritable Class HwpPositionController
             ' On the article's line the 항 keeps none of the blanks that began its own line.
             editHwp.UtilHwp.SelectText(para, pos, para, pos + pasted.Length - pasted.TrimStart().Length)
             editHwp.UtilHwp.Delete()
+        ElseIf pos = 0 AndAlso pasted.Length = pasted.TrimStart().Length Then
+            ' A 항 off its article's line begins with the blanks its siblings begin with ("  ② …").
+            editHwp.UtilHwp.SetPos(list, para, 0)
+            editHwp.UtilHwp.InsertText(siblingBlanks(list, para, part.Level))
         End If
         Dim oldSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, fromNo, fromSubNo)
         Dim newSymbol As String = IndexParser.getIndexStandardSymbol(part.Level, toNo, toSubNo)

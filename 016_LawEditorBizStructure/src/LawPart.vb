@@ -1093,7 +1093,7 @@ Public Class LawPart
                         rev_type = LawEditor.FrameWork.Com.LawRevPartType.NEW_REVT
                         rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL
                         If (Me.m_child_list IsNot Nothing AndAlso Me.m_child_list.Count > 0) Then
-                            rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NAME
+                            rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_NAME
                             Exit For
                         Else
                             Exit For
@@ -1416,7 +1416,7 @@ Public Class LawPart
                 If Me.m_indx_type = LawEditor.FrameWork.Com.LawPartType.HEAD_FORE_MATR_NUMB Then
                     rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MOVE_BEBS
                 Else
-                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.NAME
+                    rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_NAME
                 End If
 
             End If

@@ -1857,7 +1857,6 @@ Public Enum LawPartType
     [SubTitle2]
     [TB_ETC]
     [TEMP_TEXT]
-    [TITLE_ETC]
     [TIT_TITLE]
     [TYPE_IMG_TOU] = 221
     [TYPE_STR_DAI]
@@ -1947,6 +1946,8 @@ Public Enum LawPartType
     [IP_HANG_NBR] = HA
     [PARA_INDX_NUMB] = HA
     [항번] = HA
+    ' The 항 level in 015 ICommonIndexDescriptor: an article's one unnumbered 항 is a TITLE_ETC under PROVISO (= JO), and a part under it (a 호) is named "각 호 외의 부분".
+    [TITLE_ETC] = HA
     [HO_LINE] = HO
     [SUBPARA] = HO
     [TIT_SUBPARAGRAPH] = HO
@@ -2375,6 +2376,8 @@ Public Enum LawRevPartArea
     [LAWNAME] = NAME
     ' The title of an article, written "제3조의 제목" (016 ICommonIndexDescriptor): the area of a changed title.
     [TITLE_PART] = NAME
+    ' The text of a part before the parts under it (016 LawPart.addDiff): a 항's 각 호 외의 부분, as 018 UtilContents words SUBL_ELSE.
+    [CONT_NAME] = SUBL_ELSE
     ' The whole text of a part in the 대비표 (015 CompareDescriptor getPartRevision): its head and tails together.
     [REV_LAW_ALL] = ALL
     [ART_HANG_NUMBER] = ITEM_NO

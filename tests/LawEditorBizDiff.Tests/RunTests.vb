@@ -327,4 +327,22 @@ Public Class RunTests
         Assert.Contains(Rows(core), Function(r) r.StartsWith("제3조(위험) " & Under("위험이") & " 있으면 알린다. 다만, 경미한 경우는 제외한다. | 제3조(위험) " & Under("중대한 위험이")))
     End Sub
 
+    <Fact>
+    Public Sub AChangeInAParagraphBeforeItsItemsIsAChangeInThePartOutsideEachItem()
+        ' The text of a 항 before its 호 is its "각 호 외의 부분", not a title; a change made there once is not made "각각".
+        Dim current As String() = {"도로법", "제1조(점검) ① 시장은 다음 각 호를 점검한다.", "1. 포장", "2. 배수", "② 점검을 하려는 자는 다음 각 호를 지킨다.", "1. 안전", "2. 보고"}
+        Dim core As RevCoreData = Compare(current, current.Select(Function(l) l.Replace("하려는", "원하는")).ToArray())
+        Assert.Equal({"제1조제2항 각 호 외의 부분 중 " & Quote("<R>하려는</R>") & "을 " & Quote("<B>원하는</B>") & "으로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
+    Public Sub AChangedPieceIsQuotedWithoutTheBracketWhosePairStandsOutsideIt()
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(관리자의 책무) 관리자는 도로를 지킨다.", "제2조(점검) ① 시장은 도로를 점검한다.", "② 군수는 도로를 청소한다.", "제3조(관리자의 보험) 관리자는 보험에 가입한다."},
+            {"도로법", "제1조(관리자의 의무) 관리자는 도로를 지킨다.", "제2조(점검) ① 시장은 도로를 점검한다.", "② 군수는 도로를 청소한다.", "제3조(관리인의 보험) 관리자는 보험에 가입한다."})
+        ' "책무)" and "(관리자의" are cut from "(관리자의 책무)" and "(관리자의 보험)"; a bracket with its pair in the piece stays ("(보험가입)", above).
+        Assert.Equal({"제1조의 제목 중 " & Quote("<R>책무</R>") & "를 " & Quote("<B>의무</B>") & "로 한다.",
+                      "제3조의 제목 중 " & Quote("<R>관리자의</R>") & "를 " & Quote("<B>관리인의</B>") & "로 한다."}, Sentences(core))
+    End Sub
+
 End Class

@@ -80,6 +80,27 @@ Public Class PositionTests
     End Sub
 
     <Fact>
+    Public Sub AFirstParagraphMovedOffItsArticlesLineBeginsWithTheBlanksOfTheOthers()
+        Dim text As String() = {"제1조(관리) ① 국가가 관리한다.", "  ② 시장이 점검한다.", "  ③ 군수가 청소한다."}
+        Dim moved = Function(caretPara As Integer, caretPos As Integer, toNo As Integer, exchange As Boolean)
+                        Using hwp As New LEHwpEdit
+                            hwp.UtilHwp.InsertText(String.Join(vbCrLf, text))
+                            hwp.UtilHwp.SetPos(0, caretPara, caretPos)
+                            If exchange Then
+                                Call New HwpPositionController(hwp, Nothing).SetMoveExchange(LawPartType.HA, toNo, 0)
+                            Else
+                                Call New HwpPositionController(hwp, Nothing).setMove(LawPartType.HA, toNo, 0)
+                            End If
+                            Return hwp.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                        End Using
+                    End Function
+        Assert.Equal("  ② 국가가 관리한다.  <종전의 제1항에서 이동>", moved(0, 10, 2, False)(2))
+        Assert.Equal("  ② 국가가 관리한다.  <종전의 제1항에서 이동>", moved(0, 10, 2, True)(1))
+        ' The ① that a 항 moved to 1 puts off the article's line, the same way.
+        Assert.Equal("  ① 국가가 관리한다.", moved(2, 3, 1, False)(1))
+    End Sub
+
+    <Fact>
     Public Sub RevisionMarksAreTheOnesTheAnalyzerReadsBack()
         Using hwp As LEHwpEdit = ThreeArticles()
             Dim tool As New HwpPositionController(hwp, Nothing)
