@@ -316,11 +316,11 @@ Partial Public Class HwpRevisedCommand
                             ' The old word gets REV_MARKTAG_PAIR(4, …) tags and the new word gets
                             ' pair 5. The tags are how the later loop finds the words to colour.
                             ' They must survive until colouring and are stripped only afterwards.
-                            revComendAllString = revComendAllString & "“"
+                            revComendAllString = revComendAllString & ChrW(&H201C)
                             revComendAllString = revComendAllString & RevisionResouce.REV_MARKTAG_PAIR(4, 0)
                             revComendAllString = revComendAllString & LawEditor.FrameWork.Com.UtilString.TrimAll(oldRevWord)
                             revComendAllString = revComendAllString & RevisionResouce.REV_MARKTAG_PAIR(4, 1)
-                            revComendAllString = revComendAllString & "”"
+                            revComendAllString = revComendAllString & ChrW(&H201D)
                             revComendAllString = revComendAllString & LawEditor.FrameWork.Com.UtilString.getPostPosition(oldRevWord, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 0, False) & Global.Microsoft.VisualBasic.ChrW(32)
 
                             ' EachSelect is added only when three or more descriptions remain.
@@ -328,11 +328,11 @@ Partial Public Class HwpRevisedCommand
                                 revComendAllString = revComendAllString & RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.EachSelect & Global.Microsoft.VisualBasic.ChrW(32)
                             End If
 
-                            revComendAllString = revComendAllString & "“"
+                            revComendAllString = revComendAllString & ChrW(&H201C)
                             revComendAllString = revComendAllString & RevisionResouce.REV_MARKTAG_PAIR(5, 0)
                             revComendAllString = revComendAllString & newRevWord
                             revComendAllString = revComendAllString & RevisionResouce.REV_MARKTAG_PAIR(5, 1)
-                            revComendAllString = revComendAllString & "”"
+                            revComendAllString = revComendAllString & ChrW(&H201D)
                             revComendAllString = revComendAllString & LawEditor.FrameWork.Com.UtilString.getPostPosition(newRevWord, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 4, False) & Global.Microsoft.VisualBasic.ChrW(32)
 
                             revComendAllString = revComendAllString & RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.EndOf

@@ -1106,11 +1106,9 @@ Public Enum LawAnalyzerType
     [개정문]
     [구조분석]
     [문서작성]
-    [새로구문]
-    [일괄데이타기본정보취득]
+    [일괄데이타기본정보취득] = 32
     [일시만들기]
     [전체신구조문대비표생성]
-    [하선]
     [DIFF_COMPARE] = COMP_DOC1
     [DOCUMENT_CTRL] = COMP_DOC1
     [PRECEDENT] = COMP_DOC1
@@ -1122,6 +1120,8 @@ Public Enum LawAnalyzerType
     [MainList] = FileNew
     [FORWARD_REVI] = Revision
     [ALL_REVI] = RevisionAll
+    [하선] = Revision    ' 실행 and 전체실행, the runs whose 개정문 gets the 일괄변경 lines (ForwardManager)
+    [새로구문] = RevisionAll
     [OTHER_REVI] = RevisionTabeob
     [BATCH_REVI] = RevisionBatch
     [DEVIDE_PLAND] = DevidePlan
@@ -1439,8 +1439,7 @@ Public Enum LawViewDataListType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[AD] = LawPGEFDate
 	[ALL] = 14
-	[BUNDLE_CTXT]
-	[ChangeList]
+	[ChangeList] = 16
 	[CurLawAmendment]
 	[Dae]
 	[ListConstitutionResult]
@@ -1493,6 +1492,7 @@ Public Enum LawViewDataListType
 	[Head] = ErrorPopList
 	[UserBundleRevision] = BundleRevisionTermList
 	[RelRevWord] = BundleRevisionTermList    ' the terms 일괄변경 changes, which 타법개정 marks and replaces in the other law
+	[BUNDLE_CTXT] = BundleRevisionTermList    ' the terms 일괄변경 changes, whose 개정문 lines 실행 writes after the others (ForwardManager)
 End Enum
 
 

@@ -39,4 +39,29 @@ Public Class RunTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RunAfterABatchWordChangeReplacesTheAmendmentSentenceItWrote()
+        ' 일괄변경 leaves its words in the draft's term table; 실행 then writes their sentence after the others.
+        Dim law As String() = {"도로법", "제1조(목적) 이 법은 차도에 관하여 규정한다.", "제2조(정의) ""도로""란 차도를 말한다."}
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
+        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
+        data.LawRevType = LawRevType.PARTREVISION
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        data.LawViewLawDataList.AddRowItemBundleRevisionTermList("차도", "차로", "0", LawRevPartType.BundleRevision)
+        Dim run = Function()
+                      Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
+                      process.AzData.HwpCurHwpData = HwpDoc.Data(law)
+                      process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("차도", "차로")).ToArray())
+                      process.AnalyzerExec()
+                      Using edit As New LEHwpEdit
+                          edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+                          Return edit.UtilHwp.GetText().Replace(vbCrLf, vbLf).Split(ChrW(10)).Where(Function(l) l.Trim().Length > 0).ToList()
+                      End Using
+                  End Function
+        Dim first As List(Of String) = run()
+        Assert.Contains(first, Function(l) l.EndsWith(" 중 " & ChrW(&H201C) & "차도" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "차로" & ChrW(&H201D) & "로 한다."))
+        ' A second 실행 puts its 개정문 in the place of the first: no second copy.
+        Assert.Equal(first, run())
+    End Sub
+
 End Class
