@@ -18,19 +18,22 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' The number and branch number of the article (of the paragraph for HA) at the caret, and
-    ''' the message that forbids a move there ("" when it may move).
+    ''' the message that forbids a move there ("" when it may move). HA, the menu's item below the
+    ''' article (captioned with the caret's level), becomes the caret's own level where that is a
+    ''' 호, 목 or lower, with that part's number.
     ''' </summary>
-    Public Function checkToMove(ByVal partType As LawPartType, ByRef curNo As Integer, ByRef curSubNo As Integer) As String
+    Public Function checkToMove(ByRef partType As LawPartType, ByRef curNo As Integer, ByRef curSubNo As Integer) As String
         Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
         If idx Is Nothing OrElse idx.HwpJoNo <= 0 Then Return "이동할 조문에 커서를 두고 실행하십시오."
-        curNo = If(partType = LawPartType.HA, Math.Max(idx.HwpHangNo, 1), idx.HwpJoNo)
-        curSubNo = If(partType = LawPartType.HA, 0, idx.HwpJoSubNo)
+        If partType = LawPartType.HA AndAlso idx.HwpIdxType > LawPartType.HA AndAlso isLevel(idx.HwpIdxType) Then partType = idx.HwpIdxType
+        curNo = If(partType = LawPartType.HA, Math.Max(idx.HwpHangNo, 1), If(partType > LawPartType.HA, idx.m_item_mno, idx.HwpJoNo))
+        curSubNo = If(partType = LawPartType.HA, 0, If(partType > LawPartType.HA, idx.m_item_sno, idx.HwpJoSubNo))
         Return orderMessage(idx, LawRevPartType.MOVE_REVT)
     End Function
 
     ''' <summary>
-    ''' Marks the part at the caret as moved here from 제fromNo조(의fromSubNo), or from paragraph
-    ''' fromNo of its article for HA; any other level names the article itself.
+    ''' Marks the part at the caret as moved here from 제fromNo조(의fromSubNo), or from number
+    ''' fromNo of its level below the article (제5항, 제5호, 가목); any other kind names the article itself.
     ''' </summary>
     Public Sub setMoveMark(ByVal partType As LawPartType, ByVal fromNo As Integer, ByVal fromSubNo As Integer)
         Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
@@ -38,8 +41,8 @@ Partial Public NotInheritable Class HwpPositionController
         Dim source As String
         If partType = LawPartType.JO Then
             source = IndexParser.getIndexStandardSymbol(LawPartType.JO, fromNo, fromSubNo)
-        ElseIf partType = LawPartType.HA Then
-            source = IndexParser.getIndexDesc(LawPartType.HA, fromNo, fromSubNo)
+        ElseIf partType > LawPartType.JO AndAlso isLevel(partType) Then
+            source = IndexParser.getIndexDesc(partType, fromNo, fromSubNo)
         Else
             source = IndexParser.getIndexStandardSymbol(LawPartType.JO, idx.HwpJoNo, idx.HwpJoSubNo)
         End If

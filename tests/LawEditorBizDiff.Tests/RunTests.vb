@@ -139,6 +139,25 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AMoveMarkOnAnItemNamesTheItemItCameFrom()
+        ' 이동표시 asks for the menu's item below the article (frmMain: LAW_INDEX_DD, the 항); with the caret on a 호 it is that 호.
+        Dim current As String() = {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", " 2. 지방도", " 3. 군도"}
+        Dim swapped As String() = {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", " 2. 군도", " 3. 지방도"}
+        Dim markFrom = Function(lines As String(), caretLine As Integer, fromNo As Integer)
+                           Return Marked(lines, caretLine, Sub(tools)
+                                                                Dim level As LawPartType = LawPartType.LAW_INDEX_DD
+                                                                Dim curNo, curSubNo As Integer
+                                                                Assert.Equal("", tools.checkToMove(level, curNo, curSubNo))
+                                                                Assert.Equal({LawPartType.HO, caretLine - 1}, {level, CType(curNo, LawPartType)})
+                                                                tools.setMoveMark(level, fromNo, 0)
+                                                            End Sub)
+                       End Function
+        Dim moved As String() = markFrom(markFrom(swapped, 3, 3), 4, 2)
+        Assert.Equal({" 2. 군도  <종전의 제3호에서 이동>", " 3. 지방도  <종전의 제2호에서 이동>"}, moved.Skip(3))
+        Assert.Equal({"제1조제2호를 같은 조 제3호(종전의 제2호)로 한다.", "제1조제3호를 같은 조 제2호(종전의 제3호)로 한다."}, Sentences(Compare(current, moved)))
+    End Sub
+
+    <Fact>
     Public Sub ChangesInTheMainTextAProvisoOrALatterSentenceAreNamedByThatPart()
         ' 본문, 단서 (after "다만,") and 후단 (after "이 경우") are compared apart, so a change in one
         ' is recorded in its own area and the sentence names that part.
