@@ -24,6 +24,7 @@ Partial Public Class uSubModifiedDocCheck
     Public Sub 띄어쓰기()
         Dim procStep As Integer = 1
         LoadingHelper.ProgressBarPerformStepAddFirst(10, loadingHeaderDesc & " 작성된 내용의 띄어쓰기를 검사하고 있습니다.")
+        Dim draft As LEHwpEdit = Nothing
 
         Try
 
@@ -39,6 +40,7 @@ Partial Public Class uSubModifiedDocCheck
                 End If
                 revCoreData.m_rev_type = Me.workspaceDataList.LawViewMainLawDataList.LawRevType
                 Dim procStep1 As Integer = 0
+                draft = parsedText(CType(Me.ParentForm, WinUI.frmMain).workspaceEditorTab.SelectLawViewType)
 
                 For i As Integer = 0 To revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList.Count - 1
 
@@ -111,8 +113,8 @@ Partial Public Class uSubModifiedDocCheck
                     Loop
 
                     ' txt is trimmed, so offsets found in it are added to this base to point into
-                    ' the untrimmed text, where the part starts in its paragraph.
-                    Dim baseInVal As Integer = partStart(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw) + UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
+                    ' the paragraph: its leading blanks, then the parts before this one on it.
+                    Dim baseInVal As Integer = lostBlanks(draft, revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw.m_pos_list, partLaw.m_pos_para) + partStart(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw) + UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
 
                     '1. 문장내에 2개 이상의 공백 확인
                     If txt.IndexOf("  ") > 0 And Not (partLaw.m_indx_type = LawPartType.NUMBER_MUN_LIST_OR_HANG And partLaw.m_item_mno = 1 And partLaw.m_item_sno = 0) Then
@@ -249,6 +251,8 @@ Partial Public Class uSubModifiedDocCheck
         Catch tae As ThreadAbortException
         Catch ex As Exception
             Throw ex
+        Finally
+            If draft IsNot Nothing Then draft.Dispose()
         End Try
     End Sub
 

@@ -1,6 +1,7 @@
 Imports LawEditor.Biz.Structure
 Imports LawEditor.Biz.Structure.View
 Imports LawEditor.FrameWork.Com
+Imports LawEditor.FrameWork.HwpControl
 
 Partial Public Class uSubModifiedDocCheck
 
@@ -41,6 +42,7 @@ Partial Public Class uSubModifiedDocCheck
     Private Sub checkReferences(ByVal parts As List(Of LawPart), ByVal revCoreData As RevCoreData, ByVal viewType As LawViewType, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
         Dim fromRate As Integer = CInt(100 * check_type_index / check_type_cnt)
         Dim toRate As Integer = CInt(100 * (check_type_index + 1) / check_type_cnt)
+        Dim text As LEHwpEdit = parsedText(viewType)
         Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
         Dim references As New List(Of IndexReferData)
         checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
@@ -54,13 +56,33 @@ Partial Public Class uSubModifiedDocCheck
             data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
-            data.stPos = paragraphOffset(parts, reference)
+            data.stPos = lostBlanks(text, parts, reference.list, reference.para) + paragraphOffset(parts, reference)
             data.length = reference.contents.Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
             If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
         Next
+        If text IsNot Nothing Then text.Dispose()
     End Sub
+
+    ''' <summary>The draft's text of a view that the check parsed, in an editor of its own, to read its paragraphs whole; Nothing where the view has none.</summary>
+    Private Function parsedText(ByVal viewType As LawViewType) As LEHwpEdit
+        Dim law As LawViewMainLawDataSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(viewType, Nothing).GetLawData("")
+        If law Is Nothing Then Return Nothing
+        Dim text As New LEHwpEdit
+        text.UtilHwp.SetData(law.LawViewHwpData(LawWorkDetType.orgData).HwpData, False)
+        Return text
+    End Function
+
+    ''' <summary>
+    ''' The blanks that lead a paragraph of such a text and that its parts on it have lost (the body's parse trims them
+    ''' off an indented 항 or 호): an offset in the paragraph counts them.
+    ''' </summary>
+    Private Shared Function lostBlanks(ByVal text As LEHwpEdit, ByVal parts As List(Of LawPart), ByVal list As Integer, ByVal para As Integer) As Integer
+        If text Is Nothing Then Return 0
+        Dim kept As String = String.Concat(parts.Where(Function(p) p.m_pos_list = list AndAlso p.m_pos_para = para).Select(Function(p) p.m_ctxt_cont))
+        Return Math.Max(0, UtilString.getBlank(text.UtilHwp.GetParaText(list, para), True).Length - UtilString.getBlank(kept, True).Length)
+    End Function
 
     ''' <summary>
     ''' The offset in its paragraph of a reference that the checker placed within the text of its part: the paragraph's

@@ -335,9 +335,26 @@ Public Class uWorkspaceMainTab
             Case Else
                 Return Nothing
         End Select
+        ' Never narrower than its designer lays it out: the left panel that shows it keeps to this.
+        panel.MinimumSize = New Size(LayoutWidth(panel), 0)
         panel.Dock = DockStyle.Fill
         reviewPanels(reviewType) = panel
         Return panel
+    End Function
+
+    ''' <summary>
+    ''' The width at which the designers of a control and of what it holds lay out their controls: its own, or more
+    ''' where a layout control in it (its items at the sizes its root group was designed at) needs more, with what lies
+    ''' around that layout.
+    ''' </summary>
+    Private Shared Function LayoutWidth(ByVal control As Control) As Integer
+        Dim width As Integer = control.Width
+        For Each child As Control In control.Controls
+            Dim layout As DevExpress.XtraLayout.LayoutControl = TryCast(child, DevExpress.XtraLayout.LayoutControl)
+            Dim childWidth As Integer = If(layout IsNot Nothing AndAlso layout.Root IsNot Nothing, Math.Max(layout.Width, layout.Root.Width), LayoutWidth(child))
+            width = Math.Max(width, childWidth + control.Width - child.Width)
+        Next
+        Return width
     End Function
 
     ''' <summary>
@@ -366,12 +383,14 @@ Public Class uWorkspaceMainTab
                 pnLeft.Controls.Clear()
                 pnLeft.Controls.Add(panel)
                 pnLeft.Width = CInt(LawEditorMain.Width / 2)
+                pnLeft.MinimumSize = New Size(panel.MinimumSize.Width + pnLeft.Width - pnLeft.ClientSize.Width, 0)
                 ' Shown before its tab is chosen: a tab control that is not shown yet raises no page change.
                 If panel Is uCheckRevisedContents Then uCheckRevisedContents.tab_checkRevisedContents.SelectedTabPageIndex = index
                 If TypeOf panel Is uTabCheckEasyLawWords Then CType(panel, uTabCheckEasyLawWords).tab_checkReplaceWord.SelectedTabPageIndex = index
                 If TypeOf panel Is uSubCheckAndReplaceWords Then CType(panel, uSubCheckAndReplaceWords).XtraTabControl1.SelectedTabPageIndex = index
             ElseIf pnLeft.Controls.Contains(panel) Then
                 pnLeft.Controls.Clear()
+                pnLeft.MinimumSize = Size.Empty
                 pnLeft.Width = 0
                 LawEditorMain.SetPaneAlone(LawWorkDetType.법편집, False)
             End If

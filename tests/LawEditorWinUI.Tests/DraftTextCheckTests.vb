@@ -28,6 +28,19 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>조문 검사's 띄어쓰기 and 인용조문 place what they find on an indented 항 in its paragraph, after the blanks that lead it.</summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesWhatItFindsOnAnIndentedParagraph()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 운영 계획에는 대여소별  정비 사항과 제9조의 자전거 수를 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text.Replace("  정비", " 정비").Replace("제9조", "제3조"), text)
+
+            Assert.Equal({"제3조제2항 16"}, Check(workspace, panel, "errorList_blank").Select(Function(r) r.errorIndexDesc & " " & r.stPos))
+            Dim reference = CType(GetType(uSubModifiedDocCheck).GetField("errorList_reference", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
+            Assert.Equal({"제3조제2항 25 3"}, reference.Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 조문 검사's 인용조문 (spacing off) reads the 개정 pane, as the run's other checks do: its citation of an article it
     ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error.

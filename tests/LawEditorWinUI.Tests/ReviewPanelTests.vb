@@ -47,10 +47,10 @@ Public Class ReviewPanelTests
         LawEditorProgramInfo.Abbr = ConfText("Abbreviation.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Sub
 
-    ''' <summary>The panel in the left panel of the 개정 pane, half the editor's width; the pane has its page to itself.</summary>
+    ''' <summary>The panel in the left panel of the 개정 pane, half the editor's width unless its layout needs more; the pane has its page to itself.</summary>
     Private Shared Function Shown(ByVal workspace As uWorkspaceMainTab) As Control
         Dim pane As uLawEditorSub = workspace.LawEditorMain.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LawWorkControl
-        Assert.Equal(CInt(workspace.LawEditorMain.Width / 2), pane.pnLeft.Width)
+        Assert.Equal(Math.Max(CInt(workspace.LawEditorMain.Width / 2), pane.pnLeft.MinimumSize.Width), pane.pnLeft.Width)
         Assert.Equal({0.0F, 100.0F}, CType(pane.Parent.Parent, TableLayoutPanel).ColumnStyles.Cast(Of ColumnStyle).Select(Function(c) c.Width))
         Return pane.pnLeft.Controls.Cast(Of Control).Single()
     End Function
@@ -71,6 +71,21 @@ Public Class ReviewPanelTests
             workspace(LawReviewType.Asterisk, 0) = True
             Assert.Same(panel, Shown(workspace))
             Assert.Equal(0, tabs.SelectedTabPageIndex)
+        End Using
+    End Sub
+
+    ''' <summary>A panel is never narrower than its designer lays it out: in an editor area half of which is narrower, 조문 검사's check boxes stand side by side and 더보기 whole.</summary>
+    <Fact>
+    Public Sub AReviewPanelIsAsWideAsItsDesignerLaysItOut()
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.reviewCheckJomun, 2) = True
+
+            Dim panel As Control = Shown(workspace)
+            Assert.True(Find(Of CheckBox)(panel, "cb_checkReferences").Left >= Find(Of CheckBox)(panel, "cb_checkBlank").Right)
+            Dim more As Control = Find(Of Control)(panel, "btn_more")
+            Assert.True(more.Right <= more.Parent.ClientSize.Width AndAlso more.Width >= TextRenderer.MeasureText(more.Text, more.Font).Width, more.Bounds.ToString())
         End Using
     End Sub
 
