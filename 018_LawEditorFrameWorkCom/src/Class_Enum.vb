@@ -1724,7 +1724,6 @@ Public Enum LawPartType
     [ADITEM_EUI_Han]
     [ITEM_LIST]
     [ITEM_LIST_PARA_NO]
-    [IndexPart]
     [IndexPrevNote]
     [IndexSe]
     [IndxAl3pha]
@@ -1992,6 +1991,8 @@ Public Enum LawPartType
     [TYPE_STR_BETUHYOU] = NAME_AT
     [tabel] = NAME_AT
     [BL] = NAME_AT
+    ' The heading part of a 별표's tree (015 ATDiffProcess.renewLaw), under which 016 TableCellUtils.getRowTitileContents takes a part's row.
+    [IndexPart] = NAME_AT
     [Addendum] = NAME_AD
     [附則] = NAME_AD
     [SUPL] = NAME_AD
@@ -2526,7 +2527,6 @@ Public Enum LawRevPartType
     [MARK]
     [MDFY_AFTR]
     [MDFY_BEFR]
-    [MOD]
     [MODIFIED_LEGI_TITLE]
     [MODIFIED_SOURCE]
     [MOD_ALL]
@@ -2538,7 +2538,6 @@ Public Enum LawRevPartType
     [MUN_TE_CHA]
     [MainLaw]
     [MainParts]
-    [Modified]
     [ModifySentence]
     [Moum]
     [MovementAJustText]
@@ -2748,6 +2747,10 @@ Public Enum LawRevPartType
     [CHANGE] = CHGW_REVT
     [BUCHIK] = CHGW_REVT
     [DAE] = PART_REVT
+    ' A 별표 amended in place (016 AttachedTableCreator's 일부개정), which 015 ATDiffProcess compares part by part.
+    [MOD] = PART_REVT
+    ' A part whose words changed, as 015 EmpCompareDescriptor counts it in the 신ㆍ구정원대비표 (the word-change diff).
+    [Modified] = CHGW_REVT
     ' A command line's moves, the parts that have both a source and a target index (RevCommandParser.getCommandType).
     [JANG] = MOVE_REVT
     [SECTION] = MVNW_REVT

@@ -84,7 +84,7 @@ Public Class AttachedTableTests
     ''' <summary>
     ''' The start draft in the main window with 별표 1 added as 법령안 작성 adds a 별표 loaded from the PC, on the 별표 view.
     ''' </summary>
-    Private Shared Function OpenDraftOnTheTableView(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
+    Private Shared Function OpenDraftOnTheTableView(ByVal main As ReviewPanelTests.HostMain, Optional ByVal table As String = Table1) As LawViewMainLawData
         ServerDraftTests.PutConfInPlace()
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
@@ -94,10 +94,12 @@ Public Class AttachedTableTests
         ' The 일부개정 of a named law, as PC에서 불러오기 makes it.
         law.LawName = "수수료법"
         law.LawRevType = LawRevType.PARTREVISION
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "DOC", LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02), Path.Combine(UtilFolder.GetDocFolder(), LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02), True)
+        For Each template As String In {LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02, LawEditor.FrameWork.Resource.RFiles.EMP_TBL_TOP, LawEditor.FrameWork.Resource.RFiles.EMP_TBL_BDY}
+            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "DOC", template), Path.Combine(UtilFolder.GetDocFolder(), template), True)
+        Next
         Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-            edit.UtilHwp.InsertText(Table1)
-            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            edit.UtilHwp.InsertText(table)
+            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd(table.Split(vbLf)(1).Trim(), "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
         End Using
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
         Return law
@@ -190,7 +192,7 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
-    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, puts the amended 별표 into its 개정문 after its sentence.</summary>
+    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, gives the changed 호 in its 개정문 and puts the amended 별표 after its sentence.</summary>
     <Fact>
     Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
         Using main As New ReviewPanelTests.HostMain()
@@ -200,8 +202,27 @@ Public Class AttachedTableTests
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
             Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
-            Assert.Contains("별표 1을 별지와 같이 한다.", amendment)
+            Assert.Contains("별표 1제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
             Assert.Contains("2. 변경 수수료: 700원", amendment)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 실행 on an edited 정원표 puts its 신ㆍ구정원대비표 into the 대비표: a row a changed line, with its title, its 현행 and its
+    ''' 개정 (the lines of a plain-text 별표 are parts that are no table, taken whole).
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnAStaffTableAddsItsComparisonTable()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, "[별표 1]" & vbCrLf & "공단 직원 정원표(제3조 관련)" & vbCrLf & "1. 임원: 4명" & vbCrLf & "2. 직원: 40명" & vbCrLf & "3. 합계: 44명")
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("40명", "45명")
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("44명", "49명")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim lines As String() = Pane(main, LawWorkDetType.CompareTable).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToArray()
+            Assert.Equal({"신ㆍ구정원대비표", "[별표 1] 공단 직원 정원표(제3조 관련)"}, lines.Take(2))
+            Assert.Equal({"2. 직원: 45명", "2. 직원: 40명", "2. 직원: 45명", "3. 합계: 49명", "3. 합계: 44명", "3. 합계: 49명"}, lines.SkipWhile(Function(l) l <> "2. 직원: 45명"))
         End Using
     End Sub
 
