@@ -2873,7 +2873,6 @@ Public Enum RevionPlanContextType
 	[HEAD_CONTENT]
 	[InstDeleted_Sub]
 	[LAST_CHANGE_REASON]
-	[MAIN_CONTENTS]
 	[MainLaw_Rev_Sub]
 	[Mainlaw_Reason]
 	[Mainlaw_RevDoc]
@@ -2900,7 +2899,6 @@ Public Enum RevionPlanContextType
 	[RC_JE_EI_MU_2]
 	[RC_JE_EI_REASON]
 	[Requested_Reason]
-	[RevisionReason]
 	[SIZE]
 	[SUB_REV]
 	[Subtitled_Reason]
@@ -2915,7 +2913,6 @@ Public Enum RevionPlanContextType
 	[개정요약부칙]
 	[개정요약부칙요약]
 	[개정요약서문]
-	[개정이유_정부제외]
 	[대조조문서식]
 	[목차]
 	[법안제목_부가부_개정명]
@@ -2940,9 +2937,7 @@ Public Enum RevionPlanContextType
 	[부칙]
 	[_부칙]
 	[_제개정문]
-	[개정이유_및_주요내용]
 	[제안이유]
-	[주요내용]
 	[본문]
 	[ALL_CONTEXT]
 	[RC_ALL]
@@ -2967,6 +2962,12 @@ Public Enum RevionPlanContextType
 	[ATTRACH_FILE] = 별표서식    ' the 별표 and 별지
 	[G_REGULATION_PART] = 입안부서정보    ' the 〈 의안 소관 부서명 block at its end
 	[개정문] = 법안제목_시행일자_개정명    ' the law text with its 부칙 and attachments, that the gazette (frmPG) and the notice (frmFW) put in place of *^개정문^*
+	' Names that getContentsLocation (HwpRevisedLawPlan) knows under its Case labels:
+	[RevisionReason] = 제안이유    ' 저장하기(센터) (WorkspaceLsiServerSave) uploads it as lawinfo.xml's 제안이유
+	[MAIN_CONTENTS] = BODY_SUMMARY    ' and this as its 주요내용
+	[개정이유_및_주요내용] = BODY_REASON_PG    ' the 관보게재문 (frmPG.updateField) puts it in place of *^주요내용^*
+	[주요내용] = BODY_SUMMARY    ' the 관보게재문, in place of *^이유내용^*; the notice (frmFW) too
+	[개정이유_정부제외] = 입법예고개정이유    ' the 관보게재문 of a 대통령령 without 주요내용: a 개정·제정·폐지이유, not a 제안이유
 End Enum
 
 

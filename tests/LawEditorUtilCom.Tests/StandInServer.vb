@@ -11,7 +11,7 @@ Friend NotInheritable Class StandInServer
     Implements IDisposable
 
     Private ReadOnly server As Process
-    Private ReadOnly store As String = Path.Combine(Path.GetTempPath(), "lawserver-" & Guid.NewGuid().ToString("N"))
+    Friend ReadOnly store As String = Path.Combine(Path.GetTempPath(), "lawserver-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
         ' The program's start makes its tmp folder before any download (022 Program.LawStartFolderInit).

@@ -37,6 +37,17 @@ Public Class CenterDraftTests
         Next
     End Sub
 
+    ''' <summary>저장하기(센터) stores the reason and the main contents typed in the plan in the lawinfo.xml it uploads.</summary>
+    <Fact>
+    Public Sub TheSaveStoresTheReasonAndMainContentsTypedInThePlan()
+        ServerDraftRunTests.TypeReasonAndMainContents(main.workspaceDataList.LawViewMainLawDataList, "이용자 정보를 덜 보관하려는 것임.", "가. 보관 기간을 5년으로 함.")
+        Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
+        Dim stored As New Xml.XmlDocument
+        stored.Load(Directory.GetFiles(server.store, "lawinfo.xml", SearchOption.AllDirectories).OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Last())
+        Assert.Equal("이용자 정보를 덜 보관하려는 것임.", stored.SelectSingleNode("/법령안편집기/법령안/제안이유").InnerText)
+        Assert.Equal("가. 보관 기간을 5년으로 함.", stored.SelectSingleNode("/법령안편집기/법령안/주요내용").InnerText)
+    End Sub
+
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
     <Fact>
     Public Sub TheWatcherEndsWhenStoppedAfterAChangeOfDraft()

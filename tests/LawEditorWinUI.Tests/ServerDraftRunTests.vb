@@ -50,6 +50,49 @@ Public Class ServerDraftRunTests
         main.MenuProcess(LawMenuEventType.DocCreateLaw)
     End Sub
 
+    ''' <summary>
+    ''' Types a reason under the plan's "1. 제안이유" and main contents under its "2. 주요내용", as the user types them
+    ''' on its 법령안 page.
+    ''' </summary>
+    Friend Shared Sub TypeReasonAndMainContents(ByVal law As LawViewMainLawData, ByVal reason As String, ByVal contents As String)
+        Dim plan As LawViewHwpData = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            For Each typed In {({"1. 제안이유", reason}), ({"2. 주요내용", contents})}
+                Assert.True(page.UtilHwp.findText(typed(0)))
+                page.UtilHwp.MoveParaEnd()
+                page.UtilHwp.InsertText(vbCrLf & typed(1))
+            Next
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+    End Sub
+
+    ''' <summary>관보게재문 puts the reason and the main contents typed in the plan in place of its template's *^이유내용^* and *^주요내용^*.</summary>
+    <Fact>
+    Public Sub TheGazetteShowsTheReasonAndMainContentsTypedInThePlan()
+        TypeReasonAndMainContents(main.workspaceDataList.LawViewMainLawDataList, "이용자 정보를 덜 보관하려는 것임.", "가. 보관 기간을 5년으로 함.")
+        main.MenuProcess(LawMenuEventType.DocCreatePg)
+        Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Matches("이용자 정보를 덜 보관하려는 것임\.\s+가\. 보관 기간을 5년으로 함\.", text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The 관보게재문 of 일괄처리 (frmPG.updateField) puts the plan's 제안이유및주요내용 (on a 법령안, the 주요내용 section
+    ''' from its heading) in place of *^주요내용^*, and its 주요내용 in place of *^이유내용^*.
+    ''' </summary>
+    <Fact>
+    Public Sub TheBatchGazetteShowsTheMainContentsTypedInThePlan()
+        TypeReasonAndMainContents(main.workspaceDataList.LawViewMainLawDataList, "이용자 정보를 덜 보관하려는 것임.", "가. 보관 기간을 5년으로 함.")
+        Dim core As New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList) With {.cptOfiNm = "문화체육관광부"}
+        Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
+            gazette.setMetaData(core, "", "2030.12.15.")
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Matches("가\. 보관 기간을 5년으로 함\.\s+2\. 주요내용\s+가\. 보관 기간을 5년으로 함\.", text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RunAllWritesTheSentenceOfRun()
         main.MenuProcess(LawMenuEventType.RevisionProProcessAll)
