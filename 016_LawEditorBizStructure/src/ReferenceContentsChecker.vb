@@ -1931,10 +1931,9 @@ cntRefer:
             Return ReferLawReturnType.HAS
         End If
         For Each pPart In pPartList
-            ' A no-symbol reference under the first item of a
-            ' HA (항) part without a printed symbol is looked up
-            ' among that item's children.
-            If indexTypeList(0) = LawPartType.NULL AndAlso pPart.m_indx_type = LawPartType.HA AndAlso pPart.m_item_mno = 1 AndAlso Not pPart.m_is_indx_symb_prn Then Return hasReferBodyIndex(pPart.m_child_list, indexDescList, indexTypeList)
+            ' A 호 (HO) whose article has no printed 항 is looked up among the children of its
+            ' first 항, which has no printed symbol.
+            If indexTypeList(0) = LawPartType.HO AndAlso pPart.m_indx_type = LawPartType.HA AndAlso pPart.m_item_mno = 1 AndAlso Not pPart.m_is_indx_symb_prn Then Return hasReferBodyIndex(pPart.m_child_list, indexDescList, indexTypeList)
 
             If pPart.m_indx_type = indexTypeList(0) Then
                 If IndexParser.getIndexDesc(pPart.m_indx_type, pPart.m_item_mno, pPart.m_item_sno).Equals(indexDescList(0)) Then

@@ -47,7 +47,10 @@ Partial Public Class uSubModifiedDocCheck
         Dim references As New List(Of IndexReferData)
         checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
-        checker.checkCurrntLawIndexError(revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, gv_atFmAttachList, ownReferences, Nothing, False)
+        ' One made within its article (제1호, 제2항) is looked up among that article's parts, the others in the whole body.
+        For Each own In ownReferences.GroupBy(Function(r) ownArticle(parts, r))
+            checker.checkCurrntLawIndexError(If(own.Key Is Nothing, revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, own.Key.m_child_list), gv_atFmAttachList, own.ToList(), Nothing, False)
+        Next
         For Each reference As IndexReferData In references
             Dim data As New ErrorCollectData
             data.chekProcessType = CheckProcessType.인용조문
@@ -64,6 +67,18 @@ Partial Public Class uSubModifiedDocCheck
         Next
         If text IsNot Nothing Then text.Dispose()
     End Sub
+
+    ''' <summary>The article of the part that makes a reference to an item below an article (제1호, 제2항) with no article of its own; Nothing for the others.</summary>
+    Private Shared Function ownArticle(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As LawPart
+        Dim items As New List(Of String), types As New List(Of LawPartType)
+        IndexParser.PARSE_ITEM_FROM_ROW(reference.refer_index, items, types)
+        If types.Count = 0 OrElse types(0) <= LawPartType.JO OrElse types(0) > LawPartType.SSMO Then Return Nothing
+        Dim part As LawPart = parts.FirstOrDefault(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para)
+        While part IsNot Nothing AndAlso part.m_indx_type <> LawPartType.JO
+            part = part.m_pppp_lawi
+        End While
+        Return If(part IsNot Nothing AndAlso part.m_child_list IsNot Nothing, part, Nothing)
+    End Function
 
     ''' <summary>The draft's text of a view that the check parsed, in an editor of its own, to read its paragraphs whole; Nothing where the view has none.</summary>
     Private Function parsedText(ByVal viewType As LawViewType) As LEHwpEdit

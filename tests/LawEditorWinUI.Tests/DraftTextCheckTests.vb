@@ -57,6 +57,22 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 finds the 호 of an article with no printed 항 (indented, as a text file gives them): 제2조제1호
+    ''' from another article, 제1호 from within 제2조; a 호 that the article doesn't hold is reported.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckFindsTheItemsOfAnArticleWithoutPrintedParagraphs()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(정의) 용어의 뜻은 다음과 같다." & vbCrLf & "  1. 대여소란 자전거를 빌려주는 곳을 말한다." & vbCrLf &
+                "  2. 시설이란 제1호의 대여소와 제4호의 보관소를 말한다." & vbCrLf & "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 제2조제1호의 대여소와 제2조제5호의 보관소는 제1항에 따라 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제2조제2호 제4호가 존재하지 않습니다.", "제3조제2항 제2조제5호가 존재하지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 on its first run already reads the draft as the 일부개정 it is: an article deleted by an
     ''' earlier amendment (제2조 삭제) is no error of its numbers.
     ''' </summary>
