@@ -41,8 +41,9 @@ Public Class RunTests
 
     <Fact>
     Public Sub RunAfterABatchWordChangeReplacesTheAmendmentSentenceItWrote()
-        ' 일괄변경 leaves its words in the draft's term table; 실행 then writes their sentence after the others.
-        Dim law As String() = {"도로법", "제1조(목적) 이 법은 차도에 관하여 규정한다.", "제2조(정의) ""도로""란 차도를 말한다."}
+        ' 일괄변경 leaves its words in the draft's term table; 실행 then writes their sentence after the others. In 제2조 the
+        ' term stands alone ("차도 및"), so that article's own sentence quotes it as the 일괄변경 sentence does.
+        Dim law As String() = {"도로법", "제1조(목적) 이 법은 차도에 관하여 규정한다.", "제2조(정의) ""도로""란 차도 및 보도를 말한다."}
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
         Dim data As LawViewMainLawData = list.LawViewMainLawDataList
         data.LawRevType = LawRevType.PARTREVISION
@@ -51,8 +52,13 @@ Public Class RunTests
         Dim run = Function()
                       Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
                       process.AzData.HwpCurHwpData = HwpDoc.Data(law)
-                      process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("차도", "차로")).ToArray())
+                      process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("차도", "차로").Replace("보도", "인도")).ToArray())
                       process.AnalyzerExec()
+                      ' The 신ㆍ구조문대비표 marks the term in each article it changed.
+                      Using table As New LEHwpEdit
+                          table.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.CompareTable).HwpData)
+                          Assert.Contains("제1조(목적) -- 차로에 ---------", table.UtilHwp.GetText())
+                      End Using
                       Using edit As New LEHwpEdit
                           edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
                           Return edit.UtilHwp.GetText().Replace(vbCrLf, vbLf).Split(ChrW(10)).Where(Function(l) l.Trim().Length > 0).ToList()
