@@ -2562,8 +2562,9 @@ Public Enum LawRevPartType
     [RENEW]
     [RENEWED]
     [REP]
-    [REPLACE]
-    [REVISION]
+    ' A 별표 given anew as a whole ("별지와 같이 한다", 015 ATDiffProcess's fixed command and whole-table diff), whose parts keep no revision.
+    [REPLACE] = FULL_REVT
+    [REVISION] = REP + 2
     [REVISION_AFTER]
     [REVISION_DOCKEY]
     [REVISION_MODIFY]
@@ -2617,7 +2618,7 @@ Public Enum LawRevPartType
     [TextCont]
     [Tranposition_New_Create]
     [Transfer_Rest]
-    ' A 별표 amended with no marker (단순개정) is written whole: "별표 1을 별지와 같이 한다."
+    ' The part written "을 다음과 같이 한다" (CommandDescriptor's setAllRevision), a 별표's by "별지와 같이".
     [Transfer_To] = PART_REVT
     [Undifined_INDEX] = Transfer_Rest + 2
     [WORD_CHANGE]
@@ -2708,7 +2709,9 @@ Public Enum LawRevPartType
     [no_change_s] = NON_REVT
     [一部改正] = CHGW_REVT
     [나4_PART_REV] = PART_REVT
-    [단순개정] = PART_REVT
+    ' The 별표 that 020 ForwardManager.ATFMCmdConAdd brings whole after the 개정문, as its sentence reads "별표 1을 별지와 같이 한다."
+    ' (015 ATDiffProcess's REPLACE, a 전문개정's whole-table diff); an amended one (MOD) gets its changes part by part, and no 별지.
+    [단순개정] = FULL_REVT
     [PARTITION_DELETION] = DEL_REVT
     [PARTITION_INSERTION] = NEW_REVT
     [PARTITION_PRESERVATION] = NON_REVT

@@ -192,19 +192,32 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
-    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, gives the changed 호 in its 개정문 and puts the amended 별표 after its sentence.</summary>
-    <Fact>
-    Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
+    ''' <summary>The 개정문 that 실행 on the 별표 view writes after the given commands on the ticked 별표 1 and an edit of its 2호.</summary>
+    Private Shared Function AmendmentAfter(ByVal ParamArray commands As LawMenuEventType()) As String
         Using main As New ReviewPanelTests.HostMain()
             OpenDraftOnTheTableView(main)
             Tick(main)
+            For Each command As LawMenuEventType In commands
+                main.MenuProcess(command)
+            Next
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
-
-            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
-            Assert.Contains("별표 1제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
-            Assert.Contains("2. 변경 수수료: 700원", amendment)
+            Return Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
         End Using
+    End Function
+
+    ''' <summary>실행 on the 별표 view, after an edit of the ticked 별표, gives the changed 호 in its 개정문, and no 별지: the 별표 comes whole only after "별지와 같이".</summary>
+    <Fact>
+    Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
+        Dim amendment As String = AmendmentAfter()
+        Assert.Contains("별표 1제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
+        Assert.DoesNotContain("변경 수수료", amendment)
+    End Sub
+
+    ''' <summary>실행 after 전문개정 of the ticked 별표 and an edit: "별표 1을 별지와 같이 한다." and the amended 별표 after it.</summary>
+    <Fact>
+    Public Sub RunAfterAWholeRevisionBringsTheTableAfterItsSentence()
+        Assert.Matches("별표 1을 별지와 같이 한다\.\s*\[별표 1\][\s\S]*2\. 변경 수수료: 700원", AmendmentAfter(LawMenuEventType.ATFMTotalRevision))
     End Sub
 
     ''' <summary>
