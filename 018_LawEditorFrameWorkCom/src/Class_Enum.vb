@@ -2199,16 +2199,18 @@ Public Enum LawRevPartArea
     [PART_AFTR]
     [PART_LINE]
     [PART_MAIN_PAST]
-    [PART_MAIN_POST]
-    [PART_NONE]
-    [PART_POST]
-    [PART_PRE]
-    [PART_PREV]
-    [PART_SUB]
-    [PART_SUBS]
+    ' The kinds of text that 016 LawPart.updateContents writes to a split part's head and first tail, as 021
+    ' LawBundleRevisionUtil words them (본문의 후단, 후단, 전단, 단서, 단서의 후단), as 015 ICommonIndexDescriptor's names below do.
+    [PART_MAIN_POST] = COND_REAR
+    [PART_NONE] = 151
+    [PART_POST] = MAIN_REAR
+    [PART_PRE] = CONT_HEAD
+    [PART_PREV] = 154
+    [PART_SUB] = PART_COND
+    [PART_SUBS] = 156
     [PART_SUBS_PAST]
-    [PART_SUB_POST]
-    [PART_TITLE]
+    [PART_SUB_POST] = PART_REAR
+    [PART_TITLE] = 159
     [PART_TITLE_SECTION]
     [PLUGGED]
     [PRE_JO]

@@ -70,4 +70,26 @@ Public Class RunTests
         Assert.Equal(first, run())
     End Sub
 
+    <Fact>
+    Public Sub ABatchWordChangeNamesTheProvisoOrTheLatterPartThatHoldsTheWord()
+        ' The 일괄변경 sentence names the piece of a split article that holds the term: its 단서, or the 후단 of an article without one.
+        ' (Beside it stand the articles' own sentences, which quote the term with its particle.)
+        Dim law As String() = {"센터법", "제1조(목적) 이 법은 센터에 관하여 규정한다. 다만, 운영자의 책무는 따로 정한다.", "제2조(책무) 센터는 시설을 관리한다. 이 경우 운영자는 보고하여야 한다."}
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
+        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
+        data.LawRevType = LawRevType.PARTREVISION
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("센터법", "센터법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        data.LawViewLawDataList.AddRowItemBundleRevisionTermList("운영자", "관리인", "0", LawRevPartType.BundleRevision)
+        Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(law)
+        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("운영자", "관리인")).ToArray())
+        process.AnalyzerExec()
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+            Dim text As String = edit.UtilHwp.GetText()
+            Assert.Contains("제1조 제목 외의 부분 단서 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리인" & ChrW(&H201D) & "으로 한다.", text)
+            Assert.Contains("제2조 제목 외의 부분 후단 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D), text)
+        End Using
+    End Sub
+
 End Class
