@@ -2007,7 +2007,7 @@ Public Enum LawPartType
     [별지] = NAME_FM
     [FM_GO] = NAME_FM
     [BodyItem] = PY
-    [PART_TYPE_CONT] = PCTX
+    [PART_TYPE_CONT] = NULL    ' the type IndexParser.PARSE_ITEM_FROM_ROW gives a text that is no index (read in ReferenceContentsChecker.checkCurrntLawIndexError)
     [LEVEL_5] = NAME_AE
     [LEVEL_6] = DIFF
     [LEVEL_7] = PY

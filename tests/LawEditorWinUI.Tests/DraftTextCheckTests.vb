@@ -43,12 +43,13 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 조문 검사's 인용조문 (spacing off) reads the 개정 pane, as the run's other checks do: its citation of an article it
-    ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error.
+    ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error; nor is a
+    ''' 조례 named with no article of it.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckReportsTheCitationsOfTheDraft()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim cites As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(절차) 제1조의 시험은 제7조에 따른다."
+            Dim cites As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(절차) 제1조의 시험은 제7조에 따른다." & vbCrLf & Article
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, cites, cites.Replace("제7조", "제9조"))
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
 
