@@ -18,6 +18,7 @@ Public Class AddendumJobTests
     ''' <summary>The program's start, then the stand-in server's draft of 도서관이용자보호법 opened by the law-making site's link.</summary>
     Friend Shared Sub OpenByLink(ByVal main As ReviewPanelTests.HostMain)
         ServerDraftTests.PutConfInPlace()
+        ServerDraftRunTests.PutTemplatesInPlace()
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
         main.Show()

@@ -14,16 +14,20 @@ Public Class ServerDraftRunTests
 
     Public Sub New()
         ServerDraftTests.PutConfInPlace()
-        ' The program's templates (DOC), in the folder beside the running exe where it reads them.
-        Directory.CreateDirectory(UtilFolder.GetDocFolder())
-        For Each template As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "DOC"))
-            File.Copy(template, Path.Combine(UtilFolder.GetDocFolder(), Path.GetFileName(template)), True)
-        Next
+        PutTemplatesInPlace()
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
         ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
         main.Show()
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
+    End Sub
+
+    ''' <summary>The program's templates (DOC), in the folder beside the running exe where it reads them.</summary>
+    Friend Shared Sub PutTemplatesInPlace()
+        Directory.CreateDirectory(UtilFolder.GetDocFolder())
+        For Each template As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(ServerDraftRunTests).Assembly.Location), "DOC"))
+            File.Copy(template, Path.Combine(UtilFolder.GetDocFolder(), Path.GetFileName(template)), True)
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
