@@ -284,9 +284,9 @@ Public Class ADIndexDescriptor
             End If
 
             sameDesc &= upperDesc
-            ' Under a parent with a nonzero context type, the phrase ends in exactly one
-            ' space.
-            If Not pLaw.m_pppp_lawi Is Nothing AndAlso pLaw.m_pppp_lawi.m_ctxt_type <> 0 Then
+            ' Under a parent with a nonzero context type, or under a 별표 heading ("별표 1 제2호"), the
+            ' phrase ends in exactly one space.
+            If Not pLaw.m_pppp_lawi Is Nothing AndAlso (pLaw.m_pppp_lawi.m_ctxt_type <> 0 OrElse pLaw.m_pppp_lawi.m_indx_type = LawPartType.LAW_ATTACHED_TABLE) Then
                 sameDesc = sameDesc.Trim & " "
             End If
         End If

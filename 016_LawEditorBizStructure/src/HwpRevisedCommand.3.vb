@@ -445,9 +445,9 @@ Partial Public Class HwpRevisedCommand
         revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
         If innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.BODY Then
+        ElseIf innn_view_type = LawViewType.JO Then
             revCommandContext = RevionCommandContextType.JO_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.AD Then
+        ElseIf innn_view_type = LawViewType.JUBCHICK Then
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND
@@ -476,9 +476,9 @@ Partial Public Class HwpRevisedCommand
         revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
         If innn_view_type = LawViewType.BODY Then
             revCommandContext = RevionCommandContextType.DOCU_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.BODY Then
+        ElseIf innn_view_type = LawViewType.JO Then
             revCommandContext = RevionCommandContextType.JO_SUBJE_COMMAND
-        ElseIf innn_view_type = LawViewType.AD Then
+        ElseIf innn_view_type = LawViewType.JUBCHICK Then
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND

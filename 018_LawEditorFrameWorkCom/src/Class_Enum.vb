@@ -876,6 +876,7 @@ Public Enum LawViewType
 	[Jo] = BODY
 	[JoView] = BODY
 	[JomunView] = AT
+	[JUBCHICK] = AT	' the 별표 view of 016 HwpRevisedCommand.removeAndLocateOnCommands
 	[KAKUTEI_KOUSIN] = BODY
 	[KYUU_TAISYOU] = BODY
 	[LAWBON] = BODY
@@ -3007,7 +3008,6 @@ Public Enum RevionCommandContextType
 	[AD_SUBJE_COMMAND]
 	[CTXT_FORM]
 	[Contents_Cmd]
-	[JUBCHICK_SUBJE_COMMAND]
 	[REV_CMD_CTX_TYPE_ADDENDUM]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS]
 	[REV_CMD_CTX_TYPE_ARTICLE_CONTENTS_PRE]
@@ -3039,6 +3039,7 @@ Public Enum RevionCommandContextType
 	[DOCUMENT_REVW_APPEND_EXPLAIN] = ALLPART_REV
 	[DOCU_SUBJE_COMMAND] = BODY_REV
 	[JO_SUBJE_COMMAND] = BODY_REV
+	[JUBCHICK_SUBJE_COMMAND] = AT_REV	' the 별표 view's block of a 개정문, from its first line that starts with "별표" (getContPosHwp's APPEND_CONTENT)
 	[PLAN_AD] = AD_LIST	' the 부칙 title of a 공포문, found by getContPosHwp's PROVISION_TITLECHANGE branch
 End Enum
 

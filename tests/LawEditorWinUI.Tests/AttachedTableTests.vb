@@ -210,7 +210,7 @@ Public Class AttachedTableTests
     <Fact>
     Public Sub RunOnTheTableViewWritesTheAmendedTableIntoTheAmendment()
         Dim amendment As String = AmendmentAfter()
-        Assert.Contains("별표 1제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
+        Assert.Contains("별표 1 제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
         Assert.DoesNotContain("변경 수수료", amendment)
     End Sub
 
@@ -218,6 +218,35 @@ Public Class AttachedTableTests
     <Fact>
     Public Sub RunAfterAWholeRevisionBringsTheTableAfterItsSentence()
         Assert.Matches("별표 1을 별지와 같이 한다\.\s*\[별표 1\][\s\S]*2\. 변경 수수료: 700원", AmendmentAfter(LawMenuEventType.ATFMTotalRevision))
+    End Sub
+
+    ''' <summary>
+    ''' 실행 again on the 별표 view, with no change, after a further edit and after 전문개정, leaves one 개정문 for the 별표:
+    ''' the sentences of the run before are taken out of it (issue 74).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAgainOnTheTableViewLeavesOneAmendment()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Single(Regex.Matches(amendment, "별표 1 제2호 중"))
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            amendment = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Single(Regex.Matches(amendment, "제1호 중"))
+            Assert.Single(Regex.Matches(amendment, "제2호 중"))
+            main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            amendment = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Single(Regex.Matches(amendment, "별지와 같이"))
+            Assert.Single(Regex.Matches(amendment, "\[별표 1\]"))
+            Assert.DoesNotContain("제2호 중", amendment)
+        End Using
     End Sub
 
     ''' <summary>
