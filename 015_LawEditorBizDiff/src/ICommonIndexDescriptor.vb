@@ -611,7 +611,10 @@ ApplyPartArea:
                         End If
                     End If
                 Case LawRevPartArea.MAIN_PART
-                    If indexDesc.Trim.Length >= 0 And Not pLaw.m_child_list Is Nothing AndAlso pLaw.m_child_list.Count > 0 Then
+                    ' MAIN_PART_HEAD, the 본문 of a part split by its 단서, is this member.
+                    If hdtl_split Then
+                        post = String.Concat(UtilString.TrimRight(post), " ", DOC_COMMAND_PRESERVED_TEXT.PartMain)
+                    ElseIf indexDesc.Trim.Length >= 0 And Not pLaw.m_child_list Is Nothing AndAlso pLaw.m_child_list.Count > 0 Then
                         ' When the only child is an unnumbered TITLE_ETC with children, the
                         ' descriptor comes from its first grandchild instead.
                         If pLaw.m_child_list(0).m_indx_type = LawPartType.TITLE_ETC AndAlso pLaw.m_child_list.Count = 1 AndAlso pLaw.m_child_list(0).m_is_indx_symb_prn = False _

@@ -1193,8 +1193,8 @@ Public Class LawPart
             If (Me.m_hdtl_split = False AndAlso (Me.m_conn_lawi Is Nothing OrElse _
                    Me.m_conn_lawi.m_hdtl_split <> True)) _
                 And rev_type <> LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR And rev_type <> LawEditor.FrameWork.Com.LawRevPartType.MDFY_AFTR _
-                And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or _
-                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
+                And (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or _
+                        rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
                 rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL
             End If
 
@@ -1367,16 +1367,16 @@ Public Class LawPart
                                 If rnge_chg_prop Is Nothing Then
                                     Continue For
                                 End If
-                                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) Then
+                                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) Then
                                     ' Removing by object from word_chgs_list while indexing
                                     ' backwards only shifts positions that have already been
                                     ' visited.
                                     word_chgs_list.Remove(rnge_chg_prop)
-                                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
-                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) And _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
-                                    Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) Then
+                                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.ALL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
+                                    Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or diffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) And _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
+                                    Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) Then
                                     word_chgs_list.Remove(rnge_chg_prop)
                                 End If
                             Next
@@ -1396,11 +1396,11 @@ Public Class LawPart
                     If rnge_chg_prop Is Nothing Then
                         Continue For
                     End If
-                    If Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) AndAlso _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT) Then
+                    If Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) AndAlso _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD) Then
                         word_chgs_list.Remove(rnge_chg_prop)
-                    ElseIf Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) AndAlso _
-                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
+                    ElseIf Not rnge_chg_prop Is Nothing AndAlso (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) AndAlso _
+                                    (rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rnge_chg_prop.m_rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
                         word_chgs_list.Remove(rnge_chg_prop)
                     End If
                 Next
@@ -1451,12 +1451,12 @@ Public Class LawPart
             For eachIndex As Integer = 0 To Me.m_diff_prop_list.Count - 1
                 Dim currDiffProp As DiffProps = Nothing
                 currDiffProp = Me.m_diff_prop_list(eachIndex)
-                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
-                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) Then
+                If (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) And _
+                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) Then
                     point_indx = eachIndex
                     Exit For
-                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND) And _
-                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) Then
+                ElseIf (rev_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rev_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD) And _
+                    (currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD Or currDiffProp.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.CONT_HEAD) Then
                 Else
                     If currDiffProp Is Nothing Then
                         Continue For
@@ -1663,7 +1663,7 @@ end_rnge:
             ' it is appended (-1).
             If Not rnge_revi_part.m_diff_prop_list Is Nothing AndAlso rnge_revi_part.m_diff_prop_list.Count > 0 _
                 AndAlso (rnge_diff.m_rev_type = LawEditor.FrameWork.Com.LawRevPartType.MDFY_BEFR) _
-                AndAlso (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR) Then
+                AndAlso (rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL Or rnge_diff.diffArea = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL) Then
                 point_indx = -1
 
                 For eachIndex As Integer = 0 To rnge_revi_part.m_diff_prop_list.Count - 1
@@ -2232,8 +2232,8 @@ end_triple:
                 End If
             Next
             '-- 후어데이터랑 첫번 테일데이터랑 길이가 같으면....
-            If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
-                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
+            If (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
+                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
                 rspData = Me.m_rrtl_list(0)
                 Exit While
             Else
@@ -2268,10 +2268,10 @@ end_triple:
                     If tail_data.m_hdtl_type = innn_area Then
                         rspVal = True
                         Exit For
-                    ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
-                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
-                            Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
-                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
+                    ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
+                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
+                            Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
+                            And innn_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
                         rspVal = True
                         Exit For
                     End If
@@ -2304,10 +2304,10 @@ end_triple:
                         If tail_data.m_hdtl_type = innn_tail_area Then
                             rspCont = tail_data.m_cont_data
                             Exit While
-                        ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
-                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
-                           Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR _
-                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR) Then
+                        ElseIf (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
+                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
+                           Or (tail_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL _
+                           And innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL) Then
                             '-- 후어데이터랑 첫번 테일데이터랑 길이가 같으면....
                             rspCont = tail_data.m_cont_data
                             Exit While
@@ -2315,9 +2315,9 @@ end_triple:
                     End If
                 End If
             Next
-            If pp_tail_cont.Trim.Length = 0 And ((innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR _
-             AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR) _
-                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR)) Then
+            If pp_tail_cont.Trim.Length = 0 And ((innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL _
+             AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL) _
+                Or (innn_tail_area = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL AndAlso Me.m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL)) Then
                 rspCont = Me.m_rrtl_list(0).m_cont_data
                 Exit While
             Else
@@ -2379,8 +2379,8 @@ end_triple:
             ' A segment starting with a DAN word becomes DAN_HEAD and the head becomes MTTR_HEAD.
             ' Any text after it is kept whole as one HANG_TAIL, and splitting stops.
             If LawEditor.FrameWork.Com.UtilString.startsWith(currTailCont, LawEditor.FrameWork.Com.PatternDefined.DAN_START_WORDS) Then
-                nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND
-                m_frhd_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_FRNT
+                nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD
+                m_frhd_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_HEAD
                 hasDanHead = True
                 If rsp_cont.Trim.Length > 0 Then
                     m_rrtl_list.Add(nv_hdtl_data)
@@ -2388,7 +2388,7 @@ end_triple:
 
                     nv_hdtl_data = New TextSplitData
                     nv_hdtl_data.m_cont_data = rsp_cont
-                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR
+                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL
                     nv_hdtl_data.m_bndry_posi = currOrdr
                     m_rrtl_list.Add(nv_hdtl_data)
                     Exit While
@@ -2404,7 +2404,7 @@ end_triple:
                     Dim rnge_f_hd_data As TextSplitData = m_rrtl_list(0)
                     rnge_f_hd_data.m_cont_data = rnge_f_hd_data.m_cont_data & currTailCont
                 Else
-                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR
+                    nv_hdtl_data.m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL
                     m_rrtl_list.Add(nv_hdtl_data)
                     currOrdr += currTailCont.Length
                 End If
@@ -2420,10 +2420,10 @@ end_triple:
         '-- 단이 있는 경우, 다음 문서양식상 table 
         If m_rrtl_list.Count > 1 Then
             If hasDanHead Then
-                If m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Then
-                    m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.COND_REAR
-                ElseIf m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_COND And m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MAIN_REAR Then
-                    m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.PART_REAR
+                If m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Then
+                    m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_TAIL
+                ElseIf m_rrtl_list(0).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.DAN_HEAD And m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.MTTR_TAIL Then
+                    m_rrtl_list(m_rrtl_list.Count - 1).m_hdtl_type = LawEditor.FrameWork.Com.LawRevPartArea.HANG_TAIL
                 End If
             End If
 

@@ -2201,15 +2201,15 @@ Public Enum LawRevPartArea
     [PART_MAIN_PAST]
     ' The kinds of text that 016 LawPart.updateContents writes to a split part's head and first tail, as 021
     ' LawBundleRevisionUtil words them (본문의 후단, 후단, 전단, 단서, 단서의 후단), as 015 ICommonIndexDescriptor's names below do.
-    [PART_MAIN_POST] = COND_REAR
+    [PART_MAIN_POST] = MAIN_REAR
     [PART_NONE] = 151
-    [PART_POST] = MAIN_REAR
+    [PART_POST] = PART_REAR
     [PART_PRE] = CONT_HEAD
     [PART_PREV] = 154
     [PART_SUB] = PART_COND
     [PART_SUBS] = 156
     [PART_SUBS_PAST]
-    [PART_SUB_POST] = PART_REAR
+    [PART_SUB_POST] = COND_REAR
     [PART_TITLE] = 159
     [PART_TITLE_SECTION]
     [PLUGGED]
@@ -2392,20 +2392,20 @@ Public Enum LawRevPartArea
     [未定義] = ALL
     [TOTAL] = ALL
     [SUB_PART] = PART_COND
-    [MAIN_PART_HEAD] = PART_FRNT
+    [MAIN_PART_HEAD] = PART_MAIN
     [PREP_PART] = CONT_HEAD
-    [POST_PART] = MAIN_REAR
-    [SUB_PART_DETAIL] = PART_REAR
+    [POST_PART] = PART_REAR
+    [SUB_PART_DETAIL] = COND_REAR
     [hang_sub_prov_text] = PART_COND
-    [hang_sub_suffix_text] = MAIN_REAR
-    [hang_sub_decs_text] = PART_REAR
+    [hang_sub_suffix_text] = PART_REAR
+    [hang_sub_decs_text] = COND_REAR
     [hang_hotr_text] = part_name_head
     [DEL_INC_ONLY] = part_name_head
     [INS_INC_ONLY] = PART_COND
     [REV_LAW_PARA_HEADER] = part_name_head
     [UpperDan] = PART_COND
-    [MAIN_PART_DETAIL] = COND_REAR
-    [INS_EXC_ONLY] = MAIN_REAR
+    [MAIN_PART_DETAIL] = MAIN_REAR
+    [INS_EXC_ONLY] = PART_REAR
     [BASE_ARTICLE] = ALL
     [CASE_ITEM1] = PART_COND
     [CASE_ITEM2] = PART_REAR
@@ -2419,6 +2419,13 @@ Public Enum LawRevPartArea
     [PreviousText] = MAIN_REAR
     [ForeAddr] = COND_REAR
     [ART] = ALL
+    ' The pieces of a split part as 016 LawPart.updateContents names them, each the member 018 UtilContents words so:
+    ' the 본문 before a 단서, the 단서, a 후단, the 본문의 후단 before a 단서 and the 단서의 후단.
+    [MTTR_HEAD] = PART_MAIN
+    [DAN_HEAD] = PART_COND
+    [MTTR_TAIL] = PART_REAR
+    [DAN_TAIL] = MAIN_REAR
+    [HANG_TAIL] = COND_REAR
 End Enum
 
 

@@ -26,6 +26,22 @@ Public Class ParsingTests
     End Sub
 
     <Fact>
+    Public Sub TheSentencesOfAParagraphAreSplitIntoPiecesWordedAsAmendmentsNameThem()
+        ' LawPart.updateContents (as the comparison calls it) splits a paragraph at "이 경우" and "다만,"; each piece is the area a
+        ' 개정문 names it by.
+        Dim parts As List(Of LawPart) = ParseBody(New RevCoreData(), LawWorkDetType.OriginalJoMun, Title,
+            "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 도로는 국도를 말한다. 다만, 사도는 제외한다. 이 경우 사도는 개인 길을 말한다.",
+            "제2조(정의) 도로란 길을 말한다. 이 경우 길은 포장된 길을 말한다.")
+        Dim pieces = Function(article As Integer) As String()
+                         Dim paragraph As LawPart = TopParts(parts).First(Function(p) p.m_indx_type = LawPartType.JO AndAlso p.m_item_mno = article).m_child_list(0)
+                         paragraph.updateContents()
+                         Return {paragraph.m_frhd_data}.Concat(paragraph.m_rrtl_list).Select(Function(p) UtilContents.getRevisionAreaDesc(p.m_hdtl_type)).ToArray()
+                     End Function
+        Assert.Equal({"본문", "본문의 후단", "단서", "단서의 후단"}, pieces(1))
+        Assert.Equal({"", "후단"}, pieces(2))
+    End Sub
+
+    <Fact>
     Public Sub AddendaHeadingGivesNumberAndDateAndTheArticlesUnderIt()
         Dim core As New RevCoreData()
         Dim addenda As New List(Of LawAD)
