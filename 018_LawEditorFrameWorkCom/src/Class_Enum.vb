@@ -77,7 +77,6 @@ Public Enum LawMainDataWorkType
 	[Current]
 	[CurrentLawData]
 	[CurrentWKSP]
-	[DATA_NORMAL]
 	[DeputyData]
 	[GOBUpdate]
 	[HYANGGYE]
@@ -139,6 +138,7 @@ Public Enum LawMainDataWorkType
 	[PCLoadWork] = 1
 	[NewWork] = 2
 	[MainData] = LAW
+	[DATA_NORMAL] = LAW    ' a draft, as 신규 and 불러오기 make it (frmMain's tab change fills the plan's document list for it)
 	[Make_Ad_Optional] = LAW
 	[품질관리] = LAW
 	[현장설명] = PG
@@ -529,7 +529,7 @@ Public Enum LawWorkDetType
 	[NULL] = ModifiedJoMun
 	[NewHang] = ModifiedJoMun
 	[NewHwpData] = ModifiedJoMun
-	[NewLawContent] = ModifiedJoMun
+	[NewLawContent] = LawContentPlan    ' the plan, whose parts and headings the document list goes to (022 LawUtilLawContent)
 	[NewOrgLaw] = CompareTable
 	[O] = OriginalJoMun
 	[OLD_LAW] = OriginalJoMun
@@ -2870,20 +2870,12 @@ Public Enum RevionPlanContextType
 	[ByLaw_Sub]
 	[ByLaw_Summary]
 	[Bylaw_RevDoc]
-	[CHANGE_CONTENT]
 	[ContAddProvBeg]
 	[ContAmndNext]
 	[ContAttacheBeg]
 	[ContAttacheRefBeg]
 	[ContinueDep]
-	[DEPART_CONTENT]
-	[DIAGRAM_CONTENT]
-	[DIFF_DOC_CONTENT]
-	[DIFF_GARDEN_CONTENT]
-	[FORM_CONTENT]
-	[HEAD_CONTENT]
 	[InstDeleted_Sub]
-	[LAST_CHANGE_REASON]
 	[MainLaw_Rev_Sub]
 	[Mainlaw_Reason]
 	[Mainlaw_RevDoc]
@@ -2911,13 +2903,11 @@ Public Enum RevionPlanContextType
 	[RC_JE_EI_REASON]
 	[Requested_Reason]
 	[SIZE]
-	[SUB_REV]
 	[Subtitled_Reason]
 	[Subtitled_ReasonAndSummary]
 	[Subtitled_Summary]
 	[Suppliment]
 	[Suppliment_Sub]
-	[TAIL_CONTENT]
 	[_제개정이유]
 	[_표지]
 	[개정요약개정문]
@@ -2979,6 +2969,17 @@ Public Enum RevionPlanContextType
 	[개정이유_및_주요내용] = BODY_REASON_PG    ' the 관보게재문 (frmPG.updateField) puts it in place of *^주요내용^*
 	[주요내용] = BODY_SUMMARY    ' the 관보게재문, in place of *^이유내용^*; the notice (frmFW) too
 	[개정이유_정부제외] = 입법예고개정이유    ' the 관보게재문 of a 대통령령 without 주요내용: a 개정·제정·폐지이유, not a 제안이유
+	' The parts calculagePlanIndicateList (HwpRevisedLawPlan) finds in a plan, under the names the document list (022 MainViewWorker.LawContentButtons) sorts them by:
+	[HEAD_CONTENT] = 수신    ' the 제안공문
+	[TAIL_CONTENT] = 서명부
+	[LAST_CHANGE_REASON] = 제안이유
+	[CHANGE_CONTENT] = BODY
+	[SUB_REV] = APPENDIX_CMD
+	[DIAGRAM_CONTENT] = ATTACHED_TABLE
+	[FORM_CONTENT] = ATTACHED_FORM
+	[DIFF_DOC_CONTENT] = COMPARE
+	[DIFF_GARDEN_CONTENT] = 신구정원대비표
+	[DEPART_CONTENT] = 입안부서정보
 End Enum
 
 

@@ -504,6 +504,9 @@ Partial Public Class MainViewWorker
                 ' The panel is cleared so that it holds only the new tab.
                 Me.frmMain.pnTabMain.Controls.Clear()
                 Me.frmMain.pnTabMain.Controls.Add(Me.frmMain.workspaceEditorTab)
+                ' The plan's document list goes into the main window's 문서구조 dock, in place of the last tab's.
+                Me.frmMain.DockPanel1_Container.Controls.Clear()
+                Me.frmMain.DockPanel1_Container.Controls.Add(Me.frmMain.workspaceEditorTab.LawEditorDocList)
 
             End If
         Catch thEx As ThreadInterruptedException

@@ -118,9 +118,9 @@ Partial Public Class frmMain
                     Law.selectIndex(Me, args.Btn, args.Index)
                     Law.Dispose()
 
-                    ' Only the first panel of type LAW is checked; the loop exits after it.
+                    ' Only the first plan panel is checked; the loop exits after it.
                     For Each ctl As StLayoutGroupItem In workspaceEditorTab.LawEditorMain.LayoutGroupList
-                        If ctl.lawWorkDetType = LawWorkDetType.LAW Then
+                        If ctl.lawWorkDetType = LawWorkDetType.LawContentPlan Then
                             ' The button's AccessibleDescription is used as the paragraph
                             ' position, and its ToolTip holds the heading text expected there.
                             ctl.LeHwpEdit.UtilHwp.SetPos(0, args.Btn.AccessibleDescription, 0)
@@ -198,8 +198,8 @@ Partial Public Class frmMain
 
                 '부칙관련 색인클릭시는 문서를 재로드하지않고... - 문자열로 구분하여 그렇지..
                 For Each ctl As StLayoutGroupItem In workspaceEditorTab.LawEditorMain.LayoutGroupList
-                    If ctl.lawWorkDetType = LawWorkDetType.LAW Then
-                        ' For a positive position the cursor only moves in every LAW panel; the
+                    If ctl.lawWorkDetType = LawWorkDetType.LawContentPlan Then
+                        ' For a positive position the cursor only moves in every plan panel; the
                         ' document is not reloaded.
                         ctl.LeHwpEdit.UtilHwp.SetPos(0, args.Btn.AccessibleDescription, 0)
                     End If
@@ -246,9 +246,9 @@ Partial Public Class frmMain
                                                workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName)
 
 
-            ' Html is written back to the same LAW editor at the end. For a planListType not
+            ' Html is written back to the same plan editor at the end. For a planListType not
             ' listed, the editor gets its own text back unchanged.
-            Html = workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.LAW).UtilHwp.GetData
+            Html = workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.LawContentPlan).UtilHwp.GetData
 
             Select Case planListType
                 Case FrameWork.Com.planPageListType.HardPageView
@@ -261,7 +261,7 @@ Partial Public Class frmMain
                     '부속서식 꼬리행 변환
                     revdocPlan.setAssHeadTailView(Html, False, Checked)
             End Select
-            workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.LAW).UtilHwp.SetData(Html)
+            workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.LawContentPlan).UtilHwp.SetData(Html)
         Catch exth As Threading.ThreadAbortException
         Catch thi As Threading.ThreadInterruptedException
         Catch ael As ExceptionLaw

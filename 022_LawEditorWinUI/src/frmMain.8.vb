@@ -257,6 +257,8 @@ Partial Public Class frmMain
 
                 ' Runs after the work type is final, so the menu reflects Edit or tabeob mode.
                 Me.UMainMenu.SetMenuView(workspaceDataList, Me.workspaceEditorTab.LawEditorMain.SelectLawViewType, Me.workspaceEditorTab.LawEditorMain.SelectlawWorkDetType, Me.workspaceEditorTab.bTabeob)
+                ' The document list shows the parts of the plan of the draft just opened, as a tab change shows them.
+                If workspaceDataList.LawMainDataType = LawMainDataWorkType.DATA_NORMAL Then mainBackWorker.LawContentLoad(bNew)
 
 
             ElseIf workspaceDataList.IsTestData = True Or LawComGlobal.LawTestModeExec Then        '관리자 모드 테스트 및 테스트

@@ -7,7 +7,8 @@ Imports LawEditor.Biz.Structure.View
 ''' The editor area of the main window: the work tabs along the top (each a set of editor panes,
 ''' from the tab settings), the view types (body, supplementary provisions, tables, forms) down the
 ''' left, the editor groups of the law and of the other law being amended, the list of the plan's
-''' documents, the article list, and the review panels that open beside the 개정 editor.
+''' documents (shown in the main window's 문서구조 dock), the article list, and the review panels that
+''' open beside the 개정 editor.
 ''' </summary>
 Public Class uWorkspaceMainTab
     Inherits DevExpress.XtraEditors.XtraUserControl
@@ -63,9 +64,9 @@ Public Class uWorkspaceMainTab
         ULawMainTabeob.Dock = DockStyle.Fill
         ULawMainTabeob.Visible = False
 
+        ' The main window puts the list in its 문서구조 dock (MainViewWorker.LawEditorTabReCreate).
         LawEditorDocList = New uDockPlanIndexList()
-        LawEditorDocList.Dock = DockStyle.Right
-        LawEditorDocList.Width = 200
+        LawEditorDocList.Dock = DockStyle.Fill
 
         cboLawList = New ComboBoxEdit()
         cboLawList.Dock = DockStyle.Top
@@ -78,7 +79,6 @@ Public Class uWorkspaceMainTab
         pnEditors.Controls.Add(cboLawList)
 
         Me.Controls.Add(pnEditors)
-        Me.Controls.Add(LawEditorDocList)
         Me.Controls.Add(HeaderLeft)
         Me.Controls.Add(HeaderTop)
 

@@ -151,4 +151,51 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>The entries of the plan's document list (MainViewWorker.LawContentButtons): the text of each, and the paragraph it goes to.</summary>
+    Private Function DocumentList() As List(Of DevExpress.XtraEditors.SimpleButton)
+        Return main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(entry) CType(entry.Controls(0), DevExpress.XtraEditors.SimpleButton)).ToList()
+    End Function
+
+    ''' <summary>Going to the 현행 / 개정 tab and back to the 법령안 tab, as the user goes from the changed text to the plan.</summary>
+    Private Sub BackToThePlanTab()
+        main.workspaceEditorTab.SetSelectedTabPageTop(1)
+        main.workspaceEditorTab.SetSelectedTabPageTop(main.workspaceEditorTab.LawContentIndex)
+    End Sub
+
+    ''' <summary>
+    ''' Opening a draft fills the main window's 문서구조 dock with the parts of its plan, each at its heading; opening another
+    ''' puts that one's in their place.
+    ''' </summary>
+    <Fact>
+    Public Sub OpeningADraftListsThePartsOfItsPlan()
+        Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
+        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
+        Assert.Equal("1. 제안이유", DocumentList()(3).ToolTip)
+        MakePlan()
+        BackToThePlanTab()
+        Assert.Equal("법률 제   호", DocumentList()(1).ToolTip)
+
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
+
+        Assert.Equal({"부칙", "부칙"}, DocumentList().Skip(1).Take(2).Select(Function(entry) entry.ToolTip))
+    End Sub
+
+    ''' <summary>
+    ''' After 법령안작성, going back to the 법령안 tab lists the parts the plan now holds, and a click on one puts the plan
+    ''' editor's caret on its heading.
+    ''' </summary>
+    <Fact>
+    Public Sub TheDocumentListGoesToAPartOfThePlan()
+        MakePlan()
+        BackToThePlanTab()
+        Dim addendum As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "부칙")
+        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
+        Pane(LawWorkDetType.LawContentPlan).MoveFileTop()
+
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(addendum, {EventArgs.Empty})
+
+        Assert.Equal(CInt(addendum.AccessibleDescription), Pane(LawWorkDetType.LawContentPlan).GetPara())
+        Assert.Equal("부      칙", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
+    End Sub
+
 End Class
