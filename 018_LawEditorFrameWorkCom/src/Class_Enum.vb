@@ -2976,9 +2976,9 @@ Public Enum RevionPlanContextType
 	' Names that getContentsLocation (HwpRevisedLawPlan) knows under its Case labels:
 	[RevisionReason] = 제안이유    ' 저장하기(센터) (WorkspaceLsiServerSave) uploads it as lawinfo.xml's 제안이유
 	[MAIN_CONTENTS] = BODY_SUMMARY    ' and this as its 주요내용
-	[개정이유_및_주요내용] = BODY_REASON_PG    ' the 관보게재문 (frmPG.updateField) puts it in place of *^주요내용^*
-	[주요내용] = BODY_SUMMARY    ' the 관보게재문, in place of *^이유내용^*; the notice (frmFW) too
-	[개정이유_정부제외] = 입법예고개정이유    ' the 관보게재문 of a 대통령령 without 주요내용: a 개정·제정·폐지이유, not a 제안이유
+	[개정이유_및_주요내용] = BODY_SUMMARY    ' the 관보게재문 (frmPG.updateField) puts it in place of *^주요내용^*: the section under a heading that ends in 주요내용, one combined with the reason or not
+	[주요내용] = BODY_SUMMARY    ' the notice (frmFW), in place of *^이유내용^*
+	[개정이유_정부제외] = 입법예고개정이유    ' the 관보게재문 of a 대통령령 whose plan has no reason the BODY_REASON search finds: a 개정·제정·폐지이유, not a 제안이유
 End Enum
 
 

@@ -131,11 +131,11 @@ Partial Public Class frmPG
             End If
             '------------------------------------------------------------------------------------
 
-            Dim contentInfo As String = revPlanHwp.getContentsData(gv_planHwpData, RevionPlanContextType.주요내용, 11, False)
+            Dim contentInfo As String = revPlanHwp.getContentsData(gv_planHwpData, RevionPlanContextType.BODY_REASON, 11, False)
 
 
-            ' A presidential decree with no 주요내용 falls back to the reason text that excludes the
-            ' government part.
+            ' The reason goes in place of *^이유내용^*, the 주요내용 in place of *^주요내용^*. A presidential
+            ' decree with no reason found falls back to the reason text that excludes the government part.
             If gv_lawTypeSub = LawType.대통령령 AndAlso (contentInfo Is Nothing OrElse UtilHwpCtrl.getHwpText(contentInfo).Trim.Length = 0) Then
                 contentInfo = revPlanHwp.getContentsData(gv_planHwpData, RevionPlanContextType.개정이유_정부제외, 11, False)
             End If
@@ -145,7 +145,7 @@ Partial Public Class frmPG
             If pg_HwpEdit.UtilHwp.IsExistField("F_개정이유 및 주요내용") Then
                 pg_HwpEdit.UtilHwp.MoveToField("F_개정이유 및 주요내용")
 
-                ' When 주요내용 has text, the reason heading goes in the current cell, two rows are
+                ' When a reason has text, the reason heading goes in the current cell, two rows are
                 ' appended, the text fills the next cell, and "◇주요내용" heads the cell after that.
                 ' Otherwise only a heading is written.
                 If UtilHwpCtrl.getHwpText(contentInfo).Trim.Length > 0 Then

@@ -254,12 +254,18 @@ Public Class frmPGBatch
     End Sub
 
     Private Sub MakingPlanDocument(ByVal obj As FrameWork.Com.IGwanbo)
+        ' The file takes the open draft's plan page while its gazette is made (frmPG reads the plan
+        ' there); the draft's own plan is put back after.
+        Dim draftPlan As LawViewHwpData = Nothing
+        Dim draftPlanData As String = Nothing
         Try
             If (System.IO.File.Exists(obj.LocatedLoadLawFilePath) = True) Then
 
                 ' Opening loads the file into the shared control. Both workspace copies then
                 ' receive its gazette HWP data so the analysis below reads this document.
                 planHwpCtrl.UtilHwp.Open(obj.LocatedLoadLawFilePath, UtilHwpCtrl.OpenModeType.WithOpen, True)
+                draftPlan = frmMain.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Origin, Nothing).GetLawData().LawViewHwpData(LawWorkDetType.GwanBo)
+                draftPlanData = draftPlan.HwpData
 
                 '## 파일 불러오기 시 workspaceDataList의 데이터를 갱신해준다.
                 frmMain.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.Origin, Nothing).GetLawData().LawViewHwpData(LawWorkDetType.GwanBo).HwpData = planHwpCtrl.UtilHwp.GetData(False)
@@ -297,6 +303,8 @@ Public Class frmPGBatch
             UtilLog.DateLog(ex)
             LoadingHelper.LoadingClose()
             MessageHelper.openMessageBox(RError.ERR0001, ex)
+        Finally
+            If draftPlan IsNot Nothing Then draftPlan.HwpData = draftPlanData
         End Try
     End Sub
 

@@ -83,18 +83,56 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
-    ''' The 관보게재문 of 일괄처리 (frmPG.updateField) puts the plan's 제안이유및주요내용 (on a 법령안, the 주요내용 section
-    ''' from its heading) in place of *^주요내용^*, and its 주요내용 in place of *^이유내용^*.
+    ''' The 관보게재문 of 일괄처리 (frmPG.updateField) puts the plan's reason in place of *^이유내용^* and its 주요내용 in
+    ''' place of *^주요내용^*, each once and without the plan's headings, as 관보게재문 does.
     ''' </summary>
     <Fact>
-    Public Sub TheBatchGazetteShowsTheMainContentsTypedInThePlan()
+    Public Sub TheBatchGazetteShowsTheReasonAndMainContentsTypedInThePlan()
         TypeReasonAndMainContents(main.workspaceDataList.LawViewMainLawDataList, "이용자 정보를 덜 보관하려는 것임.", "가. 보관 기간을 5년으로 함.")
         Dim core As New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList) With {.cptOfiNm = "문화체육관광부"}
         Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
             gazette.setMetaData(core, "", "2030.12.15.")
             Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
-            Assert.Matches("가\. 보관 기간을 5년으로 함\.\s+2\. 주요내용\s+가\. 보관 기간을 5년으로 함\.", text)
+            Assert.Matches("이용자 정보를 덜 보관하려는 것임\.\s+가\. 보관 기간을 5년으로 함\.", text)
+            Assert.Single(Regex.Matches(text, "보관 기간을 5년으로 함"))
+            Assert.DoesNotContain("주요내용", text)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' 일괄처리 (frmPGBatch.MakingPlanDocument, for each row) makes the gazette of the row's plan file and leaves the open
+    ''' draft's own plan on its 법령안 page, for 저장 to store.
+    ''' </summary>
+    <Fact>
+    Public Sub TheBatchGazetteComesFromTheRowsFileAndLeavesTheDraftsPlan()
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        Dim plan As LawViewHwpData = law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Dim blank As String = plan.HwpData
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim rowFile As String = Path.Combine(folder, "row.hwp")
+        TypeReasonAndMainContents(law, "열람 절차를 줄이려는 것임.", "가. 열람 신청을 전자로 받음.")
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            page.UtilHwp.SaveAs(rowFile)
+        End Using
+        plan.HwpData = blank
+        TypeReasonAndMainContents(law, "이용자 정보를 덜 보관하려는 것임.", "가. 보관 기간을 5년으로 함.")
+        Dim typed As String = plan.HwpData
+        Try
+            Using batch As New frmPGBatch(main) With {.DefaultFolder = folder & Path.DirectorySeparatorChar}
+                Dim row As New GwanboInfo With {.ANC_NO = "21501", .LS_Nm = "도서관이용자보호법 일부개정법률", .ANC_YD = New Date(2030, 12, 15), .CPT_OFI_ORG_NM = "문화체육관광부", .LocatedLoadLawFilePath = rowFile}
+                GetType(frmPGBatch).GetMethod("MakingPlanDocument", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {row})
+            End Using
+            Dim gazette As String = Directory.GetFiles(folder, "21501_*.hwp").Single()
+            Using page As New LEHwpEdit
+                page.UtilHwp.Open(gazette, UtilHwpCtrl.OpenModeType.Normal, False)
+                Assert.Matches("열람 절차를 줄이려는 것임\.\s+가\. 열람 신청을 전자로 받음\.", page.UtilHwp.GetText(False))
+            End Using
+            Assert.Equal(typed, plan.HwpData)
+        Finally
+            Directory.Delete(folder, True)
+        End Try
     End Sub
 
     <Fact>
