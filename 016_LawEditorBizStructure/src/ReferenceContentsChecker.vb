@@ -498,9 +498,9 @@ Public Class ReferenceContentsChecker
                             End If
                         End If
                         retType = hasReferBodyIndex(bodyIndexPartList, indexList, partTypeList)
-                        ' A reference made only of one PART_TYPE_CONT item that is not found
-                        ' is still treated as present.
-                        If retType = ReferLawReturnType.OMIT AndAlso partTypeList.Count = 1 AndAlso partTypeList(0) = LawPartType.PART_TYPE_CONT Then
+                        ' A reference made only of one item that is no index (NULL, as PARSE_ITEM_FROM_ROW gives it:
+                        ' "조례") that is not found is still treated as present.
+                        If retType = ReferLawReturnType.OMIT AndAlso partTypeList.Count = 1 AndAlso partTypeList(0) = LawPartType.NULL Then
                             retType = ReferLawReturnType.HAS
                         End If
                     End If
@@ -1632,10 +1632,9 @@ Public Class ReferenceContentsChecker
                         End If
                         If indexExpressionPostions.Count > j AndAlso contextContents_part.IndexOf(indexExpression_transed) >= 0 Then
 
+                            ' Found in the whole text, not in the one cut by stLen: that is its position already.
                             nPos = contextContents_part.IndexOf(indexExpression_transed, indexExpressionPostions(j))
-                            If nPos >= 0 Then
-                                nPos = nPos + stLen
-                            Else
+                            If nPos < 0 Then
                                 nPos = stLen + currContent.IndexOf(indexExpression_transed)
                             End If
                         Else

@@ -2007,7 +2007,7 @@ Public Enum LawPartType
     [별지] = NAME_FM
     [FM_GO] = NAME_FM
     [BodyItem] = PY
-    [PART_TYPE_CONT] = NULL    ' the type IndexParser.PARSE_ITEM_FROM_ROW gives a text that is no index (read in ReferenceContentsChecker.checkCurrntLawIndexError)
+    [PART_TYPE_CONT] = PCTX    ' a type no parse gives a part: ReferenceContentsChecker.getReferContentsList skips every title line (a law's title is no citation)
     [LEVEL_5] = NAME_AE
     [LEVEL_6] = DIFF
     [LEVEL_7] = PY

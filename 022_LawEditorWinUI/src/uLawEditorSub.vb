@@ -40,4 +40,17 @@ Public Class uLawEditorSub
         Me.Controls.Add(pnMove)
     End Sub
 
+    ''' <summary>
+    ''' The left panel is as wide as the panel it shows lays itself out (its AutoScrollMinSize), but no wider than three
+    ''' quarters of the pane, so that the editor beside it keeps a width to work in: it scrolls to the rest.
+    ''' </summary>
+    Public Sub FitLeftPanel()
+        pnLeft.MinimumSize = If(pnLeft.AutoScrollMinSize.IsEmpty, Size.Empty, New Size(Math.Min(pnLeft.AutoScrollMinSize.Width + pnLeft.Width - pnLeft.ClientSize.Width, CInt(Width * 3 / 4)), 0))
+    End Sub
+
+    Protected Overrides Sub OnResize(ByVal e As EventArgs)
+        FitLeftPanel()
+        MyBase.OnResize(e)
+    End Sub
+
 End Class

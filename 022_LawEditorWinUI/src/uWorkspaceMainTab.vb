@@ -335,7 +335,7 @@ Public Class uWorkspaceMainTab
             Case Else
                 Return Nothing
         End Select
-        ' Never narrower than its designer lays it out: the left panel that shows it keeps to this.
+        ' Never narrower than its designer lays it out: the left panel that shows it keeps to this, or scrolls to it.
         panel.MinimumSize = New Size(LayoutWidth(panel), 0)
         panel.Dock = DockStyle.Fill
         reviewPanels(reviewType) = panel
@@ -383,14 +383,16 @@ Public Class uWorkspaceMainTab
                 pnLeft.Controls.Clear()
                 pnLeft.Controls.Add(panel)
                 pnLeft.Width = CInt(LawEditorMain.Width / 2)
-                pnLeft.MinimumSize = New Size(panel.MinimumSize.Width + pnLeft.Width - pnLeft.ClientSize.Width, 0)
+                pnLeft.AutoScrollMinSize = New Size(panel.MinimumSize.Width, 0)
+                host.LawWorkControl.FitLeftPanel()
                 ' Shown before its tab is chosen: a tab control that is not shown yet raises no page change.
                 If panel Is uCheckRevisedContents Then uCheckRevisedContents.tab_checkRevisedContents.SelectedTabPageIndex = index
                 If TypeOf panel Is uTabCheckEasyLawWords Then CType(panel, uTabCheckEasyLawWords).tab_checkReplaceWord.SelectedTabPageIndex = index
                 If TypeOf panel Is uSubCheckAndReplaceWords Then CType(panel, uSubCheckAndReplaceWords).XtraTabControl1.SelectedTabPageIndex = index
             ElseIf pnLeft.Controls.Contains(panel) Then
                 pnLeft.Controls.Clear()
-                pnLeft.MinimumSize = Size.Empty
+                pnLeft.AutoScrollMinSize = Size.Empty
+                host.LawWorkControl.FitLeftPanel()
                 pnLeft.Width = 0
                 LawEditorMain.SetPaneAlone(LawWorkDetType.법편집, False)
             End If

@@ -32,15 +32,16 @@ Public Class ReferenceCheckTests
     <Fact>
     Public Sub CitationsOfOtherLawsAreListedForTheCitingArticleSearch()
         Dim core As New RevCoreData()
-        Dim parts As List(Of LawPart) = ParseBody(core, LawWorkDetType.ModifiedJoMun, Title, Jo1, "제2조(다른 법) 「도서관법」 제3조와 제1조에 따른다.")
+        Dim parts As List(Of LawPart) = ParseBody(core, LawWorkDetType.ModifiedJoMun, Title, Jo1, "제2조(다른 법) 「도서관법」 제3조와 제5조에 따른 시설은 제1조에 따른다.")
         Dim references As New List(Of IndexReferData)
 
         Dim checker As New ReferenceContentsChecker(New LawViewMainLawData(), LawViewType.View)
         checker.getReferContentsList(references, Title, parts, Nothing)
         Dim cited = checker.getReferList(references, IndexReferData.ReferLawType.fromOtherLaw)
 
-        Assert.Equal({"도서관법"}, cited.Select(Function(r) r.law_name_ori))
-        Assert.Equal("「도서관법」 제3조", cited(0).refer_index)
+        ' The article named right after the other law's is that law's too; the one after "에 따른" is this law's.
+        Assert.Equal({"도서관법", "도서관법"}, cited.Select(Function(r) r.law_name_ori))
+        Assert.Equal({"「도서관법」 제3조", "제5조"}, cited.Select(Function(r) r.refer_index))
     End Sub
 
     <Fact>

@@ -42,6 +42,24 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 with 본문 인용정보 출력 places each citation of an indented 항 that cites two articles in its
+    ''' paragraph, the second too; the title of a 시행령 ("법 시행령") is no citation.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesEachCitationOfAParagraphAndSkipsTheTitle()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제1조(목적) 이 영은 법 제3조를 정한다." & vbCrLf & "제2조(정의) 용어의 뜻은 다음과 같다." & vbCrLf & "  1. 대여소란 곳을 말한다." & vbCrLf & "  2. 보관소란 곳을 말한다." & vbCrLf &
+                "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 시장은 제2조제1호의 대여소와 제2조제2호의 보관소를 둔다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "시험법 시행령")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
+
+            Assert.Equal({"제1조 법 제3조 13", "제3조제2항 제2조제1호 8", "제3조제2항 제2조제2호 21"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 인용조문 (spacing off) reads the 개정 pane, as the run's other checks do: its citation of an article it
     ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error; nor is a
     ''' 조례 named with no article of it.
@@ -91,14 +109,14 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
-    ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법, and the check panel on it (조문번호 off).</summary>
-    Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String) As uWorkspaceMainTab
+    ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법 (or another law), and the check panel on it (조문번호 off).</summary>
+    Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()
-        host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(name, name, True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
         workspace.SetEditorDataAllReflesh(False)
-        workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText("시험법" & vbCrLf & current)
-        workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun).UtilHwp.InsertText("시험법" & vbCrLf & draftText)
+        workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText(name & vbCrLf & current)
+        workspace.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun).UtilHwp.InsertText(name & vbCrLf & draftText)
         host.Controls.Add(panel)
         host.Show()
         ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = False

@@ -89,6 +89,22 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>In a window narrower than that, the editor beside 조문 검사 keeps a quarter of the pane: the panel keeps its layout, and its left panel scrolls to it.</summary>
+    <Fact>
+    Public Sub BesideAReviewPanelTheEditorKeepsAWidthToWorkIn()
+        Using host As New HostMain()
+            host.Size = New Drawing.Size(900, 700)
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.reviewCheckJomun, 2) = True
+
+            Dim panel As Control = Shown(workspace)
+            Dim pane As uLawEditorSub = workspace.LawEditorMain.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LawWorkControl
+            Assert.True(pane.LeHwpEditMain.Width >= pane.Width \ 4 - 1, pane.LeHwpEditMain.Width & " of " & pane.Width)
+            Assert.True(panel.Width >= panel.MinimumSize.Width AndAlso panel.Width > pane.pnLeft.ClientSize.Width AndAlso pane.pnLeft.DisplayRectangle.Width >= panel.Width, panel.Width & " in " & pane.pnLeft.DisplayRectangle.ToString())
+        End Using
+    End Sub
+
     ''' <summary>The article check panel's 닫기 goes back to the work tabs and closes the panel: the 현행 pane stands again beside the 개정 pane.</summary>
     <Fact>
     Public Sub TheArticleCheckPanelsCloseButtonClosesIt()
