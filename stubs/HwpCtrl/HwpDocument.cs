@@ -252,14 +252,26 @@ namespace HwpCtrl
             return File.Exists(file) ? Read(File.ReadAllText(file), true) : null;
         }
 
-        /// <summary>HWPML for the program's own XML readers: paragraphs of TEXT/CHAR, tables as TABLE/ROW/CELL/PARALIST.</summary>
+        /// <summary>HWPML for the program's own XML readers: paragraphs of TEXT/CHAR, tables as TABLE/ROW/CELL/PARALIST, the cells' border fill in HEAD.</summary>
         void WriteHwpml(string file)
         {
             using (var w = XmlWriter.Create(file, new XmlWriterSettings { Encoding = new UTF8Encoding(false), CheckCharacters = false }))
             {
                 w.WriteStartElement("HWPML");
                 w.WriteAttributeString("Version", "2.8");
+                // The one border fill every table cell refers to (the stand-in's tables are ruled): its left line, which the readers look at.
                 w.WriteStartElement("HEAD");
+                w.WriteStartElement("MAPPINGTABLE");
+                w.WriteStartElement("BORDERFILLLIST");
+                w.WriteAttributeString("Count", "1");
+                w.WriteStartElement("BORDERFILL");
+                w.WriteAttributeString("Id", "1");
+                w.WriteStartElement("LEFTBORDER");
+                w.WriteAttributeString("Type", "Solid");
+                w.WriteEndElement();
+                w.WriteEndElement();
+                w.WriteEndElement();
+                w.WriteEndElement();
                 w.WriteEndElement();
                 w.WriteStartElement("BODY");
                 w.WriteStartElement("SECTION");
@@ -301,6 +313,7 @@ namespace HwpCtrl
                             w.WriteAttributeString("RowAddr", Str(r));
                             w.WriteAttributeString("ColSpan", "1");
                             w.WriteAttributeString("RowSpan", "1");
+                            w.WriteAttributeString("BorderFill", "1");
                             w.WriteStartElement("PARALIST");
                             WriteHwpmlParas(w, lists[t.Rows[r][col]]);
                             w.WriteEndElement();

@@ -239,4 +239,36 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>A 정원표 written as a table (직급 | 정원, bare numbers) in the HWP stand-in's format, 직원 at the given number.</summary>
+    Private Shared Function StaffTableAsTable(ByVal staff As String) As String
+        Dim cells = Function(row As String()) "<tr>" & String.Concat(row.Select(Function(c) "<tc><p><t>" & c & "</t></p></tc>")) & "</tr>"
+        Return "<hwpstub v=""1""><p><t>[별표 1]</t></p><p><t>공단 직원 정원표(제3조 관련)</t></p><p><tbl>" &
+            String.Concat({({"직급", "정원"}), ({"임원", "4"}), ({"직원", staff}), ({"합계", "44"})}.Select(cells)) & "</tbl></p></hwpstub>"
+    End Function
+
+    ''' <summary>
+    ''' 실행's reading of a 별표 written as a table (with the informal index list of Conf and the border fill of the cells, which
+    ''' tells the table's rows from text): a table part, and each cell's text a part of its own, 현행 and 개정 alike.
+    ''' </summary>
+    <Fact>
+    Public Sub AStaffTableWrittenAsATableIsReadAsATable()
+        ServerDraftTests.PutConfInPlace()
+        Dim data = Function(xml As String)
+                       Dim file As String = Path.Combine(Path.GetTempPath(), "별표1.hwp")
+                       IO.File.WriteAllText(file, xml)
+                       Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                           edit.UtilHwp.Open(file, LawEditor.FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeEditMode, False)
+                           Return edit.UtilHwp.GetData()
+                       End Using
+                   End Function
+        Dim table As LawEditor.Biz.Structure.AttachedTable = New LawEditor.Biz.Structure.AttachedTableCreator(New LawEditor.Biz.Structure.RevCoreData()).MakeLawAttached(
+            data(StaffTableAsTable("40")), data(StaffTableAsTable("45")), "1", LawRevPartType.MainParts, True)
+
+        For Each side In {({table.NowAttachedTable, "40"}), ({table.RevAttachedTable, "45"})}
+            Dim parts As List(Of LawEditor.Biz.Structure.LawPart) = CType(side(0), LawEditor.Biz.Structure.AttachedTableDtl).LawParts
+            Assert.Single(parts.OfType(Of LawEditor.Biz.Structure.LawTb))
+            Assert.Equal({"직급", "정원", "임원", "4", "직원", CStr(side(1)), "합계", "44"}, parts.Where(Function(p) p.m_is_tbl_cont).Select(Function(p) p.m_ctxt_cont))
+        Next
+    End Sub
+
 End Class

@@ -14,7 +14,7 @@ Public Class ServerDraftTests
     End Sub
 
     ''' <summary>
-    ''' The program's Conf folder: the work tabs' settings, the template of a new draft's information card and the start draft;
+    ''' The program's Conf folder: the work tabs' settings, the template of a new draft's information card, the start draft and the informal index list;
     ''' and no 공포문 work open, as at the program's start (a 공포문 test before leaves its kind in LawComGlobal, which turns
     ''' a server open to the 공포법령 download).
     ''' </summary>
@@ -24,7 +24,7 @@ Public Class ServerDraftTests
         LawViewMainDataFileSave.Open(conf("LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
         ' The Conf folder is the test host's, shared by every test run on the machine: a file is written only when it differs, as
         ' its rewrite leaves it empty for a moment to another run's link start (lawinfo.xml: "Root element is missing").
-        For Each name As String In {"lawinfo.xml", "sample.law3"}
+        For Each name As String In {"lawinfo.xml", "sample.law3", "UnFormalIndex.xml"}
             Dim target As String = Path.Combine(UtilFolder.GetConfigFolder(), name)
             If Not File.Exists(target) OrElse Not File.ReadAllBytes(target).SequenceEqual(File.ReadAllBytes(conf(name))) Then File.Copy(conf(name), target, True)
         Next
