@@ -1901,7 +1901,6 @@ Public Enum LawPartType
     [ht]
     [table_rown]
     [관_조]
-    [전]
     [카나하위]
     [항목]
     [Gwan] = GW
@@ -1920,6 +1919,8 @@ Public Enum LawPartType
     [조] = JO
     [항] = HA
     [호] = HO
+    ' The last level named with 제 (frmRevisionMove: 제1호, but 가목).
+    [전] = HO
     [ARTICLE] = JO
     [INDEX_JO] = JO
     [JOMUN] = JO

@@ -88,7 +88,7 @@ Partial Public Class frmMain
 
                     ' MOK_NO converts a typed item symbol (가, 나, ...) to its number; a typed
                     ' number (7 for 제7조) is taken as it is.
-                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum = LawPartType.LAW_INDEX_DT) AndAlso Not IsNumeric(nMoveToJo) Then
+                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum > LawPartType.LAW_INDEX_DD) AndAlso Not IsNumeric(nMoveToJo) Then
 
                         nMoveToJo = IndexParser.MOK_NO(nMoveToJo)
                     End If
@@ -121,7 +121,7 @@ Partial Public Class frmMain
                 If moveToJo.ShowDialog(Me).Equals(Windows.Forms.DialogResult.OK) Then
                     Dim nMoveToJo As String = moveToJo.txt_idxToNo.Text.Trim()
 
-                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum = LawPartType.LAW_INDEX_DT) AndAlso Not IsNumeric(nMoveToJo) Then
+                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum > LawPartType.LAW_INDEX_DD) AndAlso Not IsNumeric(nMoveToJo) Then
 
                         nMoveToJo = IndexParser.MOK_NO(nMoveToJo)
 
@@ -151,7 +151,7 @@ Partial Public Class frmMain
                     Dim nMoveToJo As String = moveToJo.txt_idxToNo.Text.Trim()
 
 
-                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum = LawPartType.LAW_INDEX_DT) AndAlso Not IsNumeric(nMoveToJo) Then
+                    If (tempLawPartEnum = LawPartType.LAW_INDEX_DD Or tempLawPartEnum = LawPartType.LAW_INDEX_DT Or tempLawPartEnum > LawPartType.LAW_INDEX_DD) AndAlso Not IsNumeric(nMoveToJo) Then
 
                         nMoveToJo = IndexParser.MOK_NO(nMoveToJo)
 

@@ -94,7 +94,7 @@ Public Class frmRevisionMove
         Dim sJosa As String
 
         ' For these types only the number box is read, so nSn stays 0.
-        If _LawPartType = LawPartType.호 Or _LawPartType = LawPartType.세목 Or _LawPartType = LawPartType.관 Then
+        If _LawPartType = LawPartType.목 Or _LawPartType = LawPartType.세목 Or _LawPartType = LawPartType.관 Then
             nNo = LawUtil.convertMockNo(txt_idxToNo.Text.Trim)
 
         Else
