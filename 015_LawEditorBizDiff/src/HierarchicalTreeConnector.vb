@@ -330,8 +330,8 @@ Public Class HierarchicalTreeConnector
                     setPJJGMovement(newLaw, findOld)
                 End If
 
-                ' In an empty compare table, a first-row cell is paired only when its row
-                ' title matches exactly. This also applies to move-intent pairings.
+                ' In a 정원표, a first-column cell is paired only when its row title
+                ' matches exactly. This also applies to move-intent pairings.
                 If Not findOld Is Nothing And newLaw.m_ctxt_type = LawCommonCd.ContextType.TYPE_CTXT_TABL AndAlso newLaw.m_item_sno = 0 Then
                     '異なるセルに分割されても同じ位置なら移動があっても結び付ける
                     Dim isEmpCompareTable As Boolean

@@ -2340,9 +2340,9 @@ setPosition:
                 End If
 
                 '채색비교의 경우 무조건 레벨 1로 한다.
-            ElseIf lawParts.Count > 0 AndAlso lawParts(0).m_is_prsl_comp = True Then
+            ElseIf lawParts.Count > 0 AndAlso lawParts(0).m_is_prsl_comp = True AndAlso Not TableCellUtils.hasTablePart(inPreLaw) Then
                 ' If the first part is flagged m_is_prsl_comp, no-symbol text is always top level
-                ' at level 1.
+                ' at level 1, unless it is in a table: a cell's text stays in its cell.
                 noSymbolPart.m_is_top = True
                 noSymbolPart.m_item_levl = 1
 

@@ -47,11 +47,12 @@ Public Class LawCommonCd
         [TABLE] = TableCode
         [TABLE_CTXT] = TableCode
         [TABLE_TYPE] = TableCode
-        [TYPE_CTXT_TABL] = TableCode
         [CONTEXT_TB] = TableCode
         [表] = TableCode
         [TABLE_SEGEE] = TableCode
         [別表] = TableCode
+        ' 015 EmpCompareDescriptor's level whose children (a row's first cell each) are the rows of a 신ㆍ구정원대비표.
+        [TYPE_MOK] = TableCode
         [TABLE_CELL_TYPE] = CellCode
         [TB_CELL] = CellCode
         [TYPE_CELL] = CellCode
@@ -59,6 +60,8 @@ Public Class LawCommonCd
         [TblCell] = CellCode
         [tableCell] = CellCode
         [CONTEXT_CELL] = CellCode
+        ' 015 HierarchicalTreeConnector's table cell (it makes a LawTbCell for one and asks isBlankCell of it).
+        [TYPE_CTXT_TABL] = CellCode
         [TYPE_CTXT_SYSJ] = FormulaCode
         [ARTICLE] = IndexCode
         [JO_CTXT] = IndexCode
@@ -67,7 +70,6 @@ Public Class LawCommonCd
         [PARAGRAPH] = IndexCode
         [Item] = IndexCode
         [Subitem1] = IndexCode
-        [TYPE_MOK] = IndexCode
         [CHAPTER_CTXT] = IndexCode
         [CONTEXT_INDX] = IndexCode
         [INDEX_GROUP] = IndexCode

@@ -98,8 +98,18 @@ Public Class AttachedTableTests
             File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "DOC", template), Path.Combine(UtilFolder.GetDocFolder(), template), True)
         Next
         Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-            edit.UtilHwp.InsertText(table)
-            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd(table.Split(vbLf)(1).Trim(), "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            Dim title As String
+            ' A 별표 in the HWP stand-in's format (one with a table) is opened as its file; plain text is typed.
+            If table.StartsWith("<hwpstub") Then
+                Dim file As String = Path.Combine(Path.GetTempPath(), "별표1.hwp")
+                IO.File.WriteAllText(file, table)
+                edit.UtilHwp.Open(file, LawEditor.FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeEditMode, False)
+                title = Regex.Matches(table, "<t>(.*?)</t>")(1).Groups(1).Value
+            Else
+                edit.UtilHwp.InsertText(table)
+                title = table.Split(vbLf)(1).Trim()
+            End If
+            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd(title, "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
         End Using
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
         Return law
@@ -298,6 +308,29 @@ Public Class AttachedTableTests
             Assert.Single(parts.OfType(Of LawEditor.Biz.Structure.LawTb))
             Assert.Equal({"직급", "정원", "임원", "4", "직원", CStr(side(1)), "합계", "44"}, parts.Where(Function(p) p.m_is_tbl_cont).Select(Function(p) p.m_ctxt_cont))
         Next
+    End Sub
+
+    ''' <summary>
+    ''' 실행 on an edited 정원표 written as a table: the 신ㆍ구정원대비표 gives each changed row its 직급, old, new and 증감, and the
+    ''' 개정문 a part sentence per changed number (the cells' text stays in its cell, and the cells are linked one to one).
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnAStaffTableWrittenAsATableAddsItsComparisonTable()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, StaffTableAsTable("40"))
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("40", "45")
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("44", "49")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim()
+            Dim quoted = Function(text As String) ChrW(&H201C) & text & ChrW(&H201D)
+            Assert.StartsWith("별표 1 직원의 정원란 중 " & quoted("40") & "을 " & quoted("45") & "로 하고, 같은 표 ", amendment)
+            Assert.EndsWith(" 중 " & quoted("44") & "를 " & quoted("49") & "로 한다.", amendment)
+            Dim lines As String() = Pane(main, LawWorkDetType.CompareTable).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToArray()
+            Assert.Equal({"신ㆍ구정원대비표", "[별표 1] 공단 직원 정원표(제3조 관련)"}, lines.Take(2))
+            Assert.Equal({"직원", "40", "45", "+5", "합계", "44", "49", "+5"}, lines.SkipWhile(Function(l) l <> "직원"))
+        End Using
     End Sub
 
 End Class
