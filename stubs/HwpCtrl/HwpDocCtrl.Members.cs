@@ -23,7 +23,7 @@ namespace HwpCtrl
         public bool ReadOnlyMode { get; set; }
         public string Path { get { return path; } }
         public int Version { get { return 0x08000000; } }
-        public int PageCount { get { return (lists[0].Count - 1) / ParasPerPage + 1; } }
+        public int PageCount { get { int line; return PageOf(lists[0].Count - 1, out line); } }
         public bool IsEmpty { get { return lists[0].Count == 1 && lists[0][0].Cs.Count == 0; } }
         public short SelectionMode { get { return (short)(HasSelection ? 1 : 0); } }
 
@@ -160,8 +160,8 @@ namespace HwpCtrl
         public bool KeyIndicator(ref int seccnt, ref int secno, ref int prnpageno, ref int colno, ref int line, ref int pos, ref short over, ref string ctrlname)
         {
             seccnt = secno = colno = 1;
-            prnpageno = cp / ParasPerPage + 1;
-            line = cp % ParasPerPage + 1;
+            prnpageno = cl == 0 ? PageOf(cp, out line) : cp / ParasPerPage + 1;
+            if (cl != 0) line = cp % ParasPerPage + 1;
             pos = cpos + 1;
             if (cellTable.ContainsKey(cl))
             {
@@ -255,7 +255,8 @@ namespace HwpCtrl
                     Move(cl, Math.Min(cp, L.Count - 1), 0);
                     IsModified = 1;
                     break;
-                case "BreakPara": case "BreakPage": case "BreakSection": InsertText("\r\n"); break;
+                case "BreakPara": case "BreakSection": InsertText("\r\n"); break;
+                case "BreakPage": InsertText("\r\n"); P.PageBreak = true; break;
                 case "Copy": if (HasSelection) clipboard = ToXml(SelectedParas()); break;
                 case "Paste": if (clipboard != null) Insert(FromXml(clipboard)); break;
                 case "TableRightCell": MoveCell((t, r, c) => NextCell(t, r, c, 1)); break;

@@ -45,6 +45,16 @@ namespace HwpCtrl
 
         HwpDocCtrl() { NewDocument(); }
 
+        /// <summary>The page of a body paragraph and its line there: a page holds ParasPerPage paragraphs, and a paragraph after a page break starts the next.</summary>
+        int PageOf(int para, out int line)
+        {
+            int page = 1, start = 0;
+            for (int p = 1; p <= para; p++)
+                if (p - start == ParasPerPage || lists[0][p].PageBreak) { page++; start = p; }
+            line = para - start + 1;
+            return page;
+        }
+
         /// <summary>The control as AxHwpCtrl sees it: events go to sink, the document is freed with host, and a shown host shows the text.</summary>
         public static _DHwpCtrl Create(Component host, _DHwpCtrlEvents sink)
         {
@@ -465,6 +475,7 @@ namespace HwpCtrl
                 var src = lists[list][p];
                 var copy = src.Like();
                 int from = p == sp ? spos : 0, to = p == ep ? epos : src.Cs.Count;
+                copy.PageBreak = src.PageBreak && from == 0;
                 copy.Cs.AddRange(src.Cs.GetRange(from, to - from));
                 paras.Add(copy);
             }
@@ -501,7 +512,7 @@ namespace HwpCtrl
             if (paras == null || paras.Count == 0) return;
             var here = P;
             var tail = here.Cs.GetRange(cpos, here.Cs.Count - cpos);
-            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; }
+            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; here.PageBreak |= paras[0].PageBreak; }
             here.Cs.RemoveRange(cpos, tail.Count);
             here.Cs.AddRange(paras[0].Cs);
             L.InsertRange(cp + 1, paras.Skip(1));

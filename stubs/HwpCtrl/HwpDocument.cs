@@ -28,6 +28,8 @@ namespace HwpCtrl
             public List<Ch> Cs = new List<Ch>();
             public Dictionary<string, object> Shape = new Dictionary<string, object>();
             public int Style;
+            /// <summary>Set on the paragraph that a page break (BreakPage) put on a new page; a paragraph made like it has none.</summary>
+            public bool PageBreak;
             public Para Like() { return new Para { Shape = new Dictionary<string, object>(Shape), Style = Style }; }
         }
 
@@ -134,6 +136,7 @@ namespace HwpCtrl
             {
                 w.WriteStartElement("p");
                 if (p.Style != 0) w.WriteAttributeString("style", Str(p.Style));
+                if (p.PageBreak) w.WriteAttributeString("break", "page");
                 foreach (var kv in p.Shape.OrderBy(kv => kv.Key, StringComparer.Ordinal)) w.WriteAttributeString(kv.Key, Str(kv.Value));
                 for (int i = 0; i < p.Cs.Count;)
                 {
@@ -190,7 +193,9 @@ namespace HwpCtrl
             {
                 var p = new Para();
                 foreach (XmlAttribute a in pe.Attributes)
-                    if (a.Name == "style") p.Style = int.Parse(a.Value, CultureInfo.InvariantCulture); else p.Shape[a.Name] = ParseValue(a.Value);
+                    if (a.Name == "style") p.Style = int.Parse(a.Value, CultureInfo.InvariantCulture);
+                    else if (a.Name == "break") p.PageBreak = a.Value == "page";
+                    else p.Shape[a.Name] = ParseValue(a.Value);
                 Attr last = Attr.Plain;
                 foreach (var e in pe.ChildNodes.OfType<XmlElement>())
                 {

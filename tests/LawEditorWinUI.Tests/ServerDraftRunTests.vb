@@ -207,7 +207,7 @@ Public Class ServerDraftRunTests
     <Fact>
     Public Sub OpeningADraftListsThePartsOfItsPlan()
         Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
-        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
+        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
         Assert.Equal("1. 제안이유", DocumentList()(3).ToolTip)
         MakePlan()
         BackToThePlanTab()
@@ -219,21 +219,22 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
-    ''' After 법령안작성, going back to the 법령안 tab lists the parts the plan now holds, and a click on one puts the plan
-    ''' editor's caret on its heading.
+    ''' After 법령안작성, going back to the 법령안 tab lists the parts the plan now holds, the 신ㆍ구조문대비표 and the 소관부서
+    ''' each on a page of its own (the page break its template starts with), and a click on one puts the plan editor's caret
+    ''' on its heading.
     ''' </summary>
     <Fact>
     Public Sub TheDocumentListGoesToAPartOfThePlan()
         MakePlan()
         BackToThePlanTab()
-        Dim addendum As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "부칙")
-        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
+        Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "신구조문대비표")
+        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
         Pane(LawWorkDetType.LawContentPlan).MoveFileTop()
 
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(addendum, {EventArgs.Empty})
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table, {EventArgs.Empty})
 
-        Assert.Equal(CInt(addendum.AccessibleDescription), Pane(LawWorkDetType.LawContentPlan).GetPara())
-        Assert.Equal("부      칙", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
+        Assert.Equal(CInt(table.AccessibleDescription), Pane(LawWorkDetType.LawContentPlan).GetPara())
+        Assert.Equal("신ㆍ구조문대비표", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
     End Sub
 
 End Class
