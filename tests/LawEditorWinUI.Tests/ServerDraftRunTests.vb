@@ -207,7 +207,7 @@ Public Class ServerDraftRunTests
     <Fact>
     Public Sub OpeningADraftListsThePartsOfItsPlan()
         Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
-        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
+        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
         Assert.Equal("1. 제안이유", DocumentList()(3).ToolTip)
         MakePlan()
         BackToThePlanTab()
