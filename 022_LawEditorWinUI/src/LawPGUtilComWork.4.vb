@@ -41,7 +41,8 @@ Partial Public Class LawPGUtilComWork
                     lawNo &= "호"
                 End If
             End If
-            Dim lawDate As String = workspaceDataList.LawViewMainLawDataList.LawEFDate
+            ' The folder names the 공포 by its number and 공포일; the 시행일 names the folders inside it.
+            Dim lawDate As String = workspaceDataList.LawViewMainLawDataList.LawANCDate
             Dim lawDateDate As DateTime = makeDateFormat(lawDate)
             lawDate = lawDateDate.ToString("yyyy. MM. dd.")
             ' sFilePath must contain a backslash. The folder is created beside the chosen file,

@@ -575,7 +575,9 @@ Partial Public Class LawPGUtilComWork
                                             lawNumber = "제" + lawNumber + "호"
                                         End If
 
-                                        Dim revCommandStr As String = " <" + lawtypeString + " " + lawNumber + ", " + revDateDesc + ">"
+                                        ' The heading carries the 공포일, as the earlier 부칙 do; the notes above carry revDateDesc.
+                                        Dim ancDateDesc As String = Me.makeDateFormat(revCoreData.workspaceDataList.LawViewMainLawDataList.LawANCDate).ToString("yyyy. M. d.")
+                                        Dim revCommandStr As String = " <" + lawtypeString + " " + lawNumber + ", " + ancDateDesc + ">"
 
                                         ' The suffix is styled in a separate editor and then
                                         ' inserted as data, so the red 12-point format applies

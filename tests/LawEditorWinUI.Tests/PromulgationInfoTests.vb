@@ -80,6 +80,33 @@ Public Class PromulgationInfoTests
     End Sub
 
     <Fact>
+    Public Sub RemovingLinksInAnArticleTheGazetteChangedTakesItsRows()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            ' 분석 links the citations of the text (제3조②'s 제1항, 제6조①'s 제4조, 제6조②'s 제1항); 업데이트 changes 제6조① (in
+            ' coloured runs) and notes it.
+            PGResultFileTests.AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                                    "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
+                                                    "제6조제1항 중 ""500만원""을 ""300만원""으로 한다.", "부칙", "이 법은 공포 후 6개월이 경과한 날부터 시행한다."})
+            main.workspaceEditorTab.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            Dim pane As LEHwpEdit = main.workspaceEditorTab.GetSelectedHwpControl()
+            Dim para As Integer = 0
+            Do Until pane.UtilHwp.GetParaText(para).StartsWith("제6조")
+                para += 1
+            Loop
+            pane.UtilHwp.SetPos(0, para, 0)
+            Assert.Contains("300만원 이하의 과태료를 부과한다.  <개정 2027. 5. 24.>", pane.UtilHwp.GetParaText())
+            pane.UtilHwp.MovePos(0, para, 10)
+
+            main.MenuProcess(LawMenuEventType.InfoLinkDel)
+
+            Dim rows As IEnumerable(Of String) = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawDataList.DataTable(LawViewDataListType.LawLinkageTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3").ToString())
+            Assert.DoesNotContain(rows, Function(jo) jo.StartsWith("제6조"))
+            Assert.Contains("제3조제2항", rows)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AddingALinkOffersTheArticlesThatCiteTheWord()
         Using host As New ReviewPanelTests.HostMain()
             Dim workspace As uWorkspaceMainTab = PGWorkspace(host)
