@@ -341,7 +341,14 @@ namespace HwpCtrl
                     if (def != null) { GetDefault(id, new HwpSet(id)); pageDef.Merge(def); }
                     return 1;
                 case "TableCreate": CreateTable(Int(set.Item("Rows"), 1), Int(set.Item("Cols"), 1)); return 1;
-                case "InsertFile": return InsertDocument(set.Item("FileName") as string ?? "") ? 1 : 0;
+                case "InsertFile":
+                    var file = ReadFile(set.Item("FileName") as string ?? "");
+                    if (file == null) return 0;
+                    // The control below version 11 puts an inserted file on a page of its own after what stands before the
+                    // caret (the program asks later versions for that page break itself, in UtilHwpCtrl.InsertHWPFile).
+                    if (cl == 0 && (cp > 0 || cpos > 0)) { if (P.Cs.Count > 0) InsertText("\r\n"); P.PageBreak = true; }
+                    Insert(file);
+                    return 1;
                 case "InsertHyperlink":
                     var link = set.Item("HyperLink") as HwpSet ?? set;
                     InsertText(link.Item("Text") as string ?? "");

@@ -116,7 +116,7 @@ Public Class AttachedTableTests
     End Function
 
     ''' <summary>Ticks the first row of the 별표 list with a click on its check box.</summary>
-    Private Shared Sub Tick(ByVal main As ReviewPanelTests.HostMain)
+    Friend Shared Sub Tick(ByVal main As ReviewPanelTests.HostMain)
         Dim grid As DataGridView = main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "chk").Index, 0, False)
         Dim click As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
