@@ -782,7 +782,7 @@ Public Enum LawViewType
 	[AF] = BODY
 	[AFFM] = FM
 	[ALL_VIEW] = BODY
-	[ANNEXDOC] = AT
+	[ANNEXDOC] = FM	' the 서식 view of 015 RevisionAnalyzer (FMDiffProcess, the 별지서식 list)
 	[ANNEXTABLE] = AT
 	[APPENDIX] = AD
 	[AS_IS] = BODY
@@ -2288,8 +2288,8 @@ Public Enum LawRevPartArea
     [TAIL_CONT]
     [TITLE]
     [TITLE_ETC]
-    [TYPE_NONE] = TITLE_ETC + 2
-    [TailTitle]
+    [TYPE_NONE] = ALL	' the area of a 서식 that 015 FMDiffProcess marks whole, as ATDiffProcess marks a 별표 with NONE
+    [TailTitle] = TITLE_ETC + 3
     [TailTitleAll]
     [TailTitleApndx]
     [UNDEFINED]

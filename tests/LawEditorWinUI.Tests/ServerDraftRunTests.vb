@@ -238,32 +238,34 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
-    ''' 전문개정 of a 별표 of the draft and 실행 on the 별표 view: the 개정문 holds "별표 1을 별지와 같이 한다." and, in a paragraph
-    ''' of its own on the next page, the 별표 (the file the program inserts after it); 법령안작성 brings both into the plan, whose
-    ''' document list then shows the 별표 and goes to its heading.
+    ''' 전문개정 of a 별표 (or 서식) of the draft and 실행 on its view: the 개정문 holds "별표 1을 별지와 같이 한다." and, in a
+    ''' paragraph of its own on the next page, the 별표 (the file the program inserts after it); 법령안작성 brings both into the
+    ''' plan, whose document list then shows the 별표 and goes to its heading.
     ''' </summary>
-    <Fact>
-    Public Sub TheDocumentListGoesToTheTableOfThePlan()
+    <Theory>
+    <InlineData(LawViewType.AT, "[별표 1]", "별표 1", "별표 1을 별지와 같이 한다.", "별표 (1)")>
+    <InlineData(LawViewType.FM, "[별지 제1호서식]", "서식 1호", "별지 제1호서식을 별지와 같이 한다.", "별지서식 (1)")>
+    Public Sub TheDocumentListGoesToTheTableOfThePlan(ByVal view As LawViewType, ByVal heading As String, ByVal name As String, ByVal sentence As String, ByVal entry As String)
         Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
         Using edit As New LEHwpEdit
-            edit.UtilHwp.InsertText("[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원" & vbCrLf & "2. 변경 수수료: 500원")
-            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            edit.UtilHwp.InsertText(heading & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원" & vbCrLf & "2. 변경 수수료: 500원")
+            law.LawViewLawSubUtil(view).LawDataAdd("수수료(제4조 관련)", name, True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
         End Using
-        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(view)
         AttachedTableTests.Tick(main)
         main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
         MakePlan()
         Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.None).Select(Function(line) line.Trim()).ToArray()
-        Assert.Equal({"별표 1을 별지와 같이 한다.", "[별표 1]"}, amendment.Take(2))
+        Assert.Equal({sentence, heading}, amendment.Take(2))
         BackToThePlanTab()
-        Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "별표 (1)")
+        Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(button) button.Text = entry)
         Pane(LawWorkDetType.LawContentPlan).MoveFileTop()
 
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table, {EventArgs.Empty})
 
         Assert.Equal(CInt(table.AccessibleDescription), Pane(LawWorkDetType.LawContentPlan).GetPara())
-        Assert.Equal("[별표 1]", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
+        Assert.Equal(heading, Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
     End Sub
 
 End Class
