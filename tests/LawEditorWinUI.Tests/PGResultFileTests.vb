@@ -41,32 +41,7 @@ Public Class PGResultFileTests
 
     <Fact>
     Public Sub SavingWritesTheGazettesAddendaAndAmendment()
-        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
-                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
-                                    "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
-                                    "부칙", "이 법은 공포한 날부터 시행한다."})
-            Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-            Directory.CreateDirectory(folder)
-            Try
-                Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
-
-                Dim saved As Func(Of String, String) = Function(name) UtilHwpCtrl.getHwpText(File.ReadAllText(Directory.GetFiles(folder, name, SearchOption.AllDirectories).Single()))
-                Dim addenda As String = saved("부칙.hwp"), amendment As String = saved("제개정문.hwp")
-                Assert.Contains("이 법은 공포한 날부터 시행한다.", addenda)
-                Assert.DoesNotContain("제1조(목적)", addenda)
-                Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
-                Assert.Matches("제3조제1항 중 .3년.을 .2년.으로 한다\.", amendment)
-                Assert.DoesNotContain("제1조(목적)", amendment)
-            Finally
-                Directory.Delete(folder, True)
-            End Try
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub SavingNamesTheFolderAndHeadsTheAddendaByThePromulgationDate()
-        ' In force six months after its 공포 (2026. 11. 24.), on 2027. 5. 24.
+        ' In force six months after its 공포 (2026. 11. 24.), on 2027. 5. 24.: the folder and the 부칙 heading carry the 공포일.
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
             AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
                                     "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
@@ -77,11 +52,16 @@ Public Class PGResultFileTests
             Try
                 Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
 
-                Dim saved As String = Directory.GetDirectories(folder).Single()
-                Assert.Equal("도서관이용자보호법 (법률 제20481호, 2026. 11. 24.)", Path.GetFileName(saved))
-                Dim addenda As String = UtilHwpCtrl.getHwpText(File.ReadAllText(Path.Combine(saved, "2027. 5. 24. 시행 (기본시행일)", "부칙.hwp")))
+                Assert.Equal("도서관이용자보호법 (법률 제20481호, 2026. 11. 24.)", Path.GetFileName(Directory.GetDirectories(folder).Single()))
+                Dim saved As Func(Of String, String) = Function(name) UtilHwpCtrl.getHwpText(File.ReadAllText(Directory.GetFiles(folder, name, SearchOption.AllDirectories).Single()))
+                Dim addenda As String = saved("부칙.hwp"), amendment As String = saved("제개정문.hwp")
+                Assert.Contains("이 법은 공포 후 6개월이 경과한 날부터 시행한다.", addenda)
                 Assert.Contains("부칙 <법률 제19105호, 2023. 1. 3.>", addenda)
                 Assert.Contains("부칙 <법률 제20481호, 2026. 11. 24.>", addenda)
+                Assert.DoesNotContain("제1조(목적)", addenda)
+                Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
+                Assert.Matches("제3조제1항 중 .3년.을 .2년.으로 한다\.", amendment)
+                Assert.DoesNotContain("제1조(목적)", amendment)
             Finally
                 Directory.Delete(folder, True)
             End Try
