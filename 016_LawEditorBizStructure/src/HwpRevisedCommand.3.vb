@@ -451,6 +451,8 @@ Partial Public Class HwpRevisedCommand
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND
+        ElseIf innn_view_type = LawViewType.FM Then
+            revCommandContext = RevionCommandContextType.FM_REV
         End If
 
         Me.getContPosHwp(ref_docx, revCommandContext, ref_beg_para, ref_end_para, inn_revw_list, Nothing)
@@ -482,6 +484,8 @@ Partial Public Class HwpRevisedCommand
             revCommandContext = RevionCommandContextType.JUBCHICK_SUBJE_COMMAND
         ElseIf innn_view_type = LawViewType.AD Then
             revCommandContext = RevionCommandContextType.AD_SUBJE_COMMAND
+        ElseIf innn_view_type = LawViewType.FM Then
+            revCommandContext = RevionCommandContextType.FM_REV
         End If
 
         Me.getContPosHwp(ref_docx, revCommandContext, revStartPara, revEndPara, inn_revw_list, Nothing)

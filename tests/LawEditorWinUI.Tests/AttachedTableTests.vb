@@ -260,6 +260,36 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 서식 view after one on the 별표 view, and again, with no change and after a further edit, leaves each
+    ''' sentence and the 서식 once, the 서식's sentence after the 별표's: the sentences and pages of the run before are taken
+    ''' out of it (issue 79).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAgainOnTheFormViewLeavesOneAmendment()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
+                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("등록 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            End Using
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Tick(main)
+            main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
+            For Each change As String In {"", "", "이름:"}
+                If change <> "" Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("성명:", change)
+                main.MenuProcess(LawMenuEventType.RevisionProProcess)
+                Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+                Assert.Matches("^별표 1 제2호 중 [^\n]*\s+별지 제1호서식을 별지와 같이 한다\.\s*\[별지 제1호서식\]", amendment)
+                Assert.Equal(3, Regex.Matches(amendment, "제2호 중|별지 제1호서식").Count)
+            Next
+            Assert.Contains("신청인 이름:", Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 실행 on an edited 정원표 puts its 신ㆍ구정원대비표 into the 대비표: a row a changed line, with its title, its 현행 and its
     ''' 개정 (the lines of a plain-text 별표 are parts that are no table, taken whole).
     ''' </summary>
