@@ -185,7 +185,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
 
         moveNextPara
 
-        ' 이전 문단 시작 
+        ' 이전 문단 끝 
 
         movePrevPara
 

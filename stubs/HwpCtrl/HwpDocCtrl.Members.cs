@@ -189,7 +189,7 @@ namespace HwpCtrl
                 case 6: case 22: return Move(cl, cp, 0);
                 case 7: case 23: return Move(cl, cp, int.MaxValue);
                 case 10: return cp < last ? Move(cl, cp + 1, 0) : Move(cl, cp, int.MaxValue) && false;
-                case 11: return cp > 0 && Move(cl, cp - 1, 0);
+                case 11: return cp > 0 && Move(cl, cp - 1, int.MaxValue);
                 case 20: return cp < last ? Move(cl, cp + 1, cpos) : MoveCell((t, r, c) => Cell(r + 1, c));
                 case 21: return cp > 0 && Move(cl, cp - 1, cpos);
                 case 12: case 14:

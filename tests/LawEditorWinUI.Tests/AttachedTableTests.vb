@@ -224,6 +224,25 @@ Public Class AttachedTableTests
         Assert.DoesNotContain("변경 수수료", amendment)
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 별표 view after edits of two 호 of the ticked 별표: a sentence a 호 (every line of a 별표 starts a group of its
+    ''' own), in the order of the 호, each in its own paragraph.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoChangedItemsGiveTheirSentencesInOrder()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim quoted = Function(text As String) ChrW(&H201C) & text & ChrW(&H201D)
+            Assert.Equal({"별표 1 제1호 중 " & quoted("1천원") & "을 " & quoted("2천원") & "으로 한다.", "별표 1 제2호 중 " & quoted("500원") & "을 " & quoted("700원") & "으로 한다."},
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
+        End Using
+    End Sub
+
     ''' <summary>실행 after 전문개정 of the ticked 별표 and an edit: "별표 1을 별지와 같이 한다." and the amended 별표 after it.</summary>
     <Fact>
     Public Sub RunAfterAWholeRevisionBringsTheTableAfterItsSentence()
