@@ -31,6 +31,15 @@ Public Class RunTests
         Return core.m_body_ctxt_data.RevisionCompareList.Select(Function(r) r.m_curr_cont & " | " & r.m_revv_cont).ToList()
     End Function
 
+    ''' <summary>The text of the cells of the 신ㆍ구조문대비표 that Run writes, under the template's title.</summary>
+    Private Shared Function TableCells(ByVal core As RevCoreData) As String()
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(RunTests).Assembly.Location), "DOC", "COM_TBL_02.hwp"), UtilFolder.GetDocFolder() & "\COM_TBL_02.hwp", True)
+        Using table As New LEHwpEdit
+            table.UtilHwp.SetData(New HwpRevisedCompareTable().makesCompareTableDocs(core, False, ""), False)
+            Return table.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
     ''' <summary>The 개정문 as the body Run writes it (its sentences, each with the new text it brings).</summary>
     Private Shared Function Written(ByVal core As RevCoreData) As String
         Using editor As New LEHwpEdit
@@ -281,12 +290,7 @@ Public Class RunTests
         Assert.Matches("신설한다\.\n\s*3\. 조명\n제3조의2를 다음과 같이 신설하고, 제4조를 삭제한다\.\n제3조의2\(과태료\)\n\s*과태료를 부과한다\.$", document.TrimEnd())
 
         ' The table: under the headings 현행 and 개정안, one row an entry, its current text on the left.
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(RunTests).Assembly.Location), "DOC", "COM_TBL_02.hwp"), UtilFolder.GetDocFolder() & "\COM_TBL_02.hwp", True)
-        Dim cells As String()
-        Using table As New LEHwpEdit
-            table.UtilHwp.SetData(New HwpRevisedCompareTable().makesCompareTableDocs(core, False, ""), False)
-            cells = table.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-        End Using
+        Dim cells As String() = TableCells(core)
         ' The template's title stands above the table.
         Assert.Equal("신ㆍ구조문대비표", cells(0))
         cells = cells.Skip(1).ToArray()
@@ -362,6 +366,15 @@ Public Class RunTests
         ' "책무)" and "(관리자의" are cut from "(관리자의 책무)" and "(관리자의 보험)"; a bracket with its pair in the piece stays ("(보험가입)", above).
         Assert.Equal({"제1조의 제목 중 " & Quote("<R>책무</R>") & "를 " & Quote("<B>의무</B>") & "로 한다.",
                       "제3조의 제목 중 " & Quote("<R>관리자의</R>") & "를 " & Quote("<B>관리인의</B>") & "로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
+    Public Sub TheAmendedCellOfAnArticleWithTwoChangedPiecesDashesTheUnchangedTextToItsEnd()
+        ' Each dashed run of the amended cell reaches the place of its text in the current cell; the last one is not dropped.
+        Dim cells As String() = TableCells(Compare(
+            {"도로법", "제1조(이용료) 운영자는 이용자에게 실비 범위의 이용료를 받을 수 있다. 이 경우 운영자는 이용료를 미리 게시하여야 한다."},
+            {"도로법", "제1조(이용료) 운영자는 이용자에게 원가 범위의 이용료를 받을 수 있다. 이 경우 운영자는 이용료를 사전에 게시하여야 한다."}))
+        Assert.Matches("^제1조\(이용료\) -+ 원가 -+ -+ 사전에 -+$", cells.Last())
     End Sub
 
 End Class

@@ -57,7 +57,7 @@ Public Class RunTests
                       ' The 신ㆍ구조문대비표 marks the term in each article it changed.
                       Using table As New LEHwpEdit
                           table.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.CompareTable).HwpData)
-                          Assert.Contains("제1조(목적) -- 차로에 ---------", table.UtilHwp.GetText())
+                          Assert.Contains("제1조(목적) -- 차로에 --------", table.UtilHwp.GetText())
                       End Using
                       Using edit As New LEHwpEdit
                           edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
