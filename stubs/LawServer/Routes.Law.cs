@@ -40,13 +40,20 @@ namespace LawServer
                 };
                 editor["law/select" + k.Key + "TelList"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => new Dictionary<string, string>
                     { ["ORG_NM"] = data.Org(l["ORG_CD"])["ORG_NM"], ["DPT_NM"] = data.Org(l["DPT_CD"])["ORG_NM"], ["TEL_NO"] = data.Org(l["DPT_CD"])["TEL_NO"] }));
+                // The 부칙 of the law in force, oldest first, each with the kinds of the version it came with (its heading's
+                // 공포번호): all of them as the 부칙 history asks (no FETCH_ALL_YN) and 종전부칙 전체 (Y), the last alone
+                // as 종전부칙 최근 asks (an empty FETCH_ALL_YN).
                 editor["law/select" + k.Key + "ArBodyList"] = r =>
                 {
                     var law = r["LS_ID"] != "" ? data.InForce(r["LS_ID"]) : data.ByName(r["LAW_NAME"], kind);
                     if (law == null) return T();
                     var adds = law.Addenda.AsEnumerable();
-                    if (r["FETCH_ALL_YN"] != "Y") adds = adds.Skip(Math.Max(0, law.Addenda.Count - 1));
-                    return T(adds.Select(a => new Dictionary<string, string> { ["AR_CTS"] = a, ["LS_CLS_NM"] = law["LS_CLS_NM"], ["RR_CLS_NM"] = law["RR_CLS_NM"], ["LS_ID"] = law["LS_ID"] }));
+                    if (r.Json["FETCH_ALL_YN"] != null && r["FETCH_ALL_YN"] != "Y") adds = adds.Skip(Math.Max(0, law.Addenda.Count - 1));
+                    return T(adds.Select(a =>
+                    {
+                        var own = Versions(law["LS_ID"]).FirstOrDefault(l => a.Split('\n')[0].Contains("제" + l["ANC_NO"] + "호")) ?? law;
+                        return new Dictionary<string, string> { ["AR_CTS"] = a, ["LS_CLS_NM"] = own["LS_CLS_NM"], ["RR_CLS_NM"] = own["RR_CLS_NM"], ["LS_ID"] = law["LS_ID"] };
+                    }));
                 };
                 // Every 부칙 of the version asked for (its text holds them all), as ArBodyList with FETCH_ALL_YN gives them.
                 editor["law/SelectAR" + k.Key + "List"] = r => T(Versions(r["LS_ID"]).Where(l => r["LSI_SEQ"] == "" || l["LSI_SEQ"] == r["LSI_SEQ"]).Take(1)

@@ -56,8 +56,8 @@ Public Class PGResultFileTests
                 Dim saved As Func(Of String, String) = Function(name) UtilHwpCtrl.getHwpText(File.ReadAllText(Directory.GetFiles(folder, name, SearchOption.AllDirectories).Single()))
                 Dim addenda As String = saved("부칙.hwp"), amendment As String = saved("제개정문.hwp")
                 Assert.Contains("이 법은 공포 후 6개월이 경과한 날부터 시행한다.", addenda)
-                Assert.Contains("부칙 <법률 제19105호, 2023. 1. 3.>", addenda)
-                Assert.Contains("부칙 <법률 제20481호, 2026. 11. 24.>", addenda)
+                ' The 제정's 부칙, the 일부개정's and this 공포's, oldest first.
+                Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[^<]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부칙 <법률 제20481호, 2026\. 11\. 24\.>", addenda)
                 Assert.DoesNotContain("제1조(목적)", addenda)
                 Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
                 Assert.Matches("제3조제1항 중 .3년.을 .2년.으로 한다\.", amendment)
