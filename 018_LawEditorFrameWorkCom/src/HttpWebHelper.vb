@@ -265,7 +265,7 @@ Public Class HttpWebHelper
         [Sso] = QuestionUrl
         [USER_REG_REQUEST] = QuestionUrl
         [법령문서실조회URL] = QuestionUrl
-        [KLAW_API_53_SUB_JO_CHECK_JOB] = refContents
+        [KLAW_API_53_SUB_JO_CHECK_JOB] = checkReferLawIndex
         [KLAW_API_08_LAWNAME_TO_LINK_JOB] = refIndex
         [LawBundleRevise] = SearchAllLaw
         [HandleJobdocSearchList] = SearchLawDetail

@@ -270,7 +270,8 @@ Partial Public Class uReferCheckOtherLaw
     End Sub
 
     Public Sub selectBody(ByVal revCoreData As RevCoreData, ByVal gt_dataTable As DataTable, ByVal totalIndexCount As Integer, ByVal currentIndex As Integer)
-        Dim referenceChecker As ReferenceContentsChecker = New ReferenceContentsChecker(revCoreData.workspaceDataList.LawViewMainLawDataList, FrameWork.Com.LawViewType.View)
+        ' The checker's own law (getReferList's THIS) is the law searched, not the draft open in the main window.
+        Dim referenceChecker As ReferenceContentsChecker = New ReferenceContentsChecker(New LawViewMainLawData With {.LawName = select_law_name}, FrameWork.Com.LawViewType.View)
 
         Dim lawWorkDet As String
 

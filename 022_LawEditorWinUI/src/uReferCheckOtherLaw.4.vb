@@ -31,7 +31,7 @@ Partial Public Class uReferCheckOtherLaw
                         )
         ' The checker is built outside the Try, so an exception from its constructor goes to the
         ' caller instead of being logged.
-        Dim referChecker As LawEditor.Biz.Structure.ReferenceContentsChecker = New LawEditor.Biz.Structure.ReferenceContentsChecker(revCoreData.workspaceDataList.LawViewMainLawDataList, LawEditor.FrameWork.Com.LawViewType.RevCheckView)
+        Dim referChecker As LawEditor.Biz.Structure.ReferenceContentsChecker = New LawEditor.Biz.Structure.ReferenceContentsChecker(New LawViewMainLawData With {.LawName = select_law_name}, LawEditor.FrameWork.Com.LawViewType.RevCheckView)
         ' ThreadAbortException and ThreadInterruptedException are caught without logging. The
         ' runtime raises ThreadAbortException again at the end of its Catch anyway.
         Try
@@ -201,7 +201,7 @@ Partial Public Class uReferCheckOtherLaw
 
                 Dim loadingMsgPrefix As String = "[" & currentIndex + 1 & "/" & totalIndexCount & " " & at_fm_title & " (" & at_fm_index + 1 & "/" & max_at_count & ")]"
 
-                Dim referChecker As LawEditor.Biz.Structure.ReferenceContentsChecker = New LawEditor.Biz.Structure.ReferenceContentsChecker(frmMain.workspaceDataList.LawViewMainLawDataList, refer_lawview_type)
+                Dim referChecker As LawEditor.Biz.Structure.ReferenceContentsChecker = New LawEditor.Biz.Structure.ReferenceContentsChecker(New LawViewMainLawData With {.LawName = select_law_name}, refer_lawview_type)
 
                 Try
                     ' Worked example: startPoint 30 and max_at_count 3 give 30, 53 and 77 for

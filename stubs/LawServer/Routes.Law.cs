@@ -95,7 +95,6 @@ namespace LawServer
                 return T(new Dictionary<string, string> { ["LS_NM_1"] = pick(""), ["LS_NM_2"] = pick("시행령"), ["LS_NM_3"] = pick("시행규칙") });
             };
             editor["find/refIndex"] = RefIndex;
-            editor["find/refContents"] = RefContents;
             editor["find/checkReferLawIndex"] = RefContents;
 
             editor["search/detail"] = DetailSearch;
@@ -192,6 +191,9 @@ namespace LawServer
             {
                 string nm = Wire.FromBase((string)item["LS_NM"] ?? ""), abbr = Wire.FromBase((string)item["ABBR_DESC"] ?? "");
                 string name = nm;
+                // An abbreviation without a name (법 제3조 in a decree): the law, decree or rule of the citing law's family (STD_LS_NM).
+                if (name == "" && abbr != "")
+                    name = data.Family(r["STD_LS_NM"]).Select(l => l["LS_NM"]).FirstOrDefault(n => abbr.EndsWith("법") ? !n.Contains("시행") : n.EndsWith(abbr.EndsWith("규칙") ? "시행규칙" : "시행령")) ?? "";
                 var law = data.ByName(name);
                 bool spacing = law != null && law["LS_NM"] != name;
                 items.Add(new Dictionary<string, string>
@@ -205,16 +207,17 @@ namespace LawServer
             return Reply.Text(Wire.Found(items));
         }
 
-        /// <summary>Whether each cited article exists: Y, N, D (deleted), or Y-history when it moved since.</summary>
+        /// <summary>Whether each cited article exists: Y, N, D (deleted), or Y-history when it moved since; nothing for a citation of
+        /// the law alone. A citation comes as the text gives it, after its law's name or abbreviation ("「도서관이용자보호법」 제3조").</summary>
         Reply RefContents(Req r)
         {
             var law = r["LS_ID"] != "" ? data.InForce(r["LS_ID"]) : data.ByName(r["LS_NM"]);
             var items = new List<Dictionary<string, string>>();
-            foreach (string jo in r.List("REF_JO"))
+            foreach (string cited in r.List("REF_JO"))
             {
-                string has = "N";
+                string jo = Regex.Match(cited, @"(별표\s*\d|별지\s*제|제\d+조).*").Value, has = jo == "" ? "" : "N";
                 if (law != null && jo.StartsWith("별")) has = data.Attachments.Rows.Any(a => a["LSI_SEQ"] == law["LSI_SEQ"]) ? "Y" : "N";
-                else if (law != null)
+                else if (law != null && jo != "")
                 {
                     var a = law.Find(jo);
                     has = a == null ? "N" : a.Deleted ? "D" : "Y";
@@ -222,7 +225,7 @@ namespace LawServer
                     if (a != null && !a.Deleted && before != null && before.Find(jo)?.Text != a.Text)
                         has += "-<개정 " + int.Parse(law["ANC_YD"].Substring(0, 4)) + ". " + int.Parse(law["ANC_YD"].Substring(4, 2)) + ". " + int.Parse(law["ANC_YD"].Substring(6, 2)) + ".>";
                 }
-                items.Add(new Dictionary<string, string> { ["REF_JO"] = jo, ["HAS_CONTENTS"] = has });
+                items.Add(new Dictionary<string, string> { ["REF_JO"] = cited, ["HAS_CONTENTS"] = has });
             }
             return Reply.Text(Wire.Found(items));
         }

@@ -94,6 +94,25 @@ Public Class OtherLawTabTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 인용조문 검사 (법령검색's 인용조문 tab) of a law while this draft is open: 공공데이터활용촉진법's citation of the draft's law is
+    ''' listed, its article found on the server (○); 도서관이용자보호법 시행규칙's 법 제5조, 삭제 since, is Χ.
+    ''' </summary>
+    <Fact>
+    Public Sub CitationsOfAnotherLawAreCheckedOnTheServer()
+        Using search As New uReferCheckOtherLaw(main, main)
+            GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+            Dim rows As New List(Of String)
+            For Each law As String() In {New String() {"공공데이터활용촉진법", "001011", "101101", "20211021"}, New String() {"도서관이용자보호법 시행규칙", "001003", "100301", "20200911"}}
+                search.selectLaw(0, 0, law(0), "", law(1), law(2), "", "", law(3))
+                Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
+                search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
+                rows.AddRange(found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Skip(1).Take(4))))
+            Next
+            Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
+        End Using
+    End Sub
+
     ''' <summary>시행일 after 실행 in the 타법개정 tab runs on the draft's own law: its 부칙's 개정문 is the draft's.</summary>
     <Fact>
     Public Sub TheEffectiveDateAfterTheOtherLawsRunIsTheDraftsAmendment()
