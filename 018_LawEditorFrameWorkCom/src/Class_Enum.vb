@@ -2556,8 +2556,9 @@ Public Enum LawRevPartType
     [Moum]
     [MovementAJustText]
     [MovementAfterAjustText]
-    [NEW_LAW]
-    [NewDoc]
+    ' A part given anew (015 ADIndexDescriptor, the 별표 view's index words), which the analysers mark NEW_REVT (신설).
+    [NEW_LAW] = NEW_REVT
+    [NewDoc] = MovementAfterAjustText + 2
     [OLD]
     [ORG]
     [Original]
@@ -2656,8 +2657,9 @@ Public Enum LawRevPartType
     [改正文]
     [未定義]
     [項目名変更]
-    [가2_PART_ADD]
-    [관련법령]
+    ' A 서식 given anew (015 FMDiffProcess, "별지와 같이 신설한다"), as ATDiffProcess marks a new 별표 NEW.
+    [가2_PART_ADD] = NEW_REVT
+    [관련법령] = 項目名変更 + 2
     [기타]
     [나5_PART_NONE]
     [나6_PART_MOVE]
@@ -3297,8 +3299,9 @@ Public Enum LawViewDataFileStateType
     DownLoad
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [ATFM]
-    [Charter]
-    [Create]
+    ' A 별표/서식 written new or taken from a file (022 LawUtilAsterLisk): its text is at hand, as a downloaded one's (020 ForwardManager.StructCreateRevATFM).
+    [Charter] = Base
+    [Create] = ATFM + 2
     [DOWNLOAD_NOT]
     [DOWNLOAD_SUCCESS_WRONG_INDX]
     [DateFile]
@@ -3308,8 +3311,8 @@ Public Enum LawViewDataFileStateType
     [FileDelete]
     [FileNormal]
     [HwpConvert]
-    [HwpFile]
-    [Init]
+    [HwpFile] = Base
+    [Init] = HwpConvert + 2
     [LAWSELF]
     [Match]
     [Modify]

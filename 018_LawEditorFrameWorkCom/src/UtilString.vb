@@ -29,10 +29,10 @@ Public Class UtilString
 
     ''' <summary>
     ''' Removes white space, line breaks and control characters (such as the null characters of
-    ''' document text) from the end, and also from the start when trimFore is True.
+    ''' document text) from the end, and also from the start when trimFore is True; Nothing gives "", as VB's Trim does.
     ''' </summary>
     Public Shared Function NTrim(ByVal str As String, Optional ByVal trimFore As Boolean = True) As String
-        Return Regex.Replace(str, If(trimFore, "^[\s\p{Cc}]+|[\s\p{Cc}]+$", "[\s\p{Cc}]+$"), "")
+        Return Regex.Replace(If(str, ""), If(trimFore, "^[\s\p{Cc}]+|[\s\p{Cc}]+$", "[\s\p{Cc}]+$"), "")
     End Function
 
     ''' <summary>

@@ -45,7 +45,7 @@ Public Class AttachedTableTests
     End Function
 
     ''' <summary>The 별표 추가 dialog: its number and title typed, then 확인.</summary>
-    Private Shared Function AddTable(ByVal number As String, ByVal title As String) As Func(Of Form, Boolean)
+    Friend Shared Function AddTable(ByVal number As String, ByVal title As String) As Func(Of Form, Boolean)
         Return Function(form)
                    If Not TypeOf form Is frmAttachedTableListCreate Then Return False
                    Dim boxes As TextBox() = AllControls(form).OfType(Of TextBox).ToArray()

@@ -268,4 +268,26 @@ Public Class ServerDraftRunTests
         Assert.Equal(heading, Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
     End Sub
 
+    ''' <summary>
+    ''' A 별표 (or 서식) written new with 별표 추가 on the draft, which has none of its own, and typed into its 개정 pane: 실행
+    ''' gives "별표 1을 별지와 같이 신설한다." and the 별표 after it, the row keeps its 신설, and 법령안작성 brings both into the plan.
+    ''' </summary>
+    <Theory>
+    <InlineData(LawViewType.AT, "별표 1을 별지와 같이 신설한다.", "[별표 1]", "별표 (1)")>
+    <InlineData(LawViewType.FM, "별지 제1호서식을 별지와 같이 신설한다.", "[별지 제1호서식]", "별지서식 (1)")>
+    Public Sub ANewTableGetsItsAmendmentAndReachesThePlan(ByVal view As LawViewType, ByVal sentence As String, ByVal heading As String, ByVal entry As String)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(view)
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AttachedTableTests.AddTable("1", "과태료"))
+        Pane(LawWorkDetType.ModifiedJoMun).MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
+        Pane(LawWorkDetType.ModifiedJoMun).InsertText(vbCrLf & "1. 과태료: 10만원")
+        MakePlan()
+        Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(line) line.Trim()).ToArray()
+        Assert.Equal(sentence, amendment(0))
+        Assert.EndsWith(heading, amendment(1))
+        Assert.Equal("신설", main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(view).GetLawDataTable().Rows(0)("Val3"))
+        BackToThePlanTab()
+        Assert.Contains(sentence, Pane(LawWorkDetType.LawContentPlan).GetText(False))
+        Assert.Contains(entry, DocumentList().Select(Function(button) button.Text))
+    End Sub
+
 End Class
