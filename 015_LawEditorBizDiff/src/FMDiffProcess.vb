@@ -315,6 +315,12 @@ Public Class FMDiffProcess
         Next
 
 
+        ' The lines placed under the root follow one another (m_prev_lawi, m_next_lawi), as the connector pairs them by place.
+        For law_idx As Integer = 1 To root_parent_law.m_child_list.Count - 1
+            root_parent_law.m_child_list(law_idx - 1).m_next_lawi = root_parent_law.m_child_list(law_idx)
+            root_parent_law.m_child_list(law_idx).m_prev_lawi = root_parent_law.m_child_list(law_idx - 1)
+        Next
+
         root_parent_law.m_indx_symb = indx_symb
         Return root_parent_law
     End Function

@@ -31,6 +31,8 @@ Public Class LawCommonCd
         ' The 부칙 and the 별표/서식 are parts of the document, not kinds of text: no part has these.
         [Addenda]
         [Attach]
+        ' The part 015 FMDiffProcess.renewLaw keeps out of a 서식's tree, read there only: no part is given it, so each line of a 서식 joins the tree.
+        [TYPE_NOTE]
         ' Names the other parts use for the kinds above.
         [CTXT] = NoSymbolCode
         [CONTXT] = NoSymbolCode
@@ -92,9 +94,10 @@ Public Class LawCommonCd
         [WORD] = NoSymbolCode
         [FREE_CONTENT] = NoSymbolCode
         [TYPE_CONM] = NoSymbolCode
-        [TYPE_NOTE] = NoSymbolCode
         [AdNote] = NoSymbolCode
         [title] = IndexCode
+        ' The heading FMDiffProcess.renewLaw makes a 서식's root (별지 제1호서식), an indexed part as a 별표's title, so the sentence names it.
+        [TYPE_NULL] = IndexCode
         [TITLE_STYLE] = NoSymbolCode
         [notTitle] = NoSymbolCode
         [本則] = IndexCode
@@ -115,7 +118,6 @@ Public Class LawCommonCd
         [KAETARGET] = NoSymbolCode
         [SOJAE] = NoSymbolCode
         [CONTEXT_AREA] = NoSymbolCode
-        [TYPE_NULL] = Null
         [TOP] = Null
         [Base] = Null
 

@@ -2659,7 +2659,6 @@ Public Enum LawRevPartType
     [가2_PART_ADD]
     [관련법령]
     [기타]
-    [나5_PART_NONE]
     [나6_PART_MOVE]
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
@@ -2720,6 +2719,8 @@ Public Enum LawRevPartType
     [no_change_s] = NON_REVT
     [一部改正] = CHGW_REVT
     [나4_PART_REV] = PART_REVT
+    ' 015 FMDiffProcess's 서식 with no change of its own as a whole, which it marks line by line: the one PC-loaded (022 uLoadPcEdit).
+    [나5_PART_NONE] = MainParts
     ' The 별표 that 020 ForwardManager.ATFMCmdConAdd brings whole after the 개정문, as its sentence reads "별표 1을 별지와 같이 한다."
     ' (015 ATDiffProcess's REPLACE, a 전문개정's whole-table diff); an amended one (MOD) gets its changes part by part, and no 별지.
     [단순개정] = FULL_REVT

@@ -202,6 +202,28 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 서식 view after one line of the ticked 서식 is edited (no 전문개정): the 개정문 names the 서식 and the changed
+    ''' words (issue 79).
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnTheFormViewWritesTheEditedLine()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "교육 수강 신청서" & vbCrLf & "성명:" & vbCrLf & "희망 과정:")
+                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("교육 수강 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+            End Using
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("희망 과정:", "희망 교육과정:")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim()
+            Assert.Equal("별지 제1호서식 중 " & ChrW(&H201C) & "과정:" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "교육과정:" & ChrW(&H201D) & "으로 한다.", amendment)
+        End Using
+    End Sub
+
     ''' <summary>The 개정문 that 실행 on the 별표 view writes after the given commands on the ticked 별표 1 and an edit of its 2호.</summary>
     Private Shared Function AmendmentAfter(ByVal ParamArray commands As LawMenuEventType()) As String
         Using main As New ReviewPanelTests.HostMain()
