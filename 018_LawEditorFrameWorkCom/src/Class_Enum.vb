@@ -2661,7 +2661,7 @@ Public Enum LawRevPartType
     [가2_PART_ADD] = NEW_REVT
     [관련법령] = 項目名変更 + 2
     [기타]
-    [나6_PART_MOVE]
+    [나6_PART_MOVE] = 기타 + 2
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
     [다4_PART_DEL]
