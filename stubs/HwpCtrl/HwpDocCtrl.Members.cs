@@ -159,7 +159,9 @@ namespace HwpCtrl
 
         public bool KeyIndicator(ref int seccnt, ref int secno, ref int prnpageno, ref int colno, ref int line, ref int pos, ref short over, ref string ctrlname)
         {
-            seccnt = secno = colno = 1;
+            seccnt = SectionOf(0, lists[0].Count - 1);
+            secno = SectionOf(cl, cp);
+            colno = 1;
             prnpageno = cl == 0 ? PageOf(cp, out line) : cp / ParasPerPage + 1;
             if (cl != 0) line = cp % ParasPerPage + 1;
             pos = cpos + 1;
@@ -225,7 +227,12 @@ namespace HwpCtrl
             switch (actid)
             {
                 case "MoveDocBegin": case "MoveTopLevelBegin": case "MoveSectionUp": MovePos(2, null, null); break;
-                case "MoveDocEnd": case "MoveTopLevelEnd": case "MoveSectionDown": MovePos(3, null, null); break;
+                case "MoveDocEnd": case "MoveTopLevelEnd": MovePos(3, null, null); break;
+                case "MoveSectionDown":
+                    // The first paragraph of the caret's next section; in the last section, the end of the document.
+                    int sec = SectionOf(cl, cp), next = Enumerable.Range(1, lists[0].Count - 1).FirstOrDefault(p => SectionOf(0, p) > sec);
+                    if (next > 0) Move(0, next, 0); else MovePos(3, null, null);
+                    break;
                 case "MoveListBegin": case "MoveColumnBegin": MovePos(4, null, null); break;
                 case "MoveListEnd": case "MoveColumnEnd": MovePos(5, null, null); break;
                 case "MoveParaBegin": case "MoveLineBegin": MovePos(6, null, null); break;
@@ -255,8 +262,9 @@ namespace HwpCtrl
                     Move(cl, Math.Min(cp, L.Count - 1), 0);
                     IsModified = 1;
                     break;
-                case "BreakPara": case "BreakSection": InsertText("\r\n"); break;
+                case "BreakPara": InsertText("\r\n"); break;
                 case "BreakPage": InsertText("\r\n"); P.PageBreak = true; break;
+                case "BreakSection": InsertText("\r\n"); P.PageBreak = P.SectionBreak = true; break;
                 case "Copy": if (HasSelection) clipboard = ToXml(SelectedParas()); break;
                 case "Paste": if (clipboard != null) Insert(FromXml(clipboard)); break;
                 case "TableRightCell": MoveCell((t, r, c) => NextCell(t, r, c, 1)); break;
@@ -344,9 +352,9 @@ namespace HwpCtrl
                 case "InsertFile":
                     var file = ReadFile(set.Item("FileName") as string ?? "");
                     if (file == null) return 0;
-                    // The control below version 11 puts an inserted file on a page of its own after what stands before the
-                    // caret (the program asks later versions for that page break itself, in UtilHwpCtrl.InsertHWPFile).
-                    if (cl == 0 && (cp > 0 || cpos > 0)) { if (P.Cs.Count > 0) InsertText("\r\n"); P.PageBreak = true; }
+                    // The control puts an inserted file in a section of its own (on a new page) after what stands before the
+                    // caret (the program asks versions 11 and 12 for a page break before it itself, in UtilHwpCtrl.InsertHWPFile).
+                    if (cl == 0 && (cp > 0 || cpos > 0)) { if (P.Cs.Count > 0) InsertText("\r\n"); P.PageBreak = P.SectionBreak = true; }
                     Insert(file);
                     return 1;
                 case "InsertHyperlink":

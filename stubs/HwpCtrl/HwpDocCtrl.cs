@@ -55,6 +55,13 @@ namespace HwpCtrl
             return page;
         }
 
+        /// <summary>The section of a paragraph: one more than the section starts up to its body paragraph (a table cell's is the one holding the table).</summary>
+        int SectionOf(int list, int para)
+        {
+            for (Tuple<Table, int, int, int> a; list != 0 && (a = Anchor(cellTable[list])) != null; list = a.Item2, para = a.Item3) { }
+            return list != 0 ? 1 : lists[0].Take(para + 1).Skip(1).Count(p => p.SectionBreak) + 1;
+        }
+
         /// <summary>The control as AxHwpCtrl sees it: events go to sink, the document is freed with host, and a shown host shows the text.</summary>
         public static _DHwpCtrl Create(Component host, _DHwpCtrlEvents sink)
         {
@@ -476,6 +483,7 @@ namespace HwpCtrl
                 var copy = src.Like();
                 int from = p == sp ? spos : 0, to = p == ep ? epos : src.Cs.Count;
                 copy.PageBreak = src.PageBreak && from == 0;
+                copy.SectionBreak = src.SectionBreak && from == 0;
                 copy.Cs.AddRange(src.Cs.GetRange(from, to - from));
                 paras.Add(copy);
             }
@@ -512,7 +520,7 @@ namespace HwpCtrl
             if (paras == null || paras.Count == 0) return;
             var here = P;
             var tail = here.Cs.GetRange(cpos, here.Cs.Count - cpos);
-            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; here.PageBreak |= paras[0].PageBreak; }
+            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; here.PageBreak |= paras[0].PageBreak; here.SectionBreak |= paras[0].SectionBreak; }
             here.Cs.RemoveRange(cpos, tail.Count);
             here.Cs.AddRange(paras[0].Cs);
             L.InsertRange(cp + 1, paras.Skip(1));

@@ -30,6 +30,8 @@ namespace HwpCtrl
             public int Style;
             /// <summary>Set on the paragraph that a page break (BreakPage) put on a new page; a paragraph made like it has none.</summary>
             public bool PageBreak;
+            /// <summary>Set (with PageBreak) on the paragraph that starts a new section: after BreakSection, or a file inserted after text.</summary>
+            public bool SectionBreak;
             public Para Like() { return new Para { Shape = new Dictionary<string, object>(Shape), Style = Style }; }
         }
 
@@ -136,7 +138,7 @@ namespace HwpCtrl
             {
                 w.WriteStartElement("p");
                 if (p.Style != 0) w.WriteAttributeString("style", Str(p.Style));
-                if (p.PageBreak) w.WriteAttributeString("break", "page");
+                if (p.PageBreak) w.WriteAttributeString("break", p.SectionBreak ? "section" : "page");
                 foreach (var kv in p.Shape.OrderBy(kv => kv.Key, StringComparer.Ordinal)) w.WriteAttributeString(kv.Key, Str(kv.Value));
                 for (int i = 0; i < p.Cs.Count;)
                 {
@@ -194,7 +196,7 @@ namespace HwpCtrl
                 var p = new Para();
                 foreach (XmlAttribute a in pe.Attributes)
                     if (a.Name == "style") p.Style = int.Parse(a.Value, CultureInfo.InvariantCulture);
-                    else if (a.Name == "break") p.PageBreak = a.Value == "page";
+                    else if (a.Name == "break") { p.SectionBreak = a.Value == "section"; p.PageBreak = p.SectionBreak || a.Value == "page"; }
                     else p.Shape[a.Name] = ParseValue(a.Value);
                 Attr last = Attr.Plain;
                 foreach (var e in pe.ChildNodes.OfType<XmlElement>())

@@ -260,12 +260,14 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
-    ''' 실행 on the 서식 view after one on the 별표 view, and again, with no change and after a further edit, leaves each
-    ''' sentence and the 서식 once, the 서식's sentence after the 별표's: the sentences and pages of the run before are taken
-    ''' out of it (issue 79).
+    ''' 실행 on the 서식 view after one on the 별표 view (an edit of the 별표, or its 전문개정 first), and again, with no change
+    ''' and after a further edit, then on the 별표 view, leaves each sentence, the 별표 and the 서식 once, the 서식's sentence
+    ''' after the 별표's: the sentences and pages of the run before are taken out of it (issue 79).
     ''' </summary>
-    <Fact>
-    Public Sub RunAgainOnTheFormViewLeavesOneAmendment()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub RunAgainOnTheFormViewLeavesOneAmendment(ByVal tableWhole As Boolean)
         Using main As New ReviewPanelTests.HostMain()
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
             Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
@@ -273,19 +275,28 @@ Public Class AttachedTableTests
                 law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("등록 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
             End Using
             Tick(main)
+            If tableWhole Then main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
             main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
             Tick(main)
             main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
-            For Each change As String In {"", "", "이름:"}
-                If change <> "" Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("성명:", change)
-                main.MenuProcess(LawMenuEventType.RevisionProProcess)
-                Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
-                Assert.Matches("^별표 1 제2호 중 [^\n]*\s+별지 제1호서식을 별지와 같이 한다\.\s*\[별지 제1호서식\]", amendment)
-                Assert.Equal(3, Regex.Matches(amendment, "제2호 중|별지 제1호서식").Count)
-            Next
-            Assert.Contains("신청인 이름:", Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
+            Dim run As Action(Of String, String) =
+                Sub(text, by)
+                    If text <> "" Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString(text, by)
+                    main.MenuProcess(LawMenuEventType.RevisionProProcess)
+                    Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+                    Assert.Matches(If(tableWhole, "^별표 1을 별지와 같이 한다\.\s+별지 제1호서식을 별지와 같이 한다\.\s*\[별표 1\][\s\S]*\[별지 제1호서식\]",
+                                      "^별표 1 제2호 중 [^\n]*\s+별지 제1호서식을 별지와 같이 한다\.\s*\[별지 제1호서식\]"), amendment)
+                    Assert.Equal(If(tableWhole, 4, 3), Regex.Matches(amendment, "제2호 중|별지와 같이|\[별표 1\]|\[별지 제1호서식\]").Count)
+                    Assert.Contains(by, amendment)
+                End Sub
+            run("", "")
+            run("", "")
+            run("성명:", "이름:")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+            run("", "")
+            run("700원", "900원")
         End Using
     End Sub
 

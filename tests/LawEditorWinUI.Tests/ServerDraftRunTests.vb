@@ -239,7 +239,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 전문개정 of a 별표 (or 서식) of the draft and 실행 on its view: the 개정문 holds "별표 1을 별지와 같이 한다." and, in a
-    ''' paragraph of its own on the next page, the 별표 (the file the program inserts after it); 법령안작성 brings both into the
+    ''' section of its own after a blank line, the 별표 (the file the program inserts after it); 법령안작성 brings both into the
     ''' plan, whose document list then shows the 별표 and goes to its heading.
     ''' </summary>
     <Theory>
@@ -256,7 +256,7 @@ Public Class ServerDraftRunTests
         main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
         MakePlan()
-        Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.None).Select(Function(line) line.Trim()).ToArray()
+        Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.None).Select(Function(line) line.Trim()).Where(Function(line) line <> "").ToArray()
         Assert.Equal({sentence, heading}, amendment.Take(2))
         BackToThePlanTab()
         Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(button) button.Text = entry)
