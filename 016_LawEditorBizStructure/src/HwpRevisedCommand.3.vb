@@ -75,7 +75,7 @@ Partial Public Class HwpRevisedCommand
             For Each revCommandPart As RevCommandPart In revGroupParts
 
                 For Each termPosiPara As LawPart In revCommandPart.m_curr_law_list
-                    If revCommandPart.m_rev_type = LawRevPartType.PART_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
+                    If revCommandPart.m_rev_type = LawRevPartType.CHGW_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
 
                         If revCommandPart.m_rev_area = LawRevPartArea.HANG Then '항 변경
                             If termPosiParaList.Contains(termPosiPara) = False Then

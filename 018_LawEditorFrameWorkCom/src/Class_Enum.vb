@@ -2131,20 +2131,22 @@ Public Enum LawRevPartArea
     [FRHD_INDX]
     [FRONT_LIST]
     [FormerSub]
-    [GAMok]
-    [GANJI]
-    [GASEMok]
-    [GEUN]
+    ' 016 HwpRevisedCommand.makesBundleRevCommand2 sorts the comparison's parts by these areas and drops the 일괄변경 line of a piece
+    ' that a part already amends: HANG a paragraph whole, GWANG its 각 호 외의 부분, HO/JUN its 본문/전단, MOK and the rest its 단서/후단.
+    [GAMok] = PART_REAR
+    [GANJI] = 81
+    [GASEMok] = COND_REAR
+    [GEUN] = 83
     [GOVR]
-    [GWANG]
-    [HANG]
-    [HANGNAME]
+    [GWANG] = SUBL_ELSE
+    [HANG] = ALL
+    [HANGNAME] = 87
     [HANG_JNM]
     [HDCT]
     [HDLM]
     [HEAD]
-    [HO]
-    [HOGNAME]
+    [HO] = PART_MAIN
+    [HOGNAME] = 93
     [HeadTitle]
     [HeadTitleAll]
     [HeadTitleApndx]
@@ -2161,8 +2163,8 @@ Public Enum LawRevPartArea
     [JO_MOK]
     [JO_TITLE_NOR]
     [JO_TITLE_REV]
-    [JUN]
-    [Jikou]
+    [JUN] = CONT_HEAD
+    [Jikou] = 111
     [KMKG]
     [KryParaHangHead]
     [KryParaHangTail]
@@ -2178,8 +2180,8 @@ Public Enum LawRevPartArea
     [LawContExCode]
     [MAIN_INDX]
     [MODIFY_BEFORE]
-    [MOK]
-    [MOONJANG_REV]
+    [MOK] = PART_COND
+    [MOONJANG_REV] = 128
     [MOVE]
     [MOVE_BEBS]
     [MOVE_BOTH]
@@ -2269,8 +2271,8 @@ Public Enum LawRevPartArea
     [SECT_CONT]
     [SECT_INDX]
     [SECT_INDX_CONT]
-    [SEMOK]
-    [SIdi_]
+    [SEMOK] = MAIN_REAR
+    [SIdi_] = 218
     [SUP_JO]
     [SYMBOL]
     [SangWiJe]

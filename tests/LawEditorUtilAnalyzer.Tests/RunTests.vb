@@ -66,14 +66,16 @@ Public Class RunTests
                   End Function
         Dim first As List(Of String) = run()
         Assert.Contains(first, Function(l) l.EndsWith(" 중 " & ChrW(&H201C) & "차도" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "차로" & ChrW(&H201D) & "로 한다."))
+        ' The 일괄변경 line of an article that the comparison amends gives way to that article's sentence: 제1조 is amended once.
+        Assert.Single(first, Function(l) l.StartsWith("제1조 "))
         ' A second 실행 puts its 개정문 in the place of the first: no second copy.
         Assert.Equal(first, run())
     End Sub
 
     <Fact>
     Public Sub ABatchWordChangeNamesTheProvisoOrTheLatterPartThatHoldsTheWord()
-        ' The 일괄변경 sentence names the piece of a split article that holds the term: its 단서, the 후단 of an article without one,
-        ' the 본문 before a 단서 or that 본문's 후단. (Beside it stand the articles' own sentences, which quote the term with its particle.)
+        ' The 개정문 names the piece of a split article that holds the term: its 단서, the 후단 of an article without one, the 본문
+        ' before a 단서 or that 본문's 후단, in the article's own sentence, to which the 일괄변경 line of that piece gives way.
         Dim law As String() = {"센터법", "제1조(목적) 이 법은 센터에 관하여 규정한다. 다만, 운영자의 책무는 따로 정한다.", "제2조(책무) 센터는 시설을 관리한다. 이 경우 운영자는 보고하여야 한다.",
                                "제3조(관리) 운영자는 시설을 관리한다. 다만, 휴관일에는 그러하지 아니하다.", "제4조(점검) 센터는 시설을 점검한다. 이 경우 운영자는 결과를 적는다. 다만, 휴관일은 제외한다."}
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
@@ -88,10 +90,11 @@ Public Class RunTests
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
             Dim text As String = edit.UtilHwp.GetText()
-            Assert.Contains("제1조 제목 외의 부분 단서 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리인" & ChrW(&H201D) & "으로 한다.", text)
-            Assert.Contains("제2조 제목 외의 부분 후단 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D), text)
-            Assert.Contains("제3조 제목 외의 부분 본문 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D), text)
-            Assert.Contains("제4조 제목 외의 부분 본문의 후단 중 " & ChrW(&H201C) & "운영자" & ChrW(&H201D), text)
+            Assert.Contains("제1조 단서 중 " & ChrW(&H201C) & "운영자의" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리인의" & ChrW(&H201D) & "로 한다.", text)
+            Assert.Contains("제2조 후단 중 " & ChrW(&H201C) & "운영자", text)
+            Assert.Contains("제3조 본문 중 " & ChrW(&H201C) & "운영자", text)
+            Assert.Contains("제4조 본문의 후단 중 " & ChrW(&H201C) & "운영자", text)
+            Assert.DoesNotContain("제목 외의 부분", text)
         End Using
     End Sub
 
