@@ -2512,8 +2512,9 @@ Public Enum LawRevPartType
     [DEFINEFULL]
     [Delegation]
     [DeleteIndexSymbol]
-    [END_TITLE_DIFF]
-    [ETC_REV]
+    ' A part given anew (신설): 015 ATFMIndexDescriptor, the 서식 view's index words, reads it with area NONE as ADIndexDescriptor reads NEW_LAW, and a new part's words carry no "(종전의 …)".
+    [END_TITLE_DIFF] = NEW_REVT
+    [ETC_REV] = DeleteIndexSymbol + 2
     [EXT_ALL]
     [EXT_ANDTR_INDX]
     [EXT_AREA_COPY]
