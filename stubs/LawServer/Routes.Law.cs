@@ -198,9 +198,10 @@ namespace LawServer
             {
                 string nm = Wire.FromBase((string)item["LS_NM"] ?? ""), abbr = Wire.FromBase((string)item["ABBR_DESC"] ?? "");
                 string name = nm;
-                // An abbreviation without a name (법 제3조 in a decree): the law, decree or rule of the citing law's family (STD_LS_NM).
-                if (name == "" && abbr != "")
-                    name = data.Family(r["STD_LS_NM"]).Select(l => l["LS_NM"]).FirstOrDefault(n => abbr.EndsWith("법") ? !n.Contains("시행") : n.EndsWith(abbr.EndsWith("규칙") ? "시행규칙" : "시행령")) ?? "";
+                // An abbreviation: the law, decree or rule of the named law's family (같은 법 시행령 after 「도서관이용자보호법」), or of the
+                // citing law's (STD_LS_NM) where no name comes (법 제3조 in a decree).
+                if (abbr != "")
+                    name = data.Family(nm != "" ? nm : r["STD_LS_NM"]).Select(l => l["LS_NM"]).FirstOrDefault(n => abbr.EndsWith("법") ? !n.Contains("시행") : n.EndsWith(abbr.EndsWith("규칙") ? "시행규칙" : "시행령")) ?? nm;
                 var law = data.ByName(name);
                 bool spacing = law != null && law["LS_NM"] != name;
                 items.Add(new Dictionary<string, string>

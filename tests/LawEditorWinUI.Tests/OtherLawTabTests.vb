@@ -96,7 +96,8 @@ Public Class OtherLawTabTests
 
     ''' <summary>
     ''' 인용조문 검사 (법령검색's 인용조문 tab) of a law while this draft is open: 공공데이터활용촉진법's citation of the draft's law is
-    ''' listed, its article found on the server (○); 도서관이용자보호법 시행규칙's 법 제5조, 삭제 since, is Χ.
+    ''' listed, its article found on the server (○); in 도서관이용자보호법 시행규칙, 같은 법 시행령 after 「도서관이용자보호법」 is that law's
+    ''' 시행령, and 법 제5조, 삭제 since, is Χ.
     ''' </summary>
     <Fact>
     Public Sub CitationsOfAnotherLawAreCheckedOnTheServer()
@@ -109,7 +110,7 @@ Public Class OtherLawTabTests
                 search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
                 rows.AddRange(found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Skip(1).Take(4))))
             Next
-            Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
+            Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 시행령 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
         End Using
     End Sub
 
