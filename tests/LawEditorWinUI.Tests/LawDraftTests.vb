@@ -6,6 +6,10 @@ Imports LawEditor.Biz.Structure.View
 ''' </summary>
 Public Class LawDraftTests
 
+    Public Sub New()
+        ServerDraftTests.PutConfInPlace()
+    End Sub
+
     ''' <summary>
     ''' The dialog compares the chosen item's value (0, 1, 2 in its designer) with the work types
     ''' KLawWork, PCLoadWork and NewWork; it opens on PC에서 불러오기.
