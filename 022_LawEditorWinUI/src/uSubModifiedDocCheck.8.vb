@@ -60,7 +60,7 @@ Partial Public Class uSubModifiedDocCheck
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
             data.stPos = lostBlanks(text, parts, reference.list, reference.para) + paragraphOffset(parts, reference)
-            data.length = reference.contents.Length
+            data.length = citedText(parts, reference).Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
             If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
@@ -107,6 +107,20 @@ Partial Public Class uSubModifiedDocCheck
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
         Dim offset As Integer = If(reference.pos >= 0 AndAlso reference.pos <= paragraph.Length, paragraph.IndexOf(reference.contents, reference.pos, StringComparison.Ordinal), -1)
         Return If(offset < 0, reference.pos, offset)
+    End Function
+
+    ''' <summary>
+    ''' A reference's text as its paragraph holds it: its contents, or where the parser completed them from the citation
+    ''' before (a 시행령's "제10조" after "법 제11조에 따른" is "법 제10조"), the ending of them that stands at its place.
+    ''' </summary>
+    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As String
+        Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
+        If reference.pos < 0 OrElse reference.pos > paragraph.Length OrElse paragraph.IndexOf(reference.contents, reference.pos, StringComparison.Ordinal) >= 0 Then Return reference.contents
+        Dim cited As String = reference.contents
+        While cited.Length > 0 AndAlso Not paragraph.Substring(reference.pos).StartsWith(cited, StringComparison.Ordinal)
+            cited = cited.Substring(1)
+        End While
+        Return If(cited.Length > 0, cited, reference.contents)
     End Function
 
     ''' <summary>Where a part's text starts in its paragraph: after the text of the parts before it on that paragraph.</summary>

@@ -109,6 +109,22 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 조문 검사's 인용조문 on a 대통령령 places its error on the citation alone: "제10조" after "법 제11조에 따른", which
+    ''' the parser reads as "법 제10조", is this 영's own.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfADecreeSelectsTheMissingCitationAlone()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(과태료) 법 제6조제1항 및 법 제11조에 따른 과태료의 부과기준은 제10조와 같다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행령")
+            host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.대통령령
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제3조 제10조가 존재하지 않습니다. 42 4"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
     ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법 (or another law), and the check panel on it (조문번호 off).</summary>
     Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()
