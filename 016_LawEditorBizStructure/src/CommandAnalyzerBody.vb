@@ -111,6 +111,11 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         AndAlso cur_word.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.ConnectWith_3.Trim)) Then
 
                     Try
+                        ' A word change after "하고," or "하며," that names no index ("…로 하고, “C”를 “D”로 한다.") is
+                        ' made in the places of the clause before it, as CommandAnalyzerAT does.
+                        If m_ori_indx_data.Count = 0 AndAlso m_revl_data_list.Count > 0 AndAlso m_bef_cont_list.Count > 0 AndAlso m_bef_cont_list.Count = m_aft_cont_list.Count Then
+                            m_ori_indx_data.AddRange(m_revl_data_list(m_revl_data_list.Count - 1).m_indx_desc_ori_list)
+                        End If
                         ' No source index was named directly, but "(종전의 …)" supplied old numbers,
                         ' and those become the sources.
                         If (m_ori_indx_data.Count = 0) And (m_move_bef_indx_data.Count > 0) Then

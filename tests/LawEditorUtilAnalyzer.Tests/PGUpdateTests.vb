@@ -4,7 +4,7 @@ Imports LawEditor.Util.Analyzer
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
 ''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added after
-''' its sentence.
+''' its sentence; the changes of one command that joins them with "하고," each.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -63,6 +63,15 @@ Public Class PGUpdateTests
         Assert.Matches("도서관을 말한다\.\s+2\. 삭제\s+제4조", text)
         Assert.Matches("② 보관 기간이 지난 정보는 파기한다\.\s+③ 보관 방법은 대통령령으로 정한다\.", text)
         Assert.Matches("제공하여서는 아니 된다\. 다만, 본인이 동의한 경우에는 그러하지 아니하다\.", text)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateAppliesEveryChangeOfACommandJoinedByHago()
+        Dim text As String = UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
+                                          "제2조(운영) 도서관은 오전 7시부터 오후 9시까지 연다."},
+                                         {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                          "제2조 중 " & Q("오전 7시부터") & "를 " & Q("오전 6시부터") & "로 하고, " & Q("오후 9시까지") & "를 " & Q("오후 10시까지") & "로 한다."})
+        Assert.Contains("도서관은 오전 6시부터 오후 10시까지 연다.", text)
     End Sub
 
 End Class
