@@ -71,13 +71,15 @@ Partial Public Class HwpRevisedCommand
             ' Each current-law location of a MODIFY or ADD part is put into one list by the area
             ' that changed. The Contains checks keep a location once even when several parts touch
             ' it. These lists decide which descriptions the word replacement need not name
-            ' separately.
+            ' separately. A change in several 항 of an article, one with 호 (015 RevisionGroupBuilder's
+            ' ただし書き及び罰, beside 本則 = HANG), goes with the whole 항; an article's title (TITLE_PART)
+            ' with the "제N조 각 … 외의 부분" that 021 LawBundleRevisionUtil names an article by when its title holds the word.
             For Each revCommandPart As RevCommandPart In revGroupParts
 
                 For Each termPosiPara As LawPart In revCommandPart.m_curr_law_list
                     If revCommandPart.m_rev_type = LawRevPartType.CHGW_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
 
-                        If revCommandPart.m_rev_area = LawRevPartArea.HANG Then '항 변경
+                        If revCommandPart.m_rev_area = LawRevPartArea.HANG Or revCommandPart.m_rev_area = LawRevPartArea.ただし書き及び罰 Then '항 변경
                             If termPosiParaList.Contains(termPosiPara) = False Then
                                 Call termPosiParaList.Add(termPosiPara)
                             End If
@@ -89,7 +91,7 @@ Partial Public Class HwpRevisedCommand
                             If termPosiParaList3.Contains(termPosiPara) = False Then
                                 Call termPosiParaList3.Add(termPosiPara)
                             End If
-                        ElseIf revCommandPart.m_rev_area = LawRevPartArea.GWANG Or revCommandPart.m_rev_area = LawRevPartArea.GWANG Then
+                        ElseIf revCommandPart.m_rev_area = LawRevPartArea.GWANG Or revCommandPart.m_rev_area = LawRevPartArea.TITLE_PART Then
                             If termPosiParaList4.Contains(termPosiPara) = False Then
                                 Call termPosiParaList4.Add(termPosiPara)
                             End If

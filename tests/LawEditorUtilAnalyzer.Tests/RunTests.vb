@@ -76,26 +76,41 @@ Public Class RunTests
     Public Sub ABatchWordChangeNamesTheProvisoOrTheLatterPartThatHoldsTheWord()
         ' The 개정문 names the piece of a split article that holds the term: its 단서, the 후단 of an article without one, the 본문
         ' before a 단서 or that 본문's 후단, in the article's own sentence, to which the 일괄변경 line of that piece gives way.
-        Dim law As String() = {"센터법", "제1조(목적) 이 법은 센터에 관하여 규정한다. 다만, 운영자의 책무는 따로 정한다.", "제2조(책무) 센터는 시설을 관리한다. 이 경우 운영자는 보고하여야 한다.",
-                               "제3조(관리) 운영자는 시설을 관리한다. 다만, 휴관일에는 그러하지 아니하다.", "제4조(점검) 센터는 시설을 점검한다. 이 경우 운영자는 결과를 적는다. 다만, 휴관일은 제외한다."}
+        Dim text As String = RunAfterABatchWordChange({"센터법", "제1조(목적) 이 법은 센터에 관하여 규정한다. 다만, 운영자의 책무는 따로 정한다.", "제2조(책무) 센터는 시설을 관리한다. 이 경우 운영자는 보고하여야 한다.",
+                               "제3조(관리) 운영자는 시설을 관리한다. 다만, 휴관일에는 그러하지 아니하다.", "제4조(점검) 센터는 시설을 점검한다. 이 경우 운영자는 결과를 적는다. 다만, 휴관일은 제외한다."}, "운영자", "관리인")
+        Assert.Contains("제1조 단서 중 " & ChrW(&H201C) & "운영자의" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리인의" & ChrW(&H201D) & "로 한다.", text)
+        Assert.Contains("제2조 후단 중 " & ChrW(&H201C) & "운영자", text)
+        Assert.Contains("제3조 본문 중 " & ChrW(&H201C) & "운영자", text)
+        Assert.Contains("제4조 본문의 후단 중 " & ChrW(&H201C) & "운영자", text)
+        Assert.DoesNotContain("제목 외의 부분", text)
+    End Sub
+
+    <Fact>
+    Public Sub ABatchWordChangeInTitlesAndInSeveralParagraphsStatesEachChangeOnce()
+        ' The term in an article's title (named "제N조 각 조 외의 부분" by the 일괄변경) and in two 항 of an article, one with 호
+        ' (one sentence "제5조제1항 및 같은 조 제2항 …"): the 일괄변경 line of each gives way to the article's own sentence.
+        Dim lines As String() = RunAfterABatchWordChange({"정원법", "제3조(관리인의 자격) 관리인은 구민이어야 한다. 다만, 관리인이 승인을 받으면 그러하지 아니하다.",
+                               "제5조(업무) ① 관리인은 정원을 돌본다.", "② 관리인은 다음 각 호의 일을 한다.", "1. 청소", "2. 점검"}, "관리인", "관리원").Replace(vbCrLf, vbLf).Split(ChrW(10))
+        Assert.Contains("제3조의 제목 중 " & ChrW(&H201C) & "관리인의" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리원의" & ChrW(&H201D) & "로 한다.", lines)
+        Assert.Equal(3, lines.Count(Function(l) l.StartsWith("제3조")))
+        Assert.StartsWith("제5조제1항 및 같은 조 제2항 각 호 외의 부분 중 ", lines.Single(Function(l) l.StartsWith("제5조")))
+    End Sub
+
+    ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout.</summary>
+    Private Shared Function RunAfterABatchWordChange(law As String(), term As String, newTerm As String) As String
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
         Dim data As LawViewMainLawData = list.LawViewMainLawDataList
         data.LawRevType = LawRevType.PARTREVISION
-        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("센터법", "센터법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
-        data.LawViewLawDataList.AddRowItemBundleRevisionTermList("운영자", "관리인", "0", LawRevPartType.BundleRevision)
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(law(0), law(0), True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        data.LawViewLawDataList.AddRowItemBundleRevisionTermList(term, newTerm, "0", LawRevPartType.BundleRevision)
         Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
         process.AzData.HwpCurHwpData = HwpDoc.Data(law)
-        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace("운영자", "관리인")).ToArray())
+        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace(term, newTerm)).ToArray())
         process.AnalyzerExec()
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-            Dim text As String = edit.UtilHwp.GetText()
-            Assert.Contains("제1조 단서 중 " & ChrW(&H201C) & "운영자의" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리인의" & ChrW(&H201D) & "로 한다.", text)
-            Assert.Contains("제2조 후단 중 " & ChrW(&H201C) & "운영자", text)
-            Assert.Contains("제3조 본문 중 " & ChrW(&H201C) & "운영자", text)
-            Assert.Contains("제4조 본문의 후단 중 " & ChrW(&H201C) & "운영자", text)
-            Assert.DoesNotContain("제목 외의 부분", text)
+            Return edit.UtilHwp.GetText()
         End Using
-    End Sub
+    End Function
 
 End Class
