@@ -543,7 +543,7 @@ Public Class ReferenceContentsChecker
     End Sub
 
     ''' <summary>
-    ''' For each distinct law_name_ori among references that exist, have no error and have a
+    ''' For each distinct law (law_name_ori, an abbreviation's law_name) among references that exist, have no error and have a
     ''' non-blank index, sends every index that refers to the same resolved law to the
     ''' sub-article check service, and marks targets reported deleted ("D") or missing ("N"). It
     ''' relies on is_exist, has_error, law_name, ls_id and law_type as setOtherLawHyperLink
@@ -566,10 +566,13 @@ Public Class ReferenceContentsChecker
                 If referData.refer_index.Trim.Length = 0 Then
                     Continue For
                 End If
-                If lawNameDone.Contains(referData.law_name_ori) Then
+                ' A law is done under the name its request gathers by below: an abbreviation's resolved name
+                ' ("같은 법 시행령" after 「X법」 is X법 시행령), so it is not taken for the law named before it.
+                Dim law_nm_done As String = If(referData.abbr_lawType.Length > 0 And referData.law_name.Length > 0, referData.law_name, referData.law_name_ori)
+                If lawNameDone.Contains(law_nm_done) Then
                     Continue For
                 End If
-                lawNameDone.Add(referData.law_name_ori)
+                lawNameDone.Add(law_nm_done)
                 If fromRate > 0 Then
                     Dim currRate As Integer = CInt(fromRate + (i / contentsReferList.Count) * (toRate - fromRate))
                     LoadingHelper.ProgressBarPerformStep(currRate)

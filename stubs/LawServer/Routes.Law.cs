@@ -224,7 +224,7 @@ namespace LawServer
             foreach (string cited in r.List("REF_JO"))
             {
                 string jo = Regex.Match(cited, @"(별표\s*\d|별지\s*제|제\d+조).*").Value, has = jo == "" ? "" : "N";
-                if (law != null && jo.StartsWith("별")) has = data.Attachments.Rows.Any(a => a["LSI_SEQ"] == law["LSI_SEQ"]) ? "Y" : "N";
+                if (law != null && jo.StartsWith("별")) has = FindAttachment(law, jo) ? "Y" : "N";
                 else if (law != null && jo != "")
                 {
                     var a = law.Find(jo);
@@ -236,6 +236,21 @@ namespace LawServer
                 items.Add(new Dictionary<string, string> { ["REF_JO"] = cited, ["HAS_CONTENTS"] = has });
             }
             return Reply.Text(Wire.Found(items));
+        }
+
+        /// <summary>Whether the law has the 별표 or 별지 서식 cited ("별표 1의2", "별지 제3호서식"), by its BYL_NO, which holds a branch
+        /// number in its last two digits when it has six or more ("000102" is 1의2).</summary>
+        bool FindAttachment(Law law, string cited)
+        {
+            var m = Regex.Match(cited, @"^별(표|지)\s*제?\s*(\d+)\s*호?\s*(?:의\s*(\d+))?");
+            string no = m.Groups[2].Value.TrimStart('0'), branch = m.Groups[3].Value.TrimStart('0');
+            return data.Attachments.Rows.Any(a =>
+            {
+                string digits = Regex.Replace(a["BYL_NO"], @"\D", "");
+                bool wide = digits.Length >= 6;
+                return a["LSI_SEQ"] == law["LSI_SEQ"] && (a["BYL_CLS_NM"] == "별표") == (m.Groups[1].Value == "표")
+                    && (wide ? digits.Substring(0, digits.Length - 2) : digits).TrimStart('0') == no && (wide ? digits.Substring(digits.Length - 2) : "").TrimStart('0') == branch;
+            });
         }
 
         // ---- detail search (search/detail) over the laws in force (and those yet to be, with INC_PLAN_JO): their

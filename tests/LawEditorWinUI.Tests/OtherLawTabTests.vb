@@ -96,7 +96,8 @@ Public Class OtherLawTabTests
 
     ''' <summary>
     ''' 인용조문 검사 (법령검색's 인용조문 tab) of a law while this draft is open: 공공데이터활용촉진법's citation of the draft's law is
-    ''' listed, its article found on the server (○); in 도서관이용자보호법 시행규칙, 같은 법 시행령 after 「도서관이용자보호법」 is that law's
+    ''' listed, its article found on the server (○), and 같은 법 시행령 제N조 after it is looked up in the 시행령 (제8조 it lacks Χ), as a
+    ''' 별표 number is (별표 9 it lacks Χ); in 도서관이용자보호법 시행규칙, 같은 법 시행령 after 「도서관이용자보호법」 is that law's
     ''' 시행령, and 법 제5조, 삭제 since, is Χ.
     ''' </summary>
     <Fact>
@@ -110,7 +111,10 @@ Public Class OtherLawTabTests
                 search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
                 rows.AddRange(found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Skip(1).Take(4))))
             Next
-            Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 시행령 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
+            Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제4조제1항 도서관이용자보호법 「도서관이용자보호법」 제4조 및 ○",
+                          "제4조제1항 도서관이용자보호법 시행령 같은 법 시행령 제8조 Χ", "제4조제2항 도서관이용자보호법 「도서관이용자보호법」 제6조 및 ○",
+                          "제4조제2항 도서관이용자보호법 시행령 같은 법 시행령 제3조 ○", "제4조제3항 도서관이용자보호법 시행령 「도서관이용자보호법 시행령」 별표 1 및 ○",
+                          "제4조제3항 도서관이용자보호법 시행령 별표 9 Χ", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 시행령 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
         End Using
     End Sub
 
