@@ -2492,8 +2492,9 @@ Public Enum LawRevPartType
     [AddIndexSymbol]
     [Added]
     [Amdt] = 51
-    [Arise]
-    [BYLA]
+    ' A 별표 whose heading reads "<신 설>" (016 AttachedTableCreator), as AttachedDocumentMaker marks a new 서식 NEW_REVT.
+    [Arise] = NEW_REVT
+    [BYLA] = Amdt + 2
     [BundleRevision]
     [Byul1_Move]
     [Byul2_Move]

@@ -290,4 +290,18 @@ Public Class ServerDraftRunTests
         Assert.Contains(entry, DocumentList().Select(Function(button) button.Text))
     End Sub
 
+    ''' <summary>A new 별표, 실행 on the 별표 view, then a new 서식 and 실행 on the 서식 view: the 별표's row keeps its &lt;신 설&gt; and 신설.</summary>
+    <Fact>
+    Public Sub ANewTableKeepsItsMarkAfterARunOnTheFormView()
+        For Each view In {LawViewType.AT, LawViewType.FM}
+            main.workspaceEditorTab.SetSelectedTabPageLeft(view)
+            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AttachedTableTests.AddTable("1", "과태료"))
+            Pane(LawWorkDetType.ModifiedJoMun).MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
+            Pane(LawWorkDetType.ModifiedJoMun).InsertText(vbCrLf & "1. 과태료: 10만원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Next
+        Dim row As DataRow = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AT).GetLawDataTable().Rows(0)
+        Assert.Equal({"<신 설>", "신설"}, {row("Current"), row("Val3")})
+    End Sub
+
 End Class
