@@ -226,7 +226,8 @@ Partial Public Class CompareDescriptor
 			Exit Sub
 		End If
 
-		diffAreaProp = DiffUtils.getDiffAreaProp(currLaw, diffArea)
+		' The 후단 before a 단서, which getTailData gives for a 후단, may keep its changes under its own area (본문의 후단).
+		diffAreaProp = If(DiffUtils.getDiffAreaProp(currLaw, diffArea), DiffUtils.getDiffAreaProp(currLaw, If(currTailData, revTailData).m_hdtl_type))
 
 		If diffAreaProp IsNot Nothing Then
 

@@ -219,6 +219,12 @@ Partial Public Class CompareDescriptor
                                 Or RevPartArea = LawRevPartArea.REV_PREF_CONT Or RevPartArea = LawRevPartArea.REV_CTAI_CONTEXT) Then
                                 Continue For
                             End If
+
+                            ' A call for one content piece (a 단서 or a 후단 of a split part) skips the changes of the others.
+                            Dim contentAreas As LawRevPartArea() = {LawRevPartArea.REV_LAW_PROV_CONTN, LawRevPartArea.REV_LAW_PARA_CONTN_AP, LawRevPartArea.REV_PREF_CONT, LawRevPartArea.REV_CTAI_CONTEXT}
+                            If Array.IndexOf(contentAreas, RevPartArea) >= 0 AndAlso Array.IndexOf(contentAreas, oneDiff.diffArea) >= 0 AndAlso oneDiff.diffArea <> RevPartArea Then
+                                Continue For
+                            End If
                         End If
 
                         Dim workingList As List(Of WordChanges) = oneDiff.wordChangeList
@@ -317,20 +323,23 @@ Partial Public Class CompareDescriptor
                                     End If
 
 
-                                    ' For content changes that start past the heading, the heading
-                                    ' length is removed. For example, offset 10 with heading
+                                    ' For content changes that start past the heading, the start of
+                                    ' the tail text is removed: the heading length, or where the one
+                                    ' piece asked for starts. For example, offset 10 with heading
                                     ' length 4 gives 6, an offset into the tail text that is used
                                     ' when marking the tail below.
                                     If (oneChange.m_rev_area = LawRevPartArea.REV_LAW_PROV_CONTN Or oneChange.m_rev_area = LawRevPartArea.REV_LAW_PARA_CONTN_AP _
                                         Or oneChange.m_rev_area = LawRevPartArea.REV_PREF_CONT Or oneChange.m_rev_area = LawRevPartArea.REV_CTAI_CONTEXT) _
                                         AndAlso bocnt > currLaw.m_frhd_data.m_cont_data.Length Then
-                                        bocnt = bocnt - currLaw.m_frhd_data.m_cont_data.Length
+                                        Dim currPiece As TextSplitData = currLaw.getTailData(RevPartArea)
+                                        bocnt = bocnt - If(currPiece Is Nothing, currLaw.m_frhd_data.m_cont_data.Length, currPiece.m_bndry_posi)
 
 
                                         If Not currLaw.m_conn_lawi Is Nothing Then
-                                            bmcnt = bmcnt - currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Length
+                                            Dim revvPiece As TextSplitData = currLaw.m_conn_lawi.getTailData(RevPartArea)
+                                            bmcnt = bmcnt - If(revvPiece Is Nothing, currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Length, revvPiece.m_bndry_posi)
                                         Else
-                                            bmcnt = bmcnt - currLaw.m_frhd_data.m_cont_data.Length
+                                            bmcnt = bmcnt - If(currPiece Is Nothing, currLaw.m_frhd_data.m_cont_data.Length, currPiece.m_bndry_posi)
                                         End If
 
                                     End If

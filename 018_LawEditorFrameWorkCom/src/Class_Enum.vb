@@ -2242,17 +2242,19 @@ Public Enum LawRevPartArea
     [REVISION_TITLE]
     [REV_BACK_PART]
     [REV_BODY_PART]
-    [REV_CTAI_CONTEXT]
-    [REV_ETSE_PART]
+    ' The pieces after the head of a split part (016 LawPart.updateContents: 단서, 후단, 본문의 후단, 단서의 후단), whose
+    ' word changes 015 CompareDescriptor.getPartRevision marks in that tail text.
+    [REV_CTAI_CONTEXT] = COND_REAR
+    [REV_ETSE_PART] = REV_BODY_PART + 2
     [REV_FRONT_PART]
     [REV_INDEX_INTENT_TERM]
-    [REV_LAW_PARA_CONTN_AP] = REV_INDEX_INTENT_TERM + 2
-    [REV_LAW_PROV_CONTN]
-    [REV_LAW_PROV_HEADER]
+    [REV_LAW_PARA_CONTN_AP] = PART_REAR
+    [REV_LAW_PROV_CONTN] = PART_COND
+    [REV_LAW_PROV_HEADER] = REV_INDEX_INTENT_TERM + 4
     [REV_LAW_TITLE]
     [REV_PART_INTENT_TERM]
-    [REV_PREF_CONT]
-    [ROAD_TITLE_SECTION]
+    [REV_PREF_CONT] = MAIN_REAR
+    [ROAD_TITLE_SECTION] = REV_PART_INTENT_TERM + 2
     [ROW_CELL]
     [RREV]
     [RREVBIKOU]

@@ -377,4 +377,21 @@ Public Class RunTests
         Assert.Matches("^제1조\(이용료\) -+ 원가 -+ -+ 사전에 -+$", cells.Last())
     End Sub
 
+    <Fact>
+    Public Sub TheAmendedCellUnderlinesAChangeEarlyInAProvisoOrALatterSentence()
+        ' A split article's amended cell is built from its pieces: each change is marked in its own piece, wherever it stands there.
+        Dim amended As Func(Of String(), String(), String) = Function(current, revised) Rows(Compare(current, revised)).Single().Split("|"c)(1).Trim()
+        Assert.Equal("제6조(비용 지원) " & Dash("구청장은 관리인에게 관리비를 지원할 수 있다.") & " " & Dash("다만, 관리인이") & " " & Under("부정한 방법으로") & " " & Dash("지원을 받은 경우에는 이미 지원한 관리비를") & " " & Under("돌려받을") & " " & Dash("수 있다."), amended(
+            {"정원법", "제6조(비용 지원) 구청장은 관리인에게 관리비를 지원할 수 있다. 다만, 관리인이 거짓으로 지원을 받은 경우에는 이미 지원한 관리비를 회수할 수 있다."},
+            {"정원법", "제6조(비용 지원) 구청장은 관리인에게 관리비를 지원할 수 있다. 다만, 관리인이 부정한 방법으로 지원을 받은 경우에는 이미 지원한 관리비를 돌려받을 수 있다."}))
+        Assert.Equal("제7조(비용) " & Dash("구청장은 비용을 부담한다.") & " " & Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("방법은 구청장이 주민의 의견을 들어 정한다."), amended(
+            {"정원법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 금액과 방법은 구청장이 주민의 의견을 들어 정한다."},
+            {"정원법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 지원 금액과 방법은 구청장이 주민의 의견을 들어 정한다."}))
+        ' With a 본문의 후단, a 단서 and its 후단, a piece is marked with its own changes only.
+        Assert.Equal("제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 " & Under("화단을") & " 말한다. 다만, " & Under("사유지는") & " 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다. | 제10조(정의) " &
+                     Dash("정원이란 꽃밭을 말한다.") & " " & Dash("이 경우 꽃밭은 공공") & " " & Under("정원을") & " " & Dash("말한다.") & " " & Dash("다만,") & " " & Under("사유지와 농지는") & " " & Dash("제외한다.") & " " & Dash("이 경우 사유지는 개인 소유 땅을 말한다."), Rows(Compare(
+            {"정원법", "제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 화단을 말한다. 다만, 사유지는 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다."},
+            {"정원법", "제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 정원을 말한다. 다만, 사유지와 농지는 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다."})).Single())
+    End Sub
+
 End Class
