@@ -933,7 +933,7 @@ Public Enum LawViewType
 	[REV_VIEW] = BODY
 	[RefJo] = BODY
 	[Rev] = BODY
-	[RevCheckView] = BODY
+	[RevCheckView] = AD
 	[RevComp] = BODY
 	[RevCompare] = BODY
 	[RevContCode] = BODY
