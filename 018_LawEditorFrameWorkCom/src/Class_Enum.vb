@@ -1782,8 +1782,8 @@ Public Enum LawPartType
     [PAREN_START_GIHO]
     [PAREN_START_SYMBOL]
     [PAREN_SYMBOL]
-    [PART_ADD]
-    [PART_CONT]
+    [PART_ADD] = NAME_AD    ' a 부칙 heading, as ITEM_LIST_TYPE types it (022 uReferCheckOtherLaw.getSelectedReferData)
+    [PART_CONT] = PAREN_SYMBOL + 2
     [PART_TYPE_CHUI]
     [PART_TYPE_GANJI]
     [PART_TYPE_HOGI]
