@@ -602,7 +602,7 @@ Public Enum LawWorkDetType
 	[개정문] = RevisionCommand
 	[교정문] = ModifiedJoMun
 	[교정지] = ModifiedJoMun
-	[단연결장案] = ModifiedJoMun
+	[단연결장案] = LawContentPlan    ' the 공포문 in the 공포 pane (PLAN_CON) that readPlanText finds not yet divided by 분석
 	[법편집] = ModifiedJoMun
 	[변경GLP] = ModifiedJoMun
 	[본칙연혁案] = ModifiedJoMun
@@ -1085,8 +1085,8 @@ Public Enum LawAnalyzerType
     COMP_DOC1
     COMP_DOC2
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-    [All]
-    [AllChck]
+    [All] = FileNew    ' readPlanText's run on the 공포문 it has divided, as 분석's PgFile
+    [AllChck] = COMP_DOC2 + 2
     [EasyLaw]
     [LAWDATA]
     [LAW_ARTICLE_GISUL_REV]

@@ -7,8 +7,8 @@ Imports LawEditor.FrameWork.HwpControl
 ''' </summary>
 Public Class PGResultFileTests
 
-    ''' <summary>분석 and 업데이트 of the given document in the program's PG work; the main window is returned shown.</summary>
-    Friend Shared Sub AnalyseAndUpdate(ByVal main As ReviewPanelTests.HostMain, ByVal lines As String())
+    ''' <summary>분석 and 업데이트 (or the given commands) of the given document in the program's PG work; the main window is returned shown.</summary>
+    Friend Shared Sub AnalyseAndUpdate(ByVal main As ReviewPanelTests.HostMain, ByVal lines As String(), ByVal ParamArray commands As LawMenuEventType())
         ServerDraftTests.PutConfInPlace()
         LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGResultFileTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
         Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
@@ -34,8 +34,9 @@ Public Class PGResultFileTests
                     Next
                 End Sub
             timer.Start()
-            main.MenuProcess(LawMenuEventType.LawPgAnalyzer)
-            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            For Each command As LawMenuEventType In If(commands.Length > 0, commands, {LawMenuEventType.LawPgAnalyzer, LawMenuEventType.RevisionProProcess})
+                main.MenuProcess(command)
+            Next
         End Using
     End Sub
 
@@ -65,6 +66,21 @@ Public Class PGResultFileTests
             Finally
                 Directory.Delete(folder, True)
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BatchRunOnAGazetteNotYetAnalysedOffersItsAnalysisFirst()
+        ' 일괄실행 straight after 신규: its question answered Yes, the 공포문 is divided as 분석 divides it; pressed again, it runs.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                    "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
+                                    "부칙", "이 법은 공포한 날부터 시행한다."},
+                             LawMenuEventType.RevisionProProcessAll, LawMenuEventType.RevisionProProcessAll)
+
+            Dim body As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+            Assert.Contains("대출이 끝난 날부터 2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
         End Using
     End Sub
 
