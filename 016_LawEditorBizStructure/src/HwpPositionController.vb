@@ -12,9 +12,9 @@ Imports LawEditor.FrameWork.HwpControl
 Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
-    ''' Finds the paragraph of lawPart. nList, nPara and nPos get its start and nContPos the offset
-    ''' where the text after the head begins. With moveCaret the caret is left there, otherwise it
-    ''' goes back. Without searchDocument only the stored position is tried.
+    ''' Finds the paragraph of lawPart. nList, nPara and nPos get its start and nContPos its last
+    ''' paragraph. With moveCaret the caret is left at the start, otherwise it goes back. Without
+    ''' searchDocument only the stored position is tried.
     ''' </summary>
     Public Shared Function findIndexPosition(ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, _
                                              Optional ByRef nList As Integer = 0, _
@@ -64,9 +64,9 @@ Partial Public NotInheritable Class HwpPositionController
             nList = list
             nPara = para
             nPos = 0
-            Dim offset As Integer = headOffset(hwpCtrl.UtilHwp.GetParaText(list, para), head)
-            If offset < 0 Then offset = hwpCtrl.UtilHwp.GetParaText(list, para).IndexOf(" " & head & " ") + 1
-            nContPos = offset + head.Length
+            hwpCtrl.UtilHwp.SetPos(list, para, 0)
+            moveLastContents(hwpCtrl, lawPart.m_indx_type)
+            nContPos = hwpCtrl.UtilHwp.GetPara()
         End If
 
         If para >= 0 AndAlso moveCaret Then
@@ -183,13 +183,14 @@ Partial Public NotInheritable Class HwpPositionController
     ''' </summary>
     Public Shared Sub deleteIndexPart(ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, _
                                       ByVal leaveDeleted As Boolean, ByVal searchDocument As Boolean)
-        Dim list, startPara, pos, contPos As Integer
-        If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, contPos, True, searchDocument) Then Exit Sub
-
-        moveLastContents(hwpCtrl, lawPart.m_indx_type)
-        Dim endPara As Integer = hwpCtrl.UtilHwp.GetPara()
+        Dim list, startPara, pos, endPara As Integer
+        If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, endPara, True, searchDocument) Then Exit Sub
 
         If leaveDeleted Then
+            ' What follows the head (an unprinted 항's is its article's) gives way to 삭제.
+            Dim head As String = getPartHead(If(lawPart.m_is_indx_symb_prn OrElse lawPart.m_indx_type <> LawPartType.HA OrElse lawPart.m_pppp_lawi Is Nothing, lawPart, lawPart.m_pppp_lawi))
+            Dim text As String = hwpCtrl.UtilHwp.GetParaText(list, startPara)
+            Dim contPos As Integer = If(headOffset(text, head) >= 0, headOffset(text, head), text.IndexOf(" " & head & " ") + 1) + head.Length
             hwpCtrl.UtilHwp.SelectBlock(startPara, contPos, endPara)
             hwpCtrl.UtilHwp.Delete()
             hwpCtrl.UtilHwp.InsertText(" 삭제")

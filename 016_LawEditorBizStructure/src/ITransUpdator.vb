@@ -1872,9 +1872,7 @@ PASS_RTRNDATA:
 
                 If HwpPositionController.findIndexPosition(Me.inHwpCtrl, revLawPart, 0, ahead, apos, aposition, True, True) Then
 
-                    ' The label is the article's last line.
-                    Me.inHwpCtrl.UtilHwp.SetPos(0, ahead, 0)
-                    HwpPositionController.moveLastContents(Me.inHwpCtrl, revLawPart.m_indx_type)
+                    Me.inHwpCtrl.UtilHwp.SetPos(0, aposition, 0)
 
                     Dim headText As String = Me.inHwpCtrl.UtilHwp.GetParaText(-1).Trim
 

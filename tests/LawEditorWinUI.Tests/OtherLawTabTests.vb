@@ -119,6 +119,27 @@ Public Class OtherLawTabTests
     End Sub
 
     ''' <summary>
+    ''' 내용보기 of a 본문 row of 인용조문 검사 (공공데이터활용촉진법's 제3조제2항) shows, under the law's title, the article that
+    ''' holds the citation, through its last 항 and no further.
+    ''' </summary>
+    <Fact>
+    Public Sub ViewingABodyRowShowsItsArticle()
+        Using search As New uReferCheckOtherLaw(main, main)
+            GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+            search.selectLaw(0, 0, "공공데이터활용촉진법", "", "001011", "101101", "", "", "20211021")
+            search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource, 1, 0)
+
+            GetType(uReferCheckOtherLaw).GetMethod("btn_vewHwp_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+
+            Using view As frmHwpViewPop = main.OwnedForms.OfType(Of frmHwpViewPop)().Single()
+                Dim text As String = view.Controls.OfType(Of LEHwpEdit)().Single().UtilHwp.GetText(False)
+                Assert.Matches("제3조\(제공 원칙\) ① 공공기관의 장은 공공데이터를 .+\r\n② 공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다\.", text)
+                Assert.DoesNotContain("제4조", text)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed, 제4조 ○
     ''' and 제5조제1항, 삭제 since, Χ.
     ''' </summary>
