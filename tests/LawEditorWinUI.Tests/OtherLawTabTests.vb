@@ -94,6 +94,13 @@ Public Class OtherLawTabTests
         End Using
     End Sub
 
+    ''' <summary>The 인용조문 tab's control as its Load leaves it.</summary>
+    Private Function LoadedSearch() As uReferCheckOtherLaw
+        Dim search As New uReferCheckOtherLaw(main, main)
+        GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+        Return search
+    End Function
+
     ''' <summary>
     ''' 인용조문 검사 (법령검색's 인용조문 tab) of a law while this draft is open: 공공데이터활용촉진법's citation of the draft's law is
     ''' listed, its article found on the server (○), and 같은 법 시행령 제N조 after it is looked up in the 시행령 (제8조 it lacks Χ), as a
@@ -102,8 +109,7 @@ Public Class OtherLawTabTests
     ''' </summary>
     <Fact>
     Public Sub CitationsOfAnotherLawAreCheckedOnTheServer()
-        Using search As New uReferCheckOtherLaw(main, main)
-            GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+        Using search As uReferCheckOtherLaw = LoadedSearch()
             Dim rows As New List(Of String)
             For Each law As String() In {New String() {"공공데이터활용촉진법", "001011", "101101", "20211021"}, New String() {"도서관이용자보호법 시행규칙", "001003", "100301", "20200911"}}
                 search.selectLaw(0, 0, law(0), "", law(1), law(2), "", "", law(3))
@@ -124,8 +130,7 @@ Public Class OtherLawTabTests
     ''' </summary>
     <Fact>
     Public Sub ViewingABodyRowShowsItsArticle()
-        Using search As New uReferCheckOtherLaw(main, main)
-            GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+        Using search As uReferCheckOtherLaw = LoadedSearch()
             search.selectLaw(0, 0, "공공데이터활용촉진법", "", "001011", "101101", "", "", "20211021")
             search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource, 1, 0)
 
@@ -145,8 +150,7 @@ Public Class OtherLawTabTests
     ''' </summary>
     <Fact>
     Public Sub CitationsInAnAddendumAreChecked()
-        Using search As New uReferCheckOtherLaw(main, main)
-            GetType(uReferCheckOtherLaw).GetMethod("uOtherLawReferListV2_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+        Using search As uReferCheckOtherLaw = LoadedSearch()
             search.selectLaw(0, 0, "도서관이용자보호법 시행규칙", "", "001003", "100301", "", "", "20200911")
             Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
             search.selectAd(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
