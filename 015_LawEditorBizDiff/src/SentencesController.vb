@@ -181,7 +181,9 @@ Public Class SentencesController
             ' (its change, counted twice, was worded as a change made in several places: "각각").
             If Not m_word_diffed.Add(revLaw) Then Continue For
             If isDeletedArticle(revLaw) Then
-                revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
+                ' Marked on the current article, which LawPart.addDiff copies onto this one: the
+                ' connector's findDeletion then marks nothing below it (its 항 and 호 go with it).
+                revLaw.m_conn_lawi.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
                 revLaw.updateParentDiffStatus()
                 Continue For
             End If

@@ -336,6 +336,17 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheDeleteMarkOnAnArticleWithParagraphsDeletesTheArticleAlone()
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 도로를 점검한다.", "1. 국도", "2. 지방도", "③ 군수는 도로를 청소한다.", "제3조(비용) 비용은 국가가 부담한다."}
+        Dim core As RevCoreData = Compare(current, Marked(current, 2, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL)))
+        ' Its 항 and 호 go with it: one sentence, and the one row of the article with its lines taken out.
+        Assert.Equal({"제2조를 삭제한다."}, Sentences(core))
+        Dim row As String = Rows(core).Single()
+        Assert.Contains(Under("③군수는 도로를 청소한다."), row)
+        Assert.Equal(Rows(Compare(current, current.Where(Function(l, i) i < 2 Or i > 6).ToArray())).Single(), row)
+    End Sub
+
+    <Fact>
     Public Sub AChangedTitleAndAChangeBeforeAProvisoAreWordedAndShownAsTheirPart()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(관리자의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험가입) 관리자는 보험에 가입한다.", "제3조(위험) 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."},
