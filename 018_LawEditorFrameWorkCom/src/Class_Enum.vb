@@ -2508,8 +2508,9 @@ Public Enum LawRevPartType
     [CODE_MODIFY]
     [CONTENTS]
     [CURR_NUMB]
-    [Changed]
-    [Context]
+    ' A word change (일부개정 of words), as 015 CommandIndexFinder reads the type of a part's sentence and its diff props.
+    [Changed] = CHGW_REVT
+    [Context] = CURR_NUMB + 2
     [Copy]
     [Creation_Basis]
     [Currnet]

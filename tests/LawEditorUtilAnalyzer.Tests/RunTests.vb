@@ -96,6 +96,17 @@ Public Class RunTests
         Assert.StartsWith("제5조제1항 및 같은 조 제2항 각 호 외의 부분 중 ", lines.Single(Function(l) l.StartsWith("제5조")))
     End Sub
 
+    <Fact>
+    Public Sub ABatchWordChangeInAParagraphsMainTextAndItsProvisoNamesEachPieceOnce()
+        ' 제3항 holds the term alone in its 본문, which goes with 제2항's 각 호 외의 부분, and twice as "교육을" in its 단서.
+        Dim q = Function(word As String) ChrW(&H201C) & word & ChrW(&H201D)
+        Dim lines As String() = RunAfterABatchWordChange({"텃밭법", "제5조(운영) ① 구청장은 텃밭을 운영한다.", "② 구청장은 다음 각 호의 교육 계획을 세운다.", "1. 기초", "2. 심화",
+                               "③ 교육 시간은 연 2회로 한다. 다만, 교육을 받은 사람은 교육을 면제한다."}, "교육", "강습").Replace(vbCrLf, vbLf).Split(ChrW(10))
+        Assert.Contains("제5조제2항 각 호 외의 부분 및 같은 조 제3항 본문 중 " & q("교육") & "을 각각 " & q("강습") & "으로 한다.", lines)
+        Assert.Contains("제5조제3항 단서 중 " & q("교육을") & "을 각각 " & q("강습을") & "로 한다.", lines)
+        Assert.Equal(2, lines.Count(Function(l) l.StartsWith("제5조")))
+    End Sub
+
     ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout.</summary>
     Private Shared Function RunAfterABatchWordChange(law As String(), term As String, newTerm As String) As String
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
