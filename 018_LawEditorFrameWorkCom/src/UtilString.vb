@@ -773,20 +773,28 @@ Public Class UtilString
 
     Private Shared Function wrapSpans(ByVal str As String, ByVal patterns As IEnumerable(Of String), ByVal words As IEnumerable(Of String)) As String
         If String.IsNullOrEmpty(str) Then Return If(str, "")
-        Dim found As New List(Of Match)
         Dim wordPatterns = If(words, New String() {}).Where(Function(w) Not String.IsNullOrEmpty(w)).Select(Function(w) Regex.Escape(w))
-        For Each p As String In If(patterns, New String() {}).Concat(wordPatterns)
-            found.AddRange(Regex.Matches(str, p).Cast(Of Match).Where(Function(m) m.Value.Trim.Contains(" ") AndAlso Not m.Value.Contains("↘")))
-        Next
+        Dim regexes As List(Of Regex) = If(patterns, New String() {}).Concat(wordPatterns).Select(Function(p) New Regex(p)).ToList
         Dim sb As New StringBuilder
         Dim pos As Integer = 0
-        For Each m As Match In found.OrderBy(Function(x) x.Index).ThenByDescending(Function(x) x.Length)
-            If m.Index < pos Then Continue For
-            Dim inner As String = m.Value.Trim
-            Dim at As Integer = m.Index + m.Value.IndexOf(inner)
+        Do
+            ' The next span is the match that starts first after the last one; of two that start together, the
+            ' earlier pattern's, so that "같은 조에" stays a word before the index it places ("같은 조에 제3항을"),
+            ' as the command analyzers read it.
+            Dim first As Match = Nothing
+            For Each r As Regex In regexes
+                Dim m As Match = r.Match(str, pos)
+                While m.Success AndAlso Not (m.Value.Trim.Contains(" ") AndAlso Not m.Value.Contains("↘"))
+                    m = m.NextMatch()
+                End While
+                If m.Success AndAlso (first Is Nothing OrElse m.Index < first.Index) Then first = m
+            Next
+            If first Is Nothing Then Exit Do
+            Dim inner As String = first.Value.Trim
+            Dim at As Integer = first.Index + first.Value.IndexOf(inner)
             sb.Append(str, pos, at - pos).Append("↘").Append(inner).Append("↙")
             pos = at + inner.Length
-        Next
+        Loop
         Return sb.Append(str.Substring(pos)).ToString
     End Function
 

@@ -4,7 +4,7 @@ Imports LawEditor.Util.Analyzer
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
 ''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added after
-''' its sentence; the changes of one command that joins them with "하고," each.
+''' its sentence; the changes of one command that joins them with "하고," each, a 항 added there to "같은 조" too.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -72,6 +72,18 @@ Public Class PGUpdateTests
                                          {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
                                           "제2조 중 " & Q("오전 7시부터") & "를 " & Q("오전 6시부터") & "로 하고, " & Q("오후 9시까지") & "를 " & Q("오후 10시까지") & "로 한다."})
         Assert.Contains("도서관은 오전 6시부터 오후 10시까지 연다.", text)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateAddsAHangToTheSameArticleAfterHago()
+        Dim text As String = UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
+                                          "제2조(운영) ① 도서관은 오전 7시부터 연다.", "② 휴관일은 월요일로 한다.",
+                                          "제3조(보관) ① 도서관의 장은 자료를 보관한다.", "② 보관 기간은 3년으로 한다.", "③ 보관 방법은 대통령령으로 정한다."},
+                                         {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                          "제2조제1항 중 " & Q("오전 7시부터") & "를 " & Q("오전 6시부터") & "로 하고, 같은 조에 제3항을 다음과 같이 신설한다.",
+                                          "③ 운영 시간은 조례로 정한다."})
+        Assert.Matches("도서관은 오전 6시부터 연다\.\s+② 휴관일은 월요일로 한다\.\s+③ 운영 시간은 조례로 정한다\.\s+제3조", text)
+        Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(text, "보관 방법은").Count)
     End Sub
 
 End Class
