@@ -3037,9 +3037,9 @@ Public Enum RevionCommandContextType
 	[TargetStart]
 	[cmdParaList]
 	[주석_관련뉴스]
-	[주석_별표]
-	[주석_본문]
-	[주석_서식]
+	[주석_별표] = AT_REV	' where 020 ForwardManager.getATComamndHwpData puts a 별표's sentences after the first: the end of the 별표 block, before the 별지 sentences
+	[주석_본문] = 주석_관련뉴스 + 2
+	[주석_서식] = FM_REV	' the same for a 서식: the end of the 별지 block
 	[BuChick] = AD_REV
 	[BuChik] = AD_REV
 	[ByeoLpyo] = ATTACHED

@@ -342,6 +342,33 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 서식 view after a new 서식, a new 별표 and an edit of 별표 1, each run on its own view: the new 별표's
+    ''' sentence stays, once, after 별표 1's and before the 서식's (issue 90).
+    ''' </summary>
+    <Fact>
+    Public Sub ANewTableKeepsItsSentenceBeforeTheFormsAfterRunsOnBothViews()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Dim add = Sub(view As LawViewType, title As String)
+                          main.workspaceEditorTab.SetSelectedTabPageLeft(view)
+                          Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AddTable("2", title))
+                          main.MenuProcess(LawMenuEventType.RevisionProProcess)
+                      End Sub
+            add(LawViewType.FM, "변경 신청서")
+            add(LawViewType.AT, "벌칙")
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Matches("^\s*별표 1 제2호 중 [^\n]*\s+별표 2를 별지와 같이 신설한다\.\s+별지 제2호서식을 별지와 같이 신설한다\.", amendment)
+            Assert.Single(Regex.Matches(amendment, "별표 2를"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 실행 on an edited 정원표 puts its 신ㆍ구정원대비표 into the 대비표: a row a changed line, with its title, its 현행 and its
     ''' 개정 (the lines of a plain-text 별표 are parts that are no table, taken whole).
     ''' </summary>
