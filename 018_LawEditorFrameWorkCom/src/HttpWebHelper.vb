@@ -169,6 +169,7 @@ Public Class HttpWebHelper
         selectAllOrgRelList
         updateOrgRpDesc
         checkSnsLogin
+        TestPonmulgam '테스트 공포법령 목록
 
         ' Names the callers use for the requests above (each is the same request: its parameters and the fields read back).
         [LawFileDownload] = BodyDown
@@ -222,7 +223,6 @@ Public Class HttpWebHelper
         [SendServerLogDataInfo] = LawEditorLogSend
         [LawFileMerge_ANCL] = LawmkAncFileUpload
         [MINISTRY_LOCAL_LAW_LIST] = LawServerList
-        [TestPonmulgam] = LawServerList
         [RetrieveLawbillbase] = LawServerListDown
         [CreateFileupload] = LawServerSend
         [LawFileUpLoad] = LawServerSend
@@ -593,6 +593,8 @@ Public Class HttpWebHelper
                 TargetURL = String.Format("{0}/user/selectAdmrulDeptlist?request={1}", targetServerAddress, sPara)
             Case HttpWebHelperType.LawServerList
                 TargetURL = String.Format("{0}/law/selectLbicList?request={1}", targetServerAddress, sPara)
+            Case HttpWebHelperType.TestPonmulgam
+                TargetURL = String.Format("{0}/test/selectPromulgationLawList?request={1}", targetServerAddress, sPara)
             Case HttpWebHelperType.SelectServerLawList
                 TargetURL = String.Format("{0}/law/selectServerLawList?request={1}", targetServerAddress, sPara)
             Case HttpWebHelperType.selectAdmrulServerSavedList

@@ -74,6 +74,29 @@ namespace LawServer
         public List<string> Lines = new List<string>();
         public bool Deleted { get { return Lines[0].Contains(" 삭제"); } }
         public string Text { get { return string.Join("\n", Lines); } }
+
+        static readonly Regex Below = new Regex(@"^제\d+조(?:의\d+)?(?:제(\d+)항)?(?:제(\d+)호(?:의(\d+))?)?(?:([가-힣])목)?");
+
+        /// <summary>Whether the article holds the 항, 호 and 목 a citation names ("제3조제2항제1호가목"): a 항 is a line that begins
+        /// with its circled number (the first after the heading), a 호 one that begins "N." or "N의M." within it, a 목 "가." within that.</summary>
+        public bool Has(string cited)
+        {
+            var m = Below.Match(cited.Replace(" ", ""));
+            var lines = Lines.Select((l, i) => i == 0 ? Regex.Replace(l, @"^제\d+조(?:의\d+)?(?:\([^)]*\))?\s*", "") : l.Trim()).ToList();
+            var marks = new[] { m.Groups[1].Success ? ((char)('①' + int.Parse(m.Groups[1].Value) - 1)).ToString() : null,
+                m.Groups[2].Success ? m.Groups[2].Value + (m.Groups[3].Success ? "의" + m.Groups[3].Value : "") + "." : null, m.Groups[4].Success ? m.Groups[4].Value + "." : null };
+            var levels = new Func<string, bool>[] { l => l.Length > 0 && l[0] >= '①' && l[0] <= '⑳', l => Regex.IsMatch(l, @"^\d+(의\d+)?\."), l => Regex.IsMatch(l, @"^[가-힣]\.") };
+            for (int k = 0; k < 3; k++)
+            {
+                if (marks[k] == null) continue;
+                int at = lines.FindIndex(l => l.StartsWith(marks[k]));
+                if (at < 0) return false;
+                // the lines under it: to the next of its level or above
+                int end = lines.FindIndex(at + 1, l => levels.Take(k + 1).Any(f => f(l)));
+                lines = lines.GetRange(at, (end < 0 ? lines.Count : end) - at);
+            }
+            return true;
+        }
     }
 
     /// <summary>One version of a law, as a row of laws.tsv with its text from text/{LSI_SEQ}.txt.</summary>

@@ -77,7 +77,7 @@ namespace LawServer
             editor["law/findLawTypeInLsid"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LAW_TYPE", l["KIND"])));
             editor["law/selectLawByl"] = r => T(data.Attachments.Rows.Where(a => a["LSI_SEQ"] == Or(r["LSI_SEQ"], data.InForce(r["LS_ID"])?["LSI_SEQ"])).Select(a => new Dictionary<string, string>
             {
-                ["BYL_NO"] = a["BYL_NO"], ["BYL_CLS_NM"] = a["BYL_CLS_NM"], ["BYL_NM"] = a["BYL_NM"], ["BYL_TABLE_YN"] = a["BYL_TABLE_YN"],
+                ["BYL_NO"] = BylNo(a["BYL_NO"]), ["BYL_CLS_NM"] = a["BYL_CLS_NM"], ["BYL_NM"] = a["BYL_NM"], ["BYL_TABLE_YN"] = a["BYL_TABLE_YN"],
                 ["FILE_PATH"] = "original/byl/" + a["FILE_NAME"], ["FILE_PATH_BEFORE"] = "original/byl/" + a["FILE_NAME"], ["ORI_DOC_YN"] = "Y"
             }));
             editor["law/selectLawLinkType"] = r => T(data.Current().Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"]))
@@ -113,6 +113,15 @@ namespace LawServer
                 { ["TITLE_LIST"] = string.Join(", ", Listed(data.InForce(r["LS_ID"]), r["INDEX_DESC_LIST"]).Select(a => a.No + (a.Title == "" ? "" : "(" + a.Title + ")"))) }));
             editor["search/indexContentsList"] = IndexContents;
             editor["test/getSubFileList"] = SubFileList;
+            // 테스트 공포법령 (022 frmTestPromulgationLaw): every promulgated version, newest first, 150 a page from PAGE 2, the page the
+            // form asks for first; LBIC_ID is the version's promulgated law saved on the server (law/insertAncLawInfo), if any.
+            editor["test/selectPromulgationLawList"] = r => T(data.Laws.OrderByDescending(l => l["ANC_YD"]).ThenBy(l => l["LS_NM"])
+                .Skip(((int.TryParse(r["PAGE"], out int p) ? Math.Max(p, 2) : 2) - 2) * 150).Take(150).Select(l => new Dictionary<string, string>
+                {
+                    ["LS_NM"] = l["LS_NM"], ["LAW_TYPE"] = Data.LinkType(l), ["LAW_SUB_TYPE"] = l["LS_CLS_NM"], ["ANC_NO"] = l["ANC_NO"], ["ANC_YD"] = l["ANC_YD"],
+                    ["EF_YD"] = l["EF_YD"], ["LS_ID"] = l["LS_ID"], ["LSI_SEQ"] = l["LSI_SEQ"], ["FILE_PATH"] = l.FilePath,
+                    ["LBIC_ID"] = data.Drafts.Rows.Where(d => d["KIND"] == "anc" && d["LS_ID"] == l["LS_ID"] && d["ANC_NO"] == l["ANC_NO"]).Select(d => d["LBIC_ID"]).FirstOrDefault() ?? ""
+                }));
         }
 
         IEnumerable<Law> Versions(string lsId) { return data.Laws.Where(l => l["LS_ID"] == lsId).OrderByDescending(l => l["EF_YD"]); }
@@ -199,9 +208,11 @@ namespace LawServer
                 string nm = Wire.FromBase((string)item["LS_NM"] ?? ""), abbr = Wire.FromBase((string)item["ABBR_DESC"] ?? "");
                 string name = nm;
                 // An abbreviation: the law, decree or rule of the named law's family (같은 법 시행령 after 「도서관이용자보호법」), or of the
-                // citing law's (STD_LS_NM) where no name comes (법 제3조 in a decree).
+                // citing law's (STD_LS_NM) where no name comes (법 제3조 in a decree); a family without one lacks the law it names.
+                string kind = abbr.EndsWith("법") ? "" : abbr.EndsWith("규칙") ? "시행규칙" : "시행령";
                 if (abbr != "")
-                    name = data.Family(nm != "" ? nm : r["STD_LS_NM"]).Select(l => l["LS_NM"]).FirstOrDefault(n => abbr.EndsWith("법") ? !n.Contains("시행") : n.EndsWith(abbr.EndsWith("규칙") ? "시행규칙" : "시행령")) ?? nm;
+                    name = data.Family(nm != "" ? nm : r["STD_LS_NM"]).Select(l => l["LS_NM"]).FirstOrDefault(n => kind == "" ? !n.Contains("시행") : n.EndsWith(kind))
+                        ?? Regex.Replace(nm != "" ? nm : r["STD_LS_NM"], @"\s*시행(령|규칙)$", "") + (kind == "" ? "" : " " + kind);
                 var law = data.ByName(name);
                 bool spacing = law != null && law["LS_NM"] != name;
                 items.Add(new Dictionary<string, string>
@@ -228,9 +239,9 @@ namespace LawServer
                 else if (law != null && jo != "")
                 {
                     var a = law.Find(jo);
-                    has = a == null ? "N" : a.Deleted ? "D" : "Y";
+                    has = a == null || !a.Has(jo) ? "N" : a.Deleted ? "D" : "Y";
                     var before = Versions(law["LS_ID"]).Skip(1).FirstOrDefault();
-                    if (a != null && !a.Deleted && before != null && before.Find(jo)?.Text != a.Text)
+                    if (has == "Y" && before != null && before.Find(jo)?.Text != a.Text)
                         has += "-<개정 " + int.Parse(law["ANC_YD"].Substring(0, 4)) + ". " + int.Parse(law["ANC_YD"].Substring(4, 2)) + ". " + int.Parse(law["ANC_YD"].Substring(6, 2)) + ".>";
                 }
                 items.Add(new Dictionary<string, string> { ["REF_JO"] = cited, ["HAS_CONTENTS"] = has });
@@ -238,19 +249,21 @@ namespace LawServer
             return Reply.Text(Wire.Found(items));
         }
 
-        /// <summary>Whether the law has the 별표 or 별지 서식 cited ("별표 1의2", "별지 제3호서식"), by its BYL_NO, which holds a branch
-        /// number in its last two digits when it has six or more ("000102" is 1의2).</summary>
+        /// <summary>An attachment's number as the server answers it: the number in four digits, the branch in two ("000102" is 1의2),
+        /// from the data's "1", "1의2" or "000102".</summary>
+        static string BylNo(string no)
+        {
+            var m = Regex.Match(no, @"(\d+)(?:\D+(\d+))?");
+            if (m.Groups[1].Length >= 6) return m.Groups[1].Value;
+            return int.Parse("0" + m.Groups[1].Value).ToString("0000") + int.Parse("0" + m.Groups[2].Value).ToString("00");
+        }
+
+        /// <summary>Whether the law has the 별표 or 별지 서식 cited ("별표 1의2", "별지 제3호서식"), by its BYL_NO.</summary>
         bool FindAttachment(Law law, string cited)
         {
             var m = Regex.Match(cited, @"^별(표|지)\s*제?\s*(\d+)\s*호?\s*(?:의\s*(\d+))?");
-            string no = m.Groups[2].Value.TrimStart('0'), branch = m.Groups[3].Value.TrimStart('0');
-            return data.Attachments.Rows.Any(a =>
-            {
-                string digits = Regex.Replace(a["BYL_NO"], @"\D", "");
-                bool wide = digits.Length >= 6;
-                return a["LSI_SEQ"] == law["LSI_SEQ"] && (a["BYL_CLS_NM"] == "별표") == (m.Groups[1].Value == "표")
-                    && (wide ? digits.Substring(0, digits.Length - 2) : digits).TrimStart('0') == no && (wide ? digits.Substring(digits.Length - 2) : "").TrimStart('0') == branch;
-            });
+            string wanted = BylNo(m.Groups[2].Value + "의" + m.Groups[3].Value);
+            return data.Attachments.Rows.Any(a => a["LSI_SEQ"] == law["LSI_SEQ"] && (a["BYL_CLS_NM"] == "별표") == (m.Groups[1].Value == "표") && BylNo(a["BYL_NO"]) == wanted);
         }
 
         // ---- detail search (search/detail) over the laws in force (and those yet to be, with INC_PLAN_JO): their

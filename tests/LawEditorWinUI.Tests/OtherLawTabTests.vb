@@ -105,7 +105,8 @@ Public Class OtherLawTabTests
     ''' 인용조문 검사 (법령검색's 인용조문 tab) of a law while this draft is open: 공공데이터활용촉진법's citation of the draft's law is
     ''' listed, its article found on the server (○), and 같은 법 시행령 제N조 after it is looked up in the 시행령 (제8조 it lacks Χ), as a
     ''' 별표 number is (별표 9 it lacks Χ); in 도서관이용자보호법 시행규칙, 같은 법 시행령 after 「도서관이용자보호법」 is that law's
-    ''' 시행령, and 법 제5조, 삭제 since, is Χ.
+    ''' 시행령, 법 제5조, 삭제 since, is Χ, as are 같은 법 시행령 after 「공공데이터활용촉진법」, which has none, and that law's
+    ''' 제3조제3항 (its 제3조 has two 항).
     ''' </summary>
     <Fact>
     Public Sub CitationsOfAnotherLawAreCheckedOnTheServer()
@@ -120,7 +121,9 @@ Public Class OtherLawTabTests
             Assert.Equal({"제3조제2항 도서관이용자보호법 「도서관이용자보호법」 제3조 ○", "제4조제1항 도서관이용자보호법 「도서관이용자보호법」 제4조 및 ○",
                           "제4조제1항 도서관이용자보호법 시행령 같은 법 시행령 제8조 Χ", "제4조제2항 도서관이용자보호법 「도서관이용자보호법」 제6조 및 ○",
                           "제4조제2항 도서관이용자보호법 시행령 같은 법 시행령 제3조 ○", "제4조제3항 도서관이용자보호법 시행령 「도서관이용자보호법 시행령」 별표 1 및 ○",
-                          "제4조제3항 도서관이용자보호법 시행령 별표 9 Χ", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 시행령 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ"}, rows)
+                          "제4조제3항 도서관이용자보호법 시행령 별표 9 Χ", "제1조 도서관이용자보호법 「도서관이용자보호법」 및 ○", "제1조 도서관이용자보호법 시행령 같은 법 시행령 ○", "제2조 도서관이용자보호법 법 제5조 Χ",
+                          "제3조제1항 공공데이터활용촉진법 「공공데이터활용촉진법」 제3조제1항 및 ○", "제3조제1항 공공데이터활용촉진법 시행령 같은 법 시행령 제2조 Χ",
+                          "제3조제2항 공공데이터활용촉진법 「공공데이터활용촉진법」 제3조제3항 Χ"}, rows)
         End Using
     End Sub
 

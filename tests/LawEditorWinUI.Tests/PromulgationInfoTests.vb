@@ -5,9 +5,19 @@ Imports LawEditor.FrameWork.HwpControl
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded, and its 유효기간
 ''' list the 부칙's validity rows with their 시행일; 삭제 takes the links of the article at the caret out of the link
 ''' list; 추가 offers the articles that cite the word; 분석 reads the gazette's 공포번호 and date, and its effective date
-''' from the 부칙; 결과저장 writes the law text with its contacts.
+''' from the 부칙; 결과저장 writes the law text with its contacts; 도움말 → 테스트 lists the server's promulgated laws.
 ''' </summary>
 Public Class PromulgationInfoTests
+
+    ''' <summary>테스트 (공포법령업데이트) lists every promulgated law version of the server, the latest promulgation first.</summary>
+    <Fact>
+    Public Sub TheTestListShowsThePromulgatedLaws()
+        Using server As New StandInServer, test As New frmTestPromulgationLaw()
+            test.Show()
+            Assert.Equal({"1 도서관이용자보호법 시행령 법령 대통령령 제33600호 2023. 6. 27. 2023. 7. 4. ", "2 도서관이용자보호법 법령 법률 제19105호 2023. 1. 3. 2023. 7. 4. "},
+                         test.table.Rows.Cast(Of DataRow).Take(2).Select(Function(r) String.Join(" ", r.ItemArray.Take(8))))
+        End Using
+    End Sub
 
     <Fact>
     Public Sub TheLawListShowsTheEffectiveDatesTheAnalysisRecorded()
