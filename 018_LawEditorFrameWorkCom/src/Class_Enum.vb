@@ -2250,8 +2250,10 @@ Public Enum LawRevPartArea
     [REV_INDEX_INTENT_TERM]
     [REV_LAW_PARA_CONTN_AP] = PART_REAR
     [REV_LAW_PROV_CONTN] = PART_COND
-    [REV_LAW_PROV_HEADER] = REV_INDEX_INTENT_TERM + 4
-    [REV_LAW_TITLE]
+    ' The head of a split part before a 단서 (016 LawPart.updateContents: MTTR_HEAD, the 본문), whose changes
+    ' 015 CompareDescriptor.getPartRevision keeps out of the tail text.
+    [REV_LAW_PROV_HEADER] = PART_MAIN
+    [REV_LAW_TITLE] = REV_INDEX_INTENT_TERM + 5
     [REV_PART_INTENT_TERM]
     [REV_PREF_CONT] = MAIN_REAR
     [ROAD_TITLE_SECTION] = REV_PART_INTENT_TERM + 2
@@ -2405,10 +2407,12 @@ Public Enum LawRevPartArea
     [hang_sub_prov_text] = PART_COND
     [hang_sub_suffix_text] = PART_REAR
     [hang_sub_decs_text] = COND_REAR
-    [hang_hotr_text] = part_name_head
-    [DEL_INC_ONLY] = part_name_head
+    ' The head of a split part with a 후단 and no 단서 (016 LawPart.updateContents: CONT_HEAD, the 전단) is REV_LAW_PARA_HEADER;
+    ' 015 CompareDescriptor asks getPartRevision for a head under hang_hotr_text and DEL_INC_ONLY, the same head area.
+    [hang_hotr_text] = CONT_HEAD
+    [DEL_INC_ONLY] = CONT_HEAD
     [INS_INC_ONLY] = PART_COND
-    [REV_LAW_PARA_HEADER] = part_name_head
+    [REV_LAW_PARA_HEADER] = CONT_HEAD
     [UpperDan] = PART_COND
     [MAIN_PART_DETAIL] = MAIN_REAR
     [INS_EXC_ONLY] = PART_REAR

@@ -394,4 +394,16 @@ Public Class RunTests
             {"정원법", "제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 정원을 말한다. 다만, 사유지와 농지는 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다."})).Single())
     End Sub
 
+    <Fact>
+    Public Sub EachCellOfASplitArticleUnderlinesOnlyTheWordsThatChanged()
+        ' A change in the head (본문 before a 단서, 전단 before a 후단) is not marked again on a like word of a later piece.
+        Assert.Equal("제6조(보조금) 구청장은 운영자에게 " & Under("보조금을") & " 지원할 수 있다. 이 경우 지원 " & Under("한도는") & " 예산의 범위로 한다. 다만, " & Under("부정한") & " 수단으로 보조금을 받은 경우에는 이를 돌려받는다. | 제6조(보조금) " &
+                     Dash("구청장은 운영자에게") & " " & Under("지원금을") & " " & Dash("지원할 수 있다.") & " " & Dash("이 경우 지원") & " " & Under("상한은") & " " & Dash("예산의 범위로 한다.") & " " & Dash("다만,") & " " & Under("거짓이나 부정한") & " " & Dash("수단으로 보조금을 받은 경우에는 이를 돌려받는다."), Rows(Compare(
+            {"텃밭법", "제6조(보조금) 구청장은 운영자에게 보조금을 지원할 수 있다. 이 경우 지원 한도는 예산의 범위로 한다. 다만, 부정한 수단으로 보조금을 받은 경우에는 이를 돌려받는다."},
+            {"텃밭법", "제6조(보조금) 구청장은 운영자에게 지원금을 지원할 수 있다. 이 경우 지원 상한은 예산의 범위로 한다. 다만, 거짓이나 부정한 수단으로 보조금을 받은 경우에는 이를 돌려받는다."})).Single())
+        Assert.EndsWith(Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("경비를 받는 방법은 구청장이 정한다."), Rows(Compare(
+            {"텃밭법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 금액과 경비를 받는 방법은 구청장이 정한다."},
+            {"텃밭법", "제7조(비용) 구청장은 경비를 부담한다. 이 경우 지원 금액과 경비를 받는 방법은 구청장이 정한다."})).Single())
+    End Sub
+
 End Class
