@@ -185,6 +185,12 @@ Public Class SentencesController
                 revLaw.updateParentDiffStatus()
                 Continue For
             End If
+            ' A 별표 that ATDiffProcess gave as deleted or moved as a whole has that one sentence: its own text, the
+            ' heading ("[별표 2] 삭제", "[별표 5]"), is no text to compare; what it holds still is.
+            If DiffUtils.hasDiffType(revLaw, LawRevPartType.DEL_REVT) OrElse DiffUtils.hasDiffType(revLaw, LawRevPartType.MOVE_REVT) Then
+                diffWord(revLaw.m_child_list, wordChangeList)
+                Continue For
+            End If
             ' A part the user marked 전문개정 ("[전문개정]" under an article, "<전문개정>" after a 항) is
             ' given anew as a whole, with no sentence of its own for what it holds.
             Dim givenAnew As LawPart = revLaw

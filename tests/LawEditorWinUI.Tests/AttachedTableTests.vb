@@ -55,6 +55,15 @@ Public Class AttachedTableTests
                End Function
     End Function
 
+    ''' <summary>The 별표 이동 dialog: the new number typed, then 확인.</summary>
+    Friend Shared Function MoveTo(ByVal number As String) As Func(Of Form, Boolean)
+        Return Function(form)
+                   If Not TypeOf form Is frmAttachedTableListMove Then Return False
+                   AllControls(form).OfType(Of TextBox).Single().Text = number
+                   Return Press(form, "확인")
+               End Function
+    End Function
+
     ''' <summary>
     ''' PC에서 불러오기 of a law whose 별표 starts a page after its dated 부칙 offers to split both off; Yes
     ''' puts 별표 1 in the 별표 list and takes it out of the law's text.
@@ -163,9 +172,14 @@ Public Class AttachedTableTests
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
             Tick(main)
             Answering(Sub() main.MenuProcess(command), answers)
-            Dim row As DataRow = CType(main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single().DataSource, DataTable).Rows(0)
+            Dim row As DataRow = FirstRow(main)
             Return {row("Val1"), row("Val2"), row("Val3"), LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim().Split(vbCr)(0)}
         End Using
+    End Function
+
+    ''' <summary>The first row of the 별표 list (개정 Val1, 제목 Val2, 개정구분 Val3).</summary>
+    Private Shared Function FirstRow(ByVal main As ReviewPanelTests.HostMain) As DataRow
+        Return CType(main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single().DataSource, DataTable).Rows(0)
     End Function
 
     ''' <summary>A 별표 ticked in the list is the one 전문개정 marks: its heading in 개정 gets "&lt;전문개정&gt;", and so do its title and kind in the list.</summary>
@@ -178,12 +192,42 @@ Public Class AttachedTableTests
     <Fact>
     Public Sub AMovedTableTakesItsNewNumberInTheList()
         Assert.Equal({"별표 3", "수수료(제4조 관련)", "이동", "[별표 3] <종전의 별표 1에서 이동>"},
-                     TickedTableAfter(LawMenuEventType.ATFMMove,
-                                      Function(form)
-                                          If Not TypeOf form Is frmAttachedTableListMove Then Return False
-                                          AllControls(form).OfType(Of TextBox).Single().Text = "3"
-                                          Return Press(form, "확인")
-                                      End Function))
+                     TickedTableAfter(LawMenuEventType.ATFMMove, MoveTo("3")))
+    End Sub
+
+    ''' <summary>
+    ''' 실행 after 별표 이동 of the ticked 별표 1 to 3 gives its one sentence, and its row stays 이동: the heading's new number is no
+    ''' change of words (issue 90).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterAMoveGivesItsOneSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Tick(main)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMMove), MoveTo("3"))
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal("별표 1을 별표 3(종전의 별표 1)으로 한다.", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+            Assert.Equal("이동", FirstRow(main)("Val3"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 실행 after 삭제 of the ticked 별표 1, with a new 별표 2 beside it: "별표 1을 삭제한다." alone for it (its heading "[별표 1]
+    ''' &lt;삭 제&gt;" is no change of words), then the new one's sentence and page once (issue 90).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterADeletionGivesItsOneSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AddTable("2", "벌칙"))
+            Tick(main)
+            main.MenuProcess(LawMenuEventType.ATFMDel)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal({"별표 1을 삭제한다.", "별표 2를 별지와 같이 신설한다.", "[별표 2]", "벌칙"},
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
+        End Using
     End Sub
 
     ''' <summary>A 서식 beside the 별표 shows its own text in the 현행 pane of the 서식 view, not the law's.</summary>
