@@ -1490,7 +1490,7 @@ Public Class ReferenceContentsChecker
                         referValue = referValue.Substring(referValue.IndexOf(abbr_lawType_short) + abbr_lawType_short.Length).Trim
 
                         If UtilString.hasMatches(abbr_lawType_short, "(법|法)") Then
-                            If Not MainViewData Is Nothing AndAlso MainViewData.LawType = LawType.ACT Then
+                            If Not MainViewData Is Nothing AndAlso MainViewData.LawType = LawType.LAW Then
                                 abbr_lawType = ""
                                 referLawType = IndexReferData.ReferLawType.THIS
                             Else
@@ -1513,7 +1513,7 @@ Public Class ReferenceContentsChecker
                             End If
 
                         ElseIf UtilString.hasMatches(abbr_lawType_short, "(규칙|規則)") Then
-                            If Not MainViewData Is Nothing AndAlso (MainViewData.LawType = LawType.RL Or MainViewData.LawType = LawType.ADR) Then
+                            If Not MainViewData Is Nothing AndAlso (MainViewData.LawType = LawType.LAWRULE Or MainViewData.LawType = LawType.LAWADMINRULE) Then
                                 abbr_lawType = ""
                                 referLawType = IndexReferData.ReferLawType.THIS
                             Else
@@ -1636,7 +1636,7 @@ Public Class ReferenceContentsChecker
                         If indexExpressionPostions.Count > j AndAlso contextContents_part.IndexOf(indexExpression_transed) >= 0 Then
 
                             ' Found in the whole text, not in the one cut by stLen: that is its position already.
-                            nPos = contextContents_part.IndexOf(indexExpression_transed, indexExpressionPostions(j))
+                            nPos = contextContents_part.IndexOf(referContent, indexExpressionPostions(j))
                             If nPos < 0 Then
                                 nPos = stLen + currContent.IndexOf(indexExpression_transed)
                             End If

@@ -287,8 +287,7 @@ Public Enum LawType
 	[L013]
 	[L015]
 	[L020]
-	[LAWORDE]
-	[LAW_TYPE_05]
+	[LAW_TYPE_05] = L020 + 2
 	[LAW_TYPE_07]
 	[LawEVNEBEX]
 	[LawMOIS]
@@ -389,6 +388,11 @@ Public Enum LawType
 	[President] = PD
 	[OrderMinister] = OPM
 	[People] = CIR
+	' The kinds whose own abbreviation 016 ReferenceContentsChecker reads as this law ("영", "규칙"): a 대통령령, a 시행규칙 (부령,
+	' "규칙" as 018 UtilContents.LawSubTypeDesc and ConvertStrToLawType read it) and a 행정 규칙
+	[LAWORDE] = PD
+	[LAWRULE] = OM
+	[LAWADMINRULE] = ADR
 End Enum
 
 Public Enum LawOrgClassType

@@ -101,26 +101,30 @@ Partial Public Class uSubModifiedDocCheck
 
     ''' <summary>
     ''' The offset in its paragraph of a reference that the checker placed within the text of its part: the paragraph's
-    ''' text is that of the parts on it (an article's title, then its first paragraph's text), so the double-click selects it.
+    ''' text is that of the parts on it (an article's title, then its first paragraph's text), so the first place from
+    ''' there that holds one of its forms is its own, and the double-click selects it.
     ''' </summary>
     Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As Integer
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
-        Dim offset As Integer = If(reference.pos >= 0 AndAlso reference.pos <= paragraph.Length, paragraph.IndexOf(reference.contents, reference.pos, StringComparison.Ordinal), -1)
-        Return If(offset < 0, reference.pos, offset)
+        If reference.pos < 0 OrElse reference.pos > paragraph.Length Then Return reference.pos
+        Dim offsets As List(Of Integer) = citedForms(reference.contents).Select(Function(cited) paragraph.IndexOf(cited, reference.pos, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
+        Return If(offsets.Count > 0, offsets.Min(), reference.pos)
+    End Function
+
+    ''' <summary>A reference's text as its paragraph holds it at that offset: its contents, or their last words.</summary>
+    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As String
+        Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
+        Dim offset As Integer = paragraphOffset(parts, reference)
+        If offset < 0 OrElse offset > paragraph.Length Then Return reference.contents
+        Return If(citedForms(reference.contents).FirstOrDefault(Function(cited) String.CompareOrdinal(paragraph, offset, cited, 0, cited.Length) = 0), reference.contents)
     End Function
 
     ''' <summary>
-    ''' A reference's text as its paragraph holds it: its contents, or where the parser completed them from the citation
-    ''' before (a 시행령's "제10조" after "법 제11조에 따른" is "법 제10조"), the ending of them that stands at its place.
+    ''' The forms in which a paragraph may hold a reference: its contents and, where the parser completed them from the
+    ''' citation before (a 시행령's "제10조" after "법 제11조에 따른" is "법 제10조"), their last words.
     ''' </summary>
-    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As String
-        Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
-        If reference.pos < 0 OrElse reference.pos > paragraph.Length OrElse paragraph.IndexOf(reference.contents, reference.pos, StringComparison.Ordinal) >= 0 Then Return reference.contents
-        Dim cited As String = reference.contents
-        While cited.Length > 0 AndAlso Not paragraph.Substring(reference.pos).StartsWith(cited, StringComparison.Ordinal)
-            cited = cited.Substring(1)
-        End While
-        Return If(cited.Length > 0, cited, reference.contents)
+    Private Shared Function citedForms(ByVal contents As String) As IEnumerable(Of String)
+        Return Enumerable.Range(0, contents.Length).Where(Function(i) i = 0 OrElse contents(i - 1) = " "c).Select(Function(i) contents.Substring(i))
     End Function
 
     ''' <summary>Where a part's text starts in its paragraph: after the text of the parts before it on that paragraph.</summary>

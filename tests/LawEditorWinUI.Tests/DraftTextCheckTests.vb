@@ -111,17 +111,34 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 조문 검사's 인용조문 on a 대통령령 places its error on the citation alone: "제10조" after "법 제11조에 따른", which
-    ''' the parser reads as "법 제10조", is this 영's own.
+    ''' the parser reads as "법 제10조", is this 영's own, also where "법 제10조" stands after it.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckOfADecreeSelectsTheMissingCitationAlone()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제3조(과태료) 법 제6조제1항 및 법 제11조에 따른 과태료의 부과기준은 제10조와 같다."
+            Dim text As String = "제3조(과태료) 법 제6조제1항 및 법 제11조에 따른 과태료의 부과기준은 제10조와 같으며, 법 제10조에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행령")
             host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.대통령령
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
 
             Assert.Equal({"제3조 제10조가 존재하지 않습니다. 42 4"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 on a 대통령령 (a draft of 시행 → 대통령령) reads "이 영 제16조" as a citation of its own, which
+    ''' 본문인용 포함 lists, and no other law's.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfADecreeReadsItsOwnCitation()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제1조(목적) 이 영은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 영 제16조와 같다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행령")
+            host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.대통령령
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"제2조 영 제16조 16 6"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
