@@ -447,6 +447,9 @@ Public Class frmTestPromulgationLaw
 
 
         LoadingHelper.ProgressBarPerformStep("법령안을 분석합니다.")
+        ' The downloaded 공포문 goes where 신규 puts a gazette (openLawPlanFile): the LAW entry's PLAN_CON.
+        outWorkspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW, Nothing).LawDataAdd("", "본문1", True, "", "", "", LawViewDataFileStateType.ORI, LawViewDataFileType.XML, LawRevPartType.TITLE, "")
+        outWorkspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.PLAN_CON).HwpData = lawText
 
         Dim pdp As New PlanDocumentParser(outWorkspaceDataList)
 

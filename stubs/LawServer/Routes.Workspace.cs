@@ -109,13 +109,14 @@ namespace LawServer
             // The styled document of a law in force (style/plan or style/pg/{kind}/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp), and a statute's
             // original HWP body (original/lsi/BODY/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp; the other kinds have their XML body only), as a text
             // document of the HWP stand-in: its name, then its articles, a paragraph a line. One the program uploaded comes first (above).
-            bool styled = parts.Length == 4 && parts[0] == "style" && (parts[1] == "plan" || parts[1] == "pg");
-            if (parts.Length == 4 && (styled || parts[0] == "original" && parts[1] == "lsi" && parts[2] == "BODY") && parts[3].EndsWith(".hwp"))
+            // A version's 공포문 (original/{kind}/ANC/{LS_ID}_{LSI_SEQ}_{EF_YD}.hwp) the same way: see Gazette.
+            bool styled = parts.Length == 4 && parts[0] == "style" && (parts[1] == "plan" || parts[1] == "pg"), gazette = parts.Length == 4 && parts[0] == "original" && parts[2] == "ANC";
+            if (parts.Length == 4 && (styled || gazette || parts[0] == "original" && parts[1] == "lsi" && parts[2] == "BODY") && parts[3].EndsWith(".hwp"))
             {
                 string[] key = Path.GetFileNameWithoutExtension(parts[3]).Split('_');
                 string kind = styled ? parts[2] : parts[1];
                 var law = key.Length == 3 ? data.Laws.FirstOrDefault(l => l["KIND"] == kind && l["LS_ID"] == key[0] && l["LSI_SEQ"] == key[1] && l["EF_YD"] == key[2]) : null;
-                return law == null ? null : Encoding.UTF8.GetBytes(law["LS_NM"] + "\n" + string.Join("\n", law.Articles.Select(a => a.Text)) + "\n");
+                return law == null ? null : Encoding.UTF8.GetBytes(gazette ? Gazette(law) : law["LS_NM"] + "\n" + string.Join("\n", law.Articles.Select(a => a.Text)) + "\n");
             }
             if (parts.Length == 3 && parts[0] == "original" && parts[1] == "byl")
             {
@@ -123,6 +124,20 @@ namespace LawServer
                 return File.Exists(f) ? File.ReadAllBytes(f) : null;
             }
             return null;
+        }
+
+        /// <summary>A version's 공포문 as the gazette prints it: the sentence that promulgates it, its date, "법률 제N호", its title
+        /// (the name, and for an amendment its kind: 도서관이용자보호법 일부개정법률), the 개정문 (revisions.tsv RVS_COMMAND) or, for
+        /// a 제정 without one, its articles, then "부칙" and the text of the version's own 부칙 (the one headed with its 공포번호).</summary>
+        string Gazette(Law law)
+        {
+            string rvs = data.Revisions.Rows.Where(r => r["LSI_SEQ"] == law["LSI_SEQ"]).Select(r => r["RVS_COMMAND"]).FirstOrDefault() ?? "", cls = law["LS_CLS_NM"], yd = law["ANC_YD"];
+            string title = law["LS_NM"] + (rvs == "" ? "" : " " + law["RR_CLS_NM"] + (cls == "법률" ? "법률" : cls.EndsWith("령") ? "령" : cls));
+            string addendum = law.Addenda.FirstOrDefault(a => a.Split('\n')[0].Contains("제" + law["ANC_NO"] + "호")) ?? "";
+            char last = title[title.Length - 1];
+            return string.Join("\n", (cls == "법률" ? "국회에서 의결된 " : "") + title + (last >= '가' && last <= '힣' && (last - '가') % 28 == 0 ? "를" : "을") + " 이에 공포한다.",
+                int.Parse(yd.Substring(0, 4)) + "년 " + int.Parse(yd.Substring(4, 2)) + "월 " + int.Parse(yd.Substring(6, 2)) + "일", cls + " 제" + law["ANC_NO"] + "호", title,
+                rvs != "" ? rvs : string.Join("\n", law.Articles.Select(a => a.Text)), "부칙", addendum.Substring(addendum.IndexOf('\n') + 1)) + "\n";
         }
 
         /// <summary>test/getSubFileList: a folder of the store and of the data set's files (FILE_PATH encoded twice).</summary>

@@ -5,17 +5,31 @@ Imports LawEditor.FrameWork.HwpControl
 ''' The promulgation info of a PG draft: 수정's law list shows the effective dates that 분석 recorded, and its 유효기간
 ''' list the 부칙's validity rows with their 시행일; 삭제 takes the links of the article at the caret out of the link
 ''' list; 추가 offers the articles that cite the word; 분석 reads the gazette's 공포번호 and date, and its effective date
-''' from the 부칙; 결과저장 writes the law text with its contacts; 도움말 → 테스트 lists the server's promulgated laws.
+''' from the 부칙; 결과저장 writes the law text with its contacts; 도움말 → 테스트 lists the server's promulgated laws and opens one.
 ''' </summary>
 Public Class PromulgationInfoTests
 
-    ''' <summary>테스트 (공포법령업데이트) lists every promulgated law version of the server, the latest promulgation first.</summary>
+    ''' <summary>테스트 (공포법령업데이트) lists every promulgated law version of the server, the latest promulgation first; the one
+    ''' chosen opens as 신규's gazette after 분석 (confirmed): the server's 공포문 of that version, its 공포번호 read and its 개정문 apart.</summary>
     <Fact>
     Public Sub TheTestListShowsThePromulgatedLaws()
-        Using server As New StandInServer, test As New frmTestPromulgationLaw()
+        ServerDraftTests.PutConfInPlace()
+        Using server As New StandInServer, test As New frmTestPromulgationLaw(), timer As New Timer With {.Interval = 100}
             test.Show()
             Assert.Equal({"1 도서관이용자보호법 시행령 법령 대통령령 제33600호 2023. 6. 27. 2023. 7. 4. ", "2 도서관이용자보호법 법령 법률 제19105호 2023. 1. 3. 2023. 7. 4. "},
                          test.table.Rows.Cast(Of DataRow).Take(2).Select(Function(r) String.Join(" ", r.ItemArray.Take(8))))
+            AddHandler timer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(
+                Sub(f) If TypeOf f Is frmPGAnalyzeResultPop Then CType(f.Controls.Find("btnSave", True).First(), Button).PerformClick() Else f.DialogResult = DialogResult.OK)
+            timer.Start()
+            Dim control As Func(Of String, Object) = Function(name) GetType(frmTestPromulgationLaw).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(test)
+            CType(control("GridView2"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
+            CType(control("BtnLwWrite"), Button).PerformClick()
+            Dim law As LawViewMainLawData = test.resultLawViewMainList().LawViewMainLawDataList
+            Dim text As Func(Of LawWorkDetType, String) = Function(kind) UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.LAW, Nothing).GetLawData("").LawViewHwpData(kind).HwpData)
+            Assert.Equal(DialogResult.OK, test.DialogResult)
+            Assert.Equal("19105", law.LawANCNO)
+            Assert.Matches("^국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다\.\s+2023년 1월 3일\s+법률 제19105호", text(LawWorkDetType.PLAN_CON))
+            Assert.Matches("^\s*도서관이용자보호법 일부개정법률\s+도서관이용자보호법 일부를 다음과 같이 개정한다\.[^부]+제5조를 삭제한다\.", text(LawWorkDetType.PLAN_REV))
         End Using
     End Sub
 
