@@ -23,15 +23,18 @@ Partial Public Class uSubModifiedDocCheck
         checkReferences(revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, revCoreData, LawViewType.본문, check_type_cnt, check_type_index)
     End Sub
 
-    ''' <summary>Checks the references of the 부칙 (as the check parsed them) to this law's own articles, 별표 and 서식.</summary>
+    ''' <summary>
+    ''' Checks the references of the 부칙 (as the check parsed them) to this law's own articles, 별표 and 서식: of its articles
+    ''' and the parts below them that hold their text, in order, as the body's list holds its parts.
+    ''' </summary>
     Private Sub checkADReference(ByVal revCoreData As RevCoreData, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
         Dim parts As New List(Of LawPart)
         If revCoreData.m_ad_docs IsNot Nothing Then
             For Each ad As LawAD In revCoreData.m_ad_docs
-                parts.AddRange(ad.NowLawPartList)
+                ad.NowLawPartList.ForEach(Sub(part) part.getAllChildLaw(parts))
             Next
         End If
-        checkReferences(parts, revCoreData, LawViewType.부칙, check_type_cnt, check_type_index)
+        checkReferences(parts.Distinct().ToList(), revCoreData, LawViewType.부칙, check_type_cnt, check_type_index)
     End Sub
 
     ''' <summary>

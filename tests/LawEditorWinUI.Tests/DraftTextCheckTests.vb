@@ -92,6 +92,27 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 with the 부칙 as its target and 본문 인용정보 출력 lists the citations of a 부칙's article, whose
+    ''' text stands after its title on the title's paragraph; one of an article the law doesn't hold is an error.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfTheAddendumListsItsCitations()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, Article, Article)
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제2조(적용례) ① 제6조 및 제9조의 개정규정은 이 법 시행 후 적용한다." & vbCrLf & "② 제6조의 관리자는 종전의 예에 따른다.")
+            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"제2조제1항 제6조 11 3", "제2조제1항 제9조가 존재하지 않습니다. 17 3", "제2조제2항 제6조 2 3"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 on its first run already reads the draft as the 일부개정 it is: an article deleted by an
     ''' earlier amendment (제2조 삭제) is no error of its numbers.
     ''' </summary>
