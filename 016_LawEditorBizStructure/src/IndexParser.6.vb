@@ -354,9 +354,9 @@ Partial Public Class IndexParser
             End If
             innn_desc = innn_desc.Trim
 
-            ' The PY..JO range relies on the declaration order of LawPartType. Reordering
+            ' The BU_CHOO..BO_MOK range relies on the declaration order of LawPartType. Reordering
             ' the enum changes which types take this path.
-            If (item_type <= LawPartType.JO AndAlso item_type >= LawPartType.PY) _
+            If (item_type <= LawPartType.BO_MOK AndAlso item_type >= LawPartType.BU_CHOO) _
                 OrElse item_type = LawPartType.HO _
                 OrElse item_type = LawPartType.SHO _
                 OrElse item_type = LawPartType.SSHO Then
@@ -376,7 +376,7 @@ Partial Public Class IndexParser
                     End If
 
 
-                    If item_type >= LawPartType.PY AndAlso item_type <= LawPartType.JO Then
+                    If item_type >= LawPartType.BU_CHOO AndAlso item_type <= LawPartType.BO_MOK Then
                         ' The sub-number is the digit run right after "제" or "第", the same number,
                         ' the type name and "의". Anything else leaves it 0.
                         If innn_desc.Trim.StartsWith("제" & no_) Then

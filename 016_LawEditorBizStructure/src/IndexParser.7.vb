@@ -350,7 +350,7 @@ Partial Public Class IndexParser
 
                 str = UtilString.TrimRight(str) & " "
 
-            ElseIf pLawPart.m_indx_type = LawPartType.NAME_AD Then
+            ElseIf pLawPart.m_indx_type = LawPartType.BY_AGO_CHUK Then
                 str = "부칙 제" & pLawPart.m_item_mno & "호 "
             End If
 
@@ -366,7 +366,7 @@ Partial Public Class IndexParser
 
         ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode AndAlso pLawPart.m_cont_type = LawCommonCd.NoSymbolType.TitleCode Then
             str = "제명"
-        ElseIf pLawPart.m_indx_type = LawPartType.NAME_AD Then
+        ElseIf pLawPart.m_indx_type = LawPartType.BY_AGO_CHUK Then
             str = "부칙 제" & pLawPart.m_item_mno & "호 "
         ElseIf pLawPart.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode AndAlso pLawPart.m_indx_symb_desc IsNot Nothing AndAlso pLawPart.m_indx_symb_desc.Trim.Length > 0 Then
             str = pLawPart.m_indx_symb_desc
