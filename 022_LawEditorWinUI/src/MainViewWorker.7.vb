@@ -342,12 +342,12 @@ Partial Public Class MainViewWorker
 
                 Dim adUtil As Util.Com.ADCreateUtil = New Util.Com.ADCreateUtil(Me.frmMain.workspaceDataList.LawViewMainLawDataList)
                 ' The AD view is checked by rebuilding the revised AD text, parsing it and passing
-                ' its style data to the editor parser before detection.
+                ' its style data to the 부칙's parser (ADDocumentParser, which fills m_ad_docs) before detection.
                 Dim docparser As KlawDocParser = New KlawDocParser(coreData, LawWorkDetType.NewHwpData, LawEditor.FrameWork.Com.LawViewType.TYPE_AD, LawEditor.FrameWork.Com.OutDocumentType.OLD_DATA, 0, 100)
                 Dim strHwpData As String = adUtil.rebuildRevisedADData(Me.frmMain.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.TYPE_AD, Nothing).GetLawData(String.Empty).LawViewHwpData(LawWorkDetType.NewHwpData).HwpData)
 
                 docparser.parseDocument(strHwpData, True)
-                coreData.getDocumentParser(LawWorkDetType.NewHwpData, LawViewType.TYPE_EDITOR, True).toObject(docparser.m_style_hwpd_ori, False, True)
+                coreData.getDocumentParser(LawWorkDetType.NewHwpData, LawViewType.TYPE_AD, True).toObject(docparser.m_style_hwpd_ori, False, True)
 
                 ' Set after the parser has been filled so detection treats this data as the AD
                 ' view.

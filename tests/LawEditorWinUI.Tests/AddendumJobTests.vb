@@ -118,6 +118,19 @@ Public Class AddendumJobTests
         Assert.Contains("제11조(⟶) ⟶", addendum)
     End Sub
 
+    ''' <summary>
+    ''' 조문번호 순서검사 on the 부칙 tab parses the 부칙 as drafted (its articles in order, as the rebuild numbers them)
+    ''' and lists nothing, without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub OrderCheckOnTheAddendumTabChecksTheAddendum()
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("제1조(시행일)", "제2조(시행일)")
+
+        main.MenuProcess(LawMenuEventType.CheckJoMunOrder)
+        Assert.DoesNotContain(main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows.Cast(Of DataRow), Function(r) r(0).ToString() = ErrorType.STYLING.ToString())
+    End Sub
+
     ''' <summary>종전부칙 최근 adds the law's last 부칙 from the server to the 부칙 view, 전체 all of them.</summary>
     <Fact>
     Public Sub EarlierAddendaFillTheAddendumView()

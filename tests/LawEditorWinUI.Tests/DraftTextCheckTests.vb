@@ -126,19 +126,19 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
-    ''' 조문 검사's 인용조문 on a 대통령령 (a draft of 시행 → 대통령령) reads "이 영 제16조" as a citation of its own, which
-    ''' 본문인용 포함 lists, and no other law's.
+    ''' 조문 검사's 인용조문 on a 대통령령 (a draft of 시행 → 대통령령) reads "이 영 제16조" as a citation of its own, and no
+    ''' other law's: the article it doesn't hold is an error, "이 영 제1조" none, which 본문인용 포함 lists.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckOfADecreeReadsItsOwnCitation()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제1조(목적) 이 영은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 영 제16조와 같다."
+            Dim text As String = "제1조(목적) 이 영은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 영 제16조와 같고, 이 영 제1조에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행령")
             host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.대통령령
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
 
-            Assert.Equal({"제2조 영 제16조 16 6"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+            Assert.Equal({"제2조 제16조가 존재하지 않습니다. 16 6 True", "제2조 영 제1조 30 5 False"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
         End Using
     End Sub
 
