@@ -1444,8 +1444,8 @@ Public Enum LawViewDataListType
 	[CurLawAmendment]
 	[Dae]
 	[ListConstitutionResult]
-	[PGData]
-	[RevWord]
+	[PGData] = LawPGEFDate    ' the 시행일 rows, whose date before the chosen one MainViewWorker.PGDataCopy copies the law text from
+	[RevWord] = ListConstitutionResult + 2
 	[SubItemUnsang]
 	[TermUnitList]
 	[fileExchanges] = LawPGEFDate

@@ -107,4 +107,22 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpeningAProvisosEffectiveDateCarriesTheTextOfTheDateBeforeIt()
+        ' The 법령 목록's switch to the 단서시행일 (MainViewWorker.SetPGLawEFList) starts that date's text from the 기본시행일's.
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}.LawViewMainLawDataList
+            law.LawViewLawDataList.AddRowLawPGEFDate("기본", "20320204", "Y", "ANC", "M:3", "")
+            law.LawViewLawDataList.AddRowLawPGEFDate("제4조", "20320504", "N", "ANC", "M:6", "")
+            For Each efDate As String In {"20320204", "20320504"}
+                law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관이용자보호법", "본문1", True, UtilHwpCtrl.getHwpData(If(efDate = "20320204", "제3조(이용자 정보의 보관) 2년 동안 보관할 수 있다.", "")), EFDate:=efDate)
+            Next
+            law.LawViewLawSubUtil(LawViewType.BODY, "20320204").GetLawData().isExec = True
+
+            main.mainBackWorker.PGDataCopy("20320504", law)
+
+            Assert.Contains("2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY, "20320504").GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
 End Class
