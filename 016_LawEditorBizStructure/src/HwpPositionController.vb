@@ -99,10 +99,9 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' Inserts the document data of a new part in the place of its number where that stands as
-    ''' "삭제" ("제5조 삭제"), else after the previous part that is in the document, or before the next
-    ''' one when there is no previous part. A moved part goes among the parts of its level under its
-    ''' parent in the document, before the first one of the same or a higher number, or after the
-    ''' last one.
+    ''' "삭제" ("제5조 삭제"), else after the last part of its level and a lower number under its parent in
+    ''' the document (a "제5조 삭제" too), else after the previous part that is in the document, or before
+    ''' the next one. A moved part goes before the first one of the same or a higher number there.
     ''' </summary>
     Public Shared Sub insertIndexPart(ByVal revGroup As RevCommandGroup, ByVal commandPart As RevCommandPart, _
                                       ByVal hwpCtrl As LEHwpEdit, ByVal lawPart As LawPart, ByVal hwpData As String)
@@ -137,7 +136,7 @@ Partial Public NotInheritable Class HwpPositionController
             hwpCtrl.UtilHwp.InsertEnter(True)
             Exit Sub
         Next
-        If isMove AndAlso lastPara >= 0 Then
+        If lastPara >= 0 Then
             hwpCtrl.UtilHwp.SetPos(list, lastPara, 0)
             moveLastContents(hwpCtrl, lawPart.m_indx_type)
             moveBeforeNotes(hwpCtrl, lawPart.m_indx_type)

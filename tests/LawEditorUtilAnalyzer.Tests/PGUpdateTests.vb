@@ -4,7 +4,8 @@ Imports LawEditor.Util.Analyzer
 ''' 업데이트 on the PG work, as the main window's RevExec hands it to LawFileAnalyzerPG: the 개정문 of
 ''' the gazette is applied to the current text, and the 공포 pane gets the revised text: a word change
 ''' in a 항 and in an article without ①, a 호 deleted (its number stays, with 삭제), a 항 added, a 단서 added after
-''' its sentence; the changes of one command that joins them with "하고," each, a 항 added there to "같은 조" too.
+''' its sentence; the changes of one command that joins them with "하고," each, a 항 added there to "같은 조" too;
+''' a new article after the deleted one before it.
 ''' </summary>
 Public Class PGUpdateTests
 
@@ -84,6 +85,16 @@ Public Class PGUpdateTests
                                           "③ 운영 시간은 조례로 정한다."})
         Assert.Matches("도서관은 오전 6시부터 연다\.\s+② 휴관일은 월요일로 한다\.\s+③ 운영 시간은 조례로 정한다\.\s+제3조", text)
         Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(text, "보관 방법은").Count)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatePutsANewArticleAfterTheDeletedOneBeforeIt()
+        Dim text As String = UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
+                                          "제2조(신고) 이용자는 장관에게 신고할 수 있다."},
+                                         {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                                          "제2조를 삭제한다.",
+                                          "제3조를 다음과 같이 신설한다.", "제3조(과태료) 제1조를 위반한 자에게는 과태료를 부과한다."})
+        Assert.Matches("규정한다\.\s+제2조 삭제\s+제3조\(과태료\)", text)
     End Sub
 
 End Class
