@@ -99,6 +99,8 @@ Public Class uDockBylOtherList
             Return key
         End Get
         Set(ByVal value As String)
+            ' The panes' text goes into the document of the view shown before another takes its place (a tick in the list).
+            If viewType = SelectLawViewType AndAlso Item(viewType) <> "" AndAlso Item(viewType) <> If(value, "") Then SetEditorDataSave()
             lawKeys(viewType) = If(value, "")
         End Set
     End Property

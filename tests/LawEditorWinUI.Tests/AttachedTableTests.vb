@@ -124,10 +124,18 @@ Public Class AttachedTableTests
         Return law
     End Function
 
-    ''' <summary>Ticks the first row of the 별표 list with a click on its check box.</summary>
-    Friend Shared Sub Tick(ByVal main As ReviewPanelTests.HostMain)
+    ''' <summary>Adds a 별표 or 서식 of the given text (its heading, then its title) to the draft's list of the view.</summary>
+    Private Shared Sub AddDocument(ByVal law As LawViewMainLawData, ByVal view As LawViewType, ByVal number As String, ByVal text As String)
+        Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+            edit.UtilHwp.InsertText(text)
+            law.LawViewLawSubUtil(view).LawDataAdd(text.Split(vbLf)(1).Trim(), number, True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+        End Using
+    End Sub
+
+    ''' <summary>Ticks a row of the 별표 list (the first by default) with a click on its check box.</summary>
+    Friend Shared Sub Tick(ByVal main As ReviewPanelTests.HostMain, Optional ByVal row As Integer = 0)
         Dim grid As DataGridView = main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
-        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "chk").Index, 0, False)
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "chk").Index, row, False)
         Dim click As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
         For Each handler As String In {"OnMouseDown", "OnClick", "OnMouseClick", "OnMouseUp"}
             GetType(DataGridView).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {click})
@@ -235,10 +243,7 @@ Public Class AttachedTableTests
     Public Sub AFormShowsItsOwnTextAsItsCurrentText()
         Using main As New ReviewPanelTests.HostMain()
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
-            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "등록 신청서")
-                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("등록 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
-            End Using
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서")
             main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
             Tick(main)
 
@@ -254,10 +259,7 @@ Public Class AttachedTableTests
     Public Sub RunOnTheFormViewWritesTheEditedLine()
         Using main As New ReviewPanelTests.HostMain()
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
-            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "교육 수강 신청서" & vbCrLf & "성명:" & vbCrLf & "희망 과정:")
-                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("교육 수강 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
-            End Using
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "교육 수강 신청서" & vbCrLf & "성명:" & vbCrLf & "희망 과정:")
             main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
             Tick(main)
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("희망 과정:", "희망 교육과정:")
@@ -288,6 +290,21 @@ Public Class AttachedTableTests
         Dim amendment As String = AmendmentAfter()
         Assert.Contains("별표 1 제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.", amendment)
         Assert.DoesNotContain("변경 수수료", amendment)
+    End Sub
+
+    ''' <summary>An edit in 개정 of the ticked 별표 1 stays when 별표 2 is ticked before 실행: its sentence comes (issue 90).</summary>
+    <Fact>
+    Public Sub AnEditStaysWhenAnotherTableIsTickedBeforeTheRun()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            AddDocument(law, LawViewType.AT, "별표 2", "[별표 2]" & vbCrLf & "벌칙(제5조 관련)" & vbCrLf & "1. 위반: 10만원")
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            Tick(main, 1)
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.StartsWith("별표 1 제2호 중 " & ChrW(&H201C) & "500원", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+        End Using
     End Sub
 
     ''' <summary>
@@ -355,10 +372,7 @@ Public Class AttachedTableTests
     Public Sub RunAgainOnTheFormViewLeavesOneAmendment(ByVal tableWhole As Boolean)
         Using main As New ReviewPanelTests.HostMain()
             Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
-            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
-                edit.UtilHwp.InsertText("[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
-                law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("등록 신청서", "서식 1호", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
-            End Using
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
             Tick(main)
             If tableWhole Then main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
