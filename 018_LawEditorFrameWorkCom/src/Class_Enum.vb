@@ -2515,10 +2515,12 @@ Public Enum LawRevPartType
     [CHANGE_SYMB_LIST]
     [CODE_MODIFY]
     [CONTENTS]
-    [CURR_NUMB]
+    ' A part under a new number (016 LawPart: its counterpart holds the old one), which no whole-part revision wipes or blocks the parts under:
+    ' the 이동 (MOVE) that 015 ATDiffProcess records on a moved 별표, so that an edit of one of its 호 keeps its sentence.
+    [CURR_NUMB] = MOVE_REVT
     ' A word change (일부개정 of words), as 015 CommandIndexFinder reads the type of a part's sentence and its diff props.
     [Changed] = CHGW_REVT
-    [Context] = CURR_NUMB + 2
+    [Context] = CONTENTS + 3
     [Copy]
     [Creation_Basis]
     [Currnet]

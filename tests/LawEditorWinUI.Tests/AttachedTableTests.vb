@@ -197,17 +197,23 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after 별표 이동 of the ticked 별표 1 to 3 gives its one sentence, and its row stays 이동: the heading's new number is no
-    ''' change of words (issue 90).
+    ''' change of words (issue 90). An edit of its 2호 as well gives that 호's sentence under the new number after it.
     ''' </summary>
-    <Fact>
-    Public Sub RunAfterAMoveGivesItsOneSentence()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub RunAfterAMoveGivesItsOneSentence(ByVal edited As Boolean)
         Using main As New ReviewPanelTests.HostMain()
             OpenDraftOnTheTableView(main)
             Tick(main)
             Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMMove), MoveTo("3"))
+            If edited Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
-            Assert.Equal("별표 1을 별표 3(종전의 별표 1)으로 한다.", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+            Dim sentences As New List(Of String) From {"별표 1을 별표 3(종전의 별표 1)으로 한다."}
+            If edited Then sentences.Add("별표 3(종전의 별표 1) 제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.")
+            Assert.Equal(sentences,
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
             Assert.Equal("이동", FirstRow(main)("Val3"))
         End Using
     End Sub
