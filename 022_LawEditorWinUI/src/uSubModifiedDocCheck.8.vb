@@ -51,7 +51,7 @@ Partial Public Class uSubModifiedDocCheck
         checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
         ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its text.
-        ownReferences.ForEach(Sub(r) r.refer_index = System.Text.RegularExpressions.Regex.Replace(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)", ""))
+        ownReferences.ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)"))
         ' One made within its article (제1호, 제2항) is looked up among that article's parts, the others in the whole body.
         For Each own In ownReferences.GroupBy(Function(r) ownArticle(parts, r))
             checker.checkCurrntLawIndexError(If(own.Key Is Nothing, revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, own.Key.m_child_list), gv_atFmAttachList, own.ToList(), Nothing, False)
