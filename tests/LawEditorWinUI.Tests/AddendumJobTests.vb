@@ -120,15 +120,22 @@ Public Class AddendumJobTests
 
     ''' <summary>
     ''' 조문번호 순서검사 on the 부칙 tab parses the 부칙 as drafted (its articles in order, as the rebuild numbers them)
-    ''' and lists nothing, without an error.
+    ''' and lists nothing, without an error; a 호 numbered twice in an article of the 부칙 is listed.
     ''' </summary>
     <Fact>
     Public Sub OrderCheckOnTheAddendumTabChecksTheAddendum()
+        Dim listed = Function() main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows.Cast(Of DataRow).Where(Function(r) r(0).ToString() = ErrorType.STYLING.ToString()).Select(Function(r) r(4).ToString())
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("제1조(시행일)", "제2조(시행일)")
 
         main.MenuProcess(LawMenuEventType.CheckJoMunOrder)
-        Assert.DoesNotContain(main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows.Cast(Of DataRow), Function(r) r(0).ToString() = ErrorType.STYLING.ToString())
+        Assert.Empty(listed())
+
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("제11조(⟶) ⟶", "제11조(⟶) x")
+        Pane(LawWorkDetType.ModifiedJoMun).MoveToEnd()
+        Pane(LawWorkDetType.ModifiedJoMun).InsertText(vbCrLf & "1. a" & vbCrLf & "1. b")
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.CheckJoMunOrder), Function(f) AttachedTableTests.Press(f, "OK"))
+        Assert.Contains(listed(), Function(row) row.EndsWith("제1호가 중복되었습니다."))
     End Sub
 
     ''' <summary>종전부칙 최근 adds the law's last 부칙 from the server to the 부칙 view, 전체 all of them.</summary>
