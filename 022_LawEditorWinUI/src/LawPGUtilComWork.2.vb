@@ -135,7 +135,7 @@ Partial Public Class LawPGUtilComWork
                             Dim tmpNumStr As String = mth.Substring(0, mth.IndexOf("년"))
                             tmpNum = UtilString.getMatchFirstDigit(tmpNumStr)
                             If tmpNum > 0 Then
-                                tmpDt = ancDate.AddYears(tmpNum)
+                                tmpDt = tmpDt.AddYears(tmpNum)
                                 mth = mth.Substring(mth.IndexOf("년") + 1)
 
                                 If CONDITION_DATE.Length > 0 Then
@@ -148,7 +148,7 @@ Partial Public Class LawPGUtilComWork
                             Dim tmpNumStr As String = mth.Substring(0, mth.IndexOf("월"))
                             tmpNum = UtilString.getMatchFirstDigit(tmpNumStr)
                             If tmpNum > 0 Then
-                                tmpDt = ancDate.AddMonths(tmpNum)
+                                tmpDt = tmpDt.AddMonths(tmpNum)
                                 mth = mth.Substring(mth.IndexOf("월") + 1)
                                 If CONDITION_DATE.Length > 0 Then
                                     CONDITION_DATE = CONDITION_DATE & ","
@@ -160,7 +160,7 @@ Partial Public Class LawPGUtilComWork
                             Dim tmpNumStr As String = mth.Substring(0, mth.IndexOf("일"))
                             tmpNum = UtilString.getMatchFirstDigit(tmpNumStr)
                             If tmpNum > 0 Then
-                                tmpDt = ancDate.AddDays(tmpNum)
+                                tmpDt = tmpDt.AddDays(tmpNum)
                                 mth = mth.Substring(mth.IndexOf("일") + 1)
                                 If CONDITION_DATE.Length > 0 Then
                                     CONDITION_DATE = CONDITION_DATE & ","

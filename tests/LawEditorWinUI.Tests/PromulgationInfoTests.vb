@@ -206,19 +206,22 @@ Public Class PromulgationInfoTests
         Assert.Single(Regex.Matches(UtilHwpCtrl.getHwpText(revision), "③ 제1항에 따른"))
     End Sub
 
-    <Fact>
-    Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows()
+    ''' <summary>A period of years and months adds both to the 공포일, as 분석's list of 시행일 does (frmAnalyzePGInfo.getEfYdDateStr).</summary>
+    <Theory>
+    <InlineData("이 법은 공포한 날부터 시행한다.", "20261215")>
+    <InlineData("이 법은 공포 후 1년 6개월이 경과한 날부터 시행한다.", "20280615")>
+    Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows(ByVal effect As String, ByVal efDate As String)
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
         Dim addenda As String
         Using edit As New LEHwpEdit
-            edit.UtilHwp.InsertText("부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
+            edit.UtilHwp.InsertText("부칙" & vbCrLf & effect)
             addenda = edit.UtilHwp.GetData()
         End Using
 
         Call New LawPGUtilComWork().ADParse(addenda, "20261215", list, New List(Of String))
 
         ' PlanDocumentParser keys the law text by the AD table's first date, and 결과저장 writes one folder per row.
-        Assert.Equal({"20261215"}, list.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.AD).Rows.Cast(Of DataRow).Select(Function(r) r("DATE").ToString()))
+        Assert.Equal({efDate}, list.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.AD).Rows.Cast(Of DataRow).Select(Function(r) r("DATE").ToString()))
     End Sub
 
     <Fact>
