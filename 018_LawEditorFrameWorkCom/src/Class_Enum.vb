@@ -1899,8 +1899,8 @@ Public Enum LawPartType
     [pplm]
     [sihang]
     [stdrev]
-    [subsid_item]
-    [subsid_item_item]
+    [subsid_item] = NAME_AD    ' 016 HWPADDocParser.parseTexts: a 부칙 heading, as ITEM_LIST_TYPE types it, takes the 조 that follow it as its children
+    [subsid_item_item] = stdrev + 2
     [supply_rule_type]
     [sw]
     [ht]
