@@ -5,8 +5,8 @@ Public Enum EFListType
 	EF = 0
 	TB = 1
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
-	[ANCList]
-	[Law]
+	[ANCList] = TB    ' the 타법개정 rows of 수정's 법령목록 (uSubAncList), which SetPGLawEFList opens as 타법개정
+	[Law] = EF    ' the 시행일 rows of the 법령 목록 (frmPGLawEFList), which SetPGLawEFList opens as 시행일
 	[EFList] = EF
 	[시행일] = EF
 	[Tabeob] = TB
@@ -590,7 +590,7 @@ Public Enum LawWorkDetType
 	[TREATY] = OriginalJoMun
 	[Tabeob] = ModifiedJoMun
 	[Table] = ModifiedJoMun
-	[Title] = ModifiedJoMun
+	[Title] = OriginalJoMun    ' the 현행 text: the ORG that DevidePlanDoc gives the first 시행일 only and PGDataCopy carries to the next; the Org url of ATFMDataCopy/ATFMDownLoad
 	[VersionNew] = ModifiedJoMun
 	[VersionOrg] = OriginalJoMun
 	[WORKDATA] = RevisionCommand

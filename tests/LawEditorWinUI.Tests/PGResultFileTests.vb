@@ -9,13 +9,7 @@ Public Class PGResultFileTests
 
     ''' <summary>분석 and 업데이트 (or the given commands) of the given document in the program's PG work; the main window is returned shown.</summary>
     Friend Shared Sub AnalyseAndUpdate(ByVal main As ReviewPanelTests.HostMain, ByVal lines As String(), ByVal ParamArray commands As LawMenuEventType())
-        ServerDraftTests.PutConfInPlace()
-        LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGResultFileTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
-        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
-        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-        main.Show()
-        main.mainBackWorker.LawLoadNew()
-        main.MenuProcess(LawMenuEventType.ModeChange)
+        OpenPGWork(main)
         Using edit As New LEHwpEdit
             edit.UtilHwp.InsertText(String.Join(vbCrLf, lines))
             main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW).GetLawData("").LawViewHwpData(LawWorkDetType.PLAN_CON).HwpData = edit.UtilHwp.GetData()
@@ -38,6 +32,17 @@ Public Class PGResultFileTests
                 main.MenuProcess(command)
             Next
         End Using
+    End Sub
+
+    ''' <summary>The program's PG work (작성) in the shown main window.</summary>
+    Private Shared Sub OpenPGWork(ByVal main As ReviewPanelTests.HostMain)
+        ServerDraftTests.PutConfInPlace()
+        LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGResultFileTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+        Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        ribbon.SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        main.mainBackWorker.LawLoadNew()
+        main.MenuProcess(LawMenuEventType.ModeChange)
     End Sub
 
     <Fact>
@@ -107,21 +112,53 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    ''' <summary>A 공포 workspace of two 시행일 in the given window, each with its body: the 기본시행일's made, holding 현행 and 공포 text.</summary>
+    Private Shared Function TwoEffectiveDates(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
+        main.workspaceDataList = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        law.LawViewLawDataList.AddRowLawPGEFDate("기본", "20320204", "Y", "ANC", "M:3", "")
+        law.LawViewLawDataList.AddRowLawPGEFDate("제4조", "20320504", "N", "ANC", "M:6", "")
+        For Each efDate As String In {"20320204", "20320504"}
+            law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관이용자보호법", "본문1", True, UtilHwpCtrl.getHwpData(If(efDate = "20320204", "제3조(이용자 정보의 보관) 2년 동안 보관할 수 있다.", "")), EFDate:=efDate)
+        Next
+        Dim basic As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY, "20320204").GetLawData()
+        basic.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = UtilHwpCtrl.getHwpData("제3조(이용자 정보의 보관) 3년 동안 보관할 수 있다.")
+        basic.isExec = True
+        Return law
+    End Function
+
     <Fact>
     Public Sub OpeningAProvisosEffectiveDateCarriesTheTextOfTheDateBeforeIt()
-        ' The 법령 목록's switch to the 단서시행일 (MainViewWorker.SetPGLawEFList) starts that date's text from the 기본시행일's.
+        ' The 법령 목록's switch to the 단서시행일 (MainViewWorker.SetPGLawEFList) starts that date's text from the 기본시행일's,
+        ' and its 현행, which 업데이트 reads, too.
         Using main As New ReviewPanelTests.HostMain()
-            Dim law As LawViewMainLawData = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}.LawViewMainLawDataList
-            law.LawViewLawDataList.AddRowLawPGEFDate("기본", "20320204", "Y", "ANC", "M:3", "")
-            law.LawViewLawDataList.AddRowLawPGEFDate("제4조", "20320504", "N", "ANC", "M:6", "")
-            For Each efDate As String In {"20320204", "20320504"}
-                law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관이용자보호법", "본문1", True, UtilHwpCtrl.getHwpData(If(efDate = "20320204", "제3조(이용자 정보의 보관) 2년 동안 보관할 수 있다.", "")), EFDate:=efDate)
-            Next
-            law.LawViewLawSubUtil(LawViewType.BODY, "20320204").GetLawData().isExec = True
+            Dim law As LawViewMainLawData = TwoEffectiveDates(main)
 
             main.mainBackWorker.PGDataCopy("20320504", law)
 
-            Assert.Contains("2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY, "20320504").GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Dim proviso As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.BODY, "20320504").GetLawData()
+            Assert.Contains("2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(proviso.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Assert.Contains("3년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(proviso.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheLawListOpensTheProvisosEffectiveDate()
+        ' 법령 목록 (frmPGLawEFList) lists both 시행일; 확인 on the 단서시행일 opens it.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), list As New frmPGLawEFList
+            OpenPGWork(main)
+            Dim law As LawViewMainLawData = TwoEffectiveDates(main)
+            law.LawSelectEFDate = "20320204"
+            list.workspaceDataList = main.workspaceDataList
+            list.Show(main)
+            Dim grid As DevExpress.XtraGrid.GridControl = CType(list.Controls.Find("grd_ancList", True).Single(), DevExpress.XtraGrid.GridControl)
+            Assert.Equal({"기본시행일", "단서시행일"}, CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val2").ToString()))
+
+            CType(grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
+            CType(list.Controls.Find("btnOk", True).Single(), Button).PerformClick()
+
+            Assert.Equal("20320504", law.LawSelectEFDate)
+            Assert.Contains("2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
         End Using
     End Sub
 
