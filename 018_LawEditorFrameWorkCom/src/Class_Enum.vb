@@ -2681,8 +2681,9 @@ Public Enum LawRevPartType
     [나6_PART_MOVE] = 기타 + 2
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
-    [다4_PART_DEL]
-    [별표除외]
+    ' A 서식 taken out (015 FMDiffProcess, "별지 제N호서식을 삭제한다"), as ATDiffProcess marks a deleted 별표 DEL.
+    [다4_PART_DEL] = DEL_REVT
+    [별표除외] = 나7_OMITTED_TO_BASIC + 2
     [별표서식]
     [별표을변경]
     [부칙]

@@ -276,6 +276,26 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 서식 view, twice, after 삭제 of the ticked 서식: "별지 제1호서식을 삭제한다." alone (its heading is no change of
+    ''' words), and its row stays 삭제 (issue 98).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterAFormIsDeletedGivesItsOneSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Tick(main)
+            main.MenuProcess(LawMenuEventType.ATFMDel)
+            For run As Integer = 1 To 2
+                main.MenuProcess(LawMenuEventType.RevisionProProcess)
+                Assert.Equal("별지 제1호서식을 삭제한다.", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+                Assert.Equal("삭제", FirstRow(main)("Val3"))
+            Next
+        End Using
+    End Sub
+
     ''' <summary>The 개정문 that 실행 on the 별표 view writes after the given commands on the ticked 별표 1 and an edit of its 2호.</summary>
     Private Shared Function AmendmentAfter(ByVal ParamArray commands As LawMenuEventType()) As String
         Using main As New ReviewPanelTests.HostMain()
