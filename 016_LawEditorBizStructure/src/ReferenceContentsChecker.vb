@@ -938,7 +938,7 @@ Public Class ReferenceContentsChecker
 
     ''' <summary>
     ''' Collects references from every part. Builds the abbreviation dictionary, scans each
-    ''' part's text, and recurses into children when the root is HA or HO (항, 호) or when
+    ''' part's text, and recurses into children when the root is SUBI or HOGI or when
     ''' checkChildPart is set. Blank law names of LAW references are then filled from the
     ''' requested law's names, and entries with no index and no name are dropped. The list
     ''' passed in is replaced by the new list; entries it held before are not carried over.
@@ -1102,9 +1102,9 @@ Public Class ReferenceContentsChecker
                     updateReferContentsList(MainViewData, referPart, contextContents, gv_abbressiveWordDictionary, localIndexReferList, law_name_last, bIsErrorDetector)
                 End If
 
-                ' Children are scanned only under an HA or HO root (항, 호), or when checkChildPart
+                ' Children are scanned only under a SUBI or HOGI root, or when checkChildPart
                 ' is set.
-                If Not referPart.m_child_list Is Nothing AndAlso referPart.m_child_list.Count > 0 AndAlso (referPart.getRootLaw.m_indx_type = LawPartType.HA Or referPart.getRootLaw.m_indx_type = LawPartType.HO Or checkChildPart) Then
+                If Not referPart.m_child_list Is Nothing AndAlso referPart.m_child_list.Count > 0 AndAlso (referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_SUBI Or referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_HOGI Or checkChildPart) Then
                     Call getReferContentsList(localIndexReferList, requestLawName, referPart.m_child_list, MainViewData, bIsErrorDetector, fromRate, toRate, checkChildPart)
                 End If
             Next

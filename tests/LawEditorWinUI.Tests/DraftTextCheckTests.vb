@@ -113,6 +113,30 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 with the 부칙 as its target lists each citation of a 부칙 numbered only by 항 once, those of a
+    ''' 항 with 호 too.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfAnAddendumOfParagraphsListsEachCitationOnce()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "② 점검은 시가 한다." & vbCrLf & "제4조(점검) 점검은 매년 한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "① 이 법은 공포한 날부터 시행한다." & vbCrLf & "② 제3조제2항에 따른 점검은 제18조의 기준과 다음 각 호에 따른다." & vbCrLf &
+                "1. 제4조의 사항" & vbCrLf & "2. 제16조의 사항")
+            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"제2항 제3조제2항 2 6", "제2항 제18조가 존재하지 않습니다. 17 4", "제2항제1호 제4조 3 3", "제2항제2호 제16조가 존재하지 않습니다. 3 4"},
+                         Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 on its first run already reads the draft as the 일부개정 it is: an article deleted by an
     ''' earlier amendment (제2조 삭제) is no error of its numbers.
     ''' </summary>
