@@ -294,10 +294,7 @@ Public Enum LawType
 	[Law_Enforcement]
 	[MUNIC]
 	[N]
-	[None]
 	[ORD]
-	[OrderBusiness]
-	[OrderGeundaesik]
 	[Private]
 	[REG_LICENSE]
 	[REG_REGULATION]
@@ -309,14 +306,11 @@ Public Enum LawType
 	[RevisionEnfrc]
 	[RevisionPubNoti]
 	[RevisionPubNotiCOMP]
-	[Royal]
 	[RuleOfAdd]
 	[RuleOfFormer]
 	[SECTOR]
 	[SINGLE_LAW]
 	[Siheng]
-	[Special]
-	[Treaty]
 	[TrtRule]
 	[Undefine]
 	[list_AL000]
@@ -388,11 +382,20 @@ Public Enum LawType
 	[President] = PD
 	[OrderMinister] = OPM
 	[People] = CIR
-	' The kinds whose own abbreviation 016 ReferenceContentsChecker reads as this law ("영", "규칙"): a 대통령령, a 시행규칙 (부령,
-	' "규칙" as 018 UtilContents.LawSubTypeDesc and ConvertStrToLawType read it) and a 행정 규칙
+	' The kinds whose own abbreviation 016 ReferenceContentsChecker reads as this law ("영", "규칙"): a 대통령령, and the two
+	' whose texts say "이 규칙" (018 UtilContents.LawSubTypeDesc: 총리령, 부령): a 부령 and a 총리령 (uLoadPcEdit's 행정 kind)
 	[LAWORDE] = PD
 	[LAWRULE] = OM
-	[LAWADMINRULE] = ADR
+	[LAWADMINRULE] = OPM
+	' The rest of PC에서 불러오기's kinds (022 uLoadPcEdit): under 법령 헌법, ahead of 법률 as every kind list has it; under 시행
+	' the 시행규칙 beside 대통령령 (an Order is a 령: OrderMinister, OrderDepartment) and the president's other kind; under 행정
+	' its own 행정규칙; None, the kind of a 기타 draft, which keeps its typed name for the readers of ETC (LawLawTypeEtcName)
+	[Special] = CSD
+	[OrderGeundaesik] = OPM
+	[OrderBusiness] = OM
+	[Royal] = PDDT
+	[Treaty] = ADR
+	[None] = ETC
 End Enum
 
 Public Enum LawOrgClassType

@@ -163,6 +163,22 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The same on a 총리령 (a draft of 행정 → 총리령), whose texts say "이 규칙": "이 규칙 제16조" is an error, "이 규칙 제1조" none.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfAPrimeMinisterialDecreeReadsItsOwnCitation()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제1조(목적) 이 규칙은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 규칙 제16조와 같고, 이 규칙 제1조에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행규칙")
+            host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.OrderMinister
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"제2조 제16조가 존재하지 않습니다. 16 7 True", "제2조 규칙 제1조 31 6 False"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
+        End Using
+    End Sub
+
     ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법 (or another law), and the check panel on it (조문번호 off).</summary>
     Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()

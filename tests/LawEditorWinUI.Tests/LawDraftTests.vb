@@ -48,6 +48,25 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' Each 법령종류 that PC에서 불러오기 offers under 법령, 시행 and 행정 is shown by its kind's name in the name table,
+    ''' the name a draft of it bears in its title.
+    ''' </summary>
+    <Fact>
+    Public Sub EveryLawKindOfThePcLoadIsNamed()
+        Using dialog As New frmMakingTypeSelect
+            dialog.Show()
+            Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
+            Dim names = Function(topIndex As Integer)
+                            group("RadioGroup1").SelectedIndex = topIndex
+                            Return group("RadioGroup2").Properties.Items.Cast(Of DevExpress.XtraEditors.Controls.RadioGroupItem).Select(Function(i) i.Description).ToArray()
+                        End Function
+            Assert.Equal({"헌법", "법률", "부령", "지침", "기타"}, names(0))
+            Assert.Equal({"총리령", "부령", "대통령훈령", "대통령령", "헌법", "헌법기관규칙", "기타"}, names(1))
+            Assert.Equal({"총리령", "행정규칙"}, names(2))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' PC에서 불러오기 of a 시행령 taken under the second 법령구분 (시행) as 대통령령, 전부개정, gives a 대통령령 of the 법령,
     ''' named as its plan and save question name it: "… 시행령 전부개정령안".
     ''' </summary>
