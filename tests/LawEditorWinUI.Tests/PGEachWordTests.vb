@@ -1,0 +1,27 @@
+Imports LawEditor.Biz.Structure.View
+Imports LawEditor.FrameWork.HwpControl
+Imports LawEditor.Util.Analyzer
+
+''' <summary>
+''' 업데이트 of a gazette whose order changes two words of a 항 and of an article ("“A”를 “B”로, “C”를 “D”로 한다."): the
+''' analyzer reads a word ending in "로," as new words (016 CommandAnalyzerBody), so both changes are made in each.
+''' </summary>
+Public Class PGEachWordTests
+
+    <Fact>
+    Public Sub BothWordChangesOfOneOrderAreApplied()
+        ' [ and ] stand for the gazette's curly quotes, which Visual Basic reads as the quotes of a string.
+        Dim commands As String() = {"시장주차법 일부개정법률", "시장주차법 일부를 다음과 같이 개정한다.",
+            "제1조제2항 중 [점검 기록을]을 [점검 기록과 사진을]로, [2년간]을 [5년간]으로 한다.",
+            "제2조 중 [매년]을 [매월]로, [보고하여야]를 [통보하여야]로 한다."}.Select(Function(l) l.Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))).ToArray()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = PGHistoryTests.UpdateLaw(host, "20270101", {"시장주차법",
+                "제1조(점검) ① 시장은 주차장을 점검한다.", "② 시장은 점검 기록을 2년간 보관하여야 한다.",
+                "제2조(보고) 시장은 매년 장관에게 보고하여야 한다."}, commands, update)
+            Dim result As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("② 시장은 점검 기록과 사진을 5년간 보관하여야 한다.", result)
+            Assert.Contains("제2조(보고) 시장은 매월 장관에게 통보하여야 한다.", result)
+        End Using
+    End Sub
+End Class
