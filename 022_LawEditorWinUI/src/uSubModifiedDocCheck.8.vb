@@ -52,6 +52,18 @@ Partial Public Class uSubModifiedDocCheck
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
         ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its text.
         ownReferences.ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)"))
+        ' The checker keeps each as the text names it: one that runs on ("제2조제3항 및") is looked up and named without its
+        ' conjunction; one by the shorthand of this law's citation before it ("같은 조 제2항") as the parser completes it
+        ' from that one ("제3조제2항"; "" where that one is a 별표 or 부칙), and selected as written.
+        For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
+            r.refer_index = UtilString.removeMatches(r.refer_index, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)").Trim()
+            Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos).OrderBy(Function(b) b.pos).LastOrDefault()
+            Dim completed As String = If(ownReferences.Contains(before) AndAlso UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)"), IndexParser.updateIndexDescWithsLast(before.refer_index, r.contents), "")
+            If completed.Length > 0 Then
+                r.contents = r.refer_index
+                r.refer_index = completed
+            End If
+        Next
         ' One made within its article (제1호, 제2항) is looked up among that article's parts, the others in the whole body.
         For Each own In ownReferences.GroupBy(Function(r) ownArticle(parts, r))
             checker.checkCurrntLawIndexError(If(own.Key Is Nothing, revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, own.Key.m_child_list), gv_atFmAttachList, own.ToList(), Nothing, False)

@@ -61,13 +61,13 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 조문 검사's 인용조문 (spacing off) reads the 개정 pane, as the run's other checks do: its citation of an article it
-    ''' doesn't hold is reported, the one of the 현행 text is not, and the cited article it holds is no error; nor is a
-    ''' 조례 named with no article of it.
+    ''' doesn't hold is reported (named without the "및" that runs on to the next), the one of the 현행 text is not, and
+    ''' the cited article it holds is no error; nor is a 조례 named with no article of it.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckReportsTheCitationsOfTheDraft()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim cites As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(절차) 제1조의 시험은 제7조에 따른다." & vbCrLf & Article
+            Dim cites As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(절차) 제1조의 시험은 제7조 및 제6조에 따른다." & vbCrLf & Article
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, cites, cites.Replace("제7조", "제9조"))
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
 
@@ -160,6 +160,21 @@ Public Class DraftTextCheckTests
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
 
             Assert.Equal({"제2조 제16조가 존재하지 않습니다. 16 6 True", "제2조 영 제1조 30 5 False"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 reads "같은 조 제N항" after a citation of this law's article as a 항 of that article: the one it
+    ''' holds is no error, the one it doesn't is, on the citation as written.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckReadsTheSameArticleAsTheArticleCitedBefore()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "제4조(절차) 제3조제1항 및 같은 조 제2항에 따른 계획과 같은 조 제5항을 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제4조 제3조제5항이 존재하지 않습니다. 34 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
