@@ -245,7 +245,7 @@ Partial Public Class uReferCheckOtherLaw
                                             '첫번째로 찾았다면
                                             isFound = True
                                             sel_fileAdDtlStartPos = ad_hwp.UtilHwp.GetPara
-                                            If part_row_idx = gv_adPartList.Count - 1 Then
+                                            If part_row_idx = gv_adPartList.FindLastIndex(Function(p) p.m_indx_type = LawPartType.PART_ADD) Then
                                                 '마지막 부칙인 경우
                                                 select_part_end_point_para_idx = ad_hwp.UtilHwp.getLastPara  '마지막 라인
                                             End If
