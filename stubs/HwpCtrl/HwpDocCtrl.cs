@@ -157,8 +157,8 @@ namespace HwpCtrl
                 Enter += (s, e) => Raise("OnEnter", e);
                 // Mono's form, activated again after a dialog, reselects its child container: the view, no longer focused, is
                 // left and the containers between lose their active control, so the focus falls on the first pane. The view
-                // left first takes it back.
-                Leave += (s, e) => { Raise("OnLeave", e); if (Focused || refocus) return; refocus = true; BeginInvoke(new Action(() => { refocus = false; Focus(); })); };
+                // left first takes it back, unless it is being disposed or has no handle (a workspace closed while it had the focus).
+                Leave += (s, e) => { Raise("OnLeave", e); if (Focused || refocus || !IsHandleCreated || Disposing || IsDisposed) return; refocus = true; BeginInvoke(new Action(() => { refocus = false; if (!IsDisposed) Focus(); })); };
                 PreviewKeyDown += (s, e) => Raise("OnPreviewKeyDown", e);
             }
 

@@ -186,4 +186,35 @@ Public Class LawDraftTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 공포법령 작성 (ModeChange) with the 용어검토 panel open and the editor focused: the law draft's workspace is closed
+    ''' without an error and the PG work opens (issue 101).
+    ''' </summary>
+    <Fact>
+    Public Sub ModeChangeWithTheTermPanelOpenOpensThePGWork()
+        Dim conf = Function(name As String) Path.Combine(Path.GetDirectoryName(GetType(LawDraftTests).Assembly.Location), "Conf", name)
+        ' What the program's start reads: the PG work's editor tabs and the word list that the panel lists.
+        LawViewMainDataFileSave.Open(conf("LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+        LawEditorProgramInfo.EasyLawAnalysis = File.ReadAllText(conf("알법검토.txt"))
+        Using main As New ReviewPanelTests.HostMain()
+            CType(GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), Object).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            main.workspaceEditorTab(LawReviewType.정보체계, 1) = True
+            ' The focus in the 개정 pane's view (the HWP control's), as a click on it puts it.
+            AttachedTableTests.AllControls(main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)).First().Select()
+            Dim errors As New List(Of String)
+
+            AttachedTableTests.Answering(AddressOf main.mainBackWorker.LawModeChange, Function(f) AttachedTableTests.Press(f, "No"),
+                                         Function(f)
+                                             errors.Add(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+                                             Return AttachedTableTests.Press(f, "OK")
+                                         End Function)
+
+            Assert.Empty(errors)
+            Assert.Equal(LawMainDataWorkType.PG, main.workspaceDataList.LawMainDataType)
+            Assert.NotNull(main.workspaceEditorTab)
+        End Using
+    End Sub
+
 End Class
