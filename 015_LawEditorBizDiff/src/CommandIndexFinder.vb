@@ -596,7 +596,8 @@ goto_xx23:
                     Try
                         ' With several parts, the area comes from this part's own diff props of
                         ' the command's type. For Changed, only props with a word change equal to
-                        ' this command's data count. The last match wins.
+                        ' this command's data count. The last match wins, unless the matches differ
+                        ' in kind (below).
                         If revCommandPart.m_revv_law_list.Count > 1 AndAlso _
                             part_general.m_diff_prop_list IsNot Nothing AndAlso _
                             part_general.m_diff_prop_list.Count > 0 Then
@@ -646,6 +647,10 @@ goto_xx23:
                                     rev_area = LawRevPartArea.NONE
                                 End If
 
+                            ElseIf innn_rev_type = LawRevPartType.Changed AndAlso AreaListTemp.Exists(Function(AreaTemp) AreaTemp <> rev_area) Then
+                                ' A word changed in pieces of different kinds (a 본문 and its 단서)
+                                ' names the part whole, as the command's own area does with one part.
+                                rev_area = revCommandPart.m_rev_area
                             End If
                         End If
 
