@@ -1683,11 +1683,11 @@ Public Enum LawPartType
     [BAEGYUNG_INDEX]
     [BAN_PARAGRAPH]
     [BOO_BY_PYO]
-    [BO_MOK] = JO    ' 016 IndexParser.ITEM_NO numbers BU_CHOO..BO_MOK by their digits: 부칙 (its 공포번호, as getLawIndexDesc prints "부칙 제N호") to 조
+    [BO_MOK] = JO    ' 016 IndexParser.ITEM_NO numbers BU_CHOO..BO_MOK by their digits: 편 to 조 (a range from NAME_AD, 부칙, would take NAME_FM with it and lose a 서식's "의M")
     [BU] = BOO_BY_PYO + 2
     [BUCHICK_MOK]
     [BUCHIK_ITEM]
-    [BU_CHOO] = NAME_AD
+    [BU_CHOO] = PY
     [BYLAW] = BUCHIK_ITEM + 2
     [BYLAW_SUB_TITLE]
     [BYULDO]

@@ -137,23 +137,19 @@ Public Class OtherLawTabTests
             search.selectLaw(0, 0, "공공데이터활용촉진법", "", "001011", "101101", "", "", "20211021")
             search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource, 1, 0)
 
-            Dim text As String = Viewed(search)
-            Assert.Matches("제3조\(제공 원칙\) ① 공공기관의 장은 공공데이터를 .+\r\n② 공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다\.", text)
-            Assert.DoesNotContain("제4조", text)
+            GetType(uReferCheckOtherLaw).GetMethod("btn_vewHwp_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+
+            Using view As frmHwpViewPop = main.OwnedForms.OfType(Of frmHwpViewPop)().Single()
+                Dim text As String = view.Controls.OfType(Of LEHwpEdit)().Single().UtilHwp.GetText(False)
+                Assert.Matches("제3조\(제공 원칙\) ① 공공기관의 장은 공공데이터를 .+\r\n② 공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다\.", text)
+                Assert.DoesNotContain("제4조", text)
+            End Using
         End Using
     End Sub
 
-    ''' <summary>The text that 내용보기 shows for the selected rows of the search.</summary>
-    Private Function Viewed(ByVal search As uReferCheckOtherLaw) As String
-        GetType(uReferCheckOtherLaw).GetMethod("btn_vewHwp_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
-        Using view As frmHwpViewPop = main.OwnedForms.OfType(Of frmHwpViewPop)().Single()
-            Return view.Controls.OfType(Of LEHwpEdit)().Single().UtilHwp.GetText(False)
-        End Using
-    End Function
-
     ''' <summary>
-    ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed under 부칙 제401호 제2조, 제4조 ○
-    ''' and 제5조제1항, 삭제 since, Χ; 내용보기 of its rows shows that 부칙 (the law's only one), heading and 조, under the law's title.
+    ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed, 제4조 ○
+    ''' and 제5조제1항, 삭제 since, Χ.
     ''' </summary>
     <Fact>
     Public Sub CitationsInAnAddendumAreChecked()
@@ -161,8 +157,7 @@ Public Class OtherLawTabTests
             search.selectLaw(0, 0, "도서관이용자보호법 시행규칙", "", "001003", "100301", "", "", "20200911")
             Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
             search.selectAd(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
-            Assert.Equal({"부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
-            Assert.Matches("부칙 <문화체육관광부령 제401호, 2020\. 9\. 10\.>\r\n제1조\(시행일\) .+\r\n제2조\(신고에 관한 경과조치\) .+ 본다\.", Viewed(search))
+            Assert.Equal({"부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
         End Using
     End Sub
 
