@@ -296,6 +296,32 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 서식 추가 of 1의3 beside 별지 제1호서식, 제1호의2서식 and 제2호서식 puts the new 서식 after 제1호의2서식: its main number
+    ''' alone is no clash (a clash brings a message and the dialog again, which is then cancelled).
+    ''' </summary>
+    <Fact>
+    Public Sub ANewFormOfABranchNumberTakesItsPlace()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            For Each form In {({"서식 1호", "[별지 제1호서식]"}), ({"서식 1호의2", "[별지 제1호의2서식]"}), ({"서식 2호", "[별지 제2호서식]"})}
+                AddDocument(law, LawViewType.FM, form(0), form(1) & vbCrLf & "신청서")
+            Next
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Dim filled As Boolean = False
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew),
+                      Function(form)
+                          If filled OrElse Not AddTable("1의3", "정정 신청서")(form) Then Return False
+                          filled = True
+                          Return True
+                      End Function,
+                      Function(form) TypeOf form Is frmAttachedTableListCreate AndAlso Press(form, "취소"),
+                      Function(form) Press(form, "OK"))
+
+            Assert.Equal({"", "", "<신 설>", ""}, law.LawViewLawSubUtil(LawViewType.FM).GetLawDataList().Select(Function(t) If(t.LawItemEtc, "")))
+        End Using
+    End Sub
+
     ''' <summary>The 개정문 that 실행 on the 별표 view writes after the given commands on the ticked 별표 1 and an edit of its 2호.</summary>
     Private Shared Function AmendmentAfter(ByVal ParamArray commands As LawMenuEventType()) As String
         Using main As New ReviewPanelTests.HostMain()
