@@ -171,35 +171,22 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
-    ''' 조문 검사's 인용조문 on a 대통령령 (a draft of 시행 → 대통령령) reads "이 영 제16조" as a citation of its own, and no
-    ''' other law's: the article it doesn't hold is an error, "이 영 제1조" none, which 본문인용 포함 lists.
+    ''' 조문 검사's 인용조문 on a 대통령령 (a draft of 시행 → 대통령령, "이 영") and a 총리령 (행정 → 총리령, "이 규칙") reads "이 영/이 규칙
+    ''' 제16조" as a citation of its own, and no other law's: the article it doesn't hold is an error, "… 제1조" none, which 본문인용
+    ''' 포함 lists.
     ''' </summary>
-    <Fact>
-    Public Sub ArticleCheckOfADecreeReadsItsOwnCitation()
+    <Theory>
+    <InlineData("영", "시행령", LawType.대통령령, "제2조 제16조가 존재하지 않습니다. 16 6 True", "제2조 영 제1조 30 5 False")>
+    <InlineData("규칙", "시행규칙", LawType.OrderMinister, "제2조 제16조가 존재하지 않습니다. 16 7 True", "제2조 규칙 제1조 31 6 False")>
+    Public Sub ArticleCheckOfADecreeReadsItsOwnCitation(ByVal abbr As String, ByVal kind As String, ByVal type As LawType, ByVal missing As String, ByVal own As String)
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제1조(목적) 이 영은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 영 제16조와 같고, 이 영 제1조에 따른다."
-            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행령")
-            host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.대통령령
+            Dim text As String = "제1조(목적) 이 " & abbr & "은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 " & abbr & " 제16조와 같고, 이 " & abbr & " 제1조에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 " & kind)
+            host.workspaceDataList.LawViewMainLawDataList.LawType = type
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
 
-            Assert.Equal({"제2조 제16조가 존재하지 않습니다. 16 6 True", "제2조 영 제1조 30 5 False"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' The same on a 총리령 (a draft of 행정 → 총리령), whose texts say "이 규칙": "이 규칙 제16조" is an error, "이 규칙 제1조" none.
-    ''' </summary>
-    <Fact>
-    Public Sub ArticleCheckOfAPrimeMinisterialDecreeReadsItsOwnCitation()
-        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제1조(목적) 이 규칙은 시험을 정한다." & vbCrLf & "제2조(기준) 부과기준은 이 규칙 제16조와 같고, 이 규칙 제1조에 따른다."
-            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 시행규칙")
-            host.workspaceDataList.LawViewMainLawDataList.LawType = LawType.OrderMinister
-            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
-            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
-
-            Assert.Equal({"제2조 제16조가 존재하지 않습니다. 16 7 True", "제2조 규칙 제1조 31 6 False"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
+            Assert.Equal({missing, own}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length & " " & r.has_error))
         End Using
     End Sub
 
