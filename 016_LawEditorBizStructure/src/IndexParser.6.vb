@@ -355,8 +355,10 @@ Partial Public Class IndexParser
             innn_desc = innn_desc.Trim
 
             ' The BU_CHOO..BO_MOK range relies on the declaration order of LawPartType. Reordering
-            ' the enum changes which types take this path.
+            ' the enum changes which types take this path. A 부칙 heading (NAME_AD) is numbered by
+            ' its digits too, named alone, as a range from it would take NAME_FM with it.
             If (item_type <= LawPartType.BO_MOK AndAlso item_type >= LawPartType.BU_CHOO) _
+                OrElse item_type = LawPartType.NAME_AD _
                 OrElse item_type = LawPartType.HO _
                 OrElse item_type = LawPartType.SHO _
                 OrElse item_type = LawPartType.SSHO Then

@@ -1683,7 +1683,7 @@ Public Enum LawPartType
     [BAEGYUNG_INDEX]
     [BAN_PARAGRAPH]
     [BOO_BY_PYO]
-    [BO_MOK] = JO    ' 016 IndexParser.ITEM_NO numbers BU_CHOO..BO_MOK by their digits: 편 to 조 (a range from NAME_AD, 부칙, would take NAME_FM with it and lose a 서식's "의M")
+    [BO_MOK] = JO    ' 016 IndexParser.ITEM_NO numbers BU_CHOO..BO_MOK by their digits: 편 to 조 (a range from NAME_AD, 부칙, would take NAME_FM with it and lose a 서식's "의M"; ITEM_NO names NAME_AD alone)
     [BU] = BOO_BY_PYO + 2
     [BUCHICK_MOK]
     [BUCHIK_ITEM]
