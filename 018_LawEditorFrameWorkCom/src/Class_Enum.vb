@@ -776,9 +776,9 @@ Public Enum LawViewType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	' The structuring view of 016 KlawDocParser (a law built anew, with no pane of its own): no body parse is it.
 	[Structure]
-	' The view of the check panel's first branch (022 uSubModifiedDocCheck.fnCheckIndexOrder), which no caller names: its body check
-	' (bodyJo) takes the other one, which reads the draft's revision kind before its number check.
-	[Editor]
+	' The view of the check panel's first branch (022 uSubModifiedDocCheck.fnCheckIndexOrder): its 부칙 check (addenda), which the
+	' detector reads as AD (016 ErrorDetector.detect); the body check (bodyJo) takes the other one, which reads the draft's revision kind.
+	[Editor] = AD
 	[별표] = AT
 	[본문] = BODY
 	[부칙] = AD

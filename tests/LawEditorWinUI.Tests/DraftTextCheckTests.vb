@@ -205,6 +205,27 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleNumberCheckWithTheAddendumChecksEachOnce()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+            Dim text As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(운영) 운영은 시가 한다." & vbCrLf & "제17조(점검) 점검은 매년 한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제3조(경과조치) 종전의 예에 따른다.")
+            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+
+            Assert.Equal({"본문 제3조부터 제16조까지가 누락되었습니다.", "부칙 제2조가 누락되었습니다."}, Check(workspace, panel, "errorList_IndexOrder").Select(Function(r) If(r.viewType = LawViewType.AD, "부칙 ", "본문 ") & r.errorDesc))
+        End Using
+    End Sub
+
     ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법 (or another law), and the check panel on it (조문번호 off).</summary>
     Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()
