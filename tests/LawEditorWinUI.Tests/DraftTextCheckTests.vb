@@ -97,12 +97,9 @@ Public Class DraftTextCheckTests
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckOfTheAddendumListsItsCitations()
-        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, Article, Article)
-            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
-            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제2조(적용례) ① 제6조 및 제9조의 개정규정은 이 법 시행 후 적용한다." & vbCrLf & "② 제6조의 관리자는 종전의 예에 따른다.")
-            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
+            Addendum(host, "부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제2조(적용례) ① 제6조 및 제9조의 개정규정은 이 법 시행 후 적용한다." & vbCrLf & "② 제6조의 관리자는 종전의 예에 따른다.")
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
@@ -118,14 +115,11 @@ Public Class DraftTextCheckTests
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckOfAnAddendumOfParagraphsListsEachCitationOnce()
-        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "② 점검은 시가 한다." & vbCrLf & "제4조(점검) 점검은 매년 한다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
-            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
-            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "① 이 법은 공포한 날부터 시행한다." & vbCrLf & "② 제3조제2항에 따른 점검은 제18조의 기준과 다음 각 호에 따른다." & vbCrLf &
+            Addendum(host, "부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "① 이 법은 공포한 날부터 시행한다." & vbCrLf & "② 제3조제2항에 따른 점검은 제18조의 기준과 다음 각 호에 따른다." & vbCrLf &
                 "1. 제4조의 사항" & vbCrLf & "2. 제16조의 사항")
-            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
@@ -210,13 +204,10 @@ Public Class DraftTextCheckTests
     ''' </summary>
     <Fact>
     Public Sub ArticleNumberCheckWithTheAddendumChecksEachOnce()
-        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck(), addendum As New LEHwpEdit
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim text As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(운영) 운영은 시가 한다." & vbCrLf & "제17조(점검) 점검은 매년 한다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
-            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
-            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
-            addendum.UtilHwp.InsertText("부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제3조(경과조치) 종전의 예에 따른다.")
-            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = addendum.UtilHwp.GetData()
+            Addendum(host, "부칙 <제100호, 2025. 1. 1.>" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제3조(경과조치) 종전의 예에 따른다.")
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = True
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
@@ -239,6 +230,16 @@ Public Class DraftTextCheckTests
         ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkIndexOrder").Checked = False
         Return workspace
     End Function
+
+    ''' <summary>The draft's 부칙 (the 부칙 tab's text) of the given text.</summary>
+    Private Shared Sub Addendum(ByVal host As ReviewPanelTests.HostMain, ByVal text As String)
+        Using edit As New LEHwpEdit
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            edit.UtilHwp.InsertText(text)
+            law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = edit.UtilHwp.GetData()
+        End Using
+    End Sub
 
     ''' <summary>The check as 검사 runs it (the panes saved, the list of attachments taken, then the work): the rows of one of its lists.</summary>
     Private Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)

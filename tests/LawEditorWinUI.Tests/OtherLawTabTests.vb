@@ -149,7 +149,7 @@ Public Class OtherLawTabTests
 
     ''' <summary>
     ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed, 제4조 ○
-    ''' and 제5조제1항, 삭제 since, Χ.
+    ''' and 제5조제1항, 삭제 since, Χ, each under the article of its 부칙 (부칙 제401호 제2조).
     ''' </summary>
     <Fact>
     Public Sub CitationsInAnAddendumAreChecked()
@@ -157,7 +157,7 @@ Public Class OtherLawTabTests
             search.selectLaw(0, 0, "도서관이용자보호법 시행규칙", "", "001003", "100301", "", "", "20200911")
             Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
             search.selectAd(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
-            Assert.Equal({"부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
+            Assert.Equal({"부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
         End Using
     End Sub
 
