@@ -20,9 +20,16 @@ Public Class OtherLawTabTests
         server.Dispose()
     End Sub
 
-    Private Shared Sub Handle(ByVal form As Form, ByVal handler As String)
+    Private Shared Sub Handle(ByVal form As Control, ByVal handler As String)
         form.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {Nothing, EventArgs.Empty})
     End Sub
+
+    ''' <summary>The text of the viewer that 내용보기 (or a double-click on a row) of the 인용조문 tab opened, closed after.</summary>
+    Private Function Viewed() As String
+        Using view As frmHwpViewPop = main.OwnedForms.OfType(Of frmHwpViewPop)().Single()
+            Return view.Controls.OfType(Of LEHwpEdit)().Single().UtilHwp.GetText(False)
+        End Using
+    End Function
 
     Private Function Pane(ByVal kind As LawWorkDetType) As UtilHwpCtrl
         Return main.workspaceEditorTab.ULawMainTabeob.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
@@ -137,27 +144,46 @@ Public Class OtherLawTabTests
             search.selectLaw(0, 0, "공공데이터활용촉진법", "", "001011", "101101", "", "", "20211021")
             search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource, 1, 0)
 
-            GetType(uReferCheckOtherLaw).GetMethod("btn_vewHwp_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {Nothing, EventArgs.Empty})
+            Handle(search, "btn_vewHwp_Click")
 
-            Using view As frmHwpViewPop = main.OwnedForms.OfType(Of frmHwpViewPop)().Single()
-                Dim text As String = view.Controls.OfType(Of LEHwpEdit)().Single().UtilHwp.GetText(False)
-                Assert.Matches("제3조\(제공 원칙\) ① 공공기관의 장은 공공데이터를 .+\r\n② 공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다\.", text)
-                Assert.DoesNotContain("제4조", text)
-            End Using
+            Dim text As String = Viewed()
+            Assert.Matches("제3조\(제공 원칙\) ① 공공기관의 장은 공공데이터를 .+\r\n② 공공기관의 장은 「도서관이용자보호법」 제3조에 따른 이용자 정보를 제공하여서는 아니 된다\.", text)
+            Assert.DoesNotContain("제4조", text)
         End Using
     End Sub
 
+    ''' <summary>The rows that 인용조문 검사 with 검색대상 부칙 lists for a law of the stand-in server.</summary>
+    Private Function AddendumRows(ByVal search As uReferCheckOtherLaw, ByVal law As String, ByVal lsId As String, ByVal lsiSeq As String, ByVal efYd As String) As DataTable
+        search.selectLaw(0, 0, law, "", lsId, lsiSeq, "", "", efYd)
+        Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
+        search.selectAd(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
+        Return found
+    End Function
+
     ''' <summary>
-    ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed, 제4조 ○
-    ''' and 제5조제1항, 삭제 since, Χ.
+    ''' 인용조문 검사 of 도서관이용자보호법 시행규칙 with 검색대상 부칙: its 부칙's citations of 「도서관이용자보호법」 are listed under
+    ''' 부칙 제401호 제2조 (the 대상조문 getLawIndexDesc gives), 제4조 ○ and 제5조제1항, 삭제 since, Χ.
     ''' </summary>
     <Fact>
     Public Sub CitationsInAnAddendumAreChecked()
         Using search As uReferCheckOtherLaw = LoadedSearch()
-            search.selectLaw(0, 0, "도서관이용자보호법 시행규칙", "", "001003", "100301", "", "", "20200911")
-            Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
-            search.selectAd(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
-            Assert.Equal({"부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
+            Dim found As DataTable = AddendumRows(search, "도서관이용자보호법 시행규칙", "001003", "100301", "20200911")
+            Assert.Equal({"부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제5조제1항 Χ", "부칙 부칙 제401호 제2조 도서관이용자보호법 「도서관이용자보호법」 제4조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Take(5))))
+        End Using
+    End Sub
+
+    ''' <summary>내용보기 (a double-click) of a row of each 부칙 of 어촌체험마을법 shows under its title that 부칙 alone, the last to the end.</summary>
+    <Fact>
+    Public Sub ViewingAnAddendumRowShowsThatAddendum()
+        Dim texts As New List(Of String)
+        Using search As uReferCheckOtherLaw = LoadedSearch()
+            For Each row As Integer In {0, AddendumRows(search, "어촌체험마을법", "001021", "102101", "20211019").Rows.Count - 1}
+                CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).MainView.FocusedRowHandle = row
+                Handle(search, "grd_referList_DoubleClick")
+                texts.Add(Viewed())
+            Next
+            Assert.Matches("^어촌체험마을법\s+부칙 <법률 제18201호, 2021\. 6\. 8\.>\r\n제1조\(시행일\) .+\r\n제2조\(.+\r\n제3조\(다른 법률과의 관계\) .+목록으로 본다\.\s*$", texts(0))
+            Assert.Matches("^어촌체험마을법\s+부칙 <법률 제18305호, 2021\. 10\. 19\.>\r\n제1조\(시행일\) .+\r\n제2조\(지정에 관한 경과조치\) .+보관한 것으로 본다\.\s*$", texts(1))
         End Using
     End Sub
 
