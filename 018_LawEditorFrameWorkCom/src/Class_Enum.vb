@@ -434,7 +434,7 @@ Public Enum LawWorkDetType
 	[ATFRW] = CompareTable    ' the 신ㆍ구조문대비표 that 실행 keeps on the body (신구조문대비표), which 법령안작성 puts into the plan
 	[ATTACHED] = ModifiedJoMun
 	[ATTACHED_TABLE] = ModifiedJoMun
-	[AUTO] = ModifiedJoMun
+	[AUTO] = 21    ' 016 ErrorDetector.detect's default (no pane named), apart from the 개정 pane that the 조문번호 순서검사 names
 	[AdType] = ModifiedJoMun
 	[AdminLaw] = ModifiedJoMun
 	[AttachedTable] = OriginalJoMun

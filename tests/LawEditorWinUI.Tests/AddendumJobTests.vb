@@ -138,6 +138,22 @@ Public Class AddendumJobTests
         Assert.Contains(listed(), Function(row) row.EndsWith("제1호가 중복되었습니다."))
     End Sub
 
+    ''' <summary>조문번호 순서검사 on the 본문 tab after one on the 부칙 tab lists the 본문's errors, not the 부칙's.</summary>
+    <Fact>
+    Public Sub OrderCheckOnTheBodyTabAfterTheAddendumListsNoAddendumError()
+        Dim listed = Function() main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows.Cast(Of DataRow).Where(Function(r) r(0).ToString() = ErrorType.STYLING.ToString()).Select(Function(r) r(4).ToString())
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("제11조(⟶) ⟶", "제11조(⟶) x")
+        Pane(LawWorkDetType.ModifiedJoMun).MoveToEnd()
+        Pane(LawWorkDetType.ModifiedJoMun).InsertText(vbCrLf & "1. a" & vbCrLf & "1. b")
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.CheckJoMunOrder), Function(f) AttachedTableTests.Press(f, "OK"))
+        Assert.NotEmpty(listed())
+
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.CheckJoMunOrder), Function(f) AttachedTableTests.Press(f, "OK"))
+        Assert.DoesNotContain(listed(), Function(row) row.EndsWith("제1호가 중복되었습니다."))
+    End Sub
+
     ''' <summary>종전부칙 최근 adds the law's last 부칙 from the server to the 부칙 view, 전체 all of them.</summary>
     <Fact>
     Public Sub EarlierAddendaFillTheAddendumView()
