@@ -1043,7 +1043,9 @@ Public Enum RevMartType
 	[변경전] = UNDER
 	[PREPROCESS_MODIFY_BEFORE] = UNDER
 	[PREPROCESS_MODIFY_AFTER] = UNDER
-	[LawRevTagMark] = BLANK
+	' 015 CompareDescriptor setCreation marks new text and its tags ("<신  설>", "<단서 신설>") with it as setDeletion marks deleted ones
+	' with Deleted: the 대비표 (016 HwpRevisedCompareTable.setRevCont) underlines UNDER spans and writes others plain.
+	[LawRevTagMark] = UNDER
 	[PART_STATE] = BLANK
 	[REMOVE_MARK] = NONE
 	[NO_REFLECT] = UNDER

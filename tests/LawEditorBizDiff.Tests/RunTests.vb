@@ -122,7 +122,7 @@ Public Class RunTests
         Dim table As List(Of String) = Rows(core)
         ' The current column names the article by its number and title too.
         Assert.Contains(table, Function(r) r.StartsWith("제1조(목적) 이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다.")))
-        Assert.Contains(table, Function(r) r.Contains("<신  설>") And r.EndsWith("이 조는 새로 생긴다." & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)))
+        Assert.Contains(table, Function(r) r.Contains(Under("<신  설>")) And r.EndsWith(Under(" 이 조는 새로 생긴다.")))
         Assert.Contains(table, Function(r) r.Contains(Under(" 이 조는 삭제된다.")) And r.EndsWith(Under("<삭  제>")))
         Assert.Contains(table, Function(r) r.StartsWith("  " & Under("③") & " (생  략) | ") And r.EndsWith(Under("②") & " (현행 제3항과 같음)"))
         Assert.Contains(table, Function(r) r.Contains(Under("②") & " (생  략) | ") And r.EndsWith(Under("③") & " (현행 제2항과 같음)"))
@@ -215,9 +215,8 @@ Public Class RunTests
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다.", "② 시장은 도로를 점검한다."},
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "② 시장은 도로를 점검한다."})))
         ' The rows show the article's text with the 단서 marked new or deleted.
-        Dim blank As Func(Of String, String) = Function(t) RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 0) & t & RevisionResouce.REV_MARKTAG_PAIR(RevMartType.BLANK, 1)
         ' The amended column leaves the unchanged text out (dashes).
-        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & blank("다만, 사도는 제외한다.")))
+        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("다만, 사도는 제외한다.")))
         Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("<단서 삭제>")))
         ' The 개정문 brings the new 단서's text after its sentence.
         Assert.Matches("제1조에 단서를 다음과 같이 신설한다\.\n\s*다만, 사도는 제외한다\.", Written(added))
@@ -226,7 +225,15 @@ Public Class RunTests
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 국도는 장관이 관리한다."})
         Assert.Equal({"제1조에 후단을 다음과 같이 신설한다."}, Sentences(latter))
-        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & blank("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & blank("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
+        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
+    End Sub
+
+    <Fact>
+    Public Sub ANewParagraphIsUnderlinedWholeInTheAmendedColumn()
+        ' As a new article (above) and as a deleted 항 is in the current column.
+        Assert.Equal({"제1조(관리) " & Under("<신  설>") & " | 제1조(관리) " & Under("③군수는 도로를 청소한다.")}, Rows(Compare(
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다."},
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다.", "③ 군수는 도로를 청소한다."})))
     End Sub
 
     <Fact>
