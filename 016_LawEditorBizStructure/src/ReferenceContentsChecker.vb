@@ -1220,7 +1220,7 @@ Public Class ReferenceContentsChecker
                 End If
 
                 Dim stPos As Integer = 0
-                If part.m_indx_type = LawPartType.HA AndAlso part.m_item_mno = 1 AndAlso Not part.m_pppp_lawi Is Nothing AndAlso part.m_pppp_lawi.m_indx_type = LawPartType.JO AndAlso Not part.m_pppp_lawi.m_ctxt_cont Is Nothing Then
+                If part.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL AndAlso part.m_item_mno = 1 AndAlso Not part.m_pppp_lawi Is Nothing AndAlso part.m_pppp_lawi.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI AndAlso Not part.m_pppp_lawi.m_ctxt_cont Is Nothing Then
                     stPos += part.m_pppp_lawi.m_ctxt_cont.Length
                 End If
                 stPos += beforeText.Length
@@ -1620,7 +1620,7 @@ Public Class ReferenceContentsChecker
                         Dim currContent As String = contextContents_part
                         If Not pPart.m_ctxt_cont Is Nothing Then
                             currContent = pPart.m_ctxt_cont
-                            If pPart.m_indx_type = LawPartType.HA And Not pPart.m_pppp_lawi Is Nothing Then
+                            If pPart.m_indx_type = LawPartType.PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL And Not pPart.m_pppp_lawi Is Nothing Then
                                 currContent = pPart.m_pppp_lawi.m_ctxt_cont + currContent
                             End If
                         End If

@@ -1800,9 +1800,9 @@ Public Enum LawPartType
     [PART_TYPE_NO_SYMB]
     [PART_TYPE_NO_SYMB2_SUB_NO_ITEM_TEXT_TABLE]
     [PART_TYPE_NO_SYMB2_REV_HIST]
-    [PART_TYPE_RVSE_IDST_LAWI]
-    [PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL]
-    [PART_TYPE_SUBI]
+    [PART_TYPE_RVSE_IDST_LAWI] = JO    ' 016 ReferenceContentsChecker (first commit l.1220): the parent whose text (an article's title) its first 항 follows
+    [PART_TYPE_RVSE_IDST_LAWI_ISST_CHUL] = HA    ' there, at l.1620 and l.1937: the 항 (its first, with no printed symbol, an article's text without ①)
+    [PART_TYPE_SUBI] = PART_TYPE_NO_SYMB2_REV_HIST + 3
     [PATREV]
     [PATREV_CONT]
     [PHRASE_LAST_TYPE]

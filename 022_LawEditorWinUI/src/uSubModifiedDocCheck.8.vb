@@ -123,8 +123,14 @@ Partial Public Class uSubModifiedDocCheck
     ''' </summary>
     Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As Integer
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
-        If reference.pos < 0 OrElse reference.pos > paragraph.Length Then Return reference.pos
-        Dim offsets As List(Of Integer) = citedForms(reference.contents).Select(Function(cited) paragraph.IndexOf(cited, reference.pos, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
+        If reference.pos < 0 Then Return reference.pos
+        ' The checker reads a 항's text after its article's title (016 ReferenceContentsChecker, first commit l.1620), which
+        ' a 항 on a paragraph of its own (②) does not hold there: from that place the search starts the title's length earlier.
+        Dim own As LawPart = parts.FirstOrDefault(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para AndAlso p.m_indx_type = LawPartType.HA)
+        Dim start As Integer = reference.pos
+        If own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para) Then start = Math.Max(0, start - (own.m_pppp_lawi.m_ctxt_cont & "").Length)
+        If start > paragraph.Length Then Return reference.pos
+        Dim offsets As List(Of Integer) = citedForms(reference.contents).Select(Function(cited) paragraph.IndexOf(cited, start, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
         Return If(offsets.Count > 0, offsets.Min(), reference.pos)
     End Function
 

@@ -199,6 +199,18 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>조문 검사's 인용조문 places "같은 조 제N항" in a 항 after the first (②, a paragraph of its own) on the citation as written.</summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTheSameArticleInALaterParagraph()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "제4조(관리) ① 관리는 시가 한다." & vbCrLf & "  ② 제3조제1항에 따른 관리의 기준에 따라 같은 조 제5항을 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제4조제2항 제3조제5항이 존재하지 않습니다. 26 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
