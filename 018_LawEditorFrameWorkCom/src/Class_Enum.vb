@@ -210,8 +210,8 @@ Public Enum LawTopType
 	[LOCAL_LAW] = ADR
 	[LOCALREGULATION_2] = ADR
 	[RECALCD_3] = ETC
-	[대통령령] = 35
-	[총리부령] = 36
+	[대통령령] = AL
+	[총리부령] = ADR
 	[orinance] = AL
 	[RULE] = AL
 	[None] = Law

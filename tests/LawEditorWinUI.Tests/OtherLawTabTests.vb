@@ -135,6 +135,23 @@ Public Class OtherLawTabTests
     End Sub
 
     ''' <summary>
+    ''' 인용조문 검사 of a 행정규칙 (법령종류 index 1) reads its styled copy on the server (style/plan/adm/), which here cites
+    ''' 「도서관이용자보호법」 제3조 where the law service's text does not.
+    ''' </summary>
+    <Fact>
+    Public Sub CitationsOfAnAdministrativeRuleAreReadFromItsStyledCopy()
+        Dim styled As String = Path.Combine(server.store, "files", "style", "plan", "adm", "200001_200101_20220301.hwp")
+        Directory.CreateDirectory(Path.GetDirectoryName(styled))
+        File.WriteAllText(styled, "공공도서관 운영 지침" & vbLf & "제1조(목적) 이 지침은 「도서관이용자보호법」 제3조에 따라 공공도서관의 운영에 필요한 사항을 정함을 목적으로 한다." & vbLf)
+        Using search As uReferCheckOtherLaw = LoadedSearch()
+            search.selectLaw(1, 0, "공공도서관 운영 지침", "", "200001", "200101", "", "", "20220301")
+            Dim found As DataTable = CType(ReviewPanelTests.Find(Of Control)(search, "grd_referList"), Object).DataSource
+            search.selectBody(New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList), found, 1, 0)
+            Assert.Equal({"제1조 도서관이용자보호법 「도서관이용자보호법」 제3조 ○"}, found.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Skip(1).Take(4))))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 내용보기 of a 본문 row of 인용조문 검사 (공공데이터활용촉진법's 제3조제2항) shows, under the law's title, the article that
     ''' holds the citation, through its last 항 and no further.
     ''' </summary>
