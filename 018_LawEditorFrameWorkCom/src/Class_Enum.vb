@@ -2527,8 +2527,10 @@ Public Enum LawRevPartType
     [Copy]
     [Creation_Basis]
     [Currnet]
-    [CurrnetModify]
-    [DEFINEFULL]
+    ' A current 별표/서식 amended in parts (022 LawUtilAsterLisk: one taken from a 한글 file, or given back by 취소 or a second 전문개정), as
+    ' PC load's split ones: 015 FMDiffProcess gives it no revision of the whole 서식, so an edit gets its own sentence.
+    [CurrnetModify] = MainParts
+    [DEFINEFULL] = Currnet + 2
     [Delegation]
     [DeleteIndexSymbol]
     ' A part given anew (신설): 015 ATFMIndexDescriptor, the 서식 view's index words, reads it with area NONE as ADIndexDescriptor reads NEW_LAW, and a new part's words carry no "(종전의 …)".

@@ -44,13 +44,14 @@ Public Class AttachedTableTests
                End Function
     End Function
 
-    ''' <summary>The 별표 추가 dialog: its number and title typed, then 확인.</summary>
-    Friend Shared Function AddTable(ByVal number As String, ByVal title As String) As Func(Of Form, Boolean)
+    ''' <summary>The 별표 추가 dialog: its number and title typed, the 한글 file (if given) chosen, then 확인.</summary>
+    Friend Shared Function AddTable(ByVal number As String, ByVal title As String, Optional ByVal file As String = Nothing) As Func(Of Form, Boolean)
         Return Function(form)
                    If Not TypeOf form Is frmAttachedTableListCreate Then Return False
                    Dim boxes As TextBox() = AllControls(form).OfType(Of TextBox).ToArray()
                    boxes(0).Text = number
                    boxes(1).Text = title
+                   If file IsNot Nothing Then AllControls(form).OfType(Of RadioButton).Last().Checked = True : boxes(2).Text = file
                    Return Press(form, "확인")
                End Function
     End Function
@@ -273,6 +274,27 @@ Public Class AttachedTableTests
 
             Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim()
             Assert.Equal("별지 제1호서식 중 " & ChrW(&H201C) & "과정:" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "교육과정:" & ChrW(&H201D) & "으로 한다.", amendment)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 서식 추가 of a 서식 taken from a 한글 file, an edit of it in 개정 and 실행 on the 서식 view: the 개정문 names the 서식 and
+    ''' the changed words, as for a 별표 taken from a file (issue 108).
+    ''' </summary>
+    <Fact>
+    Public Sub AnEditOfAFormTakenFromAFileGetsItsSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Dim file As String = Path.Combine(Path.GetTempPath(), "장비반납신청서.hwp")
+            IO.File.WriteAllText(file, "[별지 제4호서식]" & vbCrLf & "장비 반납 신청서" & vbCrLf & "성명:" & vbCrLf & "반납 장비:")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AddTable("4", "장비 반납 신청서", file))
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("반납 장비:", "반납 장비 및 수량:")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal("별지 제4호서식 중 " & ChrW(&H201C) & "장비:" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "장비 및 수량:" & ChrW(&H201D) & "으로 한다.",
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
         End Using
     End Sub
 
