@@ -27,7 +27,7 @@ Public Class frmAttachedTableListCreate
     Private ReadOnly chkLandscape As New CheckBox()
 
     Public Sub New()
-        SetUpWindow(Me, "frmAttachedTableListCreate", "별표 추가", 420, 230, True)
+        SetUpWindow(Me, "frmAttachedTableListCreate", "별표 추가", 420, 290, True)
 
         rdoNew.Text = "새로 작성"
         rdoNew.Checked = True
