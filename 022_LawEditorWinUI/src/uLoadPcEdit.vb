@@ -540,8 +540,10 @@ Public Class uLoadPcEdit
 
             Else
                 ' The draft's 법령구분 is its kind's (as a draft made from a kind elsewhere gets it): the groups above
-                ' only list the kinds, 총리령 among 행정 and 대통령령 under 시행.
+                ' only list the kinds, 총리령 among 행정 and 대통령령 under 시행. The 행정 group's own 행정규칙, a kind
+                ' getLawTopType files under 자치법규 (which no group here offers), keeps the 법령구분 chosen.
                 workspaceDataList.LawViewMainLawDataList.LawTopType = UtilContents.getLawTopType(RadioGroup2.EditValue)
+                If workspaceDataList.LawViewMainLawDataList.LawTopType = LawTopType.ADR Then workspaceDataList.LawViewMainLawDataList.LawTopType = RadioGroup1.EditValue
                 workspaceDataList.LawViewMainLawDataList.LawType = RadioGroup2.EditValue
                 workspaceDataList.LawViewMainLawDataList.LawRevType = RadioGroup3.EditValue
             End If
