@@ -61,7 +61,7 @@ Partial Public Class HwpRevisedCommand
                                      rsp_data.m_doc_name, _
                                      rev_type)
 
-            Case LawEditor.FrameWork.Com.LawViewType.AD
+            Case LawEditor.FrameWork.Com.LawViewType.VIEW_TYPE_AD_FILE
                 For Each v_ad_data In rsp_data.m_ad_docs
                     setRevlTitleContents(v_ad_data.m_rev_grp_list, _
                                          rsp_data.m_docm_grp, _

@@ -776,6 +776,8 @@ Public Enum LawViewType
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	' The structuring view of 016 KlawDocParser (a law built anew, with no pane of its own): no body parse is it.
 	[Structure]
+	' 016 HwpRevisedCommand.setRevisionTitle's 부칙 file, a name of the first commit's own beside VIEW_TYPE_AD (the 부칙 view, AD): no view is it.
+	[VIEW_TYPE_AD_FILE]
 	' The view of the check panel's first branch (022 uSubModifiedDocCheck.fnCheckIndexOrder): its 부칙 check (addenda), which the
 	' detector reads as AD (016 ErrorDetector.detect); the body check (bodyJo) takes the other one, which reads the draft's revision kind.
 	[Editor] = AD

@@ -160,6 +160,17 @@ Public Class ServerDraftRunTests
         Assert.Contains("개   정   안", plan)
     End Sub
 
+    ''' <summary>실행 on the 본문, then 법령안작성 on the 부칙 view (its 실행 first): the plan's 개정문 has its heading once, the 부칙 after the sentence (issue 109).</summary>
+    <Fact>
+    Public Sub ARunOnTheAddendumViewLeavesOneHeadingInThePlan()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        MakePlan()
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Single(Regex.Matches(plan, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
+        Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제", plan)
+    End Sub
+
     ''' <summary>입법예고문 shows the notice of the draft: its title, then the 개정문 taken from the plan.</summary>
     <Fact>
     Public Sub TheNoticeShowsTheDraftsAmendment()
