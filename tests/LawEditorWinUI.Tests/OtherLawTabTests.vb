@@ -195,8 +195,12 @@ Public Class OtherLawTabTests
 
         AddendumJobTests.ApplyTheEffectiveDate(main, "3")
 
-        Dim command As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
-        Assert.StartsWith("도서관이용자보호법 일부개정법률안" & vbCrLf & "도서관이용자보호법 일부를 다음과 같이 개정한다.", command)
+        Dim addendum As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+        Dim command As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+        Dim table As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.CompareTable).HwpData)
+        ' The 부칙's 개정문 has no heading of its own (the body's has it, issue 109): its 대비표 names the draft's law.
+        Assert.Contains("도서관이용자보호법", table)
+        Assert.DoesNotContain("공공데이터활용촉진법", command & table)
         Assert.Contains("이 법은 공포 후 3개월이 경과한 날부터 시행한다.", command)
     End Sub
 
