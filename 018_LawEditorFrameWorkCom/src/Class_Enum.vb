@@ -311,8 +311,10 @@ Public Enum LawType
 	[SECTOR]
 	[SINGLE_LAW]
 	[Siheng]
-	[TrtRule]
-	[Undefine]
+	' 관보게재문 (021 PGDocumentUtil.GetPgDocPath, 행정규칙 group): the rule of the 행정 group's 행정규칙 (Treaty), whose gazette
+	' reads "행정규칙" as 규칙 (018 UtilContents.ConvertStrToLawType)
+	[TrtRule] = MR
+	[Undefine] = Siheng + 2
 	[list_AL000]
 	[list_DEFAULT_ORD]
 	[list_L000]

@@ -21,7 +21,7 @@ Public Class AdminRuleNoticeTests
         server.Dispose()
     End Sub
 
-    Private Shared Function Notice(ByVal topIndex As Integer, ByVal kind As String) As String
+    Private Shared Function Notice(ByVal topIndex As Integer, ByVal kind As String, Optional ByVal gazette As Boolean = False) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "공공도서관 운영 지침.txt")
         IO.File.WriteAllText(file, "공공도서관 운영 지침" & vbCrLf & "제1조(목적) 이 지침은 공공도서관의 운영에 필요한 사항을 정함을 목적으로 한다." & vbCrLf &
                              "제2조(개관 시간) 공공도서관은 평일 오전 9시부터 오후 10시까지 개관한다.")
@@ -47,6 +47,12 @@ Public Class AdminRuleNoticeTests
             main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("오후 10시", "오후 11시")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
             AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.DocCreateLaw), Function(form) AttachedTableTests.Press(form, "Yes"))
+            If gazette Then
+                main.MenuProcess(LawMenuEventType.DocCreatePg)
+                Using form As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+                    Return CType(form.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+                End Using
+            End If
             main.MenuProcess(LawMenuEventType.DocCreateFw)
             Using form As frmFWN = Application.OpenForms.OfType(Of frmFWN)().Single()
                 Return CType(form.Controls.Find("fw_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
@@ -61,6 +67,12 @@ Public Class AdminRuleNoticeTests
         Assert.Contains(AdminRuleForm, text)
         Assert.Contains("이 규칙안에 대하여", text)
         Assert.Matches("공공도서관 운영 지침 일부개정규칙안\s+공공도서관 운영 지침 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), text)
+    End Sub
+
+    ''' <summary>행정규칙 → 행정규칙: its 관보게재문 is the 행정규칙 gazette with its 개정문, not empty (issue 107, item 1).</summary>
+    <Fact>
+    Public Sub AnAdministrativeRulesGazetteHoldsItsAmendment()
+        Assert.Matches("공공도서관 운영 지침 일부개정규칙안\s+공공도서관 운영 지침 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), Notice(2, "행정규칙", True))
     End Sub
 
     ''' <summary>시행 → 대통령훈령: the 행정규칙 form, with its 일부개정훈령안, and no error (issue 107, item 2).</summary>
