@@ -48,6 +48,8 @@ Public Class AdminRuleNoticeTests
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
             AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.DocCreateLaw), Function(form) AttachedTableTests.Press(form, "Yes"))
             If gazette Then
+                ' As in a program just started: the factory keeps the last document's kind in Shared fields (021 PGDocumentFactory).
+                GetType(LawEditor.Util.Com.PGDocumentFactory).GetField("_LawTypeSubDesc", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).SetValue(Nothing, "")
                 main.MenuProcess(LawMenuEventType.DocCreatePg)
                 Using form As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
                     Return CType(form.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
