@@ -329,7 +329,8 @@ namespace HwpCtrl
                     case Keys.Home: if (line != null) MoveCaret(doc.cl, doc.cp, line.Start, e.Shift); break;
                     case Keys.End: if (line != null) MoveCaret(doc.cl, doc.cp, line.End, e.Shift); break;
                     case Keys.Back: if (edit) doc.DeleteChar(true); break;
-                    case Keys.Delete: if (edit) doc.DeleteChar(false); break;
+                    // Alt+Delete deletes the table row under the caret (the host's TableDeleteRow), nothing out of a table.
+                    case Keys.Delete: if (edit && e.Alt) doc.Run("TableDeleteRow"); else if (edit) doc.DeleteChar(false); break;
                     case Keys.Enter: if (edit) doc.InsertText("\r\n"); break;
                     default: return;
                 }
