@@ -33,6 +33,9 @@ Public Class LawCommonCd
         [Attach]
         ' The part 015 FMDiffProcess.renewLaw keeps out of a 서식's tree, read there only: no part is given it, so each line of a 서식 joins the tree.
         [TYPE_NOTE]
+        ' 015 HierarchicalTreeConnector's ZES1/ZES2, read there only (findCreation, findDeletion): no parse gives a part these, so an unlinked line of text is no ZES part.
+        [TYPE_CTXT_ZES1]
+        [TYPE_CTXT_ZES2]
         ' Names the other parts use for the kinds above.
         [CTXT] = NoSymbolCode
         [CONTXT] = NoSymbolCode
@@ -108,8 +111,6 @@ Public Class LawCommonCd
         [SAMPLE_TEXT_TYPE] = NoSymbolCode
         [TYPE_CTXT_KGKI] = NoSymbolCode
         [TYPE_CTXT_ZENH] = NoSymbolCode
-        [TYPE_CTXT_ZES1] = NoSymbolCode
-        [TYPE_CTXT_ZES2] = NoSymbolCode
         [付録] = NoSymbolCode
         [別記] = NoSymbolCode
         [様式] = NoSymbolCode

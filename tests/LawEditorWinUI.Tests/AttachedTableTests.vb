@@ -574,4 +574,25 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 after the 경비원 row of a 정원표 written as a table is deleted (the 개정 pane's 행 삭제) and its 합계 changed: the
+    ''' 신ㆍ구정원대비표 does not mark the 합계 row, which stays in the amended table with its new number, ‹삭 제›.
+    ''' </summary>
+    <Fact>
+    Public Sub ARowThatStaysInAStaffTableIsNotMarkedDeleted()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, StaffTableAsTable("40").Replace("<tr><tc><p><t>합계", "<tr><tc><p><t>경비원</t></p></tc><tc><p><t>5</t></p></tc></tr><tr><tc><p><t>합계").Replace(">44<", ">49<"))
+            Tick(main)
+            Dim amended As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = Pane(main, LawWorkDetType.ModifiedJoMun)
+            amended.findText2("경비원")
+            amended.DeleteRow()
+            amended.ReplaceString("49", "44")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim lines As String() = Pane(main, LawWorkDetType.CompareTable).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Replace(" ", "")).ToArray()
+            Assert.Contains("44", lines)
+            Assert.DoesNotContain(Enumerable.Range(0, lines.Length - 1), Function(i) lines(i) = "44" AndAlso lines(i + 1) = "<삭제>")
+        End Using
+    End Sub
+
 End Class
