@@ -2994,7 +2994,7 @@ Public Enum RevionPlanContextType
 	[PrefixOnly_Summary] = BODY_SUMMARY
 	[BDForm_Summary] = BODY_SUMMARY
 	[개정요지] = BODY_SUMMARY
-	[HwpText_CommandEnt] = BODY
+	[HwpText_CommandEnt] = 법안제목_시행일자_개정명    ' the 관보게재문 and 입법예고문 (PGDocumentLaw) put it in place of *^개정문^*, as [개정문] below
 	[CMD_Ent] = BODY
 	[제개정안] = BODY
 	' The sections analyzePlanDoc (PlanDocumentParser) takes from a 공포안, sought with the headings that getSrchList gives them:

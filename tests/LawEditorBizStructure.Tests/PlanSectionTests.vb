@@ -1,6 +1,5 @@
 ''' <summary>
-''' The sections of a draft plan (법령안) as HwpRevisedLawPlan reads them: the gazette text
-''' (관보게재문) takes the amendment from the plan's law-text section.
+''' The sections of a draft plan (법령안) as HwpRevisedLawPlan reads them.
 ''' </summary>
 Public Class PlanSectionTests
     Inherits KoreanCulture
@@ -19,7 +18,7 @@ Public Class PlanSectionTests
         Assert.Equal("도로의 뜻을 고치려는 것임.", reader.getContentsText(plan, RevionPlanContextType.제안이유))
 
         Using body As New LEHwpEdit
-            body.UtilHwp.SetData(reader.getContentsData(plan, RevionPlanContextType.HwpText_CommandEnt, 11, True), False)
+            body.UtilHwp.SetData(reader.getContentsData(plan, RevionPlanContextType.BODY, 11, True), False)
             Assert.Equal({"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제2조제1항 중 ""길""을 ""통로""로 한다."},
                          body.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using

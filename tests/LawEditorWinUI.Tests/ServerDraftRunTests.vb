@@ -171,6 +171,34 @@ Public Class ServerDraftRunTests
         Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제", plan)
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 본문, on a 별표 and on the 부칙 view, then 법령안작성 and 관보게재문: the gazette holds the plan's whole 개정문,
+    ''' the body's and the 별표's sentences and the new 부칙, under its own title only (issue 109).
+    ''' </summary>
+    <Fact>
+    Public Sub TheGazetteHoldsEverySentenceOfThePlanAfterARunOnTheAddendumView()
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원")
+            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+        End Using
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        AttachedTableTests.Tick(main)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        MakePlan()
+        main.MenuProcess(LawMenuEventType.DocCreatePg)
+        Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Contains(Sentence, text)
+            Assert.Contains("별표 1 제1호 중 " & ChrW(&H201C) & "1천원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2천원" & ChrW(&H201D) & "으로 한다.", text)
+            Assert.Matches("부\s*칙\s+<법 제\s*호", text)
+            Assert.DoesNotContain("법률안", text)
+        End Using
+    End Sub
+
     ''' <summary>입법예고문 shows the notice of the draft: its title, then the 개정문 taken from the plan.</summary>
     <Fact>
     Public Sub TheNoticeShowsTheDraftsAmendment()
