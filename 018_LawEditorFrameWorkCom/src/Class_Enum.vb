@@ -425,7 +425,7 @@ Public Enum LawWorkDetType
 	[HOGI_REVOCATION]
 	' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
 	[ACT] = ModifiedJoMun
-	[AD] = ModifiedJoMun
+	[AD] = RevisionCommand    ' the 부칙 view's 개정문, which 법령안작성 (022 MainViewWorker.getRevisedADData) makes from its 개정 pane (FULL) when no 실행 wrote it
 	[ADD_BODY] = ModifiedJoMun
 	[AD_IP] = ModifiedJoMun
 	[AD_RE] = ModifiedJoMun
@@ -941,7 +941,7 @@ Public Enum LawViewType
 	[REVISION_STATE] = BODY
 	[REVISION_SUB_DATA] = AD    ' 결과저장's 부칙 (savePG): the 부칙 that 분석 keeps under AD
 	[REV_CREATE] = BODY
-	[REV_VIEW] = BODY
+	[REV_VIEW] = AD    ' 016 HwpRevisedCommand.ADModified's 부칙 parse (ADDocumentParser), whose m_ad_docs it reads
 	[RefJo] = BODY
 	[Rev] = BODY
 	[RevCheckView] = AD

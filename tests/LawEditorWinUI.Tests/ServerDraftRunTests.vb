@@ -171,6 +171,18 @@ Public Class ServerDraftRunTests
         Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제", plan)
     End Sub
 
+    ''' <summary>
+    ''' 법령안작성 with no 실행 on the 부칙 view: the plan's new 부칙 is the one made from that view's template, its 시행일
+    ''' alone, not the template's unfilled articles (issue 109).
+    ''' </summary>
+    <Fact>
+    Public Sub WithoutARunOnTheAddendumViewThePlansNewAddendumIsMadeFromItsTemplate()
+        MakePlan()
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제[^>]*>\s+이 법은 \S*부터 시행한다\.", plan)
+        Assert.DoesNotContain("(유효기간)", plan)
+    End Sub
+
     ''' <summary>입법예고문 shows the notice of the draft: its title, then the 개정문 taken from the plan.</summary>
     <Fact>
     Public Sub TheNoticeShowsTheDraftsAmendment()
