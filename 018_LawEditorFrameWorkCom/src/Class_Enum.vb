@@ -2704,6 +2704,9 @@ Public Enum LawRevPartType
     [합쳐짐]
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
     [DeleteParagraph]
+    ' 015 HierarchicalTreeConnector's mark on a part that stays when a line under it is added (findCreation) or taken out
+    ' (findDeletion), beside that line's own AddRow/DeleteRow: no deletion of the part, so no sentence of its own.
+    [DeleteSentence]
     ' The 별표 전문개정 of the list (022 AsterriskList_AllModify), which the list shows as <전문개정>.
     [AllModify] = FULL_REVT
     [全部改正] = FULL_REVT
@@ -2776,7 +2779,6 @@ Public Enum LawRevPartType
     [ComeOn_NoChage] = CHGW_REVT
     [Modify] = FULL_REVT
     [AddRow] = NEW_REVT
-    [DeleteSentence] = DEL_REVT
     [DeleteRow] = DEL_REVT
     [MoveSentence] = MOVE_REVT
     [Transposition] = MOVE_REVT

@@ -595,4 +595,20 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 after a cell of a plain 별표 table (no 정원표) is emptied: the one sentence that deletes that cell, and no "별표 1을
+    ''' 삭제한다." beside it (issue 108).
+    ''' </summary>
+    <Fact>
+    Public Sub AnEmptiedCellOfATableGivesItsOneSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, StaffTableAsTable("40").Replace("정원표", "시설표"))
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("40", "")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal("별표 1 직원의 정원란을 삭제한다.", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+        End Using
+    End Sub
+
 End Class
