@@ -2995,8 +2995,8 @@ Public Enum RevionPlanContextType
 	[BDForm_Summary] = BODY_SUMMARY
 	[개정요지] = BODY_SUMMARY
 	[HwpText_CommandEnt] = 법안제목_시행일자_개정명    ' the 관보게재문 and 입법예고문 (PGDocumentLaw) put it in place of *^개정문^*, as [개정문] below
-	[CMD_Ent] = BODY
-	[제개정안] = BODY
+	[CMD_Ent] = 법안제목_시행일자_개정명    ' the same for a 행정규칙/훈령/조례 draft: PGDocumentADR and PGDocumentAL (제개정안) fill *^개정문^* and *^개정안^* with it
+	[제개정안] = 법안제목_시행일자_개정명
 	' The sections analyzePlanDoc (PlanDocumentParser) takes from a 공포안, sought with the headings that getSrchList gives them:
 	[PLAN_CONTENT] = BODY    ' the law text, from its number line to the 부칙
 	[PLAN_CONTENT_SUB] = TITLE    ' the same from the law's name, where no 제안이유 comes before it

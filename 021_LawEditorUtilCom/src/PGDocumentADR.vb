@@ -256,8 +256,8 @@ Public Class PGDocumentADR
             'Plan문서에서 개정문,부칙,개정안,개정이유및 주요내용 데이터를 추출후 시행문서에 데이터 삽입
             If AllPGText.Contains("*^부칙^*") Then
                 PgHwpCtrl.UtilHwp.findText("*^부칙^*", UtilHwpCtrl.SEARCH_DIRECTION.DOWN, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
-                ' The supplement placeholder is replaced with empty data, so no supplement
-                ' text reaches the document.
+                ' The supplement placeholder is replaced with empty data: the 부칙 comes with the
+                ' 개정문 below.
                 PgHwpCtrl.UtilHwp.InsertData("")
             End If
 
