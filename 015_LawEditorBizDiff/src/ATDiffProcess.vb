@@ -243,6 +243,10 @@ Public Class ATDiffProcess
             renewIndexSymbol(Me.m_ori_law_list)
             renewIndexSymbol(Me.m_rev_law_list)
 
+            For Each root As LawPart In Me.m_ori_law_list.Concat(Me.m_rev_law_list).Where(Function(law) law.m_child_list IsNot Nothing)
+                linkSiblings(root.m_child_list)
+            Next
+
         Catch ex1 As System.Threading.ThreadAbortException
         Catch ex As System.Threading.ThreadInterruptedException
         Catch ex As Exception
@@ -544,6 +548,21 @@ Public Class ATDiffProcess
             If Not parent_law.m_child_list Is Nothing AndAlso parent_law.m_child_list.Count > 0 Then
                 RemoveBlankTable(parent_law.m_child_list)
             End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Links each part of the final tree to the one before it under the same parent (m_prev_lawi, m_next_lawi), as the body
+    ''' parser's parts are: the connector pairs a part left unpaired by place, after its paired neighbour (a changed cell of a
+    ''' row with the 현행 cell beside that row's title).
+    ''' </summary>
+    Private Sub linkSiblings(ByVal pLawList As List(Of LawPart))
+        For i As Integer = 0 To pLawList.Count - 1
+            If i > 0 Then
+                pLawList(i - 1).m_next_lawi = pLawList(i)
+                pLawList(i).m_prev_lawi = pLawList(i - 1)
+            End If
+            If pLawList(i).m_child_list IsNot Nothing Then linkSiblings(pLawList(i).m_child_list)
         Next
     End Sub
 

@@ -611,4 +611,21 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 after one word of a two-word cell of a plain 별표 table is changed: the one sentence that changes that word in
+    ''' that cell, no "신설한다"/"삭제한다" of the cell or its row (the changed cell is paired with its 현행 cell by place).
+    ''' </summary>
+    <Fact>
+    Public Sub AChangedWordOfATableCellGivesItsOneSentence()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, StaffTableAsTable("40명 이내").Replace("정원표", "시설표"))
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("40명", "45명")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal("별표 1 직원의 정원란 중 " & ChrW(&H201C) & "40명" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "45명" & ChrW(&H201D) & "으로 한다.",
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
+        End Using
+    End Sub
+
 End Class
