@@ -628,4 +628,27 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 after 제3호 of a text 별표 is deleted and an unlike 제5호 added: "별표 1 제3호를 삭제한다." and "별표 1에 제5호를 다음과
+    ''' 같이 신설한다.", each once, no move of the one to the other (issue 116).
+    ''' </summary>
+    <Fact>
+    Public Sub ADeletedItemBesideANewItemGivesTheirTwoSentences()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, "[별표 1]" & vbCrLf & "이용자 준수사항(제5조 관련)" & vbCrLf & "1. 수영모를 착용할 것" & vbCrLf & "2. 샤워 후 입수할 것" & vbCrLf &
+                                    "3. 음식물을 반입하지 말 것" & vbCrLf & "4. 다이빙을 하지 말 것")
+            Tick(main)
+            Dim amended As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = Pane(main, LawWorkDetType.ModifiedJoMun)
+            amended.findText2("3. 음식물을 반입하지 말 것")
+            amended.DeleteCrLf(True)
+            amended.ReplaceString("4. 다이빙을 하지 말 것", "4. 다이빙을 하지 말 것" & vbCrLf & "5. 안전요원의 지시에 따를 것")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim amendment As String = Pane(main, LawWorkDetType.RevisionCommand).GetText(False)
+            Assert.Single(Regex.Matches(amendment, "별표 1 제3호를 삭제한다\."))
+            Assert.Single(Regex.Matches(amendment, "별표 1에 제5호를 다음과 같이 신설한다\."))
+            Assert.DoesNotContain("종전의", amendment)
+        End Using
+    End Sub
+
 End Class
