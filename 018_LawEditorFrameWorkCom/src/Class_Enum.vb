@@ -1894,13 +1894,15 @@ Public Enum LawPartType
     [article_title]
     [bdi]
     [bmok]
-    [cls_hmok_name]
-    [context]
+    ' 015 CompareDescriptor.setDeletion: a 항 (the first one set without indent, as IndexParser.ITEM_TYPE_INDT_TEXT sets 제1항), and the
+    ' items of an article's text from it to the last (항, 호, 목 and below), whose deleted piece keeps its row beside another change of the part.
+    [cls_hmok_name] = HA
+    [context] = bmok + 2
     [deep_addi_pro_type]
     [grp]
-    [hmok_name]
-    [jomak_name]
-    [letter]
+    [hmok_name] = HA
+    [jomak_name] = SSMO
+    [letter] = grp + 3
     [m_coment_body]
     [m_label_home]
     [m_label_mok_sub]
@@ -2328,8 +2330,10 @@ Public Enum LawRevPartArea
     [etc]
     [frhd_body]
     [frhd_ntnc]
-    [hang_apnd_tile_text]
-    [hang_name]
+    ' 015 CompareDescriptor: beside the head (hang_hotr_text), the area whose word change the row of a split part or of its deleted
+    ' 단서/후단 shows in that head, so that no second row is made of it: the whole part, where the amended part has no 단서/후단 left.
+    [hang_apnd_tile_text] = ALL
+    [hang_name] = frhd_ntnc + 2
     [hang_sub_apnd_text]
     [hang_subl_text]
     [hdln]

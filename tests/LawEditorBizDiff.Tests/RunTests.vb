@@ -433,4 +433,19 @@ Public Class RunTests
         Assert.Equal({"제5조제1항 및 같은 조 제2항 단서 중 " & Quote("<R>위생</R>") & "을 각각 " & Quote("<B>보건</B>") & "으로 한다."}, changed("② 위생 점검은 매월 한다."))
     End Sub
 
+    <Fact>
+    Public Sub AProvisoOrALatterSentenceDeletedBesideAChangedWordIsMarkedInTheRowOfTheChange()
+        ' As it is alone, in the one row of its 항 or 조, the changed word of the 본문 underlined beside it.
+        Dim paragraph As RevCoreData = Compare(
+            {"해변법", "제5조(근무) ① 요원은 해변을 지킨다.", "② 요원은 교대한다.", "③ 요원은 하루 8시간 근무한다. 다만, 성수기에는 연장할 수 있다."},
+            {"해변법", "제5조(근무) ① 요원은 해변을 지킨다.", "② 요원은 교대한다.", "③ 요원은 하루 7시간 근무한다."})
+        Assert.Equal({"제5조제3항 단서를 삭제한다.", "제5조제3항 중 " & Quote("<R>8시간 근무한다</R>") & "를 " & Quote("<B>7시간 근무한다</B>") & "로 한다."}, Sentences(paragraph))
+        Assert.Equal({"제5조(근무) ③ 요원은 하루 " & Under("8시간 근무한다") & ". " & Under("다만, 성수기에는 연장할 수 있다.") & " | 제5조(근무) ③ " &
+                      Dash("요원은 하루") & " " & Under("7시간 근무한다") & Dash(".") & " " & Under("<단서 삭제>")}, Rows(paragraph))
+        Assert.Equal({"제4조(보고) 관리자는 " & Under("매월 보고한다") & ". " & Under("이 경우 서면으로 한다.") & " | 제4조(보고) " &
+                      Dash("관리자는") & " " & Under("매주 보고한다") & Dash(".") & " " & Under("<후단 삭제>")}, Rows(Compare(
+            {"해변법", "제4조(보고) 관리자는 매월 보고한다. 이 경우 서면으로 한다."},
+            {"해변법", "제4조(보고) 관리자는 매주 보고한다."})))
+    End Sub
+
 End Class
