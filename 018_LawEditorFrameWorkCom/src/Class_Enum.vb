@@ -550,7 +550,7 @@ Public Enum LawWorkDetType
 	[ORIGIN_DATA] = OriginalJoMun
 	[Official] = OriginalJoMun
 	[OldHwpData] = OriginalJoMun
-	[One] = ModifiedJoMun
+	[One] = OriginalJoMun    ' the 현행 slot of a 별표/서식 the side list (022 uInnerBylList) downloads; Change takes its copy as the 개정
 	[Org] = OriginalJoMun
 	[OriginalView] = OriginalJoMun
 	[PAGE_REASON] = LawContentPlan
@@ -929,7 +929,7 @@ Public Enum LawViewType
 	[ORIGINAL] = BODY
 	[ORIGLAW] = BODY
 	[OT_promulgation] = BODY
-	[OldLaw] = BODY
+	[OldLaw] = AT    ' the 별표 rows of the PG work's 분석 (022 LawPGUtilComWork.AtAndFmAdd), which the 별표 tab and 업데이트 read under AT
 	[OldNewCompare] = BODY
 	[One] = BODY
 	[OriginalView] = AD
@@ -2551,9 +2551,7 @@ Public Enum LawRevPartType
     [Etc]
     [FORMER_AD]
     [Former] = 85
-    [InnerSelect]
-    [InnerSelection]
-    [ItemMoveCopy]
+    [ItemMoveCopy] = 88
     [Jo] = 90
     [Jomun]
     [LAW_IDU_PREV_ETC_TO_ITM]
@@ -2806,6 +2804,10 @@ Public Enum LawRevPartType
     [JANG] = MOVE_REVT
     [SECTION] = MVNW_REVT
     [FREE] = MVDL_REVT
+    ' The word change of a 별표 or 서식 part (016 CommandAnalyzerAT/FM: "중", then the words it changes), which their
+    ' makesCommandGroup splits into a part a word pair.
+    [InnerSelect] = CHGW_REVT
+    [InnerSelection] = CHGW_REVT
 End Enum
 
 
@@ -3422,10 +3424,8 @@ Public Enum CommandDocumentType
 	[JOSEON_1]
 	[Jo]
 	[MainForm_Rev_Detail]
-	[NAS]
-	[None]
-	[OCRContents]
-	[RevCommand]
+	[None] = MainForm_Rev_Detail + 2
+	[RevCommand] = MainForm_Rev_Detail + 4
 	[Sihang]
 	[SubsidiaryLaw]
 	[TABLE]
@@ -3439,6 +3439,10 @@ Public Enum CommandDocumentType
 	[APPEND] = BODY_REV
 	[BYUL_1] = AT_REV
 	[BYUL_3] = FM_REV
+	' The parts of a 별표 and of a 서식 command (016 CommandAnalyzerAT, CommandAnalyzerFM), which 015 CommandMapper hands to the
+	' 별표/서식 mapper and 연혁관리 (022 LawPGUtilComWork.9) notes in the 별표/서식.
+	[OCRContents] = AT_REV
+	[NAS] = FM_REV
 End Enum
 
 ''' <summary>

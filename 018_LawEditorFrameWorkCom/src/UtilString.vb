@@ -732,16 +732,15 @@ Public Class UtilString
 
     ''' <summary>
     ''' Splits a command text into its words at white space, keeping as one word each match of
-    ''' the patterns (such as "제목 외의 부분" or "(종전의 제5조)") and, with keepQuoted, each quoted
-    ''' text: body and addenda commands quote the words they change, tables and forms are read
-    ''' without that.
+    ''' the patterns (such as "제목 외의 부분" or "(종전의 제5조)") and each quoted text: the body and
+    ''' addenda commands (keepQuoted) and the 별표/서식 ones alike quote the words they change, and
+    ''' their analysers (016 CommandAnalyzerAT/FM.parseCommand too) read a quoted text as one word.
     ''' </summary>
     Public Shared Function splitPatterns(ByVal str As String, ByVal patterns As IEnumerable(Of String), Optional ByVal keepQuoted As Boolean = True) As List(Of String)
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
-        Dim spans As IEnumerable(Of String) = patterns
         ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
-        If keepQuoted Then spans = spans.Concat({"""[^""]*""", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
+        Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
         For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next

@@ -55,8 +55,8 @@ Public Class StringTests
     Public Sub CommandTextSplitsIntoWordsKeepingPatternsWhole()
         Dim words As List(Of String) = UtilString.splitPatterns("제3조 각 호 외의 부분 중 ""국가 및 지방"" 을 삭제한다.", New String() {"(각\s(항|호))"}, True)
         Assert.Equal({"제3조", "각 호", "외의", "부분", "중", """국가 및 지방""", "을", "삭제한다."}, words)
-        ' Without keepQuoted a quoted text splits like any other.
-        Assert.Contains("""국가", UtilString.splitPatterns("""국가 및""", New String() {}, False))
+        ' A 별표/서식 command (keepQuoted False) keeps its quoted text whole too, with the particle after it.
+        Assert.Contains(ChrW(&H201C) & "2개 이상" & ChrW(&H201D) & "을", UtilString.splitPatterns("별표 1 제2호 중 " & ChrW(&H201C) & "2개 이상" & ChrW(&H201D) & "을 삭제한다.", New String() {}, False))
         ' Phrases holding a space are marked so that the phrase splitter keeps them together.
         Assert.Equal("↘2012년 6월 7일↙ ↘하고자 하는 사람은↙ 신고한다",
                      UtilString.seperateWordsWithLaw(UtilString.seperateWordsBy("2012년 6월 7일 하고자 하는 사람은 신고한다", PatternDefined.WORD_DEFINED_PATTERN_SEP, New List(Of String))))
