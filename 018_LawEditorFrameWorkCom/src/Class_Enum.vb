@@ -3359,8 +3359,7 @@ Public Enum LawViewDataFileStateType
     [Upload]
     [변경]
     [비다운로드]
-    [수정]
-    [아카이빙]
+    [아카이빙] = 비다운로드 + 2
     [없음]
     [원본]
     [입력]
@@ -3381,6 +3380,9 @@ Public Enum LawViewDataFileStateType
     [NoLoad] = NON
     [Hwp] = Base
     [XML] = Base
+    ' A 별표/서식 of the server as 업데이트 and 실행 leave it (020 ProcessManager.initAttachList): a plain one, as a fetched
+    ' one is (Normal), which 연혁관리 notes (022 LawPGUtilComWork.updateATFMRevisionHistory writes only on NORMAL).
+    [수정] = Base
 End Enum
 
 

@@ -3,7 +3,7 @@ Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
 ''' The PG work on a gazette that amends a 별표 (issue 117): 분석 lists the law's 별표 in the 별표 tab, the list fetches it
-''' (현행 and 공포), and 업데이트 or 일괄실행 changes its 호 as the gazette says; 결과저장 writes it.
+''' (현행 and 공포), and 업데이트 (with its 〈개정〉 note) or 일괄실행 changes its 호 as the gazette says; 결과저장 writes it.
 ''' </summary>
 Public Class PGAttachmentTests
 
@@ -45,7 +45,8 @@ Public Class PGAttachmentTests
 
             Assert.Equal("별표 1", table.LawItemName)
             Assert.Contains("2. 2개 이상의 구획을 분양받은 경우: 구획마다 연 2만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
-            Assert.Contains("2. 3개 이상의 구획을 분양받은 경우: 구획마다 연 2만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            ' 업데이트's 연혁관리 notes the 별표's heading.
+            Assert.Matches("\[별표 1\] <개정 2026\. 11\. 24\.>\s+텃밭 사용료\(제4조 관련\)[^<]+2\. 3개 이상의 구획을 분양받은 경우: 구획마다 연 2만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
             Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
             Directory.CreateDirectory(folder)
             Try
