@@ -65,7 +65,8 @@ Public Class SentencesController
 
     ''' <summary>
     ''' Numbers siblings that share an index (context type, index type, number and sub-number) in
-    ''' their order, 0 for the first, in m_same_indx_ordr, through the whole tree.
+    ''' their order, 0 for the first, in m_same_indx_ordr, through the whole tree. The body's list holds
+    ''' the 항 beside their articles: a part is counted among the children of its own parent.
     ''' </summary>
     Public Sub setIndexOrder(ByVal lawList As List(Of LawPart))
         If lawList Is Nothing Then Return
@@ -75,7 +76,7 @@ Public Class SentencesController
             For j As Integer = 0 To i - 1
                 Dim prev As LawPart = lawList(j)
                 If prev.m_ctxt_type = lawPart.m_ctxt_type AndAlso prev.m_indx_type = lawPart.m_indx_type AndAlso _
-                    prev.m_item_mno = lawPart.m_item_mno AndAlso prev.m_item_sno = lawPart.m_item_sno Then
+                    prev.m_item_mno = lawPart.m_item_mno AndAlso prev.m_item_sno = lawPart.m_item_sno AndAlso prev.m_pppp_lawi Is lawPart.m_pppp_lawi Then
                     ordr += 1
                 End If
             Next

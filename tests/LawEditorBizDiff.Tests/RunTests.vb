@@ -237,6 +237,25 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AnArticleOfSeveralParagraphsDeletedBesideAnEarlierMovedOneIsDeletedWhole()
+        ' 삭제 ▾ 조문 on 제3조 and 조문이동 of 제2조 to 제5조, as the program's 개정도구 make them.
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) 도로는 국가가 관리한다.", "제3조(점검) ① 시장은 도로를 점검한다.", "② 점검은 매년 한다.", "제4조(비용) 비용은 국가가 부담한다."}
+        Dim amended As String()
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current))
+            editor.UtilHwp.SetPos(0, 3, 2)
+            Call New HwpPositionController(editor, LawMenuEventType.RevisionToolUpdateToDelete).setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL)
+            editor.UtilHwp.SetPos(0, 2, 0)
+            Call New HwpPositionController(editor, Nothing).setMove(LawPartType.LAW_INDEX_DT, 5, 0)
+            amended = editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+        Dim core As RevCoreData = Compare(current, amended)
+        Assert.Equal({"제3조를 삭제한다.", "제2조를 제5조(종전의 제2조)로 한다."}, Sentences(core))
+        ' The article's row is the one it has when deleted alone.
+        Assert.Contains(Rows(Compare(current, current.Where(Function(l, i) i < 3 Or i > 4).ToArray())).Single(), Rows(core))
+    End Sub
+
+    <Fact>
     Public Sub ArticlesRenumberedBehindANewOneAreShownAsTheCurrentArticlesUnderTheirNewNumbers()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 도로란 길을 말한다.", "제3조(관리) 도로는 국가가 관리한다."},
