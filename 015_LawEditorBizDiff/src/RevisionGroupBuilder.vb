@@ -798,6 +798,10 @@ Done:
                                 If Not rsl_seek_law.Contains(innn_law_item) Then
                                     rsl_seek_law.Insert(0, innn_law_item)
                                 End If
+                                ' The item's addition goes with the moves (addCommandMoveList registers the entry of the
+                                ' current copy, which DiffUtils.insert gives an entry of its own): its new part's is not
+                                ' registered a second time below.
+                                diff_prop.isUsed = True
                                 ' getConnectedMoveList adds to rsl_seek_law, so the loop runs over
                                 ' a copy. Changing a list inside For Each over it throws
                                 ' InvalidOperationException.

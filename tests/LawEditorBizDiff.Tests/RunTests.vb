@@ -237,6 +237,16 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ANewParagraphBetweenTwoIsStatedOnceBesideTheParagraphsRenumberedBehindIt()
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다.", "③ 군수는 도로를 청소한다."},
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 구청장은 도로를 보수한다.", "③ 시장은 도로를 점검한다.", "④ 군수는 도로를 청소한다."})
+        Assert.Equal({"제1조에 제2항을 다음과 같이 신설한다.", "제1조제2항을 같은 조 제3항(종전의 제2항)으로 한다.", "제1조제3항을 같은 조 제4항(종전의 제3항)으로 한다."}, Sentences(core))
+        ' Its text follows its sentence once.
+        Assert.Single(Text.RegularExpressions.Regex.Matches(Written(core), "구청장은 도로를 보수한다"))
+    End Sub
+
+    <Fact>
     Public Sub AnArticleOfSeveralParagraphsDeletedBesideAnEarlierMovedOneIsDeletedWhole()
         ' 삭제 ▾ 조문 on 제3조 and 조문이동 of 제2조 to 제5조, as the program's 개정도구 make them.
         Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) 도로는 국가가 관리한다.", "제3조(점검) ① 시장은 도로를 점검한다.", "② 점검은 매년 한다.", "제4조(비용) 비용은 국가가 부담한다."}
