@@ -390,6 +390,7 @@ Public Class HttpWebHelper
         [Gwanbo] = EditorServer
         [Intra] = EditorServer
         [JSON_WEB] = EditorServer
+        [Klaw3Web] = EditorServer
         [KLawAPI] = EditorServer
         [KlawLaw] = EditorServer
         [LANTEREL] = EditorServer
@@ -435,7 +436,6 @@ Public Class HttpWebHelper
         [JSP_SERVER] = MakingServer
         [Klaw3File] = MakingServer
         [Klaw3Jodori] = MakingServer
-        [Klaw3Web] = MakingServer
         [LinkLaw] = MakingServer
         [OPEN] = MakingServer
         [ServerLocal] = MakingServer

@@ -33,7 +33,8 @@ Public Class WorkspaceRelateToServer
     End Function
 
     ''' <summary>
-    ''' Takes the editors' text into the workspace and uploads it; the workspace then counts as saved.
+    ''' Takes the editors' text into the workspace and uploads it; the workspace then counts as saved. A draft with
+    ''' no server link is offered the center's drafts of its law to save into instead.
     ''' </summary>
     ''' <param name="filePath">The server link the workspace was opened from (for the log).</param>
     Public Sub save(ByVal filePath As String)
@@ -41,6 +42,17 @@ Public Class WorkspaceRelateToServer
         Dim serverSave As WorkspaceServerSaveIF = CreateServerSave()
         If serverSave Is Nothing Then
             MessageHelper.openMessageBox("서버에 저장할 수 없는 법령입니다.")
+            Return
+        End If
+        ' A draft with no server link (one opened from the PC) is saved into one of the center's drafts of its law, chosen in frmLawServerPlanList.
+        Dim lawData As LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
+        If lawData.LawCommandLine Is Nothing AndAlso Not TypeOf serverSave Is WorkspaceAnclawServerSave Then
+            Dim drafts As DataTable = serverSave.getSeverSavedList()
+            If drafts Is Nothing Then Return
+            For Each row As DataRow In drafts.Select()
+                If CStr(row("LS_ID")) <> lawData.LawLSID Then drafts.Rows.Remove(row)
+            Next
+            LawUtilCom.FormShow(New frmLawServerPlanList(drafts, lawData.LawName, workspaceDataList, workspaceEditorTab), mainForm)
             Return
         End If
 

@@ -1,8 +1,8 @@
 Imports System.Threading.Tasks
 
 ''' <summary>
-''' A draft opened by the law-making site's link: 저장하기(센터) uploads it each time, and 종료 after 실행 and a
-''' change of draft does not wait for the autosave watcher.
+''' A draft opened by the law-making site's link: 저장하기(센터) uploads it each time, also after a round through the PC
+''' (into a center draft chosen), and 종료 after 실행 and a change of draft does not wait for the autosave watcher.
 ''' </summary>
 Public Class CenterDraftTests
     Implements IDisposable
@@ -46,6 +46,57 @@ Public Class CenterDraftTests
         stored.Load(Directory.GetFiles(server.store, "lawinfo.xml", SearchOption.AllDirectories).OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Last())
         Assert.Equal("이용자 정보를 덜 보관하려는 것임.", stored.SelectSingleNode("/법령안편집기/법령안/제안이유").InnerText)
         Assert.Equal("가. 보관 기간을 5년으로 함.", stored.SelectSingleNode("/법령안편집기/법령안/주요내용").InnerText)
+    End Sub
+
+    ''' <summary>저장 to the PC (a .law3 named in the save dialog, which drops the draft's server link), then the file opened.</summary>
+    Private Sub ReopenFromThePC()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3")
+        AttachedTableTests.Answering(Sub() main.mainBackWorker.saveLawFile(True),
+                                     Function(form)
+                                         If form.Text <> "법령안 저장" Then Return False
+                                         AttachedTableTests.AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                         Return AttachedTableTests.Press(form, "Save")
+                                     End Function)
+        Assert.True(main.mainBackWorker.openLawData(False, file))
+    End Sub
+
+    ''' <summary>저장하기(센터) of the open draft, one with no server link: the choice of the center's drafts it offers.</summary>
+    Private Function SaveToTheCenter() As frmLawServerPlanList
+        Call New WorkspaceRelateToServer(main.workspaceDataList, main.workspaceEditorTab, main).save("")
+        Return Application.OpenForms.OfType(Of frmLawServerPlanList)().Single()
+    End Function
+
+    ''' <summary>The LBIC_ID of each draft the choice lists.</summary>
+    Private Shared Function Offered(ByVal choice As frmLawServerPlanList) As String()
+        Return CType(CType(ReviewPanelTests.Find(Of Control)(choice, "gd_lawServerList"), Object).DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("LBIC_ID"))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' A law draft from the center, saved to the PC and opened from the .law3: 저장하기(센터) offers the center's drafts of
+    ''' its law, and 법령안수정 uploads it into the chosen one (the stand-in keeps the upload in that draft's folder).
+    ''' </summary>
+    <Fact>
+    Public Sub ALawDraftOpenedFromThePCIsSavedIntoTheCenterDraftChosen()
+        ReopenFromThePC()
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            Assert.Equal({"9900000000001"}, Offered(choice))
+            ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick()
+        End Using
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000001"), "lawinfo.xml", SearchOption.AllDirectories))
+    End Sub
+
+    ''' <summary>An administrative rule's draft from the center, saved to the PC and opened from the .law3: 저장하기(센터) offers the center's drafts of its rule.</summary>
+    <Fact>
+    Public Sub ARuleDraftOpenedFromThePCIsOfferedTheCenterDraftsOfItsRule()
+        Dim create As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.InsAdmrulLsiCur, HttpWebHelper.HttpWebServerType.MakingServer)
+        create.WebParameter.Add("admRulSeq", "200101")
+        create.WebParameter.Add("usrSeq", "1001")
+        Dim lbicId As String = CStr(create.HttpWebRequest().Rows(0)("LBIC_ID"))
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & lbicId & "#editorType=DS#usrSeq=1001"))
+        ReopenFromThePC()
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            Assert.Equal({lbicId}, Offered(choice))
+        End Using
     End Sub
 
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
