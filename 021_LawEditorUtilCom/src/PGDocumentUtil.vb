@@ -303,9 +303,9 @@ Public MustInherit Class PGDocumentUtil
                 If UtilString.removeBlank(sTemp).IndexOf("국무총리") < 0 Then
 
                     If UtilString.removeBlank(sTemp).IndexOf("소관") >= 0 Then
-                        nDeptDesc = sTemp.Substring(0, sTemp.IndexOf("소관")).Replace("(", "").Replace(")", "").Trim
+                        nDeptDesc = sTemp.Substring(0, Regex.Match(sTemp, "소\s*관").Index).Replace("(", "").Replace(")", "").Trim
                     ElseIf UtilString.removeBlank(sTemp).IndexOf("장관") >= 0 Then
-                        nDeptDesc = sTemp.Substring(0, sTemp.IndexOf("장관")).Replace("(", "").Replace(")", "").Trim
+                        nDeptDesc = sTemp.Substring(0, Regex.Match(sTemp, "장\s*관").Index).Replace("(", "").Replace(")", "").Trim
                     End If
                 End If
 

@@ -21,9 +21,9 @@ Public Class AdminRuleNoticeTests
         server.Dispose()
     End Sub
 
-    Private Shared Function Notice(ByVal topIndex As Integer, ByVal kind As String, Optional ByVal gazette As Boolean = False) As String
-        Dim file As String = Path.Combine(Path.GetTempPath(), "공공도서관 운영 지침.txt")
-        IO.File.WriteAllText(file, "공공도서관 운영 지침" & vbCrLf & "제1조(목적) 이 지침은 공공도서관의 운영에 필요한 사항을 정함을 목적으로 한다." & vbCrLf &
+    Private Shared Function Notice(ByVal topIndex As Integer, ByVal kind As String, Optional ByVal gazette As Boolean = False, Optional ByVal title As String = "공공도서관 운영 지침") As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), title & ".txt")
+        IO.File.WriteAllText(file, title & vbCrLf & "제1조(목적) 이 지침은 공공도서관의 운영에 필요한 사항을 정함을 목적으로 한다." & vbCrLf &
                              "제2조(개관 시간) 공공도서관은 평일 오전 9시부터 오후 10시까지 개관한다.")
         Dim draft As LawViewMainList
         Using dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
@@ -89,5 +89,14 @@ Public Class AdminRuleNoticeTests
         Dim text As String = Notice(1, "대통령훈령")
         Assert.Contains(AdminRuleForm, text)
         Assert.Matches("안\s+공공도서관 운영 지침 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), text)
+    End Sub
+
+    ''' <summary>시행 → 대통령령 titled with "장 관" (a line that holds 장관 only without its blanks): its 입법예고문 holds its
+    ''' 개정문 and its 관보게재문 its 국무위원 block, with no error (issue 117, item 2).</summary>
+    <Fact>
+    Public Sub APresidentialDecreeTitledWithABlankInJangGwanGetsItsNotices()
+        Const Title As String = "해변 야영장 관리법"
+        Assert.Matches("령안\s+" & Title & " 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), Notice(1, "대통령령", False, Title))
+        Assert.Contains("국 무 위 원", Notice(1, "대통령령", True, Title))
     End Sub
 End Class
