@@ -34,30 +34,35 @@ Partial Public Class uSubModifiedDocCheck
                 ad.NowLawPartList.ForEach(Sub(part) part.getAllChildLaw(parts))
             Next
         End If
-        checkReferences(parts.Distinct().ToList(), revCoreData, LawViewType.부칙, check_type_cnt, check_type_index)
+        parts = parts.Distinct().ToList()
+        ' Under a bare "부칙" the parse gives an article with neither heading nor 항 its whole line as its text (016
+        ' ADDocumentParser, first commit l.404-408), which the 항 below it on that line holds too: it is read through that 항.
+        Dim read As List(Of LawPart) = parts.Where(Function(p) Not (p.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode AndAlso p.m_child_list IsNot Nothing AndAlso p.m_child_list.Any(Function(c) c.m_pos_list = p.m_pos_list AndAlso c.m_pos_para = p.m_pos_para))).ToList()
+        checkReferences(parts, revCoreData, LawViewType.부칙, check_type_cnt, check_type_index, read)
     End Sub
 
     ''' <summary>
     ''' Lists the references that some parts make: each in the list of all references; one that
     ''' points nowhere in this law also in the result, and the others there only where the
-    ''' settings ask for them (본문인용 포함, 타법/본문 인용정보 출력).
+    ''' settings ask for them (본문인용 포함, 타법/본문 인용정보 출력). The checker reads the parts to read (all, where none are given).
     ''' </summary>
-    Private Sub checkReferences(ByVal parts As List(Of LawPart), ByVal revCoreData As RevCoreData, ByVal viewType As LawViewType, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer)
+    Private Sub checkReferences(ByVal parts As List(Of LawPart), ByVal revCoreData As RevCoreData, ByVal viewType As LawViewType, ByVal check_type_cnt As Integer, ByVal check_type_index As Integer, Optional ByVal read As List(Of LawPart) = Nothing)
         Dim fromRate As Integer = CInt(100 * check_type_index / check_type_cnt)
         Dim toRate As Integer = CInt(100 * (check_type_index + 1) / check_type_cnt)
         Dim text As LEHwpEdit = parsedText(viewType)
         Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
         Dim references As New List(Of IndexReferData)
-        checker.getReferContentsList(references, revCoreData.m_doc_name, parts, workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
+        checker.getReferContentsList(references, revCoreData.m_doc_name, If(read, parts), workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
         ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its text.
         ownReferences.ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)"))
         ' The checker keeps each as the text names it: one that runs on ("제2조제3항 및") is looked up and named without its
         ' conjunction; one by the shorthand of this law's citation before it ("같은 조 제2항") as the parser completes it
-        ' from that one ("제3조제2항"; "" where that one is a 별표 or 부칙), and selected as written.
+        ' from that one ("제3조제2항"; "" where that one is a 부칙), and selected as written. A 별표 or 서식 cited between
+        ' ("제2조제1항에 따른 … 별표 3에 따르고 같은 조 제2항") has no 조 or 항: the shorthand names the one cited before it.
         For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
             r.refer_index = UtilString.removeMatches(r.refer_index, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)").Trim()
-            Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos).OrderBy(Function(b) b.pos).LastOrDefault()
+            Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos AndAlso Not namesAttachment(b)).OrderBy(Function(b) b.pos).LastOrDefault()
             Dim completed As String = If(ownReferences.Contains(before) AndAlso UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)"), IndexParser.updateIndexDescWithsLast(before.refer_index, r.contents), "")
             If completed.Length > 0 Then
                 r.contents = r.refer_index
@@ -76,7 +81,7 @@ Partial Public Class uSubModifiedDocCheck
             data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
-            data.stPos = lostBlanks(text, parts, reference.list, reference.para) + paragraphOffset(parts, reference)
+            data.stPos = paragraphPlace(text, parts, reference.list, reference.para, paragraphOffset(parts, reference))
             data.length = citedText(parts, reference).Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
@@ -114,6 +119,33 @@ Partial Public Class uSubModifiedDocCheck
         If text Is Nothing Then Return 0
         Dim kept As String = String.Concat(parts.Where(Function(p) p.m_pos_list = list AndAlso p.m_pos_para = para).Select(Function(p) p.m_ctxt_cont))
         Return Math.Max(0, UtilString.getBlank(text.UtilHwp.GetParaText(list, para), True).Length - UtilString.getBlank(kept, True).Length)
+    End Function
+
+    ''' <summary>
+    ''' Where an offset in the joined text of a paragraph's parts stands in the paragraph as the view holds it: the parse
+    ''' keeps neither the blanks that lead an indented 항 or 호 nor the one between the number of an article with neither
+    ''' heading nor 항 and its text ("제5조 제4조…"), so each blank of the paragraph before that place that the joined
+    ''' text lacks is counted.
+    ''' </summary>
+    Private Shared Function paragraphPlace(ByVal text As LEHwpEdit, ByVal parts As List(Of LawPart), ByVal list As Integer, ByVal para As Integer, ByVal offset As Integer) As Integer
+        If text Is Nothing OrElse offset < 0 Then Return lostBlanks(text, parts, list, para) + offset
+        Dim kept As String = String.Concat(parts.Where(Function(p) p.m_pos_list = list AndAlso p.m_pos_para = para).Select(Function(p) p.m_ctxt_cont))
+        Dim paragraph As String = text.UtilHwp.GetParaText(list, para)
+        Dim place As Integer = 0
+        For k As Integer = 0 To offset
+            While place < paragraph.Length AndAlso Char.IsWhiteSpace(paragraph(place)) AndAlso k < kept.Length AndAlso Not Char.IsWhiteSpace(kept(k))
+                place += 1
+            End While
+            If k < offset Then place += 1
+        Next
+        Return place
+    End Function
+
+    ''' <summary>Whether a reference cites a 별표 or 서식 ("별표 3", "별지 제1호서식").</summary>
+    Private Shared Function namesAttachment(ByVal reference As IndexReferData) As Boolean
+        Dim items As New List(Of String), types As New List(Of LawPartType)
+        IndexParser.PARSE_ITEM_FROM_ROW(reference.refer_index, items, types)
+        Return types.Contains(LawPartType.NAME_AT) OrElse types.Contains(LawPartType.NAME_FM)
     End Function
 
     ''' <summary>

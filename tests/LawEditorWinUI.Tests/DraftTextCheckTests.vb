@@ -185,17 +185,18 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
-    ''' 조문 검사's 인용조문 reads "같은 조 제N항" after a citation of this law's article as a 항 of that article: the one it
-    ''' holds is no error, the one it doesn't is, on the citation as written.
+    ''' 조문 검사's 인용조문 reads "같은 조 제N항" after a citation of this law's article, also with a 별표 cited between, as a
+    ''' 항 of that article: the one it holds is no error, the one it doesn't is, on the citation as written.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckReadsTheSameArticleAsTheArticleCitedBefore()
         Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "제4조(절차) 제3조제1항 및 같은 조 제2항에 따른 계획과 같은 조 제5항을 정한다."
+            Dim text As String = "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "제4조(절차) 제3조제1항 및 같은 조 제2항에 따른 계획과 같은 조 제5항을 정한다." & vbCrLf &
+                "제5조(시설) 제3조제1항에 따른 시설은 별표 3에 따르고 같은 조 제2항의 기준과 같은 조 제7항에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
 
-            Assert.Equal({"제4조 제3조제5항이 존재하지 않습니다. 34 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+            Assert.Equal({"제4조 제3조제5항이 존재하지 않습니다. 34 8", "제5조 별표 3이 존재하지 않습니다. 23 4", "제5조 제3조제7항이 존재하지 않습니다. 47 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
@@ -209,6 +210,30 @@ Public Class DraftTextCheckTests
 
             Assert.Equal({"제4조제2항 제3조제5항이 존재하지 않습니다. 26 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 places each citation of an article with neither heading nor 항 on the citation as written, past
+    ''' the blank after the article's number: in the body, and in a 부칙 under a bare "부칙", where it is listed once.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTheCitationsOfAnArticleWithNeitherHeadingNorParagraph()
+        Dim text As String = "제4조(보고) ① 보고는 시가 한다." & vbCrLf & "  ② 보고는 다음과 같다." & vbCrLf & "    1. 월보" & vbCrLf & "    2. 연보" & vbCrLf & "제5조 제4조제2항제1호 및 같은 항 제2호의 보고는 같은 조 제9항에 따른다."
+        For Each addendumText As String In {Nothing, "부칙" & vbCrLf & "제1조(시행일) 이 법은 공포한 날부터 시행한다." & vbCrLf & "제2조 이 법 시행 당시 제4조제2항에 따른 보고는 같은 조 제9항에 따른다."}
+            Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+                Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+                ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+                ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+                If addendumText IsNot Nothing Then
+                    Addendum(host, addendumText)
+                    ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
+                    ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+                End If
+
+                Assert.Equal(If(addendumText Is Nothing, {"제5조 제4조제2항제1호 4 9", "제5조 같은 항 제2호 16 8", "제5조 제4조제9항이 존재하지 않습니다. 30 8"}, {"제2조 제4조제2항 14 6", "제2조 제4조제9항이 존재하지 않습니다. 29 8"}),
+                             Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+            End Using
+        Next
     End Sub
 
     ''' <summary>
