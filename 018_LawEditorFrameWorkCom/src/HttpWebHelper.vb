@@ -374,6 +374,7 @@ Public Class HttpWebHelper
         [ApiEdit] = EditorServer
         [ApiServer] = EditorServer
         [Arms] = EditorServer
+        [AWS] = EditorServer
         [BIZ] = EditorServer
         [CORP] = EditorServer
         [ctl9_law] = EditorServer
@@ -430,7 +431,6 @@ Public Class HttpWebHelper
         [국가인증] = EditorServer
         [기본서버] = EditorServer
         [법제처] = EditorServer
-        [AWS] = MakingServer
         [GwanboK] = MakingServer
         [Home] = MakingServer
         [JSP_SERVER] = MakingServer

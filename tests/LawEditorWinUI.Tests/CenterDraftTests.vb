@@ -79,10 +79,30 @@ Public Class CenterDraftTests
     Public Sub ALawDraftOpenedFromThePCIsSavedIntoTheCenterDraftChosen()
         ReopenFromThePC()
         Using choice As frmLawServerPlanList = SaveToTheCenter()
-            Assert.Equal({"9900000000001"}, Offered(choice))
+            Assert.Equal({"9900000000001", "9900000000003"}, Offered(choice))
             ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick()
         End Using
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000001"), "lawinfo.xml", SearchOption.AllDirectories))
+    End Sub
+
+    ''' <summary>
+    ''' The same, the center's draft chosen being under review (심사안, its stage checked on the editor server): the save is
+    ''' refused with the stage's message, and nothing is uploaded into it.
+    ''' </summary>
+    <Fact>
+    Public Sub ALawDraftIsNotSavedIntoACenterDraftUnderReview()
+        ReopenFromThePC()
+        Dim shown As New List(Of String)
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            CType(ReviewPanelTests.Find(Of Control)(choice, "gd_lawServerList"), Object).MainView.FocusedRowHandle = 1
+            AttachedTableTests.Answering(Sub() ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick(),
+                                         Function(f)
+                                             shown.Add(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+                                             Return AttachedTableTests.Press(f, "OK")
+                                         End Function)
+        End Using
+        Assert.Equal({"작업하신 도서관이용자보호법는 서버에 저장할 수 없는 추진단계입니다."}, shown)
+        Assert.False(Directory.Exists(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000003")))
     End Sub
 
     ''' <summary>An administrative rule's draft from the center, saved to the PC and opened from the .law3: 저장하기(센터) offers the center's drafts of its rule.</summary>
