@@ -261,8 +261,7 @@ Public Enum LawType
 	[DEDIGATION]
 	[DecreeOfDet]
 	[DecreeOfStd]
-	[DecreeOfSupple]
-	[DecreeOfUse]
+	[DecreeOfUse] = DecreeOfStd + 2
 	[DecreeRegulation]
 	[Decree_From_Governor]
 	[Donghyang]
@@ -343,6 +342,9 @@ Public Enum LawType
 	[DAE_TONG_RYUNG] = PD
 	[Presidential_Decree] = PD
 	[DECREE] = PD
+	' 관보게재문 (021 PGDocumentUtil.GetPgDocPath): a 령 of the 법령 group (its l.1252 reads it as 령) whose gazette
+	' goes through 국무회의 as a 헌법's does
+	[DecreeOfSupple] = PD
 	[CHONG_LI_RYUNG] = OPM
 	[Ministerial] = OM
 	[OrderDepartment] = OM

@@ -92,11 +92,11 @@ Public Class AdminRuleNoticeTests
     End Sub
 
     ''' <summary>시행 → 대통령령 titled with "장 관" (a line that holds 장관 only without its blanks): its 입법예고문 holds its
-    ''' 개정문 and its 관보게재문 its 국무위원 block, with no error (issue 117, item 2).</summary>
+    ''' 개정문 and its 관보게재문 its title, 개정문 and 부칙 (the 법령 group's 령 template), with no error (issue 117, item 2).</summary>
     <Fact>
     Public Sub APresidentialDecreeTitledWithABlankInJangGwanGetsItsNotices()
         Const Title As String = "해변 야영장 관리법"
         Assert.Matches("령안\s+" & Title & " 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), Notice(1, "대통령령", False, Title))
-        Assert.Contains("국 무 위 원", Notice(1, "대통령령", True, Title))
+        Assert.Matches("제\s*호\s+" & Title & " 일부개정령\s+" & Title & " 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence) & "\s+부\s*칙", Notice(1, "대통령령", True, Title))
     End Sub
 End Class
