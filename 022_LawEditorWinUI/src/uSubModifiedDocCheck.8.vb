@@ -53,6 +53,9 @@ Partial Public Class uSubModifiedDocCheck
         Dim checker As New ReferenceContentsChecker(workspaceDataList.LawViewMainLawDataList, viewType)
         Dim references As New List(Of IndexReferData)
         checker.getReferContentsList(references, revCoreData.m_doc_name, If(read, parts), workspaceDataList.LawViewMainLawDataList, True, fromRate, toRate)
+        ' A 부칙 of one sentence under its heading has no index (016 IndexParser.getFullIndexDesc gives ""), which the checker
+        ' can't take off the front of a citation (String.Replace of "" throws): it is named by its heading, "부칙".
+        If viewType = LawViewType.부칙 Then references.Where(Function(r) r.request_index = "").ToList().ForEach(Sub(r) r.request_index = "부칙")
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
         ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its text.
         ownReferences.ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)"))

@@ -35,4 +35,23 @@ Public Class AddendumCheckTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 조문 검사's 인용조문 of a 부칙 of one sentence under a bare "부칙" heading ends and lists each citation once, named
+    ''' by the heading and selecting the citation as written.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfAnAddendumOfOneSentenceListsItsCitations()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제4조(보고) ① 보고는 시가 한다." & vbCrLf & "② 보고는 매월 한다." & vbCrLf & "제8조(점검) 점검은 매년 한다."
+            Dim workspace As uWorkspaceMainTab = DraftTextCheckTests.Draft(host, panel, text, text)
+            DraftTextCheckTests.Addendum(host, "부칙" & vbCrLf & "이 법은 공포 후 6개월이 경과한 날부터 시행한다. 다만, 제4조제2항 및 제8조는 공포한 날부터 시행한다.")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"부칙 제4조제2항 33 6", "부칙 제8조 42 3"}, DraftTextCheckTests.Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
 End Class

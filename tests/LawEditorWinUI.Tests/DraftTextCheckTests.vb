@@ -255,7 +255,7 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>The main window's editor area with the 현행 and the 개정 pane of 시험법 (or another law), and the check panel on it (조문번호 off).</summary>
-    Private Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
+    Friend Shared Function Draft(ByVal host As ReviewPanelTests.HostMain, ByVal panel As uSubModifiedDocCheck, ByVal current As String, ByVal draftText As String, Optional ByVal name As String = "시험법") As uWorkspaceMainTab
         host.workspaceDataList = New LawViewMainList()
         host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(name, name, True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
         Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
@@ -269,7 +269,7 @@ Public Class DraftTextCheckTests
     End Function
 
     ''' <summary>The draft's 부칙 (the 부칙 tab's text) of the given text.</summary>
-    Private Shared Sub Addendum(ByVal host As ReviewPanelTests.HostMain, ByVal text As String)
+    Friend Shared Sub Addendum(ByVal host As ReviewPanelTests.HostMain, ByVal text As String)
         Using edit As New LEHwpEdit
             Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
             law.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
@@ -279,7 +279,7 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>The check as 검사 runs it (the panes saved, the list of attachments taken, then the work): the rows of one of its lists.</summary>
-    Private Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)
+    Friend Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)
         workspace.SetEditorDataAllSave()
         GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, New List(Of LawViewMainLawDataSub))
         panel.process()
