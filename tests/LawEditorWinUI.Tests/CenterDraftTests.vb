@@ -51,6 +51,8 @@ Public Class CenterDraftTests
     ''' <summary>저장 to the PC (a .law3 named in the save dialog, which drops the draft's server link), then the file opened.</summary>
     Private Sub ReopenFromThePC()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3")
+        ' Mono's save dialog opens on the desktop folder and stops on a message box where that folder does not exist.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         AttachedTableTests.Answering(Sub() main.mainBackWorker.saveLawFile(True),
                                      Function(form)
                                          If form.Text <> "법령안 저장" Then Return False
