@@ -243,9 +243,7 @@ Public Class ATDiffProcess
             renewIndexSymbol(Me.m_ori_law_list)
             renewIndexSymbol(Me.m_rev_law_list)
 
-            For Each root As LawPart In Me.m_ori_law_list.Concat(Me.m_rev_law_list).Where(Function(law) law.m_child_list IsNot Nothing)
-                linkSiblings(root.m_child_list, False)
-            Next
+            linkParts(False)
 
         Catch ex1 As System.Threading.ThreadAbortException
         Catch ex As System.Threading.ThreadInterruptedException
@@ -554,18 +552,26 @@ Public Class ATDiffProcess
     ''' <summary>
     ''' Links each part under a table or a cell of the final tree to the one before it (m_prev_lawi, m_next_lawi), as
     ''' renewBlankCelllRelation links a cell it moves under another: the connector pairs a part left unpaired by place, after
-    ''' its paired neighbour (a changed cell of a row with the 현행 cell beside that row's title). The lines of a text 별표 stay
-    ''' unlinked, as the first commit leaves them: connectToSameLocate refuses a pair of different numbers in the body view
-    ''' only, so a new 호 linked by place would take a deleted one.
+    ''' its paired neighbour (a changed cell of a row with the 현행 cell beside that row's title). The lines of a text 별표 (호,
+    ''' 목) are linked (lines) only once the connectors have paired the parts, before findCreation and findDeletion
+    ''' (RevisionAnalyzer.CommonProcess): connectToSameLocate refuses a pair of different numbers in the body view only, so a
+    ''' new 호 linked by place would take a deleted one; DiffUtils.insert puts a new or deleted line after the partner of the
+    ''' line before it, as in the body, where an unlinked one goes first.
     ''' </summary>
-    Private Sub linkSiblings(ByVal pLawList As List(Of LawPart), ByVal inTable As Boolean)
+    Public Sub linkParts(ByVal lines As Boolean)
+        For Each root As LawPart In Me.m_ori_law_list.Concat(Me.m_rev_law_list).Where(Function(law) law.m_child_list IsNot Nothing)
+            linkSiblings(root.m_child_list, False, lines)
+        Next
+    End Sub
+
+    Private Sub linkSiblings(ByVal pLawList As List(Of LawPart), ByVal inTable As Boolean, ByVal lines As Boolean)
         For i As Integer = 0 To pLawList.Count - 1
-            If inTable AndAlso i > 0 Then
+            If inTable <> lines AndAlso i > 0 Then
                 pLawList(i - 1).m_next_lawi = pLawList(i)
                 pLawList(i).m_prev_lawi = pLawList(i - 1)
             End If
             If pLawList(i).m_child_list IsNot Nothing Then
-                linkSiblings(pLawList(i).m_child_list, pLawList(i).m_ctxt_type = LawCommonCd.ContextType.TableCode OrElse pLawList(i).m_ctxt_type = LawCommonCd.ContextType.CellCode)
+                linkSiblings(pLawList(i).m_child_list, pLawList(i).m_ctxt_type = LawCommonCd.ContextType.TableCode OrElse pLawList(i).m_ctxt_type = LawCommonCd.ContextType.CellCode, lines)
             End If
         Next
     End Sub

@@ -646,6 +646,7 @@ Public Class RevisionAnalyzer
 				If Not innn_revd.m_is_doc_diff Then m_diff_sndn.addPJJGMove(m_revv_law_list)
 
 				' 조출에서 찾아서 신설 혹은 폐지 여부 설정.
+				If TypeOf m_revv_anly Is ATDiffProcess Then DirectCast(m_revv_anly, ATDiffProcess).linkParts(True)
 				cnnt_ctrl.findCreation(m_curr_law_list, m_revv_law_list)
 				cnnt_ctrl.findDeletion(innn_revd, m_curr_law_list, m_revv_law_list)
 

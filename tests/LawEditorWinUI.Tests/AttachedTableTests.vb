@@ -6,6 +6,8 @@ Imports LawEditor.Biz.Structure.View
 ''' </summary>
 Public Class AttachedTableTests
 
+    Private Const PoolRules As String = "[별표 1]" & vbCrLf & "이용자 준수사항(제5조 관련)" & vbCrLf & "1. 수영모를 착용할 것" & vbCrLf & "2. 샤워 후 입수할 것" & vbCrLf &
+                                        "3. 음식물을 반입하지 말 것" & vbCrLf & "4. 다이빙을 하지 말 것"
     Private Const Table1 As String = "[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원" & vbCrLf & "2. 변경 수수료: 500원"
 
     ''' <summary>Runs the action while a timer hands each modal window that comes up to the first answer that takes it.</summary>
@@ -635,8 +637,7 @@ Public Class AttachedTableTests
     <Fact>
     Public Sub ADeletedItemBesideANewItemGivesTheirTwoSentences()
         Using main As New ReviewPanelTests.HostMain()
-            OpenDraftOnTheTableView(main, "[별표 1]" & vbCrLf & "이용자 준수사항(제5조 관련)" & vbCrLf & "1. 수영모를 착용할 것" & vbCrLf & "2. 샤워 후 입수할 것" & vbCrLf &
-                                    "3. 음식물을 반입하지 말 것" & vbCrLf & "4. 다이빙을 하지 말 것")
+            OpenDraftOnTheTableView(main, PoolRules)
             Tick(main)
             Dim amended As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = Pane(main, LawWorkDetType.ModifiedJoMun)
             amended.findText2("3. 음식물을 반입하지 말 것")
@@ -648,6 +649,27 @@ Public Class AttachedTableTests
             Assert.Single(Regex.Matches(amendment, "별표 1 제3호를 삭제한다\."))
             Assert.Single(Regex.Matches(amendment, "별표 1에 제5호를 다음과 같이 신설한다\."))
             Assert.DoesNotContain("종전의", amendment)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 실행 after 제2호 of a text 별표 is deleted, 제3호 changed and a 제5호 added: their sentences stand in the order of the 호,
+    ''' as the body's do, the new 호's last (issue 128).
+    ''' </summary>
+    <Fact>
+    Public Sub TheSentencesOfDeletedChangedAndNewItemsStandInTheOrderOfTheItems()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, PoolRules)
+            Tick(main)
+            Dim amended As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = Pane(main, LawWorkDetType.ModifiedJoMun)
+            amended.findText2("2. 샤워 후 입수할 것")
+            amended.DeleteCrLf(True)
+            amended.ReplaceString("음식물을", "주류를")
+            amended.ReplaceString("4. 다이빙을 하지 말 것", "4. 다이빙을 하지 말 것" & vbCrLf & "5. 안전요원의 지시에 따를 것")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Matches("^\s*별표 1 제2호를 삭제한다\.\s+별표 1 제3호 중 \S음식물을\S을 \S주류를\S로 한다\.\s+별표 1에 제5호를 다음과 같이 신설한다\.",
+                           Pane(main, LawWorkDetType.RevisionCommand).GetText(False))
         End Using
     End Sub
 
