@@ -464,9 +464,11 @@ Partial Public Class CompareDescriptor
 
 				' Remaining tails that are not deleted themselves are re-added in the order
 				' appendix, suffix, proviso, decs. This differs from the suffix, proviso, decs
-				' order in setTailTextCompare.
+				' order in setTailTextCompare. The 본문의 후단 (apnd) is read as the 후단 of a part
+				' without a 단서 (016 LawPart.hasPartText), so a deleted 후단 is not re-added by it.
 				If currLaw.hasPartText(LawRevPartArea.hang_sub_apnd_text) And _
-					Not hasDiffType(currLaw, LawRevPartType.Deletion, LawRevPartArea.hang_sub_apnd_text, Nothing) Then
+					Not hasDiffType(currLaw, LawRevPartType.Deletion, LawRevPartArea.hang_sub_apnd_text, Nothing) And _
+					Not hasDiffType(currLaw, LawRevPartType.Deletion, LawRevPartArea.hang_sub_suffix_text, Nothing) Then
 					revCont &= setMark(currLaw.getTailText(LawRevPartArea.hang_sub_apnd_text), RevMartType.Added, True, True)
 				End If
 

@@ -2336,8 +2336,10 @@ Public Enum LawRevPartArea
     ' 단서/후단 shows in that head, so that no second row is made of it: the whole part, where the amended part has no 단서/후단 left.
     [hang_apnd_tile_text] = ALL
     [hang_name] = frhd_ntnc + 2
-    [hang_sub_apnd_text]
-    [hang_subl_text]
+    ' 015 CompareDescriptor (getCompareContents, setDeletion): beside the 단서 (hang_sub_prov_text), the 후단 (hang_sub_suffix_text)
+    ' and the 단서의 후단 (hang_sub_decs_text), the piece of a split part that setDeletion re-adds first: the 본문의 후단 before a 단서.
+    [hang_sub_apnd_text] = MAIN_REAR
+    [hang_subl_text] = hang_name + 2
     [hdln]
     [hdyn]
     [hdyn_frhd_body]

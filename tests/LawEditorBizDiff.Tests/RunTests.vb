@@ -477,4 +477,16 @@ Public Class RunTests
             {"해변법", "제4조(보고) 관리자는 매주 보고한다."})))
     End Sub
 
+    <Fact>
+    Public Sub ALatterSentenceOfTheMainTextDeletedBeforeAProvisoHasItsRowWithTheDeletionMarked()
+        Dim core As RevCoreData = Compare(
+            {"산악법", "제9조(야간 구조) ① 대원은 야간에 구조한다. 이 경우 조명을 켠다. 다만, 기상이 나쁘면 중지한다.", "② 대장은 보고한다."},
+            {"산악법", "제9조(야간 구조) ① 대원은 야간에 구조한다. 다만, 기상이 나쁘면 중지한다.", "② 대장은 보고한다."})
+        Assert.Equal({"제9조제1항 본문의 후단을 삭제한다."}, Sentences(core))
+        Dim row As String = Rows(core).Single()
+        Assert.StartsWith("제9조(야간 구조) ① 대원은 야간에 구조한다. " & Under("이 경우 조명을 켠다.") & " 다만, 기상이 나쁘면 중지한다. | 제9조(야간 구조) ① " &
+                          Dash("대원은 야간에 구조한다.") & " " & Under("<후단 삭제>"), row)
+        Assert.EndsWith(Dash("다만, 기상이 나쁘면 중지한다."), row)
+    End Sub
+
 End Class
