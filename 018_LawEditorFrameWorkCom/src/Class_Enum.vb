@@ -174,8 +174,7 @@ Public Enum LawTopType
 	[LawsInfo]
 	[MAIN]
 	[MinistryOrg]
-	[OGWANBO]
-	[Org_Rule]
+	[Org_Rule] = MinistryOrg + 2
 	[Rules]
 	[SCHOOLRULE]
 	[STDREG]
@@ -216,6 +215,8 @@ Public Enum LawTopType
 	[RULE] = AL
 	[None] = Law
 	[ORDINANCE_1] = AL
+	' 소관부처 of a 일괄처리 row (022 uDeptList): the central ministries, which 022 frmMain.updateCentralOrgList fetches for 법령
+	[OGWANBO] = Law
 End Enum
 
 Public Enum LawType
@@ -307,8 +308,7 @@ Public Enum LawType
 	[RevisionPubNotiCOMP]
 	[RuleOfAdd]
 	[RuleOfFormer]
-	[SECTOR]
-	[SINGLE_LAW]
+	[SINGLE_LAW] = RuleOfFormer + 2
 	[Siheng]
 	' 관보게재문 (021 PGDocumentUtil.GetPgDocPath, 행정규칙 group): the rule of the 행정 group's 행정규칙 (Treaty), whose gazette
 	' reads "행정규칙" as 규칙 (018 UtilContents.ConvertStrToLawType)
@@ -348,6 +348,9 @@ Public Enum LawType
 	[CHONG_LI_RYUNG] = OPM
 	[Ministerial] = OM
 	[OrderDepartment] = OM
+	' 관보게재문 of 일괄처리 (022 frmPG.GetPgDocPath): the 부령 beside DECREE on PG_COM_001, as 021 PGDocumentUtil.GetPgDocPath
+	' puts the 부령 (its l.706) beside the 법률
+	[SECTOR] = OM
 	[대법원규칙] = CIR
 	[감사원규칙] = CIR
 	[훈령] = DT

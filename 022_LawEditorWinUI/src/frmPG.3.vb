@@ -233,10 +233,10 @@ Partial Public Class frmPG
                 '그냥 지나간다.
             ElseIf UtilString.removeBlank(oLine).IndexOf("소관") >= 0 Then
                 '기획재정부장관,
-                oDept = oLine.Substring(0, oLine.IndexOf("소관")).Replace("(", "").Replace(")", "").Trim
+                oDept = oLine.Substring(0, System.Text.RegularExpressions.Regex.Match(oLine, "소\s*관").Index).Replace("(", "").Replace(")", "").Trim
             ElseIf UtilString.removeBlank(oLine).IndexOf("장관") >= 0 Then
                 '기획재정부장관,
-                oDept = oLine.Substring(0, oLine.IndexOf("장관")).Replace("(", "").Replace(")", "").Trim
+                oDept = oLine.Substring(0, System.Text.RegularExpressions.Regex.Match(oLine, "장\s*관").Index).Replace("(", "").Replace(")", "").Trim
             End If
             ' For "A 및 B" or "A 겸 B" only the part after the joiner is kept. The +3 skips the
             ' space, the joiner and the following space, so "행정안전부 및 기획재정부" becomes "기획재정부".

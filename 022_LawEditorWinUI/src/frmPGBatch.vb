@@ -110,9 +110,9 @@ Public Class frmPGBatch
             If (UtilString.removeBlank(strTitle).IndexOf("국무총리") >= 0) Then
 
             ElseIf (UtilString.removeBlank(strTitle).IndexOf("소관") >= 0) Then
-                resVluae = strTitle.Substring(0, strTitle.IndexOf("소관")).Replace("(", "").Replace(")", "").Trim
+                resVluae = strTitle.Substring(0, Regex.Match(strTitle, "소\s*관").Index).Replace("(", "").Replace(")", "").Trim
             ElseIf (UtilString.removeBlank(strTitle).IndexOf("장관") >= 0) Then
-                resVluae = strTitle.Substring(0, strTitle.IndexOf("장관")).Replace("(", "").Replace(")", "").Trim
+                resVluae = strTitle.Substring(0, Regex.Match(strTitle, "장\s*관").Index).Replace("(", "").Replace(")", "").Trim
             End If
 
             ' For a joint title only the part after the separator is kept: "A 및 B" gives "B". The

@@ -240,6 +240,61 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>The plan of 법령안작성 with its number typed in and its words changed (pairs of a text and its new text), as a file.</summary>
+    Private Function PlanFile(ByVal folder As String, ByVal ParamArray changes As String()) As String
+        MakePlan()
+        Dim file As String = Path.Combine(folder, Guid.NewGuid().ToString("N") & ".hwp")
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, False)
+            For i As Integer = 0 To changes.Length - 1 Step 2
+                page.UtilHwp.replaceAllText(changes(i), changes(i + 1), True)
+            Next
+            page.UtilHwp.SaveAs(file)
+        End Using
+        Return file
+    End Function
+
+    ''' <summary>법령안 추가 of 일괄처리 adds a plan titled with "장 관" (a line that holds 장관 only without its blanks) as a row (issue 127, item 1).</summary>
+    <Fact>
+    Public Sub TheBatchAddsAPlanTitledWithABlankInJangGwan()
+        Dim file As String = PlanFile(Path.GetTempPath(), "도서관이용자보호법", "전통시장 관리법", "법률 제   호", "법률 제21901호")
+        Using batch As New frmPGBatch(main)
+            AttachedTableTests.Answering(Sub() GetType(frmPGBatch).GetMethod("SearchBatchFileList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {New String() {file}}),
+                                         Function(form) AttachedTableTests.Press(form, "OK"))
+            Dim rows As Dictionary(Of String, IGwanbo) = GetType(frmPGBatch).GetField("ObjList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(batch)
+            Assert.Equal("전통시장 관리법 일부개정법률안", rows("21901").LS_Nm)
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
+    ''' <summary>A row's 소관부처 (uDeptList), clicked before any gazette was made, lists the central ministries (issue 127, item 2).</summary>
+    <Fact>
+    Public Sub ARowsMinistryListHoldsTheMinistriesOnItsFirstClick()
+        Using list As New uDeptList(New GwanboInfo With {.ANC_NO = "21901", .LS_Nm = "전통시장 관리법 일부개정법률", .ANC_YD = New Date(2030, 12, 15)}, main)
+            Dim names = list.Controls.Find("plnOrgList", True).Single().Controls.Cast(Of Control).Select(Function(item) item.Text)
+            Assert.Equal({"문화체육관광부", "행정안전부"}, names.OrderBy(Function(name) name))
+        End Using
+    End Sub
+
+    ''' <summary>일괄처리 of a 부령 plan writes its gazette: its number, title, 개정문 and 부칙 (issue 127, item 3).</summary>
+    <Fact>
+    Public Sub TheBatchGazetteOfAMinistryOrdinanceHoldsItsAmendment()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim row As New GwanboInfo With {.ANC_NO = "601", .LS_Nm = "도서관이용자보호법 시행규칙 일부개정령", .ANC_YD = New Date(2030, 12, 15), .CPT_OFI_ORG_NM = "문화체육관광부",
+            .LocatedLoadLawFilePath = PlanFile(folder, "도서관이용자보호법 일부", "도서관이용자보호법 시행규칙 일부", "일부개정법률", "일부개정령", "법률 제   호", "문화체육관광부령 제601호")}
+        Using batch As New frmPGBatch(main) With {.DefaultFolder = folder & Path.DirectorySeparatorChar}
+            GetType(frmPGBatch).GetMethod("MakingPlanDocument", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {row})
+        End Using
+        Using page As New LEHwpEdit
+            page.UtilHwp.Open(Directory.GetFiles(folder, "601_*.hwp").Single(), UtilHwpCtrl.OpenModeType.Normal, False)
+            Dim text As String = page.UtilHwp.GetText(False)
+            Assert.Matches("문화체육관광부령\s*제601호\s+도서관이용자보호법 시행규칙 일부개정령\s+도서관이용자보호법 시행규칙 일부를 다음과 같이 개정한다\.", text)
+            Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙", text)
+        End Using
+        Directory.Delete(folder, True)
+    End Sub
+
     ''' <summary>The entries of the plan's document list (MainViewWorker.LawContentButtons): the text of each, and the paragraph it goes to.</summary>
     Private Function DocumentList() As List(Of DevExpress.XtraEditors.SimpleButton)
         Return main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(entry) CType(entry.Controls(0), DevExpress.XtraEditors.SimpleButton)).ToList()
