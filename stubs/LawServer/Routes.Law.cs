@@ -75,10 +75,12 @@ namespace LawServer
             editor["law/getLsiAllAncList"] = r => T(Versions(r["LS_ID"]).Select(l => Row("ANC_NO", l["ANC_NO"])));
             editor["law/getPlanARAncNoList"] = editor["law/getLsiAllAncList"];
             editor["law/findLawTypeInLsid"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LAW_TYPE", l["KIND"])));
+            // FILE_PATH_BEFORE is the earlier file's path for test data, LE_SEVER_PATH (the file on the server) for the rest (022 uKlawSearchEdit.AtAndFmAdd).
             editor["law/selectLawByl"] = r => T(data.Attachments.Rows.Where(a => a["LSI_SEQ"] == Or(r["LSI_SEQ"], data.InForce(r["LS_ID"])?["LSI_SEQ"])).Select(a => new Dictionary<string, string>
             {
                 ["BYL_NO"] = BylNo(a["BYL_NO"]), ["BYL_CLS_NM"] = a["BYL_CLS_NM"], ["BYL_NM"] = a["BYL_NM"], ["BYL_TABLE_YN"] = a["BYL_TABLE_YN"],
-                ["FILE_PATH"] = "original/byl/" + a["FILE_NAME"], ["FILE_PATH_BEFORE"] = "original/byl/" + a["FILE_NAME"], ["ORI_DOC_YN"] = "Y"
+                ["FILE_PATH"] = "original/byl/" + a["FILE_NAME"], ["FILE_PATH_BEFORE"] = "original/byl/" + a["FILE_NAME"],
+                ["LE_SEVER_PATH"] = "original/byl/" + a["FILE_NAME"], ["ORI_DOC_YN"] = "Y"
             }));
             editor["law/selectLawLinkType"] = r => T(data.Current().Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"]))
                 .Select(l => new Dictionary<string, string> { ["LAW_LINK_TYPE"] = Data.LinkType(l), ["LS_NM"] = l["LS_NM"] }));

@@ -106,6 +106,22 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' 법령안 작성 from the law search lists the law's 별표 and 서식 as the server gives them (AtAndFmAdd, which takes
+    ''' the file's path on the server, LE_SEVER_PATH), each to be fetched when opened.
+    ''' </summary>
+    <Fact>
+    Public Sub TheLawSearchsDraftListsTheLawsAttachedTablesAndForms()
+        Using server As New StandInServer
+            Dim list As New LawViewMainList
+            AttachedTableTests.Answering(Sub() uKlawSearchEdit.AtAndFmAdd("001051", "105101", "20220916", list.LawViewMainLawDataList, list),
+                                         Function(f) AttachedTableTests.Press(f, "OK"))
+            Dim listed = Function(kind As LawViewType) list.LawViewMainLawDataList.LawViewLawSubUtil(kind, Nothing).GetLawDataList.Select(Function(d) d.LawTitle & " " & d.LawViewHwpData(LawWorkDetType.OriginalJoMun).LawViewHwpDataWebUrl).ToArray()
+            Assert.Equal({"지원금 기준(제4조 관련) original/byl/105101_byl_1.txt"}, listed(LawViewType.CurrentLaw_At))
+            Assert.Equal({"골목책방 지원 신청서 original/byl/105101_fm_1.txt"}, listed(LawViewType.CurrentLaw_Fm))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An attached table without a record of its own gets one made on the spot, one entry a pane
     ''' (Ctrl, Sub, Rev, All, Split): its own panes (현행, 개정문) start empty, 개정 shows the body's
     ''' applied command, and the comparison table and the plan are the body's.
