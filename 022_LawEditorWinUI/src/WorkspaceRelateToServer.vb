@@ -44,13 +44,14 @@ Public Class WorkspaceRelateToServer
             MessageHelper.openMessageBox("서버에 저장할 수 없는 법령입니다.")
             Return
         End If
-        ' A draft with no server link (one opened from the PC) is saved into one of the center's drafts of its law, chosen in frmLawServerPlanList.
+        ' A draft with no server link (one opened from the PC) is saved into one of the center's drafts of its law, chosen in frmLawServerPlanList
+        ' (which puts the chosen draft's LBIC_ID in LawLSID: that draft is offered again).
         Dim lawData As LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
         If lawData.LawCommandLine Is Nothing AndAlso Not TypeOf serverSave Is WorkspaceAnclawServerSave Then
             Dim drafts As DataTable = serverSave.getSeverSavedList()
             If drafts Is Nothing Then Return
             For Each row As DataRow In drafts.Select()
-                If CStr(row("LS_ID")) <> lawData.LawLSID Then drafts.Rows.Remove(row)
+                If CStr(row("LS_ID")) <> lawData.LawLSID AndAlso CStr(row("LBIC_ID")) <> lawData.LawLSID Then drafts.Rows.Remove(row)
             Next
             LawUtilCom.FormShow(New frmLawServerPlanList(drafts, lawData.LawName, workspaceDataList, workspaceEditorTab), mainForm)
             Return

@@ -87,6 +87,19 @@ Public Class CenterDraftTests
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000001"), "lawinfo.xml", SearchOption.AllDirectories))
     End Sub
 
+    ''' <summary>The center draft saved into (its LBIC_ID now the draft's law ID), after another round through the PC, is offered again.</summary>
+    <Fact>
+    Public Sub TheCenterDraftSavedIntoIsOfferedAgainAfterARoundThroughThePC()
+        ReopenFromThePC()
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick()
+        End Using
+        ReopenFromThePC()
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            Assert.Equal({"9900000000001"}, Offered(choice))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The same, the center's draft chosen being under review (심사안, its stage checked on the editor server): the save is
     ''' refused with the stage's message, and nothing is uploaded into it.
