@@ -331,9 +331,9 @@ Partial Public Class uKlawSearchEdit
         Dim lawRevTypeEnum As New LawRevType
         Select Case LawRevType
             Case 0
-                lawRevTypeEnum = LawEditor.FrameWork.Com.LawRevType.AllRev
-            Case 1
                 lawRevTypeEnum = LawEditor.FrameWork.Com.LawRevType.PartRev
+            Case 1
+                lawRevTypeEnum = LawEditor.FrameWork.Com.LawRevType.AllRev
             Case 2
                 lawRevTypeEnum = LawEditor.FrameWork.Com.LawRevType.CompleteRev
             Case 3

@@ -93,14 +93,13 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' The revision kinds of the law search give the draft's revision type as GetLawRevType maps
-    ''' them: AllRev, PartRev, CompleteRev, None. Its designer lists 일부개정, 전부개정, 폐지, (폐지) 제정, so
-    ''' the first two come out crossed; the search item is disabled in the type dialog's designer.
+    ''' Each revision kind of the law search (its designer lists 일부개정, 전부개정, 폐지, (폐지) 제정) gives
+    ''' the draft the revision type its label names; the search item is disabled in the type dialog's designer.
     ''' </summary>
     <Fact>
     Public Sub EachRevisionKindOfTheLawSearchGivesItsRevisionType()
         Using dialog As New frmMakingTypeSelect, search As New uKlawSearchEdit(dialog)
-            Assert.Equal(New LawRevType() {LawRevType.ALLREVISION, LawRevType.PARTREVISION, LawRevType.REPEALED, LawRevType.PARTREPEALEENACTMENT},
+            Assert.Equal(New LawRevType() {LawRevType.PARTREVISION, LawRevType.ALLREVISION, LawRevType.REPEALED, LawRevType.PARTREPEALEENACTMENT},
                          Enumerable.Range(0, 4).Select(Function(i) search.GetLawRevType(i)).ToArray())
         End Using
     End Sub
