@@ -566,14 +566,15 @@ Partial Public Class IndexParser
 
                         ' Comparison binds tighter than Not, so this reads as "current type is not
                         ' ITEM, or is BYLAW". If it holds and the parent is ITEM or BYLAW, a
-                        ' current type above SUB_BYLN_ITEM up to PART drops this match entirely.
+                        ' current type above SUB_BYLN_ITEM (목: ITEM to it join with no blank, as in
+                        ' FULL_ITEM_DESC_BY_BEF) up to PART drops this match entirely.
                         ' Nothing is added for it, and curPos moves past it.
                         If Not currentIndexType = LawPartType.JO Or _
                             currentIndexType = LawPartType.NAME_AD Then
 
                             If parentIndexType = LawPartType.JO Or _
                                 parentIndexType = LawPartType.NAME_AD Then
-                                If currentIndexType > LawPartType.HA And _
+                                If currentIndexType > LawPartType.MO And _
                                     currentIndexType <= LawPartType.SSMO Then
                                     curPos = originMinPosition
                                     Continue For
@@ -769,8 +770,8 @@ Partial Public Class IndexParser
 
 
                 If grandParentlawPartTypeList.Count > 0 AndAlso _
-                    (grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.NAME_AT _
-                        Or grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) = LawPartType.NAME_AD) Then
+                    (grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) >= LawPartType.NAME_AT _
+                        And grandParentlawPartTypeList(grandParentlawPartTypeList.Count - 1) <= LawPartType.NAME_AE) Then
 
                     Return ""
                 End If

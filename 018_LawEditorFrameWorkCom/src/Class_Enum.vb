@@ -807,7 +807,7 @@ Public Enum LawViewType
 	[ATT_CONTEXT_VIEW] = AT
 	[ATT_FORM_VIEW] = FM
 	[ATView] = AT
-	[AT_FM_ATTACH] = AT
+	[AT_FM_ATTACH] = FM	' 022 uSubModifiedDocCheck: the 서식 that join the 별표 (Attachment) in its list of attachments, parsed as documents (SetAttachedDocument)
 	[AT_FM_REVISION] = AT
 	[A_BEFER_LAW_VIEW] = AD
 	[Addenda] = AD

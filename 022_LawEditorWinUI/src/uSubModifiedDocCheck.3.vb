@@ -113,12 +113,14 @@ Partial Public Class uSubModifiedDocCheck
                     Loop
 
                     ' txt is trimmed, so offsets found in it are added to this base to point into
-                    ' the paragraph: its leading blanks, then the parts before this one on it.
-                    Dim baseInVal As Integer = lostBlanks(draft, revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw.m_pos_list, partLaw.m_pos_para) + partStart(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw) + UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
+                    ' the paragraph: its leading blanks, then the parts before this one on it
+                    ' (inParts: in the joined text of its parts, which paragraphPlace places).
+                    Dim inParts As Integer = partStart(revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw) + UtilString.getBlank(partLaw.m_ctxt_cont, True).Length
+                    Dim baseInVal As Integer = lostBlanks(draft, revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw.m_pos_list, partLaw.m_pos_para) + inParts
 
                     '1. 문장내에 2개 이상의 공백 확인
                     If txt.IndexOf("  ") > 0 And Not (partLaw.m_indx_type = LawPartType.NUMBER_MUN_LIST_OR_HANG And partLaw.m_item_mno = 1 And partLaw.m_item_sno = 0) Then
-                        addErrorToList(Me.errorList_blank, partLaw, CheckProcessType.BLANK, "문장 내에 2개 이상의 띄어쓰기가 존재합니다.", baseInVal + txt.IndexOf("  "), 2, True)
+                        addErrorToList(Me.errorList_blank, partLaw, CheckProcessType.BLANK, "문장 내에 2개 이상의 띄어쓰기가 존재합니다.", paragraphPlace(draft, revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList, partLaw.m_pos_list, partLaw.m_pos_para, inParts + txt.IndexOf("  ")), 2, True)
                     End If
 
                     If partLaw.m_ctxt_type = LawCommonCd.ContextType.CHANGED Then

@@ -54,4 +54,20 @@ Public Class AddendumCheckTests
         End Using
     End Sub
 
+    ''' <summary>조문 검사's 인용조문 of a 부칙 lists both citations of "제N조 및 제M조제K항제J호" and checks the second.</summary>
+    <Fact>
+    Public Sub ArticleCheckOfAnAddendumListsTheCitationAfterAnArticleAnd()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제4조(보고) ① 보고는 시가 한다." & vbCrLf & "② 보고는 매월 한다." & vbCrLf & "제9조(점검) 점검은 매년 한다."
+            Dim workspace As uWorkspaceMainTab = DraftTextCheckTests.Draft(host, panel, text, text)
+            DraftTextCheckTests.Addendum(host, "부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다. 다만, 제9조 및 제4조제5항제2호는 2026년 1월 1일부터 시행한다.")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectBody").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAD").Checked = True
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalBodyRef").Checked = True
+
+            Assert.Equal({"부칙 제9조 23 3", "부칙 제4조제5항제2호가 존재하지 않습니다. 29 9"}, DraftTextCheckTests.Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
 End Class

@@ -236,6 +236,35 @@ Public Class DraftTextCheckTests
         Next
     End Sub
 
+    ''' <summary>조문 검사's 띄어쓰기 selects the double blank of an article with neither heading nor 항, past the blank after its number.</summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTheDoubleBlankOfAnArticleWithNeitherHeadingNorParagraph()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제7조 이 법에 따른  기준은 시가 정한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkReferences").Checked = False
+
+            Assert.Equal({"제7조 11 2"}, Check(workspace, panel, "errorList_blank").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 finds a cited 서식 in the 서식 list: the one it holds is no error, the one it doesn't is; "같은 조 제N항"
+    ''' after it reads the article cited before it.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckFindsTheCitedFormsAndTheSameArticleAfterThem()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제2조(신고) ① 신고는 시가 받는다." & vbCrLf & "  ② 신고는 공개한다." & vbCrLf & "  ③ 변경은 별지 제2호서식으로 한다." & vbCrLf &
+                "제3조(서식) 제2조제1항에 따른 신고는 별지 제1호서식으로 신고하고 같은 조 제2항의 공개는 같은 조 제5항에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).LawDataAdd("신고서", "서식 1호", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제2조제3항 별지 제2호서식이 존재하지 않습니다.", "제3조 제2조제5항이 존재하지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
