@@ -3426,8 +3426,7 @@ Public Enum CommandDocumentType
 	[CMD_DOC_LAW]
 	[CmdFomlt]
 	[CmdMapdy]
-	[DOCUMENT_AT]
-	[FormUnit]
+	[FormUnit] = CmdMapdy + 2
 	[JONGGEON_2]
 	[JOSEON_1]
 	[Jo]
@@ -3451,6 +3450,8 @@ Public Enum CommandDocumentType
 	' 별표/서식 mapper and 연혁관리 (022 LawPGUtilComWork.9) notes in the 별표/서식.
 	[OCRContents] = AT_REV
 	[NAS] = FM_REV
+	' The 별표 command's groups (016 RevCommandParser), to whose parts 015 CommandATMapper.setCommandMapKey gives their 별표's key.
+	[DOCUMENT_AT] = AT_REV
 End Enum
 
 ''' <summary>
