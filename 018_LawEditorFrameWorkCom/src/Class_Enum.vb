@@ -560,7 +560,7 @@ Public Enum LawWorkDetType
 	[PLAIN_DATA] = ModifiedJoMun
 	[PLAN_CON] = LawContentPlan
 	[PLAN_REV] = RevisionCommand
-	[PREV_ORIGIN] = OriginalJoMun
+	[PREV_ORIGIN] = ModifiedJoMun
 	[PROPOSED] = LawContentPlan
 	[Part] = ModifiedJoMun
 	[PlainData] = ModifiedJoMun
@@ -820,7 +820,7 @@ Public Enum LawViewType
 	[AttView] = AT
 	[AttachBookForm] = FM
 	[AttachForm] = FM
-	[AttachPart] = AT
+	[AttachPart] = FM	' the 서식 list of 020 PGRevision (its initAttachList and the 서식 pass of DataEtcProcess)
 	[AttachedForm] = FM
 	[AttachedTable] = AT
 	[Attachment] = AT
@@ -3342,29 +3342,22 @@ Public Enum LawViewDataFileStateType
     ' A 별표/서식 written new or taken from a file (022 LawUtilAsterLisk): its text is at hand, as a downloaded one's (020 ForwardManager.StructCreateRevATFM).
     [Charter] = Base
     [Create] = ATFM + 2
-    [DOWNLOAD_NOT]
-    [DOWNLOAD_SUCCESS_WRONG_INDX]
-    [DateFile]
+    [DateFile] = Create + 3
     [Empty]
     [FileAdd]
     [FileDel]
     [FileDelete]
     [FileNormal]
-    [HwpConvert]
     [HwpFile] = Base
-    [Init] = HwpConvert + 2
+    [Init] = FileNormal + 3
     [LAWSELF]
-    [Match]
-    [Modify]
-    [NEW]
+    [NEW] = LAWSELF + 3
     [New_생성]
     [Newly]
     [No]
-    [NoControl]
-    [ORI]
+    [ORI] = No + 2
     [Upload]
-    [변경]
-    [비다운로드]
+    [비다운로드] = Upload + 2
     [아카이빙] = 비다운로드 + 2
     [없음]
     [원본]
@@ -3386,9 +3379,21 @@ Public Enum LawViewDataFileStateType
     [NoLoad] = NON
     [Hwp] = Base
     [XML] = Base
-    ' A 별표/서식 of the server as 업데이트 and 실행 leave it (020 ProcessManager.initAttachList): a plain one, as a fetched
-    ' one is (Normal), which 연혁관리 notes (022 LawPGUtilComWork.updateATFMRevisionHistory writes only on NORMAL).
-    [수정] = Base
+    ' 020 ProcessManager.initAttachList (업데이트, 실행) keeps a server 별표/서식 at hand (fetched: Normal) as 변경 while a command
+    ' names it, which 연혁관리 notes (022 LawPGUtilComWork.updateATFMRevisionHistory, NORMAL only) and PGRevision.DataEtcProcess
+    ' compares (Modify); every other one it leaves as 수정, a file on the server (DownLoad), which 일괄개정 (021
+    ' LawBundleRevisionUtil, Normal only) leaves alone (one never fetched keeps no text, which 결과저장 writes not) and 015
+    ' CommandATMapper/FMMapper fetch when a command names it.
+    [변경] = Base
+    [Modify] = 변경
+    [수정] = DownLoad
+    ' A center draft's 별표/서식, stored with its paths alone (022 LawUtilNewCreate): the 별표 list fetches it as a gazette's (uInnerBylList).
+    [Match] = DownLoad
+    ' A 별표/서식 on the server that a command names: 015 CommandATMapper / CommandFMMapper fetch it and leave it at hand (Normal).
+    [DOWNLOAD_SUCCESS_WRONG_INDX] = DownLoad
+    [HwpConvert] = DownLoad
+    [DOWNLOAD_NOT] = Base
+    [NoControl] = Base
 End Enum
 
 

@@ -206,7 +206,7 @@ Partial Public Class LawPGUtilComWork
                     Dim BYL_NODESC As String = UtilString.getBylNodesc(rowCtl("BYL_TABLE_YN"), rowCtl("BYL_NO"), rowCtl("BYL_CLS_NM"))
 
                     ' 별표 rows (Y) are stored under the OldLaw view and all other rows under the
-                    ' Law view.
+                    ' FM view.
                     If rowCtl("BYL_TABLE_YN") = "Y" Then
 
 
@@ -297,8 +297,8 @@ Partial Public Class LawPGUtilComWork
                                             strData = hwpEditAdd.UtilHwp.GetData
 
                                             ' No state argument is passed here, so LawDataAdd's
-                                            ' default applies to downloaded Law entries.
-                                            Dim SAVE_FL_GUBUNCD As String = .LawViewLawSubUtil(LawViewType.Law).LawDataAdd _
+                                            ' default applies to downloaded FM entries.
+                                            Dim SAVE_FL_GUBUNCD As String = .LawViewLawSubUtil(LawViewType.FM).LawDataAdd _
                                                                                 (BYL_FL_NM, BYL_NODESC, True, strData, _
                                                                                  file_path_before, file_path, , , , ProEFYD)
 
@@ -310,21 +310,21 @@ Partial Public Class LawPGUtilComWork
                                             strData = hwpEditAdd.UtilHwp.GetData
 
                                             '개정법령 추가로드
-                                            .LawViewLawSubUtil(LawViewType.Law).GetLawData(SAVE_FL_GUBUNCD) _
+                                            .LawViewLawSubUtil(LawViewType.FM).GetLawData(SAVE_FL_GUBUNCD) _
                                                         .LawViewHwpData(LawWorkDetType.연혁案).HwpData() = strData
 
                                         End Using
 
                                     Else
                                         '개정문 첨부파일 미로드시
-                                        .LawViewLawSubUtil(LawViewType.Law).LawDataAdd(BYL_FL_NM, BYL_NODESC, _
+                                        .LawViewLawSubUtil(LawViewType.FM).LawDataAdd(BYL_FL_NM, BYL_NODESC, _
                                                                                        True, "", file_path_before, _
                                                                                        file_path, LawViewDataFileStateType.noLoadDrive, , , ProEFYD)
                                     End If
 
                                 Case "N"
                                     '개정문 첨부파일 미로드시
-                                    .LawViewLawSubUtil(LawViewType.Law).LawDataAdd(BYL_FL_NM, BYL_NODESC, _
+                                    .LawViewLawSubUtil(LawViewType.FM).LawDataAdd(BYL_FL_NM, BYL_NODESC, _
                                                                                     True, "", file_path_before, _
                                                                                     file_path, LawViewDataFileStateType.nodata, , , ProEFYD)
                             End Select

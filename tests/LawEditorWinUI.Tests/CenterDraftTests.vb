@@ -121,6 +121,22 @@ Public Class CenterDraftTests
         End Using
     End Sub
 
+    ''' <summary>A center draft of 마을텃밭운영법 (its [별표 1] on the server) opened by its link: a double-click on its row in the 별표 list opens the 별표 with its text (issue 124, item 3).</summary>
+    <Fact>
+    Public Sub ALinkedDraftsTableOpensWithItsText()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        Dim list As uInnerBylList = main.workspaceEditorTab.LawEditorMain.UMainDocList
+        Dim grid As DataGridView = list.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
+        grid.CurrentCell = grid.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
+        GetType(uInnerBylList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
+        GetType(uInnerBylList).GetMethod("GridView2_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {grid, EventArgs.Empty})
+
+        Dim table = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
+        Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    End Sub
+
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
     <Fact>
     Public Sub TheWatcherEndsWhenStoppedAfterAChangeOfDraft()

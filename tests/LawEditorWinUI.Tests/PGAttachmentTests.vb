@@ -7,15 +7,17 @@ Imports LawEditor.FrameWork.HwpControl
 ''' </summary>
 Public Class PGAttachmentTests
 
-    ''' <summary>분석 of a gazette of 마을텃밭운영법 (the stand-in's law with a [별표 1] and a 서식), the 별표 fetched by the tab's
-    ''' list, then the given run; the law's 별표 1 is returned.</summary>
-    Private Shared Function AnalyseFetchAndRun(ByVal main As ReviewPanelTests.HostMain, ByVal run As LawMenuEventType) As LawViewMainLawDataSub
+    ''' <summary>분석 of a gazette of 마을텃밭운영법 (the stand-in's law with a [별표 1] and a 서식) making the given change, the
+    ''' view's rows fetched by its list (unless not asked), then the given run; the law's row of the view is returned.</summary>
+    Private Shared Function AnalyseFetchAndRun(ByVal main As ReviewPanelTests.HostMain, ByVal run As LawMenuEventType, Optional ByVal fetch As Boolean = True,
+                                               Optional ByVal view As LawViewType = LawViewType.AT,
+                                               Optional ByVal change As String = "별표 1 제2호 중 ""2개 이상""을 ""3개 이상""으로 한다.") As LawViewMainLawDataSub
         PGResultFileTests.AnalyseAndUpdate(main, {"국회에서 의결된 마을텃밭운영법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
                                 "법률 제20490호", "마을텃밭운영법 일부개정법률", "마을텃밭운영법 일부를 다음과 같이 개정한다.",
-                                "제3조제1항 중 ""주민에게""를 ""주민과 단체에게""로 한다.", "별표 1 제2호 중 ""2개 이상""을 ""3개 이상""으로 한다.",
+                                "제3조제1항 중 ""주민에게""를 ""주민과 단체에게""로 한다.", change,
                                 "부칙", "이 법은 공포한 날부터 시행한다."}, LawMenuEventType.LawPgAnalyzer)
-        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
-        main.workspaceEditorTab.LawEditorMain.UMainDocList.reorderATFMList(LawViewType.AT)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(view)
+        If fetch Then main.workspaceEditorTab.LawEditorMain.UMainDocList.reorderATFMList(view)
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
@@ -26,7 +28,19 @@ Public Class PGAttachmentTests
             timer.Start()
             main.MenuProcess(run)
         End Using
-        Return main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
+        Return main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(view).GetLawDataList().SingleOrDefault()
+    End Function
+
+    ''' <summary>결과저장 into a new folder: the text of each file written, by its name.</summary>
+    Private Shared Function SavedFiles(ByVal main As ReviewPanelTests.HostMain) As Dictionary(Of String, String)
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(folder)
+        Try
+            Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
+            Return Directory.GetFiles(folder, "*.hwp", SearchOption.AllDirectories).ToDictionary(Function(f) Path.GetFileName(f), Function(f) UtilHwpCtrl.getHwpText(File.ReadAllText(f)))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
     End Function
 
     <Fact>
@@ -47,15 +61,33 @@ Public Class PGAttachmentTests
             Assert.Contains("2. 2개 이상의 구획을 분양받은 경우: 구획마다 연 2만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
             ' 업데이트's 연혁관리 notes the 별표's heading.
             Assert.Matches("\[별표 1\] <개정 2026\. 11\. 24\.>\s+텃밭 사용료\(제4조 관련\)[^<]+2\. 3개 이상의 구획을 분양받은 경우: 구획마다 연 2만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
-            Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-            Directory.CreateDirectory(folder)
-            Try
-                Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
-                Dim saved As String = Directory.GetFiles(folder, "별표 1.hwp", SearchOption.AllDirectories).Single()
-                Assert.Contains("3개 이상의 구획을", UtilHwpCtrl.getHwpText(File.ReadAllText(saved)))
-            Finally
-                Directory.Delete(folder, True)
-            End Try
+            Assert.Contains("3개 이상의 구획을", SavedFiles(main)("별표 1.hwp"))
+        End Using
+    End Sub
+
+    ''' <summary>A gazette that amends the 서식 (issue 123, item 1): 업데이트 changes it and 결과저장 writes it.</summary>
+    <Fact>
+    Public Sub UpdatingChangesTheFormAndSavingWritesIt()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim form As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, True, LawViewType.FM, "별지 제1호서식 중 ""신청인 성명""을 ""신청인 성명 및 연락처""로 한다.")
+
+            Assert.Contains("신청인 성명 및 연락처:", UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Assert.Contains("신청인 성명 및 연락처:", SavedFiles(main)("서식 1호.hwp"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 업데이트 of a 별표 whose row was never opened (issue 123, item 2) changes its whole text, which 결과저장 writes; the
+    ''' 서식, which the gazette does not touch, is not written.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdatingATableNotOpenedChangesItsWholeText()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, False)
+
+            Dim saved As Dictionary(Of String, String) = SavedFiles(main)
+            Assert.Matches("텃밭 사용료\(제4조 관련\)[^<]+2\. 3개 이상의 구획을", saved("별표 1.hwp"))
+            Assert.DoesNotContain("서식 1호.hwp", saved.Keys)
         End Using
     End Sub
 
