@@ -351,7 +351,7 @@ Partial Public Class PGRevision
             If law_sub.LawViewDataFileStateType = LawViewDataFileStateType.Modify Then
                 Dim od As String = law_sub.LawViewHwpData(LawWorkDetType.Official).HwpData
                 Dim nd As String = law_sub.LawViewHwpData(LawWorkDetType.Modify).HwpData
-                Dim atfmParser As New ATFMDocumentParser(AzData.revCoreData, True)
+                Dim atfmParser As New ATFMDocumentParser(task_revCoreData, True)
                 atfmParser.SetAttachedTable(od, nd, law_sub.m_law_key, law_sub.LawRevPartType, True)
             End If
         Next
@@ -365,7 +365,7 @@ Partial Public Class PGRevision
             If law_sub.LawViewDataFileStateType = LawViewDataFileStateType.Modify Then
                 Dim od As String = law_sub.LawViewHwpData(LawWorkDetType.Official).HwpData
                 Dim nd As String = law_sub.LawViewHwpData(LawWorkDetType.Modify).HwpData
-                Dim atfmParser As New ATFMDocumentParser(AzData.revCoreData, True)
+                Dim atfmParser As New ATFMDocumentParser(task_revCoreData, True)
                 atfmParser.SetAttachedDocument(od, nd, law_sub.m_law_key, law_sub.LawRevPartType, False)
             End If
         Next

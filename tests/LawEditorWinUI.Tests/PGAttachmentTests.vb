@@ -86,6 +86,17 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
+    ''' <summary>업데이트 lists no "확인하세요" row for the 별표 호 and the body 항 it changed (issue 123, item 4).</summary>
+    <Fact>
+    Public Sub UpdatingListsNoCheckRowForTheChangesItMade()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess)
+
+            Dim rows As DataTable = main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError)
+            Assert.DoesNotContain("확인하세요", String.Join(vbLf, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(4))))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 업데이트 of a 별표 whose row was never opened (issue 123, item 2) changes its whole text, which 결과저장 writes; the
     ''' 서식, which the gazette does not touch, is not written.
