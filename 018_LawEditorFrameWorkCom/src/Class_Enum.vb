@@ -2709,8 +2709,7 @@ Public Enum LawRevPartType
     [부칙]
     [카텍고리없음]
     [타법개정]
-    [타이틀삭제]
-    [합쳐짐]
+    [합쳐짐] = 타법개정 + 2
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
     [DeleteParagraph]
     ' 015 HierarchicalTreeConnector's mark on a part that stays when a line under it is added (findCreation) or taken out
@@ -2819,6 +2818,9 @@ Public Enum LawRevPartType
     ' makesCommandGroup splits into a part a word pair.
     [InnerSelect] = CHGW_REVT
     [InnerSelection] = CHGW_REVT
+    ' 020 ProcessManager.initAttachList's 별표/서식 row of the PG work, its title taken off (the same lines as 022
+    ' LawUtilAsterLisk's, which give CurrnetModify): amended in parts, with no revision of the whole 서식 (015 FMDiffProcess).
+    [타이틀삭제] = CurrnetModify
 End Enum
 
 

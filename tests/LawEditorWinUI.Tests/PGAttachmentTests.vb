@@ -86,11 +86,12 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 lists no "확인하세요" row for the 별표 호 and the body 항 it changed (issue 123, item 4).</summary>
+    ''' <summary>업데이트 lists no "확인하세요" row for the 별표 호, the 서식 (its row not opened) and the body 항 it changed (issue 123, item 4).</summary>
     <Fact>
     Public Sub UpdatingListsNoCheckRowForTheChangesItMade()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess)
+            AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, change:="별표 1 제2호 중 ""2개 이상""을 ""3개 이상""으로 한다." & vbCrLf &
+                                                                                  "별지 제1호서식 중 ""신청인 성명""을 ""신청인 성명 및 연락처""로 한다.")
 
             Dim rows As DataTable = main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError)
             Assert.DoesNotContain("확인하세요", String.Join(vbLf, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(4))))
