@@ -2174,8 +2174,7 @@ Public Enum LawRevPartArea
     [INS_CHILD]
     [INS_INC_CONT_ONLY]
     [INS_INC_NOPERIOD_ONLY]
-    [IndexUnit]
-    [Item]
+    [Item] = INS_INC_NOPERIOD_ONLY + 2
     [JNM]
     [JO]
     [JO_GYE]
@@ -2460,6 +2459,9 @@ Public Enum LawRevPartArea
     [MTTR_TAIL] = PART_REAR
     [DAN_TAIL] = MAIN_REAR
     [HANG_TAIL] = COND_REAR
+    ' 016 CommandAnalyzerFM's area of a 서식 command that names no part (the whole unit), where CommandAnalyzerAT's line for
+    ' line the same gives None: 015 RevisionAnalyzer.compareCommand finds it the area of the command the 서식 gives again.
+    [IndexUnit] = None
 End Enum
 
 

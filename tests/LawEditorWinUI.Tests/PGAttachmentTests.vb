@@ -86,7 +86,7 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 lists no "확인하세요" row for the 별표 호, the 서식 (its row not opened) and the body 항 it changed (issue 123, item 4).</summary>
+    ''' <summary>업데이트 lists no error row ("확인하세요", or one with no text) for the 별표 호, the 서식 (its row not opened) and the body 항 it changed (issue 123, item 4).</summary>
     <Fact>
     Public Sub UpdatingListsNoCheckRowForTheChangesItMade()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
@@ -94,7 +94,7 @@ Public Class PGAttachmentTests
                                                                                   "별지 제1호서식 중 ""신청인 성명""을 ""신청인 성명 및 연락처""로 한다.")
 
             Dim rows As DataTable = main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError)
-            Assert.DoesNotContain("확인하세요", String.Join(vbLf, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(4))))
+            Assert.Empty(rows.Rows.Cast(Of DataRow)().Select(Function(row) row(4)))
         End Using
     End Sub
 
