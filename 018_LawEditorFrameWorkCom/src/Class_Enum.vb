@@ -2174,8 +2174,7 @@ Public Enum LawRevPartArea
     [INS_CHILD]
     [INS_INC_CONT_ONLY]
     [INS_INC_NOPERIOD_ONLY]
-    [IndexUnit]
-    [Item]
+    [Item] = INS_INC_NOPERIOD_ONLY + 2
     [JNM]
     [JO]
     [JO_GYE]
@@ -2460,6 +2459,9 @@ Public Enum LawRevPartArea
     [MTTR_TAIL] = PART_REAR
     [DAN_TAIL] = MAIN_REAR
     [HANG_TAIL] = COND_REAR
+    ' 016 CommandAnalyzerFM's area of a 서식 command that names no part (the whole unit), where CommandAnalyzerAT's line for
+    ' line the same gives None: 015 RevisionAnalyzer.compareCommand finds it the area of the command the 서식 gives again.
+    [IndexUnit] = None
 End Enum
 
 
@@ -2709,8 +2711,7 @@ Public Enum LawRevPartType
     [부칙]
     [카텍고리없음]
     [타법개정]
-    [타이틀삭제]
-    [합쳐짐]
+    [합쳐짐] = 타법개정 + 2
     ' The 개정문 writer (016 HwpRevisedCommand) brings the text of these after their sentence; no 삭제 (DEL_REVT) is one of them.
     [DeleteParagraph]
     ' 015 HierarchicalTreeConnector's mark on a part that stays when a line under it is added (findCreation) or taken out
@@ -2819,6 +2820,9 @@ Public Enum LawRevPartType
     ' makesCommandGroup splits into a part a word pair.
     [InnerSelect] = CHGW_REVT
     [InnerSelection] = CHGW_REVT
+    ' 020 ProcessManager.initAttachList's 별표/서식 row of the PG work, its title taken off (the same lines as 022
+    ' LawUtilAsterLisk's, which give CurrnetModify): amended in parts, with no revision of the whole 서식 (015 FMDiffProcess).
+    [타이틀삭제] = CurrnetModify
 End Enum
 
 
