@@ -564,7 +564,9 @@ Public Enum LawWorkDetType
 	[PLAN_CON] = LawContentPlan
 	[PLAN_REV] = RevisionCommand
 	[PREV_ORIGIN] = ModifiedJoMun
-	[PROPOSED] = LawContentPlan
+	' 015 CommandFMMapper: the 서식's earlier file, fetched from the URL its row keeps beside the 현행 (017 LawViewDataUtilFM: ModifiedJoMun), as
+	' CommandATMapper's PREV_ORIGIN; not the 공포문 pane (LawContentPlan)
+	[PROPOSED] = ModifiedJoMun
 	[Part] = ModifiedJoMun
 	[PlainData] = ModifiedJoMun
 	[Plan] = LawContentPlan

@@ -75,13 +75,15 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
-    ''' <summary>A gazette that amends the 서식 (issue 123, item 1): 업데이트 changes it and 결과저장 writes it.</summary>
+    ''' <summary>A gazette that amends the 서식 (issue 123, item 1), its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
     <Fact>
     Public Sub UpdatingChangesTheFormAndSavingWritesIt()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            Dim form As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, True, LawViewType.FM, "별지 제1호서식 중 ""신청인 성명""을 ""신청인 성명 및 연락처""로 한다.")
+            Dim form As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, False, LawViewType.FM, "별지 제1호서식 중 ""신청인 성명""을 ""신청인 성명 및 연락처""로 한다.")
 
             Assert.Contains("신청인 성명 및 연락처:", UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            ' The 서식's earlier file, which 업데이트 fetched (its row not opened), is not put in its 공포문 pane.
+            Assert.DoesNotContain("[별지 제1호서식]", UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData))
             Assert.Contains("신청인 성명 및 연락처:", SavedFiles(main)("서식 1호.hwp"))
         End Using
     End Sub
