@@ -272,8 +272,7 @@ Public Enum LawType
 	[ENFORCE_DECREE_OLD_REVISION]
 	[ENFORCE_DECREE_REVISION_MADE]
 	[ENFORCE_RULE]
-	[ENFORCE_SECTOR]
-	[Enforcement_Rules]
+	[Enforcement_Rules] = ENFORCE_RULE + 2
 	[Executive_Order]
 	[GOOK_BU_RYUNG]
 	[GOV_REG_CONT]
@@ -351,6 +350,8 @@ Public Enum LawType
 	' 관보게재문 of 일괄처리 (022 frmPG.GetPgDocPath): the 부령 beside DECREE on PG_COM_001, as 021 PGDocumentUtil.GetPgDocPath
 	' puts the 부령 (its l.706) beside the 법률
 	[SECTOR] = OM
+	' The 총리령 (the 시행규칙 that is not a 부령) beside ACT on PG_COM_002, its form worded by frmPG.updateField (국무총리 signs)
+	[ENFORCE_SECTOR] = OPM
 	[대법원규칙] = CIR
 	[감사원규칙] = CIR
 	[훈령] = DT
