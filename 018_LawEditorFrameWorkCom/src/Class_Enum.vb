@@ -2701,8 +2701,10 @@ Public Enum LawRevPartType
     ' A 서식 given anew (015 FMDiffProcess, "별지와 같이 신설한다"), as ATDiffProcess marks a new 별표 NEW.
     [가2_PART_ADD] = NEW_REVT
     [관련법령] = 項目名変更 + 2
-    [기타]
-    [나6_PART_MOVE] = 기타 + 2
+    ' A 별표 or 서식 that a run did not open (020 ForwardManager.makesDummyATFM), whose type 020 ProcessManager.DataEtc writes back
+    ' onto its row: the row stays 미개정, and its later edit is compared line by line as that of a row opened before.
+    [기타] = NON_REVT
+    [나6_PART_MOVE] = 관련법령 + 3
     [나6_TO_DELETED_PART]
     [나7_OMITTED_TO_BASIC]
     ' A 서식 taken out (015 FMDiffProcess, "별지 제N호서식을 삭제한다"), as ATDiffProcess marks a deleted 별표 DEL.

@@ -150,6 +150,37 @@ Public Class CenterDraftTests
         Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
     End Sub
 
+    ''' <summary>Double-clicks the first row of the list of the view, as a user opens a 별표 or 서식 of a link-opened draft.</summary>
+    Private Sub OpenFirstRow(ByVal view As LawViewType)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(view)
+        Dim list As uInnerBylList = main.workspaceEditorTab.LawEditorMain.UMainDocList
+        Dim grid As DataGridView = list.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
+        grid.CurrentCell = grid.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
+        GetType(uInnerBylList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
+        GetType(uInnerBylList).GetMethod("GridView2_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {grid, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' A center draft of 골목책방지원법 opened by its link: its 별표 edited and 실행, then its 서식 (not opened before) opened,
+    ''' edited and 실행: the 서식's sentence stands beside the 별표's (issue 135, item 1).
+    ''' </summary>
+    <Fact>
+    Public Sub AFormOpenedAfterARunOnTheTableGetsItsSentence()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000051#editorType=DS#usrSeq=1001"))
+        Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+        OpenFirstRow(LawViewType.AT)
+        pane(LawWorkDetType.ModifiedJoMun).ReplaceString("100만원", "120만원")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        OpenFirstRow(LawViewType.FM)
+        pane(LawWorkDetType.ModifiedJoMun).ReplaceString("신청인 성명:", "신청인 성명 및 연락처:")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Dim amendment As String = pane(LawWorkDetType.RevisionCommand).GetText(False)
+        Assert.Contains("별표 1 제1호 중 " & ChrW(&H201C) & "100만원" & ChrW(&H201D), amendment)
+        Assert.Contains("별지 제1호서식 중 " & ChrW(&H201C) & "성명:" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "성명 및 연락처:" & ChrW(&H201D) & "로 한다.", amendment)
+    End Sub
+
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
     <Fact>
     Public Sub TheWatcherEndsWhenStoppedAfterAChangeOfDraft()
