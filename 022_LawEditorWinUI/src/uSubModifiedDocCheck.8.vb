@@ -63,10 +63,11 @@ Partial Public Class uSubModifiedDocCheck
         ' conjunction; one by the shorthand of this law's citation before it ("같은 조 제2항") as the parser completes it
         ' from that one ("제3조제2항"; "" where that one is a 부칙), and selected as written. A 별표 or 서식 cited between
         ' ("제2조제1항에 따른 … 별표 3에 따르고 같은 조 제2항") has no 조 or 항: the shorthand names the one cited before it.
+        ' The parser completes it with that one's abbreviation ("이 규칙 제3조제1항 … 같은 조 제2항": "규칙 제3조제2항"), taken off as above.
         For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
             r.refer_index = UtilString.removeMatches(r.refer_index, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)").Trim()
             Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos AndAlso Not namesAttachment(b)).OrderBy(Function(b) b.pos).LastOrDefault()
-            Dim completed As String = If(ownReferences.Contains(before) AndAlso UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)"), IndexParser.updateIndexDescWithsLast(before.refer_index, r.contents), "")
+            Dim completed As String = If(ownReferences.Contains(before) AndAlso UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)"), IndexParser.updateIndexDescWithsLast(before.refer_index, UtilString.removeMatches(r.contents, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)")), "")
             If completed.Length > 0 Then
                 r.contents = r.refer_index
                 r.refer_index = completed

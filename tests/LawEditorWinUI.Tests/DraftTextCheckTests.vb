@@ -185,6 +185,26 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 on a 대통령령 and a 총리령 reads "같은 조/같은 항" after "이 영/이 규칙 제N조…" as that article of its
+    ''' own: the 항 and 호 it holds are no error, the 항 it doesn't is, on the shorthand as written.
+    ''' </summary>
+    <Theory>
+    <InlineData("영", "시행령", LawType.대통령령, "제6조 제2조제9항이 존재하지 않습니다. 23 8")>
+    <InlineData("규칙", "시행규칙", LawType.OrderMinister, "제6조 제2조제9항이 존재하지 않습니다. 24 8")>
+    Public Sub ArticleCheckOfADecreeReadsTheSameArticleAsItsOwnCitedBefore(ByVal abbr As String, ByVal kind As String, ByVal type As LawType, ByVal missing As String)
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제2조(허가) ① 허가는 시가 한다." & vbCrLf & "  ② 신청은 다음과 같다." & vbCrLf & "    1. 월보" & vbCrLf & "    2. 연보" & vbCrLf &
+                "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "제4조 이 " & abbr & " 제3조제1항에 따른 운영시간은 같은 조 제2항에 따른다." & vbCrLf &
+                "제5조 이 " & abbr & " 제2조제2항제1호에 따른 보고와 같은 항 제2호에 따른다." & vbCrLf & "제6조 이 " & abbr & " 제2조제2항에 따른 허가는 같은 조 제9항의 신청에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법 " & kind)
+            host.workspaceDataList.LawViewMainLawDataList.LawType = type
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({missing}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 인용조문 reads "같은 조 제N항" after a citation of this law's article, also with a 별표 cited between, as a
     ''' 항 of that article: the one it holds is no error, the one it doesn't is, on the citation as written.
     ''' </summary>
