@@ -131,10 +131,10 @@ Partial Public Class CompareDescriptor
 
 			'개별 지면상, 후단 조문명이 출력되는 BUG가 있음
 			For Each diff As DiffProps In currLaw.m_diff_prop_list
-				' Only the first Adjust diff on the heading or appendix title is flagged as
-				' used, so it is not emitted again as a separate entry.
+				' Only the first Adjust diff on the head (전단, or 본문 before a 단서) or on the whole
+				' part is flagged as used, so it is not emitted again as a separate entry.
 				If diff IsNot Nothing AndAlso diff.m_rev_type = LawRevPartType.Adjust AndAlso _
-					(diff.diffArea = LawRevPartArea.hang_hotr_text Or diff.diffArea = LawRevPartArea.hang_apnd_tile_text) Then
+					(diff.diffArea = LawRevPartArea.hang_hotr_text Or diff.diffArea = LawRevPartArea.MTTR_HEAD Or diff.diffArea = LawRevPartArea.hang_apnd_tile_text) Then
 					diff.isUsed = True
 					Exit For
 				End If
@@ -435,11 +435,11 @@ Partial Public Class CompareDescriptor
 
 				'개별 지면상, 후단 조문명이 출력되는 BUG가 있음
 				If Not currLaw.m_diff_prop_list Is Nothing Then
-					' Unlike setTailTextCompare, this flags every matching heading or
-					' appendix-title Adjust diff, not just the first.
+					' Unlike setTailTextCompare, this flags every matching head or
+					' whole-part Adjust diff, not just the first.
 					For Each diff As DiffProps In currLaw.m_diff_prop_list
 						If diff IsNot Nothing AndAlso diff.m_rev_type = LawRevPartType.Adjust AndAlso _
-							(diff.diffArea = LawRevPartArea.hang_hotr_text Or diff.diffArea = LawRevPartArea.hang_apnd_tile_text) Then
+							(diff.diffArea = LawRevPartArea.hang_hotr_text Or diff.diffArea = LawRevPartArea.MTTR_HEAD Or diff.diffArea = LawRevPartArea.hang_apnd_tile_text) Then
 							diff.isUsed = True
 						End If
 					Next

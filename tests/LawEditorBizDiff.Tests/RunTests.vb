@@ -489,4 +489,15 @@ Public Class RunTests
         Assert.EndsWith(Dash("다만, 기상이 나쁘면 중지한다."), row)
     End Sub
 
+    <Fact>
+    Public Sub ALatterSentenceOfTheMainTextDeletedBeforeAProvisoBesideAChangedWordIsMarkedInTheOneRowOfTheChange()
+        ' In an article with no 항 and in a 항, as a deleted 단서 is: the changed word of the 본문 and the mark, in one row.
+        For Each head As String In {"제3조(주간 구조) ", "제3조(주간 구조) ① "}
+            Dim core As RevCoreData = Compare(
+                {"산악법", head & "대원은 주간에 구조한다. 이 경우 깃발을 든다. 다만, 기상이 나쁘면 중지한다.", "제4조(보고) 대장은 보고한다."},
+                {"산악법", head & "대원은 낮에 구조한다. 다만, 기상이 나쁘면 중지한다.", "제4조(보고) 대장은 보고한다."})
+            Assert.Contains(Dash("대원은") & " " & Under("낮에") & " " & Dash("구조한다.") & " " & Under("<후단 삭제>"), Rows(core).Single())
+        Next
+    End Sub
+
 End Class
