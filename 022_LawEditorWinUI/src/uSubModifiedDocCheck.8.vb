@@ -62,11 +62,15 @@ Partial Public Class uSubModifiedDocCheck
         ' The checker keeps each as the text names it: one that runs on ("제2조제3항 및") is looked up and named without its
         ' conjunction; one by the shorthand of this law's citation before it ("같은 조 제2항") as the parser completes it
         ' from that one ("제3조제2항"; "" where that one is a 부칙), and selected as written. A 별표 or 서식 cited between
-        ' ("제2조제1항에 따른 … 별표 3에 따르고 같은 조 제2항") has no 조 or 항: the shorthand names the one cited before it.
+        ' ("제2조제1항에 따른 … 별표 3에 따르고 같은 조 제2항") has no 조 or 항: the shorthand names the one cited before it. So is
+        ' a bare 항, 호 or 목 that one runs on to ("제3조제2항 및 제3항": "제3조제3항"), as the checker means to (016
+        ' ReferenceContentsChecker l.1562: a conjunction at the end of the entry before), which it keeps in no entry.
+        Dim runsOn As New List(Of IndexReferData)
         For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
+            If IndexParser.hasConjuction(r.refer_index) Then runsOn.Add(r)
             r.refer_index = UtilString.removeMatches(r.refer_index, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)").Trim()
             Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos AndAlso Not namesAttachment(b)).OrderBy(Function(b) b.pos).LastOrDefault()
-            Dim completed As String = If(ownReferences.Contains(before) AndAlso UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)"), IndexParser.updateIndexDescWithsLast(before.refer_index, r.contents), "")
+            Dim completed As String = If(ownReferences.Contains(before) AndAlso (UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)") OrElse runsOn.Contains(before) AndAlso IndexParser.getIndexFirstType(r.refer_index) > LawPartType.JO), IndexParser.updateIndexDescWithsLast(before.refer_index, r.contents), "")
             If completed.Length > 0 Then
                 r.contents = r.refer_index
                 r.refer_index = completed

@@ -236,6 +236,22 @@ Public Class DraftTextCheckTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' 조문 검사's 인용조문 reads a bare 항 or 호 after a full citation, joined by 및, a comma or 또는, as one of the article
+    ''' cited before it: the one it holds is no error, the one it doesn't is.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckReadsABareParagraphAfterACitationAsTheArticleCitedBefore()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제2조(보고) ① 보고는 시가 한다." & vbCrLf & "  ② 보고는 다음과 같다." & vbCrLf & "    1. 월보" & vbCrLf & "    2. 연보" & vbCrLf & "제3조(운영) ① 운영은 시가 한다." & vbCrLf & "  ② 계획은 시장이 정한다." & vbCrLf & "  ③ 점검은 매년 한다." & vbCrLf &
+                "제4조 제3조제2항 및 제3항에 따르고 제3조제1항 및 제7항을 정한다." & vbCrLf & "제5조 제2조제2항제1호 및 제2호에 따른다." & vbCrLf & "제6조 제2조제2항제1호, 제2호에 따른다." & vbCrLf & "제7조 제2조제2항제1호 또는 제3호에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제4조 제3조제7항이 존재하지 않습니다. 31 3", "제7조 제2조제2항제3호가 존재하지 않습니다. 17 3"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
     ''' <summary>조문 검사's 띄어쓰기 selects the double blank of an article with neither heading nor 항, past the blank after its number.</summary>
     <Fact>
     Public Sub ArticleCheckPlacesTheDoubleBlankOfAnArticleWithNeitherHeadingNorParagraph()
