@@ -491,8 +491,8 @@ a1:                         If temp_sub_list.Count > 0 Then
         If fullContents Is Nothing OrElse fullContents.Length = 0 Then
             Return ""
         End If
-        ' A lone "." is never marked as inserted text.
-        If fullContents.Equals(".") And markType = RevMartType.TEXT Then
+        ' A lone "." is never dashed as unchanged text.
+        If fullContents.Equals(".") And markType = RevMartType.Rev_InsertText Then
             Return fullContents
         End If
         ' Blanks are captured before trimming and restored outside the tags at the end. For
@@ -506,7 +506,7 @@ a1:                         If temp_sub_list.Count > 0 Then
         fullContents = UtilString.NTrim(fullContents, False)
         fromTailText = UtilString.splitForeTailText(fullContents, True)
         ForeTailText = UtilString.splitForeTailText(fullContents, False)
-        If isSplitted And markType = RevMartType.TEXT And ForeTailText.Length > 0 And ForeTailText.IndexOf(".") > 0 And (fromTailText.LastIndexOf(".") < fromTailText.Length) Then
+        If isSplitted And markType = RevMartType.Rev_InsertText And ForeTailText.Length > 0 And ForeTailText.IndexOf(".") > 0 And (fromTailText.LastIndexOf(".") < fromTailText.Length) Then
             If fromTailText.IndexOf(".") >= 0 Then
                 fullContents = fromTailText.Substring(0, fromTailText.LastIndexOf(".")) + RevisionResouce.REV_MARKTAG_PAIR(markType, 1) + _
                                     fromTailText.Substring(fromTailText.LastIndexOf(".") + 1, fromTailText.Length - fromTailText.LastIndexOf(".") - 1) + "."
@@ -521,7 +521,7 @@ a1:                         If temp_sub_list.Count > 0 Then
 
         Dim temp_cont = ""
 
-        If markType = RevMartType.TEXT Then
+        If markType = RevMartType.Rev_InsertText Then
             temp_cont = ""
             Dim temp_text = ""
             temp_text = UtilString.TrimAll(fullContents)

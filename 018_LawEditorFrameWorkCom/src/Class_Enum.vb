@@ -1044,6 +1044,9 @@ Public Enum RevMartType
 	[NEW_REV_PART] = UNDER
 	[ADD_MARK_ALL] = UNDER
 	[LawRevMark] = DASH
+	' 016 RevMarkerUtils.setMark keeps a lone or trailing "." out of its tags: 015 CompareDescriptor.getTextWithExtraDash dashes the
+	' unchanged text with it, and the 대비표 (016 HwpRevisedCompareTable.setRevCont) writes that period after the dashes.
+	[Rev_InsertText] = DASH
 	[Added] = DASH
 	[Modified] = UNDER
 	[Deleted] = UNDER

@@ -121,7 +121,7 @@ Public Class RunTests
 
         Dim table As List(Of String) = Rows(core)
         ' The current column names the article by its number and title too.
-        Assert.Contains(table, Function(r) r.StartsWith("제1조(목적) 이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다.")))
+        Assert.Contains(table, Function(r) r.StartsWith("제1조(목적) 이 법은 " & Under("도로에") & " 관하여") And r.EndsWith("제1조(목적) " & Dash("이 법은") & " " & Under("도로의 관리에") & " " & Dash("관하여 규정한다") & "."))
         Assert.Contains(table, Function(r) r.Contains(Under("<신  설>")) And r.EndsWith(Under(" 이 조는 새로 생긴다.")))
         Assert.Contains(table, Function(r) r.Contains(Under(" 이 조는 삭제된다.")) And r.EndsWith(Under("<삭  제>")))
         Assert.Contains(table, Function(r) r.StartsWith("  " & Under("③") & " (생  략) | ") And r.EndsWith(Under("②") & " (현행 제3항과 같음)"))
@@ -193,7 +193,7 @@ Public Class RunTests
             {"도로법", "제1조(정의) 도로란 길을 말한다. 다만, 사도는 제외한다. 이 경우 사도는 개인 소유 길을 말한다."})))
         Assert.Equal({CInt(LawRevPartArea.PART_COND) & ":사도는>사도와 농로는"},
                      WordChanges(FirstParagraph(proviso)))
-        Assert.Contains(Rows(proviso), Function(r) r.Contains("다만, " & Under("사도는") & " 제외한다.") And r.EndsWith(Dash("다만,") & " " & Under("사도와 농로는") & " " & Dash("제외한다.")))
+        Assert.Contains(Rows(proviso), Function(r) r.Contains("다만, " & Under("사도는") & " 제외한다.") And r.EndsWith(Dash("다만,") & " " & Under("사도와 농로는") & " " & Dash("제외한다") & "."))
     End Sub
 
     <Fact>
@@ -216,8 +216,8 @@ Public Class RunTests
             {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "② 시장은 도로를 점검한다."})))
         ' The rows show the article's text with the 단서 marked new or deleted.
         ' The amended column leaves the unchanged text out (dashes).
-        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("다만, 사도는 제외한다.")))
-        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("<단서 삭제>")))
+        Assert.Contains(Rows(added), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<단서 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다") & ". " & Under("다만, 사도는 제외한다.")))
+        Assert.Contains(Rows(deleted), Function(r) r.StartsWith("제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("다만, 사도는 제외한다.")) And r.EndsWith(Dash("이 법은 도로에 관하여 규정한다") & ". " & Under("<단서 삭제>")))
         ' The 개정문 brings the new 단서's text after its sentence.
         Assert.Matches("제1조에 단서를 다음과 같이 신설한다\.\n\s*다만, 사도는 제외한다\.", Written(added))
         ' A new 후단 (after "이 경우") the same way, in its article's row.
@@ -225,7 +225,7 @@ Public Class RunTests
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다."},
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 이 경우 국도는 장관이 관리한다."})
         Assert.Equal({"제1조에 후단을 다음과 같이 신설한다."}, Sentences(latter))
-        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다.") & " " & Under("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
+        Assert.Equal({"제1조(목적) 이 법은 도로에 관하여 규정한다. " & Under("<후단 신설>") & " | 제1조(목적) " & Dash("이 법은 도로에 관하여 규정한다") & ". " & Under("이 경우 국도는 장관이 관리한다.")}, Rows(latter))
     End Sub
 
     <Fact>
@@ -421,22 +421,22 @@ Public Class RunTests
         Dim cells As String() = TableCells(Compare(
             {"도로법", "제1조(이용료) 운영자는 이용자에게 실비 범위의 이용료를 받을 수 있다. 이 경우 운영자는 이용료를 미리 게시하여야 한다."},
             {"도로법", "제1조(이용료) 운영자는 이용자에게 원가 범위의 이용료를 받을 수 있다. 이 경우 운영자는 이용료를 사전에 게시하여야 한다."}))
-        Assert.Matches("^제1조\(이용료\) -+ 원가 -+ -+ 사전에 -+$", cells.Last())
+        Assert.Matches("^제1조\(이용료\) -+ 원가 -+\. -+ 사전에 -+\.$", cells.Last())
     End Sub
 
     <Fact>
     Public Sub TheAmendedCellUnderlinesAChangeEarlyInAProvisoOrALatterSentence()
         ' A split article's amended cell is built from its pieces: each change is marked in its own piece, wherever it stands there.
         Dim amended As Func(Of String(), String(), String) = Function(current, revised) Rows(Compare(current, revised)).Single().Split("|"c)(1).Trim()
-        Assert.Equal("제6조(비용 지원) " & Dash("구청장은 관리인에게 관리비를 지원할 수 있다.") & " " & Dash("다만, 관리인이") & " " & Under("부정한 방법으로") & " " & Dash("지원을 받은 경우에는 이미 지원한 관리비를") & " " & Under("돌려받을") & " " & Dash("수 있다."), amended(
+        Assert.Equal("제6조(비용 지원) " & Dash("구청장은 관리인에게 관리비를 지원할 수 있다") & ". " & Dash("다만, 관리인이") & " " & Under("부정한 방법으로") & " " & Dash("지원을 받은 경우에는 이미 지원한 관리비를") & " " & Under("돌려받을") & " " & Dash("수 있다") & ".", amended(
             {"정원법", "제6조(비용 지원) 구청장은 관리인에게 관리비를 지원할 수 있다. 다만, 관리인이 거짓으로 지원을 받은 경우에는 이미 지원한 관리비를 회수할 수 있다."},
             {"정원법", "제6조(비용 지원) 구청장은 관리인에게 관리비를 지원할 수 있다. 다만, 관리인이 부정한 방법으로 지원을 받은 경우에는 이미 지원한 관리비를 돌려받을 수 있다."}))
-        Assert.Equal("제7조(비용) " & Dash("구청장은 비용을 부담한다.") & " " & Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("방법은 구청장이 주민의 의견을 들어 정한다."), amended(
+        Assert.Equal("제7조(비용) " & Dash("구청장은 비용을 부담한다") & ". " & Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("방법은 구청장이 주민의 의견을 들어 정한다") & ".", amended(
             {"정원법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 금액과 방법은 구청장이 주민의 의견을 들어 정한다."},
             {"정원법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 지원 금액과 방법은 구청장이 주민의 의견을 들어 정한다."}))
         ' With a 본문의 후단, a 단서 and its 후단, a piece is marked with its own changes only.
         Assert.Equal("제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 " & Under("화단을") & " 말한다. 다만, " & Under("사유지는") & " 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다. | 제10조(정의) " &
-                     Dash("정원이란 꽃밭을 말한다.") & " " & Dash("이 경우 꽃밭은 공공") & " " & Under("정원을") & " " & Dash("말한다.") & " " & Dash("다만,") & " " & Under("사유지와 농지는") & " " & Dash("제외한다.") & " " & Dash("이 경우 사유지는 개인 소유 땅을 말한다."), Rows(Compare(
+                     Dash("정원이란 꽃밭을 말한다") & ". " & Dash("이 경우 꽃밭은 공공") & " " & Under("정원을") & " " & Dash("말한다") & ". " & Dash("다만,") & " " & Under("사유지와 농지는") & " " & Dash("제외한다") & ". " & Dash("이 경우 사유지는 개인 소유 땅을 말한다") & ".", Rows(Compare(
             {"정원법", "제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 화단을 말한다. 다만, 사유지는 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다."},
             {"정원법", "제10조(정의) 정원이란 꽃밭을 말한다. 이 경우 꽃밭은 공공 정원을 말한다. 다만, 사유지와 농지는 제외한다. 이 경우 사유지는 개인 소유 땅을 말한다."})).Single())
     End Sub
@@ -445,10 +445,10 @@ Public Class RunTests
     Public Sub EachCellOfASplitArticleUnderlinesOnlyTheWordsThatChanged()
         ' A change in the head (본문 before a 단서, 전단 before a 후단) is not marked again on a like word of a later piece.
         Assert.Equal("제6조(보조금) 구청장은 운영자에게 " & Under("보조금을") & " 지원할 수 있다. 이 경우 지원 " & Under("한도는") & " 예산의 범위로 한다. 다만, " & Under("부정한") & " 수단으로 보조금을 받은 경우에는 이를 돌려받는다. | 제6조(보조금) " &
-                     Dash("구청장은 운영자에게") & " " & Under("지원금을") & " " & Dash("지원할 수 있다.") & " " & Dash("이 경우 지원") & " " & Under("상한은") & " " & Dash("예산의 범위로 한다.") & " " & Dash("다만,") & " " & Under("거짓이나 부정한") & " " & Dash("수단으로 보조금을 받은 경우에는 이를 돌려받는다."), Rows(Compare(
+                     Dash("구청장은 운영자에게") & " " & Under("지원금을") & " " & Dash("지원할 수 있다") & ". " & Dash("이 경우 지원") & " " & Under("상한은") & " " & Dash("예산의 범위로 한다") & ". " & Dash("다만,") & " " & Under("거짓이나 부정한") & " " & Dash("수단으로 보조금을 받은 경우에는 이를 돌려받는다") & ".", Rows(Compare(
             {"텃밭법", "제6조(보조금) 구청장은 운영자에게 보조금을 지원할 수 있다. 이 경우 지원 한도는 예산의 범위로 한다. 다만, 부정한 수단으로 보조금을 받은 경우에는 이를 돌려받는다."},
             {"텃밭법", "제6조(보조금) 구청장은 운영자에게 지원금을 지원할 수 있다. 이 경우 지원 상한은 예산의 범위로 한다. 다만, 거짓이나 부정한 수단으로 보조금을 받은 경우에는 이를 돌려받는다."})).Single())
-        Assert.EndsWith(Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("경비를 받는 방법은 구청장이 정한다."), Rows(Compare(
+        Assert.EndsWith(Dash("이 경우") & " " & Under("지원 금액과") & " " & Dash("경비를 받는 방법은 구청장이 정한다") & ".", Rows(Compare(
             {"텃밭법", "제7조(비용) 구청장은 비용을 부담한다. 이 경우 금액과 경비를 받는 방법은 구청장이 정한다."},
             {"텃밭법", "제7조(비용) 구청장은 경비를 부담한다. 이 경우 지원 금액과 경비를 받는 방법은 구청장이 정한다."})).Single())
     End Sub
@@ -470,9 +470,9 @@ Public Class RunTests
             {"해변법", "제5조(근무) ① 요원은 해변을 지킨다.", "② 요원은 교대한다.", "③ 요원은 하루 7시간 근무한다."})
         Assert.Equal({"제5조제3항 단서를 삭제한다.", "제5조제3항 중 " & Quote("<R>8시간 근무한다</R>") & "를 " & Quote("<B>7시간 근무한다</B>") & "로 한다."}, Sentences(paragraph))
         Assert.Equal({"제5조(근무) ③ 요원은 하루 " & Under("8시간 근무한다") & ". " & Under("다만, 성수기에는 연장할 수 있다.") & " | 제5조(근무) ③ " &
-                      Dash("요원은 하루") & " " & Under("7시간 근무한다") & Dash(".") & " " & Under("<단서 삭제>")}, Rows(paragraph))
+                      Dash("요원은 하루") & " " & Under("7시간 근무한다") & ". " & Under("<단서 삭제>")}, Rows(paragraph))
         Assert.Equal({"제4조(보고) 관리자는 " & Under("매월 보고한다") & ". " & Under("이 경우 서면으로 한다.") & " | 제4조(보고) " &
-                      Dash("관리자는") & " " & Under("매주 보고한다") & Dash(".") & " " & Under("<후단 삭제>")}, Rows(Compare(
+                      Dash("관리자는") & " " & Under("매주 보고한다") & ". " & Under("<후단 삭제>")}, Rows(Compare(
             {"해변법", "제4조(보고) 관리자는 매월 보고한다. 이 경우 서면으로 한다."},
             {"해변법", "제4조(보고) 관리자는 매주 보고한다."})))
     End Sub
@@ -485,8 +485,18 @@ Public Class RunTests
         Assert.Equal({"제9조제1항 본문의 후단을 삭제한다."}, Sentences(core))
         Dim row As String = Rows(core).Single()
         Assert.StartsWith("제9조(야간 구조) ① 대원은 야간에 구조한다. " & Under("이 경우 조명을 켠다.") & " 다만, 기상이 나쁘면 중지한다. | 제9조(야간 구조) ① " &
-                          Dash("대원은 야간에 구조한다.") & " " & Under("<후단 삭제>"), row)
-        Assert.EndsWith(Dash("다만, 기상이 나쁘면 중지한다."), row)
+                          Dash("대원은 야간에 구조한다") & ". " & Under("<후단 삭제>"), row)
+        Assert.EndsWith(Dash("다만, 기상이 나쁘면 중지한다") & ".", row)
+    End Sub
+
+    <Fact>
+    Public Sub AChangedLastWordIsShownWithItsPeriodAndNoDashesAfterIt()
+        ' The period after a changed last word is not text left "as 현행": the amended cell gives it, not a run of dashes.
+        Dim core As RevCoreData = Compare(
+            {"수영장법", "제8조(요금) ① 이용자는 요금을 낸다.", "② 요금은 조례로 정한다."},
+            {"수영장법", "제8조(요금) ① 이용자는 요금을 납부한다.", "② 요금은 조례로 정한다."})
+        Assert.Equal({"제8조(요금) ① 이용자는 요금을 " & Under("낸다") & ". | 제8조(요금) ① " & Dash("이용자는 요금을") & " " & Under("납부한다") & "."}, Rows(core))
+        Assert.Matches("^제8조\(요금\) ① -+ 납부한다\.$", TableCells(core).Last())
     End Sub
 
 End Class
