@@ -506,7 +506,7 @@ Public Class RunTests
             Dim core As RevCoreData = Compare(
                 {"산악법", head & "대원은 주간에 구조한다. 이 경우 깃발을 든다. 다만, 기상이 나쁘면 중지한다.", "제4조(보고) 대장은 보고한다."},
                 {"산악법", head & "대원은 낮에 구조한다. 다만, 기상이 나쁘면 중지한다.", "제4조(보고) 대장은 보고한다."})
-            Assert.Contains(Dash("대원은") & " " & Under("낮에") & " " & Dash("구조한다.") & " " & Under("<후단 삭제>"), Rows(core).Single())
+            Assert.Contains(Dash("대원은") & " " & Under("낮에") & " " & Dash("구조한다") & ". " & Under("<후단 삭제>"), Rows(core).Single())
         Next
     End Sub
 
