@@ -106,12 +106,52 @@ Public Class SentencesController
                 words.connectTo(revWords, 0, currWords, 0, 100)
                 groupUnlinked(revWords, currWords)
                 words.updateDiffRange4Leaner(revWords, currWords)
+                splitIntended(revWords, currWords, revLaw.m_user_indt_list)
                 revLaw.m_word_diff_rate = words.calcDiffRate(revWords, currWords)
                 currLaw.m_word_diff_rate = revLaw.m_word_diff_rate
             End If
             compareTo(revLaw.m_child_list, wordChangeList)
         Next
     End Sub
+
+    ''' <summary>
+    ''' A change group that holds several word pairs of the gazette's command (the ModifySentence intent that 020
+    ''' PGRevision gives the part) is cut where each pair begins, alike on both sides, so that the command made again
+    ''' from the new text gives a pair for each, as the gazette's, which PGRevision compares with it.
+    ''' </summary>
+    Private Shared Sub splitIntended(ByVal revWords As List(Of WordProps), ByVal currWords As List(Of WordProps), ByVal intents As List(Of UserIntent))
+        If intents Is Nothing Then Return
+        Dim intended As List(Of WordChanges) = intents.Where(Function(u) u.LawIntentRevPartType = LawRevPartType.ModifySentence AndAlso u.wordChangeList IsNot Nothing).SelectMany(Function(u) u.wordChangeList).ToList
+        Dim nextGrp As Integer = revWords.Concat(currWords).Max(Function(w) w.m_diff_grp) + 1
+        For Each grp As Integer In revWords.Where(Function(w) w.m_is_diff).Select(Function(w) w.m_diff_grp).Distinct.ToList
+            ' A pair that adds words before an equal one ("“점검하여야”를 “정밀 점검하여야”로") takes that equal pair in.
+            Dim revNext As Integer = revWords.FindLastIndex(Function(w) w.m_diff_grp = grp) + 1
+            Dim currNext As Integer = currWords.FindLastIndex(Function(w) w.m_diff_grp = grp) + 1
+            If revNext < revWords.Count AndAlso currNext < currWords.Count AndAlso revWords(revNext).m_ref_word Is currWords(currNext) AndAlso Not revWords(revNext).m_is_diff _
+                AndAlso intended.Any(Function(c) c.m_curr_data.Trim = currWords(currNext).m_phra_text.Trim AndAlso c.m_revv_data.Trim.EndsWith(" " & revWords(revNext).m_phra_text.Trim)) Then
+                revWords(revNext).m_diff_grp = grp
+                currWords(currNext).m_diff_grp = grp
+            End If
+            Dim revCuts As List(Of List(Of WordProps)) = cutAtIntended(revWords.Where(Function(w) w.m_diff_grp = grp), intended.Select(Function(c) c.m_revv_data))
+            Dim currCuts As List(Of List(Of WordProps)) = cutAtIntended(currWords.Where(Function(w) w.m_diff_grp = grp), intended.Select(Function(c) c.m_curr_data))
+            If revCuts.Count < 2 OrElse revCuts.Count <> currCuts.Count Then Continue For
+            For k As Integer = 1 To revCuts.Count - 1
+                For Each word As WordProps In revCuts(k).Concat(currCuts(k))
+                    word.m_diff_grp = nextGrp
+                Next
+                nextGrp += 1
+            Next
+        Next
+    End Sub
+
+    Private Shared Function cutAtIntended(ByVal words As IEnumerable(Of WordProps), ByVal texts As IEnumerable(Of String)) As List(Of List(Of WordProps))
+        Dim cuts As New List(Of List(Of WordProps))
+        For Each word As WordProps In words
+            If cuts.Count = 0 OrElse texts.Any(Function(t) t.Trim.Split(" "c)(0) = word.m_phra_text.Trim) Then cuts.Add(New List(Of WordProps))
+            cuts(cuts.Count - 1).Add(word)
+        Next
+        Return cuts
+    End Function
 
     Private Sub groupUnlinked(ByVal revWords As List(Of WordProps), ByVal currWords As List(Of WordProps))
         Dim grp As Integer = -1

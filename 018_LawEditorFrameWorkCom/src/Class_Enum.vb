@@ -2593,8 +2593,7 @@ Public Enum LawRevPartType
     [MUN_TE_CHA]
     [MainLaw]
     [MainParts]
-    [ModifySentence]
-    [Moum]
+    [Moum] = MainParts + 2
     [MovementAJustText]
     [MovementAfterAjustText]
     ' A part given anew (015 ADIndexDescriptor, the 별표 view's index words), which the analysers mark NEW_REVT (신설).
@@ -2822,6 +2821,10 @@ Public Enum LawRevPartType
     ' makesCommandGroup splits into a part a word pair.
     [InnerSelect] = CHGW_REVT
     [InnerSelection] = CHGW_REVT
+    ' The word changes of a gazette's command, given with the part they change as the user's intent (020 PGRevision, the
+    ' part's Change diff): 015 HierarchicalTreeConnector.splitSentence keeps each a word of its own, so that the command
+    ' made again from the new text gives a pair for each, as the gazette's.
+    [ModifySentence] = CHGW_REVT
     ' 020 ProcessManager.initAttachList's 별표/서식 row of the PG work, its title taken off (the same lines as 022
     ' LawUtilAsterLisk's, which give CurrnetModify): amended in parts, with no revision of the whole 서식 (015 FMDiffProcess).
     [타이틀삭제] = CurrnetModify

@@ -24,4 +24,25 @@ Public Class PGEachWordTests
             Assert.Contains("제2조(보고) 시장은 매월 장관에게 통보하여야 한다.", result)
         End Using
     End Sub
+
+    ''' <summary>업데이트 of 항 orders of two and three word pairs, the words side by side (issue 132): made, they list no
+    ''' "확인하세요" row; an order naming a word not in the text still gets its row.</summary>
+    <Fact>
+    Public Sub OrdersOfSeveralWordPairsInAClauseListNoCheckRow()
+        Dim commands As String() = {"자전거법 일부개정법률", "자전거법 일부를 다음과 같이 개정한다.",
+            "제1조제1항 중 [매월]을 [매주]로, [자전거를]을 [공공자전거를]로, [점검하여야]를 [정밀 점검하여야]로 한다.",
+            "제1조제2항 중 [1시간에]를 [2시간에]로, [1천원을]을 [1천5백원을]로 한다.",
+            "제2조 중 [매년]을 [매월]로 한다."}.Select(Function(l) l.Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))).ToArray()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = PGHistoryTests.UpdateLaw(host, "20270101", {"자전거법",
+                "제1조(점검) ① 관리자는 매월 대여소의 자전거를 점검하여야 한다.", "② 이용자는 1시간에 1천원을 내야 한다.",
+                "제2조(보고) 시장은 장관에게 보고하여야 한다."}, commands, update)
+            Dim result As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("① 관리자는 매주 대여소의 공공자전거를 정밀 점검하여야 한다.", result)
+            Assert.Contains("② 이용자는 2시간에 1천5백원을 내야 한다.", result)
+            Dim rows As DataTable = host.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError)
+            Assert.Equal({"제2조"}, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(3).ToString))
+        End Using
+    End Sub
 End Class
