@@ -122,6 +122,7 @@ Public Class SentencesController
     Private Shared Sub splitIntended(ByVal revWords As List(Of WordProps), ByVal currWords As List(Of WordProps), ByVal intents As List(Of UserIntent))
         If intents Is Nothing Then Return
         Dim intended As List(Of WordChanges) = intents.Where(Function(u) u.LawIntentRevPartType = LawRevPartType.ModifySentence AndAlso u.wordChangeList IsNot Nothing).SelectMany(Function(u) u.wordChangeList).ToList
+        If intended.Count = 0 OrElse revWords.Count = 0 Then Return
         Dim nextGrp As Integer = revWords.Concat(currWords).Max(Function(w) w.m_diff_grp) + 1
         For Each grp As Integer In revWords.Where(Function(w) w.m_is_diff).Select(Function(w) w.m_diff_grp).Distinct.ToList
             ' A pair that adds words before an equal one ("“점검하여야”를 “정밀 점검하여야”로") takes that equal pair in.
