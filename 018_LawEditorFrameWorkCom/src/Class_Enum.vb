@@ -2708,8 +2708,10 @@ Public Enum LawRevPartType
     ' A 서식 taken out (015 FMDiffProcess, "별지 제N호서식을 삭제한다"), as ATDiffProcess marks a deleted 별표 DEL.
     [다4_PART_DEL] = DEL_REVT
     [별표除외] = 나7_OMITTED_TO_BASIC + 2
-    [별표서식]
-    [별표을변경]
+    ' A 별표/서식 of the law as the server gives it (022 uKlawSearchEdit.AtAndFmAdd, the rows the 별표 tab fetches), not yet
+    ' revised, as the link-opened draft's rows (LawUtilNewCreate): 015 ATDiffProcess gives it no revision of the whole 별표.
+    [별표서식] = NON_REVT
+    [별표을변경] = 별표除외 + 2
     [부칙]
     [카텍고리없음]
     [타법개정]

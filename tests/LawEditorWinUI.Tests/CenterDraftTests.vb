@@ -138,6 +138,14 @@ Public Class CenterDraftTests
     <Fact>
     Public Sub ALinkedDraftsTableOpensWithItsText()
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        OpenTheFirstTable()
+
+        Dim table = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
+        Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    End Sub
+
+    ''' <summary>The 별표 tab, then a double-click on the first row of its list.</summary>
+    Private Sub OpenTheFirstTable()
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
         Dim list As uInnerBylList = main.workspaceEditorTab.LawEditorMain.UMainDocList
         Dim grid As DataGridView = list.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
@@ -145,9 +153,27 @@ Public Class CenterDraftTests
         Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
         GetType(uInnerBylList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
         GetType(uInnerBylList).GetMethod("GridView2_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {grid, EventArgs.Empty})
+    End Sub
 
-        Dim table = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
-        Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    ''' <summary>
+    ''' A center draft of 도서관이용자보호법 시행령 saved to the PC while its law had no 별표 (its lists empty) and opened from
+    ''' the .law3: the 별표 tab fetches the 별표 from the server (AtAndFmAdd; its file starts with its title, no "[별표 1]"),
+    ''' and 실행 after an edit of it gives the edit's sentence, as in the draft opened by its link (issue 135, item 2).
+    ''' </summary>
+    <Fact>
+    Public Sub AnEditOfATableFetchedForADraftFromThePCGetsItsSentence()
+        Dim create As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.makesNewLsi, HttpWebHelper.HttpWebServerType.MakingServer)
+        create.WebParameter.Add("lsiSeq", "100202")
+        create.WebParameter.Add("usrSeq", "1001")
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & CStr(create.HttpWebRequest().Rows(0)("LBIC_ID")) & "#editorType=DS#usrSeq=1001"))
+        main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).LawDataRemoveALL()
+        main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).LawDataRemoveALL()
+        ReopenFromThePC()
+        OpenTheFirstTable()
+        Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+        pane(LawWorkDetType.ModifiedJoMun).ReplaceString("대출 기록: 3년", "대출 기록: 5년")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.Contains("별표 1 제1호 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다.", pane(LawWorkDetType.RevisionCommand).GetText(False))
     End Sub
 
     ''' <summary>The watcher, suspended and resumed by the change of draft, ends as soon as WorkStop (the close) asks.</summary>
