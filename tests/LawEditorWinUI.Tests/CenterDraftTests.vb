@@ -138,21 +138,10 @@ Public Class CenterDraftTests
     <Fact>
     Public Sub ALinkedDraftsTableOpensWithItsText()
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
-        OpenTheFirstTable()
+        OpenFirstRow(LawViewType.AT)
 
         Dim table = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
         Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
-    End Sub
-
-    ''' <summary>The 별표 tab, then a double-click on the first row of its list.</summary>
-    Private Sub OpenTheFirstTable()
-        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
-        Dim list As uInnerBylList = main.workspaceEditorTab.LawEditorMain.UMainDocList
-        Dim grid As DataGridView = list.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single()
-        grid.CurrentCell = grid.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
-        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
-        GetType(uInnerBylList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
-        GetType(uInnerBylList).GetMethod("GridView2_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {grid, EventArgs.Empty})
     End Sub
 
     ''' <summary>
@@ -169,7 +158,7 @@ Public Class CenterDraftTests
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).LawDataRemoveALL()
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).LawDataRemoveALL()
         ReopenFromThePC()
-        OpenTheFirstTable()
+        OpenFirstRow(LawViewType.AT)
         Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
         pane(LawWorkDetType.ModifiedJoMun).ReplaceString("대출 기록: 3년", "대출 기록: 5년")
         main.MenuProcess(LawMenuEventType.RevisionProProcess)

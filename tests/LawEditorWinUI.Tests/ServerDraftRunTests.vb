@@ -276,42 +276,26 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
-    ''' <summary>일괄처리 of a 부령 plan writes its gazette: its number, title, 개정문 and 부칙 (issue 127, item 3).</summary>
+    ''' <summary>일괄처리 of a 부령 and of a 총리령 plan writes its gazette: its number, title, 개정문 and 부칙 (issue 127, item 3;
+    ''' issue 132, item 2).</summary>
     <Fact>
-    Public Sub TheBatchGazetteOfAMinistryOrdinanceHoldsItsAmendment()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim row As New GwanboInfo With {.ANC_NO = "601", .LS_Nm = "도서관이용자보호법 시행규칙 일부개정령", .ANC_YD = New Date(2030, 12, 15), .CPT_OFI_ORG_NM = "문화체육관광부",
-            .LocatedLoadLawFilePath = PlanFile(folder, "도서관이용자보호법 일부", "도서관이용자보호법 시행규칙 일부", "일부개정법률", "일부개정령", "법률 제   호", "문화체육관광부령 제601호")}
-        Using batch As New frmPGBatch(main) With {.DefaultFolder = folder & Path.DirectorySeparatorChar}
-            GetType(frmPGBatch).GetMethod("MakingPlanDocument", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {row})
-        End Using
-        Using page As New LEHwpEdit
-            page.UtilHwp.Open(Directory.GetFiles(folder, "601_*.hwp").Single(), UtilHwpCtrl.OpenModeType.Normal, False)
-            Dim text As String = page.UtilHwp.GetText(False)
-            Assert.Matches("문화체육관광부령\s*제601호\s+도서관이용자보호법 시행규칙 일부개정령\s+도서관이용자보호법 시행규칙 일부를 다음과 같이 개정한다\.", text)
-            Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙", text)
-        End Using
-        Directory.Delete(folder, True)
-    End Sub
-
-    ''' <summary>일괄처리 of a 총리령 plan writes its gazette: its number, title, 개정문 and 부칙 (issue 132, item 2).</summary>
-    <Fact>
-    Public Sub TheBatchGazetteOfAPrimeMinisterialOrdinanceHoldsItsAmendment()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim row As New GwanboInfo With {.ANC_NO = "1801", .LS_Nm = "도서관이용자보호법 시행규칙 일부개정령", .ANC_YD = New Date(2030, 12, 15), .CPT_OFI_ORG_NM = "국무총리",
-            .LocatedLoadLawFilePath = PlanFile(folder, "도서관이용자보호법 일부", "도서관이용자보호법 시행규칙 일부", "일부개정법률", "일부개정령", "법률 제   호", "총리령 제1801호")}
-        Using batch As New frmPGBatch(main) With {.DefaultFolder = folder & Path.DirectorySeparatorChar}
-            GetType(frmPGBatch).GetMethod("MakingPlanDocument", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {row})
-        End Using
-        Using page As New LEHwpEdit
-            page.UtilHwp.Open(Directory.GetFiles(folder, "1801_*.hwp").Single(), UtilHwpCtrl.OpenModeType.Normal, False)
-            Dim text As String = page.UtilHwp.GetText(False)
-            Assert.Matches("총리령\s*제1801호\s+도서관이용자보호법 시행규칙 일부개정령\s+도서관이용자보호법 시행규칙 일부를 다음과 같이 개정한다\.", text)
-            Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙", text)
-        End Using
-        Directory.Delete(folder, True)
+    Public Sub TheBatchGazetteOfAMinistryOrPrimeMinisterialOrdinanceHoldsItsAmendment()
+        For Each ordinance As String() In {New String() {"601", "문화체육관광부", "문화체육관광부령"}, New String() {"1801", "국무총리", "총리령"}}
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Dim row As New GwanboInfo With {.ANC_NO = ordinance(0), .LS_Nm = "도서관이용자보호법 시행규칙 일부개정령", .ANC_YD = New Date(2030, 12, 15), .CPT_OFI_ORG_NM = ordinance(1),
+                .LocatedLoadLawFilePath = PlanFile(folder, "도서관이용자보호법 일부", "도서관이용자보호법 시행규칙 일부", "일부개정법률", "일부개정령", "법률 제   호", ordinance(2) & " 제" & ordinance(0) & "호")}
+            Using batch As New frmPGBatch(main) With {.DefaultFolder = folder & Path.DirectorySeparatorChar}
+                GetType(frmPGBatch).GetMethod("MakingPlanDocument", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(batch, {row})
+            End Using
+            Using page As New LEHwpEdit
+                page.UtilHwp.Open(Directory.GetFiles(folder, ordinance(0) & "_*.hwp").Single(), UtilHwpCtrl.OpenModeType.Normal, False)
+                Dim text As String = page.UtilHwp.GetText(False)
+                Assert.Matches(ordinance(2) & "\s*제" & ordinance(0) & "호\s+도서관이용자보호법 시행규칙 일부개정령\s+도서관이용자보호법 시행규칙 일부를 다음과 같이 개정한다\.", text)
+                Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙", text)
+            End Using
+            Directory.Delete(folder, True)
+        Next
     End Sub
 
     ''' <summary>The entries of the plan's document list (MainViewWorker.LawContentButtons): the text of each, and the paragraph it goes to.</summary>
