@@ -65,7 +65,7 @@ Partial Public Class uSubModifiedDocCheck
         ' ("제2조제1항에 따른 … 별표 3에 따르고 같은 조 제2항") has no 조 or 항: the shorthand names the one cited before it. So is
         ' a bare 항, 호 or 목 that one runs on to ("제3조제2항 및 제3항": "제3조제3항"), as the checker means to (016
         ' ReferenceContentsChecker l.1562: a conjunction at the end of the entry before), which it keeps in no entry.
-        ' The parser completes it with that one's abbreviation ("이 규칙 제3조제1항 … 같은 조 제2항": "규칙 제3조제2항"), taken off as above.
+        ' The parser completes the shorthand with that one's abbreviation ("이 규칙 제3조제1항 … 같은 조 제2항": "규칙 제3조제2항"), taken off as above.
         Dim runsOn As New List(Of IndexReferData)
         For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
             If IndexParser.hasConjuction(r.refer_index) Then runsOn.Add(r)
