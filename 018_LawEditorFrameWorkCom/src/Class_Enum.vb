@@ -42,8 +42,10 @@ Public Enum CommandRevisionType
 	[NONMODIFY]
 	[NotModified]
 	[NothingWord]
-	[조문내용]
-	[참조]
+	' 015 RevisionAnalyzer.compareCommand's other results, each a row of the PG check (020 PGRevision): CHANGE when the parts
+	' a command names differ in number from those of the command the new text gives, MODIFY when their area or article text differs
+	[조문내용] = MODIFY
+	[참조] = CHANGE
 	[Add] = Addition
 	[I] = Addition
 	[DELETE] = Deletion

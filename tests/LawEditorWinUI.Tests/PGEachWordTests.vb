@@ -45,4 +45,20 @@ Public Class PGEachWordTests
             Assert.Equal({"제2조"}, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(3).ToString))
         End Using
     End Sub
+
+    ''' <summary>업데이트 of an order naming two 항 where the word stands in one (issue 132): its row (the analyzer's CHANGE,
+    ''' PGRevision's 참조) says what to check.</summary>
+    <Fact>
+    Public Sub AnOrderNamingAParagraphWithoutItsWordGetsAWordedRow()
+        Dim commands As String() = {"자전거법 일부개정법률", "자전거법 일부를 다음과 같이 개정한다.",
+            "제1조제1항 및 제2항 중 [점검]을 [정비]로 한다."}.Select(Function(l) l.Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))).ToArray()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            PGHistoryTests.UpdateLaw(host, "20270101", {"자전거법", "제1조(점검) ① 관리자는 매월 자전거를 점검하여야 한다.",
+                "② 이용자는 1시간에 1천원을 내야 한다."}, commands, update)
+            Dim row As DataRow = host.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal("개정문 분석오류", row(2))
+            Assert.StartsWith("작성된 개정문 및 공포문서를 확인하세요. - 제1조제1항 및 제2항 중", row(4).ToString)
+        End Using
+    End Sub
 End Class
