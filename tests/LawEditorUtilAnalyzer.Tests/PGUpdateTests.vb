@@ -54,9 +54,10 @@ Public Class PGUpdateTests
                                           "제2조에 제3항을 다음과 같이 신설한다.", "③ 보관 방법은 대통령령으로 정한다.",
                                           "제4조에 단서를 다음과 같이 신설한다.", "다만, 본인이 동의한 경우에는 그러하지 아니하다."}, law)
 
-        ' The check after it (PGRevision) finds each command again in the new text, the deleted 호 too: no 공포문서 row.
+        ' The check after it (PGRevision) finds each command again in the new text, the deleted 호 too: no row of a command
+        ' not carried out ("공포문서 내용이 제대로 반영되었는지 확인하세요").
         For Each row As System.Data.DataRow In law.LawViewLawDataList.DataTable(LawViewDataListType.ErrorPopList).Rows
-            Assert.DoesNotContain("공포문서", CStr(row.Item(4)))
+            Assert.DoesNotContain("공포문서 내용이", CStr(row.Item(4)))
         Next
 
         Assert.Contains("① 도서관의 장은 이용자 정보를 2년 동안 보관할 수 있다.", text)
