@@ -109,6 +109,10 @@ namespace LawServer
 
         public string this[string key] { get { return Row.ContainsKey(key) ? Row[key] : ""; } }
 
+        /// <summary>The kind by the name the program reads it under (018 LawTypeDataUtil: a ministry's 문화체육관광부령 is a 부령);
+        /// LS_CLS_NM is the full name, which goes where a number is printed (부칙 headers, 공포정보, the gazette).</summary>
+        public string ShortClsNm { get { return this["LS_CLS_NM"].EndsWith("부령") ? "부령" : this["LS_CLS_NM"]; } }
+
         public Law(Dictionary<string, string> row, string textFile)
         {
             Row = row;
@@ -142,7 +146,7 @@ namespace LawServer
                     new XElement("부칙", Addenda.Select(a => new XElement("부칙내용", a))))).Declaration("UTF-8");
             return new XDocument(new XElement("법령", new XAttribute("법령키", this["LS_ID"] + this["EF_YD"]),
                 new XElement("기본정보", new XElement("법령ID", this["LS_ID"]), new XElement("공포일자", this["ANC_YD"]), new XElement("공포번호", this["ANC_NO"]),
-                    new XElement("법종구분", new XAttribute("법종구분코드", this["LS_CLS_CD"]), this["LS_CLS_NM"]),
+                    new XElement("법종구분", new XAttribute("법종구분코드", this["LS_CLS_CD"]), ShortClsNm),
                     new XElement("법령명_한글", this["LS_NM"]), new XElement("법령명_한자", this["LS_NM"]),
                     new XElement("시행일자", this["EF_YD"]), new XElement("제개정구분", this["RR_CLS_NM"])),
                 new XElement("조문", Articles.Select(ArticleXml)),
@@ -248,7 +252,7 @@ namespace LawServer
             return new Dictionary<string, string>
             {
                 ["LS_ID"] = l["LS_ID"], ["LSI_SEQ"] = l["LSI_SEQ"], ["LS_NM"] = l["LS_NM"], ["LS_NM_KO"] = l["LS_NM"],
-                ["LS_CLS_NM"] = l["LS_CLS_NM"], ["LS_CLS_NM_FULL"] = l["LS_CLS_NM"], ["LS_CLS_CD"] = l["LS_CLS_CD"],
+                ["LS_CLS_NM"] = l.ShortClsNm, ["LS_CLS_NM_FULL"] = l["LS_CLS_NM"], ["LS_CLS_CD"] = l["LS_CLS_CD"],
                 ["ANC_NO"] = l["ANC_NO"], ["ANC_NO_DESC"] = "제" + l["ANC_NO"] + "호",
                 ["ANC_YD"] = l["ANC_YD"], ["ANC_YD_VIEW"] = View(l["ANC_YD"]),
                 ["EF_YD"] = l["EF_YD"], ["EF_YD_VIEW"] = View(l["EF_YD"]),

@@ -191,7 +191,7 @@ namespace LawServer
         {
             string from = Day(r["FROM_DATE"]), to = Day(r["TO_DATE"]), dateField = r["IN_YD_TYPE"] == "EF_YD" ? "EF_YD" : "ANC_YD";
             var rows = new List<Dictionary<string, string>>();
-            foreach (var l in data.Laws.Where(l => l["KIND"] == "lsi" && (r["LS_CLS_NM"] == "" || l["LS_CLS_NM"] == r["LS_CLS_NM"])
+            foreach (var l in data.Laws.Where(l => l["KIND"] == "lsi" && (r["LS_CLS_NM"] == "" || r["LS_CLS_NM"].Split('/').Contains(l.ShortClsNm))
                 && Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && InRange(l[dateField], from, to)).OrderBy(l => l["LS_NM"]).ThenBy(l => l["EF_YD"]))
             {
                 var marks = data.Styled.Rows.Where(s => s["LSI_SEQ"] == l["LSI_SEQ"]).ToList();

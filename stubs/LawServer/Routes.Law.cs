@@ -30,7 +30,7 @@ namespace LawServer
                 // the laws whose name holds the words asked for (타법개정 추가's search)
                 editor["law/select" + k.Key + "ByName"] = r => T(data.Current(kind)
                     .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LS_ID"] == "" || l["LS_ID"] == r["LS_ID"])
-                        && (r["LS_CLS_NM"] == "" || l["LS_CLS_NM"] == r["LS_CLS_NM"])).Select(data.LawRow));
+                        && (r["LS_CLS_NM"] == "" || r["LS_CLS_NM"].Split('/').Contains(l.ShortClsNm))).Select(data.LawRow));
                 editor["law/select" + k.Key + "Law_lsnm"] = r => T(data.Current(kind).Where(l => Data.Norm(l["LS_NM"]) == Data.Norm(r["LS_NM"])).Select(data.LawRow));
                 editor["law/select" + k.Key + "Law_efyd"] = r =>
                 {
@@ -146,7 +146,7 @@ namespace LawServer
         {
             int page = int.TryParse(r["PAGE"], out int p) && p > 0 ? p : 1;
             return data.Current(kind)
-                .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LAW_TYPE2"] == "" || l["LS_CLS_NM"] == r["LAW_TYPE2"])
+                .Where(l => Data.Norm(l["LS_NM"]).Contains(Data.Norm(r["LAW_NAME"])) && (r["LAW_TYPE2"] == "" || r["LAW_TYPE2"].Split('/').Contains(l.ShortClsNm))
                     && (r["ORG_CD"] == "" || l["ORG_CD"] == r["ORG_CD"] || l["DPT_CD"] == r["ORG_CD"]))
                 .OrderBy(l => l["LS_NM"]).Skip((page - 1) * PageSize).Take(PageSize).Select(data.LawRow);
         }

@@ -151,10 +151,7 @@ Public Class CenterDraftTests
     ''' </summary>
     <Fact>
     Public Sub AnEditOfATableFetchedForADraftFromThePCGetsItsSentence()
-        Dim create As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.makesNewLsi, HttpWebHelper.HttpWebServerType.MakingServer)
-        create.WebParameter.Add("lsiSeq", "100202")
-        create.WebParameter.Add("usrSeq", "1001")
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & CStr(create.HttpWebRequest().Rows(0)("LBIC_ID")) & "#editorType=DS#usrSeq=1001"))
+        OpenANewDraft("100202")
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).LawDataRemoveALL()
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.FM).LawDataRemoveALL()
         ReopenFromThePC()
@@ -163,6 +160,28 @@ Public Class CenterDraftTests
         pane(LawWorkDetType.ModifiedJoMun).ReplaceString("대출 기록: 3년", "대출 기록: 5년")
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Assert.Contains("별표 1 제1호 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다.", pane(LawWorkDetType.RevisionCommand).GetText(False))
+    End Sub
+
+    ''' <summary>
+    ''' A center draft of 도서관이용자보호법 시행규칙, a 문화체육관광부령, opened by its link is a 부령 as one loaded from the PC is:
+    ''' its plan (법령안작성) is numbered "문화체육관광부령 제   호" and its new 부칙 says "이 규칙은" (issue 141).
+    ''' </summary>
+    <Fact>
+    Public Sub AMinistrysOrdinanceOpenedByItsLinkIsAnOrdinance()
+        OpenANewDraft("100301")
+        main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("뺀다", "제외한다")
+        ServerDraftRunTests.MakePlan(main)
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Matches("문화체육관광부령 제\s*호\s+도서관이용자보호법 시행규칙 일부개정령안", plan)
+        Assert.Matches("부\s*칙\s+<[^>]*>\s+이 규칙은", plan)
+    End Sub
+
+    ''' <summary>A new center draft of the law version (its LSI_SEQ) made on the law-making server, opened by its link.</summary>
+    Private Sub OpenANewDraft(ByVal lsiSeq As String)
+        Dim create As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.makesNewLsi, HttpWebHelper.HttpWebServerType.MakingServer)
+        create.WebParameter.Add("lsiSeq", lsiSeq)
+        create.WebParameter.Add("usrSeq", "1001")
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & CStr(create.HttpWebRequest().Rows(0)("LBIC_ID")) & "#editorType=DS#usrSeq=1001"))
     End Sub
 
     ''' <summary>Double-clicks the first row of the list of the view, as a user opens a 별표 or 서식 of a link-opened draft.</summary>

@@ -41,7 +41,7 @@ Public Class ServerDraftRunTests
     End Function
 
     ''' <summary>실행, then 법령안작성 with Yes answered to its question (a message box) once it is up.</summary>
-    Private Sub MakePlan()
+    Friend Shared Sub MakePlan(ByVal main As ReviewPanelTests.HostMain)
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick,
@@ -153,7 +153,7 @@ Public Class ServerDraftRunTests
     ''' <summary>법령안작성 puts the 개정문 and the 신ㆍ구조문대비표 that 실행 wrote into the plan.</summary>
     <Fact>
     Public Sub ThePlanHoldsTheAmendmentAndItsComparisonTable()
-        MakePlan()
+        MakePlan(main)
         Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Contains(Sentence, plan)
         Assert.Contains(ContentsDefined.DOCUMENT_COMMAND_COMPARETABLE_TITLE, plan.Substring(plan.IndexOf(Sentence)))
@@ -165,7 +165,7 @@ Public Class ServerDraftRunTests
     Public Sub ARunOnTheAddendumViewLeavesOneHeadingInThePlan()
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
-        MakePlan()
+        MakePlan(main)
         Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Single(Regex.Matches(plan, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
         Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제", plan)
@@ -188,7 +188,7 @@ Public Class ServerDraftRunTests
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
-        MakePlan()
+        MakePlan(main)
         main.MenuProcess(LawMenuEventType.DocCreatePg)
         Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
             Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
@@ -205,7 +205,7 @@ Public Class ServerDraftRunTests
     ''' </summary>
     <Fact>
     Public Sub WithoutARunOnTheAddendumViewThePlansNewAddendumIsMadeFromItsTemplate()
-        MakePlan()
+        MakePlan(main)
         Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<법 제[^>]*>\s+이 법은 \S*부터 시행한다\.", plan)
         Assert.DoesNotContain("(유효기간)", plan)
@@ -214,7 +214,7 @@ Public Class ServerDraftRunTests
     ''' <summary>입법예고문 shows the notice of the draft: its title, then the 개정문 taken from the plan.</summary>
     <Fact>
     Public Sub TheNoticeShowsTheDraftsAmendment()
-        MakePlan()
+        MakePlan(main)
         main.MenuProcess(LawMenuEventType.DocCreateFw)
         Using notice As frmFWN = Application.OpenForms.OfType(Of frmFWN)().Single()
             Dim text As String = CType(notice.Controls.Find("fw_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
@@ -226,7 +226,7 @@ Public Class ServerDraftRunTests
     ''' <summary>일괄처리 writes the 관보게재문 of each plan (frmPG.setMetaData) with the plan's 개정문 and 부칙 in place of *^개정문^*, dated with the 공포일 given.</summary>
     <Fact>
     Public Sub TheBatchGazetteHoldsThePlansAmendment()
-        MakePlan()
+        MakePlan(main)
         Dim core As New LawEditor.Biz.Structure.RevCoreData(main.workspaceDataList) With {.cptOfiNm = "문화체육관광부"}
         Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
             gazette.setMetaData(core, "", "2030.12.15.")
@@ -242,7 +242,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>The plan of 법령안작성 with its number typed in and its words changed (pairs of a text and its new text), as a file.</summary>
     Private Function PlanFile(ByVal folder As String, ByVal ParamArray changes As String()) As String
-        MakePlan()
+        MakePlan(main)
         Dim file As String = Path.Combine(folder, Guid.NewGuid().ToString("N") & ".hwp")
         Using page As New LEHwpEdit
             page.UtilHwp.SetData(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, False)
@@ -318,7 +318,7 @@ Public Class ServerDraftRunTests
         Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
         Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
         Assert.Equal("1. 제안이유", DocumentList()(3).ToolTip)
-        MakePlan()
+        MakePlan(main)
         BackToThePlanTab()
         Assert.Equal("법률 제   호", DocumentList()(1).ToolTip)
 
@@ -334,7 +334,7 @@ Public Class ServerDraftRunTests
     ''' </summary>
     <Fact>
     Public Sub TheDocumentListGoesToAPartOfThePlan()
-        MakePlan()
+        MakePlan(main)
         BackToThePlanTab()
         Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "신구조문대비표")
         Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
@@ -364,7 +364,7 @@ Public Class ServerDraftRunTests
         AttachedTableTests.Tick(main)
         main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
-        MakePlan()
+        MakePlan(main)
         Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.None).Select(Function(line) line.Trim()).Where(Function(line) line <> "").ToArray()
         Assert.Equal({sentence, heading}, amendment.Take(2))
         BackToThePlanTab()
@@ -389,7 +389,7 @@ Public Class ServerDraftRunTests
         AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AttachedTableTests.AddTable("1", "과태료"))
         Pane(LawWorkDetType.ModifiedJoMun).MovePos(UtilHwpCtrl.MOVE_POS_E.moveBottomOfFile, 0, 0)
         Pane(LawWorkDetType.ModifiedJoMun).InsertText(vbCrLf & "1. 과태료: 10만원")
-        MakePlan()
+        MakePlan(main)
         Dim amendment As String() = Pane(LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(line) line.Trim()).ToArray()
         Assert.Equal(sentence, amendment(0))
         Assert.EndsWith(heading, amendment(1))
