@@ -2773,7 +2773,8 @@ Public Enum LawRevPartType
     [NO_REVISION] = NON_REVT
     [no_change_s] = NON_REVT
     [一部改正] = CHGW_REVT
-    [나4_PART_REV] = PART_REVT
+    ' A 서식 under a new number (015 FMDiffProcess, its whole-서식 diff and intent), as ATDiffProcess marks a moved 별표 MOVE.
+    [나4_PART_REV] = MOVE_REVT
     ' 015 FMDiffProcess's 서식 with no change of its own as a whole, which it marks line by line: the one PC-loaded (022 uLoadPcEdit).
     [나5_PART_NONE] = MainParts
     ' The 별표 that 020 ForwardManager.ATFMCmdConAdd brings whole after the 개정문, as its sentence reads "별표 1을 별지와 같이 한다."

@@ -321,6 +321,31 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 서식 view after 이동 of the ticked 서식 1 to 3: the move's sentence alone, as a 별표's, with no whole-서식
+    ''' sentence nor one for its heading (issue 140); an edit of a line as well gives that line's sentence after it.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub RunAfterAFormMoveGivesItsOneSentence(ByVal edited As Boolean)
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Tick(main)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMMove), MoveTo("3"))
+            If edited Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("신청인 성명:", "신청인 이름:")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim sentences As New List(Of String) From {"별지 제1호서식을 별지 제3호서식(종전의 별지 제1호서식)으로 한다."}
+            If edited Then sentences.Add("별지 제3호서식(종전의 별지 제1호서식) 중 " & ChrW(&H201C) & "성명:" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "이름:" & ChrW(&H201D) & "으로 한다.")
+            Assert.Equal(sentences,
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
+            Assert.Equal("이동", FirstRow(main)("Val3"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 서식 추가 of 1의3 beside 별지 제1호서식, 제1호의2서식 and 제2호서식 puts the new 서식 after 제1호의2서식: its main number
     ''' alone is no clash (a clash brings a message and the dialog again, which is then cancelled).
     ''' </summary>
