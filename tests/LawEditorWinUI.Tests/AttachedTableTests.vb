@@ -207,22 +207,31 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
-    ''' 실행 after 별표 이동 of the ticked 별표 1 to 3 gives its one sentence, and its row stays 이동: the heading's new number is no
-    ''' change of words (issue 90). An edit of its 2호 as well gives that 호's sentence under the new number after it.
+    ''' 실행 after 이동 of the ticked 별표 1 (or 서식 1) to 3 gives its one sentence, and its row stays 이동: the heading's new number
+    ''' is no change of words (issue 90), and a moved 서식 gets no whole-서식 sentence (issue 140). An edit of a line as well gives
+    ''' that line's sentence under the new number after it.
     ''' </summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub RunAfterAMoveGivesItsOneSentence(ByVal edited As Boolean)
+    <InlineData(False, False)>
+    <InlineData(False, True)>
+    <InlineData(True, False)>
+    <InlineData(True, True)>
+    Public Sub RunAfterAMoveGivesItsOneSentence(ByVal form As Boolean, ByVal edited As Boolean)
         Using main As New ReviewPanelTests.HostMain()
-            OpenDraftOnTheTableView(main)
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            If form Then
+                AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
+                main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            End If
             Tick(main)
             Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMMove), MoveTo("3"))
-            If edited Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            Dim words As String() = If(form, {"성명:", "이름:"}, {"500원", "700원"})
+            If edited Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString(words(0), words(1))
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
-            Dim sentences As New List(Of String) From {"별표 1을 별표 3(종전의 별표 1)으로 한다."}
-            If edited Then sentences.Add("별표 3(종전의 별표 1) 제2호 중 " & ChrW(&H201C) & "500원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "700원" & ChrW(&H201D) & "으로 한다.")
+            Dim was As String = If(form, "별지 제1호서식", "별표 1"), moved As String = If(form, "별지 제3호서식", "별표 3")
+            Dim sentences As New List(Of String) From {was & "을 " & moved & "(종전의 " & was & ")으로 한다."}
+            If edited Then sentences.Add(moved & "(종전의 " & was & ")" & If(form, "", " 제2호") & " 중 " & ChrW(&H201C) & words(0) & ChrW(&H201D) & "을 " & ChrW(&H201C) & words(1) & ChrW(&H201D) & "으로 한다.")
             Assert.Equal(sentences,
                          Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
             Assert.Equal("이동", FirstRow(main)("Val3"))
@@ -317,31 +326,6 @@ Public Class AttachedTableTests
                 Assert.Equal("별지 제1호서식을 삭제한다.", Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Trim())
                 Assert.Equal("삭제", FirstRow(main)("Val3"))
             Next
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' 실행 on the 서식 view after 이동 of the ticked 서식 1 to 3: the move's sentence alone, as a 별표's, with no whole-서식
-    ''' sentence nor one for its heading (issue 140); an edit of a line as well gives that line's sentence after it.
-    ''' </summary>
-    <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub RunAfterAFormMoveGivesItsOneSentence(ByVal edited As Boolean)
-        Using main As New ReviewPanelTests.HostMain()
-            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
-            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서" & vbCrLf & "신청인 성명:")
-            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
-            Tick(main)
-            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMMove), MoveTo("3"))
-            If edited Then Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("신청인 성명:", "신청인 이름:")
-            main.MenuProcess(LawMenuEventType.RevisionProProcess)
-
-            Dim sentences As New List(Of String) From {"별지 제1호서식을 별지 제3호서식(종전의 별지 제1호서식)으로 한다."}
-            If edited Then sentences.Add("별지 제3호서식(종전의 별지 제1호서식) 중 " & ChrW(&H201C) & "성명:" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "이름:" & ChrW(&H201D) & "으로 한다.")
-            Assert.Equal(sentences,
-                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
-            Assert.Equal("이동", FirstRow(main)("Val3"))
         End Using
     End Sub
 
