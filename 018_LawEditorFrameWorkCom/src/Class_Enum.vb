@@ -576,7 +576,7 @@ Public Enum LawWorkDetType
 	[Promlgation] = ModifiedJoMun
 	[REV] = ModifiedJoMun
 	[REVCONT] = RevisionCommand
-	[REVISION_DATA] = ModifiedJoMun
+	[REVISION_DATA] = RevisionCommand
 	[REVISION_LAW] = ModifiedJoMun
 	[REV_CMD] = RevisionCommand
 	[REV_CONT] = RevisionCommand
@@ -591,7 +591,7 @@ Public Enum LawWorkDetType
 	[RevisedLawPlan] = LawContentPlan
 	[RevisedTitle] = RevisionCommand
 	[Revision] = ModifiedJoMun
-	[RevisionCompare] = CompareTable
+	[RevisionCompare] = RevisionCommand
 	[RevisionData] = ModifiedJoMun
 	[SIMPLE] = ModifiedJoMun
 	[SRC_ID_LINE] = ModifiedJoMun
@@ -790,6 +790,8 @@ Public Enum LawViewType
 	[Structure]
 	' 016 HwpRevisedCommand.setRevisionTitle's 부칙 file, a name of the first commit's own beside VIEW_TYPE_AD (the 부칙 view, AD): no view is it.
 	[VIEW_TYPE_AD_FILE]
+	' 020 BackwardRevision's view of a 항/호/목 revision, whose 개정 takes the 개정문's 부칙: none of the four views is it.
+	[Jo]
 	' The view of the check panel's first branch (022 uSubModifiedDocCheck.fnCheckIndexOrder): its 부칙 check (addenda), which the
 	' detector reads as AD (016 ErrorDetector.detect); the body check (bodyJo) takes the other one, which reads the draft's revision kind.
 	[Editor] = AD
@@ -894,7 +896,6 @@ Public Enum LawViewType
 	[InitView] = BODY
 	[JO_VIEW] = BODY
 	[JUNGJIN] = BODY
-	[Jo] = BODY
 	[JoView] = BODY
 	[JomunView] = AT
 	[JUBCHICK] = AT	' the 별표 view of 016 HwpRevisedCommand.removeAndLocateOnCommands
@@ -932,7 +933,7 @@ Public Enum LawViewType
 	[NOMAL] = BODY
 	[NONE_TYPE] = BODY
 	[NORMAL] = BODY
-	[NewsForm] = BODY
+	[NewsForm] = AD
 	[None] = BODY
 	[OLD_NEW] = BODY
 	[ORIGIN] = BODY

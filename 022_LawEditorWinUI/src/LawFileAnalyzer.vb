@@ -591,11 +591,17 @@ Public Class LawFileAnalyzer
             frmMain.workspaceEditorTab.SetEditorDataAllSave()
         End If
 
-        Me.AzUtil = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType,
-                                                      workspaceDataList,
-                                                      LawViewMainLawData,
-                                                      ViewType,
-                                                      WorkDetType)
+        ' 법령안분해's runs (LAWDATA) make each view's 개정 from the plan's 개정문: the FORWARD_REVI of a draft that
+        ' is no 공포문 (BackwardRevision).
+        If LawAnalyzerType = LawAnalyzerType.LAWDATA Then
+            Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
+        Else
+            Me.AzUtil = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType,
+                                                          workspaceDataList,
+                                                          LawViewMainLawData,
+                                                          ViewType,
+                                                          WorkDetType)
+        End If
         Me.AnalyzerType = LawAnalyzerType
 
         LoadingHelper.NowLoading("법령안 분석", "", True, True)

@@ -123,8 +123,8 @@ Public Class uLawEditorTabHeader
                 ' In Left mode, Index is the position in the enum value list and BtnType is the
                 ' LawViewType value, so the two may differ.
                 ' One button a value: the enum also holds other names for the same values, and the
-                ' structuring view and the 부칙 file, which are no pane.
-                Dim viewTypes As LawViewType() = [Enum].GetValues(GetType(LawViewType)).Cast(Of LawViewType)().Distinct().Where(Function(t) t <> LawViewType.Structure AndAlso t <> LawViewType.VIEW_TYPE_AD_FILE).ToArray()
+                ' structuring view, the 부칙 file and the 항/호/목 view, which are no pane.
+                Dim viewTypes As LawViewType() = [Enum].GetValues(GetType(LawViewType)).Cast(Of LawViewType)().Distinct().Where(Function(t) t <= LawViewType.FM).ToArray()
                 For i As Integer = 0 To viewTypes.Length - 1
                     Dim typ As LawViewType = viewTypes(i)
                     AddBtn(i, typ, GetLawTypeData(typ, LawTypeDataUtil.TypeStringType.String, True))

@@ -413,4 +413,36 @@ Public Class ServerDraftRunTests
         Assert.Equal({"<신 설>", "신설"}, {row("Current"), row("Val3")})
     End Sub
 
+    ''' <summary>
+    ''' 법령안분해 (the ribbon's LawPgAnalyzer) of the plan that 법령안작성 made, a sentence deleting a 항 typed into it in the
+    ''' 법령안 tab (issue 144): 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingThePlanCarriesOutItsAmendment()
+        MakePlan(main)
+        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Const Deletion As String = "제3조제3항을 삭제한다."
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            Assert.True(page.UtilHwp.findText(Sentence))
+            page.UtilHwp.MoveParaEnd()
+            page.UtilHwp.InsertText(vbCrLf & Deletion)
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Dim current As String = Pane(LawWorkDetType.OriginalJoMun).GetText(False), changed As String = Pane(LawWorkDetType.ModifiedJoMun).GetText(False)
+        Assert.Contains("3년 동안", current)
+        Assert.Contains("③ 이용자 정보의 보관 방법은", current)
+        Assert.Contains("5년 동안", changed)
+        Assert.DoesNotContain("3년 동안", changed)
+        Assert.DoesNotContain("③ 이용자 정보의 보관 방법은", changed)
+        Assert.Contains("② 제1항에 따른 보관 기간이", changed)
+        Dim amendment As String = Pane(LawWorkDetType.RevisionCommand).GetText(False)
+        Assert.Single(Regex.Matches(amendment, Regex.Escape(Sentence)))
+        Assert.Single(Regex.Matches(amendment, Regex.Escape(Deletion)))
+        Assert.Single(Regex.Matches(amendment, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
+    End Sub
+
 End Class
