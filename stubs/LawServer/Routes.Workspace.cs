@@ -349,13 +349,21 @@ namespace LawServer
             catch (System.Xml.XmlException) { }
         }
 
-        /// <summary>edtr/gwanbo/insert: keeps the uploaded gazette file for the gazette number; FAIL when it is missing.</summary>
+        /// <summary>edtr/gwanbo/insert: keeps the uploaded gazette file for the gazette number; FAIL when it is missing.
+        /// The number's row, a request, keeps its plan (FL_PTH, which the program builds the 공포안 from again) and its law's
+        /// fields: the gazette goes beside them (GZT_FL_PTH) with its number and date. A number with no row gets one of the file.</summary>
         Reply GwanboInsert(Req r)
         {
             string file = data.StoreFile(r["tmpFilePath"]);
             if (r["gztSeq"] == "" || !File.Exists(file)) return Reply.Text("FAIL");
+            var request = data.Gwanbo.Rows.FirstOrDefault(g => g["GZT_SEQ"] == r["gztSeq"]);
+            if (request != null)
+            {
+                request["ANC_NO"] = r["ancNo"]; request["ANC_YD"] = r["ancYd"]; request["USR_SEQ"] = r["usrSeq"]; request["GZT_FL_PTH"] = r["tmpFilePath"];
+                data.Gwanbo.Save();
+                return Reply.Text("SUCCESS");
+            }
             var law = data.Current().FirstOrDefault(l => l["ANC_NO"] == r["ancNo"]);
-            data.Gwanbo.Rows.RemoveAll(g => g["GZT_SEQ"] == r["gztSeq"]);
             data.Gwanbo.Add(new Dictionary<string, string>
             {
                 ["GZT_SEQ"] = r["gztSeq"], ["ANC_NO"] = r["ancNo"], ["ANC_YD"] = r["ancYd"], ["USR_SEQ"] = r["usrSeq"], ["FL_PTH"] = r["tmpFilePath"],

@@ -240,6 +240,45 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The 공포안 of the law-making site's link (openType=PG), saved to the server (서버저장), opens again by the same link with its
+    ''' 소관 and the whole 공포안 of its plan (issue 146, item 1).
+    ''' </summary>
+    <Fact>
+    Public Sub AGazetteSavedToTheServerOpensAgainByItsLink()
+        ' The site's request: the plan, uploaded as the site's files are, under a gazette number and the law's 공포번호.
+        Dim plan As String = PlanFile(UtilFolder.GetTmpFolder())
+        Dim upload As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.UPERR_UPLOD, HttpWebHelper.HttpWebServerType.DOTNET_SERVER)
+        upload.WebParameter.Add("upload_target", "/relLawmk")
+        upload.WebParameter.Add("file_path", "GWANBO")
+        upload.HttpWebUpLoadParam(plan)
+        Dim request As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.SET_DB_UPERR_LAW_GWANBO, HttpWebHelper.HttpWebServerType.JSP_SERVER)
+        For Each parameter As String() In {({"gztSeq", "G146"}), ({"ancNo", "19105"}), ({"ancYd", "20230103"}), ({"usrSeq", "1001"}),
+                                           ({"tmpFilePath", Web.HttpUtility.UrlEncode("/gli2007/tmp/GWANBO/" & Path.GetFileName(plan))})}
+            request.WebParameter.Add(parameter(0), parameter(1))
+        Next
+        request.HttpWebRequestString(Nothing, "")
+        IO.File.Delete(plan)
+        Dim openByLink = Function() As frmPG
+                             AttachedTableTests.Answering(Sub()
+                                                              main.mainBackWorker.LawLoadNew()
+                                                              main.mainBackWorker.openPlanFileFromServer("openType=PG#openKey=G146#usrSeq=1001")
+                                                          End Sub, Function(form) AttachedTableTests.Press(form, "OK"))
+                             Return Application.OpenForms.OfType(Of frmPG)().Single()
+                         End Function
+        Using gazette As frmPG = openByLink()
+            ' Its 공포번호 typed over the request's, then 서버저장.
+            CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.ReplaceString("19105", "21001")
+            AttachedTableTests.Answering(Sub() CType(gazette.Controls.Find("btn_saveServer", True).Single(), Button).PerformClick(), Function(form) AttachedTableTests.Press(form, "OK"))
+        End Using
+        Using gazette As frmPG = openByLink()
+            Assert.Equal("문화체육관광부", gazette.Controls.Find("txt_deptDescList", True).Single().Text)
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Matches("도서관이용자보호법 일부개정법률\s+도서관이용자보호법 일부를 다음과 같이 개정한다\.", text)
+            Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙", text)
+        End Using
+    End Sub
+
     ''' <summary>The plan of 법령안작성 with its number typed in and its words changed (pairs of a text and its new text), as a file.</summary>
     Private Function PlanFile(ByVal folder As String, ByVal ParamArray changes As String()) As String
         MakePlan(main)
