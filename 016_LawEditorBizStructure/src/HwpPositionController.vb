@@ -266,19 +266,16 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' The text of the part at the end of an index path such as {"제3조", "제2항"}, each symbol
-    ''' found after the one before it; "" when a symbol is not found.
+    ''' found within the part before it; "" when a symbol is not found.
     ''' </summary>
     Public Shared Function getIndexContents(ByVal hwpCtrl As LEHwpEdit, ByVal indexList As List(Of String)) As String
-        Dim list, curPara, curPos As Integer
-        hwpCtrl.UtilHwp.GetPos(list, curPara, curPos)
-
-        Dim para As Integer = 0
+        Dim para As Integer = -1
+        Dim partType As LawPartType = LawPartType.NULL
         For Each symbol As String In indexList
-            para = findHeadPara(hwpCtrl, 0, para, symbol.Trim)
+            para = findIndexPara(hwpCtrl, para, symbol.Trim, partType)
             If para < 0 Then Return ""
         Next
 
-        Dim partType As LawPartType = IndexParser.ITEM_LIST_TYPE(hwpCtrl.UtilHwp.GetParaText(0, para))
         Dim contents As New System.Text.StringBuilder(hwpCtrl.UtilHwp.GetParaText(0, para))
         Dim lastPara As Integer = hwpCtrl.UtilHwp.getLastPara()
         For p As Integer = para + 1 To lastPara
@@ -287,6 +284,24 @@ Partial Public NotInheritable Class HwpPositionController
             contents.Append(vbCrLf).Append(text)
         Next
         Return contents.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The paragraph where the part named symbol begins within the part at para of partType (the
+    ''' whole document for -1), and partType then its type. A symbol is read as printed ("②") or
+    ''' as cited ("제2항"); an article's first 항 may stand on the article's line ("제3조(…) ①").
+    ''' </summary>
+    Private Shared Function findIndexPara(ByVal hwpCtrl As LEHwpEdit, ByVal para As Integer, ByVal symbol As String, ByRef partType As LawPartType) As Integer
+        If para >= 0 AndAlso partType = LawPartType.JO Then
+            Dim first As String = IndexParser.getIndexNativeSymbol(hwpCtrl.UtilHwp.GetParaText(0, para), LawPartType.HA)
+            If first.Length > 0 AndAlso (first = symbol OrElse IndexParser.getIndexDesc(first) = symbol) Then partType = LawPartType.HA : Return para
+        End If
+        For p As Integer = para + 1 To hwpCtrl.UtilHwp.getLastPara()
+            Dim text As String = hwpCtrl.UtilHwp.GetParaText(0, p)
+            If headOffset(text, symbol) >= 0 OrElse IndexParser.getIndexDesc(text) = symbol Then partType = IndexParser.ITEM_LIST_TYPE(text) : Return p
+            If para >= 0 AndAlso startsPart(text, partType) Then Exit For
+        Next
+        Return -1
     End Function
 
     ''' <summary>

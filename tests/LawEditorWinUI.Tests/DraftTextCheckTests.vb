@@ -302,6 +302,27 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사 with 별표 ticked reads the 항 that a 별표's "(제N조제M항 관련)" names: one that names the 별표 is no
+    ''' error, a 항 its article lacks (a later article's "③" is none of its) is missing, the article line's "①" that
+    ''' doesn't name it gets its row.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfTheTablesReadsTheParagraphTheirTitleNames()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(수수료) ① 수수료는 시가 정한다." & vbCrLf & "  ② 수수료의 금액은 별표 1과 같다." & vbCrLf & "제4조(과태료) ① 과태료는 시장이 부과한다." & vbCrLf & "  ② 과태료는 매년 정한다." & vbCrLf & "  ③ 과태료의 금액은 별표 2와 같다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            Dim tables = host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT)
+            tables.LawDataAdd("수수료(제3조제2항 관련)", "별표 1", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            tables.LawDataAdd("과태료(제3조제3항 관련)", "별표 2", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            tables.LawDataAdd("기준(제3조제1항 관련)", "별표 3", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAT").Checked = True
+
+            Assert.Equal({"별표 2 제3조제3항이 존재하지 않습니다.", "별표 3 제3조제1항에 ""별표 3""이 기술되어 있지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
     <Fact>
@@ -346,7 +367,7 @@ Public Class DraftTextCheckTests
     ''' <summary>The check as 검사 runs it (the panes saved, the list of attachments taken, then the work): the rows of one of its lists.</summary>
     Friend Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)
         workspace.SetEditorDataAllSave()
-        GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, New List(Of LawViewMainLawDataSub))
+        GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, DirectCast(panel.ParentForm, frmMain).workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Attachment, Nothing).GetLawDataList())
         panel.process()
         Return CType(GetType(uSubModifiedDocCheck).GetField(list, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
     End Function
