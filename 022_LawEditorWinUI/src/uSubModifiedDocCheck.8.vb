@@ -57,8 +57,11 @@ Partial Public Class uSubModifiedDocCheck
         ' can't take off the front of a citation (String.Replace of "" throws): it is named by its heading, "부칙".
         If viewType = LawViewType.부칙 Then references.Where(Function(r) r.request_index = "").ToList().ForEach(Sub(r) r.request_index = "부칙")
         Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
-        ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its text.
-        ownReferences.ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)"))
+        Dim otherReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.OtherLaw)
+        ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its
+        ' text; so is one of another law by its name ("「X법」 제3조", "같은 법 시행령 제2조"), which the law it names is asked for.
+        Dim lawNamed As String = "^(「.*」\s*|" + PatternDefined.PTTN_CTXT_SAMELAW_ABBR + "|(" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)(" + PatternDefined.PTTN_CTXT_INDX_SUBLAW_ABBR + ")?\s*"
+        ownReferences.Concat(otherReferences).ToList().ForEach(Sub(r) r.refer_index = UtilString.removeMatches(r.refer_index, lawNamed))
         ' The checker keeps each as the text names it: one that runs on ("제2조제3항 및") is looked up and named without its
         ' conjunction; one by the shorthand of this law's citation before it ("같은 조 제2항") as the parser completes it
         ' from that one ("제3조제2항"; "" where that one is a 부칙), and selected as written. A 별표 or 서식 cited between
@@ -66,12 +69,13 @@ Partial Public Class uSubModifiedDocCheck
         ' a bare 항, 호 or 목 that one runs on to ("제3조제2항 및 제3항": "제3조제3항"), as the checker means to (016
         ' ReferenceContentsChecker l.1562: a conjunction at the end of the entry before), which it keeps in no entry.
         ' The parser completes the shorthand with that one's abbreviation ("이 규칙 제3조제1항 … 같은 조 제2항": "규칙 제3조제2항"), taken off as above.
+        ' So are another law's, from its citation before ("「X법」 제3조제1항 … 같은 조 제5항": "제3조제5항" of X법).
         Dim runsOn As New List(Of IndexReferData)
-        For Each r As IndexReferData In ownReferences.OrderBy(Function(o) o.pos)
+        For Each r As IndexReferData In ownReferences.Concat(otherReferences).OrderBy(Function(o) o.pos)
             If IndexParser.hasConjuction(r.refer_index) Then runsOn.Add(r)
             r.refer_index = UtilString.removeMatches(r.refer_index, "(^(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")|(" + PatternDefined.PTTN_CTXT_INDX_CONJECTION + ")$)").Trim()
             Dim before As IndexReferData = references.Where(Function(b) b.request_index = r.request_index AndAlso b.list = r.list AndAlso b.para = r.para AndAlso b.pos < r.pos AndAlso Not namesAttachment(b)).OrderBy(Function(b) b.pos).LastOrDefault()
-            Dim completed As String = If(ownReferences.Contains(before) AndAlso (UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)") OrElse runsOn.Contains(before) AndAlso IndexParser.getIndexFirstType(r.refer_index) > LawPartType.JO), IndexParser.updateIndexDescWithsLast(before.refer_index, UtilString.removeMatches(r.contents, "^((" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)")), "")
+            Dim completed As String = If(If(ownReferences.Contains(r), ownReferences, otherReferences).Contains(before) AndAlso (UtilString.hasMatches(r.refer_index, "^((" + PatternDefined.PTTN_CTXT_INDX_SAME_FORE + ")\s+(" + PatternDefined.CMMD_PTTN_ABBR_INDX + ")\s)") OrElse runsOn.Contains(before) AndAlso IndexParser.getIndexFirstType(r.refer_index) > LawPartType.JO), IndexParser.updateIndexDescWithsLast(before.refer_index, UtilString.removeMatches(r.contents, lawNamed)), "")
             If completed.Length > 0 Then
                 r.contents = r.refer_index
                 r.refer_index = completed
@@ -81,6 +85,11 @@ Partial Public Class uSubModifiedDocCheck
         For Each own In ownReferences.GroupBy(Function(r) ownArticle(parts, r))
             checker.checkCurrntLawIndexError(If(own.Key Is Nothing, revCoreData.m_body_ctxt_data.OriginalPart.PartLawList, own.Key.m_child_list), gv_atFmAttachList, own.ToList(), Nothing, False)
         Next
+        ' Another law's are checked against that law, as 인용조문 검사 checks them (uReferCheckOtherLaw).
+        If otherReferences.Count > 0 Then
+            checker.setOtherLawHyperLink(otherReferences, UtilContents.getLawTopTypeDesc(workspaceDataList.LawViewMainLawDataList.LawTopType), revCoreData.m_doc_name, False, False)
+            checker.checkOtherLawIndexError(otherReferences, False)
+        End If
         For Each reference As IndexReferData In references
             Dim data As New ErrorCollectData
             data.chekProcessType = CheckProcessType.인용조문

@@ -302,6 +302,36 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 on a 법률 checks its citations of other laws against those laws (the stand-in's 도서관이용자보호법, its
+    ''' 시행령 and 시행규칙): a missing 항 by 「name」, a missing 조 by "같은 법 시행규칙" and a missing bare 항 after a citation are
+    ''' errors; the 항 that exists is none.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckChecksTheCitationsOfOtherLawsAgainstThem()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제2조(자료) ① 「도서관이용자보호법 시행령」 제2조제3항 및 같은 법 시행규칙 제7조에 따른다." & vbCrLf &
+                "  ② 「도서관이용자보호법 시행규칙」 제3조제1항 및 제3항에 따르고 「도서관이용자보호법」 제6조제1항 및 제2항에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "골목책방지원법")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제2조제1항 「도서관이용자보호법 시행령」제2조제3항이 존재하지 않습니다.", "제2조제1항 「도서관이용자보호법 시행규칙」제7조가 존재하지 않습니다.",
+                          "제2조제2항 「도서관이용자보호법 시행규칙」제3조제3항이 존재하지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
+    ''' <summary>조문 검사's 인용조문 places "같은 조 제N항" after another law's citation, missing in that law, on the citation as written.</summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTheSameArticleOfAnotherLaw()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(공개) 「도서관이용자보호법 시행규칙」 제3조제1항에 따른 목록은 같은 조 제5항에 따라 공개한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "골목책방지원법")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제3조 「도서관이용자보호법 시행규칙」제3조제5항이 존재하지 않습니다. 40 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
     <Fact>
