@@ -36,8 +36,8 @@ Public Class frmHistoryInfoPop
                 End If
                 Dim article As String = HwpPositionController.getIndexContents(LawEditorMainTab.GetSelectedHwpControl(), New List(Of String) From {indexDescList(jo)})
                 For Each row As DataRow In history.Select()
-                    ' 업데이트's notes carry the 시행일 (LawPGUtilComWork.appendRevHistoryToIndex), the law's own the 공포일.
-                    Dim efDate As String = row("Val5").ToString()
+                    ' 업데이트's notes carry the 시행일 the analysis chose (LawPGUtilComWork.appendRevHistoryToIndex), the law's own the 공포일.
+                    Dim efDate As String = If(CStr(row("Val4")) = LawViewData.LawANCDate, LawViewData.LawEFDate, row("Val5").ToString())
                     If Not article.Contains(CStr(row("Val4"))) AndAlso (efDate = "" OrElse Not article.Contains(efDate)) AndAlso (CStr(row("Val6")) <> "제정" OrElse article.Contains("본조신설")) Then row.Delete()
                 Next
                 history.AcceptChanges()

@@ -57,4 +57,27 @@ Public Class ArticleHistoryTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnArticleAddedByAGazetteTheServerAlreadyListsIsListedByTheEffectiveDateTheAnalysisChose()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim workspace As uWorkspaceMainTab = PromulgationInfoTests.PGWorkspace(host)
+            Dim law As LawViewMainLawData = host.workspaceDataList.LawViewMainLawDataList
+            ' "공포 후 6개월이 경과한 날부터 시행한다.": the analysis dates it 2026. 7. 5., the server's row 2026. 7. 6.
+            law.LawName = "도서관이용자보호법" : law.LawANCNO = "20001" : law.LawANCDate = "2026. 1. 5." : law.LawEFDate = "2026. 7. 5."
+            law.LawViewLawDataList.AddRowLawPGHistoryList(0, "도서관이용자보호법", "제20001호", "2026. 1. 5.", "2026. 7. 6.", "일부개정", "법률")
+            law.LawViewLawDataList.AddRowLawPGHistoryList(1, "도서관이용자보호법", "제17001호", "2020. 3. 10.", "2020. 9. 11.", "제정", "법률")
+            workspace.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            Dim pane = workspace.GetSelectedHwpControl()
+            pane.UtilHwp.InsertText("제5조(통지) 도서관의 장은 이용자에게 알려야 한다." & vbCrLf & "[본조신설 2026. 7. 5.]")
+            pane.UtilHwp.MovePos(0, 0, 0)
+
+            host.MenuProcess(LawMenuEventType.InfoModifiedLaw)
+
+            Using history As Form = Application.OpenForms("frmHistoryInfoPop")
+                Dim grid As DataGridView = history.Controls.OfType(Of DataGridView)().Single()
+                Assert.Equal({"제20001호"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
+            End Using
+        End Using
+    End Sub
+
 End Class
