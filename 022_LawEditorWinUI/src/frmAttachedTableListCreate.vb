@@ -10,7 +10,7 @@ Public Class frmAttachedTableListCreate
     Public Property lawViewType As LawViewType
     Public Property bNew As Boolean
 
-    ''' <summary>The number, as the list writes it ("별표 3", "별지 제3호서식").</summary>
+    ''' <summary>The number, as the list writes it ("별표 3", "별지 제3호서식", "별지 제1호의2서식").</summary>
     Public MoveAndCreateListVal2 As String = ""
     Public CreateTitle As String = ""
     ''' <summary>True: written new; False: loaded from CurrentLawPath.</summary>
@@ -59,9 +59,9 @@ Public Class frmAttachedTableListCreate
         Me.Text = If(lawViewType = LawViewType.FM, "서식 추가", "별표 추가")
     End Sub
 
-    ''' <summary>The list's name of number n of the kind shown.</summary>
+    ''' <summary>The list's name of number n of the kind shown; a 서식's branch number follows its 호 ("1의2": "별지 제1호의2서식").</summary>
     Public Shared Function ItemName(ByVal viewType As LawViewType, ByVal n As String) As String
-        If viewType = LawViewType.FM Then Return String.Format("별지 제{0}호서식", n)
+        If viewType = LawViewType.FM Then Return String.Format("별지 제{0}서식", If(n.Contains("의"), n.Replace("의", "호의"), n & "호"))
         Return String.Format("별표 {0}", n)
     End Function
 
