@@ -355,6 +355,30 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A 서식 numbered 1의2, by 서식 추가 or by 서식 이동 of 별지 제2호서식, is "별지 제1호의2서식" in its row of the list and in its
+    ''' heading in 개정, as its sentence names it (issue 146, item 4).
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub AFormNumbered1의2IsNamedAfterItsHo(ByVal moved As Boolean)
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서")
+            AddDocument(law, LawViewType.FM, "서식 2호", "[별지 제2호서식]" & vbCrLf & "변경 신청서")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            If moved Then Tick(main, 1)
+            Answering(Sub() main.MenuProcess(If(moved, LawMenuEventType.ATFMMove, LawMenuEventType.ATFMNew)), If(moved, MoveTo("1의2"), AddTable("1의2", "정정 신청서")))
+
+            Dim row As DataRow = CType(main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single().DataSource, DataTable).Rows.Cast(Of DataRow).Single(Function(r) r("Val2") = If(moved, "변경 신청서", "정정 신청서"))
+            Dim form As LawViewMainLawDataSub = law.LawViewLawSubUtil(LawViewType.FM).GetLawDataList()(1)
+            Assert.Equal("별지 제1호의2서식", row("Val1"))
+            Assert.Contains("[별지 제1호의2서식] " & If(moved, "<종전의 ", "<신 설>"),
+                         LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim().Split(vbCr)(0))
+        End Using
+    End Sub
+
     ''' <summary>The 개정문 that 실행 on the 별표 view writes after the given commands on the ticked 별표 1 and an edit of its 2호.</summary>
     Private Shared Function AmendmentAfter(ByVal ParamArray commands As LawMenuEventType()) As String
         Using main As New ReviewPanelTests.HostMain()

@@ -164,11 +164,12 @@ Public Class CenterDraftTests
 
     ''' <summary>
     ''' A center draft of 도서관이용자보호법 시행규칙, a 문화체육관광부령, opened by its link is a 부령 as one loaded from the PC is:
-    ''' its plan (법령안작성) is numbered "문화체육관광부령 제   호" and its new 부칙 says "이 규칙은" (issue 141).
+    ''' its plan (법령안작성) is numbered "문화체육관광부령 제   호", its ministry's also for a user of 행정안전부 (issue 146), and
+    ''' its new 부칙 says "이 규칙은" (issue 141).
     ''' </summary>
     <Fact>
     Public Sub AMinistrysOrdinanceOpenedByItsLinkIsAnOrdinance()
-        OpenANewDraft("100301")
+        OpenANewDraft("100301", "1003")
         main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("뺀다", "제외한다")
         ServerDraftRunTests.MakePlan(main)
         Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
@@ -177,11 +178,11 @@ Public Class CenterDraftTests
     End Sub
 
     ''' <summary>A new center draft of the law version (its LSI_SEQ) made on the law-making server, opened by its link.</summary>
-    Private Sub OpenANewDraft(ByVal lsiSeq As String)
+    Private Sub OpenANewDraft(ByVal lsiSeq As String, Optional ByVal usrSeq As String = "1001")
         Dim create As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.makesNewLsi, HttpWebHelper.HttpWebServerType.MakingServer)
         create.WebParameter.Add("lsiSeq", lsiSeq)
-        create.WebParameter.Add("usrSeq", "1001")
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & CStr(create.HttpWebRequest().Rows(0)("LBIC_ID")) & "#editorType=DS#usrSeq=1001"))
+        create.WebParameter.Add("usrSeq", usrSeq)
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=" & CStr(create.HttpWebRequest().Rows(0)("LBIC_ID")) & "#editorType=DS#usrSeq=" & usrSeq))
     End Sub
 
     ''' <summary>Double-clicks the first row of the list of the view, as a user opens a 별표 or 서식 of a link-opened draft.</summary>
