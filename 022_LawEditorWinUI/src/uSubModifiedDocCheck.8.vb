@@ -226,6 +226,18 @@ Partial Public Class uSubModifiedDocCheck
             data.documentType = kind
             data.errorIndexDesc = attached.LawItemName
             data.errorDesc = result.Substring(result.IndexOf("#") + 1)
+            ' The double-click selects the citation that its first error names ("제3조제3항이 존재하지 않습니다."), in the first
+            ' paragraph of the attachment's text in the 개정 pane that holds it: its title's "(… 관련)", or a 서식's citation.
+            Dim cited As String = UtilString.getFirstMatch(data.errorDesc, "^\S+?(?=[이가] 존재하지 |에 "")")
+            Using text As New LEHwpEdit
+                text.UtilHwp.SetData(attached.LawViewHwpData(LawWorkDetType.CONTENT_EDITOR).HwpData, False)
+                Dim para As Integer = If(cited.Length = 0, -1, Enumerable.Range(0, text.UtilHwp.getLastPara() + 1).Where(Function(p) text.UtilHwp.GetParaText(0, p).Contains(cited)).DefaultIfEmpty(-1).First())
+                If para >= 0 Then
+                    data.m_pos_para = para
+                    data.stPos = text.UtilHwp.GetParaText(0, para).IndexOf(cited, StringComparison.Ordinal)
+                    data.length = cited.Length
+                End If
+            End Using
             data.has_error = True
             errorList_reference.Add(data)
             errorList_reference_all.Add(data)

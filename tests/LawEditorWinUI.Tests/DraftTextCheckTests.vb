@@ -304,7 +304,7 @@ Public Class DraftTextCheckTests
     ''' <summary>
     ''' 조문 검사 with 별표 ticked reads the 항 that a 별표's "(제N조제M항 관련)" names: one that names the 별표 is no
     ''' error, a 항 its article lacks (a later article's "③" is none of its) is missing, the article line's "①" that
-    ''' doesn't name it gets its row.
+    ''' doesn't name it gets its row, which the double-click selects in the 별표's title.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckOfTheTablesReadsTheParagraphTheirTitleNames()
@@ -313,12 +313,16 @@ Public Class DraftTextCheckTests
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
             Dim tables = host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT)
             tables.LawDataAdd("수수료(제3조제2항 관련)", "별표 1", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
-            tables.LawDataAdd("과태료(제3조제3항 관련)", "별표 2", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
-            tables.LawDataAdd("기준(제3조제1항 관련)", "별표 3", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            For Each table As String() In {New String() {"별표 2", "과태료(제3조제3항 관련)"}, New String() {"별표 3", "기준(제3조제1항 관련)"}}
+                Using edit As New LEHwpEdit
+                    edit.UtilHwp.InsertText("[" & table(0) & "]" & vbCrLf & table(1) & vbCrLf & "1. 시장이 정함")
+                    tables.LawDataAdd(table(1), table(0), True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+                End Using
+            Next
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAT").Checked = True
 
-            Assert.Equal({"별표 2 제3조제3항이 존재하지 않습니다.", "별표 3 제3조제1항에 ""별표 3""이 기술되어 있지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+            Assert.Equal({"별표 2 제3조제3항이 존재하지 않습니다. 1 4 6", "별표 3 제3조제1항에 ""별표 3""이 기술되어 있지 않습니다. 1 3 6"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.m_pos_para & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
