@@ -302,6 +302,61 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사 with 별표 ticked reads the 항 that a 별표's "(제N조제M항 관련)" names: one that names the 별표 is no
+    ''' error, a 항 its article lacks (a later article's "③" is none of its) is missing, the article line's "①" that
+    ''' doesn't name it gets its row, which the double-click selects in the 별표's title.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckOfTheTablesReadsTheParagraphTheirTitleNames()
+        Using host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(수수료) ① 수수료는 시가 정한다." & vbCrLf & "  ② 수수료의 금액은 별표 1과 같다." & vbCrLf & "제4조(과태료) ① 과태료는 시장이 부과한다." & vbCrLf & "  ② 과태료는 매년 정한다." & vbCrLf & "  ③ 과태료의 금액은 별표 2와 같다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            Dim tables = host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT)
+            tables.LawDataAdd("수수료(제3조제2항 관련)", "별표 1", True, "", "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+            For Each table As String() In {New String() {"별표 2", "과태료(제3조제3항 관련)"}, New String() {"별표 3", "기준(제3조제1항 관련)"}}
+                Using edit As New LEHwpEdit
+                    edit.UtilHwp.InsertText("[" & table(0) & "]" & vbCrLf & table(1) & vbCrLf & "1. 시장이 정함")
+                    tables.LawDataAdd(table(1), table(0), True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.NEW, LawViewDataFileType.HWP)
+                End Using
+            Next
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_selectAT").Checked = True
+
+            Assert.Equal({"별표 2 제3조제3항이 존재하지 않습니다. 1 4 6", "별표 3 제3조제1항에 ""별표 3""이 기술되어 있지 않습니다. 1 3 6"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.m_pos_para & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 on a 법률 checks its citations of other laws against those laws (the stand-in's 도서관이용자보호법, its
+    ''' 시행령 and 시행규칙): a missing 항 by 「name」, a missing 조 by "같은 법 시행규칙" and a missing bare 항 after a citation are
+    ''' errors; the 항 that exists is none.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckChecksTheCitationsOfOtherLawsAgainstThem()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제2조(자료) ① 「도서관이용자보호법 시행령」 제2조제3항 및 같은 법 시행규칙 제7조에 따른다." & vbCrLf &
+                "  ② 「도서관이용자보호법 시행규칙」 제3조제1항 및 제3항에 따르고 「도서관이용자보호법」 제6조제1항 및 제2항에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "골목책방지원법")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제2조제1항 「도서관이용자보호법 시행령」제2조제3항이 존재하지 않습니다.", "제2조제1항 「도서관이용자보호법 시행규칙」제7조가 존재하지 않습니다.",
+                          "제2조제2항 「도서관이용자보호법 시행규칙」제3조제3항이 존재하지 않습니다."}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc))
+        End Using
+    End Sub
+
+    ''' <summary>조문 검사's 인용조문 places "같은 조 제N항" after another law's citation, missing in that law, on the citation as written.</summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTheSameArticleOfAnotherLaw()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(공개) 「도서관이용자보호법 시행규칙」 제3조제1항에 따른 목록은 같은 조 제5항에 따라 공개한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "골목책방지원법")
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제3조 「도서관이용자보호법 시행규칙」제3조제5항이 존재하지 않습니다. 40 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
     <Fact>
@@ -346,7 +401,7 @@ Public Class DraftTextCheckTests
     ''' <summary>The check as 검사 runs it (the panes saved, the list of attachments taken, then the work): the rows of one of its lists.</summary>
     Friend Shared Function Check(ByVal workspace As uWorkspaceMainTab, ByVal panel As uSubModifiedDocCheck, ByVal list As String) As List(Of LawEditor.Biz.Structure.ErrorCollectData)
         workspace.SetEditorDataAllSave()
-        GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, New List(Of LawViewMainLawDataSub))
+        GetType(uSubModifiedDocCheck).GetField("gv_atFmAttachList", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(panel, DirectCast(panel.ParentForm, frmMain).workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Attachment, Nothing).GetLawDataList())
         panel.process()
         Return CType(GetType(uSubModifiedDocCheck).GetField(list, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
     End Function
