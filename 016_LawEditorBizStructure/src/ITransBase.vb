@@ -174,7 +174,7 @@ Public MustInherit Class ITransBase
             bodyMoveHwp.UtilHwp.SetData(revCoreData.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.NewsForm).GetLawData.LawViewHwpData.Item(LawWorkDetType.ModifiedJoMun).HwpData)
 
             ' 부칙 정보.
-            hwpRevCommand.getContPosHwp(bodyMoveHwp, RevionCommandContextType.AD_REV, contStartPos, contEndPos)
+            hwpRevCommand.getContPosHwp(bodyMoveHwp, RevionCommandContextType.Supplementary, contStartPos, contEndPos)
             cmdContText = ""
             ' A start position of 0 counts as no supplementary block, and nothing is appended.
             If contStartPos > 0 Then

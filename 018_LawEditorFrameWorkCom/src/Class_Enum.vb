@@ -3118,6 +3118,7 @@ Public Enum RevionCommandContextType
 	[JO_SUBJE_COMMAND] = BODY_REV
 	[JUBCHICK_SUBJE_COMMAND] = AT_REV	' the 별표 view's block of a 개정문, from its first line that starts with "별표" (getContPosHwp's APPEND_CONTENT)
 	[PLAN_AD] = AD_LIST	' the 부칙 title of a 공포문, found by getContPosHwp's PROVISION_TITLECHANGE branch
+	[Supplementary] = AD_LIST	' 016 ITransAD's block of the 부칙 view's 개정: from its last "부칙" title to the end (the same branch)
 End Enum
 
 Public Enum RevCommandDescType

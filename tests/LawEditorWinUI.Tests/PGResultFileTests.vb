@@ -64,6 +64,8 @@ Public Class PGResultFileTests
                 Assert.Contains("이 법은 공포 후 6개월이 경과한 날부터 시행한다.", addenda)
                 ' The 제정's 부칙, the 일부개정's and this 공포's, oldest first.
                 Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[^<]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부칙 <법률 제20481호, 2026\. 11\. 24\.>", addenda)
+                ' Its own 부칙 under its heading, as the 부칙 pane shows it after 업데이트.
+                Assert.Matches("부칙 <법률 제20481호, 2026\. 11\. 24\.>\s+이 법은 공포 후 6개월이 경과한 날부터 시행한다\.", addenda)
                 Assert.DoesNotContain("제1조(목적)", addenda)
                 Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
                 Assert.Matches("제3조제1항 중 .3년.을 .2년.으로 한다\.", amendment)
