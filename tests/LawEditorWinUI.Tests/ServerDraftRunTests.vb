@@ -482,6 +482,9 @@ Public Class ServerDraftRunTests
         Assert.Single(Regex.Matches(amendment, Regex.Escape(Sentence)))
         Assert.Single(Regex.Matches(amendment, Regex.Escape(Deletion)))
         Assert.Single(Regex.Matches(amendment, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
+        ' The 부칙 view's 개정 holds the law's 부칙 and, under the plan's heading, the plan's own 부칙.
+        Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.", addenda)
     End Sub
 
 End Class
