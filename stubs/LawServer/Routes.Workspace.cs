@@ -351,7 +351,7 @@ namespace LawServer
 
         /// <summary>edtr/gwanbo/insert: keeps the uploaded gazette file for the gazette number; FAIL when it is missing.
         /// The number's row, a request, keeps its plan (FL_PTH, which the program builds the 공포안 from again) and its law's
-        /// fields: the gazette goes beside them (GZT_FL_PTH) with its number and date. A number with no row gets one of the file.</summary>
+        /// fields, and takes the gazette's number and date. A number with no row gets one of the file.</summary>
         Reply GwanboInsert(Req r)
         {
             string file = data.StoreFile(r["tmpFilePath"]);
@@ -359,7 +359,7 @@ namespace LawServer
             var request = data.Gwanbo.Rows.FirstOrDefault(g => g["GZT_SEQ"] == r["gztSeq"]);
             if (request != null)
             {
-                request["ANC_NO"] = r["ancNo"]; request["ANC_YD"] = r["ancYd"]; request["USR_SEQ"] = r["usrSeq"]; request["GZT_FL_PTH"] = r["tmpFilePath"];
+                request["ANC_NO"] = r["ancNo"]; request["ANC_YD"] = r["ancYd"]; request["USR_SEQ"] = r["usrSeq"];
                 data.Gwanbo.Save();
                 return Reply.Text("SUCCESS");
             }
