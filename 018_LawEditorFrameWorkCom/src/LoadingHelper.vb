@@ -116,9 +116,9 @@ Public Class LoadingHelper
 
         Set(ByVal value As Boolean)
             ' Errors while showing or hiding are logged and swallowed, so this setter never
-            ' throws to its callers.
+            ' throws to its callers. A worker's message box hides the form on the form's thread.
             Try
-                LoadingForm.Visible = value
+                OnFormThread(New MethodInvoker(Sub() LoadingForm.Visible = value))
             Catch ex As Exception
                 UtilLog.DateLog(" !! 로딩바 오류가 남!!")
             End Try

@@ -487,4 +487,21 @@ Public Class ServerDraftRunTests
         Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.", addenda)
     End Sub
 
+    ''' <summary>
+    ''' 법령안분해 of the template's plan, which holds no sentence: the worker's question comes up over the loading
+    ''' window (hidden on its own thread), and No goes on with the law unchanged.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingAPlanWithNoSentencesAsksWhetherToStop()
+        Dim asked As Boolean = False
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer),
+                                     Function(form)
+                                         If form.Text <> ProductData.PRODUCT_NAME OrElse Not AttachedTableTests.Press(form, "No") Then Return False
+                                         asked = True
+                                         Return True
+                                     End Function)
+        Assert.True(asked)
+        Assert.Contains("3년 동안", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
+    End Sub
+
 End Class
