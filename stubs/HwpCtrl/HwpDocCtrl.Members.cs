@@ -265,7 +265,8 @@ namespace HwpCtrl
                 case "BreakPara": InsertText("\r\n"); break;
                 case "BreakPage": InsertText("\r\n"); P.PageBreak = true; break;
                 case "BreakSection": InsertText("\r\n"); P.PageBreak = P.SectionBreak = true; break;
-                case "Copy": if (HasSelection) clipboard = ToXml(SelectedParas()); break;
+                // The caller (019 UtilHwpCtrl.CopyClip) empties the clipboard before a copy: with nothing selected it stays empty.
+                case "Copy": clipboard = HasSelection ? ToXml(SelectedParas()) : null; break;
                 case "Paste": if (clipboard != null) Insert(FromXml(clipboard)); break;
                 case "TableRightCell": MoveCell((t, r, c) => NextCell(t, r, c, 1)); break;
                 case "TableLeftCell": MoveCell((t, r, c) => NextCell(t, r, c, -1)); break;

@@ -251,4 +251,42 @@ Public Class LawDraftTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 법령안분해 of the plan made from a law loaded from the PC (issue 144): the law is not on the server, so the 부칙
+    ''' view's 현행 is its 부칙 history from the server, empty, and shows none of the law's articles (styling that empty
+    ''' history pastes what 016 KlawDocParser.disposeHwpCtrl copies from it, with nothing selected: no earlier copy).
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingThePlanOfALawLoadedFromThePcShowsNoArticleAsItsAddenda()
+        ServerDraftRunTests.PutTemplatesInPlace()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "산림쉼터관리법.txt")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, "산림쉼터관리법", "제1조(목적) 이 법은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
+                                               "제2조(점검) ① 시장ㆍ군수는 산림쉼터를 매년 점검하여야 한다.", "② 점검 결과는 3년 동안 보관하여야 한다.",
+                                               "부칙 <제11111호, 2015. 3. 2.>", "이 법은 공포한 날부터 시행한다."))
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            dialog.Show()
+            Dim click = Sub(name As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog.Controls.Find(name, True).Single(), {EventArgs.Empty})
+            Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
+            AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file), Function(form) AttachedTableTests.Press(form, "Yes"))
+            group("RadioGroup1").SelectedIndex = 0
+            group("RadioGroup2").SelectedIndex = 1
+            group("RadioGroup3").EditValue = LawRevType.PARTREVISION
+            click("BtnLwWrite")
+            Dim draft As LawViewMainList = dialog.workspaceDataList
+            GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            Call New LawFileAnalyzer(main, LawAnalyzerType.NEW_Input_DB_Main_timerMain_Sub, draft, draft.LawViewMainLawDataList, LawViewType.TYPE_EDITOR, LawWorkDetType.NOT_SET).AnalyzerWorkStart()
+            Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+            pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
+            ServerDraftRunTests.MakePlan(main)
+
+            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+            Assert.DoesNotContain("제1조(목적)", pane(LawWorkDetType.OriginalJoMun).GetText(False))
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
 End Class
