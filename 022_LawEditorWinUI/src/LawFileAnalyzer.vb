@@ -593,8 +593,14 @@ Public Class LawFileAnalyzer
 
         ' 법령안분해's runs (LAWDATA) make each view's 개정 from the plan's 개정문: the FORWARD_REVI of a draft that
         ' is no 공포문 (BackwardRevision).
+        ' The 별표/서식 run reads its 개정문 where an attachment view's 실행 leaves it, the body's LawViewHwpDataRevisionCommand
+        ' (020 AnalyzerData): the plan's is there while the run takes it, then the slot is as it was (법령안작성 appends it).
         If LawAnalyzerType = LawAnalyzerType.LAWDATA Then
+            Dim body As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+            Dim kept As String = body.LawViewHwpDataRevisionCommand.HwpData
+            If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
+            body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else
             Me.AzUtil = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType,
                                                           workspaceDataList,

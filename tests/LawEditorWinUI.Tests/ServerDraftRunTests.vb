@@ -487,4 +487,36 @@ Public Class ServerDraftRunTests
         Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.", addenda)
     End Sub
 
+    ''' <summary>
+    ''' 법령안분해 of a plan of the user's own pasted in place of the 개정문 of the 법령안 tab, on 마을텃밭운영법 (its [별표 1] on
+    ''' the server): the 별표's 개정 carries out the plan's sentence on it, and the plan that 법령안작성 makes after an edit and
+    ''' 실행 holds that sentence once (issue 144).
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingAPastedPlanChangesTheTableItNames()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            Assert.True(page.UtilHwp.findText("법률 제"))
+            Dim first As Integer = page.UtilHwp.GetPara()
+            Assert.True(page.UtilHwp.findText("이 법은 공포한 날부터 시행한다."))
+            page.UtilHwp.SelectBlock(first, 0, page.UtilHwp.GetPara(), page.UtilHwp.GetParaText(-1).Length)
+            page.UtilHwp.InsertText(String.Join(vbCrLf, "법률 제      호", "마을텃밭운영법 일부개정법률안", "마을텃밭운영법 일부를 다음과 같이 개정한다.",
+                                                "제3조제2항을 삭제한다.", "별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.", "부    칙", "이 법은 공포한 날부터 시행한다."))
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Dim table As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
+        Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+        Assert.Contains("1. 한 구획을 분양받은 경우: 연 4만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("사용료를", "이용료를")
+        MakePlan(main)
+        Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Contains("제4조 중 ", made)
+        Assert.Single(Regex.Matches(made, "별표 1 제1호 중 \W연 3만원\W을"))
+    End Sub
+
 End Class
