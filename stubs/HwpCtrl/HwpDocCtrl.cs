@@ -514,14 +514,14 @@ namespace HwpCtrl
             IsModified = 1;
         }
 
-        /// <summary>Puts paragraphs at the caret in place of the selection; the caret ends after them.</summary>
+        /// <summary>Puts paragraphs at the caret in place of the selection, the first in the caret's paragraph and section; the caret ends after them.</summary>
         void Insert(List<Para> paras)
         {
             DeleteSelection();
             if (paras == null || paras.Count == 0) return;
             var here = P;
             var tail = here.Cs.GetRange(cpos, here.Cs.Count - cpos);
-            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; here.PageBreak |= paras[0].PageBreak; here.SectionBreak |= paras[0].SectionBreak; }
+            if (here.Cs.Count == 0 || (cpos == 0 && paras.Count > 1)) { here.Shape = paras[0].Shape; here.Style = paras[0].Style; here.PageBreak |= paras[0].PageBreak; }
             here.Cs.RemoveRange(cpos, tail.Count);
             here.Cs.AddRange(paras[0].Cs);
             L.InsertRange(cp + 1, paras.Skip(1));

@@ -355,15 +355,15 @@ Public Class ServerDraftRunTests
     <Fact>
     Public Sub OpeningADraftListsThePartsOfItsPlan()
         Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
-        Assert.Equal({"표지", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
-        Assert.Equal("1. 제안이유", DocumentList()(3).ToolTip)
+        Assert.Equal({"표지", "제ㆍ개정이유 및 주요내용", "부칙", "제ㆍ개정문", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
+        Assert.Equal("1. 제안이유", DocumentList()(1).ToolTip)
         MakePlan(main)
         BackToThePlanTab()
-        Assert.Equal("법률 제   호", DocumentList()(1).ToolTip)
+        Assert.Equal("법률 제   호", DocumentList()(2).ToolTip)
 
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
 
-        Assert.Equal({"부칙", "부칙"}, DocumentList().Skip(1).Take(2).Select(Function(entry) entry.ToolTip))
+        Assert.Equal({"부칙", "부칙"}, DocumentList().Skip(2).Take(2).Select(Function(entry) entry.ToolTip))
     End Sub
 
     ''' <summary>
@@ -376,7 +376,7 @@ Public Class ServerDraftRunTests
         MakePlan(main)
         BackToThePlanTab()
         Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "신구조문대비표")
-        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
+        Assert.Equal({"1. 제안이유", "법률 제   호", "부      칙", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(1).Select(Function(entry) entry.ToolTip))
         Pane(LawWorkDetType.LawContentPlan).MoveFileTop()
 
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table, {EventArgs.Empty})
@@ -454,7 +454,8 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안분해 (the ribbon's LawPgAnalyzer) of the plan that 법령안작성 made, a sentence deleting a 항 typed into it in the
-    ''' 법령안 tab (issue 144): 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once.
+    ''' 법령안 tab (issue 144): 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once;
+    ''' then another edit and 실행 give one 개정문 with each sentence once, and 법령안작성 one plan.
     ''' </summary>
     <Fact>
     Public Sub SplittingThePlanCarriesOutItsAmendment()
@@ -485,6 +486,17 @@ Public Class ServerDraftRunTests
         ' The 부칙 view's 개정 holds the law's 부칙 and, under the plan's heading, the plan's own 부칙.
         Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
         Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[^<]+부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.", addenda)
+
+        ' Another edit and 실행 write the 개정문 in place of the plan's, and 법령안작성 makes one plan of it.
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("500만원", "300만원")
+        MakePlan(main)
+        amendment = Pane(LawWorkDetType.RevisionCommand).GetText(False)
+        Assert.Single(Regex.Matches(amendment, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
+        Assert.Single(Regex.Matches(amendment, Regex.Escape(Sentence)))
+        Assert.Single(Regex.Matches(amendment, "제6조제1항 중 \S500만원\S을 \S300만원\S으로 한다\."))
+        Dim remade As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Single(Regex.Matches(remade, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
+        Assert.Single(Regex.Matches(remade, Regex.Escape(Sentence)))
     End Sub
 
 End Class
