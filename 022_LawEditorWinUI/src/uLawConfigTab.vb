@@ -78,15 +78,21 @@ Public Class uLawConfigTab
         End Function
     End Class
 
+    ''' <summary>frmConfig saves for the PG work: it writes the PG list alone, not the 작성 work's except list.</summary>
+    Private Function PG() As Boolean
+        Return CType(ParentForm, frmConfig).LawMainDataType = LawMainDataWorkType.현장설명
+    End Function
+
     ''' <summary>The settings list of the shown groups for the work type frmConfig saves them for.</summary>
     Private Function ShownGroups() As List(Of String)
-        If CType(ParentForm, frmConfig).LawMainDataType = LawMainDataWorkType.현장설명 Then Return LawEditorProgramInfo.LawConfigBtnGrpPG
+        If PG() Then Return LawEditorProgramInfo.LawConfigBtnGrpPG
         Return LawEditorProgramInfo.LawConfigBtnGrp
     End Function
 
     ''' <summary>
     ''' The main menu's groups of the work type, ticked as uMainMenu.SetBtnGrpConfig reads the settings:
-    ''' an empty list shows every group, and only a group in the except list is hidden.
+    ''' an empty list shows every group, and only a group in the except list is hidden; the PG work's groups,
+    ''' saved without an except list, are ticked by their list.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
@@ -95,7 +101,7 @@ Public Class uLawConfigTab
             Dim item As GroupItem = lstGroups.Items.OfType(Of GroupItem)().FirstOrDefault(Function(i) i.Caption = group.Text.Trim)
             If item IsNot Nothing Then item.Names.Add(group.Name) : Continue For
             item = New GroupItem(group)
-            lstGroups.Items.Add(item, item.Required OrElse shown.Contains(group.Name) OrElse Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name))
+            lstGroups.Items.Add(item, item.Required OrElse shown.Contains(group.Name) OrElse If(PG(), shown.Count = 0, Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name)))
         Next
     End Sub
 
@@ -118,12 +124,14 @@ Public Class uLawConfigTab
                 If lstGroups.GetItemChecked(i) Then shown.Add(name) Else hidden.Add(name)
             Next
         Next
-        bgrbModify = Not shown.SequenceEqual(ShownGroups()) OrElse Not hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept)
+        bgrbModify = Not shown.SequenceEqual(ShownGroups()) OrElse Not (PG() OrElse hidden.SequenceEqual(LawEditorProgramInfo.LawConfigBtnGrpExcept))
         If bgrbModify Then
             ShownGroups().Clear()
             ShownGroups().AddRange(shown)
-            LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
-            LawEditorProgramInfo.LawConfigBtnGrpExcept.AddRange(hidden)
+            If Not PG() Then
+                LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
+                LawEditorProgramInfo.LawConfigBtnGrpExcept.AddRange(hidden)
+            End If
         End If
 
         btnModify = tabTable.GetChanges() IsNot Nothing

@@ -106,6 +106,38 @@ Public Class NewDraftAndSettingsTests
         LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
     End Sub
 
+    ''' <summary>
+    ''' 설정 in the PG work writes the PG work's groups alone: a group unticked and saved there stays ticked in the
+    ''' 작성 work's 설정, and the PG work's 설정 opened again (its list read back from the file) shows it unticked.
+    ''' </summary>
+    <Fact>
+    Public Sub AGroupUntickedInThePGWorksSettingsLeavesTheDraftWorksGroups()
+        LawEditorProgramInfo.LawConfigBtnGrp.Clear()
+        LawEditorProgramInfo.LawConfigBtnGrpExcept.Clear()
+        LawEditorProgramInfo.LawConfigBtnGrpPG.Clear()
+        Using main As New ReviewPanelTests.HostMain()
+            Ribbon(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            Dim ticked = Function(work As LawMainDataWorkType, save As Boolean) As Boolean
+                             Using config As New frmConfig With {.LawMainDataType = work}
+                                 config.Show(main)
+                                 Dim settings As uLawConfigTab = All(Of uLawConfigTab)(config).Single()
+                                 settings.Visible = True
+                                 Dim list As CheckedListBox = All(Of CheckedListBox)(settings).Single()
+                                 Dim index As Integer = list.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = "개정도구")
+                                 Dim wasTicked As Boolean = list.GetItemChecked(index)
+                                 If save Then list.SetItemChecked(index, False) : All(Of Button)(config).Single(Function(b) b.Name = "btnSave").PerformClick()
+                                 Return wasTicked
+                             End Using
+                         End Function
+            Assert.True(ticked(LawMainDataWorkType.현장설명, True))
+            Assert.True(ticked(LawMainDataWorkType.품질관리, False))
+            Assert.False(ticked(LawMainDataWorkType.현장설명, False))
+        End Using
+        LawEditorProgramInfo.LawConfigBtnGrpPG.Clear()
+    End Sub
+
     ''' <summary>The 법령 선택 popup shows the columns the user reads under their captions.</summary>
     <Fact>
     Public Sub TheLawPickPopupCaptionsItsColumns()
