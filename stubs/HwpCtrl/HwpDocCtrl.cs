@@ -332,8 +332,14 @@ namespace HwpCtrl
                     // Alt+Delete deletes the table row under the caret (the host's TableDeleteRow), nothing out of a table.
                     case Keys.Delete: if (edit && e.Alt) doc.Run("TableDeleteRow"); else if (edit) doc.DeleteChar(false); break;
                     case Keys.Enter: if (edit) doc.InsertText("\r\n"); break;
-                    // Ctrl+A selects the document, Ctrl+V puts the text on the system clipboard in place of the selection.
+                    // Ctrl+A selects the document, Ctrl+C puts the selection's text on the system clipboard (Ctrl+X also deletes it),
+                    // Ctrl+V puts the text on the system clipboard in place of the selection.
                     case Keys.A when e.Control: doc.Run("SelectAll"); break;
+                    case Keys.C when e.Control: case Keys.X when e.Control:
+                        if (!doc.HasSelection || (e.KeyCode == Keys.X && !edit)) break;
+                        Clipboard.SetText((string)doc.GetTextFile("TEXT", "saveblock"));
+                        if (e.KeyCode == Keys.X) doc.DeleteSelection();
+                        break;
                     case Keys.V when e.Control: if (edit && Clipboard.ContainsText()) doc.InsertText(Clipboard.GetText()); break;
                     default: return;
                 }
