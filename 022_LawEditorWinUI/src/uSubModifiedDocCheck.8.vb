@@ -179,8 +179,14 @@ Partial Public Class uSubModifiedDocCheck
         Dim start As Integer = reference.pos
         If own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para) Then start = Math.Max(0, start - (own.m_pppp_lawi.m_ctxt_cont & "").Length)
         If start > paragraph.Length Then Return reference.pos
-        Dim offsets As List(Of Integer) = citedForms(reference.contents).Select(Function(cited) paragraph.IndexOf(cited, start, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
-        Return If(offsets.Count > 0, offsets.Min(), reference.pos)
+        ' Where it counts from the text after the article's title on that paragraph, the search starts there first: a citation
+        ' that ends in the article's number ("「X법」 제12조" in 제12조) is not taken in the title. One found in the title alone is its own.
+        Dim onParagraph As List(Of LawPart) = parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).ToList()
+        For Each from As Integer In {Math.Min(paragraph.Length, Math.Max(start, If(onParagraph.Count > 1, partStart(parts, onParagraph.Last()), 0))), start}
+            Dim offsets As List(Of Integer) = citedForms(reference.contents, paragraph, from).Select(Function(cited) paragraph.IndexOf(cited, from, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
+            If offsets.Count > 0 Then Return offsets.Min()
+        Next
+        Return reference.pos
     End Function
 
     ''' <summary>A reference's text as its paragraph holds it at that offset: its contents, or their last words.</summary>
@@ -188,14 +194,16 @@ Partial Public Class uSubModifiedDocCheck
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
         Dim offset As Integer = paragraphOffset(parts, reference)
         If offset < 0 OrElse offset > paragraph.Length Then Return reference.contents
-        Return If(citedForms(reference.contents).FirstOrDefault(Function(cited) String.CompareOrdinal(paragraph, offset, cited, 0, cited.Length) = 0), reference.contents)
+        Return If(citedForms(reference.contents, paragraph, offset).FirstOrDefault(Function(cited) String.CompareOrdinal(paragraph, offset, cited, 0, cited.Length) = 0), reference.contents)
     End Function
 
     ''' <summary>
     ''' The forms in which a paragraph may hold a reference: its contents and, where the parser completed them from the
-    ''' citation before (a 시행령's "제10조" after "법 제11조에 따른" is "법 제10조"), their last words.
+    ''' citation before (a 시행령's "제10조" after "법 제11조에 따른" is "법 제10조"), their last words. A law named by its
+    ''' abbreviation alone ("및 같은 법 시행령"), of which the checker keeps no contents, as the paragraph writes it from a place.
     ''' </summary>
-    Private Shared Function citedForms(ByVal contents As String) As IEnumerable(Of String)
+    Private Shared Function citedForms(ByVal contents As String, ByVal paragraph As String, ByVal from As Integer) As IEnumerable(Of String)
+        If contents = "" Then Return {UtilString.getFirstMatch(paragraph.Substring(from), PatternDefined.PTTN_CTXT_SAMELAW_ABBR + "(" + PatternDefined.PTTN_CTXT_INDX_SUBLAW_ABBR + ")")}.Where(Function(cited) cited <> "")
         Return Enumerable.Range(0, contents.Length).Where(Function(i) i = 0 OrElse contents(i - 1) = " "c).Select(Function(i) contents.Substring(i))
     End Function
 
