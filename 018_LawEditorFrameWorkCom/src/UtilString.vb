@@ -100,8 +100,8 @@ Public Class UtilString
         While text.EndsWith(")") AndAlso text.LastIndexOf("("c) > 0
             text = text.Substring(0, text.LastIndexOf("("c)).TrimEnd()
         End While
-        ' A text that is one bracket group ("(보험가입)") is read inside it; a colon after the last word is not read ("과정:"을).
-        text = text.TrimEnd(")"c, ":"c).TrimEnd()
+        ' A text that is one bracket group ("(보험가입)") is read inside it; a colon or a comma after the last word is not read ("과정:"을, "20대용,"을).
+        text = text.TrimEnd(")"c, ":"c, ","c).TrimEnd()
         Dim lastChar As Char = If(text.Length > 0, text(text.Length - 1), " "c)
         If Char.IsDigit(lastChar) AndAlso AscW(lastChar) < 128 Then
             blnJosaAppend = True

@@ -416,6 +416,12 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AParticleAfterAChangedPieceEndingInACommaFollowsItsLastSyllable()
+        Dim core As RevCoreData = Compare({"도로법", "제1조(차량) 차량은 20대용, 30대용 및 40대용으로 나눈다."}, {"도로법", "제1조(차량) 차량은 25대용, 30대용 및 40대용으로 나눈다."})
+        Assert.Equal({"제1조 중 " & Quote("<R>20대용,</R>") & "을 " & Quote("<B>25대용,</B>") & "으로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
     Public Sub TheAmendedCellOfAnArticleWithTwoChangedPiecesDashesTheUnchangedTextToItsEnd()
         ' Each dashed run of the amended cell reaches the place of its text in the current cell; the last one is not dropped.
         Dim cells As String() = TableCells(Compare(
