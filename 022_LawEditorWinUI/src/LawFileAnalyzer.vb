@@ -598,7 +598,9 @@ Public Class LawFileAnalyzer
         If LawAnalyzerType = LawAnalyzerType.LAWDATA Then
             Dim body As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
             Dim kept As String = body.LawViewHwpDataRevisionCommand.HwpData
-            If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData
+            If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = ApartFromTheAddendum(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData, True)
+            Dim addendum As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
+            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing Then addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = ApartFromTheAddendum(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData, False)
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
             body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else
@@ -616,5 +618,28 @@ Public Class LawFileAnalyzer
     Friend Overrides Sub LoadingBarInit()
         LoadingHelper.ProgressBarInitFirst(0, 100, 10)
     End Sub
+
+    ''' <summary>
+    ''' The plan that 법령안작성 makes has its 별표/서식 sentences after its new 부칙 (021 RevisionCommandUtil.CreateAllRevisionCommand),
+    ''' where the 개정문's parse stops (016 CommandDocumentParser) and the 부칙 view's block runs on to the end (016 ITransAD): the
+    ''' 별표/서식 run reads the 개정문 without that 부칙 (withSentences), the 부칙 run its 개정 without those sentences.
+    ''' </summary>
+    Private Shared Function ApartFromTheAddendum(ByVal hwpData As String, ByVal withSentences As Boolean) As String
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(hwpData, False)
+            Dim last As Integer = edit.UtilHwp.getLastPara(), title As Integer = -1
+            For para As Integer = 0 To last
+                Dim text As String = edit.UtilHwp.GetParaText(0, para).Trim()
+                If UtilString.removeBlank(text) = "부칙" Then
+                    title = para
+                ElseIf title >= 0 AndAlso (text.StartsWith("별표") OrElse text.StartsWith("별지 제") OrElse text.StartsWith("별지서식")) Then
+                    If withSentences Then edit.UtilHwp.SelectBlock(title, 0, para, 0) Else edit.UtilHwp.SelectBlock(para, 0, last)
+                    edit.UtilHwp.Delete()
+                    Return edit.UtilHwp.GetData(False)
+                End If
+            Next
+        End Using
+        Return hwpData
+    End Function
 
 End Class

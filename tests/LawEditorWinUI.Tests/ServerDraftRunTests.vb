@@ -548,4 +548,33 @@ Public Class ServerDraftRunTests
         Assert.Single(Regex.Matches(made, "별표 1 제1호 중 \W연 3만원\W을"))
     End Sub
 
+    ''' <summary>
+    ''' 법령안분해 of the plan that 법령안작성 made on 마을텃밭운영법 after 실행 on the 본문, on its 별표 1 and on its 별지 제1호서식, whose
+    ''' 별표/서식 sentences stand after its new 부칙 (issue 151): the 별표's and the 서식's 개정 carry out their sentences, and the
+    ''' 부칙 view's 개정 ends with the plan's 부칙, without them.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingTheMadePlanChangesItsTableAndForm()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("사용료를", "이용료를")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        For Each change In {({LawViewType.AT, "연 3만원", "연 4만원"}), ({LawViewType.FM, "주소:", "주소지:"})}
+            main.workspaceEditorTab.SetSelectedTabPageLeft(change(0))
+            AttachedTableTests.Tick(main)
+            Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(change(1), change(2))
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Next
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        MakePlan(main)
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        Dim changed = Function(view As LawViewType) UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(view).GetLawDataList().Single().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Assert.Contains("1. 한 구획을 분양받은 경우: 연 4만원", changed(LawViewType.AT))
+        Assert.Contains("주소지:", changed(LawViewType.FM))
+        Dim addenda As String = UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Assert.Matches("부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.\s*$", addenda)
+    End Sub
+
 End Class
