@@ -73,6 +73,17 @@ Public Class CenterDraftTests
         Return CType(CType(ReviewPanelTests.Find(Of Control)(choice, "gd_lawServerList"), Object).DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("LBIC_ID"))).ToArray()
     End Function
 
+    ''' <summary>법령안수정 of the choice: the messages it shows, each answered OK.</summary>
+    Private Shared Function Modify(ByVal choice As frmLawServerPlanList) As List(Of String)
+        Dim shown As New List(Of String)
+        AttachedTableTests.Answering(Sub() ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick(),
+                                     Function(f)
+                                         shown.Add(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+                                         Return AttachedTableTests.Press(f, "OK")
+                                     End Function)
+        Return shown
+    End Function
+
     ''' <summary>
     ''' A law draft from the center, saved to the PC and opened from the .law3: 저장하기(센터) offers the center's drafts of
     ''' its law, and 법령안수정 uploads it into the chosen one (the stand-in keeps the upload in that draft's folder).
@@ -85,6 +96,25 @@ Public Class CenterDraftTests
             ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick()
         End Using
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000001"), "lawinfo.xml", SearchOption.AllDirectories))
+    End Sub
+
+    ''' <summary>
+    ''' After 법령안분해 and 법령안작성 (the draft's information card made anew from Conf/lawinfo.xml), 저장하기(센터) uploads
+    ''' into the draft chosen, and that draft opened by its link shows the plan (issue 151, item 1).
+    ''' </summary>
+    <Fact>
+    Public Sub ADraftSplitAndDraftedIsSavedToTheCenterAndOpensWithItsPlan()
+        main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+        ServerDraftRunTests.MakePlan(main)
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.DocCreateLaw), Function(form) AttachedTableTests.Press(form, "Yes"))
+        Using choice As frmLawServerPlanList = SaveToTheCenter()
+            Assert.Empty(Modify(choice))
+        End Using
+
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000001#editorType=DS#usrSeq=1001"))
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Contains("제3조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다.", plan)
     End Sub
 
     ''' <summary>The center draft saved into (its LBIC_ID now the draft's law ID), after another round through the PC, is offered again.</summary>
@@ -107,16 +137,10 @@ Public Class CenterDraftTests
     <Fact>
     Public Sub ALawDraftIsNotSavedIntoACenterDraftUnderReview()
         ReopenFromThePC()
-        Dim shown As New List(Of String)
         Using choice As frmLawServerPlanList = SaveToTheCenter()
             CType(ReviewPanelTests.Find(Of Control)(choice, "gd_lawServerList"), Object).MainView.FocusedRowHandle = 1
-            AttachedTableTests.Answering(Sub() ReviewPanelTests.Find(Of Button)(choice, "btn_lawModify").PerformClick(),
-                                         Function(f)
-                                             shown.Add(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
-                                             Return AttachedTableTests.Press(f, "OK")
-                                         End Function)
+            Assert.Equal({"작업하신 도서관이용자보호법는 서버에 저장할 수 없는 추진단계입니다."}, Modify(choice))
         End Using
-        Assert.Equal({"작업하신 도서관이용자보호법는 서버에 저장할 수 없는 추진단계입니다."}, shown)
         Assert.False(Directory.Exists(Path.Combine(server.store, "files", "gli2007", "lsi", "9900000000003")))
     End Sub
 
