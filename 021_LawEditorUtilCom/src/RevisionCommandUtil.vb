@@ -392,8 +392,9 @@ LOOP_PARA:
 
                 '별표문 있으면 앞에 추가후 뒤에 본문 추가
                 HwpEdit.UtilHwp.MoveToEnd()
-                ' Revision data that has no visible text is not inserted.
-                If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 Then
+                ' Revision data that has no visible text is not inserted, nor where the 개정문 holds a 부칙 already (a split plan's):
+                ' under REVISIONDATA (= AD) it is the 부칙 view's 개정문, which the plan takes only then (016 HwpRevisedLawPlan l.1192).
+                If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 AndAlso Not HwpEdit.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(line) UtilString.removeBlank(line) = "부칙") Then
                     HwpEdit.UtilHwp.InsertData(revHwpData)
                     HwpEdit.UtilHwp.MoveToEnd()
                     HwpEdit.UtilHwp.DeleteCrLf(1, True)

@@ -455,7 +455,7 @@ Public Class ServerDraftRunTests
     ''' <summary>
     ''' 법령안분해 (the ribbon's LawPgAnalyzer) of the plan that 법령안작성 made, a sentence deleting a 항 typed into it in the
     ''' 법령안 tab (issue 144): 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once;
-    ''' then another edit and 실행 give one 개정문 with each sentence once, and 법령안작성 one plan.
+    ''' then another edit and 실행 give one 개정문 with each sentence once, and 법령안작성 one plan with one 부칙 (issue 151).
     ''' </summary>
     <Fact>
     Public Sub SplittingThePlanCarriesOutItsAmendment()
@@ -497,6 +497,7 @@ Public Class ServerDraftRunTests
         Dim remade As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Single(Regex.Matches(remade, "도서관이용자보호법 일부를 다음과 같이 개정한다\."))
         Assert.Single(Regex.Matches(remade, Regex.Escape(Sentence)))
+        Assert.Single(Regex.Matches(remade, "(?m)^부\s*칙\s*$"))
     End Sub
 
     ''' <summary>
