@@ -258,25 +258,8 @@ Public Class LawDraftTests
     ''' </summary>
     <Fact>
     Public Sub SplittingThePlanOfALawLoadedFromThePcShowsNoArticleAsItsAddenda()
-        ServerDraftRunTests.PutTemplatesInPlace()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "산림쉼터관리법.txt")
-        IO.File.WriteAllText(file, String.Join(vbCrLf, "산림쉼터관리법", "제1조(목적) 이 법은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
-                                               "제2조(점검) ① 시장ㆍ군수는 산림쉼터를 매년 점검하여야 한다.", "② 점검 결과는 3년 동안 보관하여야 한다.",
-                                               "부칙 <제11111호, 2015. 3. 2.>", "이 법은 공포한 날부터 시행한다."))
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
-            dialog.Show()
-            Dim click = Sub(name As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog.Controls.Find(name, True).Single(), {EventArgs.Empty})
-            Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
-            AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file), Function(form) AttachedTableTests.Press(form, "Yes"))
-            group("RadioGroup1").SelectedIndex = 0
-            group("RadioGroup2").SelectedIndex = 1
-            group("RadioGroup3").EditValue = LawRevType.PARTREVISION
-            click("BtnLwWrite")
-            Dim draft As LawViewMainList = dialog.workspaceDataList
-            GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-            main.Show()
-            main.mainBackWorker.LawLoadNew()
-            Call New LawFileAnalyzer(main, LawAnalyzerType.NEW_Input_DB_Main_timerMain_Sub, draft, draft.LawViewMainLawDataList, LawViewType.TYPE_EDITOR, LawWorkDetType.NOT_SET).AnalyzerWorkStart()
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0)
             Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
             pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년")
             ServerDraftRunTests.MakePlan(main)
@@ -287,6 +270,64 @@ Public Class LawDraftTests
             Assert.DoesNotContain("제1조(목적)", pane(LawWorkDetType.OriginalJoMun).GetText(False))
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The plan of a 부령 loaded from the PC (시행, 부령: no plan kind, so the draft opens with an empty plan and 표지 alone in its
+    ''' document list): 표지 clicked after 실행 lists it again from the empty plan; after 법령안작성 a click on 표지 finds the
+    ''' cover's first line at paragraph 0, where its entry holds an empty one, and lists the plan's parts, each at its heading
+    ''' (issue 152).
+    ''' </summary>
+    <Fact>
+    Public Sub TheCoverOfAPcLoadedOrdinancesPlanListsItsParts()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법 시행규칙", "규칙", 1)
+            Dim click = Sub(target As Control) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
+            Dim entries = Function() main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(entry) CType(entry.Controls(0), DevExpress.XtraEditors.SimpleButton)).ToList()
+            Assert.Equal(LawType.OM, main.workspaceDataList.LawViewMainLawDataList.LawType)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            ' 표지 clicked in the 법령안 pane (entered, as the click's caret enters it): the entry is listed again from the plan, still empty.
+            main.workspaceEditorTab.SelectlawWorkDetType = LawWorkDetType.LawContentPlan
+            click(entries().Single())
+            ServerDraftRunTests.MakePlan(main)
+
+            click(entries().First())
+
+            Dim plan As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.LawContentPlan).LeHwpEdit.UtilHwp
+            Dim heading = Function(entry As DevExpress.XtraEditors.SimpleButton)
+                              plan.SetPos(0, CInt(entry.AccessibleDescription), 0)
+                              Return Regex.Replace(entry.Text, "\s+", " ") & ": " & plan.GetParaText(-1).Trim()
+                          End Function
+            Assert.Equal({"제ㆍ개정이유 및 주요내용: 1. 제안이유", "제ㆍ개정문: 부령 제   호", "부칙: 부      칙", "신구조문대비표: 신ㆍ구조문대비표"}.OrderBy(Function(entry) entry, StringComparer.Ordinal),
+                         entries().Skip(1).Select(heading).OrderBy(Function(entry) entry, StringComparer.Ordinal))
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the second 법령종류 under the
+    ''' 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
+    ''' </summary>
+    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer)
+        ServerDraftRunTests.PutTemplatesInPlace()
+        Dim file As String = Path.Combine(Path.GetTempPath(), lawName & ".hwp")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, lawName, "제1조(목적) 이 " & itself & "은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
+                                               "제2조(점검) ① 시장ㆍ군수는 산림쉼터를 매년 점검하여야 한다.", "② 점검 결과는 3년 동안 보관하여야 한다.",
+                                               "부칙 <제11111호, 2015. 3. 2.>", "이 " & itself & "은 공포한 날부터 시행한다."))
+        dialog.Show()
+        Dim click = Sub(name As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog.Controls.Find(name, True).Single(), {EventArgs.Empty})
+        Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
+        AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file), Function(form) AttachedTableTests.Press(form, "Yes"))
+        group("RadioGroup1").SelectedIndex = topIndex
+        group("RadioGroup2").SelectedIndex = 1
+        group("RadioGroup3").EditValue = LawRevType.PARTREVISION
+        click("BtnLwWrite")
+        Dim draft As LawViewMainList = dialog.workspaceDataList
+        GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        main.Show()
+        main.mainBackWorker.LawLoadNew()
+        Call New LawFileAnalyzer(main, LawAnalyzerType.NEW_Input_DB_Main_timerMain_Sub, draft, draft.LawViewMainLawDataList, LawViewType.TYPE_EDITOR, LawWorkDetType.NOT_SET).AnalyzerWorkStart()
     End Sub
 
 End Class
