@@ -297,7 +297,8 @@ Public Class LawDraftTests
             Dim plan As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.LawContentPlan).LeHwpEdit.UtilHwp
             Dim heading = Function(entry As DevExpress.XtraEditors.SimpleButton)
                               plan.SetPos(0, CInt(entry.AccessibleDescription), 0)
-                              Return Regex.Replace(entry.Text, "\s+", " ") & ": " & plan.GetParaText(-1).Trim()
+                              ' The number line names the 부령's ministry where an earlier test's sign-in left one (CI runs the classes in one host): the kind is checked.
+                              Return Regex.Replace(entry.Text, "\s+", " ") & ": " & Regex.Replace(plan.GetParaText(-1).Trim(), "^\S+부령 ", "부령 ")
                           End Function
             Assert.Equal({"제ㆍ개정이유 및 주요내용: 1. 제안이유", "제ㆍ개정문: 부령 제   호", "부칙: 부      칙", "신구조문대비표: 신ㆍ구조문대비표"}.OrderBy(Function(entry) entry, StringComparer.Ordinal),
                          entries().Skip(1).Select(heading).OrderBy(Function(entry) entry, StringComparer.Ordinal))
