@@ -27,19 +27,12 @@ Public Class uLawConfigTab
         grdTabs.Dock = DockStyle.Fill
         grdTabs.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         grdTabs.AutoGenerateColumns = False
-        ' The kind of work is picked from the kinds the tabs already show.
         Dim workColumn As New DataGridViewComboBoxColumn()
-        For Each tab As Dictionary(Of LawWorkDetType, String) In LawEditorProgramInfo.LawConfigWorkTab
-            For Each workType As LawWorkDetType In tab.Keys
-                If Not workColumn.Items.Contains(workType.ToString()) Then workColumn.Items.Add(workType.ToString())
-            Next
-        Next
         For Each column As DataGridViewColumn In New DataGridViewColumn() {New DataGridViewTextBoxColumn(), workColumn, New DataGridViewTextBoxColumn()}
             column.DataPropertyName = tabTable.Columns(grdTabs.Columns.Count).ColumnName
             column.HeaderText = column.DataPropertyName
             grdTabs.Columns.Add(column)
         Next
-        grdTabs.DataSource = tabTable
 
         Dim boxGroups As New GroupBox()
         boxGroups.Text = "메뉴 버튼 그룹"
@@ -53,7 +46,6 @@ Public Class uLawConfigTab
         Me.Controls.Add(boxTabs)
         Me.Controls.Add(boxGroups)
         Me.Height = 420
-        LoadSettings()
     End Sub
 
     ''' <summary>
@@ -89,6 +81,12 @@ Public Class uLawConfigTab
         Return LawEditorProgramInfo.LawConfigBtnGrp
     End Function
 
+    ''' <summary>The settings list of the work tabs for the work type frmConfig saves them for.</summary>
+    Private Function WorkTabs() As List(Of Dictionary(Of LawWorkDetType, String))
+        If PG() Then Return LawEditorProgramInfo.LawConfigWorkTabPG
+        Return LawEditorProgramInfo.LawConfigWorkTab
+    End Function
+
     ''' <summary>
     ''' The main menu's groups of the work type, ticked as uMainMenu.SetBtnGrpConfig reads the settings:
     ''' an empty list shows every group, and only a group in the except list is hidden; the PG work's groups,
@@ -103,16 +101,22 @@ Public Class uLawConfigTab
             item = New GroupItem(group)
             lstGroups.Items.Add(item, item.Required OrElse shown.Contains(group.Name) OrElse If(PG(), shown.Count = 0, Not LawEditorProgramInfo.LawConfigBtnGrpExcept.Contains(group.Name)))
         Next
+        LoadSettings()
     End Sub
 
+    ''' <summary>Lists the work type's tabs; the kind of work is picked from the kinds its tabs already show.</summary>
     Private Sub LoadSettings()
+        Dim workColumn As DataGridViewComboBoxColumn = CType(grdTabs.Columns(1), DataGridViewComboBoxColumn)
         tabTable.Rows.Clear()
-        For i As Integer = 0 To LawEditorProgramInfo.LawConfigWorkTab.Count - 1
-            For Each pane As KeyValuePair(Of LawWorkDetType, String) In LawEditorProgramInfo.LawConfigWorkTab(i)
+        For i As Integer = 0 To WorkTabs().Count - 1
+            For Each pane As KeyValuePair(Of LawWorkDetType, String) In WorkTabs()(i)
+                If Not workColumn.Items.Contains(pane.Key.ToString()) Then workColumn.Items.Add(pane.Key.ToString())
                 tabTable.Rows.Add(i, pane.Key.ToString(), pane.Value)
             Next
         Next
         tabTable.AcceptChanges()
+        ' Bound once the rows are in, so that the grid shows each of them.
+        grdTabs.DataSource = tabTable
     End Sub
 
     Public Sub TabDataSave()
@@ -148,8 +152,8 @@ Public Class uLawConfigTab
                 If Not tabs.ContainsKey(CInt(row("탭"))) Then tabs(CInt(row("탭"))) = New Dictionary(Of LawWorkDetType, String)
                 tabs(CInt(row("탭")))(workType) = If(row.IsNull("제목"), "", CStr(row("제목")))
             Next
-            LawEditorProgramInfo.LawConfigWorkTab.Clear()
-            LawEditorProgramInfo.LawConfigWorkTab.AddRange(tabs.Values)
+            WorkTabs().Clear()
+            WorkTabs().AddRange(tabs.Values)
             tabTable.AcceptChanges()
         End If
     End Sub

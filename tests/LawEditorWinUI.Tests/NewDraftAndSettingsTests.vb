@@ -138,6 +138,38 @@ Public Class NewDraftAndSettingsTests
         LawEditorProgramInfo.LawConfigBtnGrpPG.Clear()
     End Sub
 
+    ''' <summary>
+    ''' 설정 in the PG work lists and writes the PG work's tabs: a tab renamed and saved there is not in the 작성 work's
+    ''' 설정, and the PG work's 설정 opened again (its tabs read back from the file) shows it.
+    ''' </summary>
+    <Fact>
+    Public Sub ATabRenamedInThePGWorksSettingsLeavesTheDraftWorksTabs()
+        Dim conf As String = Path.Combine(Path.GetDirectoryName(GetType(NewDraftAndSettingsTests).Assembly.Location), "Conf")
+        LawViewMainDataFileSave.Open(Path.Combine(conf, "LawConfigTabBase.LawDat"), LawEditorProgramInfo.LawConfigWorkTab)
+        LawViewMainDataFileSave.Open(Path.Combine(conf, "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+        Using main As New ReviewPanelTests.HostMain()
+            Ribbon(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            main.Show()
+            main.mainBackWorker.LawLoadNew()
+            Dim titles = Function(work As LawMainDataWorkType, rename As String) As List(Of String)
+                             Using config As New frmConfig With {.LawMainDataType = work}
+                                 config.Show(main)
+                                 Dim settings As uLawConfigTab = All(Of uLawConfigTab)(config).Single()
+                                 settings.Visible = True
+                                 Dim grid As DataGridView = All(Of DataGridView)(settings).Single()
+                                 Dim shown As List(Of String) = grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToList()
+                                 If rename IsNot Nothing Then CType(grid.Rows(0).DataBoundItem, DataRowView).Row("제목") = rename : All(Of Button)(config).Single(Function(b) b.Name = "btnSave").PerformClick()
+                                 Return shown
+                             End Using
+                         End Function
+            Assert.Equal({"공포문", "현행", "공포", "개정문", "대비표"}, titles(LawMainDataWorkType.현장설명, "공포문 원문"))
+            Assert.DoesNotContain("공포문 원문", titles(LawMainDataWorkType.품질관리, Nothing))
+            Assert.Equal("공포문 원문", titles(LawMainDataWorkType.현장설명, Nothing).First())
+        End Using
+        File.Delete(LawEditorProgramInfo.LawFilePathConfigTabPG)
+        LawViewMainDataFileSave.Open(Path.Combine(conf, "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
+    End Sub
+
     ''' <summary>The 법령 선택 popup shows the columns the user reads under their captions.</summary>
     <Fact>
     Public Sub TheLawPickPopupCaptionsItsColumns()
