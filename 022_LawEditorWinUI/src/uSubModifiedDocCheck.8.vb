@@ -56,8 +56,9 @@ Partial Public Class uSubModifiedDocCheck
         ' A 부칙 of one sentence under its heading has no index (016 IndexParser.getFullIndexDesc gives ""), which the checker
         ' can't take off the front of a citation (String.Replace of "" throws): it is named by its heading, "부칙".
         If viewType = LawViewType.부칙 Then references.Where(Function(r) r.request_index = "").ToList().ForEach(Sub(r) r.request_index = "부칙")
-        Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS)
-        Dim otherReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.OtherLaw)
+        ' One that the checker names as another law of this law's ("같은 법 시행령" after 「this law」: its 시행령) is that law's.
+        Dim ownReferences As List(Of IndexReferData) = checker.getReferList(references, IndexReferData.ReferLawType.THIS).Where(Function(r) r.law_name = "" OrElse r.law_name = workspaceDataList.LawViewMainLawDataList.LawName).ToList()
+        Dim otherReferences As List(Of IndexReferData) = references.Where(Function(r) r.type = IndexReferData.ReferLawType.OtherLaw AndAlso Not ownReferences.Contains(r)).ToList()
         ' One that keeps this law's abbreviation ("이 영 제16조": "영 제16조") is looked up by its index, as the checker reads its
         ' text; so is one of another law by its name ("「X법」 제3조", "같은 법 시행령 제2조"), which the law it names is asked for.
         Dim lawNamed As String = "^(「.*」\s*|" + PatternDefined.PTTN_CTXT_SAMELAW_ABBR + "|(" + PatternDefined.PTTN_CTXT_INDX_LAW_ABBR + ")\s)(" + PatternDefined.PTTN_CTXT_INDX_SUBLAW_ABBR + ")?\s*"

@@ -374,6 +374,22 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 on a draft of 도서관이용자보호법 checks "같은 법 시행령 제6조" after its own name against the 시행령 (which
+    ''' has no 제6조), not against the draft (which has one), and places the row on the citation.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckChecksTheDecreeNamedAfterThisLawAgainstTheDecree()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제3조(보관) 「도서관이용자보호법」 제3조 및 같은 법 시행령 제6조에 따른다." & vbCrLf & "제6조(과태료) 과태료를 부과한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "도서관이용자보호법")
+            host.workspaceDataList.LawViewMainLawDataList.LawName = "도서관이용자보호법"
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제3조 「도서관이용자보호법 시행령」제6조가 존재하지 않습니다. 35 3"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.errorDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 조문번호 with the 부칙 ticked lists the body's missing articles once, and the 부칙's own as the 부칙's.
     ''' </summary>
     <Fact>
