@@ -873,7 +873,7 @@ Public Enum LawViewType
 	[CurrentView] = BODY
 	[DEFAULT] = BODY
 	[DIFF] = BODY
-	[DOCUMENT] = BODY
+	[DOCUMENT] = AD    ' the 부칙 entry that the plan's and the 타법개정's addenda history (LawPGUtilComWork.3) adds
 	[DocCompare] = BODY
 	[EditView] = FM
 	[FMLaw] = FM
