@@ -601,9 +601,6 @@ Public Class LawFileAnalyzer
             If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = ApartFromTheAddendum(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData, True)
             Dim addendum As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
             If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing Then addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = ApartFromTheAddendum(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData, False)
-            ' A plan whose 부칙 is not found past its cover (all on one page) gets the 부칙 entry of updateAdHIstoryPlanContents,
-            ' the law's 부칙 and the plan's in its 개정 and no 현행: the 부칙 run takes that 개정 as its 현행, as ITransAD's base.
-            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing AndAlso addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = "" Then addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
             body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else

@@ -91,19 +91,26 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub UpdatingAfterAPlansAnalysisAppliesItsAmendment()
-        ' A 공포안: its cover page (40 paragraphs of the stand-in), the reason, the law text, its 부칙 and, from the third
-        ' page, its 신ㆍ구조문대비표.
+    ''' <summary>
+    ''' A 공포안: its cover page (40 paragraphs of the stand-in), the reason, the law text, its 부칙 (the given lines) and,
+    ''' from the third page, its 신ㆍ구조문대비표.
+    ''' </summary>
+    Private Shared Function CoveredPlan(ByVal ParamArray addenda As String()) As String()
         Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
         plan.AddRange(Enumerable.Repeat("", 39))
         plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "2. 주요내용", "가. 보관 기간을 2년으로 줄임(안 제3조제1항).",
                        "법률 제20481호", "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
-                       "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포한 날부터 시행한다."})
+                       "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙"})
+        plan.AddRange(addenda)
         plan.AddRange(Enumerable.Repeat("", 84 - plan.Count))
         plan.AddRange({"신ㆍ구조문대비표", "현 행" & vbTab & "개 정 안"})
+        Return plan.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub UpdatingAfterAPlansAnalysisAppliesItsAmendment()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AnalyseAndUpdate(main, plan.ToArray())
+            AnalyseAndUpdate(main, CoveredPlan("이 법은 공포한 날부터 시행한다."))
 
             Dim body As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
             Assert.Contains("대출이 끝난 날부터 2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
@@ -111,6 +118,21 @@ Public Class PGResultFileTests
             Dim amendment As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
             Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", amendment)
             Assert.DoesNotContain("제안이유", amendment)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheLawListsOtherLawRowKeepsThatLawsAddendaOutOfItsBody()
+        ' The plan's 부칙 amends 공공데이터활용촉진법: its 타법개정 row of the 법령 목록 (uSubAncList) opens that law, whose
+        ' 부칙 history (updateAdHIstoryPlainContents) goes to its 부칙, its 본문 keeping the law's body alone.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, CoveredPlan("제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다.",
+                                               "제3조제2항 중 ""이용자 정보""를 ""이용자의 개인정보""로 한다."), LawMenuEventType.LawPgAnalyzer)
+
+            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
+
+            Dim other As LawViewMainLawData = main.workspaceDataList.LawViewMainDataListTabeob.Single()
+            Assert.Equal({"본문1"}, other.LawViewLawSubUtil(LawViewType.BODY).GetLawDataList().Select(Function(x) x.LawItemName))
         End Using
     End Sub
 
