@@ -91,26 +91,19 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' A 공포안: its cover page (40 paragraphs of the stand-in), the reason, the law text, its 부칙 (the given lines) and,
-    ''' from the third page, its 신ㆍ구조문대비표.
-    ''' </summary>
-    Private Shared Function CoveredPlan(ByVal ParamArray addenda As String()) As String()
+    <Fact>
+    Public Sub UpdatingAfterAPlansAnalysisAppliesItsAmendment()
+        ' A 공포안: its cover page (40 paragraphs of the stand-in), the reason, the law text, its 부칙 and, from the third
+        ' page, its 신ㆍ구조문대비표.
         Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
         plan.AddRange(Enumerable.Repeat("", 39))
         plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "2. 주요내용", "가. 보관 기간을 2년으로 줄임(안 제3조제1항).",
                        "법률 제20481호", "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
-                       "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙"})
-        plan.AddRange(addenda)
+                       "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포한 날부터 시행한다."})
         plan.AddRange(Enumerable.Repeat("", 84 - plan.Count))
         plan.AddRange({"신ㆍ구조문대비표", "현 행" & vbTab & "개 정 안"})
-        Return plan.ToArray()
-    End Function
-
-    <Fact>
-    Public Sub UpdatingAfterAPlansAnalysisAppliesItsAmendment()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AnalyseAndUpdate(main, CoveredPlan("이 법은 공포한 날부터 시행한다."))
+            AnalyseAndUpdate(main, plan.ToArray())
 
             Dim body As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
             Assert.Contains("대출이 끝난 날부터 2년 동안 보관할 수 있다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
@@ -122,17 +115,24 @@ Public Class PGResultFileTests
     End Sub
 
     <Fact>
-    Public Sub TheLawListsOtherLawRowKeepsThatLawsAddendaOutOfItsBody()
-        ' The plan's 부칙 amends 공공데이터활용촉진법: its 타법개정 row of the 법령 목록 (uSubAncList) opens that law, whose
-        ' 부칙 history (updateAdHIstoryPlainContents) goes to its 부칙, its 본문 keeping the law's body alone.
+    Public Sub AnalysingAPlanWithoutACoverShowsItsAddendaInTheAddendaPane()
+        ' A 공포안 all on one page, which the plan's 부칙 search (from page 2) passes by: 분석, its 공포번호 given, shows the
+        ' law's 부칙 and the plan's (updateAdHIstoryPlanContents) in the 부칙 pane's 공포.
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AnalyseAndUpdate(main, CoveredPlan("제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다.",
-                                               "제3조제2항 중 ""이용자 정보""를 ""이용자의 개인정보""로 한다."), LawMenuEventType.LawPgAnalyzer)
+            AttachedTableTests.Answering(Sub() AnalyseAndUpdate(main, {"도서관이용자보호법 일부개정법률안", "1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.",
+                                                                      "2. 주요내용", "가. 보관 기간을 2년으로 줄임(안 제3조제1항).", "법률 제20481호",
+                                                                      "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                                                      "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포 후 3개월이 경과한 날부터 시행한다."},
+                                                                LawMenuEventType.LawPgAnalyzer),
+                                         Function(form)
+                                             Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
+                                             If number IsNot Nothing Then number.Text = "20481"
+                                             Return number IsNot Nothing
+                                         End Function)
 
-            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
-
-            Dim other As LawViewMainLawData = main.workspaceDataList.LawViewMainDataListTabeob.Single()
-            Assert.Equal({"본문1"}, other.LawViewLawSubUtil(LawViewType.BODY).GetLawDataList().Select(Function(x) x.LawItemName))
+            Dim addenda As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
+            Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+부칙 [^\n]*<제20481호, [^>]+>\s+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.",
+                           UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
         End Using
     End Sub
 
