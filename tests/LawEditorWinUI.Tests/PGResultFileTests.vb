@@ -114,6 +114,28 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnalysingAPlanWithoutACoverShowsItsAddendaInTheAddendaPane()
+        ' A 공포안 all on one page, which the plan's 부칙 search (from page 2) passes by: 분석, its 공포번호 given, shows the
+        ' law's 부칙 and the plan's (updateAdHIstoryPlanContents) in the 부칙 pane's 공포.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AttachedTableTests.Answering(Sub() AnalyseAndUpdate(main, {"도서관이용자보호법 일부개정법률안", "1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.",
+                                                                      "2. 주요내용", "가. 보관 기간을 2년으로 줄임(안 제3조제1항).", "법률 제20481호",
+                                                                      "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                                                      "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙", "이 법은 공포 후 3개월이 경과한 날부터 시행한다."},
+                                                                LawMenuEventType.LawPgAnalyzer),
+                                         Function(form)
+                                             Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
+                                             If number IsNot Nothing Then number.Text = "20481"
+                                             Return number IsNot Nothing
+                                         End Function)
+
+            Dim addenda As LawViewMainLawDataSub = main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
+            Assert.Matches("부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+부칙 [^\n]*<제20481호, [^>]+>\s+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.",
+                           UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
     ''' <summary>A 공포 workspace of two 시행일 in the given window, each with its body: the 기본시행일's made, holding 현행 and 공포 text.</summary>
     Private Shared Function TwoEffectiveDates(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
         main.workspaceDataList = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
