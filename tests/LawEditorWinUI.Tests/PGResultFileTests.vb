@@ -136,6 +136,32 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnalysingAPlanWhoseAddendaAmendAnotherLawShowsThatLawInTheOtherLawTab()
+        ' A 공포안 (its cover page, as UpdatingAfterAPlansAnalysisAppliesItsAmendment's) whose 부칙 amends 공공데이터활용촉진법:
+        ' 분석 adds that law to the 타법개정 group, which shows it with empty panes until it is fetched.
+        Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
+        plan.AddRange(Enumerable.Repeat("", 39))
+        plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "법률 제20481호", "도서관이용자보호법 일부개정법률안",
+                       "도서관이용자보호법 일부를 다음과 같이 개정한다.", "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙",
+                       "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다.",
+                       "제3조제2항 중 ""이용자 정보""를 ""이용자의 정보""로 한다."})
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AttachedTableTests.Answering(Sub() AnalyseAndUpdate(main, plan.ToArray(), LawMenuEventType.LawPgAnalyzer),
+                                         Function(form)
+                                             Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
+                                             If number IsNot Nothing Then number.Text = "20481"
+                                             Return number IsNot Nothing
+                                         End Function)
+
+            ' frmMain.OnLawViewMainUtilAction's showing of that law again, outside its message box: the law not fetched yet, its panes are empty.
+            Dim otherLaw As uDockBylOtherList = main.workspaceEditorTab.ULawMainTabeob
+            otherLaw.SetEditorGroupData(LawViewType.Law, False)
+            Assert.Equal("공공데이터활용촉진법", otherLaw.LawViewMainLawData.LawName)
+            Assert.All(otherLaw.LayoutGroupList, Sub(pane) Assert.Equal("", pane.LeHwpEdit.UtilHwp.GetText(False).Trim()))
+        End Using
+    End Sub
+
     ''' <summary>A 공포 workspace of two 시행일 in the given window, each with its body: the 기본시행일's made, holding 현행 and 공포 text.</summary>
     Private Shared Function TwoEffectiveDates(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
         main.workspaceDataList = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
