@@ -498,7 +498,7 @@ Public Enum LawWorkDetType
 	[Head] = LawContentPlan
 	[HeiseiKaiseiBefor] = OriginalJoMun
 	[History] = RevisionCommand
-	[HistoryPre] = ModifiedJoMun
+	[HistoryPre] = CompareTable    ' the plan's slot that 022 updateTabeobData copies onto the 타법개정 law last: kept off its 본문 (FinalHang), which 타법개정 분석 reads
 	[Hwp] = ModifiedJoMun
 	[HwpData] = ModifiedJoMun
 	[HwpEdit] = ModifiedJoMun
@@ -544,7 +544,7 @@ Public Enum LawWorkDetType
 	[NOTOPEN_4] = ModifiedJoMun
 	[NOT_SET] = ModifiedJoMun
 	[NULL] = ModifiedJoMun
-	[NewHang] = ModifiedJoMun
+	[NewHang] = RevisionCommand    ' the 타법개정 law's 개정문 (022 updateTabeobData), apart from the law's own text (FinalHang)
 	[NewHwpData] = ModifiedJoMun
 	[NewLawContent] = LawContentPlan    ' the plan, whose parts and headings the document list goes to (022 LawUtilLawContent)
 	[NewOrgLaw] = CompareTable

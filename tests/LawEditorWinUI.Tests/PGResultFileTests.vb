@@ -139,7 +139,7 @@ Public Class PGResultFileTests
     <Fact>
     Public Sub AnalysingAPlanWhoseAddendaAmendAnotherLawShowsThatLawInTheOtherLawTab()
         ' A 공포안 (its cover page, as UpdatingAfterAPlansAnalysisAppliesItsAmendment's) whose 부칙 amends 공공데이터활용촉진법:
-        ' 분석 adds that law to the 타법개정 group, which shows it with empty panes until it is fetched.
+        ' 분석 adds that law to the 타법개정 group, which shows it with empty panes until it is fetched, then its own text.
         Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
         plan.AddRange(Enumerable.Repeat("", 39))
         plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "법률 제20481호", "도서관이용자보호법 일부개정법률안",
@@ -159,6 +159,13 @@ Public Class PGResultFileTests
             otherLaw.SetEditorGroupData(LawViewType.Law, False)
             Assert.Equal("공공데이터활용촉진법", otherLaw.LawViewMainLawData.LawName)
             Assert.All(otherLaw.LayoutGroupList, Sub(pane) Assert.Equal("", pane.LeHwpEdit.UtilHwp.GetText(False).Trim()))
+
+            ' Its row's double-click (frmPGLawEFList) fetches and analyses it: its panes show its own text, not the plan's law.
+            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
+            otherLaw.SetEditorGroupData(LawViewType.Law, False)
+            Dim shown As String = String.Join(vbLf, otherLaw.LayoutGroupList.Select(Function(pane) pane.LeHwpEdit.UtilHwp.GetText(False)))
+            Assert.Contains("공공기관의 장은 공공데이터를 누구나 이용할 수 있도록", shown)
+            Assert.DoesNotContain("대출이 끝난 날부터", shown)
         End Using
     End Sub
 
