@@ -31,7 +31,7 @@ Public Class frmHistoryInfoPop
                     Dim addRow As DataRow = history.NewRow()
                     addRow.ItemArray = {0, LawViewData.LawName, "제" & UtilString.toInt(LawViewData.LawANCNO) & "호", LawViewData.LawANCDate, LawViewData.LawEFDate,
                                         UtilLawTypeNameCode.GetLawTypeData(LawViewData.LawRevType, LawTypeDataUtil.TypeStringType.sType0, True),
-                                        UtilLawTypeNameCode.GetLawTypeData(LawViewData.LawType, LawTypeDataUtil.TypeStringType.sType0, True)}
+                                        UtilContents.getLawSubTypeFullDesc(LawViewData.LawType, LawViewData.LawCPTOFINM, LawViewData.LawLawTypeEtcName)}
                     history.Rows.InsertAt(addRow, 0)
                 End If
                 Dim article As String = HwpPositionController.getIndexContents(LawEditorMainTab.GetSelectedHwpControl(), New List(Of String) From {indexDescList(jo)})

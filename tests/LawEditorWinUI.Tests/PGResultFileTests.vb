@@ -219,4 +219,26 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheArticleHistoryOfAMinistrysRuleNamesTheMinistrysKind()
+        ' 조문이력 on an article the gazette of a 시행규칙 (문화체육관광부령) amended: the 공포 just analysed is listed under the
+        ' kind its number carries, as 결과저장's heading and the server's own row name it.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, {"도서관이용자보호법 시행규칙 일부개정령을 이에 공포한다.", "문화체육관광부장관 홍길동 (인)", "2026년 11월 24일",
+                                    "문화체육관광부령 제450호", "도서관이용자보호법 시행규칙 일부개정령", "도서관이용자보호법 시행규칙 일부를 다음과 같이 개정한다.",
+                                    "제3조제2항 중 ""뺀다""를 ""제외한다""로 한다.", "부칙",
+                                    "제1조(시행일) 이 규칙은 공포 후 1개월이 경과한 날부터 시행한다.",
+                                    "제2조(신고서에 관한 경과조치) 이 규칙 시행 당시 종전의 서식에 따라 한 신고는 이 규칙에 따른 신고로 본다."})
+            main.workspaceEditorTab.LawEditorMain.SelectlawWorkDetType = LawWorkDetType.Promlgation
+            main.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.MovePos(0, 3, 0)
+
+            main.MenuProcess(LawMenuEventType.InfoModifiedLaw)
+
+            Using history As Form = Application.OpenForms("frmHistoryInfoPop")
+                Dim grid As DataGridView = history.Controls.OfType(Of DataGridView)().Single()
+                Assert.Equal({"제450호|문화체육관광부령", "제401호|문화체육관광부령"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value & "|" & r.Cells(6).Value))
+            End Using
+        End Using
+    End Sub
+
 End Class
