@@ -486,7 +486,7 @@ Public Enum LawWorkDetType
 	[Edit] = ModifiedJoMun
 	[EditorPage] = ModifiedJoMun
 	[FULL] = ModifiedJoMun
-	[FinalHang] = ModifiedJoMun
+	[FinalHang] = LawContentPlan    ' the plan, whose 부칙 022 updateTabeobData takes as the 타법개정 law's new 부칙 (findNewADHwpData's bare 부칙 heading ends it)
 	[FormFix] = ModifiedJoMun
 	[Free] = ModifiedJoMun
 	[GONGPO_BON] = LawContentPlan
@@ -498,7 +498,7 @@ Public Enum LawWorkDetType
 	[Head] = LawContentPlan
 	[HeiseiKaiseiBefor] = OriginalJoMun
 	[History] = RevisionCommand
-	[HistoryPre] = CompareTable    ' the plan's slot that 022 updateTabeobData copies onto the 타법개정 law last: kept off its 본문 (FinalHang), which 타법개정 분석 reads
+	[HistoryPre] = CompareTable    ' the plan's slot that 022 updateTabeobData copies onto the 타법개정 law last: kept off its 본문 (ModifiedJoMun), which 타법개정 분석 reads
 	[Hwp] = ModifiedJoMun
 	[HwpData] = ModifiedJoMun
 	[HwpEdit] = ModifiedJoMun
@@ -544,7 +544,7 @@ Public Enum LawWorkDetType
 	[NOTOPEN_4] = ModifiedJoMun
 	[NOT_SET] = ModifiedJoMun
 	[NULL] = ModifiedJoMun
-	[NewHang] = RevisionCommand    ' the 타법개정 law's 개정문 (022 updateTabeobData), apart from the law's own text (FinalHang)
+	[NewHang] = RevisionCommand    ' the 타법개정 law's 개정문 (022 updateTabeobData), apart from the law's own text
 	[NewHwpData] = ModifiedJoMun
 	[NewLawContent] = LawContentPlan    ' the plan, whose parts and headings the document list goes to (022 LawUtilLawContent)
 	[NewOrgLaw] = CompareTable

@@ -166,6 +166,15 @@ Public Class PGResultFileTests
             Dim shown As String = String.Join(vbLf, otherLaw.LayoutGroupList.Select(Function(pane) pane.LeHwpEdit.UtilHwp.GetText(False)))
             Assert.Contains("공공기관의 장은 공공데이터를 누구나 이용할 수 있도록", shown)
             Assert.DoesNotContain("대출이 끝난 날부터", shown)
+
+            ' Its 부칙 takes the plan's new 부칙 (read from the plan, FinalHang), not the plan's law's body; 업데이트 amends that law.
+            Dim addenda As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+            Assert.DoesNotContain("대출이 끝난 날부터", UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(form) AttachedTableTests.Press(form, "Yes") OrElse AttachedTableTests.Press(form, "OK"))
+            Dim body As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
+            Assert.Contains("이용자의 정보를 제공하여서는 아니 된다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            addenda = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+            Assert.Matches("부\s*칙 <법률 제20481호, [^>]+>\s+제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.", UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
         End Using
     End Sub
 
