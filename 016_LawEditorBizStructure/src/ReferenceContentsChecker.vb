@@ -133,9 +133,9 @@ Public Class ReferenceContentsChecker
         If Not MainViewData Is Nothing Then
             ' requestHwpData is passed ByRef, so the assignment at 109 stores the document
             ' that setOtherLawHyperLink returned.
-            Dim requestHwpData = MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
+            Dim requestHwpData = MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData
             setOtherLawHyperLink(contentsReferList, MainViewData.LawTopType, MainViewData.LawName, checkError, skipBlankLawName, requestHwpData, fromRate, toRate)
-            MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = requestHwpData
+            MainViewData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData = requestHwpData
         End If
     End Sub
 
@@ -261,7 +261,7 @@ Public Class ReferenceContentsChecker
                                                 linkageValue = retLawType + "/"
                                             End If
                                             linkageValue = linkageValue + referData.law_name
-                                            MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Reference, nError, gv_viewTypeDesc, referData.request_index, referData.error_desc, referData.para, LawWorkDetType.OriginalJoMun, True, linkageValue)
+                                            MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.Reference, nError, gv_viewTypeDesc, referData.request_index, referData.error_desc, referData.para, LawWorkDetType.ORI_DATA, True, linkageValue)
                                         End If
                                     End If
                                 End If
@@ -471,7 +471,7 @@ Public Class ReferenceContentsChecker
                                 referData.has_error = True
                                 referData.error_desc = errorExp
                                 MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp,
-                                                                                     referData.para, LawWorkDetType.OriginalJoMun, True)
+                                                                                     referData.para, LawWorkDetType.ORI_DATA, True)
                             End If
                         End If
                     Next
@@ -528,7 +528,7 @@ Public Class ReferenceContentsChecker
                         referData.has_error = True
                         referData.error_desc = errorExp
                         nError += 1
-                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.OriginalJoMun, True)
+                        MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData.request_index, errorExp, referData.para, LawWorkDetType.ORI_DATA, True)
                     End If
 
                 End If
@@ -690,7 +690,7 @@ Public Class ReferenceContentsChecker
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
                                                     MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
-                                                                                                         referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
+                                                                                                         referData_z.para, LawWorkDetType.ORI_DATA, True, tabLink)
                                                 End If
 
                                             ElseIf hasContents.Equals("N") Then '존재하지 않음
@@ -700,7 +700,7 @@ Public Class ReferenceContentsChecker
                                                 If checkError And Not MainLawData Is Nothing Then
                                                     nError += 1
                                                     MainLawData.LawViewLawDataList.AddRowItemInErrorList(ErrorType.INPROPER_ORDER_MSG, nError, gv_viewTypeDesc, referData_z.request_index, referData_z.error_desc,
-                                                                                                         referData_z.para, LawWorkDetType.OriginalJoMun, True, tabLink)
+                                                                                                         referData_z.para, LawWorkDetType.ORI_DATA, True, tabLink)
                                                 End If
                                             End If
                                         End If
@@ -2008,7 +2008,7 @@ cntRefer:
                 Dim bodyIndex As String = bBasTitle.Substring(bBasTitle.IndexOf("(") + 1)
                 bodyIndex = bodyIndex.Substring(0, bodyIndex.IndexOf("관련")).Trim
 
-                bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData)
+                bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData)
 
                 Dim indexList As New List(Of String)
                 Dim indexPosList As New List(Of Integer)
@@ -2082,7 +2082,7 @@ cntRefer:
                 Return True
             End If
 
-            bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData)
+            bodyHwpCtrl.UtilHwp.SetData(MainLawData.LawViewLawSubUtil(LawViewType.ORIGIN, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORI_DATA).HwpData)
 
             Dim partList As New List(Of LawPart)
             Dim fmhwpCtrl As New FrameWork.HwpControl.LEHwpEdit

@@ -556,6 +556,7 @@ Public Enum LawWorkDetType
 	[ORIGINAL_LEFT] = OriginalJoMun
 	[ORIGINAL_RIGHT] = ModifiedJoMun
 	[ORIGIN_DATA] = OriginalJoMun
+	[ORI_DATA] = ModifiedJoMun    ' 016 ReferenceContentsChecker: the pane 참조조문 링크 설정 parses (APPLIED_DATA) and links, whose paragraphs its error rows name
 	[Official] = OriginalJoMun
 	[OldHwpData] = OriginalJoMun
 	[One] = OriginalJoMun    ' the 현행 slot of a 별표/서식 the side list (022 uInnerBylList) downloads; Change takes its copy as the 개정
