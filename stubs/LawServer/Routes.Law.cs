@@ -406,12 +406,16 @@ namespace LawServer
                     return units.Any(u => Found(texts, u) && (cited.Count == 0 || CitesArticle(texts, u, cited)));
                 });
                 // One row per kind of piece, one per 부칙; a 부칙 or 개정문 row is headed "부칙 <제N호, 2020. 3. 10.>".
-                string yd = law["ANC_YD"], anc = yd.Length < 8 ? "" : " <제" + law["ANC_NO"] + "호, " + int.Parse(yd.Substring(0, 4)) + ". " + int.Parse(yd.Substring(4, 2)) + ". " + int.Parse(yd.Substring(6, 2)) + ".>";
+                Func<string, string> dotted = d => d.Length < 8 ? d : int.Parse(d.Substring(0, 4)) + ". " + int.Parse(d.Substring(4, 2)) + ". " + int.Parse(d.Substring(6, 2)) + ".";
+                string yd = law["ANC_YD"], anc = yd.Length < 8 ? "" : " <제" + law["ANC_NO"] + "호, " + dotted(yd) + ">";
+                // 공포정보 as a law's heading prints it, "[시행 2021. 10. 21.] [법률 제18010호, 2021. 4. 20., 제정]": 022 uContentsDetailSearch.7's
+                // 목록 저장 reads its kind, number, dates and revision from it.
+                string ancInfo = "[시행 " + dotted(law["EF_YD"]) + "] [" + law["LS_CLS_NM"] + " 제" + law["ANC_NO"] + "호, " + dotted(yd) + ", " + law["RR_CLS_NM"] + "]";
                 foreach (var g in found.GroupBy(p => p.Code == "AD" ? p.Key : p.Type))
                     items.Add(new Dictionary<string, string>
                     {
                         ["LS_NM"] = law["LS_NM"], ["LS_ID"] = law["LS_ID"], ["LSI_SEQ"] = law["LSI_SEQ"], ["LS_CLS_NM"] = law["LS_CLS_NM"],
-                        ["ANC_INFO"] = data.LawRow(law)["ANC_INFO"], ["EF_YD"] = law["EF_YD"], ["LS_TYPE_DESC"] = g.First().Type, ["DOC_TYPE_CODE"] = g.First().Code,
+                        ["ANC_INFO"] = ancInfo, ["EF_YD"] = law["EF_YD"], ["LS_TYPE_DESC"] = g.First().Type, ["DOC_TYPE_CODE"] = g.First().Code,
                         ["JO_INDEX_TITLE_LIST"] = string.Join(",", g.Select(p => g.First().Code == "BODY" ? p.Key : p.Title)), ["INDEX_MAP_LIST"] = string.Join(",", g.Select(p => p.Key)),
                         ["RVS_JO_CONTENTS"] = string.Join("\n", g.Select(p => p.Text)),
                         ["RVS_JOMUN_DATA"] = g.First().Code == "AD" ? g.First().Title : g.First().Code == "SCRIPT" ? g.First().Type + anc : string.Join(",", g.Select(p => p.Title))

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' 법령검색's title search (법령 tab) for 자치법규: the government chosen lists its departments as 소속기관, and a search with
-''' one of them finds that government's ordinances; 저장(*.hwpx) of a law found.
+''' one of them finds that government's ordinances; 저장(*.hwpx) of a law found; 조문패턴 검색's 목록 저장.
 ''' </summary>
 Public Class OrdinanceSearchTests
 
@@ -47,6 +47,30 @@ Public Class OrdinanceSearchTests
             End Using
         End Using
         Directory.Delete(folder, True)
+    End Sub
+
+    ''' <summary>
+    ''' 조문패턴 검색's 목록 저장(*.xls) writes each law found with the 법령종류, 제개정구분, 공포번호 and dates of its 공포정보.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticlePatternSearchListSavesTheLawsPromulgation()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), search As New uContentsDetailSearch(main)
+            main.Controls.Add(search)
+            main.Show()
+            search.Controls.Find("txt_searchText_lawName", True).Single().Text = "공공데이터활용촉진법"
+            search.Controls.Find("txt_searchText_contents", True).Single().Text = "이용자 정보"
+            CType(search.Controls.Find("bt_searchDetail", True).Single(), Button).PerformClick()
+            AttachedTableTests.Answering(Sub() CType(search.Controls.Find("btn_saveExcel", True).Single(), Button).PerformClick(),
+                                         Function(form)
+                                             If form.Text <> "Save As" Then Return False
+                                             AttachedTableTests.AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                             Return AttachedTableTests.Press(form, "Save")
+                                         End Function)
+        End Using
+        Dim cells = Regex.Matches(Net.WebUtility.HtmlDecode(IO.File.ReadAllText(file).Replace("=" & vbCrLf, "").Replace("=3D", "=")), "<td[^>]*>([^<]*)</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
+        Assert.Equal({"공공데이터활용촉진법", "법률", "제정", "제18010호", "'2021-4-20", "'2021-10-21", "본문"}, cells.Skip(11).Take(7))
+        IO.File.Delete(file)
     End Sub
 
 End Class
