@@ -307,6 +307,26 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' 입법예고문 of a 법률 and of a 부령 loaded from the PC: the 개정문 comes under the draft's title, its name, 일부개정 and its
+    ''' kind's ending (021 PGDocumentLaw's F_법령구분), not under the ending alone.
+    ''' </summary>
+    <Theory>
+    <InlineData("산림쉼터관리법", "법", 0, "일부개정법률안")>
+    <InlineData("산림쉼터관리법 시행규칙", "규칙", 1, "일부개정령안")>
+    Public Sub ThePreAnnouncementNoticeGivesTheAmendmentUnderTheDraftsTitle(ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, ByVal title As String)
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, lawName, itself, topIndex)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+            ServerDraftRunTests.MakePlan(main)
+            main.MenuProcess(LawMenuEventType.DocCreateFw)
+            Using notice As frmFWN = Application.OpenForms.OfType(Of frmFWN)().Single()
+                Assert.Matches("\n" & Regex.Escape(lawName & " " & title) & "\s+" & Regex.Escape(lawName) & " 일부를 다음과 같이 개정한다\.", CType(notice.Controls.Find("fw_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False))
+            End Using
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the second 법령종류 under the
     ''' 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
     ''' </summary>
