@@ -5,8 +5,8 @@ Imports LawEditor.FrameWork.Resource
 Public Class AttachedTableColoring
 
     ''' <summary>
-    ''' Returns the document with revisions coloured: blue in the current view and red in the
-    ''' revision view. RGB packs red plus green times 256 plus blue times 65536, so RGB(0, 0, 255)
+    ''' Returns the document with revisions coloured: blue in the 개정안 (CurrentMainConent) and red in the
+    ''' 현행안 (RevisionMainContent). RGB packs red plus green times 256 plus blue times 65536, so RGB(0, 0, 255)
     ''' is 16711680 and RGB(255, 0, 0) is 255. If the thread is interrupted or aborted, an empty
     ''' string is returned.
     ''' </summary>
@@ -94,10 +94,10 @@ Public Class AttachedTableColoring
         ' for table, row and cell areas, or GetChildPart fails.
         Dim clonePart As LawPart = lawPart.Clone
         Dim RGBColor As Integer
-        If sMainContType = LawWorkDetType.ModifiedJoMun Then
+        If sMainContType = LawWorkDetType.RevisionMainContent Then
             clonePart = lawPart.m_conn_lawi
             RGBColor = RGB(255, 0, 0)
-        ElseIf sMainContType = LawWorkDetType.OriginalJoMun Then
+        ElseIf sMainContType = LawWorkDetType.CurrentMainConent Then
             RGBColor = RGB(0, 0, 255)
         End If
 
@@ -134,7 +134,7 @@ Public Class AttachedTableColoring
             ' Each While here runs at most once and is left by Exit, so it acts as a guarded
             ' block. The whole-revision case colours only the current view. In the revision view
             ' this method does nothing.
-            While sMainContType = LawWorkDetType.OriginalJoMun
+            While sMainContType = LawWorkDetType.CurrentMainConent
                 If revPart.m_revv_law_list.Count < 1 Then Exit Sub
 
                 For Each lawPart As LawPart In revPart.m_revv_law_list
@@ -183,7 +183,7 @@ Public Class AttachedTableColoring
     Private Shared Sub PartRevColoring(revPart As RevCommandPart, sMainContType As LawWorkDetType, nDelCnt As Integer, ByRef hwpCtrl As LEHwpEdit)
         Dim curPos As UtilHwpCtrl.ocx_posi_t
 
-        While sMainContType = LawWorkDetType.OriginalJoMun '개정안인 경우 
+        While sMainContType = LawWorkDetType.CurrentMainConent '개정안인 경우 
             curPos.list = curPos.para <> curPos.posi
             If revPart.m_revv_law_list.Count < 1 Then
                 Exit While
@@ -277,7 +277,7 @@ Public Class AttachedTableColoring
 
 
         '현행안에서의 변경 색상을 처리한다. 
-        While sMainContType = LawWorkDetType.ModifiedJoMun
+        While sMainContType = LawWorkDetType.RevisionMainContent
             curPos.list = curPos.para <> curPos.posi
             If revPart.m_revv_law_list.Count < 1 Then Exit While
             ' In the revision view the earlier text is coloured red at the linked part's position,
@@ -359,7 +359,7 @@ Public Class AttachedTableColoring
         Dim lawPart As LawPart
         Dim curPos As UtilHwpCtrl.ocx_posi_t
 
-        While sMainContType = LawWorkDetType.OriginalJoMun
+        While sMainContType = LawWorkDetType.CurrentMainConent
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             For Each lawPart In revPart.m_revv_law_list
@@ -428,9 +428,9 @@ Public Class AttachedTableColoring
         Dim lawPart As LawPart
         Dim curPos As UtilHwpCtrl.ocx_posi_t
 
-        ' Deletions exist only in the revision view and are coloured red there. For a non-cell
+        ' Deletions stand only in the 현행안 (RevisionMainContent) and are coloured red there. For a non-cell
         ' part, the linked part supplies the content to colour at this part's own position.
-        While sMainContType = LawWorkDetType.ModifiedJoMun
+        While sMainContType = LawWorkDetType.RevisionMainContent
             If revPart.m_revv_law_list.Count < 1 Then
 
             End If
@@ -472,7 +472,7 @@ Public Class AttachedTableColoring
     Private Shared Sub EtcColoring(revPart As RevCommandPart, sMainContType As LawWorkDetType, nDelCnt As Integer, ByRef hwpCtrl As LEHwpEdit)
         Dim lawPart As LawPart
         Dim curPos As UtilHwpCtrl.ocx_posi_t
-        While sMainContType = LawWorkDetType.OriginalJoMun '개정안에 대한 색상처리
+        While sMainContType = LawWorkDetType.CurrentMainConent '개정안에 대한 색상처리
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             For Each lawPart In revPart.m_revv_law_list
@@ -507,7 +507,7 @@ Public Class AttachedTableColoring
 
 
         '현행안에 대한 색상처리
-        While sMainContType = LawWorkDetType.ModifiedJoMun
+        While sMainContType = LawWorkDetType.RevisionMainContent
             If revPart.m_revv_law_list.Count < 1 Then Exit While
 
             ' The revision view walks the revised list but colours each linked part's text in red.

@@ -475,6 +475,7 @@ Public Enum LawWorkDetType
 	[Context] = ModifiedJoMun
 	[ContextApplyStyle] = ModifiedJoMun
 	[CurLaw] = OriginalJoMun
+	[CurrentMainConent] = ModifiedJoMun    ' 016 AttachedTableColoring: the 개정안 it colours blue ("개정안인 경우"), where a 신설 stands
 	[DETAIL] = RevisionCommand    ' 결과저장's 제개정문 (LawWriteREV) starts from the body's 개정문, the one 분석 keeps as PLAN_REV
 	[DOC_ADD_NEW] = ModifiedJoMun
 	[DOC_ORIGIN_MODIFY] = ModifiedJoMun
@@ -594,6 +595,7 @@ Public Enum LawWorkDetType
 	[Revision] = ModifiedJoMun
 	[RevisionCompare] = RevisionCommand
 	[RevisionData] = ModifiedJoMun
+	[RevisionMainContent] = OriginalJoMun    ' 016 AttachedTableColoring: the 현행안 it colours red ("현행안에 대한 색상처리"), where a 삭제 stands
 	[SIMPLE] = ModifiedJoMun
 	[SRC_ID_LINE] = ModifiedJoMun
 	[SUBCMT] = ModifiedJoMun

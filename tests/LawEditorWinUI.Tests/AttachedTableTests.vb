@@ -256,6 +256,28 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 after a 호 of the ticked 별표 is taken out of its 개정: the 현행 pane shows that 호 in red (the 현행안's colouring), as
+    ''' 문서비교 does; the 개정 pane keeps its text black.
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterAnItemIsTakenOutShowsItRedInTheCurrentText()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("2. 변경 수수료: 500원", "")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Dim red = Function(kind As LawWorkDetType)
+                          Dim doc As New Xml.XmlDocument
+                          doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(Pane(main, kind).GetData())).Split(ChrW(0))(0))
+                          Return doc.SelectNodes("//t[@TextColor='255']").Cast(Of Xml.XmlNode).Select(Function(t) t.InnerText).ToArray()
+                      End Function
+            Assert.Equal({"2. 변경 수수료: 500원"}, red(LawWorkDetType.OriginalJoMun))
+            Assert.Empty(red(LawWorkDetType.ModifiedJoMun))
+        End Using
+    End Sub
+
     ''' <summary>A 서식 beside the 별표 shows its own text in the 현행 pane of the 서식 view, not the law's.</summary>
     <Fact>
     Public Sub AFormShowsItsOwnTextAsItsCurrentText()
