@@ -230,8 +230,9 @@ Public Class SentencesController
                 Continue For
             End If
             ' A 별표 that ATDiffProcess gave as deleted or moved as a whole has that one sentence: its own text, the
-            ' heading ("[별표 2] 삭제", "[별표 5]"), is no text to compare; what it holds still is.
-            If DiffUtils.hasDiffType(revLaw, LawRevPartType.DEL_REVT) OrElse DiffUtils.hasDiffType(revLaw, LawRevPartType.MOVE_REVT) Then
+            ' heading ("[별표 2] 삭제", "[별표 5]"), is no text to compare; what it holds still is. A part of the body moved
+            ' (조문이동, 맞교환, 이동표시) keeps its words compared: a 단서 deleted or a word changed there has its sentence.
+            If DiffUtils.hasDiffType(revLaw, LawRevPartType.DEL_REVT) OrElse DiffUtils.hasDiffType(revLaw, LawRevPartType.MOVE_REVT) AndAlso m_view_type <> LawViewType.BODY Then
                 diffWord(revLaw.m_child_list, wordChangeList)
                 Continue For
             End If

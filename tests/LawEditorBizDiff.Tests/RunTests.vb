@@ -148,6 +148,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AProvisoDeletedInAParagraphThatTheToolExchangesKeepsItsSentence()
+        ' 삭제 ▾ 단서 on 제2조②, then 맞교환 of ② and ③: the moved 항's words are still compared.
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 도로를 점검한다. 다만, 사도는 제외한다.", "③ 군수는 도로를 청소한다."}
+        Dim core As RevCoreData
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current))
+            editor.UtilHwp.SetPos(0, 3, 2)
+            Call New HwpPositionController(editor, LawMenuEventType.RevisionToolUpdateToDelete).setDeleteMark(LawPartType.HANG, LawRevPartArea.PART_COND)
+            editor.UtilHwp.SetPos(0, 3, 0)
+            Call New HwpPositionController(editor, Nothing).SetMoveExchange(LawPartType.HA, 3, 0)
+            core = Compare(current, editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries))
+        End Using
+        Assert.Equal({"제2조제2항 단서를 삭제한다.", "제2조제2항을 같은 조 제3항(종전의 제2항)으로 한다.", "제2조제3항을 같은 조 제2항(종전의 제3항)으로 한다."}, Sentences(core))
+        Assert.Contains(Rows(core), Function(r) r.EndsWith(Under("<단서 삭제>")))
+    End Sub
+
+    <Fact>
     Public Sub AMoveMarkOnAnItemNamesTheItemItCameFrom()
         ' 이동표시 asks for the menu's item below the article (frmMain: LAW_INDEX_DD, the 항); with the caret on a 호 it is that 호.
         Dim current As String() = {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", " 2. 지방도", " 3. 군도"}
