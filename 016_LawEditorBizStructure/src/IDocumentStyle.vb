@@ -82,7 +82,7 @@ Public MustInherit Class IDocumentStyle
     ''' </summary>
     Public Sub splitBody() Implements StyleController.splitBody
         Dim etcTabeobList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawDataList()
-        Dim etcAttachedList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawDataList()
+        Dim etcAttachedList As List(Of LawViewMainLawDataSub) = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttachedList, Nothing).GetLawDataList()
         ' Splitting only runs while no Appendix or AttachedList entries exist. Once any form
         ' is registered, later calls do nothing.
         If (etcTabeobList Is Nothing OrElse etcTabeobList.Count = 0) And (etcAttachedList Is Nothing OrElse etcAttachedList.Count = 0) Then
@@ -205,7 +205,7 @@ Public MustInherit Class IDocumentStyle
                                             If title.Trim.StartsWith("별표") Then
                                                 _tabeobMainSubType = LawViewType.AT
                                             Else
-                                                _tabeobMainSubType = LawViewType.AT
+                                                _tabeobMainSubType = LawViewType.AttachedList
                                             End If
                                             Dim newKeyString As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(_tabeobMainSubType, Nothing).LawDataAdd(reptitle, title, True, _tabeobHwpText, "", "", LawViewDataFileStateType.Hwp, LawViewDataFileType.None, LawRevPartType.ATTACHED_LIST, workspaceDataList.LawViewMainLawDataList.LawSelectEFDate)
                                         Catch ex1 As System.Threading.ThreadAbortException
@@ -258,7 +258,7 @@ Public MustInherit Class IDocumentStyle
                         Case LawViewType.BODY, LawViewType.AD
                             targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
                         ' Form workspaces always count as styled in the Current/Revision job.
-                        Case LawViewType.AT, LawViewType.AT
+                        Case LawViewType.AT, LawViewType.AttachedList
                             Return True
                     End Select
                 Case LawWorkDetType.CompareTable
@@ -267,7 +267,7 @@ Public MustInherit Class IDocumentStyle
                             targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
                         Case LawViewType.AD
                             targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(F_lawViewType, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
-                        Case LawViewType.AT, LawViewType.AT
+                        Case LawViewType.AT, LawViewType.AttachedList
                             If Not workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData("") Is Nothing Then
                                 targetHwp = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.CompareTable).HwpData
                             End If
@@ -362,7 +362,7 @@ Public MustInherit Class IDocumentStyle
                     targetSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(Me.F_lawViewType, Nothing).GetLawData("")
                 End If
                 targetHwp = targetSub.LawViewHwpData(lawWorkDetType).HwpData
-            Case LawViewType.AT, LawViewType.AT
+            Case LawViewType.AT, LawViewType.AttachedList
                 ' Appendix and AttachedList views style the Main entry's revision-command
                 ' data, not their own.
                 targetSub = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("")
@@ -392,7 +392,7 @@ Public MustInherit Class IDocumentStyle
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalList = 0
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalPara = 0
                     targetSub.LawViewHwpData(lawWorkDetType).HwpOriginalPos = 0
-                Case LawViewType.AT, LawViewType.AT
+                Case LawViewType.AT, LawViewType.AttachedList
                     targetSub.LawViewHwpDataRevisionCommand.HwpData = resultString
                     targetSub.LawViewHwpDataRevisionCommand.HwpOriginalList = 0
                     targetSub.LawViewHwpDataRevisionCommand.HwpOriginalPara = 0

@@ -835,6 +835,7 @@ Public Enum LawViewType
 	[AttachForm] = FM
 	[AttachPart] = FM	' the 서식 list of 020 PGRevision (its initAttachList and the 서식 pass of DataEtcProcess)
 	[AttachedForm] = FM
+	[AttachedList] = FM	' 016 IDocumentStyle.splitBody's list of the 별지 서식 (every form whose title does not start with 별표)
 	[AttachedTable] = AT
 	[Attachment] = AT
 	[AttatchedFileList] = AT
@@ -3105,7 +3106,7 @@ Public Enum RevionCommandContextType
 	[BuChick] = AD_REV
 	[BuChik] = AD_REV
 	[ByeoLpyo] = ATTACHED
-	[별지] = ATTACHED_FM
+	[별지] = ATTACHED	' 016 IDocumentStyle.splitBody's search for the 별표 and 별지 서식 pages: getContentsLocation's DOCUMENT_REVW_ORG branch
 	[DOCUMENT_REVW_LAWPLAN_PROC] = AD_REV
 	[DOCUMENT_START] = TITLE
 	[DOCUMENT_REVW_LAWPLAN] = HEADER
