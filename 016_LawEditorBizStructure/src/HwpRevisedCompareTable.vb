@@ -19,7 +19,8 @@ Public Class HwpRevisedCompareTable
     ''' the revised text on the right (setRevCont: new words underlined, unchanged runs as dashes
     ''' placed by getUnderlinePos). Tables, images and formulas of entries without differences are
     ''' copied from currHwpData and revvHwpData when given. A batch run appends the table to
-    ''' prevTableData. With no entries, compareHwpData comes back unchanged.
+    ''' prevTableData. With no entries, compareHwpData comes back unchanged; so it does on a run of the 부칙 view, which hands in
+    ''' the body's table (020 ADProcess) and writes the result back there (020 ProcessManager.DataEtc): the 대비표 stays the body's.
     ''' </summary>
     Public Function makesCompareTableDocs(ByVal revCoreData As RevCoreData, ByVal isBatch As Boolean, ByVal prevTableData As String, _
                                           Optional ByVal compareHwpData As String = "", Optional ByVal currHwpData As String = "", _
@@ -28,7 +29,7 @@ Public Class HwpRevisedCompareTable
         If revCoreData IsNot Nothing AndAlso revCoreData.m_body_ctxt_data IsNot Nothing Then
             compareList = revCoreData.m_body_ctxt_data.RevisionCompareList
         End If
-        If compareList Is Nothing OrElse compareList.Count = 0 Then Return compareHwpData
+        If compareList Is Nothing OrElse compareList.Count = 0 OrElse revCoreData.m_view_type = LawViewType.AD Then Return compareHwpData
 
         Dim tableCtrl As New LEHwpEdit
         Dim currCtrl As LEHwpEdit = Nothing

@@ -204,7 +204,7 @@ Public Class OtherLawTabTests
         End Using
     End Sub
 
-    ''' <summary>시행일 after 실행 in the 타법개정 tab runs on the draft's own law: its 부칙's 개정문 is the draft's.</summary>
+    ''' <summary>시행일 after 실행 in the 타법개정 tab runs on the draft's own law, and so does 실행 on the 본문 after it: their 개정문 are the draft's.</summary>
     <Fact>
     Public Sub TheEffectiveDateAfterTheOtherLawsRunIsTheDraftsAmendment()
         OpenTheOtherLaw()
@@ -215,10 +215,13 @@ Public Class OtherLawTabTests
         Dim addendum As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
         Dim command As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
         Dim table As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.CompareTable).HwpData)
-        ' The 부칙's 개정문 has no heading of its own (the body's has it, issue 109): its 대비표 names the draft's law.
-        Assert.Contains("도서관이용자보호법", table)
+        ' The 부칙's 개정문 has no heading of its own (the body's has it, issue 109), and its 대비표 is the body's.
         Assert.DoesNotContain("공공데이터활용촉진법", command & table)
         Assert.Contains("이 법은 공포 후 3개월이 경과한 날부터 시행한다.", command)
+        ' 실행 on the 본문 then gives the draft's 개정문, headed by the draft's law.
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData))
     End Sub
 
 End Class

@@ -172,6 +172,21 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 본문, then 시행일 (its 부칙에 반영 runs 실행 on the 부칙 view) and 법령안작성: the plan's 신ㆍ구조문대비표 is the
+    ''' body's, with none of the new 부칙's articles.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePlansComparisonTableAfterTheEffectiveDateIsTheBodys()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        AddendumJobTests.ApplyTheEffectiveDate(main, "3")
+        MakePlan(main)
+        Dim plan As String = LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Dim table As String = plan.Substring(plan.LastIndexOf(ContentsDefined.DOCUMENT_COMMAND_COMPARETABLE_TITLE))
+        Assert.Matches("제3조\(이용자 정보의 보관\) ① -+ 5년", table)
+        Assert.DoesNotContain("제1조(시행일)", table)
+    End Sub
+
+    ''' <summary>
     ''' 실행 on the 본문, on a 별표 and on the 부칙 view, then 법령안작성 and 관보게재문: the gazette holds the plan's whole 개정문,
     ''' the body's and the 별표's sentences and the new 부칙, under its own title only (issue 109).
     ''' </summary>
