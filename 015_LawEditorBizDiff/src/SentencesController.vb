@@ -89,7 +89,8 @@ Public Class SentencesController
     ''' Compares the words of each revised part with those of its current partner. Equal words
     ''' are linked, and each run of unlinked words between two links becomes one change group on
     ''' both sides; a run found on one side only takes the next linked pair (or the one before it)
-    ''' into its group, so that both sides have text. The rate of changed words is kept on both.
+    ''' into its group, so that both sides have text. A group that holds words of an intent's range (자구재설정, marked
+    ''' by splitSentence) takes in the rest of that range. The rate of changed words is kept on both.
     ''' </summary>
     Public Sub compareTo(ByVal revvLawList As List(Of LawPart), ByVal wordChangeList As List(Of WordChanges))
         If revvLawList Is Nothing Then Return
@@ -106,6 +107,7 @@ Public Class SentencesController
                 words.connectTo(revWords, 0, currWords, 0, 100)
                 groupUnlinked(revWords, currWords)
                 words.updateDiffRange4Leaner(revWords, currWords)
+                words.updateDiffRange4Intent(revLaw, currWords)
                 splitIntended(revWords, currWords, revLaw.m_user_indt_list)
                 revLaw.m_word_diff_rate = words.calcDiffRate(revWords, currWords)
                 currLaw.m_word_diff_rate = revLaw.m_word_diff_rate
@@ -117,11 +119,12 @@ Public Class SentencesController
     ''' <summary>
     ''' A change group that holds several word pairs of the gazette's command (the ModifySentence intent that 020
     ''' PGRevision gives the part) is cut where each pair begins, alike on both sides, so that the command made again
-    ''' from the new text gives a pair for each, as the gazette's, which PGRevision compares with it.
+    ''' from the new text gives a pair for each, as the gazette's, which PGRevision compares with it. A 자구재설정 range,
+    ''' which names no current words, is no such pair.
     ''' </summary>
     Private Shared Sub splitIntended(ByVal revWords As List(Of WordProps), ByVal currWords As List(Of WordProps), ByVal intents As List(Of UserIntent))
         If intents Is Nothing Then Return
-        Dim intended As List(Of WordChanges) = intents.Where(Function(u) u.LawIntentRevPartType = LawRevPartType.ModifySentence AndAlso u.wordChangeList IsNot Nothing).SelectMany(Function(u) u.wordChangeList).ToList
+        Dim intended As List(Of WordChanges) = intents.Where(Function(u) u.LawIntentRevPartType = LawRevPartType.ModifySentence AndAlso u.wordChangeList IsNot Nothing).SelectMany(Function(u) u.wordChangeList).Where(Function(c) c.m_curr_data IsNot Nothing).ToList
         If intended.Count = 0 OrElse revWords.Count = 0 Then Return
         Dim nextGrp As Integer = revWords.Concat(currWords).Max(Function(w) w.m_diff_grp) + 1
         For Each grp As Integer In revWords.Where(Function(w) w.m_is_diff).Select(Function(w) w.m_diff_grp).Distinct.ToList

@@ -2572,8 +2572,10 @@ Public Enum LawRevPartType
     [EXT_AREA_COPY]
     [EXT_FILT_COPY]
     [EXT_PART]
-    [Elements]
-    [Etc]
+    ' The range of 자구재설정 (016 LawViewMainUtilRangeChange.mapPartToIntent), which 015 HierarchicalTreeConnector.splitSentence
+    ' reads as ModifySentence, the word changes an intent gives its part.
+    [Elements] = CHGW_REVT
+    [Etc] = EXT_PART + 2
     [FORMER_AD]
     [Former] = 85
     [ItemMoveCopy] = 88

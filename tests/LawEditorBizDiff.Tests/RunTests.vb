@@ -533,4 +533,25 @@ Public Class RunTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub ARangeResetWiderThanTheChangedWordIsQuotedFromItsStart()
+        ' 자구재설정 on "공원 운영자는" (frmMain's SetRangeChange), put on the parsed 개정 text before 실행 as ForwardManager does.
+        Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) 공원 관리자는 수수료를 받을 수 있다."}
+        Dim amended As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) 공원 운영자는 수수료를 받을 수 있다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, amended))
+            editor.UtilHwp.SelectText(2, 9, 2, 16)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
+        End Using
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        ' The quotes open with the range, not with the changed word alone. (Where they close is 015 WordsController.setWordProp's.)
+        Assert.StartsWith("제2조 중 " & ChrW(&H201C) & "<R>공원 관리자는", Sentences(core).Single())
+        Assert.Contains(ChrW(&H201C) & "<B>공원 운영자는", Sentences(core).Single())
+    End Sub
 End Class
