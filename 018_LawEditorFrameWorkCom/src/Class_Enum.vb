@@ -501,7 +501,7 @@ Public Enum LawWorkDetType
 	[History] = RevisionCommand
 	[HistoryPre] = CompareTable    ' the plan's slot that 022 updateTabeobData copies onto the 타법개정 law last: kept off its 본문 (ModifiedJoMun), which 타법개정 분석 reads
 	[Hwp] = ModifiedJoMun
-	[HwpData] = ModifiedJoMun
+	[HwpData] = LawContentPlan    ' 016 HwpRevisedLawPlan: the plan that convertPlanDocTo converts and whose kinds it keeps (HwpData_gov, _assG, ...), as 021 PGDocumentUtil reads them
 	[HwpEdit] = ModifiedJoMun
 	[HwpEditOrigin] = OriginalJoMun
 	[HwpFile] = ModifiedJoMun
@@ -746,33 +746,34 @@ Public Enum LawContentPlanType
 	[AmndBefText]
 	[AssCor]
 	[AttachBefererence]
-	[CHANGECOMPARE]
 	[CPConcorT]
 	[CPMinistries]
 	[Cabinet_Office]
 	[Default]
-	[FULLPLAN]
 	[GouCor]
 	[MUNIC]
 	[MainLaw]
 	[Ministry]
 	[NORMAL]
 	[None]
-	[ORDINANCEPLAN]
 	[OrderMinister]
-	[PARTPLAN]
 	[PLAN]
-	[PLANEXAMANNO]
 	[PROMULGATION]
-	[PROMULGATIONPLAN]
 	[PlanOriginal]
 	[GOVERNMENT] = PlanTypeGov
-	[GOVERNMENTPLAN] = PlanTypeGov
 	[GovInit] = PlanTypeGov
+	' the plan kinds 022 frmMain's document list (부처법령안, 정부제출법률안, 의원발의법률안, 국무회의공포안) and its menus PlanConvertTo* convert to, as 018 LawTypeDataUtil names them
+	[ORDINANCEPLAN] = PlanTypeGov
+	[FULLPLAN] = PlanTypeGov
 	[AssInit] = PlanTypeAssG
+	[GOVERNMENTPLAN] = PlanTypeAssG
+	[CHANGECOMPARE] = PlanTypeAssG
 	[CPAssembly] = PlanTypeAssG
 	[COMMITTEEPLAN] = PlanTypeAssC
+	[PARTPLAN] = PlanTypeAssC
 	[MUNIC_COUNCIL] = PlanTypeCou
+	[PROMULGATIONPLAN] = PlanTypeCou
+	[PLANEXAMANNO] = PlanTypeCou
 End Enum
 
 ''' <summary>

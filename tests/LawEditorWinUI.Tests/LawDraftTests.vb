@@ -307,6 +307,31 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' 정부제출법률안 pressed in the document list of a 법률's plan (job 62): the plan (the 법령안 pane's data) is converted and
+    ''' its 부처법령안 kept for a way back; the 개정 text stays the law's.
+    ''' </summary>
+    <Fact>
+    Public Sub ConvertingThePlansTypeConvertsThePlanAndLeavesTheAmendedText()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+            ServerDraftRunTests.MakePlan(main)
+            Dim body As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+            Dim plan As String = body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData
+
+            GetType(frmMain).GetMethod("LawDocList_OnLawDocListClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main,
+                {Nothing, New uDockPlanIndexList.LawDocListClickEventArgs(New DevExpress.XtraEditors.SimpleButton With {.Text = "정부제출법률안"}, 0)})
+
+            Assert.Equal(LawContentPlanType.PlanTypeAssG, main.workspaceDataList.LawViewMainLawDataList.LawContentPlanType)
+            Assert.Equal(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_gov)
+            Assert.NotEqual(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+            Assert.Equal(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_assG)
+            Assert.Matches("^산림쉼터관리법\s+제1조\(목적\)[^\n]*\s+제2조\(점검\)[^\n]*\s+② 점검 결과는 5년 동안", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 입법예고문 of a 법률 and of a 부령 loaded from the PC: the 개정문 comes under the draft's title, its name, 일부개정 and its
     ''' kind's ending (021 PGDocumentLaw's F_법령구분), not under the ending alone.
     ''' </summary>
