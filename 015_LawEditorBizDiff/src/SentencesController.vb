@@ -209,7 +209,7 @@ Public Class SentencesController
     End Sub
 
     ''' <summary>
-    ''' Turns the change groups found by compareTo into word-change diffs on each revised part:
+    ''' Turns the change groups found by compareTo into word-change diffs on each revised part and its current partner:
     ''' one for the head text, one per tail area (단서, 후단, ...), and a whole addition or deletion
     ''' for a tail area found on one side only. A part left as "삭제" (the DeleteRow intent the connector gives it)
     ''' is deleted as a whole. The changes in
@@ -275,6 +275,15 @@ Public Class SentencesController
                 Next
                 addOrDeleteTails(revLaw)
                 If revLaw.m_is_diff Then revLaw.updateParentDiffStatus()
+                ' Its current partner carries the same word changes, as LawPart.addDiff gives one diff to both parts of a pair: the
+                ' 현행's colouring reads them there (016 AttachedTableColoring), in 문서비교 too, where copyDiffPropsTo does not run.
+                Dim wordDiffs As List(Of DiffProps) = If(revLaw.m_diff_prop_list, New List(Of DiffProps)).Where(Function(d) d.m_rev_type = LawRevPartType.CHGW_REVT).ToList
+                If wordDiffs.Count > 0 Then
+                    If revLaw.m_conn_lawi.m_diff_prop_list Is Nothing Then revLaw.m_conn_lawi.m_diff_prop_list = New List(Of DiffProps)
+                    revLaw.m_conn_lawi.m_diff_prop_list.AddRange(wordDiffs.Except(revLaw.m_conn_lawi.m_diff_prop_list).ToList)
+                    revLaw.m_conn_lawi.m_is_diff = True
+                    revLaw.m_conn_lawi.updateParentDiffStatus()
+                End If
             End If
             diffWord(revLaw.m_child_list, wordChangeList)
         Next

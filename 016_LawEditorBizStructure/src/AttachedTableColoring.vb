@@ -35,7 +35,7 @@ Public Class AttachedTableColoring
                                 PartRevColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
                             Case LawRevPartType.Revision_etc
                                 EtcColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
-                            Case LawRevPartType.PART_REVT
+                            Case LawRevPartType.CHGW_REVT
                                 PartRevColoring(revPart, sMainContType, nDelCnt, hwpCtrl)
                         End Select
                     Next

@@ -60,6 +60,9 @@ Public Class AnalyzerJobTests
         Assert.Equal(LawRevPartType.CHGW_REVT, change.m_rev_type)
         Assert.Equal("2. 일반국도", change.m_curr_law_list.Single().m_ctxt_cont)
         Assert.Equal("2. 지방도", change.m_revv_law_list.Single().m_ctxt_cont)
+        ' The 현행 shows the words taken out in red, the 개정 the words put in in blue.
+        Assert.Equal({"", "", "", "일반국도"}, HwpDoc.Colours(process.AzData.HwpCurHwpData).Select(Function(p) p.Coloured(255).Trim()))
+        Assert.Equal({"", "", "", "지방도"}, HwpDoc.Colours(process.AzData.HwpRevHwpData).Select(Function(p) p.Coloured(16711680).Trim()))
     End Sub
 
     <Fact>
