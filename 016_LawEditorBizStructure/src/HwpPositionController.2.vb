@@ -147,18 +147,19 @@ Partial Public NotInheritable Class HwpPositionController
     End Sub
 
     ''' <summary>
-    ''' Marks the part at the caret as revised in full, or only the area given: 본문 (PART_FRNT),
-    ''' 단서 (PART_COND), 후단 (PART_REAR), the part before its items (SUBL_ELSE) or the items
-    ''' (SUB_LIST).
+    ''' Marks the part at the caret as revised in full, or only the area given: the piece before a
+    ''' 단서 or 후단 (PART_FRNT) and the piece after it (PART_REAR), each named from its text by
+    ''' UserIntentController (본문 or 전단, 단서 or 후단) as the menu's captions are, 단서 (PART_COND),
+    ''' the part before its items (SUBL_ELSE) or the items (SUB_LIST).
     ''' </summary>
     Public Sub setAllRevMark(ByVal partType As LawPartType, ByVal area As LawRevPartArea)
+        If area = LawRevPartArea.PART_FRNT Then UserIntentController.SetRangeBody(editHwp) : Exit Sub
+        If area = LawRevPartArea.PART_REAR Then UserIntentController.SetRangeDanseo(editHwp) : Exit Sub
         Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
         If idx Is Nothing OrElse UserIntentController.PreIntentChk(editHwp, idx, LawRevPartType.FULL_REVT) Then Exit Sub
         Dim text As String
         Select Case area
-            Case LawRevPartArea.PART_FRNT : text = "본문 전문개정"
             Case LawRevPartArea.PART_COND : text = "단서 전문개정"
-            Case LawRevPartArea.PART_REAR : text = "후단 전문개정"
             Case LawRevPartArea.SUBL_ELSE : text = "각 호 외 전문개정"
             Case LawRevPartArea.SUB_LIST : text = "각 호 전문개정"
             Case Else : text = "전문개정"

@@ -15,15 +15,7 @@ Public Class MoveMarkTests
     ''' </summary>
     Private Shared Function MarkMove(ByVal line As Integer, ByVal typed As String) As String()
         Using host As New ReviewPanelTests.HostMain()
-            host.workspaceDataList = New LawViewMainList()
-            host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
-            Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
-            workspace.SetEditorDataAllReflesh(False)
-            workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText(String.Join(vbCrLf, Law) & vbCrLf)
-            Dim draft As LEHwpEdit = workspace.GetSelectedHwpControl()
-            draft.UtilHwp.InsertText(String.Join(vbCrLf, Law) & vbCrLf)
-            host.Show()
-            draft.UtilHwp.SetPos(0, line, 3)
+            Dim draft As LEHwpEdit = OpenDraft(host, Law, line)
             Dim guide As String = Nothing
             Dim message As String = Nothing
             Dim dialog As Form = Nothing
@@ -48,6 +40,20 @@ Public Class MoveMarkTests
                 End Function)
             Return {guide, message}.Concat(draft.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.None)).ToArray()
         End Using
+    End Function
+
+    ''' <summary>The law in the 현행 and 개정 panes of host, shown, with the caret on the given line of the 개정 pane, which it gives.</summary>
+    Friend Shared Function OpenDraft(ByVal host As ReviewPanelTests.HostMain, ByVal text As String(), ByVal line As Integer) As LEHwpEdit
+        host.workspaceDataList = New LawViewMainList()
+        host.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("시험법", "시험법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim workspace As uWorkspaceMainTab = ReviewPanelTests.EditorArea(host)
+        workspace.SetEditorDataAllReflesh(False)
+        workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.InsertText(String.Join(vbCrLf, text) & vbCrLf)
+        Dim draft As LEHwpEdit = workspace.GetSelectedHwpControl()
+        draft.UtilHwp.InsertText(String.Join(vbCrLf, text) & vbCrLf)
+        host.Show()
+        draft.UtilHwp.SetPos(0, line, 3)
+        Return draft
     End Function
 
     ''' <summary>On a 목 the dialog asks for a letter with no 제 before it, and the letter typed names the 목 the mark moves it from.</summary>
