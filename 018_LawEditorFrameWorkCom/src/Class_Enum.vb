@@ -174,7 +174,6 @@ Public Enum LawTopType
 	[LawRule]
 	[LawSelf]
 	[LawsInfo]
-	[MAIN]
 	[MinistryOrg]
 	[Org_Rule] = MinistryOrg + 2
 	[Rules]
@@ -197,6 +196,9 @@ Public Enum LawTopType
 	[법령] = Law
 	[자치법규] = ADR
 	[법률] = Law
+	' 022 MainViewWorker.LawContentButtons' 심사 전/심사 후 (법제처 심사): the 법령 whose plans convert to the national kinds
+	' (부처법령안, 정부제출법률안, ...), beside the 자치법규 kind whose plans take the local names (자치단체법령안, 의회발의안)
+	[MAIN] = Law
 	[법률Val] = ETC
 	[DECREE] = Law
 	[Act] = Law

@@ -294,6 +294,7 @@ Public Class LawDraftTests
 
             click(entries().First())
 
+            ' The parts after 표지, 심사 전 and 심사 후 (a 부령 is a 법령).
             Dim plan As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.LawContentPlan).LeHwpEdit.UtilHwp
             Dim heading = Function(entry As DevExpress.XtraEditors.SimpleButton)
                               plan.SetPos(0, CInt(entry.AccessibleDescription), 0)
@@ -301,7 +302,7 @@ Public Class LawDraftTests
                               Return Regex.Replace(entry.Text, "\s+", " ") & ": " & Regex.Replace(plan.GetParaText(-1).Trim(), "^\S+부령 ", "부령 ")
                           End Function
             Assert.Equal({"제ㆍ개정이유 및 주요내용: 1. 제안이유", "제ㆍ개정문: 부령 제   호", "부칙: 부      칙", "신구조문대비표: 신ㆍ구조문대비표"}.OrderBy(Function(entry) entry, StringComparer.Ordinal),
-                         entries().Skip(1).Select(heading).OrderBy(Function(entry) entry, StringComparer.Ordinal))
+                         entries().Skip(3).Select(heading).OrderBy(Function(entry) entry, StringComparer.Ordinal))
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
     End Sub
@@ -327,6 +328,28 @@ Public Class LawDraftTests
             Assert.NotEqual(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
             Assert.Equal(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_assG)
             Assert.Matches("^산림쉼터관리법\s+제1조\(목적\)[^\n]*\s+제2조\(점검\)[^\n]*\s+② 점검 결과는 5년 동안", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The document list of a 법률's plan (LawTopType MAIN, the 법령) offers 심사 전 and 심사 후 after its 표지; 심사 후 pressed
+    ''' marks the plan's 법제처 심사 note as done and becomes the current one, 심사 전 sets it back.
+    ''' </summary>
+    <Fact>
+    Public Sub TheReviewButtonsOfALawsPlanSetItsReviewNote()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0)
+            Dim entry = Function(text As String) main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(e) CType(e.Controls(0), DevExpress.XtraEditors.SimpleButton)).Single(Function(b) b.Text = text)
+            Dim note = Function() UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.HWP, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.NewLawContent).HwpData)
+            Dim click = Sub(text As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(entry(text), {EventArgs.Empty})
+            Assert.Contains("법제처 심사 전", note())
+
+            click("심사 후")
+            Assert.Contains("법제처 심사를 마침", note())
+            Assert.Equal(Drawing.Color.Blue, entry("심사 후").ForeColor)
+            click("심사 전")
+            Assert.Contains("법제처 심사 전", note())
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
     End Sub
