@@ -922,7 +922,7 @@ Public Enum LawViewType
 	[LawViewTypeJo] = BODY
 	[LawViewTypeRev] = BODY
 	[MAIN_LAW_VIEW] = BODY
-	[MAPDY] = BODY
+	[MAPDY] = AT    ' the 별표 part of a 개정문 (016 CommandDocumentParser: a "별표 " command), whose quoted lines get no index style
 	[MODIFIED] = BODY
 	[MOD_NEW] = FM
 	[MOD_ORI] = BODY

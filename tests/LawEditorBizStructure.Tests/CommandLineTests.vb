@@ -20,4 +20,27 @@ Public Class CommandLineTests
         Assert.Equal(RevCommandDescType.CONTENTS, parser.getCommandType("제3조(자격의 유효기간) " & ChrW(&H2460) & " 자격의 유효기간은 5년으로 한다.", Nothing))
     End Sub
 
+    ''' <summary>
+    ''' The 개정문's parse gives the articles it quotes their index style (조 1, 호 10) and leaves the lines of a 별표
+    ''' it quotes as they are; the quoted text keeps them (실행 puts a fixed (고정) command's text back into the 개정문 so).
+    ''' </summary>
+    <Fact>
+    Public Sub QuotedArticlesGetTheirIndexStyleButNotTheAnnex()
+        Dim core As New RevCoreData With {.m_doc_name = Title}
+        core.getDocumentParser(LawWorkDetType.RevisionCommand, LawViewType.BODY, False).toObject(HwpData(
+            "도로법 일부를 다음과 같이 개정한다.", "제2조제1항제1호를 다음과 같이 한다.", Ho1, "제3조를 다음과 같이 한다.", Jo3,
+            "별표 1을 다음과 같이 한다.", "[별표 1]", Ho2))
+        Dim styles As New List(Of String)
+        For Each group In core.m_revl_grp_list.Where(Function(g) Not String.IsNullOrEmpty(g.m_cont_hwp_data))
+            Using quoted As New LEHwpEdit
+                quoted.UtilHwp.SetData(group.m_cont_hwp_data, False)
+                For para As Integer = 0 To quoted.UtilHwp.getLastPara()
+                    quoted.UtilHwp.SetPos(0, para, 0)
+                    styles.Add(quoted.UtilHwp.GetStyleHwpCtrl())
+                Next
+            End Using
+        Next
+        Assert.Equal({"10", "1", "0", "0"}, styles)
+    End Sub
+
 End Class
