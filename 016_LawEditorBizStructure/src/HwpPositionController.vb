@@ -244,8 +244,9 @@ Partial Public NotInheritable Class HwpPositionController
     End Function
 
     ''' <summary>
-    ''' The index path of the caret paragraph, from the highest level down: the symbol of the
-    ''' nearest part of each level above the caret, e.g. {"제2장", "제5조", "①"}.
+    ''' The index path of the caret paragraph, from the highest level down: the description of the
+    ''' nearest part of each level above the caret, e.g. {"제2장", "제5조", "제1항"}, as
+    ''' LawViewMainUtilRangeChange adds "제1항" and DiffUtils.getLawPartList compares.
     ''' </summary>
     Public Shared Sub getCurIndexList(ByVal hwpCtrl As LEHwpEdit, ByRef indexDescList As List(Of String), _
                                       ByRef indexTypeList As List(Of LawPartType))
@@ -257,7 +258,7 @@ Partial Public NotInheritable Class HwpPositionController
             Dim text As String = hwpCtrl.UtilHwp.GetParaText(list, p)
             Dim partType As LawPartType = IndexParser.ITEM_LIST_TYPE(text)
             If isLevel(partType) AndAlso partType < upperLevel Then
-                indexDescList.Insert(0, IndexParser.getIndexSymbol(text))
+                indexDescList.Insert(0, IndexParser.getIndexDesc(text))
                 indexTypeList.Insert(0, partType)
                 upperLevel = partType
             End If

@@ -850,7 +850,7 @@ Public Enum LawViewType
 	[Base] = BODY
 	[BodyTOC] = BODY
 	[BuChick] = AD
-	[Bubmok] = BODY
+	[Bubmok] = FM	' 016 LawViewMainUtilRangeChange (자구재설정): the 서식 view, whose range names the 서식 (LawFMLastKey) and is found by its line
 	[Bucheck] = AD
 	[ButLaw] = BODY
 	[Bydd] = AD
@@ -990,7 +990,7 @@ Public Enum LawViewType
 	[TablePart] = AT
 	[Three] = BODY
 	[ThreeStageCompare] = BODY
-	[Tree] = BODY
+	[Tree] = AT	' 016 LawViewMainUtilRangeChange (자구재설정): the 별표 view, whose range names the 별표 (LawATLastKey) and is found by its line
 	[TuJuJo] = BODY
 	[VIEW_00] = BODY
 	[VIEW_04] = BODY
@@ -1873,11 +1873,11 @@ Public Enum LawPartType
     [Spec]
     [StartArticle]
     [StartBubu]
-    [StartItemArticle]
-    [StartItemFunc]
-    [StartItemSubFunc]
-    [StartNonItem]
-    [Structure_At]
+    [StartItemArticle] = JO    ' 016 LawViewMainUtilRangeChange (자구재설정): the article line, as ITEM_LIST_TYPE and getCurIndexList type it
+    [StartItemFunc] = NAME_FM    ' there, the 서식 view: ITEM_NO/getIndexDesc read the form's name as "별지 제N호서식"
+    [StartItemSubFunc] = HA    ' there, an article's first 항 with no number ("제1항"), which redrawAllIntent reads as 12
+    [StartNonItem] = NULL    ' there, a line with no item number: ITEM_LIST_TYPE's 0, PARSE_ITEM_CONT's "no type given"
+    [Structure_At] = StartBubu + 5
     [SuRyi]
     [SubHangCode]
     [SubItem]

@@ -554,4 +554,25 @@ Public Class RunTests
         Assert.StartsWith("제2조 중 " & ChrW(&H201C) & "<R>공원 관리자는", Sentences(core).Single())
         Assert.Contains(ChrW(&H201C) & "<B>공원 운영자는", Sentences(core).Single())
     End Sub
+
+    <Fact>
+    Public Sub ARangeResetInANumberedParagraphIsFoundByItsArticleAndParagraphAfterLinesAreAddedAboveIt()
+        ' 자구재설정 in ② of 제2조, then an article put in above it: the range is found by 제2조제2항, not by its old line.
+        Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) ① 공원 관리자는 수수료를 받을 수 있다.", "② 수수료는 조례로 정한다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace("조례로", "규칙으로"))
+            editor.UtilHwp.SelectText(3, 2, 3, 11)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            editor.UtilHwp.SetPos(0, 2, 0)
+            editor.UtilHwp.InsertText("제1조의2(정의) 공원이란 공공의 정원을 말한다." & vbCrLf)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
+        End Using
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        Assert.Contains(Sentences(core), Function(sentence) sentence.Contains(ChrW(&H201C) & "<B>수수료는 규칙으로"))
+    End Sub
 End Class

@@ -142,4 +142,28 @@ Public Class PositionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ResetRangeOnTheLawNameLineIsRefused()
+        ' 자구재설정 on words of a line with no item number at the head of the 본문 (the law's name):
+        ' "설정범위가 올바르지 않습니다", and no range is set.
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"수목원관리법", "제1조(목적) 목적을 정한다."}))
+            Dim data As New LawEditor.Biz.Structure.View.LawViewMainLawData
+            Dim messages As Integer = 0
+            Using timer As New Windows.Forms.Timer With {.Interval = 100}
+                AddHandler timer.Tick,
+                    Sub()
+                        For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                            If form.Modal AndAlso form.Visible Then messages += 1 : form.Close()
+                        Next
+                    End Sub
+                timer.Start()
+                hwp.UtilHwp.SelectText(0, 3, 0, 6)
+                Call New LawViewMainUtilRangeChange(data).SetRangeChange(LawViewType.Normal, hwp, False)
+            End Using
+            Assert.Equal(1, messages)
+            Assert.Empty(data.LawViewUserIntent)
+        End Using
+    End Sub
+
 End Class
