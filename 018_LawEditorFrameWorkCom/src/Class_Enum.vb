@@ -1872,12 +1872,12 @@ Public Enum LawPartType
     [Spare]
     [Spec]
     [StartArticle]
-    [StartBubu]
+    [StartBubu] = NAME_AD    ' 016 LawViewMainUtilRangeChange (자구재설정): the 부칙 at the head of a range's path, which replaces the 부칙 heading's entry (ITEM_LIST_TYPE's NAME_AD)
     [StartItemArticle] = JO    ' 016 LawViewMainUtilRangeChange (자구재설정): the article line, as ITEM_LIST_TYPE and getCurIndexList type it
     [StartItemFunc] = NAME_FM    ' there, the 서식 view: ITEM_NO/getIndexDesc read the form's name as "별지 제N호서식"
     [StartItemSubFunc] = HA    ' there, an article's first 항 with no number ("제1항"), which redrawAllIntent reads as 12
     [StartNonItem] = NULL    ' there, a line with no item number: ITEM_LIST_TYPE's 0, PARSE_ITEM_CONT's "no type given"
-    [Structure_At] = StartBubu + 5
+    [Structure_At] = StartArticle + 6
     [SuRyi]
     [SubHangCode]
     [SubItem]

@@ -575,4 +575,20 @@ Public Class RunTests
         Call New RevisionAnalyzer().analyzeDiff(core)
         Assert.Contains(Sentences(core), Function(sentence) sentence.Contains(ChrW(&H201C) & "<B>수수료는 규칙으로"))
     End Sub
+
+    <Fact>
+    Public Sub ARangeResetInAnArticleOfAFormerAddendumIsFoundInThatAddendum()
+        ' 자구재설정 in 제2조 of 부칙 <제1234호>, as ForwardManager maps it: the 부칙 by its number, then 제2조 in it.
+        Dim addendum As String() = {"부칙 <제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(경과조치) 이 법 시행 당시 조성된 수목원은 등록된 것으로 본다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, addendum).Replace("조성된", "설치된"))
+            editor.UtilHwp.SelectText(2, 17, 2, 28)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_AD, editor, False)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.AD, False).toObject(HwpData(addendum), editor.UtilHwp.GetData())
+        End Using
+        Dim intent As LawViewUserIntent = law.LawViewUserIntent.Single()
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_ad_docs.Single(Function(ad) ad.m_pub_no = intent.pIndexDescList(0)).RevLawPartList, intent))
+    End Sub
 End Class
