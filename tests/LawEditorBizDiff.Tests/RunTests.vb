@@ -554,4 +554,41 @@ Public Class RunTests
         Assert.StartsWith("제2조 중 " & ChrW(&H201C) & "<R>공원 관리자는", Sentences(core).Single())
         Assert.Contains(ChrW(&H201C) & "<B>공원 운영자는", Sentences(core).Single())
     End Sub
+
+    <Fact>
+    Public Sub ARangeResetInANumberedParagraphIsFoundByItsArticleAndParagraphAfterLinesAreAddedAboveIt()
+        ' 자구재설정 in ② of 제2조, then an article put in above it: the range is found by 제2조제2항, not by its old line.
+        Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) ① 공원 관리자는 수수료를 받을 수 있다.", "② 수수료는 조례로 정한다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace("조례로", "규칙으로"))
+            editor.UtilHwp.SelectText(3, 2, 3, 11)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            editor.UtilHwp.SetPos(0, 2, 0)
+            editor.UtilHwp.InsertText("제1조의2(정의) 공원이란 공공의 정원을 말한다." & vbCrLf)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
+        End Using
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        Assert.Contains(Sentences(core), Function(sentence) sentence.Contains(ChrW(&H201C) & "<B>수수료는 규칙으로"))
+    End Sub
+
+    <Fact>
+    Public Sub ARangeResetInAnArticleOfAFormerAddendumIsFoundInThatAddendum()
+        ' 자구재설정 in 제2조 of 부칙 <제1234호>, as ForwardManager maps it: the 부칙 by its number, then 제2조 in it.
+        Dim addendum As String() = {"부칙 <제1234호, 2020. 1. 1.>", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(경과조치) 이 법 시행 당시 조성된 수목원은 등록된 것으로 본다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, addendum).Replace("조성된", "설치된"))
+            editor.UtilHwp.SelectText(2, 17, 2, 28)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_AD, editor, False)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.AD, False).toObject(HwpData(addendum), editor.UtilHwp.GetData())
+        End Using
+        Dim intent As LawViewUserIntent = law.LawViewUserIntent.Single()
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_ad_docs.Single(Function(ad) ad.m_pub_no = intent.pIndexDescList(0)).RevLawPartList, intent))
+    End Sub
 End Class
