@@ -583,15 +583,16 @@ Public Class CommandBodyMapper
             Dim parent_desc As String = ""
             If Not innn_revl_item.m_revv_law_list Is Nothing AndAlso innn_revl_item.m_revv_law_list.Count > 0 AndAlso innn_revl_item.m_rev_area = LawRevPartArea.ART Then
                 ' Runs backwards so RemoveAt does not shift unvisited entries. Drops revised items
-                ' already marked deleted, or whose text (without revision history and blanks) ends
-                ' with "삭제". A paragraph item with a single child is judged by that child.
+                ' already marked deleted or moved away (the number the new one takes), or whose text
+                ' (without revision history and blanks) ends with "삭제". A paragraph item with a
+                ' single child is judged by that child.
                 For i As Integer = innn_revl_item.m_revv_law_list.Count - 1 To 0 Step -1
                     Dim revLaw As LawPart = Nothing
                     Dim rev_cont As String = ""
                     revLaw = innn_revl_item.m_revv_law_list(i)
                     parent_desc = IndexStyleUtil.RemoveRevisionHistory(DirectCast(revLaw, LawPartDtl).m_ctxt_cont, LawMainDataWorkType.NONE, False)
                     rev_cont = UtilString.removeBlank(parent_desc)
-                    If DiffUtils.hasDiffType(revLaw, DELETION) Then ' 경우에 따라서 조문과 동일한 개정대상법이 들어오는 경우가 있음. 그 경우 조문이나 항의 존재유무에 따라서 설정해준다.
+                    If DiffUtils.hasDiffType(revLaw, DELETION) OrElse DiffUtils.hasDiffType(revLaw, MOVE_REVT) Then ' 경우에 따라서 조문과 동일한 개정대상법이 들어오는 경우가 있음. 그 경우 조문이나 항의 존재유무에 따라서 설정해준다.
                         innn_revl_item.m_revv_law_list.RemoveAt(i)
                     ElseIf innn_revl_item.m_rev_area = LawRevPartArea.ART AndAlso DirectCast(revLaw, LawPartDtl).m_ctxt_cont IsNot Nothing AndAlso _
                            rev_cont.EndsWith("삭제") Then

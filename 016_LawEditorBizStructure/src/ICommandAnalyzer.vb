@@ -158,7 +158,7 @@ Public Class ICommandAnalyzer
                 ' This is skipped for INVD, FRNT, SBLT and WHOL areas.
                 If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.JO Then
                     '2018.11.01
-                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.PART_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
+                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.REVA_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
 
                     Else
                         ChckStrList = New List(Of String)
@@ -188,7 +188,7 @@ Public Class ICommandAnalyzer
                 ' Mirrors the block above. It runs after it, so it may parse a modified index that
                 ' was already extended.
                 If ChckTypeList.Count = 1 AndAlso ChckTypeList(0) = LawPartType.JO Then
-                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.PART_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
+                    If m_rev_area.Equals(LawRevPartArea.REVA_INVD) Or m_rev_area.Equals(LawRevPartArea.REVA_FRNT) Or m_rev_area.Equals(LawRevPartArea.REVA_SBLT) Or m_rev_area.Equals(LawRevPartArea.ALL) Then
 
                     Else
                         ChckStrList = New List(Of String)
@@ -457,7 +457,7 @@ Public Class ICommandAnalyzer
             RevPartType = LawRevPartType.PART_REVT
         ElseIf RevPartArea = LawRevPartArea.REVA_PRLT Or RevPartArea = LawRevPartArea.PART_COND Or RevPartArea = LawRevPartArea.REVA_SUBP Or RevPartArea = LawRevPartArea.REVA_PTLT Then
             RevPartType = LawRevPartType.PART_REVT
-        ElseIf RevPartArea = LawRevPartArea.PART_FRNT Then
+        ElseIf RevPartArea = LawRevPartArea.REVA_FRNT Then
         ElseIf RevPartArea = LawRevPartArea.REVA_SBLT Or RevPartArea = LawRevPartArea.ALL Then
         Else
             ' Any area not listed above becomes INVD.

@@ -2111,8 +2111,9 @@ Public Enum LawRevPartArea
     [APPENDIX]
     [AREA_ADSP]
     [ART_HANG]
-    [ART_TITLE_SECTION]
-    [ATTACHED]
+    ' The 전단 (PART_FRNT) that 015 CommandBodyMapper writes anew or changes in a split part's head.
+    [ART_TITLE_SECTION] = PART_FRNT
+    [ATTACHED] = 26
     [After_Line_Delete]
     [After_Paragraph_Change]
     [After_Paragraph_Delete]
@@ -2120,7 +2121,8 @@ Public Enum LawRevPartArea
     [AppendixContents]
     [AppendixName]
     [AppendixTitle]
-    [ArticleHangHead]
+    ' 016 ITransUpdator's 전단 (its note <전단 전문개정>).
+    [ArticleHangHead] = PART_FRNT
     [ArticleHangTail] = PART_COND
     [ArticleHead] = 36
     [ArticleParagraph]
@@ -2256,8 +2258,11 @@ Public Enum LawRevPartArea
     [REVA_INVD] = ALL
     [REVA_NOON] = 166
     [REVA_PRLT]
-    [REVA_PRNT]
-    [REVA_PTLT]
+    ' 016 ICommandAnalyzer.findRevArea's 전단 ("전단을", "전단 중").
+    [REVA_PRNT] = PART_FRNT
+    ' 016 ICommandAnalyzer's area kept at a lone 조 (no 항 put under it), which no analyser writes: not the 전단 above.
+    [REVA_FRNT] = 168
+    [REVA_PTLT] = 169
     [REVA_SBLT]
     [REVA_SUBP]
     [REVA_TPCH]

@@ -34,6 +34,37 @@ Public Class PGHistoryTests
         End Using
     End Sub
 
+    ''' <summary>업데이트 of a 전단 written anew, in a 항 and in an article without ① (its 항 found under it): the 전단 is
+    ''' replaced in its place, the article's heading and 후단 kept, with its note.</summary>
+    <Fact>
+    Public Sub AFrontSentenceWrittenAnewReplacesTheOldOne()
+        Dim result As String = UpdatedText({"도서관법", "제1조(보관) ① 도서관의 장은 정보를 보관할 수 있다. 이 경우 기록을 남긴다.",
+            "② 기간이 지난 정보는 파기한다.", "제2조(위임) 필요한 사항은 대통령령으로 정한다. 이 경우 장관과 협의한다."},
+            {"제1조제1항 전단을 다음과 같이 한다.", "도서관의 장은 정보를 2년 동안 보관하여야 한다.",
+            "제2조 전단을 다음과 같이 한다.", "세부 사항은 총리령으로 정한다."})
+        Assert.Contains("제1조(보관) ① 도서관의 장은 정보를 2년 동안 보관하여야 한다. 이 경우 기록을 남긴다.  <전단 전문개정>", result)
+        Assert.Contains("제2조(위임) 세부 사항은 총리령으로 정한다. 이 경우 장관과 협의한다.  <전단 전문개정>", result)
+    End Sub
+
+    ''' <summary>업데이트 of "제2조를 제3조로 하고, 제2조를 다음과 같이 신설한다.": the new 제2조 is noted [본조신설], the moved
+    ''' 제3조 is not.</summary>
+    <Fact>
+    Public Sub AnArticleMovedForANewOneIsNotNotedNew()
+        Dim result As String = UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관을 정한다.", "제2조(시행) 이 법은 공포한 날부터 시행한다."},
+            {"제2조를 제3조로 하고, 제2조를 다음과 같이 신설한다.", "제2조(협력) 도서관은 서로 협력한다."})
+        Assert.Matches("제2조\(협력\) 도서관은 서로 협력한다\.\s+\[본조신설\]\s+제3조\(시행\) 이 법은 공포한 날부터 시행한다\.\s*$", result)
+    End Sub
+
+    ''' <summary>The 공포 text after 업데이트 of a 도서관법 (its 현행 lines, its name first) by a gazette of these commands.</summary>
+    Private Shared Function UpdatedText(ByVal current As String(), ByVal commands As String()) As String
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = UpdateLaw(host, "20261201", current,
+                {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다."}.Concat(commands).ToArray(), update)
+            Return UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        End Using
+    End Function
+
     ''' <summary>업데이트 in a shown main window of a PG law (its 현행 text lines, its name first) by a gazette's commands, in force
     ''' from efDate; gives the law's body and the update run.</summary>
     Friend Shared Function UpdateLaw(ByVal host As ReviewPanelTests.HostMain, ByVal efDate As String, ByVal current As String(), ByVal commands As String(), ByRef update As ProcessBase) As LawViewMainLawDataSub
