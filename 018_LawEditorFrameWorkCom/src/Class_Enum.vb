@@ -1892,8 +1892,7 @@ Public Enum LawPartType
     [TIT_TITLE]
     [TYPE_IMG_TOU] = 221
     [TYPE_STR_DAI]
-    [TYPE_IMG_SYOU]
-    [TYPE_SYJM]
+    [TYPE_SYJM] = TYPE_STR_DAI + 2
     [TableIndex]
     [Together]
     [TypeCham]
@@ -1941,6 +1940,7 @@ Public Enum LawPartType
     [Gwan] = GW
     [HANG] = HA
     [JANG] = JA
+    [TYPE_IMG_SYOU] = JA    ' 015 HierarchicalTreeConnector: the chapter (장) its comments name; findDeletion records omitted parts from it down
     [Jul] = JE
     [MOK] = MO
     [NONE] = NULL

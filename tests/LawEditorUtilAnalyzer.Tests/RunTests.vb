@@ -107,6 +107,24 @@ Public Class RunTests
         Assert.Equal(2, lines.Count(Function(l) l.StartsWith("제5조")))
     End Sub
 
+    <Fact>
+    Public Sub RunMarksAnArticleTakenOutOfTheAmendedTextAsDeletedInItsPlace()
+        Dim law As String() = {"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(비용) 비용은 국가가 부담한다.", "제3조(보고) 시장은 장관에게 보고한다."}
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
+        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
+        data.LawRevType = LawRevType.PARTREVISION
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(law)
+        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Where(Function(l) Not l.StartsWith("제2조")).ToArray())
+        process.AnalyzerExec()
+        ' The 개정 pane's text that 실행 leaves holds "제2조 삭제" where the article stood.
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Equal({law(2), "제2조 삭제", law(4)}, edit.UtilHwp.GetText().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).Skip(2).ToArray())
+        End Using
+    End Sub
+
     ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout.</summary>
     Private Shared Function RunAfterABatchWordChange(law As String(), term As String, newTerm As String) As String
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
