@@ -77,10 +77,10 @@ Public Class ReverseConverter
                             Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                             hwpIdx.setLawPart(curPart)
 
-                            ' Every JO (조) index is searched as its parent m_part with
+                            ' Every m_label_home index is searched as its parent m_part with
                             ' hang number 0, whatever its hang number. The other methods here
                             ' do this only for hang number 1.
-                            If (hwpIdx.HwpIdxType = LawPartType.JO) Then
+                            If (hwpIdx.HwpIdxType = LawPartType.m_label_home) Then
                                 hwpIdx.HwpIdxType = LawPartType.m_part
                                 hwpIdx.HwpHangNo = 0
                             End If
@@ -165,12 +165,12 @@ Public Class ReverseConverter
                                     Else
                                         ' A zero offset leaves endP where the lookup put it.
                                         If (nRevCont > 0) Then
-                                            If (curPart.m_indx_type = LawPartType.JO And _
+                                            If (curPart.m_indx_type = LawPartType.m_label_home And _
                                                 curPart.m_item_mno = 1 = True) Then
 
                                                 If (curPart.m_pppp_lawi IsNot Nothing AndAlso curPart.m_pppp_lawi.m_ctxt_cont IsNot Nothing) Then
 
-                                                    ' For the first hang of an JO (조) item the
+                                                    ' For the first hang of an m_label_home item the
                                                     ' parent's article text length is added. Example:
                                                     ' offset 5 and a 7-character parent text give 12.
                                                     endP = nRevCont + curPart.m_pppp_lawi.m_ctxt_cont.Length
@@ -305,7 +305,7 @@ Public Class ReverseConverter
                     Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                     hwpIdx.setLawPart(curPart)
 
-                    If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
+                    If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
                         hwpIdx.HwpIdxType = LawPartType.m_part
                         hwpIdx.HwpHangNo = 0
                     End If
@@ -382,7 +382,7 @@ Public Class ReverseConverter
                     Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                     hwpIdx.setLawPart(curPart)
 
-                    If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
+                    If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
                         hwpIdx.HwpIdxType = LawPartType.m_part
                         hwpIdx.HwpHangNo = 0
                     End If
@@ -450,7 +450,7 @@ Public Class ReverseConverter
                 Dim hwpIdx As HwpLawIdx = New HwpLawIdx
                 hwpIdx.setLawPart(curPart)
 
-                If (hwpIdx.HwpIdxType = LawPartType.JO AndAlso hwpIdx.HwpHangNo = 1) Then
+                If (hwpIdx.HwpIdxType = LawPartType.m_label_home AndAlso hwpIdx.HwpHangNo = 1) Then
                     hwpIdx.HwpIdxType = LawPartType.m_part
                     hwpIdx.HwpHangNo = 0
                 End If
@@ -516,9 +516,9 @@ Public Class ReverseConverter
                         Me.hwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255), s_content)
 
                         ' Depends on the numeric order of LawPartType. Types up to
-                        ' JO (조) also get the DOCUMENT_TYPO_FONT_HYGODIC face and
+                        ' m_label_home also get the DOCUMENT_TYPO_FONT_HYGODIC face and
                         ' alignment 2 on their text.
-                        If (revPart.m_indx_type <= LawPartType.JO) Then
+                        If (revPart.m_indx_type <= LawPartType.m_label_home) Then
                             Me.hwpCtrl.UtilHwp.MoveParaBegin()
                             Me.hwpCtrl.UtilHwp.findText(s_content, 2, 1, "")
 
@@ -603,7 +603,7 @@ Public Class ReverseConverter
                     If (revPart.m_is_indx_symb_prn = True) Then
                         Dim sContent As String = revPart.m_ctxt_cont.Trim()
 
-                        If (revPart.m_indx_type = LawPartType.JO And revPart.m_item_mno = 1) Then
+                        If (revPart.m_indx_type = LawPartType.m_label_home And revPart.m_item_mno = 1) Then
                             Me.hwpCtrl.UtilHwp.setFontColor(objCharColor, sContent)
                         Else
                             ' nEndPos stays 0 when no lookup ran, so that case always takes
@@ -667,7 +667,7 @@ Public Class ReverseConverter
 
 #Region "DeleteTitleColor"
     ''' <summary>
-    ''' Inserts a blue deletion mark at the caret, indented by item level. JO (조) (other
+    ''' Inserts a blue deletion mark at the caret, indented by item level. m_label_home (other
     ''' than hang 1) and m_label_mok take two spaces, and each later case adds two more, up to
     ''' twelve for m_label_mok_sub. Styles run from 2 to 8 in the same order.
     ''' </summary>
@@ -682,7 +682,7 @@ Public Class ReverseConverter
         End If
 
         Select Case reqPart.m_indx_type
-            Case LawPartType.JO
+            Case LawPartType.m_label_home
                 ' For the first hang the mark goes after the paragraph's trimmed text length.
                 ' Example: offset 7 for "제3조(정의)".
                 If reqPart.m_item_mno = 1 Then
@@ -803,10 +803,10 @@ Public Class ReverseConverter
                     Me.hwpCtrl.UtilHwp.MoveParaBegin()
                     Dim hangStr As String = LawEditor.FrameWork.Com.UtilString.NTrim(Me.hwpCtrl.UtilHwp.GetParaText())
 
-                    ' For JO (조) the text is cut to start at the first hang symbol, or
+                    ' For m_label_home the text is cut to start at the first hang symbol, or
                     ' else at ")" or a space. The character found is kept at the start of the
                     ' result.
-                    If (revvLaw.m_indx_type = LAwPartType.JO = True) Then
+                    If (revvLaw.m_indx_type = LAwPartType.m_label_home = True) Then
                         If (hangStr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) >= 0 = True) Then
                             hangStr = hangStr.Substring(hangStr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)))
                         ElseIf (hangStr.IndexOf(")") >= 0 = True) Then

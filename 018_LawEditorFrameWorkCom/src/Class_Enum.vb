@@ -1923,10 +1923,12 @@ Public Enum LawPartType
     [jomak_name] = SSMO
     [letter] = grp + 3
     [m_coment_body]
-    [m_label_home]
-    [m_label_mok_sub]
-    [m_part]
-    [pplm]
+    ' 016 ReverseConverter's 항 and 조: the first 항 (hang 1) stands on its article's line, so it is found as that article with hang 0 and
+    ' its words lie past the article's text; a deleted 항's text starts at its symbol.
+    [m_label_home] = HA
+    [m_label_mok_sub] = m_coment_body + 2
+    [m_part] = JO
+    [pplm] = m_coment_body + 4
     [sihang]
     [stdrev]
     [subsid_item] = NAME_AD    ' 016 HWPADDocParser.parseTexts: a 부칙 heading, as ITEM_LIST_TYPE types it, takes the 조 that follow it as its children
@@ -2370,8 +2372,10 @@ Public Enum LawRevPartArea
     [lk_Lobok]
     [lk_None]
     [lk_title]
-    [m_all_law]
-    [m_bef_ctxt_cont]
+    ' 016 ReverseConverter's whole part (AllRevBomunColor, NewContentBomunColor): the area a part given anew or added as a whole has
+    ' (015 RevisionGroupBuilder's 本則, SentencesController.diffWord's ALL).
+    [m_all_law] = ALL
+    [m_bef_ctxt_cont] = lk_title + 2
     [m_bef_revo_cont]
     [m_child_list]
     [m_ctxt_cont]
@@ -2588,9 +2592,11 @@ Public Enum LawRevPartType
     [LAW_IDU_UPDATE_INSTRU_APPEND_SWINGHANG]
     [LAW_IDU_UPDATE_INSTRU_MOVE]
     [LAW_IDU_UPDATE_PART_APPEND_SWING_HANG]
-    [LET_CONT_C]
-    [LET_CONT_INSERT]
-    [LOC_MOD]
+    ' 016 BodyDocumentParser.updateColoring's kinds of a compared part: one given anew as a whole (015 SentencesController.diffWord's
+    ' FULL_REVT, "제3조를 다음과 같이 한다"), coloured whole, and one whose words changed (its CHGW_REVT with the changed words).
+    [LET_CONT_C] = FULL_REVT
+    [LET_CONT_INSERT] = CHGW_REVT
+    [LOC_MOD] = LAW_IDU_UPDATE_PART_APPEND_SWING_HANG + 3
     [LRPT_INS_DEL]
     [LawRevPartTypeWord]
     [MARK]
@@ -2602,8 +2608,9 @@ Public Enum LawRevPartType
     [MOK3]
     [MOK4]
     [MOVE_DESTINATION]
-    [MOVE_IN_DESC]
-    [MOVE_LINE_FROM]
+    ' updateColoring's part under a new number (the MOVE_REVT that 015 RevisionGroupBuilder takes from 016 DiffUtils' move), marked by MoveBomunColor.
+    [MOVE_IN_DESC] = MOVE_REVT
+    [MOVE_LINE_FROM] = MOVE_DESTINATION + 2
     [MUN_TE_CHA]
     [MainLaw]
     [MainParts]

@@ -78,4 +78,22 @@ Public Class AnalyzerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RevisionColoursTheCurrentAndRevisedText()
+        Dim process As ProcessBase = NewProcess(LawAnalyzerType.FORWARD_REVI, LawViewType.BODY)
+        process.AzData.HwpCurHwpData = HwpDoc.Data(Law)
+        ' A changed word and an article given anew as a whole ("제1조를 다음과 같이 한다").
+        Dim revised As String() = Law.Select(Function(l) l.Replace("차도를", "차로를")).ToArray()
+        revised(2) = "제1조(목적) 이 법은 도로의 관리에 필요한 사항을 정한다."
+        process.AzData.HwpRevHwpData = HwpDoc.Data(revised.Take(3).Concat({"[전문개정]"}).Concat(revised.Skip(3)).ToArray())
+        process.AnalyzerExec()
+
+        ' The 현행 side shows what goes in red, the 개정 side what comes in blue; the rest stays black.
+        Dim panes As LawViewMainLawDataSub = process.AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REV_CREATE).GetLawData("")
+        Dim cur = HwpDoc.Colours(panes.LawViewHwpData.Item(LawWorkDetType.OLD_LAW).HwpData)
+        Dim rev = HwpDoc.Colours(panes.LawViewHwpData.Item(LawWorkDetType.NEW_LAW).HwpData)
+        Assert.Equal({"", "", Law(2), "", "차도를", ""}, cur.Select(Function(p) p.Coloured(255)).ToArray())
+        Assert.Equal({"", "", revised(2), "[전문개정]", "", "차로를", ""}, rev.Select(Function(p) p.Coloured(16711680)).ToArray())
+    End Sub
+
 End Class
