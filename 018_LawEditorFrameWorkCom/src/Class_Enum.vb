@@ -753,14 +753,12 @@ Public Enum LawContentPlanType
 	[Cabinet_Office]
 	[Default]
 	[GouCor]
-	[MUNIC]
 	[MainLaw]
 	[Ministry]
 	[NORMAL]
 	[None]
 	[OrderMinister]
 	[PLAN]
-	[PROMULGATION]
 	[PlanOriginal]
 	[GOVERNMENT] = PlanTypeGov
 	[GovInit] = PlanTypeGov
@@ -771,11 +769,13 @@ Public Enum LawContentPlanType
 	[GOVERNMENTPLAN] = PlanTypeAssG
 	[CHANGECOMPARE] = PlanTypeAssG
 	[CPAssembly] = PlanTypeAssG
+	[MUNIC] = PlanTypeAssG    ' 022 MainViewWorker l.55-72: each kind hides its own conversion button (MUNIC: btnConvertPlanToAssG)
 	[COMMITTEEPLAN] = PlanTypeAssC
 	[PARTPLAN] = PlanTypeAssC
-	[MUNIC_COUNCIL] = PlanTypeCou
+	[MUNIC_COUNCIL] = PlanTypeAssC    ' 의회발의안, paired with 의원발의법률안 (022 frmMain.3 l.70); no 표지, as the 의안 layouts have no cover (016 appendDefaultContext)
 	[PROMULGATIONPLAN] = PlanTypeCou
 	[PLANEXAMANNO] = PlanTypeCou
+	[PROMULGATION] = PlanTypeCou    ' 공포안, paired with 국무회의공포안 (022 frmMain.3 l.72)
 End Enum
 
 ''' <summary>

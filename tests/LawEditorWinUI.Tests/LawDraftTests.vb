@@ -309,7 +309,8 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' 정부제출법률안 pressed in the document list of a 법률's plan (job 62): the plan (the 법령안 pane's data) is converted and
-    ''' its 부처법령안 kept for a way back; the 개정 text stays the law's.
+    ''' its 부처법령안 kept for a way back; the 개정 text stays the law's. The list keeps its 표지 entry for a 국무회의공포안, whose
+    ''' layout has a cover, and has none for a 의원발의법률안 (의회발의안, MUNIC_COUNCIL).
     ''' </summary>
     <Fact>
     Public Sub ConvertingThePlansTypeConvertsThePlanAndLeavesTheAmendedText()
@@ -320,14 +321,20 @@ Public Class LawDraftTests
             Dim body As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
             Dim plan As String = body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData
 
-            GetType(frmMain).GetMethod("LawDocList_OnLawDocListClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main,
-                {Nothing, New uDockPlanIndexList.LawDocListClickEventArgs(New DevExpress.XtraEditors.SimpleButton With {.Text = "정부제출법률안"}, 0)})
+            Dim convert = Function(kind As String)
+                              GetType(frmMain).GetMethod("LawDocList_OnLawDocListClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main,
+                                  {Nothing, New uDockPlanIndexList.LawDocListClickEventArgs(New DevExpress.XtraEditors.SimpleButton With {.Text = kind}, 0)})
+                              Return main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(e) e.Controls(0).Text).ToList()
+                          End Function
+            convert("정부제출법률안")
 
             Assert.Equal(LawContentPlanType.PlanTypeAssG, main.workspaceDataList.LawViewMainLawDataList.LawContentPlanType)
             Assert.Equal(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_gov)
             Assert.NotEqual(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
             Assert.Equal(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_assG)
             Assert.Matches("^산림쉼터관리법\s+제1조\(목적\)[^\n]*\s+제2조\(점검\)[^\n]*\s+② 점검 결과는 5년 동안", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
+            Assert.Equal("표지", convert("국무회의공포안").First())
+            Assert.DoesNotContain("표지", convert("의원발의법률안"))
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
     End Sub
