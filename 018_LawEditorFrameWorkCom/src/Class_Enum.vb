@@ -2124,8 +2124,11 @@ Public Enum LawRevPartArea
     [ArticleHangTail] = PART_COND
     [ArticleHead] = 36
     [ArticleParagraph]
-    [ArticleTail]
-    [BACK_LIST]
+    ' The 후단 of a part, as 016 ITransUpdator names it (<후단 전문개정>): the area the analysers give a 후단 (ICommandAnalyzer.findRevArea's
+    ' REVA_PRLT, CommandAnalyzerBody's PART_REAR), the mapper changes (015 CommandBodyMapper LAST_REVISE_SECTION) and LawPart.updateContents
+    ' names MTTR_TAIL.
+    [ArticleTail] = PART_REAR
+    [BACK_LIST] = 39
     [BASE_ARTICLE_TITLE]
     [BODY_HANG] = 42
     [BODY_JO]
@@ -2201,7 +2204,7 @@ Public Enum LawRevPartArea
     [KMKG]
     [KryParaHangHead]
     [KryParaHangTail]
-    [LAST_REVISE_SECTION]
+    [LAST_REVISE_SECTION] = PART_REAR
     [LAST_TITLE_SECTION] = PART_COND
     [LAW_CONT] = 117
     [LAW_PART_ALL]
@@ -2255,8 +2258,8 @@ Public Enum LawRevPartArea
     [PRMBL_INDX]
     [REVA_INVD] = ALL
     [REVA_NOON] = 166
-    [REVA_PRLT]
-    [REVA_PRNT]
+    [REVA_PRLT] = PART_REAR
+    [REVA_PRNT] = 168
     [REVA_PTLT]
     [REVA_SBLT]
     [REVA_SUBP]

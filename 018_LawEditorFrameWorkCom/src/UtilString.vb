@@ -740,7 +740,7 @@ Public Class UtilString
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
         ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
-        Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
+        Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""\S*", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
         For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next

@@ -34,6 +34,28 @@ Public Class PGHistoryTests
         End Using
     End Sub
 
+        ''' <summary>A word change in a 후단 is made in the 후단, where the 전단 holds the same word.</summary>
+    <Fact>
+    Public Sub AWordChangeInA후단IsMadeInThe후단()
+        Assert.Contains("① 도서관의 장은 기록을 보관할 수 있다. 이 경우 기록을 반드시 남긴다.", UpdatedText("제1조제1항 후단 중 [기록을]을 [기록을 반드시]로 한다.".Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))))
+    End Sub
+
+    ''' <summary>Words in plain quotes that hold a space are changed, as curly-quoted ones are.</summary>
+    <Fact>
+    Public Sub WordsInPlainQuotesWithASpaceAreChanged()
+        Assert.Contains("② 기간이 지난 모든 정보는 파기한다.", UpdatedText("제1조제2항 중 ""지난 정보는""을 ""지난 모든 정보는""으로 한다."))
+    End Sub
+
+    ''' <summary>The 공포 text of a law of one article after 업데이트 by one command.</summary>
+    Private Shared Function UpdatedText(ByVal command As String) As String
+        Using host As New ReviewPanelTests.HostMain(), edit As New LEHwpEdit
+            Dim body As LawViewMainLawDataSub = UpdateLaw(host, "20261201", {"도서관법", "제1조(보관) ① 도서관의 장은 기록을 보관할 수 있다. 이 경우 기록을 남긴다.", "② 기간이 지난 정보는 파기한다."},
+                {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.", command}, Nothing)
+            edit.UtilHwp.SetData(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Return edit.UtilHwp.GetText()
+        End Using
+    End Function
+
     ''' <summary>업데이트 in a shown main window of a PG law (its 현행 text lines, its name first) by a gazette's commands, in force
     ''' from efDate; gives the law's body and the update run.</summary>
     Friend Shared Function UpdateLaw(ByVal host As ReviewPanelTests.HostMain, ByVal efDate As String, ByVal current As String(), ByVal commands As String(), ByRef update As ProcessBase) As LawViewMainLawDataSub
