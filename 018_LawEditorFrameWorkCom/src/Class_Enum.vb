@@ -2130,8 +2130,11 @@ Public Enum LawRevPartArea
     [ArticleHangTail] = PART_COND
     [ArticleHead] = 36
     [ArticleParagraph]
-    [ArticleTail]
-    [BACK_LIST]
+    ' The 후단 of a part, as 016 ITransUpdator names it (<후단 전문개정>): the area the analysers give a 후단 (ICommandAnalyzer.findRevArea's
+    ' REVA_PRLT, CommandAnalyzerBody's PART_REAR), the mapper changes (015 CommandBodyMapper LAST_REVISE_SECTION) and LawPart.updateContents
+    ' names MTTR_TAIL.
+    [ArticleTail] = PART_REAR
+    [BACK_LIST] = 39
     [BASE_ARTICLE_TITLE]
     [BODY_HANG] = 42
     [BODY_JO]
@@ -2207,7 +2210,7 @@ Public Enum LawRevPartArea
     [KMKG]
     [KryParaHangHead]
     [KryParaHangTail]
-    [LAST_REVISE_SECTION]
+    [LAST_REVISE_SECTION] = PART_REAR
     [LAST_TITLE_SECTION] = PART_COND
     [LAW_CONT] = 117
     [LAW_PART_ALL]
@@ -2261,7 +2264,7 @@ Public Enum LawRevPartArea
     [PRMBL_INDX]
     [REVA_INVD] = ALL
     [REVA_NOON] = 166
-    [REVA_PRLT]
+    [REVA_PRLT] = PART_REAR
     ' 016 ICommandAnalyzer.findRevArea's 전단 ("전단을", "전단 중").
     [REVA_PRNT] = PART_FRNT
     ' 016 ICommandAnalyzer's area kept at a lone 조 (no 항 put under it), which no analyser writes: not the 전단 above.

@@ -55,6 +55,20 @@ Public Class PGHistoryTests
         Assert.Matches("제2조\(협력\) 도서관은 서로 협력한다\.\s+\[본조신설\]\s+제3조\(시행\) 이 법은 공포한 날부터 시행한다\.\s*$", result)
     End Sub
 
+    ''' <summary>A word change in a 후단 is made in the 후단, where the 전단 holds the same word.</summary>
+    <Fact>
+    Public Sub AWordChangeInA후단IsMadeInThe후단()
+        Assert.Contains("① 도서관의 장은 기록을 보관할 수 있다. 이 경우 기록을 반드시 남긴다.", UpdatedText(OneArticle, {"제1조제1항 후단 중 [기록을]을 [기록을 반드시]로 한다.".Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))}))
+    End Sub
+
+    ''' <summary>Words in plain quotes that hold a space are changed, as curly-quoted ones are.</summary>
+    <Fact>
+    Public Sub WordsInPlainQuotesWithASpaceAreChanged()
+        Assert.Contains("② 기간이 지난 모든 정보는 파기한다.", UpdatedText(OneArticle, {"제1조제2항 중 ""지난 정보는""을 ""지난 모든 정보는""으로 한다."}))
+    End Sub
+
+    Private Shared ReadOnly OneArticle As String() = {"도서관법", "제1조(보관) ① 도서관의 장은 기록을 보관할 수 있다. 이 경우 기록을 남긴다.", "② 기간이 지난 정보는 파기한다."}
+
     ''' <summary>The 공포 text after 업데이트 of a 도서관법 (its 현행 lines, its name first) by a gazette of these commands.</summary>
     Private Shared Function UpdatedText(ByVal current As String(), ByVal commands As String()) As String
         Using host As New ReviewPanelTests.HostMain()
