@@ -2126,8 +2126,9 @@ Public Enum LawRevPartArea
     ' 016 ITransUpdator's 전단 (its note <전단 전문개정>).
     [ArticleHangHead] = PART_FRNT
     [ArticleHangTail] = PART_COND
-    [ArticleHead] = 36
-    [ArticleParagraph]
+    ' 016 ITransUpdator's 본문 (its note <본문 전문개정>).
+    [ArticleHead] = PART_MAIN
+    [ArticleParagraph] = 37
     [ArticleTail]
     [BACK_LIST]
     [BASE_ARTICLE_TITLE]

@@ -34,16 +34,22 @@ Public Class PGHistoryTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 of a 전단 written anew, in a 항 and in an article without ① (its 항 found under it): the 전단 is
-    ''' replaced in its place, the article's heading and 후단 kept, with its note.</summary>
+    ''' <summary>업데이트 of a 전단 or a 본문 written anew, in a 항 and in an article without ① (its 항 found under it): the
+    ''' 전단 or 본문 is replaced in its place, the article's heading and 후단 or 단서 kept, with its note.</summary>
     <Fact>
-    Public Sub AFrontSentenceWrittenAnewReplacesTheOldOne()
+    Public Sub AFrontOrMainSentenceWrittenAnewReplacesTheOldOne()
         Dim result As String = UpdatedText({"도서관법", "제1조(보관) ① 도서관의 장은 정보를 보관할 수 있다. 이 경우 기록을 남긴다.",
-            "② 기간이 지난 정보는 파기한다.", "제2조(위임) 필요한 사항은 대통령령으로 정한다. 이 경우 장관과 협의한다."},
+            "② 기간이 지난 정보는 파기한다.", "제2조(위임) 필요한 사항은 대통령령으로 정한다. 이 경우 장관과 협의한다.",
+            "제3조(열람) ① 이용자는 기록을 열람할 수 있다. 다만, 비밀은 열람할 수 없다.", "② 열람은 무료로 한다.",
+            "제4조(보고) 관장은 매년 보고한다. 다만, 긴급한 경우에는 수시로 보고한다."},
             {"제1조제1항 전단을 다음과 같이 한다.", "도서관의 장은 정보를 2년 동안 보관하여야 한다.",
-            "제2조 전단을 다음과 같이 한다.", "세부 사항은 총리령으로 정한다."})
+            "제2조 전단을 다음과 같이 한다.", "세부 사항은 총리령으로 정한다.",
+            "제3조제1항 본문을 다음과 같이 한다.", "이용자는 자신의 기록을 열람할 수 있다.",
+            "제4조 본문을 다음과 같이 한다.", "관장은 매 분기 보고한다."})
         Assert.Contains("제1조(보관) ① 도서관의 장은 정보를 2년 동안 보관하여야 한다. 이 경우 기록을 남긴다.  <전단 전문개정>", result)
         Assert.Contains("제2조(위임) 세부 사항은 총리령으로 정한다. 이 경우 장관과 협의한다.  <전단 전문개정>", result)
+        Assert.Contains("제3조(열람) ① 이용자는 자신의 기록을 열람할 수 있다. 다만, 비밀은 열람할 수 없다.  <본문 전문개정>", result)
+        Assert.Contains("제4조(보고) 관장은 매 분기 보고한다. 다만, 긴급한 경우에는 수시로 보고한다.  <본문 전문개정>", result)
     End Sub
 
     ''' <summary>업데이트 of "제2조를 제3조로 하고, 제2조를 다음과 같이 신설한다.": the new 제2조 is noted [본조신설], the moved
