@@ -2128,8 +2128,9 @@ Public Enum LawRevPartArea
     ' 016 ITransUpdator's 전단 (its note <전단 전문개정>).
     [ArticleHangHead] = PART_FRNT
     [ArticleHangTail] = PART_COND
-    [ArticleHead] = 36
-    [ArticleParagraph]
+    ' 016 ITransUpdator's 본문 (its note <본문 전문개정>).
+    [ArticleHead] = PART_MAIN
+    [ArticleParagraph] = 37
     ' The 후단 of a part, as 016 ITransUpdator names it (<후단 전문개정>): the area the analysers give a 후단 (ICommandAnalyzer.findRevArea's
     ' REVA_PRLT, CommandAnalyzerBody's PART_REAR), the mapper changes (015 CommandBodyMapper LAST_REVISE_SECTION) and LawPart.updateContents
     ' names MTTR_TAIL.
