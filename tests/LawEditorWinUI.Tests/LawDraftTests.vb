@@ -309,7 +309,7 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' 정부제출법률안 pressed in the document list of a 법률's plan (job 62): the plan (the 법령안 pane's data) is converted and
-    ''' its 부처법령안 kept for a way back; the 개정 text stays the law's. The list keeps its 표지 entry for a 국무회의공포안, whose
+    ''' its 부처법령안 kept for a way back; the 개정 text stays the law's. Both 의안 have 제안이유 and 주요내용 before the 개정문. The list keeps its 표지 entry for a 국무회의공포안, whose
     ''' layout has a cover, and has none for a 의원발의법률안 (의회발의안, MUNIC_COUNCIL).
     ''' </summary>
     <Fact>
@@ -332,9 +332,12 @@ Public Class LawDraftTests
             Assert.Equal(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_gov)
             Assert.NotEqual(plan, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
             Assert.Equal(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData, body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData_assG)
+            Dim sections As String = "제안이유\s+주요내용\s+법률 제\s+호\s+산림쉼터관리법 일부개정법률안\s+산림쉼터관리법 일부를 다음과 같이 개정한다\."
+            Assert.Matches(sections, UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData))
             Assert.Matches("^산림쉼터관리법\s+제1조\(목적\)[^\n]*\s+제2조\(점검\)[^\n]*\s+② 점검 결과는 5년 동안", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim())
             Assert.Equal("표지", convert("국무회의공포안").First())
             Assert.DoesNotContain("표지", convert("의원발의법률안"))
+            Assert.Matches(sections, UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData))
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
     End Sub
