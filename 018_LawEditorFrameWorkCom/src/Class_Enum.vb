@@ -1923,13 +1923,15 @@ Public Enum LawPartType
     [hmok_name] = HA
     [jomak_name] = SSMO
     [letter] = grp + 3
-    [m_coment_body]
+    ' 016 ReverseConverter.insertDeletionMarkInBody's levels below the 항, styles 3 to 8 with the indents IndexParser.ITEM_TYPE_INDT_TEXT gives: 호 to 세세목.
+    [m_label_mok] = HO
+    [m_coment_body] = SMO
     ' 016 ReverseConverter's 항 and 조: the first 항 (hang 1) stands on its article's line, so it is found as that article with hang 0 and
     ' its words lie past the article's text; a deleted 항's text starts at its symbol.
     [m_label_home] = HA
-    [m_label_mok_sub] = m_coment_body + 2
+    [m_label_mok_sub] = SSMO
     [m_part] = JO
-    [pplm] = m_coment_body + 4
+    [pplm] = letter + 5
     [sihang]
     [stdrev]
     [subsid_item] = NAME_AD    ' 016 HWPADDocParser.parseTexts: a 부칙 heading, as ITEM_LIST_TYPE types it, takes the 조 that follow it as its children
@@ -1991,7 +1993,7 @@ Public Enum LawPartType
     [SUBPARA] = HO
     [TIT_SUBPARAGRAPH] = HO
     [LAW_SUB_PARAGRAPH] = HO
-    [m_label_ho] = HO
+    [m_label_ho] = SSHO
     [HoUnit] = HO
     [BY_AGO_BY_AGO_HANG] = HO
     [PROVISO] = JO
@@ -2080,8 +2082,8 @@ Public Enum LawPartType
     [ItemCode] = HA
     [PART_GWMOK] = GW
     [INDEX_BOBY_CONT] = HA
-    [m_label_mok_hangul] = 274
-    [m_label_mok_dot] = 275
+    [m_label_mok_hangul] = MO
+    [m_label_mok_dot] = SHO
     [Title_Law] = NULL
 End Enum
 

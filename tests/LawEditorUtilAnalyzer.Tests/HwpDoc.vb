@@ -8,6 +8,7 @@ Friend Module HwpDoc
 
     Friend Class Paragraph
         Friend Text As String = ""
+        Friend Style As String = ""
         Friend Runs As New List(Of Tuple(Of String, Integer))
 
         ''' <summary>The text of the runs in that colour, joined.</summary>
@@ -34,7 +35,7 @@ Friend Module HwpDoc
         doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(hwpData)).Split(ChrW(0))(0))
         Dim paras As New List(Of Paragraph)
         For Each p As XmlElement In doc.DocumentElement.SelectNodes("p")
-            Dim para As New Paragraph
+            Dim para As New Paragraph With {.Style = p.GetAttribute("style")}
             For Each t As XmlElement In p.SelectNodes("t")
                 Dim value As String = t.GetAttribute(item)
                 para.Runs.Add(Tuple.Create(t.InnerText, If(value = "", 0, CInt(value))))
