@@ -775,7 +775,7 @@ Public Class ReverseConverter
             nStartPara As Integer, _
             nStartPos As Integer
 
-        If (Me.sMainContType = LAwWorkDetType.ModifiedJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
 
             'Memo : 전.후 비교범위가 1.2.3. 처럼 다수 이거나
             '사이에 몇개의 조문이 있는지 알 수 없을때...
@@ -1026,7 +1026,7 @@ Public Class ReverseConverter
             tmpPosParaStart As Integer,
             tmpLPosStart As Integer
 
-        If (Me.sMainContType = LAwWorkDetType.ModifiedJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
+        If (Me.sMainContType = LAwWorkDetType.OriginalJoMun = True And revCmdPart.m_revv_law_list.Count > 0) Then
             '이동한 법률
             For Each revPart As LAwPart In revCmdPart.m_revv_law_list
 

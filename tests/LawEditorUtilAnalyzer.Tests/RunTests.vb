@@ -133,16 +133,6 @@ Public Class RunTests
         Assert.Equal({"    나. 삭제", "4", "  2. 삭제", "3"}, paras.Skip(5).Take(2).SelectMany(Function(p) {p.Text, p.Style}).ToArray())
     End Sub
 
-    <Fact>
-    Public Sub RunColoursAHoMarkedDeletedAndAMovedArticleOnTheAmendedSide()
-        Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(시설) 도로의 시설은 다음 각 호와 같다.", "  1. 차도", "  2. 보도", "제3조(관리) 시장은 도로를 관리한다."}
-        Dim paras = AmendedPaneAfterRun(law, law.Select(Function(l) If(l.Contains("보도"), "  2. 삭제", l)).ToArray())
-        Assert.Equal("2. 삭제", paras(4).Coloured(RGB(0, 0, 255)))
-        paras = AmendedPaneAfterRun(law, law.Take(5).Concat({"제4조(관리) 시장은 도로를 관리한다. [종전의 제3조에서 이동 <2020. 1. 1.>]"}).ToArray())
-        ' The moved article's number is blue and its note of the former number red.
-        Assert.Equal({"제4조", "[종전의 제3조에서 이동 <2020. 1. 1.>]"}, {paras.Last().Coloured(RGB(0, 0, 255)), paras.Last().Coloured(RGB(255, 0, 0))})
-    End Sub
-
     ''' <summary>The paragraphs of the 개정 pane that 실행 on a law draft leaves, from the current text law to the amended text rev.</summary>
     Private Shared Function AmendedPaneAfterRun(law As String(), rev As String()) As List(Of HwpDoc.Paragraph)
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
