@@ -1851,8 +1851,8 @@ Public Enum LawPartType
     [RE_TABLE_CODE]
     [RightSeparator]
     [Row]
-    [SECT_HO_LIST]
-    [SEQ_ITEM_LVL0]
+    [SECT_HO_LIST] = HO    ' 015 CompareDescriptor.setMovement: a level whose symbol ends in "." (호 "1.", 목 "가."), whose number is marked and its dot set after the mark
+    [SEQ_ITEM_LVL0] = Row + 2
     [SEQ_ITEM_LVL6]
     [SPC_SUB]
     [SPLITE_VER_ARROW]
@@ -1865,8 +1865,8 @@ Public Enum LawPartType
     [SUB_BYLN_ITEM]
     [SUB_HANG]
     [SUB_HANG_CODE]
-    [SUB_HO_LIST]
-    [SUB_ITEM]
+    [SUB_HO_LIST] = MO    ' there, the 목 ("가.")
+    [SUB_ITEM] = SUB_HANG_CODE + 2
     [SUB_ITEM1]
     [SUB_ITEM9]
     [Sentence]

@@ -184,6 +184,15 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheRowOfAMovedItemMarksItsNumberAndPutsTheDotAfterTheMark()
+        ' CompareDescriptor.setMovement: a 호 ("1.") or 목 ("가.") that changes its number.
+        Dim items As RevCoreData = Compare({"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", " 2. 지방도"}, {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 지방도", " 2. 국도"})
+        Assert.Contains("  " & Under("1") & ". (생  략) | " & "  " & Under("2") & ". (현행 제1호와 같음)", Rows(items))
+        Dim subItems As RevCoreData = Compare({"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", "  가. 고속국도", "  나. 일반국도"}, {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", "  가. 일반국도", "  나. 고속국도"})
+        Assert.Contains("    " & Under("가") & ". (생  략) | " & "    " & Under("나") & ". (현행 가목과 같음)", Rows(subItems))
+    End Sub
+
+    <Fact>
     Public Sub ChangesInTheMainTextAProvisoOrALatterSentenceAreNamedByThatPart()
         ' 본문, 단서 (after "다만,") and 후단 (after "이 경우") are compared apart, so a change in one
         ' is recorded in its own area and the sentence names that part.
