@@ -448,7 +448,7 @@ Public MustInherit Class ITransBase
                                             tmpEdit.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), attFileName), UtilHwpCtrl.OpenModeType.modeEditMode)
                                             ' FormForm entries show Current as it is; other
                                             ' entries pass it through GetFMName first.
-                                            If lawDeleteData.LawViewType = LawViewType.FM Then
+                                            If lawDeleteData.LawViewType = LawViewType.AT Then
                                                 tmpEdit.UtilHwp.InsertText(String.Format("[{0}]", lawDeleteData.Current))
                                             Else
                                                 tmpEdit.UtilHwp.InsertText(String.Format("[{0}]", UtilString.GetFMName(lawDeleteData.Current)))
@@ -490,7 +490,7 @@ Public MustInherit Class ITransBase
                                         '변경 후 데이터 수정.
                                         If moveData IsNot Nothing Then
                                             lawMoveData.LawRevPartType = LawRevPartType.MOVE_REVT
-                                            If lawMoveData.LawViewType = LawViewType.FM Then
+                                            If lawMoveData.LawViewType = LawViewType.AT Then
                                                 ' Example: "별지 제5호서식" gives "5호" for FormForm
                                                 ' entries and "서식 5호" for the others.
                                                 lawMoveData.LawItemEtc = lawMovePart.m_indx_symb.Replace("별지 제", "").Replace("서식", "").Trim()
@@ -1168,7 +1168,7 @@ Public MustInherit Class ITransBase
                 If reqPart.m_ctxt_cont IsNot Nothing Then
                     ' Form views get the old indentation, a blue font and the indent of the
                     ' nearest sibling.
-                    If revCoreData.m_view_type = LawViewType.FM Or revCoreData.m_view_type = LawViewType.FM Then
+                    If revCoreData.m_view_type = LawViewType.AT Or revCoreData.m_view_type = LawViewType.FM Then
                         reqHwpCtrl.UtilHwp.InsertText(movestr & UtilString.NTrim(reqPart.m_ctxt_cont.Trim))
                         reqHwpCtrl.UtilHwp.MoveParaBegin()
                         reqHwpCtrl.UtilHwp.SelectPara()
@@ -1818,7 +1818,7 @@ Public MustInherit Class ITransBase
                     reqHwpCtrl.UtilHwp.ApplyStyle(IndexStyleUtil.getHwpStyleSeq(modPart))
                     reqHwpCtrl.UtilHwp.InsertText(typoStr & modPart.m_ctxt_cont.Trim())
                 Else
-                    If revCoreData.m_view_type = LawViewType.FM Or revCoreData.m_view_type = LawViewType.FM Then
+                    If revCoreData.m_view_type = LawViewType.AT Or revCoreData.m_view_type = LawViewType.FM Then
                         reqHwpCtrl.UtilHwp.InsertText(modPart.m_ctxt_cont)
                         reqHwpCtrl.UtilHwp.MoveParaBegin()
                         reqHwpCtrl.UtilHwp.SelectPara()
@@ -1973,7 +1973,7 @@ Public MustInherit Class ITransBase
             ' 항/호.
             If revCmdPart.m_revv_data IsNot Nothing Then
                 ' append
-                If workViewType = LawViewType.FM Or workViewType = LawViewType.FM Then
+                If workViewType = LawViewType.AT Or workViewType = LawViewType.FM Then
                     reqHwpCtrl.UtilHwp.InsertText(typoStr & revCmdPart.m_revv_data.Trim)
                     reqHwpCtrl.UtilHwp.SelectPara()
                     ' Form views shade the new text blue.
@@ -2026,7 +2026,7 @@ Public MustInherit Class ITransBase
                 reqHwpCtrl.UtilHwp.InsertText(IndexStyleUtil.RemoveRevisionHistory(reqPart.m_ctxt_cont, revCoreData.workspaceDataList.LawMainDataType))
 
             End If
-            If workViewType = LawViewType.FM Or workViewType = LawViewType.FM Then
+            If workViewType = LawViewType.AT Or workViewType = LawViewType.FM Then
                 reqHwpCtrl.UtilHwp.SelectPara()
                 reqHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255))
                 updateAttStyle(reqHwpCtrl, reqPart)

@@ -1,3 +1,4 @@
+Imports LawEditor.Biz.Structure
 Imports LawEditor.Biz.Structure.View
 Imports LawEditor.FrameWork.HwpControl
 
@@ -113,6 +114,27 @@ Public Class PGAttachmentTests
             Assert.Matches("텃밭 사용료\(제4조 관련\)[^<]+2\. 3개 이상의 구획을", saved("별표 1.hwp"))
             Assert.DoesNotContain("서식 1호.hwp", saved.Keys)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' 업데이트's pass over the 별표 (016 ITransLawPG, which PGRevision.StructDataPrint runs on the analysis) of a command
+    ''' moving a whole 별표 ("별표 1을 별표 2로 한다."): its row is named by its new number, as the 별표 list names it.
+    ''' </summary>
+    <Fact>
+    Public Sub MovingAWholeTableNamesItsRowByTheNewNumber()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("마을텃밭운영법", "마을텃밭운영법")
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).LawDataAdd("", "부칙")
+        Dim key As String = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("텃밭 사용료(제4조 관련)", "별표 1", True, UtilHwpCtrl.getHwpData("[별표 1]" & vbCrLf & "텃밭 사용료(제4조 관련)"))
+        Dim table As LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawData(key)
+        Dim move As New RevCommandPart With {.m_rev_type = LawRevPartType.MOVE_REVT, .m_has_root_rev = True, .m_map_key = table.m_law_key}
+        move.m_revv_law_list.Add(New LawPart With {.m_indx_symb = "별표 2"})
+        Dim group As New RevCommandGroup With {.DocumentType = CommandDocumentType.AT_REV}
+        group.m_revl_indi_list.Add(move)
+
+        ITransFactory.ITransUtilCreate("", New RevCoreData(list) With {.m_revl_grp_list = New List(Of RevCommandGroup) From {group}}, "").InverseTransformation(LawViewType.BF)
+
+        Assert.Equal("별표 2", table.LawItemEtc)
     End Sub
 
 End Class
