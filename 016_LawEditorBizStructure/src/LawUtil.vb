@@ -422,7 +422,7 @@ Public Class LawUtil
                                 If Not lawPart2 Is Nothing Then
                                     tmpHwpCtrl.UtilHwp.SetPos(lawPart2.m_pos_list, lawPart2.m_pos_para, 0)
                                 End If
-                                If revCmd.m_rev_type = LawRevPartType.PART_REVT Then '전문개정일경우 문장의 색상 적용
+                                If revCmd.m_rev_type = LawRevPartType.MOONJANG_REV Then '전문개정일경우 문장의 색상 적용
                                     tmpRevConverter.PartRevBomunColor(revCmd)
                                 ElseIf revCmd.m_rev_type = LawRevPartType.NEW_REVT Then
                                     tmpRevConverter.NewContentBomunColor(revCmd)

@@ -2607,6 +2607,8 @@ Public Enum LawRevPartType
     ' FULL_REVT, "제3조를 다음과 같이 한다"), coloured whole, and one whose words changed (its CHGW_REVT with the changed words).
     [LET_CONT_C] = FULL_REVT
     [LET_CONT_INSERT] = CHGW_REVT
+    ' The same kind in 016 LawUtil.getADBomunHwp, the 부칙 view's colouring after 실행: a 부칙's changed words (PartRevBomunColor).
+    [MOONJANG_REV] = CHGW_REVT
     [LOC_MOD] = LAW_IDU_UPDATE_PART_APPEND_SWING_HANG + 3
     [LRPT_INS_DEL]
     [LawRevPartTypeWord]

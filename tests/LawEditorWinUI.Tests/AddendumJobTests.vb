@@ -170,6 +170,26 @@ Public Class AddendumJobTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 부칙 view after a word of an earlier 부칙 (종전부칙 최근) is changed colours the changed words, red in the
+    ''' 현행 pane and blue in the 개정 pane, as the 본문's 실행 does.
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterAWordOfAnEarlierAddendumIsChangedColoursTheWords()
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
+        main.MenuProcess(LawMenuEventType.ADPrevADRev)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("6개월이", "9개월이")
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Dim coloured = Function(kind As LawWorkDetType, colour As Integer)
+                           Dim doc As New Xml.XmlDocument
+                           doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(Pane(kind).GetData())).Split(ChrW(0))(0))
+                           Return doc.SelectNodes("//t[@TextColor='" & colour & "']").Cast(Of Xml.XmlNode).Select(Function(t) t.InnerText).ToArray()
+                       End Function
+        Assert.Equal({"6개월이"}, coloured(LawWorkDetType.OriginalJoMun, RGB(255, 0, 0)))
+        Assert.Equal({"9개월이"}, coloured(LawWorkDetType.ModifiedJoMun, RGB(0, 0, 255)))
+    End Sub
+
+    ''' <summary>
     ''' 타법개정 goes to the editor group of the other laws and opens their list (타법개정 법령목록), the
     ''' same window again when asked twice.
     ''' </summary>
