@@ -2990,19 +2990,10 @@ Public Enum RevionPlanContextType
 	[PrefixOnly_PGReferencedLaw]
 	[PrefixOnly_PGSummary]
 	[PrefixOnly_ReasonAndSummary]
-	[RC_101]
-	[RC_102]
-	[RC_103]
-	[RC_151]
 	[RC_152]
-	[RC_BYULJI_SIKIK]
-	[RC_BYULPYUN]
 	[RC_COVER]
-	[RC_ITEM_END]
-	[RC_JE_EI_MU]
 	[RC_JE_EI_MU_1]
 	[RC_JE_EI_MU_2]
-	[RC_JE_EI_REASON]
 	[Requested_Reason]
 	[SIZE]
 	[Subtitled_Reason]
@@ -3082,6 +3073,16 @@ Public Enum RevionPlanContextType
 	[DIFF_DOC_CONTENT] = COMPARE
 	[DIFF_GARDEN_CONTENT] = 신구정원대비표
 	[DEPART_CONTENT] = 입안부서정보
+	' The parts the document list's ▼ lists and goes to (022 LawUtilLawContent, by the entry's text), sought by moveContents as the entries' kinds above:
+	[RC_JE_EI_REASON] = 제안이유    ' 제ㆍ개정이유 및 주요내용
+	[RC_JE_EI_MU] = BODY    ' 제ㆍ개정문
+	[RC_151] = APPENDIX_CMD    ' 부칙
+	[RC_101] = COMPARE    ' 신구조문대비표
+	[RC_102] = 신구정원대비표
+	[RC_103] = 입안부서정보    ' 소관부서
+	[RC_ITEM_END] = ATTACHED_TABLE    ' 별표
+	[RC_BYULJI_SIKIK] = ATTACHED_FORM    ' 별지서식
+	[RC_BYULPYUN] = 별표서식    ' the 별표 and 별지 that follow a part
 End Enum
 
 

@@ -409,4 +409,22 @@ Public Class LawDraftTests
         Call New LawFileAnalyzer(main, LawAnalyzerType.NEW_Input_DB_Main_timerMain_Sub, draft, draft.LawViewMainLawDataList, LawViewType.TYPE_EDITOR, LawWorkDetType.NOT_SET).AnalyzerWorkStart()
     End Sub
 
+    ''' <summary>
+    ''' The ▼ of the 부칙 in the document list of a PC-loaded 법률's plan lists its parts, and its entry goes to the 부칙 (LawUtilLawContent seeks
+    ''' it as RC_151, the 부칙 that HwpRevisedLawPlan.getContentsLocation finds), not to the plan's first page.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSupplementaryProvisionsEntryOfTheDocumentListGoesToThem()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0)
+            Dim click = Sub(target As Control) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
+            Dim entry As Control = main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Single(Function(e) e.Controls(0).Text = "부칙")
+            click(entry.Controls(1))
+            Dim parts = entry.Controls.Cast(Of Control).Where(Function(c) "dtl".Equals(c.Tag)).ToList()
+            Assert.Equal({"부칙"}, parts.Select(Function(c) c.Text))
+            click(parts.Single())
+            Assert.Equal("부칙", UtilString.removeBlank(main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.LawContentPlan).LeHwpEdit.UtilHwp.GetParaText(-1)))
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
 End Class
