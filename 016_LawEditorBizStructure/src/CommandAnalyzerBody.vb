@@ -359,7 +359,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         m_rev_area = LawRevPartArea.Header
                     ElseIf test_cmmd.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) _
                         Or test_cmmd.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) Then
-                        m_rev_area = LawRevPartArea.ITEM_NO
+                        m_rev_area = LawRevPartArea.Indx
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMain.Trim Then
                         m_rev_area = LawRevPartArea.PART_MAIN
                     ElseIf test_cmmd = RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartPre.Trim Then
@@ -465,7 +465,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         If (cur_word.Contains("외의") Or next_word.Contains("외의")) Then
                             m_rev_area = LawRevPartArea.Header
                         Else
-                            m_rev_area = LawRevPartArea.ITEM_NO
+                            m_rev_area = LawRevPartArea.Indx
                         End If
 
                         If m_ori_indx_data.Count > 0 Then
@@ -1465,7 +1465,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                         innn_revl_data.m_rev_area = LawRevPartArea.Header
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndexUnit.Trim) _
                         Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartIndex.Trim) Then
-                        innn_revl_data.m_rev_area = LawRevPartArea.ITEM_NO
+                        innn_revl_data.m_rev_area = LawRevPartArea.Indx
                     ElseIf indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPost.Trim) _
                         Or indx_desc.Contains(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PartMainPostNew.Trim) Then
                         innn_revl_data.m_rev_area = LawRevPartArea.MAIN_REAR

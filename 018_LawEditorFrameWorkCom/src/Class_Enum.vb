@@ -2130,7 +2130,8 @@ Public Enum LawRevPartArea
     [ArticleHangTail] = PART_COND
     ' 016 ITransUpdator's 본문 (its note <본문 전문개정>).
     [ArticleHead] = PART_MAIN
-    [ArticleParagraph] = 37
+    ' 016 ITransUpdator's 각 호 (its note <각 호 전문개정>), as Indx below.
+    [ArticleParagraph] = SUB_LIST
     ' The 후단 of a part, as 016 ITransUpdator names it (<후단 전문개정>): the area the analysers give a 후단 (ICommandAnalyzer.findRevArea's
     ' REVA_PRLT, CommandAnalyzerBody's PART_REAR), the mapper changes (015 CommandBodyMapper LAST_REVISE_SECTION) and LawPart.updateContents
     ' names MTTR_TAIL.
@@ -2441,6 +2442,9 @@ Public Enum LawRevPartArea
     [TITLE_PART] = NAME
     ' The text of a part before the parts under it (016 LawPart.addDiff): a 항's 각 호 외의 부분, as 018 UtilContents words SUBL_ELSE.
     [CONT_NAME] = SUBL_ELSE
+    ' The 각 호 (각 항, 각 목) of a part that 016 CommandAnalyzerBody gives a command ("제2조 각 호를"), apart from its 번호 (Indx_No):
+    ' 018 UtilContents words SUB_LIST "각 ${}".
+    [Indx] = SUB_LIST
     ' The whole text of a part in the 대비표 (015 CompareDescriptor getPartRevision): its head and tails together.
     [REV_LAW_ALL] = ALL
     [ART_HANG_NUMBER] = ITEM_NO

@@ -67,6 +67,15 @@ Public Class PGHistoryTests
         Assert.Contains("① 도서관의 장은 기록을 보관할 수 있다. 이 경우 기록을 반드시 남긴다.", UpdatedText(OneArticle, {"제1조제1항 후단 중 [기록을]을 [기록을 반드시]로 한다.".Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))}))
     End Sub
 
+    ''' <summary>A word change in the 각 호 of a 항 is made in its 호, not in the 항's own text.</summary>
+    <Fact>
+    Public Sub AWordChangeInThe각호IsMadeInTheItems()
+        Dim result As String = UpdatedText({"도서관법", "제1조(대상) ① 다음 각 호의 사람은 학생증을 받는다.", "1. 주민", "2. 학생", "② 대상은 공고한다."},
+            {"제1조제1항 각 호 중 [학생]을 [대학생]으로 한다.".Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))})
+        Assert.Contains("① 다음 각 호의 사람은 학생증을 받는다.", result)
+        Assert.Matches("2\. 대학생\s", result)
+    End Sub
+
     ''' <summary>Words in plain quotes that hold a space are changed, as curly-quoted ones are.</summary>
     <Fact>
     Public Sub WordsInPlainQuotesWithASpaceAreChanged()
