@@ -110,6 +110,11 @@ Partial Public NotInheritable Class HwpPositionController
         Dim list, fromPara As Integer
         Dim parent As LawPart = If(isMove, lawPart.m_conn_lawi.m_pppp_lawi, lawPart.m_pppp_lawi)
         Dim inParent As Boolean = parent IsNot Nothing AndAlso findIndexPosition(hwpCtrl, parent, list, fromPara, 0, 0, False, True)
+        ' The new 호 of a part whose 각 호 are written anew (016 ITransUpdator.allRev's ArticleParagraph data) follow its own text.
+        If DiffUtils.hasDiffType(lawPart, LawRevPartType.PARTITION_INSERTION, LawRevPartArea.ART_PARA) AndAlso findIndexPosition(hwpCtrl, lawPart, , , , , True, True) Then
+            hwpCtrl.UtilHwp.MoveParaEnd() : hwpCtrl.UtilHwp.InsertEnter(True) : hwpCtrl.UtilHwp.InsertData(hwpData)
+            Exit Sub
+        End If
         Dim lastPara As Integer = -1
         For p As Integer = If(inParent, fromPara + 1, 0) To hwpCtrl.UtilHwp.getLastPara()
             Dim partType As LawPartType = Nothing
@@ -184,6 +189,14 @@ Partial Public NotInheritable Class HwpPositionController
                                       ByVal leaveDeleted As Boolean, ByVal searchDocument As Boolean)
         Dim list, startPara, pos, endPara As Integer
         If Not findIndexPosition(hwpCtrl, lawPart, list, startPara, pos, endPara, True, searchDocument) Then Exit Sub
+        ' A part whose 각 호 are written anew (015 CommandBodyMapper's ART_PARA) keeps its own text and its notes: its 호 give way.
+        If DiffUtils.hasDiffType(lawPart, LawRevPartType.PARTITION_INSERTION, LawRevPartArea.ART_PARA) Then
+            While endPara > startPara AndAlso hwpCtrl.UtilHwp.GetParaText(list, endPara).Trim.StartsWith("[")
+                endPara -= 1
+            End While
+            If endPara > startPara Then hwpCtrl.UtilHwp.SelectBlockEtoE(startPara, endPara) : hwpCtrl.UtilHwp.Delete()
+            Exit Sub
+        End If
 
         If leaveDeleted Then
             ' What follows the head (an unprinted 항's is its article's) gives way to 삭제.

@@ -2277,7 +2277,8 @@ Public Enum LawRevPartArea
     [REVA_SBLT]
     [REVA_SUBP]
     [REVA_TPCH]
-    [REVA_UPPR]
+    ' The 각 호 that 016 ICommandAnalyzer.renewRevPart keeps for "다음과 같이 한다" (findRevArea's "각 ${}"): the analysers' Indx, SUB_LIST.
+    [REVA_UPPR] = SUB_LIST
     [REVISED]
     [REVISED_AFTER]
     [REVISED_BEFORE]
@@ -2426,7 +2427,8 @@ Public Enum LawRevPartArea
     [항번호]
     [호번호]
 
-    [ART_PARA]
+    ' 015 CommandBodyMapper's 각 호 (written anew, its 호 rebuilt): the analysers' Indx.
+    [ART_PARA] = SUB_LIST
     [AllArea] = ALL
     [BODY] = ALL
     [Whole] = ALL
