@@ -2279,7 +2279,7 @@ Public Enum LawRevPartArea
     [REVA_TPCH]
     ' The 각 호 that 016 ICommandAnalyzer.renewRevPart keeps for "다음과 같이 한다" (findRevArea's "각 ${}"): the analysers' Indx, SUB_LIST.
     [REVA_UPPR] = SUB_LIST
-    [REVISED]
+    [REVISED] = REVA_TPCH + 2
     [REVISED_AFTER]
     [REVISED_BEFORE]
     [REVISION_ARTICLE_SUB_NO]
