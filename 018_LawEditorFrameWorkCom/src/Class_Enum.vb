@@ -3000,11 +3000,12 @@ Public Enum RevionPlanContextType
 	[PrefixOnly_PGReferencedLaw]
 	[PrefixOnly_PGSummary]
 	[PrefixOnly_ReasonAndSummary]
-	[RC_152]
-	[RC_COVER]
-	[RC_JE_EI_MU_1]
+	' The RC_ names the document list reads are with the kinds below; those left here keep their values.
+	[RC_152] = PrefixOnly_ReasonAndSummary + 5
+	[RC_COVER] = RC_152 + 3
+	[RC_JE_EI_MU_1] = RC_COVER + 3
 	[RC_JE_EI_MU_2]
-	[Requested_Reason]
+	[Requested_Reason] = RC_JE_EI_MU_2 + 2
 	[SIZE]
 	[Subtitled_Reason]
 	[Subtitled_ReasonAndSummary]
