@@ -2706,8 +2706,9 @@ Public Enum LawRevPartType
     [Transfer_Rest]
     ' The part written "을 다음과 같이 한다" (CommandDescriptor's setAllRevision), a 별표's by "별지와 같이".
     [Transfer_To] = PART_REVT
-    [Undifined_INDEX] = Transfer_Rest + 2
-    [WORD_CHANGE]
+    ' 016 IndexParser.getLawIndexDesc's unnumbered first 항 whose index is given (its two reads): the analysers mark it moved (MOVE_REVT), so its 종전 index reads "제목 외의 부분".
+    [Undifined_INDEX] = MOVE_REVT
+    [WORD_CHANGE] = Transfer_Rest + 3
     [add_del_s]
     [add_orgi]
     [addall]

@@ -273,6 +273,15 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AnArticleOfOneUnnumberedParagraphMadeItsSecondIsNamedByItsTextOutsideTheTitle()
+        ' A new ① before an article's one unnumbered paragraph: the paragraph's former index is the 제목 외의 부분.
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) 도로는 국가가 관리한다."},
+            {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 새로 관리한다.", "② 도로는 국가가 관리한다."})
+        Assert.Equal({"제2조에 제1항을 다음과 같이 신설한다.", "제2조 제목 외의 부분을 같은 조 제2항(종전의 제목 외의 부분)으로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
     Public Sub AnArticleOfSeveralParagraphsDeletedBesideAnEarlierMovedOneIsDeletedWhole()
         ' 삭제 ▾ 조문 on 제3조 and 조문이동 of 제2조 to 제5조, as the program's 개정도구 make them.
         Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) 도로는 국가가 관리한다.", "제3조(점검) ① 시장은 도로를 점검한다.", "② 점검은 매년 한다.", "제4조(비용) 비용은 국가가 부담한다."}
