@@ -1750,8 +1750,7 @@ Public Enum LawPartType
     [INDEX_ITEM_NO]
     [INDEX_ITEM_SUB]
     [INDEX_AREA]
-    [INDEX_SYMB]
-    [INDEX_UNSANG]
+    [INDEX_UNSANG] = INDEX_AREA + 2
     [INDX_REV_ADD_TYPE]
     [INDX_REV_DEL_TYPE]
     [IP_MUN_NBR]
@@ -2029,6 +2028,7 @@ Public Enum LawPartType
     [ATTACHED_TABLE] = NAME_AT
     [AttachTable] = NAME_AT
     [LAW_ATTACHED_TABLE] = NAME_AT
+    [INDEX_SYMB] = NAME_AT    ' 015 CommandATMapper: a whole 별표's root (ATDiffProcess.renewLaw gives it LAW_ATTACHED_TABLE), which sets m_has_root_rev (l.1036, 1322, 1385, 1575) and is the symbol node setCreation builds ("별표 N" by getIndexStandardSymbol)
     [별표] = NAME_AT
     [別表] = NAME_AT
     [TYPE_STR_BETUHYOU] = NAME_AT

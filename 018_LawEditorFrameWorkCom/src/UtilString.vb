@@ -735,13 +735,15 @@ Public Class UtilString
     ''' the patterns (such as "제목 외의 부분" or "(종전의 제5조)") and each quoted text: the body and
     ''' addenda commands (keepQuoted) and the 별표/서식 ones alike quote the words they change, and
     ''' their analysers (016 CommandAnalyzerAT/FM.parseCommand too) read a quoted text as one word.
+    ''' A match keeps the particle glued after it, as a quoted text does: "별표 1을" is one word, whose
+    ''' particle CommandAnalyzerAT.parseIndex drops as from "제2호를" (apart, "을" joined the index).
     ''' </summary>
     Public Shared Function splitPatterns(ByVal str As String, ByVal patterns As IEnumerable(Of String), Optional ByVal keepQuoted As Boolean = True) As List(Of String)
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
         ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
         Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""\S*", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
-        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙|[^\s↘]+")
+        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙\S*|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next
         Return words

@@ -76,6 +76,22 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 업데이트 of "별표 1을 다음과 같이 한다." with the new 별표 on the following lines replaces the whole 별표: its 개정 text is the
+    ''' gazette's, with none of the old 호 left.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdatingReplacesAWholeTable()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
+                                                                    change:="별표 1을 다음과 같이 한다." & vbCrLf & "[별표 1]" & vbCrLf & "텃밭 사용료(제4조 관련)" & vbCrLf & "1. 한 구획을 분양받은 경우: 연 4만원")
+
+            Dim text As String = UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("1. 한 구획을 분양받은 경우: 연 4만원", text)
+            Assert.DoesNotContain("2개 이상의 구획", text)
+        End Using
+    End Sub
+
     ''' <summary>A gazette that amends the 서식 (issue 123, item 1), its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
     <Fact>
     Public Sub UpdatingChangesTheFormAndSavingWritesIt()
