@@ -912,10 +912,11 @@ Public Class UtilString
 
     ''' <summary>
     ''' The levels of an index description from the top down: "제3조제2항제1호가목" gives "제3조",
-    ''' "제2항", "제1호" and "가목".
+    ''' "제2항", "제1호" and "가목"; a 별표 is a level too, as 015 CommandATMapper.setMovement reads the
+    ''' number a 별표 moves to ("별표 2") from the last one.
     ''' </summary>
     Public Shared Function getIndexPatternMatches(ByVal indexDesc As String) As List(Of String)
-        Return getMatches(indexDesc, "(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)")
+        Return getMatches(indexDesc, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT & "|(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)").Select(Function(m) m.Trim).ToList
     End Function
 
     ''' <summary>

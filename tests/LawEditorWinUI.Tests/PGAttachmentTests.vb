@@ -92,6 +92,18 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
+    ''' <summary>업데이트 of "별표 1을 별표 2로 한다." moves the whole 별표: its row and its heading take the new number.</summary>
+    <Fact>
+    Public Sub UpdatingMovesAWholeTableToItsNewNumber()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
+                                                                    change:="별표 1을 별표 2로 한다." & vbCrLf & "제2조 중 ""함께 가꾸는""을 ""함께 가꾸고 나누는""으로 한다.")
+
+            Assert.Equal("별표 2", table.LawItemEtc)
+            Assert.Contains("[별표 2] <종전의 별표 1에서 이동>", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
     ''' <summary>A gazette that amends the 서식 (issue 123, item 1), its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
     <Fact>
     Public Sub UpdatingChangesTheFormAndSavingWritesIt()
