@@ -2285,8 +2285,8 @@ Public Enum LawRevPartArea
     [REVISION_HEAD_ITEM_MAIN_POST_NO]
     [REVISION_HEAD_ITEM_SUB_NO]
     [REVISION_HEAD_ITEM_SUB_POST_NO]
-    [REVISION_SAME_AREA]
-    [REVISION_SAME_AREA_PRE_POST]
+    [REVISION_SAME_AREA] = ALL    ' 015 CommandATMapper's whole unit (a 호 or 별표 rewritten, deleted, its tail read by getTailText's ALL), the area CommandAnalyzerAT gives a command that names no part
+    [REVISION_SAME_AREA_PRE_POST] = REVISION_HEAD_ITEM_SUB_POST_NO + 2
     [REVISION_TITLE]
     [REV_BACK_PART]
     [REV_BODY_PART]

@@ -104,6 +104,19 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
+    ''' <summary>업데이트 of "별표 1 제2호를 다음과 같이 한다." with the new 호 on the next line rewrites that 호 of the 별표.</summary>
+    <Fact>
+    Public Sub UpdatingRewritesAnItemOfATable()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
+                                                                    change:="별표 1 제2호를 다음과 같이 한다." & vbCrLf & "2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원")
+
+            Dim text As String = UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원", text)
+            Assert.DoesNotContain("2개 이상의 구획", text)
+        End Using
+    End Sub
+
     ''' <summary>A gazette that amends the 서식 (issue 123, item 1), its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
     <Fact>
     Public Sub UpdatingChangesTheFormAndSavingWritesIt()
