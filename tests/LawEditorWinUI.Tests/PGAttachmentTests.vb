@@ -77,17 +77,18 @@ Public Class PGAttachmentTests
     End Sub
 
     ''' <summary>
-    ''' 업데이트 of "별표 1을 다음과 같이 한다." with the new 별표 on the following lines replaces the whole 별표: its 개정 text is the
-    ''' gazette's, with none of the old 호 left.
+    ''' 업데이트 of a command that gives the new text of a whole 별표 ("별표 1을 다음과 같이 한다.") or of one of its 호 ("별표 1
+    ''' 제2호를 다음과 같이 한다."), on the lines after it: the 별표's 개정 text has the new lines, not the old 호 2.
     ''' </summary>
-    <Fact>
-    Public Sub UpdatingReplacesAWholeTable()
+    <Theory>
+    <InlineData("별표 1을 다음과 같이 한다.|[별표 1]|텃밭 사용료(제4조 관련)|1. 한 구획을 분양받은 경우: 연 4만원", "1. 한 구획을 분양받은 경우: 연 4만원")>
+    <InlineData("별표 1 제2호를 다음과 같이 한다.|2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원", "2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원")>
+    Public Sub UpdatingGivesATableOrItsItemTheGazettesText(ByVal change As String, ByVal newLine As String)
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
-                                                                    change:="별표 1을 다음과 같이 한다." & vbCrLf & "[별표 1]" & vbCrLf & "텃밭 사용료(제4조 관련)" & vbCrLf & "1. 한 구획을 분양받은 경우: 연 4만원")
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, change:=change.Replace("|", vbCrLf))
 
             Dim text As String = UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Contains("1. 한 구획을 분양받은 경우: 연 4만원", text)
+            Assert.Contains(newLine, text)
             Assert.DoesNotContain("2개 이상의 구획", text)
         End Using
     End Sub
@@ -101,19 +102,6 @@ Public Class PGAttachmentTests
 
             Assert.Equal("별표 2", table.LawItemEtc)
             Assert.Contains("[별표 2] <종전의 별표 1에서 이동>", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
-        End Using
-    End Sub
-
-    ''' <summary>업데이트 of "별표 1 제2호를 다음과 같이 한다." with the new 호 on the next line rewrites that 호 of the 별표.</summary>
-    <Fact>
-    Public Sub UpdatingRewritesAnItemOfATable()
-        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
-                                                                    change:="별표 1 제2호를 다음과 같이 한다." & vbCrLf & "2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원")
-
-            Dim text As String = UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Contains("2. 두 구획 이상을 분양받은 경우: 구획마다 연 1만원", text)
-            Assert.DoesNotContain("2개 이상의 구획", text)
         End Using
     End Sub
 
