@@ -735,13 +735,15 @@ Public Class UtilString
     ''' the patterns (such as "제목 외의 부분" or "(종전의 제5조)") and each quoted text: the body and
     ''' addenda commands (keepQuoted) and the 별표/서식 ones alike quote the words they change, and
     ''' their analysers (016 CommandAnalyzerAT/FM.parseCommand too) read a quoted text as one word.
+    ''' A match keeps the particle glued after it, as a quoted text does: "별표 1을" is one word, whose
+    ''' particle CommandAnalyzerAT.parseIndex drops as from "제2호를" (apart, "을" joined the index).
     ''' </summary>
     Public Shared Function splitPatterns(ByVal str As String, ByVal patterns As IEnumerable(Of String), Optional ByVal keepQuoted As Boolean = True) As List(Of String)
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
         ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
         Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""\S*", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
-        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙|[^\s↘]+")
+        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙\S*|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next
         Return words
@@ -910,10 +912,11 @@ Public Class UtilString
 
     ''' <summary>
     ''' The levels of an index description from the top down: "제3조제2항제1호가목" gives "제3조",
-    ''' "제2항", "제1호" and "가목".
+    ''' "제2항", "제1호" and "가목"; a 별표 is a level too, as 015 CommandATMapper.setMovement reads the
+    ''' number a 별표 moves to ("별표 2") from the last one.
     ''' </summary>
     Public Shared Function getIndexPatternMatches(ByVal indexDesc As String) As List(Of String)
-        Return getMatches(indexDesc, "(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)")
+        Return getMatches(indexDesc, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT & "|(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)").Select(Function(m) m.Trim).ToList
     End Function
 
     ''' <summary>
