@@ -416,11 +416,10 @@ Public Class SentencesController
             If currLaw IsNot Nothing AndAlso revLaw.m_diff_prop_list IsNot Nothing AndAlso revLaw.m_diff_prop_list.Count > 0 Then
                 If currLaw.m_diff_prop_list Is Nothing Then currLaw.m_diff_prop_list = New List(Of DiffProps)
                 For Each diffProp As DiffProps In revLaw.m_diff_prop_list
-                    Dim found As Boolean = False
-                    For Each own As DiffProps In currLaw.m_diff_prop_list
-                        If own.sameAs(diffProp) Then found = True
-                    Next
-                    If Not found Then currLaw.m_diff_prop_list.Add(diffProp)
+                    ' The partner's own entry of the same diff (DiffUtils.insert gives a new part's copy one) gives way to
+                    ' this one, so that a part a revision group takes through either side is taken once (RevisionGroupBuilder).
+                    Dim own As Integer = currLaw.m_diff_prop_list.FindIndex(Function(d) d.sameAs(diffProp))
+                    If own < 0 Then currLaw.m_diff_prop_list.Add(diffProp) Else currLaw.m_diff_prop_list(own) = diffProp
                 Next
                 currLaw.m_is_diff = True
                 currLaw.m_has_child_diff = currLaw.m_has_child_diff Or revLaw.m_has_child_diff

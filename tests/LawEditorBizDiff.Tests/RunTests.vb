@@ -600,4 +600,14 @@ Public Class RunTests
         Dim intent As LawViewUserIntent = law.LawViewUserIntent.Single()
         Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_ad_docs.Single(Function(ad) ad.m_pub_no = intent.pIndexDescList(0)).RevLawPartList, intent))
     End Sub
+
+    <Fact>
+    Public Sub ArticlesAddedSideBySideAreAddedInOneSentence()
+        ' Each new article's copy in the current text (DiffUtils.insert) takes its partner's 신설 (copyDiffPropsTo), so the
+        ' group that takes the second with the first does not take both again from the second.
+        Dim core As RevCoreData = Compare({"도로법", "제4조(관리) 도로는 국가가 관리한다.", "제5조(비용) 비용은 국가가 부담한다."},
+            {"도로법", "제4조(관리) 도로는 국가가 관리한다.", "제4조의2(점검) 시장은 도로를 점검한다.", "제4조의3(청소) 군수는 도로를 청소한다.", "제5조(비용) 비용은 국가가 부담한다."})
+        Assert.Equal({"제4조의2 및 제4조의3을 각각 다음과 같이 신설한다."}, Sentences(core))
+        Assert.Matches("^제4조의2 및 제4조의3을 각각 다음과 같이 신설한다\.\n제4조의2\(점검\)\n\s*시장은 도로를 점검한다\.\n제4조의3\(청소\)\n\s*군수는 도로를 청소한다\.$", Written(core).Trim())
+    End Sub
 End Class
