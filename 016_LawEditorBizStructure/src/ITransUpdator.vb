@@ -1252,7 +1252,8 @@ PASS_RTRNDATA:
             revHwp.UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
             revHwp.UtilHwp.MoveContentEnd(False)
 
-            If DiffUtils.hasDiffType(pLawPart, LawRevPartType.FULL_REVT, revArea, Nothing) Then
+            ' A part written anew carries the kind of its command (renewRevPart, setAllRevision), AllRev.
+            If DiffUtils.hasDiffType(pLawPart, LawRevPartType.AllRev, revArea, Nothing) Then
 
                 If pLawPart.m_indx_type = LawPartType.AttachStatement Then
                     ' Attach statements get the bracketed label on a new line. Other parts get an

@@ -61,6 +61,12 @@ Public Class PGHistoryTests
         Assert.Matches("제2조\(협력\) 도서관은 서로 협력한다\.\s+\[본조신설\]\s+제3조\(시행\) 이 법은 공포한 날부터 시행한다\.\s*$", result)
     End Sub
 
+    ''' <summary>A 항 written anew is marked as such after 업데이트, as a 전단 or 본문 is.</summary>
+    <Fact>
+    Public Sub AParagraphWrittenAnewIsMarkedAsSuch()
+        Assert.Contains("② 기간이 지난 정보는 즉시 파기하여야 한다.  <전문개정>", UpdatedText(OneArticle, {"제1조제2항을 다음과 같이 한다.", "② 기간이 지난 정보는 즉시 파기하여야 한다."}))
+    End Sub
+
     ''' <summary>A word change in a 후단 is made in the 후단, where the 전단 holds the same word.</summary>
     <Fact>
     Public Sub AWordChangeInA후단IsMadeInThe후단()
