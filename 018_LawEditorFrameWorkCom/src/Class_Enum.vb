@@ -2174,8 +2174,9 @@ Public Enum LawRevPartArea
     [ETC_JO]
     [EXAMPLE]
     [EXPL]
-    [EtcPart]
-    [FRHD_INDX]
+    ' 016 ITransUpdator's 각 호 외의 부분 (its note <각 호 외 전문개정>), beside ArticleParagraph (각 호): the area the analysers give it.
+    [EtcPart] = SUBL_ELSE
+    [FRHD_INDX] = 77
     [FRONT_LIST]
     [FormerSub]
     ' 016 HwpRevisedCommand.makesBundleRevCommand2 sorts the comparison's parts by these areas and drops the 일괄변경 line of a piece
@@ -2197,8 +2198,9 @@ Public Enum LawRevPartArea
     [HeadTitle]
     [HeadTitleAll]
     [HeadTitleApndx]
-    [Header]
-    [INS_CHILD]
+    ' 016 CommandAnalyzerBody's 각 호 외의 부분 ("각 호 외의 부분을", "외의 부분"), beside Indx (각 호), as findRevArea's REVA_TPCH.
+    [Header] = SUBL_ELSE
+    [INS_CHILD] = 98
     [INS_INC_CONT_ONLY]
     [INS_INC_NOPERIOD_ONLY]
     [Item] = INS_INC_NOPERIOD_ONLY + 2
@@ -2276,10 +2278,11 @@ Public Enum LawRevPartArea
     [REVA_PTLT] = 169
     [REVA_SBLT]
     [REVA_SUBP]
-    [REVA_TPCH]
+    ' 016 ICommandAnalyzer.findRevArea's "각 ${} 외의 부분", which renewRevPart keeps beside REVA_UPPR (각 ${}): 018 UtilContents words SUBL_ELSE so.
+    [REVA_TPCH] = SUBL_ELSE
     ' The 각 호 that 016 ICommandAnalyzer.renewRevPart keeps for "다음과 같이 한다" (findRevArea's "각 ${}"): the analysers' Indx, SUB_LIST.
     [REVA_UPPR] = SUB_LIST
-    [REVISED] = REVA_TPCH + 2
+    [REVISED] = 174
     [REVISED_AFTER]
     [REVISED_BEFORE]
     [REVISION_ARTICLE_SUB_NO]

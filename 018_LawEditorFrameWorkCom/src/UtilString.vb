@@ -741,9 +741,10 @@ Public Class UtilString
     Public Shared Function splitPatterns(ByVal str As String, ByVal patterns As IEnumerable(Of String), Optional ByVal keepQuoted As Boolean = True) As List(Of String)
         Dim words As New List(Of String)
         If String.IsNullOrEmpty(str) Then Return words
-        ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones).
-        Dim spans As IEnumerable(Of String) = If(patterns, New String() {}).Concat({"""[^""]*""\S*", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"})
-        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing), "↘[^↙]*↙\S*|[^\s↘]+")
+        ' A quoted text with the particle after it: “다른 사람에게”로 (the commands' curly quotes, or plain ones), first,
+        ' so that no pattern's span ends it.
+        Dim spans As IEnumerable(Of String) = New String() {"""[^""]*""\S*", ChrW(&H201C) & "[^" & ChrW(&H201D) & "]*" & ChrW(&H201D) & "\S*"}.Concat(If(patterns, New String() {}))
+        For Each m As Match In Regex.Matches(wrapSpans(str, spans, Nothing, True), "↘[^↙]*↙\S*|[^\s↘]+")
             words.Add(m.Value.Replace("↘", "").Replace("↙", ""))
         Next
         Return words
@@ -772,7 +773,7 @@ Public Class UtilString
         Return wrapSpans(str, Nothing, PatternDefined.WORD_DEFINED_STR_SEP)
     End Function
 
-    Private Shared Function wrapSpans(ByVal str As String, ByVal patterns As IEnumerable(Of String), ByVal words As IEnumerable(Of String)) As String
+    Private Shared Function wrapSpans(ByVal str As String, ByVal patterns As IEnumerable(Of String), ByVal words As IEnumerable(Of String), Optional ByVal isCommand As Boolean = False) As String
         If String.IsNullOrEmpty(str) Then Return If(str, "")
         Dim wordPatterns = If(words, New String() {}).Where(Function(w) Not String.IsNullOrEmpty(w)).Select(Function(w) Regex.Escape(w))
         Dim regexes As List(Of Regex) = If(patterns, New String() {}).Concat(wordPatterns).Select(Function(p) New Regex(p)).ToList
@@ -783,20 +784,39 @@ Public Class UtilString
             ' earlier pattern's, so that "같은 조에" stays a word before the index it places ("같은 조에 제3항을"),
             ' as the command analyzers read it.
             Dim first As Match = Nothing
-            For Each r As Regex In regexes
-                Dim m As Match = r.Match(str, pos)
-                While m.Success AndAlso Not (m.Value.Trim.Contains(" ") AndAlso Not m.Value.Contains("↘"))
-                    m = m.NextMatch()
-                End While
-                If m.Success AndAlso (first Is Nothing OrElse m.Index < first.Index) Then first = m
+            Dim rank As Integer = 0
+            For i As Integer = 0 To regexes.Count - 1
+                Dim m As Match = spanFrom(regexes(i), str, pos)
+                If m.Success AndAlso (first Is Nothing OrElse m.Index < first.Index) Then first = m : rank = i
             Next
             If first Is Nothing Then Exit Do
             Dim inner As String = first.Value.Trim
             Dim at As Integer = first.Index + first.Value.IndexOf(inner)
+            ' In a command, a span ends before a word that an earlier pattern's span begins: "제2항 각 호 외의 부분을" is
+            ' the index and "각 호 외의 부분을", whose area CommandAnalyzerBody reads apart from the index (parseIndex drops it).
+            For i As Integer = 0 To If(isCommand, rank - 1, -1)
+                Dim m As Match = spanFrom(regexes(i), str, at + 1)
+                Dim mAt As Integer = If(m.Success, m.Index + m.Value.IndexOf(m.Value.Trim), 0)
+                If m.Success AndAlso mAt < at + inner.Length AndAlso Char.IsWhiteSpace(str(mAt - 1)) Then inner = str.Substring(at, mAt - at).Trim
+            Next
+            If Not inner.Contains(" ") Then
+                sb.Append(str, pos, at + inner.Length - pos)
+                pos = at + inner.Length
+                Continue Do
+            End If
             sb.Append(str, pos, at - pos).Append("↘").Append(inner).Append("↙")
             pos = at + inner.Length
         Loop
         Return sb.Append(str.Substring(pos)).ToString
+    End Function
+
+    ''' <summary>The first match of r from pos on that holds a space and no marked span.</summary>
+    Private Shared Function spanFrom(ByVal r As Regex, ByVal str As String, ByVal pos As Integer) As Match
+        Dim m As Match = r.Match(str, pos)
+        While m.Success AndAlso Not (m.Value.Trim.Contains(" ") AndAlso Not m.Value.Contains("↘"))
+            m = m.NextMatch()
+        End While
+        Return m
     End Function
 
 #End Region
