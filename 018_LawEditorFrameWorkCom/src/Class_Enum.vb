@@ -1963,7 +1963,7 @@ Public Enum LawPartType
     [전] = HO
     [ARTICLE] = JO
     [INDEX_JO] = JO
-    [JOMUN] = JO
+    [JOMUN] = NAME_FM    ' 015 CommandFMMapper: a whole 서식's root (FMDiffProcess gives it TYPE_FM), which sets m_has_root_rev (setDeletion etc.) and is the node setCreation builds
     [JO_LINE] = JO
     [LPT_JO] = JO
     [JomunDae_cont] = JO

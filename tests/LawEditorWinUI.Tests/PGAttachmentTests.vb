@@ -166,4 +166,18 @@ Public Class PGAttachmentTests
         Assert.Equal("별표 2", table.LawItemEtc)
     End Sub
 
+    ''' <summary>업데이트 of "별지 제1호서식을 삭제한다." takes the whole 서식 out: its row is marked deleted and its text is the 삭제 page.</summary>
+    <Fact>
+    Public Sub UpdatingDeletesAWholeForm()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim form As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, view:=LawViewType.FM,
+                                                                   change:="별지 제1호서식을 삭제한다." & vbCrLf & "제2조 중 ""함께 가꾸는""을 ""함께 가꾸고 나누는""으로 한다.")
+
+            Assert.Equal(LawRevPartType.DEL_REVT, form.LawRevPartType)
+            Dim text As String = UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("삭제 <2026. 11. 24.>", text)
+            Assert.DoesNotContain("신청인 성명", text)
+        End Using
+    End Sub
+
 End Class
