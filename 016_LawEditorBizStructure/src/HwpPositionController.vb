@@ -37,9 +37,9 @@ Partial Public NotInheritable Class HwpPositionController
         Dim para As Integer = -1
 
         Dim stored As Boolean = head.Length > 0 AndAlso headOffset(hwpCtrl.UtilHwp.GetParaText(list, lawPart.m_pos_para), head) >= 0
+        Dim parentList As Integer, parentPara As Integer = -1
         If searchDocument AndAlso head.Length > 0 Then
             Dim fromPara As Integer = 0
-            Dim parentList, parentPara As Integer
             Dim inline As Integer = -1
             If lawPart.m_pppp_lawi IsNot Nothing AndAlso _
                 findIndexPosition(hwpCtrl, lawPart.m_pppp_lawi, parentList, parentPara, 0, 0, False, True) Then
@@ -71,6 +71,11 @@ Partial Public NotInheritable Class HwpPositionController
 
         If para >= 0 AndAlso moveCaret Then
             hwpCtrl.UtilHwp.SetPos(nList, nPara, nPos)
+        ElseIf para < 0 AndAlso parentPara >= 0 AndAlso lawPart.m_pos_list = parentList AndAlso lawPart.m_pos_para > parentPara Then
+            ' A new part, not yet in the document, leaves the caret at the end of the sibling whose paragraph
+            ' 016 DiffUtils.insertChildLaw gave it (the last one for a part added at the end), where it goes.
+            hwpCtrl.UtilHwp.SetPos(parentList, lawPart.m_pos_para, 0)
+            moveLastContents(hwpCtrl, lawPart.m_indx_type)
         Else
             hwpCtrl.UtilHwp.SetPos(curList, curPara, curPos)
         End If
@@ -398,6 +403,8 @@ Partial Public NotInheritable Class HwpPositionController
     ''' The index symbol of an index part, otherwise the start of its text.
     ''' </summary>
     Private Shared Function getPartHead(ByVal lawPart As LawPart) As String
+        ' A 별표's heading stands in brackets ("[별표 1]").
+        If lawPart.m_indx_type = LawPartType.NAME_AT AndAlso lawPart.m_indx_symb IsNot Nothing AndAlso Not lawPart.m_indx_symb.Trim.StartsWith("[") AndAlso lawPart.m_indx_symb.Trim.Length > 0 Then Return "[" & lawPart.m_indx_symb.Trim & "]"
         If lawPart.m_indx_symb IsNot Nothing AndAlso lawPart.m_indx_symb.Trim.Length > 0 Then Return lawPart.m_indx_symb.Trim
         Dim text As String = If(lawPart.m_ctxt_cont, "").Trim
         Return If(text.Length > 20, text.Substring(0, 20), text)

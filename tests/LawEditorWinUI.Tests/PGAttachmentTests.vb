@@ -166,4 +166,16 @@ Public Class PGAttachmentTests
         Assert.Equal("별표 2", table.LawItemEtc)
     End Sub
 
+    ''' <summary>업데이트 of "별표 1에 제3호를 다음과 같이 신설한다." puts the new 호 after the 별표's 제2호.</summary>
+    <Fact>
+    Public Sub UpdatingAddsANewItemAfterTheTablesLastItem()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess,
+                                                                    change:="별표 1에 제3호를 다음과 같이 신설한다." & vbCrLf & "3. 세 구획 이상을 분양받은 경우: 구획마다 연 1만원")
+
+            Dim text As String = UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Matches("2\. 2개 이상의 구획을 분양받은 경우: 구획마다 연 2만원\s+3\. 세 구획 이상을 분양받은 경우: 구획마다 연 1만원", text)
+        End Using
+    End Sub
+
 End Class
