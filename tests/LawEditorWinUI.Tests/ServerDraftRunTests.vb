@@ -82,6 +82,15 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>관보게재문's number line sets the law's kind apart from 제…호 ("법률 제 호"), as the plan's does; its template held them together.</summary>
+    <Fact>
+    Public Sub TheGazettesNumberLineSetsTheKindApartFromTheNumber()
+        main.MenuProcess(LawMenuEventType.DocCreatePg)
+        Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+            Assert.Matches("(?m)^법률 제 *호\s*$", CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The 관보게재문 of 일괄처리 (frmPG.updateField) puts the plan's reason in place of *^이유내용^* and its 주요내용 in
     ''' place of *^주요내용^*, each once and without the plan's headings, as 관보게재문 does.
