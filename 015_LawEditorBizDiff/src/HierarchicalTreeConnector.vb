@@ -620,7 +620,7 @@ Public Class HierarchicalTreeConnector
                                 End If
                             Else
 
-                                ' The similarity floor is 50, and 30 for chapters. A table
+                                ' The similarity floor is 50, and 30 for articles. A table
                                 ' cell with no similar match takes the first unlinked original
                                 ' table cell.
                                 findOld = diffMoving.findSimularTextOpLaw(newLaw, originalLawList, 50)
@@ -654,7 +654,7 @@ Public Class HierarchicalTreeConnector
                             End If
 
                             ' A weak score on the head text is recomputed on the body of all
-                            ' sub-contents. Chapters (TYPE_IMG_SYOU) with equal m_indx_else
+                            ' sub-contents. Articles (TYPE_IMG_SYOU) with equal m_indx_else
                             ' get 20 points more, so a body score of 50 becomes 70 and passes
                             ' the 66 limit.
                             Dim accurRate As Double = wordsController.getAccuracy(newLaw, findOld, False)
@@ -1164,7 +1164,7 @@ Public Class HierarchicalTreeConnector
                 Dim lawPart As LawPart = Nothing
                 If findTableCnt < lawPartListForCheckTblInsert.Count Then
                     lawPart = lawPartListForCheckTblInsert(findTableCnt)
-                    ' Blank cells, RevisionText parts whose progenitor has number -1, chapters
+                    ' Blank cells, RevisionText parts whose progenitor has number -1, articles
                     ' whose only child is delete wording, and parts under an all-revision area
                     ' get no mark.
                     If (lawPart.m_ctxt_type = LawCommonCd.ContextType.TYPE_CTXT_TABL AndAlso TableCellUtils.isBlankCell(lawPart)) Or
@@ -1283,7 +1283,7 @@ Public Class HierarchicalTreeConnector
         Try
             For Each lawPart As LawPart In originalLawList
                 ' In a revision table with body context data, unlinked or renumbered parts at
-                ' chapter level or below, with no same-index revised part, are recorded in
+                ' article level or below, with no same-index revised part, are recorded in
                 ' OmitModifiedLaw.
                 If revCoreData.m_view_type = LawViewType.RevisionTable AndAlso
                     Not revCoreData.m_body_ctxt_data Is Nothing AndAlso
@@ -1333,7 +1333,7 @@ Public Class HierarchicalTreeConnector
                                     If Not lawPart.m_conn_lawi Is Nothing AndAlso
                                         (lawPart.m_item_mno <> lawPart.m_conn_lawi.m_item_mno OrElse lawPart.m_item_sno <> lawPart.m_conn_lawi.m_item_sno) Then
                                         ' And binds tighter than Or here. The partner is added
-                                        ' when its m_item_sno is 0, the type is below chapter
+                                        ' when its m_item_sno is 0, the type is below article
                                         ' level, and either this part has a next sibling or
                                         ' its number comes first. For example, an original
                                         ' numbered 3 linked to revised 5 adds the partner.

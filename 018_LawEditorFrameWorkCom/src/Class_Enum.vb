@@ -1945,7 +1945,7 @@ Public Enum LawPartType
     [Gwan] = GW
     [HANG] = HA
     [JANG] = JA
-    [TYPE_IMG_SYOU] = JA    ' 015 HierarchicalTreeConnector: the chapter (장) its comments name; findDeletion records omitted parts from it down
+    [TYPE_IMG_SYOU] = JO    ' 015 HierarchicalTreeConnector: findDeletion marks "삭제" for a part from the 조 down taken out (>=), at the old number of one below the 조 moved (>); setPJJGMovement's 편장절관 lie under it (l.898)
     [Jul] = JE
     [MOK] = MO
     [NONE] = NULL

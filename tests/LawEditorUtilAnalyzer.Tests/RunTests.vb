@@ -133,6 +133,31 @@ Public Class RunTests
         Assert.Equal({"    나. 삭제", "4", "  2. 삭제", "3"}, paras.Skip(5).Take(2).SelectMany(Function(p) {p.Text, p.Style}).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub ASecondRunAfterADeletionAndAMoveStatesTheSameSentenceWithNoDeletionAtTheMovedArticlesNumber()
+        ' 삭제 of 제2조 and 조문이동 of 제3조 to 제6조, as the 개정 pane holds them.
+        Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(비용) 비용은 국가가 부담한다.", "제3조(보고) 시장은 장관에게 보고한다.", "제4조(점검) 시장은 도로를 점검한다."}
+        Dim rev As String = HwpDoc.Data(law(0), law(1), "제2조 삭제", law(4), "제6조(보고) 시장은 장관에게 보고한다.", "  [종전의 제3조에서 이동]")
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
+        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
+        data.LawRevType = LawRevType.PARTREVISION
+        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(law(0), law(0), True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        For Each run As Integer In {1, 2}
+            Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
+            process.AzData.HwpCurHwpData = HwpDoc.Data(law)
+            process.AzData.HwpRevHwpData = rev
+            process.AnalyzerExec()
+            ' Each 실행 reads the 개정 pane the one before left: "제2조 삭제" stays, and nothing is marked deleted at 제3조.
+            rev = data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData
+            Using edit As New LEHwpEdit
+                edit.UtilHwp.SetData(rev)
+                Assert.Equal({"제2조 삭제", law(4)}, edit.UtilHwp.GetText().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).Skip(2).Take(2).ToArray())
+                edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
+                Assert.Equal("제2조를 삭제하고, 제3조를 제6조(종전의 제3조)로 한다.", edit.UtilHwp.GetText().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Last().Trim())
+            End Using
+        Next
+    End Sub
+
     ''' <summary>The paragraphs of the 개정 pane that 실행 on a law draft leaves, from the current text law to the amended text rev.</summary>
     Private Shared Function AmendedPaneAfterRun(law As String(), rev As String()) As List(Of HwpDoc.Paragraph)
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
