@@ -96,11 +96,12 @@ Public Class UtilString
     ''' syllable, blnJosaAppend is set so the caller can look the word up.
     ''' </summary>
     Public Shared Function getPostPosition(ByVal str As String, ByVal symbols As String(,), ByVal index As Integer, ByRef blnJosaAppend As Boolean) As String
-        Dim text As String = str.TrimEnd()
+        ' A colon or a comma after the last word or bracket group is not read ("과정:"을, "20대용,"을, "규모(면적):"로).
+        Dim text As String = str.TrimEnd().TrimEnd(":"c, ","c).TrimEnd()
         While text.EndsWith(")") AndAlso text.LastIndexOf("("c) > 0
             text = text.Substring(0, text.LastIndexOf("("c)).TrimEnd()
         End While
-        ' A text that is one bracket group ("(보험가입)") is read inside it; a colon or a comma after the last word is not read ("과정:"을, "20대용,"을).
+        ' A text that is one bracket group ("(보험가입)") is read inside it.
         text = text.TrimEnd(")"c, ":"c, ","c).TrimEnd()
         Dim lastChar As Char = If(text.Length > 0, text(text.Length - 1), " "c)
         If Char.IsDigit(lastChar) AndAlso AscW(lastChar) < 128 Then

@@ -457,6 +457,12 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AParticleAfterABracketGroupAndAColonFollowsTheSyllableBeforeTheBrackets()
+        Dim core As RevCoreData = Compare({"도로법", "제1조(신청서) 신청서에는 희망 규모: 를 적는다."}, {"도로법", "제1조(신청서) 신청서에는 희망 규모(면적): 를 적는다."})
+        Assert.Equal({"제1조 중 " & Quote("<R>규모:</R>") & "를 " & Quote("<B>규모(면적):</B>") & "로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
     Public Sub TheAmendedCellOfAnArticleWithTwoChangedPiecesDashesTheUnchangedTextToItsEnd()
         ' Each dashed run of the amended cell reaches the place of its text in the current cell; the last one is not dropped.
         Dim cells As String() = TableCells(Compare(
