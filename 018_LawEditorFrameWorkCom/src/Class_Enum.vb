@@ -2573,8 +2573,9 @@ Public Enum LawRevPartType
     [CHANGE_BODY_TYPE]
     [CHANGE_CONTENTS]
     [CHANGE_PART]
-    [CHANGE_SYMB]
-    [CHANGE_SYMB_LIST]
+    ' 015 CompareDescriptor.setMovement's own change of a moved part (a word changed in it), written in the move's row.
+    [CHANGE_SYMB] = CHGW_REVT
+    [CHANGE_SYMB_LIST] = CHANGE_PART + 2
     [CODE_MODIFY]
     [CONTENTS]
     ' A part under a new number (016 LawPart: its counterpart holds the old one), which no whole-part revision wipes or blocks the parts under:

@@ -165,6 +165,28 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub APartMovedByTheToolWithAWordChangedInItsProvisoShowsItsTextInTheTable()
+        ' A word of a 단서 changed, then 맞교환 of 제7조② and ③, or 조문이동 of 제3조 to 제5조: the moved part's row shows its
+        ' text, the change marked, to its end.
+        Dim current As String() = {"마을법", "제3조(공원) 주민은 공원을 가꾼다. 다만, 축제가 있으면 그러하지 아니하다.", "제4조(도로) 주민은 도로를 쓴다.", "제7조(금지 행위) ① 주민은 소음을 내지 아니한다.", "② 주민은 밤에 모이지 아니한다. 다만, 행사가 있으면 그러하지 아니하다.", "③ 주민은 불을 피우지 아니한다."}
+        For Each move In {Tuple.Create(4, LawPartType.HA, 3, "행사가", "제7조(금지 행위) " & Under("②") & " 주민은"), Tuple.Create(1, LawPartType.JO, 5, "축제가", Under("제3조") & "(공원) 주민은")}
+            Dim core As RevCoreData
+            Using editor As New LEHwpEdit
+                editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace(move.Item4, "마을 " & move.Item4))
+                editor.UtilHwp.SetPos(0, move.Item1, 0)
+                If move.Item2 = LawPartType.HA Then
+                    Call New HwpPositionController(editor, Nothing).SetMoveExchange(move.Item2, move.Item3, 0)
+                Else
+                    Call New HwpPositionController(editor, Nothing).setMove(move.Item2, move.Item3, 0)
+                End If
+                core = Compare(current, editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries))
+            End Using
+            Assert.Contains(Rows(core), Function(r) r.StartsWith(move.Item5) AndAlso r.Contains("다만, " & Under(move.Item4) & " 있으면 그러하지 아니하다. | ") AndAlso
+                                                    r.EndsWith(Dash("다만,") & " " & Under("마을 " & move.Item4) & " " & Dash("있으면 그러하지 아니하다") & "."))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AMoveMarkOnAnItemNamesTheItemItCameFrom()
         ' 이동표시 asks for the menu's item below the article (frmMain: LAW_INDEX_DD, the 항); with the caret on a 호 it is that 호.
         Dim current As String() = {"도로법", "제1조(정의) 뜻은 다음과 같다.", " 1. 국도", " 2. 지방도", " 3. 군도"}
