@@ -415,9 +415,10 @@ Public Class SentencesController
             Dim currLaw As LawPart = revLaw.m_conn_lawi
             If currLaw IsNot Nothing AndAlso revLaw.m_diff_prop_list IsNot Nothing AndAlso revLaw.m_diff_prop_list.Count > 0 Then
                 If currLaw.m_diff_prop_list Is Nothing Then currLaw.m_diff_prop_list = New List(Of DiffProps)
-                For Each diffProp As DiffProps In revLaw.m_diff_prop_list
+                For Each diffProp As DiffProps In revLaw.m_diff_prop_list.ToArray()
                     ' The partner's own entry of the same diff (DiffUtils.insert gives a new part's copy one) gives way to
                     ' this one, so that a part a revision group takes through either side is taken once (RevisionGroupBuilder).
+                    ' A copy is walked: a partner cloned from the part (LawPart.Clone) shares its list.
                     Dim own As Integer = currLaw.m_diff_prop_list.FindIndex(Function(d) d.sameAs(diffProp))
                     If own < 0 Then currLaw.m_diff_prop_list.Add(diffProp) Else currLaw.m_diff_prop_list(own) = diffProp
                 Next

@@ -603,4 +603,19 @@ Public Class ServerDraftRunTests
         Assert.Matches("부\s*칙\s+<법 제\s+호, 0000\. 0\. 0\.>\s+이 법은 \S*부터 시행한다\.\s*$", addenda)
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 별표 view of the draft opened by its link (마을텃밭운영법) after a new last 호 is added to its 별표 1: that
+    ''' 호's 신설 sentence, no error (issue 161, item 3).
+    ''' </summary>
+    <Fact>
+    Public Sub ANewLastItemOfTheDraftsTableGetsItsSentence()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        AttachedTableTests.Tick(main)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("구획마다 연 2만원", "구획마다 연 2만원" & vbCrLf & "3. 공동 구획을 분양받은 경우: 연 1만원")
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Assert.StartsWith("별표 1에 제3호를 다음과 같이 신설한다.", Pane(LawWorkDetType.RevisionCommand).GetText(False).Trim())
+    End Sub
+
 End Class
