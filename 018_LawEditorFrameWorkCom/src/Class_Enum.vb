@@ -2123,8 +2123,9 @@ Public Enum LawRevPartArea
     [After_Line_Delete]
     [After_Paragraph_Change]
     [After_Paragraph_Delete]
-    [AllCode]
-    [AppendixContents]
+    ' 016 AttachedTableColoring.NewContentColoring's 전체 조문: a 신설 of a whole part (a new 별표 호) has the area ALL. The next name keeps its value.
+    [AllCode] = ALL
+    [AppendixContents] = 31
     [AppendixName]
     [AppendixTitle]
     ' 016 ITransUpdator's 전단 (its note <전단 전문개정>).

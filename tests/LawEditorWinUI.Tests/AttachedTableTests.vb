@@ -268,15 +268,33 @@ Public Class AttachedTableTests
             Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("2. 변경 수수료: 500원", "")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
 
-            Dim red = Function(kind As LawWorkDetType)
-                          Dim doc As New Xml.XmlDocument
-                          doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(Pane(main, kind).GetData())).Split(ChrW(0))(0))
-                          Return doc.SelectNodes("//t[@TextColor='255']").Cast(Of Xml.XmlNode).Select(Function(t) t.InnerText).ToArray()
-                      End Function
-            Assert.Equal({"2. 변경 수수료: 500원"}, red(LawWorkDetType.OriginalJoMun))
-            Assert.Empty(red(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal({"2. 변경 수수료: 500원"}, Coloured(main, LawWorkDetType.OriginalJoMun, RGB(255, 0, 0)))
+            Assert.Empty(Coloured(main, LawWorkDetType.ModifiedJoMun, RGB(255, 0, 0)))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' 실행 after a new last 호 is added to the ticked 별표: the 개정 pane shows that 호 in blue (the 개정안's colouring of a
+    ''' 신설), as it shows a changed word (issue 161, item 4).
+    ''' </summary>
+    <Fact>
+    Public Sub RunAfterANewItemShowsItBlueInTheAmendedText()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, PoolRules)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("4. 다이빙을 하지 말 것", "4. 다이빙을 하지 말 것" & vbCrLf & "5. 안전요원의 지시에 따를 것")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal({"5. 안전요원의 지시에 따를 것"}, Coloured(main, LawWorkDetType.ModifiedJoMun, RGB(0, 0, 255)))
+        End Using
+    End Sub
+
+    ''' <summary>The texts of the pane in that colour.</summary>
+    Private Shared Function Coloured(ByVal main As ReviewPanelTests.HostMain, ByVal kind As LawWorkDetType, ByVal colour As Integer) As String()
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml(Text.Encoding.UTF8.GetString(Convert.FromBase64String(Pane(main, kind).GetData())).Split(ChrW(0))(0))
+        Return doc.SelectNodes("//t[@TextColor='" & colour & "']").Cast(Of Xml.XmlNode).Select(Function(t) t.InnerText).ToArray()
+    End Function
 
     ''' <summary>A 서식 beside the 별표 shows its own text in the 현행 pane of the 서식 view, not the law's.</summary>
     <Fact>
