@@ -1627,6 +1627,8 @@ PASS_RTRNDATA:
             End If
 
             reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
+            ' The symbol kept before the caret is not written again from the command's line ("② …").
+            If Microsoft.VisualBasic.Left(reqHwpCtrl.UtilHwp.GetParaText(-1), aposition).TrimEnd().EndsWith(revPart.m_indx_symb) AndAlso revContent.StartsWith(revPart.m_indx_symb) Then revContent = revContent.Substring(revPart.m_indx_symb.Length)
             reqHwpCtrl.UtilHwp.SelectBlock(apos, aposition, apos, -1)
             reqHwpCtrl.UtilHwp.InsertText(revContent)
 

@@ -101,7 +101,7 @@ Public Class PGHistoryTests
     Public Sub The각호외의부분WrittenAnewReplacesTheTextBeforeTheItems()
         Dim result As String = UpdatedText({"도서관법", "제4조(위원회) ① 위원회를 둔다.", "② 위원은 다음 각 호의 사람으로 한다.", "1. 교수", "2. 교사", "③ 위원장은 호선한다."},
             {"제4조제2항 각 호 외의 부분을 다음과 같이 한다.", "② 위원은 다음 각 호의 사람 중에서 장관이 임명한다."})
-        Assert.Matches("위원은 다음 각 호의 사람 중에서 장관이 임명한다\.  <각 호 외 전문개정>\s+1\. 교수\s+2\. 교사\s+③ 위원장은 호선한다\.", result)
+        Assert.Matches("(?m)^ *② 위원은 다음 각 호의 사람 중에서 장관이 임명한다\.  <각 호 외 전문개정>\s+1\. 교수\s+2\. 교사\s+③ 위원장은 호선한다\.", result)
         Assert.DoesNotContain("사람으로 한다", result)
     End Sub
 
