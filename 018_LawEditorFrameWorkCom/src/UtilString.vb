@@ -900,9 +900,10 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' The name of a form: by default the program's name ("별지 제3호의2서식" gives "서식 3호의2"),
-    ''' with toProgramName False the name written in the document ("서식 3호의2" gives
-    ''' "별지 제3호의2서식"). A name that is not a form name comes back as it is.
+    ''' The name of a form: by default the other of its two names, the program's for the one written in the document
+    ''' ("별지 제3호의2서식" gives "서식 3호의2", as 022 uRelRevisionSampling reads the server's list) and the document's
+    ''' for the program's (016 ITransBase heads a deleted 서식's page "[별지 제2호서식]" from its row "서식 2호"); with
+    ''' toProgramName False always the name written in the document. A name that is not a form name comes back as it is.
     ''' </summary>
     Public Shared Function GetFMName(ByVal name As String, Optional ByVal toProgramName As Boolean = True) As String
         If name Is Nothing Then Return ""
@@ -910,7 +911,7 @@ Public Class UtilString
         If Not m.Success Then Return name
         Dim no As String = m.Groups(1).Value & m.Groups(3).Value
         Dim subNo As String = removeBlank(m.Groups(2).Value & m.Groups(4).Value).Replace("-", "의")
-        Return If(toProgramName, String.Format("서식 {0}호{1}", no, subNo), String.Format("별지 제{0}호{1}서식", no, subNo))
+        Return If(toProgramName AndAlso m.Groups(1).Success, String.Format("서식 {0}호{1}", no, subNo), String.Format("별지 제{0}호{1}서식", no, subNo))
     End Function
 
     ''' <summary>
@@ -933,10 +934,11 @@ Public Class UtilString
     ''' <summary>
     ''' The levels of an index description from the top down: "제3조제2항제1호가목" gives "제3조",
     ''' "제2항", "제1호" and "가목"; a 별표 is a level too, as 015 CommandATMapper.setMovement reads the
-    ''' number a 별표 moves to ("별표 2") from the last one.
+    ''' number a 별표 moves to ("별표 2") from the last one, and so is a 서식 ("별지 제2호서식", not the 호 "제2호"), the
+    ''' first level 015 CommandFMMapper.getIndexPart looks the 서식 up by.
     ''' </summary>
     Public Shared Function getIndexPatternMatches(ByVal indexDesc As String) As List(Of String)
-        Return getMatches(indexDesc, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT & "|(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)").Select(Function(m) m.Trim).ToList
+        Return getMatches(indexDesc, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT & "|" & PatternDefined.DOC_FM_INDEX_SYMBOL_INTEXT & "|(제|第)\s*\d+\s*(세세호|세세목|세호|세목|" & PatternDefined.CMMD_PTTN_ABBR_INDX & ")(\s*의\s*\d+)*|[" & PatternDefined.INDEX_SYMBOL_MOK_DESC & "](세세목|세목|목)").Select(Function(m) m.Trim).ToList
     End Function
 
     ''' <summary>

@@ -8,13 +8,14 @@ Imports LawEditor.FrameWork.HwpControl
 ''' </summary>
 Public Class PGAttachmentTests
 
-    ''' <summary>분석 of a gazette of 마을텃밭운영법 (the stand-in's law with a [별표 1] and a 서식) making the given change, the
-    ''' view's rows fetched by its list (unless not asked), then the given run; the law's row of the view is returned.</summary>
+    ''' <summary>분석 of a gazette of 마을텃밭운영법 (the stand-in's law with a [별표 1] and a 서식; or the given law) making the given
+    ''' change, the view's rows fetched by its list (unless not asked), then the given run; the law's row of the view is returned.</summary>
     Private Shared Function AnalyseFetchAndRun(ByVal main As ReviewPanelTests.HostMain, ByVal run As LawMenuEventType, Optional ByVal fetch As Boolean = True,
                                                Optional ByVal view As LawViewType = LawViewType.AT,
-                                               Optional ByVal change As String = "별표 1 제2호 중 ""2개 이상""을 ""3개 이상""으로 한다.") As LawViewMainLawDataSub
-        PGResultFileTests.AnalyseAndUpdate(main, {"국회에서 의결된 마을텃밭운영법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
-                                "법률 제20490호", "마을텃밭운영법 일부개정법률", "마을텃밭운영법 일부를 다음과 같이 개정한다.",
+                                               Optional ByVal change As String = "별표 1 제2호 중 ""2개 이상""을 ""3개 이상""으로 한다.",
+                                               Optional ByVal law As String = "마을텃밭운영법") As LawViewMainLawDataSub
+        PGResultFileTests.AnalyseAndUpdate(main, {"국회에서 의결된 " & law & " 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                "법률 제20490호", law & " 일부개정법률", law & " 일부를 다음과 같이 개정한다.",
                                 "제3조제1항 중 ""주민에게""를 ""주민과 단체에게""로 한다.", change,
                                 "부칙", "이 법은 공포한 날부터 시행한다."}, LawMenuEventType.LawPgAnalyzer)
         main.workspaceEditorTab.SetSelectedTabPageLeft(view)
@@ -177,6 +178,24 @@ Public Class PGAttachmentTests
             Dim text As String = UtilHwpCtrl.getHwpText(form.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
             Assert.Contains("삭제 <2026. 11. 24.>", text)
             Assert.DoesNotContain("신청인 성명", text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The same on the stand-in's 마을축제지원법, whose 제2조 has 호 (issue 162, item 2): the 서식 is deleted, not read as 제2조제1호,
+    ''' no error row is listed, and 결과저장 writes its page under its own heading with one note.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdatingDeletesAWholeFormOfALawWhoseArticleHasItems()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim form As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, view:=LawViewType.FM, law:="마을축제지원법",
+                                                                   change:="별지 제1호서식을 삭제한다." & vbCrLf & "제4조제1항 중 ""세워야""를 ""세우고 알려야""로 한다.")
+
+            Assert.Equal(LawRevPartType.DEL_REVT, form.LawRevPartType)
+            Assert.Empty(main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError).Rows)
+            Dim saved As String = SavedFiles(main)("서식 1호.hwp")
+            Assert.StartsWith("[별지 제1호서식]", saved)
+            Assert.Single(Regex.Matches(saved, "삭제 <2026\. 11\. 24\.>"))
         End Using
     End Sub
 
