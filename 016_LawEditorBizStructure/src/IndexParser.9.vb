@@ -785,7 +785,7 @@ Partial Public Class IndexParser
                 ' great goes in front. With parent types t1 < t2 < t3 and current starting at t3,
                 ' the first two are prepended.
                 If parentClassDescList.Count > 0 And parentlawPartTypeList.Count > 0 AndAlso _
-                    grandParentlawPartTypeList(0) < parentlawPartTypeList(0) And _
+                    grandParentlawPartTypeList(0) < parentlawPartTypeList(0) AndAlso _
                     Not parentlawPartTypeList(0) = LawPartType.BYLAW_SUB_TITLE Then
 
                     Dim indexPrefix As String = ""

@@ -99,8 +99,11 @@ Partial Public Class uSubModifiedDocCheck
             data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
-            data.stPos = paragraphPlace(text, parts, reference.list, reference.para, paragraphOffset(parts, reference))
-            data.length = citedText(parts, reference).Length
+            ' Like citations that the checker places alike (an article's title and its text citing the same article) take their places in turn.
+            Dim likes As List(Of IndexReferData) = references.Where(Function(b) b.list = reference.list AndAlso b.para = reference.para AndAlso b.pos = reference.pos AndAlso b.contents = reference.contents).ToList()
+            Dim nth As Integer = If(likes.Count > 1, likes.IndexOf(reference), -1)
+            data.stPos = paragraphPlace(text, parts, reference.list, reference.para, paragraphOffset(parts, reference, nth))
+            data.length = citedText(parts, reference, nth).Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
             If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
@@ -171,7 +174,7 @@ Partial Public Class uSubModifiedDocCheck
     ''' text is that of the parts on it (an article's title, then its first paragraph's text), so the first place from
     ''' there that holds one of its forms is its own, and the double-click selects it.
     ''' </summary>
-    Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As Integer
+    Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal nth As Integer) As Integer
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
         If reference.pos < 0 Then Return reference.pos
         ' The checker reads a 항's text after its article's title (016 ReferenceContentsChecker, first commit l.1620), which
@@ -180,6 +183,15 @@ Partial Public Class uSubModifiedDocCheck
         Dim start As Integer = reference.pos
         If own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para) Then start = Math.Max(0, start - (own.m_pppp_lawi.m_ctxt_cont & "").Length)
         If start > paragraph.Length Then Return reference.pos
+        ' The nth of like ones is the nth place from there that holds its contents.
+        If nth >= 0 AndAlso reference.contents <> "" Then
+            Dim found As Integer = start - 1
+            For k As Integer = 0 To nth
+                found = paragraph.IndexOf(reference.contents, found + 1, StringComparison.Ordinal)
+                If found < 0 Then Exit For
+            Next
+            If found >= 0 Then Return found
+        End If
         ' Where it counts from the text after the article's title on that paragraph, the search starts there first: a citation
         ' that ends in the article's number ("「X법」 제12조" in 제12조) is not taken in the title. One found in the title alone is its own.
         Dim onParagraph As List(Of LawPart) = parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).ToList()
@@ -191,9 +203,9 @@ Partial Public Class uSubModifiedDocCheck
     End Function
 
     ''' <summary>A reference's text as its paragraph holds it at that offset: its contents, or their last words.</summary>
-    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData) As String
+    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal nth As Integer) As String
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
-        Dim offset As Integer = paragraphOffset(parts, reference)
+        Dim offset As Integer = paragraphOffset(parts, reference, nth)
         If offset < 0 OrElse offset > paragraph.Length Then Return reference.contents
         Return If(citedForms(reference.contents, paragraph, offset).FirstOrDefault(Function(cited) String.CompareOrdinal(paragraph, offset, cited, 0, cited.Length) = 0), reference.contents)
     End Function

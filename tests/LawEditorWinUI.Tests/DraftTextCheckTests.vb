@@ -358,18 +358,21 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 조문 검사's 인용조문 places each citation of another law on it as written: one that ends in the article's own number
-    ''' ("「…」 제12조" in 제12조, ① on the article's line), past the title; a law named by "같은 법 시행령" alone, on that.
+    ''' ("「…」 제12조" in 제12조, ① on the article's line), past the title; a law named by "같은 법 시행령" alone, on that; like
+    ''' citations in an article's title and its text, each on its own; a missing article cited before "및 같은 법 시행령", and
+    ''' that paragraph's other citation.
     ''' </summary>
     <Fact>
     Public Sub ArticleCheckSelectsACitationEndingInTheArticlesOwnNumberAndALawNamedAlone()
         Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim text As String = "제6조(점검) ① 「도서관이용자보호법」 제6조에 따른 과태료를 정한다." & vbCrLf & "제12조(관계) 「도서관이용자보호법」 제12조에 따른 사항을 정한다." & vbCrLf &
-                "제13조(준용) 「어촌체험마을법」 및 같은 법 시행령에 따른다."
+                "제13조(준용) 「어촌체험마을법」 및 같은 법 시행령에 따른다." & vbCrLf & "제14조(「어촌체험마을법」 제2조와의 관계) 「어촌체험마을법」 제2조에 따른다." & vbCrLf &
+                "제15조(준용) 「어촌체험마을법」 제7조 및 같은 법 시행령에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text, "골목책방지원법")
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
 
-            Assert.Equal({"제6조제1항 10 15", "제12조 9 16", "제13조 9 9", "제13조 21 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+            Assert.Equal({"제6조제1항 10 15", "제12조 9 16", "제13조 9 9", "제13조 21 8", "제14조 5 13", "제14조 25 13", "제15조 9 13", "제15조 25 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
