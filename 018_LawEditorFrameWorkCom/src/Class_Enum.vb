@@ -73,8 +73,7 @@ Public Enum LawMainDataWorkType
 	[BASIC]
 	[BODY_OBJ_INDEX]
 	[BON]
-	[BasREV]
-	[BeModified]
+	[BeModified] = BON + 2
 	[Converge]
 	[Current]
 	[CurrentLawData]
@@ -141,6 +140,7 @@ Public Enum LawMainDataWorkType
 	[NewWork] = 2
 	[MainData] = LAW
 	[DATA_NORMAL] = LAW    ' a draft, as 신규 and 불러오기 make it (frmMain's tab change fills the plan's document list for it)
+	[BasREV] = LAW    ' a draft's plan, whose ribbon offers 법령안 종류 변환 (022 MainViewWorker l.55)
 	[Make_Ad_Optional] = LAW
 	[품질관리] = LAW
 	[현장설명] = PG
@@ -295,8 +295,7 @@ Public Enum LawType
 	[LawEVNEBEX]
 	[LawMOIS]
 	[Law_Enforcement]
-	[MUNIC]
-	[N]
+	[N] = Law_Enforcement + 2
 	[ORD]
 	[Private]
 	[REG_LICENSE]
@@ -390,6 +389,9 @@ Public Enum LawType
 	[SWRULE] = OM
 	[LocalGov] = MR
 	[MainLaw] = ACT
+	' The kind whose plans convert among the four plan kinds, each with a 표지 but the 의원발의 one (022 MainViewWorker l.55-72,
+	' 112-118, 134; 018 LawTypeDataUtil: 정부제출법률안 and 의원발의법률안 are a 법률's)
+	[MUNIC] = ACT
 	' Kinds that PC에서 불러오기 (022 uLoadPcEdit) offers by these names: 대통령령, 총리령, and 국회규칙 (its comment there), a 헌법기관규칙
 	[President] = PD
 	[OrderMinister] = OPM

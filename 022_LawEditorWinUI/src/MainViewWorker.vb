@@ -136,6 +136,8 @@ Partial Public Class MainViewWorker
                         ' Creates one button per LawContentPlanType value, the current plan
                         ' included. Each button receives the current plan's name through IsExam.
                         For ii As Integer = 0 To CInt([Enum].GetValues(GetType(LawContentPlanType)).Length()) - 1
+                            ' LawContentPlanType holds other names beside the four plan kinds (018 Class_Enum): a button for each kind, once.
+                            If [Enum].GetValues(GetType(LawContentPlanType))(ii) > LawContentPlanType.PlanTypeCou OrElse (ii > 0 AndAlso [Enum].GetValues(GetType(LawContentPlanType))(ii - 1) = [Enum].GetValues(GetType(LawContentPlanType))(ii)) Then Continue For
                             Dim sDocLaw As String = ""
                             Dim sDocCP As String = ""
                             sDocLaw = UtilLawTypeNameCode.GetLawTypeData([Enum].GetValues(GetType(LawContentPlanType))(ii), LawTypeDataUtil.TypeStringType.Basic, True)

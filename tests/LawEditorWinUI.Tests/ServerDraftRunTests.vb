@@ -373,22 +373,25 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
-    ''' Opening a draft fills the main window's 문서구조 dock with the parts of its plan, each at its heading, after 표지 and a
-    ''' 법령's 심사 전/심사 후; opening another
+    ''' Opening a draft fills the main window's 문서구조 dock with the parts of its plan, each at its heading, after 표지, a
+    ''' 법령's 심사 전/심사 후 and a 법률's 법령안변환 with the four plan kinds (the ribbon shows the buttons to the three kinds
+    ''' it is not); opening another
     ''' puts that one's in their place.
     ''' </summary>
     <Fact>
     Public Sub OpeningADraftListsThePartsOfItsPlan()
         Assert.Equal("DockPanel1_Container", main.workspaceEditorTab.LawEditorDocList.Parent.Name)
-        Assert.Equal({"표지", "심사 전", "심사 후", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
-        Assert.Equal("1. 제안이유", DocumentList()(5).ToolTip)
+        Assert.Equal({"표지", "심사 전", "심사 후", "법령안변환", "부처법령안", "정부제출법률안", "의원발의법률안", "국무회의공포안", "부칙", "제ㆍ개정문", "제ㆍ개정이유 및 주요내용", "신구조문대비표", "소관부서"}, DocumentList().Select(Function(entry) Regex.Replace(entry.Text, "\s+", " ")))
+        Assert.Equal("1. 제안이유", DocumentList()(10).ToolTip)
+        Dim ribbon As Control = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        Assert.Equal({False, True, True, True}, {"Gov", "AssG", "AssC", "Cou"}.Select(Function(kind) ribbon.Controls.Find("btnConvertPlanTo" & kind, True).Single().Visible))
         MakePlan(main)
         BackToThePlanTab()
-        Assert.Equal("법률 제   호", DocumentList()(3).ToolTip)
+        Assert.Equal("법률 제   호", DocumentList()(8).ToolTip)
 
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000002#editorType=DS#usrSeq=1001"))
 
-        Assert.Equal({"부칙", "부칙"}, DocumentList().Skip(3).Take(2).Select(Function(entry) entry.ToolTip))
+        Assert.Equal({"부칙", "부칙"}, DocumentList().Skip(8).Take(2).Select(Function(entry) entry.ToolTip))
     End Sub
 
     ''' <summary>
@@ -401,7 +404,7 @@ Public Class ServerDraftRunTests
         MakePlan(main)
         BackToThePlanTab()
         Dim table As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(entry) entry.Text = "신구조문대비표")
-        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(3).Select(Function(entry) entry.ToolTip))
+        Assert.Equal({"법률 제   호", "부      칙", "1. 제안이유", "신ㆍ구조문대비표", "〈 의안 소관 부서명 〉"}, DocumentList().Skip(8).Select(Function(entry) entry.ToolTip))
         Pane(LawWorkDetType.LawContentPlan).MoveFileTop()
 
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table, {EventArgs.Empty})
