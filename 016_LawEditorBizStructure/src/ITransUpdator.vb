@@ -1200,11 +1200,11 @@ PASS_RTRNDATA:
                 Case LawRevPartArea.ArticleParagraph
                     If Not pLawPart.m_child_list Is Nothing Then
                         For Each pl As LawPart In pLawPart.m_child_list
-                            ' Children are joined by CRLF, with no leading or trailing break.
+                            ' Children are joined by CRLF, with no leading or trailing break (an index child's text ends with its own).
                             If revHang.Length > 0 Then
                                 revHang = revHang & vbCrLf
                             End If
-                            revHang = revHang & IndexParser.LAW_CONT_DESC(pl, True, LawRevPartArea.All)
+                            revHang = revHang & IndexParser.LAW_CONT_DESC(pl, True, LawRevPartArea.All).TrimEnd(ControlChars.Cr, ControlChars.Lf)
                         Next
                     End If
 

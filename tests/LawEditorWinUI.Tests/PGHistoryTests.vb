@@ -89,8 +89,9 @@ Public Class PGHistoryTests
         Dim result As String = UpdatedText({"도서관법", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. 주민", "2. 학생", "[본조신설 2020. 1. 1.]",
             "제4조(위원회) ① 위원회를 둔다.", "② 위원은 다음 각 호의 사람으로 한다.", "1. 교수", "2. 교사", "③ 위원장은 호선한다."},
             {"제2조 각 호를 다음과 같이 한다.", "1. 시민", "2. 대학생", "3. 교원", "제4조제2항 각 호를 다음과 같이 한다.", "1. 관장", "2. 사서"})
-        Assert.Matches("제2조\(정의\) 이 법에서 사용하는 용어의 뜻은 다음과 같다\.\s+1\. 시민\s+2\. 대학생\s+3\. 교원\s+\[본조신설 2020\. 1\. 1\.\]\s+제4조\(위원회\) ① 위원회를 둔다\.", result)
-        Assert.Matches("② 위원은 다음 각 호의 사람으로 한다\.\s+1\. 관장\s+2\. 사서\s+③ 위원장은 호선한다\.", result)
+        ' One line each, with no empty one between them.
+        Assert.Matches("제2조\(정의\) 이 법에서 사용하는 용어의 뜻은 다음과 같다\.\s+1\. 시민 *\r\n *2\. 대학생 *\r\n *3\. 교원 *\r\n *\[본조신설 2020\. 1\. 1\.\]\s+제4조\(위원회\) ① 위원회를 둔다\.", result)
+        Assert.Matches("② 위원은 다음 각 호의 사람으로 한다\.\s+1\. 관장 *\r\n *2\. 사서 *\r\n *③ 위원장은 호선한다\.", result)
         Assert.DoesNotContain("주민", result)
         Assert.DoesNotContain("교수", result)
     End Sub
