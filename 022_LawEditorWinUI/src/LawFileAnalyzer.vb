@@ -134,14 +134,14 @@ Public MustInherit Class LawFileAnalyzerBase
             Case LawAnalyzerType.TotalPost, LawAnalyzerType.TotalApp
                 AzUtil.AzData.ViewMainLawData.LawIsExec = True
                 ' For a linked law, its row in the LawLink table is found by Val5 = LSID and
-                ' marked done in Val9. Only the first match is marked. A 공포안's 타법개정 law (PG 분석,
-                ' PlanDocumentParser) has no row there: LawIsExec alone shows it 완료 in the 법령목록.
+                ' marked done in Val9. Only the first match is marked. No match throws
+                ' IndexOutOfRangeException.
                 If AzUtil.AzData.ViewMainLawData.isTabeob = True Then
                     With AzUtil.AzData
                         Dim dt As DataTable = .workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.LawLink)
                         Dim dr As DataRow() = dt.Select(String.Format("Val5 = '{0}'", .ViewMainLawData.LawLSID))
 
-                        If dr.Length > 0 Then dr(0)("Val9") = "완료"
+                        dr(0)("Val9") = "완료"
                     End With
                 End If
         End Select

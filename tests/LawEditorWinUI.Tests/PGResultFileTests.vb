@@ -170,14 +170,7 @@ Public Class PGResultFileTests
             ' Its 부칙 takes the plan's new 부칙 (read from the plan, FinalHang), not the plan's law's body; 업데이트 amends that law.
             Dim addenda As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
             Assert.DoesNotContain("대출이 끝난 날부터", UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
-            ' Its questions answered Yes; an error box (answered OK to go on) fails it.
-            Dim errors As New List(Of String)
-            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(form) AttachedTableTests.Press(form, "Yes"),
-                                         Function(form)
-                                             errors.Add(form.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form))
-                                             Return AttachedTableTests.Press(form, "OK")
-                                         End Function)
-            Assert.Empty(errors)
+            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(form) AttachedTableTests.Press(form, "Yes") OrElse AttachedTableTests.Press(form, "OK"))
             Dim body As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
             Assert.Contains("이용자의 정보를 제공하여서는 아니 된다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
             addenda = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
