@@ -601,6 +601,10 @@ Public Class LawFileAnalyzer
             If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = ApartFromTheAddendum(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData, True)
             Dim addendum As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
             If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing Then addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = ApartFromTheAddendum(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData, False)
+            ' A plan with no cover page keeps its 부칙 on page 1, past which PlanDocumentParser looks for none: the 부칙 entry of
+            ' updateAdHIstoryPlanContents (LawViewType.DOCUMENT) holds the law's 부칙 and the plan's in its 개정 and has no 현행,
+            ' and ITransAD builds the 개정 on the 현행: the run takes that 개정 as its 현행, so the 개정 keeps both.
+            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing AndAlso addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = "" Then addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
             body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else

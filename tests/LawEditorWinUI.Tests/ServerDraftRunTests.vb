@@ -575,6 +575,29 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 법령안분해 of a whole plan of the user's own, with no cover page, pasted over all of the 법령안 tab (issue 163): 개정 carries
+    ''' out its sentence, and the 부칙 view's 개정 holds the law's two 부칙 and the plan's.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingAWholePlanPastedWithoutACoverKeepsTheLawsAddendaAndThePlans()
+        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            page.UtilHwp.SelectAll()
+            page.UtilHwp.InsertText(String.Join(vbCrLf, "1. 제안이유", "과태료를 낮추려는 것임.", "2. 주요내용", "과태료 상한을 300만원으로 함(안 제6조제1항).", "법률 제      호",
+                                                "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.", "제6조제1항 중 ""500만원""을 ""300만원""으로 한다.",
+                                                "부    칙", "이 법은 공포 후 3개월이 경과한 날부터 시행한다. 다만, 제6조제1항의 개정규정은 공포한 날부터 시행한다."))
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Assert.Contains("300만원 이하", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
+        Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[\s\S]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.", addenda)
+    End Sub
+
+    ''' <summary>
     ''' 법령안분해 of the plan that 법령안작성 made on 마을텃밭운영법 after 실행 on the 본문, on its 별표 1 and on its 별지 제1호서식, whose
     ''' 별표/서식 sentences stand after its new 부칙 (issue 151): the 별표's and the 서식's 개정 carry out their sentences, and the
     ''' 부칙 view's 개정 ends with the plan's 부칙, without them.
