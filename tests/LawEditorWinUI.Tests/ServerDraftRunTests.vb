@@ -411,6 +411,21 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 법령안 종류 변환 of the plan that 법령안작성 made to 정부제출법률안 (the ribbon's PlanConvertToAssG): the document list's
+    ''' 제ㆍ개정문 goes to the converted plan's "법률 제 호" line, not to its 주요내용 (issue 163).
+    ''' </summary>
+    <Fact>
+    Public Sub TheConvertedPlansAmendmentEntryGoesToItsNumberLine()
+        MakePlan(main)
+        main.MenuProcess(LawMenuEventType.PlanConvertToAssG)
+        Dim entry As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(e) e.Text = "제ㆍ개정문")
+
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(entry, {EventArgs.Empty})
+
+        Assert.Equal("법률 제   호", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
+    End Sub
+
+    ''' <summary>
     ''' 전문개정 of a 별표 (or 서식) of the draft and 실행 on its view: the 개정문 holds "별표 1을 별지와 같이 한다." and, in a
     ''' section of its own after a blank line, the 별표 (the file the program inserts after it); 법령안작성 brings both into the
     ''' plan, whose document list then shows the 별표 and goes to its heading.
