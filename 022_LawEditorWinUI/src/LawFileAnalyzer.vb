@@ -42,6 +42,7 @@ Public MustInherit Class LawFileAnalyzerBase
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub AnalyzerWorkStart() Implements LawFileAnalyzerUtil.AnalyzerWorkStart
+        If AzUtil Is Nothing Then Return
 
         ' This is a range test on the enum's numeric values, so every LawAnalyzerType declared
         ' between TotalPost and Sinsuldae also gets its workspace saved through fileException.
@@ -603,8 +604,8 @@ Public Class LawFileAnalyzer
             If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing Then addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = ApartFromTheAddendum(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData, False)
             ' A plan with no cover page keeps its 부칙 on page 1, past which PlanDocumentParser looks for none: the 부칙 entry of
             ' updateAdHIstoryPlanContents (LawViewType.DOCUMENT) holds the law's 부칙 and the plan's in its 개정 and has no 현행,
-            ' and ITransAD builds the 개정 on the 현행: the run takes that 개정 as its 현행, so the 개정 keeps both.
-            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing AndAlso addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = "" Then addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData
+            ' on which ITransAD would build an empty 개정: that entry gets no run (AnalyzerWorkStart), its 개정 stays.
+            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing AndAlso addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = "" Then Return
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
             body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else
