@@ -42,6 +42,7 @@ Public MustInherit Class LawFileAnalyzerBase
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub AnalyzerWorkStart() Implements LawFileAnalyzerUtil.AnalyzerWorkStart
+        If AzUtil Is Nothing Then Return
 
         ' This is a range test on the enum's numeric values, so every LawAnalyzerType declared
         ' between TotalPost and Sinsuldae also gets its workspace saved through fileException.
@@ -601,6 +602,10 @@ Public Class LawFileAnalyzer
             If ViewType = LawViewType.AT Then body.LawViewHwpDataRevisionCommand.HwpData = ApartFromTheAddendum(body.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData, True)
             Dim addendum As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("")
             If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing Then addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = ApartFromTheAddendum(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData, False)
+            ' A plan with no cover page keeps its 부칙 on page 1, past which PlanDocumentParser looks for none: the 부칙 entry of
+            ' updateAdHIstoryPlanContents (LawViewType.DOCUMENT) holds the law's 부칙 and the plan's in its 개정 and has no 현행,
+            ' on which ITransAD would build an empty 개정: that entry gets no run (AnalyzerWorkStart), its 개정 stays.
+            If ViewType = LawViewType.AD AndAlso addendum IsNot Nothing AndAlso addendum.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = "" Then Return
             Me.AzUtil = ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.FORWARD_REVI, workspaceDataList, LawViewMainLawData, ViewType, WorkDetType)
             body.LawViewHwpDataRevisionCommand.HwpData = kept
         Else

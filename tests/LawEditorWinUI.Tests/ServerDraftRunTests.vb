@@ -414,6 +414,21 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 법령안 종류 변환 of the plan that 법령안작성 made to 정부제출법률안 (the ribbon's PlanConvertToAssG): the document list's
+    ''' 제ㆍ개정문 goes to the converted plan's "법률 제 호" line, not to its 주요내용 (issue 163).
+    ''' </summary>
+    <Fact>
+    Public Sub TheConvertedPlansAmendmentEntryGoesToItsNumberLine()
+        MakePlan(main)
+        main.MenuProcess(LawMenuEventType.PlanConvertToAssG)
+        Dim entry As DevExpress.XtraEditors.SimpleButton = DocumentList().Single(Function(e) e.Text = "제ㆍ개정문")
+
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(entry, {EventArgs.Empty})
+
+        Assert.Equal("법률 제   호", Pane(LawWorkDetType.LawContentPlan).GetParaText(-1).Trim())
+    End Sub
+
+    ''' <summary>
     ''' 전문개정 of a 별표 (or 서식) of the draft and 실행 on its view: the 개정문 holds "별표 1을 별지와 같이 한다." and, in a
     ''' section of its own after a blank line, the 별표 (the file the program inserts after it); 법령안작성 brings both into the
     ''' plan, whose document list then shows the 별표 and goes to its heading.
@@ -575,6 +590,29 @@ Public Class ServerDraftRunTests
         Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Contains("제4조 중 ", made)
         Assert.Single(Regex.Matches(made, "별표 1 제1호 중 \W연 3만원\W을"))
+    End Sub
+
+    ''' <summary>
+    ''' 법령안분해 of a whole plan of the user's own, with no cover page, pasted over all of the 법령안 tab (issue 163): 개정 carries
+    ''' out its sentence, and the 부칙 view's 개정 holds the law's two 부칙 and the plan's.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingAWholePlanPastedWithoutACoverKeepsTheLawsAddendaAndThePlans()
+        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            page.UtilHwp.SelectAll()
+            page.UtilHwp.InsertText(String.Join(vbCrLf, "1. 제안이유", "과태료를 낮추려는 것임.", "2. 주요내용", "과태료 상한을 300만원으로 함(안 제6조제1항).", "법률 제      호",
+                                                "도서관이용자보호법 일부개정법률안", "도서관이용자보호법 일부를 다음과 같이 개정한다.", "제6조제1항 중 ""500만원""을 ""300만원""으로 한다.",
+                                                "부    칙", "이 법은 공포 후 3개월이 경과한 날부터 시행한다. 다만, 제6조제1항의 개정규정은 공포한 날부터 시행한다."))
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        Assert.Contains("300만원 이하", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
+        Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[\s\S]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.", addenda)
     End Sub
 
     ''' <summary>
