@@ -264,8 +264,7 @@ Public Enum LawType
 	[Contains]
 	[DECREE_DEFAULT]
 	[DEDIGATION]
-	[DecreeOfDet]
-	[DecreeOfStd]
+	[DecreeOfStd] = DEDIGATION + 2
 	[DecreeOfUse] = DecreeOfStd + 2
 	[DecreeRegulation]
 	[Decree_From_Governor]
@@ -303,8 +302,7 @@ Public Enum LawType
 	[REVISION_DECREE]
 	[REVISION_RULE]
 	[ROOT_TEMPLATE]
-	[RULE]
-	[RevisionComp]
+	[RevisionComp] = ROOT_TEMPLATE + 2
 	[RevisionEnfrc]
 	[RevisionPubNoti]
 	[RevisionPubNotiCOMP]
@@ -322,8 +320,7 @@ Public Enum LawType
 	[list_L030]
 	[ruleType]
 	[국가법령]
-	[국제조약]
-	[규칙]
+	[규칙] = 국가법령 + 2
 	[별표]
 	[별표서식]
 	[서식]
@@ -335,6 +332,13 @@ Public Enum LawType
 	[대통령령] = PD
 	[총리령] = OPM
 	[부령] = OM
+	' 관보게재문 (021 PGDocumentUtil.GetPgDocPath, its 법령 group: 법률, 부령, 대통령령, 총리령, 헌법): Rule is the 부령 (its l.706 "부령인경우",
+	' 015 ANDiffProcess l.627 "<부처>령"), DecreeOfDet the 령 left beside DecreeOfSupple; PGDocumentFactory.GetPGDocument builds
+	' them with PGDocumentLaw (whose 법규구분상세 names "총리령안") under its two 법령 names that no other line reads
+	[RULE] = OM
+	[DecreeOfDet] = OPM
+	[감사원규칙] = OM
+	[국제조약] = OPM
 	[행정규칙] = AL
 	[자치법규] = ADR
 	[기타] = ETC
@@ -356,7 +360,6 @@ Public Enum LawType
 	' The 총리령 (the 시행규칙 that is not a 부령) beside ACT on PG_COM_002, its form worded by frmPG.updateField (국무총리 signs)
 	[ENFORCE_SECTOR] = OPM
 	[대법원규칙] = CIR
-	[감사원규칙] = CIR
 	[훈령] = DT
 	[HOON_RYEONG] = DT
 	[대통령훈령] = PDDT

@@ -385,10 +385,30 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the second 법령종류 under the
-    ''' 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
+    ''' 관보게재문 of a 시행규칙 loaded from the PC as 부령 and as 총리령 (시행's 법령종류 at kind), 일부개정, a word changed, 실행 and
+    ''' 법령안작성: the gazette opens on its template, its number line the kind's ("부령 제 호", "총리령 제 호").
     ''' </summary>
-    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer)
+    <Theory>
+    <InlineData(1, "부령")>
+    <InlineData(0, "총리령")>
+    Public Sub TheGazetteOfAPcLoadedOrdinanceIsNumberedAsItsKind(ByVal kind As Integer, ByVal number As String)
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법 시행규칙", "규칙", 1, kind)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+            ServerDraftRunTests.MakePlan(main)
+            main.MenuProcess(LawMenuEventType.DocCreatePg)
+            Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+                Assert.Matches("(?m)^\S*" & number & " 제 *호\s*$", CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False))
+            End Using
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the 법령종류 at kind (the second,
+    ''' unless given) under the 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
+    ''' </summary>
+    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, Optional ByVal kind As Integer = 1)
         ServerDraftRunTests.PutTemplatesInPlace()
         Dim file As String = Path.Combine(Path.GetTempPath(), lawName & ".hwp")
         IO.File.WriteAllText(file, String.Join(vbCrLf, lawName, "제1조(목적) 이 " & itself & "은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
@@ -399,7 +419,7 @@ Public Class LawDraftTests
         Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)
         AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file), Function(form) AttachedTableTests.Press(form, "Yes"))
         group("RadioGroup1").SelectedIndex = topIndex
-        group("RadioGroup2").SelectedIndex = 1
+        group("RadioGroup2").SelectedIndex = kind
         group("RadioGroup3").EditValue = LawRevType.PARTREVISION
         click("BtnLwWrite")
         Dim draft As LawViewMainList = dialog.workspaceDataList
