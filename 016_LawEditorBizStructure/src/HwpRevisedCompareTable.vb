@@ -75,6 +75,24 @@ Public Class HwpRevisedCompareTable
             Next
 
             Dim tableData As String = tableCtrl.UtilHwp.GetData(False)
+            ' The 신ㆍ구정원대비표 that a run of the 별표 view put after the table handed in (020 ATProcess, whose
+            ' removeEmpOrgTables takes it from the line above its title to the end) stays after the new table.
+            If Not String.IsNullOrEmpty(compareHwpData) AndAlso UtilHwpCtrl.getHwpText(compareHwpData).Contains("구정원대비표") Then
+                tableCtrl.UtilHwp.SetData(compareHwpData, False)
+                tableCtrl.UtilHwp.MoveToBegin()
+                tableCtrl.UtilHwp.findText("구정원대비표", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
+                Dim titleList, titlePara, titlePos As Integer
+                tableCtrl.UtilHwp.GetPos(titleList, titlePara, titlePos)
+                If titlePara > 1 Then
+                    tableCtrl.UtilHwp.SelectBlock(0, titlePara - 2)
+                    tableCtrl.UtilHwp.Delete()
+                End If
+                Dim staffTables As String = tableCtrl.UtilHwp.GetData(False)
+                tableCtrl.UtilHwp.SetData(tableData, False)
+                tableCtrl.UtilHwp.MoveToEnd()
+                tableCtrl.UtilHwp.InsertHWPFileData(staffTables)
+                tableData = tableCtrl.UtilHwp.GetData(False)
+            End If
             If isBatch AndAlso Not String.IsNullOrEmpty(prevTableData) Then
                 tableCtrl.UtilHwp.SetData(prevTableData, False)
                 tableCtrl.UtilHwp.MoveToEnd()

@@ -594,6 +594,31 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 on the 본문 after one on an edited 정원표: the 대비표, which 법령안작성 puts into the plan, keeps the 별표's
+    ''' 신ㆍ구정원대비표 after the 본문's rows.
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnTheBodyKeepsTheStaffTablesComparisonTable()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main, "[별표 1]" & vbCrLf & "공단 직원 정원표(제3조 관련)" & vbCrLf & "1. 임원: 4명" & vbCrLf & "2. 직원: 40명")
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("40명", "45명")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
+                edit.UtilHwp.InsertText("수수료법" & vbCrLf & "제1조(목적) 이 법은 수수료에 관하여 규정한다.")
+                For Each kind In {LawWorkDetType.OriginalJoMun, LawWorkDetType.ModifiedJoMun}
+                    law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(kind).HwpData = edit.UtilHwp.GetData()
+                Next
+            End Using
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("규정한다", "정한다")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Matches("신ㆍ구조문대비표[\s\S]*정한다[\s\S]*신ㆍ구정원대비표[\s\S]*2\. 직원: 45명", Pane(main, LawWorkDetType.CompareTable).GetText(False))
+        End Using
+    End Sub
+
     ''' <summary>A 정원표 written as a table (직급 | 정원, bare numbers) in the HWP stand-in's format, 직원 at the given number.</summary>
     Private Shared Function StaffTableAsTable(ByVal staff As String) As String
         Dim cells = Function(row As String()) "<tr>" & String.Concat(row.Select(Function(c) "<tc><p><t>" & c & "</t></p></tc>")) & "</tr>"
