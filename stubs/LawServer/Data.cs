@@ -253,7 +253,7 @@ namespace LawServer
             {
                 ["LS_ID"] = l["LS_ID"], ["LSI_SEQ"] = l["LSI_SEQ"], ["LS_NM"] = l["LS_NM"], ["LS_NM_KO"] = l["LS_NM"],
                 ["LS_CLS_NM"] = l.ShortClsNm, ["LS_CLS_NM_FULL"] = l["LS_CLS_NM"], ["LS_CLS_CD"] = l["LS_CLS_CD"],
-                ["ANC_NO"] = l["ANC_NO"], ["ANC_NO_DESC"] = "제" + l["ANC_NO"] + "호",
+                ["ANC_NO"] = l["ANC_NO"], ["ANC_NO_DESC"] = l["ANC_NO"],
                 ["ANC_YD"] = l["ANC_YD"], ["ANC_YD_VIEW"] = View(l["ANC_YD"]),
                 ["EF_YD"] = l["EF_YD"], ["EF_YD_VIEW"] = View(l["EF_YD"]),
                 ["EF_TYPE"] = string.CompareOrdinal(l["EF_YD"], Today) > 0 ? "시행예정" : "시행",

@@ -612,7 +612,7 @@ Public Class ServerDraftRunTests
 
         Assert.Contains("300만원 이하", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
         Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-        Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[\s\S]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.", addenda)
+        Assert.Matches("부칙 <법률 제17001호, 2020\. 3\. 10\.>[\s\S]+부칙 <법률 제19105호, 2023\. 1\. 3\.>[\s\S]+부칙 \(도서관이용자보호법\) <제19105호, 2023\. 1\. 3\.>\s+이 법은 공포 후 3개월이 경과한 날부터 시행한다\.", addenda)
     End Sub
 
     ''' <summary>
