@@ -232,6 +232,12 @@ Public Class SentencesController
                 revLaw.updateParentDiffStatus()
                 Continue For
             End If
+            ' An article the current text holds as "제3조 삭제 <2020. 1. 1.>" and given text again is added anew (신설), text and all.
+            If revLaw.m_conn_lawi IsNot Nothing AndAlso isDeletedArticle(revLaw.m_conn_lawi, True) AndAlso Not isDeletedArticle(revLaw, True) Then
+                revLaw.addDiff(LawRevPartType.NEW_REVT, LawRevPartArea.NONE, Nothing)
+                revLaw.updateParentDiffStatus()
+                Continue For
+            End If
             ' A 별표 that ATDiffProcess gave as deleted or moved as a whole has that one sentence: its own text, the
             ' heading ("[별표 2] 삭제", "[별표 5]"), is no text to compare; what it holds still is. A part of the body moved
             ' (조문이동, 맞교환, 이동표시) keeps its words compared: a 단서 deleted or a word changed there has its sentence.
@@ -291,13 +297,14 @@ Public Class SentencesController
 
     ''' <summary>
     ''' An article left as "제8조 삭제" (its one unnumbered paragraph "삭제", which the connector gives
-    ''' the DeleteRow intent) is deleted as a whole, as one whose lines are taken out.
+    ''' the DeleteRow intent) is deleted as a whole, as one whose lines are taken out. asWritten reads
+    ''' the paragraph's own text "삭제" instead, as the current text keeps an article deleted before.
     ''' </summary>
-    Private Shared Function isDeletedArticle(ByVal revLaw As LawPart) As Boolean
+    Private Shared Function isDeletedArticle(ByVal revLaw As LawPart, Optional ByVal asWritten As Boolean = False) As Boolean
         If revLaw.m_is_skip_comp OrElse revLaw.m_conn_lawi Is Nothing OrElse revLaw.m_indx_type <> LawPartType.JO _
             OrElse revLaw.m_child_list Is Nothing OrElse revLaw.m_child_list.Count <> 1 Then Return False
         Dim paragraph As LawPart = revLaw.m_child_list(0)
-        Return Not CType(paragraph, LawPartDtl).m_is_indx_symb_prn AndAlso IntentParser.hasIntent(paragraph, LawRevPartType.DeleteRow)
+        Return Not CType(paragraph, LawPartDtl).m_is_indx_symb_prn AndAlso If(asWritten, UserIntentController.hasDeleteIntent(paragraph), IntentParser.hasIntent(paragraph, LawRevPartType.DeleteRow))
     End Function
 
     ''' <summary>

@@ -647,4 +647,13 @@ Public Class RunTests
         Assert.Equal({"제4조의2 및 제4조의3을 각각 다음과 같이 신설한다."}, Sentences(core))
         Assert.Matches("^제4조의2 및 제4조의3을 각각 다음과 같이 신설한다\.\n제4조의2\(점검\)\n\s*시장은 도로를 점검한다\.\n제4조의3\(청소\)\n\s*군수는 도로를 청소한다\.$", Written(core).Trim())
     End Sub
+
+    <Fact>
+    Public Sub AnArticleDeletedBeforeAndGivenTextAgainIsAddedAnew()
+        Dim core As RevCoreData = Compare({"도로법", "제2조(관리) 도로는 국가가 관리한다.", "제3조 삭제 <2020. 1. 1.>", "제4조 삭제 <2020. 1. 1.>"},
+            {"도로법", "제2조(관리) 도로는 국가가 관리한다.", "제3조(점검) 시장은 도로를 점검한다.", "제4조 삭제 <2020. 1. 1.>"})
+        ' An article left as "삭제" on both sides has no sentence.
+        Assert.Equal({"제3조를 다음과 같이 신설한다."}, Sentences(core))
+        Assert.Matches("^제3조를 다음과 같이 신설한다\.\n제3조\(점검\)\n\s*시장은 도로를 점검한다\.$", Written(core).Trim())
+    End Sub
 End Class
