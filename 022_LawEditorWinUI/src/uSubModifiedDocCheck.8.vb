@@ -99,11 +99,9 @@ Partial Public Class uSubModifiedDocCheck
             data.errorDesc = If(reference.has_error, reference.error_desc, reference.contents)
             data.m_pos_list = reference.list
             data.m_pos_para = reference.para
-            ' Like citations that the checker places alike (an article's title and its text citing the same article) take their places in turn.
-            Dim likes As List(Of IndexReferData) = references.Where(Function(b) b.list = reference.list AndAlso b.para = reference.para AndAlso b.pos = reference.pos AndAlso b.contents = reference.contents).ToList()
-            Dim nth As Integer = If(likes.Count > 1, likes.IndexOf(reference), -1)
-            data.stPos = paragraphPlace(text, parts, reference.list, reference.para, paragraphOffset(parts, reference, nth))
-            data.length = citedText(parts, reference, nth).Length
+            Dim onParagraph As List(Of IndexReferData) = references.Where(Function(b) b.list = reference.list AndAlso b.para = reference.para).ToList()
+            data.stPos = paragraphPlace(text, parts, reference.list, reference.para, paragraphOffset(parts, reference, onParagraph))
+            data.length = citedText(parts, reference, onParagraph).Length
             data.has_error = reference.has_error
             errorList_reference_all.Add(data)
             If reference.has_error OrElse If(ownReferences.Contains(reference), cb_IncNormalBodyRef.Checked, cb_IncNormalOtherLawRef.Checked) Then errorList_reference.Add(data)
@@ -174,38 +172,51 @@ Partial Public Class uSubModifiedDocCheck
     ''' text is that of the parts on it (an article's title, then its first paragraph's text), so the first place from
     ''' there that holds one of its forms is its own, and the double-click selects it.
     ''' </summary>
-    Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal nth As Integer) As Integer
+    Private Shared Function paragraphOffset(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal onParagraph As List(Of IndexReferData)) As Integer
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
         If reference.pos < 0 Then Return reference.pos
         ' The checker reads a 항's text after its article's title (016 ReferenceContentsChecker, first commit l.1620), which
         ' a 항 on a paragraph of its own (②) does not hold there: from that place the search starts the title's length earlier.
         Dim own As LawPart = parts.FirstOrDefault(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para AndAlso p.m_indx_type = LawPartType.HA)
-        Dim start As Integer = reference.pos
-        If own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para) Then start = Math.Max(0, start - (own.m_pppp_lawi.m_ctxt_cont & "").Length)
+        Dim title As Integer = If(own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para), (own.m_pppp_lawi.m_ctxt_cont & "").Length, 0)
+        Dim start As Integer = Math.Max(0, reference.pos - title)
         If start > paragraph.Length Then Return reference.pos
-        ' The nth of like ones is the nth place from there that holds its contents.
-        If nth >= 0 AndAlso reference.contents <> "" Then
-            Dim found As Integer = start - 1
-            For k As Integer = 0 To nth
-                found = paragraph.IndexOf(reference.contents, found + 1, StringComparison.Ordinal)
+        ' Like citations of the paragraph (an article's title and its text citing the same article, or naming a law alone) take
+        ' their places in turn: the nth of them the nth place from the first one's.
+        Dim written As List(Of String) = onParagraph.Select(Function(r) r.contents).ToList()
+        Dim likes As List(Of IndexReferData) = onParagraph.Where(Function(r) r.contents = reference.contents).ToList()
+        If likes.Count > 1 Then
+            Dim found As Integer = Math.Max(0, likes.Min(Function(l) l.pos) - title) - 1
+            For k As Integer = 0 To likes.IndexOf(reference)
+                found = formPlace(reference.contents, paragraph, found + 1, written)
                 If found < 0 Then Exit For
             Next
             If found >= 0 Then Return found
         End If
         ' Where it counts from the text after the article's title on that paragraph, the search starts there first: a citation
         ' that ends in the article's number ("「X법」 제12조" in 제12조) is not taken in the title. One found in the title alone is its own.
-        Dim onParagraph As List(Of LawPart) = parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).ToList()
-        For Each from As Integer In {Math.Min(paragraph.Length, Math.Max(start, If(onParagraph.Count > 1, partStart(parts, onParagraph.Last()), 0))), start}
-            Dim offsets As List(Of Integer) = citedForms(reference.contents, paragraph, from).Select(Function(cited) paragraph.IndexOf(cited, from, StringComparison.Ordinal)).Where(Function(offset) offset >= 0).ToList()
-            If offsets.Count > 0 Then Return offsets.Min()
+        Dim partsOn As List(Of LawPart) = parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).ToList()
+        For Each from As Integer In {Math.Min(paragraph.Length, Math.Max(start, If(partsOn.Count > 1, partStart(parts, partsOn.Last()), 0))), start}
+            Dim offset As Integer = formPlace(reference.contents, paragraph, from, written)
+            If offset >= 0 Then Return offset
         Next
         Return reference.pos
     End Function
 
+    ''' <summary>
+    ''' The first place from an offset that holds one of the forms of a reference's contents and stands in no longer citation
+    ''' that the paragraph's references write there ("제4조" in "「A법」 제4조" is not that of "「B법」 제4조"); -1 where none does.
+    ''' </summary>
+    Private Shared Function formPlace(ByVal contents As String, ByVal paragraph As String, ByVal from As Integer, ByVal written As List(Of String)) As Integer
+        Dim held = Function(cited As String, start As Integer) Enumerable.Range(start, paragraph.Length - start).Where(Function(i) String.CompareOrdinal(paragraph, i, cited, 0, cited.Length) = 0)
+        Dim citations = written.Where(Function(w) w <> "").SelectMany(Function(w) held(w, 0).Select(Function(i) New With {.start = i, .end = i + w.Length})).ToList()
+        Return citedForms(contents, paragraph, from).SelectMany(Function(cited) held(cited, from).Where(Function(i) Not citations.Any(Function(c) c.start <= i AndAlso i + cited.Length <= c.end AndAlso c.end - c.start > cited.Length))).DefaultIfEmpty(-1).Min()
+    End Function
+
     ''' <summary>A reference's text as its paragraph holds it at that offset: its contents, or their last words.</summary>
-    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal nth As Integer) As String
+    Private Shared Function citedText(ByVal parts As List(Of LawPart), ByVal reference As IndexReferData, ByVal onParagraph As List(Of IndexReferData)) As String
         Dim paragraph As String = String.Concat(parts.Where(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para).Select(Function(p) p.m_ctxt_cont))
-        Dim offset As Integer = paragraphOffset(parts, reference, nth)
+        Dim offset As Integer = paragraphOffset(parts, reference, onParagraph)
         If offset < 0 OrElse offset > paragraph.Length Then Return reference.contents
         Return If(citedForms(reference.contents, paragraph, offset).FirstOrDefault(Function(cited) String.CompareOrdinal(paragraph, offset, cited, 0, cited.Length) = 0), reference.contents)
     End Function

@@ -377,6 +377,39 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 places each of two like citations of a law named with no article ("「…」 제8조 및 같은 법 시행령",
+    ''' in an article's title and its text, or its ①) on its own.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesEachOfTwoLikeLawsNamedAlone()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제6조(「마을축제지원법」 제8조 및 같은 법 시행령의 준용) 「마을축제지원법」 제8조 및 같은 법 시행령을 준용한다." & vbCrLf &
+                "제7조(「마을축제지원법」 및 같은 법 시행령의 준용) ① 「마을축제지원법」 및 같은 법 시행령을 준용한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+
+            Assert.Equal({"제6조 4 13", "제6조 20 8", "제6조 34 13", "제6조 50 8", "제7조 16 8", "제7조제1항 44 8"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 조문 검사's 인용조문 places each of two laws cited with the same article number in one paragraph on its own citation, not
+    ''' the second on the number inside the first; so in a title citing them in one order and a text in the other.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesTwoLawsCitedWithTheSameArticleEachOnItsOwn()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제7조(관계) 「마을텃밭운영법」 제4조 및 「마을축제지원법」 제4조에 따라 정한다." & vbCrLf &
+                "제9조(「마을텃밭운영법」 제3조 및 「마을축제지원법」 제3조의 준용) 「마을축제지원법」 제3조 및 「마을텃밭운영법」 제3조를 준용한다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
+
+            Assert.Equal({"제7조 8 13", "제7조 24 13", "제9조 4 13", "제9조 20 13", "제9조 39 13", "제9조 55 13"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 인용조문 on a draft of 도서관이용자보호법 checks "같은 법 시행령 제6조" after its own name against the 시행령 (which
     ''' has no 제6조), not against the draft (which has one), and places the row on the citation.
     ''' </summary>
