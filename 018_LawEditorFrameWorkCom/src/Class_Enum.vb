@@ -1897,8 +1897,8 @@ Public Enum LawPartType
     [TEMP_TEXT]
     [TIT_TITLE]
     [TYPE_IMG_TOU] = 221
-    [TYPE_STR_DAI]
-    [TYPE_SYJM] = TYPE_STR_DAI + 2
+    [TYPE_STR_DAI] = PY    ' 015 HierarchicalTreeConnector.setPJJGMovement (l.898): the 편장절관, from the 편 up to the 조 (TYPE_IMG_SYOU), as 015 CompareAnalyzer's PYEON <= type < JO
+    [TYPE_SYJM] = TYPE_IMG_TOU + 3
     [TableIndex]
     [Together]
     [TypeCham]

@@ -656,4 +656,16 @@ Public Class RunTests
         Assert.Equal({"제3조를 다음과 같이 신설한다."}, Sentences(core))
         Assert.Matches("^제3조를 다음과 같이 신설한다\.\n제3조\(점검\)\n\s*시장은 도로를 점검한다\.$", Written(core).Trim())
     End Sub
+
+    <Fact>
+    Public Sub AChapterHeadingMadeASectionHeadingIsDeletedAndTheNewHeadingAdded()
+        ' A 편, 장, 절 or 관 heading is paired only with one of its kind and number (HierarchicalTreeConnector.setPJJGMovement):
+        ' 제2장 made 제1절 is not moved into 제1장 as its 제1절.
+        Dim core As RevCoreData = Compare({"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2장 운영", "제2조(관리) 도로는 국가가 관리한다."},
+            {"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제1절 운영", "제2조(관리) 도로는 국가가 관리한다."})
+        Assert.Equal({"제2조 앞의 " & Quote("<R>제2장 운영</R>") & "을 삭제한다.", "제2조 앞에 절 번호 및 제목을 다음과 같이 신설한다."}, Sentences(core))
+        Assert.Matches("절 번호 및 제목을 다음과 같이 신설한다\.\n\s*제1절 운영$", Written(core).Trim())
+        Assert.Contains(Rows(core), Function(r) r.StartsWith(Under("제2장 운영")) And r.EndsWith(Under("<삭  제>")))
+        Assert.Contains(Rows(core), Function(r) r.Contains(Under("<신  설>")) And r.EndsWith(Under("제1절 운영")))
+    End Sub
 End Class
