@@ -127,6 +127,9 @@ Partial Public Class HwpRevisedCommand
                     revHwpCtrl.UtilHwp.MoveFileTop()
                     revHwpCtrl.UtilHwp.SetPos(partItem.m_pos_list, partItem.m_pos_para, 0)
                 End If
+                ' The block of the part copied before (its Select mode stays on after the copy) ends here, so
+                ' that this part's block starts at its own paragraph, not at the earlier part's.
+                revHwpCtrl.UtilHwp.Cancel()
                 revHwpCtrl.UtilHwp.MoveParaBegin()
                 revHwpCtrl.UtilHwp.HwpRun("Select")
                 revHwpCtrl.UtilHwp.MoveParaEnd()

@@ -751,6 +751,25 @@ Public Class AttachedTableTests
     End Sub
 
     ''' <summary>
+    ''' 실행 after two new 호 of a text 별표 in one edit (a 제2호의2 and a new last 제5호): each its own sentence with its own
+    ''' text, not the later one's with the text of both and the 호 between (issue 166, item 2).
+    ''' </summary>
+    <Fact>
+    Public Sub TwoNewItemsGiveEachItsOwnSentenceAndText()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, PoolRules)
+            Tick(main)
+            Dim amended As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = Pane(main, LawWorkDetType.ModifiedJoMun)
+            amended.ReplaceString("2. 샤워 후 입수할 것", "2. 샤워 후 입수할 것" & vbCrLf & "2의2. 물안경을 챙길 것")
+            amended.ReplaceString("4. 다이빙을 하지 말 것", "4. 다이빙을 하지 말 것" & vbCrLf & "5. 안전요원의 지시에 따를 것")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+            Assert.Equal({"별표 1에 제2호의2를 다음과 같이 신설한다.", "2의2. 물안경을 챙길 것", "별표 1에 제5호를 다음과 같이 신설한다.", "5. 안전요원의 지시에 따를 것"},
+                         Pane(main, LawWorkDetType.RevisionCommand).GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 실행 after 제2호 of a text 별표 is deleted, 제3호 changed and a 제5호 added: their sentences stand in the order of the 호,
     ''' as the body's do, the new 호's last (issue 128).
     ''' </summary>
