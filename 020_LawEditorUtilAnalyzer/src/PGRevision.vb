@@ -389,8 +389,8 @@ Partial Public Class PGRevision
         ' current texts. Each mismatch becomes a CommandDiffResult.
         err_grp_list = revAnalyzer.compareCommand(task_revCoreData, AzData.revCoreData.m_revl_grp_list, task_revCoreData.m_revl_grp_list)
         ' Earlier analysis error rows are cleared first, so rerunning the analysis does not
-        ' pile up duplicate rows.
-        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.LawAnalyzeError, ErrorType.All)
+        ' pile up duplicate rows: AddRowItemDiffCommandDiffList writes them as 오류, the type whose rows this clears.
+        AzData.ViewMainLawData.LawViewLawDataList.DeleteAllErrorRowList(LawViewDataListType.LawAnalyzeError, ErrorType.오류)
 
         '>> 추가로직 (개정문을 처리하다 잘못된 부분 표시하기)
         If err_grp_list IsNot Nothing AndAlso err_grp_list.Count > 0 Then

@@ -46,6 +46,22 @@ Public Class PGEachWordTests
         End Using
     End Sub
 
+    ''' <summary>업데이트 run again (issue 167): the rows of the run before are cleared, each "개정문 분석오류" row is listed once.</summary>
+    <Fact>
+    Public Sub UpdatingAgainListsEachCheckRowOnce()
+        Dim commands As String() = {"자전거법 일부개정법률", "자전거법 일부를 다음과 같이 개정한다.",
+            "제2조 중 [매년]을 [매월]로 한다."}.Select(Function(l) l.Replace("[", ChrW(&H201C)).Replace("]", ChrW(&H201D))).ToArray()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            PGHistoryTests.UpdateLaw(host, "20270101", {"자전거법", "제1조(점검) 관리자는 자전거를 점검하여야 한다.",
+                "제2조(보고) 시장은 장관에게 보고하여야 한다."}, commands, update)
+            ProcessFactory.AnalyzerPGUtilCreate(LawAnalyzerType.AnalyzerBFToAF, host.workspaceDataList, host.workspaceDataList.LawViewMainLawDataList,
+                LawViewType.BF, LawWorkDetType.HwpPromulgation).AnalyzerExec()
+            Dim rows As DataTable = host.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError)
+            Assert.Equal({"제2조"}, rows.Rows.Cast(Of DataRow)().Select(Function(row) row(3).ToString))
+        End Using
+    End Sub
+
     ''' <summary>업데이트 of an order naming two 항 where the word stands in one (issue 132): its row (the analyzer's CHANGE,
     ''' PGRevision's 참조) says what to check.</summary>
     <Fact>
