@@ -1057,7 +1057,10 @@ Public Enum RevMartType
 	[ADV_REV_PART] = UNDER
 	[Rev_Change] = UNDER
 	[iIDX] = UNDER
-	[NEW_REV_PART] = UNDER
+	' 015 CompareDescriptor.setMovement: the text of a moved part that the move leaves as it was (its title, or all of it), plain on the
+	' revised side as on the current one; the 대비표 (016 HwpRevisedCompareTable.setRevCont) pairs each underline of a revised cell with a
+	' marked piece of the current cell, and loses the end of the row when the revised cell has one more.
+	[NEW_REV_PART] = NONE
 	[ADD_MARK_ALL] = UNDER
 	[LawRevMark] = DASH
 	' 016 RevMarkerUtils.setMark keeps a lone or trailing "." out of its tags: 015 CompareDescriptor.getTextWithExtraDash dashes the

@@ -166,16 +166,17 @@ Public Class RunTests
 
     <Fact>
     Public Sub APartMovedByTheToolWithAWordChangedInItsProvisoShowsItsTextInTheTable()
-        ' A word of a 단서 changed, then 맞교환 of 제7조② and ③, or 조문이동 of 제3조 to 제5조: the moved part's row shows its
-        ' text, the change marked, to its end.
-        Dim current As String() = {"마을법", "제3조(공원) 주민은 공원을 가꾼다. 다만, 축제가 있으면 그러하지 아니하다.", "제4조(도로) 주민은 도로를 쓴다.", "제7조(금지 행위) ① 주민은 소음을 내지 아니한다.", "② 주민은 밤에 모이지 아니한다. 다만, 행사가 있으면 그러하지 아니하다.", "③ 주민은 불을 피우지 아니한다."}
-        For Each move In {Tuple.Create(4, LawPartType.HA, 3, "행사가", "제7조(금지 행위) " & Under("②") & " 주민은"), Tuple.Create(1, LawPartType.JO, 5, "축제가", Under("제3조") & "(공원) 주민은")}
+        ' A word of a 단서 changed, then 맞교환 of 제7조② and ③, or 조문이동 of 제3조 to 제5조, or of 제4조 with a 후단 before its
+        ' 단서 to 제6조 or 맞교환 with 제3조: the moved part's row shows its text, the change marked, to its end, in the table too.
+        Dim current As String() = {"마을법", "제3조(공원) 주민은 공원을 가꾼다. 다만, 축제가 있으면 그러하지 아니하다.", "제4조(도로) 주민은 도로를 쓴다. 이 경우 주민은 도로를 깨끗이 한다. 다만, 장날이 있으면 그러하지 아니하다.", "제7조(금지 행위) ① 주민은 소음을 내지 아니한다.", "② 주민은 밤에 모이지 아니한다. 다만, 행사가 있으면 그러하지 아니하다.", "③ 주민은 불을 피우지 아니한다."}
+        For Each move In {Tuple.Create(4, LawPartType.HA, -3, "행사가", "제7조(금지 행위) " & Under("②") & " 주민은"), Tuple.Create(1, LawPartType.JO, 5, "축제가", Under("제3조") & "(공원) 주민은"),
+                          Tuple.Create(2, LawPartType.JO, 6, "장날이", Under("제4조") & "(도로) 주민은"), Tuple.Create(2, LawPartType.JO, -3, "장날이", Under("제4조") & "(도로) 주민은")}
             Dim core As RevCoreData
             Using editor As New LEHwpEdit
                 editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace(move.Item4, "마을 " & move.Item4))
                 editor.UtilHwp.SetPos(0, move.Item1, 0)
-                If move.Item2 = LawPartType.HA Then
-                    Call New HwpPositionController(editor, Nothing).SetMoveExchange(move.Item2, move.Item3, 0)
+                If move.Item3 < 0 Then
+                    Call New HwpPositionController(editor, Nothing).SetMoveExchange(move.Item2, -move.Item3, 0)
                 Else
                     Call New HwpPositionController(editor, Nothing).setMove(move.Item2, move.Item3, 0)
                 End If
@@ -183,6 +184,7 @@ Public Class RunTests
             End Using
             Assert.Contains(Rows(core), Function(r) r.StartsWith(move.Item5) AndAlso r.Contains("다만, " & Under(move.Item4) & " 있으면 그러하지 아니하다. | ") AndAlso
                                                     r.EndsWith(Dash("다만,") & " " & Under("마을 " & move.Item4) & " " & Dash("있으면 그러하지 아니하다") & "."))
+            Assert.Contains(TableCells(core), Function(cell) Text.RegularExpressions.Regex.IsMatch(cell, "마을 " & move.Item4 & " -+\.$"))
         Next
     End Sub
 
