@@ -254,7 +254,9 @@ namespace HwpCtrl
                 case "SelectTable":
                     if (cellTable.ContainsKey(cl)) { var a = Anchor(cellTable[cl]); Select(a.Item2, a.Item3, a.Item4, a.Item3, a.Item4 + 1); }
                     break;
-                case "Delete": DeleteChar(false); break;
+                // A block set by SelectText is what Delete takes, an empty one too (nothing goes): 019 SelectBlock(0, 0, para, 0)
+                // then Delete removes the paragraphs before para, none when para is 0 (016 HwpRevisedLawPlan.removeBlankPage).
+                case "Delete": if (al == cl) DeleteSelection(); else DeleteChar(false); break;
                 case "DeleteBack": DeleteChar(true); break;
                 case "DeleteLine":
                     Cancel();

@@ -25,6 +25,30 @@ Public Class PlanSectionTests
     End Sub
 
     <Fact>
+    Public Sub ThePlansCoverTakenOffAndPutBackTwiceLeavesEveryParagraphOfThePlan()
+        ' The 표지 box of the plan's document list (쪽견출표시) unticked and ticked again, twice.
+        ' The cover comes from the test host's DOC folder, shared by every run on the machine: written only when it differs.
+        Dim template As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PlanSectionTests).Assembly.Location), "DOC", "LRP_LIC_TIT_01.hwp")
+        Dim target As String = UtilFolder.GetDocFolder() & "\LRP_LIC_TIT_01.hwp"
+        If Not IO.File.Exists(target) OrElse Not IO.File.ReadAllBytes(target).SequenceEqual(IO.File.ReadAllBytes(template)) Then IO.File.Copy(template, target, True)
+        Dim body As String() = {"1. 제안이유", "도로의 뜻을 고치려는 것임.", "2. 주요내용", "가. 도로의 뜻을 고침.",
+                                "법률 제   호", "도로법 일부개정법률안", "부칙", "이 법은 공포한 날부터 시행한다."}
+        Dim cover As New List(Of String) From {"도로법 일부개정법률안"}
+        cover.AddRange(Enumerable.Repeat("", 39))
+        Dim plan As String = HwpData(cover.Concat(body).ToArray())
+        Dim writer As New HwpRevisedLawPlan(LawContentPlanType.PlanTypeGov, Title, LawTopType.Law, LawType.ACT, "", LawRevType.PARTREVISION, "")
+        For Each withCover As Boolean In {False, True, False, True}
+            writer.setHardPageView(plan, withCover, False, LawContentPlanType.PlanTypeGov)
+            Using editor As New LEHwpEdit
+                editor.UtilHwp.SetData(plan, False)
+                Dim lines As String() = editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                Assert.Equal(If(withCover, "의안번호", body(0)), lines(0))
+                Assert.Equal(body, lines.SkipWhile(Function(line) line <> body(0)))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AnAmendmentWithoutAddendaTakesTheDraftsAddendaAfterABlankLineOfItsOwn()
         ' 법령안 작성 joins the draft's 부칙 to a 개정문 that has none (LawUtil.getCurAdContHwp).
         Dim amendment As String() = {"도로법 일부개정법률안", "도로법 일부를 다음과 같이 개정한다.", "제2조제1항 중 ""길""을 ""통로""로 한다."}
