@@ -135,8 +135,8 @@ Public MustInherit Class LawFileAnalyzerBase
             Case LawAnalyzerType.TotalPost, LawAnalyzerType.TotalApp
                 AzUtil.AzData.ViewMainLawData.LawIsExec = True
                 ' For a linked law, its row in the LawLink table is found by Val5 = LSID and
-                ' marked done in Val9. Only the first match is marked. No match throws
-                ' IndexOutOfRangeException.
+                ' marked done in Val9. Only the first match is marked. The 작성 forms and the PG
+                ' work's 타법개정 분석 (LawPGUtilComWork.updateTabeobData) give each such law its row.
                 If AzUtil.AzData.ViewMainLawData.isTabeob = True Then
                     With AzUtil.AzData
                         Dim dt As DataTable = .workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.LawLink)

@@ -75,6 +75,10 @@ Partial Public Class LawPGUtilComWork
         tabeobViewData.LawCPTOFINM = CPT_OFI_NM
         tabeobViewData.LawFilePath = FILE_PATH
         tabeobViewData.LawRevType = LawRevType.tabeobRev
+        ' Its row in the 타법개정 법령목록 (법령명, 법령종류, 법령ID), as the 작성 forms give theirs: its 업데이트 marks it 완료
+        ' (LawFileAnalyzerBase.AnalyzerExecWork, by Val5 = LSID).
+        Dim tabeobList As DataTable = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.LawLink)
+        tabeobList.Rows.Add(tabeobList.Rows.Count + 1, LS_NM, "", LS_CLS_NM, LS_ID)
 
 
         ' A class name not listed here leaves LawTopType unchanged.

@@ -136,23 +136,28 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub AnalysingAPlanWhoseAddendaAmendAnotherLawShowsThatLawInTheOtherLawTab()
-        ' A 공포안 (its cover page, as UpdatingAfterAPlansAnalysisAppliesItsAmendment's) whose 부칙 amends 공공데이터활용촉진법:
-        ' 분석 adds that law to the 타법개정 group, which shows it with empty panes until it is fetched, then its own text.
+    ''' <summary>분석 of a 공포안 (its cover page, as UpdatingAfterAPlansAnalysisAppliesItsAmendment's) whose 부칙 amends 공공데이터활용촉진법.</summary>
+    Private Shared Sub AnalyseAPlanAmendingAnotherLaw(ByVal main As ReviewPanelTests.HostMain)
         Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
         plan.AddRange(Enumerable.Repeat("", 39))
         plan.AddRange({"1. 제안이유", "이용자 정보의 보관 기간을 줄이려는 것임.", "법률 제20481호", "도서관이용자보호법 일부개정법률안",
                        "도서관이용자보호법 일부를 다음과 같이 개정한다.", "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "", "부칙",
                        "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다.",
                        "제3조제2항 중 ""이용자 정보""를 ""이용자의 정보""로 한다."})
+        AttachedTableTests.Answering(Sub() AnalyseAndUpdate(main, plan.ToArray(), LawMenuEventType.LawPgAnalyzer),
+                                     Function(form)
+                                         Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
+                                         If number IsNot Nothing Then number.Text = "20481"
+                                         Return number IsNot Nothing
+                                     End Function)
+    End Sub
+
+    <Fact>
+    Public Sub AnalysingAPlanWhoseAddendaAmendAnotherLawShowsThatLawInTheOtherLawTab()
+        ' 분석 adds the law the plan's 부칙 amends to the 타법개정 group, which shows it with empty panes until it is fetched,
+        ' then its own text.
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
-            AttachedTableTests.Answering(Sub() AnalyseAndUpdate(main, plan.ToArray(), LawMenuEventType.LawPgAnalyzer),
-                                         Function(form)
-                                             Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
-                                             If number IsNot Nothing Then number.Text = "20481"
-                                             Return number IsNot Nothing
-                                         End Function)
+            AnalyseAPlanAmendingAnotherLaw(main)
 
             ' frmMain.OnLawViewMainUtilAction's showing of that law again, outside its message box: the law not fetched yet, its panes are empty.
             Dim otherLaw As uDockBylOtherList = main.workspaceEditorTab.ULawMainTabeob
@@ -167,13 +172,33 @@ Public Class PGResultFileTests
             Assert.Contains("공공기관의 장은 공공데이터를 누구나 이용할 수 있도록", shown)
             Assert.DoesNotContain("대출이 끝난 날부터", shown)
 
-            ' Its 부칙 takes the plan's new 부칙 (read from the plan, FinalHang), not the plan's law's body; 업데이트 amends that law.
+            ' Its 부칙 takes the plan's new 부칙 (read from the plan, FinalHang), not the plan's law's body.
             Dim addenda As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
             Assert.DoesNotContain("대출이 끝난 날부터", UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
-            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(form) AttachedTableTests.Press(form, "Yes") OrElse AttachedTableTests.Press(form, "OK"))
-            Dim body As LawViewMainLawDataSub = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdatingTheOtherLawOfAPlanAmendsItAndMarksItsRowDone()
+        ' 법령목록's 타법개정 row opened (SetPGLawEFList), 업데이트 amends that law, gives it the plan's 부칙 and marks its row 완료,
+        ' with no error box.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAPlanAmendingAnotherLaw(main)
+            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
+
+            Dim boxes As New List(Of String)
+            AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess),
+                                         Function(form)
+                                             boxes.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(form)))
+                                             Return AttachedTableTests.Press(form, "Yes") OrElse AttachedTableTests.Press(form, "OK")
+                                         End Function)
+
+            Assert.DoesNotContain(boxes, Function(text) text IsNot Nothing AndAlso text.Contains("오류"))
+            Dim otherLaw As LawViewMainLawData = main.workspaceDataList.GetLawViewMainDataTabeobItem("공공데이터활용촉진법")
+            Assert.True(otherLaw.LawIsExec)
+            Dim body As LawViewMainLawDataSub = otherLaw.LawViewLawSubUtil(LawViewType.BODY).GetLawData()
             Assert.Contains("이용자의 정보를 제공하여서는 아니 된다.", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
-            addenda = otherLaw.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+            Dim addenda As LawViewMainLawDataSub = otherLaw.LawViewLawSubUtil(LawViewType.AD).GetLawData()
             Assert.Matches("부\s*칙 <법률 제20481호, [^>]+>\s+제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.", UtilHwpCtrl.getHwpText(addenda.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
         End Using
     End Sub
