@@ -182,8 +182,9 @@ Public Class uDockBylOtherList
     ''' <summary>Shows the document of the view type in the panes.</summary>
     Public Sub SetEditorGroupData(ByVal viewType As LawViewType, ByVal isNew As Boolean)
         SelectLawViewType = viewType
-        ' A law not fetched yet (the other law that 분석 finds amended in a 부칙) holds no text: its panes stay empty.
-        If LawViewMainLawData.LawViewLawSubUtil(viewType, Nothing).GetLawData(Item(viewType)) Is Nothing AndAlso LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("") Is Nothing Then LawEditorDataClear() : Return
+        ' A law not fetched yet (the other law that 분석 finds amended in a 부칙) holds no text, and a PG workspace opened
+        ' again names none once its other law is fetched (frmMain's LawTabeobLastKey, which only the 작성 work sets): its panes stay empty.
+        If LawViewMainLawData Is Nothing OrElse LawViewMainLawData.LawViewLawSubUtil(viewType, Nothing).GetLawData(Item(viewType)) Is Nothing AndAlso LawViewMainLawData.LawViewLawSubUtil(LawViewType.BODY, Nothing).GetLawData("") Is Nothing Then LawEditorDataClear() : Return
         LawEditorDataUtilFactory.LawEditorDataUtil(Me).LawEditorDataLoad(isNew)
         lawShown = True
         KeepShownTexts()

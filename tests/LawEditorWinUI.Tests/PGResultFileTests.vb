@@ -203,6 +203,35 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RecoveringAPlanWorkspaceWhoseOtherLawIsFetchedOpensItWithNoErrorBox()
+        ' 분석, the 타법개정 row opened (its law fetched), the watcher's save, then the next start's 복구 (Program.LawFileEx) and
+        ' its opening: the workspace comes back with its other law, and no error box.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAPlanAmendingAnotherLaw(main)
+            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
+            Dim recovery As New LawFileException()
+            recovery.Save(main.workspaceDataList)
+            Assert.True(recovery.IsRecovery(""))
+            Dim file As String = recovery.Recovery()
+
+            Dim boxes As New List(Of String)
+            AttachedTableTests.Answering(Sub() Assert.True(main.mainBackWorker.openLawData(False, file)),
+                                         Function(form)
+                                             boxes.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(form)))
+                                             Return AttachedTableTests.Press(form, "OK")
+                                         End Function)
+
+            Assert.True(boxes.Count = 0, String.Join(vbLf, boxes))
+            Assert.Equal("도서관이용자보호법", main.workspaceDataList.LawViewMainLawDataList.LawName)
+            ' Its row opened again shows the other law fetched before.
+            main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
+            Dim editor As uDockBylOtherList = main.workspaceEditorTab.LawEditorMain
+            Assert.Equal("공공데이터활용촉진법", editor.LawViewMainLawData.LawName)
+            Assert.Contains("공공기관의 장은 공공데이터를 누구나 이용할 수 있도록", String.Join(vbLf, editor.LayoutGroupList.Select(Function(pane) pane.LeHwpEdit.UtilHwp.GetText(False))))
+        End Using
+    End Sub
+
     ''' <summary>A 공포 workspace of two 시행일 in the given window, each with its body: the 기본시행일's made, holding 현행 and 공포 text.</summary>
     Private Shared Function TwoEffectiveDates(ByVal main As ReviewPanelTests.HostMain) As LawViewMainLawData
         main.workspaceDataList = New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
