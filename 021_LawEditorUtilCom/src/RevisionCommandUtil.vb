@@ -394,7 +394,17 @@ LOOP_PARA:
                 HwpEdit.UtilHwp.MoveToEnd()
                 ' Revision data that has no visible text is not inserted, nor where the 개정문 holds a 부칙 already (a split plan's):
                 ' under REVISIONDATA (= AD) it is the 부칙 view's 개정문, which the plan takes only then (016 HwpRevisedLawPlan l.1192).
+                Dim tableData As String = sCmdATFMTableData, annexData As String = ""
                 If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 AndAlso Not HwpEdit.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(line) UtilString.removeBlank(line) = "부칙") Then
+                    ' That 부칙 ends the law's amendments: the 별표/서식 views' sentences (the table data) take its place and it theirs,
+                    ' before their 별지 (from the first [별표]/[별지] heading on, which GetCmdATFMData splits off).
+                    If UtilHwpCtrl.getHwpText(tableData).Trim.Length > 0 Then
+                        tableData = revHwpData : revHwpData = sCmdATFMTableData
+                        Using atfm As New LEHwpEdit
+                            atfm.UtilHwp.SetData(sCmdATFMTableData, False)
+                            GetCmdATFMData(atfm, revHwpData, annexData)
+                        End Using
+                    End If
                     HwpEdit.UtilHwp.InsertData(revHwpData)
                     HwpEdit.UtilHwp.MoveToEnd()
                     HwpEdit.UtilHwp.DeleteCrLf(1, True)
@@ -409,7 +419,8 @@ LOOP_PARA:
                     HwpEdit.UtilHwp.InsertText(vbCrLf)
                 End If
 
-                HwpEdit.UtilHwp.appendHwpData(sCmdATFMTableData, False)
+                HwpEdit.UtilHwp.appendHwpData(tableData, False)
+                HwpEdit.UtilHwp.appendHwpData(annexData, False)
             End If
             HwpEdit.UtilHwp.MoveToEnd()
 

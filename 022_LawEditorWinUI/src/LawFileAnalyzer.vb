@@ -625,9 +625,10 @@ Public Class LawFileAnalyzer
     End Sub
 
     ''' <summary>
-    ''' The plan that 법령안작성 makes has its 별표/서식 sentences after its new 부칙 (021 RevisionCommandUtil.CreateAllRevisionCommand),
-    ''' where the 개정문's parse stops (016 CommandDocumentParser) and the 부칙 view's block runs on to the end (016 ITransAD): the
-    ''' 별표/서식 run reads the 개정문 without that 부칙 (withSentences), the 부칙 run its 개정 without those sentences.
+    ''' A plan can have its 별표/서식 sentences after its 부칙 (one of the user's own, or one saved before 법령안작성 put them before
+    ''' it, 021 RevisionCommandUtil.CreateAllRevisionCommand), where the 개정문's parse stops (016 CommandDocumentParser) and the
+    ''' 부칙 view's block runs on to the end (016 ITransAD): the 별표/서식 run reads the 개정문 without that 부칙 (withSentences), the
+    ''' 부칙 run its 개정 without those sentences.
     ''' </summary>
     Private Shared Function ApartFromTheAddendum(ByVal hwpData As String, ByVal withSentences As Boolean) As String
         Using edit As New LEHwpEdit

@@ -405,15 +405,43 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' 법령안작성 of a PC-loaded 법률 with a 별표, after a new 호 of 별표 1 (and a changed word of the 본문, or not) and 실행 on
+    ''' each: the plan gives the 별표's sentence and its 호 among the law's amendments, after the 본문's and before the plan's 부칙.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub TheTablesSentencesStandBeforeThePlansAddenda(ByVal bodyToo As Boolean)
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0, table:="[별표 1]" & vbCrLf & "이용자 준수사항(제2조 관련)" & vbCrLf & "1. 쓰레기를 되가져갈 것" & vbCrLf &
+                          "2. 취사를 하지 말 것" & vbCrLf & "3. 나무를 꺾지 말 것" & vbCrLf & "4. 야영을 하지 말 것")
+            Dim pane = Function(kind As LawWorkDetType) main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(kind).LeHwpEdit.UtilHwp
+            If bodyToo Then pane(LawWorkDetType.ModifiedJoMun).ReplaceString("3년", "5년") : main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+            AttachedTableTests.Tick(main)
+            pane(LawWorkDetType.ModifiedJoMun).ReplaceString("2. 취사를 하지 말 것", "2. 취사를 하지 말 것" & vbCrLf & "2의2. 불을 피우지 말 것")
+            ServerDraftRunTests.MakePlan(main)
+
+            Dim plan As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+            Assert.Matches("산림쉼터관리법 일부를 다음과 같이 개정한다\.\s+" & If(bodyToo, "제2조제2항 중 [^\n]*5년[^\n]*\s+", "") &
+                           "별표 1에 제2호의2를 다음과 같이 신설한다\.\s+2의2\. 불을 피우지 말 것\s+부\s*칙\s", plan)
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the 법령종류 at kind (the second,
     ''' unless given) under the 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
     ''' </summary>
-    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, Optional ByVal kind As Integer = 1)
+    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, Optional ByVal kind As Integer = 1, Optional ByVal table As String = Nothing)
         ServerDraftRunTests.PutTemplatesInPlace()
         Dim file As String = Path.Combine(Path.GetTempPath(), lawName & ".hwp")
-        IO.File.WriteAllText(file, String.Join(vbCrLf, lawName, "제1조(목적) 이 " & itself & "은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
+        Dim lines As New List(Of String) From {lawName, "제1조(목적) 이 " & itself & "은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
                                                "제2조(점검) ① 시장ㆍ군수는 산림쉼터를 매년 점검하여야 한다.", "② 점검 결과는 3년 동안 보관하여야 한다.",
-                                               "부칙 <제11111호, 2015. 3. 2.>", "이 " & itself & "은 공포한 날부터 시행한다."))
+                                               "부칙 <제11111호, 2015. 3. 2.>", "이 " & itself & "은 공포한 날부터 시행한다."}
+        ' A 별표 heads the second page (of 40 paragraphs, PC load putting two after the first line), where the load splits it off.
+        If table IsNot Nothing Then lines.AddRange(Enumerable.Repeat("", 38 - lines.Count)) : lines.Add(table)
+        IO.File.WriteAllText(file, String.Join(vbCrLf, lines))
         dialog.Show()
         Dim click = Sub(name As String) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog.Controls.Find(name, True).Single(), {EventArgs.Empty})
         Dim group = Function(name As String) CType(dialog.Controls.Find(name, True).Single(), DevExpress.XtraEditors.RadioGroup)

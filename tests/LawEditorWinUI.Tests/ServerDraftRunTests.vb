@@ -617,7 +617,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안분해 of the plan that 법령안작성 made on 마을텃밭운영법 after 실행 on the 본문, on its 별표 1 and on its 별지 제1호서식, whose
-    ''' 별표/서식 sentences stand after its new 부칙 (issue 151): the 별표's and the 서식's 개정 carry out their sentences, and the
+    ''' 별표/서식 sentences stand before its new 부칙 (issue 151): the 별표's and the 서식's 개정 carry out their sentences, and the
     ''' 부칙 view's 개정 ends with the plan's 부칙, without them.
     ''' </summary>
     <Fact>
