@@ -336,10 +336,14 @@ namespace HwpCtrl
                     if (string.IsNullOrEmpty(what)) return 0;
                     bool up = Int(set.Item("Direction"), 0) == 1;
                     return Search(FindRegex(what, up, Int(set.Item("FindRegExp"), 0) == 1), up, true);
-                case "AllReplace": return ReplaceAll(set.Item("FindString") as string, set.Item("ReplaceString") as string, set.Item("ReplaceCharShape") as HwpSet);
+                case "AllReplace": return ReplaceAll(set.Item("FindString") as string, set.Item("ReplaceString") as string, set.Item("ReplaceCharShape") as HwpSet, Int(set.Item("AutoSpell"), 0) == 1);
                 case "ExecReplace":
                     var selected = GetTextFile("TEXT", "saveblock") as string;
-                    if (selected.Length > 0 && selected == set.Item("FindString") as string) InsertText(set.Item("ReplaceString") as string ?? "");
+                    if (selected.Length > 0 && selected == set.Item("FindString") as string)
+                    {
+                        InsertText(set.Item("ReplaceString") as string ?? "");
+                        if (Int(set.Item("AutoSpell"), 0) == 1) FitParticle(set.Item("ReplaceString") as string);
+                    }
                     return Find(set.Item("FindString") as string, false);
                 case "CharShape": CharShape = set; return 1;
                 case "ParagraphShape": ParaShape = set; return 1;

@@ -637,7 +637,7 @@ namespace HwpCtrl
             return 0;
         }
 
-        int ReplaceAll(string what, string with, HwpSet shape)
+        int ReplaceAll(string what, string with, HwpSet shape, bool autoSpell = false)
         {
             if (string.IsNullOrEmpty(what)) return 0;
             int list = cl, para = cp, pos = cpos, count = 0;
@@ -649,11 +649,35 @@ namespace HwpCtrl
                 Selection(out sp, out spos, out ep, out epos);
                 insAttr = shape == null ? L[sp].Cs[spos].A : L[sp].Cs[spos].A.With(shape);
                 InsertText(with ?? "");
+                if (autoSpell) FitParticle(with);
                 count++;
             }
             Cancel();
             if (!Move(list, para, pos)) Move(0, 0, 0);
             return count > 0 ? 1 : 0;
+        }
+
+        /// <summary>The particles whose form follows the last syllable before them: with a final consonant, without one.</summary>
+        static readonly string[][] Particles = { new[] { "으로", "로" }, new[] { "을", "를" }, new[] { "은", "는" }, new[] { "이", "가" }, new[] { "과", "와" } };
+
+        /// <summary>
+        /// 조사 자동 교정 (AutoSpell) of a replacement: the particle right after the caret takes the form that the new word's last
+        /// syllable asks for ("녹지를", not "녹지을"; "로" after a final ㄹ too); a syllable that goes on a word ("공원이용") is left.
+        /// </summary>
+        void FitParticle(string word)
+        {
+            if (string.IsNullOrEmpty(word) || word[word.Length - 1] < '\uAC00' || word[word.Length - 1] > '\uD7A3') return;
+            int final = (word[word.Length - 1] - 0xAC00) % 28;
+            string after = new string(P.Cs.Skip(cpos).TakeWhile(c => c.Obj == null).Select(c => c.C).ToArray());
+            foreach (var forms in Particles)
+                foreach (string form in forms)
+                {
+                    bool ends = after.Length == form.Length || after.Length > form.Length && (after[form.Length] < '\uAC00' || after[form.Length] > '\uD7A3');
+                    if (!after.StartsWith(form, StringComparison.Ordinal) || !ends && forms[1] != "로") continue;
+                    string fit = final == 0 || final == 8 && forms[1] == "로" ? forms[1] : forms[0];
+                    if (fit != form) { Select(cl, cp, cpos, cp, cpos + form.Length); InsertText(fit); }
+                    return;
+                }
         }
 
         // ---- fields and tables ----

@@ -511,4 +511,18 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>찾아 바꾸기's 모두 바꾸기 with 조사 자동 교정: each particle after the new word fits it; a word that goes on is left.</summary>
+    <Fact>
+    Public Sub ReplaceAllWithParticleCorrectionFitsEachParticleToTheNewWord()
+        Using draft As New LEHwpEdit, tool As New frmFindReplaceTool(frmFindReplaceTool.FindType.FindReplaceTool, draft)
+            draft.UtilHwp.InsertText("제3조(관리) 시장은 공원을 관리하고, 공원이 없으면 공원으로 본다. 공원이용은 조례로 정한다.")
+            tool.Show()
+            ReviewPanelTests.Find(Of DevExpress.XtraEditors.ComboBoxEdit)(tool, "cbt_findText").Text = "공원"
+            ReviewPanelTests.Find(Of DevExpress.XtraEditors.ComboBoxEdit)(tool, "cbt_replaceText").Text = "녹지"
+            ReviewPanelTests.Find(Of CheckBox)(tool, "chk_autoSpell").Checked = True
+            ReviewPanelTests.Find(Of Button)(tool, "btn_replaceAll").PerformClick()
+            Assert.Equal("제3조(관리) 시장은 녹지를 관리하고, 녹지가 없으면 녹지로 본다. 녹지이용은 조례로 정한다.", draft.UtilHwp.GetText(False).Trim())
+        End Using
+    End Sub
+
 End Class
