@@ -329,22 +329,25 @@ namespace HwpCtrl
             {
                 case "InsertText": InsertText(set.Item("Text") as string ?? ""); return 1;
                 case "ForwardFind": case "BackwardFind": case "RepeatFind":
-                    return Find(set.Item("FindString") as string, id == "BackwardFind" || Int(set.Item("Direction"), 0) == 1, Int(set.Item("IgnoreMessage"), 0) == 1);
+                    return Find(set.Item("FindString") as string, id == "BackwardFind" || Int(set.Item("Direction"), 0) == 1, Int(set.Item("IgnoreMessage"), 0) == 1, Int(set.Item("AllWordForms"), 0) == 1);
                 case "DocFindNext":
                     // The document search that DocFindInit starts: a regular expression with FindRegExp, going round the document.
                     string what = set.Item("FindString") as string;
                     if (string.IsNullOrEmpty(what)) return 0;
                     bool up = Int(set.Item("Direction"), 0) == 1;
                     return Search(FindRegex(what, up, Int(set.Item("FindRegExp"), 0) == 1), up, true);
-                case "AllReplace": return ReplaceAll(set.Item("FindString") as string, set.Item("ReplaceString") as string, set.Item("ReplaceCharShape") as HwpSet, Int(set.Item("AutoSpell"), 0) == 1);
+                case "AllReplace": return ReplaceAll(set.Item("FindString") as string, set.Item("ReplaceString") as string, set.Item("ReplaceCharShape") as HwpSet, Int(set.Item("AutoSpell"), 0) == 1, Int(set.Item("AllWordForms"), 0) == 1);
                 case "ExecReplace":
+                    // AllWordForms (the find dialog's 띄어쓰기 무시) lets the blanks of the text differ from those of the find string.
+                    bool anySpacing = Int(set.Item("AllWordForms"), 0) == 1;
                     var selected = GetTextFile("TEXT", "saveblock") as string;
-                    if (selected.Length > 0 && selected == set.Item("FindString") as string)
+                    var whole = FindRegex(set.Item("FindString") as string ?? "", false, false, anySpacing).Match(selected);
+                    if (selected.Length > 0 && whole.Success && whole.Length == selected.Length)
                     {
                         InsertText(set.Item("ReplaceString") as string ?? "");
                         if (Int(set.Item("AutoSpell"), 0) == 1) FitParticle(set.Item("ReplaceString") as string);
                     }
-                    return Find(set.Item("FindString") as string, false);
+                    return Find(set.Item("FindString") as string, false, false, anySpacing);
                 case "CharShape": CharShape = set; return 1;
                 case "ParagraphShape": ParaShape = set; return 1;
                 case "Style":

@@ -593,18 +593,20 @@ namespace HwpCtrl
         }
 
         /// <summary>Selects the next (or previous) match of what in reading order, into table cells; with wrap (IgnoreMessage answers the control's "search from the other end?") going on round the document; 1 when found.</summary>
-        int Find(string what, bool back, bool wrap = false)
+        int Find(string what, bool back, bool wrap = false, bool anySpacing = false)
         {
-            return string.IsNullOrEmpty(what) ? 0 : Search(FindRegex(what, back, false), back, wrap);
+            return string.IsNullOrEmpty(what) ? 0 : Search(FindRegex(what, back, false, anySpacing), back, wrap);
         }
 
         /// <summary>
         /// What a find looks for: the text, or with regExp the control's regular expression, which is .NET's but for \b,
         /// a blank (the program's patterns such as "\.+\b*주요\b*내용" are written to find "3. 주요내용").
         /// </summary>
-        static Regex FindRegex(string what, bool back, bool regExp)
+        static Regex FindRegex(string what, bool back, bool regExp, bool anySpacing = false)
         {
-            string pattern = regExp ? Regex.Replace(what, @"\\\\|\\b", m => m.Value == @"\b" ? @"\s" : m.Value) : Regex.Escape(what);
+            string pattern = regExp ? Regex.Replace(what, @"\\\\|\\b", m => m.Value == @"\b" ? @"\s" : m.Value) : anySpacing
+                ? string.Join(@"\s*", what.Where(c => !char.IsWhiteSpace(c)).Select(c => Regex.Escape(c.ToString())))
+                : Regex.Escape(what);
             return new Regex(pattern, back ? RegexOptions.RightToLeft : RegexOptions.None);
         }
 
@@ -637,13 +639,13 @@ namespace HwpCtrl
             return 0;
         }
 
-        int ReplaceAll(string what, string with, HwpSet shape, bool autoSpell = false)
+        int ReplaceAll(string what, string with, HwpSet shape, bool autoSpell = false, bool anySpacing = false)
         {
             if (string.IsNullOrEmpty(what)) return 0;
             int list = cl, para = cp, pos = cpos, count = 0;
             Cancel();
             Move(0, 0, 0);
-            while (Find(what, false) == 1)
+            while (Find(what, false, false, anySpacing) == 1)
             {
                 int sp, spos, ep, epos;
                 Selection(out sp, out spos, out ep, out epos);

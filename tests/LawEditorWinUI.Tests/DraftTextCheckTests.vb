@@ -525,4 +525,18 @@ Public Class DraftTextCheckTests
         End Using
     End Sub
 
+    ''' <summary>찾아 바꾸기's 모두 바꾸기 with 띄어쓰기 무시: the word is found and replaced however it is spaced in the text.</summary>
+    <Fact>
+    Public Sub ReplaceAllIgnoringSpacingFindsTheWordSpacedOtherwise()
+        Using draft As New LEHwpEdit, tool As New frmFindReplaceTool(frmFindReplaceTool.FindType.FindReplaceTool, draft)
+            draft.UtilHwp.InsertText("제3조(관리) 시장은 도시 공원을 관리하고, 도시공원은 조례로 정한다.")
+            tool.Show()
+            ReviewPanelTests.Find(Of DevExpress.XtraEditors.ComboBoxEdit)(tool, "cbt_findText").Text = "도시공원"
+            ReviewPanelTests.Find(Of DevExpress.XtraEditors.ComboBoxEdit)(tool, "cbt_replaceText").Text = "근린공원"
+            ReviewPanelTests.Find(Of CheckBox)(tool, "chk_allWordForms").Checked = True
+            ReviewPanelTests.Find(Of Button)(tool, "btn_replaceAll").PerformClick()
+            Assert.Equal("제3조(관리) 시장은 근린공원을 관리하고, 근린공원은 조례로 정한다.", draft.UtilHwp.GetText(False).Trim())
+        End Using
+    End Sub
+
 End Class
