@@ -33,7 +33,7 @@ Public Class AttachedTableUserIntent
                     If adtl.IdxFullCont.Contains("<종전의") Then
                         lawrevChk = LawRevPartType.별표을변경
                     Else
-                        lawrevChk = LawRevPartType.NEW_REVT
+                        lawrevChk = LawRevPartType.별표을추가
                     End If
 
                     Dim pos As HwpCtrlPos = adtl.IdxPosition

@@ -2768,8 +2768,11 @@ Public Enum LawRevPartType
     ' A 별표/서식 of the law as the server gives it (022 uKlawSearchEdit.AtAndFmAdd, the rows the 별표 tab fetches), not yet
     ' revised, as the link-opened draft's rows (LawUtilNewCreate): 015 ATDiffProcess gives it no revision of the whole 별표.
     [별표서식] = NON_REVT
-    [별표을변경] = 별표除외 + 2
-    [부칙]
+    ' 016 AttachedTableUserIntent.InsertDescrition's answer when 전문개정 is taken back (022 LawUtilAsterLisk.AsterriskList_AllModify):
+    ' a moved 별표/서식 ("<종전의") goes back to 이동, another to its 현행 (CurrnetModify).
+    [별표을변경] = MOVE_REVT
+    [별표을추가] = CurrnetModify
+    [부칙] = 별표除외 + 3
     [카텍고리없음]
     [타법개정]
     [합쳐짐] = 타법개정 + 2

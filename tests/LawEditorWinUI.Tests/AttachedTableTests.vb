@@ -199,6 +199,21 @@ Public Class AttachedTableTests
         Assert.Equal({"별표 1", "<전문개정>수수료(제4조 관련)", "전문개정", "[별표 1] <전문개정>"}, TickedTableAfter(LawMenuEventType.ATFMTotalRevision))
     End Sub
 
+    ''' <summary>
+    ''' 전문개정 again on the ticked 별표 asks whether to take it back (전문개정 작업을 취소하시겠습니까?); Yes takes it back: its heading in 개정 loses
+    ''' "&lt;전문개정&gt;", and so do its title and kind in the list.
+    ''' </summary>
+    <Fact>
+    Public Sub AWholeRevisionGivenAgainIsTakenBack()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Tick(main)
+            main.MenuProcess(LawMenuEventType.ATFMTotalRevision)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMTotalRevision), Function(form) Press(form, "Yes"))
+            Assert.Equal({"수수료(제4조 관련)", "[별표 1]"}, {FirstRow(main)("Val2"), LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Trim().Split(vbCr)(0).Trim()})
+        End Using
+    End Sub
+
     ''' <summary>별표 이동 of the ticked 별표 1 to 3: its heading in 개정 and its row in the list take the new number.</summary>
     <Fact>
     Public Sub AMovedTableTakesItsNewNumberInTheList()
