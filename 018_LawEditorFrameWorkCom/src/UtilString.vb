@@ -149,12 +149,13 @@ Public Class UtilString
     End Function
 
     ''' <summary>
-    ''' A sort key for an item name: every number is padded to five digits, so "별표 2" sorts
-    ''' before "별표 10" and "별표 1의2" after "별표 1".
+    ''' A sort key for an item name: the words before its number are left out (a list holds a loaded law's "서식 1호" beside
+    ''' an added "별지 제2호서식") and every number is padded to five digits, so "별표 2" sorts before "별표 10" and "별표 1의2"
+    ''' after "별표 1".
     ''' </summary>
     Public Shared Function getIndexColumnSortValue(ByVal str As String) As String
         If str Is Nothing Then Return ""
-        Return Regex.Replace(str, "\d+", Function(m) m.Value.PadLeft(5, "0"c))
+        Return Regex.Replace(Regex.Replace(str, "^\D+(?=\d)", ""), "\d+", Function(m) m.Value.PadLeft(5, "0"c))
     End Function
 
     ''' <summary>

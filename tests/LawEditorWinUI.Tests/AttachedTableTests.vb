@@ -410,6 +410,19 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>서식 추가 of 2 beside 서식 1호 (a PC-loaded law's name for 별지 제1호서식) lists the new 서식 after it.</summary>
+    <Fact>
+    Public Sub ANewFormIsListedAfterTheFormBeforeIt()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            AddDocument(law, LawViewType.FM, "서식 1호", "[별지 제1호서식]" & vbCrLf & "등록 신청서")
+            main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+            Answering(Sub() main.MenuProcess(LawMenuEventType.ATFMNew), AddTable("2", "변경 신청서"))
+
+            Assert.Equal({"서식 1호", "별지 제2호서식"}, FirstRow(main).Table.Rows.Cast(Of DataRow).Select(Function(r) r("Val1")))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A 서식 numbered 1의2, by 서식 추가 or by 서식 이동 of 별지 제2호서식, is "별지 제1호의2서식" in its row of the list and in its
     ''' heading in 개정, as its sentence names it (issue 146, item 4).
