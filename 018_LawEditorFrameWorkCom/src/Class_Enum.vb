@@ -1129,14 +1129,11 @@ Public Enum LawAnalyzerType
     ' Names the other parts use, after the first members so that their values stay (new names first, then the ones that stand for a member above).
     [All] = FileNew    ' readPlanText's run on the 공포문 it has divided, as 분석's PgFile
     [AllChck] = COMP_DOC2 + 2
-    [EasyLaw]
-    [LAWDATA]
-    [LAW_ARTICLE_GISUL_REV]
-    [LawFile]
+    [LAWDATA] = COMP_DOC2 + 4
+    [LawFile] = COMP_DOC2 + 6
     [NOMALMAL]
     [RevDiffCopy]
-    [RevUtil]
-    [SakuseiHantei]
+    [SakuseiHantei] = COMP_DOC2 + 10
     [SakuseiIdouHantei]
     [Sinsuldae]
     [TOBE]
@@ -1162,6 +1159,9 @@ Public Enum LawAnalyzerType
     [FILE_NEW] = FileNew
     [MainList] = FileNew
     [FORWARD_REVI] = Revision
+    [EasyLaw] = Revision    ' the 신설·개정 target of 한자찾기, 띄어쓰기 (RevUtil) and 용어검토 (LAW_ARTICLE_GISUL_REV): the articles the draft revises, as autonomy
+    [RevUtil] = Revision
+    [LAW_ARTICLE_GISUL_REV] = Revision
     [ALL_REVI] = RevisionAll
     [하선] = Revision    ' 실행 and 전체실행, the runs whose 개정문 gets the 일괄변경 lines (ForwardManager)
     [새로구문] = RevisionAll

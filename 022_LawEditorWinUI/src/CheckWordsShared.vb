@@ -67,8 +67,17 @@ Friend Module CheckWordsShared
         Return uSubCheckWords.CreateTable(table)
     End Function
 
+    ''' <summary>
+    ''' Marks (column 13) the found words whose part (column 12, before "&amp;") is one of ParentPart,
+    ''' the parts the draft revises, and returns them; the panels' lists have no primary key.
+    ''' </summary>
     Function ChkFoundRow(ByVal table As DataTable, ByVal ParentPart As List(Of String)) As DataTable
-        Return uSubCheckWords.ChkFoundRow(table, ParentPart)
+        Dim found As DataTable = table.Clone
+        For Each row As DataRow In table.Rows
+            If ParentPart.Contains(row(12).ToString.Split("&"c)(0)) Then row(13) = True
+            If row(13) = True Then found.ImportRow(row)
+        Next
+        Return found
     End Function
 
     ''' <summary>

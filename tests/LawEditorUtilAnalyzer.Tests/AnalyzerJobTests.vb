@@ -81,6 +81,17 @@ Public Class AnalyzerJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 용어검토, 띄어쓰기 and 한자찾기 on 신설·개정조문 (022 uSubCheckWordsNew, uSubCheckSpaces, uSubCheckHanja) ask,
+    ''' under their names, for the draft's revision analysis, whose groups name the articles revised.
+    ''' </summary>
+    <Fact>
+    Public Sub TheWordChecksOfTheRevisedArticlesAnalyseTheRevision()
+        Assert.IsType(Of ForwardRevision)(NewProcess(LawAnalyzerType.LAW_ARTICLE_GISUL_REV, LawViewType.RevTopView, LawWorkDetType.Main))
+        Assert.IsType(Of ForwardRevision)(NewProcess(LawAnalyzerType.RevUtil, LawViewType.RevMain, LawWorkDetType.Current))
+        Assert.IsType(Of ForwardRevision)(NewProcess(LawAnalyzerType.EasyLaw, LawViewType.RevMain, LawWorkDetType.Current))
+    End Sub
+
     <Fact>
     Public Sub RevisionColoursTheCurrentAndRevisedText()
         Dim process As ProcessBase = NewProcess(LawAnalyzerType.FORWARD_REVI, LawViewType.BODY)
