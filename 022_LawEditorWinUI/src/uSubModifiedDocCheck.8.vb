@@ -179,14 +179,18 @@ Partial Public Class uSubModifiedDocCheck
         ' a 항 on a paragraph of its own (②) does not hold there: from that place the search starts the title's length earlier.
         Dim own As LawPart = parts.FirstOrDefault(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para AndAlso p.m_indx_type = LawPartType.HA)
         Dim title As Integer = If(own IsNot Nothing AndAlso own.m_pppp_lawi IsNot Nothing AndAlso Not (own.m_pppp_lawi.m_pos_list = reference.list AndAlso own.m_pppp_lawi.m_pos_para = reference.para), (own.m_pppp_lawi.m_ctxt_cont & "").Length, 0)
-        Dim start As Integer = Math.Max(0, reference.pos - title)
+        ' The number of the article that leads the paragraph ("제9조" of "제9조(「X법」 제9조…)") is no citation: no search takes it.
+        Dim article As LawPart = parts.FirstOrDefault(Function(p) p.m_pos_list = reference.list AndAlso p.m_pos_para = reference.para AndAlso p.m_indx_type = LawPartType.JO)
+        Dim number As String = If(article Is Nothing, "", IndexParser.getLawIndexDesc(article))
+        Dim skip As Integer = If(paragraph.StartsWith(number, StringComparison.Ordinal), number.Length, 0)
+        Dim start As Integer = Math.Max(skip, reference.pos - title)
         If start > paragraph.Length Then Return reference.pos
         ' Like citations of the paragraph (an article's title and its text citing the same article, or naming a law alone) take
         ' their places in turn: the nth of them the nth place from the first one's.
         Dim written As List(Of String) = onParagraph.Select(Function(r) r.contents).ToList()
         Dim likes As List(Of IndexReferData) = onParagraph.Where(Function(r) r.contents = reference.contents).ToList()
         If likes.Count > 1 Then
-            Dim found As Integer = Math.Max(0, likes.Min(Function(l) l.pos) - title) - 1
+            Dim found As Integer = Math.Max(skip, likes.Min(Function(l) l.pos) - title) - 1
             For k As Integer = 0 To likes.IndexOf(reference)
                 found = formPlace(reference.contents, paragraph, found + 1, written)
                 If found < 0 Then Exit For

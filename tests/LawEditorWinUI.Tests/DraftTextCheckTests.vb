@@ -410,6 +410,23 @@ Public Class DraftTextCheckTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 인용조문 places each citation of another law's article of the article's own number, in its title and its text
+    ''' (or its ①) with another citation between, on its own, never on the article's number.
+    ''' </summary>
+    <Fact>
+    Public Sub ArticleCheckPlacesACitationOfTheArticlesOwnNumberInItsTitleAndTextEachOnItsOwn()
+        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
+            Dim text As String = "제9조(「어촌체험마을법」 제9조와의 관계) 「어촌체험마을법」 제3조에 따른 지원은 「어촌체험마을법」 제9조에 따른다." & vbCrLf &
+                "제11조(「골목책방지원법」 제11조와의 관계) ① 「골목책방지원법」 제11조에 따른다."
+            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
+            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
+
+            Assert.Equal({"제9조 4 13", "제9조 24 13", "제9조 46 13", "제11조 5 14", "제11조제1항 28 14"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 조문 검사's 인용조문 on a draft of 도서관이용자보호법 checks "같은 법 시행령 제6조" after its own name against the 시행령 (which
     ''' has no 제6조), not against the draft (which has one), and places the row on the citation.
     ''' </summary>
