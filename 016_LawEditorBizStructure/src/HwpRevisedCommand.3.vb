@@ -194,8 +194,8 @@ Partial Public Class HwpRevisedCommand
                                 tempWordPart = IndexParser.getFullIndexDesc(termPosiPara, False)
 
                                 ' This is the same rule for the MOK family of areas, using 후단 and
-                                ' 단서 instead.
-                                If tempWordPart2.Equals(tempWordPart & " 후단") Or tempWordPart2.Equals(tempWordPart & " 단서") Or ((tempWordPart2.StartsWith(tempWordPart & " 각 ") Or tempWordPart2.StartsWith(tempWordPart & " 제목 외의 ")) And (tempWordPart2.EndsWith(" 후단") Or tempWordPart2.EndsWith(" 단서"))) Then
+                                ' 단서 instead, and the 본문의 후단 and 단서의 후단 of a part with a 단서.
+                                If tempWordPart2.Equals(tempWordPart & " 후단") Or tempWordPart2.Equals(tempWordPart & " 단서") Or tempWordPart2.Equals(tempWordPart & " 본문의 후단") Or tempWordPart2.Equals(tempWordPart & " 단서의 후단") Or ((tempWordPart2.StartsWith(tempWordPart & " 각 ") Or tempWordPart2.StartsWith(tempWordPart & " 제목 외의 ")) And (tempWordPart2.EndsWith(" 후단") Or tempWordPart2.EndsWith(" 단서"))) Then
                                     revewWordList.RemoveAt(row)
                                     del_yn_2 = True
                                     Exit For

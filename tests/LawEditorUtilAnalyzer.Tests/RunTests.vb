@@ -86,6 +86,17 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ABatchWordChangeInAParagraphsProvisoOrLatterPartBeforeAProvisoStatesItOnce()
+        ' A 항 with a 후단 and a 단서: the term in the 단서 (제1항) and in the 후단 (제2항, its 본문의 후단). The 일괄변경 line of
+        ' each gives way to the 항's own sentence: no second "본문의 후단" sentence.
+        Dim lines As String() = RunAfterABatchWordChange({"공원법", "제5조(사용료) ① 사용료를 내야 한다. 이 경우 현금으로 낸다. 다만, 관리인이 인정하면 면제한다.",
+                               "② 사용료를 돌려준다. 이 경우 관리인은 기록한다. 다만, 시장이 정하면 그러하지 아니하다."}, "관리인", "운영자").Replace(vbCrLf, vbLf).Split(ChrW(10))
+        Assert.Single(lines, Function(l) l.StartsWith("제5조제1항 단서 중 "))
+        Assert.Single(lines, Function(l) l.StartsWith("제5조제2항 본문의 후단 중 "))
+        Assert.Equal(2, lines.Count(Function(l) l.StartsWith("제5조")))
+    End Sub
+
+    <Fact>
     Public Sub ABatchWordChangeInTitlesAndInSeveralParagraphsStatesEachChangeOnce()
         ' The term in an article's title (named "제N조 각 조 외의 부분" by the 일괄변경) and in two 항 of an article, one with 호
         ' (one sentence "제5조제1항 및 같은 조 제2항 …"): the 일괄변경 line of each gives way to the article's own sentence.
