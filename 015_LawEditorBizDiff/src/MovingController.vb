@@ -46,13 +46,13 @@ Public Class MovingController
     End Function
 
     ''' <summary>
-    ''' The unpaired part of lawList, of lawPart's context type, whose text is most alike to
-    ''' lawPart's, provided the likeness reaches minRate (0 to 100). Parts marked for deletion by
-    ''' an intent are not taken.
+    ''' The part of lawList, of lawPart's context type, unpaired or paired below 67 (as by index alone, which
+    ''' connectToSimular then releases), whose text is most alike to lawPart's, provided the likeness reaches
+    ''' minRate (0 to 100). Parts marked for deletion by an intent are not taken.
     ''' </summary>
     Public Function findSimularTextOpLaw(ByVal lawPart As LawPart, ByVal lawList As List(Of LawPart), ByVal minRate As Integer) As LawPart
         If lawList Is Nothing OrElse lawPart Is Nothing Then Return Nothing
-        Return mostAlike(lawPart, lawList.Where(Function(cand) cand.m_conn_lawi Is Nothing AndAlso cand.m_ctxt_type = lawPart.m_ctxt_type _
+        Return mostAlike(lawPart, lawList.Where(Function(cand) (cand.m_conn_lawi Is Nothing OrElse cand.m_accur_rate < 67) AndAlso cand.m_ctxt_type = lawPart.m_ctxt_type _
                                                     AndAlso Not IntentParser.hasIntent(cand, LawRevPartType.DeleteSentence, LawRevPartArea.NONE)), minRate)
     End Function
 

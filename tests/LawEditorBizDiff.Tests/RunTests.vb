@@ -297,6 +297,16 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ANewParagraphBeforeOneWhoseItemsChangeRenumbersThatParagraphWithItsItems()
+        ' The 항 moved behind the new one keeps its text, not its 호: it is still the current 제2항, not a 신설.
+        Dim core As RevCoreData = Compare(
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호를 점검한다.", "1. 차도", "2. 보도"},
+            {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 구청장은 도로를 보수한다.", "③ 시장은 다음 각 호를 점검한다.", "1. 차도", "2. 교량", "3. 보도"})
+        Assert.Equal({"제1조에 제2항을 다음과 같이 신설한다.", "제1조제2항을 같은 조 제3항(종전의 제2항)으로 한다.",
+                      "제1조제3항(종전의 제2항)에 제2호를 다음과 같이 신설한다.", "제1조제3항(종전의 제2항)제2호를 같은 항 제3호(종전의 제2호)로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
     Public Sub AnArticleOfOneUnnumberedParagraphMadeItsSecondIsNamedByItsTextOutsideTheTitle()
         ' A new ① before an article's one unnumbered paragraph: the paragraph's former index is the 제목 외의 부분.
         Dim core As RevCoreData = Compare(
