@@ -3521,8 +3521,7 @@ Public Enum CommandDocumentType
 	[RevCommand] = MainForm_Rev_Detail + 4
 	[Sihang]
 	[SubsidiaryLaw]
-	[TABLE]
-	[Tabel]
+	[Tabel] = SubsidiaryLaw + 2
 	[LAW_DOC_BODY] = BODY_REV
 	[LAW_DOC_ADDITION] = AD_REV
 	[LAW_DOC_ATTACHMENT] = AT_REV
@@ -3538,6 +3537,8 @@ Public Enum CommandDocumentType
 	[NAS] = FM_REV
 	' The 별표 command's groups (016 RevCommandParser), to whose parts 015 CommandATMapper.setCommandMapKey gives their 별표's key.
 	[DOCUMENT_AT] = AT_REV
+	' The 서식 command's groups, to whose parts 015 CommandFMMapper.setCommandMapKey gives their 서식's key.
+	[TABLE] = FM_REV
 End Enum
 
 ''' <summary>

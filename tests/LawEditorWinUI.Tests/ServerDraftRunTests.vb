@@ -645,6 +645,35 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 법령안분해 of the plan made after 실행 on two words of 별표 1 and three of 별지 제1호서식 of 마을텃밭운영법, a sentence each
+    ''' (issue 172): the 별표's and the 서식's 개정 carry out every one of their sentences.
+    ''' </summary>
+    <Fact>
+    Public Sub SplittingThePlanCarriesOutEachSentenceOnOneTableAndForm()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        Dim words = {({LawViewType.AT, "연 3만원", "연 4만원", "연 2만원", "연 5만원"}), ({LawViewType.FM, "성명:", "성명(법인명):", "주소:", "주소지:", "구획 수:", "구획 수(개):"})}
+        For Each change In words
+            main.workspaceEditorTab.SetSelectedTabPageLeft(change(0))
+            AttachedTableTests.Tick(main)
+            For pair As Integer = 1 To change.Length - 1 Step 2
+                Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(change(pair), change(pair + 1))
+            Next
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Next
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        MakePlan(main)
+
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+
+        For Each change In words
+            Dim changed As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(change(0)).GetLawDataList().Single().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            For pair As Integer = 2 To change.Length - 1 Step 2
+                Assert.Contains(change(pair), changed)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
     ''' 실행 on the 별표 view of the draft opened by its link (마을텃밭운영법) after a new last 호 is added to its 별표 1: that
     ''' 호's 신설 sentence, no error (issue 161, item 3).
     ''' </summary>
