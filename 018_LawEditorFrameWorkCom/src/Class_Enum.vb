@@ -761,11 +761,12 @@ Public Enum LawContentPlanType
 	[MainLaw]
 	[Ministry]
 	[NORMAL]
-	[None]
-	[OrderMinister]
+	[OrderMinister] = NORMAL + 2
 	[PLAN]
 	[PlanOriginal]
 	[GOVERNMENT] = PlanTypeGov
+	' the plan of a law that PC에서 불러오기 (022 uLoadPcEdit) or 신규 (uCreateNewEdit) gives no kind: 법령안 작성 builds it as the 안 (016 HwpRevisedLawPlan l.1238)
+	[None] = PlanTypeGov
 	[GovInit] = PlanTypeGov
 	' the plan kinds 022 frmMain's document list (부처법령안, 정부제출법률안, 의원발의법률안, 국무회의공포안) and its menus PlanConvertTo* convert to, as 018 LawTypeDataUtil names them
 	[ORDINANCEPLAN] = PlanTypeGov

@@ -24,9 +24,12 @@ Public Class PlanSectionTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ThePlansCoverTakenOffAndPutBackTwiceLeavesEveryParagraphOfThePlan()
-        ' The 표지 box of the plan's document list (쪽견출표시) unticked and ticked again, twice.
+    <Theory>
+    <InlineData(LawType.ACT, LawContentPlanType.PlanTypeGov)>
+    <InlineData(LawType.PD, LawContentPlanType.None)>
+    Public Sub ThePlansCoverTakenOffAndPutBackTwiceLeavesEveryParagraphOfThePlan(ByVal kind As LawType, ByVal planType As LawContentPlanType)
+        ' The 표지 box of the plan's document list (쪽견출표시) unticked and ticked again, twice; a 대통령령
+        ' loaded from the PC has the plan kind uLoadPcEdit gives it, and the 안 cover 법령안 작성 made.
         ' The cover comes from the test host's DOC folder, shared by every run on the machine: written only when it differs.
         Dim template As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PlanSectionTests).Assembly.Location), "DOC", "LRP_LIC_TIT_01.hwp")
         Dim target As String = UtilFolder.GetDocFolder() & "\LRP_LIC_TIT_01.hwp"
@@ -36,9 +39,9 @@ Public Class PlanSectionTests
         Dim cover As New List(Of String) From {"도로법 일부개정법률안"}
         cover.AddRange(Enumerable.Repeat("", 39))
         Dim plan As String = HwpData(cover.Concat(body).ToArray())
-        Dim writer As New HwpRevisedLawPlan(LawContentPlanType.PlanTypeGov, Title, LawTopType.Law, LawType.ACT, "", LawRevType.PARTREVISION, "")
+        Dim writer As New HwpRevisedLawPlan(planType, Title, LawTopType.Law, kind, "", LawRevType.PARTREVISION, "")
         For Each withCover As Boolean In {False, True, False, True}
-            writer.setHardPageView(plan, withCover, False, LawContentPlanType.PlanTypeGov)
+            writer.setHardPageView(plan, withCover, False, planType)
             Using editor As New LEHwpEdit
                 editor.UtilHwp.SetData(plan, False)
                 Dim lines As String() = editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)

@@ -273,10 +273,10 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' The plan of a 부령 loaded from the PC (시행, 부령: no plan kind, so the draft opens with an empty plan and 표지 alone in its
-    ''' document list): 표지 clicked after 실행 lists it again from the empty plan; after 법령안작성 a click on 표지 finds the
-    ''' cover's first line at paragraph 0, where its entry holds an empty one, and lists the plan's parts, each at its heading
-    ''' (issue 152).
+    ''' The plan of a 부령 loaded from the PC (시행, 부령: the plan kind None, the 안's, so the draft opens with the 안's plan), emptied
+    ''' by hand: 표지 clicked after 실행 lists it again from the empty plan; after 법령안작성 (which builds an emptied plan again as
+    ''' the 안) a click on 표지 finds the cover's first line at paragraph 0, where its entry holds an empty one, and lists the
+    ''' plan's parts, each at its heading (issue 152).
     ''' </summary>
     <Fact>
     Public Sub TheCoverOfAPcLoadedOrdinancesPlanListsItsParts()
@@ -285,11 +285,12 @@ Public Class LawDraftTests
             Dim click = Sub(target As Control) GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
             Dim entries = Function() main.workspaceEditorTab.LawEditorDocList.FlPanel.Controls.Cast(Of Control).Select(Function(entry) CType(entry.Controls(0), DevExpress.XtraEditors.SimpleButton)).ToList()
             Assert.Equal(LawType.OM, main.workspaceDataList.LawViewMainLawDataList.LawType)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.LawContentPlan).LeHwpEdit.UtilHwp.Clear()
             main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
             ' 표지 clicked in the 법령안 pane (entered, as the click's caret enters it): the entry is listed again from the plan, still empty.
             main.workspaceEditorTab.SelectlawWorkDetType = LawWorkDetType.LawContentPlan
-            click(entries().Single())
+            click(entries().First())
             ServerDraftRunTests.MakePlan(main)
 
             click(entries().First())
