@@ -394,35 +394,24 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 조문 검사's 인용조문 places each of two laws cited with the same article number in one paragraph on its own citation, not
-    ''' the second on the number inside the first; so in a title citing them in one order and a text in the other.
+    ''' the second on the number inside the first; so in a title citing them in one order and a text in the other; and each
+    ''' citation of another law's article of the article's own number, in its title and its text (or its ①), never on the
+    ''' article's number.
     ''' </summary>
     <Fact>
-    Public Sub ArticleCheckPlacesTwoLawsCitedWithTheSameArticleEachOnItsOwn()
+    Public Sub ArticleCheckPlacesEachLikeCitationOfAParagraphOnItsOwnNeverOnTheArticlesNumber()
         Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim text As String = "제7조(관계) 「마을텃밭운영법」 제4조 및 「마을축제지원법」 제4조에 따라 정한다." & vbCrLf &
-                "제9조(「마을텃밭운영법」 제3조 및 「마을축제지원법」 제3조의 준용) 「마을축제지원법」 제3조 및 「마을텃밭운영법」 제3조를 준용한다."
-            Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
-            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
-            ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
-
-            Assert.Equal({"제7조 8 13", "제7조 24 13", "제9조 4 13", "제9조 20 13", "제9조 39 13", "제9조 55 13"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' 조문 검사's 인용조문 places each citation of another law's article of the article's own number, in its title and its text
-    ''' (or its ①) with another citation between, on its own, never on the article's number.
-    ''' </summary>
-    <Fact>
-    Public Sub ArticleCheckPlacesACitationOfTheArticlesOwnNumberInItsTitleAndTextEachOnItsOwn()
-        Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
-            Dim text As String = "제9조(「어촌체험마을법」 제9조와의 관계) 「어촌체험마을법」 제3조에 따른 지원은 「어촌체험마을법」 제9조에 따른다." & vbCrLf &
+                "제8조(「마을텃밭운영법」 제3조 및 「마을축제지원법」 제3조의 준용) 「마을축제지원법」 제3조 및 「마을텃밭운영법」 제3조를 준용한다." & vbCrLf &
+                "제9조(「어촌체험마을법」 제9조와의 관계) 「어촌체험마을법」 제3조에 따른 지원은 「어촌체험마을법」 제9조에 따른다." & vbCrLf &
                 "제11조(「골목책방지원법」 제11조와의 관계) ① 「골목책방지원법」 제11조에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, text, text)
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_checkBlank").Checked = False
             ReviewPanelTests.Find(Of CheckBox)(panel, "cb_IncNormalOtherLawRef").Checked = True
 
-            Assert.Equal({"제9조 4 13", "제9조 24 13", "제9조 46 13", "제11조 5 14", "제11조제1항 28 14"}, Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
+            Assert.Equal({"제7조 8 13", "제7조 24 13", "제8조 4 13", "제8조 20 13", "제8조 39 13", "제8조 55 13",
+                          "제9조 4 13", "제9조 24 13", "제9조 46 13", "제11조 5 14", "제11조제1항 28 14"},
+                         Check(workspace, panel, "errorList_reference").Select(Function(r) r.errorIndexDesc & " " & r.stPos & " " & r.length))
         End Using
     End Sub
 
