@@ -1598,7 +1598,6 @@ Public Enum LawRevType
     [Resolution]
     [RevTabeob]
     [SHINKYUU_TAISHOU_HYOU]
-    [ScattCode]
     [TAISYOHOU]
     [TILT]
     [UnknownCode]
@@ -1646,6 +1645,7 @@ Public Enum LawRevType
     [폐지] = REPEALED
     [Del] = REPEALED
     [AllAdd] = REPEALED
+    [ScattCode] = REPEALED    ' 폐지 (HwpRevisedCommand getNewRevContDtl): "…을 폐지한다."
     [일괄처리] = BATCHREVISION
     [ENFD] = BATCHREVISION
     [MINMOV] = BATCHREPEALED

@@ -431,10 +431,26 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the 법령종류 at kind (the second,
-    ''' unless given) under the 법령구분 at topIndex (법령: 법률, 시행: 부령), 일부개정; 법령안 작성 opens the draft in the main window.
+    ''' 폐지 of a 법률 loaded from the PC, 실행 and 법령안작성: the plan's 개정문 repeals the law ("… 폐지법률안", then
+    ''' "…을 폐지한다.", HwpRevisedCommand.getNewRevContDtl's sentence) before the plan's 부칙.
     ''' </summary>
-    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, Optional ByVal kind As Integer = 1, Optional ByVal table As String = Nothing)
+    <Fact>
+    Public Sub ThePlanOfAPcLoadedLawsRepealRepealsTheLaw()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0, revType:=LawRevType.REPEALED)
+            ServerDraftRunTests.MakePlan(main)
+
+            Dim plan As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+            Assert.Matches("산림쉼터관리법 폐지법률안\s+산림쉼터관리법을 폐지한다\.\s+부\s*칙\s", plan)
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' PC에서 불러오기 of a law of two articles (its text says "이 " & itself), its 부칙 split off, as the 법령종류 at kind (the second,
+    ''' unless given) under the 법령구분 at topIndex (법령: 법률, 시행: 부령), as revType (일부개정 unless given); 법령안 작성 opens the draft in the main window.
+    ''' </summary>
+    Private Shared Sub OpenFromThePc(ByVal main As ReviewPanelTests.HostMain, ByVal dialog As frmMakingTypeSelect, ByVal lawName As String, ByVal itself As String, ByVal topIndex As Integer, Optional ByVal kind As Integer = 1, Optional ByVal table As String = Nothing, Optional ByVal revType As LawRevType = LawRevType.PARTREVISION)
         ServerDraftRunTests.PutTemplatesInPlace()
         Dim file As String = Path.Combine(Path.GetTempPath(), lawName & ".hwp")
         Dim lines As New List(Of String) From {lawName, "제1조(목적) 이 " & itself & "은 산림쉼터의 관리에 필요한 사항을 정함을 목적으로 한다.",
@@ -449,7 +465,7 @@ Public Class LawDraftTests
         AttachedTableTests.Answering(Sub() click("btn_findLawFile"), AttachedTableTests.OpenFile(file), Function(form) AttachedTableTests.Press(form, "Yes"))
         group("RadioGroup1").SelectedIndex = topIndex
         group("RadioGroup2").SelectedIndex = kind
-        group("RadioGroup3").EditValue = LawRevType.PARTREVISION
+        group("RadioGroup3").EditValue = revType
         click("BtnLwWrite")
         Dim draft As LawViewMainList = dialog.workspaceDataList
         GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
