@@ -1598,7 +1598,7 @@ Public Enum LawRevType
     [Resolution]
     [RevTabeob]
     [SHINKYUU_TAISHOU_HYOU]
-    [TAISYOHOU]
+    [TAISYOHOU] = SHINKYUU_TAISHOU_HYOU + 2
     [TILT]
     [UnknownCode]
     [conf]
