@@ -1133,6 +1133,11 @@ Public Class CommandAnalyzerAT
                         lawPartData = DiffUtils.getLawPart(currentLawList, offArticalIndexList, False, False, False)
                     End If
                 End If
+                ' A part outside a 별표 is not the one named: over the body's lists getLawPart drops the "별표 N" label and
+                ' finds the body's 호 ("별표 1 제2호" as 제2조제2호). The part is left to CommandATMapper, which seeks it in the 별표.
+                If lawPartData IsNot Nothing AndAlso lawPartData.getRootLaw.m_indx_type <> LawPartType.NAME_AT Then
+                    lawPartData = Nothing
+                End If
 
                 If indx_desc.Equals(DOC_COMMAND_PRESERVED_TEXT.Title) Then
                     '제목의 경우 항의 앞에있는 제목임.

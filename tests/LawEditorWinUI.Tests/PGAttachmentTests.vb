@@ -199,6 +199,21 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 업데이트 of "별표 1 제2호 중 …" on 마을축제지원법, whose 제2조 has a 제2호 too (issue 175): the 별표's 호 is changed, not
+    ''' 제2조제2호, and no error row is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdatingChangesTheTablesItemOfALawWhoseArticleHasItems()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            Dim table As LawViewMainLawDataSub = AnalyseFetchAndRun(main, LawMenuEventType.RevisionProProcess, law:="마을축제지원법",
+                                                                    change:="별표 1 제2호 중 ""30만원""을 ""40만원""으로 한다.")
+
+            Assert.Contains("2. 다시 여는 축제: 축제마다 40만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+            Assert.Empty(main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList(LawViewDataListType.LawAnalyzeError).Rows)
+        End Using
+    End Sub
+
     ''' <summary>업데이트 of "별표 1에 제3호를 다음과 같이 신설한다." puts the new 호 after the 별표's 제2호.</summary>
     <Fact>
     Public Sub UpdatingAddsANewItemAfterTheTablesLastItem()
