@@ -395,7 +395,8 @@ LOOP_PARA:
                 ' Revision data that has no visible text is not inserted, nor where the 개정문 holds a 부칙 already (a split plan's):
                 ' under REVISIONDATA (= AD) it is the 부칙 view's 개정문, which the plan takes only then (016 HwpRevisedLawPlan l.1192).
                 Dim tableData As String = sCmdATFMTableData, annexData As String = ""
-                If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 AndAlso Not HwpEdit.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(line) UtilString.removeBlank(line) = "부칙") Then
+                Dim holdsAddendum As Boolean = HwpEdit.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(line) UtilString.removeBlank(line) = "부칙")
+                If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 AndAlso Not holdsAddendum Then
                     ' That 부칙 ends the law's amendments: the 별표/서식 views' sentences (the table data) take its place and it theirs,
                     ' before their 별지 (from the first [별표]/[별지] heading on, which GetCmdATFMData splits off).
                     If UtilHwpCtrl.getHwpText(tableData).Trim.Length > 0 Then
@@ -408,6 +409,23 @@ LOOP_PARA:
                     HwpEdit.UtilHwp.InsertData(revHwpData)
                     HwpEdit.UtilHwp.MoveToEnd()
                     HwpEdit.UtilHwp.DeleteCrLf(1, True)
+                ElseIf holdsAddendum AndAlso UtilHwpCtrl.getHwpText(tableData).Trim.Length > 0 Then
+                    ' A split plan's 개정문 holds its own 별표/서식 sentences before that 부칙: those of a kind (별표, 별지) that the views'
+                    ' sentences hold (a view's 실행 gives all of its kind), each with the lines under it, give way to these; their 별지 go last.
+                    Using atfm As New LEHwpEdit
+                        atfm.UtilHwp.SetData(sCmdATFMTableData, False)
+                        GetCmdATFMData(atfm, tableData, annexData)
+                    End Using
+                    Dim kinds = UtilHwpCtrl.getHwpText(tableData).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(line) Left(line.Trim, 2)).ToList()
+                    Dim para As Integer = 0, kind As String = ""
+                    Do Until para > HwpEdit.UtilHwp.getLastPara() OrElse UtilString.removeBlank(HwpEdit.UtilHwp.GetParaText(0, para)) = "부칙"
+                        Dim text As String = HwpEdit.UtilHwp.GetParaText(0, para).Trim
+                        If cmdParser.getCommandType(text, Nothing) = RevCommandDescType.COMMAND Then kind = Left(text, 2)
+                        If (kind = "별표" OrElse kind = "별지") AndAlso kinds.Contains(kind) AndAlso HwpEdit.UtilHwp.SelectBlock(para, 0, para + 1, 0) Then HwpEdit.UtilHwp.Delete() Else para += 1
+                    Loop
+                    HwpEdit.UtilHwp.SetPos(0, para, 0)
+                    HwpEdit.UtilHwp.InsertData(tableData)
+                    tableData = ""
                 End If
 
                 '//////2018.04.12 table파일 합치기

@@ -567,20 +567,7 @@ Public Class ServerDraftRunTests
     ''' </summary>
     <Fact>
     Public Sub SplittingAPastedPlanChangesTheTableItNames()
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
-        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
-        Using page As New LEHwpEdit
-            page.UtilHwp.SetData(plan.HwpData, False)
-            Assert.True(page.UtilHwp.findText("법률 제"))
-            Dim first As Integer = page.UtilHwp.GetPara()
-            Assert.True(page.UtilHwp.findText("이 법은 공포한 날부터 시행한다."))
-            page.UtilHwp.SelectBlock(first, 0, page.UtilHwp.GetPara(), page.UtilHwp.GetParaText(-1).Length)
-            page.UtilHwp.InsertText(String.Join(vbCrLf, "법률 제      호", "마을텃밭운영법 일부개정법률안", "마을텃밭운영법 일부를 다음과 같이 개정한다.",
-                                                "제3조제2항을 삭제한다.", "별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.", "부    칙", "이 법은 공포한 날부터 시행한다."))
-            plan.HwpData = page.UtilHwp.GetData(False)
-        End Using
-
-        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
+        SplitAPastedPlan("제3조제2항을 삭제한다.", "별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.")
 
         Dim table As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AT).GetLawDataList().Single()
         Assert.Contains("1. 한 구획을 분양받은 경우: 연 3만원", UtilHwpCtrl.getHwpText(table.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
@@ -590,6 +577,44 @@ Public Class ServerDraftRunTests
         Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
         Assert.Contains("제4조 중 ", made)
         Assert.Single(Regex.Matches(made, "별표 1 제1호 중 \W연 3만원\W을"))
+    End Sub
+
+    ''' <summary>
+    ''' After 법령안분해 of a plan of the user's own with a 별표 and a 서식 sentence, 실행 on the 서식 view and 법령안작성 give each
+    ''' sentence once, before the plan's one 부칙; a further word changed in the 서식 gives its sentences, old and new, once each
+    ''' there, the 별표's as it was (issue 176).
+    ''' </summary>
+    <Fact>
+    Public Sub TheFormsRunAfterSplittingAPastedPlanGivesEachSentenceOnceBeforeTheAddendum()
+        SplitAPastedPlan("제3조제2항을 삭제한다.", "별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.", "별지 제1호서식 중 ""주소:""를 ""주소지:""로 한다.")
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.FM)
+        AttachedTableTests.Tick(main)
+        For Each further As Boolean In {False, True}
+            If further Then Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("성명:", "성명(법인명):")
+            MakePlan(main)
+            Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+            Assert.Matches("제3조제2항을 삭제한다\.\s+별표 1 제1호 중 \W연 3만원\W을 \W연 4만원\W으로 한다\.\s+" & If(further, "별지 제1호서식 중 \W성명:\W을 \W성명\(법인명\):\W으로 한다\.\s+", "") &
+                           "별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\s+부\s*칙\s+이 법은 공포한 날부터 시행한다\.\s+신ㆍ구조문대비표", made)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Opens 마을텃밭운영법 by its link, pastes a plan of the user's own with the sentences given in place of the 개정문 of the
+    ''' 법령안 tab, and splits it (법령안분해).
+    ''' </summary>
+    Private Sub SplitAPastedPlan(ByVal ParamArray sentences As String())
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        Dim plan As LawViewHwpData = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan)
+        Using page As New LEHwpEdit
+            page.UtilHwp.SetData(plan.HwpData, False)
+            Assert.True(page.UtilHwp.findText("법률 제"))
+            Dim first As Integer = page.UtilHwp.GetPara()
+            Assert.True(page.UtilHwp.findText("이 법은 공포한 날부터 시행한다."))
+            page.UtilHwp.SelectBlock(first, 0, page.UtilHwp.GetPara(), page.UtilHwp.GetParaText(-1).Length)
+            page.UtilHwp.InsertText(String.Join(vbCrLf, {"법률 제      호", "마을텃밭운영법 일부개정법률안", "마을텃밭운영법 일부를 다음과 같이 개정한다."}.Concat(sentences).Concat({"부    칙", "이 법은 공포한 날부터 시행한다."})))
+            plan.HwpData = page.UtilHwp.GetData(False)
+        End Using
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer), Function(form) AttachedTableTests.Press(form, "OK"))
     End Sub
 
     ''' <summary>
