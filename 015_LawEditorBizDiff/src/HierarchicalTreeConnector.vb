@@ -1336,8 +1336,9 @@ Public Class HierarchicalTreeConnector
                                         ' when its m_item_sno is 0, the type is below article
                                         ' level, and either this part has a next sibling or
                                         ' its number comes first. For example, an original
-                                        ' numbered 3 linked to revised 5 adds the partner.
-                                        If lawPart.m_conn_lawi.m_item_sno = 0 AndAlso lawPart.m_indx_type > LawPartType.TYPE_IMG_SYOU AndAlso (lawPart.m_next_lawi IsNot Nothing OrElse (lawPart.m_item_mno < lawPart.m_conn_lawi.m_item_mno Or lawPart.m_item_mno = lawPart.m_conn_lawi.m_item_mno And lawPart.m_item_sno < lawPart.m_conn_lawi.m_item_sno)) Then
+                                        ' numbered 3 linked to revised 5 adds the partner, once: the flat top list and the
+                                        ' walk into each article's children both reach a 항.
+                                        If Not revCoreData.m_body_ctxt_data.OmitModifiedLaw.Contains(lawPart.m_conn_lawi) AndAlso lawPart.m_conn_lawi.m_item_sno = 0 AndAlso lawPart.m_indx_type > LawPartType.TYPE_IMG_SYOU AndAlso (lawPart.m_next_lawi IsNot Nothing OrElse (lawPart.m_item_mno < lawPart.m_conn_lawi.m_item_mno Or lawPart.m_item_mno = lawPart.m_conn_lawi.m_item_mno And lawPart.m_item_sno < lawPart.m_conn_lawi.m_item_sno)) Then
                                             revCoreData.m_body_ctxt_data.OmitModifiedLaw.Add(lawPart.m_conn_lawi)
                                         End If
                                     ElseIf Not (lawPart.m_indx_type = LawPartType.TYPE_STR_JOU AndAlso Not lawPart.m_pppp_lawi Is Nothing AndAlso

@@ -145,6 +145,14 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub RunMarksTheNumberOfAParagraphMovedDownAsDeletedOnce()
+        ' 조문이동 of 제2조제3항 to 제4항, as the 개정 pane holds it.
+        Dim law As String() = {"하천법", "제1조(목적) 이 법은 하천에 관하여 규정한다.", "제2조(관리) ① 시장은 하천을 관리한다.", "② 시장은 하천을 점검한다.", "③ 점검 결과는 공개한다.", "제3조(비용) 비용은 시가 부담한다."}
+        Dim paras = AmendedPaneAfterRun(law, {law(0), law(1), law(2), law(3), "④ 점검 결과는 공개한다. <종전의 제3항에서 이동>", law(5)})
+        Assert.Equal({law(3), "③ 삭제", "④ 점검 결과는 공개한다. <종전의 제3항에서 이동>", law(5)}, paras.Skip(3).Select(Function(p) p.Text.Trim()).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ASecondRunAfterADeletionAndAMoveStatesTheSameSentenceWithNoDeletionAtTheMovedArticlesNumber()
         ' 삭제 of 제2조 and 조문이동 of 제3조 to 제6조, as the 개정 pane holds them.
         Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(비용) 비용은 국가가 부담한다.", "제3조(보고) 시장은 장관에게 보고한다.", "제4조(점검) 시장은 도로를 점검한다."}
