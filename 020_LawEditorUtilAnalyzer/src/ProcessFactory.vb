@@ -539,7 +539,7 @@ Public MustInherit Class ProcessFactory
                         createdProcess = New LawEditor.Util.Analyzer.ForwardRevision(analyzerInfo)
                 End Select
             Case LawEditor.FrameWork.Com.LawAnalyzerType.ALL_REVI
-                createdProcess = New LawEditor.Util.Analyzer.ForwardRevision(analyzerInfo)
+                createdProcess = New LawEditor.Util.Analyzer.AllRevision(analyzerInfo)
             Case LawEditor.FrameWork.Com.LawAnalyzerType.BATCH_REVI
                 createdProcess = New LawEditor.Util.Analyzer.BatchRevision(analyzerInfo)
             Case LawEditor.FrameWork.Com.LawAnalyzerType.DOCU_COMP

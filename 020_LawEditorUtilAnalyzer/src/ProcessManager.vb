@@ -32,6 +32,33 @@ Public Class ForwardRevision
         DataEtc()
     End Sub
 End Class
+''' <summary>
+''' 전체실행: 실행 of each part of the draft that has one (본문, 부칙, 별표, 서식, in that order), each through its view's own
+''' revision with that view's data and the law's one structure, as 실행 on each view in turn.
+''' </summary>
+Public Class AllRevision
+    Implements ProcessBase
+    Public Property AzData As AnalyzerData Implements ProcessBase.AzData
+    Public Property AzWSDL As LawViewMainList Implements ProcessBase.AzWSDL
+    Public Property AzLVML As LawViewMainLawData Implements ProcessBase.AzLVML
+
+    Sub New(ByVal AzData As AnalyzerData)
+        Me.AzData = AzData
+        Me.AzWSDL = AzData.workspaceDataList
+        Me.AzLVML = AzData.ViewMainLawData
+    End Sub
+
+    Public Sub AnalyzerExec() Implements ProcessBase.AnalyzerExec
+        For Each view As LawViewType In {LawViewType.BODY, LawViewType.AD, LawViewType.AT, LawViewType.FM}
+            If AzLVML.LawViewLawSubUtil(view, Nothing).GetLawDataList().Count = 0 Then Continue For
+            Dim AzWorkProc As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.FORWARD_REVI, AzWSDL, AzLVML, view, AzData.m_subw_type)
+            AzData.revCoreData.m_view_type = view
+            AzWorkProc.AzData.revCoreData = AzData.revCoreData
+            AzWorkProc.AnalyzerExec()
+        Next
+        AzData.revCoreData.m_view_type = AzData.viewType
+    End Sub
+End Class
 Public Class OtherLawRevision
     Inherits ProcessManager
     Private LawTabeobLSID As String

@@ -150,6 +150,32 @@ Public Class ServerDraftRunTests
         Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
     End Sub
 
+    ''' <summary>
+    ''' A word changed in the body and in a 별표, then 전체실행 on the 본문 view runs every part: the body's 개정문 has its sentence, the
+    ''' 별표's 개정문 its own, and 법령안작성 gives each once, before the 부칙.
+    ''' </summary>
+    <Fact>
+    Public Sub RunAllOnTheBodyViewRunsTheTablesToo()
+        Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원")
+            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
+        End Using
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        AttachedTableTests.Tick(main)
+        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        main.MenuProcess(LawMenuEventType.RevisionProProcessAll)
+        Dim table As String = "별표 1 제1호 중 " & ChrW(&H201C) & "1천원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2천원" & ChrW(&H201D) & "으로 한다."
+        Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
+        Assert.Contains(table, UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpDataRevisionCommand.HwpData))
+        MakePlan(main)
+        Dim plan As String = UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Single(Regex.Matches(plan, Regex.Escape(Sentence)))
+        Assert.Single(Regex.Matches(plan, Regex.Escape(table)))
+        Assert.Matches(Regex.Escape(Sentence) & "\s+" & Regex.Escape(table) & "\s+부\s*칙", plan)
+    End Sub
+
     ''' <summary>실행 keeps the draft in the user folder, which a start after a crash offers to recover.</summary>
     <Fact>
     Public Sub RunKeepsTheDraftForTheRecovery()
