@@ -34,7 +34,8 @@ Public Class ForwardRevision
 End Class
 ''' <summary>
 ''' 전체실행: 실행 of each part of the draft that has one (본문, 부칙, 별표, 서식, in that order), each through its view's own
-''' revision with that view's data and the law's one structure, as 실행 on each view in turn.
+''' revision with that view's data and the law's one structure, as 실행 on each view in turn. A law of the 타법개정 tab has no
+''' 부칙 of its own to run: the draft's 부칙 revises it (부칙에반영).
 ''' </summary>
 Public Class AllRevision
     Implements ProcessBase
@@ -50,7 +51,7 @@ Public Class AllRevision
 
     Public Sub AnalyzerExec() Implements ProcessBase.AnalyzerExec
         For Each view As LawViewType In {LawViewType.BODY, LawViewType.AD, LawViewType.AT, LawViewType.FM}
-            If AzLVML.LawViewLawSubUtil(view, Nothing).GetLawDataList().Count = 0 Then Continue For
+            If AzLVML.LawViewLawSubUtil(view, Nothing).GetLawDataList().Count = 0 OrElse (view = LawViewType.AD AndAlso AzLVML.isTabeob) Then Continue For
             Dim AzWorkProc As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.FORWARD_REVI, AzWSDL, AzLVML, view, AzData.m_subw_type)
             AzData.revCoreData.m_view_type = view
             AzWorkProc.AzData.revCoreData = AzData.revCoreData

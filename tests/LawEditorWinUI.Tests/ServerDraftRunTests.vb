@@ -11,6 +11,7 @@ Public Class ServerDraftRunTests
     Private ReadOnly server As New StandInServer
     Private ReadOnly main As New ReviewPanelTests.HostMain()
     Private Const Sentence As String = "제3조제1항 중 " & ChrW(&H201C) & "3년" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "5년" & ChrW(&H201D) & "으로 한다."
+    Private Const TableSentence As String = "별표 1 제1호 중 " & ChrW(&H201C) & "1천원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2천원" & ChrW(&H201D) & "으로 한다."
 
     Public Sub New()
         ServerDraftTests.PutConfInPlace()
@@ -157,6 +158,20 @@ Public Class ServerDraftRunTests
     <Fact>
     Public Sub RunAllOnTheBodyViewRunsTheTablesToo()
         Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+        ChangeANewTable(law)
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
+        main.MenuProcess(LawMenuEventType.RevisionProProcessAll)
+        Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
+        Assert.Contains(TableSentence, UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpDataRevisionCommand.HwpData))
+        MakePlan(main)
+        Dim plan As String = UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Single(Regex.Matches(plan, Regex.Escape(Sentence)))
+        Assert.Single(Regex.Matches(plan, Regex.Escape(TableSentence)))
+        Assert.Matches(Regex.Escape(Sentence) & "\s+" & Regex.Escape(TableSentence) & "\s+부\s*칙", plan)
+    End Sub
+
+    ''' <summary>Adds a [별표 1] to the draft, ticks it on the 별표 view and changes "1천원" to "2천원" in its 개정 pane.</summary>
+    Private Sub ChangeANewTable(ByVal law As LawViewMainLawData)
         Using edit As New LEHwpEdit
             edit.UtilHwp.InsertText("[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원")
             law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
@@ -164,16 +179,6 @@ Public Class ServerDraftRunTests
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
         AttachedTableTests.Tick(main)
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
-        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.BODY)
-        main.MenuProcess(LawMenuEventType.RevisionProProcessAll)
-        Dim table As String = "별표 1 제1호 중 " & ChrW(&H201C) & "1천원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2천원" & ChrW(&H201D) & "으로 한다."
-        Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
-        Assert.Contains(table, UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpDataRevisionCommand.HwpData))
-        MakePlan(main)
-        Dim plan As String = UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
-        Assert.Single(Regex.Matches(plan, Regex.Escape(Sentence)))
-        Assert.Single(Regex.Matches(plan, Regex.Escape(table)))
-        Assert.Matches(Regex.Escape(Sentence) & "\s+" & Regex.Escape(table) & "\s+부\s*칙", plan)
     End Sub
 
     ''' <summary>실행 keeps the draft in the user folder, which a start after a crash offers to recover.</summary>
@@ -229,13 +234,7 @@ Public Class ServerDraftRunTests
     Public Sub TheGazetteHoldsEverySentenceOfThePlanAfterARunOnTheAddendumView()
         Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
-        Using edit As New LEHwpEdit
-            edit.UtilHwp.InsertText("[별표 1]" & vbCrLf & "수수료(제4조 관련)" & vbCrLf & "1. 등록 수수료: 1천원")
-            law.LawViewLawSubUtil(LawViewType.AT).LawDataAdd("수수료(제4조 관련)", "별표 1", True, edit.UtilHwp.GetData(), "", "", LawViewDataFileStateType.XML, LawViewDataFileType.HWP, LawRevPartType.MainParts, law.LawSelectEFDate)
-        End Using
-        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
-        AttachedTableTests.Tick(main)
-        Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+        ChangeANewTable(law)
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AD)
         MakePlan(main)
@@ -243,7 +242,7 @@ Public Class ServerDraftRunTests
         Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
             Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
             Assert.Contains(Sentence, text)
-            Assert.Contains("별표 1 제1호 중 " & ChrW(&H201C) & "1천원" & ChrW(&H201D) & "을 " & ChrW(&H201C) & "2천원" & ChrW(&H201D) & "으로 한다.", text)
+            Assert.Contains(TableSentence, text)
             Assert.Matches("부\s*칙\s+<법 제\s*호", text)
             Assert.DoesNotContain("법률안", text)
         End Using
