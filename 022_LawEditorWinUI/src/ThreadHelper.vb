@@ -19,7 +19,7 @@ Public Class ThreadHelper
     ''' <summary>True: AnalyzerWorkStart returns only when the work has ended.</summary>
     Public Property IsThreadWait As Boolean
 
-    ''' <summary>True when the work was stopped from the loading dialog.</summary>
+    ''' <summary>True when the work was stopped from the loading dialog, or stopped itself (ExceptionLaw "ExecCancel").</summary>
     Public ReadOnly Property IsWorkCanCel As Boolean
         Get
             Return canceled
@@ -61,6 +61,8 @@ Public Class ThreadHelper
         Catch ex As ThreadAbortException
             Thread.ResetAbort()
         Catch ex As ThreadInterruptedException
+        Catch ex As ExceptionLaw When ex.Message = "ExecCancel"
+            canceled = True
         Catch ex As Exception
             workError = ex
         Finally

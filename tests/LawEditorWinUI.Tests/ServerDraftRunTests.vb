@@ -585,6 +585,20 @@ Public Class ServerDraftRunTests
         Assert.Contains("3년 동안", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
     End Sub
 
+    ''' <summary>Yes to that question stops the split (ExceptionLaw "ExecCancel"): no error box comes after it.</summary>
+    <Fact>
+    Public Sub YesStopsSplittingAPlanWithNoSentencesWithNoErrorBox()
+        Dim boxes As Integer = 0
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.LawPgAnalyzer),
+                                     Function(form) AttachedTableTests.Press(form, "Yes"),
+                                     Function(form)
+                                         If Not AttachedTableTests.Press(form, "OK") Then Return False
+                                         boxes += 1
+                                         Return True
+                                     End Function)
+        Assert.Equal(0, boxes)
+    End Sub
+
     ''' <summary>
     ''' 법령안분해 of a plan of the user's own pasted in place of the 개정문 of the 법령안 tab, on 마을텃밭운영법 (its [별표 1] on
     ''' the server): the 별표's 개정 carries out the plan's sentence on it, and the plan that 법령안작성 makes after an edit and
