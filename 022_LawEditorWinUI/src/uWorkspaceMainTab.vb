@@ -31,12 +31,18 @@ Public Class uWorkspaceMainTab
     Public uCheckRevisedContents As uTabCheckJomun
 
     Private _workspaceDataList As LawViewMainList
-    ''' <summary>The open document; the revision group shows its main law, also when a new document reuses this tab.</summary>
+    ''' <summary>The open document; the revision group shows its main law, also when a new document reuses this tab, whose
+    ''' 타법개정 tab then shows only where that document holds other laws (the last one's law leaves the group).</summary>
     Public Property workspaceDataList As LawViewMainList
         Get
             Return _workspaceDataList
         End Get
         Set(ByVal value As LawViewMainList)
+            If _workspaceDataList IsNot Nothing AndAlso value IsNot _workspaceDataList Then
+                bTabeob = False
+                ULawMainTabeob.LawViewMainLawData = Nothing
+                SetVisibleTabPageTop(HeaderTop.TabeobIndex, value IsNot Nothing AndAlso value.LawViewMainDataListTabeob.Count > 0)
+            End If
             _workspaceDataList = value
             If value IsNot Nothing Then ULawMainRevision.LawViewMainLawData = value.LawViewMainLawDataList
         End Set

@@ -101,6 +101,22 @@ Public Class OtherLawTabTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A draft opened after one whose 타법개정 tab ran another law (the editor tab kept: the same kind of work) holds no other
+    ''' law: its tab row has no 타법개정 tab, and that law is gone from the tab's group.
+    ''' </summary>
+    <Fact>
+    Public Sub ADraftOpenedAfterTheOtherLawsRunHasNoOtherLawTab()
+        OpenTheOtherLaw()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+
+        Dim header As uLawEditorTabHeader = main.workspaceEditorTab.HeaderTop
+        Assert.False(header.BtnList.Single(Function(b) b.Index = header.TabeobIndex).Btn.Visible)
+        Assert.Null(main.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData)
+    End Sub
+
     ''' <summary>The 인용조문 tab's control as its Load leaves it.</summary>
     Private Function LoadedSearch() As uReferCheckOtherLaw
         Dim search As New uReferCheckOtherLaw(main, main)
