@@ -106,9 +106,7 @@ Public Class AttachedTableTests
         ' The 일부개정 of a named law, as PC에서 불러오기 makes it.
         law.LawName = "수수료법"
         law.LawRevType = LawRevType.PARTREVISION
-        For Each template As String In {LawEditor.FrameWork.Resource.RFiles.AT_TMPT_02, LawEditor.FrameWork.Resource.RFiles.EMP_TBL_TOP, LawEditor.FrameWork.Resource.RFiles.EMP_TBL_BDY}
-            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AttachedTableTests).Assembly.Location), "DOC", template), Path.Combine(UtilFolder.GetDocFolder(), template), True)
-        Next
+        ServerDraftRunTests.PutTemplatesInPlace()
         Using edit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
             Dim title As String
             ' A 별표 in the HWP stand-in's format (one with a table) is opened as its file; plain text is typed.
