@@ -442,10 +442,13 @@ Partial Public Class CompareDescriptor
 							(diff.diffArea = LawRevPartArea.hang_hotr_text Or diff.diffArea = LawRevPartArea.MTTR_HEAD Or diff.diffArea = LawRevPartArea.hang_apnd_tile_text) Then
 							diff.isUsed = True
 						End If
+						' A moved part's numbers are marked in this row: its move gives no second row of the numbers alone.
+						If diff IsNot Nothing AndAlso diff.m_rev_type = LawRevPartType.MOVEMENT Then diff.isUsed = True
 					Next
 				End If
 
-				currCont = getLawSymbolWithMark(currLaw)
+				Dim moved As Boolean = hasDiffType(currLaw, LawRevPartType.MOVEMENT)
+				currCont = If(moved, setMark(getLawSymbolWithMark(currLaw), RevMartType.ADV_REV_PART, True, True), getLawSymbolWithMark(currLaw))
 				currCont &= hotrInfo.m_curr_cont
 				' The current side is the symbol, the heading, and the main text marked
 				' deleted.
@@ -454,7 +457,7 @@ Partial Public Class CompareDescriptor
 				'예외
 				revCont = ""
 				If Not currLaw.m_conn_lawi Is Nothing Then
-					revCont &= getLawSymbolWithMark(currLaw.m_conn_lawi)
+					revCont &= If(moved, setMark(getLawSymbolWithMark(currLaw.m_conn_lawi), RevMartType.ADV_REV_PART, True, True), getLawSymbolWithMark(currLaw.m_conn_lawi))
 					revCont &= setMark(hotrInfo.m_revv_cont, RevMartType.Added, True, True)
 				Else
 					'부칙의 경우

@@ -161,7 +161,9 @@ Public Class RunTests
             core = Compare(current, editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using
         Assert.Equal({"제2조제2항 단서를 삭제한다.", "제2조제2항을 같은 조 제3항(종전의 제2항)으로 한다.", "제2조제3항을 같은 조 제2항(종전의 제3항)으로 한다."}, Sentences(core))
-        Assert.Contains(Rows(core), Function(r) r.EndsWith(Under("<단서 삭제>")))
+        ' The moved 항 is listed once, with its text and its numbers marked: no second row of its numbers alone.
+        Assert.Equal({"제2조(관리) " & Under("②") & " 시장은 도로를 점검한다. " & Under("다만, 사도는 제외한다.") & " | 제2조(관리) " & Under("③") & " " & Dash("시장은 도로를 점검한다") & ". " & Under("<단서 삭제>"),
+                      "  " & Under("③") & " (생  략) |   " & Under("②") & " (현행 제3항과 같음)"}, Rows(core))
     End Sub
 
     <Fact>
