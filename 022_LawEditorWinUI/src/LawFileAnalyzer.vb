@@ -82,12 +82,13 @@ Public MustInherit Class LawFileAnalyzerBase
             Thhp = New ThreadHelper(frmMain, AddressOf AnalyzerExecWork)
             Thhp.IsThreadWait = True
             Thhp.AnalyzerWorkStart()
-            ' WorkComplete runs only when the threaded work was not cancelled. On cancel only
-            ' IsSingleExec is reset.
+            ' WorkComplete runs only when the threaded work was not cancelled. On cancel
+            ' IsSingleExec is reset and the menu and tab are enabled again.
             If Thhp.IsWorkCanCel = False Then
                 WorkComplete()
             Else
                 frmMain.IsSingleExec = False
+                WorkException()
             End If
         End If
 

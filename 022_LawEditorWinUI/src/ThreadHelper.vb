@@ -51,7 +51,7 @@ Public Class ThreadHelper
                 Application.DoEvents()
             Loop
             If ownerForm IsNot Nothing Then ownerForm.Cursor = oldCursor
-            If workError IsNot Nothing Then MessageHelper.openMessageBox(RError.ERR0001, workError)
+            If workError IsNot Nothing AndAlso Not canceled Then MessageHelper.openMessageBox(RError.ERR0001, workError)
         End If
     End Sub
 

@@ -181,6 +181,29 @@ Public Class ServerDraftRunTests
         Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
     End Sub
 
+    ''' <summary>
+    ''' 중단 in the loading window stops 실행 and leaves the ribbon and the tabs enabled, so that a second 실행 writes the
+    ''' sentence.
+    ''' </summary>
+    <Fact>
+    Public Sub StoppingARunLeavesTheMenuAndTabsEnabled()
+        Dim ribbon As Control = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 20}
+        AddHandler timer.Tick,
+            Sub()
+                If ribbon.Enabled Then Return
+                timer.Dispose()
+                GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(LoadingHelper.LoadingForm.Controls.Find("btnWorkCancel", True).Single(), {EventArgs.Empty})
+            End Sub
+        timer.Start()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.True(ribbon.Enabled)
+        Assert.True(main.workspaceEditorTab.Enabled)
+        Assert.DoesNotContain(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Assert.Contains(Sentence, Pane(LawWorkDetType.RevisionCommand).GetText(False))
+    End Sub
+
     ''' <summary>실행 keeps the draft in the user folder, which a start after a crash offers to recover.</summary>
     <Fact>
     Public Sub RunKeepsTheDraftForTheRecovery()
