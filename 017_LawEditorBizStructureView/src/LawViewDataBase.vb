@@ -173,7 +173,7 @@ Public MustInherit Class LawViewDataBase
                             End If
                             dataRow("Val2") = "<전문개정>" & lawData.LawTitle
                         Case LawRevPartType.PART_REVT, LawRevPartType.MOVE_REVT
-                            If Not lawData.LawItemEtc Is Nothing Then dataRow("Val1") = lawData.LawItemEtc
+                            If Not String.IsNullOrEmpty(lawData.LawItemEtc) Then dataRow("Val1") = lawData.LawItemEtc
                     End Select
             End Select
             dataRow("Val3") = UtilLawTypeNameCode.GetLawTypeData(lawData.LawRevPartType, LawTypeDataUtil.TypeStringType.Name, True)

@@ -619,6 +619,20 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' 실행 on the 별표 view after 법령안분해 of a pasted plan that changes 별표 1: its row in the list keeps "별표 1" under 개정
+    ''' (법령안분해 clears the entry's LawItemEtc, which 개정 shows for a 별표 amended in parts only when it holds a name).
+    ''' </summary>
+    <Fact>
+    Public Sub RunOnTheTableViewAfterSplittingAPastedPlanKeepsTheTablesNumberInTheList()
+        SplitAPastedPlan("별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.")
+        main.workspaceEditorTab.SetSelectedTabPageLeft(LawViewType.AT)
+        AttachedTableTests.Tick(main)
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Dim row As DataRow = CType(main.workspaceEditorTab.LawEditorMain.UMainDocList.Controls.Find("GrdArList", True).OfType(Of DataGridView).Single().DataSource, DataTable).Rows(0)
+        Assert.Equal({"별표 1", "별표 1"}, {row("Current"), row("Val1")})
+    End Sub
+
+    ''' <summary>
     ''' After 법령안분해 of a plan of the user's own with a 별표 and a 서식 sentence, 실행 on the 서식 (or the 별표) view and 법령안작성
     ''' give each sentence once, 별표 before 별지, before the plan's one 부칙; a further word changed in that view gives its
     ''' sentences, old and new, once each there, the other's as it was (issues 176, 179).
