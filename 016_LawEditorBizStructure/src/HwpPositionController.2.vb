@@ -20,7 +20,7 @@ Partial Public NotInheritable Class HwpPositionController
     ''' The number and branch number of the article (of the paragraph for HA) at the caret, and
     ''' the message that forbids a move there ("" when it may move). HA, the menu's item below the
     ''' article (captioned with the caret's level), becomes the caret's own level where that is a
-    ''' 호, 목 or lower, with that part's number.
+    ''' 호, 목 or lower, with that part's number; a 항 is checked by its own marks only.
     ''' </summary>
     Public Function checkToMove(ByRef partType As LawPartType, ByRef curNo As Integer, ByRef curSubNo As Integer) As String
         Dim idx As HwpLawIdx = LawUtil.FindHwpIdx(editHwp, LawWorkDetType.OriginalJoMun)
@@ -28,6 +28,8 @@ Partial Public NotInheritable Class HwpPositionController
         If partType = LawPartType.HA AndAlso idx.HwpIdxType > LawPartType.HA AndAlso isLevel(idx.HwpIdxType) Then partType = idx.HwpIdxType
         curNo = If(partType = LawPartType.HA, Math.Max(idx.HwpHangNo, 1), If(partType > LawPartType.HA, idx.m_item_mno, idx.HwpJoNo))
         curSubNo = If(partType = LawPartType.HA, 0, If(partType > LawPartType.HA, idx.m_item_sno, idx.HwpJoSubNo))
+        ' A 제1항 on its article's line carries its marks on that line; the other 항's below it are not its own.
+        If partType = LawPartType.HA AndAlso idx.HwpIdxType = LawPartType.JO Then idx.IdxAllCont = idx.IdxCont
         Return orderMessage(idx, LawRevPartType.MOVE_REVT)
     End Function
 

@@ -80,6 +80,27 @@ Public Class PositionTests
     End Sub
 
     <Fact>
+    Public Sub AFirstParagraphOnItsArticlesLineIsRefusedAMoveOnlyForItsOwnMoveMark()
+        ' 조문이동 ▾ 항 with the caret on the article's line after 맞교환 of ② and ③; ▾ 조문 there checks the whole article.
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(목적) 목적을 정한다.", "제2조(관리) ① 국가가 관리한다.", " ② 시장이 점검한다.", " ③ 군수가 청소한다."}))
+            hwp.UtilHwp.SetPos(0, 2, 0)
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.SetMoveExchange(LawPartType.HA, 3, 0)
+            Dim check = Function(level As LawPartType)
+                            hwp.UtilHwp.SetPos(0, 1, 10)
+                            Dim curNo, curSubNo As Integer
+                            Return tool.checkToMove(level, curNo, curSubNo)
+                        End Function
+            Dim refused As String = "선택된 항목에 ""이동""명령이 있어 ""이동""명령을 수행할 수 없습니다."
+            Assert.Equal("", check(LawPartType.HA))
+            Assert.Equal(refused, check(LawPartType.JO))
+            tool.SetMoveExchange(LawPartType.HA, 2, 0)
+            Assert.Equal(refused, check(LawPartType.HA))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AFirstParagraphMovedOffItsArticlesLineBeginsWithTheBlanksOfTheOthers()
         Dim text As String() = {"제1조(관리) ① 국가가 관리한다.", "  ② 시장이 점검한다.", "  ③ 군수가 청소한다."}
         Dim moved = Function(caretPara As Integer, caretPos As Integer, toNo As Integer, exchange As Boolean)
