@@ -332,7 +332,8 @@ Partial Public NotInheritable Class HwpPositionController
 
     ''' <summary>
     ''' Puts a part's data in the empty paragraph at the caret, or after the head of its article's
-    ''' line, with its number changed from fromNo to toNo, and marks it as moved from its old number.
+    ''' line, with its number changed from fromNo to toNo, and marks it as moved from its old number
+    ''' where it carries no move mark yet.
     ''' </summary>
     Private Sub pastePart(ByVal part As PartAtCaret, ByVal data As String, ByVal toNo As Integer, ByVal toSubNo As Integer, _
                           ByVal fromNo As Integer, ByVal fromSubNo As Integer)
@@ -358,6 +359,11 @@ Partial Public NotInheritable Class HwpPositionController
             editHwp.UtilHwp.Delete()
             editHwp.UtilHwp.InsertText(newSymbol)
         End If
+        ' A part moved before keeps its mark alone: that one names its number in the current law.
+        editHwp.UtilHwp.SetPos(list, para, pos)
+        If part.Level = LawPartType.JO Then moveLastContents(editHwp, LawPartType.JO)
+        Dim markText As String = editHwp.UtilHwp.GetParaText(list, editHwp.UtilHwp.GetPara())
+        If markText.Substring(If(part.Level = LawPartType.JO, 0, pos)).Contains(If(part.Level = LawPartType.JO, "[종전의 ", "<종전의 ")) Then Exit Sub
         Dim idx As New HwpLawIdx With {.nHwpList = list, .nHwpPara = para}
         writeMark(idx, part.Level = LawPartType.JO, "종전의 " & IndexParser.getIndexDesc(part.Level, fromNo, fromSubNo) & "에서 이동")
     End Sub

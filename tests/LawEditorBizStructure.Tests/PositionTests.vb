@@ -55,6 +55,30 @@ Public Class PositionTests
     End Sub
 
     <Fact>
+    Public Sub APartMovedBeforeKeepsItsOwnMarkWhenItIsExchanged()
+        ' 조문이동 of 제1조 (①) to 4, then 맞교환 of 제2조 (③), which carries no move, with that 4: the moved part keeps the
+        ' mark of its number in the current law alone (it was given "종전의 제4조(제4항)에서 이동" beside it).
+        Using hwp As LEHwpEdit = ThreeArticles()
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.setMove(LawPartType.JO, 4, 0)
+            hwp.UtilHwp.SetPos(0, 0, 3)
+            tool.SetMoveExchange(LawPartType.JO, 4, 0)
+            Assert.Equal({"제2조(목적) 목적을 정한다.", "[종전의 제1조에서 이동]", "제3조(적용) 범위를 정한다.", "제4조(정의) 뜻을 정한다.", "[종전의 제2조에서 이동]"}, Lines(hwp))
+        End Using
+        Using hwp As New LEHwpEdit
+            hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"제1조(관리) ① 국가가 관리한다.", "  ② 시장이 점검한다.", "  ③ 군수가 청소한다."}))
+            hwp.UtilHwp.SetPos(0, 0, 10)
+            Dim tool As New HwpPositionController(hwp, Nothing)
+            tool.setMove(LawPartType.HA, 4, 0)
+            hwp.UtilHwp.SetPos(0, 2, 3)
+            Dim curNo, curSubNo As Integer
+            Assert.Equal("", tool.checkToMove(LawPartType.HA, curNo, curSubNo))
+            tool.SetMoveExchange(LawPartType.HA, 4, 0)
+            Assert.Equal({"제1조(관리)", "② 시장이 점검한다.", "③ 국가가 관리한다.  <종전의 제1항에서 이동>", "④ 군수가 청소한다.  <종전의 제3항에서 이동>"}, Lines(hwp))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheFirstParagraphOnItsArticlesLineMovesAndExchangesLikeAnyOther()
         ' The caret past the article line's ① takes 제1항 (frmMain.updateToForceMove).
         Using hwp As New LEHwpEdit
@@ -75,7 +99,7 @@ Public Class PositionTests
             hwp.UtilHwp.SetPos(0, 1, 10)
             tool.setMove(LawPartType.HA, 3, 0)
             Assert.Equal({"제1조(목적) 목적을 정한다.", "제2조(관리)", "① 시장이 점검한다.  <종전의 제2항에서 이동>", "② 국가가 관리한다.  <종전의 제1항에서 이동>",
-                          "1. 국도", "③ 군수가 청소한다.  <종전의 제3항에서 이동>  <종전의 제1항에서 이동>", "제3조(적용) 범위를 정한다."}, Lines(hwp))
+                          "1. 국도", "③ 군수가 청소한다.  <종전의 제3항에서 이동>", "제3조(적용) 범위를 정한다."}, Lines(hwp))
         End Using
     End Sub
 
