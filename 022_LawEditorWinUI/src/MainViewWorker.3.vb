@@ -354,7 +354,7 @@ Partial Public Class MainViewWorker
                                     tmptHwp.UtilHwp.InsertText("제1조")
                                 Else
                                     If paraText.Trim().IndexOf("(시행일)") < 0 Then
-                                        tmptHwp.UtilHwp.InsertText("제1조(시행일)")
+                                        tmptHwp.UtilHwp.InsertText("제1조(시행일) ")
                                     End If
                                 End If
 
