@@ -32,7 +32,8 @@ Public Class uWorkspaceMainTab
 
     Private _workspaceDataList As LawViewMainList
     ''' <summary>The open document; the revision group shows its main law, also when a new document reuses this tab, whose
-    ''' 타법개정 tab then shows only where that document holds other laws (the last one's law leaves the group).</summary>
+    ''' 타법개정 tab then shows only where that document names the other law the tab last showed (LawTabeobLastKey, which only
+    ''' the 작성 work sets; the last one's law leaves the group).</summary>
     Public Property workspaceDataList As LawViewMainList
         Get
             Return _workspaceDataList
@@ -41,7 +42,7 @@ Public Class uWorkspaceMainTab
             If _workspaceDataList IsNot Nothing AndAlso value IsNot _workspaceDataList Then
                 bTabeob = False
                 ULawMainTabeob.LawViewMainLawData = Nothing
-                SetVisibleTabPageTop(HeaderTop.TabeobIndex, value IsNot Nothing AndAlso value.LawViewMainDataListTabeob.Count > 0)
+                SetVisibleTabPageTop(HeaderTop.TabeobIndex, value IsNot Nothing AndAlso value.LawViewMainDataListTabeob.Count > 0 AndAlso Not String.IsNullOrEmpty(value.LawTabeobLastKey))
             End If
             _workspaceDataList = value
             If value IsNot Nothing Then ULawMainRevision.LawViewMainLawData = value.LawViewMainLawDataList

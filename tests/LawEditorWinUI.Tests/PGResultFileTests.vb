@@ -206,7 +206,8 @@ Public Class PGResultFileTests
     <Fact>
     Public Sub RecoveringAPlanWorkspaceWhoseOtherLawIsFetchedOpensItWithNoErrorBox()
         ' 분석, the 타법개정 row opened (its law fetched), the watcher's save, then the next start's 복구 (Program.LawFileEx) and
-        ' its opening: the workspace comes back with its other law, and no error box.
+        ' its opening in the running program: the workspace comes back with its other law, and no error box; as at the start,
+        ' its tab row has no 타법개정 tab (that law is reached through 법령목록).
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
             AnalyseAPlanAmendingAnotherLaw(main)
             main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
@@ -224,6 +225,7 @@ Public Class PGResultFileTests
 
             Assert.True(boxes.Count = 0, String.Join(vbLf, boxes))
             Assert.Equal("도서관이용자보호법", main.workspaceDataList.LawViewMainLawDataList.LawName)
+            Assert.False(main.workspaceEditorTab.HeaderTop.BtnList.Single(Function(b) b.Index = main.workspaceEditorTab.HeaderTop.TabeobIndex).Btn.Visible)
             ' Its row opened again shows the other law fetched before.
             main.mainBackWorker.SetPGLawEFList(EFListType.타법개정, "공공데이터활용촉진법")
             Dim editor As uDockBylOtherList = main.workspaceEditorTab.LawEditorMain
