@@ -188,14 +188,17 @@ Public Class ServerDraftRunTests
     <Fact>
     Public Sub StoppingARunLeavesTheMenuAndTabsEnabled()
         Dim ribbon As Control = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
-        Dim timer As New Windows.Forms.Timer With {.Interval = 20}
-        AddHandler timer.Tick,
-            Sub()
-                If ribbon.Enabled Then Return
-                timer.Dispose()
-                GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(LoadingHelper.LoadingForm.Controls.Find("btnWorkCancel", True).Single(), {EventArgs.Empty})
-            End Sub
-        timer.Start()
+        ' 중단 is clicked by a message queued as the run disables the ribbon, before its thread starts: the first one the run's
+        ' wait takes, while the run waits for its first step in the loading window (whose window, shown in the program, is made).
+        Dim loadingWindow As Form = LoadingHelper.LoadingForm
+        Dim handle As IntPtr = loadingWindow.Handle
+        Dim stopRun As EventHandler = Nothing
+        stopRun = Sub()
+                      If ribbon.Enabled Then Return
+                      RemoveHandler ribbon.EnabledChanged, stopRun
+                      loadingWindow.BeginInvoke(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loadingWindow.Controls.Find("btnWorkCancel", True).Single(), {EventArgs.Empty}))
+                  End Sub
+        AddHandler ribbon.EnabledChanged, stopRun
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Assert.True(ribbon.Enabled)
         Assert.True(main.workspaceEditorTab.Enabled)
