@@ -397,14 +397,20 @@ LOOP_PARA:
                 Dim tableData As String = sCmdATFMTableData, annexData As String = ""
                 Dim holdsAddendum As Boolean = HwpEdit.UtilHwp.GetText(False).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(line) UtilString.removeBlank(line) = "부칙")
                 If UtilHwpCtrl.getHwpText(revHwpData).Trim.Length > 0 AndAlso Not holdsAddendum Then
-                    ' That 부칙 ends the law's amendments: the 별표/서식 views' sentences (the table data) take its place and it theirs,
-                    ' before their 별지 (from the first [별표]/[별지] heading on, which GetCmdATFMData splits off).
+                    ' That 부칙 ends the law's amendments: the 별표/서식 views' sentences (the table data) go before it, under the last line
+                    ' of the 개정문 as its own sentences stand, and their 별지 (from the first [별표]/[별지] heading on, which GetCmdATFMData
+                    ' splits off) after it.
                     If UtilHwpCtrl.getHwpText(tableData).Trim.Length > 0 Then
-                        tableData = revHwpData : revHwpData = sCmdATFMTableData
                         Using atfm As New LEHwpEdit
                             atfm.UtilHwp.SetData(sCmdATFMTableData, False)
-                            GetCmdATFMData(atfm, revHwpData, annexData)
+                            GetCmdATFMData(atfm, tableData, annexData)
                         End Using
+                        Dim para As Integer = HwpEdit.UtilHwp.getLastPara()
+                        Do While para > 0 AndAlso HwpEdit.UtilHwp.GetParaText(0, para - 1).Trim.Length = 0 : para -= 1 : Loop
+                        HwpEdit.UtilHwp.SetPos(0, para, 0)
+                        HwpEdit.UtilHwp.InsertData(tableData)
+                        HwpEdit.UtilHwp.MoveToEnd()
+                        tableData = ""
                     End If
                     HwpEdit.UtilHwp.InsertData(revHwpData)
                     HwpEdit.UtilHwp.MoveToEnd()
