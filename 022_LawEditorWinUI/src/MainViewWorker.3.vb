@@ -332,10 +332,10 @@ Partial Public Class MainViewWorker
                             If isOtherLawRev = True Then
                                 If Not tmptHwp.UtilHwp.GetParaText().Trim().IndexOf("제") = 0 Then
                                     If cItemNo > 0 Then
-                                        ' Numbering follows the last sibling seen. If cItemNo is
-                                        ' 3, the appended article starts with "제4조". Text that
-                                        ' already begins with "제" keeps its own number.
-                                        tmptHwp.UtilHwp.InsertText("제" + CStr(cItemNo + 1) + "조")
+                                        ' The appended article replaces the last sibling seen, the
+                                        ' insert point, and takes its number, as the mid-document
+                                        ' branch does. Text that already begins with "제" keeps its own.
+                                        tmptHwp.UtilHwp.InsertText(LawEditor.Biz.Structure.IndexParser.getIndexStandardSymbol(ADItemLevel, cItemNo, cItemLevel))
                                     Else
                                         tmptHwp.UtilHwp.InsertText("제2조")
                                     End If

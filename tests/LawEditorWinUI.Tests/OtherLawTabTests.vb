@@ -121,6 +121,26 @@ Public Class OtherLawTabTests
     End Sub
 
     ''' <summary>
+    ''' 부칙에반영 a second time (MainViewWorker.applyADContents) puts the other law's 개정문 in place of the 부칙's last article,
+    ''' its (다른 법령의 개정) one, under that article's own number: 제2조 after a 부칙 of one sentence, once.
+    ''' </summary>
+    <Fact>
+    Public Sub ReflectingAgainKeepsTheOtherLawsArticleNumber()
+        Dim addendum As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
+            addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = edit.UtilHwp.GetData()
+            OpenTheOtherLaw()
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+            main.MenuProcess(LawMenuEventType.DocCreateAD)
+            main.MenuProcess(LawMenuEventType.DocCreateAD)
+
+            edit.UtilHwp.SetData(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Matches("^\s*부칙\r\n제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.\r\n제2조\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.\s*$", edit.UtilHwp.GetText(False))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A draft opened after one whose 타법개정 tab ran another law (the editor tab kept: the same kind of work) holds no other
     ''' law: its tab row has no 타법개정 tab, and that law is gone from the tab's group.
     ''' </summary>
