@@ -79,8 +79,7 @@ Public Enum LawMainDataWorkType
 	[CurrentLawData]
 	[CurrentWKSP]
 	[DeputyData]
-	[GOBUpdate]
-	[HYANGGYE]
+	[HYANGGYE] = DeputyData + 2
 	[LAWDOCUMENT]
 	[LAW_BODY]
 	[LAW_ETC]
@@ -144,6 +143,7 @@ Public Enum LawMainDataWorkType
 	[Make_Ad_Optional] = LAW
 	[품질관리] = LAW
 	[현장설명] = PG
+	[GOBUpdate] = PG    ' a 공포안 in the PG work, which 저장 names "(공포안) …", adds to the PG recent list and offers to save to the center (022 MainViewWorker.6 l.74, 94, 209, 224)
 	[Revision_Sub_Prof] = PG
 	[ReviseEdit] = PG
 	[lawTitle] = PG

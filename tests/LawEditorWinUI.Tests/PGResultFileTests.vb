@@ -77,6 +77,36 @@ Public Class PGResultFileTests
     End Sub
 
     <Fact>
+    Public Sub SavingAPromulgationToThePCNamesItAndListsItInThePGWorksRecentFiles()
+        ' 저장 of the 공포안 after 업데이트: the dialog offers "(공포안) …", the center's question is answered No, and the
+        ' file is then offered by 불러오기 of the PG work, as opening it offers it.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                    "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
+                                    "부칙", "이 법은 공포한 날부터 시행한다."})
+            Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3x"), offered As String = Nothing
+            Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+            Try
+                AttachedTableTests.Answering(Sub() main.mainBackWorker.saveLawFile(),
+                                             Function(form)
+                                                 If form.Text <> "법령안 저장" Then Return False
+                                                 Dim name As ComboBox = AttachedTableTests.AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                                 offered = name.Text
+                                                 name.Text = file
+                                                 Return AttachedTableTests.Press(form, "Save")
+                                             End Function,
+                                             Function(form) form.Text = ProductData.PRODUCT_NAME AndAlso AttachedTableTests.Press(form, "No"))
+                Assert.Equal("(공포안) 도서관이용자보호법", offered)
+                Assert.Contains(file, LawEditorProgramInfo.LawRecentFiles.RecentFilesPG)
+            Finally
+                IO.File.Delete(file)
+                IO.File.Delete(Path.ChangeExtension(file, ".hwpx"))
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BatchRunOnAGazetteNotYetAnalysedOffersItsAnalysisFirst()
         ' 일괄실행 straight after 신규: its question answered Yes, the 공포문 is divided as 분석 divides it; pressed again, it runs.
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
