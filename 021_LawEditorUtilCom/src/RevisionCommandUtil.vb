@@ -417,8 +417,9 @@ LOOP_PARA:
                     HwpEdit.UtilHwp.DeleteCrLf(1, True)
                 ElseIf holdsAddendum AndAlso UtilHwpCtrl.getHwpText(tableData).Trim.Length > 0 Then
                     ' A split plan's 개정문 holds its own 별표/서식 sentences before that 부칙: those of a kind (별표, 별지) that the views'
-                    ' sentences hold (a view's 실행 gives all of its kind), each with the lines under it, give way to these, put where the first
-                    ' of them stood, or else before the first 별지 sentence (별표, then 별지); their 별지 go last.
+                    ' sentences hold (a view's 실행 gives all of its kind), each with the lines under it up to an empty one (the blank line
+                    ' before the 부칙 stays), give way to these, put where the first of them stood, or else before the first 별지 sentence
+                    ' (별표, then 별지); their 별지 go last.
                     Using atfm As New LEHwpEdit
                         atfm.UtilHwp.SetData(sCmdATFMTableData, False)
                         GetCmdATFMData(atfm, tableData, annexData)
@@ -427,7 +428,7 @@ LOOP_PARA:
                     Dim para As Integer = 0, kind As String = "", at As Integer = -1
                     Do Until para > HwpEdit.UtilHwp.getLastPara() OrElse UtilString.removeBlank(HwpEdit.UtilHwp.GetParaText(0, para)) = "부칙"
                         Dim text As String = HwpEdit.UtilHwp.GetParaText(0, para).Trim
-                        If cmdParser.getCommandType(text, Nothing) = RevCommandDescType.COMMAND Then kind = Left(text, 2)
+                        If text.Length = 0 OrElse cmdParser.getCommandType(text, Nothing) = RevCommandDescType.COMMAND Then kind = Left(text, 2)
                         If at < 0 AndAlso (kind = "별지" OrElse kind = "별표" AndAlso kinds.Contains(kind)) Then at = para
                         If (kind = "별표" OrElse kind = "별지") AndAlso kinds.Contains(kind) AndAlso HwpEdit.UtilHwp.SelectBlock(para, 0, para + 1, 0) Then HwpEdit.UtilHwp.Delete() Else para += 1
                     Loop

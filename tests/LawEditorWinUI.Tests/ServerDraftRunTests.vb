@@ -660,12 +660,12 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' After 법령안분해 of a plan of the user's own with a 별표 and a 서식 sentence, 실행 on the 서식 (or the 별표) view and 법령안작성
-    ''' give each sentence once, 별표 before 별지, before the plan's one 부칙; a further word changed in that view gives its
-    ''' sentences, old and new, once each there, the other's as it was (issues 176, 179).
+    ''' give each sentence once, one a line, 별표 before 별지, then one blank line and the plan's one 부칙; a further word changed
+    ''' in that view gives its sentences, old and new, once each there, the other's as it was (issues 176, 179, 189).
     ''' </summary>
     <Theory>
-    <InlineData(LawViewType.FM, "성명:", "성명(법인명):", "별지 제1호서식 중 \W성명:\W을 \W성명\(법인명\):\W으로 한다\.\s+")>
-    <InlineData(LawViewType.AT, "연 2만원", "연 1만원", "별표 1 제2호 중 \W2만원\W을 \W1만원\W으로 한다\.\s+")>
+    <InlineData(LawViewType.FM, "성명:", "성명(법인명):", "별지 제1호서식 중 \W성명:\W을 \W성명\(법인명\):\W으로 한다\.\r\n")>
+    <InlineData(LawViewType.AT, "연 2만원", "연 1만원", "별표 1 제2호 중 \W2만원\W을 \W1만원\W으로 한다\.\r\n")>
     Public Sub TheFormsRunAfterSplittingAPastedPlanGivesEachSentenceOnceBeforeTheAddendum(ByVal view As LawViewType, ByVal word As String, ByVal furtherWord As String, ByVal furtherSentence As String)
         SplitAPastedPlan("제3조제2항을 삭제한다.", "별표 1 제1호 중 ""연 3만원""을 ""연 4만원""으로 한다.", "별지 제1호서식 중 ""주소:""를 ""주소지:""로 한다.")
         main.workspaceEditorTab.SetSelectedTabPageLeft(view)
@@ -674,8 +674,8 @@ Public Class ServerDraftRunTests
             If further Then Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(word, furtherWord)
             MakePlan(main)
             Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
-            Assert.Matches("제3조제2항을 삭제한다\.\s+별표 1 제1호 중 \W(연 )?3만원\W을 \W(연 )?4만원\W으로 한다\.\s+" & If(further, furtherSentence, "") &
-                           "별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\s+부\s*칙\s+이 법은 공포한 날부터 시행한다\.\s+신ㆍ구조문대비표", made)
+            Assert.Matches("제3조제2항을 삭제한다\.\r\n별표 1 제1호 중 \W(연 )?3만원\W을 \W(연 )?4만원\W으로 한다\.\r\n" & If(further, furtherSentence, "") &
+                           "별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\r\n\r\n부 +칙\s+이 법은 공포한 날부터 시행한다\.\s+신ㆍ구조문대비표", made)
         Next
     End Sub
 
