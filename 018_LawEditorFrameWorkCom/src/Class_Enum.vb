@@ -112,7 +112,6 @@ Public Enum LawMainDataWorkType
 	[Work]
 	[WorkTypeOLD]
 	[Work_Temp]
-	[Write]
 	[subsid]
 	[기본]
 	[법령초기배치]
@@ -134,6 +133,7 @@ Public Enum LawMainDataWorkType
 	[법령안] = Plan
 	[WorkTypeNewPLAN] = Plan
 	[LAW] = Plan
+	[Write] = Plan
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1

@@ -263,6 +263,20 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>조문 입법례 on a new draft lists the categories of the drafting precedents to choose from (전체, then the second level's).</summary>
+    <Fact>
+    Public Sub DraftingPrecedentsListTheirCategoriesForADraft()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList() With {.LawMainDataType = LawMainDataWorkType.Make_Ad_Optional}
+            host.IsCompleteLoading = True
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.Asterisk, 1) = True
+            Dim categories = Find(Of DevExpress.XtraEditors.ComboBoxEdit)(CType(Shown(workspace), uTabCheckJomun).sub_checkCreateIndex, "cb_step2nd")
+            Assert.Equal({"전체", "목적", "정의", "시행일"}, categories.Properties.Items.Cast(Of ComboBoxData).Select(Function(i) i.Text))
+        End Using
+    End Sub
+
     ''' <summary>A click on 용어검토's word grid before any 검토, while it has no word, does nothing.</summary>
     <Fact>
     Public Sub TermReviewClickOnTheEmptyWordGridDoesNothing()
