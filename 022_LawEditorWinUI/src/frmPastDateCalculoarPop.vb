@@ -56,7 +56,8 @@ Public Class frmPastDateCalculoarPop
     End Function
 
     Private Sub Calculate()
-        Dim result As Date = PastDate(dtBase.Value, CInt(txtDegree.Value), cmbDateType.SelectedIndex)
+        ' The period as the box shows it: Mono's NumericUpDown can miss a typed edit and keep its old Value.
+        Dim result As Date = PastDate(dtBase.Value, CInt(Val(txtDegree.Text)), cmbDateType.SelectedIndex)
         lblResult.Text = result.ToString("yyyy. M. d.") & " (" & result.ToString("ddd") & ")"
     End Sub
 

@@ -277,6 +277,20 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>경과한 날 계산기: 계산 counts the period as typed into its box, from the day after the base day.</summary>
+    <Fact>
+    Public Sub ElapsedDayCalculatorCountsThePeriodAsTyped()
+        Using calculator As New frmPastDateCalculoarPop(Nothing, Nothing)
+            calculator.Show()
+            Dim controls As List(Of Control) = AttachedTableTests.AllControls(calculator).ToList()
+            controls.OfType(Of DateTimePicker).Single().Value = New Date(2026, 12, 20)
+            controls.OfType(Of ComboBox).Single().SelectedIndex = 1
+            controls.OfType(Of NumericUpDown).Single().Controls.OfType(Of TextBox).Single().Text = "6"
+            AttachedTableTests.Press(calculator, "계산")
+            Assert.Contains(controls.OfType(Of Label), Function(l) l.Text = "2027. 6. 21. (월)")
+        End Using
+    End Sub
+
     ''' <summary>A click on 용어검토's word grid before any 검토, while it has no word, does nothing.</summary>
     <Fact>
     Public Sub TermReviewClickOnTheEmptyWordGridDoesNothing()
