@@ -263,6 +263,22 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>입안·심사 기준 검색 shows the standard of the category found (정의 › 용어의 정의) with the caret on its paragraph.</summary>
+    <Fact>
+    Public Sub DraftingStandardSearchShowsTheStandardAtItsCategory()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList()
+            host.IsCompleteLoading = True
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.Asterisk, 0) = True
+            Dim standard As LEHwpEdit = Find(Of LEHwpEdit)(CType(Shown(workspace), uTabCheckJomun).sub_searchDocuments, "joContHwpCtrl_FormFix")
+            Dim list, para As Integer
+            standard.UtilHwp.GetPos(list, para)
+            Assert.Equal("가. 용어의 정의", standard.UtilHwp.GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.None)(para))
+        End Using
+    End Sub
+
     ''' <summary>조문 입법례 on a new draft lists the categories of the drafting precedents to choose from (전체, then the second level's).</summary>
     <Fact>
     Public Sub DraftingPrecedentsListTheirCategoriesForADraft()
