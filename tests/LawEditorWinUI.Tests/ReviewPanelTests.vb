@@ -307,6 +307,24 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>연관정보 (MenuProcess: CheckReferInfo) of a draft of a law with maintenance opinions lists each opinion in the 정비의견 view, under the law's title.</summary>
+    <Fact>
+    Public Sub RelatedInfoListsTheLawsMaintenanceOpinions()
+        ServerDraftRunTests.PutTemplatesInPlace()
+        If LawEditorProgramInfo.LawUserInfo Is Nothing Then LawEditorProgramInfo.LawUserInfo = New LawUserInfoData()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList()
+            host.workspaceDataList.LawViewMainLawDataList.LawLSID = "001001"
+            host.workspaceDataList.LawViewMainLawDataList.LawName = "도서관이용자보호법"
+            host.Show()
+            host.MenuProcess(LawMenuEventType.CheckReferInfo)
+            Using opinions As frmReferenceInfoViewPop = host.OwnedForms.OfType(Of frmReferenceInfoViewPop).Single()
+                Assert.Matches("^「도서관이용자보호법」 정비의견\r\n[\s\S]*입법사유:\r\n\s*이용자 정보의 보관 기간이 시행령에 위임되어 있으나 위임 범위가 불명확함\.",
+                               Member(Of LEHwpEdit)(opinions, "hwpView_lmSts_FormFix").UtilHwp.GetText(False))
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>A click on 용어검토's word grid before any 검토, while it has no word, does nothing.</summary>
     <Fact>
     Public Sub TermReviewClickOnTheEmptyWordGridDoesNothing()
