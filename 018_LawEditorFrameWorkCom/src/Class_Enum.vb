@@ -111,7 +111,6 @@ Public Enum LawMainDataWorkType
 	[Work]
 	[WorkTypeOLD]
 	[Work_Temp]
-	[Write]
 	[subsid]
 	[기본]
 	[법령초기배치]
@@ -133,6 +132,7 @@ Public Enum LawMainDataWorkType
 	[법령안] = Plan
 	[WorkTypeNewPLAN] = Plan
 	[LAW] = Plan
+	[Write] = Plan
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1

@@ -263,6 +263,68 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>입안·심사 기준 검색 shows the standard of the category found (정의 › 용어의 정의) with the caret on its paragraph.</summary>
+    <Fact>
+    Public Sub DraftingStandardSearchShowsTheStandardAtItsCategory()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList()
+            host.IsCompleteLoading = True
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.Asterisk, 0) = True
+            Dim standard As LEHwpEdit = Find(Of LEHwpEdit)(CType(Shown(workspace), uTabCheckJomun).sub_searchDocuments, "joContHwpCtrl_FormFix")
+            Dim list, para As Integer
+            standard.UtilHwp.GetPos(list, para)
+            Assert.Equal("가. 용어의 정의", standard.UtilHwp.GetText(False).Split({vbCrLf, vbLf}, StringSplitOptions.None)(para))
+        End Using
+    End Sub
+
+    ''' <summary>조문 입법례 on a new draft lists the categories of the drafting precedents to choose from (전체, then the second level's).</summary>
+    <Fact>
+    Public Sub DraftingPrecedentsListTheirCategoriesForADraft()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList() With {.LawMainDataType = LawMainDataWorkType.Make_Ad_Optional}
+            host.IsCompleteLoading = True
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.Asterisk, 1) = True
+            Dim categories = Find(Of DevExpress.XtraEditors.ComboBoxEdit)(CType(Shown(workspace), uTabCheckJomun).sub_checkCreateIndex, "cb_step2nd")
+            Assert.Equal({"전체", "목적", "정의", "시행일"}, categories.Properties.Items.Cast(Of ComboBoxData).Select(Function(i) i.Text))
+        End Using
+    End Sub
+
+    ''' <summary>경과한 날 계산기: 계산 counts the period as typed into its box, from the day after the base day.</summary>
+    <Fact>
+    Public Sub ElapsedDayCalculatorCountsThePeriodAsTyped()
+        Using calculator As New frmPastDateCalculoarPop(Nothing, Nothing)
+            calculator.Show()
+            Dim controls As List(Of Control) = AttachedTableTests.AllControls(calculator).ToList()
+            controls.OfType(Of DateTimePicker).Single().Value = New Date(2026, 12, 20)
+            controls.OfType(Of ComboBox).Single().SelectedIndex = 1
+            controls.OfType(Of NumericUpDown).Single().Controls.OfType(Of TextBox).Single().Text = "6"
+            AttachedTableTests.Press(calculator, "계산")
+            Assert.Contains(controls.OfType(Of Label), Function(l) l.Text = "2027. 6. 21. (월)")
+        End Using
+    End Sub
+
+    ''' <summary>연관정보 (MenuProcess: CheckReferInfo) of a draft of a law with maintenance opinions lists each opinion in the 정비의견 view, under the law's title.</summary>
+    <Fact>
+    Public Sub RelatedInfoListsTheLawsMaintenanceOpinions()
+        ServerDraftRunTests.PutTemplatesInPlace()
+        If LawEditorProgramInfo.LawUserInfo Is Nothing Then LawEditorProgramInfo.LawUserInfo = New LawUserInfoData()
+        Using server As New StandInServer, host As New HostMain()
+            host.workspaceDataList = New LawViewMainList()
+            host.workspaceDataList.LawViewMainLawDataList.LawLSID = "001001"
+            host.workspaceDataList.LawViewMainLawDataList.LawName = "도서관이용자보호법"
+            host.Show()
+            host.MenuProcess(LawMenuEventType.CheckReferInfo)
+            Using opinions As frmReferenceInfoViewPop = host.OwnedForms.OfType(Of frmReferenceInfoViewPop).Single()
+                Assert.Matches("^「도서관이용자보호법」 정비의견\r\n[\s\S]*입법사유:\r\n\s*이용자 정보의 보관 기간이 시행령에 위임되어 있으나 위임 범위가 불명확함\.",
+                               Member(Of LEHwpEdit)(opinions, "hwpView_lmSts_FormFix").UtilHwp.GetText(False))
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>A click on 용어검토's word grid before any 검토, while it has no word, does nothing.</summary>
     <Fact>
     Public Sub TermReviewClickOnTheEmptyWordGridDoesNothing()
