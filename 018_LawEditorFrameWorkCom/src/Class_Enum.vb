@@ -111,7 +111,7 @@ Public Enum LawMainDataWorkType
 	[Work]
 	[WorkTypeOLD]
 	[Work_Temp]
-	[subsid]
+	[subsid] = Work_Temp + 2
 	[기본]
 	[법령초기배치]
 	[법률]
