@@ -242,7 +242,9 @@ Public Class uWorkspaceMainTab
     Private Sub HeaderTop_OnLawTabPageChanged(ByVal sender As Object, ByVal e As uLawEditorTabHeader.TabPageChangedEventArgs)
         If workspaceDataList IsNot Nothing Then SetEditorDataAllSave()
         bTabeob = (e.Page.Index = HeaderTop.TabeobIndex)
-        LawEditorMain.ShowPage(If(bTabeob, If(e.PrevPage Is Nothing, 0, e.PrevPage.Index), e.Page.Index))
+        ' The 타법개정 tab shows the other law on the page of the tab it was reached from; the other law has no plan of its own,
+        ' so from the content tab (or none) its 현행/개정 page.
+        LawEditorMain.ShowPage(If(Not bTabeob, e.Page.Index, If(e.PrevPage Is Nothing OrElse e.PrevPage.Index = LawContentIndex, LawEditorMain.PageIndex(LawWorkDetType.ModifiedJoMun), e.PrevPage.Index)))
         If workspaceDataList IsNot Nothing Then SetEditorDataAllReflesh(False)
         RaiseEvent OnEditorTopTabChange(SelectLawViewType, SelectlawWorkDetType, bTabeob)
     End Sub

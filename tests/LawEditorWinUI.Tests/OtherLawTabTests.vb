@@ -259,4 +259,20 @@ Public Class OtherLawTabTests
         Assert.Contains("도서관이용자보호법 일부를 다음과 같이 개정한다.", UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData))
     End Sub
 
+    ''' <summary>
+    ''' The 타법개정 tab reached straight from the 법령안 tab (the list's double-click, or a click on the tab) shows the other
+    ''' law's 현행/개정 page, as from the 현행/개정 tab: the other law has no plan, and its 법령안 page stays hidden.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOtherLawsTabReachedFromThePlanShowsItsCurrentAndAmendedText()
+        main.workspaceEditorTab.SelectTabRevisionContent()
+        OpenTheOtherLaw()
+
+        Dim page As Func(Of LawWorkDetType, Control) = Function(kind) main.workspaceEditorTab.ULawMainTabeob.LayoutGroupItem(kind).LawWorkControl.Parent.Parent
+        Assert.True(main.workspaceEditorTab.bTabeob)
+        Assert.True(page(LawWorkDetType.ModifiedJoMun).Visible)
+        Assert.False(page(LawWorkDetType.LawContentPlan).Visible)
+        Assert.Contains("이용자 개인정보를 제공하여서는", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
+    End Sub
+
 End Class
