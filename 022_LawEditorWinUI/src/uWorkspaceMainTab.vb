@@ -174,10 +174,11 @@ Public Class uWorkspaceMainTab
         LawEditorMain.SetEditorGroupData(LawEditorMain.SelectLawViewType, isNew)
     End Sub
 
-    ''' <summary>Shows the other law being amended in its own group.</summary>
+    ''' <summary>Shows the other law being amended in its own group, in its 본문: it has no other view, and 실행 runs on the view shown.</summary>
     Public Sub SetEditorTabeob(ByVal mainLawData As LawViewMainLawData)
         SetEditorDataAllSave()
         ULawMainTabeob.LawViewMainLawData = mainLawData
+        ULawMainTabeob.SelectLawViewType = LawViewType.BODY
         SetVisibleTabPageTop(HeaderTop.TabeobIndex, True)
         SetSelectedTabPageTop(HeaderTop.TabeobIndex, True)
     End Sub

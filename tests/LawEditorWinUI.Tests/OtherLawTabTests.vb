@@ -275,4 +275,24 @@ Public Class OtherLawTabTests
         Assert.Contains("이용자 개인정보를 제공하여서는", Pane(LawWorkDetType.ModifiedJoMun).GetText(False))
     End Sub
 
+    ''' <summary>
+    ''' The other law opened from the list shows in its 본문, also where the 부칙 view tab was clicked while the list's 타법개정
+    ''' work showed the other law's group (LawADTabeobSet): 실행 then runs on its text and writes its 개정문's command, not
+    ''' its heading alone.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOtherLawOpenedAfterTheAddendumTabWasClickedRunsOnItsBody()
+        Dim tab As uWorkspaceMainTab = main.workspaceEditorTab
+        main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
+        main.OwnedForms.OfType(Of frmRelRevisionList)().Single().Close()
+        tab.HeaderLeft.SelectIndex = tab.HeaderLeft.BtnList.Single(Function(b) CType(b.BtnType, LawViewType) = LawViewType.AD).Index
+        tab.HeaderTop.SelectIndex = tab.LawEditorMain.PageIndex(LawWorkDetType.ModifiedJoMun)
+        OpenTheOtherLaw()
+
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+
+        Dim other As LawViewMainLawData = main.workspaceDataList.LawViewMainDataListTabeob.Single()
+        Assert.Contains("제3조제2항 중", UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData))
+    End Sub
+
 End Class
