@@ -174,10 +174,11 @@ Public Class uWorkspaceMainTab
         LawEditorMain.SetEditorGroupData(LawEditorMain.SelectLawViewType, isNew)
     End Sub
 
-    ''' <summary>Shows the other law being amended in its own group.</summary>
+    ''' <summary>Shows the other law being amended in its own group, in its 본문: it has no other view, and 실행 runs on the view shown.</summary>
     Public Sub SetEditorTabeob(ByVal mainLawData As LawViewMainLawData)
         SetEditorDataAllSave()
         ULawMainTabeob.LawViewMainLawData = mainLawData
+        ULawMainTabeob.SelectLawViewType = LawViewType.BODY
         SetVisibleTabPageTop(HeaderTop.TabeobIndex, True)
         SetSelectedTabPageTop(HeaderTop.TabeobIndex, True)
     End Sub
@@ -242,7 +243,9 @@ Public Class uWorkspaceMainTab
     Private Sub HeaderTop_OnLawTabPageChanged(ByVal sender As Object, ByVal e As uLawEditorTabHeader.TabPageChangedEventArgs)
         If workspaceDataList IsNot Nothing Then SetEditorDataAllSave()
         bTabeob = (e.Page.Index = HeaderTop.TabeobIndex)
-        LawEditorMain.ShowPage(If(bTabeob, If(e.PrevPage Is Nothing, 0, e.PrevPage.Index), e.Page.Index))
+        ' The 타법개정 tab shows the other law on the page of the tab it was reached from; the other law has no plan of its own,
+        ' so from the content tab (or none) its 현행/개정 page.
+        LawEditorMain.ShowPage(If(Not bTabeob, e.Page.Index, If(e.PrevPage Is Nothing OrElse e.PrevPage.Index = LawContentIndex, LawEditorMain.PageIndex(LawWorkDetType.ModifiedJoMun), e.PrevPage.Index)))
         If workspaceDataList IsNot Nothing Then SetEditorDataAllReflesh(False)
         RaiseEvent OnEditorTopTabChange(SelectLawViewType, SelectlawWorkDetType, bTabeob)
     End Sub
