@@ -103,7 +103,8 @@ Public Class OtherLawTabTests
 
     ''' <summary>
     ''' 부칙에반영 on a 부칙 of one sentence under its heading (MainViewWorker.applyADContents) makes that sentence 제1조(시행일), its
-    ''' text after a space, and the other law's 개정문 제2조.
+    ''' text after a space, and the other law's 개정문 제2조; a second time, that 개정문 takes the place of the 부칙's last article, its
+    ''' (다른 법령의 개정) one, under that article's own number, once.
     ''' </summary>
     <Fact>
     Public Sub ReflectingIntoAnAddendumOfOneSentenceNumbersItsEnforcementArticle()
@@ -113,30 +114,11 @@ Public Class OtherLawTabTests
             addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = edit.UtilHwp.GetData()
             OpenTheOtherLaw()
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
-            main.MenuProcess(LawMenuEventType.DocCreateAD)
-
-            edit.UtilHwp.SetData(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Matches("^\s*부칙\r\n제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.\r\n제2조\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를", edit.UtilHwp.GetText(False))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' 부칙에반영 a second time (MainViewWorker.applyADContents) puts the other law's 개정문 in place of the 부칙's last article,
-    ''' its (다른 법령의 개정) one, under that article's own number: 제2조 after a 부칙 of one sentence, once.
-    ''' </summary>
-    <Fact>
-    Public Sub ReflectingAgainKeepsTheOtherLawsArticleNumber()
-        Dim addendum As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
-        Using edit As New LEHwpEdit
-            edit.UtilHwp.InsertText("부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
-            addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = edit.UtilHwp.GetData()
-            OpenTheOtherLaw()
-            main.MenuProcess(LawMenuEventType.RevisionProProcess)
-            main.MenuProcess(LawMenuEventType.DocCreateAD)
-            main.MenuProcess(LawMenuEventType.DocCreateAD)
-
-            edit.UtilHwp.SetData(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
-            Assert.Matches("^\s*부칙\r\n제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.\r\n제2조\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.\s*$", edit.UtilHwp.GetText(False))
+            For Each again As Boolean In {False, True}
+                main.MenuProcess(LawMenuEventType.DocCreateAD)
+                edit.UtilHwp.SetData(addendum.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+                Assert.Matches("^\s*부칙\r\n제1조\(시행일\) 이 법은 공포한 날부터 시행한다\.\r\n제2조\(다른 법령의 개정\) ① 공공데이터활용촉진법 일부를 다음과 같이 개정한다\.\r\n +제3조제2항 중 .정보를.을 .개인정보를.로 한다\.\s*$", edit.UtilHwp.GetText(False))
+            Next
         End Using
     End Sub
 
