@@ -82,7 +82,9 @@ Partial Public Class HwpRevisedCommand
 
                     If cmdHwpCtrl.UtilHwp.GetParaText().Trim.Length > 0 OrElse cmdHwpCtrl.UtilHwp.hasObjectInLine() Then
                         cmdHwpCtrl.UtilHwp.InsertEnter(True)
-                        cmdHwpCtrl.UtilHwp.MovePrevPara()
+                        ' Into the empty paragraph the break opened: before the text the caret stood at the start of, or
+                        ' the one it now stands in after the last entry's statement.
+                        If cmdHwpCtrl.UtilHwp.GetParaText().Trim.Length > 0 Then cmdHwpCtrl.UtilHwp.MovePrevPara()
                     Else
                         bInsertText = True
                     End If

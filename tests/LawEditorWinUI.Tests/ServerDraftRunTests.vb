@@ -698,6 +698,26 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
+    ''' The same with the 서식 view run first and two 호 of 별표 1 changed: the 별표 view's two sentences go before the 별지 sentence,
+    ''' one a line, with no blank line between them and it.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoTableSentencesRunAfterTheFormsStandOneALineBeforeTheFormsSentence()
+        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
+        For Each change In {({LawViewType.FM, "주소:", "주소지:"}), ({LawViewType.AT, "연 3만원", "연 4만원"})}
+            main.workspaceEditorTab.SetSelectedTabPageLeft(CType(change(0), LawViewType))
+            AttachedTableTests.Tick(main)
+            Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(change(1), change(2))
+            If CType(change(0), LawViewType) = LawViewType.AT Then Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("연 2만원", "연 5만원")
+            main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Next
+        MakePlan(main)
+        Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
+        Assert.Matches("다음과 같이 개정한다\.\r\n별표 1 제1호 중 \W3만원\W을 \W4만원\W으로 한다\.\r\n별표 1 제2호 중 \W2만원\W을 \W5만원\W으로 한다\.\r\n" &
+                       "별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\r\n\r\n부 +칙", made)
+    End Sub
+
+    ''' <summary>
     ''' Opens 마을텃밭운영법 by its link, pastes a plan of the user's own with the sentences given in place of the 개정문 of the
     ''' 법령안 tab, and splits it (법령안분해).
     ''' </summary>
