@@ -681,39 +681,25 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' On 마을텃밭운영법 opened by its link, a word changed in 별표 1 and in 별지 제1호서식, 실행 on each view and 법령안작성: the plan
-    ''' gives their sentences one a line after its heading, as it gives the 본문's, with no blank line before or between them.
+    ''' gives their sentences one a line after its heading, as it gives the 본문's, with no blank line before or between them; the
+    ''' same with the 서식 view run first and two 호 of 별표 1 changed, whose sentences go before the 별지 sentence.
     ''' </summary>
-    <Fact>
-    Public Sub TheTablesAndFormsSentencesStandOneALineInThePlan()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub TheTablesAndFormsSentencesStandOneALineInThePlan(ByVal formsFirst As Boolean)
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
-        For Each change In {({LawViewType.AT, "연 3만원", "연 4만원"}), ({LawViewType.FM, "주소:", "주소지:"})}
+        Dim changes = {({LawViewType.AT, "연 3만원", "연 4만원"}), ({LawViewType.FM, "주소:", "주소지:"})}
+        For Each change In If(formsFirst, changes.Reverse(), changes)
             main.workspaceEditorTab.SetSelectedTabPageLeft(CType(change(0), LawViewType))
             AttachedTableTests.Tick(main)
             Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(change(1), change(2))
+            If formsFirst AndAlso CType(change(0), LawViewType) = LawViewType.AT Then Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("연 2만원", "연 5만원")
             main.MenuProcess(LawMenuEventType.RevisionProProcess)
         Next
         MakePlan(main)
         Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
-        Assert.Matches("다음과 같이 개정한다\.\r\n별표 1 제1호 중 \W3만원\W을 \W4만원\W으로 한다\.\r\n별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\r\n\r\n부 +칙", made)
-    End Sub
-
-    ''' <summary>
-    ''' The same with the 서식 view run first and two 호 of 별표 1 changed: the 별표 view's two sentences go before the 별지 sentence,
-    ''' one a line, with no blank line between them and it.
-    ''' </summary>
-    <Fact>
-    Public Sub TwoTableSentencesRunAfterTheFormsStandOneALineBeforeTheFormsSentence()
-        Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
-        For Each change In {({LawViewType.FM, "주소:", "주소지:"}), ({LawViewType.AT, "연 3만원", "연 4만원"})}
-            main.workspaceEditorTab.SetSelectedTabPageLeft(CType(change(0), LawViewType))
-            AttachedTableTests.Tick(main)
-            Pane(LawWorkDetType.ModifiedJoMun).ReplaceString(change(1), change(2))
-            If CType(change(0), LawViewType) = LawViewType.AT Then Pane(LawWorkDetType.ModifiedJoMun).ReplaceString("연 2만원", "연 5만원")
-            main.MenuProcess(LawMenuEventType.RevisionProProcess)
-        Next
-        MakePlan(main)
-        Dim made As String = UtilHwpCtrl.getHwpText(main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("").LawViewHwpData(LawWorkDetType.LawContentPlan).HwpData)
-        Assert.Matches("다음과 같이 개정한다\.\r\n별표 1 제1호 중 \W3만원\W을 \W4만원\W으로 한다\.\r\n별표 1 제2호 중 \W2만원\W을 \W5만원\W으로 한다\.\r\n" &
+        Assert.Matches("다음과 같이 개정한다\.\r\n별표 1 제1호 중 \W3만원\W을 \W4만원\W으로 한다\.\r\n" & If(formsFirst, "별표 1 제2호 중 \W2만원\W을 \W5만원\W으로 한다\.\r\n", "") &
                        "별지 제1호서식 중 \W주소:\W를 \W주소지:\W로 한다\.\r\n\r\n부 +칙", made)
     End Sub
 
