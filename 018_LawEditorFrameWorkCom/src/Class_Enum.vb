@@ -98,8 +98,7 @@ Public Enum LawMainDataWorkType
 	[RealMaster]
 	[Registration]
 	[Revision]
-	[RivisionLaw]
-	[SUPP]
+	[SUPP] = Revision + 2
 	[Sub]
 	[SubData]
 	[TABEOB]
@@ -133,6 +132,7 @@ Public Enum LawMainDataWorkType
 	[WorkTypeNewPLAN] = Plan
 	[LAW] = Plan
 	[Write] = Plan
+	[RivisionLaw] = Plan    ' the 법령안 work, which frmMain.8 names for the mode button and opens on its 현행/개정 tab (l.101-109, 125, 153)
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1

@@ -192,7 +192,7 @@ Public Class LawDraftTests
     ''' <summary>
     ''' 공포법령 작성 (ModeChange) on a law draft reloads the start draft as the PG work, so the ribbon
     ''' shows the PG groups (분석, 업데이트, 공포정보 ...) in place of the law ones, and the editor opens on
-    ''' the 공포문 tab, where 신규 puts the gazette, with every work tab there to click.
+    ''' the 공포문 tab, where 신규 puts the gazette, with every work tab there to click; the mode button then offers 법령안 작성.
     ''' </summary>
     <Fact>
     Public Sub ModeChangeOnALawDraftOpensThePGWork()
@@ -212,6 +212,8 @@ Public Class LawDraftTests
             main.mainBackWorker.LawModeChange()
 
             Assert.Equal(LawMainDataWorkType.PG, main.workspaceDataList.LawMainDataType)
+            ' The mode button offers the other work by its name (frmMain.8: the 법령안 work is RivisionLaw).
+            Assert.Equal("법령안 작성", part(ribbon, "btnModeChange").Caption)
             Assert.True(CType(part(ribbon, "mnuLawInfo"), Control).Visible)
             Assert.False(CType(part(ribbon, "mnuRevisionProcess"), Control).Visible)
             Dim tabs As uWorkspaceMainTab = main.workspaceEditorTab
