@@ -68,7 +68,7 @@ Partial Public Class HwpRevisedCommand
                 Call revGroupParts.AddRange(revGroup.m_revl_indi_list)
             Next
 
-            ' Each current-law location of a MODIFY or ADD part is put into one list by the area
+            ' Each current-law location of a word change, 전문개정 (FULL_REVT), 삭제 or 신설 part is put into one list by the area
             ' that changed. The Contains checks keep a location once even when several parts touch
             ' it. These lists decide which descriptions the word replacement need not name
             ' separately. A change in several 항 of an article, one with 호 (015 RevisionGroupBuilder's
@@ -77,7 +77,7 @@ Partial Public Class HwpRevisedCommand
             For Each revCommandPart As RevCommandPart In revGroupParts
 
                 For Each termPosiPara As LawPart In revCommandPart.m_curr_law_list
-                    If revCommandPart.m_rev_type = LawRevPartType.CHGW_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
+                    If revCommandPart.m_rev_type = LawRevPartType.CHGW_REVT Or revCommandPart.m_rev_type = LawRevPartType.FULL_REVT Or revCommandPart.m_rev_type = LawRevPartType.DEL_REVT Or revCommandPart.m_rev_type = LawRevPartType.NEW_REVT Then
 
                         If revCommandPart.m_rev_area = LawRevPartArea.HANG Or revCommandPart.m_rev_area = LawRevPartArea.ただし書き及び罰 Then '항 변경
                             If termPosiParaList.Contains(termPosiPara) = False Then

@@ -119,6 +119,19 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ABatchWordChangeNamesNoArticleOrParagraphThatTheAmendmentGivesAnewOrDeletes()
+        ' 전문개정 of 제2조 and 삭제 of 제3조제2항, both holding the term, beside the term's change in 제4조: the 일괄변경 lines of
+        ' 제2조제2항 and 제3조제2항 give way to the 전문개정 and 삭제 sentences.
+        Dim law As String() = {"돌봄법", "제1조(목적) 이 법은 돌봄에 관하여 규정한다.", "제2조(돌봄) ① 마을은 장승을 돌본다.", "② 당번은 매달 장승을 닦는다.",
+                               "제3조(청소) ① 마을은 길을 쓴다.", "② 당번은 매주 길을 쓴다.", "제4조(보고) 당번은 이장에게 보고한다."}
+        Dim rev As String() = {law(0), law(1), law(2), "② 순번자는 매달 장승을 닦는다.", "[전문개정]", law(4), "② 삭제", "제4조(보고) 순번자는 이장에게 보고한다."}
+        Dim text As String = RunAfterABatchWordChange(law, "당번", "순번자", rev)
+        Assert.DoesNotContain("제2조제2항 중", text)
+        Assert.DoesNotContain("제3조제2항 중", text)
+        Assert.Contains("제4조 중 " & ChrW(&H201C) & "당번은" & ChrW(&H201D), text)
+    End Sub
+
+    <Fact>
     Public Sub RunMarksAnArticleTakenOutOfTheAmendedTextAsDeletedInItsPlace()
         Dim law As String() = {"도로법", "제1장 총칙", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(비용) 비용은 국가가 부담한다.", "제3조(보고) 시장은 장관에게 보고한다."}
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
@@ -190,8 +203,8 @@ Public Class RunTests
         Return HwpDoc.Colours(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
     End Function
 
-    ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout.</summary>
-    Private Shared Function RunAfterABatchWordChange(law As String(), term As String, newTerm As String) As String
+    ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout (or whose amended text is rev).</summary>
+    Private Shared Function RunAfterABatchWordChange(law As String(), term As String, newTerm As String, Optional rev As String() = Nothing) As String
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
         Dim data As LawViewMainLawData = list.LawViewMainLawDataList
         data.LawRevType = LawRevType.PARTREVISION
@@ -199,7 +212,7 @@ Public Class RunTests
         data.LawViewLawDataList.AddRowItemBundleRevisionTermList(term, newTerm, "0", LawRevPartType.BundleRevision)
         Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
         process.AzData.HwpCurHwpData = HwpDoc.Data(law)
-        process.AzData.HwpRevHwpData = HwpDoc.Data(law.Select(Function(l) l.Replace(term, newTerm)).ToArray())
+        process.AzData.HwpRevHwpData = HwpDoc.Data(If(rev, law.Select(Function(l) l.Replace(term, newTerm)).ToArray()))
         process.AnalyzerExec()
         Using edit As New LEHwpEdit
             edit.UtilHwp.SetData(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
