@@ -1091,6 +1091,7 @@ Partial Public Class frmMain
 
             Case LawMenuEventType.HyperLinkSet
 
+                Me.workspaceEditorTab.SetEditorDataAllSave()
                 Try
                     LoadingHelper.NowLoading("하이퍼링크 설정", "인용된 다른법령에 링크를 설정합니다.", False, False)
                     ' Progress steps through 10, 30, 50, 60 and 95. LoadingClose in Finally ends

@@ -483,14 +483,13 @@ Public Class DraftTextCheckTests
 
     ''' <summary>
     ''' 참조조문 링크 설정 links the other laws that the 개정 pane cites in that pane, where its parse placed them: the 현행 pane,
-    ''' one article shorter, keeps its text, and the 개정 pane its citation.
+    ''' one article shorter, keeps its text, and the 개정 pane its citation; the text typed in the panes is kept.
     ''' </summary>
     <Fact>
     Public Sub LinkingTheCitedLawsWorksOnTheDraftPaneAndLeavesTheCurrentText()
         Using server As New StandInServer, host As New ReviewPanelTests.HostMain(), panel As New uSubModifiedDocCheck()
             Dim draftText As String = "제1조(목적) 이 법은 시험을 정한다." & vbCrLf & "제2조(자료) 자료는 「도서관이용자보호법」 제3조에 따른다."
             Dim workspace As uWorkspaceMainTab = Draft(host, panel, "제1조(목적) 이 법은 시험을 정한다.", draftText)
-            workspace.SetEditorDataAllSave()
             host.MenuProcess(LawMenuEventType.HyperLinkSet)
 
             Assert.Equal("시험법" & vbCrLf & "제1조(목적) 이 법은 시험을 정한다.", workspace.GetSelectedHwpControl(LawWorkDetType.OriginalJoMun).UtilHwp.GetText(False).Trim())
