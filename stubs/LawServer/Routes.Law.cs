@@ -288,7 +288,7 @@ namespace LawServer
         IEnumerable<Law> SearchScope(Req r) { return data.Current().Where(l => InScope(r, l)); }
 
         /// <summary>A searchable piece of a law version: its kind as the list shows it, its document type, its key
-        /// among the version's INDEX_MAP_LIST, its title and its text.</summary>
+        /// among the version's INDEX_MAP_LIST, its title and its text (a 부칙's, the lines under its heading, the title).</summary>
         class Part { public string Type, Code, Key, Title, Text; }
 
         /// <summary>The pieces of a version in the areas asked for (area(name) is Y).</summary>
@@ -298,7 +298,7 @@ namespace LawServer
                 foreach (var a in l.Articles) yield return new Part { Type = "본문", Code = "BODY", Key = a.No, Title = a.Title, Text = a.Text };
             if (inForce && area("AREA_AD"))
                 for (int i = 0; i < l.Addenda.Count; i++)
-                    yield return new Part { Type = "부칙", Code = "AD", Key = "부칙" + (i + 1), Title = l.Addenda[i].Split('\n')[0], Text = l.Addenda[i] };
+                    yield return new Part { Type = "부칙", Code = "AD", Key = "부칙" + (i + 1), Title = l.Addenda[i].Split('\n')[0], Text = string.Join("\n", l.Addenda[i].Split('\n').Skip(1)) };
             foreach (var b in data.Attachments.Rows.Where(b => b["LSI_SEQ"] == l["LSI_SEQ"] && inForce && area(b["BYL_CLS_NM"] == "별표" ? "AREA_AT" : "AREA_FM")))
             {
                 string file = Path.Combine(data.DataDir, "files", b["FILE_NAME"]);

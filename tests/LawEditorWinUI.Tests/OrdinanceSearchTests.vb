@@ -1,6 +1,6 @@
 ''' <summary>
 ''' 법령검색's title search (법령 tab) for 자치법규: the government chosen lists its departments as 소속기관, and a search with
-''' one of them finds that government's ordinances; 저장(*.hwpx) of a law found; 조문패턴 검색's 목록 저장.
+''' one of them finds that government's ordinances; 저장(*.hwpx) of a law found; 조문패턴 검색's 목록 저장; 부칙 검색's text of a row.
 ''' </summary>
 Public Class OrdinanceSearchTests
 
@@ -71,6 +71,24 @@ Public Class OrdinanceSearchTests
         Dim cells = Regex.Matches(Net.WebUtility.HtmlDecode(IO.File.ReadAllText(file).Replace("=" & vbCrLf, "").Replace("=3D", "=")), "<td[^>]*>([^<]*)</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
         Assert.Equal({"공공데이터활용촉진법", "법률", "제정", "제18010호", "'2021-4-20", "'2021-10-21", "본문"}, cells.Skip(11).Take(7))
         IO.File.Delete(file)
+    End Sub
+
+    ''' <summary>부칙 검색's text of a 부칙 found (its double-click and 저장) gives the 부칙's heading once, then its articles.</summary>
+    <Fact>
+    Public Sub AddendumSearchWritesTheAddendumUnderItsHeadingOnce()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), search As New uADDetailSearch(main), found As New LEHwpEdit
+            main.Controls.Add(search)
+            main.Show()
+            search.Controls.Find("txt_searchText_lawName", True).Single().Text = "어촌체험마을법"
+            search.Controls.Find("txt_searchText_contents", True).Single().Text = "동의"
+            CType(search.Controls.Find("bt_searchDetail", True).Single(), Button).PerformClick()
+            Dim detail = CType(GetType(uADDetailSearch).GetField("detail_search", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(search), uContentsDetailSearch)
+            detail.updateHwpContentsSelectedRow(0, found, "", "", False)
+
+            Dim text As String = found.UtilHwp.GetText(False)
+            Assert.Equal(1, Regex.Matches(text, "부칙 <제18201호, 2021\. 6\. 8\.>").Count)
+            Assert.Contains("제2조(동의에 관한 경과조치) 이 법 시행 전에", text)
+        End Using
     End Sub
 
 End Class
