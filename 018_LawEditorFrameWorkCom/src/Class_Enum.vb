@@ -2363,11 +2363,14 @@ Public Enum LawRevPartArea
     [TailTitleApndx]
     [UNDEFINED]
     [UpperArt]
-    [UpperBu]
-    [UpperEtc]
-    [UpperGan]
-    [UpperHo]
-    [UpperMok]
+    ' The 후단 (PART_REAR), 본문의 후단 (MAIN_REAR) and 단서의 후단 (COND_REAR) that 015 SentencesController gives a new tail, as
+    ' UpperDan its 단서: BodyIndexDescriptor then names the part the tail goes "in" ("제1조제1항에 후단을", "제1조제1항 본문에 후단을").
+    ' UpperEtc and UpperMok keep their values.
+    [UpperBu] = PART_REAR
+    [UpperEtc] = UpperArt + 2
+    [UpperGan] = MAIN_REAR
+    [UpperHo] = COND_REAR
+    [UpperMok] = UpperEtc + 3
     [VIEW_HD]
     [WORDCHANGE]
     [ZBMK]

@@ -281,6 +281,14 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ANewLatterOfANumberedParagraphGoesInThatParagraph()
+        ' As a new 단서 does (above), not "제1조에 제1항 후단을".
+        Assert.Equal({"제1조제1항에 후단을 다음과 같이 신설한다."}, Sentences(Compare(
+            {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다.", "② 시장은 도로를 점검한다."},
+            {"도로법", "제1조(목적) ① 이 법은 도로에 관하여 규정한다. 이 경우 국도는 장관이 관리한다.", "② 시장은 도로를 점검한다."})))
+    End Sub
+
+    <Fact>
     Public Sub ANewParagraphIsUnderlinedWholeInTheAmendedColumn()
         ' As a new article (above) and as a deleted 항 is in the current column.
         Assert.Equal({"제1조(관리) " & Under("<신  설>") & " | 제1조(관리) " & Under("③군수는 도로를 청소한다.")}, Rows(Compare(
