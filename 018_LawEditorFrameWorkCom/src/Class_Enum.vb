@@ -646,7 +646,7 @@ Public Enum LawWorkDetType
 	[현행] = OriginalJoMun
 	[현행법령] = OriginalJoMun
 	[Ctrl] = OriginalJoMun
-	[Sub] = RevisionCommand
+	[Sub] = ModifiedJoMun    ' 022 LawEditorDataBase: the 개정 pane of a 별표/서식 view, empty (with Ctrl, the 현행) where no 별표/서식 is open
 	[Split] = CompareTable
 	[All] = LawContentPlan
 	[CompareAnn] = RevisionCommand

@@ -196,8 +196,8 @@ Public MustInherit Class LawEditorDataBase
     End Sub
 
     ''' <summary>
-    ''' Builds a record for a key that has none. Ctrl and Sub get empty hwp entries. Rev, All and
-    ''' Split come from the BODY record when it exists.
+    ''' Builds a record for a key that has none. Ctrl and Sub (현행, 개정) get empty hwp entries.
+    ''' RevisionCommand (the 개정문 that 별표 and 서식 share), All and Split come from the BODY record when it exists.
     ''' </summary>
     Private Function DataSubViewCreate() As Biz.Structure.View.LawViewMainLawDataSub
         Dim LawDataSub As New Biz.Structure.View.LawViewMainLawDataSub
@@ -205,7 +205,7 @@ Public MustInherit Class LawEditorDataBase
         LawDataSub.LawViewHwpData.Add(FrameWork.Com.LawWorkDetType.Ctrl, New Biz.Structure.View.LawViewHwpData("", FrameWork.Com.LawViewDataFileType.hwp, ""))
         LawDataSub.LawViewHwpData.Add(FrameWork.Com.LawWorkDetType.Sub, New Biz.Structure.View.LawViewHwpData("", FrameWork.Com.LawViewDataFileType.hwp, ""))
         If Not LawDataSub_BODY Is Nothing Then
-            LawDataSub.LawViewHwpData(FrameWork.Com.LawWorkDetType.Rev) = LawDataSub_BODY.LawViewHwpDataRevisionCommand
+            LawDataSub.LawViewHwpData(FrameWork.Com.LawWorkDetType.RevisionCommand) = LawDataSub_BODY.LawViewHwpDataRevisionCommand
             LawDataSub.LawViewHwpData(FrameWork.Com.LawWorkDetType.All) = LawDataSub_BODY.LawViewHwpData(FrameWork.Com.LawWorkDetType.All)
             LawDataSub.LawViewHwpData(FrameWork.Com.LawWorkDetType.Split) = LawDataSub_BODY.LawViewHwpData(FrameWork.Com.LawWorkDetType.Split)
         End If
@@ -227,7 +227,7 @@ Public MustInherit Class LawEditorDataBase
             Select Case Me.LawEditorMain.LayoutGroupList(idx).lawWorkDetType
                 Case FrameWork.Com.LawWorkDetType.Ctrl, FrameWork.Com.LawWorkDetType.Sub
                     Continue For
-                Case FrameWork.Com.LawWorkDetType.Rev
+                Case FrameWork.Com.LawWorkDetType.RevisionCommand
                     LawViewHwpData = LawDataSub_BODY.LawViewHwpDataRevisionCommand
                 Case Else
                     LawViewHwpData = LawDataSub_BODY.LawViewHwpData(Me.LawEditorMain.LayoutGroupList(idx).lawWorkDetType)

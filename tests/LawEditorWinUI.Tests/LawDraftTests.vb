@@ -122,8 +122,8 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' An attached table without a record of its own gets one made on the spot, one entry a pane
-    ''' (Ctrl, Sub, Rev, All, Split): its own panes (현행, 개정문) start empty, 개정 shows the body's
-    ''' applied command, and the comparison table and the plan are the body's.
+    ''' (Ctrl, Sub, RevisionCommand, All, Split): its own panes (현행, 개정) start empty, 개정문 shows the
+    ''' applied command that the 별표 and 서식 share, and the comparison table and the plan are the body's.
     ''' </summary>
     <Fact>
     Public Sub ATableWithoutARecordShowsEmptyOwnPanesAndTheBodysShared()
@@ -156,8 +156,8 @@ Public Class LawDraftTests
 
             Dim shown = Function(kind As LawWorkDetType) editor.LayoutGroupItem(kind).LeHwpEdit.UtilHwp.GetText(False).Trim()
             Assert.Equal("", shown(LawWorkDetType.OriginalJoMun))
-            Assert.Equal("", shown(LawWorkDetType.RevisionCommand))
-            Assert.Equal("도로법 일부를 다음과 같이 개정한다.", shown(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal("", shown(LawWorkDetType.ModifiedJoMun))
+            Assert.Equal("도로법 일부를 다음과 같이 개정한다.", shown(LawWorkDetType.RevisionCommand))
             Assert.Equal("신ㆍ구조문대비표", shown(LawWorkDetType.CompareTable))
             Assert.Equal("법령안", shown(LawWorkDetType.LawContentPlan))
         End Using
