@@ -272,12 +272,14 @@ Public Class SentencesController
                     revLaw.addDiff(LawRevPartType.CHGW_REVT, headArea, headChanges)
                 End If
                 ' Each tail is compared with its partner's tail of the same area, so a change is
-                ' credited to the tail it is in (the 후단 after a 단서 apart from the 단서).
+                ' credited to the tail it is in (the 후단 after a 단서 apart from the 단서), and named
+                ' as the current text names it: a 후단 whose 단서 is deleted is its 본문 후단 (getTailData).
                 For Each tail As TextSplitData In revLaw.m_rrtl_list
-                    Dim inArea As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw.m_conn_lawi.getTailData(tail.m_hdtl_type), tail, wordChangeList, True)
+                    Dim partnerTail As TextSplitData = revLaw.m_conn_lawi.getTailData(tail.m_hdtl_type)
+                    Dim inArea As List(Of WordChanges) = DiffUtils.getWordChangeList(partnerTail, tail, wordChangeList, True)
                     If inArea Is Nothing OrElse inArea.Count = 0 Then Continue For
-                    inArea.ForEach(Sub(change) change.m_rev_area = tail.m_hdtl_type)
-                    revLaw.addDiff(LawRevPartType.CHGW_REVT, tail.m_hdtl_type, inArea)
+                    inArea.ForEach(Sub(change) change.m_rev_area = partnerTail.m_hdtl_type)
+                    revLaw.addDiff(LawRevPartType.CHGW_REVT, partnerTail.m_hdtl_type, inArea)
                 Next
                 addOrDeleteTails(revLaw)
                 If revLaw.m_is_diff Then revLaw.updateParentDiffStatus()

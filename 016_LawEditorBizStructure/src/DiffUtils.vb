@@ -327,7 +327,7 @@ Public Class DiffUtils
                         For dndx As Integer = 0 To ori_word_list.Count - 1
                             cmpr_and_revl_word = ori_word_list(dndx)
                             If ori_revl_word.m_diff_grp >= 0 And ori_revl_word.m_diff_grp = cmpr_and_revl_word.m_diff_grp And _
-                                ori_revl_word.m_is_frhd = cmpr_and_revl_word.m_is_frhd And (ori_revl_word.m_is_frhd Or ori_revl_word.m_tail_rvar = cmpr_and_revl_word.m_tail_rvar) Then
+                                ori_revl_word.m_is_frhd = cmpr_and_revl_word.m_is_frhd And (ori_revl_word.m_is_frhd Or cmpr_and_revl_word.m_tail_rvar = modSplitData.m_hdtl_type) Then
                                 If cmpr_and_revl_word.m_acuracy < 100 Then gap_yn = True
                                 is_found_same_diff = True
                                 cmpr_rev_str = cmpr_rev_str & cmpr_and_revl_word.m_phra_text & cmpr_and_revl_word.m_sepr_char

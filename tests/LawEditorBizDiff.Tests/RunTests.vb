@@ -594,6 +594,16 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub AWordChangedInTheLatterSentenceOfTheMainTextBesideADeletedProvisoIsStated()
+        ' With its 단서 deleted, the 본문's 후단 ends its 항: it is still the 본문 후단 of the current text, its words compared.
+        Dim current As String() = {"산악법", "제3조(주간 구조) ① 대원은 주간에 구조한다. 이 경우 깃발을 든다. 다만, 기상이 나쁘면 중지한다.", "② 대장은 보고한다."}
+        Dim deleted As String = current(1).Replace(" 다만, 기상이 나쁘면 중지한다.", "")
+        Assert.DoesNotContain(Under("든다"), Rows(Compare(current, {current(0), deleted, current(2)})).Single())
+        Assert.Equal({"제3조제1항 단서를 삭제한다.", "제3조제1항 본문의 후단 중 " & Quote("<R>깃발을 든다</R>") & "를 " & Quote("<B>붉은 깃발을 든다</B>") & "로 한다."},
+                     Sentences(Compare(current, {current(0), deleted.Replace("깃발을", "붉은 깃발을"), current(2)})))
+    End Sub
+
+    <Fact>
     Public Sub ARangeResetWiderThanTheChangedWordIsQuotedFromItsStart()
         ' 자구재설정 on "공원 운영자는" (frmMain's SetRangeChange), put on the parsed 개정 text before 실행 as ForwardManager does.
         Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) 공원 관리자는 수수료를 받을 수 있다."}
