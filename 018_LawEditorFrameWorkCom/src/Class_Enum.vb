@@ -95,8 +95,8 @@ Public Enum LawMainDataWorkType
 	[ORIGINAL]
 	[Proposer]
 	[REV_CMD]
-	[RealMaster]
-	[Registration]
+	[RealMaster] = PG    ' the PG work, whose own recent list 비우기 empties (022 ULawEditorMain.v4 l.319)
+	[Registration] = REV_CMD + 2
 	[Revision]
 	[SUPP] = Revision + 2
 	[Sub]

@@ -106,6 +106,25 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    ''' <summary>비우기 of 불러오기's list in the PG work empties the PG work's list and leaves the 작성 work's.</summary>
+    <Fact>
+    Public Sub EmptyingTheRecentListInThePGWorkEmptiesThePGWorksList()
+        Dim recent As LawRecentFiles = LawEditorProgramInfo.LawRecentFiles
+        Using main As New ReviewPanelTests.HostMain()
+            OpenPGWork(main)
+            recent.RecentFilesAdd(Path.Combine(Path.GetTempPath(), "작성.law3"))
+            recent.RecentFilesPGAdd(Path.Combine(Path.GetTempPath(), "공포.law3x"))
+            Dim ribbon As Object = GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main)
+            Dim openMenu = CType(ribbon.GetType().GetProperty("pmOpen", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(ribbon), DevExpress.XtraBars.PopupMenu)
+            Dim link As DevExpress.XtraBars.BarItemLink = openMenu.ItemLinks.Cast(Of DevExpress.XtraBars.BarItemLink).Single(Function(l) l.Item.Caption = "비우기")
+            GetType(DevExpress.XtraBars.BarItem).GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(link.Item, {link})
+
+            Assert.Empty(recent.RecentFilesPG)
+            Assert.Contains(Path.Combine(Path.GetTempPath(), "작성.law3"), recent.RecentFiles)
+        End Using
+        recent.RecentFilesAllDel()
+    End Sub
+
     <Fact>
     Public Sub BatchRunOnAGazetteNotYetAnalysedOffersItsAnalysisFirst()
         ' 일괄실행 straight after 신규: its question answered Yes, the 공포문 is divided as 분석 divides it; pressed again, it runs.
