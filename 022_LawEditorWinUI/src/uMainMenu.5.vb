@@ -66,9 +66,9 @@ Partial Public Class uMainMenu
         End If
 
 
-        ' Array.Reverse reorders the array in place, so the list shows the stored entries
-        ' last-first.
-        Array.Reverse(aryRecentFiles)
+        ' A reversed copy is listed, so the list shows the stored entries last-first and the
+        ' stored order (newest last, as RecentFilesAdd keeps it) stays.
+        aryRecentFiles = aryRecentFiles.Reverse().ToArray()
         '확장자에 따라
 
         btnPmOpenList.ItemLinks.Clear()

@@ -65,6 +65,20 @@ Public Class NewDraftAndSettingsTests
         End Using
     End Sub
 
+    ''' <summary>The open menu, rebuilt after each file as the program rebuilds it, lists the recent files newest first.</summary>
+    <Fact>
+    Public Sub TheOpenMenuListsTheRecentFilesNewestFirst()
+        Dim recent As New LawRecentFiles()
+        Dim menu As New uMainMenu()
+        AddHandler recent.OnLawRecentChange, Sub() menu.SetRecentFilesList(recent)
+        Dim files As String() = {"가", "나", "다"}.Select(Function(n) Path.Combine(Path.GetTempPath(), n & ".law3")).ToArray()
+        For Each file As String In files
+            recent.RecentFilesAdd(file)
+        Next
+        Dim openMenu = CType(GetType(uMainMenu).GetProperty("pmOpen", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(menu), DevExpress.XtraBars.PopupMenu)
+        Assert.Equal(files.Reverse(), openMenu.ItemLinks.Cast(Of DevExpress.XtraBars.BarItemLink).Select(Function(l) l.Item.Tag).OfType(Of String)())
+    End Sub
+
     ''' <summary>
     ''' 설정's 메뉴 버튼 그룹 lists the main menu's groups of the work type, all ticked while the settings are
     ''' empty; a group unticked and saved is hidden from the menu, one marked (필수) can't be unticked.
