@@ -115,8 +115,8 @@ Public Enum LawMainDataWorkType
 	[법령초기배치]
 	[법률]
 	[현행법령]
-	[Consult]
-	[ViewOther]
+	[Consult] = Plan    ' the 작성 work, whose draft opens with its 타법개정 tab where it holds other laws (022 MainViewWorker.5 l.291)
+	[ViewOther] = 현행법령 + 2
 	[PromulgationData] = PG
 	[PromulagtionData] = PG
 	[Promulgation] = PG

@@ -138,6 +138,31 @@ Public Class OtherLawTabTests
         Assert.Null(main.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData)
     End Sub
 
+    ''' <summary>
+    ''' A draft whose 타법개정 tab ran another law, saved to the PC and opened at the program's start (a main window of its
+    ''' own, the file its first document), opens with its 타법개정 tab, which shows that law.
+    ''' </summary>
+    <Fact>
+    Public Sub ADraftSavedAfterTheOtherLawsRunOpensAtTheStartWithItsOtherLawTab()
+        OpenTheOtherLaw()
+        main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3")
+        LawViewMainDataFileSave.Save(file, main.workspaceDataList)
+        Try
+            Using started As New ReviewPanelTests.HostMain()
+                GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(started).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+                started.Show()
+                Assert.True(started.mainBackWorker.openLawData(False, file))
+
+                Dim header As uLawEditorTabHeader = started.workspaceEditorTab.HeaderTop
+                Assert.True(header.BtnList.Single(Function(b) b.Index = header.TabeobIndex).Btn.Visible)
+                Assert.Equal("공공데이터활용촉진법", started.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData.LawName)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     ''' <summary>The 인용조문 tab's control as its Load leaves it.</summary>
     Private Function LoadedSearch() As uReferCheckOtherLaw
         Dim search As New uReferCheckOtherLaw(main, main)
