@@ -72,11 +72,8 @@ Public Class LawRecentFiles
             Return
         End If
 
-        'Del Blank Item
-        Array.Sort(RecentFiles)
-        Array.Reverse(RecentFiles)
-
-        ReDim Preserve RecentFiles(RecentFiles.Length - Chk - 1)
+        'Del Blank Item (the others keep their order, newest last)
+        RecentFiles = Array.FindAll(RecentFiles, Function(f) f <> "")
 
         RaiseEvent OnLawRecentChange()
     End Sub
@@ -131,11 +128,8 @@ Public Class LawRecentFiles
             Return
         End If
 
-        'Del Blank Item
-        Array.Sort(RecentFilesPG)
-        Array.Reverse(RecentFilesPG)
-
-        ReDim Preserve RecentFilesPG(RecentFilesPG.Length - Chk - 1)
+        'Del Blank Item (the others keep their order, newest last)
+        RecentFilesPG = Array.FindAll(RecentFilesPG, Function(f) f <> "")
 
         RaiseEvent OnLawRecentChange()
     End Sub

@@ -79,6 +79,21 @@ Public Class NewDraftAndSettingsTests
         Assert.Equal(files.Reverse(), openMenu.ItemLinks.Cast(Of DevExpress.XtraBars.BarItemLink).Select(Function(l) l.Item.Tag).OfType(Of String)())
     End Sub
 
+    ''' <summary>존재하지 않는 파일 지우기 drops the file no longer on the PC and keeps the others newest first.</summary>
+    <Fact>
+    Public Sub DroppingTheMissingFilesKeepsTheOthersNewestFirst()
+        Dim recent As New LawRecentFiles()
+        Dim files As String() = {"하", "가", "마"}.Select(Function(n) Path.Combine(Path.GetTempPath(), n & ".law3")).ToArray()
+        For Each file As String In files
+            IO.File.WriteAllText(file, "")
+            recent.RecentFilesAdd(file)
+        Next
+        IO.File.Delete(files(0))
+        recent.RecentFilesExistDel()
+        Array.ForEach(files, AddressOf IO.File.Delete)
+        Assert.Equal({files(1), files(2)}, recent.RecentFiles)
+    End Sub
+
     ''' <summary>
     ''' 설정's 메뉴 버튼 그룹 lists the main menu's groups of the work type, all ticked while the settings are
     ''' empty; a group unticked and saved is hidden from the menu, one marked (필수) can't be unticked.
