@@ -165,10 +165,10 @@ Public Class uWorkspaceMainTab
         If _bTabeob Then ULawMainTabeob.SetEditorDataSave()
     End Sub
 
-    ''' <summary>Shows the law data again in the panes of the group shown.</summary>
+    ''' <summary>Shows the law data again in the panes of the group shown; the 타법개정 group shows no law before one is opened.</summary>
     Public Sub SetEditorDataAllReflesh(Optional ByVal isNew As Boolean = False)
-        If LawEditorMain.LawViewMainLawData Is Nothing AndAlso workspaceDataList IsNot Nothing Then
-            LawEditorMain.LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
+        If ULawMainRevision.LawViewMainLawData Is Nothing AndAlso workspaceDataList IsNot Nothing Then
+            ULawMainRevision.LawViewMainLawData = workspaceDataList.LawViewMainLawDataList
         End If
         If LawEditorMain.LawViewMainLawData Is Nothing Then Return
         LawEditorMain.SetEditorGroupData(LawEditorMain.SelectLawViewType, isNew)

@@ -37,6 +37,18 @@ Public Class OtherLawTabTests
 
     ''' <summary>일괄변경's term, 추가 of the law that uses it (found by a part of its name), and a double-click on it in the list.</summary>
     Private Function OpenTheOtherLaw() As frmRelRevisionList
+        Dim list As frmRelRevisionList = AddTheOtherLaw()
+        Dim grid As DataGridView = CType(list.Controls.Find("GrdRelvisionLwList", True).Single(), DataGridView)
+        grid.CurrentCell = grid.Rows(0).Cells(0)
+        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
+        GetType(frmRelRevisionList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
+
+        Handle(list, "GridView1_DoubleClick")
+        Return list
+    End Function
+
+    ''' <summary>일괄변경's term and 추가 of the law that uses it (found by a part of its name) to the 타법개정 list.</summary>
+    Private Function AddTheOtherLaw() As frmRelRevisionList
         main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemBundleRevisionTermList("이용자 정보", "이용자 개인정보", "0", LawRevPartType.BundleRevision)
         main.MenuProcess(LawMenuEventType.ADTabeob_Revision)
         Dim list As frmRelRevisionList = main.OwnedForms.OfType(Of frmRelRevisionList)().Single()
@@ -48,12 +60,6 @@ Public Class OtherLawTabTests
             found.CurrentCell = found.Rows(0).Cells(0)
             Handle(add, "BtnSelect_Click")
         End Using
-        Dim grid As DataGridView = CType(list.Controls.Find("GrdRelvisionLwList", True).Single(), DataGridView)
-        grid.CurrentCell = grid.Rows(0).Cells(0)
-        Dim row As System.Drawing.Rectangle = grid.GetRowDisplayRectangle(0, False)
-        GetType(frmRelRevisionList).GetField("mMouseHitPoint", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(list, New System.Drawing.Point(row.X + row.Width \ 2, row.Y + row.Height \ 2))
-
-        Handle(list, "GridView1_DoubleClick")
         Return list
     End Function
 
@@ -146,22 +152,34 @@ Public Class OtherLawTabTests
     Public Sub ADraftSavedAfterTheOtherLawsRunOpensAtTheStartWithItsOtherLawTab()
         OpenTheOtherLaw()
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
+        Using started As ReviewPanelTests.HostMain = SavedAndOpenedAtTheStart()
+            Dim header As uLawEditorTabHeader = started.workspaceEditorTab.HeaderTop
+            Assert.True(header.BtnList.Single(Function(b) b.Index = header.TabeobIndex).Btn.Visible)
+            Assert.Equal("공공데이터활용촉진법", started.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData.LawName)
+        End Using
+    End Sub
+
+    ''' <summary>A law added to the 타법개정 list and never opened: the draft opened at the start shows no law in that tab, not its own.</summary>
+    <Fact>
+    Public Sub TheOtherLawTabOfADraftWhoseListedLawWasNeverOpenedShowsNoLaw()
+        AddTheOtherLaw().Close()
+        Using started As ReviewPanelTests.HostMain = SavedAndOpenedAtTheStart()
+            started.workspaceEditorTab.SetSelectedTabPageTop(started.workspaceEditorTab.HeaderTop.TabeobIndex, True)
+            Assert.Null(started.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData)
+        End Using
+    End Sub
+
+    ''' <summary>The draft saved to the PC and opened at the program's start: a main window of its own, the file its first document.</summary>
+    Private Function SavedAndOpenedAtTheStart() As ReviewPanelTests.HostMain
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3")
         LawViewMainDataFileSave.Save(file, main.workspaceDataList)
-        Try
-            Using started As New ReviewPanelTests.HostMain()
-                GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(started).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
-                started.Show()
-                Assert.True(started.mainBackWorker.openLawData(False, file))
-
-                Dim header As uLawEditorTabHeader = started.workspaceEditorTab.HeaderTop
-                Assert.True(header.BtnList.Single(Function(b) b.Index = header.TabeobIndex).Btn.Visible)
-                Assert.Equal("공공데이터활용촉진법", started.workspaceEditorTab.ULawMainTabeob.LawViewMainLawData.LawName)
-            End Using
-        Finally
-            IO.File.Delete(file)
-        End Try
-    End Sub
+        Dim started As New ReviewPanelTests.HostMain()
+        GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(started).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+        started.Show()
+        Assert.True(started.mainBackWorker.openLawData(False, file))
+        IO.File.Delete(file)
+        Return started
+    End Function
 
     ''' <summary>The 인용조문 tab's control as its Load leaves it.</summary>
     Private Function LoadedSearch() As uReferCheckOtherLaw
