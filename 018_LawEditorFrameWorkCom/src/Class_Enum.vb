@@ -95,8 +95,8 @@ Public Enum LawMainDataWorkType
 	[ORIGINAL]
 	[Proposer]
 	[REV_CMD]
-	[RealMaster]
-	[Registration]
+	[RealMaster] = PG    ' the PG work, whose own recent list 비우기 empties (022 ULawEditorMain.v4 l.319)
+	[Registration] = REV_CMD + 2
 	[Revision]
 	[SUPP] = Revision + 2
 	[Sub]
@@ -115,8 +115,8 @@ Public Enum LawMainDataWorkType
 	[법령초기배치]
 	[법률]
 	[현행법령]
-	[Consult]
-	[ViewOther]
+	[Consult] = Plan    ' the 작성 work, whose draft opens with its 타법개정 tab where it holds other laws (022 MainViewWorker.5 l.291)
+	[ViewOther] = 현행법령 + 2
 	[PromulgationData] = PG
 	[PromulagtionData] = PG
 	[Promulgation] = PG
