@@ -199,16 +199,21 @@ namespace DevExpress.XtraEditors
         public object StyleController { get; set; }
         public string ToolTip { get; set; }
 
+        /// <summary>An EditValue among none of the items of a box the user can't type in, kept as it is: 타법개정 추가 so sets the law kind of its read-only box, which has no items.</summary>
+        object valueNotListed;
+
         public object EditValue
         {
-            get { return SelectedItem ?? (Text == "" ? null : Text); }
+            get { return SelectedItem ?? valueNotListed ?? (Text == "" ? null : Text); }
             set
             {
+                valueNotListed = null;
                 if (value == null || value == DBNull.Value) { SelectedIndex = -1; Text = ""; return; }
                 int i = Items.IndexOf(value);
                 if (i < 0) i = Items.Cast<object>().ToList().FindIndex(o => Convert.ToString(o) == Convert.ToString(value));
                 if (i >= 0) SelectedIndex = i;
                 else if (DropDownStyle != ComboBoxStyle.DropDownList) Text = Convert.ToString(value);
+                else { SelectedIndex = -1; valueNotListed = value; }
             }
         }
 

@@ -63,6 +63,18 @@ Public Class OtherLawTabTests
         Return list
     End Function
 
+    ''' <summary>추가 on a 법률 draft searches 법률 alone: its read-only law-kind box holds 법률, so a law's 시행령 and 시행규칙 are not listed.</summary>
+    <Fact>
+    Public Sub AddingToALawDraftFindsLawsAlone()
+        Using add As New frmRevisionLwAdd(main.workspaceDataList, -1)
+            add.Show()
+            add.Controls.Find("TxtLwName", True).Single().Text = "도서관이용자보호법"
+            Handle(add, "LawBtn1_Click")
+            Dim found As DataTable = CType(CType(add.Controls.Find("GrdLwList", True).Single(), DataGridView).DataSource, DataTable)
+            Assert.Equal({"도서관이용자보호법"}, found.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Val3"))))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The law found by 추가 and opened by a double-click in the list shows in the 타법개정 tab: its text with the old
     ''' term in blue, its amended text with the new term in red, and the 개정문 RevContentCreate builds.
