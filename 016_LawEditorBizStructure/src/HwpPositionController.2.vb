@@ -136,14 +136,16 @@ Partial Public NotInheritable Class HwpPositionController
             editHwp.UtilHwp.Delete()
             Exit Sub
         End If
-        Dim part As PartAtCaret = findPart(If(partType = LawPartType.JO, LawPartType.JO, idx.HwpIdxType))
+        ' A 항 with the caret on its article's line is the 제1항 there.
+        Dim part As PartAtCaret = If(partType = LawPartType.HA AndAlso idx.HwpIdxType = LawPartType.JO, findMovingPart(partType), findPart(If(partType = LawPartType.JO, LawPartType.JO, idx.HwpIdxType)))
         If part Is Nothing Then Exit Sub
         editHwp.UtilHwp.SetPos(part.List, part.Para, 0)
-        Dim head As String = IndexParser.getIndexSymbol(editHwp.UtilHwp.GetParaText(part.List, part.Para))
-        Dim offset As Integer = headOffset(editHwp.UtilHwp.GetParaText(part.List, part.Para), head)
+        Dim paraText As String = editHwp.UtilHwp.GetParaText(part.List, part.Para).Substring(part.Offset)
+        Dim head As String = IndexParser.getIndexSymbol(paraText)
+        Dim offset As Integer = headOffset(paraText, head)
         ' A paragraph with no index head (the title) has no part to delete.
         If offset < 0 Then Exit Sub
-        editHwp.UtilHwp.SelectBlock(part.Para, offset + head.Length, part.LastPara)
+        editHwp.UtilHwp.SelectBlock(part.Para, part.Offset + offset + head.Length, part.LastPara)
         editHwp.UtilHwp.Delete()
         editHwp.UtilHwp.InsertText(" 삭제")
     End Sub

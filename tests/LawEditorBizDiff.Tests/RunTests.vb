@@ -462,6 +462,20 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheDeleteMarkOnTheFirstParagraphOnItsArticlesLineDeletesThatParagraphAlone()
+        ' 삭제 ▾ 항 with the caret in ① on the article's line (frmMain.forceUpdateToRevision passes HANG).
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 도로를 점검한다.", "1. 국도", "2. 지방도"}
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current))
+            editor.UtilHwp.SetPos(0, 2, 12)
+            Call New HwpPositionController(editor, LawMenuEventType.RevisionToolUpdateToDelete).setDeleteMark(LawPartType.HANG, LawRevPartArea.ALL)
+            Dim marked As String() = editor.UtilHwp.GetText(False).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal({"제2조(관리) ① 삭제", "② 시장은 다음 도로를 점검한다.", "1. 국도", "2. 지방도"}, marked.Skip(2).Select(Function(l) l.Trim()))
+            Assert.Equal({"제2조제1항을 삭제한다."}, Sentences(Compare(current, marked)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AChangedTitleAndAChangeBeforeAProvisoAreWordedAndShownAsTheirPart()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(관리자의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험가입) 관리자는 보험에 가입한다.", "제3조(위험) 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."},
