@@ -20,8 +20,10 @@ Public Class PGResultFileTests
                 Sub()
                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
                         Dim confirm As Control = form.Controls.Find("btnSave", True).FirstOrDefault()
+                        ' 확인 once the window holds its 공포번호, which a caller's own answer may be the one to type.
+                        Dim number As Control = form.Controls.Find("txt_ancNo", True).FirstOrDefault()
                         If TypeOf form Is frmPGAnalyzeResultPop Then
-                            If confirm IsNot Nothing AndAlso confirm.Visible Then CType(confirm, Button).PerformClick()
+                            If confirm IsNot Nothing AndAlso confirm.Visible AndAlso number.Text.Trim() <> "" Then CType(confirm, Button).PerformClick()
                         ElseIf form.Modal AndAlso form.Visible Then
                             form.DialogResult = DialogResult.Yes
                         End If
