@@ -380,6 +380,8 @@ Partial Public Class BodyIndexDescriptor
         ' When every item is new, the move wording is dropped. " 각 호" is appended only to
         ' non-empty text.
         If oUtil.isNewLawAllHo(m_law_item) = True Then
+            ' They are named once, by the first of them.
+            If m_law_mem_indx > 0 AndAlso m_last_law_item IsNot Nothing AndAlso m_last_law_item.m_pppp_lawi Is m_law_item.m_pppp_lawi Then Return ""
             move_desc = ""
             If same_abbr_desc.Length > 0 Then
                 same_abbr_desc = same_abbr_desc & " 각 호"

@@ -902,8 +902,8 @@ Public Class CommandDescriptor
         indx_part = ContextContentsUtil.getPostPosition(m_last_rev_grp.m_rev_indi_sbr.ToString, APPEND_JOSA_TRANS_PAIR, ContextContentsUtil.enumJosaType.krEUL) & " "
         addCommand(indx_part)
 
-        '각각선택을 표시
-        If hasMultiLaw() Then
+        '각각선택을 표시 (not for the 각 호 deleted together, as setCreation)
+        If hasMultiLaw() AndAlso Not New LawEditor.Util.Com.RevisionOthrUtil().isNewLawAllHo(m_rev_law_item) Then
             addCommand(DOC_COMMAND_PRESERVED_TEXT.EachSelect & " ")
         End If
 

@@ -1728,15 +1728,15 @@ Public Class HierarchicalTreeConnector
     End Sub
 
     ''' <summary>
-    ''' Returns True when this part or any ancestor has a DeleteRow diff in area NONE. Nothing,
-    ''' or a part without a diff list, gives False. Null entries are skipped, and the recursion
-    ''' ends at the root.
+    ''' Returns True when this part or any ancestor has a DeleteRow diff in area NONE. Nothing
+    ''' gives False; a part without a diff list is passed up to its parent. Null entries are
+    ''' skipped, and the recursion ends at the root.
     ''' </summary>
     Public Function isDeleted(ByVal inLaw As LawPart) As Boolean
-        If inLaw Is Nothing OrElse inLaw.m_diff_prop_list Is Nothing Then
+        If inLaw Is Nothing Then
             Return False
         End If
-        For Each dfpro As DiffProps In inLaw.m_diff_prop_list
+        For Each dfpro As DiffProps In If(inLaw.m_diff_prop_list, New List(Of DiffProps))
             If dfpro Is Nothing Then
                 Continue For
             ElseIf dfpro.m_rev_type = LawRevPartType.DeleteRow And dfpro.diffArea = LawRevPartArea.NONE Then

@@ -259,7 +259,8 @@ Public Class SentencesController
                 Continue For
             End If
             If Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso IntentParser.hasIntent(revLaw, LawRevPartType.DeleteRow) Then
-                revLaw.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
+                ' Marked on the current part, as a deleted article is, so that findDeletion marks nothing below it; the text of a deleted article goes with it.
+                If Not DiffUtils.hasDiffType(revLaw.m_pppp_lawi, LawRevPartType.DEL_REVT) Then revLaw.m_conn_lawi.addDiff(LawRevPartType.DEL_REVT, LawRevPartArea.ALL, Nothing)
                 revLaw.updateParentDiffStatus()
             ElseIf Not revLaw.m_is_skip_comp AndAlso revLaw.m_conn_lawi IsNot Nothing AndAlso revLaw.m_word_prop_list IsNot Nothing Then
                 Dim headChanges As List(Of WordChanges) = DiffUtils.getWordChangeList(revLaw, True, wordChangeList, True)

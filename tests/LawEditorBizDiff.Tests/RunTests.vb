@@ -462,6 +462,22 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ItemsThatGoAllTogetherAreDeletedInOneSentenceOrWithTheirParagraphOrArticle()
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호를 점검한다.", "1. 국도", "2. 지방도",
+                                   "제3조(청소) 군수는 다음 각 호를 청소한다.", "1. 차도", "2. 인도", "3. 광장"}
+        ' The 항 or the article deleted by the mark takes its 호 with it.
+        Assert.Equal({"제2조제2항을 삭제한다."}, Sentences(Compare(current, Marked(current, 3, Sub(tools) tools.setDeleteMark(LawPartType.HANG, LawRevPartArea.ALL)))))
+        Assert.Equal({"제3조를 삭제한다."}, Sentences(Compare(current, Marked(current, 6, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.ALL)))))
+        ' All the 호 of a 항 or an article taken out are its "각 호", deleted once; one of several is named.
+        Assert.Equal({"제2조제2항 각 호를 삭제한다."}, Sentences(Compare(current, current.Where(Function(l, i) i <> 4 And i <> 5).ToArray())))
+        Dim all As RevCoreData = Compare(current, current.Take(7).ToArray())
+        Assert.Equal({"제3조 각 호를 삭제한다."}, Sentences(all))
+        ' Each keeps its row in the table, beside that of its article.
+        Assert.Equal(4, Rows(all).Count)
+        Assert.Equal({"제3조제2호를 삭제한다."}, Sentences(Compare(current, current.Where(Function(l, i) i <> 8).ToArray())))
+    End Sub
+
+    <Fact>
     Public Sub AChangedTitleAndAChangeBeforeAProvisoAreWordedAndShownAsTheirPart()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(관리자의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험가입) 관리자는 보험에 가입한다.", "제3조(위험) 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."},
