@@ -28,6 +28,15 @@ Partial Public Class CompareDescriptor
             Dim out As String = ""
             Dim out_after As String = ""
 
+            ' A part whose 각 호 외의 부분 (SUBL_ELSE) is given anew shows that text alone on each side, marked; one whose
+            ' 각 호 (SUB_LIST) are, its text as it stands and the 호 marked under it.
+            If diffArea = LawRevPartArea.SUBL_ELSE Or diffArea = LawRevPartArea.SUB_LIST Then
+                Dim sides As String() = {currLaw, If(currLaw.m_conn_lawi, currLaw)}.Select(Function(side) RevMarkerUtils.getLawContentsDescWithMark(side, If(diffArea = LawRevPartArea.SUB_LIST, RevMartType.NONE, RevMartType.ITEMS), True, False) &
+                    If(diffArea = LawRevPartArea.SUB_LIST, String.Concat(side.m_child_list.Select(Function(c) RevMarkerUtils.getLawContentsDescWithMark(c, RevMartType.ITEMS, True, True))), "")).ToArray()
+                out = sides(0)
+                out_after = sides(1)
+                GoTo goto_out
+            End If
             ' NONE is ALL (018 LawRevPartArea): a part given anew shows whole on each side.
             If diffArea = LawRevPartArea.ALL Or diffArea = LawRevPartArea.VIEW_HD Then
                 Dim ret2 As Boolean = False

@@ -955,10 +955,10 @@ Public Class HierarchicalTreeConnector
 
                     Dim hasAddTextParent As Boolean = False
                     Dim isTblInsert As Boolean = False
-                    ' Any ancestor marked AddRow already covers this part, so nothing below it
+                    ' Any ancestor marked AddRow, or whose 각 호 are given anew, already covers this part, so nothing below it
                     ' is marked again.
                     For Each pLaw As LawPart In lawPart.getParentLawList(False, True)
-                        If DiffUtils.hasDiffType(pLaw, LawRevPartType.AddRow, LawRevPartArea.NONE, Nothing) Then
+                        If DiffUtils.hasDiffType(pLaw, LawRevPartType.AddRow, LawRevPartArea.NONE, Nothing) OrElse DiffUtils.hasDiffType(pLaw, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing) Then
                             hasAddTextParent = True
                             Exit For
                         End If

@@ -446,10 +446,10 @@ TrimIndexDesc:
             ' wording is added, so the unit is never doubled.
             If Not indexDesc.Trim.EndsWith(DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit) And _
                 Not indexDesc.Trim.EndsWith(DOC_COMMAND_PRESERVED_TEXT.PartIndexEtcUnit & "에") Then
-                ' MAIN_PART, FRONT_LIST, LIST, BACK_LIST and TITLE_PART get no child wording here
+                ' MAIN_PART, FRONT_LIST, LIST, BACK_LIST, TITLE_PART and SUB_LIST get no child wording here
                 ' and go straight to the area suffix.
                 If revision_area <> LawRevPartArea.MAIN_PART And revision_area <> LawRevPartArea.FRONT_LIST And revision_area <> LawRevPartArea.LIST And _
-                    revision_area <> LawRevPartArea.BACK_LIST AndAlso revision_area <> LawRevPartArea.TITLE_PART Then
+                    revision_area <> LawRevPartArea.BACK_LIST AndAlso revision_area <> LawRevPartArea.TITLE_PART AndAlso revision_area <> LawRevPartArea.SUB_LIST Then
 
                     If viewType = LawViewType.NEW_OLD Or revision_area <> LawRevPartArea.TOTAL Then
 
@@ -662,6 +662,11 @@ ApplyPartArea:
                         Else
                             post = String.Concat(UtilString.TrimRight(post) & " " & DOC_COMMAND_PRESERVED_TEXT.PartSubPost)
                         End If
+                    End If
+                Case LawRevPartArea.SUB_LIST
+                    ' The parts under this one as a whole ("각 호"), named by the first of them.
+                    If pLaw.m_child_list IsNot Nothing AndAlso pLaw.m_child_list.Count > 0 Then
+                        post = String.Concat(UtilString.TrimRight(post), " ", UtilContents.getRevisionAreaDesc(revision_area, IndexParser.getAbbrIndexTypeDesc(pLaw.m_child_list(0), isDescAbbr)))
                     End If
                 Case LawRevPartArea.TITLE_PART
                     ' TITLE_PART always gets TitleTail, regardless of hdtl_split, with no

@@ -245,6 +245,17 @@ Public Class SentencesController
                 diffWord(revLaw.m_child_list, wordChangeList)
                 Continue For
             End If
+            ' A part the user marked "<각 호 전문개정>" gives its 각 호 anew, with no sentence of their own; one marked
+            ' "<각 호 외 전문개정>" its 각 호 외의 부분, its 호 compared still (UserIntentController.setLawIntent's intents).
+            If revLaw.m_pppp_lawi IsNot Nothing AndAlso revLaw.m_pppp_lawi.getParentLawList(False).Any(Function(p) IntentParser.hasIntent(p, LawRevPartType.Index_ALLTITLE_REVISION)) Then Continue For
+            Dim givenArea As LawRevPartArea = If(IntentParser.hasIntent(revLaw, LawRevPartType.Index_ALLTITLE_REVISION), LawRevPartArea.SUB_LIST,
+                If(IntentParser.hasIntent(revLaw, LawRevPartType.ExceptTitle_totalRevision), LawRevPartArea.SUBL_ELSE, LawRevPartArea.ALL))
+            If givenArea <> LawRevPartArea.ALL AndAlso revLaw.m_conn_lawi IsNot Nothing Then
+                revLaw.addDiff(LawRevPartType.FULL_REVT, givenArea, Nothing)
+                revLaw.updateParentDiffStatus()
+                If givenArea = LawRevPartArea.SUBL_ELSE Then diffWord(revLaw.m_child_list, wordChangeList)
+                Continue For
+            End If
             ' A part the user marked 전문개정 ("[전문개정]" under an article, "<전문개정>" after a 항) is
             ' given anew as a whole, with no sentence of its own for what it holds.
             Dim givenAnew As LawPart = revLaw

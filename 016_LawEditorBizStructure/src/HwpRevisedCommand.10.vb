@@ -576,6 +576,21 @@ Partial Public Class HwpRevisedCommand
 
                                                     cmdHwpCtrl.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_ETC_TEXT(v_LawPart.m_indx_type) & cont_str, RGB(0, 0, 255))
 
+                                                ElseIf rev_indi.m_rev_area = LawRevPartArea.SUBL_ELSE Then
+                                                    ' Its 각 호 외의 부분 given anew: the part's own text, without its 호.
+                                                    cmdHwpCtrl.UtilHwp.setHwpStyle(v_LawPart.m_indx_type, 0, LawViewType.None)
+                                                    cmdHwpCtrl.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(v_LawPart.m_indx_type, 0) & v_LawPart.m_ctxt_cont.Trim, RGB(0, 0, 255))
+                                                ElseIf rev_indi.m_rev_area = LawRevPartArea.SUB_LIST Then
+                                                    ' Its 각 호 given anew: the parts under it, each on a line it opens (the one opened here is taken out).
+                                                    Dim endList, endPara, endPos As Integer
+                                                    cmdHwpCtrl.UtilHwp.MovePrevPara()
+                                                    cmdHwpCtrl.UtilHwp.MoveParaEnd()
+                                                    cmdHwpCtrl.UtilHwp.GetPos(endList, endPara, endPos)
+                                                    cmdHwpCtrl.UtilHwp.SelectText(endPara, endPos, endPara + 1, 0)
+                                                    cmdHwpCtrl.UtilHwp.Delete()
+                                                    For Each v_child In v_LawPart.m_child_list
+                                                        WriteRevIdxCont(v_child, lawType, LawViewType.None, cmdHwpCtrl, revHwpCtrl)
+                                                    Next
                                                 End If
                                             End If
                                         End If

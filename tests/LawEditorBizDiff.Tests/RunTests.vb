@@ -438,6 +438,26 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheFullRevisionMarkOnTheItemsOrOnThePartOutsideThemGivesThatPartAnew()
+        Dim current As String() = {"도로법", "제1조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호의 일을 한다.", "1. 포장 닦기", "2. 배수"}
+        ' "<각 호 전문개정>" on the 항: its 호 are given anew together, a new one among them.
+        Dim items As New List(Of String)(Marked(current, 2, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.SUB_LIST)))
+        Assert.EndsWith("<각 호 전문개정>", items(2))
+        items(3) = "1. 포장 물로 씻기"
+        items.Add("3. 청소")
+        Dim core As RevCoreData = Compare(current, items.ToArray())
+        Assert.Equal({"제1조제2항 각 호를 다음과 같이 한다."}, Sentences(core))
+        Assert.Matches("각 호를 다음과 같이 한다\.\n *1\. 포장 물로 씻기\n *2\. 배수\n *3\. 청소", Written(core))
+        Assert.Equal({"제1조(관리) ②시장은 다음 각 호의 일을 한다." & vbCrLf & "  " & Under("1.포장 닦기") & vbCrLf & "  " & Under("2.배수") & " | 제1조(관리) ②시장은 다음 각 호의 일을 한다." & vbCrLf & "  " & Under("1.포장 물로 씻기") & vbCrLf & "  " & Under("2.배수") & vbCrLf & "  " & Under("3.청소")}, Rows(core).Select(Function(r) r.TrimEnd()))
+        ' "<각 호 외 전문개정>": the text before them is given anew.
+        Dim head As String() = Marked(current, 2, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.SUBL_ELSE)).Select(Function(l) l.Replace("일을", "일을 맡아")).ToArray()
+        core = Compare(current, head)
+        Assert.Equal({"제1조제2항 각 호 외의 부분을 다음과 같이 한다."}, Sentences(core))
+        Assert.Matches("각 호 외의 부분을 다음과 같이 한다\.\n *② 시장은 다음 각 호의 일을 맡아 한다\.", Written(core))
+        Assert.Equal({"제1조(관리) " & Under("②시장은 다음 각 호의 일을 한다.") & " | 제1조(관리) " & Under("②시장은 다음 각 호의 일을 맡아 한다.")}, Rows(core))
+    End Sub
+
+    <Fact>
     Public Sub TheDeleteMarkOnAProvisoOrAnArticleGivesWhatDeletingItByHandGives()
         Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "제2조(폐지) 이 조는 삭제된다.", "제3조(관리) 도로는 국가가 관리한다."}
         Dim proviso As String() = Marked(current, 1, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.PART_COND))
