@@ -408,6 +408,25 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' 관보게재문 of a 법률 loaded from the PC: the 대통령 and the 국무총리 (021 PGDocumentLaw asks the server for them by name) sign it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheGazetteOfAPcLoadedLawIsSignedByThePresidentAndThePrimeMinister()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), dialog As New frmMakingTypeSelect With {.MainDataWorkType = LawMainDataWorkType.Make_Ad_Optional}
+            OpenFromThePc(main, dialog, "산림쉼터관리법", "법", 0)
+            main.workspaceEditorTab.ULawMainRevision.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.ReplaceString("3년", "5년")
+            ServerDraftRunTests.MakePlan(main)
+            main.MenuProcess(LawMenuEventType.DocCreatePg)
+            Using gazette As frmPGN = Application.OpenForms.OfType(Of frmPGN)().Single()
+                Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LEHwpEdit).UtilHwp.GetText(False)
+                Assert.Matches("(?m)^\s*대\s*통\s*령\s+홍\s*길\s*동", text)
+                Assert.Matches("(?m)^\s*국\s*무\s*총\s*리\s+김\s*철\s*수", text)
+            End Using
+            If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' 법령안작성 of a PC-loaded 법률 with a 별표, after a new 호 of 별표 1 (and a changed word of the 본문, or not) and 실행 on
     ''' each: the plan gives the 별표's sentence and its 호 among the law's amendments, after the 본문's and before the plan's 부칙.
     ''' </summary>
