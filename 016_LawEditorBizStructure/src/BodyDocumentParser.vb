@@ -1603,7 +1603,7 @@ Public Class BodyDocumentParser
                                 If prevParts IsNot Nothing AndAlso _
                                     HwpPositionController.findIndexPosition(bodyHwpCtrl, prevParts, 0, py, pz, 0, True, True) Then
 
-                                    HwpPositionController.moveLastContents(bodyHwpCtrl, LawPartType.NULL)
+                                    HwpPositionController.moveLastContents(bodyHwpCtrl, prevParts.m_indx_type)
 
                                     If bodyHwpCtrl.UtilHwp.GetParaText(-1).Trim.Length > 0 OrElse bodyHwpCtrl.UtilHwp.hasObjectInLine(-1) Then
 

@@ -158,6 +158,14 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub RunMarksTheHoTakenOutTogetherAsDeletedInTheirOrder()
+        Dim law As String() = {"정자법", "제1조(관리인) ① 이장은 관리인을 둔다.", "② 관리인은 다음 각 호의 일을 한다.", "1. 마루 닦기", "2. 지붕 살피기",
+                               "제2조(규칙) 이용자는 다음 각 호를 지킨다.", "1. 신발을 벗는다.", "2. 음식을 남기지 않는다.", "3. 밤에는 조용히 한다.", "제3조(비용) 비용은 마을이 낸다."}
+        Dim paras = AmendedPaneAfterRun(law, law.Where(Function(l, i) i < 3 Or i = 5 Or i = 9).ToArray())
+        Assert.Equal({law(2), "1. 삭제", "2. 삭제", law(5), "1. 삭제", "2. 삭제", "3. 삭제", law(9)}, paras.Skip(2).Select(Function(p) p.Text.Trim()).Where(Function(t) t.Length > 0).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RunMarksTheNumberOfAParagraphMovedDownAsDeletedOnce()
         ' 조문이동 of 제2조제3항 to 제4항, as the 개정 pane holds it.
         Dim law As String() = {"하천법", "제1조(목적) 이 법은 하천에 관하여 규정한다.", "제2조(관리) ① 시장은 하천을 관리한다.", "② 시장은 하천을 점검한다.", "③ 점검 결과는 공개한다.", "제3조(비용) 비용은 시가 부담한다."}
