@@ -684,6 +684,25 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ARangeResetIsQuotedToItsEndAndNoWordFurther()
+        ' 자구재설정 on "매년 2회": the quotes close with the range, not with the word after it.
+        Dim current As String() = {"시험법", "제1조(목적) 이 법은 시험에 관하여 규정한다.", "제3조(시험의 실시) ① 시험은 매년 1회 이상 실시한다.", "② 시험의 방법은 필기시험으로 한다."}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace("1회", "2회"))
+            editor.UtilHwp.SelectText(2, 18, 2, 23)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
+        End Using
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        Assert.Equal({"제3조제1항 중 " & Quote("<R>매년 1회</R>") & "를 " & Quote("<B>매년 2회</B>") & "로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
     Public Sub ARangeResetInANumberedParagraphIsFoundByItsArticleAndParagraphAfterLinesAreAddedAboveIt()
         ' 자구재설정 in ② of 제2조, then an article put in above it: the range is found by 제2조제2항, not by its old line.
         Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) ① 공원 관리자는 수수료를 받을 수 있다.", "② 수수료는 조례로 정한다."}
