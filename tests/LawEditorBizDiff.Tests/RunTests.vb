@@ -678,7 +678,7 @@ Public Class RunTests
         End Using
         Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
         Call New RevisionAnalyzer().analyzeDiff(core)
-        ' The quotes open with the range, not with the changed word alone. (Where they close is 015 WordsController.setWordProp's.)
+        ' The quotes open with the range, not with the changed word alone.
         Assert.StartsWith("제2조 중 " & ChrW(&H201C) & "<R>공원 관리자는", Sentences(core).Single())
         Assert.Contains(ChrW(&H201C) & "<B>공원 운영자는", Sentences(core).Single())
     End Sub
