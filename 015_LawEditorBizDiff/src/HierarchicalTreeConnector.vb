@@ -1282,6 +1282,8 @@ Public Class HierarchicalTreeConnector
         Dim moveCtrl As New MovingController(revCoreData)
         Try
             For Each lawPart As LawPart In originalLawList
+                ' Below a part whose 각 호 are given anew nothing is taken out on its own, as findCreation adds nothing there.
+                If lawPart.m_pppp_lawi IsNot Nothing AndAlso lawPart.m_pppp_lawi.getParentLawList(False).Any(Function(p) p.m_conn_lawi IsNot Nothing AndAlso DiffUtils.hasDiffType(p.m_conn_lawi, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing)) Then Continue For
                 ' In a revision table with body context data, unlinked or renumbered parts at
                 ' article level or below, with no same-index revised part, are recorded in
                 ' OmitModifiedLaw.

@@ -458,6 +458,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheItemsGivenAnewWithOneFewerNeedNoDeletionOfTheOneTakenOut()
+        ' "<각 호 전문개정>" on a 항 and on an article, 1. rewritten and 3. taken out: the new 호 stand for all of them.
+        Dim current As String() = {"대장간법", "제1조(관리) ① 이장은 대장간을 관리한다.", "② 이장은 다음 각 호의 일을 한다.", "1. 화로 닦기", "2. 풀무 살피기", "3. 망치 세기",
+                                   "제2조(준수) 대장간을 찾는 사람은 다음 각 호를 지킨다.", "1. 불을 조심한다.", "2. 망치를 제자리에 둔다.", "3. 물을 아낀다."}
+        For Each caret As Integer In {2, 6}
+            Dim items As List(Of String) = Marked(current, caret, Sub(tools) tools.setAllRevMark(LawPartType.HANG, LawRevPartArea.SUB_LIST)).ToList()
+            items(caret + 1) = items(caret + 1) & " 새로"
+            items.RemoveAt(caret + 3)
+            Dim core As RevCoreData = Compare(current, items.ToArray())
+            Assert.Equal({If(caret = 2, "제1조제2항", "제2조") & " 각 호를 다음과 같이 한다."}, Sentences(core))
+            Assert.Matches("각 호를 다음과 같이 한다\.\n *1\. [^\n]+ 새로\n *2\. [^\n]+\n*$", Written(core))
+            Dim row As String = Rows(core).Single().Split("|"c)(1)
+            Assert.Equal({Under("1." & current(caret + 1).Substring(3) & " 새로"), Under("2." & current(caret + 2).Substring(3))}, row.Split({vbCrLf}, StringSplitOptions.None).Skip(1).Select(Function(l) l.Trim()))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheDeleteMarkOnAProvisoOrAnArticleGivesWhatDeletingItByHandGives()
         Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "제2조(폐지) 이 조는 삭제된다.", "제3조(관리) 도로는 국가가 관리한다."}
         Dim proviso As String() = Marked(current, 1, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.PART_COND))
