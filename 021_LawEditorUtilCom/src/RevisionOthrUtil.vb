@@ -33,7 +33,8 @@ Public Class RevisionOthrUtil
             For i As Integer = 0 To child_list.Count - 1
                 ccccccccccc = Nothing
                 ccccccccccc = child_list(i)
-                If ccccccccccc.m_has_conn Then
+                ' A 호 deleted as this one is ("N. 삭제" after a 실행, or 삭제 ▾ 호) goes with it, as one taken out does.
+                If ccccccccccc.m_has_conn AndAlso Not (DiffUtils.hasDiffType(innn, LawRevPartType.DEL_REVT) AndAlso DiffUtils.hasDiffType(ccccccccccc, LawRevPartType.DEL_REVT)) Then
                     isNewLawAllHo = False
                     Exit While
                 Else

@@ -512,6 +512,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ItemsDeletedTogetherStayOneSentenceAtTheNextRunOrWhenEachIsMarked()
+        Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) ① 도로는 국가가 관리한다.", "② 시장은 다음 각 호를 점검한다.", "1. 국도", "2. 지방도",
+                                   "제3조(청소) 군수는 다음 각 호를 청소한다.", "1. 차도", "2. 인도", "3. 광장"}
+        ' The 개정 pane after the first 실행, each 호 taken out standing as "N. 삭제", run again with a word changed.
+        Dim afterRun As String() = current.Select(Function(l, i) If(i = 4 Or i = 5 Or i >= 7, l.Substring(0, 3) & "삭제", l)).ToArray()
+        afterRun(1) = "제1조(목적) 이 법은 도로에 관하여 정한다."
+        Assert.Equal({"제2조제2항 각 호를 삭제한다.", "제3조 각 호를 삭제한다."}, Sentences(Compare(current, afterRun)).Skip(1))
+        ' 삭제 ▾ 호 on each of them; one of several is named.
+        Dim eachMarked As String() = current
+        For line As Integer = 7 To 9
+            eachMarked = Marked(eachMarked, line, Sub(tools) tools.setDeleteMark(LawPartType.HO, LawRevPartArea.ALL))
+        Next
+        Assert.Equal({"제3조 각 호를 삭제한다."}, Sentences(Compare(current, eachMarked)))
+        Assert.Equal({"제3조제2호를 삭제한다."}, Sentences(Compare(current, Marked(current, 8, Sub(tools) tools.setDeleteMark(LawPartType.HO, LawRevPartArea.ALL)))))
+    End Sub
+
+    <Fact>
     Public Sub AChangedTitleAndAChangeBeforeAProvisoAreWordedAndShownAsTheirPart()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(관리자의 의무) ① 관리자는 도로를 지킨다.", "② 관리자는 도로를 점검한다.", "제2조(보험가입) 관리자는 보험에 가입한다.", "제3조(위험) 위험이 있으면 알린다. 다만, 경미한 경우는 제외한다."},
