@@ -1517,6 +1517,8 @@ Public Class BodyDocumentParser
                     Dim py As Integer
                     Dim pz As Integer
                     Dim delLaw As LawPart
+                    ' The texts of the marks written below.
+                    Dim marks As New List(Of String)
 
                     For i As Integer = 0 To revCoreData.m_body_ctxt_data.OmitModifiedLaw.Count - 1
 
@@ -1597,13 +1599,17 @@ Public Class BodyDocumentParser
                                 End If
                             Else
                                 ' When there is no next part, the mark goes after the last content
-                                ' of the previous part.
+                                ' of the previous part and the marks already written after it.
                                 Dim prevParts As LawPart = HwpPositionController.getValidPrevPhyPart(delLaw, True)
 
                                 If prevParts IsNot Nothing AndAlso _
                                     HwpPositionController.findIndexPosition(bodyHwpCtrl, prevParts, 0, py, pz, 0, True, True) Then
 
                                     HwpPositionController.moveLastContents(bodyHwpCtrl, prevParts.m_indx_type)
+                                    While bodyHwpCtrl.UtilHwp.GetPara() < bodyHwpCtrl.UtilHwp.getLastPara() AndAlso marks.Contains(bodyHwpCtrl.UtilHwp.GetParaText(bodyHwpCtrl.UtilHwp.GetPara() + 1).Trim)
+                                        bodyHwpCtrl.UtilHwp.MoveNextPara()
+                                        bodyHwpCtrl.UtilHwp.MoveParaEnd()
+                                    End While
 
                                     If bodyHwpCtrl.UtilHwp.GetParaText(-1).Trim.Length > 0 OrElse bodyHwpCtrl.UtilHwp.hasObjectInLine(-1) Then
 
@@ -1662,6 +1668,7 @@ Public Class BodyDocumentParser
                             ' The mark is always inserted at the current cursor, even when no
                             ' position was found above.
                             revConverter.insertDeletionMarkInBody(delLaw)
+                            marks.Add(bodyHwpCtrl.UtilHwp.GetParaText(-1).Trim)
                         End If
                     Next
 

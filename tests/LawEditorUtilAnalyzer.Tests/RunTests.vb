@@ -166,6 +166,15 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub RunMarksTheLastPartsTakenOutTogetherAsDeletedInTheirOrder()
+        Dim law As String() = {"방문법", "제1조(목적) 이 법은 방문에 관하여 규정한다.", "제2조(규칙) 방문객은 다음 각 호를 지킨다.", "1. 신발을 벗는다.", "2. 음식을 남기지 않는다.", "3. 밤에는 조용히 한다.",
+                               "제3조(비용) 방문객은 다음 각 호를 낸다.", "1. 입장료", "2. 주차료", "3. 관리비", "제4조(안내) 안내는 이장이 한다.", "제5조(기록) 이장은 방문을 기록한다."}
+        ' The last two 호 of 제2조, the last 호 of 제3조 and the last two articles are taken out.
+        Dim paras = AmendedPaneAfterRun(law, law.Take(9).Where(Function(l, i) i <> 4 And i <> 5).ToArray())
+        Assert.Equal({"1. 신발을 벗는다.", "2. 삭제", "3. 삭제", law(6), law(7), law(8), "3. 삭제", "제4조 삭제", "제5조 삭제"}, paras.Skip(3).Select(Function(p) p.Text.Trim()).Where(Function(t) t.Length > 0).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RunMarksTheNumberOfAParagraphMovedDownAsDeletedOnce()
         ' 조문이동 of 제2조제3항 to 제4항, as the 개정 pane holds it.
         Dim law As String() = {"하천법", "제1조(목적) 이 법은 하천에 관하여 규정한다.", "제2조(관리) ① 시장은 하천을 관리한다.", "② 시장은 하천을 점검한다.", "③ 점검 결과는 공개한다.", "제3조(비용) 비용은 시가 부담한다."}
