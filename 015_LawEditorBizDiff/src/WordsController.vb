@@ -89,7 +89,7 @@ Public Class WordsController
                     '''''''''''''''''''''''
 
                     ''1-2. Intentの包括的な文字列及び調査する範囲を比べ、データ取得
-                    If (bef_at_cnt - 1 < record_inttlen And allLen >= record_inttlen - 1 Or _
+                    If (bef_at_cnt - 1 < record_inttlen And allLen > record_inttlen - 1 Or _
                         bef_at_cnt - 1 < record_inttlen + inttext.Length - 1 And allLen > record_inttlen + inttext.Length - 1 Or _
                         bef_at_cnt > record_inttlen - 1 And allLen - 1 < record_inttlen + inttext.Length) And _
                         isForeText = intt_word.m_is_frhd Then

@@ -15,6 +15,24 @@ Public Class RunTests
         Return core
     End Function
 
+    ''' <summary>자구재설정 on columns fromCol to toCol of a line of the amended text (frmMain's SetRangeChange), the range put on
+    ''' the parsed 개정 text before 실행 as ForwardManager does, then 실행.</summary>
+    Private Shared Function CompareWithARangeReset(ByVal current As String(), ByVal amended As String(), ByVal line As Integer, ByVal fromCol As Integer, ByVal toCol As Integer) As RevCoreData
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, amended))
+            editor.UtilHwp.SelectText(line, fromCol, line, toCol)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
+        End Using
+        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        Return core
+    End Function
+
     Private Shared Function HwpData(ByVal lines As String()) As String
         Using editor As New LEHwpEdit
             editor.UtilHwp.InsertText(String.Join(vbCrLf, lines))
@@ -663,21 +681,9 @@ Public Class RunTests
 
     <Fact>
     Public Sub ARangeResetWiderThanTheChangedWordIsQuotedFromItsStart()
-        ' 자구재설정 on "공원 운영자는" (frmMain's SetRangeChange), put on the parsed 개정 text before 실행 as ForwardManager does.
+        ' 자구재설정 on "공원 운영자는".
         Dim current As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) 공원 관리자는 수수료를 받을 수 있다."}
-        Dim amended As String() = {"공원법", "제1조(목적) 이 법은 공원에 관하여 규정한다.", "제2조(수수료) 공원 운영자는 수수료를 받을 수 있다."}
-        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
-        Dim core As New RevCoreData()
-        core.m_view_type = LawViewType.BODY
-        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
-        Using editor As New LEHwpEdit
-            editor.UtilHwp.InsertText(String.Join(vbCrLf, amended))
-            editor.UtilHwp.SelectText(2, 9, 2, 16)
-            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
-            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
-        End Using
-        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
-        Call New RevisionAnalyzer().analyzeDiff(core)
+        Dim core As RevCoreData = CompareWithARangeReset(current, {current(0), current(1), current(2).Replace("관리자는", "운영자는")}, 2, 9, 16)
         ' The quotes open with the range, not with the changed word alone.
         Assert.StartsWith("제2조 중 " & ChrW(&H201C) & "<R>공원 관리자는", Sentences(core).Single())
         Assert.Contains(ChrW(&H201C) & "<B>공원 운영자는", Sentences(core).Single())
@@ -687,19 +693,16 @@ Public Class RunTests
     Public Sub ARangeResetIsQuotedToItsEndAndNoWordFurther()
         ' 자구재설정 on "매년 2회": the quotes close with the range, not with the word after it.
         Dim current As String() = {"시험법", "제1조(목적) 이 법은 시험에 관하여 규정한다.", "제3조(시험의 실시) ① 시험은 매년 1회 이상 실시한다.", "② 시험의 방법은 필기시험으로 한다."}
-        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
-        Dim core As New RevCoreData()
-        core.m_view_type = LawViewType.BODY
-        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
-        Using editor As New LEHwpEdit
-            editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace("1회", "2회"))
-            editor.UtilHwp.SelectText(2, 18, 2, 23)
-            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
-            core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(editor.UtilHwp.GetData())
-        End Using
-        Assert.True(New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, law.LawViewUserIntent.Single()))
-        Call New RevisionAnalyzer().analyzeDiff(core)
+        Dim core As RevCoreData = CompareWithARangeReset(current, current.Select(Function(l) l.Replace("1회", "2회")).ToArray(), 2, 18, 23)
         Assert.Equal({"제3조제1항 중 " & Quote("<R>매년 1회</R>") & "를 " & Quote("<B>매년 2회</B>") & "로 한다."}, Sentences(core))
+    End Sub
+
+    <Fact>
+    Public Sub ARangeResetInANumberedParagraphOnItsOwnLineIsQuotedFromItsStartAndNoWordBefore()
+        ' 자구재설정 on "활동 결과 보고서를" in ② on its own line (indented as PC에서 불러오기 puts it): not "매년" before it.
+        Dim current As String() = {"위원회법", "제1조(목적) 이 법은 위원회에 관하여 규정한다.", "제2조(위원회) ① 위원회를 둔다.", "  ② 위원회는 매년 활동 보고서를 군수에게 낸다."}
+        Dim core As RevCoreData = CompareWithARangeReset(current, current.Select(Function(l) l.Replace("활동 보고서를", "활동 결과 보고서를")).ToArray(), 3, 12, 22)
+        Assert.Equal({"제2조제2항 중 " & Quote("<R>활동 보고서를</R>") & "을 " & Quote("<B>활동 결과 보고서를</B>") & "로 한다."}, Sentences(core))
     End Sub
 
     <Fact>
