@@ -1667,8 +1667,8 @@ lu_done:
                 End If
             End If
 
-            ' A 호 deleted with all its siblings joins the part that deletes the one before it: they are the "각 호" it deletes.
-            If cpr_revl_typ = LawRevPartType.削除 AndAlso cpr_revl_cmnd IsNot Nothing AndAlso cpr_revl_cmnd.m_pppp_lawi Is innn_curr_lawi.m_pppp_lawi _
+            ' A 호 deleted or added with all its siblings joins the part of the one before it: they are the "각 호" it deletes or adds.
+            If (cpr_revl_typ = LawRevPartType.削除 Or cpr_revl_typ = LawRevPartType.新規追加) AndAlso cpr_revl_cmnd IsNot Nothing AndAlso cpr_revl_cmnd.m_pppp_lawi Is innn_curr_lawi.m_pppp_lawi _
                 AndAlso New LawEditor.Util.Com.RevisionOthrUtil().isNewLawAllHo(innn_curr_lawi) Then is_makes_new = False
             ' New-part path. First decide whether the open group must be closed. Then create
             ' m_rev_indi and append it.

@@ -388,6 +388,17 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ItemsAllNewUnderAParagraphOrAnArticleWithoutItemsAreAddedInOneSentence()
+        Dim core As RevCoreData = Compare({"도로법", "제1조(관리) ① 시장은 도로를 점검한다.", "② 도로는 국가가 관리한다.", "제2조(청소) 군수는 도로를 청소한다."},
+                                          {"도로법", "제1조(관리) ① 시장은 다음 각 호를 점검한다.", "1. 국도", "2. 지방도", "② 도로는 국가가 관리한다.", "제2조(청소) 군수는 다음 각 호를 청소한다.", "1. 차도", "2. 인도"})
+        Dim change As String = " 중 " & Quote("<R>도로를</R>") & "을 " & Quote("<B>다음 각 호를</B>") & "로 한다."
+        Assert.Equal({"제1조제1항" & change, "제1조제1항에 각 호를 다음과 같이 신설한다.", "제2조" & change, "제2조에 각 호를 다음과 같이 신설한다."}, Sentences(core))
+        ' Each 호 is written once after its sentence, and stands in one row of the table.
+        Assert.Matches("제1조제1항에 각 호를 다음과 같이 신설한다\.\n *1\. 국도\n *2\. 지방도\n제2조 중 [^\n]+\n제2조에 각 호를 다음과 같이 신설한다\.\n *1\. 차도\n *2\. 인도\n*$", Written(core))
+        Assert.Single(Rows(core), Function(r) r.Contains("2.지방도"))
+    End Sub
+
+    <Fact>
     Public Sub RunNamesTheItemsInArticleOrderAndWritesTheTableARowAnEntry()
         Dim core As RevCoreData = Compare(
             {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 이 법에서 사용하는 용어의 뜻은 다음과 같다.", "1. 도로란 길을 말한다.", "2. 사도란 개인 길을 말한다.", "3. 국도란 국가 길을 말한다.",
