@@ -955,10 +955,11 @@ Public Class HierarchicalTreeConnector
 
                     Dim hasAddTextParent As Boolean = False
                     Dim isTblInsert As Boolean = False
-                    ' Any ancestor marked AddRow, or whose 각 호 are given anew, already covers this part, so nothing below it
-                    ' is marked again.
+                    ' Any ancestor marked AddRow, or whose 각 호 are given anew, or given anew as a whole above this part, already
+                    ' covers this part, so nothing below it is marked again.
                     For Each pLaw As LawPart In lawPart.getParentLawList(False, True)
-                        If DiffUtils.hasDiffType(pLaw, LawRevPartType.AddRow, LawRevPartArea.NONE, Nothing) OrElse DiffUtils.hasDiffType(pLaw, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing) Then
+                        If DiffUtils.hasDiffType(pLaw, LawRevPartType.AddRow, LawRevPartArea.NONE, Nothing) OrElse DiffUtils.hasDiffType(pLaw, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing) OrElse
+                            pLaw IsNot lawPart AndAlso DiffUtils.hasDiffType(pLaw, LawRevPartType.FULL_REVT, LawRevPartArea.ALL, Nothing) Then
                             hasAddTextParent = True
                             Exit For
                         End If
@@ -1282,8 +1283,9 @@ Public Class HierarchicalTreeConnector
         Dim moveCtrl As New MovingController(revCoreData)
         Try
             For Each lawPart As LawPart In originalLawList
-                ' Below a part whose 각 호 are given anew nothing is taken out on its own, as findCreation adds nothing there.
-                If lawPart.m_pppp_lawi IsNot Nothing AndAlso lawPart.m_pppp_lawi.getParentLawList(False).Any(Function(p) p.m_conn_lawi IsNot Nothing AndAlso DiffUtils.hasDiffType(p.m_conn_lawi, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing)) Then Continue For
+                ' Below a part whose 각 호, or which as a whole, is given anew nothing is taken out on its own, as findCreation adds nothing there.
+                If lawPart.m_pppp_lawi IsNot Nothing AndAlso lawPart.m_pppp_lawi.getParentLawList(False).Any(Function(p) p.m_conn_lawi IsNot Nothing AndAlso
+                    (DiffUtils.hasDiffType(p.m_conn_lawi, LawRevPartType.FULL_REVT, LawRevPartArea.SUB_LIST, Nothing) OrElse DiffUtils.hasDiffType(p.m_conn_lawi, LawRevPartType.FULL_REVT, LawRevPartArea.ALL, Nothing))) Then Continue For
                 ' In a revision table with body context data, unlinked or renumbered parts at
                 ' article level or below, with no same-index revised part, are recorded in
                 ' OmitModifiedLaw.

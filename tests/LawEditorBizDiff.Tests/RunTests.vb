@@ -475,6 +475,22 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub APartGivenAnewWithAnItemMoreOrFewerNeedsNoSentenceForThatItem()
+        ' "<전문개정>" on ② with 호 1. 2., or "[전문개정]" on its article, the text changed and 3. added or 2. taken out: the
+        ' ② or the article given anew stands for its 호.
+        Dim current As String() = {"대장간법", "제1조(목적) 이 법은 대장간에 관하여 규정한다.", "제2조(관리) ① 이장은 대장간을 관리한다.", "② 이장은 다음 각 호의 일을 한다.", "1. 화로 닦기", "2. 풀무 살피기"}
+        For Each paragraph As Boolean In {True, False}
+            For Each more As Boolean In {True, False}
+                Dim items As List(Of String) = Marked(current, If(paragraph, 3, 2), Sub(tools) tools.setAllRevMark(If(paragraph, LawPartType.HANG, LawPartType.SINGLE_CONTENTS), LawRevPartArea.ALL)).Select(Function(l) l.Replace("일을", "일을 맡아")).ToList()
+                If more Then items.Insert(6, "3. 망치 세기") Else items.RemoveAt(5)
+                Dim core As RevCoreData = Compare(current, items.ToArray())
+                Assert.Equal({If(paragraph, "제2조제2항을", "제2조를") & " 다음과 같이 한다."}, Sentences(core))
+                Assert.Single(Rows(core))
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheDeleteMarkOnAProvisoOrAnArticleGivesWhatDeletingItByHandGives()
         Dim current As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다. 다만, 사도는 제외한다.", "제2조(폐지) 이 조는 삭제된다.", "제3조(관리) 도로는 국가가 관리한다."}
         Dim proviso As String() = Marked(current, 1, Sub(tools) tools.setDeleteMark(LawPartType.SINGLE_CONTENTS, LawRevPartArea.PART_COND))
