@@ -1113,6 +1113,14 @@ Public Class CommandBodyMapper
             Case ART
                 If Not revLaw.m_child_list Is Nothing Then ' 조(조의x)
                 End If
+            Case ART_PARA ' 각 호의 삭제: 호마다 삭제한다 (본문삭제로 전환).
+                commandPart.m_rev_area = ART
+                If Not curLaw.m_child_list Is Nothing Then
+                    For Each itemLaw As LawPart In curLaw.m_child_list.ToArray()
+                        setDeletion(itemLaw, commandPart)
+                    Next
+                End If
+                Return
             Case LAST_TITLE_SECTION
                 If DirectCast(revLaw, LawPartDtl).m_indx_type = INDEX_HANG _
                 And Not revLaw.m_child_list Is Nothing AndAlso revLaw.m_child_list.Count > 0 Then

@@ -34,6 +34,21 @@ Public Class PGHistoryTests
         End Using
     End Sub
 
+    ''' <summary>"제3조 각 호를 삭제한다." (an article without ①) and "제2조제2항 각 호를 삭제한다.": after 업데이트 and 연혁관리
+    ''' each 호 stays as "N. 삭제" with its date, the article's and the 항's own text kept with no note.</summary>
+    <Fact>
+    Public Sub The각호DeletedAreEachMarkedDeleted()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = UpdateLaw(host, "20261201", {"도서관법", "제2조(위원) ① 위원을 둔다.", "② 위원은 다음 각 호의 사람으로 한다.", "1. 교수", "2. 교사",
+                "제3조(정의) 용어의 뜻은 다음과 같다.", "1. 주민", "2. 학생", "3. 교원"},
+                {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.", "제2조제2항 각 호를 삭제한다.", "제3조 각 호를 삭제한다."}, update)
+            Call New LawPGUtilComWork().RevCommandStep(host.workspaceEditorTab, update.AzData.revCoreData)
+            Dim result As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Matches("② 위원은 다음 각 호의 사람으로 한다\.\s+1\. 삭제  <2026\. 12\. 1\.>\s+2\. 삭제  <2026\. 12\. 1\.>\s+제3조\(정의\) 용어의 뜻은 다음과 같다\.\s+1\. 삭제  <2026\. 12\. 1\.>\s+2\. 삭제  <2026\. 12\. 1\.>\s+3\. 삭제  <2026\. 12\. 1\.>\s*$", result)
+        End Using
+    End Sub
+
     ''' <summary>업데이트 of a 전단 or a 본문 written anew, in a 항 and in an article without ① (its 항 found under it): the
     ''' 전단 or 본문 is replaced in its place, the article's heading and 후단 or 단서 kept, with its note.</summary>
     <Fact>
