@@ -39,7 +39,8 @@ Public Class LawViewMainUtilRangeChange
             Dim prevuserIntent As LawViewUserIntent = Nothing
 
             prevuserIntent = setUserIntentList(prevIntent)
-            If UserIntentController.isDupIntent(prevuserIntent, compUserIntent) AndAlso prevuserIntent.lawPartType = compUserIntent.lawPartType AndAlso prevuserIntent.isTabeob = isTabeob Then
+            ' A mark of the same item (view and index path), whatever its words: the overlap test below decides.
+            If prevuserIntent.workViewType = compUserIntent.workViewType AndAlso prevuserIntent.pIndexDescList.SequenceEqual(compUserIntent.pIndexDescList) AndAlso prevuserIntent.pIndexTypeList.SequenceEqual(compUserIntent.pIndexTypeList) AndAlso prevuserIntent.lawPartType = compUserIntent.lawPartType AndAlso prevuserIntent.isTabeob = isTabeob Then
                 prevStPos = prevuserIntent.revBeforeCharsCount + 1
                 prevEdPos = prevStPos + Len(prevuserIntent.revText) - 1
 

@@ -777,6 +777,40 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ARangeResetOverAnEarlierRangeOfItsLineReplacesItAndStaysUnderlinedAfterTheRun()
+        ' 자구재설정 on "각 호의 업무를", then on "업무를 한다" in the same ②: the second replaces the first, so the run
+        ' (ForwardManager's mapping, the comparison, BODYProcess's redraw) quotes it and keeps it underlined.
+        Dim current As String() = {"회의법", "제1조(목적) 이 법은 위원회에 관하여 규정한다.", "제2조(위원회) ① 위원회를 둔다.", "② 위원회는 다음 각 호의 일을 한다.", "1. 예산 심의"}
+        Dim law As New LawEditor.Biz.Structure.View.LawViewMainLawData()
+        Dim core As New RevCoreData()
+        core.m_view_type = LawViewType.BODY
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.BODY, False).toObject(HwpData(current))
+        Dim amended As String
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(String.Join(vbCrLf, current).Replace("일을", "업무를"))
+            editor.UtilHwp.SelectText(3, 10, 3, 18)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            editor.UtilHwp.SelectText(3, 15, 3, 21)
+            Call New LawViewMainUtilRangeChange(law).SetRangeChange(LawViewType.BY_CTXT, editor, False)
+            amended = editor.UtilHwp.GetData()
+        End Using
+        core.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.BODY, False).toObject(amended)
+        For Each intent As LawViewUserIntent In law.LawViewUserIntent.AsEnumerable().Reverse().ToList()
+            Call New LawViewMainUtilRangeChange(law).mapPartToIntent(core.m_body_ctxt_data.ModifiedPart.PartLawList, intent)
+        Next
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        Assert.Equal({"제2조제2항 각 호 외의 부분 중 " & Quote("<R>일을 한다</R>") & "를 " & Quote("<B>업무를 한다</B>") & "로 한다."}, Sentences(core))
+        StyleLawBodyImpl.redrawAllIntent(amended, law.LawViewUserIntent)
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.SetData(amended, False)
+            editor.UtilHwp.SelectText(3, 15, 3, 21)
+            Assert.Equal(1, CInt(editor.AxHwpCtrl1.CharShape.Item("UnderlineType")))
+            editor.UtilHwp.SelectText(3, 10, 3, 14)
+            Assert.Equal(0, CInt(editor.AxHwpCtrl1.CharShape.Item("UnderlineType")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ArticlesAddedSideBySideAreAddedInOneSentence()
         ' Each new article's copy in the current text (DiffUtils.insert) takes its partner's 신설 (copyDiffPropsTo), so the
         ' group that takes the second with the first does not take both again from the second.
