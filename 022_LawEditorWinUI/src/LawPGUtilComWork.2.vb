@@ -74,7 +74,8 @@ Partial Public Class LawPGUtilComWork
 
                 ' The first piece with a date becomes the main row "기본" flagged "Y", and
                 ' earlier pieces without a date are dropped. Later pieces are stored as "N"
-                ' rows under their reference, even when efDate is "".
+                ' rows under their reference; one without a date of its own goes to
+                ' inPartErrList, which 분석 shades and lists as a 단서시행일 it could not read.
                 If isMainContentsOK = False Then
                     If efDate.Trim.Length > 0 Then
                         workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGEFDate("기본", efDate, "Y", dateType, conditionDate, contents)
@@ -84,7 +85,11 @@ Partial Public Class LawPGUtilComWork
                     Dim tmpList As New List(Of String)
                     Dim tmpNums As New List(Of Integer)
                     IndexParser.getIncludedIndiesList(strIndex, tmpList, tmpNums, True, True)
-                    workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGEFDate(strIndex, efDate, "N", dateType, conditionDate, contents)
+                    If efDate.Trim.Length = 0 Then
+                        inPartErrList.Add(contents.Trim)
+                    Else
+                        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGEFDate(strIndex, efDate, "N", dateType, conditionDate, contents)
+                    End If
                 End If
 
             Next

@@ -224,6 +224,24 @@ Public Class PromulgationInfoTests
         Assert.Equal({efDate}, list.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.AD).Rows.Cast(Of DataRow).Select(Function(r) r("DATE").ToString()))
     End Sub
 
+    ''' <summary>A 단서 with a date of its own gets its own 시행일 row (분석's 단서시행일); one without is no row, whose
+    ''' empty date 분석's list can't read, but is listed for review as a 단서시행일 분석 could not read.</summary>
+    <Theory>
+    <InlineData("다만, 제3조의 개정규정은 공포 후 1년이 경과한 날부터 시행한다.", "기본 20261215|제3조 20271215", "")>
+    <InlineData("다만, 이 법 시행 전에 준비된 축제는 종전의 규정에 따르며, 시장은 이 법 시행 후 6개월 이내에 계획을 세워야 한다.", "기본 20261215",
+                "다만, 이 법 시행 전에 준비된 축제는 종전의 규정에 따르며, 시장은 이 법 시행 후 6개월 이내에 계획을 세워야 한다.")>
+    Public Sub AProvisoGetsItsOwnEffectiveDateRowOnlyWithADate(ByVal proviso As String, ByVal rows As String, ByVal unread As String)
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim unreadList As New List(Of String)
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("부칙" & vbCrLf & "이 법은 공포한 날부터 시행한다. " & proviso)
+            Call New LawPGUtilComWork().ADParse(edit.UtilHwp.GetData(), "20261215", list, unreadList)
+        End Using
+
+        Assert.Equal(rows, String.Join("|", list.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.AD).Rows.Cast(Of DataRow).Select(Function(r) r("JOMUN") & " " & r("DATE"))))
+        Assert.Equal(unread, String.Join("|", unreadList))
+    End Sub
+
     <Fact>
     Public Sub SavingWritesTheLawTextUnderItsContacts()
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PGWORK}
