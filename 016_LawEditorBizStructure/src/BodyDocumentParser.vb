@@ -1517,8 +1517,6 @@ Public Class BodyDocumentParser
                     Dim py As Integer
                     Dim pz As Integer
                     Dim delLaw As LawPart
-                    ' The texts of the marks written below.
-                    Dim marks As New List(Of String)
 
                     For i As Integer = 0 To revCoreData.m_body_ctxt_data.OmitModifiedLaw.Count - 1
 
@@ -1599,14 +1597,15 @@ Public Class BodyDocumentParser
                                 End If
                             Else
                                 ' When there is no next part, the mark goes after the last content
-                                ' of the previous part and the marks already written after it.
+                                ' of the previous part (the own text of the parent) and the marks of
+                                ' earlier parts that stand after it.
                                 Dim prevParts As LawPart = HwpPositionController.getValidPrevPhyPart(delLaw, True)
 
                                 If prevParts IsNot Nothing AndAlso _
                                     HwpPositionController.findIndexPosition(bodyHwpCtrl, prevParts, 0, py, pz, 0, True, True) Then
 
-                                    HwpPositionController.moveLastContents(bodyHwpCtrl, prevParts.m_indx_type)
-                                    While bodyHwpCtrl.UtilHwp.GetPara() < bodyHwpCtrl.UtilHwp.getLastPara() AndAlso marks.Contains(bodyHwpCtrl.UtilHwp.GetParaText(bodyHwpCtrl.UtilHwp.GetPara() + 1).Trim)
+                                    HwpPositionController.moveLastContents(bodyHwpCtrl, If(prevParts Is delLaw.m_pppp_lawi, delLaw.m_indx_type, prevParts.m_indx_type))
+                                    While bodyHwpCtrl.UtilHwp.GetPara() < bodyHwpCtrl.UtilHwp.getLastPara() AndAlso isEarlierMark(bodyHwpCtrl.UtilHwp.GetParaText(bodyHwpCtrl.UtilHwp.GetPara() + 1).Trim, delLaw)
                                         bodyHwpCtrl.UtilHwp.MoveNextPara()
                                         bodyHwpCtrl.UtilHwp.MoveParaEnd()
                                     End While
@@ -1668,7 +1667,6 @@ Public Class BodyDocumentParser
                             ' The mark is always inserted at the current cursor, even when no
                             ' position was found above.
                             revConverter.insertDeletionMarkInBody(delLaw)
-                            marks.Add(bodyHwpCtrl.UtilHwp.GetParaText(-1).Trim)
                         End If
                     Next
 
@@ -1955,5 +1953,18 @@ Public Class BodyDocumentParser
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Whether text is the "삭제" mark of an earlier part: of lawPart's level with a lower number ("2. 삭제"
+    ''' before 3.), or of a lower level ("3. 삭제" of the article before).
+    ''' </summary>
+    Private Shared Function isEarlierMark(ByVal text As String, ByVal lawPart As LawPart) As Boolean
+        Dim partType As LawPartType = Nothing
+        Dim itemNo, itemSubNo As Integer
+        Dim symbol As String = IndexParser.getIndexSymbol(text, partType, itemNo, itemSubNo)
+        Dim earlier As Boolean = If(partType = lawPart.m_indx_type, itemNo * 100 + itemSubNo < lawPart.m_item_mno * 100 + lawPart.m_item_sno, _
+                                    partType > lawPart.m_indx_type AndAlso partType <= LawPartType.SSMO)
+        Return earlier AndAlso text.StartsWith(symbol) AndAlso text.Substring(symbol.Length).Trim.StartsWith("삭제")
+    End Function
 
 End Class

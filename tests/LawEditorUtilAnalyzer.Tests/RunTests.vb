@@ -166,6 +166,15 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub RunMarksTheFirstHoTakenOutBeforeTheMarksOfItsLaterHo()
+        Dim law As String() = {"정자법", "제1조(관리인) ① 이장은 관리인을 둔다.", "② 관리인은 다음 각 호의 일을 한다.", "1. 마루 닦기", "2. 지붕 살피기",
+                               "제2조(규칙) 이용자는 다음 각 호를 지킨다.", "1. 신발을 벗는다.", "2. 음식을 남기지 않는다.", "3. 밤에는 조용히 한다.", "제3조(비용) 비용은 마을이 낸다."}
+        ' A later 실행: the later 호 stand as "삭제" from the one before, and the first 호 is taken out now.
+        Dim paras = AmendedPaneAfterRun(law, {law(0), law(1), law(2), "2. 삭제", law(5), "2. 삭제", "3. 삭제", law(9)})
+        Assert.Equal({law(2), "1. 삭제", "2. 삭제", law(5), "1. 삭제", "2. 삭제", "3. 삭제", law(9)}, paras.Skip(2).Select(Function(p) p.Text.Trim()).Where(Function(t) t.Length > 0).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RunMarksTheLastPartsTakenOutTogetherAsDeletedInTheirOrder()
         Dim law As String() = {"방문법", "제1조(목적) 이 법은 방문에 관하여 규정한다.", "제2조(규칙) 방문객은 다음 각 호를 지킨다.", "1. 신발을 벗는다.", "2. 음식을 남기지 않는다.", "3. 밤에는 조용히 한다.",
                                "제3조(비용) 방문객은 다음 각 호를 낸다.", "1. 입장료", "2. 주차료", "3. 관리비", "제4조(안내) 안내는 이장이 한다.", "제5조(기록) 이장은 방문을 기록한다."}
