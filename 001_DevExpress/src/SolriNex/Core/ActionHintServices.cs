@@ -45,7 +45,10 @@ namespace DevExpress.SolriNex.Core {
                 Log.SendException("Exception raised reading persistent action hint settings.", ex);
             }
             // Font is built outside the try, so a failed read still leaves a usable font.
+            Font oldFont = _Font;
             _Font = new Font(fontFamily, fontSize);
+            if(oldFont != null)
+                oldFont.Dispose();
             Log.SendMsg("ActionHintsServices is initialized.");
         }
 
