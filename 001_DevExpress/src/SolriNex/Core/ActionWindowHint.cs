@@ -174,8 +174,11 @@ namespace DevExpress.SolriNex.Core
       tmrEvents.Start();
       // Resets the interval because tmrClose_Tick may have shortened it to 2000 ms while the mouse
       // was over the window.
-      tmrClose.Interval = _CloseInterval;
-      tmrClose.Start();
+      if (_CloseInterval > 0)
+      {
+        tmrClose.Interval = _CloseInterval;
+        tmrClose.Start();
+      }
     }
 
     private void Initialize(string caption, IEnumerable<IActionControls> actionControls, Point startPoint)
@@ -280,7 +283,8 @@ namespace DevExpress.SolriNex.Core
     private void RestartCloseTimer()
     {
       this.tmrClose.Stop();
-      this.tmrClose.Start();
+      if (this._CloseInterval > 0)
+        this.tmrClose.Start();
     }
 
     /// <summary>
@@ -402,13 +406,14 @@ namespace DevExpress.SolriNex.Core
       get { return this._CloseInterval / 1000; }
       set
       {
-        // Zero or a negative value disables the timer, but the interval is still written below.
-        // Show later restarts the timer with that stored value.
+        // Zero or a negative value disables the timer, and only the stored value is written below.
+        // Show leaves the timer off while that stored value is not positive.
         if (value <= 0)
           this.tmrClose.Enabled = false;
         // The setter takes seconds and the getter returns whole seconds, so 2500 ms reads back as
         // 2.
-        this.tmrClose.Interval = value * 1000;
+        else
+          this.tmrClose.Interval = value * 1000;
         this._CloseInterval = value * 1000;
       }
     }
