@@ -408,10 +408,9 @@ namespace DevExpress.SolriNex.Core
 				
 				// set linkOffset to imagesize when image is present
 				ZenmeRixLabel lbl = ctl as ZenmeRixLabel;
-				// The offset takes the width of the last image found in the table, not the widest
-				// one.
+				// The offset takes the width of the widest image found in the table.
 				if (lbl != null && lbl.Image != null)
-					linkOffset = lbl.Image.Width;
+					linkOffset = Math.Max(lbl.Image.Width, linkOffset);
 			}
 			
 			// create heading
