@@ -374,6 +374,8 @@ namespace DevExpress.SolriNex.Core
           new PointF(_ArrowHeadLength, _ArrowHeadHalfHeight) 
         };
 
+      if (_Path != null)
+        _Path.Dispose();
       _Path = new GraphicsPath();
       _Path.StartFigure();
       _Path.AddLine(bothArrowPoints[0], bothArrowPoints[1]);
@@ -394,6 +396,7 @@ namespace DevExpress.SolriNex.Core
       M.TransformPoints(aryPointsToAlterLater);
 
       // Move path so its bounds start at (0, 0)
+      M.Dispose();
       M = new Matrix();
       RectangleF bounds = _Path.GetBounds();
       // Saved so CreateInsideBorder can apply the same shift to the inner outlines.
@@ -402,6 +405,7 @@ namespace DevExpress.SolriNex.Core
       M.Translate(_TranslateX, _TranslateY);
       _Path.Transform(M);
       M.TransformPoints(aryPointsToAlterLater);
+      M.Dispose();
 
       _HotPoint = new Point((int)aryPointsToAlterLater[0].X, (int)aryPointsToAlterLater[0].Y);
       _FontTopLeft = new PointF(aryPointsToAlterLater[1].X, aryPointsToAlterLater[1].Y);
