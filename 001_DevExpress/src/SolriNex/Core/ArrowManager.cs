@@ -28,6 +28,7 @@ namespace DevExpress.SolriNex.Core
       // screen bounds.
       newRegion.Translate(-aHotPoint.X + aScreenPos.X, -aHotPoint.Y + aScreenPos.Y);
       RectangleF arrowBounds = newRegion.GetBounds(aGraphics);
+      newRegion.Dispose();
       Rectangle bounds = new Rectangle((int)System.Math.Round(arrowBounds.X), (int)System.Math.Round(arrowBounds.Y), (int)System.Math.Round(arrowBounds.Width), (int)System.Math.Round(arrowBounds.Height));
       if (!aScreen.Bounds.Contains(bounds))
         return true;
@@ -56,9 +57,16 @@ namespace DevExpress.SolriNex.Core
         arrowRegion.Translate(-arrowIter.HotPoint.X, -arrowIter.HotPoint.Y);
         possibleRegion.Intersect(arrowRegion);
 
-        if (!possibleRegion.IsEmpty(aGraphics))
+        bool occupied = !possibleRegion.IsEmpty(aGraphics);
+        possibleRegion.Dispose();
+        arrowRegion.Dispose();
+        if (occupied)
+        {
+          newRegion.Dispose();
           return true;
+        }
       }
+      newRegion.Dispose();
       return false;
     }
 
