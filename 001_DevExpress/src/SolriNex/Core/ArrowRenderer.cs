@@ -145,8 +145,8 @@ namespace DevExpress.SolriNex.Core
 					_GlobalHeadShiftY = Math.Round(((2.0 * _Head.Size) / 3) * lSin);
 					break;
 				case ArrowEndStyle.OvalArrow:
-					_GlobalHeadShiftX = -Math.Round((_Head.Size / 2.0) * lCos);
-					_GlobalHeadShiftY = -Math.Round((_Head.Size / 2.0) * lSin);
+					_GlobalHeadShiftX = Math.Round((_Head.Size / 2.0) * lCos);
+					_GlobalHeadShiftY = Math.Round((_Head.Size / 2.0) * lSin);
 					break;
 			}
 		}
