@@ -87,7 +87,15 @@ namespace DevExpress.SolriNex.Core
 		private void StopFarThread()
 		{
 			lock( this )
+			{
+				if ( _Requests != null && _Requests.Count > 0 )
+				{
+					_Thread = null;
+					StartThread();
+					return;
+				}
 				StopThread();
+			}
 		}
 		/// <summary>
 		/// Requests enqueued while the loop runs are handled by the same worker.
@@ -115,7 +123,11 @@ namespace DevExpress.SolriNex.Core
 			}
 			finally
 			{
-				CurrentRequest = null;
+				lock( this )
+				{
+					if ( _CurrentRequest == request )
+						_CurrentRequest = null;
+				}
 			}
 		}
 		/// <summary>
