@@ -52,7 +52,7 @@ namespace DevExpress.SolriNex.Core
 
 		public override int GetHashCode()
 		{
-			return base.GetHashCode ();
+			return _Line.GetHashCode() ^ (_ViewColumn.GetHashCode() << 16);
 		}
 
 		public override string ToString()
