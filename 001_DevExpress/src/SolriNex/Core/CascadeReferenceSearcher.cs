@@ -117,7 +117,7 @@ namespace DevExpress.SolriNex.Core
             // Only types cascade. For example, for class B : A, searching A adds B's references
             // and then those of types deriving from B. Method Foo(A a) has its calls added, but
             // the search stops there because Foo is not a type.
-            if(!(element is ITypeElement))
+            if(!(element is ITypeElement) || references == null)
                 return result;
 
             foreach (IElement reference in references)
