@@ -243,7 +243,7 @@ namespace DevExpress.SolriNex.Core {
 					return (check != null) && check.IsEqualTo(item);
 				});
 				if (curItem != null)
-					RemoveItem(item);
+					RemoveItem(curItem);
 			}
 		}
 
