@@ -383,12 +383,15 @@ namespace DevExpress.SolriNex.Core {
       get {
         if (Anchor == null)
           return SourcePoint.Empty;
-        // Offsets the anchor by the absolute caret-to-anchor distance in the source: with an
-        // anchor at line 10 and a 2-line selection, the result is line 12. This dereferences
+        // Offsets the anchor by the caret-to-anchor distance in the source: with an
+        // anchor at line 10 and a 2-line selection, the result is line 12. A caret at the
+        // selection start yields the anchor itself. This dereferences
         // Source, so it assumes a Source exists whenever an Anchor does.
         int line = Source.CaretLine - Source.AnchorLine;
         int col = Source.CaretColumn - Source.AnchorColumn;
-        return new SourcePoint(Anchor.Line + Math.Abs(line), Anchor.Offset + Math.Abs(col));
+        if (line < 0 || (line == 0 && col < 0))
+          return AnchorPoint;
+        return new SourcePoint(Anchor.Line + line, Anchor.Offset + col);
       }
     }
 
