@@ -180,6 +180,7 @@ namespace DevExpress.SolriNex.Core {
         switch (((WindowMessage)aMsg.Msg)) {
           case WindowMessage.DrawClipboard:
             ClipboardChanged();
+            ForwardMessage(ref aMsg);
             break;
           // When the window leaving the chain is our successor, we link to its successor;
           // otherwise the message is passed down the chain. The flag guards against reentrant
