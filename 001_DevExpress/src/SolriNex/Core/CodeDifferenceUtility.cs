@@ -134,7 +134,11 @@ namespace DevExpress.SolriNex.Core
 		public int AddChangeRec(ChangeRec changeRec)
 		{
 			if (Find(changeRec) != null) return -1;
-			ChangeRec add = Find(changeRec.ModifiedLine, changeRec.ChangeKind);
+			ChangeRec add = null;
+			foreach (ChangeRec change in this)
+				if (change.ModifiedLine == changeRec.ModifiedLine && change.ChangeKind == changeRec.ChangeKind &&
+					(add == null || change.Koef > add.Koef))
+					add = change;
 			if (add != null)
 				changeRec.Koef = add.Koef + 1;
 			return this.List.Add(changeRec);
