@@ -77,19 +77,19 @@ namespace DevExpress.SolriNex.Core{
 			FileSignature storedSignature = FileSignature.Read(reader);
 			FileSignature currentSignature = new FileSignature(fullPath);
 			if (!currentSignature.Match(storedSignature))
-				return new CodeIssueFileSignature(fullPath, 0) { IsValid = false};
+				return new CodeIssueFileSignature(fullPath, count) { IsValid = false};
 			return new CodeIssueFileSignature(fullPath, count);
 		}
 		bool DeserializeIssues(string solutionRoot, out string fileName, out List<CodeIssue> issues, Stream issuesStream, BinaryFormatter formatter) {
 			CodeIssueFileSignature signature = ReadCodeIssueFileSignature(solutionRoot, issuesStream, formatter);
 			fileName = signature.FileName;
 			issues = new List<CodeIssue>();
-			if (!signature.IsValid)
-				return false;
 			for (int i = 0; i < signature.IssueCount; i++) {
 				CodeIssue issue = formatter.Deserialize(issuesStream) as CodeIssue;
 				issues.Add(issue);
 			}
+			if (!signature.IsValid)
+				return false;
 			return true;
 		}
 
