@@ -91,6 +91,7 @@ namespace DevExpress.SolriNex.Core {
     #region IDisposable Members
     public void Dispose() {
       SaveComplexities();
+      GC.SuppressFinalize(this);
     }
     #endregion
 
