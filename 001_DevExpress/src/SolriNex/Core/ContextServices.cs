@@ -22,7 +22,7 @@ using IComponent = System.ComponentModel.IComponent;
 namespace DevExpress.SolriNex.Core {
     /// <summary>
     /// Answers whether named contexts apply. Between BeginCheck and EndCheck, results are cached by
-    /// the full context string, parameters included.
+    /// the context name and its parameters, with match values filled in.
     /// </summary>
     public class ContextServices : Service {
         int _CheckCount;
@@ -51,9 +51,11 @@ namespace DevExpress.SolriNex.Core {
             // The search restarts at the front after every replacement. A group value that itself
             // holds '%' is read again as a reference.
             for (int iBeginMatchRef = parameters.IndexOf('%'); iBeginMatchRef > -1; iBeginMatchRef = parameters.IndexOf('%')) {
-                // A lone '%' with no closing one gives -1 here, and the Substring below then
-                // throws.
+                // A lone '%' with no closing one gives -1 here, and the loop then stops,
+                // leaving it in place.
                 int iEndMatchRef = parameters.IndexOf('%', iBeginMatchRef + 1);
+                if (iEndMatchRef < 0)
+                    break;
                 string sBegin = string.Empty;
                 if (iBeginMatchRef > 0)
                     sBegin = parameters.Substring(0, iBeginMatchRef);
@@ -175,11 +177,12 @@ namespace DevExpress.SolriNex.Core {
             SolriNex.StrUtil.SeparateParams(ref sContextName, out sParams);
             if (sParams != null && match != null)
                 CheckParamsForMatches(ref sParams, match);
-            // The cache key is the raw context string, so the same text with different match
-            // values shares one cached result.
+            // The cache key holds the parameters after match values are filled in, so the same
+            // text with different match values is cached apart.
+            string sCacheKey = sParams == null ? context : sContextName + "\0" + sParams;
             if (_CheckCount > 0) {
-                if (_CachedContexts.ContainsKey(context))
-                    return(ContextResult)_CachedContexts[context];
+                if (_CachedContexts.ContainsKey(sCacheKey))
+                    return(ContextResult)_CachedContexts[sCacheKey];
             }
             // An empty name is always satisfied and is never cached.
             if (sContextName == string.Empty)
@@ -194,7 +197,7 @@ namespace DevExpress.SolriNex.Core {
             else
                 newResult = ContextResult.NotSatisfied;
             if (_CheckCount > 0)
-                _CachedContexts[context] = newResult;
+                _CachedContexts[sCacheKey] = newResult;
             return newResult;
         }
 
