@@ -103,6 +103,30 @@ namespace SolriNexCore.Tests
         }
 
         [Fact]
+        public void DeletingAFolderKeepsASiblingWhoseNameStartsWithIt()
+        {
+            using (DecoupledStorage storage = Storage("Core"))
+            {
+                storage.WriteString("Main", "Name", "root");
+                storage.FolderName = "Dark";
+                storage.WriteString("Main", "Name", "dark");
+                storage.FolderName = "DarkBlue";
+                storage.WriteString("Main", "Name", "blue");
+            }
+            using (DecoupledStorage storage = Storage("Core"))
+            {
+                storage.LoadSubFolders();
+                storage.DeleteFolder("Dark");
+            }
+            Assert.False(File.Exists(Path.Combine(SettingsFolder, "Example", "Core_Dark.xml")));
+            using (DecoupledStorage storage = Storage("Core"))
+            {
+                storage.FolderName = "DarkBlue";
+                Assert.Equal("blue", storage.ReadString("Main", "Name", "none"));
+            }
+        }
+
+        [Fact]
         public void AliasesSavedOverALargerSaveAreLoadedBackAloneWithTheirExtras()
         {
             AliasCollection aliases = new AliasCollection();

@@ -259,8 +259,8 @@ namespace DevExpress.SolriNex.Core
 		}
 		/// <summary>
 		/// Collects the targets first because Folders cannot be modified while it is being
-		/// enumerated. IsInFolder uses a prefix test, so every folder whose name starts with the
-		/// parent is gathered.
+		/// enumerated. IsInFolder uses a prefix test, so the parent and every folder nested under
+		/// it are gathered.
 		/// </summary>
 		private void FillDeletedFolders(string parentFolder, Hashtable deletedFolders)
 		{
@@ -412,7 +412,7 @@ namespace DevExpress.SolriNex.Core
 			if (parentFolder.Length == 0)
 				return GetFolderFirstLevelName(currentFolder);
 			string folder = RemoveParentFolderPrefix(currentFolder, parentFolder);
-			return GetFolderFirstLevelName(folder);
+			return GetFolderFirstLevelName(folder.TrimStart(STR_FolderNameSeparator[0]));
 		}
 		/// <summary>
 		/// True when currentFolder is a direct child. At the root this means a name without "_".
@@ -432,7 +432,7 @@ namespace DevExpress.SolriNex.Core
 		}
 		/// <summary>
 		/// An empty parent contains everything, and a folder contains itself. Otherwise this is a
-		/// plain prefix test on the name.
+		/// prefix test on the name followed by "_".
 		/// </summary>
 		private bool IsInFolder(string currentFolder, string parentFolder)
 		{
@@ -442,11 +442,11 @@ namespace DevExpress.SolriNex.Core
 				return true;
 			if (currentFolder.Length <= parentFolder.Length)
 				return false;
-			int indexFound = currentFolder.IndexOf(parentFolder);
+			int indexFound = currentFolder.IndexOf(parentFolder + STR_FolderNameSeparator);
 			return indexFound == 0;
 		}
 		/// <summary>
-		/// Returns empty unless parentFolder is a strict prefix of currentFolder. The leading "_"
+		/// Returns empty unless currentFolder starts with parentFolder and "_". The leading "_"
 		/// is kept in the result, e.g. "A", "A_B" -&gt; "_B".
 		/// </summary>
 		private string RemoveParentFolderPrefix(string currentFolder, string parentFolder)
@@ -455,7 +455,7 @@ namespace DevExpress.SolriNex.Core
 				return string.Empty;
 			if (currentFolder.Length <= parentFolder.Length)
 				return string.Empty;
-			int indexFound = currentFolder.IndexOf(parentFolder);
+			int indexFound = currentFolder.IndexOf(parentFolder + STR_FolderNameSeparator);
 			if (indexFound != 0)
 				return string.Empty;
 			return currentFolder.Substring(parentFolder.Length);
@@ -629,7 +629,10 @@ namespace DevExpress.SolriNex.Core
 			SaveChangesAndRemoveAllFolders();
 			string[] fileList = GetAvailableFiles();
 			if (fileList == null || fileList.Length == 0)
+			{
+				SelectActiveStorageObject(languageID, string.Empty);
 				return;
+			}
 			string savedLang = _LanguageID;
 			try
 			{
@@ -672,7 +675,7 @@ namespace DevExpress.SolriNex.Core
 				DeleteFolder(folder);
 		}
 		/// <summary>
-		/// Does nothing for unknown names. Any folder whose name starts with folderName is removed
+		/// Does nothing for unknown names. Any folder nested under folderName is removed
 		/// as well.
 		/// </summary>
 		public void DeleteFolder(string folderName)
