@@ -49,6 +49,10 @@ namespace DevExpress.SolriNex.Core
             e.Graphics.DrawRectangle(borderPen, 0, 0, this.Size.Width - 1, this.Size.Height - 1);
 
             e.Graphics.DrawString(this._Hint, this.Font, brush, new Rectangle(1, _BorderValue, this.Size.Width, this.Size.Height - (2 * _BorderValue)), sf);
+
+            brush.Dispose();
+            borderPen.Dispose();
+            sf.Dispose();
         }
 
         private void CalculateSize()
@@ -66,6 +70,8 @@ namespace DevExpress.SolriNex.Core
             Graphics g = CreateGraphics();
             SizeF size = g.MeasureString(_Hint, this.Font, _MaxWidth,
                 sf);
+            g.Dispose();
+            sf.Dispose();
 
             // Example: a measured height of 26 with padding 4 gives 26 + 2*4 = 34.
             this.Size = new Size((int)size.Width, (int)size.Height + (2 * _BorderValue));
