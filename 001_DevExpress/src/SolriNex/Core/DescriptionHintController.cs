@@ -104,9 +104,9 @@ namespace DevExpress.SolriNex.Core
 
         public void InitiateHint(string text)
         {
-            // Closes the current window without clearing _HintIsShown; DisplayHint sets the flag
+            // Closes the current window and clears _HintIsShown; DisplayHint sets the flag
             // again.
-            HideHint(false);
+            HideHint(true);
             DisplayHint(text);
         }
 
