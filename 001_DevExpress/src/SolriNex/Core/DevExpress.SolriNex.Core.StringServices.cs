@@ -398,7 +398,7 @@ namespace DevExpress.SolriNex.Core {
         }
         public bool IsNumber(string text) {
             // The %...% names are resolved by SolriNex.RegEx before matching.
-            return SolriNex.RegEx.IsMatch(text, @"^(%HexNumber%)|(%FloatOrIntNumber%)$");
+            return SolriNex.RegEx.IsMatch(text, @"^((%HexNumber%)|(%FloatOrIntNumber%))$");
         }
         public string JoinLines(string[] lines, LineTerminator lineTerm, bool lineTermAtEnd) {
             if (lines == null)
