@@ -46,6 +46,8 @@ namespace DevExpress.SolriNex.Core {
 			// Edit points cannot sit in virtual space, so the coordinates are clamped to real text
 			// before binding.
 			textView.ConvertToNonVirtualCoordinates(ref row, ref column);
+			if (_BindingPoint != null && !_BindingPoint.IsDisposed)
+				_BindingPoint.Dispose();
 			_BindingPoint = SolriNex.EditPoints.New(textView.TextDocument, row, column);
 		}
 		public void BindToRowAndColumn(TextView textView) {
@@ -54,6 +56,8 @@ namespace DevExpress.SolriNex.Core {
 			int row = _Row;
 			int column = _Column;
 			textView.ConvertToNonVirtualCoordinates(ref row, ref column);
+			if (_BindingPoint != null && !_BindingPoint.IsDisposed)
+				_BindingPoint.Dispose();
 			_BindingPoint = SolriNex.EditPoints.New(textView.TextDocument, row, column);
 			// Remembers how far past the line end the point was, so Column can give back the
 			// virtual position. For example, column 20 on a 12-character line stores an offset of
