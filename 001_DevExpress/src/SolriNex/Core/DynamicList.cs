@@ -90,12 +90,12 @@ namespace DevExpress.SolriNex.Core
 		}
 		
 		/// <summary>
-		/// Does not mark the list as changed, so LongestEntry can keep the old value until the next
-		/// Add or Remove.
+		/// Marks the list as changed, so LongestEntry is recomputed on its next read.
 		/// </summary>
 		public void Clear()
 		{
 			_Entries.Clear();
+			_Changed = true;
 		}
 
 		public bool Contains(string name)
@@ -283,9 +283,9 @@ namespace DevExpress.SolriNex.Core
 		public DynamicEntry this[string mnemonic]
 		{
 			get { return GetEntry(mnemonic); }
-			// Writes straight to the table without setting the changed flag, so LongestEntry is
-			// not refreshed by this setter.
-			set { _Entries[mnemonic] = value; }
+			// Writes straight to the table and sets the changed flag, so LongestEntry is
+			// refreshed on its next read.
+			set { _Entries[mnemonic] = value; _Changed = true; }
 		}
         
 		public DynamicEntry GetDynamicEntry(string mnemonic, bool caseSensitive)
