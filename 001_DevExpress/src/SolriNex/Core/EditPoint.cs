@@ -509,10 +509,10 @@ namespace DevExpress.SolriNex.Core {
 			Option<int> lines = TextBufferUtils.GetLastLine(_Buffer);
 			if (lines.IsNone)
 				return;
-			// The target line is clamped to the range below lines.Value, and the offset is clamped
+			// The target line is clamped to lines.Value, and the offset is clamped
 			// to that line's length, so moving down never lands past the buffer or inside virtual
 			// space.
-			int nextLine = Math.Min(_Line + count, lines.Value - 1);
+			int nextLine = Math.Min(_Line + count, lines.Value);
 
 			Option<int> nextLength = TextBufferUtils.GetLineLength(_Buffer, nextLine);
 			if (nextLength.IsNone)
