@@ -76,7 +76,7 @@ namespace DevExpress.SolriNex.Core
             _ArrowInner = 10;
             _Margin = 5;
             _Border = 3;
-            // The arrow outline is built only here, from these starting sizes.
+            // The arrow outline is built here from these starting sizes and rebuilt when a size changes.
             LoadArrowPoints(_ArrowWidth, _ArrowHeight, _ArrowInner);
         }
         /// <summary>
@@ -108,9 +108,11 @@ namespace DevExpress.SolriNex.Core
         {
             // Moves the origin-based outline to p.
             GraphicsPath path = new GraphicsPath(_ArrowPoints, _ArrowPointTypes);
-            Matrix m = new Matrix();
-            m.Translate(p.X, p.Y);
-            path.Transform(m);
+            using (Matrix m = new Matrix())
+            {
+                m.Translate(p.X, p.Y);
+                path.Transform(m);
+            }
             return path;
         }
         protected void DrawArrow(Graphics g, Point p, int opacity)
@@ -119,12 +121,14 @@ namespace DevExpress.SolriNex.Core
             // into later drawing.
             SmoothingMode old = g.SmoothingMode;
             g.SmoothingMode = SmoothingMode.AntiAlias;
-            GraphicsPath path = CreateArrowPath(p);
-            // Opacity is an alpha value, and Color.FromArgb throws unless it lies in 0..255.
-            using (Brush br = new SolidBrush(Color.FromArgb(opacity, ArrowFillColor)))
-                g.FillPath(br, path);
-            using (Pen p1 = new Pen(ArrowLineColor, 1))
-                g.DrawPath(p1, path);
+            using (GraphicsPath path = CreateArrowPath(p))
+            {
+                // Opacity is an alpha value, and Color.FromArgb throws unless it lies in 0..255.
+                using (Brush br = new SolidBrush(Color.FromArgb(opacity, ArrowFillColor)))
+                    g.FillPath(br, path);
+                using (Pen p1 = new Pen(ArrowLineColor, 1))
+                    g.DrawPath(p1, path);
+            }
             g.SmoothingMode = old;
         }
         protected void DrawLine(Graphics g, int start, int length, float border, int opacity)
@@ -247,6 +251,7 @@ namespace DevExpress.SolriNex.Core
                 if (_ArrowWidth == value)
                     return;
                 _ArrowWidth = value;
+                LoadArrowPoints(_ArrowWidth, _ArrowHeight, _ArrowInner);
             }
         }
         [System.ComponentModel.DefaultValue(20)]
@@ -258,6 +263,7 @@ namespace DevExpress.SolriNex.Core
                 if (_ArrowHeight == value)
                     return;
                 _ArrowHeight = value;
+                LoadArrowPoints(_ArrowWidth, _ArrowHeight, _ArrowInner);
             }
         }
         [System.ComponentModel.DefaultValue(10)]
@@ -269,6 +275,7 @@ namespace DevExpress.SolriNex.Core
                 if (_ArrowInner == value)
                     return;
                 _ArrowInner = value;
+                LoadArrowPoints(_ArrowWidth, _ArrowHeight, _ArrowInner);
             }
         }
         public int ArrowFillOpacity
