@@ -34,6 +34,7 @@ namespace DevExpress.SolriNex.Core
 
 		protected internal override void FinalizeMonitor(FinalizeCause cause)
 		{
+			EventNexus.ZenmeRixLoaded -= new ZenmeRixLoadedEventHandler(ehZenmeRixLoaded);
 			_IdleTimer.Tick -= new EventHandler(ehIdleTimer_Tick);
 
 			SetEnabled(false);
