@@ -144,8 +144,8 @@ namespace DevExpress.SolriNex.Core
 			}
 			if (windows == null)
 				return false;
-			// Only the first window of the document is examined: a code window is activated, any
-			// other kind returns false at once.
+			// Each window of the document is examined: the first code window is activated, other
+			// kinds are skipped.
 			foreach (Window window in windows)
 			{
 				if (SolriNex.Windows.IsCodeWindow(window))
@@ -153,9 +153,8 @@ namespace DevExpress.SolriNex.Core
 					window.Activate();
 					return true;
 				}
-				return false;
 			}
-			// Reached only when the document has no windows; opens it in code view but still
+			// Reached only when the document has no code window; opens it in code view but still
 			// returns false because nothing was activated here.
 			if (forceOpen)
 			{
