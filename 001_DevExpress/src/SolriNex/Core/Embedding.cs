@@ -574,6 +574,8 @@ namespace DevExpress.SolriNex.Core
                 name = _Collection.GetUniqueName(name);
 			result._Name                = name;
 			result._Top                 = SolriNex.StrUtil.DuplicateArray(_Top);
+			result._FormatStyle         = _FormatStyle;
+			result._VisibleOnMenu       = _VisibleOnMenu;
 			return result;
 		}
 		object ICloneable.Clone()
