@@ -37,6 +37,18 @@ namespace DevExpress.SolriNex.Core
 			((Embedding)value).SetCollection(null);
 		}
 
+		protected override void OnClear()
+		{
+			foreach (Embedding item in this.InnerList)
+				item.SetCollection(null);
+		}
+
+		protected override void OnSetComplete(int index, object oldValue, object newValue)
+		{
+			((Embedding)oldValue).SetCollection(null);
+			((Embedding)newValue).SetCollection(this);
+		}
+
 		protected override void OnValidate(object value)
 		{
 			if (value == null) throw new ArgumentNullException("value");
