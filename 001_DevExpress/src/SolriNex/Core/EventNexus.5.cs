@@ -426,11 +426,13 @@ namespace DevExpress.SolriNex.Core {
 					EventNexus.FireHandler(EventKey.SolutionProjectRenamed, project, oldName);
 				}
 				/// <summary>
-				/// Only the current value of cancel is passed on; nothing a subscriber does is
+				/// The current value of cancel is passed on; the value left by subscribers is
 				/// written back to the ref parameter.
 				/// </summary>
 				private void ehQueryCloseSolution(ref bool cancel) {
-					EventNexus.FireHandler(EventKey.SolutionQueryClose, cancel);
+					object[] args = new object[] { cancel };
+					EventNexus.FireHandler(EventKey.SolutionQueryClose, args);
+					cancel = (bool)args[0];
 				}
 				private void ehRenamed(string oldName) {
 					EventNexus.FireHandler(EventKey.SolutionRenamed, oldName);
