@@ -64,7 +64,7 @@ namespace DevExpress.SolriNex.Core
 			// A null group name is rejected. An empty name means no group and is accepted without
 			// effect.
 			if (eventGroup == null)
-				throw new NullReferenceException("eventGroup");
+				throw new ArgumentNullException("eventGroup");
 			if (eventGroup == String.Empty)
 				return;
 			// Parsing is case-insensitive. An unknown name throws ArgumentException.
@@ -107,11 +107,17 @@ namespace DevExpress.SolriNex.Core
 		private static void InvokeHandlerAndProfile(int key, Delegate method, params object[] args)
 		{
 			// A profiling task is opened only when the profiler asks for this event. If the
-			// handler throws, EndTask is skipped.
+			// handler throws, EndTask still runs.
 			IProfilingTask task = SolriNex.Profiling.NeedProfileEvent((SolriNexEventKey)key) ? SolriNex.Profiling.Task("Event handler: " + GetMethodName(method)) : null;
-			InvokeHandler(key, method, args);
-			if (task != null)
-				SolriNex.Profiling.EndTask(task);
+			try
+			{
+				InvokeHandler(key, method, args);
+			}
+			finally
+			{
+				if (task != null)
+					SolriNex.Profiling.EndTask(task);
+			}
 		}
 
 		// Execute a default or timed Event Handler
@@ -343,10 +349,10 @@ namespace DevExpress.SolriNex.Core
 			// declare it. Later calls return here.
 			if (_DemandTriggered[(int)key + _SolriNexEventKeyCount] != -1)
 				return;
-			// Unlike the SolriNexEventKey overload, this marks the event as demanded even when no
-			// loader engine exists, so it is never retried.
-			TriggerDemand(key.ToString());
-			_DemandTriggered[(int)key + _SolriNexEventKeyCount] = 1;
+			// As in the SolriNexEventKey overload, the event is marked only if a loader engine
+			// existed, so the demand is retried on later calls until one is available.
+			if (TriggerDemand(key.ToString()))
+				_DemandTriggered[(int)key + _SolriNexEventKeyCount] = 1;
 		}
 		private static void TriggerDemand(SolriNexEventKey key)
 		{
