@@ -114,7 +114,7 @@ namespace DevExpress.SolriNex.Core{
 					window = SolriNex.ApplicationObject.ItemOperations.OpenFile(fileName, "{7651A703-06E5-11D1-8EBD-00A0C90F26EA}");
 			}
 			catch {
-				Log.SendErrorWithStackTrace("SolriNex.ApplicationObject.ItemOperations.OpenFile failed for: ", fileName);
+				Log.SendErrorWithStackTrace("SolriNex.ApplicationObject.ItemOperations.OpenFile failed for: {0}", fileName);
 				return null;
 			}
 			return GetDocumentFromWindow(window);
