@@ -67,6 +67,9 @@ namespace DevExpress.SolriNex.Core
 			if (_GraphicsPath != null)
 				_GraphicsPath.Dispose();
 
+			if (_HideFeedbackTimer != null)
+				_HideFeedbackTimer.Dispose();
+
 			base.Dispose(disposing);
 		}
 
@@ -174,6 +177,8 @@ namespace DevExpress.SolriNex.Core
 							fontSize *= 2.00;
 					}
 				}
+				transformMatrix.Dispose();
+				StrF.Dispose();
 			}
 			// When the loop never runs, the previous form size is reapplied.
 			this.Size = new Size(_FormWidth, _FormHeight);
@@ -192,7 +197,9 @@ namespace DevExpress.SolriNex.Core
 
 		private bool CalculateRegion()
 		{
-			// A new path replaces the old one without disposing it.
+			// A new path replaces the old one, which is disposed first.
+			if (_GraphicsPath != null)
+				_GraphicsPath.Dispose();
 			_GraphicsPath = new GraphicsPath();
 			bool result = true;
 			try
@@ -207,6 +214,8 @@ namespace DevExpress.SolriNex.Core
 					new RectangleF(0, 0, _FormWidth, _FormHeight),
 					format);
 				RotatePathAroundCenter(_GraphicsPath, SolriNex.Hints.Settings.FeedbackRotationAngle);
+				font.Dispose();
+				format.Dispose();
 			}
 			catch
 			{
