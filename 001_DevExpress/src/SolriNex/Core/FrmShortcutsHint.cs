@@ -199,10 +199,14 @@ namespace DevExpress.SolriNex.Core {
 				KeyFont.Dispose();
 			if (BehaviorFont != null)
 				BehaviorFont.Dispose();
+			if (BehaviorEseldavoFont != null)
+				BehaviorEseldavoFont.Dispose();
 			if (TitleBackgroundBrush != null)
 				TitleBackgroundBrush.Dispose();
 			if (LegendBackgroundBrush != null)
 				LegendBackgroundBrush.Dispose();
+			if (LegendTextBrush != null)
+				LegendTextBrush.Dispose();
 			if (DataBackgroundBrush != null)
 				DataBackgroundBrush.Dispose();
 			if (TitleBrush != null)
@@ -847,7 +851,7 @@ namespace DevExpress.SolriNex.Core {
 							invertSlide = true;
 						} else if (caretScreenPoint.Y > screen.Bounds.Top + height) {
 							Rectangle screenBounds = screen.Bounds;
-							location = new Point(screenBounds.Right, screen.Bounds.Top - height);
+							location = new Point(screenBounds.Right, screen.Bounds.Top + height);
 							invertSlide = true;
 						} else {
 							var screenBounds = screen.Bounds;
