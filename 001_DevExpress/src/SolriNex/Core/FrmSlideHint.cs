@@ -176,7 +176,7 @@ namespace DevExpress.SolriNex.Core
 		private Size GetTitleTextSize()
 		{
             // A scratch bitmap gives a Graphics to measure with before the window has a handle.
-            Image image = new Bitmap(10, 10);
+            using (Image image = new Bitmap(10, 10))
             using (Graphics gr = Graphics.FromImage(image))
             {
                 Size result = SolriNex.Graphics.MeasureString(gr, _Title, _TitleFont).ToSize();
@@ -203,7 +203,7 @@ namespace DevExpress.SolriNex.Core
 			// Tab height is the text height plus both margins. A 15 pixel text gives a tab 22
 			// pixels tall.
 			titleHeight = textSize.Height + INT_TitleTopMargin + INT_TitleBottomMargin;
-			titleWidth = textSize.Width;
+			titleWidth = textSize.Width + 14;
 		}
 
 		private void DrawTitle(Graphics gr, ref int yPos)
