@@ -129,7 +129,7 @@ namespace DevExpress.SolriNex.Core
 				_LineHeight = value;
 				// A new line height changes the scale of the shape, so the scaling values are
 				// recalculated.
-				CalculateScalingValues();
+				InvalidateScaling();
 			}
 		}
 
