@@ -95,8 +95,8 @@ namespace DevExpress.SolriNex.Core
 
 		protected override void InvalidateCoordinates() {
 			_BoundsRect = Rectangle.Empty;
-			// The path is dropped without disposal and rebuilt on the next Path access.
-			_Path = null;
+			// The path is disposed and rebuilt on the next Path access.
+			DisposePath();
 		}
 
 		protected override void CalculateBounds() {
