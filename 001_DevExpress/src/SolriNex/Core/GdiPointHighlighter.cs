@@ -73,6 +73,8 @@ namespace DevExpress.SolriNex.Core {
 		/// </summary>
 		public void Paint(Graphics graphics, TextView textView, SourcePoint sourcePoint, Pen pen) {
 			GraphicsPath Path = GetPath(sourcePoint, textView);
+			if (Path == null)
+				return;
 			graphics.SmoothingMode = SmoothingMode.AntiAlias;
 			graphics.DrawPath(pen, Path);
 			Path.Dispose();
@@ -80,6 +82,8 @@ namespace DevExpress.SolriNex.Core {
 
 		public void Paint(Graphics graphics, TextView textView, SourcePoint sourcePoint, Pen pen, Brush brush) {
 			GraphicsPath Path = GetPath(sourcePoint, textView);
+			if (Path == null)
+				return;
 			graphics.SmoothingMode = SmoothingMode.AntiAlias;
 			graphics.FillPath(brush, Path);
 			graphics.DrawPath(pen, Path);
@@ -88,6 +92,8 @@ namespace DevExpress.SolriNex.Core {
 
 		public void Paint(Graphics graphics, TextView textView, SourcePoint sourcePoint, Brush brush) {
 			GraphicsPath Path = GetPath(sourcePoint, textView);
+			if (Path == null)
+				return;
 			graphics.SmoothingMode = SmoothingMode.AntiAlias;
 			graphics.FillPath(brush, Path);
 			Path.Dispose();
