@@ -334,7 +334,11 @@ namespace DevExpress.SolriNex.Core {
 			workStringFormat.SetMeasurableCharacterRanges(characterRanges);
 			Region[] drawnRegions = new Region[1];
 			drawnRegions = graphics.MeasureCharacterRanges(text, font, workRect, workStringFormat);
-			return drawnRegions[0].GetBounds(graphics);
+			RectangleF bounds = drawnRegions[0].GetBounds(graphics);
+			foreach (Region region in drawnRegions)
+				region.Dispose();
+			workStringFormat.Dispose();
+			return bounds;
 		}
 
 		/// <summary>
@@ -431,10 +435,12 @@ namespace DevExpress.SolriNex.Core {
 					Point pt = new Point(0, curHeight);
 					imageGraphics.DrawString(strings[i], font, textBrush, pt, stringFormat);
 					if (drawCrossLines && strings[i].Length > 0)
-						imageGraphics.DrawLine(new Pen(crossLineColor, crossLineWidth), 0, middle, stringSize.Width, middle);
+						using (Pen crossPen = new Pen(crossLineColor, crossLineWidth))
+							imageGraphics.DrawLine(crossPen, 0, middle, stringSize.Width, middle);
 					curHeight += (int)Math.Round(stringSize.Height, 0);
 				}
 			}
+			textBrush.Dispose();
 			return image;
 		}
 
@@ -456,6 +462,8 @@ namespace DevExpress.SolriNex.Core {
 			gr.SmoothingMode = SmoothingMode.AntiAlias;
 			gr.DrawBezier(pen, fromPoint, controlPoint1, controlPoint2, toPoint);
 			gr.SmoothingMode = oldSmoothingMode;
+			pen.Dispose();
+			arrowCap.Dispose();
 		}
 
 		/// <summary>
@@ -479,6 +487,7 @@ namespace DevExpress.SolriNex.Core {
 			Bitmap tempBitmap = DevExpress.ZenmeRix.Platform.Drawing.Image.ConvertTo<Bitmap>(platformImage);
 			if (tempBitmap == null)
 				return bitmap;
+			bitmap.Dispose();
 			bitmap = tempBitmap;
 			Color backgroundColor = SolriNex.VSSettings.BackgroundColor;
 			Brush clearBrush = new SolidBrush(backgroundColor);
@@ -488,6 +497,7 @@ namespace DevExpress.SolriNex.Core {
 				if (secondClearRect != Rectangle.Empty)
 					bitmapGraphics.FillRectangle(clearBrush, secondClearRect);
 			}
+			clearBrush.Dispose();
 			// Any pixel inside the text that exactly matches the background also becomes
 			// transparent.
 			bitmap.MakeTransparent(backgroundColor);
