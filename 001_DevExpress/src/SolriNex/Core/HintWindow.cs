@@ -153,6 +153,7 @@ namespace DevExpress.SolriNex.Core
 			sf.Alignment = StringAlignment.Near;
 			sf.FormatFlags = StringFormatFlags.LineLimit;
 			e.Graphics.DrawString(text, Font, e.TextBrush, rect, sf);
+			sf.Dispose();
 		}
 		#endregion
 		#region protected virtual void PaintContents(HintPaintEventArgs e)
@@ -207,6 +208,7 @@ namespace DevExpress.SolriNex.Core
                 if (_ShowInterval == value)
                     return;
                 _ShowInterval = value;
+                _Timer.Interval = value;
             }
             get { return _ShowInterval; }
         }
