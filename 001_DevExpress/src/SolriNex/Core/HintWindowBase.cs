@@ -279,7 +279,7 @@ namespace DevExpress.SolriNex.Core
 
         public virtual void Show()
         {
-            if (Disposing || IsDisposed || (IsCovered && this.IsTopmost))
+            if (Disposing || IsDisposed || (IsCovered && !this.IsTopmost))
                 return;
 
             // Bounds are captured before SetWindowPos shows the window and written back
@@ -406,6 +406,7 @@ namespace DevExpress.SolriNex.Core
                     tmFadeOut.Enabled = false;
                     DestroyShadows();
                     base.Hide();
+                    this.Opacity = 0;
                 }
             }
             catch
