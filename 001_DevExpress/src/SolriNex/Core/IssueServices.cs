@@ -308,8 +308,8 @@ namespace DevExpress.SolriNex.Core
 			if (document == null)
 				return false;
 			SourcePoint caretPoint = SolriNex.Caret.SourcePoint;
-			// The dictionary is read here without taking the _TextMarkers lock used by the
-			// writers.
+			// The dictionary is read here under the _TextMarkers lock used by the writers.
+			lock (_TextMarkers)
 			if (_TextMarkers.ContainsKey(document))
 			{
 				List<ITextMarker> markers = _TextMarkers[document];
@@ -686,8 +686,9 @@ namespace DevExpress.SolriNex.Core
 				return new List<CodeIssue>();
 			lock (_IssuesSyncObject)
 			{
-				if (fileNode.HasData(STR_CodeIssues))
-					return fileNode.GetData<List<CodeIssue>>(STR_CodeIssues);
+				List<CodeIssue> cached = fileNode.HasData(STR_CodeIssues) ? fileNode.GetData<List<CodeIssue>>(STR_CodeIssues) : null;
+				if (cached != null)
+					return cached;
 			}
 			return new List<CodeIssue>();
 		}
@@ -812,10 +813,12 @@ namespace DevExpress.SolriNex.Core
 			lock (_IssuesSyncObject)
 			{
 				// Issues are added only when a cache entry exists. For a file that was never
-				// cached, the call is silently ignored.
+				// cached or whose cache was invalidated, the call is silently ignored.
 				if (!fileNode.HasData(STR_CodeIssues))
 					return;
 				List<CodeIssue> heap = fileNode.GetData<List<CodeIssue>>(STR_CodeIssues);
+				if (heap == null)
+					return;
 				heap.AddRange(issues);
 			}
 		}
@@ -867,6 +870,8 @@ namespace DevExpress.SolriNex.Core
 				if (!fileNode.HasData(STR_CodeIssues))
 					return;
 				List<CodeIssue> heap = fileNode.GetData<List<CodeIssue>>(STR_CodeIssues);
+				if (heap == null)
+					return;
 				// List.Remove deletes only the first reference-equal match.
 				heap.Remove(issue);
 			}
