@@ -374,12 +374,13 @@ namespace DevExpress.SolriNex.Core
 
         #region Methods
         /// <summary>
-        /// Uses the reference hash while Equals compares values, so two equal Keys can hash
-        /// differently in hashed collections.
+        /// Combines the modifier flags and the image hash, the same fields Equals compares, so
+        /// equal Keys hash alike in hashed collections.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return (_Image == null ? 0 : _Image.GetHashCode()) ^
+                   ((_ControlKeyDown ? 1 : 0) | (_AltKeyDown ? 2 : 0) | (_ShiftKeyDown ? 4 : 0));
         }
 
         public override bool Equals(object obj)
