@@ -161,6 +161,7 @@ namespace DevExpress.SolriNex.Core
             // GetKeyNameText reads the scan code from bits 16–23 of keyState, so those bits are
             // replaced with the scan code mapped from keyCode. Scan code 0x1E turns 0x00000001
             // into 0x001E0001. When mapping gives 0, keyState is used as given.
+            int originalKeyState = keyState;
             uint scanCode = NativeMethods.MapVirtualKey((uint)keyCode, NativeMethods.MAPVK_VK_TO_VSC);
             if (scanCode != 0)
                 keyState = (int)((keyState & ~0x00ff0000) | (scanCode << 16) & 0x00FF0000);
@@ -171,12 +172,12 @@ namespace DevExpress.SolriNex.Core
             int result = NativeMethods.GetKeyNameText(keyState, sb, 65);
             string sKeyName = sb.ToString(0, result);
             if (SolriNex.StrUtil.IsNullOrEmpty(sKeyName))
-                sKeyName = GetAppServicesKeyName(keyState, keyCode);
+                sKeyName = GetAppServicesKeyName(originalKeyState, keyCode);
             sb.Length = 0;
             sb.Append(ShiftPrefix(isCtrlKeyDown, isShiftKeyDown, isAltKeyDown));
             // For a modifier key the prefix already names it, so the key name is dropped and only
             // the trailing "+" removed: Ctrl with isCtrlKeyDown gives "Ctrl".
-            if (IsModifierKey(keyCode))
+            if (IsModifierKey(keyCode) && sb.Length > 0)
                 sb.Remove(sb.Length - 1, 1);
             else
                 sb.Append(sKeyName);
