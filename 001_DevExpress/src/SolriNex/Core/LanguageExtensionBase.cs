@@ -800,7 +800,7 @@ namespace DevExpress.SolriNex.Core {
 
         protected internal virtual void OnChangeElementSectionVisibility(AccessSpecifiedElement element, MemberVisibility newVisibility)
         {
-            if (element == null)
+            if (element == null || ChangeElementSectionVisibility == null)
                 return;
             try
             {
@@ -1051,7 +1051,7 @@ namespace DevExpress.SolriNex.Core {
         /// therefore yields null, not the caller's incoming builder.
         /// </summary>
         protected internal virtual void OnGetElementBuilder(ref ElementBuilder builder) {
-            if(!SupportsCodeGeneration)
+            if(GetElementBuilder == null)
                 return;
             try {
                 builder = null;
@@ -1364,7 +1364,7 @@ namespace DevExpress.SolriNex.Core {
         /// </summary>
         protected internal virtual void OnGetNullCheckExpression(string valueName, out Expression nullCheckExpression) {
             nullCheckExpression = null;
-            if (valueName == null || valueName == string.Empty)
+            if (valueName == null || valueName == string.Empty || GetNullCheckExpression == null)
                 return;
             try {
                 nullCheckExpression = GetNullCheckExpression(valueName);
