@@ -73,6 +73,7 @@ namespace DevExpress.SolriNex.Core {
 			_LanguageServiceTable = null;
 			_BraceSettings = null;
 			_LastLanguageExtension = null;
+			_LastLanguageID = null;
 			_LastLanguageExtensionFromFileExt = null;
 			_ActiveExtension = null;
 			_Parsers = null;
@@ -1908,7 +1909,7 @@ namespace DevExpress.SolriNex.Core {
 			if (file == null || document == null)
 				return result;
 
-			if (extension.SupportsGetMacroExpansion)
+			if (extension != null && extension.SupportsGetMacroExpansion)
 				extension.OnGetMacroExpansion(file, document, range, ref result);
 
 			return result;
@@ -1921,7 +1922,7 @@ namespace DevExpress.SolriNex.Core {
 		}
 		public Expression GetTypeParameterInitializer(string name, LanguageExtensionBase extension) {
 			Expression result = null;
-			if (extension.SupportsGetTypeParameterInitializer)
+			if (extension != null && extension.SupportsGetTypeParameterInitializer)
 				extension.OnGetTypeParameterInitializer(name, ref result);
 			return result;
 		}
