@@ -371,8 +371,8 @@ namespace DevExpress.SolriNex.Core {
         }
 
         bool RegistryContainsCRProductsOnly() {
-            RegistryKey root = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\DevExpress");
-            return RegistryContainsCRProductsOnly(root);
+            using (RegistryKey root = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\DevExpress"))
+                return RegistryContainsCRProductsOnly(root);
         }
 
 
@@ -385,11 +385,13 @@ namespace DevExpress.SolriNex.Core {
         /// user storage, with each later source overriding the earlier ones.
         /// </summary>
         private void ReadCurrentUserValues(string registryRoot) {
-            ReadRegistryValues(Registry.CurrentUser.OpenSubKey(registryRoot));
+            using (RegistryKey key = Registry.CurrentUser.OpenSubKey(registryRoot))
+                ReadRegistryValues(key);
         }
 
         private void ReadLocalMachineValues(string registryRoot) {
-            ReadRegistryValues(Registry.LocalMachine.OpenSubKey(registryRoot));
+            using (RegistryKey key = Registry.LocalMachine.OpenSubKey(registryRoot))
+                ReadRegistryValues(key);
         }
 
         private void ReadRegistryValues(RegistryKey key) {
