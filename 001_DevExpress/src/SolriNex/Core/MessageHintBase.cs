@@ -186,8 +186,8 @@ namespace DevExpress.SolriNex.Core
             if (_Text == null || _Text == string.Empty)
                 return;
             using (Brush b = new SolidBrush(ForeColor))
+            using (StringFormat format = new StringFormat())
             {
-                StringFormat format = new StringFormat();
                 format.Trimming = StringTrimming.None;
                 format.Alignment = StringAlignment.Near;
                 format.LineAlignment = StringAlignment.Near;
