@@ -53,6 +53,7 @@ namespace DevExpress.SolriNex.Core
         /// </summary>
         protected internal override void FinalizeMonitor(FinalizeCause cause)
         {
+            EventNexus.ZenmeRixLoaded  -= new ZenmeRixLoadedEventHandler(ehZenmeRixLoaded);
             EventNexus.CommandExecuted -= new CommandExecutedEventHandler(ehCommandExecuted);
             EventNexus.DocumentClosing -= new DocumentEventHandler(ehDocumentClosing);
             EventNexus.WindowActivated -= new WindowActivatedHandler(ehWindowActivated);
@@ -149,12 +150,11 @@ namespace DevExpress.SolriNex.Core
             if (SolriNex.TextExpansions.IsExpanding || SolriNex.UndoStack.IsUndoing || SolriNex.UndoStack.IsRedoing)
                 return;
             // In XAML, only edits whose inserted or deleted range contains the last known caret
-            // trigger a check.
-            if (SolriNex.Language.IsXAML)
+            // trigger a check; with no caret recorded, every edit triggers a check.
+            if (SolriNex.Language.IsXAML && _CurrentPos != null)
             {
                 SourceRange sr = ea.Insertion;
-                // Reads _CurrentPos without a null check, so it relies on a caret having been
-                // recorded before the first XAML text change.
+                // _CurrentPos is known to be non-null here.
                 if (!sr.Contains(_CurrentPos.SourcePoint))
                     if (!ea.Deletion.Contains(_CurrentPos.SourcePoint))
                         return;
