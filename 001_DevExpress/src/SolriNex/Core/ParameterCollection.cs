@@ -96,7 +96,7 @@ namespace DevExpress.SolriNex.Core
 			// Strips one pair of enclosing double quotes, from the default value too. Example: a
 			// stored value of "a,b" in quotes, with surrounding spaces, returns a,b. A lone quote
 			// character is kept because the length must exceed 1.
-			if( (result.Length > 1) && (result[0] == '"') && (result[result.Length - 1] == '"') )
+			if( (result != null) && (result.Length > 1) && (result[0] == '"') && (result[result.Length - 1] == '"') )
 				result = result.Substring( 1, result.Length - 2 );
 			return result;
 		}
