@@ -148,17 +148,17 @@ namespace DevExpress.SolriNex.Core
                     {
                         bool shouldBeRemoved;
                         PlugInExtension realExtension = extension.GetRealExtension(out shouldBeRemoved);
-                        if (realExtension == null && shouldBeRemoved)
+                        if (realExtension == null)
                         {
-                            this.RemoveAt(i);
+                            if (shouldBeRemoved)
+                                this.RemoveAt(i);
                             continue;
                         }
 
-                        // Can store null when the real extension is missing but the proxy was not
-                        // removed; the null then fails validation.
+                        // Stores the resolved extension in place of its proxy.
                         this.List[i] = realExtension;
                     }
-                    extensions.Add(this[i]);
+                    extensions.InnerList.Add(this[i]);
                 }
             }
             return extensions;
@@ -185,7 +185,8 @@ namespace DevExpress.SolriNex.Core
                             return null;
                         }
 
-                        this.List[i] = realExtension;
+                        if (realExtension != null)
+                            this.List[i] = realExtension;
                         return realExtension;
                     }
                     else
@@ -213,8 +214,8 @@ namespace DevExpress.SolriNex.Core
 
         public PlugInExtensionCollection ByLanguage(string languageID)
         {
-            // The result's category is empty; it is a filtered view, and adding an item to it also
-            // makes that collection the item's parent.
+            // The result's category is empty; it is a filtered view, so its items keep their own
+            // parent collection.
             PlugInExtensionCollection result = new PlugInExtensionCollection(string.Empty);
             foreach (PlugInExtension extension in this)
             {
@@ -224,7 +225,7 @@ namespace DevExpress.SolriNex.Core
                 if (extension is IMultiLanguageExtension)
                     include = ((IMultiLanguageExtension)extension).IsLanguageSupported(languageID);
                 if (include)
-                    result.Add(extension);
+                    result.InnerList.Add(extension);
             }
             return result;
         }
