@@ -51,9 +51,8 @@ namespace DevExpress.SolriNex.Core
 
         public void Clear()
         {
-            // Throws if no collection was ever created, because _Collections is read directly
-            // rather than through the lazy property.
-            IDictionaryEnumerator enumerator = _Collections.GetEnumerator();
+            // Reads through the lazy property, so an empty registry is handled as well.
+            IDictionaryEnumerator enumerator = Collections.GetEnumerator();
             while (enumerator.MoveNext())
             {
                 DictionaryEntry entry = (DictionaryEntry)enumerator.Current;
