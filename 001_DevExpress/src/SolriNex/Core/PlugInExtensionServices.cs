@@ -64,7 +64,7 @@ namespace DevExpress.SolriNex.Core
         #region Shared with PlugInExtensionCollection
         private void UnregisterExtension(PlugInExtension extension)
         {
-            if (extension == null)
+            if (extension == null || _Registry == null)
                 return;
 
             // Removal goes through the collection's name lookup, so the first entry with the same
