@@ -183,7 +183,7 @@ namespace DevExpress.SolriNex.Core
             }
         }
         /// <summary>
-        /// Unknown keys are ignored. Unlike ClearProjects, this path does not unhook web site
+        /// Unknown keys are ignored. Like ClearProjects, this path unhooks web site
         /// events before disposing.
         /// </summary>
         private void RemoveProject(EnvDTE.Project project)
@@ -194,6 +194,7 @@ namespace DevExpress.SolriNex.Core
                 return;
             Log.SendMsg("Project removed: {0}, \"{1}\"", dxProject.Type, dxProject.FileName);
             Projects.Remove(key);
+            UnhookWebSiteEvents(dxProject);
             dxProject.Dispose();
         }
         /// <summary>
