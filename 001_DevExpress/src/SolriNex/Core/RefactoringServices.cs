@@ -634,6 +634,7 @@ namespace DevExpress.SolriNex.Core {
                 CodeTypeReference typeRef = CodeDomUtils.CreateTypeReference(param.MemberTypeReference);
                 CodeParameterDeclarationExpression expression = new CodeParameterDeclarationExpression(typeRef, param.Name);
                 expression.Direction = CodeDomUtils.GetDirection(param.Direction);
+                declarations.Add(expression);
             }
             return declarations;
         }
