@@ -516,6 +516,8 @@ namespace DevExpress.SolriNex.Core
 			object val;
 			foreach (PropertyInfo info in properties)
 			{
+				if (info.GetIndexParameters().Length > 0)
+					continue;
 				val = info.GetValue(aObject, new object[] {});
 				propList += endl + String.Format("{0} = \"{1}\"", info.Name, val);
 			}
