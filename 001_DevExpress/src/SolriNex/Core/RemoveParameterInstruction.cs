@@ -335,7 +335,8 @@ namespace DevExpress.SolriNex.Core {
         /// <summary>
         /// For each removed parameter, finds the doc tags named in tagNames whose first attribute
         /// equals the parameter name, and deletes each one together with the text back to the
-        /// previous node. This removes the line break or comment prefix in front of the tag.
+        /// previous node, except paramref tags, which are deleted alone. This removes the line
+        /// break or comment prefix in front of the tag.
         /// </summary>
         private List<SourceRange> GetDocCommentDeletionRanges(List<Param> parameters, XmlDocComment xmlDoc, string[] tagNames) {
             if (((parameters == null) 
@@ -367,9 +368,10 @@ namespace DevExpress.SolriNex.Core {
                             XmlAttribute attr = (curElement.DetailNodes[0] as XmlAttribute);
                             if (((attr != null) 
                                         && (attr.Value == attrName))) {
-                                // A matching tag with no preceding node is deleted by its own
-                                // range only.
-                                if ((prev == null)) {
+                                // A matching tag with no preceding node, or an inline paramref,
+                                // is deleted by its own range only.
+                                if (((prev == null) 
+                                            || (curElement.Name.ToLower() == "paramref"))) {
                                     deletedRanges.Add(curElement.Range);
                                 }
                                 else if ((prev is XmlDocComment)) {
@@ -382,8 +384,11 @@ namespace DevExpress.SolriNex.Core {
                                 }
                             }
                             // Matched tags also become prev, so two tags in a row for one
-                            // parameter each take the text between them.
-                            prev = curNode;
+                            // parameter each take the text between them. An inline paramref
+                            // does not, so a later tag is not measured from inside the prose.
+                            if ((curElement.Name.ToLower() != "paramref")) {
+                                prev = curNode;
+                            }
                         }
                     }
                 }
