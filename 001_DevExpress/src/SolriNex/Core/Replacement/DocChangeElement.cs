@@ -119,7 +119,7 @@ namespace DevExpress.SolriNex.Core.Replacement
 
 		private void FormatCode (DevExpress.SolriNex.StructuralParser.SourceRange range)
 		{
-			if (range == DevExpress.SolriNex.StructuralParser.SourceRange.Empty) return;
+			if (range == DevExpress.SolriNex.StructuralParser.SourceRange.Empty || _Document == null) return;
 			_Document.Format(range);
 		}
 
