@@ -67,7 +67,7 @@ namespace DevExpress.SolriNex.Core.Replacement
 		{
 			System.Collections.ArrayList result = new System.Collections.ArrayList();
 			foreach (object key in keys)
-                if (table.ContainsKey(key))
+                if (table[key] != null)
                     result.Add(table[key]);
 			return result;
 		}
@@ -76,7 +76,7 @@ namespace DevExpress.SolriNex.Core.Replacement
 		{
 			System.Collections.ArrayList result = new System.Collections.ArrayList();
 			foreach (object key in keys)
-				if (table.ContainsKey(key))
+				if (table[key] != null)
 					result.Add(key);
 			return result;
 		}
