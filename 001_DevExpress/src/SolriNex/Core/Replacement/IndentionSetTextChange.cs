@@ -48,9 +48,9 @@ namespace DevExpress.SolriNex.Core.Replacement {
             DevExpress.ZenmeRix.TextBuffers.ITextBuffer buffer = GetBuffer();
             if (buffer == null)
                 return false;
-            // The end-terminator check is made at Range.Start as well.
-            SourcePoint startPoint = Range.Start;
-            return SolriNex.StrUtil.IsEndLineTerminatorNeeded(buffer, startPoint);
+            // The end-terminator check is made at Range.End.
+            SourcePoint endPoint = Range.End;
+            return SolriNex.StrUtil.IsEndLineTerminatorNeeded(buffer, endPoint);
         }
         private void DefineStartTerminatorChange() {
             _StartTerminatorChange = null;
