@@ -223,14 +223,14 @@ namespace DevExpress.SolriNex.Core
 		{
 			string[] filesForQEdit = FilterFilesUnderSourceControl(filePaths);
 			if(filesForQEdit == null || filesForQEdit.Length == 0) return true;
-			int filesCount = filePaths.Length;
+			int filesCount = filesForQEdit.Length;
 			tagVSQueryEditFlags queryEditFlags = 0;
 			// Without prompting, the edit query runs in silent mode so no dialog is shown.
 			if(!usePrompting)
 				queryEditFlags = tagVSQueryEditFlags.QEF_SilentMode | (tagVSQueryEditFlags)0x40;
 			uint pdwQEditResult;
 			uint pfEditVerdict;
-			VisualStudioServices.VsQueryEditQuerySave.QueryEditFiles((uint)queryEditFlags, filesCount, filePaths, null, null, out pdwQEditResult, out pfEditVerdict);
+			VisualStudioServices.VsQueryEditQuerySave.QueryEditFiles((uint)queryEditFlags, filesCount, filesForQEdit, null, null, out pdwQEditResult, out pfEditVerdict);
 			// Only a zero QueryEditFiles result counts as success, and pfEditVerdict is not
 			// consulted.
 			return pdwQEditResult == 0;
