@@ -213,14 +213,13 @@ namespace DevExpress.SolriNex.Core
 				return element;
 			IElement startReference = qualifiedReference;
 			// Walks left through Source links until it reaches a non-qualified element. If a
-			// Source is null the loop still ends, because startReference is then the same
-			// qualified reference and the next pass re-reads its null Source.
+			// Source is null the loop ends, and startReference is that qualified reference.
 			while (qualifiedReference != null)
 			{
-				// When Source is null, startReference stays on the current reference and is
-				// re-tested.
-				if (qualifiedReference.Source != null)
-					startReference = qualifiedReference.Source;
+				// When Source is null, startReference stays on the current reference.
+				if (qualifiedReference.Source == null)
+					break;
+				startReference = qualifiedReference.Source;
 				qualifiedReference = startReference as IQualifiedElementReferenceExpression;
 			}
 			return startReference;
