@@ -27,6 +27,12 @@ namespace DevExpress.SolriNex.Core {
 				} else {
 					try {
 						result = LoadFromBinaryFile(fileName, serializationBinder);
+						if (result == null) {
+							string xmlFileName = Path.ChangeExtension(fileName, ".xml");
+							if (File.Exists(xmlFileName)) {
+								result = LoadFromXmlFile(xmlFileName, serializationBinder);
+							}
+						}
 					} catch (Exception exc) {
 						fileName = Path.ChangeExtension(fileName, ".xml");
 						if (File.Exists(fileName)) {
