@@ -146,11 +146,13 @@ namespace DevExpress.SolriNex.Core.Settings
             XmlReader xmlReader = SettingsManager.GetXmlReader(filePath);
             if (xmlReader == null)
                 return;
-            int nodesCountBeforeLoad = page.Languages.Count;
-            Page newPage = GetPageData(xmlReader, pageName);
-            // Stops unless the base file has more languages than the page. This is a quick filter,
-            // not a per-name check.
-            if (newPage.Languages.Count <= nodesCountBeforeLoad)
+            Page newPage;
+            using (xmlReader)
+            {
+                newPage = GetPageData(xmlReader, pageName);
+            }
+            // Stops if the base file has no languages. Each base language is then checked by name.
+            if (newPage.Languages.Count == 0)
                 return;
             foreach (Language language in newPage.Languages)
             {
