@@ -191,9 +191,8 @@ namespace DevExpress.SolriNex.Core
 
         #region Implementation for ICloneable
         /// <summary>
-        /// RowName, Visible, the undefined and "or" texts, the icon size and the total width are
-        /// not copied; the clone keeps constructor defaults for them until its size is
-        /// recalculated.
+        /// RowName, Visible, the undefined and "or" texts and the total width are not copied; the
+        /// clone keeps constructor defaults for them until its size is recalculated.
         /// </summary>
         public object Clone()
         {
@@ -202,6 +201,8 @@ namespace DevExpress.SolriNex.Core
             shortcutsHintRow._KeyName = this._KeyName;
             shortcutsHintRow._Behavior = this._Behavior;
             shortcutsHintRow._Icon = this._Icon;
+            shortcutsHintRow._IconWidth = this._IconWidth;
+            shortcutsHintRow._IconHeight = this._IconHeight;
             shortcutsHintRow._RowStyle = this._RowStyle;
             shortcutsHintRow._Height = this._Height;
             shortcutsHintRow._KeyWidth = this._KeyWidth;
