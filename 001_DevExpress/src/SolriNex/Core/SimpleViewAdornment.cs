@@ -83,12 +83,12 @@ public abstract class SimpleViewAdornment : ITextViewAdornment
     {
         get { return _Adornment != null ? _Adornment.FillColor : _FillColor; }
         // Once added, colour changes go straight to the live adornment.
-        set { if (_Adornment == null) _FillColor = value; else _Adornment.FillColor = value; }
+        set { _FillColor = value; if (_Adornment != null) _Adornment.FillColor = value; }
     }
     public Color OutlineColor
     {
         get { return _Adornment != null ? _Adornment.OutlineColor : _OutlineColor; }
-        set { if (_Adornment == null) _OutlineColor = value; else _Adornment.OutlineColor = value; }
+        set { _OutlineColor = value; if (_Adornment != null) _Adornment.OutlineColor = value; }
     }
     public string HolderName
     {
