@@ -50,7 +50,12 @@ namespace DevExpress.SolriNex.Core
         {
             Image image = GetBackgroundImage();
             if (image != null)
+            {
+                Image oldImage = BackgroundImage;
                 BackgroundImage = image;
+                if (oldImage != null)
+                    oldImage.Dispose();
+            }
         }
         bool AddRectangleToPath(GraphicsPath graphicsPath, int width, int idealHeight)
         {
@@ -352,7 +357,7 @@ namespace DevExpress.SolriNex.Core
             {
                 // Points back to the top edge the window had before the current step, which is
                 // where the uncovered strip begins.
-                Point lWindowLocation = new Point(Location.X, Location.Y - _NumLinesToShow);
+                Point lWindowLocation = new Point(Location.X, Location.Y - lDistanceToMove);
                 Point lWindowLocationClientPoint = lTextView.ToClientPoint(lWindowLocation);
                 Rectangle lInvalidRectangle = new Rectangle(lWindowLocationClientPoint.X, lWindowLocationClientPoint.Y, Width, lDistanceToMove);
                 lGdiTextView.Repaint(lInvalidRectangle);
