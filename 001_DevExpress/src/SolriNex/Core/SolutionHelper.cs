@@ -620,9 +620,9 @@ namespace DevExpress.SolriNex.Core
                 return;
 
             EnvDTE.ProjectItem foundItem = SolutionHelper.FindProjectItem(project, path);
-            // Throws if the item is not open, because Document is then null; changes are discarded
+            // Does nothing if the item is not open, because Document is then null; changes are discarded
             // without saving.
-            if (foundItem != null)
+            if (foundItem != null && foundItem.Document != null)
                 foundItem.Document.Close(vsSaveChanges.vsSaveChangesNo);
         }
         #endregion
