@@ -36,6 +36,8 @@ namespace DevExpress.SolriNex.Core
             VisualStudioServices.VsSolutionBuildManager.UnadviseUpdateSolutionEvents(_UpdateSolutionEventsCookie);
             VisualStudioServices.VsSolution.UnadviseSolutionEvents(_SolutionEventsCookie);
             VisualStudioServices.VsTrackProjectDocuments.UnadviseTrackProjectDocumentsEvents(_TrackProjectDocumentsEventsCookie);
+            foreach (HierarchyEvents hierarchyEvents in _Hierarchies.Values)
+                hierarchyEvents.Dispose();
             _Hierarchies.Clear();
             _Hierarchies = null;
         }
