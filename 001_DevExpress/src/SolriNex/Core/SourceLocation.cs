@@ -104,9 +104,16 @@ namespace DevExpress.SolriNex.Core
 
         public override int GetHashCode()
         {
-            // Uses the reference hash although Equals compares values, so two equal locations can
-            // land in different hash buckets.
-            return base.GetHashCode();
+            // Built from fields that Equals compares, so equal locations share a hash code.
+            unchecked
+            {
+                int hash = FileName == null ? 0 : FileName.GetHashCode();
+                hash = hash * 31 + (MethodName == null ? 0 : MethodName.GetHashCode());
+                hash = hash * 31 + CaretLine;
+                hash = hash * 31 + CaretColumn;
+                hash = hash * 31 + AnchorLine;
+                return hash * 31 + AnchorColumn;
+            }
         }
 
         public bool IsCurrent
