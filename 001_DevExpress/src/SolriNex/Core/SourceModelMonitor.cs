@@ -21,6 +21,7 @@ namespace DevExpress.SolriNex.Core
         {
             EventNexus.CaretMoved -= new CaretMovedEventHandler(ehCaretMoved);
             EventNexus.AfterParse -= new AfterParseEventHandler(ehAfterParse);
+            EventNexus.DocumentClosing -= new DocumentEventHandler(ehDocumentClosing);
             _Element = null;
             DevExpress.SolriNex.Diagnostics.Events.Log.SendMsg("Source model monitor finalized.");
         }
