@@ -87,6 +87,7 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
         EventNexus.ProjectRemoved -= ehProjectRemoved;
         EventNexus.ProjectRenamed -= ehProjectRenamed;
         EventNexus.DocumentOpened -= ehDocumentOpened;
+        EventNexus.DocumentDeactivated -= ehDocumentDeactivated;
         EventNexus.BeforeParse -= ehBeforeParse;
         EventNexus.AfterParse -= ehAfterParse;
         EventNexus.ReferenceAdded -= ehReferenceAdded;
@@ -484,7 +485,7 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
         return GetProject(project);
     }
     /// <summary>
-    /// A missing project for reference.Project would throw at AddReference. Only VS references and
+    /// A reference whose project is not in the model is ignored. Only VS references and
     /// web-site references are mirrored. Other reference kinds are ignored.
     /// </summary>
     void AddReference(Reference reference) {
@@ -492,6 +493,8 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
             return;
 
         ProjectElement elAddedTo = GetProject(reference.Project);
+        if(elAddedTo == null)
+            return;
         VSReference vsRef = reference as VSReference;
         if(vsRef != null)
             elAddedTo.AddReference(vsRef.ReferenceObject);
@@ -505,6 +508,8 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
     }
     void RemoveReference(Reference reference) {
         ProjectElement elRemovedFrom = GetProject(reference.Project);
+        if(elRemovedFrom == null)
+            return;
         VSReference vsRef = reference as VSReference;
         if(vsRef != null)
             elRemovedFrom.RemoveReference(vsRef.ReferenceObject);
@@ -1682,8 +1687,8 @@ public sealed class SourceModelServices : Service, ISourceModelService, ISolutio
         // The +1 removes the single-character separator after the namespace.
         fullTypeName = fullTypeName.Remove(0, namespaceName.Length + 1);
         // A separator longer than one character, such as "::", leaves one non-letter character
-        // behind, which is dropped here. A name starting with '_' would lose that character too.
-        if(!char.IsLetter(fullTypeName[0]))
+        // behind, which is dropped here. A leading '_' belongs to the name and is kept.
+        if(!char.IsLetter(fullTypeName[0]) && fullTypeName[0] != '_')
             fullTypeName = fullTypeName.Substring(1);
         return fullTypeName;
     }
