@@ -34,7 +34,7 @@ namespace DevExpress.SolriNex.Core {
 			// 8-pixel icon, that is 11 pixels to the left of the frame.
 			double leftOffset = -(iconSize + _IconOffset);
 			Point adornmentLocation = frame.Location.Offset(leftOffset, (double) iTopOffset);
-			Rect iconRect = new Rect(adornmentLocation, new Size(_IconSize, _IconSize));
+			Rect iconRect = new Rect(adornmentLocation, new Size(iconSize, iconSize));
 
 			Point lineStart;
 			Point pointEnd;
@@ -432,6 +432,7 @@ namespace DevExpress.SolriNex.Core {
 		internal void BindToTextMarker(TextMarkers.ITextMarker marker) {
 			if (marker == null)
 				return;
+			RemoveTextMarkerBinding();
 			_Marker = marker;
 			HookEvents();
 			SetMarkerVisibility();
