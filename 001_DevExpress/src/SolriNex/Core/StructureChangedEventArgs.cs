@@ -119,7 +119,7 @@ namespace DevExpress.SolriNex.Core
 				return LevelType.Member;
 			if (IsType(element))
 			{
-				if (IsType(element.Parent))
+				if (IsType(element.Parent) && element.Parent.ElementType != LanguageElementType.Namespace)
 					return LevelType.NestedType;
 				return LevelType.Type;
 			}
