@@ -45,6 +45,11 @@ namespace DevExpress.SolriNex.Core
 			if (fileName == null)
 				throw new ArgumentNullException("fileName");
 			_FileName = fileName;
+			if (_FileName.Length == 0)
+			{
+				_Language = null;
+				return;
+			}
 			FileIOPermission permission = new FileIOPermission(FileIOPermissionAccess.Read, _FileName);
 			permission.Demand();
 			if (File.Exists(_FileName))
