@@ -153,7 +153,7 @@ namespace DevExpress.SolriNex.Core
 
 		public void SetName(string value)
 		{
-			_Name = value;
+			Name = value;
 		}
 
 		/// <summary>
@@ -214,7 +214,12 @@ namespace DevExpress.SolriNex.Core
 		public string Name
 		{
 			get { return _Name; }
-			set { _Name = value; }
+			set
+			{
+				_Name = value;
+				_MatchType = TemplateMatchType.Unknown;
+				_DynamicMatch = null;
+			}
 		}
 		public string Comment
 		{
@@ -411,9 +416,13 @@ namespace DevExpress.SolriNex.Core
 
 			if (!_IsMultiFile && target._IsMultiFile)
 				return -1;
+			if (_IsMultiFile && !target._IsMultiFile)
+				return 1;
 
 			if (!_SuppressFormatting && target._SuppressFormatting)
 				return -1;
+			if (_SuppressFormatting && !target._SuppressFormatting)
+				return 1;
 
 			if (string.Compare(_Name, target._Name, true) == 0)
 			{
