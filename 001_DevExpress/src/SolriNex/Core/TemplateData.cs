@@ -39,7 +39,7 @@ namespace DevExpress.SolriNex.Core
 			_UseDoubleEqualsInsideParens = info.GetBoolean("_UseDoubleEqualsInsideParens");
 			_Priority = info.GetInt32("_Priority");
 			_Context = (ContextPickerData)info.GetValue("_Context", typeof(ContextPickerData));
-            _ContextRoot = new ContextNode(_Context.Selected);
+            _ContextRoot = _Context != null ? new ContextNode(_Context.Selected) : null;
             _UsingClause = (StringCollection)info.GetValue("_UsingClause", typeof(StringCollection));
             _SuppressLastChar = info.GetBoolean("_SuppressLastChar");
 		}
@@ -129,7 +129,7 @@ namespace DevExpress.SolriNex.Core
 
         /// <summary>
         /// When ContextRoot is null there is no selected-context requirement. The excluded list is
-        /// always evaluated. The result is true only when both checks pass.
+        /// evaluated whenever a context is set. The result is true only when both checks pass.
         /// </summary>
         public bool ContextMatches()
         {
@@ -138,7 +138,7 @@ namespace DevExpress.SolriNex.Core
                 contextSatisfied = _ContextRoot.IsSatisfied();
             else
                 contextSatisfied = true;
-            bool excludedSatisfied = SolriNex.Context.Satisfied(_Context.Excluded, false);
+            bool excludedSatisfied = _Context != null ? SolriNex.Context.Satisfied(_Context.Excluded, false) : true;
             if (contextSatisfied)
                 return excludedSatisfied;
             return false;
