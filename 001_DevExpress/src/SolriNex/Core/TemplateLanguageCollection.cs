@@ -69,7 +69,7 @@ namespace DevExpress.SolriNex.Core
 		{
 			get
 			{
-				return BaseGetAllValues() as DevExpress.SolriNex.Core.TemplateCategoryCollection[];
+				return (DevExpress.SolriNex.Core.TemplateCategoryCollection[])BaseGetAllValues(typeof(DevExpress.SolriNex.Core.TemplateCategoryCollection));
 
 			}
 		}
