@@ -365,10 +365,11 @@ namespace DevExpress.SolriNex.Core {
     public void InsertSyntaxBoxText(DevExpress.ZenmeRix.Controls.Compona.Windows.Forms.SyntaxBoxControl aCtl, string aText) {
       // The selection is deleted first so the inserted text replaces it.
       aCtl.Selection.Delete();
-      aCtl.Document.InsertText( aText, aCtl.Caret.Position.Column, aCtl.Caret.Position.Line, true);
-      // The caret column is set to the text's length, not the old column plus that length. This
-      // assumes the text was inserted at the start of the line.
-      aCtl.Caret.Position = new DevExpress.ZenmeRix.Controls.Compona.SourceCode.TextPoint(aCtl.Caret.Position.Line, aText.Length);
+      int column = aCtl.Caret.Position.Column;
+      aCtl.Document.InsertText( aText, column, aCtl.Caret.Position.Line, true);
+      // The caret column is set to the old column plus the text's length, so the caret lands
+      // just after the inserted text.
+      aCtl.Caret.Position = new DevExpress.ZenmeRix.Controls.Compona.SourceCode.TextPoint(aCtl.Caret.Position.Line, column + aText.Length);
     }
 
     [Obsolete("Use SolriNex.TextExpansions.Insert")]
