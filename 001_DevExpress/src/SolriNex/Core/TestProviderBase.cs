@@ -253,9 +253,8 @@ namespace DevExpress.SolriNex.Core
         /// </summary>
         private void LoadTargetTests()
         {
-            // Returns early only when there is no target and the component is in design mode.
-            // Otherwise, a null target or a null Site throws here.
-            if (_TestTarget == null && this.Site.DesignMode)
+            // Returns early when there is no target or the component is in design mode.
+            if (_TestTarget == null || DesignMode)
                 return;
             Type targetType = _TestTarget.GetType();
             // Only public instance methods are scanned, and the order in which reflection returns
@@ -297,6 +296,7 @@ namespace DevExpress.SolriNex.Core
             handler = delegate(object sender, EventArgs e)
             {
                 if (handler != null) timer.Tick -= handler;
+                timer.Dispose();
                 try
                 {
                     action();
@@ -347,6 +347,7 @@ namespace DevExpress.SolriNex.Core
                     TestLogs.WriteException(ex.InnerException);
                 else
                     TestLogs.WriteException(ex);
+                throw;
             }
         }
 
@@ -468,8 +469,8 @@ namespace DevExpress.SolriNex.Core
         /// <param name="args">Array of objects to write.</param>
         public void Log(params object[] args)
         {
-            // Only args[0] is written, because the format string has a single placeholder.
-            _TestLogs.Write(string.Format("{0}", args));
+            // All objects are written one after another.
+            _TestLogs.Write(string.Concat(args));
         }
 
         /// <summary>
