@@ -76,9 +76,14 @@ namespace DevExpress.SolriNex.Core.Testing
 
 			foreach (System.IO.DirectoryInfo dir in dirs)
 			{
-				System.IO.FileInfo[] files = dir.GetFiles(dllName, System.IO.SearchOption.AllDirectories);
-				if (files != null && files.Length > 0)
-					return files[0].FullName;
+				try
+				{
+					System.IO.FileInfo[] files = dir.GetFiles(dllName, System.IO.SearchOption.AllDirectories);
+					if (files != null && files.Length > 0)
+						return files[0].FullName;
+				}
+				catch
+				{ }
 			}
 			
 			return string.Empty;
@@ -100,13 +105,18 @@ namespace DevExpress.SolriNex.Core.Testing
 			List<string> paths = GetPaths();
 			foreach (string path in paths)
 			{
-				System.IO.DirectoryInfo di = new System.IO.DirectoryInfo(path);
-				if (di.Exists)
+				try
 				{
-					System.IO.FileInfo[] files = di.GetFiles(dllName, System.IO.SearchOption.AllDirectories);
-					if (files != null && files.Length > 0)
-						return files[0].FullName;
+					System.IO.DirectoryInfo di = new System.IO.DirectoryInfo(path);
+					if (di.Exists)
+					{
+						System.IO.FileInfo[] files = di.GetFiles(dllName, System.IO.SearchOption.AllDirectories);
+						if (files != null && files.Length > 0)
+							return files[0].FullName;
+					}
 				}
+				catch
+				{ }
 			}
 
 			return string.Empty;
