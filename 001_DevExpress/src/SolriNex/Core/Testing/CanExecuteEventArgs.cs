@@ -35,9 +35,9 @@ namespace DevExpress.SolriNex.Core.Testing {
 				foreach (string assembly in assemblies) {
 					extension = System.IO.Path.GetExtension(assembly);
 					searchPattern = string.Empty;
-					// The comparison is case-sensitive, so a name ending in ".DLL" gets ".dll"
-					// appended again.
-					if (string.Compare(extension, STR_DllExtension) == 0)
+					// The comparison ignores case, so a name ending in ".DLL" is used
+					// as it is.
+					if (string.Compare(extension, STR_DllExtension, StringComparison.OrdinalIgnoreCase) == 0)
 						searchPattern = assembly;
 					else
 						searchPattern = assembly + STR_DllExtension;
@@ -58,6 +58,7 @@ namespace DevExpress.SolriNex.Core.Testing {
 			}
 			catch (Exception ex) {
 				Log.SendExceptionSync(ex);
+				return false;
 			}
 			return true;
 		}
