@@ -99,7 +99,7 @@ namespace DevExpress.SolriNex.Core.Testing
 
 		public override int GetHashCode()
 		{
-			return base.GetHashCode();
+			return FullName == null ? 0 : StringComparer.CurrentCulture.GetHashCode(FullName);
 		}
 		
 		#endregion
