@@ -21,7 +21,7 @@ namespace DevExpress.SolriNex.Core.Testing
 			_SolutionData = solutionData;
 			_AssemblyLocation = AssemblySearcher.FindByProjectName(projectName);
 			string xapFileName = GetXapFileName(projectName);
-			if (string.IsNullOrEmpty(xapFileName))
+			if (string.IsNullOrEmpty(xapFileName) || string.IsNullOrEmpty(_AssemblyLocation))
 				return;
 			_XapFileName = System.IO.Path.Combine(
 						System.IO.Path.GetDirectoryName(_AssemblyLocation), xapFileName);
