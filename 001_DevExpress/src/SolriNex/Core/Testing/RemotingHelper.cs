@@ -42,6 +42,7 @@ namespace DevExpress.SolriNex.Core.Testing
 			}
 			catch (Exception)
 			{
+				throw;
 			}
 			return channel;
 		}// public IChannel RegisterChannel
