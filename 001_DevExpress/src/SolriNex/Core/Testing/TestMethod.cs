@@ -313,9 +313,15 @@ namespace DevExpress.SolriNex.Core.Testing
 		}
 		public override int GetHashCode()
 		{
-			// The hash code is per instance and does not follow the value-based Equals. Two equal
-			// tests can therefore hash differently in a dictionary or hash set.
-			return base.GetHashCode();
+			// The hash code is built from the name, fixture name and file that Equals compares, so
+			// equal tests hash alike in a dictionary or hash set.
+			unchecked
+			{
+				int hash = Name == null ? 0 : Name.GetHashCode();
+				hash = hash * 31 + (FixtureFullName == null ? 0 : FixtureFullName.GetHashCode());
+				hash = hash * 31 + (File == null ? 0 : File.GetHashCode());
+				return hash;
+			}
 		}
 		public static TestMethod FromNativeTestMethod(NativeTestMethod test, UnitTestProvider provider, string projectName)
 		{
