@@ -572,13 +572,13 @@ namespace DevExpress.SolriNex.Core.Testing
             {
                 // Out-of-range indexes return null instead of throwing; the setter does not do
                 // this check.
-                if (index < 0 || index > Count - 1)
-                    return null;
-                
                 TestMethod result;
 
                 lock (this)
                 {
+                    if (index < 0 || index > _List.Count - 1)
+                        return null;
+
                     result = _List[index];
                 }
                 
