@@ -125,10 +125,9 @@ namespace DevExpress.SolriNex.Core.Testing
                     if (string.Compare(this[i - 1].Name, this[i].Name) == 1)
                     {
                         isDone = false;
-                        // The item moved to the later position is a clone, so after sorting it is
-                        // no longer the same reference as before. Find and Contains compare by
-                        // reference and will not match the old object.
-                        TestReportItem parent = this[i - 1].Clone();
+                        // The items keep their references, so Find and Contains, which compare
+                        // by reference, still match them after sorting.
+                        TestReportItem parent = this[i - 1];
                         this[i - 1] = this[i];
                         this[i] = parent;
                     }
@@ -160,7 +159,7 @@ namespace DevExpress.SolriNex.Core.Testing
                         if (this[i].Status == TestState.Failed)
                         {
                             isDone = false;
-                            TestReportItem parent = this[i - 1].Clone();
+                            TestReportItem parent = this[i - 1];
                             this[i - 1] = this[i];
                             this[i] = parent;
                         }
