@@ -172,7 +172,7 @@ namespace DevExpress.SolriNex.Core.Testing
             }
             else if(!string.IsNullOrEmpty(parameters))
             {
-                builder.AppendFormat("{3}{0} has {2}\r\n", parameters, failedString, tabstring);
+                builder.AppendFormat("{2}{0} has {1}\r\n", parameters, failedString, tabstring);
             }
 
             if (!string.IsNullOrEmpty(Message))
