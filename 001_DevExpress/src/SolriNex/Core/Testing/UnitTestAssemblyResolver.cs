@@ -27,11 +27,11 @@ namespace DevExpress.SolriNex.Core.Testing {
       AppDomain.CurrentDomain.AssemblyResolve += new ResolveEventHandler(CurrentDomain_AssemblyResolve);
     }
     /// <summary>
-    /// With a base path but an existing shared instance, _Dirs is null here and Add throws
-    /// NullReferenceException.
+    /// With a base path but an existing shared instance, _Dirs is null here and the path goes to
+    /// the shared instance's list.
     /// </summary>
     public UnitTestAssemblyResolver(string basePath) : this() {
-      _Dirs.Add(basePath);
+      (_Dirs ?? _Instance._Dirs).Add(basePath);
     }
     string GetAssemblyFullname(string file) {
       if (string.IsNullOrEmpty(file)) 
@@ -159,7 +159,7 @@ namespace DevExpress.SolriNex.Core.Testing {
         _Instance._Dirs.Remove(path);
         return;
       }
-      if (_Dirs.Contains(path))
+      if (_Dirs != null && _Dirs.Contains(path))
         _Dirs.Remove(path);
     }
     public static void AddPath(string path) {
@@ -174,7 +174,7 @@ namespace DevExpress.SolriNex.Core.Testing {
         _Instance._Dirs.Add(path);
         return;
       }
-      if (!_Dirs.Contains(path))
+      if (_Dirs != null && !_Dirs.Contains(path))
         _Dirs.Add(path);
     }
     /// <summary>
