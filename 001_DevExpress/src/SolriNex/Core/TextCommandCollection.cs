@@ -89,11 +89,14 @@ namespace DevExpress.SolriNex.Core
 		}
 		public void Remove(TextCommand value)
 		{
+			if (ByIndex.Contains(value))
+				ByName.Remove(value.CommandName);
 			ByIndex.Remove(value);
 		}
 		public void Remove(string name)
 		{
 			TextCommand textCommand = ByName[name] as TextCommand;
+			ByName.Remove(name);
 			ByIndex.Remove(textCommand);
 		}
 
