@@ -1118,10 +1118,9 @@ namespace DevExpress.SolriNex.Core
 
 		public bool AtEndOfLine(int line, int offset)
 		{
-			// This compares the one-based offset with the line length, so an offset equal to the
-			// length already counts as end of line, one before the caret-after-last-character
-			// position.
-			return offset >= GetLine(line).Length;
+			// This compares the one-based offset with the line length, so only the
+			// caret-after-last-character position or beyond counts as end of line.
+			return offset > GetLine(line).Length;
 		}
 
 		public bool AtEndOfLine(DevExpress.SolriNex.StructuralParser.SourcePoint point)
@@ -2021,7 +2020,7 @@ namespace DevExpress.SolriNex.Core
 		{
 			int startLine, startOffset, endLine, endOffset;
 			bool exists = GetSelectionBounds(out startLine, out startOffset, out endLine, out endOffset);
-			range = new DevExpress.SolriNex.StructuralParser.SourceRange(endLine, endOffset, startLine, startOffset);
+			range = new DevExpress.SolriNex.StructuralParser.SourceRange(startLine, startOffset, endLine, endOffset);
 			return exists;
 		}
 
@@ -2315,7 +2314,8 @@ namespace DevExpress.SolriNex.Core
 			Log.SendMsg("Refreshing views for {0}", System.IO.Path.GetFileName(FullName));
 			var textViews = GetTextViews();
 			foreach (var v in textViews)
-				v.Invalidate();
+				if (v != null)
+					v.Invalidate();
 		}
 
 		public bool ReplacePattern(string pattern, string replaceText)
@@ -3254,12 +3254,17 @@ namespace DevExpress.SolriNex.Core
 				}
 				if (trackForWordWrap)
 					view.BeginViewChange("Insert text");
-				result = _TextBuffer.SetText(startLine, startOffset, endLine, endOffset, text);
-                if (trackForWordWrap)
-                {
-                    view.Caret.MoveTo(wordWrapRestoreEditPoint.ToSourcePoint());
-                    view.EndViewChange();
-                }
+				try
+				{
+					result = _TextBuffer.SetText(startLine, startOffset, endLine, endOffset, text);
+					if (trackForWordWrap)
+						view.Caret.MoveTo(wordWrapRestoreEditPoint.ToSourcePoint());
+				}
+				finally
+				{
+					if (trackForWordWrap)
+						view.EndViewChange();
+				}
                 if (!selectionAnchor.IsEmpty)
                 {
                     TextViewSelection selection = view.Selection;
@@ -3626,7 +3631,10 @@ namespace DevExpress.SolriNex.Core
 			{
 				// A name of $ZenmeRix$ is the default Insertion Point
 				if (_InsertionPoints.ContainsKey(name))
+				{
+					((EditPoint)_InsertionPoints[name]).Dispose();
 					_InsertionPoints.Remove(name);
+				}
 			}
 			else
 			{
