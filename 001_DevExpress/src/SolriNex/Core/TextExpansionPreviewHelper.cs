@@ -77,8 +77,10 @@ namespace DevExpress.SolriNex.Core {
                 return;
             }
             int openParenIndex = command.IndexOf('(');
-            if (openParenIndex < 0)
+            if (openParenIndex < 0) {
+                command = string.Empty;
                 return;
+            }
             string commandStart = command.Substring(0, openParenIndex + 1);
             command = command.Remove(0, openParenIndex + 1);
             command = command.Remove(command.Length - 2, 2);
@@ -96,7 +98,7 @@ namespace DevExpress.SolriNex.Core {
             // Intellassist lists every choice, e.g. «Intellassist("a","b")» becomes "a or b".
             if (arguments.Length > 1 && commandStart == "«Intellassist(") {
                 string choices = string.Empty;
-                for (int i = 1; i < arguments.Length; i++) {
+                for (int i = 0; i < arguments.Length; i++) {
                     choices += arguments[i];
                     if (i < arguments.Length - 1)
                         choices += " or ";
