@@ -82,7 +82,9 @@ namespace DevExpress.SolriNex.Core
 			_Buffer = reference.Buffer;
 			_StartPos = -1;
 			_EndPos = -1;
-			SetIndexes(reference.Range);
+			_CachedRange = reference.Range;
+			_NeedToCachRange = false;
+			SetIndexes(_CachedRange);
 		}
 
 		public SmartTextBuffer Buffer
