@@ -166,9 +166,9 @@ public class TextViewLineMarker
         if ((point == null) || (point.Offset == 1))
             return string.Empty;
 
-        // Everything left of the point is taken as the indent, whitespace or not.
+        // Only the leading whitespace left of the point is taken as the indent.
         string lineTextLeft = point.LineTextLeft;
-        return lineTextLeft;
+        return SolriNex.StrUtil.GetLeadingWhiteSpace(lineTextLeft);
     }
     private string GetPastedCodeForDeletion()
     {
@@ -409,6 +409,7 @@ public class TextViewLineMarker
     }
     private void DrawIcon(EditorPaintEventArgs ea, Color color)
     {
+        if ((ea == null) || (_MarkerPoint == null)) return;
         int iconSize = _IconSize;
         // iconSize is clamped to the line height but only used for dx. The rectangle and dy still
         // use the full _IconSize.
