@@ -92,7 +92,7 @@ namespace DevExpress.SolriNex.Core
 		#region Comparison and Hashing Support Methods
 		public override int GetHashCode()
 		{
-			return base.GetHashCode();
+			return _Bounds.GetHashCode();
 		}
 		/// <summary>
 		/// Dereferences tile, so converting a null Tile throws NullReferenceException.
