@@ -554,7 +554,7 @@ namespace DevExpress.SolriNex.Core {
 
 		private static int CompareMenuControls(IMenuControl x, IMenuControl y) {
 			int xType = x.Type == ControlType.Button ? 0 : 1;
-			int yType = y.Type == ControlType.Popup ? 1 : 0;
+			int yType = y.Type == ControlType.Button ? 0 : 1;
 			if (xType < yType)
 				return -1;
 			if (xType > yType)
