@@ -24,7 +24,7 @@ namespace DevExpress.SolriNex.Core
             _Button = button;
         }
 
-        [DefaultValue("Nothing"), Description("Caption of toolbar item")]
+        [DefaultValue(null), Description("Caption of toolbar item")]
         public string Caption
         {
             get
