@@ -300,7 +300,13 @@ namespace DevExpress.SolriNex.Core
 				if (_Enabled)
 				{
 					if (Bar == null)
+					{
 						InitBar();
+						// A bar made again after the load gets its buttons now; the first bar gets
+						// them when loading completes.
+						if (SolriNex.IsLoaded)
+							AddButtons();
+					}
 					UpdateVisibility(_Visible);
 				}
 				else
@@ -308,6 +314,7 @@ namespace DevExpress.SolriNex.Core
 					UpdateVisibility(false);
 					if (Bar != null)
 						Bar.Delete();
+					_Bar = null;
 				}
 			}
 		}
@@ -341,9 +348,15 @@ namespace DevExpress.SolriNex.Core
 			// Detaches itself, so buttons are added only on the first load.
 			EventNexus.ZenmeRixLoaded -= EventNexus_ZenmeRixLoaded;
 
+			AddButtons();
+		}
+
+		private void AddButtons()
+		{
 			if (Bar == null)
 				return;
 
+			_Actions.Clear();
 			List<ToolbarAction> toolbarActions = GetToolbarActions();
 			if (toolbarActions != null && toolbarActions.Count > 0)
 			{
