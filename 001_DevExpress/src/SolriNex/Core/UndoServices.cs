@@ -177,12 +177,11 @@ namespace DevExpress.SolriNex.Core
     private void UndoExecuted()
     {
       _IsUndoing = false;
-      // UndoExecuted fills UndoExecutingArgs in the marker branch but raises UndoExecutedArgs, so
-      // the executed event carries the description only when there is no marker.
+      // The executed event carries the description, and the marker cookie when there is a marker.
       if (_LastUndoMarker == null)
         UndoExecutedArgs.SetValues(_LastDescription);
       else
-        UndoExecutingArgs.SetValues(_LastDescription, true, _LastUndoMarker.Cookie);
+        UndoExecutedArgs.SetValues(_LastDescription, true, _LastUndoMarker.Cookie);
       EventNexus.OnUndoExecuted(UndoExecutedArgs);
       UndoExecutedArgs.ClearValues();
       _LastUndoMarker = null;
@@ -611,12 +610,14 @@ namespace DevExpress.SolriNex.Core
       if (manager == null)
         return null;
 
-      // The reference from FindUndoMarker is not released here; the runtime wrapper is returned
+      // The reference from FindUndoMarker is released here; the runtime wrapper is returned
       // for comparison.
       IntPtr unit = FindUndoMarker(manager, cookie);
       if (unit == IntPtr.Zero)
         return null;
-      return Marshal.GetObjectForIUnknown(unit);
+      object markerObject = Marshal.GetObjectForIUnknown(unit);
+      Marshal.Release(unit);
+      return markerObject;
     }
     /// <summary>
     /// True only when a marker with this cookie exists and the text buffer's last undo action wraps
@@ -979,7 +980,7 @@ namespace DevExpress.SolriNex.Core
       if (unit == null)
         throw new ArgumentNullException("unit");
       IOleUndoUnit undoUnit = unit.UnitObject as IOleUndoUnit;
-      return UndoTo(undoUnit);
+      return UndoTo(textDoc, undoUnit);
     }
     [EditorBrowsable(EditorBrowsableState.Never)]
     [Obsolete("Do not use.")]
