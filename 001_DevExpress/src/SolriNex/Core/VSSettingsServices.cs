@@ -686,7 +686,7 @@ namespace DevExpress.SolriNex.Core {
 					valueCode = 4;
 					break;
 				case AtStartUp.OpenHomePage:
-					if (VersionAtLeast(VisualStudioVersion.VS2005)) valueCode = 5;
+					if (VersionAtLeast(VisualStudioVersion.VS2005)) valueCode = 0;
 					break;
 			}
 			if (valueCode < 0) {
