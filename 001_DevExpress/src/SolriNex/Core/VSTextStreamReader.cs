@@ -143,6 +143,7 @@ namespace DevExpress.SolriNex.Core {
                     // bytes per char.
                     IntPtr destination = Marshal.AllocCoTaskMem((count + 1) * 2);
                     try {
+                        Marshal.WriteInt16(destination, count * 2, 0);
                         int hResult = 0;
                         // The stream call is run through SolriNex.Synchronization when it reports
                         // InvokeRequired, with the result returned through ReadInvoker.
