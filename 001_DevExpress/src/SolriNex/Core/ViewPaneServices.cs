@@ -63,17 +63,19 @@ namespace DevExpress.SolriNex.Core
     /// </summary>
     private void CreateViewPanes()
     {
-      _ViewPanesByID = new Hashtable();
-      _AllPanes = new ViewPaneCollection();
+      Hashtable viewPanesByID = new Hashtable();
+      ViewPaneCollection allPanes = new ViewPaneCollection();
       ViewPaneBase viewPaneBase;
       foreach (ViewPaneType paneType in ViewPaneTypesByID.Values)
       {
         // A proxy whose real type has not been set, or a constructor failure, throws here and
         // aborts building the remaining panes.
         viewPaneBase = (ViewPaneBase)Activator.CreateInstance(paneType.RealType);
-        _AllPanes.Add(viewPaneBase);
-        _ViewPanesByID.Add(paneType.PaneID, viewPaneBase);
+        allPanes.Add(viewPaneBase);
+        viewPanesByID.Add(paneType.PaneID, viewPaneBase);
       }
+      _ViewPanesByID = viewPanesByID;
+      _AllPanes = allPanes;
     }
     private string GetID(Type paneType)
     {
