@@ -189,7 +189,7 @@ namespace DevExpress.SolriNex.Core
 		/// </summary>
 		private bool HookMappingChangeEvents()
 		{
-			if (_HookState != HookState.Unhooked && !_Rehook)
+			if (_HookState != HookState.Unhooked && (!_Rehook || LineMapChanging))
 				return false;
 
 			IVsTextLayer layer = GetTopLayer();
