@@ -177,12 +177,13 @@ namespace DevExpress.SolriNex.Core {
 		}
 
 		/// <summary>
-		/// Replaces the base clean-up. The handle is released only while the control still has one,
-		/// both control events are unhooked so the control stops referencing this instance, and
-		/// then Disposed is raised.
+		/// Replaces the base clean-up. Disposing is raised first, the handle is released only while
+		/// the control still has one, both control events are unhooked so the control stops
+		/// referencing this instance, and then Disposed is raised.
 		/// </summary>
 		protected override void Dispose(bool disposing) {
 			if (disposing) {
+				OnDisposing();
 				if (_Control != null) {
 					if (_Control.IsHandleCreated)
 						ReleaseHandle();
@@ -357,7 +358,7 @@ namespace DevExpress.SolriNex.Core {
 		public static bool TestBit(short value, byte bit) {
 			if (bit < 0 || bit > 15) throw new ArgumentOutOfRangeException("aBit", bit, "Bit must be between 0 and 15.");
 			ushort testBit = (ushort)(1 << bit);
-			return ((short)((ushort)value & testBit) == testBit);
+			return (((ushort)value & testBit) == testBit);
 		}
 
 		/// <summary>
