@@ -672,7 +672,7 @@ namespace DevExpress.SolriNex.Core
 
     public void ForceCloseTipWindow()
     {
-      if (!IsIntellisenseActive)
+      if (!IsTipWindowActive)
         return;
       SolriNex.Command.Execute("Selection.Cancel");
     }
