@@ -178,9 +178,15 @@ namespace DevExpress.SolriNex.Core
                 aParams[4] = false;
                 aParams[5] = String.Empty;
                 aParams[6] = false;
-                ((EnvDTE._DTE)SolriNex.ApplicationObject).LaunchWizard(aTempFile, ref aParams);
-                // The temporary file is not deleted if LaunchWizard throws.
-                File.Delete(aTempFile);
+                try
+                {
+                    ((EnvDTE._DTE)SolriNex.ApplicationObject).LaunchWizard(aTempFile, ref aParams);
+                }
+                finally
+                {
+                    // The temporary file is deleted whether or not LaunchWizard throws.
+                    File.Delete(aTempFile);
+                }
             }
         }
 
@@ -240,6 +246,8 @@ namespace DevExpress.SolriNex.Core
 
             // Create temporary VSZ file.
             string aTempFile = Path.GetTempFileName();
+            try
+            {
 
             // Fill data in.
             StringCollection aData = SolriNex.File.ReadTextFile(aVSZFileName);
@@ -263,8 +271,12 @@ namespace DevExpress.SolriNex.Core
             args[5] = aProjectInstallDirectory;
             args[6] = aRunSilent;
             ((EnvDTE._DTE)SolriNex.ApplicationObject).LaunchWizard(aTempFile, ref args);
-            // The temporary copy is deleted only if LaunchWizard returns without throwing.
-            File.Delete(aTempFile);
+            }
+            finally
+            {
+                // The temporary copy is deleted whether or not LaunchWizard throws.
+                File.Delete(aTempFile);
+            }
         }
 
         /// <summary>
@@ -494,6 +506,8 @@ namespace DevExpress.SolriNex.Core
             // The wizard is run on a temporary copy that holds the appended Param= lines, so the
             // source VSZ file is not changed.
             string tempFileName = Path.GetTempFileName();
+            try
+            {
             StringCollection data = SolriNex.File.ReadTextFile(vszFileName);
             for (int i = 0; i < customParams.Length; i++)
                 data.Add("Param=" + customParams[i].ToString());
@@ -510,8 +524,12 @@ namespace DevExpress.SolriNex.Core
             args[5] = solutionName;
             args[6] = runSilent;
             ((EnvDTE._DTE)SolriNex.ApplicationObject).LaunchWizard(tempFileName, ref args);
-            // Not deleted if LaunchWizard throws.
-            File.Delete(tempFileName);
+            }
+            finally
+            {
+                // Deleted whether or not LaunchWizard throws.
+                File.Delete(tempFileName);
+            }
         }
 
         /// <summary>
