@@ -90,7 +90,11 @@ namespace DevExpress.SolriNex.Core
         }
         public XmlNode ReadXmlNode(string name)
         {
-            List<UserXmlNode> nodes = Settings.Categories[Category].Pages[Page].UserXmlData;
+            string category = Category;
+            if (string.IsNullOrEmpty(category))
+                category = "*Root*";
+
+            List<UserXmlNode> nodes = Settings.Categories[category].Pages[Page].UserXmlData;
             foreach (UserXmlNode node in nodes)
             {
                 if (node.Name == name)
@@ -199,12 +203,12 @@ namespace DevExpress.SolriNex.Core
         public void Clear() 
         {
             string language = DevExpress.SolriNex.Core.Settings.Settings.GetLanguageName(Language);
-            Settings.Categories[Category].Pages[Page].Languages[language].Sections.Clear();
+            Settings.Categories[CategoryKey].Pages[Page].Languages[language].Sections.Clear();
         }
 
         public void DeleteKey(string sectionName, string keyName)
         {
-            Section section = Settings.Categories[Category].Pages[Page].Languages[Language].Sections[sectionName];
+            Section section = Settings.Categories[CategoryKey].Pages[Page].Languages[Language].Sections[sectionName];
             Setting setting = section.Settings[keyName];
             section.Settings.Remove(setting);
         }
@@ -248,12 +252,12 @@ namespace DevExpress.SolriNex.Core
         public void EraseSection(string sectionName)
         {
             string language = DevExpress.SolriNex.Core.Settings.Settings.GetLanguageName(Language);
-            Settings.Categories[Category].Pages[Page].Languages[language].Sections[sectionName].Settings.Clear();
+            Settings.Categories[CategoryKey].Pages[Page].Languages[language].Sections[sectionName].Settings.Clear();
         }
 
         public string[] GetKeys(string section)
         {
-            Section s = Settings.Categories[Category].Pages[Page].Languages[Language].Sections[section];
+            Section s = Settings.Categories[CategoryKey].Pages[Page].Languages[Language].Sections[section];
             List<string> keys = new List<string>();
             foreach (Setting setting in s.Settings)
                 keys.Add(setting.Name);
@@ -267,7 +271,7 @@ namespace DevExpress.SolriNex.Core
             if (string.IsNullOrEmpty(language))
                 language = "*Neutral*";
 
-            Language l = Settings.Categories[Category].Pages[Page].Languages[language];
+            Language l = Settings.Categories[CategoryKey].Pages[Page].Languages[language];
             List<string> sections = new List<string>();
 
             foreach (Section section in l.Sections)
@@ -300,6 +304,18 @@ namespace DevExpress.SolriNex.Core
             get
             {
                 return _OwnerStorage.Category;
+            }
+        }
+
+        /// <summary>
+        /// The category's node in the settings tree: an empty category is the "*Root*" one, where
+        /// Settings.Read and Write keep its values.
+        /// </summary>
+        string CategoryKey
+        {
+            get
+            {
+                return string.IsNullOrEmpty(Category) ? DevExpress.SolriNex.Core.Settings.Settings.STR_RootCategory : Category;
             }
         }
 
