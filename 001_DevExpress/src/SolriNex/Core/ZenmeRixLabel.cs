@@ -41,7 +41,8 @@ namespace DevExpress.SolriNex.Core
       if (gr == null || String.IsNullOrEmpty(text))
         return;
 
-      gr.DrawString(text, this.Font, new SolidBrush(this.ForeColor), point);
+      using (SolidBrush brush = new SolidBrush(this.ForeColor))
+        gr.DrawString(text, this.Font, brush, point);
 
     }
 
@@ -152,7 +153,9 @@ namespace DevExpress.SolriNex.Core
       }
       catch (Exception ex)
       {
-        g.DrawString(ex.StackTrace, new System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 8), new SolidBrush(Color.Black), new Point(0, 0));
+        using (System.Drawing.Font font = new System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 8))
+        using (SolidBrush brush = new SolidBrush(Color.Black))
+          g.DrawString(ex.StackTrace, font, brush, new Point(0, 0));
       }
     }
 
@@ -239,7 +242,8 @@ namespace DevExpress.SolriNex.Core
       CalcWidthIfNeeded(this.Parent as TableLayoutPanel);
       // Paints right away on text, font or size changes, because painting also resizes the label
       // to fit the wrapped text.
-      PaintLabel(this.CreateGraphics());
+      using (Graphics graphics = this.CreateGraphics())
+        PaintLabel(graphics);
     }
     #endregion
   }
