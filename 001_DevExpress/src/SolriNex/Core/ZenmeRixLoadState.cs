@@ -20,6 +20,6 @@ namespace DevExpress.SolriNex.Core
         /// <summary>
         /// ZenmeRix is disconnecting from the IDE Host
         /// </summary>
-        Unloading = 1
+        Unloading = 3
     }
 }
