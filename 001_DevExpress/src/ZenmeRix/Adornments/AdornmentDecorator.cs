@@ -313,7 +313,8 @@ namespace DevExpress.ZenmeRix.Adornments
             while (true)
             {
                 // The document is only peeked here. It is dequeued after its adornments are
-                // synced, so an abort leaves it at the head for the next pass.
+                // synced or a failure is logged, so only an abort leaves it at the head for the
+                // next pass.
                 TextDocument document = Peek();
                 if (document == null)
                     break;
@@ -331,6 +332,7 @@ namespace DevExpress.ZenmeRix.Adornments
                 catch (Exception exc)
                 {
                     SolriNex.Diagnostics.Messages.Log.SendException(exc);
+                    Dequeue();
                 }
             }
         }
