@@ -107,21 +107,25 @@ namespace DevExpress.ZenmeRix.Adornments {
     /// Returns a snapshot copy; after Close the dictionary is null and an empty array comes back.
     /// </summary>
     public String[] GetHolderNames() {
-      if (_AdornmentHolders == null)
-        return new string[0];
-      String[] holderNames = new string[_AdornmentHolders.Count];
-      _AdornmentHolders.Keys.CopyTo(holderNames, 0);
+      lock (this) {
+        if (_AdornmentHolders == null)
+          return new string[0];
+        String[] holderNames = new string[_AdornmentHolders.Count];
+        _AdornmentHolders.Keys.CopyTo(holderNames, 0);
 
-      return holderNames;
+        return holderNames;
+      }
     }
 
     public IAdornmentsHolder[] GetHolders() {
-      if (_AdornmentHolders == null)
-        return new IAdornmentsHolder[0];
-      IAdornmentsHolder[] holders = new IAdornmentsHolder[_AdornmentHolders.Count];
-      _AdornmentHolders.Values.CopyTo(holders, 0);
+      lock (this) {
+        if (_AdornmentHolders == null)
+          return new IAdornmentsHolder[0];
+        IAdornmentsHolder[] holders = new IAdornmentsHolder[_AdornmentHolders.Count];
+        _AdornmentHolders.Values.CopyTo(holders, 0);
 
-      return holders;
+        return holders;
+      }
     }
 
     public IAdornmentsHolder FindHolder(String holderName) {
@@ -214,22 +218,23 @@ namespace DevExpress.ZenmeRix.Adornments {
 
 
     /// <summary>
-    /// Clears each holder before dropping the dictionary; afterwards the lookup methods that lock
-    /// will fail on the null dictionary.
+    /// Clears each holder before dropping the dictionary; afterwards FindHolder and the methods that
+    /// read the dictionary directly will fail on the null dictionary.
     /// </summary>
     public void Close() {
-      _View = null;
-
       if (_AdornmentHolders != null) {
         // Iterates a copy, so clearing a holder that raises Changed cannot disturb enumeration.
         IAdornmentsHolder[] adornmentHolders = GetHolders();
         foreach (IAdornmentsHolder adornmentHolder in adornmentHolders) {
           adornmentHolder.Clear();
+          adornmentHolder.Changed -= ehHolderChanged;
         }
 
         _AdornmentHolders.Clear();
         _AdornmentHolders = null;
       }
+
+      _View = null;
     }
 
     /// <summary>
