@@ -55,6 +55,8 @@ namespace DevExpress.ZenmeRix.Adornments
       {
         _Adornments.TryGetValue(holderName, out thisListOfAdornments);
         by_holder.TryGetValue(holderName, out thatListOfAdornments);
+        if (thatListOfAdornments == null)
+          continue;
         if (thisListOfAdornments == null)
         {
           thisListOfAdornments = new AdornmentList();

@@ -159,6 +159,8 @@ namespace DevExpress.ZenmeRix.Adornments
         }
         void AddAdornments(string holderName, AdornmentList adornments)
         {
+            if (adornments == null)
+                return;
             List<TextDocumentAdornment> list = new List<TextDocumentAdornment>();
             foreach (AdornmentBase adornment in adornments)
             {
@@ -417,19 +419,25 @@ namespace DevExpress.ZenmeRix.Adornments
         /// </summary>
         public string[] GetHolderNames()
         {
-            if (_AdornmentHolders == null)
-                return new string[] { };
-            string[] names = new string[_AdornmentHolders.Count];
-            _AdornmentHolders.Keys.CopyTo(names, 0);
-            return names;
+            lock (this)
+            {
+                if (_AdornmentHolders == null)
+                    return new string[] { };
+                string[] names = new string[_AdornmentHolders.Count];
+                _AdornmentHolders.Keys.CopyTo(names, 0);
+                return names;
+            }
         }
         public DocumentAdornmentsHolder[] GetHolders()
         {
-            if (_AdornmentHolders == null)
-                return new DocumentAdornmentsHolder[] { };
-            DocumentAdornmentsHolder[] holders = new DocumentAdornmentsHolder[_AdornmentHolders.Count];
-            _AdornmentHolders.Values.CopyTo(holders, 0);
-            return holders;
+            lock (this)
+            {
+                if (_AdornmentHolders == null)
+                    return new DocumentAdornmentsHolder[] { };
+                DocumentAdornmentsHolder[] holders = new DocumentAdornmentsHolder[_AdornmentHolders.Count];
+                _AdornmentHolders.Values.CopyTo(holders, 0);
+                return holders;
+            }
         }
         public DocumentAdornmentsHolder FindHolder(string holderName)
         {
@@ -459,7 +467,10 @@ namespace DevExpress.ZenmeRix.Adornments
                 // dictionary is still in use.
                 DocumentAdornmentsHolder[] holders = GetHolders();
                 foreach (DocumentAdornmentsHolder holder in holders)
+                {
                     holder.Clear();
+                    holder.Changed -= ehHolderChanged;
+                }
                 _AdornmentHolders.Clear();
                 _AdornmentHolders = null;
             }
