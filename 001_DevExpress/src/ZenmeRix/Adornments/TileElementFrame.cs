@@ -76,6 +76,8 @@ namespace DevExpress.ZenmeRix.Adornments
 
         public virtual ElementFrameGeometry CalculateTileGeometry()
         {
+            if (_BaseBinding == null)
+                return ElementFrameGeometry.Zero;
             ElementFrameGeometry bindingGeometry = _BaseBinding.CalculateGeometry();
             return CalculateTileGeometry(bindingGeometry);
         }
@@ -104,6 +106,8 @@ namespace DevExpress.ZenmeRix.Adornments
 
         public virtual ElementFrameGeometry CalculateGeometry()
         {
+            if (_BaseBinding == null)
+                return ElementFrameGeometry.Zero;
             ElementFrameGeometry baseGeometry = _BaseBinding.CalculateGeometry();
             ElementFrameGeometry tilingGeometry = CalculateTileGeometry(baseGeometry);
             // A Zero tile geometry falls back to the base geometry unchanged.
