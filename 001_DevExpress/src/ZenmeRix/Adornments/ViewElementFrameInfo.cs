@@ -52,6 +52,8 @@ namespace DevExpress.ZenmeRix.Adornments
         public Rectangle GetCharBounds(int line, int offset)
         {
             Point start = GetPoint(TextView, this.ElementFrameGeometry, line, offset);
+            if (this.ElementFrameGeometry == null)
+                return default(Rectangle);
             return new Rectangle(start, this.ElementFrameGeometry.StartRect.Size);
         }
     }
