@@ -797,6 +797,16 @@ namespace DevExpress.ZenmeRix.TextBuffers {
                 g_DisposeMethod = GetEditArrayType().GetMethod("Dispose", Type.EmptyTypes);
             return g_DisposeMethod;
         }
+        private static void TryDisposeEditArray(object editArray) {
+            MethodInfo disposeMethod = GetDisposeMethod();
+            if (disposeMethod == null) return;
+            try {
+                disposeMethod.Invoke(editArray, null);
+            }
+            catch (Exception e) {
+                Diag.Log.SendException("Exception occurred while invoking Microsoft.VisualStudio.Package.EditArray.Dispose()", e);
+            }
+        }
         private object GetSource(object languageServiceObj, IVsTextLines buffer) {
             MethodInfo getSourceMethod = GetGetSourceMethod();
             if (getSourceMethod != null)
@@ -845,6 +855,7 @@ namespace DevExpress.ZenmeRix.TextBuffers {
             }
             catch (Exception e) {
                 Diag.Log.SendException("Exception occurred while invoking Microsoft.VisualStudio.Package.Source.ReformatSpan()", e);
+                TryDisposeEditArray(editArray);
                 return FormatResult.Failure;
             }
             MethodInfo applyEditsMethod = GetApplyEditsMethod();
@@ -854,6 +865,7 @@ namespace DevExpress.ZenmeRix.TextBuffers {
             }
             catch (Exception e) {
                 Diag.Log.SendException("Exception occurred while invoking Microsoft.VisualStudio.Package.EditArray.ApplyEdits()", e);
+                TryDisposeEditArray(editArray);
                 return FormatResult.Failure;
             }
             MethodInfo disposeMethod = GetDisposeMethod();
