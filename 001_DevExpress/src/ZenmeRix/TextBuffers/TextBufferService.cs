@@ -499,6 +499,15 @@ namespace DevExpress.ZenmeRix.TextBuffers {
 			IntPtr docData = IntPtr.Zero;
 			Guid riid = typeof(IVsTextLines).GUID;
 			hr = invisibleEditor.GetDocData(0, ref riid, out docData);
+			if (HResult.Failed(hr)) {
+				TextBuffers.Log.SendErrorWithStackTrace(
+					"Bad HRESULT ({0:x8}) returned from IVsInvisibleEditor.GetDocData().",
+					hr
+				);
+			}
+			if (docData != IntPtr.Zero) {
+				Marshal.Release(docData);
+			}
 			return m_Collection[fileName];
 		}
 
