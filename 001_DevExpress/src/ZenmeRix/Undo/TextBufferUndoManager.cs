@@ -54,15 +54,16 @@ namespace DevExpress.ZenmeRix.Undo
         }
         /// <summary>
         /// Inverse of IndexToPosition for positions on the undo stack. With UndoCount 5, position 4
-        /// gives index 0.
+        /// gives index 0; a position on the redo stack gives a negative index.
         /// </summary>
         private int PositionToIndex(int position)
         {
-            return Math.Abs((m_UndoManager.UndoCount-1) - position);
+            return (m_UndoManager.UndoCount-1) - position;
         }
         /// <summary>
         /// Returns -1 when the id is unknown or its recorded action no longer matches; otherwise
-        /// the current undo index of the linked action.
+        /// the current undo index of the linked action, negative when it was undone and now sits on
+        /// the redo stack.
         /// </summary>
         private int GetIndexOfLinkedUndo(Guid id)
         {
@@ -126,8 +127,8 @@ namespace DevExpress.ZenmeRix.Undo
         public void UnblockLinkedUndo(Guid id)
         {
             int linkedUndoIndex = GetIndexOfLinkedUndo(id);
-            // The linked action is already the most recent one.
-            if (linkedUndoIndex == 0)
+            // The linked action is already the most recent one, or is not on the undo stack.
+            if (linkedUndoIndex <= 0)
                 return;
             IUndoRedoAction actionToBeUndone = GetUndoAction(linkedUndoIndex-1);
             Undo(actionToBeUndone);            
