@@ -158,8 +158,11 @@ namespace DevExpress.ZenmeRix.Undo
 					// Index and type are stamped here, and Undo and Redo later check them against
 					// a fresh enumeration. An action is only valid while the stack keeps the same
 					// shape.
-					accessor.SetIndex(i);
-					accessor.SetType(type);
+					if (accessor != null)
+					{
+						accessor.SetIndex(i);
+						accessor.SetType(type);
+					}
 					actions[i] = action;
 				}
 				return actions;
@@ -266,7 +269,7 @@ namespace DevExpress.ZenmeRix.Undo
 			// If maxCount is larger than the stack, every action is returned. A maxCount of 0 or
 			// less gives an empty array.
 			int count = Math.Min(maxCount, allRedos.Length);
-			if(count == 0)
+			if(count <= 0)
 				return new IUndoRedoAction[0];
 			IUndoRedoAction[] actions = new IUndoRedoAction[count];
 			Array.Copy(allRedos, 0, actions, 0, count);
@@ -289,7 +292,7 @@ namespace DevExpress.ZenmeRix.Undo
 			// If maxCount is larger than the stack, every action is returned. A maxCount of 0 or
 			// less gives an empty array.
 			int count = Math.Min(maxCount, allUndos.Length);
-			if(count == 0)
+			if(count <= 0)
 				return new IUndoRedoAction[0];
 			IUndoRedoAction[] actions = new IUndoRedoAction[count];
 			Array.Copy(allUndos, 0, actions, 0, count);
