@@ -51,6 +51,18 @@ namespace DevExpress.ZenmeRix.Undo
             EventNexus.CommandExecuting -= new CommandExecutingEventHandler(ehCommandExecuting);
             EventNexus.CommandExecuted -= new CommandExecutedEventHandler(ehCommandExecuted);
             EventNexus.EditorIdle -= new EditorIdleEventHandler(ehEditorIdle);
+            foreach (LinkedUndoTransaction transaction in m_Transactions.Values)
+            {
+                if (!transaction.IsDisposed && !transaction.IsDisposing)
+                {
+                    transaction.Dispose();
+                }
+            }
+            if (m_ActiveTransaction != null)
+            {
+                m_ActiveTransaction.Dispose();
+                m_ActiveTransaction = null;
+            }
             m_Transactions = null;
             m_ExecutingActionStack = null;
         }
@@ -319,7 +331,7 @@ namespace DevExpress.ZenmeRix.Undo
             }
 
             // At this point the executing entry has already been pushed. If the user declines
-            // below, that entry stays on the stack, flagged as not cancelled.
+            // below, that entry is replaced on the stack by one flagged as cancelled.
             ArrayList linkedTransactions = new ArrayList();
             foreach (IUndoRedoAction action in actions)
             {
@@ -371,6 +383,8 @@ namespace DevExpress.ZenmeRix.Undo
                     }
                     else
                     {
+                        ExecutingAction declinedAction = (ExecutingAction)m_ExecutingActionStack.Pop();
+                        m_ExecutingActionStack.Push(new ExecutingAction(declinedAction.Description, true));
                         return true; // Stop execution.
                     }
                 }
