@@ -109,6 +109,9 @@ namespace DevExpress.SolriNex.Extensions
             if (element == null)
                 throw new System.ArgumentNullException("element");
 
+            if (_IsValidMetric == null)
+                return false;
+
             ValidMetricEventArgs ea = new ValidMetricEventArgs(element);
             _IsValidMetric(this, ea);
             return ea.IsValid;

@@ -36,6 +36,12 @@ public class CodeMetricProviderTests {
 	}
 
 	[Fact]
+	public void WithoutAValidityHandlerNoElementIsAValidMetric() {
+		ICodeMetricProvider provider = new CodeMetricProvider();
+		Assert.False(provider.IsValidMetric(Type("Invoice", 3)));
+	}
+
+	[Fact]
 	public void DefaultComparerPutsNullAndHigherValuesFirstAndRejectsOtherObjects() {
 		IComparer comparer = ((ICodeMetricProvider)MemberCount()).Comparer;
 		ArrayList types = new ArrayList { Type("Small", 1), null, Type("Big", 4) };
