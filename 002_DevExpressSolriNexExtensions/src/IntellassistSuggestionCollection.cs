@@ -109,9 +109,11 @@ namespace DevExpress.SolriNex.Extensions {
 				if (xStr == yStr)
 					return 0;
 				if (String.Compare(xStr, yStr, true) == 0) {
-					if (xStr.Substring(0, _MatchStrLength) == _MatchStr)
+					bool xMatch = xStr.Substring(0, _MatchStrLength) == _MatchStr;
+					bool yMatch = yStr.Substring(0, _MatchStrLength) == _MatchStr;
+					if (xMatch && !yMatch)
 						rc = -1;
-					else if (yStr.Substring(0, _MatchStrLength) == _MatchStr)
+					else if (yMatch && !xMatch)
 						rc = 1;
 				}
 				if (rc == 0)
