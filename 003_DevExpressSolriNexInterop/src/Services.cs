@@ -75,7 +75,10 @@ namespace DevExpress.SolriNex.Interop
             VSIP.IVsEnumGUID enumServiceId;
 
             // Get a list of all registered language services.
-            int hr = VsTextManager.EnumLanguageServices(out enumServiceId);
+            VSIP.IVsTextManager textManager = VsTextManager;
+            if (textManager == null)
+                return new Guid[0];
+            int hr = textManager.EnumLanguageServices(out enumServiceId);
             // Every failure path returns an empty array rather than null, so callers can iterate
             // without checking.
             if (HResult.Failed(hr))
@@ -200,7 +203,8 @@ namespace DevExpress.SolriNex.Interop
 
             // The output pane is fetched eagerly here, while every other service waits for its
             // first access.
-            _VsTextOut = Services.QueryService(VSIP.Guids.SID_SVsTextOut, VSIP.Guids.IID_IVsTextOut) as VSIP.IVsTextOut;
+            if (m_ServiceProvider != null)
+                _VsTextOut = Services.QueryService(VSIP.Guids.SID_SVsTextOut, VSIP.Guids.IID_IVsTextOut) as VSIP.IVsTextOut;
         }
 
         /// <summary>
@@ -232,6 +236,7 @@ namespace DevExpress.SolriNex.Interop
                 _VsShellMonitorSelection = null;
                 _VsSolution = null;
                 _VsSolutionBuildManager = null;
+                _VsStatusbar = null;
                 _VsTextManager = null;
                 _VsTextOut = null;
                 _VsToolbox = null;
