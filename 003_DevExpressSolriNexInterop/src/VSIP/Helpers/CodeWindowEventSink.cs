@@ -91,21 +91,22 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         }
 
         /// <summary>
-        /// The field is read twice, so a handler removed on another thread between the check and
-        /// the call can leave a null delegate being invoked; copy it to a local first if that
-        /// matters.
+        /// The field is read once into a local, so a handler removed on another thread between the
+        /// check and the call cannot leave a null delegate being invoked.
         /// </summary>
         int IVsCodeWindowEvents.OnNewView(IVsTextView view) {
-            if (newView != null)
-                newView(view);
+            TextViewEventHandler handler = newView;
+            if (handler != null)
+                handler(view);
             // S_OK is returned even when there are no subscribers, so the code window never sees a
             // failure from this sink.
             return S_OK;
         }
 
         int IVsCodeWindowEvents.OnCloseView(IVsTextView view) {
-            if (closeView != null)
-                closeView(view);
+            TextViewEventHandler handler = closeView;
+            if (handler != null)
+                handler(view);
             return S_OK;
         }
         /// <summary>

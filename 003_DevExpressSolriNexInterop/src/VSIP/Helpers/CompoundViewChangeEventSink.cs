@@ -92,16 +92,18 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// subscribers see each call as it comes.
         /// </summary>
         public int OpenCompoundViewChange() {
-            if (openCompoundViewChanged != null)
-                openCompoundViewChanged();
+            SimpleHandler handler = openCompoundViewChanged;
+            if (handler != null)
+                handler();
             // Always reports success, so an exception from a handler is the only way to pass a
             // problem back to the buffer.
             return (int)HRESULT.S_OK;
         }
 
         public int CloseCompoundViewChange() {
-            if (closeCompoundViewChanged != null)
-                closeCompoundViewChanged();
+            SimpleHandler handler = closeCompoundViewChanged;
+            if (handler != null)
+                handler();
             return (int)HRESULT.S_OK;
         }
         /// <summary>

@@ -61,8 +61,9 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// makes to it do not reach the caller.
         /// </summary>
         public void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed) {
-            if (changesCommitted != null)
-                changesCommitted(flags, changed);
+            TextChangeCommittedEventhandler handler = changesCommitted;
+            if (handler != null)
+                handler(flags, changed);
         }
         /// <summary>
         /// Returns true only if the buffer exposes a non-null connection point for the final commit

@@ -225,10 +225,11 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// </summary>
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnAfterFirstDocumentLock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
-            // The check and the call read the field separately; a removal on another thread in
-            // between could make the call run on null.
-            if (afterFirstDocumentLock != null)
-                afterFirstDocumentLock(docCookie, dwRDTLockType, dwReadLocksRemaining, dwEditLocksRemaining);
+            // The field is read once, so a removal on another thread between the check and the
+            // call cannot leave a null delegate being invoked.
+            DocCookieLockEventHandler handler = afterFirstDocumentLock;
+            if (handler != null)
+                handler(docCookie, dwRDTLockType, dwReadLocksRemaining, dwEditLocksRemaining);
             // Every callback returns S_OK whether or not anyone is subscribed, so the document
             // table always sees success.
             return S_OK;
@@ -236,36 +237,41 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
 
         [EditorBrowsable(EditorBrowsableState.Never)]
 		public int OnBeforeLastDocumentUnlock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
-            if (beforeLastDocumentUnlock != null)
-                beforeLastDocumentUnlock(docCookie, dwRDTLockType, dwReadLocksRemaining, dwEditLocksRemaining);
+            DocCookieLockEventHandler handler = beforeLastDocumentUnlock;
+            if (handler != null)
+                handler(docCookie, dwRDTLockType, dwReadLocksRemaining, dwEditLocksRemaining);
             return S_OK;
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnAfterSave(int docCookie) {
-            if (afterSave != null)
-                afterSave(docCookie);
+            DocCookieEventHandler handler = afterSave;
+            if (handler != null)
+                handler(docCookie);
             return S_OK;
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnAfterAttributeChange(int docCookie, VSRDTATTRIB grfAttribs) {
-            if (afterAttributeChange != null)
-                afterAttributeChange(docCookie, grfAttribs);
+            DocCookieAttribChangeEventHandler handler = afterAttributeChange;
+            if (handler != null)
+                handler(docCookie, grfAttribs);
             return S_OK;
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnBeforeDocumentWindowShow(int docCookie, bool fFirstShow, IVsWindowFrame pFrame) {
-            if (beforeDocumentWindowShow != null)
-                beforeDocumentWindowShow(docCookie, fFirstShow, pFrame);
+            DocCookieBeforeWindowShowHandler handler = beforeDocumentWindowShow;
+            if (handler != null)
+                handler(docCookie, fFirstShow, pFrame);
             return S_OK;
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnAfterDocumentWindowHide(int docCookie, IVsWindowFrame pFrame) {
-            if (afterDocumentWindowHide != null)
-                afterDocumentWindowHide(docCookie, pFrame);
+            DocCookieAfterWindowHideHandler handler = afterDocumentWindowHide;
+            if (handler != null)
+                handler(docCookie, pFrame);
             return S_OK;
         }
 
@@ -275,14 +281,16 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// </summary>
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnAfterAttributeChangeEx(int docCookie, VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, string pszMkDocumentNew) {
-            if (afterAttributeChangeEx != null)
-                afterAttributeChangeEx(docCookie, grfAttribs, pHierOld, itemidOld, pszMkDocumentOld, pHierNew, itemidNew, pszMkDocumentNew);
+            DocCookieAttribChangeExEventHandler handler = afterAttributeChangeEx;
+            if (handler != null)
+                handler(docCookie, grfAttribs, pHierOld, itemidOld, pszMkDocumentOld, pHierNew, itemidNew, pszMkDocumentNew);
             return S_OK;
         }
         [EditorBrowsable(EditorBrowsableState.Never)]
         public int OnBeforeSave(int docCookie) {
-            if (beforeSave != null)
-                beforeSave(docCookie);
+            DocCookieEventHandler handler = beforeSave;
+            if (handler != null)
+                handler(docCookie);
             return S_OK;
         }
     }

@@ -85,13 +85,15 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// attributes are passed through as raw uint values.
         /// </summary>
         public void OnFileChanged(uint grfChange, uint dwFileAttrs) {
-            if (fileChanged != null)
-                fileChanged(grfChange, dwFileAttrs);
+            FileChangedEventHandler handler = fileChanged;
+            if (handler != null)
+                handler(grfChange, dwFileAttrs);
         }
         public int OnLoadCompleted(bool fReload) {
             // fReload is passed on unchanged so handlers can tell a reload from the first load.
-            if (loadCompleted != null)
-                loadCompleted(fReload);
+            LoadCompletedEventHandler handler = loadCompleted;
+            if (handler != null)
+                handler(fReload);
             return (int)HRESULT.S_OK;
         }
         /// <summary>
