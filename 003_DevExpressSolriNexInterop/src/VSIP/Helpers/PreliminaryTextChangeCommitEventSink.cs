@@ -64,8 +64,9 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// made the call.
         /// </summary>
         public void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed) {
-            if (changesCommitted != null)
-                changesCommitted(flags, changed);
+            TextChangeCommittedEventhandler handler = changesCommitted;
+            if (handler != null)
+                handler(flags, changed);
         }
         /// <summary>
         /// Checks for the preliminary interface only. A buffer that offers only final commit events
