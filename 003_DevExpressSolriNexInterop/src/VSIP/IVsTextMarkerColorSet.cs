@@ -12,6 +12,7 @@ namespace DevExpress.SolriNex.Interop.VSIP
         /// <summary>
         /// The colors come back as raw uint values.
         /// </summary>
+        [PreserveSig]
         int GetMarkerColors(int markerType, out uint foreground, out uint background);
     }
 }
