@@ -40,7 +40,7 @@ namespace DevExpress.SolriNex.Interop.VSIP
 		/// must hold at least celt slots because SizeParamIndex ties its marshaled length to celt.
 		/// </summary>
 		[PreserveSig]
-		int Next( [In] uint celt, [In, MarshalAs(UnmanagedType.LPArray, ArraySubType=UnmanagedType.Interface, SizeParamIndex=0)]
+		int Next( [In] uint celt, [MarshalAs(UnmanagedType.LPArray, ArraySubType=UnmanagedType.Interface, SizeParamIndex=0), Out]
 					 IVsHierarchy[] rgelt, out uint pceltFetched);
 
 		[PreserveSig]
