@@ -56,7 +56,8 @@ namespace DevExpress.SolriNex.StructuralParser
         public static LanguageElement Parse(SourceFile parentDoc, ISourceReader sourceReader, IDocument document)
         {
             ValidateActiveParser();
-            lock (_ActiveParser)
+            ParserBase parser = _ActiveParser;
+            lock (parser)
             {
                 ParserContext Context = new ParserContext();
                 Context.Context = parentDoc;
@@ -64,7 +65,7 @@ namespace DevExpress.SolriNex.StructuralParser
                 Context.TextStrings = parentDoc.TextStrings;
                 Context.CompilerDirectiveContext = parentDoc.CompilerDirectiveRootNode;
                 Context.Document = document;
-                return ActiveParser.Parse(Context, sourceReader);
+                return parser.Parse(Context, sourceReader);
             }
         }
 
@@ -93,7 +94,8 @@ namespace DevExpress.SolriNex.StructuralParser
             {
                 ValidateActiveParser();
                 LanguageElement Result = null;
-                lock (_ActiveParser)
+                ParserBase parser = _ActiveParser;
+                lock (parser)
                 {
                     ParserContext Context = new ParserContext();
                     Context.Context = context;
@@ -106,7 +108,7 @@ namespace DevExpress.SolriNex.StructuralParser
                         Context.TextStrings = VSIXContext.TextStrings;
                         Context.CompilerDirectiveContext = VSIXContext.CompilerDirectiveRootNode;
                     }
-                    Result = ActiveParser.Parse(Context, reader);
+                    Result = parser.Parse(Context, reader);
                 }
                 result = true;
                 return Result;
@@ -122,9 +124,10 @@ namespace DevExpress.SolriNex.StructuralParser
         public static LanguageElement Parse(ParserContext parserContext, ISourceReader sourceReader)
         {
             ValidateActiveParser();
-            lock (_ActiveParser)
+            ParserBase parser = _ActiveParser;
+            lock (parser)
             {
-                return ActiveParser.Parse(parserContext, sourceReader);
+                return parser.Parse(parserContext, sourceReader);
             }
         }
 
@@ -134,9 +137,10 @@ namespace DevExpress.SolriNex.StructuralParser
             {
                 LanguageElement Result = null;
                 ValidateActiveParser();
-                lock (_ActiveParser)
+                ParserBase parser = _ActiveParser;
+                lock (parser)
                 {
-                    Result = ActiveParser.Parse(parserContext, sourceReader);
+                    Result = parser.Parse(parserContext, sourceReader);
                 }
                 result = true;
                 return Result;
