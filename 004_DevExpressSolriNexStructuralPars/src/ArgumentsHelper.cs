@@ -800,9 +800,9 @@ namespace DevExpress.SolriNex.StructuralParser
                 }
                 else return null;
             
-            // Asc depends on the code page, while AscW is the UTF-16 code unit. The name test is
-            // case-sensitive, so a differently cased Asc goes down the AscW path.
-            decimal? result = methodName == "Asc" ? AscAnalog(ch) : (int)ch;
+            // Asc depends on the code page, while AscW is the UTF-16 code unit. The name test
+            // ignores case, as Visual Basic does.
+            decimal? result = String.Compare(methodName, "Asc", true) == 0 ? AscAnalog(ch) : (int)ch;
             if (result == null) return null;
 
             return GetMinimumArgumentTypesForPrimitiveValue(resolver, (IElement)methodCall, (object)result.Value, PrimitiveType.Int);
