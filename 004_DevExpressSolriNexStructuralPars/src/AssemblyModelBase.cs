@@ -15,8 +15,8 @@ namespace DevExpress.SolriNex.StructuralParser {
   public abstract class AssemblyModelBase : SourceFile, IAssemblyModel, IRemovableDataHolder, IAccessTimeInfoCollector {
     #region data fields
     /// <summary>
-    /// Lock object used only around the cache lookup in FindElementByFullName; other shared state
-    /// is guarded by lock(this).
+    /// Currently unused lock object; shared state, including the cache lookup in
+    /// FindElementByFullName, is guarded by lock(this).
     /// </summary>
     private readonly object _NullElementsLock = new object();
     private readonly AssemblyReference _Assembly;
@@ -267,7 +267,7 @@ namespace DevExpress.SolriNex.StructuralParser {
       fullName = SourceModelUtils.ReplaceAccessOperators(fullName);
 
       IElement result;
-      lock (_NullElementsLock) {
+      lock (this) {
         result = null;
         result = FindInCache(fullName, caseSensitive);
       }
