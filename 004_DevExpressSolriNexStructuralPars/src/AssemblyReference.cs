@@ -571,7 +571,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         if (IsProjectReference) return null;
         if (this._AssemblyModel != null) return this._AssemblyModel;
         lock (this) {
-          this._AssemblyModel = AssemblyManager.CreateAssemblyModel(this);
+          if (this._AssemblyModel == null)
+            this._AssemblyModel = AssemblyManager.CreateAssemblyModel(this);
           return this._AssemblyModel;
         }
       }
