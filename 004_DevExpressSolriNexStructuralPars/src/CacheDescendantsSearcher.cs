@@ -152,15 +152,38 @@ namespace DevExpress.SolriNex.StructuralParser {
 			ISolutionElement solution = target.Solution;
 			// A type with no solution is searched only in its own project. Otherwise every project
 			// of the solution is searched and the results are concatenated.
-			if(solution == null)
-				return GetDescendants(target.Project, target);
+			if(solution == null) {
+				ITypeElement[] projectDescendents = GetDescendants(target.Project, target);
+				if(projectDescendents == null)
+					return null;
+				List<ITypeElement> projectResult = new List<ITypeElement>(projectDescendents);
+				AddIndirectDescendants(projectResult, null, target.Project);
+				return projectResult.ToArray();
+			}
 			List<ITypeElement> descendentsResult = new List<ITypeElement>();
 			foreach(IProjectElement project in solution.Projects) {
 				ITypeElement[] descendents = GetDescendants(project, target);
 				if(descendents != null)
 					descendentsResult.AddRange(descendents);
 			}
+			AddIndirectDescendants(descendentsResult, solution, null);
 			return descendentsResult.ToArray();
+		}
+
+		private void AddIndirectDescendants(List<ITypeElement> result, ISolutionElement solution, IProjectElement project) {
+			for(int i = 0; i < result.Count; i++) {
+				List<ITypeElement[]> found = new List<ITypeElement[]>();
+				if(solution == null)
+					found.Add(GetDescendants(project, result[i]));
+				else
+					foreach(IProjectElement current in solution.Projects)
+						found.Add(GetDescendants(current, result[i]));
+				foreach(ITypeElement[] descendents in found)
+					if(descendents != null)
+						foreach(ITypeElement descendent in descendents)
+							if(!result.Contains(descendent))
+								result.Add(descendent);
+			}
 		}
 	}
 }
