@@ -179,12 +179,12 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
     }
 
     /// <summary>
-    /// Picks the member with the smallest primitive value; the cast to int assumes the primitive
-    /// value is boxed as Int32.
+    /// Picks the member with the smallest numeric primitive value, whatever integral type it is
+    /// boxed as.
     /// </summary>
     private static bool EnumsHaveValue(IElementCollection enums, out IEnumElement minElement) {
       minElement = null;
-      int min = 0;
+      decimal min = 0;
       int count = enums.Count;
       for (int i = 0; i < count; ++i) {
         IEnumElement element = enums[i] as IEnumElement;
@@ -193,14 +193,15 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
         if (!(element.ValueExpression is PrimitiveExpression))
           continue;
         PrimitiveExpression value = (PrimitiveExpression)element.ValueExpression;
-        // Only members whose value is a non-null primitive marked as a null literal pass this
+        // Only members whose value is a non-null number that is not a null literal pass this
         // filter.
-        if (value.PrimitiveValue == null || !value.IsNullLiteral)
+        decimal current;
+        if (value.PrimitiveValue == null || value.IsNullLiteral || !decimal.TryParse(value.PrimitiveValue.ToString(), out current))
           continue;
         // The minElement null test lets the first candidate win even when its value is above the
         // initial min of 0.
-        if (minElement == null || min > (int)value.PrimitiveValue) {
-          min = (int)value.PrimitiveValue;
+        if (minElement == null || min > current) {
+          min = current;
           minElement = element;
         }
       }
