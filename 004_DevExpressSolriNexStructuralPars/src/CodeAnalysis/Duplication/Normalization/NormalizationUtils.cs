@@ -279,8 +279,10 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication.Normaliz
         /// </summary>
         public static IElement GetCommonParent(IEnumerable<IElement> elements) {
 		    IElement potential = null;
+		    bool started = false;
             foreach (IElement element in elements) {
-			    if (potential == null) {
+			    if (!started) {
+				    started = true;
 				    potential = element;
 				    continue;
                 }
@@ -389,9 +391,9 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication.Normaliz
             IVariableDeclarationStatement varDecl = variable as IVariableDeclarationStatement;
             if (varDecl == null) 
                 return false;
-            // A declaration with no initializer can still be a catch variable. Any other
+            // A declaration with no initializer can still be a catch or foreach variable. Any other
             // uninitialized declaration is not one of these.
-            if (varDecl.Expression == null)
+            if (varDecl.Expression == null && !(((IElement)variable).Parent is IForEachStatement))
                 return IsCatchExceptionVariable(variable);
             IElement parent = ((IElement)variable).Parent;
             IForStatement forStmt = parent as IForStatement;
