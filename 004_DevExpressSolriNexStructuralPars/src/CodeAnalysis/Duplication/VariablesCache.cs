@@ -75,6 +75,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis.Duplication {
 
         private List<IElement> GetReferencesCore(IBaseVariable variable) {
             List<IElement> storedReferences;
+            if (variable == null) return null;
             if (_ReferencesMap.TryGetValue(variable, out storedReferences)) 
                 return storedReferences;
             return null;
