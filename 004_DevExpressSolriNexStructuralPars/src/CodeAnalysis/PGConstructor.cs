@@ -116,6 +116,18 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
 
             result.AddNode(aDetailNode);
 
+            if(_LoopsMode == PGConstructorCalculationMode.Parallel && ((element is While) || (element is ForEach))) {
+                PGParallelNode aLoopNode = new PGParallelNode(result);
+                PGSequenceNode aLoopBody = GetPGNodeFromSequenceBlock(aLoopNode, element);
+                aLoopNode.AddNode(aLoopBody);
+
+                PGTermNode emptyBranch = new PGTermNode(aLoopNode);
+                aLoopNode.AddNode(emptyBranch);
+
+                result.AddNode(aLoopNode);
+                return result;
+            }
+
             PGSequenceNode aBodyNode = GetPGNodeFromSequenceBlock(result, element);
             result.AddNode(aBodyNode);
 
@@ -158,18 +170,22 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
 
 
             // Then and else are alternatives; without an else an empty term stands for the path
-            // that skips the body.
+            // that skips the body, and so does an empty then block.
             PGParallelNode aBranchNode = new PGParallelNode(result);
 
             PGSequenceNode aBody = GetPGNodeFromSequenceBlock(aBranchNode, element);
             aBranchNode.AddNode(aBody);
+            if(aBody == null)
+                aBranchNode.AddNode(new PGTermNode(aBranchNode));
 
             PGNode anElseBody = new PGTermNode(aBranchNode);
             if(element.NextSibling != null && element.NextSibling is Else) {
                 Else aElseBlock = element.NextSibling as Else;
-                // An empty else block yields null and is then not added, leaving only the then
-                // branch.
+                // An empty else block yields null and is then replaced by an empty term, as if
+                // there were no else.
                 anElseBody = GetPGNodeFromSequenceBlock(aBranchNode, aElseBlock);
+                if(anElseBody == null)
+                    anElseBody = new PGTermNode(aBranchNode);
             }
 
             if(anElseBody != null)
