@@ -15,5 +15,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		ModulusAssign,
 		MultiplyAssign,
 		ShiftLeftAssign,
+		ShiftRightAssign,
+		XOrAssign,
 	}
 }

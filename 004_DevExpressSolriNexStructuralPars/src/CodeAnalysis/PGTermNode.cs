@@ -292,7 +292,9 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
                                                                         || assignment.AssignmentOperator == AssignmentOperatorType.Minus
                                                                         || assignment.AssignmentOperator == AssignmentOperatorType.ModulusAssign
                                                                         || assignment.AssignmentOperator == AssignmentOperatorType.MultiplyAssign
-                                                                        || assignment.AssignmentOperator == AssignmentOperatorType.ShiftLeftAssign);
+                                                                        || assignment.AssignmentOperator == AssignmentOperatorType.ShiftLeftAssign
+                                                                        || assignment.AssignmentOperator == AssignmentOperatorType.ShiftRightAssign
+                                                                        || assignment.AssignmentOperator == AssignmentOperatorType.XOrAssign);
             
             if(modificationFollows)
                 return AssignmentAnalysisResult.ReferencedBeforeAssigned;
