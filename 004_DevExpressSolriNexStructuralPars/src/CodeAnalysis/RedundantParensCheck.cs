@@ -94,9 +94,12 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
             BinaryOperatorType exprOp = binaryOp.BinaryOperator;
             if (leftOp == exprOp) {
                 // With the same operator on both sides, the operator must be associative. a / (b /
-                // c) and a - (b - c) change meaning without the parentheses.
+                // c), a - (b - c), a % (b % c) and a << (b << c) change meaning without the
+                // parentheses.
                 if (exprOp == BinaryOperatorType.Divide) return false;
                 if (exprOp == BinaryOperatorType.Subtract) return false;
+                if (exprOp == BinaryOperatorType.Modulus) return false;
+                if (exprOp == BinaryOperatorType.LeftShift || exprOp == BinaryOperatorType.RightShift) return false;
                 return true;
             }
             if (CheckSubAddOperations(leftOp, exprOp)) return true;
