@@ -679,7 +679,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 			// run.
 			if(TypeIsEnum(first))
 			{
-				return EnumTypeHasWideningConversion(srcExpr, srcType as IEnumerationElement, second) ||
+				return EnumTypeHasWideningConversion(srcExpr, first as IEnumerationElement, second) ||
 					HasImplicitNullableConvertion(resolver, first, srcExpr, second) ||
 					HasImplicitOperatorConvertion(resolver, first, srcExpr, second);
 			}
@@ -1620,7 +1620,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 							return false;
 						break;
 					default:
-						if (!TypesAreEqual(resolver, firstTypeRef, secondTypeRef) && !HasImplicitConversion(resolver, secondTypeRef, firstTypeRef))
+						if (!TypesAreEqual(resolver, firstTypeRef, secondTypeRef))
 							return false;
 						break;
 				}
@@ -1718,7 +1718,15 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 				return false;
 
 			ReduceTypes(resolver, ref srcType, ref destType);
+			IElement srcReference = srcType;
+			IElement destReference = destType;
 			ResolveTypes(resolver, srcType, destType, out srcType, out destType);
+			// An array type reference resolves to its element type, so the reference itself is
+			// kept for the array rules below.
+			if(IsArrayTypeReference(srcReference))
+				srcType = srcReference;
+			if(IsArrayTypeReference(destReference))
+				destType = destReference;
 
 			if(destType is IDynamicTypeElement)
 				return true;
@@ -1731,12 +1739,16 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 			if(TypesAreEqual(resolver, srcType, destType))
 				return true;
 
-			if(TypeIsDerivedFrom(resolver, srcType, destType))
+			if(!IsArrayTypeReference(srcType) && !IsArrayTypeReference(destType) && TypeIsDerivedFrom(resolver, srcType, destType))
 				return true;
 
 			if(IsArrayType(srcType))
 			{
 				if(IsSystemArrayType(destType))
+					return true;
+				// An array reference also converts to what System.Array derives from or implements.
+				ITypeElement systemArray = IsArrayTypeReference(srcType) ? resolver.ResolveSystemArray(srcType) : null;
+				if(systemArray != null && TypeIsDerivedFrom(resolver, systemArray, destType))
 					return true;
 
 				ITypeElement destTypeDec = destType as ITypeElement;
