@@ -369,7 +369,7 @@ namespace DevExpress.SolriNex.StructuralParser
 			// stays MethodTypeEnum.Other.
 			if (element.IsConstructor)
 				m.MethodType = MethodTypeEnum.Constructor;
-			else if (m.IsDestructor)
+			else if (element.IsDestructor)
 				m.MethodType = MethodTypeEnum.Destructor;
 			else if (element.Type != null)
 				m.MethodType = MethodTypeEnum.Method;
@@ -400,9 +400,7 @@ namespace DevExpress.SolriNex.StructuralParser
 
 			if (element.SetMethod != null)
 			{
-				// The property's own modifiers are overwritten with the setter's, so when a setter
-				// exists the property takes the setter's visibility and flags instead of its own.
-				SetAccessModifiers(p, element.SetMethod);
+				// The setter's modifiers apply only to the Set accessor; the property keeps its own.
 				Set s = new Set();
 				SetAccessModifiers(s, element.SetMethod);
 				p.AddNode(s);
