@@ -183,11 +183,14 @@ namespace DevExpress.SolriNex.StructuralParser
         }
 
         /// <summary>
-        /// Runs without the lock that Get takes.
+        /// Runs under the same lock that Get takes.
         /// </summary>
         public void Clear()
         {
-            _Cache.Clear();
+            lock (this)
+            {
+                _Cache.Clear();
+            }
         }
     }
 }
