@@ -139,7 +139,7 @@ namespace DevExpress.SolriNex.StructuralParser
 
                         builtInTypes.Add(name, fullTypeName);
 
-                        name = LiteModelUtils.GetSimpleName(project, name, true);
+                        name = LiteModelUtils.GetSimpleName(project, fullTypeName, true);
                     }
                     else
                         notBuiltInTypes.Add(name, name);
