@@ -69,10 +69,11 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (!File.Exists(cacheFileName))
                 return null;
 
-            Reader reader = new Reader(new FileStream(cacheFileName, FileMode.Open));
-            FileSignature fileSignature = Read(reader);
-            reader.Close();
-            return fileSignature;
+            using (Reader reader = new Reader(new FileStream(cacheFileName, FileMode.Open))) {
+                FileSignature fileSignature = Read(reader);
+                reader.Close();
+                return fileSignature;
+            }
         }
 
         public DateTime LastChange {
