@@ -437,6 +437,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             int fileNameHash = fileName.GetHashCode();
             _StreamProvider.BeginAccess();
             try {
+                _Files.UpdateTable(_IndexStream, fileNameHash, false);
                 if (!FileExists(fileName)) return;
                 _Files.UpdateTable(_IndexStream, fileNameHash, true);
                 MemoryStream newData = new MemoryStream();
