@@ -5,7 +5,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         /// type falls back to "HtmlInputControl".
         /// </summary>
         private static string GetHtmlInputControlSimpleTypeName(string type) {
-            string result = string.Empty;
+            string result = "HtmlInputControl";
             if (string.IsNullOrEmpty(type))
                 return result;
 
