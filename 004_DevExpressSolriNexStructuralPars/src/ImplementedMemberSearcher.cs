@@ -187,12 +187,14 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(resolver == null || types == null || active == null)
 				return res;
 			foreach(ITypeElement type in types) {
-				// If this type and member pair is already queued, nothing more is queued and the
-				// search stops, which stops endless recursion.
+				// If this type and member pair is already queued, it is not queued again, which
+				// stops endless recursion.
+				bool queued = false;
 				foreach(ImplementedMemberSearcher.ImplementedSearchTask task in _Tasks)
 					if(task.Member == active && task.Type == type)
-						return res;
-				_Tasks.Add(new ImplementedMemberSearcher.ImplementedSearchTask(type, active));
+						queued = true;
+				if(!queued)
+					_Tasks.Add(new ImplementedMemberSearcher.ImplementedSearchTask(type, active));
 			}
 			return res;
 		}
