@@ -441,6 +441,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 					le = Convert(expression as ITypeReferenceExpression);
 					break;
 				case LanguageElementType.PtrRefTypeRef:
+					le = Convert(expression as ITypeReferenceExpression);
+					break;
 				case LanguageElementType.DeleteArrayExp:
 					le = Convert(expression as IDeleteExpression);
 					break;
@@ -1467,7 +1469,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			method.MethodType = MethodTypeEnum.Void;
 			if (element.IsConstructor) {
 				method.MethodType = MethodTypeEnum.Constructor;
-			} else if (method.IsDestructor) {
+			} else if (element.IsDestructor) {
 				method.MethodType = MethodTypeEnum.Destructor;
 			} else if (element.Type != null) {
 				method.MethodType = MethodTypeEnum.Function;
@@ -1491,9 +1493,6 @@ namespace DevExpress.SolriNex.StructuralParser {
 				property.AddNode(getter);
 			}
 			if (element.SetMethod != null) {
-				// The setter's modifiers are applied to the property itself as well, overwriting
-				// the flags that were copied from the property a few lines earlier.
-				SetAccessModifiers(property, element.SetMethod);
 				Set setter = new Set();
 				SetAccessModifiers(setter, element.SetMethod);
 				property.AddNode(setter);

@@ -1,23 +1,18 @@
+using System;
 using DevExpress.SolriNex.StructuralParser;
 using Xunit;
 
 namespace DevExpressSolriNexStructuralPars.Tests
 {
-    // Members of the lite tree built as full-tree elements (what ToLanguageElement gives).
+    // Members of the lite tree turned back into full-tree elements: by ElementConverter (what
+    // ToLanguageElement gives) and by the source cache's LanguageElementConverter.
     public class ElementConverterTests
     {
-        static T RoundTrip<T>(LanguageElement member) where T : LanguageElement
+        // ~Cart() { } and public int Count { get; private set; }, each through the lite tree and back.
+        static void AssertMembersKeepWhatTheyAre(Func<IElement, LanguageElement> convert)
         {
-            return Assert.IsType<T>(ElementConverter.Build(new LiteConverter().ConvertElement(member)));
-        }
-
-        [Fact]
-        public void ADestructorAndAPropertyWithAPrivateSetterKeepWhatTheyAre()
-        {
-            // ~Cart() { }
             Method destructor = new Method("void", "~Cart");
             destructor.MethodType = MethodTypeEnum.Destructor;
-            // public int Count { get; private set; }
             Property count = new Property("int", "Count");
             count.Visibility = MemberVisibility.Public;
             Get getter = new Get();
@@ -27,10 +22,23 @@ namespace DevExpressSolriNexStructuralPars.Tests
             count.AddNode(getter);
             count.AddNode(setter);
 
-            Assert.Equal(MethodTypeEnum.Destructor, RoundTrip<Method>(destructor).MethodType);
-            Property converted = RoundTrip<Property>(count);
+            Method convertedDestructor = Assert.IsType<Method>(convert(new LiteConverter().ConvertElement(destructor)));
+            Assert.Equal(MethodTypeEnum.Destructor, convertedDestructor.MethodType);
+            Property converted = Assert.IsType<Property>(convert(new LiteConverter().ConvertElement(count)));
             Assert.Equal(MemberVisibility.Public, converted.Visibility);
             Assert.Equal(MemberVisibility.Private, converted.Setter.Visibility);
+        }
+
+        [Fact]
+        public void ADestructorAndAPropertyWithAPrivateSetterKeepWhatTheyAre()
+        {
+            AssertMembersKeepWhatTheyAre(ElementConverter.Build);
+        }
+
+        [Fact]
+        public void TheSourceCacheKeepsADestructorAndAPropertyWithAPrivateSetter()
+        {
+            AssertMembersKeepWhatTheyAre(LanguageElementConverter.ConvertElement);
         }
     }
 }
