@@ -29,12 +29,13 @@ namespace DevExpress.SolriNex.StructuralParser
 			yield break;
 		}
 		/// <summary>
-		/// Unlike sibling nodes, this does not call the base copy, so only the name is copied.
+		/// Copies the base element data, then the name.
 		/// </summary>
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options)
 		{
 			if(source == null)
 				return;
+			base.CloneDataFrom(source, options);
 			if(source is LiteBaseReferenceExpression)
 				_Name = source.Name;
 		}

@@ -606,12 +606,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 				_AddressOfExpression.SetParent(this);
 		}
 		/// <summary>
-		/// Unlike the variable declaration, base.CloneDataFrom is not called here, so only the two
-		/// expressions are copied.
+		/// Like the variable declaration, the base data is copied, then the two expressions.
 		/// </summary>
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
 			if(source == null)
 				return;
+			base.CloneDataFrom(source, options);
 			if(!(source is LiteHandlerStatement))
 				return;
 			LiteHandlerStatement instance = (LiteHandlerStatement)source;
@@ -736,6 +736,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
 			if(source == null)
 				return;
+			base.CloneDataFrom(source, options);
 			if(!(source is LiteAssignmentStatement))
 				return;
 			LiteAssignmentStatement instance = (LiteAssignmentStatement)source;

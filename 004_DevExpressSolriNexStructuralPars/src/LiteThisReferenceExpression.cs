@@ -18,7 +18,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
 			if(source == null)
 				return;
-			// Does not call the base, so flags, file and name range are not copied to the clone.
+			// The base copies flags, file and name range; the name is held here.
+			base.CloneDataFrom(source, options);
 			if(source is LiteThisReferenceExpression)
 				_Name = source.Name;
 		}
@@ -57,9 +58,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		#endregion
 		#region Overrides
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
-			// Copies nothing, so a clone keeps a null name and default flags.
+			// Copies what the this reference copies.
 			if(source == null)
 				return;
+			base.CloneDataFrom(source, options);
 		}
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		public override LiteElement Clone(ElementCloneOptions options) {
