@@ -81,7 +81,7 @@ namespace DevExpress.SolriNex.StructuralParser {
       base.WriteData(writer);
       Write(writer, _BitFieldSize);
     }
-    public override LanguageElementType ElementType { get { return LanguageElementType.BitFieldConst; } }
+    public override LanguageElementType ElementType { get { return LanguageElementType.BitFieldVolatile; } }
     public override bool IsBitField { get { return true; } }
     public override IExpression BitFieldSize { get { return _BitFieldSize; } }
   }
