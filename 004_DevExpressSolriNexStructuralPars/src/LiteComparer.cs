@@ -64,7 +64,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                     // Only value types and strings are compared by value. Other reference
                     // properties are checked only for name and type, and child elements are
                     // compared through AllChildren below.
-                    if(pi.PropertyType.IsValueType || expectedValue is string) {
+                    if(pi.PropertyType.IsValueType || expectedValue is string || value is string) {
                         if(!Object.Equals(expectedValue, value)) {
                             throw new LiteComparerExpection(string.Format("Property values are not equal for element {0}. Property {1}. Expected {2} but was {3}", expectedElement.FullName, pir.Name, expectedValue, value));
                         }
