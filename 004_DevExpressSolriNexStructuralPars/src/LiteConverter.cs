@@ -299,11 +299,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return lite;
 		}
 		/// <summary>
-		/// Unlike the other unit literals, Value is not copied here.
+		/// Like the other unit literals, Unit, Value, Delimiter and Sign are copied here.
 		/// </summary>
 		LiteCssTimeLiteral ConvertCssTimeLiteral(CssTimeLiteral cssTimeLiteral) {
 			LiteCssTimeLiteral lite = new LiteCssTimeLiteral();
 			lite.Unit = cssTimeLiteral.Unit;
+			lite.Value = cssTimeLiteral.Value;
 			lite.Delimiter = cssTimeLiteral.Delimiter;
 			lite.Sign = cssTimeLiteral.Sign;
 			return lite;
