@@ -21,7 +21,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				return;
 			this.Delimiter = castSrc.Delimiter;
 			if (castSrc.PrimitiveValue != null)
-				SetPrimitiveValue(castSrc.PrimitiveValue.Clone() as LiteCssTerm);
+				SetPrimitiveValue(castSrc.PrimitiveValue.Clone(options) as LiteCssTerm);
 		}
 		protected override void Accept(IElementVisitor visitor)
 		{
