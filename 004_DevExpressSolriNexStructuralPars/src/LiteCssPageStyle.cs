@@ -91,6 +91,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				base.ReplaceChild(oldElement, newElement);
 				return;
 			}
+			newElement.SetParent(this);
 			_Properties[index] = newElement;
 		}
 		public LiteCssPropertyDeclarationCollection Properties
