@@ -46,8 +46,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 
             _CssElements = new LiteCssElementCollection();
             foreach (var element in liteSource._CssElements) {
-                // Cloned elements are added directly, so SetParent is not called on them here.
-                _CssElements.Add(element.Clone());
+                // Each cloned element is parented to this sheet before it is added.
+                var clonedElement = (LiteElement)element.Clone();
+                clonedElement.SetParent(this);
+                _CssElements.Add(clonedElement);
             }
         }
 
