@@ -36,8 +36,8 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (files == null || files.Count == 0)
                 return;
 
-            // A single file is not put into _FileTable, so GetSourceFileByFileName's single-file
-            // shortcut only fires after the table holds exactly one entry.
+            // A single file is not put into _FileTable; GetSourceFileByFileName returns it for
+            // every path.
             if (files.Count == 1) {
                 _FirstFile = files[0];
                 return;
@@ -53,9 +53,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         private ISourceFile GetSourceFileByFileName(string path) {
             ISourceFile result = null;
 
-            // Once exactly one path has been cached and a single file was supplied, every path
-            // maps to that file, whatever its name.
-            if (_FileTable.Count == 1 && _FirstFile != null)
+            // When a single file was supplied, every path maps to that file, whatever its name.
+            if (_FirstFile != null)
                 return _FirstFile;
 
             if (_FileTable.ContainsKey(path))
