@@ -92,8 +92,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// <summary>
 		/// Returns early when the source is null or not a variable declaration; in the second case
 		/// only the base data is copied. Child nodes are cloned with the same options and
-		/// reparented to this node through the setters. _DeclarationFlags and _IterationExpression
-		/// are not copied here.
+		/// reparented to this node through the setters. _DeclarationFlags is copied as is and
+		/// _IterationExpression is cloned like the other child nodes.
 		/// </summary>
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
 			if(source == null)
@@ -103,10 +103,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return;
 			LiteVariableDeclarationStatement instance = (LiteVariableDeclarationStatement)source;
 			_Name = instance.Name;
+			_DeclarationFlags = instance._DeclarationFlags;
 			if(instance._Type != null)
 				SetType(instance._Type.Clone(options) as LiteTypeReferenceExpression);
 			if(instance._NameQualifier != null)
 				SetNameQualifier(instance._NameQualifier.Clone(options) as LiteExpression);
+			if(instance._IterationExpression != null)
+				SetIterationExpression(instance._IterationExpression.Clone(options) as LiteExpression);
 			// Modifiers are deep-cloned and added only when the source has at least one, so an
 			// empty source collection leaves _Modifiers untouched.
 			if(instance._Modifiers != null)
