@@ -88,7 +88,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			LiteElement.Write(writer, _ValueExpression);
 		}
 
-		public override LanguageElementType ElementType { get { return LanguageElementType.Enum; } }
+		public override LanguageElementType ElementType { get { return LanguageElementType.EnumElement; } }
 		public override int ImageIndex {
 			get { return 15; }
 		}

@@ -40,5 +40,19 @@ namespace DevExpressSolriNexStructuralPars.Tests
         {
             AssertMembersKeepWhatTheyAre(LanguageElementConverter.ConvertElement);
         }
+
+        [Fact]
+        public void AnEnumMemberComesBackAsAnEnumMember()
+        {
+            // enum Status { Draft }
+            Enumeration status = new Enumeration("Status");
+            status.AddNode(new EnumElement("Draft"));
+
+            LanguageElement converted = ElementConverter.Build(new LiteConverter().ConvertElement(status));
+
+            Assert.IsType<Enumeration>(converted);
+            EnumElement draft = Assert.IsType<EnumElement>(Assert.Single(converted.Nodes));
+            Assert.Equal("Draft", draft.Name);
+        }
     }
 }
