@@ -326,8 +326,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				visitor.Visit(_Type);
 		}
 		/// <summary>
-		/// The cloned type is assigned to the field directly, so unlike the Type setter this does
-		/// not call SetParent on it.
+		/// The cloned type is assigned through the Type setter, so it gets reparented to this node.
 		/// </summary>
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {
 			if(source == null)
@@ -335,7 +334,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			base.CloneDataFrom(source, options);
 			LiteLambdaFunctionExpression liteSource = source as LiteLambdaFunctionExpression;
 			if(liteSource != null && liteSource._Type != null)
-				_Type = liteSource._Type.Clone(options) as LiteTypeReferenceExpression;
+				Type = liteSource._Type.Clone(options) as LiteTypeReferenceExpression;
 		}
 		#region FileSystem
 		/// <summary>
