@@ -78,6 +78,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if (!(source is LiteHtmlAttribute))
 				return;
 			LiteHtmlAttribute _source = (LiteHtmlAttribute)source;
+			this._ScriptLanguage = _source._ScriptLanguage;
 			if (_source._InlineExpression != null)
 				this.SetInlineExpression(_source._InlineExpression.Clone(options) as LiteExpression);
 		}
@@ -94,7 +95,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 		public override void ReadData(BinaryReader reader) {
 			base.ReadData(reader);
-			_InlineExpression = LiteElement.Read(reader, FirstSourceFile) as LiteExpression;
+			SetInlineExpression(LiteElement.Read(reader, FirstSourceFile) as LiteExpression);
 			// Read after the inline expression as a single byte, matching Write. A language value
 			// outside 0 to 255 comes back truncated.
 			_ScriptLanguage = (DotNetLanguageType)reader.ReadByte();
