@@ -48,7 +48,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		{
 			// Only the value is a child; an unrelated oldElement is ignored.
 			if (Object.ReferenceEquals(oldElement, _Value))
-				_Value = newElement as LiteExpression;
+				SetValue(newElement as LiteExpression);
 		}
 
 		#region ILiteNode Members
