@@ -142,7 +142,7 @@ namespace DevExpress.SolriNex.StructuralParser
         {
             get
             {
-                return LanguageElementType.AttributeSection;
+                return LanguageElementType.Attribute;
             }
         }
 
