@@ -78,9 +78,9 @@ namespace DevExpress.SolriNex.StructuralParser {
       // combined one, counts as Unspecified.
       switch((int)info.TypeParameterDirection) {
         case 0x01:
-          return TypeParameterDirection.Contravariant;
-        case 0x02:
           return TypeParameterDirection.Covariant;
+        case 0x02:
+          return TypeParameterDirection.Contravariant;
         default:
           return TypeParameterDirection.Unspecified;
       }
@@ -344,7 +344,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         LiteMetaDataTypeReferenceExpression[] typeArguments = NewTypeReferences(GetGenericArguments(typeInfo, genericArguments), source);
         if(typeInfo.IsGeneric && typeArguments != null && typeArguments.Length > 0) {
           if(source != null)
-            result = CreateQualifiedGenericTypeReferenceExpression(GetTypeRefName(typeInfo), source, typeArguments);
+            result = CreateQualifiedGenericTypeReferenceExpression(GetName(typeInfo), source, typeArguments);
           else
             result = CreateSimpleGenericTypeReferenceExpression(GetTypeRefName(typeInfo), typeArguments);
       } else if(source != null)
