@@ -104,8 +104,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				_Initializer.SetParent(this);
 		}
 		/// <summary>
-		/// Accessors are not copied, so a clone carries type and initializer but no getter or
-		/// setter.
+		/// Accessors are copied, so a clone carries type, getter, setter and initializer.
 		/// </summary>
 		protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options)
 		{
@@ -122,6 +121,12 @@ namespace DevExpress.SolriNex.StructuralParser
 			LiteMetaDataPropertyElement sourceElement = (LiteMetaDataPropertyElement)source;
 			if (sourceElement._Type != null)
 				SetType(sourceElement._Type.Clone(options) as ITypeReferenceExpression);
+
+			if (sourceElement._GetMethod != null)
+				SetGetMethod(sourceElement._GetMethod.Clone(options) as LiteMetaDataMethodElement);
+
+			if (sourceElement._SetMethod != null)
+				SetSetMethod(sourceElement._SetMethod.Clone(options) as LiteMetaDataMethodElement);
 
 			if (sourceElement._Initializer != null)
 				SetInitializer(sourceElement._Initializer.Clone(options) as LiteMetaDataExpression);
