@@ -524,7 +524,8 @@ namespace DevExpress.SolriNex.StructuralParser
 				LiteElement.Write(writer, _TypeParametersList);
 				writer.Write(_IsTypeParameter);
 				LiteElement.Write(writer, _NestedTypeList);
-				WriteMembers();
+				if (!_MembersAreReleased)
+					WriteMembers();
 			}
 		}
 		public override void ReadData(BinaryReader reader)
