@@ -402,7 +402,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         #region Clone
         [EditorBrowsable(EditorBrowsableState.Never)]
         public override LiteElement Clone(ElementCloneOptions options) {
-            LiteMetaDataSimpleTypeReferenceExpression result = new LiteMetaDataSimpleTypeReferenceExpression();
+            LiteMetaDataSimpleTypeReferenceExpression result = IsDynamic ? new LiteMetaDataDynamicTypeReferenceExpression() : new LiteMetaDataSimpleTypeReferenceExpression();
             result.CloneDataFrom(this, options);
             return result;
         }
