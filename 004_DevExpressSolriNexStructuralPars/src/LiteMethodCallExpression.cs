@@ -103,7 +103,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		{
 			if (_Source == oldElement)
 			{
-				SetSource(newElement as LiteTypeReferenceExpression);
+				SetSource(newElement as LiteExpression);
 				return;
 			}
 			// Anything that is not the source is looked up among the arguments; an element found
