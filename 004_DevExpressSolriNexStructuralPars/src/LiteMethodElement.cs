@@ -275,10 +275,10 @@ namespace DevExpress.SolriNex.StructuralParser {
                 _HandlesExpressionsList = sourceMember._HandlesExpressionsList.DeepClone(options) as LiteExpressionCollection;
                 SetParent(_HandlesExpressionsList);
             }
-            // The cloned implicit variable is assigned directly, without SetImplicitVariable, so
-            // it is not re-parented here.
+            // The cloned implicit variable is assigned through SetImplicitVariable, so it is
+            // re-parented to the clone.
             if (sourceMember._ImplicitVariable != null)
-                _ImplicitVariable = sourceMember._ImplicitVariable.Clone(options) as IBaseVariable;
+                SetImplicitVariable(sourceMember._ImplicitVariable.Clone(options) as IBaseVariable);
         }
         #endregion
         #region Private members
@@ -324,8 +324,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         }
 
         /// <summary>
-        /// _Lib and _Alias are written with BinaryWriter.Write(string), which throws on null
-        /// strings.
+        /// _Lib and _Alias go through the writer's Write(string): the cache's LiteDataWriter keeps
+        /// a null string as index -1, which reads back as null.
         /// </summary>
         public override void WriteData(BinaryWriter writer) {
             base.WriteData(writer);
