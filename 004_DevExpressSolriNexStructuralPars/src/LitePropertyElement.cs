@@ -95,7 +95,7 @@ namespace DevExpress.SolriNex.StructuralParser
     }
 
     /// <summary>
-    /// Unlike the event element, the flags are not copied here, so a clone loses its
+    /// Like the event element, the flags are copied here, so a clone keeps its
     /// explicit-interface and auto-implemented bits.
     /// </summary>
     protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options)
@@ -105,6 +105,7 @@ namespace DevExpress.SolriNex.StructuralParser
       if (!(source is LitePropertyElement))
         return;
       LitePropertyElement sourceElement = (LitePropertyElement)source;
+      _Flags = sourceElement._Flags;
       if (sourceElement._Type != null)
         SetType(sourceElement._Type.Clone(options) as LiteTypeReferenceExpression);
       if (sourceElement._Initializer != null)
