@@ -27,7 +27,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			// The base type is cloned deeply rather than shared, so the copy never points at the
 			// source's child node.
 			if (qual._BaseType != null)
-				SetBaseType(qual._BaseType.Clone(options) as LiteTypeReferenceExpression);
+				SetSource(qual._BaseType.Clone(options) as LiteExpression);
 		}
 		protected override void Accept(IElementVisitor visitor) {
 			base.Accept(visitor);
