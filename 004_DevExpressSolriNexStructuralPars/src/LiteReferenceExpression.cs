@@ -57,10 +57,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 		}
 
 		public override void ReplaceChild(LiteElement oldElement, LiteElement newElement) {
-			// Only the qualifier can be replaced here. Type argument replacement in the base class
-			// is overridden and never reached from this level.
+			// The qualifier is replaced here; other children, such as type arguments, are
+			// passed on to the base class.
 			if (_NameQualifier == oldElement)
 				SetNameQualifier(newElement as LiteExpression);
+			else
+				base.ReplaceChild(oldElement, newElement);
 		}
 		#endregion
 
