@@ -104,7 +104,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		public override LiteElement Clone(ElementCloneOptions options) {
-			LiteFakeStatement result = new LiteFakeStatement();
+			LiteFakeStatement result = (LiteFakeStatement)Activator.CreateInstance(GetType());
 			result.CloneDataFrom(this, options);
 			return result;
 		}
