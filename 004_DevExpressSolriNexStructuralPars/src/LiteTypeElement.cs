@@ -45,9 +45,10 @@ namespace DevExpress.SolriNex.StructuralParser {
             return DescendsFrom(type, type, fullTypeName, types);
         }
         private static bool DescendsFrom(ITypeElement start, ITypeElement type, string fullTypeName, Hashtable types) {
-            SourceTreeResolver resolver = ParserServices.SourceTreeResolver as SourceTreeResolver;
-            if (resolver != null)
-                start = resolver.GetParentOrCurrentType(start);
+            ISourceTreeResolver resolver = ParserServices.SourceTreeResolver;
+            SourceTreeResolver src = resolver as SourceTreeResolver;
+            if (src != null)
+                start = src.GetParentOrCurrentType(start);
             return DescendsFrom(resolver, start, type, fullTypeName, types);
         }
         private static bool DescendsFrom(ISourceTreeResolver resolver, ITypeElement type, string fullTypeName, Hashtable types) {
@@ -56,7 +57,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (src != null) {
                 start = src.GetParentOrCurrentType(start);
             }
-            return DescendsFrom(src, start, type, fullTypeName, types);
+            return DescendsFrom(resolver, start, type, fullTypeName, types);
         }
         /// <summary>
         /// The types table records every base already visited, so a cyclic or diamond-shaped
@@ -156,18 +157,21 @@ namespace DevExpress.SolriNex.StructuralParser {
         /// <summary>
         /// Nested types are taken out of the list before writing because they are serialized on
         /// their own in WriteData. The flag written first tells ReadMembers which layout follows.
-        /// On the inline path the nested types are not restored, and when no source model exists
-        /// the method returns before restoring them.
+        /// The nested types are put back into the list on every path once writing is done.
         /// </summary>
         private void WriteMembers(NodeList members, BinaryWriter writer) {
             writer.Write(ProjectSourceModelCache.UseSeparateMembersStorage);
             this.RemoveNestedTypes(members, _NestedTypeList);
             if (!ProjectSourceModelCache.UseSeparateMembersStorage) {
                 Write(writer, _MembersList);
+                this.RestoreNestedTypes(members, _NestedTypeList);
                 return;
             }
             ProjectElement project = this.Project as ProjectElement;
-            if (project == null || project.SourceModel == null) return;
+            if (project == null || project.SourceModel == null) {
+                this.RestoreNestedTypes(members, _NestedTypeList);
+                return;
+            }
             project.SourceModel.WriteMembers(this, members, writer);
             this.RestoreNestedTypes(members, _NestedTypeList);
         }
@@ -198,6 +202,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             bool useSeparateStorage = reader.ReadBoolean();
             if (!useSeparateStorage) {
                 ReadMemberElements(ref _MembersList, reader);
+                this.RestoreNestedTypes(_MembersList, _NestedTypeList);
                 return;
             }
 

@@ -66,6 +66,28 @@ namespace DevExpressSolriNexStructuralPars.Tests
         }
 
         [Fact]
+        public void AClassKeepsItsNestedClassWhenTheCacheIsWritten()
+        {
+            // class Order { class Line { } int Count; }
+            Class order = new Class("Order");
+            order.AddNode(new Class("Line"));
+            order.AddNode(new Variable("int", "Count"));
+            IElementCollection elements = new IElementCollection();
+            elements.Add(new LiteConverter().ConvertElement(order));
+            MemoryStream stream = new MemoryStream();
+            ProjectSourceModelCache.Write(new BinaryWriter(stream), elements);
+            stream.Position = 0;
+
+            IElement read = ProjectSourceModelCache.Read(stream, null, null)[0];
+
+            foreach (IElement type in new IElement[] { elements[0], read })
+            {
+                Assert.Equal(2, type.Children.Count);
+                Assert.Contains(type.Children, child => child.Name == "Line" && child.ElementType == LanguageElementType.Class);
+            }
+        }
+
+        [Fact]
         public void TheLighterSerializerGivesBackTheTreeItWrote()
         {
             LighterElementSerializer serializer = new LighterElementSerializer();
