@@ -71,7 +71,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 			if (sourceLite._ConstraintReference != null) {
 				_ConstraintReference = sourceLite._ConstraintReference.Clone(options) as LiteTypeReferenceExpression;
-				SetParent(_ConstraintReference);
+				SetConstraintReference(_ConstraintReference);
 			}
 			if (sourceLite._AttributeList != null) {
 				_AttributeList = sourceLite._AttributeList.DeepClone(options) as LiteAttributeElementCollection;
