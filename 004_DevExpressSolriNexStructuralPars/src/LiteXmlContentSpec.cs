@@ -55,7 +55,7 @@ namespace DevExpress.SolriNex.StructuralParser
         { }
 
         public LiteXmlChildrenContentSpec(LiteXmlContentParticle source)
-        { _Source = source; }
+        { SetSource(source); }
 
         /// <summary>
         /// The base class is visited first, then the particle, in the same order GetAllChildren
@@ -90,7 +90,7 @@ namespace DevExpress.SolriNex.StructuralParser
         }
 
         /// <summary>
-        /// Only base node data is copied here; _Source is not transferred to the clone.
+        /// Base node data is copied here, and _Source is cloned into the copy.
         /// </summary>
         protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options)
         {
@@ -98,6 +98,8 @@ namespace DevExpress.SolriNex.StructuralParser
             base.CloneDataFrom(source, options);
             if (!(source is LiteXmlChildrenContentSpec)) return;
             LiteXmlChildrenContentSpec reference = (LiteXmlChildrenContentSpec)source;
+            if (reference._Source != null)
+                SetSource((LiteXmlContentParticle)reference._Source.Clone(options));
         }
 
         /// <summary>
@@ -255,12 +257,12 @@ namespace DevExpress.SolriNex.StructuralParser
             if (source == null) return;
             base.CloneDataFrom(source, options);
             if (!(source is LiteXmlNamedContentParticle)) return;
-            // SetParticleName assigns the source's name object itself and reparents it to this
-            // node, so source and copy share that name instance.
+            // SetParticleName assigns a clone of the source's name object and parents it to this
+            // node, so source and copy each own their name instance.
             LiteXmlNamedContentParticle reference = source as LiteXmlNamedContentParticle;
             //Particle name
-            if (reference != null)
-                SetParticleName(reference._ParticleName);
+            if (reference != null && reference._ParticleName != null)
+                SetParticleName((LiteXmlName)reference._ParticleName.Clone(options));
         }
 
         public override void ReplaceChild(LiteElement oldElement, LiteElement newElement)
