@@ -243,7 +243,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 					// base or interface declaration gets a second chance to supply the parameter
 					// type.
 					if (!ArgumentsHelper.HasParamConversion(_Resolver, parameter, arg, argument, true, currentMode)) {
-						return CompareParamFromBaseMember(currentMode, parameter, arg, argument);
+						if (!CompareParamFromBaseMember(currentMode, parameter, arg, argument))
+							return false;
 					}
 				}
 			}
@@ -293,7 +294,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				// declaration.
 				baseMethodElement = _Resolver.GetDeclaration(parentMethod.ImplementsExpressions[0]) as IMethodElement;
 			}
-			if (baseMethodElement == null || baseMethodElement.Parameters.Count < 0)
+			if (baseMethodElement == null || baseMethodElement.Parameters.Count <= parameterIndex)
 				return false;
 			IParameterElement baseMethodParameter = baseMethodElement.Parameters[parameterIndex];
 			if (baseMethodParameter == null)
