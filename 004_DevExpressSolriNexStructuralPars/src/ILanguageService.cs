@@ -76,6 +76,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		bool IsExtensionMethod(ISourceTreeResolver resolver, IMethodElement method, string language);
 
 		bool SupportsOutParameters();
+		bool SupportsOutParameters(string languageID);
 		bool SupportsPartialClasses();
 		bool SupportsPrototypesAndImplementations();
 		bool SupportsPrototypesAndImplementations(string languageID);

@@ -693,7 +693,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (string.IsNullOrEmpty(languageID))
                 return ParserServices.LanguageService.SupportsOutParameters();
             else
-                return ParserServices.LanguageService.SupportsPrototypesAndImplementations(languageID);
+                return ParserServices.LanguageService.SupportsOutParameters(languageID);
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
