@@ -749,8 +749,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 			NodeList result = new NodeList();
 			// Iterates a clone of the file tables so that parsing can change the live table
 			// without breaking this enumeration. With no source model, FileTables is null and the
-			// Clone call throws.
-			Hashtable fileTables = this.FileTables.Clone() as Hashtable;
+			// result is empty.
+			Hashtable fileTables = this.FileTables;
+			if(fileTables == null)
+				return result;
+			fileTables = fileTables.Clone() as Hashtable;
 			IDictionaryEnumerator enumerator = fileTables.GetEnumerator();
 			while(enumerator.MoveNext()) {
 				SourceFile file = enumerator.Key as SourceFile;
@@ -2043,7 +2046,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 				try {
 					// If this write throws, the remaining cleanup steps are skipped, but the
 					// finally block still marks the project closed.
-					this.SourceModel.WriteMacrosCalls();
+					if(this.SourceModel != null)
+						this.SourceModel.WriteMacrosCalls();
 
 					OnFarCacheChanged();
 					OnClose();
@@ -2216,6 +2220,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void SetDefinesCore(string[] defines) {
 			if(defines == null || defines.Length == 0)
 				return;
+			this._Defines = null;
 			foreach(string definition in defines) {
 				// Existing keys keep their values. A plain define is stored with its own name as
 				// its value.
@@ -2229,6 +2234,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public void SetDefinesCore(Dictionary<string, object> defines) {
 			if(defines == null || defines.Count == 0)
 				return;
+			this._Defines = null;
 			ICollection<string> keys = defines.Keys;
 			foreach(string key in keys) {
 				object val = defines[key];
@@ -2402,9 +2408,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(this._SourceModel != null)
 				return this._SourceModel;
 
-			// The null check outside the lock is not repeated inside it, so two threads can each
-			// build a model; the one assigned last is kept.
+			// The null check outside the lock is repeated inside it, so only one thread builds
+			// the model.
 			lock(this) {
+				if(this._SourceModel != null)
+					return this._SourceModel;
 
 				this._SourceModel = CreateSourceModel(options);
 				if(this._SourceModel != null)
@@ -2572,9 +2580,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 		}
 		private EnvDTE.Property GetCLRSupportProperty() {
-			// The solution service is used whenever it exists, even when SupportsCLRSettings is
-			// false.
-			if(!this.SupportsCLRSettings && !ParserServices.HasSolutionService)
+			// The solution service is used only when it exists and SupportsCLRSettings is
+			// true.
+			if(!this.SupportsCLRSettings || !ParserServices.HasSolutionService)
 				return null;
 
 			Project project = ParserServices.SolutionService.FindEnvDTEProject(this.Name);
@@ -2671,7 +2679,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 			set {
 				if(ParserServices.LanguageService == null || !ParserServices.LanguageService.SupportsCLRSettings)
 					return;
-				this.CLRSupport = CLRSupportType.OldSyntax;
+				if(value)
+					this.CLRSupport = CLRSupportType.OldSyntax;
+				else if(this.CLRSupport == CLRSupportType.OldSyntax)
+					this.CLRSupport = CLRSupportType.None;
 			}
 		}
 		#endregion IsCLRProject
