@@ -1347,7 +1347,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         if (baseClass != null) {
           LanguageElement clonedNuggetsTree = nuggetsTree.Clone() as LanguageElement;
           if (clonedNuggetsTree != null)
-            baseClass.AddNode(nuggetsTree);
+            baseClass.AddNode(clonedNuggetsTree);
         } else
           result.Add(nuggetsTree);
       }
@@ -3234,6 +3234,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     /// and also when any step throws. In each of those cases the caller parses the file instead.
     /// </summary>
     private bool TryLoadFileSymbols(SourceFile proxy) {
+      BinaryReader reader = null;
       try {
         LogMessage("TryLoadFileSymbols");
         if (proxy == null || proxy.IsFakeNode || CacheManager == null || proxy.NeedReload) {
@@ -3243,7 +3244,6 @@ namespace DevExpress.SolriNex.StructuralParser {
         // LoadMembersOnDemand is a static flag, so it affects every instance. It is set back to
         // false only on the success path, and BuildProjectSymbols clears it again before parsing.
         LoadMembersOnDemand = true;
-        BinaryReader reader = null;
         if (!CanLoadFromCache(proxy, out reader)) {
           LogMessage("!CanLoadFromCache");
           return false;
@@ -3279,6 +3279,8 @@ namespace DevExpress.SolriNex.StructuralParser {
         LogMessage(ex.Source);
         LogMessage(ex.StackTrace);
         Log.SendException(ex);
+        if (reader != null)
+          reader.Close();
         return false;
       }
     }
@@ -3624,7 +3626,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         return;
       if (proxy.SymbolsInvalidated)
         return;
-      lock (InvalidatedFiles) {
+      lock (this) {
         if (!InvalidatedFiles.Contains(proxy)) {
           InvalidatedFiles.Add(proxy, proxy);
           proxy.SymbolsInvalidated = true;
@@ -3838,8 +3840,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     }
 
     public void RemoveUnusedData(bool skipTimeCheck) {
-      if (!skipTimeCheck)
-        RemoveCacheManager(skipTimeCheck);
+      RemoveCacheManager(skipTimeCheck);
     }
 
     /// <summary>
