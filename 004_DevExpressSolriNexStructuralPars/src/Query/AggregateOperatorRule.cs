@@ -66,8 +66,8 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 		protected override LanguageElement TranslateWithSingleIntoTarget(TransparentIdentifierBinder binder, AggregateExpression aggrExpr)
 		{
 			Expression initializer = base.TranslateWithSingleIntoTarget(binder, aggrExpr) as Expression;
-			// Assumes IntoElements is non-null here; an empty list gives a let with an empty name.
-			LanguageElement intoTarget = aggrExpr.IntoElements.Count > 0 ? aggrExpr.IntoElements[0] : null;
+			// A null or empty IntoElements list gives a let with an empty name.
+			LanguageElement intoTarget = aggrExpr.IntoElements != null && aggrExpr.IntoElements.Count > 0 ? aggrExpr.IntoElements[0] : null;
 			string name = intoTarget != null ? intoTarget.Name : string.Empty;
 			LetExpression letExpr = new LetExpression();
 			QueryIdent declaration = new QueryIdent(name);
