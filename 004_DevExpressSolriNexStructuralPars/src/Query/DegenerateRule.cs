@@ -22,6 +22,8 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 			// element type, so only a plain from clause qualifies.
 			if(fromExpr == null || fromExpr.ElementType != LanguageElementType.FromExpression)
 				return false;
+			if(fromExpr.InExpressions == null || fromExpr.InExpressions.Count != 1)
+				return false;
 			SelectExpression selectExpr = details[1] as SelectExpression;
 			return selectExpr != null;
 		}
@@ -33,8 +35,8 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 			NodeList details = queryExpr.DetailNodes;
 			FromExpression fromExpr = details[0] as FromExpression;
 			SelectExpression selectExpr = details[1] as SelectExpression;
-			// Only the first range variable of the from clause is used; Supports does not check
-			// that one exists, so an empty InExpressions list would fail here.
+			// Only the first range variable of the from clause is used; Supports ensures that
+			// exactly one exists.
 			InExpression inExpr = fromExpr.InExpressions[0] as InExpression;
 			MethodCallExpression res = CreateExtensionMethodCallExpression(inExpr.Expression, "Select", SourceRange.Empty);
 			TypeReferenceExpression[] lambdaParamTypes = new TypeReferenceExpression[] { inExpr.QueryIdent.MemberTypeReference };
