@@ -88,7 +88,7 @@ namespace DevExpress.SolriNex.StructuralParser.Query {
                 string paramName = expr.Parameters[i].Name;
                 AnonymousType transparentIdentifier = bindings[paramName] as AnonymousType;
                 if (transparentIdentifier != null) {
-                    // Only direct children of the bound type are searched; a member found here is
+                    // The bound type and the types nested in it are searched; a member found here is
                     // qualified through each enclosing type up to the parameter.
                     LanguageElement member = transparentIdentifier.FindChildByName(start.Name);
                     if (member != null)
