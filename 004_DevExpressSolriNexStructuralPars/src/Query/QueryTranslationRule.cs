@@ -451,7 +451,7 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 			MethodCallExpression aggregateFunction = CreateExtensionMethodCallExpression(qualifier, fun.Name, fun.NameRange, addParens);
 			for(int i = 0, c = fun.ArgumentsCount; i < c; i++)
 			{
-				LambdaExpression lambda = CreateLambdaExpression(lambdaParamType, lambdaParamName, lambdaParamNameRange, fun.Arguments[i], true);
+				LambdaExpression lambda = CreateLambdaExpression(lambdaParamType, lambdaParamName, lambdaParamNameRange, fun.Arguments[i].Clone() as Expression, true);
 				aggregateFunction.AddArgument(lambda);
 			}
 			return aggregateFunction;
