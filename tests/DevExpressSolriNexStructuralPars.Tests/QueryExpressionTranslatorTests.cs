@@ -99,5 +99,20 @@ namespace DevExpressSolriNexStructuralPars.Tests
             Assert.IsType<RelationalOperation>(LambdaOf(translated, "Where", out source));
             Assert.Equal("numbers", source.Name);
         }
+
+        [Fact]
+        public void ClausesAfterASelectOfTheRangeVariableAreKept()
+        {
+            // from n in numbers select n where n > 2  >>  numbers.Select(n => n).Where(n => n > 2)
+            RelationalOperation condition = new RelationalOperation(new ElementReferenceExpression("n"), RelationalOperator.GreaterThan, new PrimitiveExpression("2"));
+
+            LanguageElement translated = Translate(From("n", "numbers"), Select(new ElementReferenceExpression("n")), new WhereExpression(condition));
+
+            Expression select;
+            Assert.IsType<RelationalOperation>(LambdaOf(translated, "Where", out select));
+            Expression source;
+            Assert.Equal("n", LambdaOf(select, "Select", out source).Name);
+            Assert.Equal("numbers", source.Name);
+        }
     }
 }

@@ -58,8 +58,8 @@ namespace DevExpress.SolriNex.StructuralParser.Query {
             InExpression inExpr = from.InExpressions[0] as InExpression;
             string queryIdentName = inExpr.QueryIdent.Name;
             // In simplify mode, "from s in x" and "from s in x select s" both reduce to x without
-            // adding a Select.
-            if (Translator.SimplifySelectExpressions && (select == null || CheckElementReference(queryIdentName, selElements)))
+            // adding a Select when no clauses follow.
+            if (Translator.SimplifySelectExpressions && queryExpression.DetailNodeCount <= 2 && (select == null || CheckElementReference(queryIdentName, selElements)))
                 return inExpr.Expression;
             MethodCallExpression selectMethodCall = CreateExtensionMethodCallExpression(inExpr.Expression, "Select", SourceRange.Empty, new TypeReferenceExpression[0]);
             LambdaExpression selectLambda = CreateLambdaExpression(new TypeReferenceExpression[] { inExpr.QueryIdent.MemberTypeReference }, new string[] { queryIdentName }, new[] { inExpr.QueryIdent.NameRange }, selElements);
