@@ -502,7 +502,10 @@ namespace DevExpress.SolriNex.StructuralParser
 		{
 			if (element == null)
 				return null;
-			return GetResolvedElement(element, ElementsCache);
+			Hashtable cache = ElementsCache;
+			if (cache == null && _ResolvedResultCache != null)
+				cache = new Hashtable();
+			return GetResolvedElement(element, cache);
 		}
 		public IElement GetLocalDeclaration(IElement element) 
 		{
