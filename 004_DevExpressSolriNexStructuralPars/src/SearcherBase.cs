@@ -270,7 +270,8 @@ namespace DevExpress.SolriNex.StructuralParser {
                         if (stop) return;
                     }
                     this.SearchInChildren(element);
-                    this.SearchInQueryTranslation(element);
+                    if (!_Stop)
+                        this.SearchInQueryTranslation(element);
                 }
             }
             finally {
@@ -325,8 +326,10 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (!CheckChildren(element)) return;
             IEnumerable<IElement> children = element.AllChildren;
             if (children == null) return;
-            foreach (IElement child in children)
+            foreach (IElement child in children) {
                 SearchInElement(child);
+                if (_Stop) break;
+            }
         }
         
         private void SearchInQueryTranslation(IElement element) {
