@@ -29,7 +29,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			result.ImageSize = new Size(16, 16);
 			bool transparentColorSet = false;
             using (Stream stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(RES_BASE_NAME + resourceName)) {
-                using (Bitmap bitMap = new Bitmap(Image.FromStream(stream))) {
+                using (Image image = Image.FromStream(stream))
+                using (Bitmap bitMap = new Bitmap(image)) {
 					if (!transparentColorSet) {
 						Color value = bitMap.GetPixel(0, 0);
 						result.TransparentColor = value;
@@ -58,7 +59,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		/// draws columns 3 to 15 at x+3.
 		/// </summary>
 		static void Draw(Graphics graphics, int x, int y, ImageList imageList, int imageIndex, double opacity) {
-			Bitmap bitmap = imageList.Images[imageIndex] as Bitmap;
+			using (Bitmap bitmap = imageList.Images[imageIndex] as Bitmap) {
             int clippedX = 0;
             int clippedWidth = bitmap.Width;
             int clippedHeight = bitmap.Height;
@@ -93,9 +94,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			clippedWidth = tempClippedWidth;
 
 			newX += clippedX;
-			// Nothing is drawn when the remaining width is not positive or the clip offset reaches
-			// past it.
-			if ((clippedWidth <= 0) || (clippedX >= clippedWidth))
+			// Nothing is drawn when the remaining width is not positive.
+			if (clippedWidth <= 0)
 				return;
 			try {					
 				using (Bitmap theImage = bitmap.Clone(new Rectangle(clippedX, 0, clippedWidth, clippedHeight), bitmap.PixelFormat)) {
@@ -109,6 +109,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 			}
 			catch (OutOfMemoryException) {
 				Log.SendError("Error creating clipped bitmap. X = {0}, Y = {1}, Width = {2}, Height = {3}", clippedX, 0, clippedWidth, clippedHeight);
+			}
 			}
 		}
 		/// <summary>
