@@ -30,6 +30,7 @@ namespace DevExpress.SolriNex.StructuralParser
     private ProjectElement _Project;
     private string _BaseStoragePath;
     private long _LastAccessTime;
+    private static readonly object _StorageSwitchLock = new object();
 		#endregion
     #region constructor
     public SourceCacheManager(ProjectElement project)
@@ -342,7 +343,7 @@ namespace DevExpress.SolriNex.StructuralParser
     /// </summary>
     private Hashtable LoadFileReferenceCacheData(BinaryReader reader, out bool storeStrings)
     {
-      lock (this)
+      lock (_StorageSwitchLock)
       {
         ProjectSourceModelCache.UseSeparateMembersStorage = false;
         Hashtable table = null;
@@ -353,7 +354,7 @@ namespace DevExpress.SolriNex.StructuralParser
     }
     private void SaveFileReferenceCacheData(BinaryWriter writer, Hashtable hash, bool storeStrings)
     {
-      lock (this)
+      lock (_StorageSwitchLock)
       {
         ProjectSourceModelCache.UseSeparateMembersStorage = false;
         writer.Write(storeStrings);
@@ -362,7 +363,7 @@ namespace DevExpress.SolriNex.StructuralParser
     }
     private IElementCollection LoadProjectSourceModelCacheData(SourceFile parsedFile, BinaryReader reader)
 		{
-      lock (this)
+      lock (_StorageSwitchLock)
       {
         // With the switch on, type members are stored in separate entries through
         // SaveMembersInSeparateStream and ReadMembersFromSeparateStream.
@@ -373,7 +374,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		}
     private void SaveProjectSourceModelCacheData(BinaryWriter writer, IElementCollection symbols)
 		{
-      lock (this)
+      lock (_StorageSwitchLock)
       {
         ProjectSourceModelCache.UseSeparateMembersStorage = true;
         ProjectSourceModelCache.Write(writer, symbols);
@@ -863,9 +864,10 @@ namespace DevExpress.SolriNex.StructuralParser
         string driverFileName = par.Key;
         IElementCollection memberGroup = par.Value;
 
-        // Every group uses type.FirstRange. GetStorageFileNames builds names from each file's own
-        // ranges instead, so the two only agree when those ranges coincide.
-        string storageFileName = GetStorageFileName(type, driverFileName, type.FirstRange);
+        // Each group uses the first range of the type in its own file, as GetStorageFileNames does.
+        ITextRangeCollection fileRanges = type.GetRangesInFile(driverFileName);
+        TextRange groupRange = ((ICollection)fileRanges).Count > 0 ? fileRanges[0] : type.FirstRange;
+        string storageFileName = GetStorageFileName(type, driverFileName, groupRange);
 
         MemoryStream storageStream = new MemoryStream();
         BinaryWriter writer = new BinaryWriter(storageStream);
@@ -1043,9 +1045,8 @@ namespace DevExpress.SolriNex.StructuralParser
       if (type == null)
         return;
 
-      // This uses type.Name, while member entries are written under type.FullName. For nested or
-      // namespaced types the name may not match the saved entry.
-      string storageFileName = GetStorageFileName(type.Name, proxy.Name, range);
+      // Member entries are written under type.FullName, so the same name is used here.
+      string storageFileName = GetStorageFileName(type.FullName, proxy.Name, range);
       IMemberElementCollection members = type.Members;
       if (!(_CacheFileSystem.FileExists(storageFileName)))
         return;
@@ -1147,9 +1148,8 @@ namespace DevExpress.SolriNex.StructuralParser
 		}
 
     /// <summary>
-    /// The written count is the total entry count. Entries whose key is empty or whose call list is
-    /// empty are skipped after that count is written, so ReadMacrosCalls would read past the real
-    /// records.
+    /// The written count is the number of entries actually stored. Entries whose key is empty or
+    /// whose call list is empty are skipped and not counted.
     /// </summary>
     public void WriteMacrosCalls(string projectName, DefinesNames macrosNames)
     {
@@ -1175,6 +1175,7 @@ namespace DevExpress.SolriNex.StructuralParser
 
 				int count = macrosNames.Count;
 				writer.Write(count);
+				int written = 0;
 
 				IDictionaryEnumerator en = macrosNames.GetEnumerator();
 				while (en.MoveNext())
@@ -1198,7 +1199,10 @@ namespace DevExpress.SolriNex.StructuralParser
 						string call = macroCalls[i];
 						writer.Write(call);
 					}
+					written++;
 				}
+				writer.Seek(0, SeekOrigin.Begin);
+				writer.Write(written);
 			}
 			finally
 			{
@@ -1244,8 +1248,8 @@ namespace DevExpress.SolriNex.StructuralParser
 
     /// <summary>
     /// This records the computed storage name on the member, so later reads reuse it even if the
-    /// member's name or range changes. The cast assumes a LiteMemberElement whenever a non-empty
-    /// name is produced.
+    /// member's name or range changes. The name is recorded only when the member is a
+    /// LiteMemberElement.
     /// </summary>
     public void WriteChildrens(IElement member, IElementCollection childrenList)
     {
@@ -1257,7 +1261,8 @@ namespace DevExpress.SolriNex.StructuralParser
         return;
 
       LiteMemberElement liteMember = member as LiteMemberElement;
-      liteMember.ChildrenStorageFileName = storageFileName;
+      if (liteMember != null)
+        liteMember.ChildrenStorageFileName = storageFileName;
 
       MemoryStream storageStream = new MemoryStream();
       BinaryWriter writer = new BinaryWriter(storageStream);
