@@ -368,7 +368,7 @@ namespace DevExpress.SolriNex.StructuralParser
                 // Case-sensitive only in case-sensitive languages, so "actionname" matches in
                 // Visual Basic but not in C#. The short name is compared; the "Attribute" suffixed
                 // form does not match.
-                if (String.Compare(attribute.Name, STR_ActionNameAttribute, ParserServices.IsCaseSensitiveLanguage(method)) != 0)
+                if (String.Compare(attribute.Name, STR_ActionNameAttribute, !ParserServices.IsCaseSensitiveLanguage(method)) != 0)
                     continue;
                 // Only the single-argument form is read, and the first such attribute wins.
                 if (attribute.Arguments == null || attribute.Arguments.Count != 1)
@@ -1251,7 +1251,7 @@ namespace DevExpress.SolriNex.StructuralParser
                 // over or it takes parameters. A default one is also reported when the type
                 // already declares a parameterised constructor, because then the language no
                 // longer supplies the implicit default.
-                if (skipDefaultConstructor || !isDefaultConstructor || paramedConstructorExist)
+                if (!skipDefaultConstructor || !isDefaultConstructor || paramedConstructorExist)
                 {
                     result.Add(ancestorConstructor);
                     if (breakOnFirstFound)
