@@ -104,13 +104,13 @@ namespace DevExpress.SolriNex.StructuralParser {
             return result;
         }
         /// <summary>
-        /// Only properties get a body comparison at this level; methods and other members are left
+        /// Only properties and methods get a body comparison at this level; other members are left
         /// to the child comparison in FindCodeDifferences.
         /// </summary>
         private bool ShouldCheckMemberContent(IElement firstElement, IElement secondElement) {
             if (firstElement.ElementType != secondElement.ElementType)
                 return false;
-            if (firstElement.ElementType == LanguageElementType.Property)
+            if (firstElement.ElementType == LanguageElementType.Property || firstElement.ElementType == LanguageElementType.Method)
                 return true;
             return false;
         }

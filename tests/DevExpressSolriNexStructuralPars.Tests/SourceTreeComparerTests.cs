@@ -56,5 +56,17 @@ namespace DevExpressSolriNexStructuralPars.Tests
             Assert.Equal(CodeDifferenceType.ElementAdded, differences[1].Difference);
             Assert.Same(after, differences[1].Element);
         }
+
+        [Fact]
+        public void AChangedMethodBodyIsReported()
+        {
+            CommonVisibilityElement before = Member("M", LanguageElementType.Method, MemberVisibility.Public, new CommonElement("a", LanguageElementType.Return));
+            CommonVisibilityElement after = Member("M", LanguageElementType.Method, MemberVisibility.Public, new CommonElement("b", LanguageElementType.Return));
+
+            CodeDifference difference = (CodeDifference)Assert.Single(new SourceTreeComparer().FindCodeDifferences(Class(before), Class(after)));
+
+            Assert.Equal(CodeDifferenceType.MemberContent, difference.Difference);
+            Assert.Same(after, difference.NewElement);
+        }
     }
 }
