@@ -461,7 +461,7 @@ namespace DevExpress.SolriNex.StructuralParser
 			{
 				// Native unmanaged types have no implicit Object base, so none is added.
 				if (IsNativeUnmanagedType(type))
-					return new ITypeElement[] { };
+					return res.ToArray();
 				ITypeElement systemObject = null;
 				if (type is IStructElement)
 					systemObject = ResolveSystemValueType(type);
