@@ -466,7 +466,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         #region ResolveUnaryOperatorExpression
         IElement ResolveUnaryOperatorExpression(IUnaryOperatorExpression expression)
         {
-            IElement element = ResolveExpression(expression);
+            IElement element = ResolveExpression(expression.Expression);
 
             IElement type = ResolveElementType(element);
 
@@ -799,10 +799,11 @@ namespace DevExpress.SolriNex.StructuralParser {
                 return IElementCollection.Empty;
             if (method == null)
                 return elements;
+            IElement declaration = LiteModelUtils.FindElementInSnapshotStructure(method);
             IElementCollection result = new IElementCollection();
             for (int i = 0, count = elements.Count; i < count; i++) {
                 IElement element = elements[i];
-                if (element != null && (!LiteModelUtils.DeclarationsMatch(this, element.ParentMethod, method) ||
+                if (element != null && (!LiteModelUtils.DeclarationsMatch(this, element.ParentMethod, declaration) ||
                     !IsImplicitVariableReference(element)))
                     result.Add(element);
             }
