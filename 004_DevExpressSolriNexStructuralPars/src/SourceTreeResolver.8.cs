@@ -702,6 +702,9 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		public bool IsTypeReference(IElement type, IElement start) {
 			lock (this) {
+				if (type == null || start == null) {
+					return false;
+				}
 				var previousProject = _ActiveProject;
 				var previousCaseSensitiveLanguage = _IsCaseSensitiveLanguage;
 				var previousInVisualBasic = _IsInVisualBasic;
