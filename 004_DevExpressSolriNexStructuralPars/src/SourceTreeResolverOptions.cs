@@ -52,8 +52,8 @@ namespace DevExpress.SolriNex.StructuralParser
             storage.WriteBoolean(STR_General, STR_SearchInAssemblies, _SearchInAssemblies);
             storage.WriteBoolean(STR_General, STR_CacheElementsFromAssemblies, _CacheElementsFromAssemblies);
             storage.WriteBoolean(STR_General, STR_ResolveAliases, _ResolveAliases);
-            // The late-binding setting is always saved as true, whatever the current value is.
-            storage.WriteBoolean(STR_General, STR_CanCreateLateBindingVariableDeclaration, true);
+            // The late-binding setting is saved with its current value.
+            storage.WriteBoolean(STR_General, STR_CanCreateLateBindingVariableDeclaration, _CanCreateLateBindingVariableDeclaration);
         }
 
         public void ResetToDefaults()
