@@ -236,7 +236,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                         break;
                     // For a params parameter the element type is what gets matched, e.g. params
                     // T[] becomes T.
-                    if (parameter != null && parameter.IsParamArray && type.IsArrayType)
+                    if (parameter != null && parameter.IsParamArray && type != null && type.IsArrayType)
                         type = type.BaseType;
                     if (TypeInferenceHelper.IsExplicitlyTypedLambdaExpression(argument) || TypeInferenceHelper.IsExplicitlyTypedAnonymousMethod(argument))
                         ExplicitTypeInference(context, argument, type);
