@@ -480,6 +480,15 @@ namespace DevExpress.SolriNex.StructuralParser {
         /// </summary>
         bool HasDependence(IExpressionCollection arguments, string xi, string xj)
         {
+            return HasDependence(arguments, xi, xj, new Dictionary<string, bool>());
+        }
+
+        bool HasDependence(IExpressionCollection arguments, string xi, string xj, Dictionary<string, bool> visited)
+        {
+            string key = xi + "\n" + xj;
+            if(visited.ContainsKey(key))
+                return false;
+            visited.Add(key, true);
             if(HasDirectDependence(arguments, xi, xj))
                 return true;
             StringCollection typeVariables = TypeVariables;
@@ -487,7 +496,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             for(int i = 0; i < typeVariablesCount; i++)
             {
                 string xk = typeVariables[i];
-                if(HasDirectDependence(arguments, xj, xk) && HasDependence(arguments, xk, xi))
+                if(HasDirectDependence(arguments, xj, xk) && HasDependence(arguments, xk, xi, visited))
                     return true;
             }
             return false;
@@ -1096,7 +1105,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                 if(resolvingCache.ContainsTypeRef(type))
                 {
                     result = resolvingCache.GetTypeRef(type);
-                    _RefTypeHash[result] = type;
+                    _RefTypeHash[result] = type is ITypeReferenceExpression ? (object)TypeInferenceHelper.GetDeclaration((ITypeReferenceExpression)type) : type;
                     return result;
                 }
                 result = TypeInferenceHelper.ConvertToTypeReference(type);
