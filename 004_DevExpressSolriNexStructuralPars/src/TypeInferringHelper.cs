@@ -61,8 +61,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return first.Rank != second.Rank;
 		}
 		private static bool IsPointer(ITypeReferenceExpression reference) {
-			return (reference.TypeReferenceType != TypeReferenceType.Pointer) && 
-				(reference.TypeReferenceType != TypeReferenceType.SharedPointer);
+			return (reference.TypeReferenceType == TypeReferenceType.Pointer) || 
+				(reference.TypeReferenceType == TypeReferenceType.SharedPointer);
 		}
 		private static bool IsPointers(ITypeReferenceExpression first, ITypeReferenceExpression second) {
 			if(first == null || second == null)

@@ -74,5 +74,19 @@ namespace DevExpressSolriNexStructuralPars.Tests
             rest.Direction = ArgumentDirection.ParamArray;
             Assert.True(new ParamsCountFilter(arguments).Apply(sum));
         }
+
+        [Fact]
+        public void AGenericParametersTypeParameterTakesTheArgumentsType()
+        {
+            // void Add<T>(T item) called with an int: T is int.
+            LiteMethodElement add = new LiteProcedureElement("Add");
+            add.AddTypeParameter(new LiteTypeParameterElement("T"));
+            LiteTypeReferenceExpression type = (LiteTypeReferenceExpression)new LiteConverter().ConvertElement(new TypeReferenceExpression("T"));
+            add.AddParameter(new LiteParameterElement("item", type));
+            System.Collections.Hashtable inferred;
+
+            Assert.True(TypeInferringHelper.MakeInferring(null, type, new TypeReferenceExpression("int"), out inferred));
+            Assert.Equal("int", ((ITypeReferenceExpression)inferred["T"]).Name);
+        }
     }
 }
