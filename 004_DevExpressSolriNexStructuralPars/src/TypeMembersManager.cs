@@ -48,7 +48,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         }
         public void UpdatePriority(ICachedMemberType type) {
             lock(_Priorities) {
-                if(_Priorities.ContainsKey(type))
+                if(_Priorities.ContainsKey(type) && _Priorities[type]!=null)
                     _Priorities[type].UpdatePriority();
             }
         }
