@@ -20,7 +20,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             return true;
         }
         /// <summary>
-        /// Both sides must be type parameters that are also generic elements; identical owners
+        /// Both sides must be type parameters whose owners are generic elements; identical owners
         /// match at once, otherwise the owners must match as declarations and have the same type
         /// parameter names.
         /// </summary>
@@ -29,8 +29,8 @@ namespace DevExpress.SolriNex.StructuralParser {
             ITypeParameter secondParam = second as ITypeParameter;
             if (firstParam == null || secondParam == null)
                 return false;
-            IGenericElement firstGenericElement = firstParam as IGenericElement;
-            IGenericElement secondGenericElement = secondParam as IGenericElement;
+            IGenericElement firstGenericElement = firstParam.Parent as IGenericElement;
+            IGenericElement secondGenericElement = secondParam.Parent as IGenericElement;
             if (firstGenericElement == null || secondGenericElement == null)
                 return false;
             if (firstGenericElement == secondGenericElement)
