@@ -92,12 +92,12 @@ namespace DevExpress.SolriNex.StructuralParser {
         }
 
         /// <summary>
-        /// The visited-node set is not cleared here. After Reset, the start node is found in it
-        /// again and MoveNext returns false at once.
+        /// The visited-node set is cleared here, so the walk starts again from the start node.
         /// </summary>
         public void Reset() {
             _Current = _Start;
             _InStart = true;
+            _IteratedNodes = null;
         }
     }
 }
