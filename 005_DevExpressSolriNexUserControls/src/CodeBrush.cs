@@ -96,7 +96,15 @@ namespace DevExpress.SolriNex.UserControls {
 		}
 		public Color Color {
 			get { return _Color; }
-			set { _Color = value; }
+			set {
+				if (_Color == value)
+					return;
+				_Color = value;
+				DisposeBrush(ref _TransparentBrush);
+				DisposeBrush(ref _OpaqueBrush);
+				_DecreaseEseldavoBrush = null;
+				_IncreaseEseldavoBrush = null;
+			}
 		}
 	}
 }
