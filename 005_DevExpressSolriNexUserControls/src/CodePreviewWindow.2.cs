@@ -164,6 +164,7 @@ namespace DevExpress.SolriNex.UserControls {
 			AdjustableArrowCap ArrowBumper = new AdjustableArrowCap(3, 4, true);
 			Pen ArrowPen = new Pen(_ArrowColor, 1);
 			ArrowPen.CustomEndCap = ArrowBumper;
+			ArrowBumper.Dispose();
 			return ArrowPen;
 		}
 
@@ -171,6 +172,7 @@ namespace DevExpress.SolriNex.UserControls {
 			AdjustableArrowCap ArrowBumper = new AdjustableArrowCap(3, 4, true);
 			Pen ShadowPen = new Pen(_ShadowColor, 1);
 			ShadowPen.CustomEndCap = ArrowBumper;
+			ArrowBumper.Dispose();
 			return ShadowPen;
 		}
 
@@ -224,6 +226,10 @@ namespace DevExpress.SolriNex.UserControls {
 
 		void InitializeArrow() {
 			if (_HasArrow) {
+				if (_ArrowPen != null)
+					_ArrowPen.Dispose();
+				if (_ShadowPen != null)
+					_ShadowPen.Dispose();
 				_ArrowPen = GetArrowPen();
 				_ShadowPen = GetShadowPen();
 				_ArrowPoints = GetArrowPoints(_ActiveView);
@@ -303,7 +309,8 @@ namespace DevExpress.SolriNex.UserControls {
 
 		public void HidePreview() {
 			HideArrow();
-			_ActiveView.Invalidate();
+			if (_ActiveView != null)
+				_ActiveView.Invalidate();
 			if (this.Visible)
 				base.Hide();
 		}
@@ -551,10 +558,10 @@ namespace DevExpress.SolriNex.UserControls {
 			Array.Copy(points, shadowPoints, points.Length);
 			// The shadow is the same curve shifted 1 pixel right, and the start also 1 pixel down.
 			// Drawing it before the arrow keeps it underneath.
-			shadowPoints[0].Offset(2, 1);
-			shadowPoints[1].Offset(1, 0);
-			shadowPoints[2].Offset(1, 0);
-			shadowPoints[3].Offset(1, 0);
+			shadowPoints[0] = shadowPoints[0].Offset(2, 1);
+			shadowPoints[1] = shadowPoints[1].Offset(1, 0);
+			shadowPoints[2] = shadowPoints[2].Offset(1, 0);
+			shadowPoints[3] = shadowPoints[3].Offset(1, 0);
 			context.DrawBezierLineWithArrowCap(_ShadowColor, shadowPoints);
 		}
 		void DrawArrow(IDrawingSurface context, DevExpress.ZenmeRix.Platform.Drawing.Point[] arrowPoints) {
@@ -657,8 +664,8 @@ public class Contrast {
 
 		/// <summary>
 		/// Shared by every palette and created lazily. After InvalidateSharedBrushes disposes it,
-		/// palettes that copied it still hold the disposed brush. Only a null _BackBrush is
-		/// refilled, with a fresh default.
+		/// palettes that use the default background read the fresh default through BackBrush.
+		/// A null _BackBrush is also refilled with it.
 		/// </summary>
 		static CodeBrush _DefaultBackBrush;
 
@@ -672,6 +679,8 @@ public class Contrast {
 
 		public CodeBrush BackBrush {
 			get {
+				if (_UsesBackgroundColor)
+					return DefaultBackBrush;
 				if (null == _BackBrush)
 					_BackBrush = DefaultBackBrush;
 				return _BackBrush;
