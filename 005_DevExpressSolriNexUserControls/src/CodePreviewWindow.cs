@@ -42,6 +42,9 @@ namespace DevExpress.SolriNex.UserControls {
 			InitializeWindow(view, insertionPoint, moveByHalfLineUp, drawBottom);
 		}
 		private void InitializeWindow(TextView view, SourcePoint insertionPoint, bool moveByHalfLineUp, bool drawBottom) {
+			_TextView = view;
+			_MoveByHalfLineUp = moveByHalfLineUp;
+			_DrawBottom = drawBottom;
 			_CodePreviewHint = new CodePreviewWindowHint(view, insertionPoint, moveByHalfLineUp, drawBottom);
 			_PreviewCode = new ArrayList();
 		}
