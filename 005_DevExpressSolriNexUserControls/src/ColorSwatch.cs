@@ -60,8 +60,11 @@ namespace DevExpress.SolriNex.UserControls {
     }
 
     protected override void Dispose(bool disposing) {
-      if (disposing)
+      if (disposing) {
+        ShowingColorPicker -= new ShowingColorPickerEventHandler(ColorSwatch_ShowingColorPicker);
+        CloseHoveredColorPickers -= new ShowingColorPickerEventHandler(ColorSwatch_CloseHoveredColorPickers);
         if (components != null) components.Dispose();
+      }
       base.Dispose(disposing);
     }
 
@@ -83,6 +86,8 @@ namespace DevExpress.SolriNex.UserControls {
       pe.Graphics.FillRectangle(ColorBrush, r);
       Pen p = new Pen(_BorderColor);
       pe.Graphics.DrawRectangle(p, r);
+      p.Dispose();
+      ColorBrush.Dispose();
 
       if (_ShowColorName) DrawColorName(pe.Graphics, r);
 
@@ -119,7 +124,7 @@ namespace DevExpress.SolriNex.UserControls {
 
     protected override void OnMouseHover(EventArgs e) {
       base.OnMouseHover(e);
-      if (IsPopupOpen) return;
+      if (IsPopupOpen || !_DropDownOnMouseHover) return;
       // Hovering within 2000 ms of a close-up does not reopen the picker. Hover-opened pickers
       // elsewhere are asked to close first. A picker opened by click or key keeps the count above
       // zero and blocks the hover drop-down.
@@ -380,6 +385,7 @@ namespace DevExpress.SolriNex.UserControls {
       sFormat.LineAlignment = StringAlignment.Center;
 
       aGraphics.DrawString(ColorName, Font, DrawBrush, aRectangle, sFormat);
+      DrawBrush.Dispose();
     }
 
     protected virtual void CalculateColors() {
@@ -537,7 +543,7 @@ namespace DevExpress.SolriNex.UserControls {
     /// </summary>
     public bool InternalCloseOnOuterMouseClick {
       get { return Properties.CloseOnOuterMouseClick; }
-      set { SetNonPublicValue(Properties, "_closeOnOuterMouseClick,", value); }
+      set { SetNonPublicValue(Properties, "_closeOnOuterMouseClick", value); }
     }
 
     public bool InternalCloseOnLostFocus {
