@@ -621,7 +621,8 @@ namespace DevExpress.SolriNex.UserControls
     /// <summary>
     /// Walks the path one segment at a time and creates only the missing tail. DataPath and
     /// Description go on the deepest new node only, so intermediate nodes can't take parameters and
-    /// aren't listed by WalkTreePaths. A path whose nodes all exist changes nothing.
+    /// aren't listed by WalkTreePaths. A path whose nodes all exist only gives its last node a
+    /// DataPath and Description when that node has none yet.
     /// </summary>
     public void Add(IContextProvider iContextProvider)
     {
@@ -692,6 +693,12 @@ namespace DevExpress.SolriNex.UserControls
         {
           treeListNodes = treeListNode.Nodes;
         }
+      }
+      ContextPickerNodeData existingData = GetNodeData(treeListNode);
+      if (existingData != null && existingData.DataPath == "")
+      {
+        existingData.DataPath = aDataPath;
+        existingData.Description = iContextProvider.Description;
       }
     }
 
@@ -879,8 +886,9 @@ namespace DevExpress.SolriNex.UserControls
 
     public bool CurrentNodeCanHaveParams()
     {
-      // Requires a focused node with ContextPickerNodeData.
-      return GetNodeData().DataPath != "";
+      // Requires a focused node with ContextPickerNodeData; otherwise false.
+      ContextPickerNodeData data = GetNodeData();
+      return data != null && data.DataPath != "";
     }
 
     /// <summary>
@@ -1137,7 +1145,7 @@ namespace DevExpress.SolriNex.UserControls
       RectangleF textRect = new RectangleF(aXpos,
                                            (this._Legend.Height - textBounds.Height) / 2,
                                            textBounds.Width, textBounds.Height);
-      aGraphics.DrawString(aText, _Legend.Font, new SolidBrush(SystemColors.ControlDarkDark),
+      aGraphics.DrawString(aText, _Legend.Font, SystemBrushes.ControlDarkDark,
         textRect, StringFormat.GenericTypographic);
       aXpos = (aXpos + textBounds.ToSize().Width + 5);
     }
