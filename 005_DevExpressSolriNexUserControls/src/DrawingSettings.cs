@@ -256,11 +256,29 @@ namespace DevExpress.SolriNex.UserControls
     #endregion InitializeTransparentImageAttributes
 
     /// <summary>
+    /// Releases a cached font unless it is the provider's shared font.
+    /// </summary>
+    private void DisposeFont(Font font)
+    {
+      if (font != null && font != FontSettings.Font)
+        font.Dispose();
+    }
+
+    /// <summary>
     /// Drops the cached fonts and heights so each one is rebuilt on next access. The heights are
     /// reset to 0, and the height getters treat 0 or less as not yet measured.
     /// </summary>
     private void ClearTempData()
     {
+      DisposeFont(_EditorFont);
+      DisposeFont(_EditorBoldFont);
+      DisposeFont(_MemberFont);
+      DisposeFont(_ReferenceParentFont);
+      DisposeFont(_NamespaceFont);
+      DisposeFont(_ProjectFont);
+      DisposeFont(_SourceFileFont);
+      DisposeFont(_SummaryFont);
+      DisposeFont(_TypeFont);
       _EditorFont = null;
       _EditorBoldFont = null;
       _MemberFont = null;
