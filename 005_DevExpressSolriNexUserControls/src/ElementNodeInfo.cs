@@ -193,10 +193,10 @@ namespace DevExpress.SolriNex.UserControls
                 return result;
 
             // For a method call the range of the called source expression is used rather than the
-            // whole call. The IsEmpty branch re-reads the same range and so yields the same value.
+            // whole call. When that range is empty, the element's own name range is used instead.
             result = (SourceRange)source.NameRanges[0];
             if (result.IsEmpty)
-                result = (SourceRange)source.NameRanges[0];
+                result = (SourceRange)element.NameRanges[0];
 
             return result;
         }
