@@ -89,10 +89,10 @@ namespace DevExpress.SolriNex.UserControls
       }
       public void ClearLeafNodes(object container)
       {
-         // No null-to-0 mapping here, so the null container's list is never removed this way, and
-         // passing null throws.
-         if (_LeafNodes.Contains(container))
-            _LeafNodes.Remove(container);
+         // A null container is mapped to 0, as in GetLeafNodes.
+         object containerObj = container != null ? container : 0;
+         if (_LeafNodes.Contains(containerObj))
+            _LeafNodes.Remove(containerObj);
       }
       public void Clear()
       {
