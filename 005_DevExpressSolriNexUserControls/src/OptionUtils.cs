@@ -27,7 +27,7 @@ public class OptionUtils {
 			public static void ToggleDisplayOption(ref DisplayOptions options, DisplayOptions option, bool flag) {
 				if (flag && !DisplayOptionIsSet(options, option))
 					IncludeDisplayOption(ref options, option);
-				else if (!flag && DisplayOptionIsSet(options, option))
+				else if (!flag && (options & option) != 0)
 					ExcludeDisplayOption(ref options, option);
 			}
 		}
