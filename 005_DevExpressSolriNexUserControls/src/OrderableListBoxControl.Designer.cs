@@ -207,6 +207,8 @@ namespace DevExpress.SolriNex.UserControls
 		private void cmdAdd_ItemClick (object sender, DevExpress.ZenmeRix.Controls.XtraBars.ItemClickEventArgs e)
 		{
 			object NewItem = OnItemAdding (new ItemAddingEventArgs());
+			if (NewItem == null)
+				return;
 			lstListBoxControl.Items.Add (NewItem);
 			lstListBoxControl.SelectedItem = NewItem;
 
@@ -215,6 +217,8 @@ namespace DevExpress.SolriNex.UserControls
 
 		private void cmdDelete_ItemClick (object sender, DevExpress.ZenmeRix.Controls.XtraBars.ItemClickEventArgs e)
 		{
+			if (lstListBoxControl.SelectedIndex < 0)
+				return;
 			bool Cancel = OnItemDeleting (new ItemDeletingEventArgs (SelectedItem));
 			if (Cancel == false)
 				lstListBoxControl.Items.RemoveAt (lstListBoxControl.SelectedIndex);

@@ -79,4 +79,14 @@ public class OrderableListBoxControlTests {
 		Assert.Equal("Delta", list.SelectedItem);
 		Assert.Equal(1, added);
 	}
+
+	[Fact]
+	public void AddWithoutAnItemOrDeleteWithoutASelectionChangesNothing() {
+		List list = new List(showDelete: true, showAdd: true);
+		list.ItemAdded += (s, e) => Assert.Fail("added");
+		list.ItemDeleting += (s, e) => Assert.Fail("deleting");
+		list.Press(Keys.Shift | Keys.Insert);
+		list.Press(Keys.Control | Keys.Delete);
+		Assert.Equal("Alpha,Beta,Gamma", list.Order);
+	}
 }
