@@ -289,9 +289,9 @@ namespace DevExpress.SolriNex.UserControls
 
         private void cmbScopes_DrawItem(object sender, ListBoxDrawItemEventArgs e)
         {
-            // The state must equal exactly Selected, so a selected row that also carries other
-            // flags such as Focus draws as unselected.
-            bool isSelected = (e.State == DrawItemState.Selected);
+            // Only the Selected flag is tested, so a selected row that also carries other
+            // flags such as Focus still draws as selected.
+            bool isSelected = ((e.State & DrawItemState.Selected) == DrawItemState.Selected);
             ScopeWrapper wrapper = e.Item as ScopeWrapper;
             if(wrapper == null) 
                 return;
