@@ -59,6 +59,7 @@ namespace DevExpress.SolriNex.UserControls
         static Pen _BorderPen;
         static Pen _TransitionBorderPen;
         static bool _Valid = false;
+        static bool _OwnsEditorFont = false;
 
         /// <summary>
         /// The typographic format is used so trailing spaces are measured and text neither wraps
@@ -122,10 +123,18 @@ namespace DevExpress.SolriNex.UserControls
 
         static void SetEditorFont()
         {
+            if (_OwnsEditorFont && _EditorFont != null)
+                _EditorFont.Dispose();
             if (SolriNex.Initialized)
+            {
                 _EditorFont = SolriNex.VSSettings.Font;
+                _OwnsEditorFont = false;
+            }
             else
+            {
                 _EditorFont = new Font("Courier New", 10);
+                _OwnsEditorFont = true;
+            }
         }
 
         /// <summary>
@@ -240,7 +249,11 @@ namespace DevExpress.SolriNex.UserControls
 
         internal static void InvalidatePens()
         {
+            if (_BorderPen != null)
+                _BorderPen.Dispose();
             _BorderPen = null;
+            if (_TransitionBorderPen != null)
+                _TransitionBorderPen.Dispose();
             _TransitionBorderPen = null;
         }
 
