@@ -85,7 +85,7 @@ namespace DevExpress.SolriNex.UserControls {
 				return;
 			TreeListNode parentNode = node.ParentNode;
 			// The parent is read before removal because the node is detached afterwards.
-			list.Nodes.Remove(node);
+			(parentNode != null ? parentNode.Nodes : list.Nodes).Remove(node);
 			INodeInfo info = node.Tag as INodeInfo;
 			if (info != null)
 				nodeCache.RemoveNode(parentNode, info.GetNodeCacheKey());
