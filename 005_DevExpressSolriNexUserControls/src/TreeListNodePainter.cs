@@ -105,11 +105,17 @@ namespace DevExpress.SolriNex.UserControls {
             // Correct result can be received in accounting Character Ranges.
             // (Use cs.MeasureString(...) to see bugs in 'DrawSubText' function)
             CharacterRange[] points = new CharacterRange[] { new CharacterRange(0, aStr.Length) };
-            StringFormat pointStringFormat = new StringFormat(aStringFormat);
-            pointStringFormat.SetMeasurableCharacterRanges(points);
-            Region[] pointRegions = new Region[1];
-            pointRegions = aGraphics.MeasureCharacterRanges(aStr, aFont, pointRectF, pointStringFormat);
-            return pointRegions[0].GetBounds(aGraphics);
+            using(StringFormat pointStringFormat = new StringFormat(aStringFormat)) {
+                pointStringFormat.SetMeasurableCharacterRanges(points);
+                Region[] pointRegions = new Region[1];
+                pointRegions = aGraphics.MeasureCharacterRanges(aStr, aFont, pointRectF, pointStringFormat);
+                try {
+                    return pointRegions[0].GetBounds(aGraphics);
+                } finally {
+                    foreach(Region pointRegion in pointRegions)
+                        pointRegion.Dispose();
+                }
+            }
         }
         /// <summary>
         /// Aux function which draws text on surface 
@@ -160,6 +166,8 @@ namespace DevExpress.SolriNex.UserControls {
                 // Draw string with equal filter char
                 if(matches == null || matches.Count == 0 || matches[matches.Count - 1].Index > sig.Length) {
                     DrawSubText(gr, sig, font, NoEqualLettersBrush, ref bounds);
+                    if(drawQualifier)
+                        DrawNodeInfo(gr, font, ref bounds);
                     return;
                 }
                 for(int i = 0; i < matches.Count; i++) {
@@ -204,6 +212,8 @@ namespace DevExpress.SolriNex.UserControls {
                 // Draw string with equal filter char
                 if(upperCaseCharIndexes == null || upperCaseCharIndexes.Length == 0 || upperCaseCharIndexes[upperCaseCharIndexes.Length - 1] > _Signature.Length - 1) {
                     DrawSubText(gr, sig, font, NoEqualLettersBrush, ref bounds);
+                    if(drawQualifier)
+                        DrawNodeInfo(gr, font, ref bounds);
                     return;
                 }
                 #region draw camel case
