@@ -222,7 +222,7 @@ namespace DevExpress.SolriNex.UserControls
 
     private void PaintReferenceType(CustomDrawNodeCellEventArgs e, DrawingSettings settings, TreeListNode node, INodeInfo nodeInfo)
     {
-      DrawNode(e, nodeInfo.Text, nodeInfo.GetSummary(node), settings.NamespaceFont, settings.NamespaceNodeColor, settings);
+      DrawNode(e, nodeInfo.Text, nodeInfo.GetSummary(node), settings.ReferenceTypeFont, settings.NamespaceNodeColor, settings);
     }
 
     private bool NeedDrawSummary(TreeListNode node, INodeInfo nodeInfo)
