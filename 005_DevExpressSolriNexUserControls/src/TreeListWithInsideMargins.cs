@@ -34,7 +34,7 @@ namespace DevExpress.SolriNex.UserControls {
 			base.OnPaintBackground(e);
 			// Paints the margin strips in the window colour so they do not show the base
 			// background.
-			Brush brush = new SolidBrush(SystemColors.Window);
+			Brush brush = SystemBrushes.Window;
 
 			if (LeftMargin > 0)
 				e.Graphics.FillRectangle(brush, 1, 1, LeftMargin, _ViewInfo.ViewRects.Window.Height - 1);
