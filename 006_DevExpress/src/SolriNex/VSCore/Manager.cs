@@ -170,7 +170,7 @@ namespace DevExpress.SolriNex.VSCore
             {
                 type = assembly.GetType(typeName);
                 if (type == null)
-                    throw new System.InvalidOperationException(string.Format("Could not find the necessary type, \"{0}\".", type));
+                    throw new System.InvalidOperationException(string.Format("Could not find the necessary type, \"{0}\".", typeName));
                 Log.SendMsg(ImageType.Ok, "Found '{0}'", typeName);
             }
             catch (Exception e)
@@ -270,7 +270,8 @@ namespace DevExpress.SolriNex.VSCore
             string typeName;
             GetVersionedAssemblyAndTypeNames("DevExpress.ZenmeRix.VCProjectInfo.VCProjectManager", out assemblyName, out typeName);
             ZenmeRix.VCProjectInfo.VCProjectManager vcProjectManager = (ZenmeRix.VCProjectInfo.VCProjectManager)LoadAndCreateObject(assemblyName, typeName);
-            vcProjectManager.Initialize(g_ApplicationObject);
+            if (vcProjectManager != null)
+                vcProjectManager.Initialize(g_ApplicationObject);
             return vcProjectManager;
         }
 
