@@ -337,9 +337,9 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
         }
 
         internal bool AtStartOfStream {
-            // Compares the raw position with 0 rather than with m_Start, so for a sub-window
-            // starting at a nonzero offset this is never true.
-            get { return m_Position == 0; }
+            // Compares the raw position with m_Start, so a sub-window starting at a nonzero
+            // offset is at its start when the cursor is at that offset.
+            get { return m_Position == m_Start; }
         }
 
         internal bool AtEndOfStream {
