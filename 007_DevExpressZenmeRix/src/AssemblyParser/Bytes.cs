@@ -6,8 +6,8 @@ using DevExpress.ZenmeRix.Common;
 namespace DevExpress.ZenmeRix.AssemblyParser {
     internal static class Bytes {
         /// <summary>
-        /// GetBuffer returns the whole internal buffer, which can be longer than the data read, so
-        /// callers may see trailing zero bytes past the stream's end.
+        /// ToArray returns only the bytes written, so the result ends exactly at the
+        /// stream's end.
         /// </summary>
         internal static byte[] FromStream(Stream stream) {
             if(stream == null) {
@@ -20,7 +20,7 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
                 while((bytesRead = stream.Read(buffer, 0, buffer.Length)) > 0) {
                     ms.Write(buffer, 0, bytesRead);
                 }
-                return ms.GetBuffer();
+                return ms.ToArray();
             }
         }
 
