@@ -71,7 +71,7 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
             // DataDirectory reads its address and size from the current position of the shared
             // reader.
             m_MetaData = new DataDirectory(peImage);    //NOTE: Most important metadata header for our needs
-            m_Flags = ReadUInt64();
+            m_Flags = ReadUInt32();
             m_EntryPoint = ReadUInt32();
             m_Resources = new DataDirectory(peImage);
             m_StrongNameSignature = new DataDirectory(peImage);
