@@ -16,9 +16,9 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
 				return null;
 			MethodSemanticsScheme row = new MethodSemanticsScheme();
 			row._Semantics = reader.ReadUInt16();
-			// The width of this index is taken from the MethodSemantics row count, as the code
+			// The width of this index is taken from the MethodDef row count, as the code
 			// shows.
-			row._Method = reader.ReadTableIndex(TableType.MethodSemantics, rowsNumbers);
+			row._Method = reader.ReadTableIndex(TableType.MethodDef, rowsNumbers);
 			row._Association = reader.ReadHasSemantic(rowsNumbers);
 			return row;
 		}
