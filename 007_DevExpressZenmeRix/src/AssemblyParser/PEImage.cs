@@ -44,14 +44,14 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
         }
         /// <summary>
         /// Maps a virtual address to a file offset using the first section that contains it. The
-        /// upper bound is inclusive, so one past the end still matches.
+        /// upper bound is exclusive, so one past the end does not match.
         /// </summary>
         internal int ResolveRVA(int virtualAddress) {
             foreach(SectionHeader section in m_Sections) {
                 // We need to include by virtual size as well, as, for example, .text section
                 // may have the size 0x3fb4 (e.g. m_VirtualSize is 0x3fb4) but only 0x7c0 (so, 
                 // m_SizeOfRawData in not only defined on a page boundary)
-                if(section.VirtualAddress <= virtualAddress && virtualAddress <= section.VirtualAddress + section.VirtualSize)
+                if(section.VirtualAddress <= virtualAddress && virtualAddress < section.VirtualAddress + section.VirtualSize)
                     return section.PointerToRawData + (virtualAddress - section.VirtualAddress);
             }
             // An address outside every section is returned unchanged, as if it were already a file
