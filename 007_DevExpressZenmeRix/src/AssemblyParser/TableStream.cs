@@ -814,6 +814,8 @@ namespace DevExpress.ZenmeRix.AssemblyParser
 			this._MethodCustomAttributes = null;
 			this._ParamCustomAttributes = null;
 			this._TypeCustomAttributes = null;
+			this._FieldCustomAttributes = null;
+			this._PropertyCustomAttributes = null;
 			this._EventsTypeMapping = null;
 			this._PropertiesTypeMapping = null;
 			this._InterfaceImpl = null;
