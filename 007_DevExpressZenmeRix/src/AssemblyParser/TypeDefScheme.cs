@@ -25,8 +25,8 @@ namespace DevExpress.ZenmeRix.AssemblyParser
 			ret._TypeNameIndex = reader.ReadIndexForStringHeap(heapSize);
 			ret._TypeNamespaceIndex = reader.ReadIndexForStringHeap(heapSize);
 			ret._Extends = reader.ReadTypeDefOrRef(rowsNumbers);
-			// The width of this index is taken from the TypeDef row count, not the Field count.
-			ret._FieldList = reader.ReadTableIndex(TableType.TypeDef, rowsNumbers);
+			// The width of this index is taken from the Field row count.
+			ret._FieldList = reader.ReadTableIndex(TableType.Field, rowsNumbers);
 			ret._MethodList = reader.ReadTableIndex(TableType.MethodDef, rowsNumbers);
 			return ret;
 		}
