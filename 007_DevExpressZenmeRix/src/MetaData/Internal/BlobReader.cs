@@ -185,14 +185,15 @@ namespace DevExpress.ZenmeRix.MetaData.Internal {
 			return token;
 		}
 		/// <summary>
-		/// A length of 0xFF marks a null string. Each byte becomes one char, so only single-byte
+		/// A marker byte of 0xFF marks a null string. Each byte becomes one char, so only single-byte
 		/// text comes out intact. The position does not move past the string bytes.
 		/// </summary>
 		public String ReadPackedString() {
-			UInt32 length = ReadValue();
-			if (length == 0xFF) {
+			if (RemainingLength > 0 && m_Data[m_Position] == 0xFF) {
+				IncrementPosition(1);
 				return null;
 			}
+			UInt32 length = ReadValue();
 			if (length == 0) {
 				return String.Empty;
 			}
