@@ -215,7 +215,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
 
 			if(m_BaseType is TypeSpecInfo) {
 				// This strips TypeSpec away and leaves the base type
-				size = ((TypeSpecInfo)m_BaseType).GetTotalMemory();
+				size += ((TypeSpecInfo)m_BaseType).GetTotalMemory();
 			}
 
 			if(m_Interfaces != null) {
