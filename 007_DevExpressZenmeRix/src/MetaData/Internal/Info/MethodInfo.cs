@@ -185,7 +185,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
                 return;
 
             SignatureParser parser = SignatureParser.New(row.Blob);
-            // The parser is not released in this method.
+            // The parser is returned to the pool once the locals are read.
             try
             {
                 LocalVarSig sig = parser.ReadLocalVarSig(this);
@@ -199,6 +199,10 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
             }
             catch (InvalidOperationException)
             {
+            }
+            finally
+            {
+                SignatureParser.Release(parser);
             }
         }
         private void LoadSignature()
