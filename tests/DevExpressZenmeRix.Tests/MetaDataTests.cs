@@ -100,6 +100,28 @@ namespace DevExpressZenmeRix.Tests {
 			}
 		}
 
+		[Fact]
+		public void AScopeOfAChangedFileReloadsWithNothingOfTheOldFile() {
+			// A copy in a folder of its own: its references (xunit, ...) are found nowhere.
+			string copy = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".dll");
+			File.Copy(AssemblyPath, copy);
+			IMetaDataScope scope = null;
+			try {
+				scope = ScopeManager.FromFile(copy, ScopeOptions.OpenLocal | ScopeOptions.LoadAssemblyReferences);
+				Assert.Equal(new[] { "DevExpressZenmeRix.Friend" }, scope.FriendAssemblyNames);
+				File.Copy(typeof(ScopeManager).Assembly.Location, copy, true);
+				File.SetLastWriteTime(copy, DateTime.Now.AddMinutes(1));
+				Assert.True(scope.ReloadIfModified());
+				Assert.Equal("DevExpressZenmeRix", scope.Assembly.Name);
+				Assert.Empty(scope.FriendAssemblyNames);
+			}
+			finally {
+				if (scope != null)
+					scope.Close(true);
+				File.Delete(copy);
+			}
+		}
+
 		IMethodInfo MethodWithBody(string name) {
 			return ScopeManager.FromFile(AssemblyPath, All | ScopeOptions.LoadMethodBodies).FindType(SampleName).Methods.Single(m => m.Name == name);
 		}

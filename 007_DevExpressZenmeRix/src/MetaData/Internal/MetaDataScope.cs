@@ -615,8 +615,9 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
                 {
                     if (!reference.Resolved)
                     {
-                        MetaDataScope scope = reference.Resolve().Scope;
-                        scope.ForceLoad();
+                        AssemblyInfo assembly = reference.Resolve();
+                        if (assembly != null)
+                            assembly.Scope.ForceLoad();
                     }
                 }
             }
@@ -796,6 +797,14 @@ namespace DevExpress.ZenmeRix.MetaData.Internal
             {
                 // The time and size are stored only after Reload, so they reflect the file state
                 // that was checked.
+                _RowInternalsVisibleNumbers.Clear();
+                _RowXmlNamespacesNumbers.Clear();
+                _XmlnsAttributeRefsOrDefs.Clear();
+                _RowInternalsVisibleNumbersFromMemberRef.Clear();
+                _FriendAssembliesNames.Clear();
+                _HasInternalVisibilityAttribute = false;
+                _XmlNamespaces.Clear();
+                _ElementConstantIndex = new ElementConstantIndex();
                 Reload();
                 m_LastWriteTime = file.LastWriteTime;
                 m_FileSize = file.Length;
