@@ -30,9 +30,9 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Rows {
         /// owners are registered.
         /// </summary>
         private void AddConstElement(uint constType) {
-            // An empty or missing blob registers no constant. A null-valued string constant
-            // therefore leaves no entry.
-            if(m_Blob == null || m_Blob.Length == 0)
+            // A missing blob registers no constant, and neither does an empty one, except that an
+            // empty string blob registers the empty string.
+            if(m_Blob == null || (m_Blob.Length == 0 && constType != CorElementType.ELEMENT_TYPE_STRING))
                 return;
             uint type = MetaDataToken.TypeFromToken(_Parent);
             switch(type) {
