@@ -101,6 +101,12 @@ namespace DevExpressZenmeRix.Tests {
 		}
 
 		[Fact]
+		public void DisplayTextWithFullNamesNamesEachGenericInstance() {
+			IMethodInfo point = ScopeManager.FromFile(AssemblyPath, All).FindType(SampleName).Methods.Single(m => m.Name == "Point");
+			Assert.Equal("Point(System.Byte*, System.Collections.Generic.Dictionary<System.String,System.Collections.Generic.List<!0>>) : System.Void", point.GetDisplayText(DisplayTextOptions.FullNames));
+		}
+
+		[Fact]
 		public void AScopeOfAChangedFileReloadsWithNothingOfTheOldFile() {
 			// A copy in a folder of its own: its references (xunit, ...) are found nowhere.
 			string copy = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".dll");

@@ -28,7 +28,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Signatures {
 				}
 				string name;
 				if((options & DisplayTextOptions.FullNames) == DisplayTextOptions.FullNames)
-					name = this.FullName;
+					name = this.RealType.FullName;
 				else
 					name = this.Name;
 				// The arity suffix is removed, so "List`1" is shown as "List<...>". A tick at
