@@ -633,9 +633,9 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Signatures
 				if (m_Sizes.Length > i)
 				{
 					UInt32 size = m_Sizes[i];
-					UInt32 lo = 0;
+					Int32 lo = 0;
 					if (m_LoBounds.Length > i)
-						lo = m_LoBounds[i];
+						lo = unchecked((Int32)m_LoBounds[i]);
 					if (i > 0)
 						builder.Append(' ');
 					builder.Append(lo);
@@ -677,9 +677,9 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Signatures
 				m_Sizes[i] = parser.ReadValue();
 			UInt32 loCount = parser.ReadValue();
 			m_LoBounds = new UInt32[loCount];
-			// Lower bounds are read as unsigned values, not through ReadSignedData.
+			// Lower bounds are signed values, read through ReadSignedData.
 			for (int i = 0; i < loCount; i++)
-				m_LoBounds[i] = parser.ReadValue();
+				m_LoBounds[i] = unchecked((UInt32)parser.ReadSignedData());
 		}
 
 		public static void Clear()
