@@ -71,8 +71,8 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
 			}
 			for(int i = 0; i < (int)ulOS; i++)
 			{
-				// Uses ToInt32, so the pointer arithmetic assumes 32-bit addresses.
-				IntPtr element = new IntPtr(rOS.ToInt32() + (OSINFO.Size * i));
+				// Uses ToInt64, so the pointer arithmetic works for 32-bit and 64-bit addresses.
+				IntPtr element = new IntPtr(rOS.ToInt64() + ((long)OSINFO.Size * i));
 				results[i] = (OSINFO)Marshal.PtrToStructure(element,typeof(OSINFO));
 			}
 			return results;
