@@ -10,6 +10,8 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
 		// StrongNameTokenFromAssembly (wchar_t* , BYTE** , DWORD* )
 		[DllImport(MSCOREE, EntryPoint = "StrongNameTokenFromAssembly")]
 		public static extern int StrongNameTokenFromAssembly([MarshalAs(UnmanagedType.LPWStr)] string wszFilePath, out IntPtr ppbStrongNameToken, out UInt32 pcbStrongNameToken);
+		[DllImport(MSCOREE, EntryPoint = "StrongNameFreeBuffer")]
+		private static extern void StrongNameFreeBuffer(IntPtr pbMemory);
 		/// <summary>
 		/// Checks the path before the native call so bad input gives managed exceptions. Both a
 		/// failed HRESULT and an empty token return null.
@@ -31,8 +33,13 @@ namespace DevExpress.ZenmeRix.MetaData.Interop {
 			}
 			if (tokenLength > 0) {
 				byte[] token = new byte[tokenLength];
-				// Copies the token into managed memory. The native buffer is not freed here.
-				Marshal.Copy(pToken, token, 0, token.Length);
+				// Copies the token into managed memory, then frees the native buffer.
+				try {
+					Marshal.Copy(pToken, token, 0, token.Length);
+				}
+				finally {
+					StrongNameFreeBuffer(pToken);
+				}
 				return token;
 			}
 			return null;
