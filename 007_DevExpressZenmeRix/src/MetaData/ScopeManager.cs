@@ -177,16 +177,20 @@ namespace DevExpress.ZenmeRix.MetaData {
 		}
 		/// <include file='MetaData.doc.xml' path='docs/member[@name="ScopeManager.CloseAll1"]/*'/>
 		public static void CloseAll(bool release) {
-			foreach (MetaDataScope scope in g_AllScopes.Values) {
-				scope.Close(release);
+			lock (g_AllScopes) {
+				foreach (MetaDataScope scope in g_AllScopes.Values) {
+					scope.Close(release);
+				}
 			}
 		}
 		/// <include file='MetaData.doc.xml' path='docs/member[@name="ScopeManager.ClearAll"]/*'/>
 		public static void ClearAll() {
 			// Closes with release before clearing, so no cached scope is left open once it is
 			// dropped.
-			CloseAll(true);
-			g_AllScopes.Clear();
+			lock (g_AllScopes) {
+				CloseAll(true);
+				g_AllScopes.Clear();
+			}
 		}
 		/// <include file='MetaData.doc.xml' path='docs/member[@name="ScopeManager.FromFile"]/*'/>
 		public static IMetaDataScope FromFile(string fileName) {
