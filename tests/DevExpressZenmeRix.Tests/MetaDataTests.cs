@@ -107,6 +107,20 @@ namespace DevExpressZenmeRix.Tests {
 		}
 
 		[Fact]
+		public void TypeMatchOptionsChooseTheVisibilitiesOfTheTypes() {
+			IAssemblyInfo assembly = ScopeManager.FromFile(AssemblyPath, All).Assembly;
+			string[] publicOnly = assembly.GetTypes(new TypeMatchOptions()).Select(t => t.Name).ToArray();
+			Assert.Contains("Sample`1", publicOnly);
+			Assert.DoesNotContain("NameProvider", publicOnly);
+			TypeMatchOptions internalOnly = new TypeMatchOptions();
+			internalOnly.Public = false;
+			internalOnly.Assembly = true;
+			string[] internals = assembly.GetTypes(internalOnly).Select(t => t.Name).ToArray();
+			Assert.Contains("<Module>", internals);
+			Assert.DoesNotContain("Sample`1", internals);
+		}
+
+		[Fact]
 		public void AScopeOfAChangedFileReloadsWithNothingOfTheOldFile() {
 			// A copy in a folder of its own: its references (xunit, ...) are found nowhere.
 			string copy = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".dll");

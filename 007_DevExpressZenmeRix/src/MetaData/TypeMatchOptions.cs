@@ -62,8 +62,8 @@ namespace DevExpress.ZenmeRix.MetaData {
 			return true;
 		}
 		/// <summary>
-		/// Applies only the namespace, sealed, abstract and nested filters. Visibility is checked
-		/// separately by MatchesVisibility.
+		/// Applies the namespace, sealed, abstract and nested filters, and the visibility filter
+		/// through MatchesVisibility.
 		/// </summary>
 		internal bool MatchesType(ITypeInfo type) {
 			if (type == null) {
@@ -81,6 +81,9 @@ namespace DevExpress.ZenmeRix.MetaData {
 				return false;
 			}
 			if(!m_Nested && type.IsNested) {
+				return false;
+			}
+			if(!MatchesVisibility(type)) {
 				return false;
 			}
 			return true;
