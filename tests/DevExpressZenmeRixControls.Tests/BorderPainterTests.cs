@@ -121,6 +121,8 @@ public class BorderPainterTests {
 		info["b"] = -1;
 		Assert.Equal(2, info.Count);
 		Assert.Equal(new ChildrenInfo("a", 2), info);
+		Assert.Contains(info, new System.Collections.Generic.HashSet<ChildrenInfo> { new ChildrenInfo("a", 2) });
+		Assert.False(info.Equals(null));
 		Assert.NotEqual(new ChildrenInfo("b", 2), info);
 		info["a"] = 0;
 		Assert.Equal(new ChildrenInfo(), info);

@@ -35,13 +35,19 @@ namespace DevExpress.ZenmeRix.Controls.Accessibility {
         }
 
         public override int GetHashCode() {
-            return base.GetHashCode();
+            int result = Count;
+            if(hash != null) {
+                foreach(System.Collections.DictionaryEntry de in hash)
+                    result = unchecked(result + (de.Key.GetHashCode() ^ (int)de.Value));
+            }
+            return result;
         }
         /// <summary>
         /// Compares totals first, then each kind's count; both empty compares equal.
         /// </summary>
         public override bool Equals(object obj) {
-            ChildrenInfo two = (ChildrenInfo)obj;
+            ChildrenInfo two = obj as ChildrenInfo;
+            if(two == null) return false;
             if(two.Count != Count) return false;
             if(Count == 0) return true;
             if(hash.Count != two.hash.Count) return false;
