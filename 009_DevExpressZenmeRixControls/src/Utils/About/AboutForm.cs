@@ -227,7 +227,10 @@ namespace DevExpress.ZenmeRix.Controls.Utils.About {
         myProcess.StartInfo.FileName = proc;
         myProcess.StartInfo.Verb = "Open";
         myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal;
-        myProcess.Start();
+        try {
+          myProcess.Start();
+        }
+        finally { myProcess.Dispose(); }
       }
     }
 
@@ -355,6 +358,14 @@ namespace DevExpress.ZenmeRix.Controls.Utils.About {
       {
         if(components != null)
           components.Dispose();
+        if(logo != null) {
+          logo.Dispose();
+          logo = null;
+        }
+        if(logoEx != null) {
+          logoEx.Dispose();
+          logoEx = null;
+        }
       }
       base.Dispose( disposing );
     }

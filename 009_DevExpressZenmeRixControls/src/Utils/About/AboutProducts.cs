@@ -79,6 +79,13 @@ namespace DevExpress.ZenmeRix.Controls.Utils.About {
         return logoEx2;
       }
     }
+    protected override void Dispose(bool disposing) {
+      if(disposing) {
+        if(logoEx != null) logoEx.Dispose();
+        if(logoEx2 != null) logoEx2.Dispose();
+      }
+      base.Dispose(disposing);
+    }
 
 
 		/// <summary>
