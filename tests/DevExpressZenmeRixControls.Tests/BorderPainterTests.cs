@@ -68,6 +68,7 @@ public class BorderPainterTests {
 			Assert.Equal(dark, bmp.GetPixel(0, 0).ToArgb());
 			Assert.Equal(light, bmp.GetPixel(9, 0).ToArgb());
 			Assert.Equal(light, bmp.GetPixel(0, 9).ToArgb());
+			Assert.Equal(light, bmp.GetPixel(9, 9).ToArgb());
 		}
 	}
 

@@ -155,12 +155,12 @@ namespace DevExpress.ZenmeRix.Controls.Utils.Drawing {
 			AppearanceObject style = GetStyle(e);
 			Brush darkBrush = e.Cache.GetSolidBrush(ControlPaint.Dark(style.BackColor));
 			Brush lightBrush = e.Cache.GetSolidBrush(ControlPaint.LightLight(style.BackColor));
-			// Lengths are shortened by one so the light bottom and right lines own the corners
+			// Dark lengths are shortened so the light bottom and right lines own the corners
 			// they share with the dark ones.
 			e.Graphics.FillRectangle(darkBrush, new Rectangle(bounds.X, bounds.Y, bounds.Width - 1, 1));
 			e.Graphics.FillRectangle(darkBrush, new Rectangle(bounds.X, bounds.Y + 1, 1, bounds.Height - 2));
 			e.Graphics.FillRectangle(lightBrush, new Rectangle(bounds.X, bounds.Bottom - 1, bounds.Width - 1, 1));
-			e.Graphics.FillRectangle(lightBrush, new Rectangle(bounds.Right - 1, bounds.Y, 1, bounds.Height - 1));
+			e.Graphics.FillRectangle(lightBrush, new Rectangle(bounds.Right - 1, bounds.Y, 1, bounds.Height));
 		}
 	}
 	/// <summary>
