@@ -23,7 +23,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		public override bool IsVisible { get { return true; } }
 		public virtual RowCollection Rows { get { return rows; } }
 		public TableViewInfoCollection Tables { get { return tables; } }
-		public bool IsEmpty { get { return rows.Count <= 0; } }
+		public bool IsEmpty { get { return Rows.Count <= 0; } }
 		protected internal override DocumentLayoutDetailsLevel DetailsLevel { get { return DocumentLayoutDetailsLevel.Column; } }
 		protected internal override HitTestAccuracy HitTestAccuracy { get { return HitTestAccuracy.ExactColumn; } }
 		#endregion
@@ -55,15 +55,15 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		/// </summary>
 		protected internal override Box CalcHitTestAmongNestedBoxes(Point point, DocumentLayoutDetailsLevel detailsLevel, HitTestAccuracy accuracy) {
 			bool strictHitTest = (accuracy & HitTestAccuracy.ExactRow) != HitTestAccuracy.None;
-			return rows.FastHitTestAssumingArrangedVertically(point, detailsLevel, accuracy, strictHitTest);
+			return Rows.FastHitTestAssumingArrangedVertically(point, detailsLevel, accuracy, strictHitTest);
 		}
 	}
 	#endregion
 
 	#region TableCellColumn
 	/// <summary>
-	/// Rows returns the parent's collection. IsEmpty and nested hit testing read this instance's
-	/// own rows field instead.
+	/// Rows returns the parent's collection. IsEmpty and nested hit testing read it through Rows
+	/// as well.
 	/// </summary>
 	public class TableCellColumn : Column {
 		#region Fields
