@@ -47,4 +47,26 @@ public class CommandTests {
 			Assert.False(model.PieceTable.Ranges[new RangeIndex(2)].FontBold);
 		}
 	}
+
+	[Fact]
+	public void ScriptTogglesSwitchSubscriptAndSuperscriptTextOver() {
+		using (XtraRichTextEdit control = new XtraRichTextEdit()) {
+			DocumentModel model = control.DocumentModel;
+			model.InsertText(new DocumentLogPosition(0), "abcd");
+			model.Selection.Start = new DocumentLogPosition(1);
+			model.Selection.End = new DocumentLogPosition(3);
+			DefaultCommandUIState state = new DefaultCommandUIState();
+			new ToggleFontSubscriptCommand(control).ForceExecute(state);
+			ToggleFontSuperscriptCommand superscript = new ToggleFontSuperscriptCommand(control);
+			superscript.UpdateUIState(state);
+			Assert.False(state.Checked);
+			superscript.ForceExecute(state);
+			Assert.Equal(CharacterFormattingScript.Superscript, model.PieceTable.Ranges[new RangeIndex(1)].Script);
+			ToggleFontSubscriptCommand subscript = new ToggleFontSubscriptCommand(control);
+			subscript.UpdateUIState(state);
+			Assert.False(state.Checked);
+			subscript.ForceExecute(state);
+			Assert.Equal(CharacterFormattingScript.Subscript, model.PieceTable.Ranges[new RangeIndex(1)].Script);
+		}
+	}
 }

@@ -340,8 +340,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 		protected internal override XtraRichTextEditStringId MenuCaptionStringId { get { return XtraRichTextEditStringId.MenuCmd_FontSuperscript; } }
 		protected internal override RangePropertyModifier<CharacterFormattingScript> CreateModifier(CommandUIState state) {
 			CharacterFormattingScript value;
-			// If the selection has any non-Normal script, including subscript, it shows as
-			// checked, and the command sets Normal.
+			// Only a superscript selection shows as checked, and the command then sets
+			// Normal.
 			if (state.Checked)
 				value = CharacterFormattingScript.Normal;
 			else
@@ -349,7 +349,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 			return new RangeScriptModifier(value);
 		}
 		protected internal override bool IsCheckedValue(CharacterFormattingScript value) {
-			return value != CharacterFormattingScript.Normal;
+			return value == CharacterFormattingScript.Superscript;
 		}
 	}
 
@@ -360,7 +360,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 		protected internal override XtraRichTextEditStringId MenuCaptionStringId { get { return XtraRichTextEditStringId.MenuCmd_FontSubscript; } }
 		protected internal override RangePropertyModifier<CharacterFormattingScript> CreateModifier(CommandUIState state) {
 			CharacterFormattingScript value;
-			// As with superscript, a superscript selection counts as checked here and is reset to
+			// As with superscript, only a subscript selection counts as checked here and is reset to
 			// Normal.
 			if (state.Checked)
 				value = CharacterFormattingScript.Normal;
@@ -369,7 +369,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 			return new RangeScriptModifier(value);
 		}
 		protected internal override bool IsCheckedValue(CharacterFormattingScript value) {
-			return value != CharacterFormattingScript.Normal;
+			return value == CharacterFormattingScript.Subscript;
 		}
 	}
 
