@@ -29,6 +29,19 @@ public class CommandTests {
 	}
 
 	[Fact]
+	public void DeleteBackWithASelectionRemovesTheSelectedText() {
+		using (XtraRichTextEdit control = new XtraRichTextEdit()) {
+			DocumentModel model = control.DocumentModel;
+			model.InsertText(new DocumentLogPosition(0), "abcd");
+			model.Selection.Start = new DocumentLogPosition(3);
+			model.Selection.End = new DocumentLogPosition(1);
+			new DeleteBackCommand(control).ForceExecute(new DefaultCommandUIState());
+			Assert.Equal("ad", Text(model));
+			Assert.Equal(new DocumentLogPosition(1), model.Selection.Start);
+		}
+	}
+
+	[Fact]
 	public void ToggleBoldChecksWhenWholeSelectionIsBoldAndFlipsIt() {
 		using (XtraRichTextEdit control = new XtraRichTextEdit()) {
 			DocumentModel model = control.DocumentModel;

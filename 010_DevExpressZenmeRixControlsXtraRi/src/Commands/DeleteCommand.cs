@@ -52,7 +52,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 
 		protected internal override void ModifyModel() {
 			int deleteLength = Math.Max(1, Math.Abs(DocumentModel.Selection.End - DocumentModel.Selection.Start));
-			DocumentLogPosition pos = DocumentLogPosition.Min(DocumentModel.Selection.Start, DocumentModel.Selection.End) - deleteLength;
+			DocumentLogPosition pos = DocumentLogPosition.Min(DocumentModel.Selection.Start, DocumentModel.Selection.End) - (DocumentModel.Selection.End - DocumentModel.Selection.Start == 0 ? deleteLength : 0);
 			// Clamp at the document start, e.g. caret 0 gives pos -1, delta 1, length 0, so
 			// nothing is deleted.
 			if (pos < new DocumentLogPosition(0)) {
