@@ -48,7 +48,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Commands {
 		}
 		#endregion
 		#region Properties
-		protected internal override XtraRichTextEditStringId MenuCaptionStringId { get { return XtraRichTextEditStringId.MenuCmd_ZoomIn; } }
+		protected internal override XtraRichTextEditStringId MenuCaptionStringId { get { return XtraRichTextEditStringId.MenuCmd_ZoomOut; } }
 		protected internal override string ImageName { get { return "ZoomOut"; } }
 		#endregion
 		#region Methods
