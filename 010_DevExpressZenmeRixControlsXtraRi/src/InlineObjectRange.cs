@@ -379,6 +379,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			this.Format = level.Format;
 			this.Start = level.Start;
 			this.ConvertPreviousLevelNumberingToDecimal = level.ConvertPreviousLevelNumberingToDecimal;
+			this.Separator = level.Separator;
 			this.SuppressBulletResize = level.SuppressBulletResize;
 			this.SuppressRestart = level.SuppressRestart;
 			this.Alignment = level.Alignment;
