@@ -102,8 +102,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		}
 		/// <summary>
 		/// The start and end offsets are inclusive. When the span covers several ranges, the first
-		/// range is read to its last character with GetText, not GetPlainText, while the middle
-		/// ranges and the end range use plain text.
+		/// range is read to its last character, and every range contributes plain text.
 		/// </summary>
 		internal string GetPlainText(FormatterPosition startPos, FormatterPosition endPos) {
 			TextRangeBase range = Ranges[startPos.RangeIndex];
@@ -111,7 +110,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				return range.GetPlainText(this.growBuffer, startPos.Offset, endPos.Offset);
 			else {
 				StringBuilder str = new StringBuilder();
-				str.Append(range.GetText(this.growBuffer, startPos.Offset, range.Length - 1));
+				str.Append(range.GetPlainText(this.growBuffer, startPos.Offset, range.Length - 1));
 				RangeIndex endIndex = endPos.RangeIndex;
 				for (RangeIndex i = startPos.RangeIndex + 1; i < endIndex; i++) {
 					str.Append(GetRangePlainText(i));
