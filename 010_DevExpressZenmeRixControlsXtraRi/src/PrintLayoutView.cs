@@ -228,7 +228,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		public override void Draw(Graphics gr) {
 			IdmSelectionPainter selectionPainter = new SemitransparentSelectionPainter();
 			DocumentLayout.SelectionLayout.Update();
-			Matrix matrix = gr.Transform.Clone();
+			Matrix matrix = gr.Transform;
 			DrawEmptyPages(gr);
 			// This is 6 device pixels in document units, divided by zoom so the threshold stays 6
 			// screen pixels. For example, at ZoomFactor 2 the value is half of what it is at
@@ -251,7 +251,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				}
 				DrawPageSelection(gr, selectionPainter, page);
 			}
-			gr.Transform = matrix.Clone();
+			gr.Transform = matrix;
+			matrix.Dispose();
 		}
 		#region DrawPageSelection
 		/// <summary>
@@ -294,7 +295,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				return;
 			caret.Bounds = caretPosition.CalculateCaretBounds();
 			Rectangle clientBounds = caretPosition.PageViewInfo.ClientBounds;
-			Matrix matrix = gr.Transform.Clone();
+			Matrix matrix = gr.Transform;
 			try {
 				gr.ResetTransform();
 				gr.TranslateTransform(clientBounds.X, clientBounds.Y);
@@ -309,7 +310,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			finally {
 				// Restored in finally so a failed caret draw does not leave the caller's Graphics
 				// transformed.
-				gr.Transform = matrix.Clone();
+				gr.Transform = matrix;
+				matrix.Dispose();
 			}
 		}
 		#endregion
