@@ -142,8 +142,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		internal TableCellCore DeleteCellShiftCellsLeft(int rowIndex, int cellIndex) {
 			ValidateRowIndex(rowIndex);
 			TableRowCore row = TableCore.Rows[rowIndex];
-			DocumentModel.History.BeginTransaction();
 			TableCellCore result = row.Cells[row.ValidateExistingCellIndex(cellIndex)];
+			DocumentModel.History.BeginTransaction();
 			try {
 				BreakMerge(row, cellIndex);
 				TableRow tableRow = new TableRow(DocumentModel, row);
@@ -163,7 +163,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			TableRowCoreCollection rows = table.Rows;
 			historyItem.BottomRow = rows[rowIndex - 1];
 			historyItem.TopRow = rows[rowIndex];
-			historyItem.StartBottomCellIndex = 0;
+			historyItem.StartTopCellIndex = 0;
 			historyItem.StartBottomCellIndex = 0;
 			historyItem.Table = table;
 			DocumentModel.History.Add(historyItem);
