@@ -67,7 +67,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables {
 				return;
 			offsetIndex = Columns.IndexOf(row.Offset);
 			Columns[offsetIndex] = Columns[offsetIndex] + increment;
-			ValidatePrevColumns(offsetIndex, Columns.Count);
+			ValidatePrevColumns(offsetIndex, Columns.Count - offsetIndex);
 		}
 		/// <summary>
 		/// Raises each following border to this value until a larger border is met, which keeps the
