@@ -1,5 +1,6 @@
 using System;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit;
+using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables.Native;
 using Xunit;
 
 public class ModelTests {
@@ -34,5 +35,14 @@ public class ModelTests {
 		Assert.True(new TableCellMargins() == new TableCellMargins());
 		ArgumentException e = Assert.Throws<ArgumentException>(() => margins.Left = new TableWidthUnit { Value = -1 });
 		Assert.Contains("left", e.Message);
+	}
+
+	[Fact]
+	public void CompressTableGridShrinksOnlyTheColumnsOfItsRange() {
+		TableGrid grid = new TableGrid();
+		foreach (int width in new[] { 100, 100, 300 })
+			grid.Columns.Add(new TableGridColumn(width));
+		new AutofitTableLayoutCalculator().CompressTableGrid(grid, 1, 2, 300);
+		Assert.Equal(new[] { 100, 75, 225 }, grid.Columns.ConvertAll(c => c.Width));
 	}
 }

@@ -467,7 +467,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables.Native {
 			// shrunk, in proportion. Example: slacks 30 and 10 with a reduction of 20 take 15 and
 			// 5.
 			if (totalDifferenceWidth > deltaTableWidth) {
-				CompressProportionallyWidthCore(grid, differences, totalDifferenceWidth, deltaTableWidth);
+				CompressProportionallyWidthCore(grid, startIndex, differences, totalDifferenceWidth, deltaTableWidth);
 				return;
 			}
 			// Otherwise every column drops to its MinWidth, and the remaining reduction is spread
@@ -514,15 +514,14 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.Tables.Native {
 			}
 		}
 		/// <summary>
-		/// Loops over every grid column starting at 0, while items holds one entry per column from
-		/// startIndex. The two only line up when the range covers the whole grid.
+		/// Items holds one entry per column, starting at grid column startIndex.
 		/// </summary>
-		void CompressProportionallyWidthCore(TableGrid grid, List<int> items, int totalItemsWidth, int deltaTableWidth) {
+		void CompressProportionallyWidthCore(TableGrid grid, int startIndex, List<int> items, int totalItemsWidth, int deltaTableWidth) {
 			int restTableDeltaWidth = deltaTableWidth;
-			int columnCount = grid.Columns.Count;
+			int columnCount = items.Count;
 			for (int i = 0; i < columnCount; i++) {
 				int deltaWidth = (i != columnCount - 1) ? items[i] * deltaTableWidth / totalItemsWidth : restTableDeltaWidth;
-				grid.Columns[i].Width -= deltaWidth;
+				grid.Columns[startIndex + i].Width -= deltaWidth;
 				restTableDeltaWidth -= deltaWidth;
 			}
 		}
