@@ -160,7 +160,7 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 				if (pendingCell.BottomAnchor.Column == tableViewInfo.Column) {
 					newRowCellViewInfo.BottomAnchor = pendingCell.BottomAnchor;
 					pendingCells.RemoveAt(j);
-					pendingCell.BottomAnchor = new BottomTableCellVerticalAnchor(tableViewInfo);
+					pendingCell.BottomAnchor = new BottomTableCellVerticalAnchor(pendingCell.TopAnchor.TableViewInfo);
 				}
 				else {
 					newRowCellViewInfo.BottomAnchor = new BottomTableCellVerticalAnchor(tableViewInfo);
