@@ -88,6 +88,11 @@ namespace DevExpress.SolriNex.PlugInCore
 			// IsActive depends on _Adornment, so if CreateAnimatedAdornment returns null the
 			// animation is never active and Tick never paints.
 			_Adornment = InitializeAdornment(textView);
+			if (_Adornment == null)
+			{
+				_TextView = null;
+				return;
+			}
 			OnStarting();
 			_Pause = false;
 			RunTimer();
@@ -167,6 +172,8 @@ namespace DevExpress.SolriNex.PlugInCore
 			if (newTextViewDocAdornment == null)
 				return null;
 			AnimatedAdornment newAnimatedAdornment = newTextViewDocAdornment.CreateTextViewAdornment(textView);
+			if (newAnimatedAdornment == null)
+				return null;
 			textView.AddAdornment("CR_Editor", newAnimatedAdornment);
 			// The frame count is fixed when the adornment is created, so Duration must be set
 			// before the start.
