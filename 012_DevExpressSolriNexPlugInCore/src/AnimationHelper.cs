@@ -122,12 +122,16 @@ namespace DevExpress.SolriNex.PlugInCore
 			if (_CroppedRectangle.Width <= 0 || _CroppedRectangle.Height <= 0)
 				return;
 
+			if (_TargetGraphics != null)
+				_TargetGraphics.Dispose();
 			_TargetGraphics = Graphics.FromHwnd((IntPtr)_Handle);
 			_DoubleBufferRect = new Rectangle(new Point(0, 0), _CroppedRectangle.Size);
 
 			// The target area is repainted before it is captured, so the stored background holds
 			// the window's current content.
 			RefreshTarget();
+			if (_BackgroundImage != null)
+				_BackgroundImage.Dispose();
 			_BackgroundImage = DevExpress.SolriNex.Core.SolriNex.Graphics.GetImageFromWindow(_Handle, _CroppedRectangle);
 			_Active = true;
 			OnStarting();
@@ -240,10 +244,10 @@ namespace DevExpress.SolriNex.PlugInCore
 			{
 				TimeSpan timeSpentPausedRecently = (_TimeResumed - _TimePaused);
 				_TimeSpentPaused += timeSpentPausedRecently.TotalMilliseconds;
+				_TimePaused = _TimeResumed;
 				TimeSpan timeSpentFromSart = (DateTime.Now - _TimeLocatorStarted);
-				// Elapsed time subtracts only the most recent pause interval, while the running
-				// total of all pauses is kept in _TimeSpentPaused and not used here.
-				_TimeSpentAnimating = timeSpentFromSart.TotalMilliseconds - timeSpentPausedRecently.TotalMilliseconds;
+				// Elapsed time subtracts the running total of all pauses, kept in _TimeSpentPaused.
+				_TimeSpentAnimating = timeSpentFromSart.TotalMilliseconds - _TimeSpentPaused;
 				if (_TimeSpentAnimating >= _Duration)
 					return true;
 				if (_Duration == 0)
