@@ -80,6 +80,8 @@ namespace DevExpress.SolriNex.PlugInCore
 
         protected virtual void InitializeEvents()
         {
+            FinalizeEvents();
+            tmrContext.Start();
             EventNexus.EditorScrolled += new EditorScrolledEventHandler(crEvents_EditorScrolled);
             EventNexus.CaretMoved += new CaretMovedEventHandler(crEvents_CaretMoved);
             EventNexus.WindowMoved += new WindowMovedHandler(crEvents_WindowMoved);
@@ -339,8 +341,8 @@ namespace DevExpress.SolriNex.PlugInCore
             // point is vertically visible.
             _HintIsHidden = true;
             // Events are hooked only after the state is set, so handlers never see a half-filled
-            // stick. Each call adds handlers again without removing any first; UnstickFromTextView
-            // removes one set.
+            // stick. Handlers from an earlier stick are removed before they are added again, so
+            // only one set is ever hooked.
             SetBestHintLocation(view, StickLine, StickOffset);
             // Once stuck, the hint stays subscribed until it is closed, unstuck or this component
             // is disposed.
@@ -464,6 +466,7 @@ namespace DevExpress.SolriNex.PlugInCore
         public void UnstickFromTextView()
         {
             FinalizeEvents();
+            tmrContext.Stop();
             _StickRange = SourceRange.Empty;
             _ActiveView = null;
             _StuckHint = null;
