@@ -77,6 +77,7 @@ namespace DevExpress.SolriNex.PlugInCore
 				return;
 			// Select bypasses the timer and sets _Adornment directly, so IsActive becomes true and
 			// a later Start is ignored until the overlay is removed.
+			DisposeSelectionAdornment();
 			_TextView = view;
 			SourcePoint startPoint = range.Start;
 			SourcePoint endPoint = range.End;
