@@ -71,12 +71,13 @@ namespace DevExpress.SolriNex.PlugInCore
 				locationToInsertionPointEnd = new Point(startPoint.X - _ReplacementArrowRadius, startPoint.Y + _ArrowHeight / 4),
 				insertionPointToLocationStart;
 			// When the target is less than one line away, the arrow is arched by placing the
-			// control points at 30% and 60% of the length and twice the height, so it does not
-			// collapse into a flat line.
+			// control points at 30% and 60% of the length and twice the height (one line height
+			// above the start when the height is zero), so it does not collapse into a flat line.
 			if (Math.Abs(_ArrowHeight) < _LineHeight)
 			{
-				locationToInsertionPointStart = new Point(startPoint.X + _ArrowLength * 0.3, startPoint.Y + 2 * _ArrowHeight);
-				locationToInsertionPointEnd = new Point(startPoint.X + _ArrowLength * 0.6, startPoint.Y + 2 * _ArrowHeight);
+				double archHeight = _ArrowHeight == 0 ? -_LineHeight : 2 * _ArrowHeight;
+				locationToInsertionPointStart = new Point(startPoint.X + _ArrowLength * 0.3, startPoint.Y + archHeight);
+				locationToInsertionPointEnd = new Point(startPoint.X + _ArrowLength * 0.6, startPoint.Y + archHeight);
 			}
 			insertionPointToLocationStart = new Point(startPoint.X + _ArrowLength, startPoint.Y + _ArrowHeight);
 			Point[] arrowPoints = new Point[]
