@@ -39,9 +39,9 @@ namespace DevExpress.SolriNex.PlugInCore
 		{
 			ElementFrameGeometry frameGeometry = CalculateGeometry();
 			frameGeometry = frameGeometry.ToLocation();
-			// The width runs from the left edge of the range start to the left edge of its end, so
-			// the box covers the text but not the last rectangle's width.
-			Rect rect = new Rect(frameGeometry.StartRect.TopLeft, new DevExpress.ZenmeRix.Platform.Drawing.Size(frameGeometry.EndRect.Left - frameGeometry.StartRect.Left, frameGeometry.Size.Height));
+			// The width runs from the left edge of the range start to the right edge of its end, so
+			// the box covers the text including the last rectangle's width.
+			Rect rect = new Rect(frameGeometry.StartRect.TopLeft, new DevExpress.ZenmeRix.Platform.Drawing.Size(frameGeometry.EndRect.Left + frameGeometry.EndRect.Width - frameGeometry.StartRect.Left, frameGeometry.Size.Height));
 			context.DrawRectangle(FillColor, OutlineColor, rect);
 		}
 	}
