@@ -44,13 +44,11 @@ namespace DevExpress.SolriNex.PlugInCore
             // stopped selector keeps its last range.
             if (IsActive == false || IsVisible == false)
                 return;
-            SourceRange oldRange = _SelectedRange;
             // The selected range and position are replaced by whatever the SelectorChanged handler
             // returns; with no handler they become SourceRange.Empty and Middle.
             OnChangeSelector(direction, out _SelectedRange, out _SelectorPosition);
-            // Bounds are computed from the range held before the change, so the repaint area
-            // covers where the frame was.
-            _Sign.CalculateBounds(ActiveView, oldRange);
+            // Bounds are computed from the newly selected range, so they match the drawn frame.
+            _Sign.CalculateBounds(ActiveView, _SelectedRange);
         }
         private void InitiateMove(MoveDirection direction)
         {
