@@ -41,8 +41,8 @@ namespace DevExpress.SolriNex.PlugInCore
             geometry = geometry.ToLocation();
 
             Point start = geometry.StartRect.TopLeft;
-            // The bottom-left of the end rect is used, so the box reaches below the last line.
-            Point finish = geometry.EndRect.BottomLeft;
+            // The bottom-right of the end rect is used, so the box reaches below and past the last element.
+            Point finish = geometry.EndRect.BottomRight;
             bool isCorrectRect = IsCorrectRect(geometry);
             TextHighlighter.DrawSelectionBox(context, BorderColorProperty, FillColorProperty, isCorrectRect, _UseGradient, start, finish);
             if (_ShowArrows)
