@@ -62,7 +62,7 @@ namespace DevExpress.SolriNex.PlugInCore {
       SourcePoint hintPoint = GetHintSourcePoint();
       SourcePoint startPoint = GetPickerStartSourcePoint();
       this._NavigationHelper.ExpandParentRegions(startPoint);
-      ActiveView.EnsureSpanIsVisible(startPoint, startPoint);
+      ActiveView.EnsureSpanIsVisible(startPoint, hintPoint);
       AddPickerAdornment(document);
     }
     private void DeletePickerAdornment(TextDocument document) {
@@ -90,10 +90,10 @@ namespace DevExpress.SolriNex.PlugInCore {
       host.AddAdornment("CR_Outlining", this._PickerAdornment);
     }
     private TargetPickerDocumentAdornment GetPickerAdornment() {
-      // The adornment spans from the location's offset to an end offset equal to the picker
+      // The adornment spans from the location's offset to that offset plus the picker
       // length, all on the picker's line.
       DocPoint start = new DocPoint(this._Location.Line, 0.0f, this._Location.Offset, 0.0f);
-      int endOffset = CalculatePickerLength();
+      int endOffset = this._Location.Offset + CalculatePickerLength();
       DocPoint end = new DocPoint(this._Location.Line, 0.0f, endOffset, 0.0f);
       return new TargetPickerDocumentAdornment("", this.ActiveView, start, end);
     }
@@ -701,12 +701,12 @@ namespace DevExpress.SolriNex.PlugInCore {
       InsertionPoint.ArrowLineColor = TargetPicker.LineColor;
       InsertionPoint.ArrowFillColor = TargetPicker.FillColor;
       InsertionPoint.ArrowFillOpacity = TargetPicker.FillOpacity;
-      InsertionPoint.Paint(ea, Location.Line, Location.Offset, CalculatePickerLength());
+      InsertionPoint.Paint(ea, Location.Line, Location.Offset, Location.Offset + CalculatePickerLength());
     }
     public override void Refresh() {
       if (ActiveView == null)
         return;
-      InsertionPoint.CalculateBounds(ActiveView, Location.Line, Location.Offset, CalculatePickerLength());
+      InsertionPoint.CalculateBounds(ActiveView, Location.Line, Location.Offset, Location.Offset + CalculatePickerLength());
       ActiveView.Invalidate();
     }
     public int CalculatePickerLength() {
