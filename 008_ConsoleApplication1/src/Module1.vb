@@ -5,8 +5,8 @@ Module Module1
 
     Sub Main()
 
-        ' One Try covers every step, so an error deleting the folder skips both shortcut sweeps,
-        ' and a desktop error skips the Start menu.
+        ' An error deleting the folder is reported and both shortcut sweeps still run;
+        ' one Try covers the sweeps, so a desktop error skips the Start menu.
         Try
 
             Dim DeletePath As String
@@ -18,9 +18,13 @@ Module Module1
             DI = New System.IO.DirectoryInfo(DeletePath)
 
             If DI.Exists = True Then
-                System.IO.Directory.Delete _
+                Try
+                    System.IO.Directory.Delete _
                         (Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) _
                             & "\" & "LawEditor3.0", True)
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
+                End Try
             End If
 
             DeletePath = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
