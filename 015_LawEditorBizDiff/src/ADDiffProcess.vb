@@ -119,7 +119,7 @@ Public Class ADDiffProcess
                     current.m_pppp_lawi.m_child_list.Add(current)
                 End If
             End If
-            rootLawPartAD.m_child_list.Add(current)
+            If current.m_pppp_lawi Is rootLawPartAD AndAlso Not rootLawPartAD.m_child_list.Contains(current) Then rootLawPartAD.m_child_list.Add(current)
 
             If prev IsNot Nothing Then
                 prev.m_next_lawi = current
@@ -214,12 +214,13 @@ Public Class ADDiffProcess
         End If
 
         ' Without an existing addendum group, the insert point is before the last group starting
-        ' with 별표 or 서식. Failing that, it is just after the first group starting with 제.
+        ' with 별표 or 서식. Failing that, it is just after the last group starting with 제.
         If inItemno < 0 AndAlso revCoreData.m_revl_grp_list IsNot Nothing AndAlso revCoreData.m_revl_grp_list.Count > 0 Then
             For idx As Int32 = revCoreData.m_revl_grp_list.Count - 1 To 0 Step -1
                 Dim rci As RevCommandGroup = revCoreData.m_revl_grp_list(idx)
                 If rci.m_rev_indi_sbr.ToString().Trim.StartsWith("제") Then
                     inItemno = idx + 1
+                    Exit For
                 ElseIf rci.m_rev_indi_sbr.ToString().Trim.StartsWith("별표") OrElse rci.m_rev_indi_sbr.ToString().Trim.StartsWith("서식") Then
                     inItemno = idx
                     Exit For
@@ -227,8 +228,8 @@ Public Class ADDiffProcess
             Next
         End If
 
-        ' With 5 groups, position 4 appends at the end instead of inserting before the last group.
-        If inItemno < 0 Or inItemno >= revCoreData.m_revl_grp_list.Count() - 1 Then
+        ' With 5 groups, position 4 inserts before the last group and position 5 appends at the end.
+        If inItemno < 0 Or inItemno >= revCoreData.m_revl_grp_list.Count() Then
             revCoreData.m_revl_grp_list.AddRange(revResultDataList)
         Else
             revCoreData.m_revl_grp_list.InsertRange(inItemno, revResultDataList)

@@ -406,6 +406,19 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub TheSentenceOfTheAddendumFollowsTheArticlesAmendedBeforeIt()
+        Dim core As RevCoreData = Compare({"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(관리) 도로는 국가가 관리한다.", "제3조(청소) 군수는 도로를 청소한다."},
+                                          {"도로법", "제1조(목적) 이 법은 도로의 관리에 관하여 규정한다.", "제2조(관리) 도로는 시가 관리한다.", "제3조(청소) 구청장은 도로를 청소한다."})
+        core.m_view_type = LawViewType.AD
+        core.m_doc_name = "도로법"
+        core.getDocumentParser(LawWorkDetType.OriginalJoMun, LawViewType.AD, False).toObject(
+            HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포한 날부터 시행한다."}), HwpData({"부칙 <법률 제1234호, 2020. 1. 1.>", "이 법은 공포 후 1년부터 시행한다."}))
+        Call New RevisionAnalyzer().analyzeDiff(core)
+        ' The 개정문 amends the articles in their order, and the 부칙 after them.
+        Assert.Equal({"제1조", "제2조", "제3조", "법률"}, core.m_revl_grp_list.Select(Function(g) g.m_rev_indi_sbr.ToString().Trim().Split(" "c)(0)))
+    End Sub
+
+    <Fact>
     Public Sub ItemsAllNewUnderAParagraphOrAnArticleWithoutItemsAreAddedInOneSentence()
         Dim core As RevCoreData = Compare({"도로법", "제1조(관리) ① 시장은 도로를 점검한다.", "② 도로는 국가가 관리한다.", "제2조(청소) 군수는 도로를 청소한다."},
                                           {"도로법", "제1조(관리) ① 시장은 다음 각 호를 점검한다.", "1. 국도", "2. 지방도", "② 도로는 국가가 관리한다.", "제2조(청소) 군수는 다음 각 호를 청소한다.", "1. 차도", "2. 인도"})
