@@ -215,7 +215,7 @@ Public Class ADIndexDescriptor
                    pLaw.m_pppp_lawi.m_item_mno = 1 AndAlso Not pLaw.m_pppp_lawi.m_is_indx_symb_prn Then
 
                 Else
-                    If Not pLaw.m_pppp_lawi Is Nothing And revision_area = LawRevPartArea.SYMBOL Then
+                    If Not pLaw.m_pppp_lawi Is Nothing And revision_area = LawRevPartArea.CONTEXT_SYMBOL Then
                         upperDesc = getUpperIndexDesc(pLaw.m_pppp_lawi, revision_type, findUpperCid, totalParentCnt, LawCommonCd.ContextType.TOP, True, generIndi, False).Trim
                         findUpperCid = pLaw.m_pppp_lawi
                     Else
@@ -229,9 +229,9 @@ Public Class ADIndexDescriptor
                     pLaw.m_pppp_lawi.m_is_curr AndAlso _
                     Not pLaw.m_pppp_lawi.m_conn_lawi Is Nothing Then
                     ' When the parent was newly inserted on the current side and has a
-                    ' counterpart, the text is built from pLaw's connected part and the parent
-                    ' becomes the anchor.
-                    upperDesc = getUpperIndexDesc(pLaw.m_conn_lawi, revision_type, findUpperCid, totalParentCnt, LawCommonCd.ContextType.TOP, False, True, False).Trim
+                    ' counterpart, the text is built from pLaw's connected part (or, without one,
+                    ' from the parent's, that parent included) and the parent becomes the anchor.
+                    upperDesc = getUpperIndexDesc(If(pLaw.m_conn_lawi, pLaw.m_pppp_lawi.m_conn_lawi), revision_type, findUpperCid, totalParentCnt, LawCommonCd.ContextType.TOP, pLaw.m_conn_lawi Is Nothing, True, False).Trim
                     findUpperCid = pLaw.m_pppp_lawi
                 Else
                     If Not findUpperCid Is Nothing AndAlso _
