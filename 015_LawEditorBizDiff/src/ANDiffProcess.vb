@@ -165,6 +165,7 @@ Public Class ANDiffProcess
                     End If
 
 
+                    If tSubCont.Length > 0 Then
                     Dim tLaw2 As LawPart = New LawPart
 
                     ' 제목부 첨자 제거
@@ -187,6 +188,7 @@ Public Class ANDiffProcess
                     tLaw.m_child_list.Add(tLaw2)
 
                     tLaw2.m_pppp_lawi = tLaw
+                    End If
 
                 End If ' 3-1
 
@@ -633,13 +635,13 @@ Public Class ANDiffProcess
 
         If iInserListIdx < 0 AndAlso revCoreData.m_revl_grp_list IsNot Nothing AndAlso revCoreData.m_revl_grp_list.Count > 0 Then
             ' When no slot was removed, the last "별지" group wins and new groups go before it.
-            ' Otherwise they go after the earliest group that starts with "제" or the kind
-            ' label.
+            ' Otherwise they go after the last group that starts with "제" or the kind label.
             For i As Integer = revCoreData.m_revl_grp_list.Count - 1 To 0 Step -1
                 Dim rg As RevCommandGroup = revCoreData.m_revl_grp_list(i)
                 If rg.m_rev_indi_sbr.ToString.Trim.StartsWith("제") _
                     Or rg.m_rev_indi_sbr.ToString.Trim.StartsWith(kind) Then
                     iInserListIdx = i + 1
+                    Exit For
                 ElseIf rg.m_rev_indi_sbr.ToString.Trim.StartsWith("별지") Then
                     iInserListIdx = i
                     Exit For
@@ -648,10 +650,10 @@ Public Class ANDiffProcess
             Next
         End If
 
-        ' The bound check uses the body context's group list count. InsertRange needs the
+        ' The bound check uses m_revl_grp_list's count. InsertRange needs the
         ' index to be at most m_revl_grp_list's count.
         If iInserListIdx < 0 _
-            Or (revCoreData.m_body_ctxt_data.m_rev_grp_list IsNot Nothing AndAlso iInserListIdx >= revCoreData.m_body_ctxt_data.m_rev_grp_list.Count) Then
+            Or (revCoreData.m_revl_grp_list IsNot Nothing AndAlso iInserListIdx > revCoreData.m_revl_grp_list.Count) Then
             revCoreData.m_revl_grp_list.AddRange(originalCommandGroupList)
         Else
             revCoreData.m_revl_grp_list.InsertRange(iInserListIdx, originalCommandGroupList)
