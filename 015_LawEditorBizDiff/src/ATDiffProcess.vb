@@ -444,7 +444,7 @@ Public Class ATDiffProcess
         Dim childLaw As LawPart
         childLaw = New LawPart
         ATtitle = ""
-        For i As Integer = 0 To atLawList.LawParts.Count - 1
+        For i As Integer = 0 To If(atLawList.LawParts Is Nothing, 0, atLawList.LawParts.Count) - 1
 
             childLaw = atLawList.LawParts(i)
 
@@ -1112,7 +1112,7 @@ Public Class ATDiffProcess
 
             ' Only commands whose text starts with "별표" are placed here. Every fixed group is
             ' flagged fixed first, including the ones skipped.
-            If Not commmandGroup.m_rev_indi_sbr Is Nothing AndAlso commmandGroup.m_rev_indi_sbr.ToString.StartsWith("별표") = False Then
+            If commmandGroup.m_rev_indi_sbr Is Nothing OrElse commmandGroup.m_rev_indi_sbr.ToString.StartsWith("별표") = False Then
                 Continue For
             End If
 
@@ -1202,13 +1202,14 @@ Public Class ATDiffProcess
 
         If firstATIndex < 0 AndAlso Not coreData.m_revl_grp_list Is Nothing AndAlso coreData.m_revl_grp_list.Count > 0 Then
             Dim first_comm As RevCommandGroup
-            ' The scan runs from the end and keeps overwriting. A "별지" command stops it at that
-            ' command's own position. Otherwise the result is one past the earliest command
-            ' starting with "제" or title_str. Example: "제" commands at 2 and 5 and no "별지" give 3.
+            ' The scan runs from the end. A "별지" command stops it at that command's own position;
+            ' a command starting with "제" or title_str stops it one past that command, the last of
+            ' them. Example: "제" commands at 2 and 5 and no "별지" give 6.
             For i As Integer = coreData.m_revl_grp_list.Count - 1 To 0 Step -1
                 first_comm = coreData.m_revl_grp_list(i)
                 If first_comm.m_rev_indi_sbr.ToString.Trim.StartsWith("제") Or first_comm.m_rev_indi_sbr.ToString.Trim.StartsWith(title_str) Then
                     firstATIndex = i + 1
+                    Exit For
                 ElseIf first_comm.m_rev_indi_sbr.ToString.Trim.StartsWith("별지") Then
                     firstATIndex = i
                     Exit For
@@ -1217,10 +1218,9 @@ Public Class ATDiffProcess
             Next
         End If
 
-        ' The insert position is checked against the body's command group count, not against
-        ' m_revl_grp_list. When no position was found, or it is past that count, the groups are
+        ' When no position was found, or it is past m_revl_grp_list's count, the groups are
         ' appended at the end.
-        If firstATIndex < 0 Or (Not coreData.m_body_ctxt_data.m_rev_grp_list Is Nothing AndAlso firstATIndex >= coreData.m_body_ctxt_data.m_rev_grp_list.Count) Then
+        If firstATIndex < 0 Or (Not coreData.m_revl_grp_list Is Nothing AndAlso firstATIndex > coreData.m_revl_grp_list.Count) Then
             coreData.m_revl_grp_list.AddRange(originalCommandGroupList)
         Else
             coreData.m_revl_grp_list.InsertRange(firstATIndex, originalCommandGroupList)
