@@ -23,7 +23,7 @@ Partial Public Class BODYDiffProcess
                     m_rev_data.m_body_ctxt_data.OriginalPart.PartLawList = New List(Of LawPart)
                 End If
 
-                If m_rev_data.m_body_ctxt_data.ModifiedPart.PartLawList Is Nothing Then
+                If m_rev_data.m_body_ctxt_data.ModifiedPart IsNot Nothing AndAlso m_rev_data.m_body_ctxt_data.ModifiedPart.PartLawList Is Nothing Then
                     m_rev_data.m_body_ctxt_data.ModifiedPart.PartLawList = New List(Of LawPart)
                 End If
 
@@ -210,7 +210,7 @@ Partial Public Class BODYDiffProcess
                     n_indx = k
                 End If
             Next
-            If n_indx < 0 Or n_indx >= m_rev_data.m_body_ctxt_data.m_rev_grp_list.Count Then
+            If n_indx < 0 OrElse n_indx > m_rev_data.m_revl_grp_list.Count Then
                 m_rev_data.m_revl_grp_list.AddRange(rev_grp_list)
             Else
                 m_rev_data.m_revl_grp_list.InsertRange(n_indx, rev_grp_list)
