@@ -238,7 +238,9 @@ Partial Public Class BodyIndexDescriptor
                     If Not m_law_item.m_pppp_lawi Is Nothing AndAlso _
                     DiffUtils.hasDiffType(m_law_item.m_pppp_lawi, LawRevPartType.Ins) AndAlso _
                     m_law_item.m_pppp_lawi.m_is_curr AndAlso m_law_item.m_pppp_lawi.m_conn_lawi Is Nothing = False Then
-                        any_sameindexdesc = IndexParser.getUpperIndexDesc(m_law_item.m_conn_lawi, m_rev_type, pPar, upparent_cnt, LawCommonCd.ContextType.Base, False, True, False)
+                        ' An item without a counterpart of its own is described from its parent's
+                        ' counterpart, that parent included.
+                        any_sameindexdesc = IndexParser.getUpperIndexDesc(If(m_law_item.m_conn_lawi, m_law_item.m_pppp_lawi.m_conn_lawi), m_rev_type, pPar, upparent_cnt, LawCommonCd.ContextType.Base, m_law_item.m_conn_lawi Is Nothing, True, False)
                         any_sameindexdesc = any_sameindexdesc.Trim
                         pPar = m_law_item.m_pppp_lawi
                     ElseIf Not pPar Is Nothing AndAlso _
