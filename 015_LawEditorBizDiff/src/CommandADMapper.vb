@@ -52,7 +52,7 @@ Public Class CommandADMapper
             hmno = splitIndexList(0)
             hmno = UtilString.getFirstMatch(hmno, "(제\d{1,}호)") '제n호만 있는 경우
             If hmno Is Nothing OrElse hmno.Trim.Length = 0 Then
-                hmno = UtilString.getFirstMatch(hmno, "(제(.)*호)") '제n호  복합이 나옴
+                hmno = UtilString.getFirstMatch(splitIndexList(0), "(제(.)*호)") '제n호  복합이 나옴
             End If
             ' When the index text has no 호 marker, the command's own m_rev_indi text is tried.
             If hmno Is Nothing OrElse hmno.Trim.Length = 0 Then
@@ -103,7 +103,7 @@ Public Class CommandADMapper
                 ' The spaces around hmno keep a marker such as " 제1호 " from matching inside
                 ' "제11호", so only a whole 호 marker in the text counts as a hit.
                 If (revLaw.m_item_mno = mno) OrElse
-               (revLaw.m_ctxt_cont IsNot Nothing AndAlso revLaw.m_ctxt_cont.IndexOf(" " & hmno & " ") > 0) Then
+               (revLaw.m_ctxt_cont IsNot Nothing AndAlso revLaw.m_ctxt_cont.IndexOf(" " & hmno & " ") >= 0) Then
                     If splitIndexList.Count > 0 Then
                         retLaw = DiffUtils.getLawPart(revLaw.m_child_list, splitIndexList, True, False, False)
                     Else
@@ -285,9 +285,11 @@ Public Class CommandADMapper
         Dim s_cont As String
         ' The lines are joined with LF. For example, {"a", "b"} gives "a" & vbLf & "b", and an
         ' empty list gives "".
+        i = 0
         For Each s_cont In contentsList
-            If str_cont.Length > 0 Then str_cont += vbLf
+            If i > 0 Then str_cont += vbLf
             str_cont += s_cont
+            i += 1
         Next
         ' Every area except ntnc works on an unnumbered first paragraph. ntnc rebuilds the
         ' article's own children instead.
@@ -314,8 +316,8 @@ Public Class CommandADMapper
                     ' A new text that already starts with the part's symbol is cut, because
                     ' full_ntnc is prefixed again below.
                     If str_cont.Trim.StartsWith(full_ntnc.Trim) Then
-                        str_cont = str_cont.Substring(str_cont.IndexOf(full_ntnc.Trim) + 1,
-                                                      str_cont.Length - str_cont.IndexOf(full_ntnc.Trim) - 1)
+                        str_cont = str_cont.Substring(str_cont.IndexOf(full_ntnc.Trim) + full_ntnc.Trim.Length,
+                                                      str_cont.Length - str_cont.IndexOf(full_ntnc.Trim) - full_ntnc.Trim.Length)
                     End If
 
                     revLaw.m_indx_else = str_cont
@@ -437,7 +439,7 @@ Public Class CommandADMapper
             ElseIf Not commandPart.m_indx_desc_list Is Nothing AndAlso commandPart.m_indx_desc_list.Count > lawIdx Then
                 Dim index_desc_strLst As New List(Of String)
                 Dim index_desc_pttyLst As New List(Of LawPartType)
-                IndexParser.PARSE_ITEM_FROM_ROW(commandPart.m_indx_desc_move_list(lawIdx), index_desc_strLst, index_desc_pttyLst)
+                IndexParser.PARSE_ITEM_FROM_ROW(commandPart.m_indx_desc_list(lawIdx), index_desc_strLst, index_desc_pttyLst)
                 revLaw = LawEditor.Biz.Structure.DiffUtils.getLawPart(Me.m_mod_ctxt_list, index_desc_strLst, True, False, False)
             End If
             If revLaw Is Nothing Then Exit Sub
@@ -487,7 +489,7 @@ Public Class CommandADMapper
                 ' 조항호목 부분 신구문 위치 찾기
                 If tmpNewLaw.m_indx_type > LawPartType.ht Then
                     Dim parent_law As LawPart = Nothing
-                    Dim wrk_desc As List(Of String) = UtilString.getIndexPatternMatches(commandPart.m_indx_desc_list(lawIdx))
+                    Dim wrk_desc As List(Of String) = UtilString.getIndexPatternMatches(commandPart.m_indx_desc_list(Math.Min(lawIdx, commandPart.m_indx_desc_list.Count - 1)))
                     If wrk_desc.Count > 0 Then
                         wrk_desc.RemoveAt(wrk_desc.Count - 1)
                         parent_law = LawEditor.Biz.Structure.DiffUtils.getLawPart(m_mod_ctxt_list, wrk_desc, True, False, False)
@@ -845,7 +847,7 @@ Public Class CommandADMapper
             ' other.
             newLaw.m_conn_lawi = curLaw
             curLaw.addDiff(commandPart.m_rev_type, commandPart.m_rev_area, Nothing)
-            If Not LawEditor.Biz.Structure.DiffUtils.hasDiffType(curLaw, commandPart.m_rev_type, commandPart.m_rev_area, Nothing) Then
+            If Not LawEditor.Biz.Structure.DiffUtils.hasDiffType(newLaw, commandPart.m_rev_type, commandPart.m_rev_area, Nothing) Then
                 newLaw.addDiff(commandPart.m_rev_type, commandPart.m_rev_area, Nothing)
             End If
             If Not newLaw Is Nothing Then
