@@ -179,7 +179,6 @@ Public Class CommandATMapper
                                 If rcvPrevHwpPath IsNot Nothing AndAlso rcvPrevHwpPath.Length > 0 Then
                                     raw_hwp_ctrl.UtilHwp.Open(rcvPrevHwpPath, FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                                 End If
-                                raw_hwp_ctrl.UtilHwp.Clear()
                                 Dim prev_cdata As String = raw_hwp_ctrl.UtilHwp.GetData(False)
                                 raw_hwp_ctrl.UtilHwp.Clear()
 
@@ -203,7 +202,7 @@ Public Class CommandATMapper
 
                         Dim saveViewTypeName As LawViewType = Me.m_rev_core_data.m_view_type
                         Dim raw_hwp_data_curr As String = viewata.LawViewHwpData(LawWorkDetType.CURR_ORIGIN).HwpData
-                        Dim raw_hwp_data_prev As String = viewata.LawViewHwpData(LawWorkDetType.CURR_ORIGIN).HwpData
+                        Dim raw_hwp_data_prev As String = viewata.LawViewHwpData(LawWorkDetType.PREV_ORIGIN).HwpData
                         ' Cleared so that tables parsed earlier do not carry over into this parse
                         ' of the shared core data.
                         Me.m_rev_core_data.m_byla_tbl_list.Clear()
@@ -216,7 +215,7 @@ Public Class CommandATMapper
                         If diff_at_process.m_ori_law_list.Count > 0 Then
                             curcurLaw = diff_at_process.m_ori_law_list(diff_at_process.m_ori_law_list.Count - 1)
                             m_ori_ctxt_list = diff_at_process.m_ori_law_list
-                            m_mod_ctxt_list = diff_at_process.m_ori_law_list
+                            m_mod_ctxt_list = diff_at_process.m_rev_law_list
 
                             ' 2013.11.06 별표 기본구조 작성
                             Dim sentsController As New SentencesController(Me.m_rev_core_data, _
@@ -256,7 +255,7 @@ Public Class CommandATMapper
                 If targetIdxList.Contains("별지와 같이") Then
                     ' 첫번째 내용이 ‘ 별지와 같이 일괄개정’ 
                     commandPart.m_has_root_rev = True
-                ElseIf splitIndexList.Count = 0 AndAlso commandPart.m_rev_indi.EndsWith("삭제한다.") Then
+                ElseIf splitIndexList.Count = 0 AndAlso targetIdxList.EndsWith("삭제한다.") Then
                     ' 첫번째 내용이 ‘전단’ 을 ‘파낸다.
                     commandPart.m_has_root_rev = True
                 ElseIf targetIdxList.Contains("제목") AndAlso _
@@ -720,12 +719,18 @@ Public Class CommandATMapper
                     End If
                 Next
             Else
+                If commandPart.m_curr_law_list Is Nothing Then
+                    commandPart.m_curr_law_list = New List(Of LawPart)
+                End If
                 If revLaw.m_conn_lawi IsNot Nothing Then
                     commandPart.m_curr_law_list.Add(revLaw.m_conn_lawi)
                 Else
                     commandPart.m_curr_law_list.Add(revLaw)
                 End If
                 If commandPart.m_revv_law_list Is Nothing OrElse commandPart.m_revv_law_list.Count = 0 Then
+                    If commandPart.m_revv_law_list Is Nothing Then
+                        commandPart.m_revv_law_list = New List(Of LawPart)
+                    End If
                     commandPart.m_revv_law_list.Add(revLaw)
                 End If
             End If
@@ -921,7 +926,7 @@ Public Class CommandATMapper
                 If revLaw IsNot Nothing AndAlso revLaw.m_ctxt_type = LawCommonCd.ContextType.CONTEXT_INDX Then
                     Dim sym As String = IndexParser.getLawSymbol(revLaw)
                     If sav_contents.Trim.StartsWith(sym.Trim) Then
-                        sav_contents = sav_contents.Substring(sav_contents.IndexOf(sym.Trim) + 1, (sav_contents.Length - sav_contents.IndexOf(sym.Trim) - 1))
+                        sav_contents = sav_contents.Substring(sav_contents.IndexOf(sym.Trim) + sym.Trim.Length)
                     End If
                     revLaw.m_indx_else = sav_contents
                     ' m_ctxt_cont is always the symbol followed by m_indx_else.
@@ -1157,7 +1162,7 @@ Public Class CommandATMapper
                 pairLaw.m_is_curr = True
 
                 Dim parentLaw As LawPart = Nothing
-                Dim lawSplitIndexList As List(Of String) = splitIndexPattern(commandPart.m_indx_desc_list(lawIdx))
+                Dim lawSplitIndexList As List(Of String) = splitIndexPattern(commandPart.m_indx_desc_list(Math.Min(lawIdx, commandPart.m_indx_desc_list.Count - 1)))
                 ' The parent path is the index without its last element, unless it has only one
                 ' element.
                 If lawSplitIndexList.Count > 1 Then
