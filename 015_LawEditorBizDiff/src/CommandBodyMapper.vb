@@ -158,7 +158,9 @@ Public Class CommandBodyMapper
                                         If revLaw.m_child_list.Count > 0 _
                                         AndAlso (revLaw.m_child_list(0).m_frhd_data.m_cont_data.IndexOf(strCurr) < 0 Or commandPart.m_is_multi = True) _
                                         AndAlso Not revc.getTailText(LawRevPartArea.ART) Is Nothing Then
-                                            revc.m_frhd_data.m_cont_data = UtilString.Replace(revc.getTailText(LawRevPartArea.ART), strCurr, strRevv, commandPart.m_is_multi, 0)
+                                            For Each hDtl As TextSplitData In revc.m_rrtl_list
+                                                hDtl.m_cont_data = UtilString.Replace(hDtl.m_cont_data, strCurr, strRevv, commandPart.m_is_multi, 0)
+                                            Next
                                         End If
                                         If Not DirectCast(revc, LawPartDtl).m_indx_else Is Nothing Then
                                             DirectCast(revc, LawPartDtl).m_indx_else = UtilString.Replace(DirectCast(revc, LawPartDtl).m_indx_else, strCurr, strRevv, commandPart.m_is_multi, 0)
@@ -400,15 +402,15 @@ Public Class CommandBodyMapper
                         Next
                     End If
                     If Not contentsList Is Nothing Then
-                        revLaw.m_child_list.Clear()
+                        If Not revLaw.m_child_list Is Nothing Then revLaw.m_child_list.Clear()
                         createNewLawContents(revLaw, contentsList, False)
                     End If
                 Case ART_HANG ' 본문정보를 수정하고 body_contents로 수정한 효과를 낸다.
                     If Not revLaw Is Nothing AndAlso revLaw.m_ctxt_type = LawCommonCd.ContextType.JO Then 'JO
                         Dim lawSymb As String = getLawSymbol(revLaw)
-                        ' Substring starts one character after where the symbol begins. A
-                        ' one-character symbol is removed whole: "X abc" becomes "abc" after Trim.
-                        If revCont.Trim.StartsWith(lawSymb.Trim) Then revCont = revCont.Substring(revCont.IndexOf(lawSymb.Trim) + 1, revCont.Length - revCont.IndexOf(lawSymb.Trim) - 1)
+                        ' Substring starts right after the end of the symbol. The symbol is
+                        ' removed whole: "X abc" becomes "abc" after Trim.
+                        If revCont.Trim.StartsWith(lawSymb.Trim) Then revCont = revCont.Substring(revCont.IndexOf(lawSymb.Trim) + lawSymb.Trim.Length, revCont.Length - revCont.IndexOf(lawSymb.Trim) - lawSymb.Trim.Length)
                         DirectCast(revLaw, LawPartDtl).m_indx_else = revCont.Trim
                         DirectCast(revLaw, LawPartDtl).m_ctxt_cont = lawSymb + " " + revCont.Trim
                     End If
@@ -441,17 +443,17 @@ Public Class CommandBodyMapper
                         ' Splits the new text at the first "(" into symbol and rest. For example,
                         ' "S(title) body" gives symbol "S" and rest "(title) body". Article types
                         ' below split at the first space instead.
-                        If revCont.IndexOf("(") <> 0 Then
+                        If revCont.IndexOf("(") > 0 Then
                             symbol = revCont.Substring(0, revCont.IndexOf("(")).Trim
                             indx_else = revCont.Substring(revCont.IndexOf("(")).Trim
                         Else
-                            If revCont.IndexOf(" ") <> 0 Then
+                            If revCont.IndexOf(" ") > 0 Then
                                 symbol = revCont.Substring(0, revCont.IndexOf(" ")).Trim
                                 indx_else = revCont.Substring(revCont.IndexOf(" ")).Trim
                             End If
                         End If
                     ElseIf DirectCast(revLaw, LawPartDtl).m_indx_type < INDEX_HANG And DirectCast(revLaw, LawPartDtl).m_indx_type >= INDEX_JO Then
-                        If revCont.IndexOf(" ") <> 0 Then
+                        If revCont.IndexOf(" ") > 0 Then
                             symbol = revCont.Substring(0, revCont.IndexOf(" ")).Trim
                             indx_else = revCont.Substring(revCont.IndexOf(" ")).Trim
                         End If
@@ -516,7 +518,7 @@ Public Class CommandBodyMapper
                             Else
                                 If Not revLaw Is Nothing AndAlso revLaw.m_ctxt_type = LawCommonCd.ContextType.JO Then
                                     Dim lawSymb As String = getLawSymbol(revLaw)
-                                    If revCont.Trim.StartsWith(lawSymb.Trim) Then revCont = revCont.Substring(revCont.IndexOf(lawSymb.Trim) + 1, revCont.Length - revCont.IndexOf(lawSymb.Trim) - 1)
+                                    If revCont.Trim.StartsWith(lawSymb.Trim) Then revCont = revCont.Substring(revCont.IndexOf(lawSymb.Trim) + lawSymb.Trim.Length, revCont.Length - revCont.IndexOf(lawSymb.Trim) - lawSymb.Trim.Length)
                                     DirectCast(revLaw, LawPartDtl).m_indx_else = revCont.Trim
                                     DirectCast(revLaw, LawPartDtl).m_ctxt_cont = lawSymb + " " + revCont.Trim
                                 End If
@@ -745,7 +747,7 @@ Public Class CommandBodyMapper
                     If DirectCast(new_law_item, LawPartDtl).m_indx_type >= INDEX_HANG Then ' 법률 제4879호 부칙 부터 조번호보다 항/호/목이 변경될 경우발생.
                         '조문이 신설될 경우 조문의 존재유무를 확인하여 설정해준다.
                         Dim pre_law_item As LawPart = Nothing
-                        Dim pre_cont_list As List(Of String) = UtilString.getIndexPatternMatches(innn_revl_item.m_indx_desc_list(innn_mem_indx))
+                        Dim pre_cont_list As List(Of String) = UtilString.getIndexPatternMatches(innn_revl_item.m_indx_desc_list(Math.Min(innn_mem_indx, innn_revl_item.m_indx_desc_list.Count - 1)))
                         If pre_cont_list.Count > 0 Then
                             pre_cont_list.RemoveAt(pre_cont_list.Count - 1)
                             pre_law_item = DiffUtils.getLawPart(m_mod_ctxt_list, pre_cont_list, True, False, False)
@@ -786,11 +788,11 @@ Public Class CommandBodyMapper
                                 Dim curlaw As LawPart
                                 curlaw = m_ori_ctxt_list(i)
                                 If curlaw.Equals(config_law) Then
-                                    If i < m_mod_ctxt_list.Count - 1 Then
-                                        m_mod_ctxt_list.Insert(i + 1, new_law_orig)
+                                    If i < m_ori_ctxt_list.Count - 1 Then
+                                        m_ori_ctxt_list.Insert(i + 1, new_law_orig)
                                     Else
-                                        If new_law_orig.containsIn(m_mod_ctxt_list) = False Then
-                                            m_mod_ctxt_list.Add(new_law_orig)
+                                        If new_law_orig.containsIn(m_ori_ctxt_list) = False Then
+                                            m_ori_ctxt_list.Add(new_law_orig)
                                         End If
                                     End If
                                     Exit For
@@ -1064,9 +1066,9 @@ Public Class CommandBodyMapper
                                 mcdc_lawi.m_conn_lawi = orgValue
                                 innn_law_item.m_conn_lawi.m_child_list.Add(mcdc_lawi)
                                 mcdc_lawi.m_pppp_lawi = innn_law_item.m_conn_lawi
-                                If innn_law_item.m_conn_lawi.m_child_list.Count > 0 Then
-                                    innn_law_item.m_conn_lawi.m_child_list(innn_law_item.m_conn_lawi.m_child_list.Count - 1).m_next_lawi = mcdc_lawi
-                                    mcdc_lawi.m_prev_lawi = innn_law_item.m_conn_lawi.m_child_list(innn_law_item.m_conn_lawi.m_child_list.Count - 1)
+                                If innn_law_item.m_conn_lawi.m_child_list.Count > 1 Then
+                                    innn_law_item.m_conn_lawi.m_child_list(innn_law_item.m_conn_lawi.m_child_list.Count - 2).m_next_lawi = mcdc_lawi
+                                    mcdc_lawi.m_prev_lawi = innn_law_item.m_conn_lawi.m_child_list(innn_law_item.m_conn_lawi.m_child_list.Count - 2)
                                 End If
                                 mcdc_lawi.updateParentDiffStatus()
                             End If
