@@ -534,7 +534,7 @@ Public Class CommandDescriptor
                     If Not curr_rev_item.m_curr_data Is Nothing AndAlso
                        curr_rev_item.m_curr_data.Length <> 0 AndAlso
                        Not curr_rev_item.m_revv_data Is Nothing AndAlso
-                       curr_rev_item.m_curr_data.Length <> 0 Then
+                       curr_rev_item.m_revv_data.Length <> 0 Then
 
                         If curr_rev_item.m_revv_law_list.Count = 1 AndAlso
                              curr_rev_item.m_rev_type = revl_item.m_rev_type AndAlso
@@ -741,7 +741,7 @@ Public Class CommandDescriptor
                     ' types outside Pyeon..Jo.
                     Dim bIsTitleTail As Boolean = indx_part.Trim().EndsWith(DOC_COMMAND_PRESERVED_TEXT.PartTitle)
                     If bIsTitleTail = False AndAlso m_rev_law_item.m_indx_type <= LawPartType.Jo AndAlso m_rev_law_item.m_indx_type >= LawPartType.Pyeon Then
-                        addCommand(UtilString.TrimRight(indx_part) & "의 ")
+                        addCommand("의 ")
 
                         addCommand(DOC_COMMAND_PRESERVED_TEXT.PartTitle)
                         addCommand(" ")
@@ -775,7 +775,7 @@ Public Class CommandDescriptor
 
                 '상위항목 숫자
                 Dim uppIdx_ctxt As String = ""
-                If m_rev_law_item.getParentLawList(False, True) Is Nothing AndAlso m_rev_law_item.getParentLawList(False, True).Count > 0 Then
+                If Not m_rev_law_item.getParentLawList(False, True) Is Nothing AndAlso m_rev_law_item.getParentLawList(False, True).Count > 0 Then
                     uppIdx_ctxt = IndexParser.getUpperIndexDesc(m_rev_law_item, LawRevPartType.Modify, m_rev_law_item.getParentLawList(False, True)(0), -1, LawCommonCd.ContextType.AdNote, True, False, False)
                 Else
                     uppIdx_ctxt = IndexParser.getUpperIndexDesc(m_rev_law_item, LawRevPartType.Modify, Nothing, -1, LawCommonCd.ContextType.AdNote, True, False, False)
@@ -801,7 +801,7 @@ Public Class CommandDescriptor
 
                 '상위항목 숫자
                 Dim uppIdx_ctxt As String = ""
-                If m_rev_law_item.getParentLawList(False, True) Is Nothing AndAlso m_rev_law_item.getParentLawList(False, True).Count > 0 Then
+                If Not m_rev_law_item.getParentLawList(False, True) Is Nothing AndAlso m_rev_law_item.getParentLawList(False, True).Count > 0 Then
                     uppIdx_ctxt = IndexParser.getUpperIndexDesc(m_rev_law_item, LawRevPartType.Modify, m_rev_law_item.getParentLawList(False, True)(0), -1, LawCommonCd.ContextType.AdNote, True, False, False)
                 Else
                     uppIdx_ctxt = IndexParser.getUpperIndexDesc(m_rev_law_item, LawRevPartType.Modify, Nothing, -1, LawCommonCd.ContextType.AdNote, True, False, False)
@@ -1352,6 +1352,9 @@ Public Class CommandDescriptor
             addCommand(DOC_COMMAND_PRESERVED_TEXT.PrePositionEx & " ")
         ElseIf Not jo_item Is Nothing Then
             jo_item = DiffUtils.getPreviousJoIndex(jo_item)
+            If Not jo_item Is Nothing Then
+                indx_desc = IndexParser.getLawIndexDesc(jo_item, False, False)
+            End If
             addCommand(indx_desc & " ")
             addCommand(DOC_COMMAND_PRESERVED_TEXT.NextPositionEx & " ")
         End If
