@@ -429,7 +429,8 @@ Public Class CommandFMMapper
                 '[동일성에 대한 정의.101]
                 '[예외상황에 대한 정의.102]'
                 '102.5 색인개선의 ToBe적용(2012-11-19)
-                If resultLawPart IsNot Nothing AndAlso indexLawPart.m_conn_lawi IsNot Nothing Then
+                If resultLawPart IsNot Nothing AndAlso indexLawPart.m_conn_lawi IsNot Nothing _
+                   AndAlso resultLawPart.m_conn_lawi IsNot Nothing Then
                     resultLawPart = resultLawPart.m_conn_lawi
                 End If
             End If
