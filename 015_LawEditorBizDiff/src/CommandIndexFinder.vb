@@ -506,8 +506,8 @@ goto_xx22:
 
                                 If Me.m_view_type = LawViewType.AttachedForm Then
                                     Dim av_lawData_list As List(Of LawViewMainLawDataSub) = Nothing
-                                    Dim dataxclass As String = CType(part_general, LawPartDtl).m_indx_symb.Replace("별지 제", "")
-                                    dataxclass = dataxclass.Replace("서식", "")
+                                    Dim dataxclass As String = CType(part_general, LawPartDtl).m_indx_symb
+                                    If dataxclass IsNot Nothing Then dataxclass = dataxclass.Replace("별지 제", "").Replace("서식", "")
                                     av_lawData_list = m_rev_core_data.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttachedForm, Nothing).GetLawDataList()
                                     For Each workspace_data_sub As LawViewMainLawDataSub In av_lawData_list
 
@@ -639,7 +639,7 @@ goto_xx23:
                                 ' children, otherwise NONE.
                                 If have_row_col AndAlso have_cell Then
                                     If part_general.m_child_list IsNot Nothing AndAlso part_general.m_child_list.Count > 0 Then
-                                        If part_general.m_conn_lawi Is Nothing OrElse (part_general.m_conn_lawi.m_child_list IsNot Nothing AndAlso part_general.m_child_list.Count > 0) Then
+                                        If part_general.m_conn_lawi Is Nothing OrElse (part_general.m_conn_lawi.m_child_list IsNot Nothing AndAlso part_general.m_conn_lawi.m_child_list.Count > 0) Then
                                             rev_area = LawRevPartArea.CHILDREN
                                             GoTo goto_x21
                                         End If
@@ -723,7 +723,7 @@ goto_x22:
                                     Dim rev_last_lawi As LawPart = revCommandPart.m_revv_law_list(revCommandPart.m_revv_law_list.Count - 1)
                                     If part_general.m_is_curr = True Then
                                         rev_start_lawi = revCommandPart.m_curr_law_list(0)
-                                        rev_last_lawi = revCommandPart.m_curr_law_list(revCommandPart.m_revv_law_list.Count - 1)
+                                        rev_last_lawi = revCommandPart.m_curr_law_list(revCommandPart.m_curr_law_list.Count - 1)
                                     End If
 
                                     Dim connect_flag As Boolean = False
