@@ -105,7 +105,7 @@ Public Class CommandMapper
                             If testMem2 IsNot Nothing Then
                                 For indx_mem2 = testMem2.Count - 1 To 0 Step -1
                                     Dim indx_desc_curr As String = ""
-                                    If itm_cmnd_part.m_indx_desc_list.Count > indx_mem2 Then
+                                    If itm_cmnd_part.m_indx_desc_list IsNot Nothing AndAlso itm_cmnd_part.m_indx_desc_list.Count > indx_mem2 Then
                                         indx_desc_curr = itm_cmnd_part.m_indx_desc_list(indx_mem2)
                                     Else
                                         Exit For
@@ -154,7 +154,7 @@ Public Class CommandMapper
                         Dim itm_revl_part = itm_revl_grp.m_revl_indi_list(indx_pt)
                         ' Splits only whole-entry updates, inserts and deletes that have a root
                         ' revision and name more than one revised entry.
-                        If (itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_UPDATE Or itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_INSERT Or itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_DELETE) And itm_revl_part.m_rev_area = LawRevPartArea.LAW_PART_NONE And itm_revl_part.m_has_root_rev = True And itm_revl_part.m_revv_law_list.Count > 1 Then
+                        If (itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_UPDATE Or itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_INSERT Or itm_revl_part.m_rev_type = LawRevPartType.LAW_IDU_DELETE) And itm_revl_part.m_rev_area = LawRevPartArea.LAW_PART_NONE And itm_revl_part.m_has_root_rev = True AndAlso itm_revl_part.m_revv_law_list IsNot Nothing AndAlso itm_revl_part.m_revv_law_list.Count > 1 Then
                             ' Peels entries off the end until only one remains, and gives each one
                             ' its own group inserted right after this one. Every new group goes
                             ' into the same slot, so the final order matches the source order.
@@ -202,6 +202,7 @@ Public Class CommandMapper
                                             ' Forms are not compared by exact text. The literal
                                             ' markers are removed from the entry's symbol and from
                                             ' the open form's title first.
+                                            If openDocLawi.m_indx_symb Is Nothing Then Exit For
                                             Dim openDocLawiSbrIndxSymb As String = openDocLawi.m_indx_symb.Replace("별지 제", "")
                                             openDocLawiSbrIndxSymb = openDocLawiSbrIndxSymb.Replace("서식", "")
                                             If openDocLawiSbrIndxSymb.Equals(itm_open_lawP.Current.Replace("서식 ", "")) Then
@@ -399,7 +400,7 @@ Public Class CommandMapper
                     parent_lawis_indx_desc.Add(IndexParser.getLawIndexDesc(plawi, False, False))
                 Next
                 parent_lawis_revv_ctxt = New List(Of LawPart)
-                DiffUtils.getLawPartList(m_revv_ctxt_list, rev_cmmd_lawi, 0, parent_lawis_revv_ctxt, True)
+                DiffUtils.getLawPartList(m_revv_ctxt_list, parent_lawis_indx_desc, 0, parent_lawis_revv_ctxt, True)
                 If parent_lawis_revv_ctxt IsNot Nothing AndAlso parent_lawis_revv_ctxt.Count > 1 Then
                     ' Walks backward so RemoveAt leaves unvisited entries in place, and stops once
                     ' a single entry remains.
@@ -490,7 +491,7 @@ Public Class CommandMapper
 
                 ElseIf innn_revl_indi.m_rev_area = LawRevPartArea.LAW_PART_CNTNT Then
 
-                    If rslt_rev_indi_prev.m_child_list IsNot Nothing AndAlso rslt_rev_indi_prev.m_child_list.Count > 0 Then
+                    If rslt_rev_indi_prev IsNot Nothing AndAlso rslt_rev_indi_prev.m_child_list IsNot Nothing AndAlso rslt_rev_indi_prev.m_child_list.Count > 0 Then
 
                         m_revl_map_cpsr.setAllRevision(rslt_rev_indi_prev, innn_revl_indi, innn_cont_list)
                     Else
@@ -557,7 +558,7 @@ Public Class CommandMapper
         Catch ex1 As ThreadAbortException
 
         Catch ex2 As ThreadInterruptedException
-
+            Throw
         Catch ex3 As Exception
             Throw ex3
         End Try
