@@ -163,6 +163,9 @@ Public Class CompareAnalyzer
                             For c = contentsTypeList.Count - 1 To indx_pos + 1 Step -1
 
                                 contentsTypeList.RemoveAt(c)
+                                If contentsLarTypeList.Count > c Then
+                                    contentsLarTypeList.RemoveAt(c)
+                                End If
                             Next
 
                         End If
@@ -272,9 +275,6 @@ Public Class CompareAnalyzer
                         If revLawFound Then
 
                             Dim cnt_pos As Integer = 0
-                            If DiffUtils.hasDiffType(tmpLawPart, LawRevPartType.MARK, LawRevPartArea.UNDEFINED, Nothing) And modContProps.Count > 1 Then
-                                cnt_pos = 1
-                            End If
 
                             ' Amended text with "--" separators is split into pieces that feed the
                             ' instruction parts one by one through cnt_pos. Without "--",
@@ -303,13 +303,13 @@ Public Class CompareAnalyzer
                                     ' leading period. The symbol is checked twice so one that
                                     ' follows the period is removed too.
                                     If modContProps.Count = 0 Then
-                                        If Not CType(tmpLawPart, LawPartDtl).m_indx_symb Is Nothing AndAlso ContentLine.Trim().StartsWith(CType(tmpLawPart, LawPartDtl).m_indx_symb) Then
+                                        If Not tmpLawPart Is Nothing AndAlso Not CType(tmpLawPart, LawPartDtl).m_indx_symb Is Nothing AndAlso ContentLine.Trim().StartsWith(CType(tmpLawPart, LawPartDtl).m_indx_symb) Then
                                             ContentLine = UtilString.ReplaceFirst(ContentLine.Trim(), CType(tmpLawPart, LawPartDtl).m_indx_symb, "", 0).Trim()
                                         End If
                                         If ContentLine.Trim().StartsWith(".") Then
                                             ContentLine = ContentLine.Trim().Substring(1).Trim()
                                         End If
-                                        If Not CType(tmpLawPart, LawPartDtl).m_indx_symb Is Nothing AndAlso ContentLine.Trim().StartsWith(CType(tmpLawPart, LawPartDtl).m_indx_symb) Then
+                                        If Not tmpLawPart Is Nothing AndAlso Not CType(tmpLawPart, LawPartDtl).m_indx_symb Is Nothing AndAlso ContentLine.Trim().StartsWith(CType(tmpLawPart, LawPartDtl).m_indx_symb) Then
                                             ContentLine = UtilString.ReplaceFirst(ContentLine.Trim(), CType(tmpLawPart, LawPartDtl).m_indx_symb, "", 0)
                                         End If
                                     End If
@@ -322,6 +322,9 @@ Public Class CompareAnalyzer
                                 If modContProps.Count = 0 Then
                                     Continue For
                                 End If
+                            End If
+                            If DiffUtils.hasDiffType(tmpLawPart, LawRevPartType.MARK, LawRevPartArea.UNDEFINED, Nothing) And modContProps.Count > 1 Then
+                                cnt_pos = 1
                             End If
 
                             ' The next untyped entry will not be merged with this one.
@@ -362,7 +365,7 @@ Public Class CompareAnalyzer
                                             CType(tmpLawPart, LawPartDtl).m_ctxt_cont = tmp_ori_cont
                                             revPart.m_revv_data = tmp_ori_cont
                                             foundRevGroup.Contents = New StringBuilder(foundRevGroup.Contents.ToString() & tmp_ori_cont)
-                                        ElseIf Not tmpLawPart Is Nothing AndAlso revPart.m_rev_area = LawRevPartArea.SIdi_ And modContProps.Count > 0 Then
+                                        ElseIf Not tmpLawPart Is Nothing AndAlso revPart.m_rev_area = LawRevPartArea.SIdi_ And modContProps.Count > cnt_pos Then
                                             ' For a paragraph, a SIdi_ change is applied to its
                                             ' parent.
                                             If CType(tmpLawPart, LawPartDtl).m_indx_type = LawPartType.HANG Then
@@ -593,7 +596,7 @@ Public Class CompareAnalyzer
                                                                         ' words is skipped.
                                                                         Dim strt_pos As Integer = wChange.m_bef_ori_cnt
                                                                         Dim wrds_Lst As New List(Of String)
-                                                                        If wChange.m_bef_ori_cnt < 0 Then
+                                                                        If wChange.m_bef_ori_cnt < 0 AndAlso Not CType(prevLaw, LawPartDtl).m_indx_else Is Nothing Then
                                                                             wChange.m_bef_ori_cnt = CType(prevLaw, LawPartDtl).m_indx_else.IndexOf(wChange.m_curr_data)
                                                                         End If
                                                                         If Not CType(prevLaw, LawPartDtl).m_indx_else Is Nothing AndAlso CType(prevLaw, LawPartDtl).m_indx_else.Length > 0 AndAlso strt_pos > 0 Then
@@ -615,8 +618,8 @@ Public Class CompareAnalyzer
                                                                                 Exit For
                                                                             ElseIf newMarkSiYu.Contains(imsiTxt) Then
                                                                                 If bef_string.Length > 0 Then
-                                                                                    If newMarkSiYu.Contains(bef_string + " " + imsiTxt) Then
-                                                                                        bef_string = bef_string + " " + imsiTxt
+                                                                                    If newMarkSiYu.Contains(imsiTxt + " " + bef_string) Then
+                                                                                        bef_string = imsiTxt + " " + bef_string
                                                                                         If newMarkSiYu.StartsWith(bef_string) Then
                                                                                             Exit For
                                                                                         End If
@@ -640,14 +643,14 @@ Public Class CompareAnalyzer
                                                                             wChange.m_curr_data = (bef_string.Trim() + " " + wChange.m_curr_data).Trim()
                                                                         End If
                                                                         ' strt_pos is the offset just past the extended
-                                                                        ' phrase. The prefix length is subtracted because
-                                                                        ' m_bef_ori_cnt points at the start of the
-                                                                        ' unextended phrase. For example, m_bef_ori_cnt 4
+                                                                        ' phrase. The prefix length and the joining space are
+                                                                        ' subtracted because m_bef_ori_cnt points at the start
+                                                                        ' of the unextended phrase. For example, m_bef_ori_cnt 4
                                                                         ' with "나 다" (3 chars) and prefix "나" (1 char) gives
-                                                                        ' 6.
+                                                                        ' 5.
                                                                         strt_pos = wChange.m_bef_ori_cnt + wChange.m_curr_data.Length
                                                                         If Not bef_string.Trim().Length = 0 Then
-                                                                            strt_pos = strt_pos - bef_string.Trim().Length
+                                                                            strt_pos = strt_pos - bef_string.Trim().Length - 1
                                                                         End If
                                                                         Dim aft_Strinh_Lst As New List(Of String)
                                                                         If Not CType(prevLaw, LawPartDtl).m_indx_else Is Nothing AndAlso CType(prevLaw, LawPartDtl).m_indx_else.Length > 0 AndAlso strt_pos >= 0 AndAlso CType(prevLaw, LawPartDtl).m_indx_else.Length > strt_pos Then
@@ -665,8 +668,8 @@ Public Class CompareAnalyzer
                                                                                 Exit For
                                                                             ElseIf newMarkSiYu.Contains(imsiTxt) Then
                                                                                 If bef_string.Length > 0 Then
-                                                                                    If newMarkSiYu.Contains(imsiTxt + " " + bef_string) Then
-                                                                                        bef_string = (imsiTxt + " " + bef_string).Trim()
+                                                                                    If newMarkSiYu.Contains(bef_string + " " + imsiTxt) Then
+                                                                                        bef_string = (bef_string + " " + imsiTxt).Trim()
                                                                                         If newMarkSiYu.EndsWith(bef_string) Then
                                                                                             Exit For
                                                                                         End If
