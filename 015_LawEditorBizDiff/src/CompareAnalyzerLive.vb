@@ -197,7 +197,7 @@ Public Class CompareAnalyzerLive
                 p_new_revv_cont_desc = IndexParser.getIndexDesc(p_curr_cont_type2, p_chidx_item_no0, p_einhang_item_no0)
 
                 Dim p_delete_chk As Boolean = False
-                Dim p_delete_idx As Integer = -1
+                Dim p_delete_idx As Integer = -2
 
                 p_revv_mark_cont = ""
                 p_curr_lawi_state = ""
@@ -228,11 +228,12 @@ Public Class CompareAnalyzerLive
                             Exit For
                         Else
                             p_delete_idx = lii_1 - 1
+                            Exit For
                         End If
                     End If
                 Next
 
-                If p_delete_idx >= 0 Then
+                If p_delete_idx >= -1 Then
                     '??? 같은색인이나 하위 색인정보 삭제
                     For lii_1 As Integer = p_insert_diff_list.Count - 1 To p_delete_idx + 1 Step -1
                         p_insert_diff_list.RemoveAt(lii_1)
@@ -373,7 +374,7 @@ Public Class CompareAnalyzerLive
                     End If
 
                     Dim p_new_curr_cont As String = UtilString.ReplaceFirst(p_curr_cont_fore, p_curr_lawi_skey, "", 0).Trim
-                    Dim p_new_rev_cont As String = UtilString.ReplaceFirst(p_rev_cont_fore, p_curr_lawi_skey, "", 0).Trim
+                    Dim p_new_rev_cont As String = UtilString.ReplaceFirst(p_rev_cont_fore, p_revv_lawi_skey, "", 0).Trim
 
                     ' A CHANG..JO row whose text differs is replaced whole on the NO area.
                     If p_curr_cont_type2 <= LawPartType.JO And p_curr_cont_type2 >= LawPartType.CHANG And Not p_curr_cont_fore = p_rev_cont_fore Then
@@ -435,7 +436,7 @@ Public Class CompareAnalyzerLive
 
                     If p_word_change_info.Count > 0 Then
 
-                        p_curr_cont_type2 = p_word_change_info(0).m_rev_type
+                        p_item_rev_type = p_word_change_info(0).m_rev_type
                         For Each p_word_chg_row As WordChanges In p_word_change_info    '단위칸 변경사항 목록을 읽기위해 For 
                             ' updateCompareContents takes the amended text before the current
                             ' text, while addDiffInfo stores current before amended. That is why
@@ -678,7 +679,7 @@ Public Class CompareAnalyzerLive
                             ' m_ctxt_cont is built as symbol + text, so text that already starts
                             ' with the symbol is cut first to avoid a repeat.
                             If p_mod_cont_state_str.Trim.StartsWith(p_lawsymbole.Trim) Then
-                                p_mod_cont_state_str = p_mod_cont_state_str.Substring(p_mod_cont_state_str.IndexOf(p_lawsymbole.Trim) + 1, p_mod_cont_state_str.Length - p_mod_cont_state_str.IndexOf(p_lawsymbole.Trim) - 1)
+                                p_mod_cont_state_str = p_mod_cont_state_str.Substring(p_mod_cont_state_str.IndexOf(p_lawsymbole.Trim) + p_lawsymbole.Trim.Length, p_mod_cont_state_str.Length - p_mod_cont_state_str.IndexOf(p_lawsymbole.Trim) - p_lawsymbole.Trim.Length)
                             End If
                             Dim p_new_cont_txt = p_lawsymbole + p_mod_cont_state_str
                             curLaw.m_indx_else = p_mod_cont_state_str
