@@ -252,7 +252,7 @@ Partial Public Class CompareDescriptor
                         End If
                     End If
 
-                    If currLaw.m_conn_lawi IsNot Nothing Then
+                    If currLaw IsNot Nothing Then
                         If currLaw.m_conn_lawi IsNot Nothing Then
                             If CType(currLaw.m_conn_lawi, LawPartDtl).m_is_indx_symb_prn = True Then
                                 If CType(currLaw, LawPartDtl).m_indx_type = LawPartType.SECT_HO_LIST OrElse CType(currLaw, LawPartDtl).m_indx_type = LawPartType.SUB_HO_LIST Then
