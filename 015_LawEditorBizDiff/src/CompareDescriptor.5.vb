@@ -80,7 +80,7 @@ Partial Public Class CompareDescriptor
                     ' already folded into this entry through subs.
                     For Each idp As DiffProps In currLaw.m_diff_prop_list
                         If (idp IsNot Nothing) AndAlso idp.m_rev_type = LawRevPartType.PART_SUBSTITUTE Then
-                            If (idp.diffArea = LawRevPartArea.SECT_CONT Or idp.diffArea = LawRevPartArea.GOVR Or diffArea = LawRevPartArea.HDCT Or diffArea = LawRevPartArea.HDLM) Then
+                            If (idp.diffArea = LawRevPartArea.SECT_CONT Or idp.diffArea = LawRevPartArea.GOVR Or idp.diffArea = LawRevPartArea.HDCT Or idp.diffArea = LawRevPartArea.HDLM) Then
                                 idp.isUsed = True
                             End If
                         End If
@@ -117,7 +117,7 @@ Partial Public Class CompareDescriptor
                     ''!중복 문장이 있는지 확인
                     If Not out.EndsWith(subs1.m_curr_cont) Then
                         out += subs1.m_curr_cont
-                        out += RevMarkerUtils.setMark(subs1.m_revv_cont, RevMartType.ADD_MARK_ALL, True, True)
+                        out_after += RevMarkerUtils.setMark(subs1.m_revv_cont, RevMartType.ADD_MARK_ALL, True, True)
                     End If
 
                 Next
