@@ -209,7 +209,7 @@ Partial Public Class CompareDescriptor
 
                             If (RevPartArea = LawRevPartArea.REV_LAW_PROV_HEADER Or RevPartArea = LawRevPartArea.REV_LAW_PARA_HEADER) _
                                 And (oneDiff.diffArea = LawRevPartArea.REV_LAW_PROV_CONTN Or oneDiff.diffArea = LawRevPartArea.REV_LAW_PARA_CONTN_AP _
-                                Or RevPartArea = LawRevPartArea.REV_PREF_CONT Or RevPartArea = LawRevPartArea.REV_CTAI_CONTEXT) Then
+                                Or oneDiff.diffArea = LawRevPartArea.REV_PREF_CONT Or oneDiff.diffArea = LawRevPartArea.REV_CTAI_CONTEXT) Then
 
                                 Continue For
                             End If
@@ -285,7 +285,7 @@ Partial Public Class CompareDescriptor
                                         End If
                                     End If
                                     If Not currLaw.m_conn_lawi Is Nothing Then
-                                        If bmcnt < currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Length And currContent.IndexOf(currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Trim()) >= 0 Then
+                                        If bmcnt < currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Length And revvContent.IndexOf(currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Trim()) >= 0 Then
                                             plainoldMcnt += currLaw.m_conn_lawi.m_frhd_data.m_cont_data.Length
                                         End If
                                     Else
@@ -433,14 +433,19 @@ Partial Public Class CompareDescriptor
                 ' With no word changes, the text is split at the symbol end into an unmarked head
                 ' and a body that is marked as a whole.
                 If Not currLaw.m_conn_lawi Is Nothing Then
-                    revvSymbEnd = revvContent.IndexOf(currLaw.m_conn_lawi.m_indx_symb) + currLaw.m_conn_lawi.m_indx_symb.Length
+                    If currLaw.m_conn_lawi.m_indx_symb IsNot Nothing Then
+                        revvSymbEnd = revvContent.IndexOf(currLaw.m_conn_lawi.m_indx_symb) + currLaw.m_conn_lawi.m_indx_symb.Length
+                    End If
                 Else
-                    revvSymbEnd = revvContent.IndexOf(currLaw.m_indx_symb) + currLaw.m_indx_symb.Length
+                    If currLaw.m_indx_symb IsNot Nothing Then
+                        revvSymbEnd = revvContent.IndexOf(currLaw.m_indx_symb) + currLaw.m_indx_symb.Length
+                    End If
                 End If
                 revvHead = revvContent.Substring(0, revvSymbEnd)
                 currHead = currContent.Substring(0, currSymbEnd)
                 If RevPartArea = LawRevPartArea.REV_LAW_PARA_HEADER Or RevPartArea = LawRevPartArea.REV_LAW_PROV_HEADER Then
                     revvSymbEnd = 0
+                    currSymbEnd = 0
                     revvHead = ""
                     currHead = ""
                 End If
@@ -497,7 +502,11 @@ Partial Public Class CompareDescriptor
             If (DiffUtils.hasDiffArea(currLaw, LawRevPartArea.REV_LAW_ALL) Or DiffUtils.hasDiffArea(currLaw, LawRevPartArea.REV_LAW_TITLE)) _
                 And currLaw.m_ctxt_type = LawCommonCd.ContextType.FREE_CONTENT And currLaw.m_cont_type = LawCommonCd.NoSymbolType.SpecialChars Then
                 currContent = RevMarkerUtils.setMark(currLaw.m_ctxt_cont, RevMartType.DELETE, True, True)
-                revvContent = RevMarkerUtils.setMark(currLaw.m_conn_lawi.m_ctxt_cont, RevMartType.DELETE, True, True)
+                If currLaw.m_conn_lawi Is Nothing Then
+                    revvContent = RevMarkerUtils.setMark(currLaw.m_ctxt_cont, RevMartType.DELETE, True, True)
+                Else
+                    revvContent = RevMarkerUtils.setMark(currLaw.m_conn_lawi.m_ctxt_cont, RevMartType.DELETE, True, True)
+                End If
             End If
 
             resultPair.addOriginalPart(currLaw)
