@@ -93,7 +93,7 @@ Partial Public Class CompareDescriptor
         If inStr.Trim.StartsWith("(") And inStr.Trim.EndsWith(")") Then
             prefix &= "("
             postfix = ")" & postfix
-            inStr = inStr.Substring(1, inStr.Length - 2)
+            inStr = inStr.Trim.Substring(1, inStr.Trim.Length - 2)
         End If
         If inStr Is Nothing OrElse inStr.Length = 0 Then
             Return ""
