@@ -22,7 +22,7 @@ Partial Public Class CompareDescriptor
     ''' </summary>
     Public Sub New(ByVal currentContextList As List(Of LawPart), ByRef revResultDataList As List(Of RevCommandGroup), ByVal viewType As LawViewType)
 
-        m_revl_grp_list = revResultDataList
+        If revResultDataList IsNot Nothing Then m_revl_grp_list = revResultDataList
         m_curr_law_list = currentContextList
         m_law_view_type = viewType
 
@@ -38,6 +38,7 @@ Partial Public Class CompareDescriptor
             Dim revlGrp_tmp As RevCommandGroup = revResultDataList(i)
             For Each revlPart_tmp As RevCommandPart In revlGrp_tmp.m_revl_indi_list
                 revlPart_tmp.m_is_prn_out = False
+                If revlPart_tmp.m_revv_law_list IsNot Nothing Then
                 For Each lawPart_tmp As LawPart In revlPart_tmp.m_revv_law_list
                     If lawPart_tmp.m_diff_prop_list IsNot Nothing Then
                         For Each diffProp_tmp As DiffProps In lawPart_tmp.m_diff_prop_list
@@ -53,6 +54,7 @@ Partial Public Class CompareDescriptor
                         Next
                     End If
                 Next
+                End If
             Next
         Next
     End Sub
@@ -347,7 +349,7 @@ lable_1:
                         ((diffProp.m_rev_type = LawRevPartType.명령_삽입 Or diffProp.m_rev_type = LawRevPartType.명령_추가 Or diffProp.m_rev_type = LawRevPartType.명령_삭제) And Not innn_curr_lawi.m_has_child_diff) Or _
                         (innn_curr_lawi.m_ctxt_type = LawCommonCd.ContextType.첫항 AndAlso DirectCast(innn_curr_lawi, LawPartDtl).m_indx_type = LawPartType.조 AndAlso diffProp.m_rev_type <> LawRevPartType.Change AndAlso _
                         (innn_curr_lawi.m_child_list Is Nothing OrElse innn_curr_lawi.m_child_list.Count = 1) AndAlso _
-                        (innn_curr_lawi.m_child_list(0).m_child_list Is Nothing OrElse (innn_curr_lawi.m_child_list(0).m_child_list.Count = 0 And Not innn_curr_lawi.m_child_list(0).m_is_diff))) Then
+                        (innn_curr_lawi.m_child_list Is Nothing OrElse innn_curr_lawi.m_child_list(0).m_child_list Is Nothing OrElse (innn_curr_lawi.m_child_list(0).m_child_list.Count = 0 And Not innn_curr_lawi.m_child_list(0).m_is_diff))) Then
                         bRet = False
                     End If
                 Next
