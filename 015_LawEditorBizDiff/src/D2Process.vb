@@ -38,8 +38,9 @@ Public Class D2Process
 		m_match_data = New ArrayList
 		dst_size = m_dst_data.SIZE
 		src_size = m_src_data.SIZE
-		' If either side is empty, no matching runs and m_stat_data is not rebuilt. PROCESS_REPORT
+		' If either side is empty, no matching runs and m_stat_data stays Nothing. PROCESS_REPORT
 		' checks it for Nothing for that reason.
+		m_stat_data = Nothing
 		If dst_size > 0 And src_size > 0 Then
 			m_stat_data = New D2StatList(dst_size)
 			_D2_RANGE(0, dst_size - 1, 0, src_size - 1)
@@ -255,8 +256,7 @@ Public Class D2Process
 			If src_indx > src_end Then
 				Exit Do
 			End If
-			' After each probe, the search skips ahead by the best length found so far plus one.
-			src_indx = src_indx + max_size
+			' After each probe, the search moves on to the next src position.
 			src_indx += 1
 		Loop
 		If max_indx = -1 Then
