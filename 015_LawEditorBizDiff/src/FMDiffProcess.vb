@@ -770,6 +770,7 @@ Public Class FMDiffProcess
                 revl_grp = m_rev_core_data.m_revl_grp_list.Item(cmd_idx)
                 If revl_grp.m_rev_indi_sbr.ToString.Trim.StartsWith("제") Or revl_grp.m_rev_indi_sbr.ToString.Trim.StartsWith(lawTopic) Then
                     start_positon = cmd_idx + 1
+                    Exit For
                 ElseIf revl_grp.m_rev_indi_sbr.ToString.Trim.StartsWith("별지") Then
                     start_positon = cmd_idx
                     Exit For
