@@ -188,7 +188,7 @@ Public Class HierarchicalTreeConnector
                 If lawPart.m_conn_lawi IsNot Nothing AndAlso
                         lawPart.m_conn_lawi.m_hdtl_split AndAlso
                         lawPart.m_conn_lawi.m_rrtl_list.Count > 0 Then
-                    For j As Integer = 0 To lawPart.m_rrtl_list.Count - 1
+                    For j As Integer = 0 To lawPart.m_conn_lawi.m_rrtl_list.Count - 1
                         lawPart.addDiff(LawRevPartType.AddRow, lawPart.m_conn_lawi.m_rrtl_list(j).m_hdtl_type, Nothing)
                     Next
                 End If
