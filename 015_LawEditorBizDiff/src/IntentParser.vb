@@ -120,7 +120,7 @@ Public Class IntentParser
                             Dim m_indx_from As String = GetMoveFromIndex(CType(croot, LawPartDtl).m_ctxt_cont)
                             ' GetMoveFromIndex returns "" when no move marker is found, and
                             ' then no intent is updated.
-                            If Not m_indx_from Is Nothing And m_indx_from.Length > 0 Then
+                            If Not m_indx_from Is Nothing And m_indx_from.Length > 0 AndAlso Not croot.m_user_indt_list Is Nothing Then
 
                                 ' Only the first MOVE_LINE_FROM intent gets the source index.
                                 For Each uIndent As UserIntent In croot.m_user_indt_list
@@ -141,7 +141,7 @@ Public Class IntentParser
                         End If
 
                         rev_ctxt_without_intent = removeIntents(CType(croot, LawPartDtl).m_ctxt_cont)
-                        rev_indx_desc_without_intent = removeIntents(CType(croot, LawPartDtl).m_indx_else)
+                        If Not CType(croot, LawPartDtl).m_indx_else Is Nothing Then rev_indx_desc_without_intent = removeIntents(CType(croot, LawPartDtl).m_indx_else)
 
                         ' The emptiness test uses Trim, while the stored text keeps any
                         ' leading spaces and loses only the trailing ones.
@@ -152,7 +152,7 @@ Public Class IntentParser
                             If croot.m_pppp_lawi IsNot Nothing Then croot.m_pppp_lawi.m_child_list.Remove(croot)
                         End If
                         CType(croot, LawPartDtl).m_ctxt_cont = UtilString.TrimRight(rev_ctxt_without_intent)
-                        CType(croot, LawPartDtl).m_indx_else = UtilString.TrimRight(rev_indx_desc_without_intent)
+                        If Not rev_indx_desc_without_intent Is Nothing Then CType(croot, LawPartDtl).m_indx_else = UtilString.TrimRight(rev_indx_desc_without_intent)
                     Else
 
                         rev_ctxt_without_intent = removeIntents(CType(croot, LawPartDtl).m_ctxt_cont)
@@ -357,7 +357,8 @@ Public Class IntentParser
                             If wc.m_is_frhd = True And (revision_area = LawRevPartArea.MAIN_INDX Or revision_area = LawRevPartArea.FRHD_INDX) _
                                 Or wc.m_is_frhd = False And (revision_area = LawRevPartArea.DANSE_INDX Or revision_area = LawRevPartArea.ANDTR_INDX _
                                                              Or revision_area = LawRevPartArea.GANJI Or revision_area = LawRevPartArea.ADDT_TITLE) Then
-                                Return True
+                                validArea = True
+                                Exit For
                             End If
                         Next
                     End If
