@@ -195,6 +195,7 @@ Public Class PlanTextConnector
                 Dim nextIndex As Integer
                 Dim prevIndex As Integer
                 Dim nextCount As Integer
+                Dim foundIndex As Integer
                 Dim accuracy As Integer
                 Dim i As Integer
                 For i = 0 To originalLawList.Count - 1
@@ -218,10 +219,11 @@ Public Class PlanTextConnector
                     While nextIndex >= 0
 
                         If minAccuracy = 100 Then
-                            nextIndex = Me.getNextEqualsIndex(originalLawList(i).m_ctxt_cont.Trim, modifiedLawList.GetRange(nextIndex, modifiedLawList.Count - nextIndex), checkByChar)
+                            foundIndex = Me.getNextEqualsIndex(originalLawList(i).m_ctxt_cont.Trim, modifiedLawList.GetRange(nextIndex, modifiedLawList.Count - nextIndex), checkByChar)
                         Else
-                            nextIndex = Me.getNextSimularIndex(originalLawList(i).m_ctxt_cont.Trim, modifiedLawList.GetRange(nextIndex, modifiedLawList.Count - nextIndex), checkByChar, minAccuracy)
+                            foundIndex = Me.getNextSimularIndex(originalLawList(i).m_ctxt_cont.Trim, modifiedLawList.GetRange(nextIndex, modifiedLawList.Count - nextIndex), checkByChar, minAccuracy)
                         End If
+                        nextIndex = If(foundIndex < 0, -1, nextIndex + foundIndex)
                         ' Ends the scan for this original when no further candidate exists or
                         ' the search did not move forward.
                         If prevIndex >= nextIndex OrElse nextIndex < 0 Then Exit While
@@ -251,8 +253,8 @@ Public Class PlanTextConnector
                                 Exit For
                             End If
                         End If
-                        nextIndex += 1
                         prevIndex = nextIndex
+                        nextIndex += 1
 
                     End While
 
@@ -579,7 +581,7 @@ Public Class PlanTextConnector
     ''' </summary>
     Public Function getNextSimularIndex(ByVal originalText As String, ByVal compareLawList As List(Of LawPart), ByVal checkByChar As Boolean, ByVal accurate As Integer) As Integer
 
-        Dim bestRate As Integer = 0
+        Dim bestRate As Double = 0
         Dim index As Integer = -1
         Dim originalStr1 As String
         originalStr1 = originalText.Trim
@@ -759,8 +761,6 @@ Public Class PlanTextConnector
 
                     ' The first part, when unpaired, goes to the front of the other list.
                     If i = 0 Then
-                        requestPartList.Insert(0, modifiedPart)
-
                         If Not modifiedPart.m_prev_lawi Is Nothing OrElse Not modifiedPart.m_next_lawi Is Nothing Then
 
                             If requestPartList.Count > 0 Then
@@ -770,6 +770,8 @@ Public Class PlanTextConnector
                                 modifiedPart.m_pos_para = requestPartList(0).m_pos_para
                             End If
                         End If
+
+                        requestPartList.Insert(0, modifiedPart)
                     Else
 
 
@@ -809,8 +811,8 @@ Public Class PlanTextConnector
                             If Not modifiedPart.m_prev_lawi Is Nothing OrElse Not modifiedPart.m_next_lawi Is Nothing Then
                                 If requestPartList.Count > nextIndex Then
                                     If Not requestPartList(nextIndex).m_prev_lawi Is Nothing Then
-                                        requestPartList(nextIndex).m_prev_lawi.m_next_lawi = requestPartList(nextIndex)
-                                        requestPartList(nextIndex).m_prev_lawi = requestPartList(nextIndex).m_prev_lawi
+                                        requestPartList(nextIndex).m_prev_lawi.m_next_lawi = modifiedPart
+                                        modifiedPart.m_prev_lawi = requestPartList(nextIndex).m_prev_lawi
                                     End If
                                     modifiedPart.m_next_lawi = requestPartList(nextIndex)
                                     requestPartList(nextIndex).m_prev_lawi = modifiedPart
