@@ -287,6 +287,7 @@ Public Class RevisionAnalyzer
 			' additional-document lists with empty ones. A non-annex group in BODY view goes to
 			' the body list. An annex-type group in any view, or any group in ANNEXTABLE view, is
 			' added to every annex table.
+			If Not innn_revv.m_revl_grp_list Is Nothing Then
 			For irgi As Integer = 0 To innn_revv.m_revl_grp_list.Count - 1
 				Dim revl_grup As RevCommandGroup = Nothing
 				revl_grup = innn_revv.m_revl_grp_list(irgi)
@@ -309,6 +310,7 @@ Public Class RevisionAnalyzer
 					End If
 				End If
 			Next
+			End If
 
 			' 로딩메세지
 			If LoadingHelper.bFirstShow = True Then LoadingHelper.ProgressBarPerformStep(74)
@@ -961,7 +963,7 @@ Public Class RevisionAnalyzer
 		rslt_revl_list = New List(Of RevCommandPart)
 
 		ori_law_list = Nothing
-		ori_law_list = innn_revl.m_revv_law_list
+		ori_law_list = innn_revl.m_curr_law_list
 		If ori_law_list Is Nothing OrElse ori_law_list.Count = 0 Then ori_law_list = innn_revl.m_revv_law_list
 
 		' 서로 대응하는 최후 Item 찾기
