@@ -970,7 +970,7 @@ Done:
 
                                 End If
                                 find_inde += 1
-                                next_law = next_law.m_prev_lawi
+                                next_law = next_law.m_next_lawi
                             Loop
                             For i As Integer = rslt_find.Count - 1 To 0 Step -1
                                 splitRevision(rslt_find.Item(i), ref_seek_list, innn_subl_diff, LawRevPartType.未定義)
@@ -1853,7 +1853,7 @@ lu_done:
                                 AndAlso (get_curr_rev_part.m_rev_area = LawRevPartArea.ただし書き及び罰 Or get_curr_rev_part.m_rev_area = LawRevPartArea.参考様式 _
                                     Or get_curr_rev_part.m_rev_area = LawRevPartArea.附則様式 Or get_curr_rev_part.m_rev_area = LawRevPartArea.附則表 _
                                     Or get_curr_rev_part.m_rev_area = LawRevPartArea.附則別表 _
-                                    Or last_revl_part.m_rev_area = LawRevPartArea.附則別例 Or last_revl_part.m_rev_area = LawRevPartArea.別記) Then
+                                    Or get_curr_rev_part.m_rev_area = LawRevPartArea.附則別例 Or get_curr_rev_part.m_rev_area = LawRevPartArea.別記) Then
                                 makesNew()
                                 Exit For
                             End If
@@ -2027,7 +2027,7 @@ Done:
                 ' Extend path: the item joins the last part instead of creating one.
                 last_revl_part.m_curr_law_list.Add(innn_curr_lawi)
                 If innn_curr_lawi.m_conn_lawi IsNot Nothing Then
-                    If Not m_rev_indi.m_revv_law_list.Contains(innn_curr_lawi.m_conn_lawi) Then
+                    If Not last_revl_part.m_revv_law_list.Contains(innn_curr_lawi.m_conn_lawi) Then
                         last_revl_part.m_revv_law_list.Add(innn_curr_lawi.m_conn_lawi)
 
 
