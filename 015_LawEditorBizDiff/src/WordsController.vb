@@ -480,7 +480,7 @@ Public Class WordsController
 
             '■後方の残り要素があった場合、再帰処理により要素を調べる。
             '■一致項目が連続でない場合（ただし、不一致項目が存在する場合はまだ連続していると仮定）
-            If now_to_idx <= pLawWordList.Count - 1 AndAlso rev_to_idx <= pLawWordList.Count - 1 Then
+            If now_to_idx <= pLawWordList.Count - 1 AndAlso rev_to_idx <= compLawWordList.Count - 1 Then
                 '■後方の対象要素リストを取得
                 '■第一要素に要素が含まれる場合のみ
                 connectTo(pLawWordList.GetRange(now_to_idx + 1, pLawWordList.Count - now_to_idx - 1), pIdx + now_to_idx + 1, _
@@ -608,9 +608,9 @@ Public Class WordsController
                         For rev_idx = tmp_now_to_idx To compLawWordList.Count - 1
 
                             If compLawWordList(rev_idx).m_ref_indx >= 0 Then Exit For
-                            If tmp_now_to_idx >= 0 And compLawWordList.Count < rev_idx Then
+                            If now_from_idx >= 0 And compLawWordList.Count > rev_idx Then
                                 compLawWordList(rev_idx).m_acuracy = 0
-                                compLawWordList(rev_idx).m_ref_indx = pLawWordList(tmp_now_to_idx).m_ref_indx + rev_idx - tmp_now_to_idx
+                                compLawWordList(rev_idx).m_ref_indx = pIDX + rev_idx - tmp_now_to_idx
                                 compLawWordList(rev_idx).m_ref_word = pLawWordList(compLawWordList(rev_idx).m_ref_indx)
                                 pLawWordList(compLawWordList(rev_idx).m_ref_indx).m_ref_word = compLawWordList(rev_idx)
 
@@ -628,7 +628,7 @@ Public Class WordsController
                             ' Otherwise the two gaps are matched against each other again at a
                             ' fixed accuracy of 50.
                             connectTo(pLawWordList.GetRange(pIDX, idx - pIDX), pIDX, _
-                                      compLawWordList.GetRange(tmp_now_to_idx + 1, rev_idx - tmp_now_to_idx - 1), rev_from_idx + 1, 50)
+                                      compLawWordList.GetRange(tmp_now_to_idx, rev_idx - tmp_now_to_idx), rev_from_idx + 1, 50)
                         End If
 
                     End If
@@ -1158,7 +1158,7 @@ diff_end_flg2:
                             Not rtrrtr Is Nothing AndAlso rtrrtr.Trim.Length > 0 AndAlso _
                             type <> LawPartType.NONE Then
 
-                            If idx <> pWordList.Count - 1 AndAlso pWordList(idx + 1).m_diff_grp >= 0 Then
+                            If beforeWord.m_diff_grp >= 0 Then
                                 updateRefWordDiffGroup(pWordList, beforeWord.m_diff_grp, pItem.m_diff_grp)
                             Else
                                 beforeWord.m_is_diff = pItem.m_is_diff
@@ -1586,7 +1586,7 @@ diff_end_flg2:
                     End If
                     If idx <> pLawWordList.Count - 1 AndAlso Not pLawWordList(idx + 1).m_is_diff Then
                         aftflag_flg = True
-                        revGroup = pLawWordList(idx + 1).m_diff_grp
+                        If pLawWordList(idx + 1).m_diff_grp >= 0 Then revGroup = pLawWordList(idx + 1).m_diff_grp
                     End If
                 End If
             End If
@@ -2662,7 +2662,7 @@ diff_end_flg2:
                                     (diffstart_text.Contains(braceTo) Or curr_word.Contains(braceTo)) Then
 
                                     '■changeWordと前要素かの判断
-                                    If (curr_word.IndexOf(braceTo) And curr_word.LastIndexOf(braceFrom) < curr_word.LastIndexOf(braceTo)) Then
+                                    If (curr_word.Contains(braceTo) And curr_word.LastIndexOf(braceFrom) < curr_word.LastIndexOf(braceTo)) Then
                                         '■対象文字列が前要素の場合、後で追加される文字列と重複しない
 
                                         Continue For
@@ -2712,7 +2712,7 @@ diff_end_flg2:
 
                                         '■２）修正要素、かつ、フラグが連続する
                                         If curr_word.Contains(braceTo) Or curr_word.Contains(braceFrom) _
-                                         Or prev_word.Contains(braceTo) Or prev_word.Contains(braceTo) Then Continue For
+                                         Or prev_word.Contains(braceTo) Or prev_word.Contains(braceFrom) Then Continue For
 
                                         '■対象の要素内（条文）の閉じる括弧、開くカッコ両方が同条文内に含まれた場合、
                                         If Not diffstart_text.Contains(braceTo) Or diffstart_text.Contains(braceFrom) And diffstart_text.IndexOf(braceFrom) < diffstart_text.IndexOf(braceTo) _
@@ -2769,7 +2769,7 @@ diff_end_flg2:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function getSpecCharsInnerDiffCount(ByRef pLaw As LawPart, diffGroup As Integer, ByVal sFrom As String, ByVal sTo As String, ByRef wordAllCount As Integer, ByRef wordDiffCount As Integer) As Boolean
-        ' Finds the bracket span around the first changed phrase of group 1: the nearest
+        ' Finds the bracket span around the first changed phrase of group diffGroup: the nearest
         ' phrase at or before it containing sFrom, and the first at or after it containing
         ' sTo. wordAllCount is to minus from, while wordDiffCount counts changed phrases with
         ' both ends included. Returns False when any phrase in the span has an intent.
@@ -2780,7 +2780,7 @@ diff_end_flg2:
         Dim has_specChard As Boolean = False
         For n As Integer = 0 To pLaw.m_word_prop_list.Count - 1
             Dim word_prop As WordProps = pLaw.m_word_prop_list(n)
-            If Not has_specChard And word_prop.m_is_diff And word_prop.m_diff_grp = 1 Then
+            If Not has_specChard And word_prop.m_is_diff And word_prop.m_diff_grp = diffGroup Then
                 has_specChard = True
                 For s_l_idx As Integer = n To 0 Step -1
                     Dim sp_wd_pr As WordProps = pLaw.m_word_prop_list(s_l_idx)
