@@ -374,8 +374,6 @@ Public Class ADDocumentParser : Inherits DocumentParser
 
                             End If
 
-                            CHILD_LVL = 0
-
                             ' The start position of the paragraph is stored so the item can be
                             ' located in the document. Children receive the same position
                             ' below.
@@ -403,6 +401,8 @@ Public Class ADDocumentParser : Inherits DocumentParser
                             If CHILD_LVL > 0 Then
                                 article.m_law_util.setError(CHILD_LVL)
                             End If
+
+                            CHILD_LVL = 0
 
                             '항목이 아무것도 없을 때 : 코드를 무번호로 변환
                             If (standardDate.Equals("") And adSubtt.Equals("")) AndAlso article.m_indx_else IsNot Nothing AndAlso article.m_indx_else.Equals("") Then
@@ -503,14 +503,15 @@ Public Class ADDocumentParser : Inherits DocumentParser
             End While
 
         Catch ex As System.Threading.ThreadInterruptedException
+            Throw
         Catch ex As System.Threading.ThreadAbortException
         Catch ex As Exception
             Throw ex
         End Try
 
         ' Only the list that matches the current pass is linked, NowLawPartList for current
-        ' and RevLawPartList for modified. An absorbed interrupt still reaches this call with
-        ' whatever was collected.
+        ' and RevLawPartList for modified. An interrupt is passed on and does not reach this
+        ' call.
         setAdChildNode(lawAdList, m_subw_type)
 
     End Sub
