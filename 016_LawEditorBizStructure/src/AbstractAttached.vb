@@ -15,6 +15,10 @@ Public MustInherit Class AbstractAttached
     ''' </summary>
     Private m_revCoreData As RevCoreData
 
+    Private Shared ReadOnly s_tableSerialiser As New System.Xml.Serialization.XmlSerializer(GetType(TableInfo), New Xml.Serialization.XmlRootAttribute("TABLE"))
+    Private Shared ReadOnly s_borderFillSerialiser As New System.Xml.Serialization.XmlSerializer(GetType(BorderFillListInfo), New Xml.Serialization.XmlRootAttribute("BORDERFILLLIST"))
+    Private Shared ReadOnly s_charShapeSerialiser As New System.Xml.Serialization.XmlSerializer(GetType(CharShapeListInfo), New Xml.Serialization.XmlRootAttribute("CHARSHAPELIST"))
+
     ''' <summary>
     ''' Implemented per appendix kind. The tree state is passed ByRef, so whatever an override
     ''' assigns to nSort, inPreLaw, fixedParentPart, lawParts or mapIndexType is seen by the next
@@ -307,12 +311,14 @@ Public MustInherit Class AbstractAttached
                     If Not tmpHwpPos Is Nothing Then
                         ' GetTableInfo returns Nothing when the index is beyond the parsed tables.
                         Dim workTable As TableInfo = GetTableInfo(tmpTableHwpPath, WorkTables, positionParaInfos.IndexOf(tmpHwpPos))
-                        SetLogicalTableTree(workTable)
-                        DivideTablePart(workTable.Items, nSort, inPreLaw, rtAttachedTableDtl, lawInOutParts, mapIndexType)
+                        If Not workTable Is Nothing Then
+                            SetLogicalTableTree(workTable)
+                            DivideTablePart(workTable.Items, nSort, inPreLaw, rtAttachedTableDtl, lawInOutParts, mapIndexType, LawRevPartType, isCurrentLaw)
+                        End If
                     End If
                 Else
 
-                    ProcessSentence(sentence, nSort, inPreLaw, Nothing, rtAttachedTableDtl, lawInOutParts, curHwpPos, mapIndexType)
+                    ProcessSentence(sentence, nSort, inPreLaw, Nothing, rtAttachedTableDtl, lawInOutParts, curHwpPos, mapIndexType, LawRevPartType, isCurrentLaw)
 
                     Dim workTable2 As TableInfo
 
@@ -320,8 +326,10 @@ Public MustInherit Class AbstractAttached
 
                     If Not tmpTmHwPos Is Nothing Then
                         workTable2 = GetTableInfo(tmpTableHwpPath, WorkTables, positionParaInfos.IndexOf(tmpTmHwPos))
-                        SetLogicalTableTree(workTable2)
-                        DivideTablePart(workTable2.Items, nSort, inPreLaw, rtAttachedTableDtl, lawInOutParts, mapIndexType)
+                        If Not workTable2 Is Nothing Then
+                            SetLogicalTableTree(workTable2)
+                            DivideTablePart(workTable2.Items, nSort, inPreLaw, rtAttachedTableDtl, lawInOutParts, mapIndexType, LawRevPartType, isCurrentLaw)
+                        End If
                     End If
 
                 End If
@@ -1071,7 +1079,7 @@ Public MustInherit Class AbstractAttached
                                                 ' top.
                                                 If lawParts.Count <= 1 AndAlso paraText.Contains("[") Then paraText = paraText.Substring(paraText.IndexOf("["))
                                                 Me.ProcessSentence(paraText, nSort, inPreLaw, Nothing, appendixTable, lawParts, _
-                                                           para.PositionInfo, tmp_dic_map, skipTreeIndex:=skipTreeIndex)
+                                                           para.PositionInfo, tmp_dic_map, LawRevPartType, isCurrentLaw, skipTreeIndex:=skipTreeIndex)
 
                                             End If
 
@@ -1335,7 +1343,7 @@ Public MustInherit Class AbstractAttached
                 Dim tmpPart As LawPart = pList(ii)
                 If tmpPart.m_ctxt_type = inLawPart.m_ctxt_type And tmpPart.m_indx_type = inLawPart.m_indx_type _
                     AndAlso (tmpPart.m_item_mno + 1 = inLawPart.m_item_mno Or _
-                         tmpPart.m_item_mno = inLawPart.m_item_mno And tmpPart.m_item_mno < inLawPart.m_item_mno) Then
+                         tmpPart.m_item_mno = inLawPart.m_item_mno And tmpPart.m_item_sno < inLawPart.m_item_sno) Then
 
                     Dim word1 As String = UtilString.getBlank(tmpPart.m_ctxt_cont, True)
                     Dim word2 As String = UtilString.getBlank(inLawPart.m_ctxt_cont, True)
@@ -1821,10 +1829,10 @@ Public MustInherit Class AbstractAttached
                 Dim tmpPart As LawPart = partList(ii)
                 If tmpPart.m_ctxt_type = inLawPart.m_ctxt_type And tmpPart.m_indx_type = inLawPart.m_indx_type _
                     And (tmpPart.m_item_mno + 1 = inLawPart.m_item_mno Or _
-                         tmpPart.m_item_mno = inLawPart.m_item_mno And tmpPart.m_item_mno < inLawPart.m_item_mno) Then
+                         tmpPart.m_item_mno = inLawPart.m_item_mno And tmpPart.m_item_sno < inLawPart.m_item_sno) Then
 
                     If compareLaw.m_item_mno + 1 = inLawPart.m_item_mno Or _
-                        compareLaw.m_item_mno = inLawPart.m_item_mno And compareLaw.m_item_mno < inLawPart.m_item_mno Then
+                        compareLaw.m_item_mno = inLawPart.m_item_mno And compareLaw.m_item_sno < inLawPart.m_item_sno Then
 
                         Dim compareWord2 As String
                         Dim compareWord1 As String
@@ -2579,13 +2587,14 @@ setPosition:
 
             logicalTableCells.Sort(
        Function(ByVal src As LogicalTableCell, ByVal tar As LogicalTableCell) As Integer
-           Dim intType As Integer
-           If src Is Nothing OrElse tar Is Nothing OrElse src.MainKey >= tar.MainKey Then
-               intType = 0
-           Else
-               intType = 1
+           If src Is Nothing AndAlso tar Is Nothing Then
+               Return 0
+           ElseIf src Is Nothing Then
+               Return 1
+           ElseIf tar Is Nothing Then
+               Return -1
            End If
-           Return -intType
+           Return src.MainKey.CompareTo(tar.MainKey)
        End Function)
 
             resultTree.Cells = logicalTableCells
@@ -2973,7 +2982,7 @@ setPosition:
                 Dim reader As String = ""
 
                 If tReader.Name = "RECTANGLE" Then
-
+                    tReader.Read()
                 ElseIf tReader.Name = "BINDATA" AndAlso tReader.NodeType = XmlNodeType.Element Then
                     ' Binary data and images are consumed whole, so their contents are not scanned
                     ' for tables.
@@ -3007,7 +3016,7 @@ setPosition:
                         Using tableStream As New XmlTextReader(New System.IO.StringReader(reader))
                             tableStream.WhitespaceHandling = WhitespaceHandling.All
                             tableStream.XmlResolver = Nothing
-                            Dim tableSerialiser As New System.Xml.Serialization.XmlSerializer(tmpTable.GetType(), x)
+                            Dim tableSerialiser As System.Xml.Serialization.XmlSerializer = s_tableSerialiser
 
 
 
@@ -3093,7 +3102,7 @@ setPosition:
                         Using tableStream As New XmlTextReader(New System.IO.StringReader(reader))
                             tableStream.WhitespaceHandling = WhitespaceHandling.All
                             tableStream.XmlResolver = Nothing
-                            Dim tableSerialiser As New System.Xml.Serialization.XmlSerializer(borderFillList.GetType(), x)
+                            Dim tableSerialiser As System.Xml.Serialization.XmlSerializer = s_borderFillSerialiser
                             borderFillList = CType(tableSerialiser.Deserialize(tableStream), BorderFillListInfo)
 
                         End Using
@@ -3131,7 +3140,7 @@ setPosition:
                         Using tableStream As New XmlTextReader(New System.IO.StringReader(reader))
                             tableStream.WhitespaceHandling = WhitespaceHandling.All
                             tableStream.XmlResolver = Nothing
-                            Dim tableSerialiser As New System.Xml.Serialization.XmlSerializer(charShapeList.GetType(), x)
+                            Dim tableSerialiser As System.Xml.Serialization.XmlSerializer = s_charShapeSerialiser
                             charShapeList = CType(tableSerialiser.Deserialize(tableStream), CharShapeListInfo)
 
                         End Using
