@@ -166,14 +166,14 @@ Public Class AttachedDocumentMaker
                         If (curTableInfo IsNot Nothing) Then
                             SetLogicalTableTree(curTableInfo)
 
-                            DivideTablePart(curTableInfo.Items, index, preLaw, curAppendix, lawParts, mapIndexType, skipTreeIndex, True, False, False)
+                            DivideTablePart(curTableInfo.Items, index, preLaw, curAppendix, lawParts, mapIndexType, LawRevPartType, True, False, skipTreeIndex)
                         End If
 
                     End If
 
 
                 Else
-                    ProcessSentence(paraText, index, preLaw, Nothing, curAppendix, lawParts, postionInfo, mapIndexType, skipTreeIndex, True, False, False)
+                    ProcessSentence(paraText, index, preLaw, Nothing, curAppendix, lawParts, postionInfo, mapIndexType, LawRevPartType, True, False, skipTreeIndex)
 
                     Dim tblPos As HwpCtrlPos = LawUtil.GetControlPos(tblCtrlPosList, paralist,
                                                                                  parapara, 0)
@@ -183,7 +183,7 @@ Public Class AttachedDocumentMaker
                         If (curTableInfo IsNot Nothing) Then
 
                             SetLogicalTableTree(curTableInfo)
-                            DivideTablePart(curTableInfo.Items, index, preLaw, curAppendix, lawParts, mapIndexType, skipTreeIndex, True, False, False)
+                            DivideTablePart(curTableInfo.Items, index, preLaw, curAppendix, lawParts, mapIndexType, LawRevPartType, True, False, skipTreeIndex)
                         End If
                     End If
 
@@ -406,7 +406,7 @@ Public Class AttachedDocumentMaker
                 ' between the brackets.
                 If (positionInfo.List <= 1 And positionInfo.Para = 0 And strParaText IsNot Nothing AndAlso strParaText.Contains("[") AndAlso strParaText.Contains("]") AndAlso strParaText.IndexOf("[") + 1 < strParaText.IndexOf("]")) Then
                     ' 본문의 첫번째 문단
-                    strParaText = sentence.Substring(strParaText.IndexOf("[") + 1, strParaText.IndexOf("]") - (strParaText.IndexOf("[") + 1))
+                    strParaText = strParaText.Substring(strParaText.IndexOf("[") + 1, strParaText.IndexOf("]") - (strParaText.IndexOf("[") + 1))
                 End If
 
                 ' ###############
