@@ -229,8 +229,8 @@ Public Class AttachedTableColoring
                     For Each wordChang As WordChanges In diffProp.wordChangeList
                         '위치를 지정한다. 
                         If lawPart.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso lawPart.m_child_list Is Nothing = False AndAlso lawPart.m_child_list.Count > 0 Then
-                            curPos.list = lawPart.m_conn_lawi.m_child_list(0).m_pos_list
-                            curPos.para = lawPart.m_conn_lawi.m_child_list(0).m_pos_para + nDelCnt
+                            curPos.list = lawPart.m_child_list(0).m_pos_list
+                            curPos.para = lawPart.m_child_list(0).m_pos_para + nDelCnt
                         Else
                             curPos.list = lawPart.m_pos_list
                             curPos.para = lawPart.m_pos_para + nDelCnt
@@ -317,6 +317,7 @@ Public Class AttachedTableColoring
                         End If
                     End If
 
+                    If lawPart.m_diff_prop_list Is Nothing Then Continue For
                     For Each diffProp As DiffProps In lawPart.m_diff_prop_list
                         If diffProp.wordChangeList Is Nothing Then
                             Continue For
@@ -454,7 +455,7 @@ Public Class AttachedTableColoring
                                             RGB(255, 0, 0), hwpCtrl, lawViewType)
                     End If
                 End If
-                SetTableColoring(hwpCtrl, lawPart, sMainContType, revPart.m_rev_area)
+                If lawPart.m_conn_lawi Is Nothing = False Then SetTableColoring(hwpCtrl, lawPart, sMainContType, revPart.m_rev_area)
 
             Next
 
@@ -630,12 +631,12 @@ Public Class AttachedTableColoring
                     ' treated as leftover markers and deleted. For example, a full text of "Title
                     ' <tag>" that cleans to "Title" leaves "<tag>". If the cleaned text is not
                     ' found inside the full text, nothing is deleted.
-                    If newContentRemoveTail.Contains(bef_at_str) Then
+                    If bef_at_str <> "" AndAlso newContentRemoveTail.Contains(bef_at_str) Then
                         ' Replace removes every occurrence of the cleaned text, not just the first
                         ' one.
                         aft_at_str = newContentRemoveTail.Replace(bef_at_str, "").Trim
                     End If
-                    If aft_at_str.Trim <> "" Then
+                    If aft_at_str.Trim <> "" AndAlso Not atDtl.IdxPosition Is Nothing Then
                         InitParaRemoveDir(hwpCtrl, aft_at_str, atDtl.IdxPosition.List, atDtl.IdxPosition.Para, atDtl.IdxPosition.Pos)
                     End If
                 End If
