@@ -222,8 +222,10 @@ Partial Public Class AttachedTableCreator
                     Dim curHead As HwpCtrlPos = LawUtil.GetControlPos(dics, currentList, currentPara, 0)
                     If curHead IsNot Nothing Then
                         Dim atPaTable As TableInfo = GetTableInfo(_sTableFileFullpath, atPaTables, dics.IndexOf(curHead))
-                        SetLogicalTableTree(atPaTable)
-                        DivideTablePart(atPaTable.Items, headPos, preLps, department, treeItems, mapIndexType, LawRevPartType, isCurrentLaw, False, skipTreeIndex)
+                        If atPaTable IsNot Nothing Then
+                            SetLogicalTableTree(atPaTable)
+                            DivideTablePart(atPaTable.Items, headPos, preLps, department, treeItems, mapIndexType, LawRevPartType, isCurrentLaw, False, skipTreeIndex)
+                        End If
                     End If
 
                 ElseIf stxt.Trim().Length = 0 AndAlso _tgtHwpForImportTable.UtilHwp.hasImageObjectInLine() AndAlso Not _tgtHwpForImportTable.UtilHwp.hasTableObjectInLine(currentPara, -1) Then
@@ -492,7 +494,7 @@ Partial Public Class AttachedTableCreator
                                 ' Existing parts are shifted down by one so the new title
                                 ' takes sort index 0.
                                 For Each lawItem As LawPart In lawParts
-                                    lawItem.m_sort_indx = lawItem.m_sort_indx - 1
+                                    lawItem.m_sort_indx = lawItem.m_sort_indx + 1
                                 Next
 
                                 tmpLp.m_sort_indx = 0

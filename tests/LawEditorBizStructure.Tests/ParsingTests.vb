@@ -55,4 +55,10 @@ Public Class ParsingTests
         Assert.Same(addenda, core.m_ad_docs)
     End Sub
 
+    <Fact>
+    Public Sub AnAppendixTitleBelowItsFirstItemsIsSortedBeforeThemAndTheyKeepTheirOrder()
+        Dim appendix As AttachedTableDtl = New AttachedTableCreator(New RevCoreData()).MakeLawAttachedDtl(HwpData("[별표 1]", "1. 고속국도", "2. 일반국도", "도로의 종류(제2조 관련)", "3. 지방도"))
+        Assert.Equal({"도로의 종류(제2조 관련)", "1. 고속국도", "2. 일반국도", "3. 지방도"}, appendix.LawParts.OrderBy(Function(p) p.m_sort_indx).Select(Function(p) p.m_ctxt_cont.Trim()))
+    End Sub
+
 End Class
