@@ -92,6 +92,7 @@ Public Class AttachedTableRegionAnalyzer
                     Next
                 Next
                 If iIdx > 1 And bContainsIndexName = False Then                 '' 공백이 없는 셀이 하나이상이고 문서의 종류 행이 없으면 표로 인식
+                    bTable = True
                 Else
                     bTable = False          ''그외엔 일반문장으로 처리 표로 보지 않음
                 End If
