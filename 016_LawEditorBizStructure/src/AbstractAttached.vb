@@ -2967,8 +2967,6 @@ setPosition:
     ''' </summary>
     Public Sub getTableObject(ByRef tReader As XmlTextReader, ByRef tables As List(Of TableInfo))
 
-        Dim x As Xml.Serialization.XmlRootAttribute = New Xml.Serialization.XmlRootAttribute
-        x.ElementName = "TABLE"
         tReader.Read()
         Dim maxCount As Integer = 0
         While tReader.ReadState <> ReadState.EndOfFile
@@ -3093,8 +3091,6 @@ setPosition:
 
                 tReader.WhitespaceHandling = WhitespaceHandling.All
                 tReader.XmlResolver = Nothing
-                Dim x As Xml.Serialization.XmlRootAttribute = New Xml.Serialization.XmlRootAttribute
-                x.ElementName = "BORDERFILLLIST"
                 tReader.Read()
                 While tReader.ReadState = ReadState.Interactive
                     If tReader.Name = "BORDERFILLLIST" AndAlso tReader.NodeType = XmlNodeType.Element Then
@@ -3131,8 +3127,6 @@ setPosition:
             Using tReader As New XmlTextReader(sTableXml)
                 tReader.WhitespaceHandling = WhitespaceHandling.All
                 tReader.XmlResolver = Nothing
-                Dim x As Xml.Serialization.XmlRootAttribute = New Xml.Serialization.XmlRootAttribute
-                x.ElementName = "CHARSHAPELIST"
                 tReader.Read()
                 While tReader.ReadState = ReadState.Interactive
                     If tReader.Name = "CHARSHAPELIST" AndAlso tReader.NodeType = XmlNodeType.Element Then
