@@ -243,15 +243,15 @@ Public Class AttachedTableUserIntent
 
             Dim adtlRev As AttachedTableDtl = csol.MakeLawAttachedDtl(originTableData, LawRevPartType.별표除외)
 
-            Dim startPos As Integer = adtlRev.IdxFullCont.IndexOf("<")
-            Dim endPos As Integer = adtlRev.IdxFullCont.Length - 1
+            Dim startPos As Integer = If(adtlRev.IdxFullCont Is Nothing, -1, adtlRev.IdxFullCont.IndexOf("<"))
+            Dim endPos As Integer = If(adtlRev.IdxFullCont Is Nothing, -1, adtlRev.IdxFullCont.Length - 1)
             Dim PreStr As String = String.Empty
 
             If startPos <> -1 Then
                 PreStr = adtlRev.IdxFullCont.Substring(startPos, endPos - startPos + 1)
             End If
 
-            Dim adtlRev2 As AttachedTableDtl = csol.MakeLawAttachedDtl(originTableData, LawRevPartType.별표除외)
+            Dim adtlRev2 As AttachedTableDtl = csol.MakeLawAttachedDtl(targetTableData, LawRevPartType.별표除외)
             Dim preIdx As String = adtlRev2.IdxFullCont
 
             Dim idxCtrlPos As HwpCtrlPos = adtlRev.IdxPosition
@@ -259,12 +259,16 @@ Public Class AttachedTableUserIntent
             Dim tempIdxCtrlPos As New HwpCtrlPos()
 
             locHwp.UtilHwp.SetData(originTableData, False)
-            locHwp.UtilHwp.SetPos(idxCtrlPos.List, idxCtrlPos.Para, idxCtrlPos.Pos)
+            If Not idxCtrlPos Is Nothing Then
+                locHwp.UtilHwp.SetPos(idxCtrlPos.List, idxCtrlPos.Para, idxCtrlPos.Pos)
+            End If
             ' The text from the index position to the end of its paragraph is selected and deleted
             ' before the new index text is written.
             locHwp.UtilHwp.MoveParaEnd()
             locHwp.UtilHwp.GetPos(tempIdxCtrlPos.List, tempIdxCtrlPos.Para, tempIdxCtrlPos.Pos)
-            locHwp.UtilHwp.SelectText(idxCtrlPos.Para, idxCtrlPos.Pos, tempIdxCtrlPos.Para, tempIdxCtrlPos.Pos)
+            If Not idxCtrlPos Is Nothing Then
+                locHwp.UtilHwp.SelectText(idxCtrlPos.Para, idxCtrlPos.Pos, tempIdxCtrlPos.Para, tempIdxCtrlPos.Pos)
+            End If
             locHwp.UtilHwp.Delete()
             locHwp.UtilHwp.MoveParaBegin()
 
