@@ -485,7 +485,10 @@ Public Class BodyDocumentParser
                         If oneParaLine.Trim.StartsWith("[") And oneParaLine.Trim.EndsWith("]") Then
 
                             Dim cont As String = oneParaLine
-                            Dim rootLaw As LawPart = entLaw.getRootLaw
+                            Dim rootLaw As LawPart = Nothing
+                            If entLaw IsNot Nothing Then
+                                rootLaw = entLaw.getRootLaw
+                            End If
 
                             Dim bodyLaw As bodyPartContexts = revCoreData.m_body_ctxt_data.OriginalPart
                             Dim ojuLawList As List(Of LawPart) = bodyLaw.PartLawList
@@ -511,6 +514,7 @@ Public Class BodyDocumentParser
             Next
 
         Catch thread_exp As System.Threading.ThreadInterruptedException
+            Throw
 
         Catch thread_exp As System.Threading.ThreadAbortException
 
@@ -653,7 +657,7 @@ Public Class BodyDocumentParser
             End If
 
         Catch thread_exp As System.Threading.ThreadInterruptedException
-
+            Throw
         Catch thread_exp As System.Threading.ThreadAbortException
 
         Catch ex As Exception
@@ -1006,8 +1010,6 @@ Public Class BodyDocumentParser
                 Else
                     If bodyHwpCtrl.UtilHwp.hasTableObjectInLine(CInt(sEndLine), -1) And tbli_list.Count > tbl_idx Then
 
-                        Me.parseTableToObject(atcHwp, tbli_list, mapIndexType, inPartLawList, inPreLaw, tempHmlPath, tbl_idx, CInt(sEndList), CInt(sEndLine), CInt(sEndPos), nItemLevl)
-
                         If sEndLine > 2 Then
 
 
@@ -1164,7 +1166,6 @@ Public Class BodyDocumentParser
                         inPartLawList.Add(newFormula)
                         nPrePos = nPrePos + 1
                         nItemLevl = nItemLevl + 1
-                        nPicIndx = nPicIndx + 1
                     End If
 
                 End If
@@ -1182,7 +1183,10 @@ Public Class BodyDocumentParser
                     If ctntOneLine.Trim.StartsWith("[") And ctntOneLine.Trim.EndsWith("]") Then
 
                         Dim cont As String = ctntOneLine
-                        Dim rootLaw As LawPart = inPreLaw.getRootLaw
+                        Dim rootLaw As LawPart = Nothing
+                        If inPreLaw IsNot Nothing Then
+                            rootLaw = inPreLaw.getRootLaw
+                        End If
 
                         Dim bodyLaw As bodyPartContexts = revCoreData.m_body_ctxt_data.OriginalPart
                         Dim ojuLawList As List(Of LawPart) = bodyLaw.PartLawList
@@ -1739,11 +1743,13 @@ Public Class BodyDocumentParser
                     akCnts = UtilString.updateSpecCharsText(akCnts, iSymbols)
 
                     If UtilString.removeBlank(akCnts.Trim).EndsWith("(삭제)") Then
-                        ' The "(삭제)" test ignores blanks, but the cut uses the raw text and also
-                        ' drops the character before "(". For example, "제3조 (삭제)" has "(" at index
-                        ' 4, so Substring(0, 3) gives "제3조", and the result is "제3조 삭제".
-                        akCnts = akCnts.Substring(0, CInt(akCnts.LastIndexOf("(") - 1)) + " 삭제"
+                        ' The "(삭제)" test ignores blanks, but the cut uses the raw text up to "("
+                        ' and trims the blanks before it. For example, "제3조 (삭제)" has "(" at index
+                        ' 4, so Substring(0, 4) gives "제3조 ", and the result is "제3조 삭제".
+                        akCnts = akCnts.Substring(0, CInt(akCnts.LastIndexOf("("))).TrimEnd() + " 삭제"
                     End If
+
+                    retty = 0
 
                     Dim one_law As LawPart = Nothing
 
@@ -1800,8 +1806,6 @@ Public Class BodyDocumentParser
                     End If
 
 
-                    retty = 0
-
                     ' parse이 가능하다면(법체계리스트를 구성을 가능하게 한다면)
                     ' 1. UTF-8형식의 조.항.호.목에 대해서만이 해당된다
                     ' 2. 법체계리스트(ilaw_list)
@@ -1811,7 +1815,7 @@ Public Class BodyDocumentParser
                             one_law.m_ctxt_cont.Trim.Length = 0 Then
 
                             ' An UNKNOWN part with empty text ends the whole call, not just this
-                            ' entry. Later strings in cnts_list are not parsed, and 0 is returned.
+                            ' entry. Later strings in cnts_list are not parsed, and that entry's code is returned.
                             Return retty
                         End If
                     End If
@@ -1826,11 +1830,11 @@ Public Class BodyDocumentParser
 
                     Dim ent_law As New LawPart
 
+                    ent_law = one_law
+
                     If retty > 0 Then
                         ent_law.m_law_util.setError(retty)
                     End If
-
-                    ent_law = one_law
 
                     ilaw_list.Add(ent_law)
 
@@ -1865,7 +1869,7 @@ Public Class BodyDocumentParser
             Next
 
         Catch thread_exp As System.Threading.ThreadInterruptedException
-
+            Throw
         Catch thread_exp As System.Threading.ThreadAbortException
 
         Catch ex As Exception
@@ -1910,10 +1914,10 @@ Public Class BodyDocumentParser
                             ' ReadString consumes the element's text, so the Read at the bottom of
                             ' the loop moves on past this element. Line feeds and blanks are
                             ' stripped before the text is stored as image_data.
+                            imgMapList(cnt).image_size = xmlRead.GetAttribute("Size")
                             oneLine = xmlRead.ReadString()
                             oneLine = UtilString.removeBlank(UtilString.replaceAll(oneLine, vbLf, ""))
 
-                            imgMapList(cnt).image_size = xmlRead.GetAttribute("Size")
                             imgMapList(cnt).image_data = oneLine
                         End If
                     Next

@@ -26,6 +26,15 @@ Public Class ParsingTests
     End Sub
 
     <Fact>
+    Public Sub AnArticleDeletedWithNoBlankBeforeItsMarkKeepsItsNumber()
+        ' "제2조(삭제)" is read as "제2조 삭제": the article stays in the tree, its one paragraph reading 삭제.
+        Dim parts As List(Of LawPart) = ParseBody(New RevCoreData(), LawWorkDetType.OriginalJoMun, Title, Jo1, "제2조(삭제)", Jo3)
+        Dim articles As List(Of LawPart) = TopParts(parts).Where(Function(p) p.m_indx_type = LawPartType.JO).ToList()
+        Assert.Equal({"제1조", "제2조", "제3조"}, articles.Select(Function(p) p.m_indx_symb))
+        Assert.Equal("삭제", articles(1).m_child_list.Single().m_ctxt_cont.Trim())
+    End Sub
+
+    <Fact>
     Public Sub TheSentencesOfAParagraphAreSplitIntoPiecesWordedAsAmendmentsNameThem()
         ' LawPart.updateContents (as the comparison calls it) splits a paragraph at "이 경우" and "다만,"; each piece is the area a
         ' 개정문 names it by.
