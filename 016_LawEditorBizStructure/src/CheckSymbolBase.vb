@@ -135,7 +135,8 @@ Friend MustInherit Class CheckSymbolBase
     ''' <summary>
     ''' Deletes the blanks between the cursor and the next non-blank character, rightward when
     ''' bRight is set and leftward otherwise. It stores that character in sLastTxt and returns the
-    ''' blank count. It ends only at a non-blank character.
+    ''' blank count. At the paragraph edge with no non-blank character it deletes nothing, restores
+    ''' the cursor, sets sLastTxt to "" and returns 0.
     ''' </summary>
     Public Function SpaceDel(ByVal reqHwpCtrl As LEHwpEdit, ByVal bRight As Boolean, ByRef sLastTxt As String) As Integer
         Dim i As Integer = 0
@@ -151,6 +152,13 @@ Friend MustInherit Class CheckSymbolBase
             .UtilHwp.GetPos(toList, toPara, toPos)
 
             Do While True
+                If Not bRight AndAlso toPos + i <= 0 Then
+                    .UtilHwp.SetPos(toList, toPara, toPos)
+                    sLastTxt = ""
+                    i = 0
+                    Exit Do
+                End If
+
                 If bRight Then
                     .UtilHwp.SelectText(toPara, toPos + i, toPara, toPos + i + 1)
                 Else
@@ -158,6 +166,14 @@ Friend MustInherit Class CheckSymbolBase
                 End If
 
                 sTmp = .UtilHwp.GetText(True)
+
+                If sTmp = "" Then
+                    .UtilHwp.Cancel()
+                    .UtilHwp.SetPos(toList, toPara, toPos)
+                    sLastTxt = ""
+                    i = 0
+                    Exit Do
+                End If
 
                 If sTmp.Trim <> "" Then
                     .UtilHwp.Cancel()
