@@ -43,7 +43,7 @@ Public Class CheckSymbolUtil
                         LoadingHelper.LoadingMessage("", "마침표를 교정합니다.")
                     End If
 
-                    Do While toPara <> enPos
+                    Do
                         Dim rTxt As String = ""
 
                         If viewLoading And LoadingHelper.bFirstShow = -1 Then
@@ -67,6 +67,7 @@ Public Class CheckSymbolUtil
                             End If
                         End If
 
+                        If toPara = enPos Then Exit Do
                         .UtilHwp.MoveNextPara()
                         .UtilHwp.GetPos(toPos, toPara, toLen)
                     Loop
