@@ -350,7 +350,7 @@ Public Class CommandAnalyzerAD
             operStr = operStr.Trim().Substring(0, operStr.Trim().Length - 1)
         End If
         If operStr.EndsWith("((") Then
-            operStr = operStr.Substring(1, operStr.Length - 1)
+            operStr = operStr.Substring(0, operStr.Length - 1)
         End If
         ' Position words are handled by parseCommand, so no reference is parsed here.
         If operStr.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.PrePosition) Or operStr.EndsWith(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.NextPosition) Then
@@ -461,7 +461,7 @@ Public Class CommandAnalyzerAD
 
                 ' The text before the parenthesis is joined with the text after it, skipping one
                 ' more character when the group ends in "))".
-                indxDesc__ += operStr.Substring(UtilString.indexOf(operStr, ")", "(") + 1, operStr.Length - (oper_chk + 1))
+                indxDesc__ += operStr.Substring(oper_chk + 1, operStr.Length - (oper_chk + 1))
 
             End If
             Dim last_cont_str As String = ""
@@ -570,12 +570,12 @@ Public Class CommandAnalyzerAD
                         lastPos = stPos + tmpStr3.IndexOf(")")
                     End If
                     If tmpStr3.IndexOf(")") = tmpStr3.IndexOf("))") Then
-                        lastPos = stPos + tmpStr3.IndexOf("))")
+                        lastPos = stPos + tmpStr3.IndexOf("))") + 1
                     End If
                     Dim subIndi As String = indxDesc.Substring(stPos, lastPos - stPos)
                     strippedList.Add(subIndi.Replace("(종전의 ", "").Trim())
-                    If lastPos + 1 <= indxDesc.Length - lastPos - 2 AndAlso indxDesc.Length > lastPos - 2 Then
-                        indxDesc = indxDesc.Substring(0, stPos) & indxDesc.Substring(lastPos + 1, indxDesc.Length - lastPos - 2)
+                    If indxDesc.Length - lastPos - 1 > 0 AndAlso indxDesc.Length > lastPos - 1 Then
+                        indxDesc = indxDesc.Substring(0, stPos) & indxDesc.Substring(lastPos + 1, indxDesc.Length - lastPos - 1)
                     Else
                         indxDesc = indxDesc.Substring(0, stPos)
                     End If
@@ -927,6 +927,8 @@ Public Class CommandAnalyzerAD
             End If
             For Each indxDesc As String In oriIndxLIst
                 Dim indxDescList As New List(Of String)
+                Dim indxTypeList As New List(Of LawPartType)
+                IndexParser.PARSE_ITEM_FROM_ROW(indxDesc, indxDescList, indxTypeList)
                 Dim ln As LawPart = Nothing
                 If currentLawList IsNot Nothing Then
                     If RevRartCommandData.m_rev_type = LawRevPartType.PART_ADD Then
@@ -1223,7 +1225,7 @@ Public Class CommandAnalyzerAD
                                             ld.Add(wordChange)
                                         End If
                                         indxRev.addDiff(revPart.m_rev_type, revPart.m_rev_area, ld)
-                                        If indxRev.m_conn_lawi IsNot Nothing And (DiffUtils.hasDiffType(indxRev, revPart.m_rev_type, revPart.m_rev_area, wordChange) = False) Then
+                                        If indxRev.m_conn_lawi IsNot Nothing AndAlso (DiffUtils.hasDiffType(indxRev.m_conn_lawi, revPart.m_rev_type, revPart.m_rev_area, wordChange) = False) Then
                                             indxRev.m_conn_lawi.addDiff(revPart.m_rev_type, revPart.m_rev_area, ld)
                                         End If
                                     End If
