@@ -214,7 +214,7 @@ Public Class CommandAnalyzerAT
 
                     If operStr.EndsWith(DOC_COMMAND_PRESERVED_TEXT.ConnectWith_part1.Trim()) Or operStr.EndsWith(DOC_COMMAND_PRESERVED_TEXT.ConnectWith_part2.Trim()) Then
 
-                        Dim matchIndex As Integer = InStr(lastIndexDesc.Length - operStr.Length, commandDesc, operStr)
+                        Dim matchIndex As Integer = InStr(foundIndex + lastIndexDesc.Length - operStr.Length, commandDesc, operStr)
                         If matchIndex > 0 And matchIndex + operStr.Length - foundIndex > 0 And (commandDesc.Length >= matchIndex + operStr.Length - foundIndex - 1) Then
                             lastIndexDesc = commandDesc.Substring(foundIndex, matchIndex + operStr.Length - foundIndex - 1)
                             '나머지 부분을 제거 
@@ -363,7 +363,7 @@ Public Class CommandAnalyzerAT
         End If
 
         If operStr.EndsWith("((") Then
-            operStr = operStr.Substring(1, operStr.Length - 1)
+            operStr = operStr.Substring(0, operStr.Length - 1)
         End If
 
 
@@ -654,13 +654,13 @@ Public Class CommandAnalyzerAT
                         foundIndex = foundFormIndex + tempStr.IndexOf(")")
 
                         If tempStr.IndexOf(")") = tempStr.IndexOf("))") Then
-                            foundIndex = foundFormIndex + tempStr.IndexOf("))")
+                            foundIndex = foundFormIndex + tempStr.IndexOf("))") + 1
                         End If
 
                         Dim tempSubStr = indexDesc.Substring(foundFormIndex, foundIndex - foundFormIndex)
                         replacedIndexList.Add(tempSubStr.Replace("(종전의 ", "").Trim())
 
-                        indexDesc = indexDesc.Substring(0, foundFormIndex) + indexDesc.Substring(foundIndex + 1, indexDesc.Length - foundIndex - 2)
+                        indexDesc = indexDesc.Substring(0, foundFormIndex) + indexDesc.Substring(foundIndex + 1, indexDesc.Length - foundIndex - 1)
 
                     End While
                 End If
@@ -1291,11 +1291,11 @@ Public Class CommandAnalyzerAT
 
             '변경의 경우 개개의 item별 관계로 묶여 있으므로 목과 같이 가장 하위 item별로 Grouping 처리
             If RevRartCommandData.m_rev_type = LawRevPartType.InnerSelect Then
-                ' Pairs are matched by position. ModifiedContList must have at least as many
-                ' entries as OriginalContList.
+                ' Pairs are matched by position. Original entries without a matching entry in
+                ' ModifiedContList are not paired.
                 If RevRartCommandData.OriginalContList.Count > 0 And RevRartCommandData.ModifiedContList.Count > 0 Then
                     For idx = 0 To RevRartCommandData.OriginalContList.Count - 1
-                        If RevRartCommandData.OriginalContList.Count <= idx Then
+                        If RevRartCommandData.OriginalContList.Count <= idx Or RevRartCommandData.ModifiedContList.Count <= idx Then
                             Exit For
                         End If
                         ' Whichever law list is empty is filled from the connected nodes of the
@@ -1350,8 +1350,8 @@ Public Class CommandAnalyzerAT
                         RevCommandPartTemp.m_curr_data = RevRartCommandData.OriginalContList(idx)
                         RevCommandPartTemp.m_revv_data = RevRartCommandData.ModifiedContList(idx)
 
-                        RevCommandPart.m_next_curr_desc_list = RevRartCommandData.m_next_curr_desc_list
-                        RevCommandPart.m_prev_curr_desc_list = RevRartCommandData.m_prev_curr_desc_list
+                        RevCommandPartTemp.m_next_curr_desc_list = RevRartCommandData.m_next_curr_desc_list
+                        RevCommandPartTemp.m_prev_curr_desc_list = RevRartCommandData.m_prev_curr_desc_list
 
                         RevCommandPartTemp.m_uppr_pjjg_desc = m_uppr_pjjg_desc
 
