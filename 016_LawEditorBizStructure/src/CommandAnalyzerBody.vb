@@ -525,7 +525,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                 operStr = operStr.Trim.Substring(0, operStr.Trim.Length - 1)
             End If
             If operStr.EndsWith("((") Then
-                operStr = operStr.Substring(1, operStr.Length - 1)
+                operStr = operStr.Substring(0, operStr.Length - 1)
             End If
 
 
@@ -1135,7 +1135,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                     ' down to X, followed by this index's levels below X. The
                                     ' graft applies only when this index itself contains level X.
                                     If m_revl_data_list IsNot Nothing AndAlso m_revl_data_list.Count > 0 _
-                                            AndAlso m_revl_data_list(0).m_indx_desc_ori_list.Count > 0 _
+                                            AndAlso m_revl_data_list(m_revl_data_list.Count - 1).m_indx_desc_ori_list.Count > 0 _
                                             AndAlso operStrList.Count > 0 _
                                             AndAlso operStrList(curOperIdx - 1).IndexOf("같은 ") = 0 Then
                                         Dim last_indx_str = operStrList(curOperIdx - 1)
@@ -1320,7 +1320,7 @@ Public Class CommandAnalyzerBody : Inherits ICommandAnalyzer
                                 next_desc_list.Add(innn_revl_data.m_next_curr_desc_list(0))
                                 law_part = DiffUtils.getLawPart(innn_curr_data, next_desc_list, False, False, False)
                                 If law_part IsNot Nothing AndAlso law_part.m_prev_lawi IsNot Nothing _
-                                    AndAlso law_part.m_prev_lawi.m_item_mno = item_sno _
+                                    AndAlso law_part.m_prev_lawi.m_item_mno = item_mno _
                                     AndAlso law_part.m_prev_lawi.m_item_sno = item_sno _
                                     AndAlso law_part.m_prev_lawi.m_indx_type = indx_type Then
                                     law_part = law_part.m_prev_lawi
