@@ -305,7 +305,7 @@ Public Class CommandAnalyzerFM
         Dim operStr_next As String = ""
         If operStrList.Count > curOperIdx + 1 Then operStr_next = operStrList(curOperIdx + 1)
         If operStr.EndsWith("((") Then
-            operStr = operStr.Substring(1, operStr.Length - 1)
+            operStr = operStr.Substring(0, operStr.Length - 1)
         End If
 
         '앞에 다음에는 무시한다.
@@ -480,12 +480,12 @@ Public Class CommandAnalyzerFM
                     idxE = idxS + tmpDesc.IndexOf(")")
 
                     If tmpDesc.IndexOf(")") = tmpDesc.IndexOf("))") Then
-                        idxE = idxS + tmpDesc.IndexOf("))")
+                        idxE = idxS + tmpDesc.IndexOf("))") + 1
                     End If
                     Dim targetStr As String = idx_r.Substring(idxS, idxE - idxS)
                     p_old_list.Add(targetStr.Replace("(종전의 ", "").Trim)
 
-                    idx_r = idx_r.Substring(0, idxS) & idx_r.Substring(idxE + 1, idx_r.Length - idxE - 2)
+                    idx_r = idx_r.Substring(0, idxS) & idx_r.Substring(idxE + 1, idx_r.Length - idxE - 1)
                     ' If nothing but the object particle remains after stripping, the part leaves
                     ' all state unchanged.
                     If idx_r.Trim.Equals("을") Or idx_r.Trim.Equals("를") Then Exit Sub
@@ -669,10 +669,10 @@ Public Class CommandAnalyzerFM
                             tmp_cont = lst_idx
                             Dim tmp_srch_list As List(Of String) = UtilString.getMatches(tmp_cont, PatternDefined.INDX_TEXT_PTTN)
                             Dim tmp_srch_lawi As LawPart = DiffUtils.getLawPart(m_curr_law_data, tmp_srch_list)
-                            If tmp_srch_lawi.m_is_curr Then
+                            If tmp_srch_lawi Is Nothing OrElse tmp_srch_lawi.m_is_curr Then
                                 m_ori_indx_data.Add(lst_idx)
                                 If Not m_is_from_indx Then
-                                    If Not tmp_srch_lawi.m_conn_lawi Is Nothing Then
+                                    If Not tmp_srch_lawi Is Nothing AndAlso Not tmp_srch_lawi.m_conn_lawi Is Nothing Then
                                         m_mod_indx_data.Add(prev_desc & IndexParser.getLawIndexDesc(tmp_srch_lawi.m_conn_lawi))
                                     Else
                                         m_mod_indx_data.Add(lst_idx)
