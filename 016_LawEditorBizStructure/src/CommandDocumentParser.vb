@@ -563,7 +563,7 @@ Public Class CommandDocumentParser
                 rev_group.m_cont_hwp_data = docx_cont.UtilHwp.GetData(False)
             End If
         Catch ex As Exception
-
+            Throw
         Finally
             If Not docx_cont Is Nothing Then
                 docx_cont.Dispose()
@@ -603,8 +603,8 @@ Public Class CommandDocumentParser
                 Dim m_data As New bodyContextData
                 Dim rev_grp_list As New List(Of RevCommandGroup)
 
-                ' Unlike parseCommand, this loop ends when the list index stops changing.
-                Do While (pos1.list <> tempShowProgressBarCnt)
+                ' Like parseCommand, this loop ends when the paragraph index stops changing.
+                Do While (pos1.para <> tempShowProgressBarCnt)
 
                     docx.UtilHwp.GetTextPara(sPara)
 
@@ -648,7 +648,7 @@ Public Class CommandDocumentParser
                     docx.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
                     docx.UtilHwp.GetPos(pos2Last)
 
-                    tempShowProgressBarCnt = pos1.list
+                    tempShowProgressBarCnt = pos1.para
                     docx.UtilHwp.GetPos(pos1)
                 Loop
 
