@@ -853,9 +853,9 @@ Public Class DiffPartCompare
         ' Score is m_accur_rate minus 5 per unit of distance, and the result is comp's score
         ' minus Me's score. For example, Me with rate 80 and distance 2 scores 70, and comp
         ' with rate 60 and distance 0 scores 60. The difference is 60 - 70 = -10, so Me comes
-        ' first when sorted. The difference is passed as a string to UtilString.toInt before
-        ' it is returned. A comp of Nothing throws here.
-        Return UtilString.toInt(CStr(comp.m_accur_rate - comp.distance * 5 - (Me.m_accur_rate - Me.distance * 5)))
+        ' first when sorted. Only the sign of the difference is returned. A comp of Nothing
+        ' throws here.
+        Return Math.Sign(comp.m_accur_rate - comp.distance * 5 - (Me.m_accur_rate - Me.distance * 5))
     End Function
 
 End Class
