@@ -486,9 +486,9 @@ Public Class DiffUtils
                 mod_word_left = innn_revv_word.Substring(0, max_equal_modFrom)
                 equal_cnt += calcEqualCount(org_word_left, mod_word_left)
             End If
-            ' The right remainder is compared only when both texts have at least two characters
+            ' The right remainder is compared only when both texts have at least one character
             ' after the run.
-            If max_equal_oriTo < innn_curr_word.Length - 1 AndAlso max_equal_modTo < innn_revv_word.Length - 1 Then
+            If max_equal_oriTo < innn_curr_word.Length AndAlso max_equal_modTo < innn_revv_word.Length Then
                 org_word_left = innn_curr_word.Substring(max_equal_oriTo, innn_curr_word.Length - max_equal_oriTo)
                 mod_word_left = innn_revv_word.Substring(max_equal_modTo, innn_revv_word.Length - max_equal_modTo)
                 equal_cnt += calcEqualCount(org_word_left, mod_word_left)
@@ -935,6 +935,7 @@ Public Class DiffUtils
         Dim parent_list As List(Of LawPart) = Nothing
         parent_list = New List(Of LawPart)
         For Each parent_law As LawPart In innn_law_item.getParentLawList(False, True)
+            If parent_law.m_diff_prop_list Is Nothing Then Continue For
             For Each rev_law As DiffProps In parent_law.m_diff_prop_list
                 If (is_inc_used Or Not rev_law.isUsed) AndAlso (rev_law.m_rev_type = LawRevPartType.MVDL_REVT Or _
                     rev_law.m_rev_type = LawRevPartType.MOVE_REVT Or rev_law.m_rev_type = LawRevPartType.MVNW_REVT) Then
@@ -1747,7 +1748,7 @@ NEXT_REV_INDX:
                                     If cmp_law.m_cell_uppr_indx IsNot Nothing AndAlso cmp_law.m_cell_uppr_indx.Trim.Equals(innn_uppr_pjjg_desc.Trim) Then Exit For
                                     Dim find_law_i As LawPart = Nothing
                                     find_law_i = cmp_law.m_prev_lawi
-                                    Do While True
+                                    Do While find_law_i IsNot Nothing
                                         indx -= 1
                                         max_end_indx -= 1
                                         If find_law_i IsNot Nothing AndAlso _
@@ -1923,9 +1924,9 @@ FIND_END_INDX:
                         inLaw.m_prev_lawi = revParentLaw.m_child_list(findIdx - 1)
                         revParentLaw.m_child_list(findIdx - 1).m_next_lawi = inLaw
                     End If
-                    If findIdx < revParentLaw.m_child_list.Count - 1 Then
-                        inLaw.m_next_lawi = revParentLaw.m_child_list(findIdx + 1)
-                        revParentLaw.m_child_list(findIdx + 1).m_prev_lawi = inLaw
+                    If findIdx < revParentLaw.m_child_list.Count Then
+                        inLaw.m_next_lawi = revParentLaw.m_child_list(findIdx)
+                        revParentLaw.m_child_list(findIdx).m_prev_lawi = inLaw
                     End If
 
                     If revParentLaw.m_child_list.Count > 0 Then
@@ -1962,6 +1963,8 @@ FIND_END_INDX:
 
                     If UtilString.removeBlank(dummyLaw.m_indx_else).Equals("삭제") OrElse UtilString.removeBlank(dummyLaw.m_indx_else).Trim.Length = 0 Then
                         revParentLaw.m_child_list(findIdx) = inLaw
+                        inLaw.m_next_lawi = dummyLaw.m_next_lawi
+                        If dummyLaw.m_next_lawi IsNot Nothing Then dummyLaw.m_next_lawi.m_prev_lawi = inLaw
                         Exit Sub
                     End If
                 End If
@@ -2302,7 +2305,7 @@ FIND_END_INDX:
                 copy_law.m_prev_lawi = prev_law
                 prev_law.m_next_lawi = copy_law
                 If prev_law.m_prev_lawi IsNot Nothing Then
-                    prev_law.m_prev_lawi.m_next_lawi = copy_law
+                    prev_law.m_prev_lawi.m_next_lawi = prev_law
                 End If
                 uppr_indx = innn_ctxt_list.Count
 
