@@ -49,8 +49,8 @@ Public Class DocumentParser
                 If pLawPart.m_indx_type = LawEditor.FrameWork.Com.LawPartType.IP_MUN_NBR Then
                     ' An article heading and its first child's text share one paragraph. The
                     ' paragraph must start with the heading, and what remains after removing it
-                    ' must equal the first child's text. Replace removes every occurrence of the
-                    ' heading text, not only the leading one.
+                    ' must equal the first child's text. Only the leading heading is removed, so
+                    ' later occurrences of the heading text stay part of the child's text.
                     If hwpText.StartsWith(pLawPart.m_ctxt_cont.Trim) Then
 
                         ' If there is no child list, the check falls through to Return True. An
@@ -60,7 +60,7 @@ Public Class DocumentParser
                         Else
                             If pLawPart.m_ctxt_cont Is Nothing Then
                             Else
-                                If pLawPart.m_child_list(0).m_ctxt_cont IsNot Nothing AndAlso hwpText.Replace(pLawPart.m_ctxt_cont.Trim, "").Trim.Equals(pLawPart.m_child_list(0).m_ctxt_cont.Trim) Then
+                                If pLawPart.m_child_list(0).m_ctxt_cont IsNot Nothing AndAlso hwpText.Substring(pLawPart.m_ctxt_cont.Trim.Length).Trim.Equals(pLawPart.m_child_list(0).m_ctxt_cont.Trim) Then
                                     Continue For
                                 End If
                             End If
