@@ -343,6 +343,7 @@ Public Class HWPADDocParser
 
 							If Not blTable Then
 								bTableEnd = False
+								bIsTable = False
 							End If
 						End If
 					End If
@@ -457,7 +458,7 @@ Public Class HWPADDocParser
 								updateHwpData(indx_parts(int_p_iter), prev_ctxt_stl_type)
 								Exit For
 							Else
-								If indx_parts(int_p_iter).m_child_list.Count > 0 Then
+								If indx_parts(int_p_iter).m_child_list IsNot Nothing AndAlso indx_parts(int_p_iter).m_child_list.Count > 0 Then
 									' The whole line is written for the part it matched: an article's own text is its child,
 									' not a next part, so the article may be the last part of the list.
 									addContents(lawContents, prev_ctxt_stl_type, indx_parts(int_p_iter))
