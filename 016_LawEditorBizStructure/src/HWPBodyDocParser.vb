@@ -89,8 +89,6 @@ Public Class HWPBodyDocParser
             eqed_content_list = New List(Of String)
 
             hwp_ctrl.UtilHwp.SetCtrlObjectTreatAsCharAll(True, False, False)
-            hwp_ctrl.UtilHwp.getImgCtrlPos(image_pos_list, False)
-            hwp_ctrl.UtilHwp.getEqedCtrlPos(eqed_pos_list, eqed_content_list, True)
 
             check_qmark = New CheckQMark()
 
@@ -102,6 +100,8 @@ Public Class HWPBodyDocParser
 
             ' Applied again after SetData loads the content.
             hwp_ctrl.UtilHwp.SetCtrlObjectTreatAsCharAll(True, False, False)
+            hwp_ctrl.UtilHwp.getImgCtrlPos(image_pos_list, False)
+            hwp_ctrl.UtilHwp.getEqedCtrlPos(eqed_pos_list, eqed_content_list, True)
 
 
             hwp_ctrl.UtilHwp.MoveFileTop()
@@ -353,12 +353,12 @@ Public Class HWPBodyDocParser
 
                             hwp_ctrl.UtilHwp.SetPos(cpos.list, cpos.para, cpos.posi)
                             If body_image_in_check Then
-                                If pre_ctxt.Trim.IndexOf("<img") = 0 AndAlso pre_ctxt.IndexOf(">") = pre_ctxt.Length - 1 Then
+                                If pre_ctxt.Trim.ToLower.IndexOf("<img") = 0 AndAlso pre_ctxt.IndexOf(">") = pre_ctxt.Length - 1 Then
                                     hwp_ctrl.UtilHwp.deletePara(False)
                                 Else
                                     Dim img_arrange_tag As String = ""
 
-                                    img_arrange_tag = pre_ctxt.Substring(pre_ctxt.Trim.IndexOf("<img"))
+                                    img_arrange_tag = pre_ctxt.Substring(pre_ctxt.ToLower.IndexOf("<img"))
 
                                     If img_arrange_tag.IndexOf(">") >= 0 Then
                                         img_arrange_tag = img_arrange_tag.Substring(0, img_arrange_tag.IndexOf(">") + 1)
@@ -465,11 +465,12 @@ Public Class HWPBodyDocParser
 
                             hwp_ctrl.UtilHwp.SetPos(table_text_pos.list, table_text_pos.para, 0)
                             table_text_parsing = False
+                        Else
+                            ' Continue skips the MoveNextPara at the loop bottom, since on success the
+                            ' cursor already sits past the closing paragraph. The counter is not
+                            ' increased for these paragraphs.
+                            Continue While
                         End If
-                        ' Continue skips the MoveNextPara at the loop bottom, since on success the
-                        ' cursor already sits past the closing paragraph. The counter is not
-                        ' increased for these paragraphs.
-                        Continue While
 
                     Else
                         ' With no closing marker before the last paragraph, the cursor returns and
@@ -489,7 +490,7 @@ Public Class HWPBodyDocParser
                     ' For a new document, a marker paragraph can end parsing. This happens when it
                     ' is not of a PY to MO kind (편 to 목) and it starts with "[별표"
                     ' or "[별지". A new page is then added and everything from this paragraph to
-                    ' max_body_para is copied unparsed.
+                    ' the last paragraph is copied unparsed.
                     If opt_newm_doc And (System.Text.RegularExpressions.Regex.IsMatch(pre_ctxt, PatternDefined.DOC_AT_INDEX_SYMBOL_INDOC) _
                                          OrElse System.Text.RegularExpressions.Regex.IsMatch(pre_ctxt, PatternDefined.DOC_FM_INDEX_SYMBOL_INDOC) _
                                          OrElse pre_ctxt.Trim.Equals("별지 1")) Then
@@ -503,7 +504,7 @@ Public Class HWPBodyDocParser
                             If pre_ctxt.StartsWith("[별표") OrElse pre_ctxt.StartsWith("[별지") Then
                                 m_style_docx.UtilHwp.addNewPage(True)
 
-                                hwp_ctrl.UtilHwp.SelectBlock(cpos.para, max_body_para)
+                                hwp_ctrl.UtilHwp.SelectBlock(cpos.para, hwp_ctrl.UtilHwp.getLastPara)
                                 m_style_docx.UtilHwp.appendHwpData(hwp_ctrl.UtilHwp.GetSelectedData, False)
 
 
@@ -928,7 +929,7 @@ Public Class HWPBodyDocParser
                                     End If
 
                                     If indx_unt >= 0 Then
-                                        m_style_docx.UtilHwp.SelectBlock(doc_pos.list, 0, doc_pos.list, indx_unt)
+                                        m_style_docx.UtilHwp.SelectBlock(doc_pos.para, 0, doc_pos.para, indx_unt)
 
                                         m_style_docx.UtilHwp.hwpCtrlSetFont(14, ContentsDefined.DOCUMENT_TYPO_FONT_HYGODIC, 1, True, False, False, "")
                                     End If
