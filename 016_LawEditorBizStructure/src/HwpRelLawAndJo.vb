@@ -6,7 +6,7 @@ Public Class HwpRelLawAndJo
 
     ''' <summary>
     ''' Writes descending numbers into table cells, starting a new row after each number ending in
-    ''' 0. At every positive multiple of 100000, the document is saved under that number and the
+    ''' 0. At every multiple of 100000 down to 0, the document is saved under that number and the
     ''' template is reopened. Each number is also passed as the cell background color.
     ''' </summary>
     Public Sub makesRelLawDocListxxx()
@@ -18,7 +18,7 @@ Public Class HwpRelLawAndJo
             Dim idx As Integer = 22010840
             Do
                 If idx Mod 100000 = 0 Then
-                    If idx > 0 Then
+                    If idx >= 0 Then
                         inHwpCtrl.UtilHwp.SaveAs("A:\문서\test\a\" & idx & ".hwp")
                     End If
                     inHwpCtrl.UtilHwp.Open("A:\문서\test\a.hwp", UtilHwpCtrl.OpenModeType.modeReadOnly, False)
@@ -256,9 +256,6 @@ Public Class HwpRelLawAndJo
 
                         jomun_explain = jomun.Replace(" 「", " ").Replace("」 ", " ").Replace("「", " ").Replace("」", " ").Trim
                         jomun = TrimDblSpace(jomun_explain)
-                        Dim jomunList As List(Of String) = splitContents(jomun, vbCrLf, True)
-                        Dim sayupList As List(Of String) = splitContents(hang_desc, vbCrLf, True)
-                        Dim ministryList As List(Of String) = splitContents(ministry_name, vbCrLf, True)
 
                         ' A "-" in a cell stands for an empty value.
                         If dilireabeop_document = "-" Then
@@ -280,6 +277,9 @@ Public Class HwpRelLawAndJo
                         If jomun.Trim.EndsWith(",") Then
                             jomun = jomun.Trim.Substring(0, jomun.Trim.Length - 1)
                         End If
+                        Dim jomunList As List(Of String) = splitContents(jomun, vbCrLf, True)
+                        Dim sayupList As List(Of String) = splitContents(hang_desc, vbCrLf, True)
+                        Dim ministryList As List(Of String) = splitContents(ministry_name, vbCrLf, True)
 
                         ' A non-empty first column starts a new group of rows that share one
                         ' document cell. The previous group is kept for merging only when both its
@@ -700,7 +700,7 @@ Public Class HwpRelLawAndJo
 
                         Dim fstr As String = text.Substring(text.IndexOf("(") + 1, text.IndexOf(")") - text.IndexOf("(") - 1).Trim
 
-                        If Not hasMatches(fstr, "^(a-zA-Z0-9)*$") Then
+                        If Not hasMatches(fstr, "^[a-zA-Z0-9]*$") Then
                             ' 영문 숫자가 아니라면 
                             ' 숫자가 같이 있는 법명 체크
                             text = text.Substring(0, text.IndexOf("(")).Trim
