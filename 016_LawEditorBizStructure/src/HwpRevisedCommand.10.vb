@@ -293,9 +293,6 @@ Partial Public Class HwpRevisedCommand
                                                     ' Caption and contents text is selected with its
                                                     ' paragraph and colored blue as a whole.
                                                     Dim v_text As String = v_LawPart.m_ctxt_cont.Trim
-                                                    If DiffUtils.hasDiffArea(v_LawPart, LawRevPartArea.RevisedArticleCaption) Then
-                                                        v_text = v_text & v_LawPart.m_ctxt_cont
-                                                    End If
                                                     cmdHwpCtrl.UtilHwp.InsertText("  " & v_text)
                                                     cmdHwpCtrl.UtilHwp.SelectPara()
 
@@ -436,7 +433,7 @@ Partial Public Class HwpRevisedCommand
                                                             cont_str = IndexStyleUtil.RemoveRevisionHistory(cont_str, lawType, False)
                                                         End If
                                                         If v_LawPart.m_child_list Is Nothing Then
-                                                            cmdHwpCtrl.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(v_LawPart.m_indx_type, 0) & cont_str & cont_str, RGB(0, 0, 255))
+                                                            cmdHwpCtrl.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(v_LawPart.m_indx_type, 0) & cont_str, RGB(0, 0, 255))
 
                                                         Else
 
