@@ -36,7 +36,7 @@ Partial Public Class HwpRevisedCommand
                 nPosIndxContsText = revPart.m_ctxt_cont.IndexOf(")") + 1
             Else
                 If revPart.m_ctxt_cont.Trim.IndexOf(" ") > 0 Then
-                    nPosIndxContsText = UtilString.getBlank(revPart.m_ctxt_cont, True) & revPart.m_ctxt_cont.Trim.IndexOf(" ") + 1
+                    nPosIndxContsText = UtilString.getBlank(revPart.m_ctxt_cont, True).Length + revPart.m_ctxt_cont.Trim.IndexOf(" ") + 1
                 End If
             End If
         End If
@@ -60,7 +60,7 @@ Partial Public Class HwpRevisedCommand
         cmdHwpCtrl.UtilHwp.setFontColor(RGB(0, 0, 255))
         cmdHwpCtrl.UtilHwp.MoveParaBegin()
         '삭제되는 내용 처리.
-        Dim revpara As String = cmdHwpCtrl.UtilHwp.GetPara()
+        Dim revpara As String = cmdHwpCtrl.UtilHwp.GetParaText(-1)
         '수정(개정)이력에서 삭제 및 삽입되는 내용 추출.
         Dim revisionhistory As List(Of String) = IndexStyleUtil.getRevisionHistory(revpara)
         '삭제 이력이 존재하면 삭제 처리. 
@@ -213,6 +213,7 @@ Partial Public Class HwpRevisedCommand
                                              ByVal childPartList As List(Of LawPart))
 
         For Each partItem In childPartList
+            Dim childrenWritten As Boolean = False
             Try
                 If partItem.m_is_exist_ori = True Or partItem.m_is_curr = False Then
 
@@ -247,6 +248,7 @@ Partial Public Class HwpRevisedCommand
 
                         Case Else
                             ATFMContextInsert(partItem, cmdHwpCtrl, revHwpCtrl)
+                            childrenWritten = DiffUtils.hasDiffArea(partItem, LawRevPartArea.PART_MAIN)
 
                     End Select
 
@@ -256,7 +258,7 @@ Partial Public Class HwpRevisedCommand
                 UtilLog.DateLog(ex)
             End Try
 
-            If Not partItem.m_child_list Is Nothing Then
+            If Not childrenWritten AndAlso Not partItem.m_child_list Is Nothing Then
                 If partItem.m_child_list.Count > 0 Then
                     setChildHwpContentsToCommand(cmdHwpCtrl, revHwpCtrl, partItem.m_child_list)
                 End If
@@ -304,7 +306,7 @@ Partial Public Class HwpRevisedCommand
             'origin 문서에서 내용이 삭제된 경우 Pass
             'origin 문서에서 내용이 존재하지 않은 경우 Pass
             If LawViewType = LawViewType.RevCompare AndAlso _
-                (revPart.m_ctxt_cont.Trim.Equals("삭제") Or revPart.m_is_exist_ori = False) Then
+                ((revPart.m_ctxt_cont IsNot Nothing AndAlso revPart.m_ctxt_cont.Trim.Equals("삭제")) Or revPart.m_is_exist_ori = False) Then
                 ' Leaving here also skips every child of this part.
                 Exit Sub
             End If
@@ -342,7 +344,7 @@ Partial Public Class HwpRevisedCommand
                 ' part is an item, and m_item_mno is 1. Every other case starts a new
                 ' paragraph.
                 If revModifyContentOption And (revPart.m_item_mno = 1) Then
-                    revl_docx.UtilHwp.InsertColorText(" " & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
+                    revl_docx.UtilHwp.InsertColorText(" " & IndexStyleUtil.RemoveRevisionHistory(If(revPart.m_ctxt_cont, "").Trim, LawType, False), RGB(0, 0, 255))
                 Else
                     revl_docx.UtilHwp.InsertText(vbCrLf)
                     If revPart.m_ctxt_type = LawCommonCd.ContextType.NoSymbolCode Then
@@ -354,13 +356,13 @@ Partial Public Class HwpRevisedCommand
                             revl_docx.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.Left)
                             ' An undefined item has no index text, only a three-space lead,
                             ' and is left-aligned.
-                            revl_docx.UtilHwp.InsertColorText("   " & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
+                            revl_docx.UtilHwp.InsertColorText("   " & IndexStyleUtil.RemoveRevisionHistory(If(revPart.m_ctxt_cont, "").Trim, LawType, False), RGB(0, 0, 255))
                         Else
-                            revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) + "   " & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
+                            revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) + "   " & IndexStyleUtil.RemoveRevisionHistory(If(revPart.m_ctxt_cont, "").Trim, LawType, False), RGB(0, 0, 255))
                         End If
                     Else
                         revl_docx.UtilHwp.setHwpStyle(revPart.m_indx_type, LawWorkDetType.ModifiedJoMun, LawViewType.RevCompare)
-                        revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) & IndexStyleUtil.RemoveRevisionHistory(revPart.m_ctxt_cont.Trim, LawType, False), RGB(0, 0, 255))
+                        revl_docx.UtilHwp.InsertColorText(IndexParser.ITEM_TYPE_INDT_TEXT(revPart.m_indx_type) & IndexStyleUtil.RemoveRevisionHistory(If(revPart.m_ctxt_cont, "").Trim, LawType, False), RGB(0, 0, 255))
                     End If
                 End If
 
