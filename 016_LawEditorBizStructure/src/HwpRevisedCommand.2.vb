@@ -135,14 +135,15 @@ Partial Public Class HwpRevisedCommand
 
 
                 Dim m As Integer = 0
+                Dim written_cnt As Integer = 0
+                Dim last_conn As String = ""
                 Dim indexWord As String = ""
                 For m = 0 To allRevWordIndexDescArr.Count - 1
 
                     indexWord = ""
                     indexWord = allRevWordIndexDescArr(m)
                     ' Entries without both "->" and ":" add nothing to the text, but m still
-                    ' counts them. That affects the connective choice and the last-entry check
-                    ' below.
+                    ' counts them. Only written entries count for the connective choice below.
                     If indexWord.Contains("->") And indexWord.Contains(":") Then
 
 
@@ -309,7 +310,7 @@ Partial Public Class HwpRevisedCommand
 
                                             changeTarget = lp.m_conn_lawi.m_indx_else
 
-                                            If lp.m_diff_prop_list Is Nothing Then
+                                            If lp.m_conn_lawi.m_diff_prop_list Is Nothing Then
 
                                             Else
 
@@ -407,18 +408,19 @@ Partial Public Class HwpRevisedCommand
                                 allRevCommandString += RevisionResouce.REV_MARKTAG_PAIR(5, 1)
                                 allRevCommandString += "”"
                                 allRevCommandString += UtilString.getPostPosition(conver_word2, RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 4, False) & " "
-                                ' Only the last input entry ends with EndOf. If that entry is
-                                ' skipped or fully filtered, no EndOf is written. Earlier entries
-                                ' alternate ConnectWith_1 for odd m and ConnectWith_2 for even m.
+                                ' The last written entry ends with EndOf. Earlier written entries
+                                ' alternate ConnectWith_1 for odd and ConnectWith_2 for even count.
                                 If m = allRevWordIndexDescArr.Count - 1 Then
                                     allRevCommandString += DOC_COMMAND_PRESERVED_TEXT.EndOf
                                 Else
-                                    If m Mod 2 = 1 Then
-                                        allRevCommandString += DOC_COMMAND_PRESERVED_TEXT.ConnectWith_1 & " "
+                                    If written_cnt Mod 2 = 1 Then
+                                        last_conn = DOC_COMMAND_PRESERVED_TEXT.ConnectWith_1 & " "
                                     Else
-                                        allRevCommandString += DOC_COMMAND_PRESERVED_TEXT.ConnectWith_2 & " "
+                                        last_conn = DOC_COMMAND_PRESERVED_TEXT.ConnectWith_2 & " "
                                     End If
+                                    allRevCommandString += last_conn
                                 End If
+                                written_cnt += 1
 
                             End If
 
@@ -427,6 +429,10 @@ Partial Public Class HwpRevisedCommand
                     End If
                 Next
 
+
+                If last_conn.Length > 0 AndAlso Not allRevCommandString.EndsWith(DOC_COMMAND_PRESERVED_TEXT.EndOf) Then
+                    allRevCommandString = allRevCommandString.Substring(0, allRevCommandString.Length - last_conn.Length) & DOC_COMMAND_PRESERVED_TEXT.EndOf
+                End If
 
                 Dim table_arrr As List(Of String) = Nothing
 
