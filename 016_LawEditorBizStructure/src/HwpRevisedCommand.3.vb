@@ -247,7 +247,7 @@ Partial Public Class HwpRevisedCommand
                                             conn_word_orig = ""
                                             conn_word_orig = termPosiPara.m_conn_lawi.m_indx_else
 
-                                            If termPosiPara.m_diff_prop_list Is Nothing = False Then
+                                            If termPosiPara.m_conn_lawi.m_diff_prop_list Is Nothing = False Then
                                                 For Each diffProp As DiffProps In termPosiPara.m_conn_lawi.m_diff_prop_list
                                                     If diffProp.m_rev_type = LawRevPartType.ADD_JO Then
                                                         If diffProp.wordChangeList Is Nothing = False AndAlso diffProp.wordChangeList.Count > 0 Then
