@@ -352,20 +352,24 @@ Partial Public Class HwpRevisedCommand
         ' Zero means no section heading has been seen yet.
         Dim rec_last_type As FrameWork.Com.RevionCommandContextType = 0
         Dim isProvContents As Boolean = False
+        Dim isStartScanned As Boolean = False
 
         rsp_begp = -1 : rsp_endp = -1
 
         ' The explanation block is located by list rather than by paragraph. cont_list keeps the
-        ' list whose first paragraph ends with "개정이유", and the final SetPos reuses that list
-        ' index.
+        ' list whose first paragraph ends with "개정이유" (0 when no list does), and the final
+        ' SetPos reuses that list index.
         If req_type = LawEditor.FrameWork.Com.RevionCommandContextType.DOCUMENT_REVW_ORG_LAWPLAN_EXPLAIN Then
 
             Dim tmp_odxl As String = ""
+            Dim tmp_list As Integer, tmp_lpos As Integer, tmp_cpos As Integer
 
             cont_list = 0
 
             Do
                 innn_docx.UtilHwp.SetPos(cont_list, 0, 0)
+                innn_docx.UtilHwp.GetPos(tmp_list, tmp_lpos, tmp_cpos)
+                If tmp_list <> cont_list Then cont_list = 0 : Exit Do
 
                 innn_docx.UtilHwp.GetTextPara(tmp_odxl)
 
@@ -484,6 +488,7 @@ Partial Public Class HwpRevisedCommand
                         ' Example: a first text paragraph at 5 is reset to 0 and becomes 1. One at
                         ' 1 stays 1 and becomes 2. With isProvContents set, the +1 is skipped.
                         rsp_endp = cont_lpos : If rsp_endp > 1 Then rsp_endp = 0
+                        isStartScanned = True
                         If isProvContents = True Then Exit Do
                         rsp_endp = rsp_endp + 1
                         Exit Do
@@ -797,7 +802,7 @@ Partial Public Class HwpRevisedCommand
 
         ' No title was recognised, so the document-start block ends at the last paragraph scanned,
         ' plus one unless isProvContents is set.
-        If req_type = FrameWork.Com.RevionCommandContextType.DOCUMENT_START And rec_last_type = 0 Then
+        If req_type = FrameWork.Com.RevionCommandContextType.DOCUMENT_START And rec_last_type = 0 And Not isStartScanned Then
             rsp_endp = cont_lpos
             If isProvContents = False Then rsp_endp = rsp_endp + 1
         End If
