@@ -355,6 +355,10 @@ Partial Public Class HwpRevisedCommand
 
                     ' Pages before the first form location are skipped and never become pieces.
                     If firstSectorPara > oldPage Then
+                        If oldParability = oldPage Then
+                            Exit Do
+                        End If
+                        oldParability = oldPage
                         cmdHwpCtrl.UtilHwp.moveNextPage()
                     Else
 
