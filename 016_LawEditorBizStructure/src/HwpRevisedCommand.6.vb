@@ -223,6 +223,10 @@ Partial Public Class HwpRevisedCommand
                         If titleDescList.Count > cnt Then
                             titleDescList.RemoveAt(cnt)
                         End If
+
+                        If atfmContentsHwpDataList.Count > cnt Then
+                            atfmContentsHwpDataList.RemoveAt(cnt)
+                        End If
                     End If
 
                 Next
