@@ -190,14 +190,13 @@ Partial Public Class HwpRevisedCommand
                         subContent_Title = StyleContent.Substring(StyleContent.IndexOf("("), StyleContent.IndexOf(")") - 2) '제목부분만..
 
                         If Left(AdList(0), 1) <> "(" Then
-                            ' Keeps the first word up to '(', e.g. "제2조". The statement after it
-                            ' takes character 1, so Text holds only the first digit of the article
-                            ' number ("2"), and the Select Case below works on that single
-                            ' character.
+                            ' Keeps the first word up to '(', e.g. "제12조". The statement after it
+                            ' takes the digits, so Text holds the whole article number ("12"),
+                            ' and the Select Case below works on that number.
                             AdList(0) = Left(AdList(0), AdTitle - 1)
 
                             '변경사항 없을때
-                            Text = AdList(0).Substring(1, 1)
+                            Text = Regex.Match(AdList(0), "\d{1,}").Value
                             If SetADWrite = True Then
 
                                 ' Adds an amendment article after the enforcement-date article
@@ -266,7 +265,7 @@ Partial Public Class HwpRevisedCommand
                                         CheckHwp.UtilHwp.MovePrevPara()
                                         CheckHwp.UtilHwp.MoveParaEnd()
                                         CheckHwp.UtilHwp.GetPos(getADStyleNewPosXmCheck, getADStyleNewPosYmCheck, getADStyleNewPosCheck)
-                                    ElseIf modSubTitle Is Nothing Then '제목이 없는 것이면 이부분은 if문이 실행되면 안되는 것임
+                                    Else '제목이 없는 것이면 이부분은 if문이 실행되면 안되는 것임
                                         CheckHwp.UtilHwp.MoveToEnd()
                                         CheckHwp.UtilHwp.GetPos(getADStyleNewPosXmCheck, getADStyleNewPosYmCheck, getADStyleNewPosCheck)
                                     End If
@@ -300,7 +299,7 @@ Partial Public Class HwpRevisedCommand
                                     CheckHwp.UtilHwp.SelectText(startADSelectCheckPosY, startADSelectCheckPos, GetADDataPos, startADSelectCheckPosYm)
 
                                     CheckHwp.UtilHwp.Delete()
-                                    CheckHwp.UtilHwp.InsertText(StyleContent.Replace(StyleContent.Substring(1, 1), CStr(CDbl(Text) + 1)))
+                                    CheckHwp.UtilHwp.InsertText(StyleContent.Remove(1, Text.Length).Insert(1, CStr(CDbl(Text) + 1)))
 
                                     CheckHwp.UtilHwp.SetPos(0, startADSelectCheckPosY, 0)
                                     CheckHwp.UtilHwp.MovePos(11)
@@ -410,9 +409,8 @@ Partial Public Class HwpRevisedCommand
                                     '    2014.06.02
                                     If objLawCoreD.m_ad_docs(0).NowLawPartList.Count = 1 Then
                                         ' With only one addendum article, everything up to the
-                                        ' last ')' is cut: "제2조(다른 …의 개정) 본문" becomes "본문". A ')'
-                                        ' inside the body moves the cut to it.
-                                        hwpContent = String.Format("{0}", hwpContent.Remove(0, hwpContent.LastIndexOf(")") + 1).Trim)
+                                        ' first ')' is cut: "제2조(다른 …의 개정) 본문" becomes "본문".
+                                        hwpContent = String.Format("{0}", hwpContent.Remove(0, hwpContent.IndexOf(")") + 1).Trim)
                                     End If
 
                                     '위치 셋팅 하면서 제거해줘야함
@@ -442,10 +440,10 @@ Partial Public Class HwpRevisedCommand
                                     ' before comparing with the stored originals.
                                     StyleContent = StyleContent.Replace("⟶", "").Replace("&#10230;",
                                     "").Replace("&#8066;", "")
-                                    ' Text is the single digit from above. Article 1 is never
-                                    ' compared here. Articles 2 to 7 are compared with
-                                    ' ListDoment(n - 2), e.g. article 3 with entry 1, and article
-                                    ' 8 with entry 8; any other character is always restyled.
+                                    ' Text is the article number from above. Article 1 is never
+                                    ' compared here. Articles 2 to 8 are compared with
+                                    ' ListDoment(n - 2), e.g. article 3 with entry 1; any other
+                                    ' number is always restyled.
                                     ' AdStyleContent_Nodif_text = True records that at least one
                                     ' paragraph differs, which later decides between renumbering
                                     ' and rebuilding the enforcement article.
@@ -463,7 +461,7 @@ Partial Public Class HwpRevisedCommand
                                                 End If
                                             End If
                                         Case "8"
-                                            If ListDoment.Item(8).Trim <> StyleContent.Trim Then
+                                            If ListDoment.Item(CDbl(Text) - 2).Trim <> StyleContent.Trim Then
                                                 styling(LeHwp, StyleContent, SetADWrite, True)
                                                 AdStyleContent_Nodif_text = True
                                             End If
@@ -875,8 +873,8 @@ Partial Public Class HwpRevisedCommand
 
                 Dim L3ADContent As String = ""
                 ' Identical text means no paragraph was changed; "제1조(시행일)" is stripped so the
-                ' enforcement paragraph keeps only its body. This path ends without a Return, so
-                ' the caller receives Nothing.
+                ' enforcement paragraph keeps only its body. The result is merged with ModHwp as
+                ' in the other paths.
                 If LeHwp.UtilHwp.GetText(False) = CheckHwp.UtilHwp.GetText(False) Then
                     '2014.06.02
                     '셋팅하면서 개정 추가 부칙 1회 삽입문제로
@@ -899,6 +897,7 @@ Partial Public Class HwpRevisedCommand
                         LeHwp.UtilHwp.InsertText(L3ADContent)
 
                     End If
+                    Return setReturnHwpData(ModHwp, LeHwp)
                 Else
                     'AdTrans는 복사되어서는 안됨
                     '2014.06.02
