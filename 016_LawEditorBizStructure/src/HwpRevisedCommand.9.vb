@@ -440,7 +440,6 @@ Partial Public Class HwpRevisedCommand
                                                     setImageContentsToCommand(revHwpCtrl, cmdHwpCtrl, revLawPart, revLawGrp.m_rev_area)
                                                 Else
                                                     'Bug 958
-                                                    cmdHwpCtrl.UtilHwp.InsertText(IndexParser.ITEM_TYPE_INDT_TEXT(revLawPart.m_indx_type))
                                                     Dim strContText As String = revLawPart.m_ctxt_cont.Trim()
                                                     If Not (revLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso revLawPart.m_indx_type = LawPartType.Detail_Sub_Y_Item) Then
                                                         strContText = IndexStyleUtil.RemoveRevisionHistory(strContText, lawType)
