@@ -254,10 +254,10 @@ Partial Public Class HwpRevisedCommand
 
                 ' In the info view, the tail starting at the TargetFinish position is deleted
                 ' before the TargetStart block. Deleting the later range first keeps the earlier
-                ' paragraph indices valid. An "<고정>" marker at index 0 is not counted here, so
-                ' that case clears the whole document.
+                ' paragraph indices valid. Without an "<고정>" marker the whole document is
+                ' cleared.
                 If lawViewType = LawViewType.InfoViewCode Then
-                    If hwpCtrl.UtilHwp.GetText(False).IndexOf("<고정>") > 0 Then
+                    If hwpCtrl.UtilHwp.GetText(False).IndexOf("<고정>") >= 0 Then
 
                         Call hwpRevCmd.getContPosHwp(hwpCtrl, RevionCommandContextType.TargetFinish, iStPara, iEdPara, lstCmdPartCtx, Nothing)
 
@@ -318,7 +318,7 @@ Partial Public Class HwpRevisedCommand
                                 sAdconts2 = Nothing
                                 sAdconts2 = sAdContHwp.Trim.Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.RemoveEmptyEntries)
 
-                                Dim s1 As String = UtilString.removeBlank(sAdconts2(0))
+                                Dim s1 As String = If(sAdconts2.Length > 0, UtilString.removeBlank(sAdconts2(0)), "")
 
                                 If s1.Equals("부칙") Or s1.Equals("附則") Then
                                     bCheck = False
