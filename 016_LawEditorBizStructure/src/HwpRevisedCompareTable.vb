@@ -558,7 +558,7 @@ D1:
                     End If
                     Dim nCont As String = tPart.Substring(uStart, uEnd - uStart)
                     idxList.Add(nCont)
-                    If uEnd < UtilString.TrimRight(tPart).Length - 1 Then
+                    If uEnd <= tPart.Length Then
                         tPart = tPart.Substring(uEnd)
                     End If
                     If tPart.Trim.IndexOf(".") = 0 Then
@@ -639,7 +639,7 @@ D2:
                 Dim posVal As String = curr_list_cnt & "," & (langth + contPrtIdx) & "," & start_pos
                 ' A duplicate entry is not written again. The caret steps right and the search
                 ' repeats, for at most five tries in all, before the fragment is given up.
-                If posStr.IndexOf(posVal & "|") < 0 Then
+                If ("|" & posStr).IndexOf("|" & posVal & "|") < 0 Then
                     posStr &= posVal
                     Exit Do
                 End If
