@@ -237,9 +237,11 @@ Public Class ICommandAnalyzer
         m_next_ori_data = New List(Of LawPart)
         m_prev_ori_data = New List(Of LawPart)
         m_move_bef_indx_data = New List(Of String)
+        m_next_ori_desc_data = New List(Of String)
+        m_prev_ori_desc_data = New List(Of String)
 
-        ' The neighbour desc lists, m_uppr_pjjg_desc, the word counts and m_is_pjjg_indi are not
-        ' reset here. The next record gets the same values and list objects.
+        ' m_uppr_pjjg_desc, the word counts and m_is_pjjg_indi are not
+        ' reset here. The next record gets the same values.
         m_rev_area = LawRevPartArea.REVA_NOON
         m_rev_type = LawRevPartType.NON_REVT
         m_is_from_indx = True
@@ -298,7 +300,7 @@ Public Class ICommandAnalyzer
         Next
 
         '상위인덱스 제거
-        For idx As Integer = target_index.Count - 1 To 0 Step -1
+        For idx As Integer = 0 To target_index.Count - 1
             ' Guards against an index past the end after earlier removals.
             If inIndexDescList.Count > target_index(idx) Then
                 inIndexDescList.RemoveAt(target_index(idx))

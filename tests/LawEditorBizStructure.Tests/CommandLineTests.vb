@@ -43,4 +43,15 @@ Public Class CommandLineTests
         Assert.Equal({"10", "1", "0", "0"}, styles)
     End Sub
 
+    ''' <summary>
+    ''' An index the next one names more closely ("제3조" before "제3조제1항") is dropped from a command's index list,
+    ''' and the other entries stay as they were.
+    ''' </summary>
+    <Fact>
+    Public Sub AnArticleNamedAgainWithItsParagraphLeavesOnlyTheParagraph()
+        Dim indexes As New List(Of String) From {"제3조", "제3조제1항", "제5조", "제5조제2항"}
+        ICommandAnalyzer.removeUpperIndexInSiblings(indexes)
+        Assert.Equal({"제3조제1항", "제5조제2항"}, indexes)
+    End Sub
+
 End Class
