@@ -20,6 +20,9 @@ Public Class ITransLawPlan
         Try
             ' Only the requested view is rebuilt. A viewType outside these cases returns an empty
             ' string.
+            If Me.revCoreData.m_revl_grp_list Is Nothing Then
+                Me.revCoreData.m_revl_grp_list = New List(Of RevCommandGroup)
+            End If
             Select Case viewType
                 Case LawEditor.FrameWork.Com.LawViewType.BODY
                     Dim axHwpCtrl As LEHwpEdit
