@@ -398,6 +398,10 @@ Class ITransUpdator
                     isDefine = True
                 End If
 
+                If Not isDefine Then
+                    instBody.Add(Nothing)
+                End If
+
                 If isDefine Then
 
                     IsPrint = revldrp.m_is_indx_symb_prn
@@ -429,7 +433,7 @@ Class ITransUpdator
                             For Each lstLawi As LawPart In curlawHang.m_pppp_lawi.m_child_list
                                 If curlawHang.compare(lstLawi, False) = 0.0R Then
 
-                                    hasDiff = False
+                                    hasDiff = True
                                     Exit For
                                 End If
                             Next
@@ -494,8 +498,8 @@ PASS_jo_ho_di_hang:
                 End If
 
                 ' A part that could not be located has no captured fragment, so no insert happens
-                ' for indices past the end of instBody.
-                If instBody.Count > revIndex Then
+                ' for it.
+                If instBody.Count > revIndex AndAlso instBody.Item(revIndex) IsNot Nothing Then
                     HwpPositionController.insertIndexPart(revGroup, commandPart, inHwpCtrl, commandPart.m_revv_law_list.Item(revIndex), instBody.Item(revIndex))
                 End If
             Next
@@ -1264,7 +1268,7 @@ PASS_RTRNDATA:
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
                     revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
-                    revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
+                    revHwp.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
                 Else
 
                     Dim strTypo As String = ""
@@ -1306,13 +1310,14 @@ PASS_RTRNDATA:
                         End If
 
                         bcnt += 1
+                        revHwp.UtilHwp.MoveNextPara()
                     End While
 
                     revHwp.UtilHwp.MoveParaEnd()
                     revHwp.UtilHwp.InsertText(insertText)
                     revHwp.UtilHwp.MoveParaBegin()
                     revHwp.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
-                    revHwp.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
+                    revHwp.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
 
                 End If
             End If
@@ -1387,7 +1392,7 @@ PASS_RTRNDATA:
 
 
         '신구개정 비교표에서 호번호 개정  (호번호) (소제목) 한경우에 대한 처리 
-        If Not reqHwpCtrl.UtilHwp.findText(findText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "") Then
+        If Not bFind Then
             reqHwpCtrl.UtilHwp.SetPos(ahead, apos, aposition)
             Dim cont_text As String = reqHwpCtrl.UtilHwp.GetParaText(-1)
 
@@ -1409,7 +1414,7 @@ PASS_RTRNDATA:
         If bFind = True Then
             reqHwpCtrl.UtilHwp.InsertText(revGroupItem.Contents.ToString.Trim)
 
-            reqHwpCtrl.UtilHwp.GetPos(ahead, apos, 0)
+            reqHwpCtrl.UtilHwp.GetPos(ahead, apos, aposition)
 
             Dim fc As Integer = aposition
 
@@ -1545,7 +1550,7 @@ PASS_RTRNDATA:
                     reqHwpCtrl.UtilHwp.InsertText(insertText)
                     reqHwpCtrl.UtilHwp.MoveParaBegin()
                     reqHwpCtrl.UtilHwp.findText(insertText, UtilHwpCtrl.SEARCH_DIRECTION.FORWARD, UtilHwpCtrl.SEARCH_SCOPE.CUR_PARA_ONLY, "")
-                    reqHwpCtrl.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
+                    reqHwpCtrl.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
                     reqHwpCtrl.UtilHwp.SelectText(apos, aposition, apos, fc)
                 End If
 
@@ -1567,6 +1572,7 @@ PASS_RTRNDATA:
         reqHwpCtrl.UtilHwp.MoveParaBegin()
 
         reqHwpCtrl.UtilHwp.GetPos(ahead, leng, aposition)
+        apos = leng
 
         Dim revContent As String = revGroupItem.Contents.ToString.Trim
 
@@ -1875,7 +1881,7 @@ PASS_RTRNDATA:
 
                 If HwpPositionController.findIndexPosition(Me.inHwpCtrl, revLawPart, 0, ahead, apos, aposition, True, True) Then
 
-                    Me.inHwpCtrl.UtilHwp.SetPos(0, aposition, 0)
+                    Me.inHwpCtrl.UtilHwp.SetPos(0, ahead, 0)
 
                     Dim headText As String = Me.inHwpCtrl.UtilHwp.GetParaText(-1).Trim
 

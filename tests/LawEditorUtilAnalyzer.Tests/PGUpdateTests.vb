@@ -98,4 +98,16 @@ Public Class PGUpdateTests
         Assert.Matches("규정한다\.\s+제2조 삭제\s+제3조\(과태료\)", text)
     End Sub
 
+    <Fact>
+    Public Sub AParagraphGivenAnewIsMarkedInRed()
+        ' "다음과 같이 한다." of a 항: its new text in blue, and its label <전문개정> after it in red.
+        Dim law As LawViewMainLawData = Nothing
+        UpdatedText({"도서관법", "제1조(목적) 이 법은 도서관에 관하여 규정한다.",
+                     "제2조(보관) ① 도서관의 장은 이용자 정보를 3년 동안 보관할 수 있다.", "② 보관 기간이 지난 정보는 파기한다."},
+                    {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.",
+                     "제2조제1항을 다음과 같이 한다.", "① 도서관의 장은 이용자 정보를 2년 동안 보관한다."}, law)
+        Dim paragraph As HwpDoc.Paragraph = HwpDoc.Colours(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData).Single(Function(p) p.Text.Contains("2년"))
+        Assert.Equal("<전문개정>", paragraph.Coloured(RGB(255, 0, 0)).Trim())
+    End Sub
+
 End Class
