@@ -320,7 +320,7 @@ Partial Public Class IndexParser
         Dim tempIndexArray As New List(Of String)
         Dim tempArrType As New List(Of LawPartType)
 
-        PARSE_ITEM_FROM_ROW(inIndex, tempIndexArray, tempArrType)
+        PARSE_ITEM_FROM_ROW(addIndex, tempIndexArray, tempArrType)
 
         If tempArrType0.Count > 0 AndAlso tempArrType.Count > 0 Then
             ' When both parsed types at the join lie in 7 to 18, the parts are joined without a
