@@ -17,7 +17,7 @@ Partial Public Class IndexParser
     Public Shared Function NEW_CTXT_ITEM(ByVal innn_data As String, _
                                          Optional ByVal innn_pre_law_item As LawPart = Nothing, _
                                          Optional ByVal innn_subm_type As LawMainDataWorkType = Nothing, _
-                                         Optional ByVal opt_err_code As Integer = 0) As LawPart
+                                         Optional ByRef opt_err_code As Integer = 0) As LawPart
 
         'NoSymbolCode(번호가 없는 내용): 주어진 내용항목에 번호기호가 없는 경우.
         'IndexCode(번호가 있는 내용): 주어진 내용의 번호기호를 찾은 경우.
@@ -497,16 +497,17 @@ Partial Public Class IndexParser
                 ' previous type is not 0. The headings (편, 장, 절, 관: types from PY up to, but not
                 ' including, Jo) get no parent reference.
                 If r.m_indx_type < LawPartType.Jo AndAlso r.m_indx_type >= LawPartType.PY Then
-                    r.m_pppp_lawi = Nothing
                     If r.m_pppp_lawi IsNot Nothing Then
                         If r.m_pppp_lawi.m_child_list.Contains(r) Then
                             r.m_pppp_lawi.m_child_list.Remove(r)
                         End If
                     End If
+                    r.m_pppp_lawi = Nothing
                 ElseIf r.m_ctxt_type = LawCommonCd.ContextType.IndexCode Then
                     ' The same type as the previous item makes r its sibling, replacing the
                     ' parent chosen above.
                     If r.m_indx_type = innn_pre_law_item.m_indx_type Then
+                        If r.m_pppp_lawi IsNot Nothing AndAlso r.m_pppp_lawi IsNot innn_pre_law_item.m_pppp_lawi Then r.m_pppp_lawi.m_child_list.Remove(r)
                         r.m_pppp_lawi = innn_pre_law_item.m_pppp_lawi
 
 
@@ -527,6 +528,7 @@ Partial Public Class IndexParser
                         For Each itm In items
                             If itm.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso _
                                     itm.m_indx_type = r.m_indx_type Then
+                                If r.m_pppp_lawi IsNot Nothing AndAlso r.m_pppp_lawi IsNot itm.m_pppp_lawi Then r.m_pppp_lawi.m_child_list.Remove(r)
                                 r.m_pppp_lawi = itm.m_pppp_lawi
                                 If r.m_pppp_lawi IsNot Nothing Then
                                     If r.m_pppp_lawi.m_child_list.Contains(r) = False Then
@@ -540,6 +542,7 @@ Partial Public Class IndexParser
                         ''#####  상위항목과 간격이 발생하는 경우 하위로 설정
 
                         If is_found = False AndAlso innn_pre_law_item.m_indx_type >= LawPartType.Jo AndAlso r.m_indx_type <> LawPartType.Jo Then
+                            If r.m_pppp_lawi IsNot Nothing AndAlso r.m_pppp_lawi IsNot innn_pre_law_item Then r.m_pppp_lawi.m_child_list.Remove(r)
                             r.m_pppp_lawi = innn_pre_law_item
                             If r.m_pppp_lawi IsNot Nothing Then
                                 If r.m_pppp_lawi.m_child_list.Contains(r) = False Then
