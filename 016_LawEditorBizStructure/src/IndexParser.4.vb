@@ -281,8 +281,8 @@ Partial Public Class IndexParser
 					End If
 				End If
 
-				If in_diff_cell = False And row_height_cd = ContextType.IndexCode _
-					AndAlso row_height_cd = ContextType.IndexCode Then
+				If in_diff_cell = False And (row_height_cd = ContextType.IndexCode _
+					Or row_height_cd = ContextType.UnformalIndexCode) Then
 					in_diff_cell = True
 				End If
 
@@ -442,7 +442,7 @@ Partial Public Class IndexParser
 											If innn_lawi.m_ctxt_type = ContextType.IndexCode _
 												AndAlso innn_lawi.m_cell_uppr_lawi IsNot Nothing _
 												AndAlso innn_lawi.m_cell_uppr_lawi.m_ctxt_type = ContextType.IndexCode Then
-												row_ctxt_str = String.Concat(innn_lawi.m_cell_uppr_indx.Trim(), innn_lawi.m_indx_symb_desc)
+												row_ctxt_str = String.Concat(If(innn_lawi.m_cell_uppr_indx, "").Trim(), innn_lawi.m_indx_symb_desc)
 											Else
 												row_ctxt_str = innn_lawi.m_indx_symb_desc
 											End If
