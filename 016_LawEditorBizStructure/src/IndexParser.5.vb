@@ -270,6 +270,7 @@ Partial Public Class IndexParser
                             ' last. In that path, empty lines are dropped.
                             If bIsAbbr = False And tstr.Trim.IndexOf("[") = 0 Then
                                 bIsAbbr = True
+                                If sResult.Trim.Length > 0 Then sResult += vbCrLf
                                 sResult += s1
                             End If
                             If sResult.Trim.Length > 0 Then sResult += vbCrLf
@@ -277,7 +278,7 @@ Partial Public Class IndexParser
                         End If
                     Next
                     If bIsAbbr Then
-                        sLawitem = sResult
+                        sLawitem = sResult & vbCrLf
                     Else
                         ' Without a bracketed line, the child is appended untrimmed. This needs a
                         ' second recursive call, because s1 was trimmed.
