@@ -119,8 +119,8 @@ Partial Public Class IndexParser
             Dim replaceTexts As String = indexTexts
             ' Number runs are stripped first so a dot inside them does not count. "1.2" is left
             ' with no dot and returns NONE, while "3." keeps its dot.
-            If Regex.IsMatch(indexTexts, "\d{1,}.\d{1,}(.)?\d{1,}?(.)?") Then
-                Dim numberMatches As MatchCollection = Regex.Matches(replaceTexts, "\d{1,}.\d{1,}(.)?\d{1,}?(.)?")
+            If Regex.IsMatch(indexTexts, "\d{1,}\.\d{1,}(\.)?\d{1,}?(\.)?") Then
+                Dim numberMatches As MatchCollection = Regex.Matches(replaceTexts, "\d{1,}\.\d{1,}(\.)?\d{1,}?(\.)?")
                 For i1 As Integer = 0 To numberMatches.Count - 1
                     replaceTexts = replaceTexts.Replace(numberMatches(i1).Value, "")
                 Next
@@ -263,15 +263,16 @@ Partial Public Class IndexParser
             If pNewIndexTypeList.Count > 0 Then
                 Dim matcheIndex = -1
                 For i = 0 To pIndexTypeList.Count - 1
-                    ' This compares enum values and keeps the last position at or above the new
-                    ' type, not the first. With stored values 1, 5, 3 and a new 4, the match is
-                    ' position 1, leaving only 1. With 1, 3, 5 and a new 3, only the 5 is removed.
+                    ' This compares enum values and keeps the first position at or above the new
+                    ' type. With stored values 1, 5, 3 and a new 4, the match is
+                    ' position 1, leaving only 1. With 1, 3, 5 and a new 3, the 3 and the 5 are removed.
                     If pIndexTypeList(i) >= pNewIndexTypeList(0) Then
                         matcheIndex = i
+                        Exit For
                     End If
                 Next
                 If matcheIndex >= 0 Then
-                    ' This branch only trims; the new row is not added here. The desc list is
+                    ' This branch trims, then adds the new row. The desc list is
                     ' checked separately because it may be shorter than the type list.
                     For i = pIndexTypeList.Count - 1 To matcheIndex Step -1
                         pIndexTypeList.RemoveAt(i)
@@ -279,9 +280,11 @@ Partial Public Class IndexParser
                             pIndexDescList.RemoveAt(i)
                         End If
                     Next
+                    pIndexDescList.AddRange(pNewIndexDescList)
+                    pIndexTypeList.AddRange(pNewIndexTypeList)
                 Else
-                    ' The parsed row is appended only when no stored type is at or above the new
-                    ' one. If the new row parses to nothing, both lists stay as they are.
+                    ' Here no stored type is at or above the new one, so the parsed row is
+                    ' appended. If the new row parses to nothing, both lists stay as they are.
                     pIndexDescList.AddRange(pNewIndexDescList)
                     pIndexTypeList.AddRange(pNewIndexTypeList)
                 End If
@@ -302,8 +305,8 @@ Partial Public Class IndexParser
     ''' <param name="newIndexDescList">새로운  IndexDesc 리스트</param>
     Public Shared Sub renewIndexTypeList(ByRef pIndexDescList As List(Of String), ByRef pIndexTypeList As List(Of LawPartType), ByVal newIndexDescList As List(Of String), ByVal newIndexTypeList As List(Of LawPartType))
 
-        ' Same rule as the single-row overload. Only the first new type is compared, trimming adds
-        ' nothing, and an empty stored list takes the new lists whole.
+        ' Unlike the single-row overload, trimming adds nothing here. Only the first new type is
+        ' compared, and an empty stored list takes the new lists whole.
         If pIndexTypeList.Count > 0 Then
             If newIndexTypeList.Count > 0 Then
                 Dim matcheIndex = -1
@@ -536,6 +539,9 @@ Partial Public Class IndexParser
                 ElseIf innn_desc.Contains("의") AndAlso innn_desc.Contains(")") AndAlso innn_desc.Trim.IndexOf("의") < innn_desc.Trim.IndexOf(")") Then
                     '목차 앞부분에서 의가 나올때 - 숫자로 간주
                     Dim chk As String = innn_desc.Substring(innn_desc.IndexOf("의") + 1, innn_desc.Length - (innn_desc.IndexOf("의") + 1))
+                    If chk.IndexOf(")") > 0 Then
+                        chk = chk.Substring(0, chk.IndexOf(")"))
+                    End If
                     If IsNumeric(chk) Then
                         subno_ = UtilString.toInt(chk)
                         Exit Sub

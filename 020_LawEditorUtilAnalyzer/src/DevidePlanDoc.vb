@@ -501,7 +501,10 @@ Public Class DevidePlanDoc
 
                             Dim itemDescInCmd As String = splitIndexDescInCommand(joCmd.m_rev_indi.Trim)
                             renewIndexTypeList(allIndexDescList2, allIndexTypeList, itemDescInCmd)
-                            joCmd.m_rev_indi = ITEM_DESC_IN_REVL(allIndexDescList2, allIndexTypeList) & joCmd.m_rev_indi.Trim
+                            ' The list now ends with the command's own index, which the command already starts with.
+                            Dim parentDesc As String = ITEM_DESC_IN_REVL(allIndexDescList2, allIndexTypeList)
+                            If parentDesc.EndsWith(itemDescInCmd) Then parentDesc = parentDesc.Substring(0, parentDesc.Length - itemDescInCmd.Length)
+                            joCmd.m_rev_indi = parentDesc & joCmd.m_rev_indi.Trim
                         End If
 
                         If lastIndexDesc.Length > 0 Then lastIndexDesc = lastIndexDesc & " "

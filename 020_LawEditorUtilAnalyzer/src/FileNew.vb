@@ -669,7 +669,10 @@ Public Class FileNew
                                 '항목인경우
                                 Dim descText As String = IndexParser.splitIndexDescInCommand(cmdPart.m_rev_indi.Trim())
                                 IndexParser.renewIndexTypeList(lawDescStack, lawDescTypeStack, descText)
-                                cmdPart.m_rev_indi = IndexParser.ITEM_DESC_IN_REVL(lawDescStack, lawDescTypeStack) & cmdPart.m_rev_indi.Trim
+                                ' The stack now ends with the command's own index, which the command already starts with.
+                                Dim parentDesc As String = IndexParser.ITEM_DESC_IN_REVL(lawDescStack, lawDescTypeStack)
+                                If parentDesc.EndsWith(descText) Then parentDesc = parentDesc.Substring(0, parentDesc.Length - descText.Length)
+                                cmdPart.m_rev_indi = parentDesc & cmdPart.m_rev_indi.Trim
                             End If
 
                             If tmp_s.Length > 0 Then

@@ -70,4 +70,10 @@ Public Class ParsingTests
         Assert.Equal({"도로의 종류(제2조 관련)", "1. 고속국도", "2. 일반국도", "3. 지방도"}, appendix.LawParts.OrderBy(Function(p) p.m_sort_indx).Select(Function(p) p.m_ctxt_cont.Trim()))
     End Sub
 
+    <Fact>
+    Public Sub AnItemWithABranchNumberIsAnItem()
+        ' IndexParser.getIndexFirstType, as the comparison reads the first index of a changed part.
+        Assert.Equal(LawPartType.HO, IndexParser.getIndexFirstType("2의10. 보도란 사람이 다니는 길을 말한다."))
+    End Sub
+
 End Class
