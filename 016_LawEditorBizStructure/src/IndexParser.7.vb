@@ -146,11 +146,11 @@ Partial Public Class IndexParser
                             ' strictly higher level. The nearest heading of each level is used and
                             ' the result reads outermost first: a level-9 part under level-8 and
                             ' level-7 parts gives the level-7 label, then level-8, then its own.
-                            str = "제" & p_.m_item_mno & ITEM_TYPE_ABBR_DESC(p_) & str
-
                             If p_.m_item_sno > 0 Then
-                                str = str & "의" & p_.m_item_sno
+                                str = "의" & p_.m_item_sno & str
                             End If
+
+                            str = "제" & p_.m_item_mno & ITEM_TYPE_ABBR_DESC(p_) & str
                         End If
 
                         i_ += 1
@@ -315,7 +315,7 @@ Partial Public Class IndexParser
                     If symbStr.Trim.EndsWith(itemStr) = True Then
                         str &= symbStr
                     Else
-                        str = str & "별표 " & itemStr
+                        str = str & "별표" & itemStr
                     End If
                 Else
                     If pLawPart.m_item_mno > 0 Then
@@ -412,13 +412,13 @@ Partial Public Class IndexParser
         End If
 
         If matchList.Count > 0 Then
-            ' The fields are padded by rpad with "0" to 4 and 3 characters, and the key is
+            ' The fields are left-padded with "0" to 4 and 3 characters, and the key is
             ' compared as text.
-            no1_ = LawEditor.FrameWork.Com.UtilString.rpad(matchList(0), 4, "0")
+            no1_ = matchList(0).ToString().PadLeft(4, "0"c)
         End If
 
         If matchList.Count > 1 Then
-            no2_ = LawEditor.FrameWork.Com.UtilString.rpad(matchList(1), 3, "0")
+            no2_ = matchList(1).ToString().PadLeft(3, "0"c)
         End If
 
         Return numberStr & no1_ & no2_

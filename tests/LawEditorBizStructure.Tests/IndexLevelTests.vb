@@ -17,4 +17,10 @@ Public Class IndexLevelTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub TheSortKeyOfArticleThreeComesBeforeArticleTwelve()
+        ' IndexParser.getIndexOrder's keys are compared as text (022 uReferTHDCMPLawList).
+        Assert.True(IndexParser.getIndexOrder("제3조") < IndexParser.getIndexOrder("제12조"))
+    End Sub
+
 End Class
