@@ -123,10 +123,10 @@ Partial Public Class IndexParser
         Dim indexNo As String = System.Text.RegularExpressions.Regex.Match(indexDesc, "[\d]+").Value
 
         If indexNo.Length > 0 Then
-            ' Every run of digits is replaced by the first run plus one, not only the first run.
-            ' "제3조" becomes "제4조", but "제3조의2" becomes "제4조의4". A description without digits is
+            ' Only the first run of digits is replaced by that run plus one.
+            ' "제3조" becomes "제4조", and "제3조의2" becomes "제4조의2". A description without digits is
             ' returned unchanged.
-            nextDesc = System.Text.RegularExpressions.Regex.Replace(indexDesc, "[\d]+", UtilString.toInt(indexNo) + 1 & "")
+            nextDesc = New System.Text.RegularExpressions.Regex("[\d]+").Replace(indexDesc, UtilString.toInt(indexNo) + 1 & "", 1)
         End If
 
         Return nextDesc
@@ -249,6 +249,8 @@ Partial Public Class IndexParser
                             ' again by the recursive call.
                             Dim tmpParaNo As Integer = getNearestIndexPara(pLaw.m_child_list, childList)
                             If tmpParaNo > 0 Then
+                                retPara = tmpParaNo
+                                Exit For
                             Else
                                 ' If nothing is found below, the matched part's own paragraph
                                 ' position is used.
