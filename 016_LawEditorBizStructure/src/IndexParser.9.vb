@@ -729,7 +729,7 @@ Partial Public Class IndexParser
                 Dim obtainedUpperType As LawPartType
 
                 If lastLevelCmmdClassDesc IsNot Nothing AndAlso lastLevelCmmdClassDesc.Length > 0 Then
-                    obtainedUpperType = ITEM_ABBR_TYPE(lastLevelCmmdClassDesc.Trim.Substring(lastLevelCmmdClassDesc.LastIndexOf(" ")).Trim)
+                    obtainedUpperType = ITEM_ABBR_TYPE(lastLevelCmmdClassDesc.Trim.Substring(lastLevelCmmdClassDesc.Trim.LastIndexOf(" ")).Trim)
 
                     If grandParentlawPartTypeList.Contains(obtainedUpperType) Then
                         Dim indexPrefix As String = ""

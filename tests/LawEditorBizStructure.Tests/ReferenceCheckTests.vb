@@ -55,4 +55,11 @@ Public Class ReferenceCheckTests
         Assert.Equal({"교통법"}, duplicates)
     End Sub
 
+    <Fact>
+    Public Sub AReferenceToTheSameParagraphOrArticleTakesItsNumbers()
+        ' As the citation check completes "같은 항 제1호" written after a citation of 제3조제2항.
+        Assert.Equal("제3조제2항제1호", IndexParser.updateIndexDescWithsLast("제3조제2항", "같은 항 제1호"))
+        Assert.Equal("제3조제4항", IndexParser.updateIndexDescWithsLast("제3조제2항", "같은 조 제4항"))
+    End Sub
+
 End Class
