@@ -422,8 +422,9 @@ Public Class KlawDocParser
                     in_cont = IndexStyleUtil.RemoveRevisionHistory(in_cont, m_rev_core_data.workspaceDataList.LawMainDataType, False)
                 End If
 
+                Dim line_error As Integer = QuestionCd.NoError
                 If m_rev_core_data IsNot Nothing AndAlso m_rev_core_data.workspaceDataList IsNot Nothing Then
-                    cont_item = IndexParser.NEW_CTXT_ITEM(in_cont, innn_prev_law, m_rev_core_data.workspaceDataList.LawMainDataType, in_error)
+                    cont_item = IndexParser.NEW_CTXT_ITEM(in_cont, innn_prev_law, m_rev_core_data.workspaceDataList.LawMainDataType, line_error)
                 Else
                     cont_item = IndexParser.NEW_CTXT_ITEM(in_cont, innn_prev_law, LawMainDataWorkType.No, 0)
                 End If
@@ -449,7 +450,7 @@ Public Class KlawDocParser
                         End If
                     End If
                 End If
-                in_error = QuestionCd.NoError
+                If line_error > 0 Then in_error = line_error
 
                 ' A zero paragraph position means unset. It is taken once from the editor caret,
                 ' and all later lines in this call share it.
@@ -464,8 +465,8 @@ Public Class KlawDocParser
                 cont_item.m_sort_indx = innn_sort
                 cont_item.m_item_levl = innn_levl
 
-                If in_error > 0 Then
-                    add_item.m_law_util.setError(in_error)
+                If line_error > 0 Then
+                    cont_item.m_law_util.setError(line_error)
                 End If
                 add_item = cont_item
                 innn_law_list.Add(add_item)
