@@ -952,7 +952,7 @@ Public Class LawPart
     Public Function getLawSeqNo(ByVal innn_law_item As LawPart _
                                         , ByVal comp_law_item As LawPart _
                                         , ByVal seek_law_list As System.Collections.Generic.List(Of LawPart)) As Double
-        Dim rtnValue As Integer = 1
+        Dim rtnValue As Double = 1
 
         While innn_law_item IsNot Nothing AndAlso comp_law_item IsNot Nothing
 
@@ -972,7 +972,7 @@ Public Class LawPart
                                     (innn_law_item.m_indx_type = LawEditor.FrameWork.Com.LawPartType.PARA_INDX_NUMB)) And _
                                     (innn_law_item.m_next_lawi IsNot Nothing) And _
                                     (comp_law_item.m_next_lawi IsNot Nothing) Then
-                rtnValue = CInt(getLawSeqNo(innn_law_item.m_next_lawi, comp_law_item.m_next_lawi, seek_law_list))
+                rtnValue = getLawSeqNo(innn_law_item.m_next_lawi, comp_law_item.m_next_lawi, seek_law_list)
                 Exit While
             End If
             '-- comp_law_item 의 전 위치에서 fromLeftSeqNo 를 찾아.....
@@ -1014,7 +1014,7 @@ Public Class LawPart
                             Exit While
                         ElseIf (low_item.m_item_mno > innn_law_item.m_item_mno) Or _
                                                     (low_item.m_item_mno = innn_law_item.m_item_mno And low_item.m_item_sno > innn_law_item.m_item_sno) Then
-                            rtnValue = CInt(low_item.m_sort_indx + 0.5)
+                            rtnValue = low_item.m_sort_indx + 0.5
                             Exit While
                         Else
                             '--- 크지않으면, 다음...
@@ -1024,7 +1024,7 @@ Public Class LawPart
                             rtnValue = low_item.m_sort_indx
                             Exit While
                         ElseIf low_item.m_sort_indx > innn_law_item.m_sort_indx Then
-                            rtnValue = CInt(low_item.m_sort_indx + 0.5)
+                            rtnValue = low_item.m_sort_indx + 0.5
                             Exit While
                         End If
                     End If
@@ -1530,7 +1530,7 @@ Public Class LawPart
                                         End If
                                     End If
                                 Next
-                                If hasAllNum = False Then
+                                If hasAllNum = False AndAlso rnge_revi_part.m_pppp_lawi.m_conn_lawi IsNot Nothing Then
                                     For Each same_lawi As LawPart In rnge_revi_part.m_pppp_lawi.m_conn_lawi.m_child_list
                                         If Not same_lawi.Equals(rnge_revi_part) Then
                                             If same_lawi.m_ctxt_type = LawCommonCd.ContextType.UnformalIndexCode OrElse _
@@ -1922,7 +1922,7 @@ end_triple:
             If Me.m_pppp_lawi Is Nothing Then
                 Exit While
             Else
-                rspItem = Me.m_pppp_lawi.hasParentAllRevisionArea()
+                rspItem = Me.m_pppp_lawi.hasParentAllDeleteRevision()
             End If
             Exit While
         End While
@@ -2201,7 +2201,7 @@ end_triple:
             For Each lawItem As LawPart In innn_law_list
                 rspLawiList.Add(CType(lawItem.Clone, LawPart))
                 If Not lawItem.m_child_list Is Nothing Then
-                    lawItem.m_child_list = copyPartList(lawItem.m_child_list)
+                    rspLawiList(rspLawiList.Count - 1).m_child_list = copyPartList(lawItem.m_child_list)
                 End If
             Next
 
