@@ -18,16 +18,16 @@ Public NotInheritable Class LawPartUtil
     Public Function setAtyPartTxt(ByVal sText As String, ByVal nSort As Integer, ByVal nLevel As Integer _
                                   , ByVal nList As Integer, ByVal nPara As Integer, ByVal nPos As Integer, ByVal inPreLaw As LawPart, ByVal bSymbolPrintYN As Boolean) As String
 
-        pLawPart.m_pos_list = nList ' 문단 시작 List 좌표
-        pLawPart.m_pos_para = nPara   ' 문단 시작 Paralist 좌표
-        pLawPart.m_pos_posi = nPos  ' 문단 시작 position 좌표
-        pLawPart.m_sort_indx = nSort ' 문단 순번
-        pLawPart.m_is_indx_symb_prn = bSymbolPrintYN
         pLawPart = IndexParser.PARSE_ITEM_CONT(sText, Nothing)
 
         Dim sConvertText As String = sText
 
         pLawPart = IndexParser.PARSE_ITEM_CONT(sText, Nothing)
+        pLawPart.m_pos_list = nList ' 문단 시작 List 좌표
+        pLawPart.m_pos_para = nPara   ' 문단 시작 Paralist 좌표
+        pLawPart.m_pos_posi = nPos  ' 문단 시작 position 좌표
+        pLawPart.m_sort_indx = nSort ' 문단 순번
+        pLawPart.m_is_indx_symb_prn = bSymbolPrintYN
         Dim sIdxType As String
 
         ' Three cases are checked in order: a parsed index code, then the first paragraph (nSort
@@ -224,10 +224,13 @@ Public NotInheritable Class LawPartUtil
             If pLawPart.m_pppp_lawi.m_user_indt_list IsNot Nothing Then
 
                 ' Every Context intent reparents the part, so with several the last one wins. The
-                ' part is not removed from the old parent's child list.
+                ' part is removed from the old parent's child list.
                 For Each userintent As UserIntent In pLawPart.m_pppp_lawi.m_user_indt_list
 
                     If userintent.LawIntentRevPartType = LawRevPartType.Context Then
+                        If pLawPart.m_pppp_lawi IsNot Nothing Then
+                            pLawPart.m_pppp_lawi.m_child_list.Remove(pLawPart)
+                        End If
                         pLawPart.m_pppp_lawi = userintent.nowLawPart
                         If pLawPart.m_pppp_lawi IsNot Nothing Then
 
