@@ -219,7 +219,7 @@ Public Class LawViewMainUtilRangeChange
                         pIndexDescList(0) = curIndexVal
                     Else
                         pIndexDescList.Insert(0, curIndexVal)
-                        pIndexTypeList.Insert(0, LawPartType.StartArticle)
+                        pIndexTypeList.Insert(0, LawPartType.StartItemFunc)
                     End If
                 End If
             End If
@@ -380,8 +380,8 @@ Public Class LawViewMainUtilRangeChange
         ' Leading and trailing blanks are never part of a mark.
         blockString = blockString.Trim
 
-        Dim firstBlock As String = UtilString.splitForeTailText(stdParaText, True)
-        Dim lastBlock As String = UtilString.splitForeTailText(stdParaText, False)
+        Dim firstBlock As String = UtilString.splitForeTailText(blockString, True)
+        Dim lastBlock As String = UtilString.splitForeTailText(blockString, False)
 
         ' A mark must lie within one paragraph.
         If blockString.Contains(vbCrLf) Or blockString.Contains(vbCr) Then
