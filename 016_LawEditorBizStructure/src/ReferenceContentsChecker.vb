@@ -228,7 +228,11 @@ Public Class ReferenceContentsChecker
                             ' The first response row whose original name and abbreviation type
                             ' match is used (Exit For). A reference with no matching row keeps
                             ' law_type "법령" and gets no ls_id.
-                            If (ls_nm_ori + "_" + abbr_lawType).Equals(referData.law_name_ori + "_" + referData.abbr_lawType) Then
+                            Dim refer_nm_ori As String = referData.law_name_ori
+                            If refer_nm_ori.IndexOf(")") > 0 AndAlso refer_nm_ori.Trim.EndsWith(")") Then
+                                refer_nm_ori = refer_nm_ori.Substring(0, refer_nm_ori.LastIndexOf("(")).Trim
+                            End If
+                            If (ls_nm_ori + "_" + abbr_lawType).Equals(refer_nm_ori + "_" + referData.abbr_lawType) Then
                                 p_law_name = UtilString.decodeBase(jArr(j).Item("LS_NM"))
 
                                 referData.law_name = UtilString.decodeBase(jArr(j).Item("LS_NM"))
@@ -307,7 +311,7 @@ Public Class ReferenceContentsChecker
                             If p_contents.IndexOf("(") >= 0 And p_contents.EndsWith(")") Then
                                 Dim arrCont() As String = {p_contents.Substring(0, p_contents.IndexOf("(")).Trim, p_contents.Substring(UtilString.indexOf(p_contents, ")", "(") + 1).Trim}
                                 If arrCont(0).Length = 0 And arrCont(1).Length = 0 Then
-                                    setLawLink(bodyHwpCtrl, contentsReferList, arrCont(0), linkageUrl)
+                                    setLawLink(bodyHwpCtrl, contentsReferList, p_contents, linkageUrl)
                                 Else
                                     If arrCont(0).Length > 0 Then
                                         setLawLink(bodyHwpCtrl, contentsReferList, arrCont(0), linkageUrl)
@@ -493,7 +497,7 @@ Public Class ReferenceContentsChecker
                         ' taken off the text used in the message.
                         If checkIndexDesc.StartsWith(referData.request_index) Then
                             checkIndexDesc = checkIndexDesc.Replace(referData.request_index, "")
-                            If checkIndexDesc.Equals(referData.request_index) AndAlso indexList.Count > 0 Then
+                            If checkIndexDesc.Trim.Length = 0 AndAlso indexList.Count > 0 Then
                                 checkIndexDesc = indexList(indexList.Count - 1)
                             End If
                         End If
@@ -512,7 +516,7 @@ Public Class ReferenceContentsChecker
                             deleteExpression = "존재하지 않습니다."
                         End If
                         errorExp = String.Format("{0} {1}", checkIndexDesc + UtilString.getPostPosition(checkIndexDesc, appendJosaTransPair, 1), deleteExpression)
-                        If retType = ReferLawReturnType.OMIT And referData.refer_index.StartsWith("별표") Or referData.refer_index.StartsWith("별지") Then
+                        If retType = ReferLawReturnType.OMIT And (referData.refer_index.StartsWith("별표") Or referData.refer_index.StartsWith("별지")) Then
                             Dim indexList As New List(Of String)
                             Dim partTypeList As New List(Of LawPartType)
                             Call IndexParser.PARSE_ITEM_FROM_ROW(referData.refer_index, indexList, partTypeList)
@@ -821,7 +825,7 @@ Public Class ReferenceContentsChecker
             ' the closing bracket stays in referValue.
             If referValue.Trim().Contains(BRACE_PAIR_SEP(0, 1)) And referValue.Contains(BRACE_PAIR_SEP(0, 0)) Then
                 If referValue.IndexOf(BRACE_PAIR_SEP(0, 0)) < referValue.IndexOf(BRACE_PAIR_SEP(0, 1)) Then
-                    lawName = referValue.Substring(referValue.IndexOf(BRACE_PAIR_SEP(0, 0)) + 1, referValue.IndexOf(BRACE_PAIR_SEP(0, 1)) - 1)
+                    lawName = referValue.Substring(referValue.IndexOf(BRACE_PAIR_SEP(0, 0)) + 1, referValue.IndexOf(BRACE_PAIR_SEP(0, 1)) - referValue.IndexOf(BRACE_PAIR_SEP(0, 0)) - 1)
                     referValue = referValue.Substring(referValue.IndexOf(BRACE_PAIR_SEP(0, 1)) + 1).Trim
                 End If
             End If
@@ -1105,7 +1109,9 @@ Public Class ReferenceContentsChecker
                 ' Children are scanned only under a SUBI or HOGI root, or when checkChildPart
                 ' is set.
                 If Not referPart.m_child_list Is Nothing AndAlso referPart.m_child_list.Count > 0 AndAlso (referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_SUBI Or referPart.getRootLaw.m_indx_type = LawPartType.PART_TYPE_HOGI Or checkChildPart) Then
-                    Call getReferContentsList(localIndexReferList, requestLawName, referPart.m_child_list, MainViewData, bIsErrorDetector, fromRate, toRate, checkChildPart)
+                    Dim childReferList As New List(Of IndexReferData)
+                    Call getReferContentsList(childReferList, requestLawName, referPart.m_child_list, MainViewData, bIsErrorDetector, fromRate, toRate, checkChildPart)
+                    localIndexReferList.AddRange(childReferList)
                 End If
             Next
 
@@ -1996,7 +2002,7 @@ cntRefer:
             Dim atHwpData As View.LawViewMainLawDataSub = MainLawData.LawViewLawSubUtil(LawViewType.AT, Nothing).GetLawData(lawKey)
             If atHwpData Is Nothing Then
                 '다른 로직으로 검증 유도
-                Return True
+                Return ""
             End If
 
             Dim bBasTitle As String = atHwpData.LawTitle
@@ -2027,7 +2033,7 @@ cntRefer:
                         Dim contextData As String = HwpPositionController.getIndexContents(bodyHwpCtrl, contextIndexList)
                         If Not contextData Is Nothing AndAlso contextData.Length > 0 Then
                             hasBackIndexForm = True
-                            If contextData.IndexOf(atHwpData.LawItemName) > 0 Then
+                            If contextData.IndexOf(atHwpData.LawItemName) >= 0 Then
                                 hasIndex = True
                             End If
                         End If
