@@ -213,7 +213,7 @@ Public Class RevMarkerUtils
                 If pLaw.m_ctxt_cont.IndexOf(pLaw.m_indx_symb) >= 0 Then
                     lawSym = pLaw.m_ctxt_cont.Substring(0, pLaw.m_ctxt_cont.IndexOf(pLaw.m_indx_symb) + pLaw.m_indx_symb.Length)
                 ElseIf pLaw.m_indx_symb_desc IsNot Nothing AndAlso pLaw.m_ctxt_cont.IndexOf(pLaw.m_indx_symb_desc) >= 0 Then
-                    lawSym = pLaw.m_ctxt_cont.Substring(0, pLaw.m_ctxt_cont.IndexOf(pLaw.m_indx_symb_desc) + pLaw.m_indx_symb.Length)
+                    lawSym = pLaw.m_ctxt_cont.Substring(0, pLaw.m_ctxt_cont.IndexOf(pLaw.m_indx_symb_desc) + pLaw.m_indx_symb_desc.Length)
                 Else
                     ' When neither the symbol nor its description is found, the first
                     ' m_indx_symb.Length characters are taken.
@@ -295,7 +295,7 @@ Public Class RevMarkerUtils
 
                     Dim temp_ndx As String = IndexParser.ITEM_TYPE_INDT_TEXT(indx_typ)
                     Dim temp_cont As String = innn_lawi.m_ctxt_cont
-                    temp_cont = UtilString.TrimAll(temp_ndx)
+                    temp_cont = UtilString.TrimAll(temp_cont)
                     temp_cont = setMark(temp_cont, mark_type)
                     temp_ndx += temp_cont
                     temp_context = temp_ndx
@@ -446,7 +446,7 @@ a1:                         If temp_sub_list.Count > 0 Then
                     Dim assure As Integer = 0
                     Do While fromTailText.IndexOf(findText) >= 0
                         fromTailText = fromTailText.Substring(fromTailText.IndexOf(findText))
-                        If (fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 1)) >= 0 AndAlso fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 0)) < 0) Or fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 0)) < fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 0)) Then
+                        If (fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 1)) >= 0 AndAlso fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 0)) < 0) Or (fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 1)) >= 0 AndAlso fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 1)) < fromTailText.IndexOf(RevisionResouce.REV_MARKTAG_PAIR(markType, 0))) Then
                             posOpenTag = fromForeText.LastIndexOf(findText)
                             If posOpenTag >= 0 Then
                                 fromTailText = fromForeText.Substring(posOpenTag)
