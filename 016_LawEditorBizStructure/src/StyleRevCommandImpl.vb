@@ -527,6 +527,7 @@ Public Class StyleRevCommandImpl
 							End If
 							loopCounter += 1
 						End While
+						strOriContentsBulsok = Chr(&HA4D0) + strOriContents + Chr(&HA4D1)
 					End If
 
 					'만약 동일 표현이 반복되는 경우에 대한 대응
@@ -605,6 +606,7 @@ Public Class StyleRevCommandImpl
 							End If
 							loopCounter += 1
 						End While
+						strOriContentsJosa = Chr(&HA4D0) + strOriContents + Chr(&HA4D1)
 					End If
 
 					'만약 동일 표현이 반복되는 경우에 대한 대응
