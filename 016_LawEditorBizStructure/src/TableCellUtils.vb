@@ -640,7 +640,7 @@ Public Class TableCellUtils
                 childIndex = 0
                 parentTitleLaw = pLaw
                 While parentTitleLaw IsNot Nothing
-                    If parentTitleLaw.m_pppp_lawi.m_indx_type = LawPartType.IndexPart Or childIndex > 10 Then
+                    If (parentTitleLaw.m_pppp_lawi IsNot Nothing AndAlso parentTitleLaw.m_pppp_lawi.m_indx_type = LawPartType.IndexPart) Or childIndex > 10 Then
                         Exit While
                     End If
                     parentTitleLaw = parentTitleLaw.m_pppp_lawi
@@ -1526,7 +1526,7 @@ Public Class TableCellUtils
                 If rowIndex <> 0 Then
                     pOldChildLaw = plaw.m_child_list(rowIndex)
                 Else
-                    pOldChildLaw = plaw.m_child_list(plaw.m_child_list.Count - 1 - rowIndex)
+                    pOldChildLaw = plaw.m_child_list(rowIndex)
                 End If
 
                 If pOldChildLaw.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso _
@@ -2022,7 +2022,7 @@ Public Class TableCellUtils
                     End If
 
                 End If
-            ElseIf firstChildCellLaw(parentPart) Is Nothing AndAlso parentPart.m_child_list.Count > 0 Then
+            ElseIf firstChildCellLaw(parentPart) Is Nothing AndAlso parentPart.m_child_list IsNot Nothing AndAlso parentPart.m_child_list.Count > 0 Then
 
                 ' 행범위 종내에서 머무르도록 아래 행사이에서 블록을 씌움 
                 revHwpCtrl.UtilHwp.SetPos(parentPart.m_child_list(0).m_pos_list, parentPart.m_child_list(0).m_pos_para, 0)
