@@ -78,6 +78,10 @@ Public Class OutSideMarginInfo
     <Xml.Serialization.XmlAttribute("RepeatHeader")> Public Property RepeatHeader As String
     <Xml.Serialization.XmlAttribute("RowCount")> Public Property RowCount As String
     <Xml.Serialization.XmlAttribute("ColCount")> Public Property ColCount As String
+    <Xml.Serialization.XmlAttribute("Left")> Public Property Left As String
+    <Xml.Serialization.XmlAttribute("Right")> Public Property Right As String
+    <Xml.Serialization.XmlAttribute("Top")> Public Property Top As String
+    <Xml.Serialization.XmlAttribute("Bottom")> Public Property Bottom As String
 End Class
 
 ''' <summary>
