@@ -107,7 +107,7 @@ Public Class TextCorrectUtil
                             No += 1
                         End If
 
-                    ElseIf doc_text.IndexOf(UtilString.gv_specCharsList(idx)(depth_idx)) > 0 Then  '문서내에 깨진 문자가 존재하면
+                    ElseIf doc_text.IndexOf(UtilString.gv_specCharsList(idx)(depth_idx)) >= 0 Then  '문서내에 깨진 문자가 존재하면
                         reqHwpCtrl.UtilHwp.MoveFileTop()
                         reqHwpCtrl.UtilHwp.replaceAllText(UtilString.gv_specCharsList(idx)(depth_idx), UtilString.gv_specCharsList(idx)(0), True)
                         specCount += 1
@@ -494,7 +494,7 @@ Public Class TextCorrectUtil
                         If outText.Contains(UtilString.getSpecCharsValue(i, j)) Then
                             outText = UtilString.replaceAllSpecs(outText, UtilString.getSpecCharsValue(i, j), UtilString.getSpecCharsValue(i, 0))
                         ElseIf outText.Contains("&#" & re_code & ";") Then
-                            outText = outText.Replace("&#" & re_code & ";", UtilString.getSpecCharsValue(i, j))
+                            outText = outText.Replace("&#" & re_code & ";", UtilString.getSpecCharsValue(i, 0))
                         End If
                     End If
                 Next

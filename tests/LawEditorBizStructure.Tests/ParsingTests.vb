@@ -76,4 +76,10 @@ Public Class ParsingTests
         Assert.Equal(LawPartType.HO, IndexParser.getIndexFirstType("2의10. 보도란 사람이 다니는 길을 말한다."))
     End Sub
 
+    <Fact>
+    Public Sub AMiddleDotWrittenAsTheReferenceOfABrokenOneBecomesTheMiddleDotOfTheLaw()
+        ' The law text the server sends (XMLParser) goes through updateSpecChars; "&#183;" is the broken "·".
+        Assert.Equal("도로ㆍ교량", TextCorrectUtil.updateSpecChars("도로&#183;교량"))
+    End Sub
+
 End Class
