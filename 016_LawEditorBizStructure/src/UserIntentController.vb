@@ -665,7 +665,7 @@ Public Class UserIntentController
         If src.workViewType <> dst.workViewType Then Return False
         Try
             ' Missing lists on src are replaced with empty ones, which changes src. If dst's lists
-            ' are Nothing, the exception is logged and the pair is reported as a duplicate.
+            ' are Nothing, the exception is logged and the pair is reported as distinct.
             If src.pIndexDescList Is Nothing Then src.pIndexDescList = New List(Of String)
             If src.pIndexTypeList Is Nothing Then src.pIndexTypeList = New List(Of LawPartType)
             If src.pIndexDescList.Count <> dst.pIndexDescList.Count Then Return False
@@ -687,6 +687,7 @@ Public Class UserIntentController
 
         Catch ex As Exception
             UtilLog.DateLog(ex)
+            Return False
         End Try
         Return True
     End Function
