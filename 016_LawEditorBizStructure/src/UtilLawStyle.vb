@@ -369,14 +369,17 @@ Public Class UtilLawStyle
 
     Dim Idx As Integer = 0
     Dim Lcurlist As Integer = 0
-    Dim LcurPara As Integer = 0
+    Dim LcurPara As Integer = -1
     Dim LcurPos As Integer = 0
     Dim oJumunNum As jomunStructure = New jomunStructure
     Dim oJumunNames As jomunNameStructure = New jomunNameStructure
     Dim oViewType As LawViewType = Nothing
 
     ' An empty document is left untouched.
-    If (sData = "") Then Return
+    If (sData = "") Then
+      eHwpEditor.Dispose()
+      Return
+    End If
 
     Try
       eHwpEditor.UtilHwp.Clear()
@@ -387,6 +390,8 @@ Public Class UtilLawStyle
       eHwpEditor.UtilHwp.InsertColor(RGB(0, 0, 0))
       eHwpEditor.UtilHwp.setUnderLine(False, "ALL", False)
       eHwpEditor.UtilHwp.setShadeColor(RGB(255, 255, 255), "ALL")
+      eHwpEditor.UtilHwp.HwpRun("Cancel")
+      eHwpEditor.UtilHwp.MovePos(MOVE_POS_E.moveTopOfFile, 0, 0)
 
       ' The progress UI is driven only when LoadingHelper.bFirstShow is -1.
       If LoadingHelper.bFirstShow = -1 Then
