@@ -99,7 +99,7 @@ Public Class XMLDocParser
 
             xmlContents = UtilString.correctXMLContents(xmlContents)
 
-            If (Not xmlContents.Trim.StartsWith("<xml")) And (Not xmlContents.Trim.StartsWith("<MXL")) Then
+            If (Not xmlContents.Trim.StartsWith("<?xml")) And (Not xmlContents.Trim.StartsWith("<xml")) And (Not xmlContents.Trim.StartsWith("<MXL")) Then
                 xmlContents = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""no"" ?>" & xmlContents
             End If
 
