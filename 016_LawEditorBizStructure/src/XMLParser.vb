@@ -72,8 +72,10 @@ Public Class AdmrulBodyXMLParser
                     XMLtextReader.Read()
                 ElseIf XMLtextReader.Name = "행정규칙명" And XMLtextReader.NodeType = XmlNodeType.Element Then 'Lawname
                     Dim sname As String = Com.UtilString.removeCDATA(XMLtextReader.ReadInnerXml())
-                    sname = IndexStyleUtil.RemoveRevisionHistory(sname, m_rev_core_data.workspaceDataList.LawMainDataType)
-                    m_rev_core_data.m_doc_name = sname
+                    If Not m_rev_core_data Is Nothing AndAlso Not m_rev_core_data.workspaceDataList Is Nothing Then
+                        sname = IndexStyleUtil.RemoveRevisionHistory(sname, m_rev_core_data.workspaceDataList.LawMainDataType)
+                    End If
+                    If Not m_rev_core_data Is Nothing Then m_rev_core_data.m_doc_name = sname
                     Dim lpc As LawPart = Nothing
                     If Not m_rev_core_data Is Nothing AndAlso Not m_rev_core_data.workspaceDataList Is Nothing Then
                         lpc = IndexParser.NEW_CTXT_ITEM(sname, partocontent, m_rev_core_data.workspaceDataList.LawMainDataType, sidxAsCtxt)
@@ -405,6 +407,7 @@ Public Class LsiBodyXMLParser
                                                         Dim bRet As Boolean = TableCellUtils.convertTextToTable(m_style_docx, jsonTbltxtCont)
                                                         If bRet = False Then
                                                             hasTableEndItem = False
+                                                            needToNext = False
                                                         End If
                                                     End If
                                                 End If
