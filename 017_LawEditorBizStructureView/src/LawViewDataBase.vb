@@ -79,7 +79,7 @@ Public MustInherit Class LawViewDataBase
 #Region "Table"
     ''' <summary>
     ''' Makes room for an entry right after LawKey and returns its order, which is the anchor
-    ''' order + 1. Every entry after the anchor in the working list is shifted up by one. The
+    ''' order + 1. Every entry ordered after the anchor in the working list is shifted up by one. The
     ''' working list holds the same entries as the shared list, so the shift shows there too.
     ''' Example: anchor order 4, following orders 5 and 6 become 6 and 7, and 5 is returned.
     ''' Throws on a blank key. An unknown key shifts nothing and returns 0.
@@ -96,7 +96,11 @@ Public MustInherit Class LawViewDataBase
             If Me._LawViewLawData(i).m_law_key = LawKey Then
                 bFound = True
                 insertOrder = Me._LawViewLawData(i).LawOrder + 1
-            ElseIf bFound Then
+            End If
+        Next
+
+        For i As Integer = 0 To Me._LawViewLawData.Count - 1
+            If bFound AndAlso Me._LawViewLawData(i).LawOrder >= insertOrder Then
                 Me._LawViewLawData(i).LawOrder = Me._LawViewLawData(i).LawOrder + 1
             End If
         Next
