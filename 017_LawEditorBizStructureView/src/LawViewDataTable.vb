@@ -310,8 +310,8 @@ Public Class LawViewDataTable
 
         Try
 
-            ' exists is never set to False, so a new row is added on every call, also when
-            ' existing rows were merged above.
+            ' exists is set to False when a row with the same date is found, so a new row is
+            ' added only for a date not yet in the table.
             Dim exists As Boolean = True
             Dim row As DataRow
 
@@ -321,6 +321,7 @@ Public Class LawViewDataTable
                     ' separated, unless its current article text is "기본"; for example, "제1조"
                     ' plus "제3조" gives "제1조,제3조", and two empty values give "".
                     If row("DATE") = PGDATE Then
+                        exists = False
                         Dim trimval As String
                         Dim val1 As String
                         Dim val2 As String
