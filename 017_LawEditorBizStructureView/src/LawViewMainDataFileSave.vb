@@ -14,7 +14,7 @@ Public Class LawViewMainDataFileSave
             binary.Serialize(stream, LawViewHwpDataObj)
 
         Catch ex As Exception
-
+            Return False
         Finally
             If stream IsNot Nothing Then
                 '保存の時ファイルをクローズする
@@ -47,6 +47,7 @@ Public Class LawViewMainDataFileSave
 
         Catch ex As Exception
             LawEditor.FrameWork.Com.UtilLog.DateLog(ex)
+            Return False
         Finally
             stream.Close()
             stream.Dispose()
