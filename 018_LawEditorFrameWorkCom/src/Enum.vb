@@ -32,7 +32,7 @@ Public NotInheritable Class ContentsDefined
     Public Shared ReadOnly DOCUMENT_FORM_PREFIX As String = "별지"
 
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_SUGGESTREASION() As String = {"제안이유", "개정이유", "제정이유", "개정(제정)이유", "폐지이유"}
-    Public Shared ReadOnly DOCUMENT_PLAN_TITLE_SUGGESTREASION_PATTERN() As String = {"제안(\s)?이유", "개정(\s)?이유", "제정(\s)?이유", "개정(제정)(\s)?이유", "폐지(\s)?이유"}
+    Public Shared ReadOnly DOCUMENT_PLAN_TITLE_SUGGESTREASION_PATTERN() As String = {"제안(\s)?이유", "개정(\s)?이유", "제정(\s)?이유", "개정\(제정\)(\s)?이유", "폐지(\s)?이유"}
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_MAINCONTENTS() As String = {"주요내용"}
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_NOTEDITEM() As String = {"참고사항"}
     Public Shared ReadOnly DOCUMENT_PLAN_TITLE_STYLE_LIST() As String = {"의결주문", "주요내용", "제안이유", "개정이유", "제정이유", "개정(제정)이유", "폐지이유"}
