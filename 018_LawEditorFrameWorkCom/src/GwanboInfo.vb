@@ -239,6 +239,7 @@ Public Class GwanboInfo
             If _LocatedLoadLawFilePath.Length = 0 Then
                 Throw New Exception("저장 경로가 지장되지 않았습니다.")
             End If
+            ThreadLawDownload = New Thread(AddressOf LawFiledownload)
             ThreadLawDownload.Start()
         Catch ex As Exception
             ' On any failure the worker thread is aborted before the exception is rethrown.
