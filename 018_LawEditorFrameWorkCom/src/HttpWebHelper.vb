@@ -947,7 +947,7 @@ Public Class HttpWebHelper
 
     Private Function GetParameter_Json()
         Dim RtnParameter = ""
-        If WebParameter_Jobject.GetValue("LOGGED_USER_ID") Is Nothing Then
+        If WebParameter_Jobject.GetValue("LOGGED_USER_ID") Is Nothing AndAlso LawEditorProgramInfo.LawUserInfo IsNot Nothing Then
             Try
                 WebParameter_Jobject.Add("LOGGED_USER_ID", UtilString.encodeBase(UtilAESEncrypt.encrypt(LawEditorProgramInfo.LawUserInfo.UserId)))
             Catch ex As Exception
@@ -993,7 +993,7 @@ Public Class HttpWebHelper
             Try
                 RtnRequsetValue = UtilHttpWeb.HttpWebRequest(TargetURL, UtilHttpWeb.HttpWebMethodType.HttpGet, , 300000, True)
             Catch ex As Exception
-                TargetURL = GetURL(HttpUtility.UrlEncode(RtnParameter))
+                TargetURL = GetURL(RtnParameter)
                 RtnRequsetValue = UtilHttpWeb.HttpWebRequest(TargetURL, UtilHttpWeb.HttpWebMethodType.HttpGet, , 300000, True)
             End Try
 
@@ -1149,10 +1149,11 @@ Public Class HttpWebHelper
                 Exit Sub
             End If
             wcUpload.UploadFile(Cmd, localFilePath)
-            wcUpload.Dispose()
         Catch ex As Exception
             Dim ShorMsg As String = String.Format("웹서비스 에러 : URL({0})", Cmd)
             UtilLog.DateLog(ShorMsg, ex)
+        Finally
+            wcUpload.Dispose()
         End Try
     End Sub
 
@@ -1166,10 +1167,11 @@ Public Class HttpWebHelper
                 Exit Sub
             End If
             wcUpload.UploadFile(Cmd, localFilePath)
-            wcUpload.Dispose()
         Catch ex As Exception
             Dim ShorMsg As String = String.Format("웹서비스 에러 : URL({0})", Cmd)
             UtilLog.DateLog(ShorMsg, ex)
+        Finally
+            wcUpload.Dispose()
         End Try
     End Sub
 
