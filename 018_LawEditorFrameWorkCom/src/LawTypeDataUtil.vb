@@ -227,7 +227,8 @@ Public Class LawTypeDataUtil
 
     Public Function GetLawTypeDataCodeToType(ByVal cond_type As Type, ByVal cond_code As String) As Object
         GetLawTypeDataCodeToType = Nothing
-        GetLawTypeDataCodeToType = LawTypeDataList.Find(Function(x) x.Type.ToString = cond_type.ToString And x.Code = cond_code).EnumItem
+        Dim DataItem As LawTypeDataBase = LawTypeDataList.Find(Function(x) x.Type.ToString = cond_type.ToString And x.Code = cond_code)
+        If Not IsNothing(DataItem) Then GetLawTypeDataCodeToType = DataItem.EnumItem
 
 
     End Function
