@@ -77,12 +77,13 @@ Partial Public Class MessageHelper
 		End If
 
 		Dim Result As DialogResult
-		' If formatting or showing fails, the exception is swallowed and Result keeps its
-		' default, DialogResult.None, which is neither Yes nor No.
+		' If formatting or showing fails, the exception is logged and the unformatted
+		' message is shown instead so the user still answers.
 		Try
 			Result = MessageBox.Show(String.Format(message, param), ProductData.PRODUCT_NAME, MessageBoxButtons.YesNo)
 		Catch ex As Exception
-
+			UtilLog.DateLog(message, ex)
+			Result = MessageBox.Show(message, ProductData.PRODUCT_NAME, MessageBoxButtons.YesNo)
 		End Try
 
 		' 로딩작업이 실행중이면 다시 실행
@@ -154,7 +155,7 @@ Partial Public Class MessageHelper
 	End Sub
 
 	Private Shared Function DisplayMessage(ByVal message As String, ByVal dialogType As DialogType) As DialogResult
-		Dim frmMsg As New frmMessageBox(message)
+		Using frmMsg As New frmMessageBox(message)
 		frmMsg.ChangeDlgType(dialogType)
 		frmMsg.BringToFront()
 		frmMsg.TopLevel = True
@@ -162,37 +163,41 @@ Partial Public Class MessageHelper
 		' blocks.
 		frmMsg.TopMost = True
 		Return frmMsg.ShowDialog()
+		End Using
 	End Function
 
 	Private Shared Function DisplayMessage(ByVal message As String, ByVal dialogType As DialogType, ByVal ParamArray param As Object()) As DialogResult
 		' Formatted before the form is built so the dialog shows the filled-in text. The same
 		' format rules as openMessageBox apply.
 		message = String.Format(message, param)
-		Dim frmMsg As New frmMessageBox(message)
+		Using frmMsg As New frmMessageBox(message)
 		frmMsg.ChangeDlgType(dialogType)
 		frmMsg.BringToFront()
 		frmMsg.TopLevel = True
 		frmMsg.TopMost = True
 		Return frmMsg.ShowDialog()
+		End Using
 	End Function
 
 	Private Shared Function DisplayMessage(ByVal message As String, ByVal dialogType As DialogType, ByVal ex As Exception) As DialogResult
-		Dim frmMsg As New frmMessageBox(message, ex)
+		Using frmMsg As New frmMessageBox(message, ex)
 		frmMsg.ChangeDlgType(dialogType)
 		frmMsg.BringToFront()
 		frmMsg.TopLevel = True
 		frmMsg.TopMost = True
 		Return frmMsg.ShowDialog()
+		End Using
 	End Function
 
 	Private Shared Function DisplayMessage(ByVal message As String, ByVal dialogType As DialogType, ByVal ex As Exception, ByVal ParamArray param As Object()) As DialogResult
 		message = String.Format(message, param)
-		Dim frmMsg As New frmMessageBox(message, ex)
+		Using frmMsg As New frmMessageBox(message, ex)
 		frmMsg.ChangeDlgType(dialogType)
 		frmMsg.BringToFront()
 		frmMsg.TopLevel = True
 		frmMsg.TopMost = True
 		Return frmMsg.ShowDialog()
+		End Using
 	End Function
 
 End Class
