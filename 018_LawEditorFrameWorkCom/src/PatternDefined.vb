@@ -379,7 +379,7 @@ Public NotInheritable Class PatternDefined
 																				DOC_ATTACH_INDEX_SYMBOL_INTEXT}
 		' Matches notes such as "(종전의 제5조)", "(종전의 가목)" and "(종전의 제목 외의 부분)".
 		CMMD_PTTN_REMOVAL_DEFINED = New String() {"(\(종전의\s(제목\s외의\s부분|((제|\()?((\d{1,})|([" & INDEX_SYMBOL_MOK_DESC & "]))(조|항|호|목|\))(의(\d{1,}))?))\))"}
-		XML_INVALID_CHAR_LIST = New String() {"0x0", "0x1", "0x2", "0x3", "0x4", "0x5", "0x6", "0x7", "0x8", "0x10", "0x11", "0x12", "0x13", "0x14", "0x15", "0x16", "0x17", "0x19", "0x0F", "0x1A", "0x1B", "0x1C", "0x1D", "0x1E", "0x1F", CStr(56194), CStr(56403), CStr(56402), CStr(65279)}
+		XML_INVALID_CHAR_LIST = New String() {CStr(ChrW(&H0)), CStr(ChrW(&H1)), CStr(ChrW(&H2)), CStr(ChrW(&H3)), CStr(ChrW(&H4)), CStr(ChrW(&H5)), CStr(ChrW(&H6)), CStr(ChrW(&H7)), CStr(ChrW(&H8)), CStr(ChrW(&HB)), CStr(ChrW(&HC)), CStr(ChrW(&HE)), CStr(ChrW(&H10)), CStr(ChrW(&H11)), CStr(ChrW(&H12)), CStr(ChrW(&H13)), CStr(ChrW(&H14)), CStr(ChrW(&H15)), CStr(ChrW(&H16)), CStr(ChrW(&H17)), CStr(ChrW(&H18)), CStr(ChrW(&H19)), CStr(ChrW(&HF)), CStr(ChrW(&H1A)), CStr(ChrW(&H1B)), CStr(ChrW(&H1C)), CStr(ChrW(&H1D)), CStr(ChrW(&H1E)), CStr(ChrW(&H1F)), CStr(ChrW(56194)), CStr(ChrW(56403)), CStr(ChrW(56402)), CStr(ChrW(65279))}
 
 		INDEX_SYMBOL_TYPE_DESC = New String() {"편", "장", "절", "관", "조", "항", "호", "목", "세호", "세목", "세세호", "세세목"}
 		' The first twelve entries follow INDEX_SYMBOL_TYPE_DESC order (편 … 세세목) and are
@@ -486,11 +486,11 @@ Public NotInheritable Class PatternDefined
 
 		AD_VALID_DATE_CONTENTS_DATE_FIX = "(\d{4,4}(년|年)\s*)?\d{1,2}(월|月)\s*\d{1,2}(일|日)까지"
 
-		AD_VALID_DATE_CONTENTS_DATE_DEGREE = "(시행|공포)(일로부터|일\s*부터|\s*후) [(\d{}년\s*)?(\d{}(개)?월\s*)?(\d{}일)?](간|까지|이 되는 날까지)"
+		AD_VALID_DATE_CONTENTS_DATE_DEGREE = "(시행|공포)(일로부터|일\s*부터|\s*후) ((\d{1,}년\s*)?(\d{1,}(개)?월\s*)?(\d{1,}일)?)(간|까지|이 되는 날까지)"
 
 		AD_VALID_DATE_CONTENTS_TAIL_TYPE_1 = "개정규정 중 \w+?에 관한 부분은"
 
-		BODY_HEAD_TEXT_PATTERN = "^\[시행(\S)*\]$ "
+		BODY_HEAD_TEXT_PATTERN = "^\[시행(\S)*\]$"
 
 		REVISION_HISTORY_DATE_PATTERN = "[,]?[\s]*[‘|'|’]?([1|2][9|0][0-9][0-9]|[0-9][0-9])[\s]*[.|·|ㆍ|-|/|.][\s]*([0][1-9]|[1|2][0-9]|[1-9])[\s]*[.|·|ㆍ|-|/|.][\s]*([0][1-9]|[1|2][0-9]|3[0-1]|[1-9])[.|·|ㆍ|-|/|.]?"
 
