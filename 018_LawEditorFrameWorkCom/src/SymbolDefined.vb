@@ -65,8 +65,8 @@ Public NotInheritable Class SymbolDefined
     Public Shared ReadOnly TEXT_TABLE_SYMBOL_LIST(,) As String = {
         {"┌", "┏", "┎"}, _
         {"┐", "┓", "┒"}, _
-        {"└", "└", "┖"}, _
-        {"┘", "┘", "┚"}, _
+        {"└", "┗", "┖"}, _
+        {"┘", "┛", "┚"}, _
         {"├", "┣", "┠"}, _
         {"┤", "┫", "┨"}, _
         {"┴", "┻", "┸"}, _
