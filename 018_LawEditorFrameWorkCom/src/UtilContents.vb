@@ -178,10 +178,10 @@ Public Class UtilContents
                     If LawEditorProgramInfo.LawUserInfo IsNot Nothing Then
                         inDeptDesc = LawEditorProgramInfo.LawUserInfo.AgendaFirstJob
                     End If
-                    If inDeptDesc.Length = 0 Then
+                    If (inDeptDesc Is Nothing OrElse inDeptDesc.Length = 0) AndAlso LawEditorProgramInfo.LawUserInfo IsNot Nothing Then
                         inDeptDesc = LawEditorProgramInfo.LawUserInfo.SelfOrgName
                     End If
-
+                    If inDeptDesc Is Nothing Then inDeptDesc = ""
                 End If
 
                 ' With no department found, the generic label "부령" is returned.
@@ -684,7 +684,7 @@ Public Class UtilContents
             Else
                 If lawDetType = LawType.CIR Then
                     vsLawType = "규칙"
-                ElseIf lawDetType = LawType.OM And etcDesc.Length > 0 Then
+                ElseIf lawDetType = LawType.OM AndAlso etcDesc.Length > 0 Then
                     vsLawType = etcDesc
                 End If
             End If
@@ -701,7 +701,7 @@ Public Class UtilContents
                 vsLawType = "공고"
             ElseIf lawDetType = LawType.AM Then
                 vsLawType = "고시"
-            ElseIf lawDetType = LawType.OM And etcDesc.Length > 0 Then
+            ElseIf lawDetType = LawType.ETC AndAlso etcDesc IsNot Nothing AndAlso etcDesc.Length > 0 Then
                 vsLawType = etcDesc
             End If
 
@@ -714,11 +714,11 @@ Public Class UtilContents
                 vsLawType = "조례"
             ElseIf lawDetType = LawType.MR Then
                 vsLawType = "규칙"
-            ElseIf lawDetType = LawType.ETC And etcDesc.Length > 0 Then
+            ElseIf lawDetType = LawType.ETC AndAlso etcDesc IsNot Nothing AndAlso etcDesc.Length > 0 Then
                 vsLawType = etcDesc
             End If
 
-        ElseIf lawTopType = LawTopType.ETC And etcDesc.Length > 0 Then
+        ElseIf lawTopType = LawTopType.ETC AndAlso etcDesc IsNot Nothing AndAlso etcDesc.Length > 0 Then
             vsLawType = etcDesc
 
         End If
@@ -811,6 +811,9 @@ Public Class UtilContents
         Catch ex As Xml.XmlException
             Throw New ExceptionLaw("본문이 존재 하지 않습니다.")
         End Try
+        If loadXMlDoc.DocumentElement Is Nothing Then
+            Throw New ExceptionLaw("본문이 존재 하지 않습니다.")
+        End If
         ' OuterXml serialises whatever loadXml left in the document.
         loadContents = loadXMlDoc.OuterXml
         Return loadContents

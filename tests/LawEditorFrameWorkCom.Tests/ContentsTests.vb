@@ -30,4 +30,12 @@ Public Class ContentsTests
         Assert.Equal(CType(LawEditorType.LawReview, Object), UtilLawTypeNameCode.GetLawTypeDataCodeToType(GetType(LawEditorType), "SS"))
     End Sub
 
+    <Fact>
+    Public Sub OtherAdministrativeRuleGoesByItsOwnName()
+        ' A 행정규칙 of the 기타 kind is named as its drafter named it, like a 자치법규 of that kind; a missing name leaves the kind's word.
+        Assert.Equal("운영지침", UtilContents.getLawTypeAbbrDesc_2(LawTopType.AL, LawType.ETC, "운영지침"))
+        Assert.Equal("규칙", UtilContents.getLawTypeAbbrDesc_2(LawTopType.AL, LawType.GL, Nothing))
+        Assert.Equal("법규", UtilContents.getLawTypeAbbrDesc_2(LawTopType.ADR, LawType.ETC, Nothing))
+    End Sub
+
 End Class
