@@ -423,10 +423,11 @@ Public Class UtilFile
                 ' folder; it is passed on through the Catch below.
                 Dim sEntryPath As String = GetEntryPath(theFolder.FullName, entry.Name)
 
-                ' Only names with "\" after the first character create a subfolder. For
-                ' "sub\a.xml" this makes "sub".
-                If entry.Name.LastIndexOf("\") > 0 Then
-                    strDir = entry.Name.Substring(0, entry.Name.LastIndexOf("\"))
+                ' Only names with "\" or "/" after the first character create a subfolder. For
+                ' "sub\a.xml" or "sub/a.xml" this makes "sub".
+                Dim sEntryName As String = entry.Name.Replace("/", "\")
+                If sEntryName.LastIndexOf("\") > 0 Then
+                    strDir = sEntryName.Substring(0, sEntryName.LastIndexOf("\"))
                     If Not System.IO.Directory.Exists(Path.Combine(theFolder.FullName, strDir)) Then
                         theFolder.CreateSubdirectory(strDir)
                     End If
