@@ -67,7 +67,7 @@ Public Class UtilFolder
             If sFiles.Length > nMaxCnt Then '파일수가 최대유지수량보다 크면
 
                 '기존 로그파일 삭제
-                For i As Integer = 0 To sFiles.Length - nMaxCnt
+                For i As Integer = 0 To sFiles.Length - nMaxCnt - 1
                     Dim fInfo As New System.IO.FileInfo(sFiles(i))
                     fInfo.Delete()
                 Next
