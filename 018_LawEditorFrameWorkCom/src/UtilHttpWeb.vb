@@ -100,15 +100,16 @@ Public Class UtilHttpWeb
                     req.ContentLength = bytes.Length
                     result = WithoutContext(Function() req.BeginGetRequestStream(Nothing, Nothing))
                     ' Fires once after UserHttpTimeOut ms if the handle is not yet signalled;
-                    ' TimeoutCallback only sets bTimeOut.
+                    ' TimeoutCallback sets bTimeOut and aborts the request.
                     Threading.ThreadPool.RegisterWaitForSingleObject(result.AsyncWaitHandle, AddressOf TimeoutCallback, req, UserHttpTimeOut, True)
                     ResultCompleted(result)
                     Try
-                        ' A failure to open or write the body is swallowed here; the method still
-                        ' goes on to request the response.
+                        ' A failure to open or write the body is passed on to the Catch below,
+                        ' which logs and throws it.
                         reqst = req.EndGetRequestStream(result)
                         reqst.Write(bytes, 0, bytes.Length)
                     Catch ex As Exception
+                        Throw
                     Finally
                         If reqst IsNot Nothing Then reqst.Close()
                     End Try
@@ -232,15 +233,16 @@ Public Class UtilHttpWeb
         ' Runs on a thread-pool thread; a signalled handle (timedOut False) leaves the flag alone.
         If timedOut Then
             bTimeOut = True
+            Dim timedOutReq As HttpWebRequest = TryCast(state, HttpWebRequest)
+            If timedOutReq IsNot Nothing Then timedOutReq.Abort()
         End If
     End Sub
 
 
     ' File Upload (최적화된 방식)
     Public Shared Sub HttpWebFileUpLoad(ByVal sURL As String, ByVal FilePath As String)
-        ' Posts one file as multipart/form-data under field name "file". The server's reply is
-        ' never read, and write errors inside the inner Try are swallowed. An unreachable host
-        ' returns silently.
+        ' Posts one file as multipart/form-data under field name "file". Write errors and error
+        ' replies from the server are logged and thrown. An unreachable host returns silently.
         Try
             If Not IsDomainAlive(sURL, ConnectTimeout) Then
                 Return
@@ -288,9 +290,13 @@ Public Class UtilHttpWeb
                 reqst.Write(My.Computer.FileSystem.ReadAllBytes(FilePath), 0, My.Computer.FileSystem.ReadAllBytes(FilePath).Length)
                 reqst.Write(formFooter, 0, formFooter.Length)
             Catch e As Exception
+                Throw
             Finally
                 If reqst IsNot Nothing Then reqst.Close()
             End Try
+
+            ' GetResponse throws WebException when the server answers with an error status.
+            request.GetResponse().Close()
 
         Catch e As Threading.ThreadInterruptedException
         Catch e As System.Threading.ThreadAbortException
@@ -508,7 +514,8 @@ Public Class UtilHttpWeb
                         ' default_temp_file with no extension. useKlaw reports which of the two
                         ' ran.
                         If alter_lawmk_url.IndexOf("www.law.go.kr") < 0 Then
-                            fileDataBytes = HttpLEFileDownLoadContents(alter_lawmk_url, filePath_local)
+                            Dim alterUrl As String = alter_lawmk_url
+                            fileDataBytes = HttpLEFileDownLoadContents(alterUrl, filePath_local)
                             useKlaw = False
                         Else
                             fileDataBytes = client.DownloadData(ToServerBase(alter_lawmk_url))
@@ -565,18 +572,22 @@ Public Class UtilHttpWeb
                         UtilContents.XmlToString(filePath_local)
                     Catch ex As Exception
                         Dim tmp As String = ""
-                        ' alter_lawmk_url is passed ByRef. If the earlier
-                        ' HttpLEFileDownLoadContents call ran, this variable already holds the
-                        ' full editor-server URL that call wrote back, and that URL is what gets
-                        ' wrapped again here.
+                        ' alter_lawmk_url is passed ByRef. The earlier HttpLEFileDownLoadContents
+                        ' call was given a copy, so this variable still holds the original
+                        ' alternative URL here.
                         fileDataBytes = HttpLEFileDownLoadContents(alter_lawmk_url, tmp)
                         If localSavingPath IsNot Nothing AndAlso localSavingPath.Trim.Length > 0 Then
-                            filePath_local = localSavingPath
+                            tmp = localSavingPath
                         Else
                             tmp = String.Format("{0}\{1}", UtilFolder.GetTmpFolder(), tmp)
                         End If
                         streamIn = System.IO.File.Create(tmp)
-                        streamIn.Write(fileDataBytes, 0, fileDataBytes.Length)
+                        Try
+                            streamIn.Write(fileDataBytes, 0, fileDataBytes.Length)
+                        Finally
+                            streamIn.Close()
+                        End Try
+                        filePath_local = tmp
                         useKlaw = False
                     End Try
                 End If
@@ -627,6 +638,8 @@ Public Class UtilHttpWeb
                 validate = False
             Finally
             End Try
+
+            If Not validate Then Return Nothing
 
             Dim streamIn As System.IO.Stream
             Try
@@ -682,15 +695,16 @@ Public Class UtilHttpWeb
                     streamIn = System.IO.File.Create(filePath_local)
                     streamIn.Write(fileDataBytes, 0, fileDataBytes.Length)
                 Catch ex As Exception
+                    UtilLog.DateLog(ex)
+                    filePath_local = ""
                 Finally
                     If streamIn IsNot Nothing Then
                         streamIn.Close()
                         streamIn.Dispose()
                     End If
                 End Try
-                ' Skips the law.go.kr fallback once any bytes arrived, even if writing them
-                ' failed.
-                Exit Try
+                ' Skips the law.go.kr fallback once the bytes were written.
+                If filePath_local.Length > 0 Then Exit Try
             End If
             If serverSavedFileName Is Nothing Then serverSavedFileName = ""
             If serverSavedFileName.IndexOf(".") > 0 Then serverSavedFileName = serverSavedFileName.Substring(0, serverSavedFileName.IndexOf("."))
@@ -821,9 +835,8 @@ Public Class UtilHttpWeb
             url = lawTitle & "/부칙"
             indexDesc = indexDesc.Replace("부칙", "").Trim
 
-            ' CDbl throws InvalidCastException when the text after 부칙 is empty or not a number,
-            ' and nothing here catches it.
-            If CDbl(indexDesc.Trim) > 0 Then
+            ' Only a non-empty text after 부칙 adds to the link.
+            If indexDesc.Trim.Length > 0 Then
                 If indexDesc.IndexOf("(") = 0 Then
                     url = url & indexDesc
                 ElseIf indexDesc.IndexOf("제") >= 0 And indexDesc.IndexOf("제") < indexDesc.IndexOf("호") Then
@@ -972,6 +985,7 @@ Public Class UtilHttpWeb
                     aTimeoutSeconds *= 2
                     bRtn = result.AsyncWaitHandle.WaitOne(aTimeoutSeconds)
                 End If
+                If Not client.Connected AndAlso Not bRtn Then Throw New TimeoutException
                 ' EndConnect waits for a pending connect and throws when it failed. The Catch then
                 ' sets LawNetType to NON, so later checks give up after the first wait. Nothing in
                 ' this method sets it back.

@@ -182,4 +182,34 @@ Public Class WebTests
         Assert.Equal({"/user/select", "/find/refIndex"}, requests.Select(Function(u) u.AbsolutePath))
     End Sub
 
+    <Fact>
+    Public Sub ADocumentCutShortIsFetchedAgainFromTheEditorServer()
+        SignIn()
+        Dim requests As New List(Of Uri)
+        Dim law As String = "<?xml version=""1.0"" encoding=""UTF-8""?><법령><기본정보/><조문/></법령>"
+        ' The law service answers with a web page, the editor server first with the document cut short, then whole; a spare last reply.
+        Dim address As String = Serve({"<!DOCTYPE html><html></html>", law.Substring(0, 50), law, ""}, requests)
+        UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", address)
+        Dim local As String = ""
+        Try
+            Dim url As String = ProductData.LINK_LAW_GO_KR & "/DRF/lawService.do?OC=YOUR_OC_ID&target=eflawdown&MST=101101&efYd=20211021"
+            local = UtilHttpWeb.HttpKlawFileDownLoad(url, "/lsi/BODY/001_101101_20211021", True, Nothing)
+            Assert.Equal(law, File.ReadAllText(local))
+            Assert.Equal({"/DRF/lawService.do", "/LE3/file/download", "/LE3/file/download"}, requests.Select(Function(u) u.AbsolutePath))
+            Assert.Equal(requests(1), requests(2))
+        Finally
+            UtilIni.SetValue(UtilIni.IniType.LawEditor, "INFO", "SERVER_BASE", Nothing)
+            If File.Exists(local) Then File.Delete(local)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AddendumLinksTakeTheirDateOrNumberWhenGiven()
+        ' A cited 부칙 links to the law service whether it names no more, its date or its number.
+        Dim law As String = ProductData.LINK_LAW_GO_KR & "/법령/도서관법/부칙"
+        Assert.Equal(law, UtilHttpWeb.getKlawVewLinkUrl("도서관법", "부칙"))
+        Assert.Equal(law & "(2020. 1. 1.)", UtilHttpWeb.getKlawVewLinkUrl("도서관법", "부칙(2020. 1. 1.)"))
+        Assert.Equal(law & "(3)", UtilHttpWeb.getKlawVewLinkUrl("도서관법", "부칙 제3호"))
+    End Sub
+
 End Class
