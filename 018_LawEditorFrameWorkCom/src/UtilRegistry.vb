@@ -64,6 +64,7 @@ Public Class UtilRegistry
             ' Non-string values come back through ToString, e.g. a DWORD 1 becomes "1".
             result = regkey.GetValue(valuename).ToString()
         End If
+        regkey.Close()
 
         Return result
     End Function
