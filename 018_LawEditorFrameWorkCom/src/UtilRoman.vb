@@ -27,6 +27,7 @@ Public Class UtilRoman
         NumberRomanDictionary.Add(500, "D")
         NumberRomanDictionary.Add(400, "CD")
         NumberRomanDictionary.Add(100, "C")
+        NumberRomanDictionary.Add(90, "XC")
         NumberRomanDictionary.Add(50, "L")
         NumberRomanDictionary.Add(40, "XL")
         NumberRomanDictionary.Add(10, "X")
