@@ -271,9 +271,12 @@ Public Class frmLoading
     End Sub
 
 
+    Private lastHWPWorkStatus As HWPWorkType
+
     Public Sub ChangeHWPWorkStatus(ByVal status As HWPWorkType) Implements IFrmMain.ChangeHWPWorkStatus
 
         Try
+            Me.lastHWPWorkStatus = status
             ' The cancel button is shown only while the work status is HWPIdle.
             Me.btnWorkCancel.Visible = (status = HWPWorkType.HWPIdle)
         Catch ex As Exception
@@ -284,9 +287,9 @@ Public Class frmLoading
 
     Public Function GetHWPWorkStatus() As HWPWorkType Implements IFrmMain.GetHWPWorkStatus
 
-        ' Reports the status from the cancel button's visibility alone, which ChangeHWPWorkStatus
-        ' makes visible only for HWPIdle.
-        Return IIf(Me.btnWorkCancel.Visible, True, False)
+        ' Reports HWPIdle while the cancel button is visible, which ChangeHWPWorkStatus makes
+        ' visible only for HWPIdle; otherwise the last status passed to ChangeHWPWorkStatus.
+        Return If(Me.btnWorkCancel.Visible, HWPWorkType.HWPIdle, Me.lastHWPWorkStatus)
 
     End Function
 
