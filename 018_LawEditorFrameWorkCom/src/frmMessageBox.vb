@@ -202,7 +202,7 @@ Friend Class frmMessageBox
     End Sub
 
     Private Function GetMinHeigth() As Integer
-        nCurrentTextBoxHeight = Me.Height - Convert.ToInt32(Me.Height)
+        If m_bDetailShow Then nCurrentTextBoxHeight = txtDetail.Height
         txtDetail.Visible = False
         ' Labels shorter than 80 count as 80. With the 36-high button panel, the minimum is 80 +
         ' 30 + 36 = 146.
