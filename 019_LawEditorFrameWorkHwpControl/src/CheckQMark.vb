@@ -184,7 +184,7 @@ Public Class CheckQMark
             inHwpCtrl.UtilHwp.MoveToBegin()
             ' nParaNow starts at 0 and is read from the cursor on each pass. The loop ends after
             ' the paragraph whose index equals nParaMax has been processed.
-            While (nParaMax <> nParaNow)
+            Do
                 If viewLoading = True And LoadingHelper.bFirstShow = True Then
                     LoadingHelper.ProgressBarPerformStep("")
                 End If
@@ -221,7 +221,7 @@ Public Class CheckQMark
                 ElseIf nFrontQutation = 0 And nBackQutation = 2 Then
 
                     ' Two closings and no opening: the first closing is turned into an opening.
-                    nIndex = Value.IndexOf(GetQMarkString(QMType, False, False), nIndex + 1)
+                    nIndex = Value.IndexOf(GetQMarkString(QMType, False, False), nIndex)
 
                     If nIndex > -1 Then
                         inHwpCtrl.UtilHwp.SelectText(nParaNow, nIndex, nParaNow, nIndex + GetQMarkString(QMType, False, False).ToString.Length)
@@ -233,7 +233,7 @@ Public Class CheckQMark
                     ' the same offsets in the paragraph.
                     Dim sTextmst As String = GetGroupContentMst(Value, QMType)
 
-                    Dim nChkIdx As Integer = 0
+                    Dim nChkIdx As Integer = -1
                     Do
 
                         nChkIdx = sTextmst.IndexOf(GetQMarkString(QMType, True, False), nChkIdx + 1)
@@ -245,7 +245,7 @@ Public Class CheckQMark
                 End If
 
                 inHwpCtrl.UtilHwp.MoveNextPara()
-            End While
+            Loop While (nParaMax <> nParaNow)
             inHwpCtrl.UtilHwp.MoveToBegin()
             inHwpCtrl.UtilHwp.replaceAllText(GetQMarkString(QMType, True, False), GetQMarkString(QMType, True, True), True)
             inHwpCtrl.UtilHwp.MoveToBegin()
@@ -254,6 +254,7 @@ Public Class CheckQMark
             Dim sPara As String = inHwpCtrl.UtilHwp.GetData(False)
 
         Catch exThread As ThreadInterruptedException
+            Throw
 
         Catch exAbort As ThreadAbortException
 
@@ -326,7 +327,7 @@ Public Class CheckQMark
         Dim nOverLappingCnt As Integer = 0
 
         Do
-            Dim nindex As Integer = sRe.IndexOf(BackQuotationMark, nOldIndex + 1)
+            Dim nindex As Integer = sRe.IndexOf(BackQuotationMark, If(nOldIndex = 0, 0, nOldIndex + 1))
 
             If nindex = -1 Then
                 nindex = sRe.IndexOf(FrontQuotationMark, nOldIndex + 1)
@@ -335,10 +336,11 @@ Public Class CheckQMark
 
             Dim ChkIndex As Integer = sRe.IndexOf(FrontQuotationMark, nOldIndex, nindex - nOldIndex)
             ' Stops when the index no longer advances.
-            If nOldIndex = nindex Then Exit Do
+            If nOldIndex = nindex And nindex <> 0 Then Exit Do
 
-            If ChkIndex + FrontQuotationMark.Length = nindex Then
+            If ChkIndex >= 0 And ChkIndex + FrontQuotationMark.Length = nindex Then
                 bOverLapping = True
+                nOverLappingCnt = 0
             ElseIf bOverLapping = True Or (nOldIndex <> 0 And ChkIndex >= nOldIndex) Or (nOldIndex = 0 And ChkIndex >= 0 And nindex > ChkIndex) Then
                 nOldIndex = nindex
                 nOverLappingCnt += 1
