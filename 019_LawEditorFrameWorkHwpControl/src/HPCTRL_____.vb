@@ -79,7 +79,8 @@ Public Class ocx_data_c
         ' CType throws InvalidCastException when obj is not an ocx_data_c.
         r_data = CType(obj, ocx_data_c)
 
-        If r_data.posi.list < 1 Then
+        intResult = m_data_posi.list.CompareTo(r_data.posi.list)
+        If intResult = 0 Then
             intResult = m_data_posi.para.CompareTo(r_data.posi.para)
             If intResult = 0 Then
                 intResult = m_data_posi.posi.CompareTo(r_data.posi.posi)
@@ -318,6 +319,7 @@ Public NotInheritable Class ocx_line_c
                 For i_ck2 = idx To m_line_data.Count - 1
                     Dim r_data As ocx_data_c
                     r_data = CType(m_line_data(i_ck2), ocx_data_c)
+                    If r_data.data = ControlChars.Cr Then Exit For
                     If r_data.data = " "c Or r_data.data = vbTab Then
                         If blank_handle = False Then
                             real_chars = real_chars + " "
