@@ -191,8 +191,8 @@ Public Class LEHwpEdit
     End Sub
 
     ''' <summary>
-    ''' Loads strData into a temporary LEHwpEdit, selects from its start and runs Copy. Building
-    ''' that editor registers the checker module again. It is always disposed, which takes it out of
+    ''' Loads strData into a temporary LEHwpEdit, selects from its start, runs Copy and pastes the
+    ''' copy at this editor's caret. Building that editor registers the checker module again. It is always disposed, which takes it out of
     ''' the global list. Other exceptions are rethrown.
     ''' </summary>
     Public Sub InsertDocument(ByVal strData As String, Optional ByVal isVbCrLf As Boolean = True)
@@ -203,6 +203,7 @@ Public Class LEHwpEdit
             CopyHwp.UtilHwp.MoveToBegin()
             CopyHwp.UtilHwp.SelectCtrlFront()
             CopyHwp.UtilHwp.Copy()
+            UtilHwp.Paste()
 
         Catch ex As System.Threading.ThreadInterruptedException
         Catch tae As System.Threading.ThreadAbortException
