@@ -401,13 +401,13 @@ Partial Public NotInheritable Class UtilHwpCtrl
         checkCnt = 0
         Do While (1)
             pageEndPara = GetPara()
-            If pageEndPara >= lastPara Then
-                delEnd = lastPara
-                Exit Do
-            ElseIf pageNo <> getPageNo() Then
+            If pageNo <> getPageNo() Then
                 ' delEnd is the last paragraph of this page, or lastPara when the page runs to the
                 ' end.
                 delEnd = pageEndPara - 1
+                Exit Do
+            ElseIf pageEndPara >= lastPara Then
+                delEnd = lastPara
                 Exit Do
             End If
             '입력조건 만족
@@ -608,6 +608,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             oriHwpData = tempEditor.UtilHwp.GetData(False)
 
         Catch ex As Exception
+            Throw
 
         Finally
             If Not tempEditor Is Nothing Then
@@ -633,6 +634,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             oriHwpData = tempEditor.UtilHwp.GetData(False)
 
         Catch ex As Exception
+            Throw
 
         Finally
             If Not tempEditor Is Nothing Then
