@@ -474,6 +474,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
         ' \ READ TEXT
         ' \ READ TABLE
 
+        SetPos(save_posi)
+
         innn = m_ocx_list
         Return innn
     End Function
@@ -525,10 +527,10 @@ Partial Public NotInheritable Class UtilHwpCtrl
             curr_posi.list = list
             curr_posi.para = CLng(0)
             curr_posi.posi = CLng(0)
+            SetPos(curr_posi)
 
-            ' before stays 0, so the cell is coloured whenever its list id is positive. No SetPos
-            ' is issued, so the first pass colours whatever SelectAll covers at the caret's
-            ' current place.
+            ' before stays 0, so the cell is coloured whenever its list id is positive. The caret
+            ' is first moved to the start of that list, so SelectAll covers the requested cell.
             If list > before Then
                 HwpRun("SelectAll")
                 setFontColor(colr, "", False)
