@@ -383,6 +383,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             ' The copy has to happen before Finally disposes the temporary editor that holds
             ' the source content.
             dlg.UtilHwp.Copy()
+            Paste()
 
         Catch ex1 As System.Threading.ThreadInterruptedException
         Catch ex2 As System.Threading.ThreadAbortException
@@ -592,12 +593,12 @@ Partial Public NotInheritable Class UtilHwpCtrl
             Dim bObj As Boolean = False
 
             dlg = New LEHwpEdit()
+            dlg.UtilHwp.SetData(innn_data)
             bObj = dlg.UtilHwp.hasObject()
             If (bObj) Then
                 UtilContents.ClipboardClearData()
             End If
 
-            dlg.UtilHwp.SetData(innn_data)
             dlg.UtilHwp.SelectAll()
             If (bObj) Then
                 dlg.UtilHwp.CopyClip()
@@ -691,8 +692,19 @@ Partial Public NotInheritable Class UtilHwpCtrl
             ' Walks up from the end deleting lines whose trimmed text is empty. It stops at
             ' the first line with text, so exactly one line break ends the document. For
             ' example, "abc", "", "" becomes "abc" followed by one new break.
+            Dim n_list As Integer
+            Dim n_para As Integer
+            Dim n_pos As Integer
+            Dim n_listUp As Integer
+            Dim n_paraUp As Integer
+            Dim n_posUp As Integer
             While True
+                GetPos(n_list, n_para, n_pos)
                 MoveLineUp()
+                GetPos(n_listUp, n_paraUp, n_posUp)
+                If n_list = n_listUp AndAlso n_para = n_paraUp AndAlso n_pos = n_posUp Then
+                    Exit While
+                End If
                 GetTextPara(s_lastText)
 
                 If s_lastText.Trim <> "" Then

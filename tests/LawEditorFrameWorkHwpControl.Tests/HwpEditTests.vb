@@ -81,6 +81,26 @@ Public Class HwpEditTests
     End Sub
 
     <Fact>
+    Public Sub DocumentDataIsInsertedAtTheCaret()
+        Dim data As String
+        Using source As New LEHwpEdit
+            source.UtilHwp.InsertText(Jo2)
+            data = source.UtilHwp.GetData()
+        End Using
+
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(Jo1 & vbCrLf)
+            editor.InsertDocument(data)
+            Assert.Equal(Document, editor.UtilHwp.GetText().Trim())
+        End Using
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.InsertText(Jo1 & vbCrLf)
+            editor.UtilHwp.InsertDocument(data)
+            Assert.Equal(Document, editor.UtilHwp.GetText().Trim())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavedDocumentOpensAgain()
         Dim file As String = TempFile(".hwp")
         Try
