@@ -346,6 +346,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
             MoveNextPara()
             GetPos(tmpoList, tmpoPara, 0)
         Loop While clist = tmpoList AndAlso cPara <> tmpoPara
+        tmpoList = clist
+        tmpoPara = cPara
 
         ' No move happened, so only the single paragraph is selected.
         If tmpoList = nList And tmpoPara = nPara Then
@@ -412,19 +414,19 @@ Partial Public NotInheritable Class UtilHwpCtrl
     Public Sub InsertTable(ByVal sTableName As String, ByVal nRows As Integer, ByVal nCols As Integer)
         Dim HwpActionMakeTable As HWPCONTROLLib.HwpAction = AxHwpCtrl1.CreateAction("TableCreate")
         Dim HwpParamSetCreateTable As HWPCONTROLLib.HwpParameterSet = HwpActionMakeTable.CreateSet()
+        HwpActionMakeTable.GetDefault(HwpParamSetCreateTable)
 
         Dim HwpParamArrayWidth As HWPCONTROLLib.DHwpParameterArray
         HwpParamArrayWidth = HwpParamSetCreateTable.CreateItemArray("ColWidth", nCols)
         Dim HwpParamArrayHeight As HWPCONTROLLib.DHwpParameterArray
         HwpParamArrayHeight = HwpParamSetCreateTable.CreateItemArray("RowHeight", nRows)
-        HwpActionMakeTable.GetDefault(HwpParamSetCreateTable)
 
         HwpParamSetCreateTable.SetItem("Rows", nRows)
         HwpParamSetCreateTable.SetItem("Cols", nCols)
         HwpParamSetCreateTable.CreateItemSet("TableProperties", "Table")
 
         Dim i, j As Integer
-        ' Unlike the overload below, the width and height arrays are created before
+        ' As in the overload below, the width and height arrays are created after
         ' GetDefault.
         For i = CInt(0) To nRows - 1 Step 1
             HwpParamArrayHeight.SetItem(i, 282)
@@ -488,20 +490,17 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Try
             Dim Action As HWPCONTROLLib.HwpAction = Nothing
             Dim ParamSet As HWPCONTROLLib.HwpParameterSet = Nothing
-            Action = AxHwpCtrl1.CreateAction("ParagraphShape")
+            Action = AxHwpCtrl1.CreateAction("CellBorderFill")
             ParamSet = Action.CreateSet()
             Action.GetDefault(ParamSet)
 
             ' The colour is only set when every nested item exists. Otherwise the action still
             ' executes with its defaults. The nested sets are reached through Object by late
             ' binding, which only compiles with Option Strict Off.
-            If ParamSet.ItemExist("BorderFill") Then
-                Dim BorderFill As Object = ParamSet.Item("BorderFill")
-                If BorderFill.ItemExist("FillAttr") Then
-                    Dim FillAttr As Object = BorderFill.Item("FillAttr")
-                    If FillAttr.ItemExist("WinBrushFaceColor") Then
-                        FillAttr.setItem("WinBrushFaceColor", bgcolor)
-                    End If
+            If ParamSet.ItemExist("FillAttr") Then
+                Dim FillAttr As Object = ParamSet.Item("FillAttr")
+                If FillAttr.ItemExist("WinBrushFaceColor") Then
+                    FillAttr.setItem("WinBrushFaceColor", bgcolor)
                 End If
             End If
 
