@@ -250,6 +250,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
 
             Dim astrFields As String() = GetClickFieldArray()
             For Each fname As String In astrFields
+                If fname.IndexOf("{") < 0 Then Continue For
                 ' Compares the part before the first "{" without regard to case, so "Party{{2}}"
                 ' matches "party".
                 If 0 = String.Compare(oldfieldname, fname.Substring(0, fname.IndexOf("{")), True) Then
@@ -310,8 +311,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
         If Not bRawData Then
             AxHwpCtrl1.PutFieldText(sFieldName, sFieldData)
         Else
-            Me.MoveToFieldSelect(sFieldName)
-            Me.InsertData(sFieldData)
+            If Me.MoveToFieldSelect(sFieldName) Then
+                Me.InsertData(sFieldData)
+            End If
         End If
     End Sub
 #End Region
@@ -496,12 +498,31 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 Me.InsertText(ReplaceString)
             End If
 
+            ' When the replacement holds the search text, a match at or before the last replacement
+            ' means the search has come round to text already replaced.
+            Dim bHolds As Boolean = Not String.IsNullOrEmpty(ReplaceString) AndAlso Not String.IsNullOrEmpty(FindString) AndAlso ReplaceString.IndexOf(FindString, StringComparison.OrdinalIgnoreCase) > -1
+            Dim pndx As Integer
+            Dim plen As Integer
+            Dim ppos As Integer
+            Me.GetPos(pndx, plen, ppos)
+
             While (Me.findText(FindString) = True)
+                If bHolds Then
+                    Dim cndx As Integer
+                    Dim clen As Integer
+                    Dim cpos As Integer
+                    Me.GetPos(cndx, clen, cpos)
+                    If (cndx > 0 And cndx < pndx) Or (cndx = pndx And clen < plen) Or (cndx = pndx And clen = plen And cpos <= ppos) Then
+                        Exit While
+                    End If
+                End If
+
                 If (ReplaceString = "") Then
                     Me.Delete()
                 Else
                     Me.InsertText(ReplaceString)
                 End If
+                Me.GetPos(pndx, plen, ppos)
             End While
         End If
     End Sub
@@ -836,10 +857,11 @@ Partial Public NotInheritable Class UtilHwpCtrl
         ' Walks from the last control back through Prev and removes every one with id pghd.
         ctrlCode = Me.AxHwpCtrl1.LastCtrl
         While (Not ctrlCode Is Nothing)
+            Dim prevCtrl As HWPCONTROLLib.DHwpCtrlCode = ctrlCode.Prev
             If ctrlCode.ctrlid = "pghd" Then
                 Me.AxHwpCtrl1.DeleteCtrl(ctrlCode)
             End If
-            ctrlCode = ctrlCode.Prev
+            ctrlCode = prevCtrl
         End While
     End Sub
 
