@@ -396,7 +396,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             Loop
         End If
 
-        GetPos(prev_POS_list, prev_pos_para, prev_pos_pos)
+        SetPos(prev_POS_list, prev_pos_para, prev_pos_pos)
 
         Return sRes
 
@@ -766,6 +766,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
         oCtrlCode = Nothing
         Dim infinityLoopCheck As Integer = 0
         ref_para_list = New List(Of Integer)
+        Dim org_list As Integer, org_para As Integer, org_pos As Integer
+        Me.GetPos(org_list, org_para, org_pos)
 
         oCtrlCode = AxHwpCtrl1.HeadCtrl
 
@@ -780,8 +782,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 nList = CType(wset.Item("List"), Integer)
                 ' An anchor inside a sub-list, such as a table cell, is replaced by the main-list
                 ' paragraph reached by moving the caret left, for at most 101 steps. The caret is
-                ' not restored afterwards.
+                ' put back afterwards.
                 If nList > 0 Then
+                    SetPos(nList, nPara, CType(wset.Item("Pos"), Integer))
                     Dim infinitLoopCheck_ As Integer = 0
                     Do While True
                         MoveLeft()
@@ -807,6 +810,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 infinityLoopCheck = infinityLoopCheck + 1
             End If
         Loop
+        SetPos(org_list, org_para, org_pos)
         Return ref_para_list
 
     End Function
@@ -948,7 +952,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 reader.Read()
             Loop
 
-        Catch
+        Catch ex As Exception
+            UtilLog.DateLog(ex)
+            Throw
         Finally
             ' The copy is disposed and the temporary file deleted, whether or not reading
             ' succeeded. On any failure the ByRef outputs keep their incoming values.
