@@ -347,7 +347,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
                             Dim pSet As DHwpParameterSet = pAction.CreateSet
                             pAction.GetDefault(pSet)
 
-                            pSet.SetItem("Height", intFontSize * 20)
+                            pSet.SetItem("Height", intFontSize * 100)
 
                             pSet.SetItem("ApplyTo", 2)
                             pAction.Execute(pSet)
