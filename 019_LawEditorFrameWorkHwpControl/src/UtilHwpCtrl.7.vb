@@ -61,7 +61,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         If scope = "ALL" Then
             SelectAll()
         ElseIf scope.Trim.Length > 0 Then
-            findText(scope, SEARCH_DIRECTION.down, SEARCH_SCOPE.Top)
+            If Not findText(scope, SEARCH_DIRECTION.down, SEARCH_SCOPE.Top) Then Return
         End If
 
         Try
@@ -629,8 +629,8 @@ EndWhile:
                 Return True
             Else
                 ' When nothing matches, the caret returns to the starting paragraph and offset
-                ' in list 0.
-                SetPos(0, lPara, curPos)
+                ' in its starting list.
+                SetPos(lList, lPara, curPos)
                 Return False
 
             End If
@@ -718,7 +718,7 @@ EndWhile:
         ' All anchors are collected before any memo is deleted, and the caret is put back
         ' afterwards.
         getMemoCtrlList(pMemoList, pMemoParaList, pMemoPosList)
-        For i As Integer = 0 To pMemoList.Count - 1
+        For i As Integer = pMemoList.Count - 1 To 0 Step -1
             ' Guards against the three lists having different lengths.
             If pMemoParaList.Count > i And pMemoPosList.Count > i Then
                 MovePos(pMemoList(i), pMemoParaList(i), pMemoPosList(i))
