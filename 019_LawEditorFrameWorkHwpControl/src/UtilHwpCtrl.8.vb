@@ -777,7 +777,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Dim pageDefSet As HWPCONTROLLib.HwpParameterSet = secDefSet.CreateItemSet("PageDef", "PageDef")
         HwpAct.GetDefault(secDefSet)
         pageDefSet = secDefSet.Item("PageDef")
-        pageDefSet.SetItem("Landscape", MMTOHWPUNIT * [Com].UtilString.toInt(Landscape))
+        pageDefSet.SetItem("Landscape", [Com].UtilString.toInt(Landscape))
         secDefSet.SetItem("ApplyTo", 2) '구역 포함 문서 전체
         HwpAct.Execute(secDefSet)
 
