@@ -178,9 +178,16 @@ Partial Public NotInheritable Class UtilHwpCtrl
     ''' </summary>
     Public Sub MoveLastInputTextPara()
         MoveToEnd()
+        Dim nList, nPara, nPos As Long
+        Dim nPrevList, nPrevPara, nPrevPos As Long
         While EmptyLineYN() = True
+            GetPos(nPrevList, nPrevPara, nPrevPos)
             MovePrevPara()
             MoveParaBegin()
+            GetPos(nList, nPara, nPos)
+            If nList = nPrevList And nPara = nPrevPara And nPos = nPrevPos Then
+                Exit While
+            End If
         End While
 
     End Sub
@@ -319,7 +326,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             ' Any control type is checked here, and only list and paragraph are compared, so the
             ' first control anchored anywhere in the cursor's paragraph decides the result.
             If nList = set_object.Item("List") And nPara = set_object.Item("Para") Then
-                Dim hwpSet As HwpParameterSet = AxHwpCtrl1.CreateSet("ShapeObject")
+                Dim hwpSet As DHwpParameterSet = headCtrl.Properties
                 Return hwpSet.Item("TreatAsChar")
             End If
 
@@ -336,8 +343,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Dim headCtrl As DHwpCtrlCode
         headCtrl = AxHwpCtrl1.HeadCtrl
 
-        Dim nBeforeList As Integer
-        Dim nBeforePara As Integer
+        Dim nBeforeList As Integer = -1
+        Dim nBeforePara As Integer = -1
         While Not (headCtrl Is Nothing)
 
             If headCtrl.ctrlid = ObjNmae Then
