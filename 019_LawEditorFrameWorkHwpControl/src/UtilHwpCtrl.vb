@@ -428,7 +428,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
             If trimLeft = True Then
                 Dim intEmptyArea As Integer = UtilString.getBlank(strLine, True).Length
 
-                If intEmptyArea > 0 Then
+                If intEmptyArea > 0 AndAlso Not (trimright = True AndAlso UtilString.TrimRight(strLine).Length = 0) Then
                     ' The "]" goes just after the leading blanks, then the "[" goes at the
                     ' paragraph start, which shifts the blanks one place right.
                     Me.SetPos(nPara, nLine, nPos1 + intEmptyArea)
@@ -442,6 +442,9 @@ Partial Public NotInheritable Class UtilHwpCtrl
                         ' The caret keeps its place in the text by moving left by the number of
                         ' blanks removed.
                         nPos = nPos - intEmptyArea
+                        If nPos < 0 Then
+                            nPos = 0
+                        End If
 
                     End If
                 End If
@@ -557,7 +560,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
         Try
 
             Dim strLine As String = ""
-            Dim nBefPara As Integer, nPara As Integer
+            Dim nBefPara As Integer = -1, nPara As Integer
             Dim nCnt As Integer = 0
             While True
                 Me.GetPos(0, nPara, 0)
@@ -580,8 +583,8 @@ Partial Public NotInheritable Class UtilHwpCtrl
                 End If
                 nCnt = nCnt + 1
                 ' An unchanged paragraph index means the last move hit the document edge. nBefPara
-                ' starts at 0, so a blank paragraph 0 ends the scan on the first pass in either
-                ' direction. At most 20 paragraphs are examined.
+                ' starts at -1, so the first pass never matches it. At most 20 paragraphs are
+                ' examined.
                 If nBefPara = nPara Or nCnt >= 20 Then Exit While
                 nBefPara = nPara
                 If moveToDown Then Me.MoveNextPara() Else Me.MovePrevPara()
@@ -655,7 +658,7 @@ Partial Public NotInheritable Class UtilHwpCtrl
     Public Sub MoveScrollRate(ByVal rate As Object)
         Dim pSet As HWPCONTROLLib.HwpParameterSet
         pSet = Me.ScrollPosInfo
-        pSet.SetItem("HorzPos", rate / 100 * getScrollVPosMax)
+        pSet.SetItem("VertPos", rate / 100 * getScrollVPosMax)
         Me.ScrollPosInfo = pSet
 
     End Sub
