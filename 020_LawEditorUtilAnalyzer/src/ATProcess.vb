@@ -47,10 +47,9 @@ Public Class ATProcess
         End If
 
 
-        Try
-
             '별표서식
             For Each att As AttachedTable In AzData.revCoreData.m_byla_tbl_list
+            Try
                 Dim vLawView As LawViewMainLawDataSub = AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.ATFM_NEW, Nothing).GetLawData(att.m_law_key)
 
                 If (vLawView Is Nothing = False) Then
@@ -63,7 +62,7 @@ Public Class ATProcess
                                 Dim idxData As String = vLawView.LawItemName.Replace("<전부개정>", "").Trim()
 
                                 If idxData Is Nothing OrElse idxData.Trim.Length = 0 OrElse idxData.IndexOf("별표") < 0 Then
-                                    idxData = vLawView.Current.Trim()
+                                    If vLawView.Current IsNot Nothing Then idxData = vLawView.Current.Trim()
                                 End If
 
                                 att.RevAttachedTable.Idx = idxData
@@ -85,7 +84,7 @@ Public Class ATProcess
                                 Dim idxData As String = vLawView.Current.Trim()
 
                                 If idxData Is Nothing OrElse idxData.Trim.Length = 0 OrElse idxData.IndexOf("별표") < 0 Then
-                                    idxData = vLawView.LawItemName.Trim()
+                                    If vLawView.LawItemName IsNot Nothing Then idxData = vLawView.LawItemName.Trim()
                                 End If
 
                                 att.NowAttachedTable.Idx = idxData
@@ -95,12 +94,12 @@ Public Class ATProcess
 
                     End If
                 End If
+            Catch ex As Exception
+                ' A failure is only logged. The remaining tables, and the comparison section below,
+                ' are still processed.
+                UtilLog.DateLog(ex)
+            End Try
             Next
-        Catch ex As Exception
-            ' A failure is only logged. Tables after the failing one keep an empty index, and
-            ' the comparison section below is still processed.
-            UtilLog.DateLog(ex)
-        End Try
 
         Me.AzData.HwpRevContHwpData = Me.DelRevContTbl(Me.AzData.HwpRevContHwpData)
     End Sub
@@ -211,7 +210,7 @@ Public Class ATProcess
             Loop
 
             ' 별표일 경우 블럭설정이 된 경우.
-            If nType > 1 Then
+            If nType = 2 Then
 
                 hwpTempCtrl.UtilHwp.SetPos( _
                         startPosNextPage, _
