@@ -396,7 +396,7 @@ Public Class BODYProcess
                 reHwpCtrl.UtilHwp.Delete()
 
                 'タイトル設定
-                reHwpCtrl.UtilHwp.InsertText(AzData.revCoreData.m_doc_name.Trim + "안")
+                reHwpCtrl.UtilHwp.InsertText(("" & AzData.revCoreData.m_doc_name).Trim + "안")
                 If reHwpCtrl.UtilHwp.findText(ContentsDefined.DOCUMENT_COMMAND_AD_TITLE) Then
                     '法令改題名（改め文書名）設定
 
