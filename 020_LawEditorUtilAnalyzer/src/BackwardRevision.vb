@@ -449,7 +449,7 @@ Partial Public Class BackwardRevision
                                             cmmd_grup_new.RevProcessType = cmmd_grup.RevProcessType
 
                                             cmmd_part_new.m_rev_indi = cmmd_part.m_rev_indi
-                                            cmmd_part_new.m_doc_type = cmmd_part.m_rev_type
+                                            cmmd_part_new.m_doc_type = cmmd_part.m_doc_type
                                             cmmd_part_new.m_rev_type = cmmd_part.m_rev_type
                                             cmmd_part_new.m_rev_area = cmmd_part.m_rev_area
                                             cmmd_part_new.m_map_key = cmmd_part.m_map_key
