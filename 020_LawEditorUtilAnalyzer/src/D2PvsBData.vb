@@ -105,7 +105,7 @@ Public Class D2PvsBData
                 Exit While
             End If
             'Set
-            P_RV_INTG = LT_RV_INTG
+            P_RV_INTG += LT_RV_INTG
             '
             LT_RV_INTG = _MAKE_RSN_DATA(docx, kind, innn)
             '
@@ -129,9 +129,8 @@ Public Class D2PvsBData
             '
         End While
 
-        ' The value returned is the addenda count plus the reason and main-content counts. The
-        ' body count is assigned first, but the addenda assignment replaces it, so the body
-        ' only changes the result when it is negative.
+        ' The value returned is the body count plus the addenda, reason and main-content
+        ' counts.
         Return P_RV_INTG
         '
     End Function
