@@ -586,11 +586,14 @@ Public Class DevidePlanDoc
                         utilHwp.UtilHwp.InsertHWPFileData(sbrDescList(i))
                     Else
                         ' With more than one date, an attachment is inserted only when a kept
-                        ' command added it. A name followed by "의" is a differently numbered
-                        ' attachment and is not taken.
+                        ' command added it. A name followed by "의" or a digit is a differently
+                        ' numbered attachment and is not taken.
                         For Each di As String In reDesignatedDescList
-                            If UtilString.TrimDblSpace(di).StartsWith(UtilString.TrimDblSpace(sbr)) AndAlso Not di.StartsWith(sbr & "의") Then
+                            Dim designatedDesc As String = UtilString.TrimDblSpace(di)
+                            Dim attachDesc As String = UtilString.TrimDblSpace(sbr)
+                            If designatedDesc.StartsWith(attachDesc) AndAlso (designatedDesc.Length = attachDesc.Length OrElse Not Char.IsDigit(designatedDesc(attachDesc.Length))) AndAlso Not di.StartsWith(sbr & "의") Then
                                 utilHwp.UtilHwp.InsertHWPFileData(sbrDescList(i))
+                                Exit For
                             End If
                         Next
                     End If
@@ -609,6 +612,7 @@ Public Class DevidePlanDoc
 
         Catch ex1 As Threading.ThreadAbortException
         Catch ex2 As Threading.ThreadInterruptedException
+            Throw
         Catch ex As Exception
             Throw ex
         Finally
