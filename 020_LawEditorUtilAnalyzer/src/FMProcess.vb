@@ -75,7 +75,7 @@ Public Class FMProcess
                                     If SetIdxStr Is Nothing OrElse _
                                        SetIdxStr.Trim.Length = 0 OrElse _
                                        SetIdxStr.IndexOf("서식") < 0 Then
-                                        SetIdxStr = CurrentFMData.Current.Trim
+                                        If CurrentFMData.Current IsNot Nothing Then SetIdxStr = CurrentFMData.Current.Trim
                                     End If
 
                                     ' A name that starts with "서식" is reworded, so "서식 3"
@@ -108,7 +108,7 @@ Public Class FMProcess
                                     If SetIdxStr Is Nothing OrElse _
                                        SetIdxStr.Trim.Length = 0 OrElse _
                                        SetIdxStr.IndexOf("서식") < 0 Then
-                                        SetIdxStr = CurrentFMData.LawItemName.Trim
+                                        If CurrentFMData.LawItemName IsNot Nothing Then SetIdxStr = CurrentFMData.LawItemName.Trim
                                     End If
 
                                     ' This is the same rewording as for the old version: "서식
