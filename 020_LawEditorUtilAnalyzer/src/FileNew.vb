@@ -348,8 +348,7 @@ Public Class FileNew
     Public Function updateRevisionCommand(cmdOriginalHwpData As String, _
                                           joIndexDescList As String, _
                                           allIndexDescList As List(Of String), totalCount As Integer) As String
-        ' If ThreadInterruptedException is caught before GetData, the function returns an
-        ' empty string.
+        ' If ThreadInterruptedException occurs, it is passed on to the caller.
         Dim editedHwpData As String = ""
 
         Dim cmdOriginalHwp As LawEditor.FrameWork.HwpControl.LEHwpEdit = New FrameWork.HwpControl.LEHwpEdit()
@@ -748,15 +747,18 @@ Public Class FileNew
                     If contentTitleList.Count > i Then
                         ' With a single article row every attachment is appended. Otherwise an
                         ' attachment is appended only when a deletedArticle name starts with
-                        ' its name, excluding names continuing with "의". contentHwpDataList
+                        ' its name, excluding names continuing with "의" or a digit. contentHwpDataList
                         ' supplies the name to match and contentTitleList supplies the HWP
                         ' data inserted.
                         If totalCount = 1 Then
                             cmdOriginalHwp.UtilHwp.InsertHWPFileData(contentTitleList.Item(i))
                         Else
                             For Each originalDesc In deletedArticle
-                                If UtilString.TrimDblSpace(originalDesc).StartsWith(UtilString.TrimDblSpace(indexDesc)) AndAlso Not originalDesc.StartsWith(indexDesc & "의") Then
+                                Dim articleDesc As String = UtilString.TrimDblSpace(originalDesc)
+                                Dim attachDesc As String = UtilString.TrimDblSpace(indexDesc)
+                                If articleDesc.StartsWith(attachDesc) AndAlso (articleDesc.Length = attachDesc.Length OrElse Not Char.IsDigit(articleDesc(attachDesc.Length))) AndAlso Not originalDesc.StartsWith(indexDesc & "의") Then
                                     cmdOriginalHwp.UtilHwp.InsertHWPFileData(contentTitleList.Item(i))
+                                    Exit For
                                 End If
                             Next
                         End If
@@ -776,6 +778,7 @@ Public Class FileNew
 
             Catch ex As ThreadAbortException
             Catch ex As ThreadInterruptedException
+                Throw
 
             Catch ex As Exception
                 Throw ex
