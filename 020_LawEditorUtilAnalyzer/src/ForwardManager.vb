@@ -180,7 +180,7 @@ Public MustInherit Class ForwardManager
                 ' If the walk stopped at curline 2, everything from the end of the previous
                 ' paragraph to the recorded document end is deleted. This keeps only the text
                 ' before that paragraph. Otherwise the whole document stays as it is.
-                If curline > 1 Then
+                If curline = 2 Then
                     hwpCtrl.UtilHwp.SetPos(iRowEndThread, iParaEndThread, idxEndThread)
                     hwpCtrl.UtilHwp.MovePrevPara()
                     hwpCtrl.UtilHwp.MoveParaEnd()
@@ -726,9 +726,13 @@ Public MustInherit Class ForwardManager
             revlHeader = ""
         End If
         '문서에서 제목은 한번 추출.
+        Dim hdrRow, hdrPara, hdrIdx, hdrRowNext, hdrParaNext, hdrIdxNext As Integer
         Do While revlHeader.Trim.Length = 0
             revl_docx.UtilHwp.GetTextPara(revlHeader)
+            revl_docx.UtilHwp.GetPos(hdrRow, hdrPara, hdrIdx)
             revl_docx.UtilHwp.MovePos(20)
+            revl_docx.UtilHwp.GetPos(hdrRowNext, hdrParaNext, hdrIdxNext)
+            If hdrRow = hdrRowNext AndAlso hdrPara = hdrParaNext AndAlso hdrIdx = hdrIdxNext Then Exit Do
         Loop
         AzData.revCoreData.m_doc_name = revlHeader.Trim()
         '-------------------4. 개정주석-----------------------------
@@ -868,6 +872,7 @@ Public MustInherit Class ForwardManager
                 cmdHwpCtrl.UtilHwp.SetData(AzData.HwpRevContHwpData, False)
                 Dim tmpCmdApp As HwpRevisedCommand = New HwpRevisedCommand(AzData.revCoreData.m_doc_name, AzData.revCoreData.m_docm_grp, AzData.revCoreData.m_docm_type, AzData.revCoreData.m_docm_subn, AzData.revCoreData.m_rev_type, AzData.revCoreData.m_docm_etcn)
                 tmpCmdApp.removeAndLocateOnCommands(cmdHwpCtrl, AzData.viewType, LawUtil.getAllPartTermList(AzData.revCoreData))
+                AzData.HwpRevContHwpData = cmdHwpCtrl.UtilHwp.GetData(False)
                 ' This works on the HwpRevContHwpData string with its own control and updates
                 ' it through ByRef.
                 InputNewAllRevAtFm(AzData.revCoreData, AzData.ViewMainLawData, AzData.HwpRevContHwpData)
