@@ -171,9 +171,9 @@ Public Class OtherLawUtil
 
                                                 End If
                                                 tabeobEdit.UtilHwp.SetCtrlObjectTreatAsCharAll(False, False, False)
+                                                tabeobData.Add(tabeobEdit.UtilHwp.GetData(False))
 
                                             Next
-                                            tabeobData.Add(tabeobEdit.UtilHwp.GetData(False))
                                         Catch ex As Exception
                                         End Try
 
@@ -183,6 +183,7 @@ Public Class OtherLawUtil
 
                             Catch thex As Threading.ThreadAbortException
                             Catch thex As Threading.ThreadInterruptedException
+                                Throw
                             Catch ex As Exception
                                 Throw ex
                             End Try
