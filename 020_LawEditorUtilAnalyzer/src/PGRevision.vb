@@ -156,7 +156,7 @@ Partial Public Class PGRevision
                                                 revl_grp_mem.RevProcessType = revl_grp.RevProcessType
 
                                                 revl_indi_mem.m_rev_indi = revl_indi.m_rev_indi
-                                                revl_indi_mem.m_doc_type = revl_indi.m_rev_type
+                                                revl_indi_mem.m_doc_type = revl_indi.m_doc_type
                                                 revl_indi_mem.m_rev_type = revl_indi.m_rev_type
                                                 revl_indi_mem.m_rev_area = revl_indi.m_rev_area
                                                 revl_indi_mem.m_map_key = revl_indi.m_map_key
@@ -409,6 +409,10 @@ Partial Public Class PGRevision
                     Dim selectProflie As Boolean = True
 
                     err_grp.m_revl_diff_desc = ""
+                    If err_grp.m_ori_revl_part Is Nothing Then err_grp.m_ori_revl_part = New RevCommandPart
+                    If err_grp.m_mod_revl_part Is Nothing Then err_grp.m_mod_revl_part = New RevCommandPart
+                    If err_grp.m_ori_revl_part.m_rev_indi Is Nothing Then err_grp.m_ori_revl_part.m_rev_indi = ""
+                    If err_grp.m_mod_revl_part.m_rev_indi Is Nothing Then err_grp.m_mod_revl_part.m_rev_indi = ""
 
                     ' Entries whose original indicator is blank produce no error row at all.
                     If err_grp.m_ori_revl_part.m_rev_indi.Trim.Length <> 0 Then
