@@ -118,7 +118,7 @@ Public MustInherit Class ProcessManager
     Public Sub AnalyzerExec() Implements ProcessBase.AnalyzerExec
 
         ' 데이타 분석 타입에 따라서 메세지 출력
-        If Me.AzData.analyzerType = LawAnalyzerType.신규법령오픈 Then
+        If Me.AzData.analyzerType = LawAnalyzerType.신규법령오픈 Or Me.AzData.analyzerType = LawAnalyzerType.일시만들기 Then
             ' 신규 법령 오픈일 경우
             UtilLog.DateLog("<신규 법령 오픈 START>")
         Else
