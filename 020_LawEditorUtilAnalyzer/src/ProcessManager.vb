@@ -83,8 +83,10 @@ Public Class OtherLawRevision
             ' XML, that data is stored unparsed as both the original and the amended text. No law
             ' list is built on this path.
             If AzData.workspaceDataList.LawViewMainLawDataList.IsHwpServerSaved AndAlso Not AzData.HwpRevHwpData.StartsWith("<?xml") Then
-                AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REVISION, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORIGINAL).HwpData = AzData.HwpRevHwpData
-                AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REVISION, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.MODIFY).HwpData = AzData.HwpRevHwpData
+                If AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REVISION, Nothing).GetLawData("") IsNot Nothing Then
+                    AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REVISION, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ORIGINAL).HwpData = AzData.HwpRevHwpData
+                    AzData.ViewMainLawData.LawViewLawSubUtil(LawViewType.REVISION, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.MODIFY).HwpData = AzData.HwpRevHwpData
+                End If
             Else
                 Dim kfp As New Biz.Structure.KlawDocParser(AzData.revCoreData, LawWorkDetType.ORIGINAL, LawViewType.REVISION, OutDocumentType.OTHER_BODY, 0, 100)
                 kfp.parseDocument(AzData.HwpRevHwpData, True)
