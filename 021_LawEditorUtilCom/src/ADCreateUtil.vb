@@ -268,6 +268,8 @@ Public Class ADCreateUtil
 
                             '조건을 만족하는 법령이면
                             If currIdxLawPartType = revIdxLawPartType And currIdxSubItemIdx = revIdxSubItemIdx + 1 And priIdxSubSubItemIdx = revIdxSubSubItemIdx Then
+                                ' The next item is counted from this one, so the block ends at the item after it.
+                                revIdxSubItemIdx = currIdxSubItemIdx
                                 '다른법령인경우
                                 If adPartText.IndexOf(law_name) >= 0 And (adPartText.Trim.IndexOf("일부를 다음과 같이 개정한다") > 0) Then
 
@@ -439,10 +441,9 @@ Public Class ADCreateUtil
                     resultAdCmdHwpData = adCmdHwpCtrl.UtilHwp.GetData(False)
 
                 Else
-                    ' Without attachments the block is taken again from newAdHwpCtrl. The rewrites
-                    ' made in adCmdHwpCtrl are therefore not part of this result.
-                    newAdHwpCtrl.UtilHwp.SelectBlock(adCmdStartIdx, adCmdEndIdx)
-                    resultAdCmdHwpData = newAdHwpCtrl.UtilHwp.GetData(True)
+                    ' Without attachments the rewritten block in adCmdHwpCtrl is the result as it
+                    ' is.
+                    resultAdCmdHwpData = adCmdHwpCtrl.UtilHwp.GetData(False)
                 End If
             End If
 
@@ -750,7 +751,7 @@ Public Class ADCreateUtil
                             If adCmdSndPart = LawPartType.ARTICLE Then
                                 subAD_ALH = False
                                 Dim totalPageCountModify As Integer = 0
-                                Dim subLineCount As Integer = 0
+                                Dim subLineCount As Integer = adCmdCurrPos
 
                                 ' The article's continuation paragraphs are joined into
                                 ' adCmdCurrText, at most 11 of them. Joining stops at the next
@@ -758,7 +759,7 @@ Public Class ADCreateUtil
                                 ' has "條". Example: "제12조" has "조" at 3.
                                 While True
                                     newAdCmdHwpCtrl.UtilHwp.MoveNextPara()
-                                    If subLineCount = adCmdCurrPos OrElse totalPageCountModify > 10 Then
+                                    If newAdCmdHwpCtrl.UtilHwp.GetPara = subLineCount OrElse totalPageCountModify > 10 Then
                                         Exit While
                                     End If
                                     Dim subText As String = newAdCmdHwpCtrl.UtilHwp.GetParaText(-1).Trim
@@ -824,7 +825,7 @@ Public Class ADCreateUtil
                     adCmdCurrByte = adCmdCurrByte + 1
                     ' After a deletion the next paragraph has moved into the current index, so the
                     ' cursor stays in place.
-                    If subAD_ALH = False Then
+                    If subAD_ALH = False OrElse adCmdCurrText.Trim.Length = 0 Then
                         If adCmdCurrPos >= newAdCmdHwpCtrl.UtilHwp.getLastPara() Then
                             Exit While
                         Else
@@ -1373,10 +1374,10 @@ Public Class ADCreateUtil
                         If Not Left(ADTitleKeyOf(0), 1) = "(" Then
 
                             ADTitleKeyOf(0) = Left(ADTitleKeyOf(0), LSpt - 1)
-                            ' LSID is only the second character of the heading, a single digit:
-                            ' "제2조" gives "2". With Option Strict off, LSID + 1 below is numeric
-                            ' addition, so "2" + 1 formats as 3, not "21".
-                            LSID = ADTitleKeyOf(0).Substring(1, 1)
+                            ' LSID is the first run of digits in the heading: "제12조" gives "12".
+                            ' With Option Strict off, LSID + 1 below is numeric addition, so "2" + 1
+                            ' formats as 3, not "21".
+                            LSID = Regex.Match(ADTitleKeyOf(0), "\d+").Value
 
                             ' With SetADWrite, each branch below writes the other-law revision
                             ' article into myHwp once and ends the loop. The branch depends on
@@ -1438,7 +1439,7 @@ Public Class ADCreateUtil
                                         myHwp.UtilHwp.MovePrevPara()
                                         myHwp.UtilHwp.MoveParaEnd()
                                         myHwp.UtilHwp.GetPos(StartList, PPara, StartPos)
-                                    ElseIf rmCnt Is Nothing Then
+                                    Else
 
                                         myHwp.UtilHwp.MoveToEnd()
                                         myHwp.UtilHwp.GetPos(StartList, PPara, StartPos)
@@ -1469,7 +1470,7 @@ Public Class ADCreateUtil
                                     myHwp.UtilHwp.SelectText(baePara, baePos, PList2, ppos2)
                                     myHwp.UtilHwp.Delete()
 
-                                    myHwp.UtilHwp.InsertText(yoputxt.Replace(yoputxt.Substring(1, 1), (LSID + 1)))
+                                    myHwp.UtilHwp.InsertText(yoputxt.Substring(0, 1) & (LSID + 1) & yoputxt.Substring(1 + LSID.Length))
                                     myHwp.UtilHwp.SetPos(0, baePara, 0)
                                     myHwp.UtilHwp.MovePos(11)
                                     myHwp.UtilHwp.InsertText(vbCrLf)
@@ -1949,6 +1950,8 @@ Public Class ADCreateUtil
                         Jo = Jo.Substring(Jo.IndexOf(")") + 1, Jo.Length - Jo.IndexOf(")") - 1).Trim
                         sEditor.UtilHwp.InsertText(Jo)
                     End If
+                    Dim WorkADContents As String = setReturnHwpData(NewADHwpCtrl, sEditor)
+                    Return WorkADContents
 
                 Else
                     ''개정코드로 실행해야하는 경우
@@ -1985,6 +1988,7 @@ Public Class ADCreateUtil
         Catch ex As Exception
             ' Any exception returns myHwp's data in whatever state the edits left it. Finally
             ' still disposes all three editors.
+            DateLog(ex)
             ADModified = myHwp.UtilHwp.GetData(False)
 
         Finally
