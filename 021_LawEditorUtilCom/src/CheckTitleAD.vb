@@ -67,13 +67,13 @@ Public Class CheckTitleAD
                 checkTitleTarget = CheckTitleDataCreate(partList)
 
                 LoadingHelper.ProgressBarPerformStepAdd(view, "제목순서 검사를 실행합니다.")
+                errorItems.Clear()
                 errorItems.AddRange(CheckBaseDataOder(checkTitleTarget).ToArray)
 
                 LoadingHelper.ProgressBarPerformStepAdd(view, "제목순서 오류결과를 작성합니다.")
                 errorResults.AddRange(ErrorDataCreate(errorItems, checkTitleTarget, LawViewType.AD).ToArray())
 
 
-                view += view
             Next
 
         Catch ex As Threading.ThreadAbortException

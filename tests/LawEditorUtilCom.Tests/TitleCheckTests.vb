@@ -47,6 +47,21 @@ Public Class TitleCheckTests
     End Sub
 
     <Fact>
+    Public Sub AnErrorOfOneAddendumIsReportedOnceWhenMoreAddendaFollow()
+        Dim data As String = HwpData("부칙 <법률 제100호, 2020. 1. 1.>",
+                                     "제1조(시행일) 이 법은 공포한 날부터 시행한다.",
+                                     "제2조(다른 법률의 개정) 도서관법 일부를 다음과 같이 개정한다.",
+                                     "제3조(처분 등에 관한 경과조치) 종전의 처분은 이 법에 따른 처분으로 본다.",
+                                     "부칙 <법률 제200호, 2021. 1. 1.>",
+                                     "제1조(시행일) 이 법은 공포한 날부터 시행한다.",
+                                     "부칙 <법률 제300호, 2022. 1. 1.>",
+                                     "이 법은 공포한 날부터 시행한다.")
+        Dim checker As CheckTitleUtil = CheckTitleFactory.CheckTitleUtilCreate(New RevCoreData(), LawViewType.AD)
+        Dim found As ErrorCollectData = Assert.Single(checker.Check(data))
+        Assert.Equal(3, DirectCast(found.LawData, LawPartDtl).m_item_mno)
+    End Sub
+
+    <Fact>
     Public Sub OnlyTheMainTextAndTheAddendaCanBeChecked()
         Assert.Throws(Of ExceptionLaw)(Function() CheckTitleFactory.CheckTitleUtilCreate(New RevCoreData(), LawViewType.AT))
     End Sub
