@@ -429,6 +429,7 @@ Public Class LawBundleRevisionUtil
                 revl_data = hrcm.makesBundleRevCommand(revl_data, buff_dptv_coms, term_list, innn_revd.m_revl_grp_list)
             Catch ex As Exception
                 UtilLog.DateLog(ex)
+                Throw
 
             End Try
         Finally
@@ -680,6 +681,7 @@ Public Class LawBundleRevisionUtil
                 revl_data = hrcm.makesBundleRevCommand2(revl_data, buff_dptv_coms, term_list, innn_revd.m_revl_grp_list)
             Catch ex As Exception
                 UtilLog.DateLog(ex)
+                Throw
 
             End Try
         Finally
