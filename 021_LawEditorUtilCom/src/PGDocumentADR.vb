@@ -179,14 +179,14 @@ Public Class PGDocumentADR
 
                         Dim strText As String = PgHwpCtrl.UtilHwp.GetText(False)
 
-                        ' A match at position 0 does not count, so text that starts with the
-                        ' phrase falls to the summary-only heading.
-                        If (strText.IndexOf("이유 및 주요") > 0) Then
+                        ' Any match counts, including one at position 0.
+                        If (strText.IndexOf("이유 및 주요") >= 0) Then
                             PgHwpCtrl.UtilHwp.InsertText(String.Format("◇{0}이유 및 주요내용", RevisionTypeDescOfIssue.ToString))
                         Else
                             PgHwpCtrl.UtilHwp.InsertText("◇주요내용")
                         End If
                     Else
+                        PgHwpCtrl.UtilHwp.MoveToField("F_개정이유 및 주요내용")
                         PgHwpCtrl.UtilHwp.InsertText(String.Format("◇{0}이유", RevisionTypeDescOfIssue.ToString))
                     End If
                 End If
@@ -276,6 +276,8 @@ Public Class PGDocumentADR
                 Dim TablePosList As New List(Of HwpCtrlPos)
                 Dim strText As String
                 templetHWP.UtilHwp.getTbCtrlPos(TablePosList, False)
+                ' Tables are handled from last to first so that earlier positions stay valid.
+                TablePosList.Reverse()
                 ' Tables whose first cell matches the attachment pattern get 11pt text and the
                 ' template page definition. Tables whose first cell, with spaces removed, has
                 ' text before 의안소관부서명 lose their paragraph.
@@ -307,7 +309,7 @@ Public Class PGDocumentADR
                     Dim maxChkCnt As Integer = 0
                     Dim nowPara As Integer
                     Dim lastPara As Integer
-                    Dim saveOldCurPara As Integer
+                    Dim saveOldCurPara As Integer = -1
 
                     With templetHWP
                         .UtilHwp.MoveParaBegin()
@@ -454,9 +456,8 @@ Public Class PGDocumentADR
         Try
 
             PgHwpCtrl.UtilHwp.replaceAllText("*^기관명^*", LawEditorProgramInfo.LawUserInfo.EfThirdApparatus, True)
-            ' The year comes from today's date, not from the notice date seven days later, so
-            ' near year end the two years can differ.
-            PgHwpCtrl.UtilHwp.replaceAllText("*^공고연도^*", Now.Date.Year.ToString, True)
+            ' The year is taken from the notice date seven days later.
+            PgHwpCtrl.UtilHwp.replaceAllText("*^공고연도^*", DateAdd("d", 7, Now).Year.ToString, True)
 
             PgHwpCtrl.UtilHwp.replaceAllText("*^공고번호^*", (LawAncSchNo).ToString, True)
 
