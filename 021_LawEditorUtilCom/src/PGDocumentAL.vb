@@ -173,14 +173,15 @@ Public Class PGDocumentAL
                 ElseIf _HwpLawReviedPlan.m_cont_para_beg >= 0 Then
                     MyBase.PgHwpCtrl.UtilHwp.MoveToField("F_개정이유 및 주요내용")
                     Dim strText As String = MyBase.PgHwpCtrl.UtilHwp.GetText(False)
-                    ' IndexOf returns 0 for a match at the very start, so only a match after the
-                    ' first character counts.
-                    If strText.IndexOf("이유 및 주요") > 0 Then
+                    ' IndexOf returns 0 for a match at the very start, so any match from the
+                    ' first character on counts.
+                    If strText.IndexOf("이유 및 주요") >= 0 Then
                         MyBase.PgHwpCtrl.UtilHwp.InsertText(String.Format("◇{0}이유 및 주요내용", RevisionTypeDescOfIssue.ToString))
                     Else
                         MyBase.PgHwpCtrl.UtilHwp.InsertText("◇주요내용")
                     End If
                 Else
+                    MyBase.PgHwpCtrl.UtilHwp.MoveToField("F_개정이유 및 주요내용")
                     MyBase.PgHwpCtrl.UtilHwp.InsertText(String.Format("◇{0}이유", RevisionTypeDescOfIssue.ToString))
                 End If
             ElseIf (Me.AllPGText.Contains("*^이유내용^*")) Then
@@ -255,6 +256,8 @@ Public Class PGDocumentAL
                 Dim tblLst As New List(Of HwpCtrlPos)
                 ' Table positions are collected once, before any table is reformatted or deleted.
                 util_hwp_.UtilHwp.getTbCtrlPos(tblLst, False)
+                ' Tables are handled from last to first so that earlier positions stay valid.
+                tblLst.Reverse()
 
                 For Each hwpPos In tblLst
                     util_hwp_.SetPos(hwpPos.List, hwpPos.Para, hwpPos.Pos)
@@ -285,7 +288,7 @@ Public Class PGDocumentAL
                     Dim lastPara = util_hwp_.UtilHwp.getLastPara
                     Dim nCount = 0
                     Dim nCurPara As Integer
-                    Dim nPrevPara As Integer
+                    Dim nPrevPara As Integer = -1
 
                     Do While True
                         nCurPara = util_hwp_.UtilHwp.GetPara()
@@ -413,8 +416,8 @@ Public Class PGDocumentAL
 
             PgHwpCtrl.UtilHwp.FieldInsertText("F_기관명", LawEditorProgramInfo.LawUserInfo.EfThirdApparatus)
 
-            ' The year comes from the current clock, not from the notice date below.
-            PgHwpCtrl.UtilHwp.FieldInsertText("F_공고연도", Now.Date.Year.ToString)
+            ' The year is taken from the notice date below.
+            PgHwpCtrl.UtilHwp.FieldInsertText("F_공고연도", DateAdd("d", 7, Now).Year.ToString)
 
 
             PgHwpCtrl.UtilHwp.FieldInsertText("F_공고번호", MyBase.LawAncSchNo.ToString())
