@@ -67,8 +67,10 @@ Public Class PGDocumentLaw
 
                 ' The same pattern is applied again after line breaks are joined, because a title
                 ' spread over several lines only becomes a single "(…안)" string here.
-                Dim m2 As Match = Regex.Match(Me.RevTitleDesc, "^\(?(.+안)\)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                If (m2.Success = True) Then Me.RevTitleDesc = m2.Groups(1).ToString
+                If Me.RevTitleDesc IsNot Nothing Then
+                    Dim m2 As Match = Regex.Match(Me.RevTitleDesc, "^\(?(.+안)\)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    If (m2.Success = True) Then Me.RevTitleDesc = m2.Groups(1).ToString
+                End If
             Catch ex As Exception
                 Throw ex
             End Try
@@ -285,12 +287,13 @@ Public Class PGDocumentLaw
                     If Me._HwpLawReviedPlan.m_cont_para_beg >= 0 Then
                         PgHwpCtrl.UtilHwp.MoveToField("F_개정이유 및 주요내용")
                         Dim sText As String = PgHwpCtrl.UtilHwp.GetText(False)
-                        If sText.IndexOf("이유 및 주요") > 0 Then
+                        If sText.IndexOf("이유 및 주요") >= 0 Then
                             PgHwpCtrl.UtilHwp.InsertText($"◇{RevisionTypeDescOfIssue.ToString()}이유 및 주요내용")
                         Else
                             PgHwpCtrl.UtilHwp.InsertText("◇주요내용")
                         End If
                     Else
+                        PgHwpCtrl.UtilHwp.MoveToField("F_개정이유 및 주요내용")
                         PgHwpCtrl.UtilHwp.InsertText($"◇{RevisionTypeDescOfIssue.ToString()}이유")
 
                     End If
@@ -355,6 +358,8 @@ Public Class PGDocumentLaw
                 '개정안내용으로 표 앞에 *개정안*이 있으면 이를 삭제하고 단으로 변경한다.
                 Dim lsTblPos As New List(Of HwpCtrlPos)
                 PGDataCtrl.UtilHwp.getTbCtrlPos(lsTblPos, False)
+                ' Tables are handled from last to first so that earlier positions stay valid.
+                lsTblPos.Reverse()
                 For Each hwpTbPos As HwpCtrlPos In lsTblPos
                     PGDataCtrl.SetPos(hwpTbPos.List, hwpTbPos.Para, hwpTbPos.Pos)
 
@@ -378,7 +383,7 @@ Public Class PGDocumentLaw
                 Next
 
                 Try
-                    Dim paraidx As Integer, lastIdx As Integer, statusCnt As Integer = 0, beforeparaidx As Integer
+                    Dim paraidx As Integer, lastIdx As Integer, statusCnt As Integer = 0, beforeparaidx As Integer = -1
                     PGDataCtrl.UtilHwp.MoveParaBegin()
                     ' lastIdx is taken once, before any deletion, so it does not shrink as
                     ' paragraphs are removed.
@@ -607,7 +612,7 @@ Public Class PGDocumentLaw
             '*^법규구분상세^*(ex. 대통령령안, 총리령안)
             If Me.AllPGText.Contains("*^법규구분상세^*") = True Then
                 PgHwpCtrl.UtilHwp.findText("*^법규구분상세^*", UtilHwpCtrl.SEARCH_DIRECTION.down, UtilHwpCtrl.SEARCH_SCOPE.Top, "")
-                If Me.RevTitleDesc IsNot Nothing AndAlso Me.RevTitleDesc.ToString.Trim.Length > 0 Then
+                If Me.LawTypeSubDesc IsNot Nothing AndAlso Me.LawTypeSubDesc.ToString.Trim.Length > 0 Then
                     PgHwpCtrl.UtilHwp.replaceAllText("*^법규구분상세^*", Me.LawTypeSubDesc, True)
                 Else
                     PgHwpCtrl.UtilHwp.replaceAllText("*^법규구분상세^*", "       ", True)
@@ -679,9 +684,8 @@ Public Class PGDocumentLaw
     Public Sub SetFWLawTitleInfo() Implements IPGDocumentUtil.SetFWLawTitleInfo
         Try
             PgHwpCtrl.UtilHwp.FieldInsertText("F_기관명", LawEditorProgramInfo.LawUserInfo.EfThirdApparatus)
-            ' The notice year comes from the local clock at run time, not from any date in the
-            ' document.
-            PgHwpCtrl.UtilHwp.FieldInsertText("F_공고연도", Now.Date.Year.ToString)
+            ' The notice year is taken from the notice date below.
+            PgHwpCtrl.UtilHwp.FieldInsertText("F_공고연도", DateAdd("d", 7, Now).Year.ToString)
             PgHwpCtrl.UtilHwp.FieldInsertText("F_공고번호", Me.LawAncSchNo.ToString())
             '2015/08/24
             '특정 단어를 제외한 나머지 단어만
