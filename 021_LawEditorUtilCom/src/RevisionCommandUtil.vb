@@ -137,7 +137,7 @@ Public Class RevisionCommandUtil
                 ' the law data is kept whole and the backup stays empty.
                 If _my_start_page < _my_end_page And _my_end_page > 0 Then
                     HwpEdit.UtilHwp.Cancel()
-                    HwpEdit.UtilHwp.SelectBlock(_my_start_page, _my_end_page)
+                    HwpEdit.UtilHwp.SelectBlock(_my_start_page, _my_end_page - 1)
                     ' GetData(True) reads only the selection. The whole document is read again
                     ' after the delete so that lawHwpData no longer holds the backed-up block.
                     lawHwpDataBackup = HwpEdit.UtilHwp.GetData(True)
@@ -794,6 +794,7 @@ LOOP_PARA:
                     If bAddpage Then
                         hwpCtl.UtilHwp.MoveFileTop()
                         hwpCtl.UtilHwp.addNewPage(True)
+                        sTableData = hwpCtl.UtilHwp.GetData(False)
                     End If
 
                 Catch ex As Exception
