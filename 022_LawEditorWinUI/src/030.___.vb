@@ -119,8 +119,8 @@ Public Class frmLogin
                 info.FS_ORG_CD = row("FS_ORG_CD")
                 info.OfficeHomePage = row("OFFI_HOMEPAGE")
 
-                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.EfFrontName, "○○○")
-                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.EfAname, "○○○")
+                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.EfFrontName, info.EfFirstName)
+                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.EfAname, info.EfSecondName)
 
                 If (row("ORG_TYPE").ToString().Equals("중앙행정기관")) Then
                     SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.SetCommittee, info.SetCommittee, row("ORG_NM"))
@@ -136,7 +136,7 @@ Public Class frmLogin
 
                 SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.AgendaDept, info.AgendaDept, row("ASND_DPT_NM"))
 
-                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.AgendaPhone, UtilString.getPhoneNoDiplay(info.AgendaPhone), row("TEL_NO_1"))
+                SetPunlisherDefaultData(USER_PUBLISH_FIELD_TYPE.AgendaPhone, info.AgendaPhone, row("TEL_NO_1"))
 
             End If
 
@@ -158,10 +158,11 @@ Public Class frmLogin
         Catch ex2 As System.Threading.ThreadInterruptedException
         Catch ex As Exception
             Call MessageHelper.openMessageBox(RError.ERR0000, ex)
+            Return False
         End Try
 
-        ' Only an empty lookup returns False. A caught exception is shown to the user and
-        ' execution still reaches True.
+        ' An empty lookup returns False. A caught exception is shown to the user and also
+        ' returns False.
         Return True
     End Function
 
@@ -254,6 +255,7 @@ Public Class frmLogin
             Me.Cursor = Cursors.WaitCursor
 
             If Login_chk() = False Then
+                Me.Cursor = Cursors.Default
                 LoadingHelper.ProgressBarPerformStep(100, "")
                 LoadingHelper.LoadingClose()
                 Return
@@ -293,7 +295,7 @@ Public Class frmLogin
                     Me.Close()
 
                 Else
-                    ' SetUserData returns False only when neither user lookup found a row.
+                    ' SetUserData returns False when neither user lookup found a row or loading failed.
                     sMsg = "정부입법지원센터에 등록된 아이디 및 비밀번호와 일치하지 않습니다."
                 End If
             End If
