@@ -57,17 +57,18 @@ Public Class AsyncMainService
         ' 접속 Socket중지
         If EventThread IsNot Nothing Then EventThread.Abort()
         ' Clean Socket Object
-        Try
+        SyncLock UserConnectionList
             For Each ClassSocket As ClassSocket In UserConnectionList
-                ClassSocket.Close()
+                Try
+                    ClassSocket.Close()
+                Catch exp As Exception
+                End Try
                 ' This clears only the loop variable. The list entries are dropped by Clear
-                ' below, which runs even if a Close throws.
+                ' below; a Close that throws does not stop the others.
                 ClassSocket = Nothing
             Next
-        Catch exp As Exception
-
-        End Try
-        UserConnectionList.Clear()
+            UserConnectionList.Clear()
+        End SyncLock
 
     End Sub
 
@@ -91,7 +92,9 @@ Public Class AsyncMainService
 
             ' Control Socket 처리
             Dim ClassSocket As New ClassSocket(acceptedSocket, Me)
-            UserConnectionList.Add(ClassSocket)
+            SyncLock UserConnectionList
+                UserConnectionList.Add(ClassSocket)
+            End SyncLock
         Catch exp As Exception
 
         Finally
