@@ -11,11 +11,11 @@ Public Class LawEditorDataUtilAT
     End Sub
 
     ''' <summary>
-    ''' Does not step: it reloads the current key, passing the move type's nonzero-ness as isNew. It
-    ''' then remembers that key as the last AT key.
+    ''' Steps to the previous or next document by the move type, passing isNew through. It
+    ''' then remembers the resulting key as the last AT key.
     ''' </summary>
     Public Overrides Sub LawEditorDataLoad(ByVal ATFMMoveType As LawEditorDataUtil.ATFMMoveType, ByVal isNew As Boolean)
-        MyBase.LawEditorDataLoad(CBool(ATFMMoveType))
+        MyBase.LawEditorDataLoad(ATFMMoveType, isNew)
         Me.LawViewMainLawData.LawATLastKey = Me.LawEditorMain.Item(Me.LawViewType, True)
         Return
     End Sub
