@@ -14,11 +14,11 @@ Public Class LawEditorDataUtilFM
     End Sub
 
     ''' <summary>
-    ''' Does not step: it reloads the current key, passing the move type's nonzero-ness as isNew,
+    ''' Steps by the move type through the base load, passing isNew on,
     ''' then remembers the key as the last FM key.
     ''' </summary>
     Public Overrides Sub LawEditorDataLoad(ByVal ATFMMoveType As LawEditorDataUtil.ATFMMoveType, ByVal isNew As Boolean)
-        MyBase.LawEditorDataLoad(CBool(ATFMMoveType))
+        MyBase.LawEditorDataLoad(ATFMMoveType, isNew)
         Me.LawViewMainLawData.LawFMLastKey = Me.LawEditorMain.Item(Me.LawViewType, True)
     End Sub
     ''' <summary>

@@ -164,6 +164,33 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
+    ''' ▽ under the panes of a 서식 steps to the next ticked 서식: the panes show its text, and the law keeps it as the
+    ''' 서식 shown last.
+    ''' </summary>
+    <Fact>
+    Public Sub TheNextButtonOfAFormShowsTheNextTickedForm()
+        Dim law As LawViewMainLawData = New LawViewMainList().LawViewMainLawDataList
+        law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Dim keys As New List(Of String)
+        For Each title As String In {"신청서", "확인서"}
+            keys.Add(law.LawViewLawSubUtil(LawViewType.FM).LawDataAdd(title, "별지 제" & (keys.Count + 1) & "호서식", True, UtilHwpCtrl.getHwpData(title & " 양식")))
+            law.LawViewLawSubUtil(LawViewType.FM).GetLawData(keys.Last()).chk = True
+        Next
+        Using editor As New uDockBylOtherList
+            editor.SetEditorGroup(New List(Of Dictionary(Of LawWorkDetType, String)) From {
+                New Dictionary(Of LawWorkDetType, String) From {{LawWorkDetType.OriginalJoMun, "현행"}, {LawWorkDetType.ModifiedJoMun, "개정"}}})
+            editor.LawViewMainLawData = law
+            editor(LawViewType.FM, False) = keys(0)
+            editor.SetEditorGroupData(LawViewType.FM, False)
+
+            GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(editor.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LawWorkControl.btnNext, {EventArgs.Empty})
+
+            Assert.Equal("확인서 양식", editor.LayoutGroupItem(LawWorkDetType.ModifiedJoMun).LeHwpEdit.UtilHwp.GetText(False).Trim())
+            Assert.Equal(keys(1), law.LawFMLastKey)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The 부칙 split off a law loaded from the PC (uLoadPcEdit styles the 부칙 block, 법령안 작성 hands it to
     ''' BasicADContent) is the 부칙 view's 현행 text, its articles included; its 개정 text is that 부칙 followed
     ''' by the base of the new 부칙.
