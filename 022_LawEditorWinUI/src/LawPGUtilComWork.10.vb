@@ -173,7 +173,7 @@ Partial Public Class LawPGUtilComWork
                                     ' appears in a paragraph of the article, the note was added
                                     ' before. The loop then ends with loopFlag False and nothing
                                     ' is inserted again.
-                                    If tempStr.Length > 0 And tempStr.IndexOf(effNm) > 0 Then
+                                    If tempStr.Length > 0 And tempStr.IndexOf(effNm) >= 0 Then
                                         loopFlag = False
                                         Exit Do
                                     End If
@@ -280,9 +280,9 @@ Partial Public Class LawPGUtilComWork
 
                     modifiedHwpCtrl.UtilHwp.MovePos(2)
                     ' Each search starts again from the document start, so the hit is the first
-                    ' occurrence of this line. Even when it is not found, the scan still ends
+                    ' occurrence of this symbol. Even when it is not found, the scan still ends
                     ' after this line.
-                    If toolIdxStr.Length > 0 AndAlso modifiedHwpCtrl.UtilHwp.findText(indexString, UtilHwpCtrl.SEARCH_DIRECTION.forward, UtilHwpCtrl.SEARCH_SCOPE.scopeAll, "") Then
+                    If toolIdxStr.Length > 0 AndAlso modifiedHwpCtrl.UtilHwp.findText(toolIdxStr, UtilHwpCtrl.SEARCH_DIRECTION.forward, UtilHwpCtrl.SEARCH_SCOPE.scopeAll, "") Then
                         IndexParser.ITEM_NO(toolIdxStr, partType, sJo, sHang)
                         altPos = IndexParser.getIndexStandardSymbol(partType, sJo, sHang)
 
