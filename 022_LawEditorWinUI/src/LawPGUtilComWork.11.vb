@@ -315,6 +315,7 @@ Partial Public Class LawPGUtilComWork
                                         , ox_Link_jo_sub _
                                         , ox_Link_type _
                                         , lawLinkList, lawLinkPara, lawLinkPos, False)
+                        tmpStr = ox_Link_law_name
 
                     Next
                     'END :부칙서식정보의 원래의 서양식정보를 따라서 처리해 준다. - 이렇게 해야 증분과 동일한 정보를 피드백 처리해 줄 수가 있다.
