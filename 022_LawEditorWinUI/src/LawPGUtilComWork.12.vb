@@ -180,13 +180,13 @@ Public Class LawUtilADTool
                 parseEFstr = strADContent
 
                 ' The heading is stripped in priority order: after ")" for "제1조(시행일)" forms, else
-                ' after the first "조", else after the first hang symbol. Each test needs the mark
-                ' after position 0. "제1조(시행일) 이 영은 공포한 날부터 시행한다." gives "이 영은 공포한 날부터 시행한다.".
+                ' after the first "조", else after the first hang symbol. The ")" test needs the mark
+                ' after position 0; "제1조" or the hang symbol may start the line. "제1조(시행일) 이 영은 공포한 날부터 시행한다." gives "이 영은 공포한 날부터 시행한다.".
                 If parseEFstr.IndexOf(")") > 0 Then
                     parseEFstr = parseEFstr.Substring(parseEFstr.IndexOf(")") + 1).Trim
-                ElseIf parseEFstr.IndexOf("제1조") > 0 Then
+                ElseIf parseEFstr.IndexOf("제1조") >= 0 Then
                     parseEFstr = parseEFstr.Substring(parseEFstr.IndexOf("조") + 1).Trim
-                ElseIf parseEFstr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) > 0 Then
+                ElseIf parseEFstr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) >= 0 Then
                     parseEFstr = parseEFstr.Substring(parseEFstr.IndexOf(PatternDefined.INDEX_GIHO_LIST_HANG(0)) + 1).Trim
                 End If
 
@@ -379,6 +379,9 @@ Public Class LawUtilADTool
 
             ' A Nothing result closes the loading window and leaves all stored data untouched.
             If taebkContentNew Is Nothing Then
+                If workspaceDataList IsNot Nothing AndAlso workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
+                    workspaceDataList.LawViewMainLawDataList.BodyStyleType = STYLE_TYPE.STYLE_I
+                End If
                 LoadingHelper.LoadingClose()
                 Exit Sub
             End If
@@ -446,7 +449,11 @@ Public Class LawUtilADTool
             LoadingHelper.LoadingClose()
 
         Catch ex As Exception
-
+            UtilLog.DateLog(ex)
+            If Me.frmMain.workspaceDataList IsNot Nothing AndAlso Me.frmMain.workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
+                Me.frmMain.workspaceDataList.LawViewMainLawDataList.BodyStyleType = STYLE_TYPE.STYLE_I
+            End If
+            LoadingHelper.LoadingClose()
         Finally
 
         End Try
@@ -476,6 +483,9 @@ Public Class LawUtilADTool
 
 
             If tabContentText2 Is Nothing Then
+                If workspaceDataList IsNot Nothing AndAlso workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
+                    workspaceDataList.LawViewMainLawDataList.BodyStyleType = STYLE_TYPE.STYLE_I
+                End If
                 LoadingHelper.LoadingClose()
                 Exit Sub
             End If
@@ -490,7 +500,11 @@ Public Class LawUtilADTool
             LoadingHelper.LoadingClose()
 
         Catch ex As Exception
-
+            UtilLog.DateLog(ex)
+            If Me.frmMain.workspaceDataList IsNot Nothing AndAlso Me.frmMain.workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
+                Me.frmMain.workspaceDataList.LawViewMainLawDataList.BodyStyleType = STYLE_TYPE.STYLE_I
+            End If
+            LoadingHelper.LoadingClose()
         Finally
 
         End Try
