@@ -17,6 +17,7 @@ Partial Public Class LawPGUtilComWork
             lawOtherList = workspaceDataList.LawViewMainDataListTabeob
             If lawOtherList Is Nothing Then
                 lawOtherList = New List(Of LawViewMainLawData)
+                workspaceDataList.LawViewMainDataListTabeob = lawOtherList
             End If
 
             Dim adStr As String = UtilString.RegExpReturnSubMatch("제\d+?조\([\w|\s]+?\)", inputStr)
@@ -298,6 +299,7 @@ Partial Public Class LawPGUtilComWork
                 hwpUtil.UtilHwp.findText("개정이유", 2, 1)
                 hwpUtil.UtilHwp.GetPos(adSearchPos, revReasonPara, 0)
                 ' 부칙에서 개정이유 위치의 이전줄 블록 지정
+                If revReasonPara > 0 Then revReasonPara -= 1
 
                 If revReasonPara = 0 Then
                     adSearchPos = 0

@@ -187,6 +187,20 @@ Public Class PGResultFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnalysingAGazetteLeavesTheReasonsAfterItsAddendaOutOfThem()
+        ' A gazette that prints its 개정이유 after the 부칙, as the 관보 does: 분석 shows the 부칙 in the 부칙 pane without that heading.
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
+            AnalyseAndUpdate(main, {"국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", "대통령 홍길동 (인)", "2026년 11월 24일",
+                                    "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
+                                    "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "부칙", "이 법은 공포한 날부터 시행한다.",
+                                    "◇ 개정이유 및 주요내용", "이용자 정보의 보관 기간을 줄이려는 것임."}, LawMenuEventType.LawPgAnalyzer)
+            Dim addenda As String = UtilHwpCtrl.getHwpText(main.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.AD).GetLawData("").LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Contains("이 법은 공포한 날부터 시행한다.", addenda)
+            Assert.DoesNotContain("개정이유", addenda)
+        End Using
+    End Sub
+
     ''' <summary>분석 of a 공포안 (its cover page, as UpdatingAfterAPlansAnalysisAppliesItsAmendment's) whose 부칙 amends 공공데이터활용촉진법.</summary>
     Private Shared Sub AnalyseAPlanAmendingAnotherLaw(ByVal main As ReviewPanelTests.HostMain)
         Dim plan As New List(Of String) From {"도서관이용자보호법 일부개정법률안"}
