@@ -11,10 +11,11 @@ Partial Public Class LawPGUtilComWork
             Return
         End If
 
+        Dim backupEF_date As String = Nothing
         Try
             ' Saved before the loop because savePGFiles overwrites LawSelectEFDate for each
-            ' effective date. It is put back after the server step.
-            Dim backupEF_date As String = workspaceDataList.LawViewMainLawDataList.LawSelectEFDate
+            ' effective date. It is put back in Finally.
+            backupEF_date = workspaceDataList.LawViewMainLawDataList.LawSelectEFDate
 
             Dim fmWorkList = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.FORM_FOLDER)
             Dim taybeob_list = workspaceDataList.LawViewMainDataListTabeob.FindAll(Function(j) j.TabeobIsPGWork)
@@ -31,9 +32,9 @@ Partial Public Class LawPGUtilComWork
             Dim lawName As String = UtilString.NTrim(workspaceDataList.LawViewMainLawDataList.LawName, False)
             Dim lawSubTypeDesc As String = UtilContents.getLawSubTypeFullDesc(workspaceDataList.LawViewMainLawDataList.LawType, workspaceDataList.LawViewMainLawDataList.LawCPTOFINM, workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName)
             Dim lawNo As String = workspaceDataList.LawViewMainLawDataList.LawANCNO
-            ' Wraps the number as "제...호" only when it has more than one character. For example,
+            ' Wraps the number as "제...호" when it is not empty. For example,
             ' "1234" becomes "제1234호".
-            If (lawNo.Length > 1) Then
+            If (lawNo.Length > 0) Then
                 If (lawNo.Substring(0, 1) <> "제") Then
                     lawNo = "제" & lawNo
                 End If
@@ -134,10 +135,6 @@ Partial Public Class LawPGUtilComWork
             '연계 데이터 추가
             insertPGLink(workspaceDataList)
 
-            ' Only reached on success. When an exception is caught, LawSelectEFDate keeps the date
-            ' of the last folder written.
-            workspaceDataList.LawViewMainLawDataList.LawSelectEFDate = backupEF_date '복구
-
         Catch ex As System.Threading.ThreadAbortException
         Catch ex As System.Threading.ThreadInterruptedException
         Catch ex As Exception
@@ -147,6 +144,7 @@ Partial Public Class LawPGUtilComWork
             UtilLog.DateLog("[폴더링/파일링 저장 에러]")
             LoadingHelper.LoadingClose()
         Finally
+            If backupEF_date IsNot Nothing Then workspaceDataList.LawViewMainLawDataList.LawSelectEFDate = backupEF_date '복구
             LoadingHelper.ProgressBarPerformStep("저장을 종료합니다.")
             ' Finally also runs after the early returns for an overlong path or a locked folder.
             LoadingHelper.ProgressBarPerformStepAdd(100, "")
@@ -337,9 +335,8 @@ Partial Public Class LawPGUtilComWork
                 Dim sEFDate = EFDate.ToString("yyyy. M. d.")
 
                 ' Keeps rows whose Val4 is before the law's announcement date, or equal to it with
-                ' Val5 not after the current effective date. Both are compared as text in "yyyy.
-                ' M. d." form.
-                dataRows = DataTable.Select("Val4 < '" & sOldEFDate & "' or (Val4 = '" & sOldEFDate & "' and Val5 <= '" & sEFDate & "')", "")
+                ' Val5 not after the current effective date. Both are compared as dates.
+                dataRows = Array.FindAll(DataTable.Select("", ""), Function(r) isHistoryRowInRange(r, oldEFDate, EFDate))
             Else
                 ' Without a date, every history row is written.
                 dataRows = DataTable.Select("", "")
@@ -409,6 +406,14 @@ Partial Public Class LawPGUtilComWork
         End If
 
     End Sub
+
+    Private Function isHistoryRowInRange(ByVal row As System.Data.DataRow, ByVal oldEFDate As Date, ByVal EFDate As Date) As Boolean
+        If IsDBNull(row("Val4")) Then Return False
+        Dim ancDate As Date = makeDateFormat(CStr(row("Val4")))
+        If ancDate < oldEFDate Then Return True
+        If ancDate <> oldEFDate OrElse IsDBNull(row("Val5")) Then Return False
+        Return makeDateFormat(CStr(row("Val5"))) <= EFDate
+    End Function
 
 
 #End Region

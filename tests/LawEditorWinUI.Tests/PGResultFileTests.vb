@@ -55,12 +55,15 @@ Public Class PGResultFileTests
                                     "법률 제20481호", "도서관이용자보호법 일부개정법률", "도서관이용자보호법 일부를 다음과 같이 개정한다.",
                                     "제3조제1항 중 ""3년""을 ""2년""으로 한다.", "제4조 중 ""제3자에게""를 ""다른 사람에게""로 한다.",
                                     "부칙", "이 법은 공포 후 6개월이 경과한 날부터 시행한다."})
+            ' An amendment earlier in the year of this 공포 (March before November), which its 연혁 lists.
+            main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawPGHistoryList(9, "도서관이용자보호법", "제20100호", "2026. 3. 2.", "2026. 9. 3.", "일부개정", "법률")
             Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
             Directory.CreateDirectory(folder)
             Try
                 Call New LawPGUtilComWork().savePG(main.workspaceDataList, folder & "\결과")
 
                 Assert.Equal("도서관이용자보호법 (법률 제20481호, 2026. 11. 24.)", Path.GetFileName(Directory.GetDirectories(folder).Single()))
+                Assert.Contains("제20100호", File.ReadAllText(Directory.GetFiles(folder, "연혁.txt", SearchOption.AllDirectories).Single()))
                 Dim saved As Func(Of String, String) = Function(name) UtilHwpCtrl.getHwpText(File.ReadAllText(Directory.GetFiles(folder, name, SearchOption.AllDirectories).Single()))
                 Dim addenda As String = saved("부칙.hwp"), amendment As String = saved("제개정문.hwp")
                 Assert.Contains("이 법은 공포 후 6개월이 경과한 날부터 시행한다.", addenda)
