@@ -77,9 +77,9 @@ Partial Public Class LawPGUtilComWork
                 sw.WriteLine("")
 
                 sw.WriteLine("<html xmlns:v=3D'urn:schemas-microsoft-com:vml'" & _
-                        "xmlns:o=3D'urn:schemas-microsoft-com:office:office'" & _
-                        "xmlns:x=3D'urn:schemas-microsoft-com:office:excel'" & _
-                        "xmlns=3D'http://www.w3.org/TR/REC-html40'>")
+                        " xmlns:o=3D'urn:schemas-microsoft-com:office:office'" & _
+                        " xmlns:x=3D'urn:schemas-microsoft-com:office:excel'" & _
+                        " xmlns=3D'http://www.w3.org/TR/REC-html40'>")
                 sw.WriteLine("<head>")
                 sw.WriteLine("<xml>")
                 sw.WriteLine("    <x:ExcelWorkbook>")
