@@ -86,6 +86,7 @@ Partial Public Class LawPGUtilComWork
             Case "법률", "대통령령", "총리령", "부령"
                 tabeobViewData.LawTopType = LawTopType.Law
             Case "훈령", "예규", "고시", "공고"
+                tabeobViewData.LawTopType = LawTopType.LawLimit
             Case "대통령훈령", "국무총리훈령"
                 tabeobViewData.LawTopType = LawTopType.LawLimit
             Case "조례", "규칙"
@@ -151,11 +152,15 @@ Partial Public Class LawPGUtilComWork
                     Case ".hwp" '그림포함 Hwp문서다운로드
                         Dim lercHwp As LEHwpEdit
                         lercHwp = New LEHwpEdit
-                        lercHwp.UtilHwp.Open(KLawFilePathName, UtilHwpCtrl.OpenModeType.HwpDoc)
-                        strXmlData = lercHwp.UtilHwp.GetData()
-                        ' The editor instance is released as soon as the data is read, before the
-                        ' error check.
-                        lercHwp.Dispose()
+                        Try
+                            lercHwp.UtilHwp.Open(KLawFilePathName, UtilHwpCtrl.OpenModeType.HwpDoc)
+                            strXmlData = lercHwp.UtilHwp.GetData()
+                        Finally
+                            ' The editor instance is released as soon as the data is read, before the
+                            ' error check.
+                            lercHwp.Dispose()
+                            File.Delete(KLawFilePathName)
+                        End Try
                         If (strXmlData = "ERROR") Then Throw New ExceptionLaw("본문 hwp 데이터 오류입니다.")
 
                         tabeobViewData.LawViewLawSubUtil(LawViewType.HangmogData).GetLawData().LawViewHwpData(LawWorkDetType.FinalHang).HwpData = strXmlData
