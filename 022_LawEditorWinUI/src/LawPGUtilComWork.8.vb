@@ -128,12 +128,14 @@ Partial Public Class LawPGUtilComWork
                     Dim line As Integer = 0
                     Dim outCtl = revCtrl, outPart = Part, outPosY = 0, outPosX = 0
                     ' If the index cannot be found, line falls back to the part's stored paragraph
-                    ' only when an original exists. Otherwise it stays 0.
+                    ' only when an original exists. Otherwise the part is skipped.
                     If HwpPositionController.findIndexPosition(outCtl, outPart, 0, outPosY, outPosX, 0, True, True) Then
                         outCtl.UtilHwp.GetPos(0, line, 0)
                     Else
                         If oriPart IsNot Nothing Then
                             line = Part.m_pos_para
+                        Else
+                            Continue For
                         End If
                     End If
 
@@ -310,6 +312,7 @@ Partial Public Class LawPGUtilComWork
                     hwpCtrl.UtilHwp.SetPos(1, 0, 0)
                     hwpCtrl.UtilHwp.MoveParaEnd()
                 End If
+                hwpCtrl.UtilHwp.GetPos(0, startLine, 0)
             End If
 
 
@@ -341,6 +344,7 @@ Partial Public Class LawPGUtilComWork
                     If rblr.Contains("<") And rblr.Contains(">") Then
                         startIdx = rblr.LastIndexOf("<")
                         endIdx = rblr.LastIndexOf(">") + 1
+                        testText = rblr.Substring(startIdx + 1, endIdx - startIdx - 2)
                     Else
                         startIdx = rblr.Length
                         endIdx = rblr.Length

@@ -34,6 +34,20 @@ Public Class PGHistoryTests
         End Using
     End Sub
 
+    ''' <summary>연혁관리 after 업데이트 of "제2조를 제3조로 한다.": the article at its new number is noted as moved from its old one,
+    ''' and the old number left deleted is noted as moved on to the new one.</summary>
+    <Fact>
+    Public Sub AMovedArticleIsNotedWithTheNumberItMovedFrom()
+        Using host As New ReviewPanelTests.HostMain()
+            Dim update As ProcessBase = Nothing
+            Dim body As LawViewMainLawDataSub = UpdateLaw(host, "20261201", {"도서관법", "제1조(목적) 이 법은 도서관을 정한다.", "제2조(시행) 이 법은 공포한 날부터 시행한다."},
+                {"도서관법 일부개정법률", "도서관법 일부를 다음과 같이 개정한다.", "제2조를 제3조로 한다."}, update)
+            Call New LawPGUtilComWork().RevCommandStep(host.workspaceEditorTab, update.AzData.revCoreData)
+            Dim result As String = UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+            Assert.Matches("제2조 삭제\s+\[종전 제2조는 제3조로 이동 2026\. 12\. 1\.\]\s+제3조\(시행\) 이 법은 공포한 날부터 시행한다\.\s+\[제2조에서 이동 2026\. 12\. 1\.\]", result)
+        End Using
+    End Sub
+
     ''' <summary>"제3조 각 호를 삭제한다." (an article without ①) and "제2조제2항 각 호를 삭제한다.": after 업데이트 and 연혁관리
     ''' each 호 stays as "N. 삭제" with its date, the article's and the 항's own text kept with no note.</summary>
     <Fact>
