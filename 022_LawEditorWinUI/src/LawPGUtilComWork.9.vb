@@ -295,6 +295,7 @@ Partial Public Class LawPGUtilComWork
                         End If
 
                         Dim tmpInsString As String = ""
+                        Dim moveNoteParaRemoved As Boolean = False
 
                         If jopartLaw Is Nothing = False Then
 
@@ -331,6 +332,7 @@ Partial Public Class LawPGUtilComWork
                                 biWhaBody.UtilHwp.MovePrevPara()
                                 biWhaBody.UtilHwp.deletePara(False)
                                 biWhaBody.UtilHwp.DeleteBlankPara()
+                                moveNoteParaRemoved = True
 
 
                             ElseIf nextParaStr.Contains("[" + tmpInsString + "]") AndAlso tmpInsString.Trim.Length > 0 Then
@@ -437,7 +439,7 @@ Partial Public Class LawPGUtilComWork
                                             biWhaBody.UtilHwp.MoveNextPara()
                                             biWhaBody.UtilHwp.GetTextPara(nextParaStr)
 
-                                            If paraString.Contains(tmpInsString) Then
+                                            If paraString.Contains(tmpInsString) AndAlso Not moveNoteParaRemoved Then
                                                 biWhaBody.UtilHwp.MovePrevPara()
                                                 biWhaBody.UtilHwp.deletePara(False)
                                                 biWhaBody.UtilHwp.DeleteBlankPara()
