@@ -93,9 +93,8 @@ Public Class LawUtilAsterLisk
                 If frmAttachedTableListCreate.MoveAndCreateListVal2 = ItemNoStr Or (KeyBCheck = j And KeyCCheck = i) Then
                     MessageHelper.openMessageBox("같은 번호가 이미 존재합니다. 다른 번호를 입력하시기 바랍니다.")
                     ' Reopens the dialog by calling itself so the user can enter another number;
-                    ' this call then stops.
-                    AsterriskList_Create(workspaceDataList, bNew)
-                    Exit Function
+                    ' this call then returns that call's key.
+                    Return AsterriskList_Create(workspaceDataList, bNew)
                 End If
             Next
 
@@ -104,8 +103,7 @@ Public Class LawUtilAsterLisk
             If KeyCCheck > 0 Then
                 If _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).GetLawDataList.Count = 0 Then
                     MessageHelper.openMessageBox("가지번호를 마지막에 신설할 수 없습니다.")
-                    AsterriskList_Create(workspaceDataList, bNew)
-                    Exit Function
+                    Return AsterriskList_Create(workspaceDataList, bNew)
                 End If
                 ' The last list entry is treated as the highest existing number.
                 Dim ItemData As LawViewMainLawDataSub = LawViewLawSubList(_LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).GetLawDataList.Count - 1)
@@ -131,8 +129,7 @@ Public Class LawUtilAsterLisk
                 ' with branch 2 is refused and a new 2 with branch 2 is allowed.
                 If KeyBCheck > j Or KeyBCheck = j And KeyCCheck > i Then
                     MessageHelper.openMessageBox("가지번호를 마지막에 신설할 수 없습니다.")
-                    AsterriskList_Create(workspaceDataList, bNew)
-                    Exit Function
+                    Return AsterriskList_Create(workspaceDataList, bNew)
                 End If
             End If
 
@@ -195,8 +192,7 @@ Public Class LawUtilAsterLisk
                 ' refused too.
                 If frmAttachedTableListCreate.CurrentLawPath = Nothing Then
                     MessageHelper.openMessageBox("별표/서식 파일을 선택하세요.")
-                    AsterriskList_Create(workspaceDataList, bNew)
-                    Exit Function
+                    Return AsterriskList_Create(workspaceDataList, bNew)
                 End If
 
                 Dim filePath As String = frmAttachedTableListCreate.CurrentLawPath
@@ -389,7 +385,6 @@ Public Class LawUtilAsterLisk
                 MainDocList.setAtFmList(True)
             End If
 
-            _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).GetLawData(CurLawKey).LawViewDataFileStateType = LawViewDataFileStateType.HwpFile
             If _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).GetLawData(CurLawKey).LawItemEtc = String.Format("[{0}]", _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).GetLawData(CurLawKey).LawItemName) Then
                 '전문개정 항목은 제거한다.
                 _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).LawDataRemove(CurLawKey, LawRevPartType.Del)
@@ -592,6 +587,7 @@ Public Class LawUtilAsterLisk
             LawDataVal.LawRevPartType = LawRevPartType.CurrnetModify
             strATAddDocFilePath _
                 = AttachedTableUserIntent.AllModifyTable(ATAdd, oldAddMode)
+            oldAddMode = LawRevPartType.CurrnetModify
         End If
 
         '수정 혹은 설정된 경우 
