@@ -182,8 +182,10 @@ Public MustInherit Class LawUtilCom
 
             Process.Start(tmpFile)
         Catch ex As Exception
-            wclient.DownloadFile(ProductData.LINK_LAWMAKING_GO_KR + openPath, tmpFile)
+            wclient.DownloadFile(ProductData.LINK_POLLMAKING_GO_KR + "/SE/edtr" + openPath, tmpFile)
             Process.Start(tmpFile)
+        Finally
+            wclient.Dispose()
         End Try
 
     End Sub
