@@ -78,6 +78,7 @@ Public MustInherit Class LawUtilComWork
                 TestResult = UtilFile.TarExtract(sCopyFile, sFoler)
 
                 If TestResult = False Then
+                    Com.LoadingHelper.LoadingClose()
                     Return False
                 End If
                 Com.LoadingHelper.ProgressBarPerformStep("")
@@ -197,7 +198,11 @@ Public MustInherit Class LawUtilComWork
 
         Dim pNode As XmlNode
 
-        LawInfoXmlDocument.Load(LawinfoXmlReader)
+        Try
+            LawInfoXmlDocument.Load(LawinfoXmlReader)
+        Finally
+            LawinfoXmlReader.Close()
+        End Try
 
         pNode = Nothing
         ' Each node set through FirstChild must already contain text in the template. An empty
@@ -432,9 +437,9 @@ Public MustInherit Class LawUtilComWork
                         LeHwpCtrl.UtilHwp.SelectCtrlReverse()
                         LeHwpCtrl.UtilHwp.Cut()
                         LeHwpCtrl2.UtilHwp.Clear()
-                        ' LeHwpCtrl3 is not cleared before this paste. It is emptied only after a
-                        ' save below, so anything unsaved from an earlier round stays ahead of the
-                        ' new piece.
+                        ' LeHwpCtrl3 is cleared before this paste, so nothing unsaved from an
+                        ' earlier round stays with the new piece.
+                        LeHwpCtrl3.UtilHwp.Clear()
                         LeHwpCtrl3.UtilHwp.MoveToBegin()
                         LeHwpCtrl3.UtilHwp.Paste()
 
@@ -456,6 +461,7 @@ Public MustInherit Class LawUtilComWork
 
                         LeHwpCtrl.UtilHwp.MoveToEnd()
                         LeHwpCtrl.UtilHwp.Cut()
+                        LeHwpCtrl3.UtilHwp.Clear()
                         LeHwpCtrl3.UtilHwp.Paste()
 
 
@@ -595,9 +601,9 @@ Public MustInherit Class LawUtilComWork
     End Function
 
     ''' <summary>
-    ''' Same split as SplitHWPData, for forms marked "[별지". The differences: LeHwpCtrl3 is cleared
-    ''' before every paste, the number is normalised to "서식 …", no page size is applied, and pieces
-    ''' are saved only when gubun is True, with the title optional.
+    ''' Same split as SplitHWPData, for forms marked "[별지". The differences: the number is
+    ''' normalised to "서식 …", no page size is applied, and pieces are saved only when gubun is True,
+    ''' with the title optional.
     ''' </summary>
     Public Shared Function SplitHWPDataForm(ByVal HwpPaht As String, ByVal LawViewMainLawData As LawViewMainLawData, Optional ByVal no As String = "", Optional ByVal title As String = "", Optional ByVal gubun As Boolean = False) As Boolean
         Dim TmpHwpCtrlLeft As New LEHwpEdit
@@ -938,7 +944,7 @@ Public MustInherit Class LawUtilComWork
             LeHwpCtrlTmp.Dispose()
 
         End Try
-        Return Data
+        Return strContent
     End Function
 
     ''' <summary>
@@ -1339,13 +1345,14 @@ Public MustInherit Class LawUtilComWork
     ''' <summary>
     ''' Re-parses the body's 원본 as a new draft, then splits its revision commands. RevPlanParse may
     ''' replace workspaceDataList, and since both parameters are ByRef, the steps below and the
-    ''' caller see the new workspace. The return value is not checked, so after a Cancel the steps
-    ''' run on the unchanged workspace.
+    ''' caller see the new workspace. After a Cancel, the steps below are skipped.
     ''' </summary>
     Public Shared Sub RevPlanParseTool(ByVal frmMainNew As LawEditor.WinUI.frmMain, ByRef workspaceDataList As LawViewMainList)
         Dim CurDocDataText As String = workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.개정조문, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.원본).HwpData
 
-        RevPlanParse(workspaceDataList, CurDocDataText, False)
+        If Not Windows.Forms.DialogResult.OK.Equals(RevPlanParse(workspaceDataList, CurDocDataText, False)) Then
+            Return
+        End If
 
         Dim RevCmdUtil = New RevisionCommandUtil(workspaceDataList, workspaceDataList.LawViewMainLawDataList)
         RevCmdUtil.DivisionAllRevisionCommand()
@@ -1972,8 +1979,7 @@ Public MustInherit Class LawUtilComWork
                         Dim lsHistoryLawDocumentXmlPath As String = UtilHttpWeb.HttpKlawFileDownLoad(lsDocPath, Nothing, bLoadingFile, Nothing)
 
                         ' The extension of the saved file decides the branch: .xml is stored as
-                        ' TEXT_H and .hwp as TEXT. Any other extension adds no body entry, and the
-                        ' flow continues.
+                        ' TEXT_H and .hwp as TEXT. Any other extension cancels the parse.
                         Dim exeName As String = IO.Path.GetExtension(lsHistoryLawDocumentXmlPath)
                         If exeName = ".xml" Then
                             ' When the first download is XML and the path holds "eflawdown", the
@@ -2018,6 +2024,11 @@ Public MustInherit Class LawUtilComWork
 
                             workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.개정조문, Nothing).LawDataAdd(lsNm, "본문1", True, lsHistoryLawDocumentXml, lsDocPath, lsDocPath, LawViewDataFileStateType.원본, LawViewDataFileType.TEXT, LawRevPartType.카텍고리없음, "")
 
+                        Else
+                            LeHwpCtrl.Dispose()
+                            Com.LoadingHelper.LoadingClose()
+                            LawEditor.FrameWork.Com.MessageHelper.openMessageBox("편집기가 제공하지 않는 법령입니다.  " & vbCrLf & "국가법령정보센터에서 한글파일을 다운로드 후 PC에서 불러오기 기능을 사용하십시오.")
+                            Return DialogResultCancel
                         End If
 
 
