@@ -14,7 +14,7 @@ Public Class LawUtilHwpVer
     ''' versions.
     ''' </summary>
     Public Function HwpVerChk() As Boolean
-        Dim hwpExec As String = LawUtilHwpVer.GetHwpExecPath
+        Dim hwpExec As String
 
         Dim intHwpLUB As Integer = 0
         Dim intHwpRUB As Integer = 0
@@ -25,6 +25,7 @@ Public Class LawUtilHwpVer
         Dim strPgType As String = ""
         Dim iVersion As FileVersionInfo
         Try
+            hwpExec = LawUtilHwpVer.GetHwpExecPath
             ' GetHwpExecPath returns Nothing when the version digit is negative, and the literal
             ' text "Nothing" when no subkey starts with HWP.
             If hwpExec Is Nothing OrElse hwpExec.Trim = "Nothing" Then
@@ -240,6 +241,7 @@ Public Class LawUtilHwpVer
         com.LawEditorProgramInfo.hwpProgramVersion_major = com.UtilString.getMatchFirstDigit(sKey)
 
         If com.LawEditorProgramInfo.hwpProgramVersion_major < 0 Then
+            regkey.Close()
             Return Nothing
         ElseIf com.LawEditorProgramInfo.hwpProgramVersion_major = 0 Then
             ' A zero result is stored as 80.
@@ -258,6 +260,7 @@ Public Class LawUtilHwpVer
                 sVer = Array.Find(subKeys, AddressOf FindHcelKey)
                 regkey2 = regkey.OpenSubKey(sVer)
                 sPat = regkey2.GetValue("path")
+                regkey2.Close()
 
                 ' For example, a key named "HOffice90" gives the folder "HOffice9" under the path
                 ' value.
@@ -277,6 +280,7 @@ Public Class LawUtilHwpVer
 
                 regkey2 = regkey.OpenSubKey(sKey)
                 sPat = regkey2.GetValue("path")
+                regkey2.Close()
 
                 ' No separator is inserted, so the "path" value must end with one. For example,
                 ' "C:\HNC\" with "Hwp80" gives "C:\HNC\Hwp80\Hwp.exe".
@@ -298,6 +302,7 @@ Public Class LawUtilHwpVer
 
         End Select
 
+        regkey.Close()
         Return sExec
     End Function
 
