@@ -96,7 +96,7 @@ Public Class LawUtilLawContent
                 ElseIf Not curHwp.UtilHwp.GetFieldText("F_법무담당관 심사").Length <= 0 Then
                     curHwp.UtilHwp.ModifyFieldData("F_법무담당관 심사", "법무담당관 심사를 마침", False)
                 End If
-            ElseIf btn.AccessibleDescription.Length > 0 Then
+            ElseIf Not btn.AccessibleDescription Is Nothing AndAlso btn.AccessibleDescription.Length > 0 Then
 
                 ' AccessibleDescription holds the paragraph number kept on the button. It is
                 ' converted implicitly, so it must contain digits only.
@@ -287,10 +287,10 @@ Public Class LawUtilLawContent
                 Dim doAction As Boolean = False
 
                 If Not curBtn Is Nothing AndAlso Not curBtn.AccessibleDescription Is Nothing AndAlso CInt(curBtn.AccessibleDescription) > 0 Then
-                    endPara = CInt(curBtn.AccessibleDescription)
+                    startPara = CInt(curBtn.AccessibleDescription)
                     doAction = True
 
-                    tooltip = curHwp.UtilHwp.GetParaText(endPara)
+                    tooltip = curHwp.UtilHwp.GetParaText(startPara)
                     ' A stored paragraph number is used only while that paragraph's text still
                     ' equals the button's tooltip. If the document has been edited since, doAction
                     ' turns False and the section is located again through moveContents.
@@ -360,7 +360,8 @@ Public Class LawUtilLawContent
                                 ' A row inside a table is read from the cell paragraph. It is
                                 ' listed only when it matches DOCUMENT_PLAN_TITLE_STYLE_LIST, and
                                 ' MoveParaBegin then MoveLeft returns the cursor out of the cell.
-                                If curHwp.UtilHwp.hasTableObjectInLine(startPara) Then
+                                If curHwp.UtilHwp.hasTableObjectInLine(startPara + n) Then
+                                    curHwp.UtilHwp.SetPos(0, startPara + n, 0)
                                     curHwp.UtilHwp.MoveRight()
                                     curHwp.UtilHwp.MoveRight()
                                     curHwp.UtilHwp.MoveParaBegin()
@@ -509,7 +510,7 @@ Public Class LawUtilLawContent
                             IndexParser.PARSE_ITEM_FROM_ROW(tmpDataStr, curBtnParaStr, tmpDataStrType, tmpDataStrArtNo, tmpDataStrClauseNo)
 
                             ' oldPlanName stops the same label from being added twice in a row.
-                            If Not tmpDataStr.Substring(0, 1) = " " AndAlso Text.RegularExpressions.Regex.IsMatch(curBtnParaStr, "[편|장|절|관|조|별표|별지]") AndAlso Not oldPlanName = curBtnParaStr Then
+                            If tmpDataStr.Length > 0 AndAlso Not tmpDataStr.Substring(0, 1) = " " AndAlso Text.RegularExpressions.Regex.IsMatch(curBtnParaStr, "[편|장|절|관|조|별표|별지]") AndAlso Not oldPlanName = curBtnParaStr Then
                                 btnList.Add(curBtnParaStr)
                                 listList.Add(0)
                                 paraList.Add(startPara)
@@ -524,7 +525,7 @@ Public Class LawUtilLawContent
                 If btnList.Count = 0 Then
                     btnList.Add(curBtnText)
                     listList.Add(0)
-                    paraList.Add(btnPara)
+                    paraList.Add(startPara)
                     posList.Add(0)
                 End If
 
@@ -625,13 +626,13 @@ Public Class LawUtilLawContent
                 If curContentType = RevionPlanContextType.RC_JE_EI_REASON Then
                     ' The search walks forward one paragraph at a time from the section start
                     ' until endPara is reached. If no paragraph matches, targetIndex stays 0.
-                    While Not startPara = endPara
+                    While startPara < endPara
                         curHwp.UtilHwp.MoveParaBegin()
                         curHwp.UtilHwp.GetTextPara(curBtnParaStr)
 
                         ' Same heading test as in selectIndexDtl, except that the paragraph text
                         ' must also equal the clicked button's text exactly.
-                        If Not curBtnParaStr.Substring(0, 1) = " " AndAlso Not Val(curBtnParaStr.Substring(0, 2)) <= 0 AndAlso curBtnParaStr.Equals(curBtnDesc) Then
+                        If curBtnParaStr.Length >= 2 AndAlso Not curBtnParaStr.Substring(0, 1) = " " AndAlso Not Val(curBtnParaStr.Substring(0, 2)) <= 0 AndAlso curBtnParaStr.Equals(curBtnDesc) Then
                             targetIndex = startPara
                             Exit While
                         Else
@@ -655,7 +656,7 @@ Public Class LawUtilLawContent
                         End If
                     End While
                 Else
-                    While Not startPara = endPara
+                    While startPara < endPara
                         curHwp.UtilHwp.MoveParaBegin()
                         curHwp.UtilHwp.GetTextPara(curBtnParaStr)
 
@@ -664,13 +665,13 @@ Public Class LawUtilLawContent
                         Dim artNo As Integer = 0
                         Dim clauseNo As Integer = 0
                         IndexParser.PARSE_ITEM_FROM_ROW(curBtnParaStr, curBtnParaNo, tmpParaType, artNo, clauseNo)
-                        If Not curBtnParaStr.Substring(0, 1) = " " AndAlso Text.RegularExpressions.Regex.IsMatch(curBtnParaNo, "[편|장|절|관|조|별표|별지]") AndAlso curBtnParaNo.Equals(curBtnDesc) Then
+                        If curBtnParaStr.Length > 0 AndAlso Not curBtnParaStr.Substring(0, 1) = " " AndAlso Text.RegularExpressions.Regex.IsMatch(curBtnParaNo, "[편|장|절|관|조|별표|별지]") AndAlso curBtnParaNo.Equals(curBtnDesc) Then
                             targetIndex = startPara
                             Exit While
                         Else
                             ' When the clicked button is the heading itself, the target is the
                             ' start of the section.
-                            If (curBtnDesc.Equals(curBtnText1)) Then
+                            If (curBtnDesc.Trim().Replace(" ", "").Equals(curBtnText1)) Then
                                 targetIndex = tmpStartPara
                                 Exit While
                             End If
