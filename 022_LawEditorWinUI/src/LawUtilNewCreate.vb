@@ -39,6 +39,7 @@ Public Class LawUtilNewCreate
         ' progress bar and neither opens nor closes it.
         Dim bLoad As Boolean = LoadingHelper.Visible
         If bLoad = False Then LoadingHelper.NowLoading("법령안 오픈", "법령을 생성합니다.")
+        Try
 
         '법령의 본문을 가져온다.
         LoadingHelper.ProgressBarPerformStep("법령 본문 데이터를 불러옵니다.")
@@ -64,10 +65,12 @@ Public Class LawUtilNewCreate
 
         LoadingHelper.ProgressBarPerformStep("법령 생성 완료")
 
+        Finally
         If bLoad = False Then
             LoadingHelper.ProgressBarPerformStep(100, "")
             LoadingHelper.LoadingClose()
         End If
+        End Try
         UtilLog.DateLog(Me.m_class_name & "::LawDataNewCreate() 작업 종료...")
     End Sub
     Public Sub LawDataNewCreateConvert(ByVal LS_ID As String, ByVal LSI_SEQ As String, ByVal EF_YD As String)
@@ -183,7 +186,7 @@ Public Class LawUtilNewCreate
         Dim strContents As String = Nothing
         If Me.LawMainData.LawViewLawSubUtil(LawEditor.FrameWork.Com.LawViewType.Law).GetLawData("") Is Nothing Then
             Dim FinalFileDownLoadPath As String = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , True)
-            If strContents = "ERROR" Then Throw New ExceptionLaw("본문 다운로드 데이터 오류입니다.")
+            If String.IsNullOrEmpty(FinalFileDownLoadPath) Then Throw New ExceptionLaw("본문 다운로드 데이터 오류입니다.")
 
             Select Case Path.GetExtension(FinalFileDownLoadPath)
                 Case ".xml"
@@ -236,7 +239,7 @@ Public Class LawUtilNewCreate
             LawMainData.LawName = dt.Rows(0)("LS_NM_KO").ToString().Replace(vbNewLine, "")
             Dim typeName As String = dt.Rows(0)("LS_CLS_NM")
 
-            If typeName.Length > 0 And LawMainData.LawType <> LawType.Undefine Then LawMainData.LawType = UtilLawTypeNameCode.GetLawTypeDataNameToType(GetType(LawType), typeName)
+            If typeName.Length > 0 Then LawMainData.LawType = UtilLawTypeNameCode.GetLawTypeDataNameToType(GetType(LawType), typeName)
             If typeName.Length > 0 And LawMainData.LawType <> LawType.Undefine Then LawMainData.LawTopType = UtilLawTypeNameCode.GetLawTypeLawTopType(typeName)
             ' The dates and ANC number now hold the display columns (_VIEW, _DESC), not the raw
             ' values that were sent as parameters.
