@@ -215,7 +215,7 @@ Partial Public Class MainViewWorker
             Return planHwpData_after
 
         Catch ex As Exception
-            Return planHwpData_after
+            Throw
         Finally
             m_Control.Dispose()
             m_TestControl.Dispose()
@@ -235,8 +235,8 @@ Partial Public Class MainViewWorker
         Dim beforeParaState As String = ""
         Dim resultText As New List(Of String)
         HwpCtrl.UtilHwp.SetPos(0, beforePara, 0)
-        ' The loop ends only when the cursor's paragraph index equals findPara exactly.
-        While (beforePara <> findPara)
+        ' The loop ends once the cursor's paragraph index reaches or passes findPara.
+        While (beforePara < findPara)
             HwpCtrl.UtilHwp.GetTextPara(beforeParaState)
             HwpCtrl.UtilHwp.SelectPara()
             If beforeParaState.Trim <> "" Then
