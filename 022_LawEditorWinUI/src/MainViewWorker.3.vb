@@ -82,7 +82,7 @@ Partial Public Class MainViewWorker
                             tmptHwp.UtilHwp.InsertText(vbCrLf)
                         End If
 
-                        tmptHwp.UtilHwp.SelectBlock(tmptHwp.UtilHwp.GetPara(), currLastPara)
+                        tmptHwp.UtilHwp.SelectBlock(tmptHwp.UtilHwp.GetPara(), tmptHwp.UtilHwp.getLastPara())
 
                         originalADContent = tmptHwp.UtilHwp.GetData(True)
                     End If
@@ -164,21 +164,21 @@ Partial Public Class MainViewWorker
                                 ' Content taken as document data is left unchanged.
                                 If hasObjectADTMPT = False Then
                                     If ADItemLevel = LawEditor.FrameWork.Com.LawPartType.LAWCLAUSES Then
-                                        If addADContents.Trim().IndexOf(LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_HANG(0)) <> 0 Then
-                                            addADContents = addADContents.Replace(LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_HANG(0), "").Trim()
+                                        If addADContents.Trim().IndexOf(LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_HANG(0)) = 0 Then
+                                            addADContents = addADContents.Trim().Substring(LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_HANG(0).Length).Trim()
                                         End If
 
                                         If addADContents.IndexOf("제1조") = 0 Then
-                                            addADContents = addADContents.Replace("제1조", "").Trim()
+                                            addADContents = addADContents.Substring("제1조".Length).Trim()
                                         End If
 
                                         If addADContents.IndexOf("(시행일)") = 0 Then
-                                            addADContents = addADContents.Replace("(시행일)", "").Trim()
+                                            addADContents = addADContents.Substring("(시행일)".Length).Trim()
                                         End If
                                     ElseIf ADItemLevel = LawEditor.FrameWork.Com.LawPartType.LAWITEM_LEVEL4_HANG Then
                                         If addADContents.Trim().IndexOf(LawEditor.FrameWork.Com.PatternDefined.INDEX_GIHO_LIST_HANG(0)) <> 0 Then
                                             If addADContents.IndexOf("제1조") = 0 Then
-                                                addADContents = addADContents.Replace("제1조", "").Trim()
+                                                addADContents = addADContents.Substring("제1조".Length).Trim()
                                             End If
 
                                             If addADContents.IndexOf("(시행일)") < 0 Then
@@ -194,7 +194,7 @@ Partial Public Class MainViewWorker
                                             End If
 
                                             If addADContents.Trim().IndexOf("(시행일)") = 0 Then
-                                                addADContents = addADContents.Replace("(시행일)", "").Trim()
+                                                addADContents = addADContents.Trim().Substring("(시행일)".Length).Trim()
                                             End If
 
                                             addADContents = "제1조(시행일)" + addADContents.Trim()
@@ -268,9 +268,6 @@ Partial Public Class MainViewWorker
 
                                         End If
                                     Else
-                                        If isOtherLawRev = True Then
-                                            addADContents = LawEditor.Biz.Structure.IndexParser.getIndexStandardSymbol(ADItemLevel, cItemNo, cItemLevel) & " "
-                                        End If
                                         tmptHwp.UtilHwp.InsertText(addADContents)
                                     End If
                                     ' Marks the content as placed. The loop exits at once, so the
