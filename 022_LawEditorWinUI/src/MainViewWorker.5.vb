@@ -85,9 +85,12 @@ Partial Public Class MainViewWorker
       rsp_serv_info.FullCommandLine = rsp_file_path
 
       If rsp_isfr_make Then
-         LawEditorProgramInfo.LawUserInfo = userLawmkLogin(rsp_serv_info.UsrSeq)
-         LawEditorProgramInfo.LawUserInfo.LoginAuto = True
-         LawEditorProgramInfo.LawUserInfo.UserInfoSave()
+         Dim lawmkUserInfo As LawUserInfoData = userLawmkLogin(rsp_serv_info.UsrSeq)
+         If lawmkUserInfo IsNot Nothing Then
+            LawEditorProgramInfo.LawUserInfo = lawmkUserInfo
+            LawEditorProgramInfo.LawUserInfo.LoginAuto = True
+            LawEditorProgramInfo.LawUserInfo.UserInfoSave()
+         End If
          LoginMacAddressSave("LAWMK") '--관리자용 파일 수정 불가 관련
       End If
 
@@ -260,8 +263,13 @@ Partial Public Class MainViewWorker
          Return False
       Else
          If Me.frmMain.workspaceDataList Is Nothing Then
+            LoadingHelper.LoadingClose()
             Return False
          End If
+      End If
+
+      If frmMain.workspaceDataList.LawViewMainLawDataList IsNot Nothing Then
+         rev_prov = frmMain.workspaceDataList.LawViewMainLawDataList.LawContentPlanType
       End If
 
       Try
@@ -306,7 +314,6 @@ Partial Public Class MainViewWorker
          End If
       End If
 
-      rev_prov = frmMain.workspaceDataList.LawViewMainLawDataList.LawContentPlanType
       If Not (rev_prov = frmMain.workspaceDataList.LawViewMainLawDataList.LawContentPlanType) Then
          Dim revp As HwpRevisedLawPlan = Nothing
          revp = New HwpRevisedLawPlan(frmMain.workspaceDataList.LawViewMainLawDataList.LawContentPlanType,
