@@ -267,6 +267,7 @@ Partial Public Class MainViewWorker
             pgUtilComWork.savePG(Me.frmMain.workspaceDataList, initSelectFileName)
 
         End If
+        Me.frmMain.Cursor = Cursors.Default
     End Function
 
     ''' <summary>
@@ -458,6 +459,7 @@ Partial Public Class MainViewWorker
         Try
             If Me.frmMain.workspaceEditorTab Is Nothing Then
                 LawEditorTabReCreate()
+                If Me.frmMain.workspaceEditorTab Is Nothing Then Exit Sub
             Else
                 ' An existing tab is reused: both editors are cleared and then bound to the
                 ' current data list.
