@@ -51,6 +51,7 @@ Partial Public Class MainViewWorker
             If Not LawEditorProgramInfo.LawUserInfo.planPageType = LawContentPlanType.PlanOriginal Then
 
                 newLawRevisedLawPlan.appendDefaultContext(lawObjHwpControl, RevionPlanContextType.ALL_CONTEXT, CType(LawEditorProgramInfo.LawUserInfo.planPageType, LawContentPlanType))
+                strHwpContext = lawObjHwpControl.UtilHwp.GetData(False)
             End If
 
             lawObjHwpControl.UtilHwp.SetData(strHwpContext, False)
@@ -169,6 +170,7 @@ Partial Public Class MainViewWorker
                             laAnalyzer.AnalyzerWorkStart()
                         End If
                     End If
+                    frmTest.Dispose()
 
                 Else
                     Dim planParser As New PlanDocumentParser(Nothing)
@@ -405,6 +407,7 @@ Partial Public Class MainViewWorker
         frmMain.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.TYPE_EDITOR, Nothing).GetLawData(String.Empty).LawViewHwpData(LawWorkDetType.OldHwpData).HwpData = AnalyzerComUtil.LawErrorShadeColor(strHwpView, dtHead)
         strHwpView = frmMain.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.OldHwpData).UtilHwp.GetData(False)
         strHwpView = AnalyzerComUtil.LawErrorShadeColor(strHwpView, dtHead)
+        frmMain.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.OldHwpData).UtilHwp.SetData(strHwpView, False)
 
         LawViewMainLawData = frmMain.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.TYPE_EDITOR, Nothing).GetLawData(String.Empty)
 
