@@ -217,12 +217,17 @@ Partial Public Class MainViewWorker
                     If frmMain.workspaceDataList.LawViewMainLawDataList.LawContentPlanType = LawContentPlanType.MUNIC_COUNCIL AndAlso _
                        frmMain.workspaceDataList.LawViewMainLawDataList.LawType = LawType.DEDIGATION Then
                         Dim tmpSignTarget As String = ""
+                        Dim tmpSignID As Integer = 0
                         ' The signature target is taken only when both lists have the same length.
-                        ' Otherwise it stays empty, while the ID still comes from the last entry.
-                        If subLawTypeList.Count = subLawIDList.Count Then
+                        ' Otherwise it stays empty, while the ID still comes from the last entry, or
+                        ' 0 when there is none.
+                        If subLawTypeList.Count = subLawIDList.Count AndAlso subLawIDList.Count > 0 Then
                             tmpSignTarget = subLawTypeList(subLawIDList.Count - 1)
                         End If
-                        frmMain.workspaceEditorTab.LawEditorDocList.DocBtnCreate("발의자(찬성자) 서명부", subLawIDList(subLawIDList.Count - 1), tmpSignTarget, True, True, Me.frmMain.workspaceEditorTab.LawEditorDocList.isTailViewChecked)
+                        If subLawIDList.Count > 0 Then
+                            tmpSignID = subLawIDList(subLawIDList.Count - 1)
+                        End If
+                        frmMain.workspaceEditorTab.LawEditorDocList.DocBtnCreate("발의자(찬성자) 서명부", tmpSignID, tmpSignTarget, True, True, Me.frmMain.workspaceEditorTab.LawEditorDocList.isTailViewChecked)
                     End If
 
                 End If
@@ -243,6 +248,7 @@ Partial Public Class MainViewWorker
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub applyRevionToPlan()
+        Dim loadingOpened As Boolean = False
         Try
             Dim sendMainLawList As LawViewMainList = Nothing
 
@@ -268,6 +274,7 @@ Partial Public Class MainViewWorker
                 mainlaw = sendMainLawList.LawViewMainLawDataList
 
                 LoadingHelper.NowLoading("법령안 반영", "법령안에 부칙, 개정지시문 및 신구조문대비표를 적용하고 있습니다.")
+                loadingOpened = True
 
                 ' Editors are saved first so the data read for the merge includes the current
                 ' editor content.
@@ -378,6 +385,7 @@ Partial Public Class MainViewWorker
 
                 LoadingHelper.ProgressBarPerformStep(100)
                 LoadingHelper.LoadingClose()
+                loadingOpened = False
                 If Not sendMainLawList Is Nothing AndAlso Not mainlaw Is Nothing Then
                     mainlaw.BodyStyleType = 1
                 End If
@@ -387,12 +395,21 @@ Partial Public Class MainViewWorker
                 UtilLog.DateLog(String.Format(" >>>>>>> 전체 : 1## {0}", Now() - totalDate))
                 Exit While
             End While
-            LogUsageHistory("PLAN")
+            If conti = DialogResult.Yes Then
+                LogUsageHistory("PLAN")
+            End If
 
         Catch ex As System.Threading.ThreadInterruptedException
         Catch ex As System.Threading.ThreadAbortException
         Catch ex As Exception
             UtilLog.DateLog(ex)
+        Finally
+            If loadingOpened Then
+                LoadingHelper.LoadingClose()
+                If Not frmMain.workspaceDataList Is Nothing AndAlso Not frmMain.workspaceDataList.LawViewMainLawDataList Is Nothing Then
+                    frmMain.workspaceDataList.LawViewMainLawDataList.BodyStyleType = 1
+                End If
+            End If
         End Try
 
     End Sub
