@@ -260,7 +260,9 @@ Public Class PlanDocumentParser
                 ' The user confirms the parsed data here. Cancelling ends the import with
                 ' endSuccess False.
                 Dim resultPop As New frmPGAnalyzeResultPop(frmMain, resultWorkspaceDataList, True)
-                If resultPop.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Dim popResult As Windows.Forms.DialogResult = resultPop.ShowDialog()
+                resultPop.Dispose()
+                If popResult <> Windows.Forms.DialogResult.OK Then
                     LoadingHelper.LoadingClose()
                     Me.endSuccess = False
                     Return False
@@ -382,6 +384,7 @@ Public Class PlanDocumentParser
                         End While
 
                         tempHwp.UtilHwp.NTrim(True, True)
+                        Me.parseAdContents = tempHwp.UtilHwp.GetData(False)
                     End If
                 Catch ex As Exception
                     UtilLog.DateLog(ex)
@@ -400,6 +403,11 @@ Public Class PlanDocumentParser
             Call LoadingHelper.ProgressBarPerformStep("작업할 법령 문서를 가져오고 있습니다.")
             If Not getLawData(resultWorkspaceDataList, True) Then
                 'getLawData 함수 안에서 작업할데이터를 없을경우 수정본문을 만들어 주게 되어 있음 
+            End If
+
+            If resultWorkspaceDataList Is Nothing Then
+                Me.endSuccess = False
+                Return False
             End If
 
             Call LoadingHelper.ProgressBarPerformStep("부칙 문서를 가져오고 있습니다.")
@@ -621,6 +629,9 @@ Public Class PlanDocumentParser
                             lawName = UtilContents.parseRevDocTitle(docTxt, revLawType)
                             Exit While
                         End If
+                    End If
+                    If hwpControl.UtilHwp.GetPara() >= hwpControl.UtilHwp.getLastPara() Then
+                        Exit While
                     End If
                     hwpControl.UtilHwp.MoveNextPara()
                 End While
@@ -1105,7 +1116,8 @@ Public Class PlanDocumentParser
             If parseRevision = "" Then
                 Dim customRevInfo As String = ""
                 Dim parseLawType As LawType = LawType.N ' 법률, 대통령령, 부령
-                parseRevision = customRevParser(sData, customRevInfo, parseLawType)
+                Dim parseRevType As LawRevType = LawRevType.N
+                parseRevision = customRevParser(sData, customRevInfo, parseRevType)
                 If Not parseLawType = LawType.N Then
                     workspaceDataList.LawViewMainLawDataList.LawType = parseLawType
                     workspaceDataList.LawViewMainLawDataList.LawTopType = UtilContents.getLawTopType(parseLawType)
@@ -1241,7 +1253,7 @@ Public Class PlanDocumentParser
                                 workspaceDataList.LawViewMainLawDataList.LawRevType = LawRevType.WHOLE_REV
                                 lawName = lawName.Substring(0, lawName.Length - 4).Trim()
                             Else
-                                If lawName.EndsWith("페지") Then
+                                If lawName.EndsWith("폐지") Then
                                     workspaceDataList.LawViewMainLawDataList.LawRevType = LawRevType.ABOLISH
                                     lawName = lawName.Substring(0, lawName.Length - 2).Trim()
                                 Else

@@ -190,6 +190,21 @@ Public Class PromulgationInfoTests
         Assert.Contains("법률 제   호" & vbCrLf & "도서관법 일부개정법률안" & vbCrLf, UtilHwpCtrl.getHwpText(revision))
     End Sub
 
+    ''' <summary>A 폐지법률안's title (getAncNo) names the law without its 폐지 and makes the draft an abolition.</summary>
+    <Fact>
+    Public Sub APlanAbolishingALawNamesTheLawAndItsAbolition()
+        Dim plan As New List(Of String) From {"도서관법 폐지법률안"}
+        plan.AddRange(Enumerable.Repeat("", 39))
+        plan.AddRange({"1. 제안이유", "법을 폐지하려는 것임.", "법률 제   호", "도서관법 폐지법률안", "도서관법을 폐지한다.", "", "부칙", "이 법은 공포한 날부터 시행한다."})
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim revision As String = "", addenda As String = "", compare As String = ""
+
+        Assert.True(New PlanDocumentParser(list).analyzePlanDoc(UtilHwpCtrl.getHwpData(String.Join(vbCrLf, plan)), list, revision, addenda, compare))
+
+        Assert.Equal("도서관법", list.LawViewMainLawDataList.LawName)
+        Assert.Equal(LawRevType.ABOLISH, list.LawViewMainLawDataList.LawRevType)
+    End Sub
+
     <Fact>
     Public Sub APlansAddendaStartAtTheirHeading()
         ' The 개정문's last command line stands right above the 부칙 (issue 59).
