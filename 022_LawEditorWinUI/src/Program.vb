@@ -139,17 +139,17 @@ Friend NotInheritable Class Program
 
             ' Per-user installer assembly entries for the two DevExpress RichEdit assemblies,
             ' keyed by the detected folder. The value strings are written exactly as they stand.
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.RichEdit.v11.1.Core.dll")
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.RichEdit.v11.1.Core.dll").Close()
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.RichEdit.v11.1.Core.dll", _
                                           "DevExpress.RichEdit.v11.1.Core,Version=""11.1.12.0"",Culture=""neutral"",PublicKeyToken=""B88D1754D700E49A"",ProcessorArchitecture=""MSIL""", _
                                           "Qia?U82mX?Hg-4?RSXos>[^r)89n%%3XFY,mnHqTg")
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.XtraRichEdit.v11.1.dll")
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.XtraRichEdit.v11.1.dll").Close()
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Installer\Assemblies\" & regFolder & "DevExpress.XtraRichEdit.v11.1.dll", _
                                           "DevExpress.XtraRichEdit.v11.1,Version=""11.1.12.0"",Culture=""neutral"",PublicKeyToken=""B88D1754D700E49A"",ProcessorArchitecture=""MSIL""", _
                                           "Qia?U82mX?Hg-4?RSXos>`A&7^%y5ovU_.B8@p3F4")
             ' Registers le3.openlink as a URL scheme: the empty "URL protocol" value marks it as
             ' one. Windows then runs the updater with the link as %1.
-            My.Computer.Registry.ClassesRoot.CreateSubKey("le3.openlink\shell\open\command")
+            My.Computer.Registry.ClassesRoot.CreateSubKey("le3.openlink\shell\open\command").Close()
             My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\le3.openlink\shell\open\command", "", """" & folder & "LawEditorUpdate.exe"" ""%1""")
             My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\le3.openlink\", _
                                           "URL protocol", _
@@ -186,16 +186,16 @@ Friend NotInheritable Class Program
                 My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\.law3x\shell\open\command", "", "") Is Nothing) Then
 
                 UtilLog.DateLog("[REGISTRY] Update the registries Law3x to open")
-                My.Computer.Registry.ClassesRoot.CreateSubKey("HKEY_CLASSES_ROOT\.law3x\.law3x\ShellNew")
+                My.Computer.Registry.ClassesRoot.CreateSubKey(".law3x\.law3x\ShellNew").Close()
                 My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\.law3x\ShellNew", "", "")
-                My.Computer.Registry.ClassesRoot.CreateSubKey("HKEY_CLASSES_ROOT\.law3x\DefaultIcon")
+                My.Computer.Registry.ClassesRoot.CreateSubKey(".law3x\DefaultIcon").Close()
                 My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\DefaultIcon", "", exePath & "PG_Icon_Law3X.exe,0")
 
-                My.Computer.Registry.ClassesRoot.CreateSubKey("HKEY_CLASSES_ROOT\.law3x\shell")
-                My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\F.law3x\shell", "", "open")
-                My.Computer.Registry.ClassesRoot.CreateSubKey("HKEY_CLASSES_ROOT\.law3x\shell\open")
+                My.Computer.Registry.ClassesRoot.CreateSubKey(".law3x\shell").Close()
+                My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\shell", "", "open")
+                My.Computer.Registry.ClassesRoot.CreateSubKey(".law3x\shell\open").Close()
                 My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\shell\open", "", "&Open")
-                My.Computer.Registry.ClassesRoot.CreateSubKey("HKEY_CLASSES_ROOT\.law3x\shell\open\command")
+                My.Computer.Registry.ClassesRoot.CreateSubKey(".law3x\shell\open\command").Close()
                 ' Opening a .law3x document runs the updater with the document path as %1.
                 My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\shell\open\command", "", """" & folder & "LawEditorUpdate.exe"" ""%1""")
                 My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\.law3x\shell\open\command", _
@@ -383,13 +383,13 @@ Friend NotInheritable Class Program
             threadMain.Join()
         End If
 
-        ' After the main window closes, every process with this entry assembly's name is killed.
-        ' That includes this one and any other running copies.
+        ' After the main window closes, this process is killed. Other running copies with this
+        ' entry assembly's name are left running.
         Dim proc() As System.Diagnostics.Process = _
             System.Diagnostics.Process.GetProcessesByName(Assembly.GetEntryAssembly().GetName().Name)
         Try
             For Each p As System.Diagnostics.Process In proc
-                p.Kill()
+                If p.Id = System.Diagnostics.Process.GetCurrentProcess().Id Then p.Kill()
             Next
         Catch ex As Exception
             UtilLog.DateLog(ex)
