@@ -390,7 +390,7 @@ Public Class UserEzLawTerm
                         If table.Rows(i)(1).ToString.IndexOf("~") = 0 And Not foundMatch.Value = "" Then
                             FindTextIndex = law.m_ctxt_cont.IndexOf(foundMatch.Value)
                             FindTextIndex = FindTextIndex + foundMatch.Value.Length
-                            FindText = law.m_ctxt_cont.Substring(FindTextIndex, 1)
+                            FindText = law.m_ctxt_cont.Substring(FindTextIndex, Math.Min(1, law.m_ctxt_cont.Length - FindTextIndex))
                             FindTextVal = Regex.Match(FindText, "[가-힣]").Value
 
                             If Not FindTextVal = "" Then
@@ -509,8 +509,16 @@ Public Class UserEzLawTerm
             LoadingHelper.LoadingClose()
 
             ' table3 arrives ByRef from the field, so this assignment replaces the form's table3
-            ' with the filtered copy. cnt and val1cnt keep the values numbered before filtering.
+            ' with the filtered copy. cnt and val1cnt are then numbered again for the kept rows.
             table3 = ChkFoundRow(table3, ParentPartList)
+            For i As Integer = 0 To table3.Rows.Count - 1
+                table3.Rows(i)(7) = i
+                If i > 0 AndAlso table3.Rows(i)(1).ToString() = table3.Rows(i - 1)(1).ToString() Then
+                    table3.Rows(i)(8) = CInt(table3.Rows(i - 1)(8)) + 1
+                Else
+                    table3.Rows(i)(8) = 1
+                End If
+            Next
 
         End If
 
@@ -948,7 +956,7 @@ Public Class UserEzLawTerm
         ' Main
         Dim main As frmMain = DirectCast(ParentForm, frmMain)
         ' Table3 행 인덱스
-        Dim Table3Row As Integer
+        Dim Table3Row As Integer = CInt(table3.Rows.Find(GridView2.GetFocusedDataRow()(12))(7))
         ' 현재 포커스 된 한글에디터 TextBlock
         Dim CurTextBlock As String = ""
 
@@ -959,8 +967,8 @@ Public Class UserEzLawTerm
         For Each tableRow As DataRow In table3.Rows
             If tableRow(2).ToString().Trim().Equals(CurTextBlock) Then
                 ' Several rows can share a match value, so the focused grid row's full key picks
-                ' the row. When nothing matches, Table3Row stays 0 and the first table3 row is
-                ' used.
+                ' the row. When nothing matches, Table3Row keeps the focused grid row's
+                ' occurrence.
                 If tableRow(12) = GridView2.GetFocusedDataRow()(12) Then
                     Table3Row = tableRow(7)
                     Exit For
@@ -973,9 +981,9 @@ Public Class UserEzLawTerm
         ' Table3 ChangeWordArr 가져옴
         Dim ChangeWordArray() As String = ConvertRegex(GridView2.GetFocusedRowCellValue("refinetext").ToString(), False)
         ' Table3 Parent Value
-        Dim PartVal() As String = Dr("ChangeWordArr")
+        Dim PartVal() As String = TryCast(Dr("ChangeWordArr"), String())
         ' Table3 Table3 변환 카운트
-        Dim val1cnt As Integer = PartVal.Length
+        Dim val1cnt As Integer = If(PartVal Is Nothing, 0, PartVal.Length)
         ' 변환될 순화용어
         Dim changeval1 As String = ChangeWordArray(0)
 
@@ -1044,9 +1052,9 @@ Public Class UserEzLawTerm
         ' Table3 ChangeWordArr 가져옴
         Dim ChangeWordArray() As String = ConvertRegex(GridView2.GetFocusedRowCellValue("refinetext").ToString(), False)
         ' Table3 Parent Value
-        Dim PartVal() As String = Dr("ChangeWordArr")
+        Dim PartVal() As String = TryCast(Dr("ChangeWordArr"), String())
         ' Table3 Table3 변환 카운트
-        Dim val1cnt As Integer = PartVal.Length
+        Dim val1cnt As Integer = If(PartVal Is Nothing, 0, PartVal.Length)
 
         ' 변환될 순화용어
         ChangeWord = ChangeWordArray(0)
@@ -1056,14 +1064,21 @@ Public Class UserEzLawTerm
             ChangeWord = ChangeWord.Replace(String.Format("(${0})", i), PartVal(i - 1))
         Next
 
-        ' Dr is not advanced inside the loop, so the same positioning, search and replacement run
-        ' once per table3 row.
+        ' Each table3 row of the focused term is positioned, searched and replaced with its own
+        ' captured texts.
         For i As Integer = 0 To table3.Rows.Count - 1
+            Dim Row As DataRow = table3.Rows(i)
+            If Not Row(1).ToString() = Dr(1).ToString() Then Continue For
+            Dim RowVal() As String = TryCast(Row("ChangeWordArr"), String())
+            Dim RowWord As String = ChangeWordArray(0)
+            For j As Integer = 1 To If(RowVal Is Nothing, 0, RowVal.Length)
+                RowWord = RowWord.Replace(String.Format("(${0})", j), RowVal(j - 1))
+            Next
             ' Hwp Search
-            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.SetPos(CInt(Dr("nList")), CInt(Dr("nPara")), CInt(Dr("nPos")))
-            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.findText(Dr("val2"), LawEditor.FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DIR_FORWARD, LawEditor.FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.SCOPE_ALL, "")
+            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.SetPos(CInt(Row("nList")), CInt(Row("nPara")), CInt(Row("nPos")))
+            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.findText(Row("val2"), LawEditor.FrameWork.HwpControl.UtilHwpCtrl.SEARCH_DIRECTION.DIR_FORWARD, LawEditor.FrameWork.HwpControl.UtilHwpCtrl.SEARCH_SCOPE.SCOPE_ALL, "")
             main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.MoveCurrentCaret()
-            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.ReplaceString(Dr("val2"), ChangeWord)
+            main.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.HOGI_VIEW).UtilHwp.ReplaceString(Row("val2"), RowWord)
         Next
 
         ' 순화대상 수형도 마지막 노드일 경우 Exit
@@ -1098,9 +1113,9 @@ Public Class UserEzLawTerm
         ' Table3 ChangeWordArr 가져옴
         Dim ChangeWordArray() As String = ConvertRegex(GridView2.GetFocusedRowCellValue("refinetext").ToString(), False)
         ' Table3 Parent Value
-        Dim PartVal() As String = Dr("ChangeWordArr")
+        Dim PartVal() As String = TryCast(Dr("ChangeWordArr"), String())
         ' Integer 순화용어 변환 갯수
-        Dim val1cnt As Integer = PartVal.Length
+        Dim val1cnt As Integer = If(PartVal Is Nothing, 0, PartVal.Length)
 
         Dim bodyCoreData = New RevCoreData()
         Dim DP As DocumentParser = bodyCoreData.getDocumentParser(LawWorkDetType.HOGI_VIEW, LawViewType.HOGI_VIEW, True)
