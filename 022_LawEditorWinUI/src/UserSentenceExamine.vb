@@ -13,6 +13,9 @@ Public Class UserSentenceExamine
     Private Sub RdoLwMethodSelect_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RdoLwMethodSelect.SelectedIndexChanged
         Dim intHeight As Integer
 
+        For i As Integer = PnSelectContent.Controls.Count - 1 To 0 Step -1
+            PnSelectContent.Controls(i).Dispose()
+        Next
         PnSelectContent.Controls.Clear()
         ' EditValue holds the item's Single value (0, 1 or 2); the string is compared numerically
         ' against the cases.
@@ -45,6 +48,9 @@ Public Class UserSentenceExamine
     Private Sub LawBtn1_Click(sender As Object, e As EventArgs) Handles LawBtn1.Click
         Dim intHeight As Integer
 
+        For i As Integer = PnSelectContent.Controls.Count - 1 To 0 Step -1
+            PnSelectContent.Controls(i).Dispose()
+        Next
         PnSelectContent.Controls.Clear()
         Dim result As String = RdoLwMethodSelect.EditValue
 
