@@ -9,6 +9,6 @@ Public Class Win32API
     ''' </summary>
     Public Declare Function IsIconic Lib "user32.dll" (ByVal hWnd As IntPtr) As Boolean
 
-    Public Declare Function LocalAlloc Lib "kernel32.dll" (ByVal flag As Integer, ByVal size As Integer) As String
-    Public Declare Function LocalFree Lib "kernel32.dll" (ByVal p As String) As String
+    Public Declare Function LocalAlloc Lib "kernel32.dll" (ByVal flag As Integer, ByVal size As Integer) As IntPtr
+    Public Declare Function LocalFree Lib "kernel32.dll" (ByVal p As IntPtr) As IntPtr
 End Class
