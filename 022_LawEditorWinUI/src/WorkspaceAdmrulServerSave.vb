@@ -140,8 +140,8 @@ Public Class WorkspaceAdmrulServerSave
         ' files, new rule data for any other case, or Nothing when a path was given but the
         ' download produced none.
         If lsb_rvs_legacyCommandLine = "" Or lsb_rvs_legacyLawContentPath <> "" Then
-            ' The extension test is case-sensitive, so ".LAW" falls through to building new data.
-            If IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3" Or IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3x" Or IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law" Then
+            ' The extension test ignores case, so the "system.Law" that the upload writes is opened.
+            If String.Equals(IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3", StringComparison.OrdinalIgnoreCase) Or String.Equals(IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3x", StringComparison.OrdinalIgnoreCase) Or String.Equals(IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law", StringComparison.OrdinalIgnoreCase) Then
                 Return lsb_rvs_legacyLawContentPath
             Else
                 Dim lawViewDataNewCreate As New LawUtilNewCreate(LawMainListData)
@@ -331,10 +331,11 @@ Public Class WorkspaceAdmrulServerSave
 
             ' UTF-8 without a byte order mark.
             Dim utfe8 As System.Text.Encoding = New System.Text.UTF8Encoding(False)
-            Dim Writer As IO.TextWriter = New IO.StreamWriter(SavePathXml, False, utfe8)
-            Writer.Write(xmlDoc.InnerXml)
-            Writer.Flush()
-            Writer.Close()
+            Using Writer As IO.TextWriter = New IO.StreamWriter(SavePathXml, False, utfe8)
+                Writer.Write(xmlDoc.InnerXml)
+                Writer.Flush()
+                Writer.Close()
+            End Using
 
             Dim lssb_xml_HwpSave As String = lawViewMainData.LawViewLawSubUtil(LawViewType.ALL, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.SUBCMT).HwpData
 
@@ -345,6 +346,7 @@ Public Class WorkspaceAdmrulServerSave
             HwpWin.UtilHwp.SaveAs(SavaPathLawContent)
 
         Catch ex1 As System.Threading.ThreadInterruptedException
+            Throw
         Catch ex As System.Threading.ThreadAbortException
         Catch ex2 As Exception
             Throw ex2
