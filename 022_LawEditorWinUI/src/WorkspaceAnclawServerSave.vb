@@ -127,7 +127,7 @@ Public Class WorkspaceAnclawServerSave
         LoadingHelper.ProgressBarPerformStep(60, "")
 
         Dim HwpWin As FrameWork.HwpControl.LEHwpEdit = Nothing
-        ' HWP errors are only logged, and LawDataHttpSend still runs afterwards.
+        ' An HWP error is logged and passed on, so LawDataHttpSend does not run.
         Try
             HwpWin = New FrameWork.HwpControl.LEHwpEdit
 
@@ -143,6 +143,8 @@ Public Class WorkspaceAnclawServerSave
 
         Catch ex As Exception
             UtilLog.DateLog(ex)
+            LoadingHelper.LoadingClose()
+            Throw
         Finally
 
             If Not HwpWin Is Nothing Then
