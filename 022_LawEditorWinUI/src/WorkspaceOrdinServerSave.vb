@@ -101,7 +101,7 @@ Public Class WorkspaceOrdinServerSave
         If (legacy_csFileName = "") Or (lsb_rvs_legacyLawContentPath <> "") Then
             ' Paths ending in .law3, .law3x or .law are returned for opening as files. Anything
             ' else returns a newly created document instead.
-            If System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3" Or System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3x" Or System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law" Then
+            If String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3", StringComparison.OrdinalIgnoreCase) Or String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3x", StringComparison.OrdinalIgnoreCase) Or String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law", StringComparison.OrdinalIgnoreCase) Then
                 Return lsb_rvs_legacyLawContentPath
             Else
                 '' XML을 가지고 
@@ -265,10 +265,11 @@ Public Class WorkspaceOrdinServerSave
             ' UTF8Encoding(False) writes amllinfo.xml without a byte order mark.
             Dim utf8WithoutBom As System.Text.Encoding = New System.Text.UTF8Encoding(False)
 
-            Dim writer As System.IO.TextWriter = New System.IO.StreamWriter(SavePathXml, False, utf8WithoutBom)
-            writer.Write(loadXmlDoc.InnerXml)
-            writer.Flush()
-            writer.Close()
+            Using writer As System.IO.TextWriter = New System.IO.StreamWriter(SavePathXml, False, utf8WithoutBom)
+                writer.Write(loadXmlDoc.InnerXml)
+                writer.Flush()
+                writer.Close()
+            End Using
 
             Dim LawHwpData As String
             LawHwpData = LawdataUildata.LawViewLawSubUtil(LawViewType.MainView, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.lsb).HwpData
@@ -276,6 +277,7 @@ Public Class WorkspaceOrdinServerSave
             hwpOnlyLawEdit.UtilHwp.SaveAs(SavaPathLawContent)
 
         Catch exa As Threading.ThreadInterruptedException
+            Throw
 
         Catch exb As Threading.ThreadAbortException
 
