@@ -109,11 +109,11 @@ Public Class easyLawAnalysis
         ElseIf Not (Me.BlockText = "") Then
             ' FindDr holds a detached copy of the first row whose BeforeWord contains BlockText.
             ' Only that first match is used.
-            FindDr = EasyLawTable.NewRow
+            FindDr = Me.EasyLawTable.DefaultView.ToTable(False, "first", "second", "third", "BeforeWord", "firstLv", "secondLv", "thirdLv", "wordLv", "AfterWord").NewRow
             For Each dr As DataRow In Me.EasyLawTable.Rows
                 If dr(4).ToString.Contains(Me.BlockText) Then
                     openSearch = True
-                    FindDr.ItemArray = dr.ItemArray
+                    FindDr.ItemArray = New Object() {dr(1), dr(2), dr(3), dr(4), dr(6), dr(7), dr(8), dr(9), dr(5)}
                     Dim CboSelectFirst As Com.ComboBoxData
                     CboSelectFirst = comboFirstDataList.Find(Function(x) x.ID = FindDr(4))
                     CboFirst.SelectedItem = CboSelectFirst
@@ -140,6 +140,7 @@ Public Class easyLawAnalysis
                     Call setCboData()
                 End If
             End If
+            FindDr = Nothing
         End If
     End Sub
 
@@ -152,7 +153,7 @@ Public Class easyLawAnalysis
         Dim returnFrm As New frmEasyLawSearch(Me.EasyLawTable)
 
         ' returnDr is a new row, so the Is Nothing check below always passes. The branch then
-        ' depends on column 0 (No), which GetTextValue never fills.
+        ' depends on column 4 (BeforeWord), which holds text only when a term matched.
         Me.returnDr = Me.EasyLawTable.NewRow
 
         returnFrm.TxtTerm.EditValue = Me.BlockText
@@ -166,7 +167,7 @@ Public Class easyLawAnalysis
             Next
 
             If Not Me.returnDr Is Nothing Then
-                If Not (Me.returnDr(0).ToString = "") Then
+                If Not (Me.returnDr(4).ToString = "") Then
 
                     Call setCboData()
 
@@ -280,7 +281,7 @@ Public Class easyLawAnalysis
                 Dim arrays(cnt1) As String
                 Dim changeStr As String
                 For i As Integer = 1 To cnt1
-                    arrays(i - 1) = Ex_RxString.Result(String.Format("${0}", i))
+                    arrays(i - 1) = Ex_RxString.Groups(i).Value
                 Next
 
                 changeStr = ConvertRegex(AfterWord.Text, False, cnt2)
@@ -321,9 +322,8 @@ Public Class easyLawAnalysis
         Dim tempAfterStr As String
 
 
-        ' A term with no marker passes through unchanged and cnt stays 0.
+        ' A term with no marker is one literal run, escaped in regex mode, and cnt stays 0.
         If RegChkStr = "" Then
-            BeforeAfterChk = False
             firstBool = False
             Dim newDr As DataRow = blockDt.NewRow
             newDr(0) = BeforeWord
@@ -392,9 +392,9 @@ Public Class easyLawAnalysis
                     Case ")"
                         Continue For
                     Case Else
-                        ' Literal runs are inserted unescaped, so characters such as ., ? or + in
-                        ' a term keep their regex meaning.
-                        changeWord = String.Format("{0}{1}", changeWord, strChar)
+                        ' Literal runs are escaped, so characters such as ., ? or + in a term
+                        ' match themselves.
+                        changeWord = String.Format("{0}{1}", changeWord, Regex.Escape(strChar))
                 End Select
             Next
         Else
@@ -474,15 +474,15 @@ Public Class easyLawAnalysis
         Dim HtmlCnt As Integer = 1
         Dim wordCnt As Integer = 1
 
-        ' vbCr is listed first, so a CRLF splits into two pieces with an empty piece between them.
-        ' RemoveEmptyEntries drops that piece along with any blank line.
-        tmpLine = tmptext.Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-        ' strArr(0) is the text before the first ★, which is why Value1Num starts at 1. The ★
-        ' lines of tmpLine and the sections of strArr are walked in step through Value1Num.
-        Dim strArr As String() = LawEditorProgramInfo.EasyLawAnalysis.Split("★")
         ' Any exception other than the ones named below ends parsing silently and keeps the rows
         ' already added.
         Try
+            ' vbCr is listed first, so a CRLF splits into two pieces with an empty piece between them.
+            ' RemoveEmptyEntries drops that piece along with any blank line.
+            tmpLine = tmptext.Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            ' strArr(0) is the text before the first ★, which is why Value1Num starts at 1. The ★
+            ' lines of tmpLine and the sections of strArr are walked in step through Value1Num.
+            Dim strArr As String() = LawEditorProgramInfo.EasyLawAnalysis.Split("★")
             For I As Integer = 0 To tmpLine.Length - 1
                 If tmpLine(I).Contains("★") Then
                     row1 = ""
@@ -507,10 +507,9 @@ Public Class easyLawAnalysis
 
                                 ' A → heading followed directly by another → heading gets a row
                                 ' with empty words and wordLv 0, so it still shows in the combos.
-                                ' K + 1 is not bounds-checked. When → is the last line of a
-                                ' section, the exception goes to the catch-all below and loading
-                                ' stops with the rows added so far.
-                                If strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(K + 1).Contains("→") Then
+                                ' A → heading that is the last line of a section is treated the
+                                ' same way.
+                                If K + 1 = strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length OrElse strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(K + 1).Contains("→") Then
                                     Dim newDr1 As DataRow = EasyLawTable.NewRow
                                     newDr1(1) = row1
                                     newDr1(2) = row2
@@ -535,7 +534,7 @@ Public Class easyLawAnalysis
                                     row3 = strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(K).Replace("●", "").Trim
                                     Value5Num = Value5Num + 1
                                     wordCnt = 1
-                                    If strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(K + 1).Contains("●") Then
+                                    If K + 1 = strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length OrElse strArr(J).Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)(K + 1).Contains("●") Then
                                         Dim newDr2 As DataRow = EasyLawTable.NewRow
                                         newDr2(1) = row1
                                         newDr2(2) = row2
