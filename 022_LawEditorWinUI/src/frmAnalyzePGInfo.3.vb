@@ -106,9 +106,9 @@ Partial Public Class frmAnalyzePGInfo
             If workspaceDataList.LawViewMainLawDataList.LawEFDate = "" Then workspaceDataList.LawViewMainLawDataList.LawANCDate = lawPGUtilComWork.makeDateFormat(UtilString.TrimAll(dt_ancYd.Text)).ToString("yyyy. M. d.")
             workspaceDataList.LawViewMainLawDataList.LawEFDate = lawPGUtilComWork.makeDateFormat(dt_basicEfYd.Text).ToString("yyyy. M. d.")
 
-            udt_basicYd = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.EFYD)
-            ' The effective date table is rebuilt from scratch, with the basic date row added
-            ' before the grid rows.
+            udt_basicYd = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.EFYD).Clone()
+            ' The effective date table is rebuilt from scratch in a copy, with the basic date row
+            ' added before the grid rows.
             udt_basicYd.Clear()
             udr_basicYd = udt_basicYd.NewRow
             udr_basicYd("JOMUN") = UtilContents.LAW_LIST_EFYD_NAME_BASIC
@@ -151,9 +151,10 @@ Partial Public Class frmAnalyzePGInfo
 
             Close()
         Catch ex As Exception
-            ' On error the dialog stays open without a result, and changes made before the error
-            ' remain in the document.
+            ' On error the dialog stays open without a result. Fields set before the error remain
+            ' in the document; the effective date table is kept as it was.
             UtilLog.DateLog(ex)
+            MessageHelper.openMessageBox(ex.Message)
         End Try
     End Sub
 
