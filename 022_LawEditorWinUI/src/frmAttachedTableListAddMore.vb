@@ -22,6 +22,7 @@ Public Class frmAttachedTableListAddMore
     Private Sub BtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_ok.Click
 
         If TxtFileName.EditValue = "" Then
+            MessageHelper.openMessageBox("추가할 파일을 선택하세요.")
             Return
         End If
 
