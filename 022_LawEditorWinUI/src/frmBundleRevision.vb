@@ -44,9 +44,9 @@ Public Class frmBundleRevision
     Private Sub ConfirmWord()
 
         For Each DR As DataRow In SaveTable.Rows
-            ' A saved term that contains the passed text counts as already listed, so the add
+            ' A saved term equal to the passed text counts as already listed, so the add
             ' dialog is skipped.
-            If DR(0).ToString().Contains(stxt) Then
+            If DR(0).ToString() = stxt.Trim() Then
                 dragWordChk = True
                 Exit For
             End If
@@ -130,7 +130,7 @@ Public Class frmBundleRevision
 
             End If
         Catch ex As Exception
-
+            MessageBox.Show(Me, ex.Message)
         End Try
         GrdCur_Rev_Word.DataSource = TempTable
         ' Renumbers the number column from 1 after a removal.

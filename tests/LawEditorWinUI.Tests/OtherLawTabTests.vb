@@ -352,4 +352,34 @@ Public Class OtherLawTabTests
         Assert.Contains("제3조제2항 중", UtilHwpCtrl.getHwpText(other.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData))
     End Sub
 
+    ''' <summary>
+    ''' 일괄자구변경 on a word selected in the draft that a listed term only contains (이용자, in "이용자 정보") offers to add
+    ''' that word: its add dialog opens with it, also while no window of the program is the active one.
+    ''' </summary>
+    <Fact>
+    Public Sub BatchChangeOffersToAddTheSelectedWord()
+        main.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemBundleRevisionTermList("이용자 정보", "이용자 개인정보", "0", LawRevPartType.BundleRevision)
+        Dim hwp As UtilHwpCtrl = main.workspaceEditorTab.GetSelectedHwpControl().UtilHwp
+        hwp.MoveToBegin()
+        hwp.findText("이용자", UtilHwpCtrl.SEARCH_DIRECTION.DIR_FORWARD, UtilHwpCtrl.SEARCH_SCOPE.SCOPE_ALL, "")
+        Dim offered As String = Nothing
+        Dim ticks As Integer = 0
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       ticks += 1
+                                       For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf form Is frmBundleRevisionItemAdd AndAlso form.Visible Then
+                                               offered = form.Controls.Find("TxtRevisionBef", True).Single().Text
+                                               form.Close()
+                                           ElseIf TypeOf form Is frmBundleRevision AndAlso form.OwnedForms.Length = 0 AndAlso (offered IsNot Nothing OrElse ticks > 30) Then
+                                               form.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            timer.Start()
+            main.MenuProcess(LawMenuEventType.RevisionToolBatchChange)
+        End Using
+        Assert.Equal("이용자", offered)
+    End Sub
+
 End Class
