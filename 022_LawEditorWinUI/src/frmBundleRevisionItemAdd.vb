@@ -11,8 +11,10 @@ Public Class frmBundleRevisionItemAdd
 
     Private Sub frmBundleRevisionItemAdd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Places the dialog 320 pixels right of the window active at load time, with the same top
-        ' edge.
-        Me.Location = New Point(System.Windows.Forms.Form.ActiveForm.Location.X + 320, System.Windows.Forms.Form.ActiveForm.Location.Y)
+        ' edge; with no active window the default location is kept.
+        Dim activeFrm As System.Windows.Forms.Form = System.Windows.Forms.Form.ActiveForm
+        If activeFrm Is Nothing Then Exit Sub
+        Me.Location = New Point(activeFrm.Location.X + 320, activeFrm.Location.Y)
     End Sub
 
     Private Sub BtnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAdd.Click
