@@ -62,8 +62,8 @@ Public Class frmCompDocPop
     '/* 폼 핸들링 함수                                                                 */
     '/* ============================================================================== */
     Private Sub frmCompDocPop_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Every exception in Load is swallowed and the form still opens. m_ocx_work is created
-        ' last, so it stays Nothing if any earlier step throws.
+        ' Every exception in Load is logged and the form still opens. m_ocx_work is created
+        ' last, and the Catch creates it if an earlier step throws.
         Try
             '-----------------------------------------------------------------------------
             ' 문서 로드
@@ -95,6 +95,10 @@ Public Class frmCompDocPop
             Me.m_ocx_work = New LEHwpEdit()
         Catch ex As Exception
             Dim m_oRet As Integer = 0
+            LawEditor.FrameWork.Com.UtilLog.DateLog(ex)
+            If (Me.m_ocx_work Is Nothing) Then
+                Me.m_ocx_work = New LEHwpEdit()
+            End If
         End Try
     End Sub
     ''' <summary>
