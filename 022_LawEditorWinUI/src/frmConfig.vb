@@ -141,6 +141,7 @@ Public Class frmConfig
         If CLng(ig.DpiX) <> 96 Then
             Me.Size = New System.Drawing.Size(Me.Width, Me.Height + uConFigTab.Height - 300)
         End If
+        ig.Dispose()
     End Sub
 
     Private Sub LawBtn2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LawBtn2.Click
