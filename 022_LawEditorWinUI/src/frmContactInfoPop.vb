@@ -100,10 +100,8 @@ Public Class frmContactInfoPop
                     For Each dr1 As DataRow In dt_rf_emd.Rows
 
                         For Each dr2 As DataRow In conDt.Rows
-                            ' The counter rises for every pair of date and contact, matched or
-                            ' not. With 2 dates and 3 contacts, where the second date is selected,
-                            ' the rows are numbered 4, 5, 6.
-                            iCnt += 1
+                            ' The counter rises only for rows that are added, so they are
+                            ' numbered from one.
                             Dim org_nm As String = "전체"
                             ' A non-empty organisation name gives "ORG_NM(DPT_NM)"; otherwise only
                             ' the department name is shown.
@@ -115,6 +113,7 @@ Public Class frmContactInfoPop
                             ' Only the selected effective date adds rows. If that date occurs
                             ' twice in the date table, each contact is added twice.
                             If enfc_ymd = LawViewData.LawSelectEFDate Then
+                                iCnt += 1
                                 Dim DRow As DataRow = dt.NewRow
                                 DRow.Item(0) = iCnt
                                 DRow.Item(1) = org_nm
@@ -148,7 +147,7 @@ Public Class frmContactInfoPop
         ' pick the wrong row.
         Dim selectRowIndex As Integer = Me.gv_contactInfoList.GetFocusedDataSourceRowIndex
 
-        Me.LawViewData.LawViewLawDataList.DataTable(LawViewDataListType.law_Contact).Rows(selectRowIndex).Delete()
+        Me.LawViewData.LawViewLawDataList.DataTable(LawViewDataListType.law_Contact).DefaultView(selectRowIndex).Row.Delete()
 
         Me.grd_contactInfoList.DataSource = LawViewData.LawViewLawDataList.DataTable(LawViewDataListType.law_Contact)
     End Sub
