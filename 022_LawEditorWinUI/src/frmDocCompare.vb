@@ -339,11 +339,15 @@ Public Class frmDocCompare
         End If
 
         ' This is the same percent-then-row mapping as the original side, but it uses the modified
-        ' document's own maximum. Here no Catch surrounds it.
-        Dim nowScrollLocation As Integer = CInt(LeHwpModified_FormFix.UtilHwp.getScrollVPos() / gv_modMaxVScrollLocation * 100)
-        Dim rowIndex As Integer = CInt(nowScrollLocation / 100 * gv_scrollRowCount)
+        ' document's own maximum. The Catch below logs any error, as on the original side.
+        Try
+            Dim nowScrollLocation As Integer = CInt(LeHwpModified_FormFix.UtilHwp.getScrollVPos() / gv_modMaxVScrollLocation * 100)
+            Dim rowIndex As Integer = CInt(nowScrollLocation / 100 * gv_scrollRowCount)
 
-        ilb_compareSpotList.SelectedIndex = rowIndex
+            ilb_compareSpotList.SelectedIndex = rowIndex
+        Catch ex As Exception
+            UtilLog.DateLog(ex)
+        End Try
 
     End Sub
     Private Sub tb_compareSpotList_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ilb_compareSpotList.MouseUp
@@ -475,8 +479,8 @@ Public Class frmDocCompare
 
                         For k As Integer = rcp.m_revv_law_list.Count - 1 To 0 Step -1
 
-                            ' Only indexes present in both lists are paired. The first index
-                            ' beyond m_curr_law_list ends this part.
+                            ' Only indexes present in both lists are paired. Indexes beyond
+                            ' m_curr_law_list are skipped.
                             If k < rcp.m_curr_law_list.Count Then
 
                                 Dim orgLawPat As LawPart = rcp.m_curr_law_list(k)
@@ -517,7 +521,7 @@ Public Class frmDocCompare
                                                     ' The code walks to the first following part that
                                                     ' exists in the original, capped at about a hundred
                                                     ' steps.
-                                                    Do While revLawPart.m_is_exist_ori <> True
+                                                    Do While revLawPart IsNot Nothing AndAlso revLawPart.m_is_exist_ori <> True
 
                                                         revLawPart = revLawPart.m_next_lawi
                                                         tempCount = tempCount + 1
@@ -555,7 +559,7 @@ Public Class frmDocCompare
                                 End If
 
                             Else
-                                Exit For
+                                Continue For
                             End If
 
                         Next
@@ -567,7 +571,7 @@ Public Class frmDocCompare
             End If
 
         Catch ex As Exception
-
+            UtilLog.DateLog(ex)
         End Try
 
     End Sub
