@@ -49,8 +49,8 @@ Public Class frmDocumentsComparePop
 
         Try
 
-            Me.uDocumentsComapre = New uDocumentsComapre(Me, Me.workspaceDataList, Me.uShowCompareResult)
             Me.uShowCompareResult = New uShowCompareResult(Me, Me.workspaceDataList)
+            Me.uDocumentsComapre = New uDocumentsComapre(Me, Me.workspaceDataList, Me.uShowCompareResult)
 
             Me.uShowCompareResult.Dock = DockStyle.Fill
 
@@ -60,6 +60,14 @@ Public Class frmDocumentsComparePop
 
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Releases both views, including the one not currently attached to pnl_viewSubPage.
+    ''' </summary>
+    Private Sub frmDocumentsComparePop_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Me.uDocumentsComapre IsNot Nothing Then Me.uDocumentsComapre.Dispose()
+        If Me.uShowCompareResult IsNot Nothing Then Me.uShowCompareResult.Dispose()
     End Sub
 
     ''' <summary>
