@@ -70,10 +70,11 @@ Public Class frmEnDateWrite
                 Me.GrdDanserList.DataSource = targetTable
 
             Catch ex As Exception
-
+                UtilLog.DateLog(ex)
+                MessageHelper.openMessageBox(RError.ERR0001, ex)
             End Try
         Finally
-            ' Also closes the loading window when the inner Catch swallows an exception.
+            ' Also closes the loading window when the inner Catch handles an exception.
             LoadingHelper.LoadingClose()
         End Try
     End Sub
@@ -85,7 +86,7 @@ Public Class frmEnDateWrite
             LoadTableColumn()
         Else
             ' Reuses assignments stored by a previous Apply instead of re-extracting the articles.
-            Me.GrdDanserList.DataSource = workspaceDataList.LawViewMainLawDataList.EndateTable
+            Me.GrdDanserList.DataSource = workspaceDataList.LawViewMainLawDataList.EndateTable.Copy
         End If
 
         LwEnDateWrite()
@@ -220,8 +221,7 @@ Public Class frmEnDateWrite
 
                 If rowArr.Length <> 0 Then
 
-                    ' Stays 0 when the period box is empty, so elapsed rows then sort as the
-                    ' schedule date itself.
+                    ' Stays 0 when the period box is empty.
                     Dim IntEfStr As Integer
                     If TxtLapseDateInput_Danser.Text <> "" Then
                         ' Non-numeric text throws here. The Catch below logs it and shows a
@@ -236,18 +236,11 @@ Public Class frmEnDateWrite
                         For j As Integer = 0 To rowArr.Length - 2 - i
                             If rowArr(j)(4) = 1 And rowArr(j)(2) <> "" Then
                                 minTypeDate = DateTime.Parse(rowArr(j)(2))
-                            ElseIf rowArr(j)(4) = 2 Then
+                            ElseIf rowArr(j)(4) = 2 And Not workspaceDataList.LawViewMainLawDataList.LawANCScheduleDate = "" Then
                                 minTypeDate = workspaceDataList.LawViewMainLawDataList.LawANCScheduleDate
-                                ' SelectedIndex follows the combo items 일, 개월, 년. A period of 3
-                                ' with index 1 adds three months to the schedule date.
-                                Select Case CboLapseDateType_Danser.SelectedIndex
-                                    Case 0
-                                        minTypeDate = minTypeDate.AddDays(IntEfStr)
-                                    Case 1
-                                        minTypeDate = minTypeDate.AddMonths(IntEfStr)
-                                    Case 2
-                                        minTypeDate = minTypeDate.AddYears(IntEfStr)
-                                End Select
+                                ' The row's own stored period is added to the schedule date. A stored
+                                ' "공포 후 3개월" adds three months.
+                                minTypeDate = AddStoredLapse(minTypeDate, rowArr(j)(2).ToString())
                             End If
 
                             If rowArr(j + 1)(4) = 1 Then
@@ -256,14 +249,7 @@ Public Class frmEnDateWrite
                                 maxTypeDate = DateTime.Parse(rowArr(j + 1)(2))
                             ElseIf rowArr(j + 1)(4) = 2 And Not workspaceDataList.LawViewMainLawDataList.LawANCScheduleDate = "" Then
                                 maxTypeDate = DateTime.Parse(workspaceDataList.LawViewMainLawDataList.LawANCScheduleDate)
-                                Select Case CboLapseDateType_Danser.SelectedIndex
-                                    Case 0
-                                        maxTypeDate = maxTypeDate.AddDays(IntEfStr)
-                                    Case 1
-                                        maxTypeDate = maxTypeDate.AddMonths(IntEfStr)
-                                    Case 2
-                                        maxTypeDate = maxTypeDate.AddYears(IntEfStr)
-                                End Select
+                                maxTypeDate = AddStoredLapse(maxTypeDate, rowArr(j + 1)(2).ToString())
                             End If
 
                             If DateTime.Compare(minTypeDate, maxTypeDate) > 0 Then
@@ -380,6 +366,20 @@ Public Class frmEnDateWrite
 
     End Sub
 
+    Private Function AddStoredLapse(baseDate As Date, stored As String) As Date
+        Dim m As Match = Regex.Match(stored, "([0-9]+)\s*(일|개월|년)")
+        If Not m.Success Then Return baseDate
+        Dim n As Integer = CInt(m.Groups(1).Value)
+        Select Case m.Groups(2).Value
+            Case "일"
+                Return baseDate.AddDays(n)
+            Case "개월"
+                Return baseDate.AddMonths(n)
+            Case Else
+                Return baseDate.AddYears(n)
+        End Select
+    End Function
+
     Private Sub DanserListRowAdd()
 
         Dim strADValue As String = RdoDanserEnDate.EditValue
@@ -444,7 +444,7 @@ Public Class frmEnDateWrite
             ' Key codes 48-57 are top-row digits and 96-105 are keypad digits. KeyDown fires
             ' before the key reaches the box, so the first key typed into an empty box is not
             ' checked.
-            If TxtLapseDateInput_Basic.Text.Length > 0 And (CInt(e.KeyCode) < 48 Or CInt(e.KeyCode) > 57) And (CInt(e.KeyCode) < 96 Or CInt(e.KeyCode) > 105) And Not e.KeyCode = Keys.Back And Not e.KeyCode = Keys.Enter Then
+            If TxtLapseDateInput_Basic.Text.Length > 0 And (CInt(e.KeyCode) < 48 Or CInt(e.KeyCode) > 57) And (CInt(e.KeyCode) < 96 Or CInt(e.KeyCode) > 105) And Not e.KeyCode = Keys.Back And Not e.KeyCode = Keys.Enter And Not e.KeyCode = Keys.Tab And Not e.KeyCode = Keys.Delete And Not (e.KeyCode >= Keys.PageUp And e.KeyCode <= Keys.Down) Then
                 MessageHelper.openMessageBox("숫자만 입력하세요")
                 TxtLapseDateInput_Basic.Text = ""
             End If
@@ -456,7 +456,7 @@ Public Class frmEnDateWrite
             updateDanserEfDate(False)
         Else
 
-            If TxtLapseDateInput_Danser.Text.Length > 0 And (CInt(e.KeyCode) < 48 Or CInt(e.KeyCode) > 57) And (CInt(e.KeyCode) < 96 Or CInt(e.KeyCode) > 105) And Not e.KeyCode = Keys.Back Then
+            If TxtLapseDateInput_Danser.Text.Length > 0 And (CInt(e.KeyCode) < 48 Or CInt(e.KeyCode) > 57) And (CInt(e.KeyCode) < 96 Or CInt(e.KeyCode) > 105) And Not e.KeyCode = Keys.Back And Not e.KeyCode = Keys.Tab And Not e.KeyCode = Keys.Delete And Not (e.KeyCode >= Keys.PageUp And e.KeyCode <= Keys.Down) Then
 
                 MessageHelper.openMessageBox("숫자만 입력하세요")
                 TxtLapseDateInput_Danser.Text = ""
@@ -484,15 +484,16 @@ Public Class frmEnDateWrite
             tmpControl.UtilHwp.InsertText(strContent)
             Dim rtnTxt As String = tmpControl.UtilHwp.GetText(False)
 
-            workspaceDataList.LawViewMainLawDataList.EndateTable = GrdDanserList.DataSource
-            ' Owner must be frmMain. Otherwise DirectCast throws, the Catch only logs it, and the
-            ' form stays open.
+            ' Owner must be frmMain. Otherwise DirectCast throws, the Catch logs and reports it,
+            ' and the form stays open.
             DirectCast(Owner, frmMain).mainBackWorker.applyADContents(rtnTxt, False)
+            workspaceDataList.LawViewMainLawDataList.EndateTable = GrdDanserList.DataSource
             Me.Close()
 
 
         Catch ex As Exception
             UtilLog.DateLog(ex)
+            MessageHelper.openMessageBox(RError.ERR0001, ex)
         Finally
             tmpControl.Dispose()
         End Try
@@ -528,7 +529,7 @@ Public Class frmEnDateWrite
     End Sub
 
     Private Sub DtAPointDay_Basic_EditValueChanged(sender As Object, e As EventArgs) Handles DtAPointDay_Basic.EditValueChanged
-        If Not workspaceDataList Is Nothing And TxtLapseDateInput_Basic.Text.Trim.Length > 0 Then SetEnDateText()
+        If Not workspaceDataList Is Nothing And DtAPointDay_Basic.Text.Trim.Length > 0 Then SetEnDateText()
     End Sub
 
     Private Sub TxtLapseDateInput_DanserValueChanged(sender As Object, e As EventArgs) Handles TxtLapseDateInput_Danser.EditValueChanged
