@@ -169,7 +169,7 @@ Partial Public Class frmErrorReportList
 
             Next
 
-            GridView1.SelectRow(1)
+            GridView1.SelectRow(0)
 
         Catch abortEx As Threading.ThreadAbortException
         Catch interruptedEx As Threading.ThreadInterruptedException
@@ -179,6 +179,9 @@ Partial Public Class frmErrorReportList
         Catch ex As Exception
             LoadingHelper.LoadingClose()
             MessageHelper.openMessageBox(ContentsDefined.MESSAGE_ALERT_SERVER_NOT_WORK, ex)
+        Finally
+            Dt_Reg_From.Properties.EditMask = "yyyy년 M월 d일"
+            Dt_Reg_To.Properties.EditMask = "yyyy년 M월 d일"
         End Try
 
         ' This also runs after either catch, so the progress bar always finishes and loading is
