@@ -68,7 +68,8 @@ Public Class frmErrorReportNew
             LawViewMainDataFileSave.Save(strFileName & strLawFileExt, workspaceDataList)
 
             ' The log takes the same base name as the draft, so the two files share one suffix.
-            File.Copy(String.Format("{0}\{1}_Log.log", UtilFolder.GetLogFolder, DateTime.Now.ToString("yyyyMMdd")), strFileName & ".log")
+            Dim strLogSource As String = String.Format("{0}\{1}_Log.log", UtilFolder.GetLogFolder, DateTime.Now.ToString("yyyyMMdd"))
+            If File.Exists(strLogSource) AndAlso Not File.Exists(strFileName & ".log") Then File.Copy(strLogSource, strFileName & ".log")
 
             Try
                 ' Each existing file is uploaded with its own helper. A file that was not written
@@ -109,7 +110,9 @@ Public Class frmErrorReportNew
             ClsRpt.WebParameter.Add("LAWNETTYPE", CStr(CInt(LawUtilCom.LawNetworkInner1)))
             ClsRpt.WebParameter.Add("DS_STATUS", "신고완료")
             '* 컴퓨터환경
-            ClsRpt.WebParameter.Add("WINVER", CStr(Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion").GetValue("ProductName")))
+            Using WinKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
+                ClsRpt.WebParameter.Add("WINVER", CStr(WinKey.GetValue("ProductName")))
+            End Using
             ClsRpt.WebParameter.Add("HWPVER", GetHwpVer())
 
             ClsRpt.HttpWebRequestString(Nothing, "")
@@ -149,6 +152,7 @@ Public Class frmErrorReportNew
         'Hwp로 시작하는건 한글이다. 
         Dim LmKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\HNC\Shared\Install Information")
         If LmKey Is Nothing Then Return ("한글 등록정보 없음")
+        Dim RootKey As RegistryKey = LmKey
         Dim arrayKey As String() = LmKey.GetSubKeyNames()
         Dim hwpkey As String = Array.Find(Of String)(arrayKey, New Predicate(Of String)(AddressOf PredicateHwp))
         '즉 한글10뿐만아니라 한글9도 설치되어 있으므로 Hwp90은 무시한다. 
@@ -171,6 +175,8 @@ Public Class frmErrorReportNew
                 sProgId = CType(LmKey.GetValue("path"), String)
                 sHwp = String.Format("{0}{1}\Hwp.exe", sProgId, hwpkey)     '2016-06-22
         End Select
+        If LmKey IsNot Nothing AndAlso LmKey IsNot RootKey Then LmKey.Close()
+        RootKey.Close()
         If Not File.Exists(sHwp) Then sHwp = sHwp.Replace("Hwp2007", "Hwp70")
         Dim hVersion As String = ""
         Dim fileVer As FileVersionInfo = Nothing
@@ -182,7 +188,11 @@ Public Class frmErrorReportNew
 
         If Not (fileVer Is Nothing) Then
             hVersion = fileVer.ProductName
-            hVersion = hVersion.Substring(hVersion.IndexOf("20"), 4)
+            If hVersion IsNot Nothing AndAlso hVersion.IndexOf("20") >= 0 AndAlso hVersion.IndexOf("20") + 4 <= hVersion.Length Then
+                hVersion = hVersion.Substring(hVersion.IndexOf("20"), 4)
+            Else
+                hVersion = ""
+            End If
 
             HOffice1stMajorPart = fileVer.FileMajorPart
             HOffice1stMinorPart = fileVer.FileMinorPart
