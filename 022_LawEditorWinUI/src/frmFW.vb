@@ -228,7 +228,7 @@ Public Class frmFW
                 Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_공고연도", Format(Now(), "yyyy"))
                 Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_기관장호칭", LawEditorProgramInfo.LawUserInfo.EfThirdSpot)
 
-                Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_마감일자", "")
+                Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_마감일자", Format(DateAdd("d", 47, Now()), "yyyy년 M월 d일"))
                 Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_주소", LawEditorProgramInfo.LawUserInfo.OfficeAddress)
                 Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_전자우편", LawEditorProgramInfo.LawUserInfo.Email)
                 Me.fw_HwpEdit.UtilHwp.FieldInsertText("F_법령구분", getTypeStr(Me.gv_lawTypeTop, Me.gv_lawTypeSub))
