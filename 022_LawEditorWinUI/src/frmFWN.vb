@@ -33,7 +33,7 @@ Public Class frmFWN
 
         Try
 
-            If _FWDocument.RevCoreData IsNot Nothing Then
+            If _RevCoreData IsNot Nothing Then
 
                 If Me.MainLawData Is Nothing Then
 
