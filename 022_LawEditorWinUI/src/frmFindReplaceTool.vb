@@ -4,7 +4,7 @@ Imports LawEditor.FrameWork.HwpControl
 Public Class frmFindReplaceTool
 
     Private planHwpCtrl As LEHwpEdit
-    Private ReplaceFunction As Boolean
+    Private ReplaceFunction As Boolean = True
 
     Public Enum FindType
         Find
@@ -48,7 +48,6 @@ Public Class frmFindReplaceTool
         cmb_directionCombo.SelectedIndex = 2
 
         getToolUseHistory("All")
-        ReplaceFunction = True
         cbt_findText.Focus()
     End Sub
 
