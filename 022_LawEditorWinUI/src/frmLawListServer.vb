@@ -194,7 +194,7 @@ Partial Public Class frmLawListServer
         column.ColumnName = "LS_CLS_NM"
         dt2.Columns.Add(column)
 
-        Me.gd_lawList.DataSource = dt
+        Me.gd_lawList.DataSource = dt2
 
 
     End Sub
@@ -231,9 +231,8 @@ Partial Public Class frmLawListServer
 
             '열람 웹서비스 호출
             Dim flagAuthLawOpen As String = "N"
-            ' In VB, And binds tighter than Or. So the DOEUM net-type test applies only to the
-            ' last UserOrgKind = "중앙행정기관" term. The other three checks set "Y" on any net type.
-            If LawEditorProgramInfo.LawUserInfo.usrTpNm = "중앙부처" Or LawEditorProgramInfo.LawUserInfo.UserOrgKind = "중앙부처" Or LawEditorProgramInfo.LawUserInfo.usrTpNm = "중앙행정기관" Or LawEditorProgramInfo.LawUserInfo.UserOrgKind = "중앙행정기관" _
+            ' The DOEUM net-type test applies to all four user type and organisation kind checks.
+            If (LawEditorProgramInfo.LawUserInfo.usrTpNm = "중앙부처" Or LawEditorProgramInfo.LawUserInfo.UserOrgKind = "중앙부처" Or LawEditorProgramInfo.LawUserInfo.usrTpNm = "중앙행정기관" Or LawEditorProgramInfo.LawUserInfo.UserOrgKind = "중앙행정기관") _
                     And LawComGlobal.LawNetType = Com.LawNetType.DOEUM Then
                 flagAuthLawOpen = "Y"
             End If
