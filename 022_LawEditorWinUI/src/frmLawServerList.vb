@@ -87,7 +87,7 @@ Public Class frmLawServerList
                     Case LawTopType.Admrul
                         serverSave = New WorkspaceAdmrulServerSave
                     Case LawTopType.NONE
-
+                        serverSave = New WorkspaceLsiServerSave
                 End Select
 
             End If
@@ -109,7 +109,7 @@ Public Class frmLawServerList
 
             Dim resultObject = serverSave.downloadLawFile(serverInfo, False)
 
-            If resultObject.GetType().ToString() = GetType(LawViewMainLawData).ToString() Then
+            If resultObject.GetType().ToString() = GetType(LawViewMainList).ToString() Then
                 workspaceDataList = New LawViewMainList
                 workspaceDataList = CType(resultObject, LawViewMainList)
                 ' The dialog must be shown with a frmMain owner, or this cast and the one below
