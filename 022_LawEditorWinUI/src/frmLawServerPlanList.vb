@@ -222,6 +222,8 @@ Public Class frmLawServerPlanList
         Dim webhelper As HttpWebHelper
         Dim ServerCreate As WorkspaceServerSaveIF = Nothing
         If workspaceDataList Is Nothing Then
+            MessageHelper.openMessageBox("작업하신 " + lawTitle + "을 서버에 저장할 수 없습니다.")
+            Return
             ServerCreate = New WorkspaceLsiServerSave
 
             If MessageHelper.openMessageYesNo("작업하신 [" + workspaceDataList.LawViewMainLawDataList.LawName + "]을 초안작성 진행하시겠습니까?", "초안작성") = Windows.Forms.DialogResult.Yes Then
@@ -252,14 +254,6 @@ Public Class frmLawServerPlanList
                         If workspaceDataList.LawViewMainLawDataList.LawCommandLine Is Nothing Then
                             workspaceDataList.LawViewMainLawDataList.LawCommandLine = New LawViewDataServerInfo
                         End If
-                        If LawEditorProgramInfo.LawUserInfo.UserSEQ = "22832" Then
-                            workspaceDataList.LawViewMainLawDataList.LawCommandLine.LbicId = "9900000000004"
-                            workspaceDataList.LawViewMainLawDataList.LawFileModify = False
-                            For jo As Integer = 0 To workspaceDataList.LawViewMainDataListTabeob.Count - 1
-                                workspaceDataList.LawViewMainDataListTabeob(jo).LawFileModify = False
-                            Next
-                            ServerCreate.SetLawMainDataUpLoad(workspaceDataList)
-                        Else
                             webhelper = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.InsRemndlfdlgCur, HttpWebHelper.HttpWebServerType.AWS)
 
                             ' This overrides the AWS server type passed to the constructor, so the
@@ -281,7 +275,6 @@ Public Class frmLawServerPlanList
                                 Next
                                 ServerCreate.SetLawMainDataUpLoad(workspaceDataList)
                             End If
-                        End If
                     End If
                 Case FrameWork.Com.LawTopType.Ordin
                     ServerCreate = New WorkspaceOrdinServerSave
