@@ -352,7 +352,7 @@ Partial Public Class frmMain
         Me.Refresh()
 
         ' The window handle setup and the service notice run in their own block. Any failure here
-        ' is ignored, and the notice is shown on every start.
+        ' is logged, and the notice is shown on every start.
         Try
             workspaceEditorTab.setWindowHandle()
 
@@ -376,7 +376,7 @@ Partial Public Class frmMain
             MessageHelper.openMessageBox(msg)
 
         Catch ex As Exception
-
+            UtilLog.DateLog(ex)
         End Try
 
     End Sub
