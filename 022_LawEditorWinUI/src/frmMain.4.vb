@@ -18,7 +18,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Runs a move, exchange or move-mark on the article or paragraph under the cursor in the
-    ''' active document. Any failure is only logged, so the user gets no message.
+    ''' active document. Any failure is logged and shown to the user in a message.
     ''' </summary>
     Public Sub updateToForceMove(ByVal moveEventType As LawMenuEventType, Optional ByVal revAreaType As LawMenuEventType = Nothing, Optional ByVal target_desc As String = "") Implements IFrmMain.updateToForceMove
 
@@ -92,7 +92,7 @@ Partial Public Class frmMain
 
                         nMoveToJo = IndexParser.MOK_NO(nMoveToJo)
                     End If
-                    ' Non-numeric input throws here and is only logged. A blank serial stays 0.
+                    ' Non-numeric input throws here and is logged and shown. A blank serial stays 0.
                     nMoveNo = CType(nMoveToJo, Integer)
                     If IsNumeric(moveToJo.txt_idxToSn.Text.Trim()) Then
                         nMoveSn = CType(moveToJo.txt_idxToSn.Text.Trim(), Integer)
@@ -127,9 +127,8 @@ Partial Public Class frmMain
 
                     End If
                     nMoveNo = CType(nMoveToJo, Integer)
-                    ' Only emptiness is checked here, not IsNumeric. A non-empty, non-numeric
-                    ' serial throws, and the exchange is dropped and only logged.
-                    If moveToJo.txt_idxToSn.Text.Trim().Length > 0 Then
+                    ' A blank or non-numeric serial is skipped and stays 0.
+                    If IsNumeric(moveToJo.txt_idxToSn.Text.Trim()) Then
                         nMoveSn = CType(moveToJo.txt_idxToSn.Text.Trim(), Integer)
                     End If
                     positionController.SetMoveExchange(tempLawPartEnum, nMoveNo, nMoveSn)
@@ -173,6 +172,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             Call UtilLog.DateLog(ex)
+            Call MessageHelper.openMessageBox(RError.ERR0001, ex)
         End Try
 
 
