@@ -227,13 +227,14 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
                             ' Usage is logged even when the threaded run was cancelled.
                             mainBackWorker.LogUsageHistory("DIFF")
 
+                            mainBackWorker.LawMemoryClose()
+                        Catch ex As ExceptionLaw
+                            Throw
+
+                        Finally
                             UMainMenu.Enabled = True
                             workspaceEditorTab.Enabled = True
-                            mainBackWorker.LawMemoryClose()
                             LoadingHelper.LoadingClose()
-                        Catch ex As ExceptionLaw
-                            Throw New ExceptionLaw("전체 실행 실패")
-
                         End Try
 
                 End Select
