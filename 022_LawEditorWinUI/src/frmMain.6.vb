@@ -881,9 +881,9 @@ Partial Public Class frmMain
                 'REPLACE ERASE IN TEXT
                 strText = chkobj.CheckReplace(strText, True)
 
-                ' ncnt, editList and cnt are filled by this call from the editor's current data.
+                ' ncnt, editList and cnt are filled by this call from the text of the first pass.
                 ' The result is written back even when nothing changed.
-                strText = clsFind.updateSpecCharsHwp(Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.GetData(False), ncnt, editList, cnt, True)
+                strText = clsFind.updateSpecCharsHwp(strText, ncnt, editList, cnt, True)
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.SetData(strText, False)
 
                 ' The change list is shown only when ncnt is positive and editList has entries.
@@ -925,6 +925,7 @@ Partial Public Class frmMain
                 Dim frmPGAnalyzeResultPop As New frmPGAnalyzeResultPop(Me, Me.workspaceDataList, False)
 
                 frmPGAnalyzeResultPop.ShowDialog()
+                frmPGAnalyzeResultPop.Dispose()
 
             Case LawMenuEventType.LawPgEfList  '법령 목록 클릭
 

@@ -92,6 +92,15 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>특수문자확인 on the pane being edited writes back its text with the quotation marks its first pass made typographic.</summary>
+    <Fact>
+    Public Sub TheSpecialCharacterCheckKeepsTheQuotationMarksItsFirstPassMade()
+        Dim edited As LawEditor.FrameWork.HwpControl.UtilHwpCtrl = main.workspaceEditorTab.GetSelectedHwpControl().UtilHwp
+        edited.SetData(LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpData("제3조제1항 중 ""3년""을 ""5년""으로 한다."), False)
+        AttachedTableTests.Answering(Sub() main.MenuProcess(LawMenuEventType.CheckSpecialChr), Function(f) AttachedTableTests.Press(f, "OK"))
+        Assert.Equal(Sentence, edited.GetText(False).Trim())
+    End Sub
+
     ''' <summary>
     ''' The 관보게재문 of 일괄처리 (frmPG.updateField) puts the plan's reason in place of *^이유내용^* and its 주요내용 in
     ''' place of *^주요내용^*, each once and without the plan's headings, as 관보게재문 does.
