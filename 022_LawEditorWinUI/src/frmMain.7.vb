@@ -35,7 +35,7 @@ Partial Public Class frmMain
 
             Dim TempLawData As LawViewMainLawData = Nothing
 
-            TempLawData = workspaceDataList.LawViewMainLawDataList
+            TempLawData = If(workspaceDataList Is Nothing, Nothing, workspaceDataList.LawViewMainLawDataList)
 
             ' The loop body runs at most once. Exit Do is used as an early break out of the
             ' checks, and every path ends at Exit Do, Return or an exception.
@@ -171,7 +171,7 @@ Partial Public Class frmMain
 
             UtilLog.DateLog("활성 HwpCtrl : " & ci)
             '마지막 호출
-            UtilLog.DateLog(lh.HwpStackTrace.ToString.Substring(0, 400))
+            UtilLog.DateLog(lh.HwpStackTrace.ToString.Substring(0, Math.Min(400, lh.HwpStackTrace.ToString.Length)))
             ci = ci + 1
 
         Next

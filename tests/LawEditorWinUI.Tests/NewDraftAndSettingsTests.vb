@@ -49,6 +49,14 @@ Public Class NewDraftAndSettingsTests
         End Using
     End Sub
 
+    ''' <summary>The save check that 신규 and 파일 열기 run first, on the main window before any draft is open: nothing to save, they go on.</summary>
+    <Fact>
+    Public Sub TheSaveCheckBeforeAnyDraftLetsTheCommandGoOn()
+        Using main As New ReviewPanelTests.HostMain()
+            Assert.Equal(DialogResult.Yes, main.LawDataSaveChk())
+        End Using
+    End Sub
+
     ''' <summary>The open menu rebuilt with the recent files keeps its server entry as SetMenuServer left it.</summary>
     <Fact>
     Public Sub TheOpenMenusServerEntryKeepsItsStateWhenTheListIsRebuilt()
