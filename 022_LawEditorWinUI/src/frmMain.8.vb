@@ -194,10 +194,9 @@ Partial Public Class frmMain
                             Dim tempHwpEdit As New LEHwpEdit
 
                             Try
-                                ' A newly created tab starts with an empty temporary editor, so
-                                ' the placeholder is always written. A kept tab gets it only when
-                                ' its imported text is blank.
-                                If Not bNewCreateMainTab Then tempHwpEdit.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Law, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ImportLaw).HwpData, False)
+                                ' The imported text is loaded first, and the placeholder is
+                                ' written only when that text is blank.
+                                tempHwpEdit.UtilHwp.SetData(workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Law, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.ImportLaw).HwpData, False)
                                 If tempHwpEdit.UtilHwp.GetText(False).Trim.Length = 0 Then
                                     ' The four blank lines and the centring push the two
                                     ' instruction lines into the middle of the page.
@@ -315,15 +314,19 @@ Partial Public Class frmMain
             Me.Refresh()
 
         Catch _tae_ As ThreadAbortException
+            Me.ResumeLayout(True)
         Catch _tie_ As ThreadInterruptedException
+            Me.ResumeLayout(True)
         Catch _exL_ As ExceptionLaw
             LoadingHelper.LoadingClose()
             MessageHelper.openMessageBox(_exL_.Message)
             Me.UMainMenu.Enabled = True
+            Me.ResumeLayout(True)
         Catch _ex_ As Exception
             LoadingHelper.LoadingClose()
             MessageHelper.openMessageBox(RError.ERR0001, _ex_)
             Me.UMainMenu.Enabled = True
+            Me.ResumeLayout(True)
         End Try
     End Sub
 

@@ -37,6 +37,23 @@ Public Class PGResultFileTests
     End Sub
 
     ''' <summary>The program's PG work (작성) in the shown main window.</summary>
+    ''' <summary>A 공포 draft saved with its 공포문 and opened at the program's start (a main window of its own) shows that 공포문, not the blank draft's guide text.</summary>
+    <Fact>
+    Public Sub AGazetteDraftSavedWithItsTextOpensWithThatText()
+        Using main As New ReviewPanelTests.HostMain(), started As New ReviewPanelTests.HostMain()
+            OpenPGWork(main)
+            Dim gazette As Func(Of LawViewMainList, LawViewHwpData) = Function(list) list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.LAW).GetLawData("").LawViewHwpData(LawWorkDetType.PLAN_CON)
+            gazette(main.workspaceDataList).HwpData = UtilHwpCtrl.getHwpData("국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.")
+            Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".law3")
+            LawViewMainDataFileSave.Save(file, main.workspaceDataList)
+            GetType(frmMain).GetProperty("UMainMenu", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(started).SetRecentFilesList(LawEditorProgramInfo.LawRecentFiles)
+            started.Show()
+            Assert.True(started.mainBackWorker.openLawData(False, file))
+            IO.File.Delete(file)
+            Assert.Equal("국회에서 의결된 도서관이용자보호법 일부개정법률을 이에 공포한다.", UtilHwpCtrl.getHwpText(gazette(started.workspaceDataList).HwpData).Trim())
+        End Using
+    End Sub
+
     Private Shared Sub OpenPGWork(ByVal main As ReviewPanelTests.HostMain)
         ServerDraftTests.PutConfInPlace()
         LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(PGResultFileTests).Assembly.Location), "Conf", "LawConfigTabBasePG.LawDat"), LawEditorProgramInfo.LawConfigWorkTabPG)
