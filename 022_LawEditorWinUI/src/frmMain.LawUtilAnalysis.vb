@@ -18,6 +18,11 @@ Public Class LawUtilLawContentAnalysis
     ''' </summary>
     Private MainLawData As LawViewMainLawData
 
+    ''' <summary>
+    ''' New-work HWP data of the main law, loaded into the editor used by GetContents
+    ''' </summary>
+    Private LawHwpData As String
+
 
     Sub New(ByVal MainLawData As LawViewMainLawData)
         Me.MainLawData = MainLawData
@@ -28,6 +33,7 @@ Public Class LawUtilLawContentAnalysis
                 ' Loads the new-work HWP data of the main law into a temporary editor control.
                 Dim HwpData As String = MainLawData.LawViewLawSubUtil(Nothing, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.WorkNewHWP).HwpData
                 LEHwp.UtilHwp.SetData(HwpData, False)
+                Me.LawHwpData = HwpData
 
             Catch ex As System.Threading.ThreadInterruptedException
 
@@ -100,6 +106,8 @@ Public Class LawUtilLawContentAnalysis
         Dim HwpPosEnd As New HwpCtrlPos
         Using LEHwp As New LawEditor.FrameWork.HwpControl.LEHwpEdit
             Try
+                LEHwp.UtilHwp.SetData(Me.LawHwpData, False)
+
                 ' Clears any active block before searching.
                 LEHwp.UtilHwp.HwpRun("Cancel")
 
