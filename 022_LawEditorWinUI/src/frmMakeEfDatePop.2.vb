@@ -80,7 +80,6 @@ Partial Public Class frmMakeEfDatePop
                     workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowLawJoMunList(LawViewDataListType.LAW_OLD_JO, False, joList(i), rVal)
                 Next
             End If
-            LoadingHelper.LoadingClose()
 
             Dim LawViewDataList_Len_dt As DataTable = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.LAW_OLD_JO)
             ' The grid is bound to a copy, so grid edits do not change the workspace LAW_OLD_JO
@@ -89,6 +88,8 @@ Partial Public Class frmMakeEfDatePop
             grd_JoEfDateList_D.DataSource = g_grdLawCompare_Len
         Catch ex As Exception
             UtilLog.DateLog(ex)
+        Finally
+            LoadingHelper.LoadingClose()
         End Try
     End Sub
 
@@ -130,7 +131,7 @@ Partial Public Class frmMakeEfDatePop
         If Me.workspaceDataList.LawViewMainLawDataList.EndateTable Is Nothing Then
             LoadTableColumn()
         Else
-            grd_JoEfDateList_D.DataSource = workspaceDataList.LawViewMainLawDataList.EndateTable
+            grd_JoEfDateList_D.DataSource = workspaceDataList.LawViewMainLawDataList.EndateTable.Copy
         End If
 
 
