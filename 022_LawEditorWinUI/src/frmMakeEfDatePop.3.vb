@@ -59,7 +59,7 @@ Partial Public Class frmMakeEfDatePop
                             Dim ADate, ADate2 As DateTime
                             If DateRow(j)(4) = 1 And DateRow(j)(2) <> "" Then
                                 ADate = DateTime.Parse(CStr(DateRow(j)(2)))
-                            ElseIf DateRow(j)(4) = 2 Then
+                            ElseIf DateRow(j)(4) = 2 And workspaceDataList.LawViewMainLawDataList.LawANCScheduleDate <> "" Then
                                 ' Every period row is measured with the unit and amount currently
                                 ' in the exception inputs, not with the row's own text. All period
                                 ' rows therefore get the same date.
@@ -384,6 +384,7 @@ Partial Public Class frmMakeEfDatePop
         ' row.
         Dim f As frmAddIndexPop = New frmAddIndexPop(Me, -1)
         f.ShowDialog(Me)
+        f.Dispose()
     End Sub
 
     Private Sub btn_delList_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_delList.Click
@@ -573,5 +574,6 @@ Partial Public Class frmMakeEfDatePop
     Private Sub btn_openPastDateCalcPop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_openPastDateCalcPop.Click
         Dim PastDateCalc As New frmPastDateCalculoarPop(txt_dateDegree_B.Text, CStr(cmb_dateType_B.SelectedIndex))
         PastDateCalc.ShowDialog(Me)
+        PastDateCalc.Dispose()
     End Sub
 End Class
