@@ -18,7 +18,12 @@ Public Class frmMakingTypeSelect
         ' content.
         Me.AutoSize = False
         Me.SuspendLayout()
+        Dim oldControls(Me.PnSelectContent.Controls.Count - 1) As Control
+        Me.PnSelectContent.Controls.CopyTo(oldControls, 0)
         Me.PnSelectContent.Controls.Clear()
+        For Each oldControl As Control In oldControls
+            oldControl.Dispose()
+        Next
         ' EditValue holds the item value (0, 1 or 2) as text, so each Case matches only if the
         ' enum member converts to that same text.
         Dim selectValue As String = Me.RdoLwMethodSelect.EditValue
