@@ -14,7 +14,7 @@ Public Class frmOpenPDF
     End Sub
     Private Sub frmOpenPDF_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
-        Dim WClient = New MyWebClient()
+        Using WClient = New MyWebClient()
 
         ' Only the part after the PDF base path is kept, e.g. base + "/file/static/pdf/a/b" gives
         ' "a/b".
@@ -26,6 +26,7 @@ Public Class frmOpenPDF
         WClient.DownloadFile(PdfUrl, localPath)
 
         WebBrowser1.Navigate(localPath)
+        End Using
 
     End Sub
 
