@@ -257,6 +257,7 @@ Partial Public Class frmPG
                         Dim lsTbPos As New List(Of HwpCtrlPos)
 
                         tmpHwp.UtilHwp.getTbCtrlPos(lsTbPos, False)
+                        lsTbPos.Reverse()
 
                         Dim firstStr As String = tmpHwp.UtilHwp.GetParaText(-1)
 
@@ -296,7 +297,7 @@ Partial Public Class frmPG
                         strCreaRevBody = tmpHwp.UtilHwp.GetData(False)
 
                     Catch ex As Exception
-
+                        tmpHwp.Dispose()
                         Throw ex
                     End Try
 
@@ -340,6 +341,8 @@ Partial Public Class frmPG
                                 tmpHwp.UtilHwp.MoveNextPara()
                             End If
                         Loop
+
+                        strCreaRevBody = tmpHwp.UtilHwp.GetData(False)
                     Catch ex As Exception
                         Throw ex
                     Finally
@@ -586,9 +589,8 @@ Partial Public Class frmPG
             pg_HwpEdit.UtilHwp.FieldInsertText("F_기관장명", SetPersonNameBlank(LawEditorProgramInfo.LawUserInfo.EfThirdName, 1, True))
 
             pg_HwpEdit.UtilHwp.FieldInsertText("F_공포번호", "")
-            ' The year comes from the clock, not from dt_ancDate, so it can differ from 공포일자
-            ' around a year end.
-            pg_HwpEdit.UtilHwp.FieldInsertText("F_공포연도", Format(Now, "yyyy"))
+            ' The year comes from dt_ancDate, the same date used for 공포일자.
+            pg_HwpEdit.UtilHwp.FieldInsertText("F_공포연도", arDt.Year.ToString)
 
             pg_HwpEdit.UtilHwp.FieldInsertText("F_제개정구분", UtilContents.getRevTypeStr(gv_revType))
 
