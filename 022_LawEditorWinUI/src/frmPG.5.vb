@@ -43,6 +43,10 @@ Partial Public Class frmPG
       ' "/" counts the same as ",", so "A/B, C" gives three departments. Empty pieces are skipped
       ' below.
       Dim deptArray As String() = in_ministerDeptDesc.Replace("/", ",").Split(",")
+      Dim lastDeptIdx As Integer = deptArray.Length - 1
+      While lastDeptIdx > 0 AndAlso deptArray(lastDeptIdx).Trim.Length = 0
+         lastDeptIdx -= 1
+      End While
 
       pg_HwpEdit.UtilHwp.MoveToField("F_국무위원장관")
       Dim ministerArray As List(Of String)
@@ -130,7 +134,7 @@ Partial Public Class frmPG
 
          ' A row is appended for every department except the last, so n departments use the
          ' template row plus n-1 new rows.
-         If deptArray.Length > 1 And i <> deptArray.Length - 1 Then
+         If deptArray.Length > 1 And i <> lastDeptIdx Then
             pg_HwpEdit.UtilHwp.AppendRow()
          End If
 
