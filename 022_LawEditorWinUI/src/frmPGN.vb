@@ -406,6 +406,7 @@ Partial Public Class frmPGN
             lwInfoCorrect = New LawEditor.WinUI.frmLwInfoCorrect(CType(Me.Owner, frmMain), CType(Me.Owner, frmMain).workspaceDataList, 2)
 
             resultDlg = lwInfoCorrect.ShowDialog(frmMain)
+            lwInfoCorrect.Dispose()
 
             ' The view is regenerated only when the dialog is confirmed with OK.
             If resultDlg = Windows.Forms.DialogResult.OK Then
