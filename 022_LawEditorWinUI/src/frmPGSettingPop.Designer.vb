@@ -149,7 +149,7 @@ Partial Class frmPGSettingPop
         '
         Me.btn_reload.BackgroundImage = CType(resources.GetObject("btn_reload.BackgroundImage"), System.Drawing.Image)
         Me.btn_reload.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
-        Me.btn_reload.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btn_reload.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btn_reload.FlatAppearance.BorderSize = 0
         Me.btn_reload.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.btn_reload.Font = New System.Drawing.Font("굴림", 9.0!)
