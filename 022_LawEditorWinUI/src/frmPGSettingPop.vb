@@ -180,7 +180,6 @@ Public Class frmPGSettingPop
                     iValue = iPer
 
                     Dim dr As DataRow = gc_deptList.DataSource.Rows.item(index)
-                    LoadingHelper.ProgressBarPerformStep(50, "")
                     Dim col_deptName As Object = dr("col_deptName")
                     Dim col_deptTitle As Object = dr("col_deptTitle")
                     Dim col_ministerName As Object = dr("col_ministerName")
