@@ -235,6 +235,7 @@ Partial Public Class frmPromulgationInfo
         Try
             DataParse(False)
         Catch ex As Exception
+            FrameWork.Com.MessageHelper.openMessageBox(ex.ToString())
             FrameWork.Com.LoadingHelper.LoadingClose()
         End Try
     End Sub
