@@ -407,12 +407,12 @@ Partial Public Class frmPromulgationInfo
 
                 ' For example, "제3조의2제1항" gives "3조의2", so jo is "3" and joBR is "2"; "제5조제2항"
                 ' gives "5조", so jo is "5" and joBR is "".
-                Dim SubTargetJoNo As String = UtilString.RegExpReturnSubMatch("(?<=제)\d+?조(의\d+?)?", TargetJomun, 0, True)
+                Dim SubTargetJoNo As String = UtilString.RegExpReturnSubMatch("(?<=제)\d+?조(의\d+)?", TargetJomun, 0, True)
 
-                ' IIf evaluates both arms, so SubTargetJoNo must contain 조 even when the Split
-                ' arm is chosen.
-                Dim jo As String = CStr(IIf(SubTargetJoNo.Contains("조의"), SubTargetJoNo.Split("조"c)(0), SubTargetJoNo.Substring(0, SubTargetJoNo.IndexOf("조"))))
-                Dim joBR As String = CStr(IIf(SubTargetJoNo.Contains("조의"), SubTargetJoNo.Split("조"c)(1), ""))
+                ' If() evaluates only the chosen arm, so an empty SubTargetJoNo gives an empty jo
+                ' and joBR.
+                Dim jo As String = SubTargetJoNo.Split("조"c)(0)
+                Dim joBR As String = If(SubTargetJoNo.Contains("조의"), SubTargetJoNo.Split("조"c)(1), "")
 
                 Dim http As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LawJomunRlat, HttpWebHelper.HttpWebServerType.Default)
 
