@@ -118,6 +118,7 @@ Partial Public Class frmPromulgationInfo
             Next
         End If
 
+        Try
         ' Server history is fetched only when LS_ID is set; a null result adds nothing.
         If Not String.IsNullOrEmpty(LS_ID) Then
             Dim LSWebHelper As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.GetLawSTypeHistory, HttpWebHelper.HttpWebServerType.ML)
@@ -156,10 +157,12 @@ Partial Public Class frmPromulgationInfo
             End If
         End If
 
+        Finally
         ' Close only in the case that opened NowLoading above.
         If chkTabIdx(SelectTabIndex) Then
             LoadingHelper.LoadingClose()
         End If
+        End Try
 
     End Sub
 
