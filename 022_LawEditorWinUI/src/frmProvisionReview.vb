@@ -171,9 +171,13 @@ Public Class frmProvisionReview
         ' the bracket rows.
         Dim cnt As Integer = 1
 
-        Do While srJMU.Peek >= 0
-            JWList.Add(srJMU.ReadLine)
-        Loop
+        Try
+            Do While srJMU.Peek >= 0
+                JWList.Add(srJMU.ReadLine)
+            Loop
+        Finally
+            srJMU.Close()
+        End Try
 
         LoadingHelper.NowLoading("조문검토", "본문에서 검토할 대상을 분석하고 있습니다.", False, False)
         LoadingHelper.ProgressBarInitSecond(0, Me.revCoreData.m_body_ctxt_data.ModifiedPart.PartLawList.Count, 1)
