@@ -28,7 +28,8 @@ Public Class frmQuestion
         httpHelper.WebParameter.Add("VW_URL", "/advc/stmInq/insert")
         Dim dt As DataTable = httpHelper.HttpWebRequest()
 
-        ' The first cell of the first row holds the session number; an empty table throws here.
+        ' The first cell of the first row holds the session number; with an empty table no page is opened.
+        If dt.Rows.Count = 0 Then Return
         Dim sessionnumber As String = dt.Rows(0)(0).ToString()
 
         ' The session is requested as Target; the type is set to Home before the address is read.
