@@ -153,7 +153,7 @@ Public Class frmReferenceInfoViewPop
                 hwpView_lmSts_FormFix.UtilHwp.MoveParaBegin()
                 hwpView_lmSts_FormFix.UtilHwp.SelectPara()
                 hwpView_lmSts_FormFix.UtilHwp.hwpCtrlSetFont(10, LawEditor.FrameWork.Com.ContentsDefined.DOCUMENT_TYPO_FONT_HYSHINMYUNGJO, 1, True, False, False, "")
-                hwpView_lmSts_FormFix.UtilHwp.setFontColor(ConsoleColor.Red, "", False)
+                hwpView_lmSts_FormFix.UtilHwp.setFontColor(RGB(255, 0, 0), "", False)
                 hwpView_lmSts_FormFix.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.LEFT, "")
                 hwpView_lmSts_FormFix.UtilHwp.MoveParaEnd()
                 hwpView_lmSts_FormFix.UtilHwp.InsertText(vbCrLf)
