@@ -141,7 +141,9 @@ Partial Public Class frmRelRevisionList
         Dim tmptable As DataTable = CType(GrdRelvisionLwList.DataSource, DataTable)
         Dim a As Integer = GridView1.GetFocusedDataSourceRowIndex
         ' Deletes from the workspace table itself, then rebinds the grid so it redraws.
-        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows(a).Delete()
+        Dim tmptrans As LawViewMainLawData = workspaceDataList.GetLawViewMainDataTabeobItem(tmptable.Rows(a)(4))
+        workspaceDataList.LawViewMainDataListTabeob.Remove(tmptrans)
+        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows.RemoveAt(a)
         GrdRelvisionLwList.DataSource = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw)
 
         Dim tmpnum As Integer = 1
@@ -218,6 +220,7 @@ Partial Public Class frmRelRevisionList
                             ' XmlToString reports failure with the string "ERROR", not an
                             ' exception.
                             If filename = "ERROR" Then
+                                LoadingHelper.loadingClose()
                                 MessageHelper.openMessageBox("본문 xml 데이터 오류입니다.")
                                 Exit Sub
                             Else
@@ -234,6 +237,7 @@ Partial Public Class frmRelRevisionList
                                 End Try
                             End Using
                             If filename = "ERROR" Then
+                                LoadingHelper.loadingClose()
                                 MessageHelper.openMessageBox("본문 hwp 데이터 오류입니다.")
                                 Exit Sub
                             Else
@@ -437,7 +441,7 @@ Partial Public Class frmRelRevisionList
                     arrinx += 1
                 Next
             Else
-                GridView1.Columns(0).ColumnEditName = "항번호"
+                GridView1.Columns(0).Caption = "항번호"
                 ' A single row gets no clause symbol at all.
                 If tmptable.Rows.Count = 1 Then
                     tmpstr31 = Space(2) & Replace(tmptable.Rows(0)(6).ToString, vbLf, vbCrLf) & vbCrLf
