@@ -13,6 +13,9 @@ Public Class frmRelTaIndexPop
 
     Private frmMain As frmMain
 
+    ' Server file names of the listed laws, in combo order after the placeholder.
+    Private lawFileNames As New List(Of String)
+
     Public Sub New(ByVal frmMain As frmMain)
 
         ' 디자이너에서 이 호출이 필요합니다.
@@ -144,6 +147,7 @@ Public Class frmRelTaIndexPop
             updateOrgLawList(law_file_name)
         End If
 
+        Return findIndex > 0
     End Function
 
 
@@ -187,6 +191,7 @@ Public Class frmRelTaIndexPop
 
         Else
             cb_lawName.Properties.Items.Clear()
+            lawFileNames.Clear()
             Dim webHelper2 As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.GET_FILE_LIST, HttpWebHelper.HttpWebServerType.LAW_EDITOR)
             webHelper2.WebParameter.Add("FILE_PATH", LawEditor.FrameWork.Com.UtilString.encodeBase("style/relindex/" & cb_orgDesc.SelectedItem.ToString()))
             Dim dt2 As DataTable = webHelper2.HttpWebRequest()
@@ -209,6 +214,7 @@ Public Class frmRelTaIndexPop
 
                         ' Remove ".hwpx" before ".hwp". In the other order "a.hwpx" would become
                         ' "ax".
+                        lawFileNames.Add(file_nm)
                         file_nm = file_nm.Replace(".hwpx", "").Replace(".hwp", "").Trim()
                         Me.cb_lawName.Properties.Items.Add(New LawEditor.FrameWork.Com.ComboBoxData(file_nm, file_nm, Nothing))
 
@@ -265,10 +271,10 @@ Public Class frmRelTaIndexPop
 
                 hwpView_FormFix.UtilHwp.Clear()
 
-                Dim serverFileLink As String = "style/relindex/" & cb_orgDesc.SelectedItem.ToString() & "/" & cb_lawName.SelectedItem.ToString() & ".hwp"
-                ' Every download goes to this one local name, so each selection overwrites the
-                ' last.
-                Dim localFileLink As String = "default_temp_file.hwp"
+                Dim serverFileLink As String = "style/relindex/" & cb_orgDesc.SelectedItem.ToString() & "/" & lawFileNames(cb_lawName.SelectedIndex - 1)
+                ' Every download of the same file type goes to one local name, so each selection
+                ' overwrites the last.
+                Dim localFileLink As String = "default_temp_file" & System.IO.Path.GetExtension(serverFileLink)
 
                 Dim saveFilePath As String = LawEditor.FrameWork.Com.UtilHttpWeb.HttpLEFileDownLoadToLocalFile(serverFileLink, localFileLink, Nothing)
                 hwpView_FormFix.UtilHwp.Open(saveFilePath, OpenModeType.READONLY, False)
