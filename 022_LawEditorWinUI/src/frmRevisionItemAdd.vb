@@ -81,8 +81,17 @@ Public Class frmRevisionItemAdd
 
 #End Region
 
+    ' Set when the key that goes up was pressed in this field, so the Enter that closes a message
+    ' box runs no second check. Enter that ends a Hangul composition goes down as ProcessKey.
+    Private enterKeyDown As Boolean
+
+    Private Sub TxtRevisionAft_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRevisionAft.KeyDown
+        enterKeyDown = e.KeyCode = Keys.Enter Or e.KeyCode = Keys.ProcessKey
+    End Sub
+
     Private Sub TxtRevisionAft_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRevisionAft.KeyUp
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter AndAlso enterKeyDown Then
+            enterKeyDown = False
 
             ' Enter in the after-field runs the same checks as the Add button.
             BtnAdd_Click(sender, e)
