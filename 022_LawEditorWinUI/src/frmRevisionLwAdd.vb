@@ -122,9 +122,11 @@ Public Class frmRevisionLwAdd
                 CboLwType.Properties.ReadOnly = True
             End If
 
-            ' Every document that is not new ends up read-only here. TableSetInfo uses this flag
+            ' Every document that is not new ends up read-only here, except enforcement and
+            ' comparison revisions, whose office entries stay selectable. TableSetInfo uses this flag
             ' to decide between the combo value and the document's own type and office.
-            CboLwType.Properties.ReadOnly = True
+            CboLwType.Properties.ReadOnly = Not (workspaceDataList.LawViewMainLawDataList.LawType = LawType.RevisionEnfrc Or _
+                workspaceDataList.LawViewMainLawDataList.LawType = LawType.RevisionComp)
         End If
 
     End Sub
