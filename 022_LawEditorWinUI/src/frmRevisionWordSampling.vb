@@ -7,6 +7,8 @@ Public Class frmRevisionWordSampling
 
     Public Property workspaceDataList As LawViewMainList   '창 생성 모법
 
+    Private revWordBackup As DataTable
+
     Public Sub New(ByVal workspaceDataList As LawViewMainList)
         InitializeComponent()
         Me.workspaceDataList = workspaceDataList
@@ -18,11 +20,24 @@ Public Class frmRevisionWordSampling
     Private Sub ChkRevWordReLoad_CheckedChanged(sender As Object, e As System.EventArgs) Handles ChkRevWordReLoad.CheckedChanged
         If ChkRevWordReLoad.EditValue = True Then
             ' Checking the box clears the term list at once, before extraction runs. Unchecking it
-            ' does not bring the rows back.
+            ' or closing without extraction brings the saved rows back.
+            revWordBackup = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RevWord).Copy()
             workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RevWord).Clear()
         Else
+            RestoreRevWordBackup()
             Exit Sub
         End If
+    End Sub
+
+    Private Sub RestoreRevWordBackup()
+        If revWordBackup IsNot Nothing Then
+            workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RevWord).Merge(revWordBackup)
+            revWordBackup = Nothing
+        End If
+    End Sub
+
+    Private Sub RestoreRevWordOnClose(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RestoreRevWordBackup()
     End Sub
 
 
@@ -40,6 +55,7 @@ Public Class frmRevisionWordSampling
         Dim index As Integer = Nothing
         Dim wordlist As List(Of WordChanges) = RevisionContentsUtil.getRevWordList(workspaceDataList, sborgin_str)
         If ChkRevWordReLoad.EditValue = True Then
+            revWordBackup = Nothing
             workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RevWord).Clear()
 
             For index = Nothing To wordlist.Count - 1
