@@ -31,8 +31,8 @@ Public Class frmSNSLoginPop
 
         Try
             InitializeComponent()
-            tcpListener = New Net.Sockets.TcpClient
             For i As Integer = 39178 To 39190
+                tcpListener = New Net.Sockets.TcpClient
                 Try
                     tcpListener.Connect("localhost", i)
                     UtilLog.DateLog("   > Port:" & i & " is O.K.")
@@ -40,6 +40,8 @@ Public Class frmSNSLoginPop
                     UtilLog.DateLog("   - Port:" & i & " is used.")
                     gv_servicePort = i
                     Exit For
+                Finally
+                    tcpListener.Close()
                 End Try
             Next i
             
@@ -132,7 +134,7 @@ Public Class frmSNSLoginPop
                     iv_local_response.ContentLength64 = ls_local_buffer.Length
                     Dim output As System.IO.Stream = iv_local_response.OutputStream
                     output.Write(ls_local_buffer, 0, ls_local_buffer.Length)
-                    reloadSnsLoginForm()
+                    gv_this_form.BeginInvoke(New MethodInvoker(AddressOf reloadSnsLoginForm))
                     Dim ls_local_request_path As String = context.Request.RawUrl
 
                     If ls_local_request_path.IndexOf("/") = 0 Then
