@@ -49,7 +49,7 @@ Public Class frmSelOPM_OM
         ' The inner pass visits every row and advances i once per row, so the outer loop ends
         ' after that single pass.
         For i As Integer = 0 To Dtable.Rows.Count - 1
-            If i = Dtable.Rows.Count - 1 Then Exit For
+            If i >= Dtable.Rows.Count Then Exit For
             For Each itemC As DataRow In Dtable.Rows
                 If itemC(0) = True Then
                     GetValue &= itemC(1) & ","
