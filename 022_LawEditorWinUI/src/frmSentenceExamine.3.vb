@@ -88,8 +88,8 @@ Partial Public Class frmSentenceExamine
     Private Sub FindText(ByVal chk As Boolean, Optional ByVal Dr As DataRow = Nothing)
 
         ' False means the review has reached the end. Answering No closes the form and returns;
-        ' Yes reloads everything through EzLawTerm, which calls FindText(True) again before this
-        ' call goes on with the rows below.
+        ' Yes reloads everything through EzLawTerm, which calls FindText(True) again, and then
+        ' this call returns without going on with the rows below.
         Select Case chk
             Case True
             Case False
@@ -102,6 +102,7 @@ Partial Public Class frmSentenceExamine
                     If Not (TxtSearchWord.Text.Trim = "") Then
                         SearchWord()
                     End If
+                    Return
                 End If
         End Select
 
@@ -192,7 +193,7 @@ Partial Public Class frmSentenceExamine
             For cnt As Integer = 0 To arr.Length - 1
                 ' Only lines with ■ are term lines. Example: "■ A ▶ B/C" gives key 1 and val1 "A"
                 ' in table, and key 1 and val1 " B/C" in table2. Only the first part is trimmed. A
-                ' term line without ▶ throws on TempArr(1) and ends the load silently.
+                ' term line without ▶ throws on TempArr(1) and ends the load with a message.
                 If arr(cnt).Contains("■") Then
                     Dim TempArr() As String = arr(cnt).Split(New Char() {"▶"c})
                     Dim Dr As DataRow = table.NewRow
@@ -214,9 +215,10 @@ Partial Public Class frmSentenceExamine
         Catch ex2 As System.Threading.ThreadInterruptedException
         Catch ex3 As NullReferenceException
             ' A missing setting leaves Tex as Nothing, so Split throws and this message is shown.
-            ' Any other exception is swallowed, and rows added before it stay.
+            ' Any other exception shows its message, and rows added before it stay.
             MessageHelper.openMessageBox("알법검토를 실행하기 위한 Text파일이 없습니다. Conf 폴더의 '알법검토.txt'파일이 있는지 확인바랍니다")
         Catch ex4 As Exception
+            MessageHelper.openMessageBox(ex4.Message)
         End Try
 
 
