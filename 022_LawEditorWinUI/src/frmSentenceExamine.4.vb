@@ -63,7 +63,7 @@ Partial Public Class frmSentenceExamine
 
                 ' This early exit happens before any table or grid is cleared, so the previous
                 ' results stay visible.
-                If oProcessClass.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                If oProcessClass.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
 
                     For Each cmg As RevCommandGroup In oProcessClass.AzData.revCoreData.m_revl_grp_list
                         LoadingHelper.ProgressBarPerformStep()
@@ -239,15 +239,13 @@ Partial Public Class frmSentenceExamine
                                 resultRow.Item(3) = modifiedPartList.m_pos_list
                                 resultRow.Item(4) = modifiedPartList.m_pos_para
                                 ' Column 5 is the match offset within the trimmed article text.
-                                ' ArrIndex is updated only when the article changes. For example,
-                                ' with ArrIndex 10 and a match of length 3, a first occurrence
-                                ' before 13 is reused; otherwise the search starts at 13.
+                                ' Within the same article, the search starts at this match's own
+                                ' position, so repeated occurrences get their own offsets.
                                 If prevname = IndexParser.getFullIndexDesc(modifiedPartList, False) Then
-                                    If ArrIndex + matchData(i).Value.Length > modifiedPartList.m_ctxt_cont.Trim.IndexOf(matchData(i).Value) Then
-                                        resultRow.Item(5) = UtilString.toInt(modifiedPartList.m_ctxt_cont.Trim.IndexOf(matchData(i).Value))
-                                    Else
-                                        resultRow.Item(5) = UtilString.toInt(modifiedPartList.m_ctxt_cont.Trim.IndexOf(matchData(i).Value, (ArrIndex + matchData(i).Value.Length)).ToString)
-                                    End If
+                                    Dim trimmedCont As String = modifiedPartList.m_ctxt_cont.Trim
+                                    Dim matchStart As Integer = Math.Min(Math.Max(0, matchData(i).Index - (modifiedPartList.m_ctxt_cont.Length - modifiedPartList.m_ctxt_cont.TrimStart.Length)), trimmedCont.Length)
+                                    resultRow.Item(5) = UtilString.toInt(trimmedCont.IndexOf(matchData(i).Value, matchStart))
+                                    ArrIndex = UtilString.toInt(resultRow.Item(5))
                                 Else
                                     resultRow.Item(5) = UtilString.toInt(modifiedPartList.m_ctxt_cont.Trim.IndexOf(matchData(i).Value))
                                     ArrIndex = UtilString.toInt(resultRow.Item(5))
@@ -369,9 +367,9 @@ Partial Public Class frmSentenceExamine
                         ' subfixWord is the last character of the captured word. With several
                         ' captures, it uses the capture at the current alternative's index.
                         If ChangeWordArr.Length = 1 Then
-                            subfixWord = ChangeWordArr(0).Substring(ChangeWordArr(0).Length - 1, 1)
+                            If ChangeWordArr(0).Length > 0 Then subfixWord = ChangeWordArr(0).Substring(ChangeWordArr(0).Length - 1, 1)
                         Else
-                            subfixWord = ChangeWordArr(i).Trim.Substring(ChangeWordArr(i).Trim.Length - 1, 1)
+                            If ChangeWordArr(i).Trim.Length > 0 Then subfixWord = ChangeWordArr(i).Trim.Substring(ChangeWordArr(i).Trim.Length - 1, 1)
                         End If
 
                         Dim CntChangeWord As Integer = ChangeWordArr.Length
@@ -490,6 +488,7 @@ Partial Public Class frmSentenceExamine
 
         Catch ex As Exception
             Call LoadingHelper.LoadingClose()
+            MessageHelper.openMessageBox(ex.Message)
         End Try
 
     End Sub
