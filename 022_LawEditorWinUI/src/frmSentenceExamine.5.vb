@@ -208,6 +208,7 @@ Partial Public Class frmSentenceExamine
     Private Sub CreateFinalWord(ByVal tmpStr As String, ByVal resultStr As String, ByVal matchinWord As String, ByRef FinalAfterWord As String, ByVal WordArrIdx As Integer, ByVal endWord As String)
 
 
+        Dim originalAfterWord As String = FinalAfterWord
         Try
             Dim ChkEndName As Boolean = False
 
@@ -268,7 +269,7 @@ Partial Public Class frmSentenceExamine
                 ' Pieces starting with "$" are group references, not alternatives, so they are
                 ' skipped.
                 For i = 0 To resultStr.Split("[").Length - 1
-                    If Not resultStr.Split("[")(i).StartsWith("$") Then
+                    If Not resultStr.Split("[")(i).StartsWith("$") And resultStr.Split("[")(i).Contains("]") Then
                         afteArr.Insert(afteArridx, resultStr.Split("[")(i))
                         afteArridx = afteArridx + 1
                     End If
@@ -293,7 +294,7 @@ Partial Public Class frmSentenceExamine
                     FoundMatch = MatchCnt - MatchCnt1
                     For i = 0 To FoundMatch - 1
                         'before list 가 길다.
-                        befoArr.Remove(befoArr(i))
+                        befoArr.RemoveAt(0)
 
                     Next
                 End If
@@ -344,7 +345,7 @@ Partial Public Class frmSentenceExamine
             End If
 
         Catch ex As Exception
-
+            FinalAfterWord = originalAfterWord
         End Try
 
     End Sub
@@ -434,7 +435,7 @@ Partial Public Class frmSentenceExamine
                 changedWord = dr.Item(11).ToString().Split("/")
 
                 Dim newDr As DataRow = table.NewRow()
-                val = System.Text.RegularExpressions.Regex.Match(dr.Item(6), "((\S+(\s{1,})?)?|(\S+\s\S+)?)(" & dr.Item(1) & ")(\S+\s\S+|\s\S+)?").Value
+                val = System.Text.RegularExpressions.Regex.Match(dr.Item(6), "((\S+(\s{1,})?)?|(\S+\s\S+)?)(" & Regex.Escape(dr.Item(1).ToString()) & ")(\S+\s\S+|\s\S+)?").Value
                 newDr(1) = val
                 ' The term is replaced by "/" so the context splits into the text before it (z(0))
                 ' and after it (z(1)).
