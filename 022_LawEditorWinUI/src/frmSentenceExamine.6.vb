@@ -104,6 +104,7 @@ Partial Public Class frmSentenceExamine
 
     Private Sub LbtnPreWord_Click(sender As Object, e As System.EventArgs) Handles LawBtn3.Click
         Dim Row_index As Integer = GridView3.GetFocusedDataSourceRowIndex()
+        If (Row_index < 0) Then Exit Sub
         Dim Datas As DataTable = GridControl3.DataSource
         x = New RepositoryItemRadioGroup()
 
@@ -194,7 +195,7 @@ Partial Public Class frmSentenceExamine
                 ' States are matched as exact strings. Any other value keeps the default style.
                 Select Case state
                     Case ("확인완료")
-                        e.Appearance.Font = New System.Drawing.Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Bold)
+                        e.Appearance.Font = BoldCellFont
                         e.Appearance.ForeColor = Color.Red
 
                     Case "변경완료"
@@ -204,6 +205,9 @@ Partial Public Class frmSentenceExamine
         Catch ex As Exception
         End Try
     End Sub
+
+    Private Shared ReadOnly RegularCellFont As New System.Drawing.Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Regular)
+    Private Shared ReadOnly BoldCellFont As New System.Drawing.Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Bold)
 
     '' State값에 따라 해당 행의 Cell 색깔을 변경하고 Focus된 행의 색상을 지우기
     Private Sub GridView3_RowCellStyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellStyleEventArgs) Handles GridView3.RowCellStyle
@@ -218,7 +222,7 @@ Partial Public Class frmSentenceExamine
                     Select Case tmp
                         Case ("확인완료")
                             e.Appearance.ForeColor = Color.Red
-                            e.Appearance.Font = New System.Drawing.Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Bold)
+                            e.Appearance.Font = BoldCellFont
                         Case "변경완료"
                             e.Appearance.ForeColor = Color.Blue
                     End Select
@@ -227,7 +231,7 @@ Partial Public Class frmSentenceExamine
                 ' Columns are matched here by Name, not FieldName. GridColumn21 keeps the font set
                 ' by RowStyle.
                 If (e.Column.Name <> "GridColumn21") Then
-                    e.Appearance.Font = New System.Drawing.Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Regular)
+                    e.Appearance.Font = RegularCellFont
 
                 End If
 
