@@ -95,7 +95,7 @@ Public Class frmSpecialChr
         Else
             Dim curChr As String = strCaller.Text
             idx = Com.UtilString.parseInt(curChr)
-            If idx > 0 Then curChr = PatternDefined.INDEX_GIHO_LIST_HANG(idx - 1)
+            If idx > 0 AndAlso idx <= PatternDefined.INDEX_GIHO_LIST_HANG.Length Then curChr = PatternDefined.INDEX_GIHO_LIST_HANG(idx - 1)
             ' Inserts at the caret, e.g. "ab" with caret 1 and "「" gives "a「b".
             If strCaller.SelectionStart < strCaller.Text.Length Then
                 curChr = strCaller.Text.Substring(0, strCaller.SelectionStart)

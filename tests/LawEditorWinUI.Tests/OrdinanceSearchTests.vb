@@ -91,4 +91,22 @@ Public Class OrdinanceSearchTests
         End Using
     End Sub
 
+    ''' <summary>조문 검색's 특수문자 picker, opened for a search box that holds a year, puts the bracket clicked after it.</summary>
+    <Fact>
+    Public Sub TheSymbolPickerPutsItsBracketInASearchBoxHoldingAYear()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), search As New uContentsDetailSearch(main)
+            main.Controls.Add(search)
+            main.Show()
+            Dim box = CType(search.Controls.Find("txt_searchText_contents", True).Single(), DevExpress.XtraEditors.TextEdit)
+            box.Text = "2023"
+            box.SelectionStart = 4
+            GetType(uContentsDetailSearch).GetMethod("txt_lawName_Enter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(search, {box, EventArgs.Empty})
+            CType(search.Controls.Find("btn_specialChar", True).Single(), Button).PerformClick()
+            Using picker As Form = Application.OpenForms.OfType(Of frmSpecialChr)().Single()
+                picker.Controls.Find("btnChr", True).Cast(Of Button)().Single(Function(b) b.Text = "「").PerformClick()
+            End Using
+            Assert.Equal("2023「", box.Text)
+        End Using
+    End Sub
+
 End Class
