@@ -83,13 +83,13 @@ Public Class frmTestBtnMenu
         If hasParent Then
             ' All child rows share ID -10, so no row can be a child of them. ParentID links them
             ' to the top-level row whose ID equals id.
-            TreeListRowData("ID") = -10
+            TreeListRowData("ID") = CType(-10, LawEditor.FrameWork.Com.RevionPlanContextType)
             TreeListRowData("ParentID") = id
             TreeListRowData("IconBox") = My.Resources.다운로드2
         Else
             TreeListRowData("ID") = id
             ' -1 marks a top-level row because no row uses it as its ID.
-            TreeListRowData("ParentID") = -1
+            TreeListRowData("ParentID") = CType(-1, LawEditor.FrameWork.Com.RevionPlanContextType)
             TreeListRowData("IconBox") = My.Resources.smallIcon_20
             If id = LawEditor.FrameWork.Com.RevionPlanContextType._표지 Then
                 TreeListRowData("TitleCheckBox") = DocCheckImg
@@ -132,7 +132,7 @@ Public Class frmTestBtnMenu
         mouseLoca = tree.PointToClient(mouseLoca)
         Dim info As DevExpress.XtraTreeList.TreeListHitInfo = tree.CalcHitInfo(mouseLoca)
         If info.Node IsNot Nothing Then
-            If info.Node.Item("ID") = LawEditor.FrameWork.Com.RevionPlanContextType._표지 And info.Column.Name = "TitleCheckBox" Then
+            If info.Node.Item("ID") = LawEditor.FrameWork.Com.RevionPlanContextType._표지 AndAlso info.Column IsNot Nothing AndAlso info.Column.Name = "TitleCheckBox" Then
                 DocTitleExist = Not DocTitleExist
                 ' Rows(0) has to be the cover row, which setTmpData adds first. It runs after the
                 ' toggle because setting DocTitleExist is what swaps DocCheckImg.
