@@ -67,7 +67,7 @@ Partial Class frmTestPop
         'col_test
         '
         Me.col_test.Caption = "col_test"
-        Me.col_test.FieldName = "컬럼"
+        Me.col_test.FieldName = "col_test"
         Me.col_test.Name = "col_test"
         Me.col_test.Visible = True
         Me.col_test.VisibleIndex = 1
