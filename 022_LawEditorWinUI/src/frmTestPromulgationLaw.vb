@@ -21,8 +21,8 @@ Public Class frmTestPromulgationLaw
 #Region "Public"
     Public cnt As Integer = 1
     ''' <summary>
-    ''' This is sent as PAGE by both the first load and each scroll load. Only DoWork advances it,
-    ''' and only after a request that did not raise NullReferenceException.
+    ''' This is sent as PAGE by each scroll load; the first load always requests page 1. Only DoWork
+    ''' advances it, and only after a request that raised no exception.
     ''' </summary>
     Public NextPageCnt As Integer = 2
     '보여주는 로우 카운트
@@ -130,7 +130,7 @@ Public Class frmTestPromulgationLaw
             LoadingHelper.ProgressBarPerformStep(30, "현행법령을 검색하고 있습니다.")
             Dim _lawPG As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.TestPonmulgam, HttpWebHelper.HttpWebServerType.LawEditor)
 
-            _lawPG.WebParameter.Add("PAGE", NextPageCnt)
+            _lawPG.WebParameter.Add("PAGE", 1)
             Dim currentLaw_table As DataTable = _lawPG.HttpWebRequest()
             TableRowCnt = currentLaw_table.Rows.Count
 
@@ -279,9 +279,10 @@ Public Class frmTestPromulgationLaw
             NextCurrentLaw_table = _lawPG.HttpWebRequest()
 
         Catch ncEx As NullReferenceException
+            e.Cancel = True
             Exit Sub
         Catch ex As Exception
-
+            Throw
         End Try
 
         NextPageCnt = NextPageCnt + 1
@@ -294,7 +295,10 @@ Public Class frmTestPromulgationLaw
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
-        If e.Cancelled = True Then
+        If e.Error IsNot Nothing Then
+            LoadingHelper.LoadingClose()
+            MessageHelper.openMessageBox(ContentsDefined.MESSAGE_ALERT_SERVER_NOT_WORK, e.Error)
+        ElseIf e.Cancelled = True Then
 
         Else
             LoadingHelper.ProgressBarPerformStep(60, "")

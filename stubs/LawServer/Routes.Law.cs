@@ -115,11 +115,11 @@ namespace LawServer
                 { ["TITLE_LIST"] = string.Join(", ", Listed(data.InForce(r["LS_ID"]), r["INDEX_DESC_LIST"]).Select(a => a.No + (a.Title == "" ? "" : "(" + a.Title + ")"))) }));
             editor["search/indexContentsList"] = IndexContents;
             editor["test/getSubFileList"] = SubFileList;
-            // 테스트 공포법령 (022 frmTestPromulgationLaw): every promulgated version, newest first, 150 a page from PAGE 2, the page the
+            // 테스트 공포법령 (022 frmTestPromulgationLaw): every promulgated version, newest first, 150 a page from PAGE 1, the page the
             // form asks for first; FILE_PATH is its 공포문 (file/download); LBIC_ID is the version's promulgated law saved on the server
             // (law/insertAncLawInfo), if any.
             editor["test/selectPromulgationLawList"] = r => T(data.Laws.OrderByDescending(l => l["ANC_YD"]).ThenBy(l => l["LS_NM"])
-                .Skip(((int.TryParse(r["PAGE"], out int p) ? Math.Max(p, 2) : 2) - 2) * 150).Take(150).Select(l => new Dictionary<string, string>
+                .Skip(((int.TryParse(r["PAGE"], out int p) ? Math.Max(p, 1) : 1) - 1) * 150).Take(150).Select(l => new Dictionary<string, string>
                 {
                     ["LS_NM"] = l["LS_NM"], ["LAW_TYPE"] = Data.LinkType(l), ["LAW_SUB_TYPE"] = l["LS_CLS_NM"], ["ANC_NO"] = l["ANC_NO"], ["ANC_YD"] = l["ANC_YD"],
                     ["EF_YD"] = l["EF_YD"], ["LS_ID"] = l["LS_ID"], ["LSI_SEQ"] = l["LSI_SEQ"], ["FILE_PATH"] = l.FilePath.Replace("/BODY/", "/ANC/").Replace(".xml", ".hwp"),
