@@ -389,9 +389,9 @@ Public Class frmWebLinkInfoPop
                     ' This takes the article after "제". For example, "제12조의3제1항" gives "12조의3", so
                     ' the article is "12" and the branch is "의3". "제5조" gives "5" and an empty
                     ' branch.
-                    Dim srchJoIndex = UtilString.RegExpReturnSubMatch("(?<=제)\d+?조(의\d+?)?", TargetJomun, 0, True)
-                    Dim LawSearchJomun As String = IIf(srchJoIndex.Contains("조의"), srchJoIndex.Split(New Char() {"조"c})(0), srchJoIndex.Substring(0, srchJoIndex.IndexOf("조")))
-                    Dim LawSearchGaji As String = IIf(srchJoIndex.Contains("조의"), srchJoIndex.Split(New Char() {"조"c})(1), "")
+                    Dim srchJoIndex = UtilString.RegExpReturnSubMatch("(?<=제)\d+?조(의\d+)?", TargetJomun, 0, True)
+                    Dim LawSearchJomun As String = If(srchJoIndex.Contains("조의"), srchJoIndex.Split(New Char() {"조"c})(0), If(srchJoIndex.Contains("조"), srchJoIndex.Substring(0, srchJoIndex.IndexOf("조")), ""))
+                    Dim LawSearchGaji As String = If(srchJoIndex.Contains("조의"), srchJoIndex.Split(New Char() {"조"c})(1), "")
                     Dim web As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.URL_LawLinkSearch, HttpWebHelper.HttpWebServerType.Gallera)
 
                     web.WebParameter.Add("LS_ID", Me.LawViewData.LawLSID)
@@ -488,7 +488,7 @@ Public Class frmWebLinkInfoPop
         Try
 
             '실제 insert 된 테이블 지움
-            Dim rowIndex As Integer = gv_LinkList.GetFocusedDataSourceRowIndex
+            Dim rowIndex As Integer = -1
             Dim dt As DataTable = LawViewData.LawViewLawDataList.DataTable(LawViewDataListType.linkinfo)
 
             Dim row_viewdata As DataRow = grd_LinkList.DataSource.Rows.Item(gv_LinkList.GetFocusedDataSourceRowIndex)
@@ -497,9 +497,10 @@ Public Class frmWebLinkInfoPop
 
                 Dim target As DataRow = dt.Rows(index)
 
-                ' A grid row is matched to the model row on columns 0 to 4 and 7 to 9. The first
+                ' A grid row is matched to the model row on columns 1 to 4 and 7 to 9, with column 4
+                ' blanked as in updateLinkList. The first
                 ' match wins, so one click removes at most one row.
-                If UtilString.nvl(target(0)) = UtilString.nvl(row_viewdata(0)) And UtilString.nvl(target(1)) = UtilString.nvl(row_viewdata(1)) And UtilString.nvl(target(2)) = UtilString.nvl(row_viewdata(2)) And UtilString.nvl(target(3)) = UtilString.nvl(row_viewdata(3)) And UtilString.nvl(target(4)) = UtilString.nvl(row_viewdata(4)) And UtilString.nvl(target(7)) = UtilString.nvl(row_viewdata(7)) And UtilString.nvl(target(8)) = UtilString.nvl(row_viewdata(8)) And UtilString.nvl(target(9)) = UtilString.nvl(row_viewdata(9)) Then
+                If UtilString.nvl(target(1)) = UtilString.nvl(row_viewdata(1)) And UtilString.nvl(target(2)) = UtilString.nvl(row_viewdata(2)) And UtilString.nvl(target(3)) = UtilString.nvl(row_viewdata(3)) And If(UtilString.nvl(target(1)).EndsWith("정한") Or UtilString.nvl(target(1)).EndsWith("정하는"), String.Empty, UtilString.nvl(target(4))) = UtilString.nvl(row_viewdata(4)) And UtilString.nvl(target(7)) = UtilString.nvl(row_viewdata(7)) And UtilString.nvl(target(8)) = UtilString.nvl(row_viewdata(8)) And UtilString.nvl(target(9)) = UtilString.nvl(row_viewdata(9)) Then
                     rowIndex = index
                     Exit For
                 End If

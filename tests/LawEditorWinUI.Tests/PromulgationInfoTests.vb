@@ -286,4 +286,25 @@ Public Class PromulgationInfoTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    ''' <summary>연결정보's 삭제, clicked twice on the first link of the date shown, takes out that date's two links and keeps the
+    ''' link of another date.</summary>
+    <Fact>
+    Public Sub DeletingLinksOneAfterAnotherKeepsTheLinksOfOtherDates()
+        Dim law As LawViewMainLawData = New LawViewMainList().LawViewMainLawDataList
+        law.LawSelectEFDate = "20300101"
+        law.LawViewLawDataList.AddRowLawPGLink(1, "대통령령으로 정하는", "제2조", "도서관이용자보호법 시행령", "제3조", "AUTO", "20290101", "", "")
+        law.LawViewLawDataList.AddRowLawPGLink(1, "대통령령으로 정하는", "제4조", "도서관이용자보호법 시행령", "제5조", "AUTO", "20300101", "", "")
+        law.LawViewLawDataList.AddRowLawPGLink(2, "같은 법", "제6조", "도서관이용자보호법", "제7조", "AUTO", "20300101", "", "")
+        Using links As New frmWebLinkInfoPop(law, Nothing)
+            links.Show()
+            Dim grid = CType(GetType(frmWebLinkInfoPop).GetProperty("gv_LinkList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(links), DevExpress.XtraGrid.Views.Grid.GridView)
+            For Each click As Integer In {1, 2}
+                grid.FocusedRowHandle = 0
+                GetType(frmWebLinkInfoPop).GetMethod("rowDeleteLink_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(links, {Nothing, EventArgs.Empty})
+            Next
+        End Using
+        Dim left As DataTable = law.LawViewLawDataList.DataTable(LawViewDataListType.linkinfo)
+        Assert.Equal({"20290101 제2조"}, left.Rows.Cast(Of DataRow).Select(Function(r) r(8) & " " & r(2)))
+    End Sub
+
 End Class
