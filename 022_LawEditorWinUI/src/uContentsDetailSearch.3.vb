@@ -365,7 +365,7 @@ Partial Public Class uContentsDetailSearch
                     Return False
                 End If
             Case "add"
-                If txt_searchText_contents_gv.Text.Trim.Length < 2 Then
+                If txt_searchText_except_gv.Text.Trim.Length < 2 Then
                     MessageHelper.openMessageBox("제외어를 2자이상으로 입력하세요.")
                     Return False
                 End If
