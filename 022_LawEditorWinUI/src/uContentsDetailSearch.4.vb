@@ -108,7 +108,7 @@ Partial Public Class uContentsDetailSearch
 
         ' For a local-government user whose own org is the selected sub-type, the item with the
         ' detailed org name is preselected. If no item matches, index 0 stays selected.
-        If "지방자치단체" = LawEditorProgramInfo.LawUserInfo.UserOrgKind AndAlso cb_LawType_gv.SelectedIndex = 2 AndAlso cb_LawSubType_gv.SelectedItem.ToString() = LawEditorProgramInfo.LawUserInfo.SelfOrgName Then
+        If "지방자치단체" = LawEditorProgramInfo.LawUserInfo.UserOrgKind AndAlso cb_LawType_gv.SelectedIndex = 2 AndAlso cb_LawSubType_gv.SelectedItem IsNot Nothing AndAlso cb_LawSubType_gv.SelectedItem.ToString() = LawEditorProgramInfo.LawUserInfo.SelfOrgName Then
             For Each tComboBoxData As ComboBoxData In cb_orgcd_gv.Properties.Items
                 If tComboBoxData.Text = LawEditorProgramInfo.LawUserInfo.SelfOrgName_Detail Then
                     cb_orgcd_gv.SelectedItem = tComboBoxData
