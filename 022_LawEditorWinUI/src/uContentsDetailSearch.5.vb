@@ -401,11 +401,13 @@ Partial Public Class uContentsDetailSearch
         Dim result As DialogResult = frm.ShowDialog()
 
         If result = DialogResult.Cancel Then
+            frm.Dispose()
             Return
         ElseIf result = DialogResult.OK Then
             ' The first option leaves savingList empty.
             If frm.rd_saveAreaType.SelectedIndex = 0 Then
             ElseIf frm.rd_saveAreaType.SelectedIndex = 1 AndAlso frm.txtsavingNumber.Text.Trim.Length = 0 Then
+                frm.Dispose()
                 Return
             Else
                 ' With no numbers entered, the focused row is saved. Its handle plus 1 matches the
@@ -469,6 +471,7 @@ Partial Public Class uContentsDetailSearch
             End If
         End If
 
+        frm.Dispose()
         Dim hwp As New LEHwpEdit
 
         Dim title As String = ""
