@@ -282,7 +282,7 @@ Partial Public Class uContentsDetailSearch
             partHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_02), UtilHwpCtrl.OpenModeType.Edit, False)
 
             ''조회결과를 출력
-            updateHwpContentsSelectedRow(partIdx, partHwpCtrl, "", "", False, isSelSearchServer)
+            updateHwpContentsSelectedRow(partIdx, partHwpCtrl, part_lawTitle_last, "", False, isSelSearchServer)
             partHwpCtrl.UtilHwp.InsertEnter(True)
 
             ''교정코드 치환
