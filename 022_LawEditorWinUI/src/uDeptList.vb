@@ -55,7 +55,7 @@ Public Class uDeptList
 
             With objGwanbo
                 Me.txtAncNo.Text = .ANC_NO
-                Me.txtAncDate.Text = String.Format(.ANC_YD, "yyyy").ToString & "." & String.Format(.ANC_YD, "mm").ToString & "." & String.Format(.ANC_YD, "dd").ToString & "."
+                Me.txtAncDate.Text = String.Format("{0:yyyy}.{0:MM}.{0:dd}.", .ANC_YD)
                 Me.txtOrgNm.Text = .CPT_OFI_ORG_NM
                 Me.txtLawName.Text = .LS_Nm
             End With
@@ -112,13 +112,13 @@ Public Class uDeptList
 
                 Next
 
-                ' This uses the last tile's row index. For example, 9 tiles in 4 columns ends on
-                ' row 2, so the height is 2 * 45 + 30 = 120.
-                Me.plnOrgList.Height = intRowCnt * 45 + 30
+                ' This uses the last tile's row index plus one. For example, 9 tiles in 4 columns
+                ' ends on row 2, so the height is 3 * 45 + 30 = 165.
+                Me.plnOrgList.Height = (intRowCnt + 1) * 45 + 30
 
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "소관부처", MessageBoxButtons.OK)
         End Try
     End Sub
 
