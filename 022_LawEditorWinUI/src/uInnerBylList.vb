@@ -243,7 +243,7 @@ Public Class uInnerBylList
                 For Each dr As DataRow In drlist
                     index = dr.Table.Rows.IndexOf(dr)
                 Next
-                Me.GridView2.FocusedRowHandle = index
+                If drlist.Length > 0 Then Me.GridView2.FocusedRowHandle = index
 
             End If
 
@@ -552,6 +552,8 @@ Public Class uInnerBylList
                 End If
 
                 Dim DataSub As LawViewMainLawDataSub = LawViewMainLawData.LawViewLawSubUtil(LawViewType, Nothing).GetLawData(Val8)
+                ' Only entries still waiting for download and having a source are fetched here.
+                If datastate <> LawViewDataFileStateType.Download OrElse (UtilString.nvl(Val9).Trim = "" AndAlso UtilString.nvl(DataSub.LawViewHwpData(FrameWork.Com.LawWorkDetType.One).HwpDataORG).Trim = "") Then Continue For
                 ' Messages are off, so numbering corrections apply without asking for each file.
                 ATFMDown(Val9, Val13, DataSub, LawWorkDetType.One, False)
 
@@ -751,6 +753,7 @@ Public Class uInnerBylList
                 hwpData = hwpLaw.UtilHwp.GetData(False)
             Catch ex As Exception
                 UtilLog.DateLog(ex)
+                Throw
             Finally
                 hwpLaw.Dispose()
             End Try
@@ -829,7 +832,9 @@ Public Class uInnerBylList
 
                             ' The source entry is removed because its content now lives in the
                             ' rows just added. The grid is then rebound to a freshly sorted copy.
-                            _LawViewMainLawData.LawViewLawSubUtil(_lawViewType, Nothing).LawDataRemove(DataSub.m_law_key, LawRevPartType.refresh)
+                            Dim ownerType As Com.LawViewType = Com.LawViewType.FMView
+                            If LawViewMainLawData.LawViewLawSubUtil(Com.LawViewType.ATView, Nothing).GetLawData(DataSub.m_law_key) Is DataSub Then ownerType = Com.LawViewType.ATView
+                            _LawViewMainLawData.LawViewLawSubUtil(ownerType, Nothing).LawDataRemove(DataSub.m_law_key, LawRevPartType.refresh)
 
                             Dim dvd As New DataView(LawViewMainLawData.LawViewLawSubUtil(lawViewType, Nothing).GetLawDataTable)
                             dvd.Sort = "SortColumn asc, Val8 asc"

@@ -816,4 +816,17 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>별표 및 별지서식 목록 교정 (전체 조문 정렬, Yes) keeps the edit made in 개정 of a 별표 already in the list.</summary>
+    <Fact>
+    Public Sub CorrectingTheListKeepsTheEditOfATable()
+        Using main As New ReviewPanelTests.HostMain()
+            Dim law As LawViewMainLawData = OpenDraftOnTheTableView(main)
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("1천원", "2천원")
+            main.workspaceEditorTab.SetEditorDataAllSave()
+            Answering(Sub() main.MenuProcess(LawMenuEventType.reorderAttaches), Function(form) Press(form, "Yes"), Function(form) Press(form, "OK"))
+            Assert.Contains("1. 등록 수수료: 2천원", LawEditor.FrameWork.HwpControl.UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.AT).GetLawDataList()(0).LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData))
+        End Using
+    End Sub
+
 End Class
