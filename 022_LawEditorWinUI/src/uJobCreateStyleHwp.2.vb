@@ -131,10 +131,10 @@ Partial Public Class uJobCreateStyleHwp
         ' caller.
         Try
             ' Each date is parsed into a DateTime and turned back into text in the current
-            ' culture's format, and that text is what the server receives. Both dates are parsed
-            ' even when their use boxes are unchecked, so empty or unparseable text throws here.
-            Dim encodeFromData As String = DateTime.Parse(Me.dt_fromDate.Text.Trim)
-            Dim encodeToData As String = DateTime.Parse(Me.dt_toDate.Text.Trim)
+            ' culture's format, and that text is what the server receives. A date is parsed only
+            ' when its use box is checked, so unparseable text in a used box throws here.
+            Dim encodeFromData As String = If(cb_useDateFrom.Checked, CStr(DateTime.Parse(Me.dt_fromDate.Text.Trim)), "")
+            Dim encodeToData As String = If(cb_useDateTo.Checked, CStr(DateTime.Parse(Me.dt_toDate.Text.Trim)), "")
             Dim lawSubName As String
 
             lawSubName = cb_LawSubType.SelectedItem.ToString()
@@ -174,7 +174,7 @@ Partial Public Class uJobCreateStyleHwp
                 urlAgent.WebParameter.Add("STYLED_FILE_SAVE_YN", "Y")
             End If
 
-            urlAgent.WebParameter.Add("OBJCT_PART_DEVIDE_YN", Me.cb_statusDevidision.SelectedText)
+            urlAgent.WebParameter.Add("OBJCT_PART_DEVIDE_YN", Me.cb_statusDevidision.SelectedItem.ID)
 
             Dim dt_result As DataTable = urlAgent.HttpWebRequest()
             If Not dt_result Is Nothing Then
@@ -229,6 +229,7 @@ Partial Public Class uJobCreateStyleHwp
     End Sub
 
     Private Sub btn_executeRetry_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_executeRetry.Click
+        If gc_styleLawDocList.DataSource Is Nothing Then Return
         Try
 
             ' The loading window is opened before any work and is closed in Finally.
