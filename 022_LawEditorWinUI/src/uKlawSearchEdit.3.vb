@@ -319,8 +319,8 @@ Partial Public Class uKlawSearchEdit
                         ' from its value after the previous search, and table.Clear does not reset
                         ' it.
                         Lawrows.Item(0) = cnt
-                        ' Any EF_TYPE other than "N" or "Y" returns True, which the String column
-                        ' stores as "True".
+                        ' Any EF_TYPE other than "N" or "Y" returns an empty string, which leaves
+                        ' the status cell blank.
                         Lawrows.Item(1) = Ef_Type_chk(CStr(lawrow("EF_TYPE")))
                         Lawrows.Item(2) = lawrow("LS_NM_KO")
                         Lawrows.Item(3) = lawrow("LS_CLS_NM")
@@ -558,7 +558,7 @@ Partial Public Class uKlawSearchEdit
             openMessageBox("상태체크 에러", ex)
             Return False
         End Try
-        Return True
+        Return ""
     End Function
 
 #End Region
