@@ -99,17 +99,16 @@ Partial Class uKlawSearchEdit
         ghi = GridView2.CalcHitInfo(mMouseHitPoint)
 
         If ghi.InRow Then
-            createNewWorkspace()
+            BtnLwWrite_Click(sender, EventArgs.Empty)
         End If
     End Sub
 
     ''' <summary>
-    ''' Unlike the button, there is no exception handler here, so failures from createNewWorkspace
-    ''' propagate out of the key event.
+    ''' Failures from createNewWorkspace are handled the same way as for the button.
     ''' </summary>
     Private Sub GrdLwList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GrdLwList.KeyDown
         If e.KeyCode = Keys.Enter Then
-            createNewWorkspace()
+            BtnLwWrite_Click(sender, EventArgs.Empty)
         End If
     End Sub
 
@@ -183,7 +182,7 @@ Partial Class uKlawSearchEdit
 
             ' An empty EF_YD leaves a trailing underscore in the body URL. For example, LawId
             ' "100", LSI_SEQ "5" and EF_YD "" give "/lsi/BODY/100_5_".
-            If rowView("EF_YD") Is Nothing Or rowView("EF_YD") = "" Then
+            If rowView("EF_YD") Is Nothing OrElse IsDBNull(rowView("EF_YD")) OrElse rowView("EF_YD") = "" Then
                 klawEFYD = ""
             Else
                 klawEFYD = CType(rowView("EF_YD"), String)
@@ -196,8 +195,11 @@ Partial Class uKlawSearchEdit
             End If
         Catch ex As Threading.ThreadAbortException
         Catch ex As Threading.ThreadInterruptedException
+        Catch ex As System.IO.IOException
+        Catch ex As UnauthorizedAccessException
         Catch ex As Exception
             System.IO.Directory.CreateDirectory(FrameWork.Com.UtilFolder.GetTmpLawDataDownloadFolder())
+            Throw
         Finally
             System.IO.Directory.CreateDirectory(FrameWork.Com.UtilFolder.GetTmpLawDataDownloadFolder())
         End Try
@@ -333,6 +335,7 @@ Partial Class uKlawSearchEdit
                         ' XmlToString reports failure with the literal "ERROR". Exiting here means
                         ' no workspace is handed to the parent form.
                         If hwpFilePath = "ERROR" Then
+                            FrameWork.Com.LoadingHelper.LoadingClose()
                             FrameWork.Com.MessageHelper.openMessageBox("본문 xml 데이터 오류입니다.")
                             Exit Sub
                         End If
