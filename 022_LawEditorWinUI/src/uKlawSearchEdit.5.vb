@@ -177,6 +177,7 @@ Partial Public Class uKlawSearchEdit
                 ' download.
                 If rst_CONTENT = "ERROR" Or rst_CONTENT.Trim.StartsWith("<!DOCTYPE html") Or rst_CONTENT.Trim.StartsWith("???<!DOCTYPE html") Then
                     If String.IsNullOrEmpty(alter_lawmk_url) Then
+                        rst_CONTENT = "ERROR"
                         Throw New XmlException
                     End If
 
