@@ -17,7 +17,8 @@ Partial Public Class uKlawSearchEdit
 
     Dim tab_name As String
     Dim cbo_id As LawEditor.FrameWork.Com.ComboBoxData
-    cbo_id = Me.CboLwType.SelectedItem
+    cbo_id = Me.Invoke(New Func(Of Object)(Function() Me.CboLwType.SelectedItem))
+    Dim TxtLwTitleText As String = Me.Invoke(New Func(Of Object)(Function() Me.TxtLwTitle.Text))
     tab_name = Me.CboLwType_chk(cbo_id.ID)
     Dim TxtLwType As String
     TxtLwType = ""
@@ -38,7 +39,7 @@ Partial Public Class uKlawSearchEdit
           HttpWebHelper.WebParameter.Add("PAGE", NextPageCnt)
           ' The "All" entries send an empty LAW_TYPE2; the others send the trimmed combo text.
           HttpWebHelper.WebParameter.Add("LAW_TYPE2", TxtLwType)
-          HttpWebHelper.WebParameter.Add("LAW_NAME", Me.TxtLwTitle.Text)
+          HttpWebHelper.WebParameter.Add("LAW_NAME", TxtLwTitleText)
           'http 웹 통신을 한다. (현행법령)
 
           NextCurrentLaw_table = HttpWebHelper.HttpWebRequest
@@ -59,7 +60,7 @@ Partial Public Class uKlawSearchEdit
           '파라메터를 지정한다.(행정규칙)
           HttpWebHelper.WebParameter.Add("PAGE", NextPageCnt)
           HttpWebHelper.WebParameter.Add("LAW_TYPE2", TxtLwType)
-          HttpWebHelper.WebParameter.Add("LAW_NAME", Me.TxtLwTitle.Text)
+          HttpWebHelper.WebParameter.Add("LAW_NAME", TxtLwTitleText)
 
           'http 웹 통신을 한다. (행정규칙)
           NextCurrentLaw_table = HttpWebHelper.HttpWebRequest
@@ -78,7 +79,7 @@ Partial Public Class uKlawSearchEdit
 
           HttpWebHelper.WebParameter.Add("PAGE", NextPageCnt)
           HttpWebHelper.WebParameter.Add("LAW_TYPE2", TxtLwType)
-          HttpWebHelper.WebParameter.Add("LAW_NAME", Me.TxtLwTitle.Text)
+          HttpWebHelper.WebParameter.Add("LAW_NAME", TxtLwTitleText)
 
           NextCurrentLaw_table = HttpWebHelper.HttpWebRequest
 
@@ -86,11 +87,12 @@ Partial Public Class uKlawSearchEdit
     Catch ex1 As System.NullReferenceException '제목을 입력하지 않고 조회 했을경우 발생 
       ' Leaving here skips the page increment, so the same page is asked for again on the next
       ' scroll.
-      Exit Sub
+      Throw
     Catch ex2 As System.Exception
+      Throw
     End Try
    
-    ' Other exceptions are swallowed and fall through to here, so the page counter still advances.
+    ' The page counter advances only after a request that succeeds.
     NextPageCnt = NextPageCnt + 1
     ' Saved for the 150-row check in GridView2_TopRowChanged.
     TableRowCnt = NextCurrentLaw_table.Rows.Count
@@ -175,7 +177,7 @@ Partial Public Class uKlawSearchEdit
   End Sub
 
   Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-    If e.Cancelled = True Then
+    If e.Cancelled = True OrElse e.Error IsNot Nothing Then
       '작업 취소일때
     Else
       FrameWork.Com.LoadingHelper.ProgressBarPerformStep(60, "")
@@ -233,6 +235,8 @@ Partial Public Class uKlawSearchEdit
             row(7) = NextCurrent_row.Item("FILE_PATH") 'FILE_PATH
             row(8) = NextCurrent_row.Item("CPT_OFI_NM")
             row(9) = NextCurrent_row.Item("LSI_SEQ") '일련번호(법령일련번호, 행정규칙, 자치법규일련번호)
+            row(10) = NextCurrent_row.Item("EF_YD")
+            row(11) = NextCurrent_row.Item("STYLED_PLAN_SAVE_YN")
 
             cnt = cnt + 1
 
@@ -256,6 +260,8 @@ Partial Public Class uKlawSearchEdit
             row(8) = NextCurrent_row.Item("FILE_PATH") 'FILE_PATH
             row(9) = NextCurrent_row.Item("CPT_OFI_NM")
             row(10) = NextCurrent_row.Item("LSI_SEQ") '일련번호(법령일련번호, 행정규칙, 자치법규일련번호)
+            row(11) = NextCurrent_row.Item("EF_YD")
+            row(12) = NextCurrent_row.Item("STYLED_PLAN_SAVE_YN")
 
             cnt = cnt + 1
 
