@@ -7,6 +7,9 @@ Partial Public Class uKlawSearchEdit
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         ' Reset paging for a new search; SetListData below loads the first page, so the
         ' background load starts from page 2.
+        If BackgroundWorker1.IsBusy Then
+            Return
+        End If
         cnt = 1
         NextPageCnt = 2
         Dim myCboItem As ComboBoxData = CType(CboLwType.SelectedItem, ComboBoxData)
