@@ -14,8 +14,10 @@ Public Class uLawConfigHwpDoc
 
         VersionInfo()
 
-        ' The fields start from a new LawConfHwpInfoData, not from
-        ' LawEditorProgramInfo.LawConfigHwpInfo.
+        ' The fields start from a copy of LawEditorProgramInfo.LawConfigHwpInfo when it is set.
+        If LawEditorProgramInfo.LawConfigHwpInfo IsNot Nothing Then
+            confHwpInfoData = CType(LawEditorProgramInfo.LawConfigHwpInfo.ShallowCopy(), LawConfHwpInfoData)
+        End If
         PaperBaseHwpInfo()
 
     End Sub
