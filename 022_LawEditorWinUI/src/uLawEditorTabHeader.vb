@@ -93,6 +93,9 @@ Public Class uLawEditorTabHeader
 
     Private Sub TabCreate()
 
+        For Each oldBtnData As BtnData In BtnList
+            oldBtnData.Btn.Dispose()
+        Next
         BtnList.Clear()
         LPanel.Controls.Clear()
 
@@ -309,9 +312,9 @@ Public Class uLawEditorTabHeader
                             Case LawMainDataWorkType.공포문
                                 CurBtnData.Btn.btnMain.BackgroundImage = My.Resources.공포문_on
                         End Select
-                    ' Review and new-article tabs are hidden as soon as they are selected.
+                    ' Review and new-article tabs are shown as soon as they are selected.
                     Case ReviewToolIndex, NewJoMunIndex
-                        CurBtnData.Btn.Visible = False
+                        CurBtnData.Btn.Visible = True
                     Case Else
                         ' Other work types keep this RoyalBlue. 공포문 replaces it.
                         CurBtnData.Btn.BackColor = Color.RoyalBlue
