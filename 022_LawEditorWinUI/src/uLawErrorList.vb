@@ -122,6 +122,7 @@ Public Class uLawErrorList
         ' The cast only works after SetDataList has bound a DataView. ToTable copies only the rows
         ' that pass the current filter, so the export matches the visible list.
         Dv = listError.DataSource
+        If Dv Is Nothing Then Exit Sub
         Dim dt As DataTable
         dt = Dv.ToTable()
 
@@ -204,9 +205,9 @@ Public Class uLawErrorList
 
             'HTML 태그
             file.WriteLine("<html xmlns:v=3D'urn:schemas-microsoft-com:vml'" _
-            & "xmlns:o=3D'urn:schemas-microsoft-com:office:office'" _
-            & "xmlns:x=3D'urn:schemas-microsoft-com:office:excel'" _
-            & "xmlns=3D'http://www.w3.org/TR/REC-html40'>")
+            & " xmlns:o=3D'urn:schemas-microsoft-com:office:office'" _
+            & " xmlns:x=3D'urn:schemas-microsoft-com:office:excel'" _
+            & " xmlns=3D'http://www.w3.org/TR/REC-html40'>")
 
             'head 태그
             file.WriteLine("<head>")
