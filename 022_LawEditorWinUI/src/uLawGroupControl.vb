@@ -42,7 +42,7 @@ Imports DevExpress.XtraTreeList.Nodes
     ''' tracks it, and it fills ContainerPanel. At run time nothing is added.
     ''' </summary>
     Private Sub AddFixedPanel()
-        If Me.DesignMode Then
+        If Me.DesignMode AndAlso Not Me.HasFixedPanel() Then
             Dim host As System.ComponentModel.Design.IDesignerHost _
                 = DirectCast(Me.GetService(GetType(System.ComponentModel.Design.IDesignerHost)),  _
                 System.ComponentModel.Design.IDesignerHost)
@@ -53,5 +53,12 @@ Imports DevExpress.XtraTreeList.Nodes
             Me.ContainerPanel.Controls.Add(panel)
         End If
     End Sub
+
+    Private Function HasFixedPanel() As Boolean
+        For Each ctl As System.Windows.Forms.Control In Me.ContainerPanel.Controls
+            If TypeOf ctl Is FixedPanel Then Return True
+        Next
+        Return False
+    End Function
 
 End Class
