@@ -79,6 +79,7 @@ Partial Public Class uMainMenu
 
             End If
         End With
+        cfg.Dispose()
 
         ' The config menu move is logged whether the dialog was confirmed or cancelled.
         DirectCast(Me.ParentForm, frmMain).mainBackWorker.setLogMenuMoveHistory("btnConfig")
