@@ -155,7 +155,7 @@ Public Class uPG
                 Me.Height = DefaultHeight * 2
                 Me.plnTitle.Height = 31
             Else
-                Me.Height = DefaultHeight
+                Me.Height = DefaultHeight + Me.plnTitle.Height
             End If
             _SetTitle = value
         End Set
@@ -176,9 +176,15 @@ Public Class uPG
             chkAncNo.Checked = objGwanbo.blnSaved
             Me.lblAncNo.Text = objGwanbo.ANC_NO.Trim
 
-            ' Unlike the constructor, this has no fallback to the file name. ANC_NO, LS_Nm and
+            ' Like the constructor, this falls back to the file name. ANC_NO and
             ' CPT_OFI_ORG_NM must not be Nothing, since each is trimmed.
-            Me.lblPlanNm.Text = objGwanbo.LS_Nm.Trim
+            If (Not (IsNothing(objGwanbo.LS_Nm))) AndAlso (objGwanbo.LS_Nm.Trim.Length > 0) Then
+                Me.lblPlanNm.Text = objGwanbo.LS_Nm.Trim
+            ElseIf (Not (IsNothing(objGwanbo.LocatedLoadLawFilePath))) AndAlso (objGwanbo.LocatedLoadLawFilePath.Trim.Length > 0) Then
+                Me.lblPlanNm.Text = objGwanbo.LocatedLoadLawFilePath.Substring(objGwanbo.LocatedLoadLawFilePath.LastIndexOf("\") + 1).Trim
+            Else
+                Me.lblPlanNm.Text = ""
+            End If
 
             Me.dtpAncYd.Value = objGwanbo.ANC_YD
             If (objGwanbo.Replaced_Org_Nm) = True Then
@@ -205,10 +211,11 @@ Public Class uPG
 
     Private Sub lblOrgNm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblOrgNm.Click
         Try
-            ' Exceptions from ChangeOrgName handlers are discarded and do not leave the click
-            ' handler.
+            ' Exceptions from ChangeOrgName handlers are shown to the user and do not leave the
+            ' click handler.
             RaiseEvent ChangeOrgName(Me.lblOrgNm.Text, Me)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
