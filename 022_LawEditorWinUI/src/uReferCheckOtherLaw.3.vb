@@ -199,10 +199,11 @@ Partial Public Class uReferCheckOtherLaw
             LawEditor.FrameWork.Com.LoadingHelper.NowLoading("인용조문참조검사 연결정보", "법령내 인용중인 참조법령 연결정보를 분석중입니다.")
             LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep(3, "인용조문참조검사를 진행합니다.")
 
-            Dim resultDt As DataTable = Me.grd_referList.DataSource
-            If resultDt Is Nothing Then
+            Dim boundDt As DataTable = Me.grd_referList.DataSource
+            If boundDt Is Nothing Then
                 Exit Sub
             End If
+            Dim resultDt As DataTable = boundDt.Clone()
 
             ' The lists are reused across runs and emptied here so results from an earlier search
             ' never mix into this one.
@@ -225,7 +226,7 @@ Partial Public Class uReferCheckOtherLaw
             Me.gv_atHwpDataList.Clear()
             Me.gv_fmHwpDataList.Clear()
 
-            resultDt.Rows.Clear()
+            Me.requestForm_gv.Invoke(New System.Windows.Forms.MethodInvoker(Sub() boundDt.Rows.Clear()))
 
             ' The attachment information is fetched only when attachments or forms are searched.
             If Me.cb_selectAT.Checked = True Or Me.cb_selectFM.Checked = True Then
@@ -254,6 +255,8 @@ Partial Public Class uReferCheckOtherLaw
                 selectATFM(rcd, "N", resultDt, allCount, currentIndex)
                 currentIndex += 1
             End If
+
+            Me.requestForm_gv.Invoke(New System.Windows.Forms.MethodInvoker(Sub() boundDt.Merge(resultDt)))
 
             ' Goes through BeginInvoke because this may run on a worker thread, and the label must
             ' be updated on the UI thread.
