@@ -222,9 +222,8 @@ Partial Public Class uReferCheckOtherLaw
                     Dim mng_rev_hist_ymd As String = ""
 
                     Dim download_file_path As String = UtilHttpWeb.HttpKlawFileDownLoad(at_fm_file_path, Nothing, True, Nothing)
-                    ' If opening or reading the file throws, the inner Catch leaves this Nothing
-                    ' and keeps only the lines read so far in ref_lawpart. The checks below still
-                    ' run on those values.
+                    ' If opening or reading the file throws, the inner Catch passes the error on to
+                    ' the outer Catch, which logs it and skips the checks below for this file.
                     Dim at_fm_hwp_data As String
                     Dim ref_lawpart As List(Of LawPart) = New List(Of LawPart)
                     Using attfmHwp As LawEditor.FrameWork.HwpControl.LEHwpEdit = New LawEditor.FrameWork.HwpControl.LEHwpEdit
@@ -244,12 +243,10 @@ Partial Public Class uReferCheckOtherLaw
                                 If line_data.Trim.Length = 0 Then
                                 Else
 
-                                    ' AndAlso binds tighter than Or, so this reads (date still
-                                    ' empty AndAlso annex pattern) Or form pattern. A form-pattern
-                                    ' line therefore sets mng_rev_hist_ymd again even when it is
-                                    ' already set, while an annex-pattern line sets it only once.
-                                    If mng_rev_hist_ymd.Trim.Length = 0 AndAlso Regex.IsMatch(line_data, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT) Or _
-                                    Regex.IsMatch(line_data, PatternDefined.DOC_FM_INDEX_SYMBOL_INTEXT) Then
+                                    ' Only the first line matching the annex or form pattern sets
+                                    ' mng_rev_hist_ymd.
+                                    If mng_rev_hist_ymd.Trim.Length = 0 AndAlso (Regex.IsMatch(line_data, PatternDefined.DOC_AT_INDEX_SYMBOL_INTEXT) Or _
+                                    Regex.IsMatch(line_data, PatternDefined.DOC_FM_INDEX_SYMBOL_INTEXT)) Then
                                         ' The revision date shown on the annex or form header line
                                         ' becomes the request date for the moved-citation test on
                                         ' every reference in this file.
@@ -264,14 +261,14 @@ Partial Public Class uReferCheckOtherLaw
 
 
                         Catch ex As Exception
-                            Exit Try
+                            Throw
                         End Try
                     End Using
 
                     LoadingHelper.ProgressBarPerformStep(endProgressPoint + 30 * progerssPoint, loadingMsgPrefix & " 인용중인 조문을 검사하고 있습니다.")
 
                     Dim referContentsList As New List(Of IndexReferData)
-                    referChecker.getReferContentsList(referContentsList, select_law_name, ref_lawpart, Nothing, Not (startPoint + 31 * progerssPoint = 0), CInt(startPoint + 44 * progerssPoint), -1, False)
+                    referChecker.getReferContentsList(referContentsList, select_law_name, ref_lawpart, Nothing, Not (endProgressPoint + 31 * progerssPoint = 0), CInt(endProgressPoint + 44 * progerssPoint), -1, False)
 
 
                     Dim otherLawReferList As List(Of IndexReferData) = referChecker.getReferList(referContentsList, IndexReferData.ReferLawType.OtherLaw)
@@ -476,7 +473,7 @@ Partial Public Class uReferCheckOtherLaw
         Using leHwp As LEHwpEdit = New LEHwpEdit
 
 
-            ' Any failure in the dialog, SetData or SaveAs is caught here with no message shown.
+            ' Any failure in the dialog, SetData or SaveAs is caught here, logged and reported.
             Try
                 Me.saveFD.Filter = UtilUI.FilterString(UtilUI.FilterType.HWPX_Type)
                 Me.saveFD.FileName = Me.defaultFileName & ".hwpx"
@@ -495,7 +492,8 @@ Partial Public Class uReferCheckOtherLaw
                 End If
 
             Catch ex As Exception
-
+                LawEditor.FrameWork.Com.UtilLog.DateLog(ex)
+                LawEditor.FrameWork.Com.MessageHelper.openMessageBox("파일을 저장하지 못했습니다.")
             End Try
         End Using
 
