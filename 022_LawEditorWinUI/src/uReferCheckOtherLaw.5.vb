@@ -226,6 +226,7 @@ Partial Public Class uReferCheckOtherLaw
                                 Dim sel_fileAdDtlStartPos As Integer = gv_adPartList(part_row_idx).m_pos_para
                                 ad_hwp.UtilHwp.MoveFileTop()
                                 Dim isFound As Boolean = False
+                                select_part_end_point_para_idx = -1
                                 Dim max_idx As Integer = ad_hwp.UtilHwp.getLastPara
                                 Dim idx As Integer = 0
                                 ' Scan from the top: the start is the paragraph whose trimmed text
