@@ -292,12 +292,14 @@ Public Class uReferRevIndexHistory
                     lawList.LawViewMainLawDataList.LawType = lawTypeTmp
                     lawList.LawViewMainLawDataList.LawName = ls_nm
                     Dim resultPartList As List(Of LawPart) = uReferTHDCMPLawList.parseBodyContextPartList(lawList, ls_id, lsi_seq, ef_yd, filePath)
-                    ' A version with no parsed parts is dropped from both lists at once, which
-                    ' keeps them aligned.
+                    ' A version with no parsed parts is kept as an empty list, which keeps both
+                    ' lists aligned with the history rows.
                     If Not resultPartList Is Nothing AndAlso resultPartList.Count > 0 Then
                         bodyContextPartList_gv.Add(resultPartList)
-                        ancYdList_gv.Add(ancYd)
+                    Else
+                        bodyContextPartList_gv.Add(New List(Of LawPart))
                     End If
+                    ancYdList_gv.Add(ancYd)
 
                 Next
 
@@ -819,6 +821,7 @@ Public Class uReferRevIndexHistory
         If e.KeyCode = System.Windows.Forms.Keys.Enter Then
             If txt_lawName.Text.Trim.Length < 2 Then
                 FrameWork.Com.MessageHelper.openMessageBox("검색어를 2자이상으로 입력하세요.")
+                Exit Sub
             End If
             openLawSelectPop()
         End If
@@ -848,8 +851,9 @@ Public Class uReferRevIndexHistory
             End If
 
         Catch ex As Exception
-            ' Save failures are only logged, and no message is shown to the user.
+            ' Save failures are logged and a message is shown to the user.
             FrameWork.Com.UtilLog.DateLog(ex)
+            FrameWork.Com.MessageHelper.openMessageBox("문서를 저장하지 못했습니다.")
         End Try
     End Sub
 
