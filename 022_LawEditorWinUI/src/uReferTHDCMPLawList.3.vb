@@ -101,7 +101,9 @@ Partial Public Class uReferTHDCMPLawList
                 If sheetIdx < gv_indexDescReferList.Count AndAlso gv_indexDescReferList(sheetIdx) IsNot Nothing Then
                     For Each refer In gv_indexDescReferList(sheetIdx)
                         ' Citations are comma separated. For example, "제3조,제5조" adds 2.
-                        jocnt += refer.request_index.Split(",").Length
+                        If refer.request_index.Trim.Length > 0 Then
+                            jocnt += refer.request_index.Split(",").Length
+                        End If
                     Next
                 End If
 
@@ -476,7 +478,7 @@ Partial Public Class uReferTHDCMPLawList
                                     For Each referIndexList_tmp In referAttIndexList
                                         ' Skip buckets that are empty or whose first request index
                                         ' is not one of the target articles.
-                                        If referIndexList_tmp.Count <= 0 OrElse gv_joIndexList.IndexOf(referIndexList_tmp(0).request_index) < 0 Then
+                                        If referIndexList_tmp.Count <= 0 OrElse gv_joIndexList.IndexOf(IndexParser.getIndexFirstDesc(referIndexList_tmp(0).request_index)) < 0 Then
                                             Continue For
                                         End If
 
