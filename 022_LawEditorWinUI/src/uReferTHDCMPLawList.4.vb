@@ -45,6 +45,7 @@ Partial Public Class uReferTHDCMPLawList
         Next
 
         Dim progressRate As Double = 0
+        Dim processedCount As Integer = 0
         For row_index As Integer = 0 To bylTableData.Rows.Count - 1
             Dim row As DataRow = bylTableData.Rows(row_index)
             Dim BYL_CLS_NM As String = row("BYL_CLS_NM")
@@ -75,11 +76,14 @@ Partial Public Class uReferTHDCMPLawList
                 If progressRate >= 1 Then
                     tempProgressRate = 1
                     progressRate = 0
+                Else
+                    tempProgressRate = 0
                 End If
             End If
 
             request_index = fixAttIndexDesc(request_index)
-            LoadingHelper.ProgressBarPerformStepAddFirst(tempProgressRate, "[" & (row_index + 1) & "/" & rowCount & "] " & request_index & " - " & bylTitle)
+            processedCount += 1
+            LoadingHelper.ProgressBarPerformStepAddFirst(tempProgressRate, "[" & processedCount & "/" & rowCount & "] " & request_index & " - " & bylTitle)
 
             Dim bodyContextPartList As New List(Of LawPart)
             Dim lawTextControl As New LEHwpEdit
@@ -390,12 +394,12 @@ Partial Public Class uReferTHDCMPLawList
                                         ' exist in the split, so a shorter error list does not
                                         ' throw.
                                         If arr_error_desc.Length > lt_index Then
-                                            If lt_index = idx Then
-                                                gv_indexDescReferList(joIndex_index)(insertAttIndex).error_desc &= "," & referData.contents
+                                            If lt_index > 0 Then
+                                                gv_indexDescReferList(joIndex_index)(insertAttIndex).error_desc &= "#"
                                             End If
 
-                                            If lt_index > 0 Then
-                                                gv_indexDescReferList(joIndex_index)(insertAttIndex).error_desc &= ", "
+                                            If lt_index = idx Then
+                                                gv_indexDescReferList(joIndex_index)(insertAttIndex).error_desc &= referData.contents & "#"
                                             End If
 
                                             gv_indexDescReferList(joIndex_index)(insertAttIndex).error_desc &= arr_error_desc(lt_index)
