@@ -13,6 +13,9 @@ Partial Public Class uReferTHDCMPLawList
 
     Public Delegate Sub DGSetTotList(ByVal totCountDesc As String)
 
+    Private ReadOnly lawNodeFont_ As New System.Drawing.Font("굴림", 11, FontStyle.Bold)
+    Private ReadOnly joNodeFont_ As New System.Drawing.Font("굴림", 9)
+
     ''' <summary>
     ''' 상하위조문 검색 결과 트리 리스트 선택여부를 확인하고 선택된 rowData를 구한다.
     ''' </summary>
@@ -44,7 +47,7 @@ Partial Public Class uReferTHDCMPLawList
                     ElseIf focusedNode.Level = 0 Then
                         ' VB "/" divides as floating point and the assignment rounds to Integer,
                         ' so 4 children give 12.5, stored as 12, and 3 children give 17.
-                        chileCount = 50 / focusedNode.Nodes.Count
+                        If focusedNode.Nodes.Count > 0 Then chileCount = 50 / focusedNode.Nodes.Count
 
                         For m As Integer = 0 To focusedNode.Nodes.Count - 1
                             If chileCount > 0 Then
@@ -203,9 +206,9 @@ Partial Public Class uReferTHDCMPLawList
         '법령명에 배경색은 입히고 조문 set은 색을 입히지않는다.
         If e.Node.ParentNode Is Nothing Then
             e.Appearance.BackColor = Color.Yellow
-            e.Appearance.Font = New System.Drawing.Font("굴림", 11, FontStyle.Bold)
+            e.Appearance.Font = lawNodeFont_
         Else
-            e.Appearance.Font = New System.Drawing.Font("굴림", 9)
+            e.Appearance.Font = joNodeFont_
         End If
     End Sub
 
@@ -218,6 +221,7 @@ Partial Public Class uReferTHDCMPLawList
             ' Law names shorter than 2 characters trigger a warning.
             If txt_lawName.Text.Trim.Length < 2 Then
                 Call MessageHelper.openMessageBox("검색어를 2자이상으로 입력하세요.")
+                Exit Sub
             End If
 
             Call openLawSelectPop()
@@ -264,6 +268,7 @@ Partial Public Class uReferTHDCMPLawList
                 If saveFD.FileName.Length > 0 Then Process.Start(saveFD.FileName)
 
             Catch ex As Exception
+                Call MessageHelper.openMessageBox(ex.Message)
             End Try
         End Using
     End Sub
@@ -359,10 +364,11 @@ Partial Public Class uReferTHDCMPLawList
                 Catch ex As ThreadInterruptedException
                 Catch ex As ThreadAbortException
                 Catch ex As Exception
+                    If i < tree_referLawList.Nodes.Count - 1 Then LoadingHelper.LoadingClose()
                     Throw ex
                 Finally
                     LoadingHelper.ProgressBarPerformStepAdd(100, "")
-                    LoadingHelper.LoadingClose()
+                    If i = tree_referLawList.Nodes.Count - 1 Then LoadingHelper.LoadingClose()
                 End Try
 
             Next
