@@ -45,7 +45,7 @@ Partial Public Class uRelRevisionSampling
                 cptString = Me.workspaceDataList.LawViewMainLawDataList.LawCPTOFINM
             End If
             ' An empty LawCPTOFINM falls back to the user's own organization name.
-            If cptString.Length = 0 Then
+            If cptString Is Nothing OrElse cptString.Length = 0 Then
                 cptString = LawEditorProgramInfo.LawUserInfo.SelfOrgName
             End If
 
@@ -58,7 +58,7 @@ Partial Public Class uRelRevisionSampling
                 If cptString.Equals("국세청") Or cptString.Equals("관세청") Or cptString.Equals("조달청") Or cptString.Equals("통계청") Then
                     cptString = "기획재정부"
                 ElseIf cptString.Equals("경찰청") Then
-                    cptString = "법무부"
+                    cptString = "행정안전부"
                 ElseIf cptString.Equals("병무청") Or cptString.Equals("방위사업청") Then
                     cptString = "국방부"
                 ElseIf cptString.Equals("경찰청") Or cptString.Equals("소방청") Then
