@@ -279,7 +279,7 @@ Partial Public Class uRelRevisionSampling
 
             Else
 
-                gv_otherLawList.Columns(0).ColumnEditName = "항번호"
+                gv_otherLawList.Columns(0).Caption = "항번호"
 
                 ' A single amended law gets no paragraph symbol.
                 If dsAnal.Rows.Count = 1 Then
@@ -356,6 +356,7 @@ Partial Public Class uRelRevisionSampling
         Else
             ' With nothing checked, only the focused row is removed.
             Dim currentRowIndex As Integer = gv_otherLawList.GetFocusedDataSourceRowIndex
+            If currentRowIndex < 0 Then Return
             Dim ViewID3 As String = CStr(lawTable.Rows(currentRowIndex).Item("Val5"))
             Me.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.OtherLawList).Rows.Remove(lawTable.Rows(currentRowIndex))
             Dim removedLawViewMainLawData As LawViewMainLawData = Me.workspaceDataList.GetLawViewMainDataTabeobItem(ViewID3)
@@ -460,7 +461,7 @@ Partial Public Class uRelRevisionSampling
                     'excep log
                     frmMain.fileException.Save(analyType.AzData.workspaceDataList)
                 Catch ex As Exception
-                    UtilLog.DateLog("타법개정 일괄실행 에러" + OtherLawIDTabeob.LawName, ex)
+                    UtilLog.DateLog("타법개정 일괄실행 에러" + If(OtherLawIDTabeob Is Nothing, "", OtherLawIDTabeob.LawName), ex)
                 End Try
                 compareint = compareint + 1
 
@@ -488,6 +489,8 @@ Partial Public Class uRelRevisionSampling
         Catch eLaw As ExceptionLaw
             Me.ParentForm.Enabled = True
             Throw New ExceptionLaw("실행 실패")
+        Finally
+            Me.ParentForm.Enabled = True
         End Try
 
 
@@ -507,6 +510,7 @@ Partial Public Class uRelRevisionSampling
         If ArrClause = "" Then Exit Sub
 
         LoadingHelper.NowLoading("실행", "실행", True, True)
+        Try
         ' The range 0 to 150 is filled in three stages: download at 50, analysis at 100, and close
         ' at 150.
         LoadingHelper.ProgressBarInitFirst(0, 50 * 3, 1)
@@ -551,7 +555,9 @@ Partial Public Class uRelRevisionSampling
         End If
 
         LoadingHelper.ProgressBarPerformStep(150, "")
-        LoadingHelper.LoadingClose()
+        Finally
+            LoadingHelper.LoadingClose()
+        End Try
 
     End Sub
 
