@@ -53,11 +53,11 @@ Partial Public Class uScheduleList
         Dim ExeToDate As String = DateTime.Parse(dt_toDate.Text.Trim()).ToString("yyyMMdd")
 
         Dim scheduleHelper As New FrameWork.Com.HttpWebHelper(FrameWork.Com.HttpWebHelper.HttpWebHelperType.SearchScheduleJob, FrameWork.Com.HttpWebHelper.HttpWebServerType.ApiServer)
-        scheduleHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.SelectedText)
+        scheduleHelper.WebParameter.Add("JOB_COMMAND_TYPE", cb_commandJobList.Text)
         scheduleHelper.WebParameter.Add("TARGET_CHANNEL", "CLIENT")
         scheduleHelper.WebParameter.Add("FROM_DATE", ExeFromDate)
         scheduleHelper.WebParameter.Add("TO_DATE", ExeToDate)
-        scheduleHelper.WebParameter.Add("STATUS", cb_status.SelectedText)
+        scheduleHelper.WebParameter.Add("STATUS", cb_status.Text)
         Dim resultHistory As DataTable = scheduleHelper.HttpWebRequest()
 
         ' When the request returns Nothing, the grid and count label keep the previous search's
