@@ -160,6 +160,7 @@ Partial Public Class uSubCheckAndReplaceWords
                 End If
             End If
         End If
+        FearchTable.Dispose()
         ' FindDr holds the dialog's row only while setCboData runs above. It is always Nothing
         ' after this method.
         FindDr = Nothing
@@ -302,7 +303,10 @@ Partial Public Class uSubCheckAndReplaceWords
                     Next
                 Next
             ElseIf TxtSearch.Text.Contains(" ") Then
-                firstChk = False
+                For Each dr As DataRow In FirstList
+                    SearchTable.ImportRow(dr)
+                Next
+                firstChk = True
                 For j As Integer = 0 To OrWord.Length - 1
                     If OrWord(j) = "" Then
                         Continue For
@@ -331,7 +335,7 @@ Partial Public Class uSubCheckAndReplaceWords
 
         ' FirstList is only set when a first-level item other than "전체" is chosen, so the caret
         ' moves only for category searches.
-        If FirstList IsNot Nothing Then
+        If FirstList IsNot Nothing AndAlso FirstList.Length > 0 Then
             LeHwpEditMain.UtilHwp.SetPos(0, CInt(FirstList(0).Item(4)), 0)
             LeHwpEditMain.UtilHwp.MoveCurrentCaret()
         End If

@@ -178,6 +178,28 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>단어찾기 with a category chosen (법령 문장 정비) and words apart ("법령 한"): the rows of that category that hold every word, none of another.</summary>
+    <Fact>
+    Public Sub WordSearchInACategoryListsThatCategorysRowsAlone()
+        LawEditorProgramInfo.EasyLawAnalysis = ConfText("알법검토.txt")
+        For Each guide As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(ConfPath("알법검토.txt")), "..", "HWP"))
+            File.Copy(guide, Path.Combine(UtilFolder.GetHWPFolder(), Path.GetFileName(guide)), True)
+        Next
+        Using host As New HostMain()
+            Dim workspace As uWorkspaceMainTab = EditorArea(host)
+            host.Show()
+            workspace(LawReviewType.정보체계, 0) = True
+
+            Dim panel As Control = Shown(workspace)
+            Member(Of DevExpress.XtraEditors.ComboBoxEdit)(panel, "CboFirst").SelectedIndex = 2
+            Member(Of DevExpress.XtraEditors.TextEdit)(panel, "TxtSearch").Text = "법령 한"
+            GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Member(Of Control)(panel, "LbtnWordSearch"), {EventArgs.Empty})
+
+            Dim rows As DataTable = CType(Member(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl2").DataSource, DataTable)
+            Assert.Equal({"하여야 한다"}, rows.Rows.Cast(Of DataRow).Select(Function(r) r("third").ToString))
+        End Using
+    End Sub
+
     ''' <summary>A word panel's 검토/검사 over all its words (its first way of matching), in a shown window: the words it found.</summary>
     Friend Shared Function Run(ByVal host As Form, ByVal panel As Control) As DataTable
         host.Controls.Add(panel)
@@ -213,6 +235,7 @@ Public Class ReviewPanelTests
             Assert.Equal({"갯수", "년도"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim).OrderBy(Function(s) s))
         End Using
     End Sub
+
 
     ''' <summary>알기 쉬운 법령 용어 검사 → 검토/검사 lists the terms of the draft's body in its grid.</summary>
     <Fact>
