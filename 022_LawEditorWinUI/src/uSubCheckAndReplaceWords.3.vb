@@ -53,6 +53,7 @@ Partial Public Class uSubCheckAndReplaceWords
                 getFirstShape = ""
                 getSecondShape = ""
                 secondName = ""
+                thirdName = ""
                 Dim st As String = ArrayEasyAnaly(i)
                 ArrayFirstShape = st.Split(New Char() {"▶"c})
                 getFirstShape = ArrayFirstShape(0).ToString.Trim
@@ -242,7 +243,7 @@ Partial Public Class uSubCheckAndReplaceWords
                 New ComboBoxData(0, "전체"))
 
             ' When "전체" is chosen at the second level, no individual third-level items are listed.
-            If Not CboItemSecond.Text = "전체" Then
+            If CboItemSecond IsNot Nothing AndAlso Not CboItemSecond.Text = "전체" Then
                 For Each dr As DataRow In sendDr
 
                     ComBoList.Add(
@@ -528,11 +529,15 @@ Partial Public Class uSubCheckAndReplaceWords
             Me.strLawName = LawViewMainLawData.LawName
             '법령명이 다르면 판단해서 지우기
             If PanelControl2.Controls.Count > 0 Then
+                Dim removed2 As Control = PanelControl2.Controls(0)
                 PanelControl2.Controls.RemoveAt(0)
+                removed2.Dispose()
             End If
 
             If PanelControl3.Controls.Count > 0 Then
+                Dim removed3 As Control = PanelControl3.Controls(0)
                 PanelControl3.Controls.RemoveAt(0)
+                removed3.Dispose()
             End If
         End If
     End Sub
