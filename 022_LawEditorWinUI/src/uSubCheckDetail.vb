@@ -47,7 +47,7 @@ Public Class uSubCheckDetail
         End If
 
         '법령 축약어 사전을 확인하여 법령축약어를 표시한다.
-        For i As Integer = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr)
+        For i As Integer = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr) - 1 Step 2
             ' The first entry found anywhere in the selection wins, so the order of Abbr decides.
             If BefText.IndexOf(LawEditorProgramInfo.Abbr(i)) >= 0 Then
                 ' The entry right after the matched one supplies the text shown.
