@@ -243,11 +243,11 @@ Public Class uSubCheckEasyLaw
                 ' The rows are refilled into the table already bound to the grid, so the grid's
                 ' columns and FieldNames stay valid.
                 Dim dt_copyTable As DataTable = Me.grd_resultEwList.DataSource
-                dt_copyTable.Clear()
+                Dim dt_newRows As DataTable = dt_copyTable.Clone()
 
                 Dim dr As DataRow
                 For Each dr_orgRow As DataRow In dt.Rows
-                    dr = dt_copyTable.NewRow
+                    dr = dt_newRows.NewRow
                     ' The document key is STEP_1_CD, or STEP_1_CD_STEP_2_CD when a second-step
                     ' code exists. For example, "3" and "12" give "3_12", which opens
                     ' easyLaw_3_12.hwp. STEP_3_CD is never part of the key.
@@ -266,8 +266,10 @@ Public Class uSubCheckEasyLaw
                     ' Stored as "LOC_LIST,LOC_PARA", for example "5,2". resultEwSelected splits
                     ' this at the comma to find the caret position.
                     dr(4) = dr_orgRow("LOC_LIST") & "," & dr_orgRow("LOC_PARA")
-                    dt_copyTable.Rows.Add(dr)
+                    dt_newRows.Rows.Add(dr)
                 Next
+                dt_copyTable.Clear()
+                dt_copyTable.Merge(dt_newRows)
 
                 ' The document for the focused row is opened as soon as the rows are refilled.
                 Me.resultEwSelected()
@@ -281,7 +283,8 @@ Public Class uSubCheckEasyLaw
 
         Catch ex As Exception
             UtilLog.DateLog(ex)
-            ' Errors are only logged, and the grid keeps its previous rows.
+            ' Errors are logged and shown, and the grid keeps its previous rows.
+            MessageHelper.openMessageBox(RError.ERR0001, ex)
             Return
         End Try
     End Sub
