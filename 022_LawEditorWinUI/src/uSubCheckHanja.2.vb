@@ -347,7 +347,7 @@ Partial Public Class uSubCheckHanja
             For i = 0 To sp.Length - 1
                 If sp(i).Replace(vbLf, "").StartsWith("■") Then
                     ' Every entry line needs a "▶". Without it RowStr(1) throws, and the generic
-                    ' Catch ends loading of all later lines without a message.
+                    ' Catch ends loading of all later lines and shows the error message.
                     Dim RowStr As String() = sp(i).Split("▶")
                     Dim dr1 As DataRow = table.NewRow()
                     dr1(0) = nCount
@@ -368,11 +368,11 @@ Partial Public Class uSubCheckHanja
 
 
                         Else
-                            ' The help text for a term starts one character past the first double
-                            ' quote after the term's first match in HelpData and runs toward the
-                            ' next "■" after that quote. Only terms found with a leading "■" get
-                            ' this lookup; others keep the bare help key.
-                            dr2(2) = HelpData.Substring((HelpData.IndexOf("""", HelpData.IndexOf(dr2(2).ToString().Trim()) + 1)) + 1, HelpData.IndexOf("■", (HelpData.IndexOf("""", HelpData.IndexOf(dr2(2).ToString().Trim()) + 1))) - dr2(2).ToString().Length - HelpData.IndexOf("""", HelpData.IndexOf(dr2(2).ToString().Trim()) + 1) + 1)
+                            ' The help text for a term is what stands between the first pair of
+                            ' double quotes after the term's first match in HelpData. Only terms
+                            ' found with a leading "■" get this lookup; others keep the bare help key.
+                            Dim quote As Integer = HelpData.IndexOf("""", HelpData.IndexOf(dr2(2).ToString().Trim()) + 1)
+                            dr2(2) = HelpData.Substring(quote + 1, HelpData.IndexOf("""", quote + 1) - quote - 1)
                         End If
                     Else
                         dr2(1) = RowStr(1)
@@ -398,6 +398,7 @@ Partial Public Class uSubCheckHanja
             ' help data was not loaded.
             FrameWork.Com.MessageHelper.openMessageBox("용어검토를 실행하기 위한 파일이 없습니다.")
         Catch ex As Exception
+            FrameWork.Com.MessageHelper.openMessageBox(ex.Message)
         End Try
     End Sub
     Friend Shared Sub DataSet2(ByRef table As DataTable)

@@ -236,6 +236,20 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>한자찾기 with a word whose help (맞춤법) is the last of 용어정비2도움말.txt: each word shows the text of its help, and the words after it are checked too.</summary>
+    <Fact>
+    Public Sub HanjaCheckShowsEachWordsHelpUpToTheLastOfItsFile()
+        LawEditorProgramInfo.wordAnalysisHanja = "■ 갯수 ▶ 개수 → 맞춤법" & vbCrLf & "■ 년도 ▶ 연도 → 한자표기"
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        ' A message box that a failure opens is closed, so that the test fails and does not wait.
+        Using host As New HostMain(), dismiss As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+            AddHandler dismiss.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+            Dim hwp As LEHwpEdit = EditorArea(host).GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            hwp.UtilHwp.InsertText("도로법" & vbCrLf & "제1조(조사) 관리청은 매 년도 도로의 갯수를 조사한다.")
+            Dim found As DataTable = Run(host, New uSubCheckHanja(hwp))
+            Assert.Equal({"갯수: 한글 맞춤법에 맞게 씁니다.", "년도: 잘못 쓰기 쉬운 한자어는 바른 표기로 고쳐 씁니다."}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val2").ToString.Trim & ": " & r("AfterWord").ToString).OrderBy(Function(s) s))
+        End Using
+    End Sub
 
     ''' <summary>알기 쉬운 법령 용어 검사 → 검토/검사 lists the terms of the draft's body in its grid.</summary>
     <Fact>
