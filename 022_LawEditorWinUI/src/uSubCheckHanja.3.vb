@@ -31,9 +31,8 @@ Partial Public Class uSubCheckHanja
                 LoadingHelper.ProgressBarPerformStep(40, "")
                 analyzer.AnalyzerExec()
                 LoadingHelper.ProgressBarInitSecond(0, analyzer.AzData.revCoreData.m_revl_grp_list.Count, 1)
-                ' With two or fewer revision groups, the method returns here and the grid is left
-                ' as it was.
-                If analyzer.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                ' With no revision group, the method returns here and the grid is left as it was.
+                If analyzer.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
                     For Each revGroup As RevCommandGroup In analyzer.AzData.revCoreData.m_revl_grp_list
                         LoadingHelper.ProgressBarPerformStep("")
                         If revGroup.m_revl_indi_list.Count = 0 Then
@@ -100,6 +99,7 @@ Partial Public Class uSubCheckHanja
                             If matches.Count <> 0 Then
                                 Dim FirstmListIndex As Integer = 0
                                 lastIdx = 0
+                                ChangeWord = ""
 
                                 For j As Integer = 0 To matches.Count - 1
 
@@ -396,9 +396,9 @@ nextt:
                                 Else
                                     For i_tmp As Integer = 0 To ChaindexCnt - 1
                                         If i_tmp = 0 Then
-                                            ChangeWordFin = ChangeWordFin.Replace(String.Format("$(1))", i_tmp), dtArry(i_tmp))
+                                            ChangeWordFin = ChangeWordFin.Replace(String.Format("(${0})", i_tmp + 1), dtArry(i_tmp))
                                         Else
-                                            ChangeWordFin = ChangeWordFin.Replace("(" & "$" & i_tmp & ")", dtArry(i_tmp - 1))
+                                            ChangeWordFin = ChangeWordFin.Replace("(" & "$" & (i_tmp + 1) & ")", dtArry(i_tmp))
                                         End If
 
                                     Next
@@ -407,22 +407,22 @@ nextt:
 
                             Else
 
-                                ' When the counts match, tokens are filled by position, not by
-                                ' number. With "($2) ($1)" and captures {"가","나"}, "($2)" becomes
-                                ' "가" and "($1)" becomes "나".
+                                ' When the counts match, tokens are filled by number. With
+                                ' "($2) ($1)" and captures {"가","나"}, "($2)" becomes
+                                ' "나" and "($1)" becomes "가".
                                 If resultCollection.Count = ChaindexCnt Then
                                     For j As Integer = 1 To ChaindexCnt
-                                        ChangeWordFin = ChangeWordFin.Replace(String.Format("(${0})", CType(resultCollection.Item(j - 1).Result("$1"), String)), dtArry(j - 1))
+                                        ChangeWordFin = ChangeWordFin.Replace(String.Format("(${0})", j), dtArry(j - 1))
                                     Next
 
 
                                 Else
-                                    For cnt As Integer = 0 To ChaindexCnt
+                                    For cnt As Integer = 1 To ChaindexCnt
 
                                         For resultIdx As Integer = 0 To resultCollection.Count - 1
                                             If resultCollection.Item(resultIdx).Result("$1") = cnt Then
-                                                If dtArry.Length - 1 < cnt Then Continue For
-                                                ChangeWordFin = ChangeWordFin.Replace(String.Format("(${0})", cnt), dtArry(cnt))
+                                                If dtArry.Length < cnt Then Continue For
+                                                ChangeWordFin = ChangeWordFin.Replace(String.Format("(${0})", cnt), dtArry(cnt - 1))
                                             End If
                                         Next
 

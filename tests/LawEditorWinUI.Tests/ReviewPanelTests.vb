@@ -251,6 +251,20 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>한자찾기 places a word that opens its part where it stands, also when another rule's word was found in that part before.</summary>
+    <Fact>
+    Public Sub HanjaCheckPlacesAWordOpeningThePartAfterAnotherRulesWord()
+        LawEditorProgramInfo.wordAnalysisHanja = ConfText("틀리기 쉬운 단어 및 한자.txt")
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        Using host As New HostMain()
+            Dim hwp As LEHwpEdit = EditorArea(host).GetSelectedHwpControl(LawWorkDetType.ModifiedJoMun)
+            hwp.UtilHwp.InsertText("도로법" & vbCrLf & "제1조(조사) 갯수는 매 년도 조사한다.")
+            Dim found As DataTable = Run(host, New uSubCheckHanja(hwp))
+            Assert.Equal(2, found.Rows.Count)
+            Assert.All(found.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(r("Part").ToString.IndexOf(r("val2").ToString.Trim), CInt(r("nPos"))))
+        End Using
+    End Sub
+
     ''' <summary>알기 쉬운 법령 용어 검사 → 검토/검사 lists the terms of the draft's body in its grid.</summary>
     <Fact>
     Public Sub EasyTermCheckListsTheTermsOfTheDraft()
