@@ -268,7 +268,7 @@ Partial Public Class uSubCheckHanja
         Else
             Dim i As Integer
             Dim tmp As String
-            For i = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr)
+            For i = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr) - 1 Step 2
                 If BefText.IndexOf(LawEditorProgramInfo.Abbr(i)) >= 0 Then
                     tmp = LawEditorProgramInfo.Abbr(i + 1)
                     tmp = ChkMetaChars(tmp).Replace("^", " ")
