@@ -128,7 +128,7 @@ Partial Public Class uSubCheckHanja
 							End If
 						Else
 							ichkidx = i + 1 - Keyidx
-							StartSearch = ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx))
+							StartSearch = ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx), setSeach)
 							MatchWordBW(UBound(MatchWordBW)) = New String() {BeforeWord.Substring(Keyidx, i + 1 - Keyidx), Keyidx, ichkidx, "", StartSearch, ichkidx} '조사1
 						End If
 						If MatchWordBW.Length > 1 Then
@@ -141,22 +141,23 @@ Partial Public Class uSubCheckHanja
 				CheckReplacePosition(Content, MatchWordBW, ReplaceWord)
 
 				'MatchWordBW에 필요문자열 조합.
+				Dim strPart As String = ""
 				For i = 0 To UBound(MatchWordBW)
-					strReturn += LTrim(MatchWordBW(i)(3))
+					strPart += LTrim(MatchWordBW(i)(3))
 				Next
 
 				' Drop a trailing character unless it is a letter (Hangul and Hanja are
 				' OtherLetter) or ")". An empty result raises here and the Catch returns
 				' ReplaceWordArray.
-				If (Char.GetUnicodeCategory(strReturn(strReturn.Length - 1)) = Globalization.UnicodeCategory.OtherLetter Or strReturn(strReturn.Length - 1) = ")") Then
+				If (Char.GetUnicodeCategory(strPart(strPart.Length - 1)) = Globalization.UnicodeCategory.OtherLetter Or strPart(strPart.Length - 1) = ")") Then
 				Else
-					strReturn = strReturn.Substring(0, strReturn.Length - 1)
+					strPart = strPart.Substring(0, strPart.Length - 1)
 				End If
 
-				strReturn = RTrim(strReturn) + " / "
+				strReturn += RTrim(strPart) + " / "
 
 			Next
-			Return strReturn.Substring(0, strReturn.Length - 2)
+			Return strReturn.Substring(0, strReturn.Length - 3)
 
 		Catch ex As Exception
 			Return ReplaceWordArray
@@ -206,7 +207,7 @@ Partial Public Class uSubCheckHanja
 						MatchWordBW(I)(3) = ReplaceWord.Substring(MatchWordBW(I)(4), MatchWordBW(I)(5))
 					End If
 					If MatchWordBW(I)(3).StartsWith("(") Then If Not MatchWordBW(I)(3).Substring(1, 1) = "\" Then MatchWordBW(I)(3) = MatchWordBW(I)(3).Substring(1)
-					If MatchWordBW(I)(3).EndsWith(")") Then If Not MatchWordBW(I)(3).Substring(MatchWordBW(I)(3).Length - 1, 1) = "\" Then MatchWordBW(I)(3) = MatchWordBW(I)(3).Substring(0, MatchWordBW(I)(3).Length - 1)
+					If MatchWordBW(I)(3).EndsWith(")") Then If Not MatchWordBW(I)(3).EndsWith("\)") Then MatchWordBW(I)(3) = MatchWordBW(I)(3).Substring(0, MatchWordBW(I)(3).Length - 1)
 				End If
 			Else
 				MatchWordBW(I)(3) = ReplaceWord.Substring(MatchWordBW(I)(4), MatchWordBW(I)(5))
