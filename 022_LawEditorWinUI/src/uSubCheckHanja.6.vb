@@ -48,7 +48,7 @@ Partial Public Class uSubCheckHanja
 160:     For p = LBound(PostArray) To UBound(PostArray)
             ' When both forms end the word (as with 으로 and 로), the longer form is taken. The
             ' preceding syllable has a final consonant when (code - 가) Mod 28 > 0. For example, 원:
-            ' (50896 - 44032) Mod 28 = 4, so form 0 is used.
+            ' (50896 - 44032) Mod 28 = 4, so form 0 is used. A final ㄹ (Mod 28 = 8) takes 로, not 으로.
             If (strWord.EndsWith(PostArray(p).Split("/")(0)) And strWord.EndsWith(PostArray(p).Split("/")(1))) = True Then
 170:             CheckIndex = IIf(Len(PostArray(p).Split("/")(0)) > Len(PostArray(p).Split("/")(1)), 0, 1)
             ElseIf strWord.EndsWith(PostArray(p).Split("/")(0)) = True Then
@@ -59,10 +59,11 @@ Partial Public Class uSubCheckHanja
 200:             Continue For
 210:         End If
 
+            If strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) < 1 Then Return strWord
 220:         If (AscW(strWord.Substring(strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) - 1, 1)) < AscW("가")) Or (AscW(strWord.Substring(strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) - 1, 1)) > AscW("힣")) Then Return strWord
 
             '대체하고자 하는 단어를 합침
-230:         Return strWord.Substring(0, strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex))) + IIf((CInt(AscW(strWord.Substring(strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) - 1, 1)) - AscW("가")) Mod 28) > 0, PostArray(p).Split("/")(0), PostArray(p).Split("/")(1))
+230:         Return strWord.Substring(0, strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex))) + IIf(((CInt(AscW(strWord.Substring(strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) - 1, 1)) - AscW("가")) Mod 28) > 0) AndAlso Not ((((CInt(AscW(strWord.Substring(strWord.LastIndexOf(PostArray(p).Split("/")(CheckIndex)) - 1, 1))) - AscW("가")) Mod 28) = 8) AndAlso PostArray(p).StartsWith("으로")), PostArray(p).Split("/")(0), PostArray(p).Split("/")(1))
         Next
 
 240:     Return strWord
