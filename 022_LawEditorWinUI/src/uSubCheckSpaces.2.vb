@@ -361,7 +361,11 @@ Partial Public Class uSubCheckSpaces
                             ' Takes the help text that starts after the first double quote
                             ' following the target's first occurrence in strHelp, and stops before
                             ' the next "■".
-                            row2(2) = strHelp.Substring(strHelp.IndexOf("""", strHelp.IndexOf(row2(2).ToString.Trim) + 1) + 1, strHelp.IndexOf("■", strHelp.IndexOf("""", strHelp.IndexOf(row2(2).ToString.Trim) + 1)) - row2(2).ToString.Length - strHelp.IndexOf("""", strHelp.IndexOf(row2(2).ToString.Trim) + 1) + 1)
+                            ' Without a later "■" the help text runs to the end of strHelp.
+                            Dim nQuote As Integer = strHelp.IndexOf("""", strHelp.IndexOf(row2(2).ToString.Trim) + 1)
+                            Dim nEnd As Integer = strHelp.IndexOf("■", nQuote)
+                            If nEnd = -1 Then nEnd = strHelp.Length
+                            row2(2) = strHelp.Substring(nQuote + 1, nEnd - nQuote - 1)
                         End If
                     Else
                         row2(1) = arr(1)

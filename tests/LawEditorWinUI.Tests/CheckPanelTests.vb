@@ -42,6 +42,24 @@ Public Class CheckPanelTests
         End Using
     End Sub
 
+    ''' <summary>An entry whose help is the last of the help text (맞춤법) does not end the reading of the list: the entries after it are checked.</summary>
+    <Fact>
+    Public Sub SpacingCheckReadsTheEntriesAfterOneWhoseHelpIsTheLast()
+        LawEditorProgramInfo.wordAnalysisSpace = "■ 해야할 ▶ 해야 할 → 맞춤법" & vbCrLf & "■ 할수 있다 ▶ 할 수 있다 → 띄어쓰기"
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        Using hwp As New LEHwpEdit, host As New Form
+            hwp.UtilHwp.InsertText("제1조(목적) 이 법은 도로를 관리할수 있다.")
+            Dim panel As New uSubCheckSpaces(hwp)
+            host.Controls.Add(panel)
+            host.Show()
+
+            Find(Of Button)(panel, "LawBtnRun").PerformClick()
+
+            Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource, DataTable)
+            Assert.Equal({"할수 있다"}, found.Rows.Cast(Of DataRow).Select(Function(r) r("val1").ToString.Trim))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The article check's reference step (인용조문 검사) on the body as the check parses it: every
     ''' reference to this law is listed, and one to an article that does not exist is an error.
