@@ -33,9 +33,9 @@ Partial Public Class uSubCheckSpaces
                 AzUtil.AnalyzerExec()
 
                 LawEditor.FrameWork.Com.LoadingHelper.ProgressBarInitSecond(0, AzUtil.AzData.revCoreData.m_revl_grp_list.Count, 1)
-                ' With two or fewer revision groups, the loading window is closed and the method
-                ' returns before the grid is touched.
-                If AzUtil.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                ' With no revision group, the loading window is closed and the method returns
+                ' before the grid is touched.
+                If AzUtil.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
                     For Each rGroupData As RevCommandGroup In AzUtil.AzData.revCoreData.m_revl_grp_list
                         LawEditor.FrameWork.Com.LoadingHelper.ProgressBarPerformStep("")
                         If rGroupData.m_revl_indi_list.Count = 0 Then Continue For
@@ -106,7 +106,7 @@ Partial Public Class uSubCheckSpaces
                             regm = Regex.Matches(goodText, strWord)
 
                             If regm.Count <> 0 Then
-                                j = 0
+                                j = -1
                                 intpos = 0
                                 For x As Integer = 0 To regm.Count - 1
                                     ' FullWord keeps every match. Word2 drops trimmed matches
@@ -173,7 +173,7 @@ Partial Public Class uSubCheckSpaces
 
 
                                     '단락의 전체가 매칭되는 경우에 IndexOf가 계속 잘못되는 것을 방지하기 위하여... 
-                                    If strTmp = IndexParser.getFullIndexDesc(partData, False) Then
+                                    If strTmp = IndexParser.getFullIndexDesc(partData, False) AndAlso j >= 0 Then
                                         ' Column 5 is an offset into the trimmed text. Column 12
                                         ' uses the first offset in the untrimmed text.
                                         tmpRow.Item(5) = LawEditor.FrameWork.Com.UtilString.toInt(goodText.Trim.IndexOf(regm(x).Value, j + regm(x).Value.Length).ToString)
@@ -400,22 +400,22 @@ Partial Public Class uSubCheckSpaces
                                     Else
                                         For cv As Integer = 0 To Count - 1
                                             If cv = 0 Then
-                                                ConvertTxt = ConvertTxt.Replace(String.Format("$(1))", cv), ListOfChangeWord(cv))
+                                                ConvertTxt = ConvertTxt.Replace(String.Format("(${0})", cv + 1), ListOfChangeWord(cv))
                                             Else
-                                                ConvertTxt = ConvertTxt.Replace("($" & cv & ")", ListOfChangeWord(cv - 1))
+                                                ConvertTxt = ConvertTxt.Replace("($" & (cv + 1) & ")", ListOfChangeWord(cv))
                                             End If
 
                                         Next
                                     End If
                                 ElseIf regChk.Count = Count Then
                                     For cv As Integer = 1 To Count
-                                        ConvertTxt = ConvertTxt.Replace(String.Format("(${0})", regChk(cv - 1).Result("$1")), ListOfChangeWord(cv - 1))
+                                        ConvertTxt = ConvertTxt.Replace(String.Format("(${0})", cv), ListOfChangeWord(cv - 1))
                                     Next
                                 Else
-                                    For cv As Integer = 0 To Count
+                                    For cv As Integer = 1 To Count
                                         For tt As Integer = 0 To regChk.Count - 1
                                             If CType(regChk(tt).Result("$1"), Double) = cv Then
-                                                ConvertTxt = ConvertTxt.Replace(String.Format("(${0})", cv), ListOfChangeWord(cv))
+                                                ConvertTxt = ConvertTxt.Replace(String.Format("(${0})", cv), ListOfChangeWord(cv - 1))
                                             End If
                                         Next
                                     Next

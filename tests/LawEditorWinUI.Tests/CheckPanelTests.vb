@@ -42,6 +42,25 @@ Public Class CheckPanelTests
         End Using
     End Sub
 
+    ''' <summary>Each listed word is placed where it stands in its part, also when another entry's word was found after it in the same part.</summary>
+    <Fact>
+    Public Sub SpacingCheckPlacesAWordFoundBeforeAnotherEntrysWord()
+        LawEditorProgramInfo.wordAnalysisSpace = ConfText("띄어쓰기.txt")
+        LawEditorProgramInfo.wordAnalysisNewHelp = ConfText("용어정비2도움말.txt")
+        Using hwp As New LEHwpEdit, host As New Form
+            hwp.UtilHwp.InsertText("제1조(목적) 해야할 일은 도로를 관리할수 있다.")
+            Dim panel As New uSubCheckSpaces(hwp)
+            host.Controls.Add(panel)
+            host.Show()
+
+            Find(Of Button)(panel, "LawBtnRun").PerformClick()
+
+            Dim found As DataTable = CType(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource, DataTable)
+            Assert.Equal(2, found.Rows.Count)
+            Assert.All(found.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(r("Part").ToString.Trim.IndexOf(r("val1").ToString.Trim), CInt(r("nPos"))))
+        End Using
+    End Sub
+
     ''' <summary>An entry whose help is the last of the help text (맞춤법) does not end the reading of the list: the entries after it are checked.</summary>
     <Fact>
     Public Sub SpacingCheckReadsTheEntriesAfterOneWhoseHelpIsTheLast()
