@@ -13,6 +13,8 @@ Imports DevExpress.XtraEditors
 Partial Public Class uSubCheckSpaces
     Inherits DevExpress.XtraEditors.XtraUserControl
 
+    Private Shared ReadOnly CheckSpacesRegularCellFont As Font = New Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Regular)
+
 #Region "검색"
 
 
@@ -200,7 +202,7 @@ Partial Public Class uSubCheckSpaces
                             e.Appearance.ForeColor = Color.Red
                     End Select
                 ElseIf e.Column.Name <> "GridColumn21" Then
-                    e.Appearance.Font = New Font(DevExpress.Utils.AppearanceObject.DefaultFont, FontStyle.Regular)
+                    e.Appearance.Font = CheckSpacesRegularCellFont
                 End If
 
             End If
@@ -272,7 +274,7 @@ Partial Public Class uSubCheckSpaces
 
         RowArrayCount = UBound(LawEditorProgramInfo.Abbr)
 
-        For iRow As Integer = LBound(LawEditorProgramInfo.Abbr) To RowArrayCount
+        For iRow As Integer = LBound(LawEditorProgramInfo.Abbr) To RowArrayCount - 1 Step 2
             ' Abbr is read as pairs: a code at iRow, followed by its pattern text at iRow + 1.
             If BefText.IndexOf(LawEditorProgramInfo.Abbr(iRow)) >= 0 Then
                 Dim ChkText As String
