@@ -201,7 +201,7 @@ Private Function FindMatch(ByVal Content As String, ByVal BeforeWord As String, 
                         ' MatchLength is set only here and is used as an offset when a later group
                         ' finds no partner.
                         MatchLength = j + 1 - LastStartPosition
-                        StartPosition = ReplaceWord.IndexOf(BeforeWord.Substring(LastStartPosition, j + 1 - LastStartPosition))
+                        StartPosition = ReplaceWord.IndexOf(BeforeWord.Substring(LastStartPosition, j + 1 - LastStartPosition), TempStartPosition)
                         MatchWordBW(UBound(MatchWordBW)) = New String() {BeforeWord.Substring(LastStartPosition, j + 1 - LastStartPosition), LastStartPosition, MatchLength, "", StartPosition, MatchLength}
 
                     End If
@@ -226,23 +226,24 @@ Private Function FindMatch(ByVal Content As String, ByVal BeforeWord As String, 
 
             CheckReplacePosition(Content, MatchWordBW, ReplaceWord)
 
+            Dim ScriptValue As String = ""
             For index As Integer = 0 To MatchWordBW.Length - 1
-                ReturnValue += LTrim(MatchWordBW(index)(3))
+                ScriptValue += LTrim(MatchWordBW(index)(3))
             Next
 
             ' Hangul syllables are OtherLetter. Any other final character except ")" is dropped.
-            If Char.GetUnicodeCategory(ReturnValue.Chars(ReturnValue.Length - 1)) = Globalization.UnicodeCategory.OtherLetter Or ReturnValue.Chars(ReturnValue.Length - 1) = ")" Then
+            If Char.GetUnicodeCategory(ScriptValue.Chars(ScriptValue.Length - 1)) = Globalization.UnicodeCategory.OtherLetter Or ScriptValue.Chars(ScriptValue.Length - 1) = ")" Then
 
             Else
-                ReturnValue = ReturnValue.Substring(0, ReturnValue.Length - 1)
+                ScriptValue = ScriptValue.Substring(0, ScriptValue.Length - 1)
             End If
 
-            ReturnValue = RTrim(ReturnValue) + " / "       ' / 뒤에 한칸 공백추가
+            ReturnValue += RTrim(ScriptValue) + " / "       ' / 뒤에 한칸 공백추가
 
         Next
 
-        ' Removes the final "/ " and keeps the space before it.
-        Return ReturnValue.Substring(0, ReturnValue.Length - 2)
+        ' Removes the final " / ".
+        Return ReturnValue.Substring(0, ReturnValue.Length - 3)
     Catch ex As Exception
         Return ReplaceWordArray
     End Try
@@ -316,7 +317,7 @@ Private Sub CheckReplacePosition(ByVal Content As String, ByRef MatchWordBW As S
 
                 ' Strips the ")" left at the end of the last alternative.
                 If MatchWordBW(i)(3).EndsWith(")") Then
-                    If MatchWordBW(i)(3).Substring(MatchWordBW(i)(3).Length - 1, 1) <> "\" Then
+                    If Not MatchWordBW(i)(3).EndsWith("\)") Then
                         MatchWordBW(i)(3) = MatchWordBW(i)(3).Substring(0, MatchWordBW(i)(3).Length - 1)
                     End If
                 End If
