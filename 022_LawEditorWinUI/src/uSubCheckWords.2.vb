@@ -216,13 +216,13 @@ Partial Public Class uSubCheckWords
 
         Try
 
-            ' Only lines holding ■ are entries. For "■ A ▶ B", table gets A trimmed and table2
+            ' Only lines holding both ■ and ▶ are entries. For "■ A ▶ B", table gets A trimmed and table2
             ' gets B untrimmed, both under the same key.
             Dim ListArr As String() = wordAnalysis.Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.RemoveEmptyEntries)
             ' Keys start at 1 and rise by one per entry, so table and table2 pair up by key.
             Dim idx As Integer = 1
             For i As Integer = 0 To ListArr.Length - 1
-                If ListArr(i).Contains("■") Then
+                If ListArr(i).Contains("■") AndAlso ListArr(i).Contains("▶") Then
                     Dim arr As String() = ListArr(i).Split("▶"c)
                     Dim Row As DataRow = table.NewRow()
                     Row(0) = idx
@@ -241,8 +241,8 @@ Partial Public Class uSubCheckWords
         Catch ex As Threading.ThreadInterruptedException
 
         Catch ex As NullReferenceException
-            ' A null wordAnalysis makes Split throw here. Other errors, such as a ■ line with no
-            ' ▶, end parsing silently and keep the rows added so far.
+            ' A null wordAnalysis makes Split throw here. Other errors end parsing silently and
+            ' keep the rows added so far.
             MessageHelper.openMessageBox("알법검토를 실행하기 위한 Text파일이 없습니다. Conf 폴더의 '알법검토.txt'파일이 있는지 확인바랍니다")
         Catch ex As Exception
 
