@@ -33,9 +33,9 @@ Partial Public Class uSubCheckWords
                 azUtil.AnalyzerExec()
                 LoadingHelper.ProgressBarInitSecond(0, azUtil.AzData.revCoreData.m_revl_grp_list.Count, 1)
 
-                ' With two or fewer revision groups the method returns here. No rows are built and
+                ' With no revision groups the method returns here. No rows are built and
                 ' the grid keeps its current data.
-                If azUtil.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                If azUtil.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
                     For Each grp As RevCommandGroup In azUtil.AzData.revCoreData.m_revl_grp_list
                         LoadingHelper.ProgressBarPerformStep("")
                         If grp.m_revl_indi_list.Count = 0 Then
@@ -117,6 +117,7 @@ Partial Public Class uSubCheckWords
                             Regms = Regex.Matches(lawPart.m_ctxt_cont, TargetText)
                             If Regms.Count <> 0 Then
                                 y = 0
+                                x = ""
                                 For matchCount As Integer = 0 To Regms.Count - 1
                                     ' Length filters on the trimmed match: methods 1 and 2 need at
                                     ' least 3 characters, method 4 exactly 2, and method 3 needs
@@ -196,10 +197,11 @@ Partial Public Class uSubCheckWords
                                         ' Offsets are taken in the trimmed paragraph text. When
                                         ' the hit is in the same paragraph as the previous row,
                                         ' the search starts past y plus the match length so that a
-                                        ' repeated word is not found again at the same place. y is
-                                        ' reset only when the paragraph changes.
+                                        ' repeated word is not found again at the same place. y
+                                        ' keeps the offset of the last hit.
                                         If x = IndexParser.getFullIndexDesc(lawPart, False) Then
                                             dr(5) = UtilString.toInt(lawPart.m_ctxt_cont.Trim.IndexOf(Regms(matchCount).Value, y + Regms(matchCount).Value.Length))
+                                            y = UtilString.toInt(dr(5))
                                         Else
                                             dr(5) = UtilString.toInt(lawPart.m_ctxt_cont.Trim.IndexOf(Regms(matchCount).Value))
                                             y = UtilString.toInt(dr(5))
@@ -342,7 +344,7 @@ Partial Public Class uSubCheckWords
                                         Next
                                     End If
                                 Else
-                                    For idx2 As Integer = 0 To cntBracket - 1
+                                    For idx2 As Integer = 0 To cntBracket
                                         If idx2 = 0 Then
                                             replaceWord = replaceWord.Replace(String.Format("(${0})", idx2), ChangeWordArr(idx2))
                                         Else
@@ -353,13 +355,13 @@ Partial Public Class uSubCheckWords
 
                             ElseIf Regms.Count = cntBracket Then
                                 For idx2 As Integer = 1 To cntBracket
-                                    replaceWord = replaceWord.Replace(String.Format("(${0})", Regms(idx2 - 1).Result("$1")), ChangeWordArr(idx2 - 1))
+                                    replaceWord = replaceWord.Replace(String.Format("(${0})", idx2), ChangeWordArr(idx2 - 1))
                                 Next
                             Else
-                                For Shrink As Integer = 0 To cntBracket
+                                For Shrink As Integer = 1 To cntBracket
                                     For KK As Integer = 0 To Regms.Count - 1
                                         If CDbl(Regms(KK).Result("$1")) = Shrink Then
-                                            replaceWord = replaceWord.Replace(String.Format("(${0})", Shrink), ChangeWordArr(Shrink))
+                                            replaceWord = replaceWord.Replace(String.Format("(${0})", Shrink), ChangeWordArr(Shrink - 1))
                                         End If
                                     Next
                                 Next
@@ -431,6 +433,7 @@ Partial Public Class uSubCheckWords
             UtilLog.DateLog("<정비필요용어 순화 END>")
         Catch ex As Exception
             LoadingHelper.LoadingClose()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
