@@ -286,7 +286,7 @@ Partial Public Class uSubCheckWords
                         '[가 있는 친구들 제거
                         totalChkCnt = bracketCnt - responseBracketCnt
                         For removeIdx As Integer = 0 To totalChkCnt - 1
-                            tmpList.Remove(tmpList(removeIdx))
+                            tmpList.RemoveAt(0)
                         Next
                     End If
                     For i As Integer = 0 To tmpList.Count - 1
@@ -347,6 +347,7 @@ Partial Public Class uSubCheckWords
                             tmplst.Add(makeStr)
                         Else
                             Dim makeStr2 As String = tmpStr.Substring(tmpStr.IndexOf("[", bracketLastIdx), tmpStr.IndexOf("]", bracketLastIdx) - tmpStr.IndexOf("[", bracketLastIdx) + 1)
+                            bracketLastIdx = tmpStr.IndexOf("[", bracketLastIdx) + makeStr2.Length
                             tmplst.Add(makeStr2)
                         End If
                     Next
@@ -359,6 +360,7 @@ Partial Public Class uSubCheckWords
                             resultlst.Add(makeStr)
                         Else
                             Dim makeStr2 As String = resultStr.Substring(resultStr.IndexOf("[", bracketLastIdx), resultStr.IndexOf("]", bracketLastIdx) - resultStr.IndexOf("[", bracketLastIdx) + 1)
+                            bracketLastIdx = resultStr.IndexOf("[", bracketLastIdx) + makeStr2.Length
                             resultlst.Add(makeStr2)
                         End If
                     Next
@@ -375,7 +377,7 @@ Partial Public Class uSubCheckWords
                         If tmplst(0).Equals("[편|장|절|관|조|항|호]") Then
                             '현재 []가   첨에 3개있다.  값이 똑같은것이 있을 경우 마지막에 ]빼주어야한다.
                             For checkIdx As Integer = 0 To tmplst.Count - 1
-                                For checkforIdx As Integer = 1 To tmplst.Count - 1
+                                For checkforIdx As Integer = checkIdx + 1 To tmplst.Count - 1
                                     If tmplst(checkIdx).Equals(tmplst(checkforIdx)) Then
                                         resultTmpBracket = True
                                     End If
@@ -401,9 +403,9 @@ Partial Public Class uSubCheckWords
                             For j As Integer = 0 To tmpStrArr.Length - 1
                                 If matchinWord.Contains(tmpStrArr(j).Trim) Then
                                     ' If the matched alternative reappears later in the result
-                                    ' alternatives, this token is left unreplaced. isSkipSearch is
-                                    ' never reset, so every later alternative and token is also
-                                    ' skipped.
+                                    ' alternatives, this alternative is left unreplaced. isSkipSearch
+                                    ' is reset before the skip, so later alternatives and tokens are
+                                    ' still checked.
                                     For AfterFinalTokenIdx As Integer = j + 1 To tmpStrArr.Length - 1
                                         If tmpStrArr(j).Equals(resultStrArr(AfterFinalTokenIdx).Trim) Then
                                             isSkipSearch = True
@@ -411,6 +413,7 @@ Partial Public Class uSubCheckWords
                                         End If
                                     Next
                                     If isSkipSearch Then
+                                        isSkipSearch = False
                                         GoTo Last
                                     End If
                                     FinalAfterWord = FinalAfterWord.Replace(resultlst(i), resultStrArr(j))
@@ -449,10 +452,10 @@ Last:
                                         End If
                                     Next
                                     ' The "]"-split pieces are rejoined only after the last token.
-                                    ' Only the first tmplst.Count pieces are kept.
+                                    ' All pieces are kept, including text after the last bracket.
                                     If i = tmplst.Count - 1 Then
                                         FinalAfterWord = ""
-                                        For joinIdx As Integer = 0 To tmplst.Count - 1
+                                        For joinIdx As Integer = 0 To arrFinalSetAfterWord.Length - 1
                                             FinalAfterWord = FinalAfterWord & arrFinalSetAfterWord(joinIdx)
                                         Next
                                     End If
