@@ -47,12 +47,7 @@ Partial Public Class uSubCheckWords
                 tergetword = row.Item(11).ToString().Split("/")
                 newRow = newTable1.NewRow()
 
-                Dim wd As String = ""
-                If row.Item(1).ToString().Contains("(") Or row.Item(1).ToString().Contains(")") Then
-                    wd = row.Item(1).ToString().Replace("(", "\(").Replace(")", "\)")
-                Else
-                    wd = row.Item(1)
-                End If
+                Dim wd As String = Regex.Escape(row.Item(1).ToString())
                 ' Matches the term with up to one or two neighbouring words on each side from the
                 ' sentence in column 6, so candidates can be shown in context. Example: in "pay
                 ' the fee forthwith to him" with term "forthwith", s is "fee forthwith to".
@@ -84,7 +79,7 @@ Partial Public Class uSubCheckWords
             Else
                 Dim row1 As DataRow = newTable1.NewRow()
                 Dim tmp As String = row.Item(1)
-                tmp = tmp.Replace("(", "\(").Replace(")", "\)")
+                tmp = Regex.Escape(tmp)
                 s = System.Text.RegularExpressions.Regex.Match(row.Item(6), "((\S+(\s{1,})?)?|(\S+\s\S+)?)" & tmp & "(\s\S+|\S+)?").Value
 
                 sentencestart = s.Replace(row.Item(1).Trim(), "/").Split("/")
@@ -102,7 +97,9 @@ Partial Public Class uSubCheckWords
             GridControl4.DataSource = newTable1
 
         Catch ex As Exception
-
+            GridControl4.DataSource = Nothing
+            Me.LbtnReplaceWord.Enabled = False
+            Me.LbtnReplaceWord.BackColor = Color.Gray
         End Try
     End Sub
 
@@ -117,11 +114,14 @@ Partial Public Class uSubCheckWords
                 e.RepositoryItem = RepositoryItemRadioGroup1
 
                 ' With a single candidate, it is written to "refinetext" and the replace button is
-                ' enabled without the user picking anything.
+                ' enabled without the user picking anything, unless the row is already replaced.
                 If RepositoryItemRadioGroup1.Items.Count = 1 Then
                     view.SetRowCellValue(view.FocusedRowHandle, "refinetext", RepositoryItemRadioGroup1.Items.Item(0).Value)
-                    Me.LbtnReplaceWord.Enabled = True
-                    Me.LbtnReplaceWord.BackColor = Color.Transparent
+                    Dim focusedRow As DataRow = GridView3.GetFocusedDataRow()
+                    If focusedRow IsNot Nothing AndAlso focusedRow.Item(15).ToString() <> "변경완료" Then
+                        Me.LbtnReplaceWord.Enabled = True
+                        Me.LbtnReplaceWord.BackColor = Color.Transparent
+                    End If
                 End If
         End Select
     End Sub
@@ -264,12 +264,11 @@ Partial Public Class uSubCheckWords
         Dim dt As DataTable = GridControl3.DataSource
 
         Try
-            Dim FocuseIndex As Integer = GridView3.GetFocusedDataSourceRowIndex()
+            Dim FocuseIndex As Integer = GridView3.FocusedRowHandle
 
             FocuseIndex = FocuseIndex + 1
 
-            ' Uses a data source index as a row handle; the two agree only while the view is not
-            ' sorted, grouped or filtered.
+            ' Steps to the next row in display order.
             GridView3.FocusedRowHandle = FocuseIndex
 
             Call InsertSelectRow()
@@ -288,19 +287,22 @@ Partial Public Class uSubCheckWords
     End Sub
 
     Private Sub LbtnPreWord_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LawBtn1.Click
-        Dim FocuseIndex As Integer = GridView3.GetFocusedDataSourceRowIndex()
+        Dim FocuseIndex As Integer = GridView3.FocusedRowHandle
         Dim dt As DataTable = GridControl3.DataSource
+        If dt Is Nothing OrElse FocuseIndex < 0 Then
+            Return
+        End If
 
         x = New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
         ' On the first row, focus stays put and that row is searched again.
         If FocuseIndex = 0 Then
             Call InsertSelectRow()
-            Dim rows As DataRow = dt.Rows(FocuseIndex)
+            Dim rows As DataRow = GridView3.GetFocusedDataRow()
             FindText(True, rows)
         Else
             GridView3.FocusedRowHandle = FocuseIndex - 1
             Call InsertSelectRow()
-            Dim rows As DataRow = dt.Rows(FocuseIndex - 1)
+            Dim rows As DataRow = GridView3.GetFocusedDataRow()
             FindText(True, rows)
         End If
 

@@ -387,6 +387,17 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>The term check (SubCheckWord)'s 이전 before any 검토, while its word grid is empty, does nothing.</summary>
+    <Fact>
+    Public Sub TermCheckPreviousBeforeAnyCheckDoesNothing()
+        Using hwp As New LEHwpEdit, host As New Form, panel As New uSubCheckWords(hwp)
+            host.Controls.Add(panel)
+            host.Show()
+            Find(Of Button)(panel, "LawBtn1").PerformClick()
+            Assert.Null(Find(Of DevExpress.XtraGrid.GridControl)(panel, "GridControl3").DataSource)
+        End Using
+    End Sub
+
     ''' <summary>Each 법안정보 item (MenuProcess: 0 법령정보, 1 사용자, 2 제출(공포)자, 3 개정문 설정) and the login (-1) open their own tab.</summary>
     <Fact>
     Public Sub LawInfoItemsOpenTheirOwnTab()
