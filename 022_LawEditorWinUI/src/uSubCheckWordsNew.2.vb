@@ -316,7 +316,7 @@ Partial Public Class uSubCheckWordsNew
     Private Sub LbtnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LbtnNext.Click
         ' Focus moves down one row, then the suggestion list and document selection are rebuilt
         ' for the new row.
-        If GridView3.GetFocusedDataSourceRowIndex() < GridView3.RowCount Then
+        If GridView3.FocusedRowHandle < GridView3.RowCount - 1 Then
             GridView3.FocusedRowHandle = GridView3.FocusedRowHandle + 1
             InsertSelectRow()
             SelectChangeWords()
