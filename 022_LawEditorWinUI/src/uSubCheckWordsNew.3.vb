@@ -39,9 +39,9 @@ Partial Public Class uSubCheckWordsNew
             If bUseGisul Then
                 Dim anaExec As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.LAW_ARTICLE_GISUL_REV, CType(Me.ParentForm, frmMain).workspaceDataList, CType(Me.ParentForm, frmMain).workspaceDataList.LawViewMainLawDataList, LawViewType.RevTopView, LawWorkDetType.Main)
                 anaExec.AnalyzerExec()
-                ' With two groups or fewer the scan stops here. The grid keeps its previous rows,
-                ' and Finally still closes the loading window.
-                If anaExec.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                ' With no group the scan stops here. The grid keeps its previous rows, and
+                ' Finally still closes the loading window.
+                If anaExec.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
                     For Each revGroup As RevCommandGroup In anaExec.AzData.revCoreData.m_revl_grp_list
                         LoadingHelper.ProgressBarPerformStep("")
                         If revGroup.m_revl_indi_list.Count = 0 Then
@@ -56,7 +56,7 @@ Partial Public Class uSubCheckWordsNew
                             m_numList.Add(strFullIndex)
                         Next
                     Next
-                Else '이부분에서 그냥 실행이 완료된다. ( m_revl_grp_list 값 < 3 일때 )
+                Else '이부분에서 그냥 실행이 완료된다. ( m_revl_grp_list 값 = 0 일때 )
                     Exit Sub
                 End If
 
@@ -121,7 +121,7 @@ Partial Public Class uSubCheckWordsNew
                             ' For "sen", post searches from the first hit to the end of the part,
                             ' pre searches the text before it, and anything else searches the
                             ' whole part.
-                            strPosIf = If(compName.Substring(compName.IndexOf("in")).Trim().StartsWith("in post"), "post", If(compName.Substring(compName.IndexOf("in")).Trim().StartsWith("in pre"), "pre", ""))
+                            strPosIf = If(compName.Substring(compName.IndexOf(" in ")).Trim().StartsWith("in post"), "post", If(compName.Substring(compName.IndexOf(" in ")).Trim().StartsWith("in pre"), "pre", ""))
 
 
                             If compName.EndsWith("docu") Then
@@ -148,6 +148,8 @@ Partial Public Class uSubCheckWordsNew
                             Dim resultPC = Regex.Matches(strFindIf, reg)
 
                             If resultPC.Count = 0 Then Continue For
+                        Else
+                            pCollection = Regex.Matches(partItem.m_ctxt_cont, strFind)
                         End If
                     Else
                         pCollection = Regex.Matches(partItem.m_ctxt_cont, strFind)
@@ -455,33 +457,32 @@ Partial Public Class uSubCheckWordsNew
                                 Else
                                     For num = 0 To wordListCnt - 1
                                         If num = 0 Then
-                                            rdata = rdata.Replace(String.Format("$(1))", num), changewordList(num))
+                                            rdata = rdata.Replace(String.Format("(${0})", num + 1), changewordList(num))
 
                                         Else
-                                            rdata = rdata.Replace("($" & num & ")", changewordList(num - 1))
+                                            rdata = rdata.Replace("($" & (num + 1) & ")", changewordList(num))
                                         End If
                                     Next
                                 End If
                             ElseIf mc.Count = wordListCnt Then
 
 
-                                ' Same count: the k-th placeholder in order gets the k-th kept
-                                ' text, whatever its number. Example: "($2)와 ($1)" with ["가","나"]
-                                ' gives "가와 나".
+                                ' Same count: placeholder n gets the n-th kept text. Example:
+                                ' "($2)와 ($1)" with ["가","나"] gives "나와 가".
                                 For num = 1 To wordListCnt
-                                    rdata = rdata.Replace(String.Format("(${0})", mc(num - 1).Result("$1")), changewordList(num - 1))
+                                    rdata = rdata.Replace(String.Format("(${0})", num), changewordList(num - 1))
                                 Next
                             Else
-                                ' More placeholders than kept texts: placeholder n takes item n of
-                                ' the zero-based list, and numbers past the list stay unreplaced.
-                                For groupNum = 0 To wordListCnt
+                                ' More placeholders than kept texts: placeholder n takes the n-th
+                                ' kept text, and numbers past the list stay unreplaced.
+                                For groupNum = 1 To wordListCnt
                                     For num = 0 To mc.Count - 1
                                         If CDbl(mc(num).Result("$1")) = groupNum Then
-                                            If (changewordList.Length - 1) < groupNum Then
+                                            If changewordList.Length < groupNum Then
                                                 Continue For
                                             End If
 
-                                            rdata = rdata.Replace(String.Format("(${0})", groupNum), changewordList(groupNum))
+                                            rdata = rdata.Replace(String.Format("(${0})", groupNum), changewordList(groupNum - 1))
                                         End If
                                     Next
                                 Next
