@@ -80,10 +80,10 @@ Partial Public Class uSubCheckWordsNew
                                 Dim table3row As DataRow = table3.NewRow
                                 table3row(0) = table.Rows(i).Item(0)                   '바뀐단어
                                 table3row(1) = table.Rows(i).Item(1)                   '실제적용단어
-                                table3row(2) = reg(0).Value.Trim                           '찾은단어
+                                table3row(2) = reg(r).Value.Trim                           '찾은단어
                                 table3row(3) = 0                                       '변경유무
                                 table3row(4) = 0                                       '임시로 0
-                                table3row(5) = reg(0).Index                            '찾은 단어의 위치
+                                table3row(5) = reg(r).Index                            '찾은 단어의 위치
                                 table3row(6) = WorkListHwp                             '문서한행
                                 table3row(7) = row.m_law_key
                                 ' With no groups, the whole match becomes a single-element capture
@@ -107,14 +107,13 @@ Partial Public Class uSubCheckWordsNew
 
                                 Dim stSameContainedCh As Boolean = False
 
-                                ' A hit is dropped when an earlier row with the same item name
-                                ' (column 12) contains its found text, is contained in it, or
-                                ' overlaps its span. Columns 3 and 4 are always 0 here, so column
-                                ' 12 is the only key, and hits from other documents with the same
-                                ' item name are compared too.
+                                ' A hit is dropped when an earlier row from the same document
+                                ' (column 7) with the same item name (column 12) contains its found
+                                ' text, is contained in it, or overlaps its span. Columns 3 and 4
+                                ' are always 0 here.
                                 For Each tempItem As Object In table3.Rows
 
-                                    If tempItem.ItemArray(12) = table3row(12).ToString() And tempItem.ItemArray(3) = table3row(3) And tempItem.ItemArray(4) = table3row(4) Then
+                                    If tempItem.ItemArray(7).ToString() = table3row(7).ToString() And tempItem.ItemArray(12) = table3row(12).ToString() And tempItem.ItemArray(3) = table3row(3) And tempItem.ItemArray(4) = table3row(4) Then
 
                                         If tempItem.ItemArray(2).ToString.IndexOf(table3row(2)) > -1 Or table3row(2).ToString.IndexOf(tempItem.ItemArray(2)) > -1 Then
                                             stSameContainedCh = True
@@ -208,9 +207,9 @@ Partial Public Class uSubCheckWordsNew
                                     Next
                                 End If
                             Else
-                                For i As Integer = 0 To ChgLen - 1
+                                For i As Integer = 0 To ChgLen
                                     If i = 0 Then
-                                        words = words.Replace(String.Format("$(1))", i), ChangeWordArr(i))
+                                        words = words.Replace(String.Format("(${0})", i + 1), ChangeWordArr(i))
                                     Else
                                         words = words.Replace("($" & i & ")", ChangeWordArr(i - 1))
                                     End If
@@ -221,23 +220,22 @@ Partial Public Class uSubCheckWordsNew
                         ElseIf wordidx.Count = ChgLen Then
                             '단어에 연속되게 $에 숫자들어있을때 ex) (아니)(여니) 
                             For i As Integer = 1 To ChgLen
-                                ' Placeholders are filled in order of appearance, not by their
-                                ' number. With "($2) 및 ($1)" and captures {"A","B"}, ($2) gets "A"
-                                ' and ($1) gets "B".
-                                words = words.Replace(String.Format("(${0})", wordidx(i - 1).Result("$1")), ChangeWordArr(i - 1))
+                                ' Placeholders are filled by their number. With "($2) 및 ($1)"
+                                ' and captures {"A","B"}, ($2) gets "B" and ($1) gets "A".
+                                words = words.Replace(String.Format("(${0})", i), ChangeWordArr(i - 1))
                             Next
 
                         Else
 
-                            ' In this branch ($i) takes element i of the array. A placeholder
-                            ' numbered past the array length is left in place.
-                            For i As Integer = 0 To ChgLen
+                            ' In this branch ($i) takes capture i. A placeholder numbered past
+                            ' the array length is left in place.
+                            For i As Integer = 1 To ChgLen
                                 For j As Integer = 0 To wordidx.Count - 1
                                     If wordidx(j).Result("$1") = i Then
-                                        If ChangeWordArr.Length - 1 < i Then
+                                        If ChangeWordArr.Length < i Then
                                             Continue For
                                         End If
-                                        words = words.Replace(String.Format("(${0})", i), ChangeWordArr(i))
+                                        words = words.Replace(String.Format("(${0})", i), ChangeWordArr(i - 1))
                                     End If
                                 Next
                             Next
@@ -257,7 +255,7 @@ Partial Public Class uSubCheckWordsNew
                         End If
 
                         For i As Integer = 1 To ChgLen
-                            If ChangeWordArr(i - 1).IndexOf(":") > -1 And ChangeWordArr.Length > i Then
+                            If ChangeWordArr(i - 1) IsNot Nothing AndAlso ChangeWordArr(i - 1).IndexOf(":") > -1 And ChangeWordArr.Length > i Then
                                 words = words.Replace(String.Format("(${0})", i), ChangeWordArr(i))
                             Else
                                 words = words.Replace(String.Format("(${0})", i), ChangeWordArr(i - 1))
