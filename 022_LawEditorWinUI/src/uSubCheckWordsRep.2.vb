@@ -50,9 +50,9 @@ Partial Public Class uSubCheckWordsRep
 
                 analyzer.AnalyzerExec()
 
-                ' With two groups or fewer, the method returns without touching the grid.
+                ' With no groups, the method returns without touching the grid.
                 ' Finally still closes the loading dialog.
-                If analyzer.AzData.revCoreData.m_revl_grp_list.Count > 2 Then
+                If analyzer.AzData.revCoreData.m_revl_grp_list.Count > 0 Then
                     For Each grp As RevCommandGroup In analyzer.AzData.revCoreData.m_revl_grp_list
                         FrameWork.Com.LoadingHelper.ProgressBarPerformStep("")
 
@@ -493,28 +493,28 @@ NextRow:
                                 Else '빼야할 용어가 배열안에 있을때..
                                     For CurStartCnt As Integer = 0 To finalWordCount - 1
                                         If CurStartCnt = 0 Then
-                                            tmpReplcVal = tmpReplcVal.Replace(String.Format("$(1))", CurStartCnt), finalWord(CurStartCnt))
+                                            tmpReplcVal = tmpReplcVal.Replace(String.Format("(${0})", CurStartCnt + 1), finalWord(CurStartCnt))
                                         Else
-                                            tmpReplcVal = tmpReplcVal.Replace("($" & CurStartCnt & ")", finalWord(CurStartCnt - 1))
+                                            tmpReplcVal = tmpReplcVal.Replace("($" & (CurStartCnt + 1) & ")", finalWord(CurStartCnt))
                                         End If
                                     Next
                                 End If
 
                             ElseIf matchGbn.Count = finalWordCount Then
-                                ' When the counts are equal, placeholders are filled in order
-                                ' of appearance, not by their number. Example: with "($2) and
-                                ' ($1)" and values [x, y], "($2)" receives x.
+                                ' When the counts are equal, placeholders are filled by their
+                                ' number. Example: with "($2) and ($1)" and values [x, y],
+                                ' "($2)" receives y.
                                 For j As Integer = 1 To finalWordCount
-                                    tmpReplcVal = tmpReplcVal.Replace(String.Format("(${0})", matchGbn(j - 1).Result("$1")), finalWord(j - 1))
+                                    tmpReplcVal = tmpReplcVal.Replace(String.Format("(${0})", j), finalWord(j - 1))
                                 Next
-                            Else '괄호 개수보다 배열개수가 더 클 경우 --> 정상 작동 안됨.
-                                For i As Integer = 0 To finalWordCount
+                            Else '괄호 개수보다 배열개수가 더 클 경우
+                                For i As Integer = 1 To finalWordCount
                                     For j As Integer = 0 To matchGbn.Count - 1
                                         If matchGbn(j).Result("$1") = i Then
-                                            If finalWord.Length - 1 < i Then
+                                            If finalWord.Length < i Then
                                                 Continue For
                                             End If
-                                            tmpReplcVal = tmpReplcVal.Replace(String.Format("(${0})", i), finalWord(i))
+                                            tmpReplcVal = tmpReplcVal.Replace(String.Format("(${0})", i), finalWord(i - 1))
                                         End If
                                     Next
                                 Next
