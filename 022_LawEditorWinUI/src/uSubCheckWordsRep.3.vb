@@ -189,27 +189,27 @@ Partial Public Class uSubCheckWordsRep : Inherits DevExpress.XtraEditors.XtraUse
                             Else
                                 For i As Integer = 0 To Cnt - 1
                                     If i = 0 Then
-                                        CreateWord = CreateWord.Replace(String.Format("$(1))", i), rWordArr(i))
+                                        CreateWord = CreateWord.Replace(String.Format("(${0})", i + 1), rWordArr(i))
                                     Else
-                                        CreateWord = CreateWord.Replace("($" & i & ")", rWordArr(i - 1))
+                                        CreateWord = CreateWord.Replace("($" & (i + 1) & ")", rWordArr(i))
                                     End If
                                 Next
                             End If
                         Else
-                            ' With equal counts, placeholders are filled in order of appearance:
-                            ' the nth "($k)" found gets the nth capture, whatever k is.
+                            ' With equal counts, placeholders are filled by their number:
+                            ' "($k)" gets the kth capture.
                             If ncol.Count = Cnt Then
                                 For i As Integer = 1 To Cnt
-                                    CreateWord = CreateWord.Replace(String.Format("(${0})", ncol(i - 1).Result("$1")), rWordArr(i - 1))
+                                    CreateWord = CreateWord.Replace(String.Format("(${0})", i), rWordArr(i - 1))
                                 Next
                             Else
-                                ' Otherwise "($i)" is filled from zero-based rWordArr(i), and
+                                ' Otherwise "($i)" is filled from the ith capture, and
                                 ' placeholders past the end of the array are left in place.
-                                For i As Integer = 0 To Cnt
+                                For i As Integer = 1 To Cnt
                                     For y As Integer = 0 To ncol.Count - 1
                                         If (ncol(y).Result("$1")) = i Then
-                                            If (rWordArr.Length - 1) < i Then Continue For
-                                            CreateWord = CreateWord.Replace(String.Format("(${0})", i), rWordArr(i))
+                                            If rWordArr.Length < i Then Continue For
+                                            CreateWord = CreateWord.Replace(String.Format("(${0})", i), rWordArr(i - 1))
                                         End If
                                     Next
                                 Next
