@@ -72,7 +72,7 @@ Partial Public Class uSubCheckWordsRep
 
         ' Abbr is read as key/expansion pairs; the first key contained in the text wins, so order
         ' matters.
-        For i = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr)
+        For i = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr) - 1 Step 2
             If BefText.IndexOf(LawEditorProgramInfo.Abbr(i)) >= 0 Then
                 strTemp = LawEditorProgramInfo.Abbr(i + 1)
                 strTemp = ChkMetaChars(strTemp)
@@ -296,9 +296,8 @@ MokcheoListLoopFinished:
                 End If
                 tmpStr = RTrim(tmpStr) + " / "
             Next
-            ' Removes the final "/ " but keeps the space before it, e.g. "A / B / " becomes "A / B
-            ' ".
-            Return tmpStr.Substring(0, tmpStr.Length - 2)
+            ' Removes the final " / ", e.g. "A / B / " becomes "A / B".
+            Return tmpStr.Substring(0, tmpStr.Length - 3)
         Catch ex As Exception
             Return ReplaceWordArray
         End Try
@@ -376,7 +375,7 @@ MokcheoListLoopFinished:
                             If MatchWordBW(j)(3).Substring(1, 1) <> "\" Then MatchWordBW(j)(3) = MatchWordBW(j)(3).Substring(1)
                         End If
                         If MatchWordBW(j)(3).EndsWith(")") Then
-                            If MatchWordBW(j)(3).Substring(MatchWordBW(j)(3).Length - 1, 1) <> "\" Then MatchWordBW(j)(3) = MatchWordBW(j)(3).Substring(0, MatchWordBW(j)(3).Length - 1)
+                            If Not MatchWordBW(j)(3).EndsWith("\)") Then MatchWordBW(j)(3) = MatchWordBW(j)(3).Substring(0, MatchWordBW(j)(3).Length - 1)
                         End If
                     End If
                 Else
