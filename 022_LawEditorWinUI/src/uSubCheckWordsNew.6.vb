@@ -61,7 +61,7 @@ Partial Public Class uSubCheckWordsNew
 
         If Regex.Matches(BefText, "\[\*.+?\-.+?\*\]").Count > 0 Then Return ""
         ' Abbr is read as key/value pairs: a hit at i returns the entry at i + 1.
-        For i As Integer = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr)
+        For i As Integer = LBound(LawEditorProgramInfo.Abbr) To UBound(LawEditorProgramInfo.Abbr) - 1 Step 2
             If BefText.IndexOf(LawEditorProgramInfo.Abbr(i)) >= 0 Then
                 Dim Aft As String = LawEditorProgramInfo.Abbr(i + 1)
                 Aft = ChkMetaChars(Aft).Replace("^", " ")
@@ -205,8 +205,8 @@ Partial Public Class uSubCheckWordsNew
                 '************************ */끝에 임으로 */를 붙여줌(이전함수에서 찾은 단어가 붙어서 찾아지기 때문)
 
             Next
-            ' This drops the last two characters of the final " / " separator.
-            Return tmpReplWord.Substring(0, tmpReplWord.Length - 2)
+            ' This drops the final " / " separator.
+            Return tmpReplWord.Substring(0, tmpReplWord.Length - 3)
 
         Catch ex As Exception
             ' On any failure the caller gets the unparsed pattern back.
@@ -285,7 +285,7 @@ Partial Public Class uSubCheckWordsNew
                     End If
 
                     If CType(MatchWordBW(i)(3), String).EndsWith(")") Then
-                        If CType(MatchWordBW(i)(3), String).Substring(CType(MatchWordBW(i)(3), String).Length - 1, 1) <> "\" Then
+                        If Not CType(MatchWordBW(i)(3), String).EndsWith("\)") Then
                             MatchWordBW(i)(3) = CType(MatchWordBW(i)(3), String).Substring(0, CType(MatchWordBW(i)(3), String).Length - 1)
                         End If
                     End If
