@@ -173,9 +173,10 @@ Partial Public Class uSubCheckWordsRep
                         Or AscW(strWord.Substring(strWord.LastIndexOf(strReplaceChar(LoopCount).Split("/")(CInt(intReplaceIndex))) - 1, 1)) > &HD7A3 Then Return strWord
 
             ' A non-zero (code − &HAC00) Mod 28 means a final consonant, so the first form is
-            ' used. For example, "사람는" becomes "사람은".
+            ' used. For example, "사람는" becomes "사람은". A final ㄹ (Mod 28 = 8) takes 로, not 으로.
             Return strWord.Substring(0, strWord.LastIndexOf(strReplaceChar(LoopCount).Split("/")(CInt(intReplaceIndex)))) _
-                                         + IIf((AscW(strWord.Substring(strWord.LastIndexOf(strReplaceChar(LoopCount).Split("/")(CInt(intReplaceIndex))) - &H1, &H1)) - &HAC00) Mod &H1C > 0,
+                                         + IIf((AscW(strWord.Substring(strWord.LastIndexOf(strReplaceChar(LoopCount).Split("/")(CInt(intReplaceIndex))) - &H1, &H1)) - &HAC00) Mod &H1C > 0 _
+                                                AndAlso Not ((AscW(strWord.Substring(strWord.LastIndexOf(strReplaceChar(LoopCount).Split("/")(CInt(intReplaceIndex))) - &H1, &H1)) - &HAC00) Mod &H1C = 8 AndAlso strReplaceChar(LoopCount).StartsWith("으로")),
                                                 strReplaceChar(LoopCount).Split("/")(0),
                                                 strReplaceChar(LoopCount).Split("/")(1))
         Next
