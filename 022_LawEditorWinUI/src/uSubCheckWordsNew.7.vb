@@ -61,7 +61,9 @@ Partial Public Class uSubCheckWordsNew
 
 
             ' Only a preceding Hangul syllable (U+AC00 to U+D7A3) can pick a particle form, so the
-            ' word is returned unchanged after a Latin letter, a digit or a bracket.
+            ' word is returned unchanged after a Latin letter, a digit or a bracket, or when the
+            ' word is only the particle.
+            If strWord.LastIndexOf(strPostWord(i).Split("/")(index)) < 1 Then Return strWord
             If _
                 AscW(strWord.Substring(strWord.LastIndexOf(strPostWord(i).Split("/")(index)) - 1, 1)) < 44032 Or _
                 AscW(strWord.Substring(strWord.LastIndexOf(strPostWord(i).Split("/")(index)) - 1, 1)) > 55203 Then _
@@ -69,9 +71,10 @@ Partial Public Class uSubCheckWordsNew
 
             ' A syllable code minus 44032, mod 28, is non-zero when the syllable has a final
             ' consonant, which takes the first form. For example, 법 is 48277, and 4245 mod 28 =
-            ' 17, so 법 takes 은.
+            ' 17, so 법 takes 은. A final ㄹ (Mod 28 = 8) takes 로, not 으로.
             Return strWord.Substring(0, strWord.LastIndexOf(strPostWord(i).Split("/")(index))) + _
-                    IIf((AscW(strWord.Substring(strWord.LastIndexOf(strPostWord(i).Split("/")(index)) - 1, 1)) - 44032) Mod 28 > 0, _
+                    IIf((AscW(strWord.Substring(strWord.LastIndexOf(strPostWord(i).Split("/")(index)) - 1, 1)) - 44032) Mod 28 > 0 AndAlso _
+                        Not ((AscW(strWord.Substring(strWord.LastIndexOf(strPostWord(i).Split("/")(index)) - 1, 1)) - 44032) Mod 28 = 8 AndAlso strPostWord(i).StartsWith("으로")), _
                         strPostWord(i).Split("/")(0), strPostWord(i).Split("/")(1))
 
         Next
