@@ -226,9 +226,9 @@ Public Class WorkspaceLsiServerSave : Inherits WorkspaceServerSaveIF
         End If
         If ServerLaw3FileName = "" Or lsb_rvs_legacyLawContentPath <> "" Then
             '서버에서 파일 가져온후 처리
-            If (System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3" _
-               Or System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law3x" _
-               Or System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath) = ".law") Then
+            If (String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3", StringComparison.OrdinalIgnoreCase) _
+               Or String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law3x", StringComparison.OrdinalIgnoreCase) _
+               Or String.Equals(System.IO.Path.GetExtension(lsb_rvs_legacyLawContentPath), ".law", StringComparison.OrdinalIgnoreCase)) Then
 
                 loded_data = lsb_rvs_legacyLawContentPath
 
@@ -446,9 +446,11 @@ Public Class WorkspaceLsiServerSave : Inherits WorkspaceServerSaveIF
 
             ' UTF-8 without a byte order mark.
             sw = New System.IO.StreamWriter(SavePathXml, False, Uni8un)
-            sw.Write(docXml.InnerXml)
-            sw.Flush()
-            sw.Close()
+            Using sw
+                sw.Write(docXml.InnerXml)
+                sw.Flush()
+                sw.Close()
+            End Using
 
             Dim CurrHwpData As String = ""
             CurrHwpData = lawdata.LawViewLawSubUtil(Com.LawViewType.ReviewView, Nothing).GetLawData("").LawViewHwpData(Com.LawWorkDetType.Byulpyo).HwpData
