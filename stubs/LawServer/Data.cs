@@ -256,7 +256,7 @@ namespace LawServer
                 ["ANC_NO"] = l["ANC_NO"], ["ANC_NO_DESC"] = l["ANC_NO"],
                 ["ANC_YD"] = l["ANC_YD"], ["ANC_YD_VIEW"] = View(l["ANC_YD"]),
                 ["EF_YD"] = l["EF_YD"], ["EF_YD_VIEW"] = View(l["EF_YD"]),
-                ["EF_TYPE"] = string.CompareOrdinal(l["EF_YD"], Today) > 0 ? "시행예정" : "시행",
+                ["EF_TYPE"] = string.CompareOrdinal(l["EF_YD"], Today) > 0 ? "Y" : "N",
                 ["RR_CLS_NM"] = l["RR_CLS_NM"], ["CPT_OFI_CD"] = l["ORG_CD"], ["CPT_OFI_NM"] = org["ORG_NM"],
                 ["CPT_DPT_CD"] = l["DPT_CD"], ["CPT_DPT_NM"] = dpt["ORG_NM"], ["FILE_PATH"] = l.FilePath,
                 ["ANC_INFO"] = string.Format("{0} 제{1}호,{2},{3}", l["LS_CLS_NM"], l["ANC_NO"], View(l["ANC_YD"]), l["RR_CLS_NM"]),
