@@ -8,8 +8,8 @@ Partial Public Class uSubCheckWordsNew
     Inherits DevExpress.XtraEditors.XtraUserControl
 
     Private Sub InsertSelectRow()
-        ' Any failure here ends silently in the empty Catch, which can leave the panel partly
-        ' updated.
+        ' Any failure here ends in the Catch, which clears the suggestion grid, help text and
+        ' "replace all" button.
         Try
             Dim DR As DataRow = GridView3.GetFocusedDataRow
 
@@ -61,15 +61,10 @@ Partial Public Class uSubCheckWordsNew
             Dim vals As String() = valque.Split(New Char() {"/"c})
 
             Dim newRow As DataRow = InsertSelectTable.NewRow
-            Dim rep As String = ""
-            If DR(1).ToString.Contains("(") Or DR(1).ToString.Contains(")") Then
-                rep = DR(1).ToString.Replace("(", "\(").Replace(")", "\)")
-            Else
-                rep = DR(1)
-            End If
+            Dim rep As String = System.Text.RegularExpressions.Regex.Escape(DR(1).ToString)
 
             ' Takes up to three words on each side of the term as the excerpt. rep is the term
-            ' with ( and ) escaped, so a term such as A(B) matches literally.
+            ' with regex special characters escaped, so a term such as A(B) matches literally.
             Dim val As String = System.Text.RegularExpressions.Regex.Match(DR(6), "((\S+(\s{1,})?){0,3}|(\S+\s\S+){0,3})" & rep & "(\S+\s\S+|\s\S+|.){0,3}").Value
             ' Texts under 40 characters are shown whole. A match under 20 characters is widened to
             ' four words per side. A match over 40 is narrowed in steps, down to one word per
@@ -81,7 +76,7 @@ Partial Public Class uSubCheckWordsNew
             ElseIf val.Length > 40 Then
                 ' When the term starts past character 20, fewer words are kept before it than
                 ' after it, so the term stays near the front.
-                If val.IndexOf(rep) > 20 Then
+                If val.IndexOf(DR(1).ToString) > 20 Then
                     val = System.Text.RegularExpressions.Regex.Match(DR(6), "((\S+(\s{1,})?){0,2}|(\S+\s\S+){0,2})" & rep & "(\S+\s\S+|\s\S+|.){0,3}").Value
                 Else
                     val = System.Text.RegularExpressions.Regex.Match(DR(6), "((\S+(\s{1,})?){0,3}|(\S+\s\S+){0,3})" & rep & "(\S+\s\S+|\s\S+|.){0,2}").Value
@@ -116,9 +111,9 @@ Partial Public Class uSubCheckWordsNew
 
             ' The excerpt is split at the flagged term, so vals2(0) is the text before it and
             ' vals2(1) the text after it. If the term does not occur in val, vals2 has one element
-            ' and reading vals2(1) throws. The empty Catch then leaves the suggestion grid as it
-            ' was.
-            Dim valque2 As String = val.Replace(DR(1).ToString.Trim, "/")
+            ' and reading vals2(1) throws. The Catch then clears the suggestion grid and help
+            ' text.
+            Dim valque2 As String = New System.Text.RegularExpressions.Regex(System.Text.RegularExpressions.Regex.Escape(DR(1).ToString.Trim)).Replace(val, "/", 1)
             Dim vals2 As String() = valque2.Split(New Char() {"/"c})
 
 
@@ -130,7 +125,7 @@ Partial Public Class uSubCheckWordsNew
                     vals2(0) = ""
                 ElseIf vals2(0).IndexOf(vbCrLf) > 0 Then
                     fh1 = ""
-                    vals2(0) = vals2(0).Substring(vals2(0).IndexOf(vbCrLf))
+                    vals2(0) = vals2(0).Substring(vals2(0).LastIndexOf(vbCrLf))
                 ElseIf vals2(0).Trim = "" Then
                     fh1 = ""
                     vals2(0) = ""
@@ -208,6 +203,9 @@ Partial Public Class uSubCheckWordsNew
             End If
 
         Catch ex As Exception
+            txtHelpText.Text = ""
+            GridControl4.DataSource = Nothing
+            LbtnReplaceWordAll.Enabled = False
         End Try
     End Sub
 
