@@ -106,7 +106,7 @@ Partial Public Class uSubCheckWordsRep
 
                         delValue = AfnCnt - BefCnt
                         For fixIdx = 0 To delValue - 1
-                            arrAfterTag.Remove(arrAfterTag(fixIdx))
+                            arrAfterTag.Remove(arrAfterTag(0))
                         Next
                     End If
 
@@ -180,6 +180,7 @@ Partial Public Class uSubCheckWordsRep
                             tmpAftr.Add(subStr1)
                         Else
                             subStr1 = tmpStr.Substring(tmpStr.IndexOf("[", localcnt), tmpStr.IndexOf("]", localcnt) - tmpStr.IndexOf("[", localcnt) + 1)
+                            localcnt = tmpStr.IndexOf("[", localcnt) + subStr1.Length
                             tmpAftr.Add(subStr1)
                         End If
 
@@ -200,6 +201,7 @@ Partial Public Class uSubCheckWordsRep
                             tmpBfr.Add(subStr)
                         Else
                             subStr = resultStr.Substring(resultStr.IndexOf("[", localcnt), resultStr.IndexOf("]", localcnt) - resultStr.IndexOf("[", localcnt) + 1)
+                            localcnt = resultStr.IndexOf("[", localcnt) + subStr.Length
                             tmpBfr.Add(subStr)
                         End If
                     Next
@@ -221,7 +223,7 @@ Partial Public Class uSubCheckWordsRep
                         Next
 
                         If eqstate = True Then
-                            For idx1 As Integer = 0 To strSplit.Length - 1
+                            For idx1 As Integer = 0 To strSplit.Length - 2
                                 If strSplit(idx1).Length > 0 Then
                                     strSplit(idx1) = strSplit(idx1) & "]"
                                 End If
@@ -247,6 +249,7 @@ Partial Public Class uSubCheckWordsRep
                             For fixrepTagIdxA = 0 To arrSplit1.Length - 1
                                 If matchinWord.Contains(arrSplit1(fixrepTagIdxA).Trim) Then
 
+                                    tmpTF = False
                                     For fixrepTagIdxB = fixrepTagIdxA + 1 To arrSplit1.Length - 1
                                         If arrSplit1(fixrepTagIdxA).Equals(arrSplit2(fixrepTagIdxB).Trim) Then
 
@@ -305,12 +308,11 @@ Partial Public Class uSubCheckWordsRep
                                         End If
                                     Next
 
-                                    ' FinalAfterWord is rebuilt only after the last group, and
-                                    ' only from the first tmpAftr.Count pieces; any later pieces
-                                    ' are dropped.
+                                    ' FinalAfterWord is rebuilt only after the last group, from
+                                    ' all pieces.
                                     If idxArr = tmpAftr.Count - 1 Then
                                         FinalAfterWord = ""
-                                        For idx3 As Integer = 0 To tmpAftr.Count - 1
+                                        For idx3 As Integer = 0 To strSplit.Length - 1
                                             FinalAfterWord = FinalAfterWord & strSplit(idx3)
                                         Next
 

@@ -314,6 +314,31 @@ Public Class ReviewPanelTests
         End Using
     End Sub
 
+    ''' <summary>알기 쉬운 법령 용어 검사 → 검토 with the rule list on the start draft, its body holding the text: the terms found and their suggestions (col_repFixWord).</summary>
+    Private Shared Function EasyTermCheck(ByVal list As String, ByVal text As String) As DataTable
+        LoadTermList()
+        LawEditorProgramInfo.wordAnalysisNew = list
+        Using main As New HostMain()
+            LawViewMainDataFileSave.Open(ConfPath("sample.law3"), main.workspaceDataList)
+            Using hwp As New LEHwpEdit
+                hwp.UtilHwp.InsertText("도로법" & vbCrLf & text)
+                main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.Law, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.HOBO).HwpData = hwp.UtilHwp.GetData()
+            End Using
+            EditorArea(main)
+            Dim tabs As New uTabCheckEasyLawWords()
+            main.Controls.Add(tabs)
+            GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Find(Of Control)(tabs.sub_CheckWordsNew, "btnCheck"), {EventArgs.Empty})
+            Return CType(Find(Of DevExpress.XtraGrid.GridControl)(tabs.sub_CheckWordsNew, "gc_findWordList").DataSource, DataTable)
+        End Using
+    End Function
+
+    ''' <summary>알기 쉬운 법령 용어 검사 with a rule of three bracket groups: each group of the suggestion takes the alternative of the word found in that group.</summary>
+    <Fact>
+    Public Sub EasyTermCheckFillsEachBracketGroupOfARule()
+        Dim found As DataTable = EasyTermCheck("■ [당해|동] [관계|소관] [기관|부서] ▶ [해당|같은] [관련|담당] [기구|부처] → 순화용어", "제1조(목적) 동 소관 기관이 도로를 관리한다.")
+        Assert.Equal("같은 담당 기구", found.Rows.Cast(Of DataRow).Single()("col_repFixWord"))
+    End Sub
+
     ''' <summary>입안·심사 기준 검색 shows the standard of the category found (정의 › 용어의 정의) with the caret on its paragraph.</summary>
     <Fact>
     Public Sub DraftingStandardSearchShowsTheStandardAtItsCategory()
