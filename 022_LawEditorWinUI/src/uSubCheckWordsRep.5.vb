@@ -9,6 +9,9 @@ Imports System.ComponentModel
 Partial Public Class uSubCheckWordsRep
     Inherits DevExpress.XtraEditors.XtraUserControl
 
+    Private ReadOnly stateBoldFont As New Font(DevExpress.Utils.AppearanceObject.DefaultFont, Drawing.FontStyle.Bold)
+    Private ReadOnly stateRegularFont As New Font(DevExpress.Utils.AppearanceObject.DefaultFont, Drawing.FontStyle.Regular)
+
     ''' <summary>
     ''' Builds the choice list for the focused term. The first row shows the found term in its
     ''' context. Each later row shows the same context with one alternative from column 11 in place
@@ -69,13 +72,9 @@ Partial Public Class uSubCheckWordsRep
 
             newRow = InsertSelectTable.NewRow()
             Dim matchText As String = ""
-            ' Parentheses are escaped because the term is pasted into a regex, where an unescaped
-            ' "(" would open a group.
-            If nowRow(1).ToString.Contains("(") Or nowRow(1).ToString.Contains(")") Then
-                matchText = nowRow(1).ToString.Replace("(", "\(").Replace(")", "\)")
-            Else
-                matchText = CStr(nowRow(1))
-            End If
+            ' The term is escaped because it is pasted into a regex, where "(", "." and the like
+            ' would be read as pattern syntax.
+            matchText = System.Text.RegularExpressions.Regex.Escape(nowRow(1).ToString)
 
             ' Takes up to three whitespace-separated tokens before the term and up to three tokens
             ' or characters after it, so the term is shown in its surroundings.
@@ -90,7 +89,7 @@ Partial Public Class uSubCheckWordsRep
                 ' When the term starts past character 20, one token less is kept before it.
                 ' Otherwise one less is kept after it. The following steps cut to 2/2 and then to
                 ' 1/1 while the snippet is still over 40.
-                If strText.IndexOf(matchText) > 20 Then
+                If strText.IndexOf(nowRow(1).ToString) > 20 Then
                     strText = System.Text.RegularExpressions.Regex.Match(CStr(nowRow(6)), "((\S+(\s{1,})?){0,2}|(\S+\s\S+){0,2})" & matchText & "(\S+\s\S+|\s\S+|.){0,3}").Value
                 Else
                     strText = System.Text.RegularExpressions.Regex.Match(CStr(nowRow(6)), "((\S+(\s{1,})?){0,3}|(\S+\s\S+){0,3})" & matchText & "(\S+\s\S+|\s\S+|.){0,2}").Value
@@ -123,7 +122,7 @@ Partial Public Class uSubCheckWordsRep
             ' The term is replaced by "|o|" so that splitting on "|" gives the text before the
             ' term at index 0 and the text after it at index 2. For "A term B" the parts are "A ",
             ' "o" and " B".
-            Spltstr = strText.Replace(nowRow(1).ToString.Trim, "|o|")
+            Spltstr = New System.Text.RegularExpressions.Regex(System.Text.RegularExpressions.Regex.Escape(nowRow(1).ToString.Trim)).Replace(strText, "|o|", 1)
 
             sPlitText = Spltstr.Split("|"c)
 
@@ -134,9 +133,9 @@ Partial Public Class uSubCheckWordsRep
                 If sPlitText(0).EndsWith(vbCrLf) Then
                     SEpchk1 = ""
                     sPlitText(0) = ""
-                ElseIf sPlitText(0).IndexOf(vbCrLf) > 0 Then
+                ElseIf sPlitText(0).LastIndexOf(vbCrLf) > 0 Then
                     SEpchk1 = ""
-                    sPlitText(0) = sPlitText(0).Substring(sPlitText(0).IndexOf(vbCrLf))
+                    sPlitText(0) = sPlitText(0).Substring(sPlitText(0).LastIndexOf(vbCrLf) + vbCrLf.Length)
                 ElseIf sPlitText(0).Trim = "" Then
                     SEpchk1 = ""
                     sPlitText(0) = ""
@@ -229,7 +228,7 @@ Partial Public Class uSubCheckWordsRep
 
 
         Catch ex As Exception
-
+            gc_choiceWordList.DataSource = Nothing
         End Try
 
     End Sub
@@ -513,7 +512,7 @@ Partial Public Class uSubCheckWordsRep
 
                 Select Case category
                     Case "확인완료"
-                        e.Appearance.Font = New Font(DevExpress.Utils.AppearanceObject.DefaultFont, Drawing.FontStyle.Bold)
+                        e.Appearance.Font = stateBoldFont
                         e.Appearance.ForeColor = Color.Red
                     Case "변경완료"
                         e.Appearance.ForeColor = Color.Blue
@@ -539,7 +538,7 @@ Partial Public Class uSubCheckWordsRep
                     Case "확인완료"
                         If e.Column.FieldName = "col_state" Then
                             e.Appearance.ForeColor = Color.Red
-                            e.Appearance.Font = New Font(DevExpress.Utils.AppearanceObject.DefaultFont, Drawing.FontStyle.Bold)
+                            e.Appearance.Font = stateBoldFont
                         End If
 
                     Case "변경완료"
@@ -555,7 +554,7 @@ Partial Public Class uSubCheckWordsRep
                 ' Rows other than the focused one get a regular font on their non-state cells.
                 ' This overrides the bold that RowStyle applies to "확인완료" rows.
                 If Not (e.Column.Name = "col_state") Then
-                    e.Appearance.Font = New Font(DevExpress.Utils.AppearanceObject.DefaultFont, Drawing.FontStyle.Regular)
+                    e.Appearance.Font = stateRegularFont
                 End If
 
             End If
