@@ -97,9 +97,9 @@ Partial Public Class uSubCheckWordsRep
                         resultLen = resultLen.Replace("#,#", "#")
                     End If
 
-                    ' Every "#" and "$" becomes "0", so the number is zero-padded to the
-                    ' placeholder width.
-                    resultLen = resultLen.Replace("#", "0").Replace("$", "0")
+                    ' Every "$" becomes "#", so the placeholders stay optional and the number
+                    ' is not zero-padded; the third section ";;0" still shows a zero result as 0.
+                    resultLen = resultLen.Replace("$", "#") & ";;0"
 
                     Return result.ToString(resultLen) _
                                + returnValue _

@@ -339,6 +339,13 @@ Public Class ReviewPanelTests
         Assert.Equal("같은 담당 기구", found.Rows.Cast(Of DataRow).Single()("col_repFixWord"))
     End Sub
 
+    ''' <summary>알기 쉬운 법령 용어 검사 with a rule that multiplies the number found ("(12×$=#,###)개월"): the product as written, without leading zeros.</summary>
+    <Fact>
+    Public Sub EasyTermCheckWritesAMultipliedNumberWithoutLeadingZeros()
+        Dim found As DataTable = EasyTermCheck("■ △년 ▶(12×$=#,###)개월 → 순화용어", "제1조(기간) 도로의 점용기간은 3년으로 한다.")
+        Assert.Equal("36개월", found.Rows.Cast(Of DataRow).Single()("col_repFixWord"))
+    End Sub
+
     ''' <summary>입안·심사 기준 검색 shows the standard of the category found (정의 › 용어의 정의) with the caret on its paragraph.</summary>
     <Fact>
     Public Sub DraftingStandardSearchShowsTheStandardAtItsCategory()
