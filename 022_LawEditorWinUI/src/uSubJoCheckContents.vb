@@ -122,12 +122,12 @@ Public Class uSubJoCheckContents
     End Sub
 
     ''' <summary>
-    ''' Both lists are appended with isClearAll False, so rows already in the grid stay and the new
-    ''' rows are numbered after them.
+    ''' The first call clears the grid and the second appends, so only this run's rows are shown,
+    ''' numbered from 1.
     ''' </summary>
     Public Sub updateAllErrorList()
 
-        addErrorList(errorList_abbrWords, False)
+        addErrorList(errorList_abbrWords, True)
         addErrorList(errorList_titleOrder, False)
     End Sub
 
@@ -255,6 +255,7 @@ Public Class uSubJoCheckContents
                             If tmpAbbressiveDic.Count > 0 Then
 
                                 Dim rootLaw As LawPart = itemLaw.getRootLaw
+                                Dim defCountBefore As Integer = defList.Count
 
                                 ' A definition inside a part whose root is titled "(목적)" is
                                 ' reported. The title is compared after UtilString.removeBlank.
@@ -292,14 +293,14 @@ Public Class uSubJoCheckContents
 
                                 End If
 
-                                ' A key already in defList is reported as a duplicate. Otherwise,
+                                ' A key defined by an earlier clause is reported as a duplicate. Otherwise,
                                 ' a key found in a part from HangTitle up to but not including
                                 ' MokTitle is reported as malformed, and any other key is recorded
                                 ' as a new definition.
                                 For Each itemKeyValue As KeyValuePair(Of String, String) In tmpAbbressiveDic
                                     If itemKeyValue.Key.Length > 0 Then
                                         Dim locationStr As String = IndexParser.getIndexSymbolDesc(itemLaw)
-                                        If defList.Contains(itemKeyValue.Key) Then
+                                        If defList.IndexOf(itemKeyValue.Key) >= 0 AndAlso defList.IndexOf(itemKeyValue.Key) < defCountBefore Then
                                             Dim indexOfDef As Integer = defList.IndexOf(itemKeyValue.Key)
                                             If indexOfDef >= 0 AndAlso defLocationList.Count > indexOfDef Then
                                                 Dim errorData As ErrorCollectData = New ErrorCollectData
@@ -474,6 +475,7 @@ Public Class uSubJoCheckContents
         Dim nPosIndex As Integer
 
         ' Only col_para and col_pos are used to move the caret; col_list is not read here.
+        If IsDBNull(gv_detectErrorList.GetFocusedRowCellValue("col_para")) Then Exit Sub
         nParaIndex = gv_detectErrorList.GetFocusedRowCellValue("col_para")
         nPosIndex = gv_detectErrorList.GetFocusedRowCellValue("col_pos")
 
@@ -511,7 +513,7 @@ Public Class uSubJoCheckContents
             For i As Integer = 0 To gv_detectErrorList.RowCount - 1
                 Dim matchType, matchIdx, matchSource As String
                 matchType = gv_detectErrorList.GetRowCellValue(i, "col_errorType").trim
-                matchIdx = gv_detectErrorList.GetRowCellValue(i, "col_indexDesc").trim
+                matchIdx = Convert.ToString(gv_detectErrorList.GetRowCellValue(i, "col_indexDesc")).Trim
                 matchSource = gv_detectErrorList.GetRowCellValue(i, "col_errorDesc").trim
 
                 Dim colCont1 As New List(Of ExcelCellData)
