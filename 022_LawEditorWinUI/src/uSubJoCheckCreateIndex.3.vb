@@ -242,21 +242,22 @@ Partial Public Class uSubJoCheckCreateIndex
 
                 Dim resultDt As System.Data.DataTable = oHttpWebHelper.HttpWebRequest()
 
+                ' The old list and preview are cleared first, so a row without samples shows
+                ' none of the previous row's samples.
+                If gv_sampleContentsList Is Nothing Then
+                    gv_sampleContentsList = New List(Of String)
+                End If
+                gv_sampleContentsList.Clear()
+
+                If gv_fileNameList Is Nothing Then
+                    gv_fileNameList = New List(Of String)
+                End If
+                gv_fileNameList.Clear()
+
+                cb_sampleContents.Properties.Items.Clear()
+                joContHwpCtrl_FormFix.UtilHwp.Clear()
+
                 If resultDt IsNot Nothing AndAlso resultDt.Rows.Count > 0 Then
-                    ' The old list is replaced only when samples came back. Otherwise the combo
-                    ' keeps what updateGridList cleared.
-                    cb_sampleContents.Properties.Items.Clear()
-
-                    If gv_sampleContentsList Is Nothing Then
-                        gv_sampleContentsList = New List(Of String)
-                    End If
-                    gv_sampleContentsList.Clear()
-
-                    If gv_fileNameList Is Nothing Then
-                        gv_fileNameList = New List(Of String)
-                    End If
-                    gv_fileNameList.Clear()
-
                     For Each result_dr As System.Data.DataRow In resultDt.Rows
 
                         Dim law_name As String = result_dr("LAW_NAME")
