@@ -386,7 +386,7 @@ Partial Public Class uSubJoCheckCreateIndex
                                         Next
 
                                         addStrModify = paraText.Trim
-                                        addStrModify = addStrModify.Substring(addStrModify.IndexOf(" ")).Trim
+                                        If addStrModify.IndexOf(" ") >= 0 Then addStrModify = addStrModify.Substring(addStrModify.IndexOf(" ")).Trim
                                         partIdxNoStack.Add(ParaNo)
                                         strIndexTitleStack.Add(addStrModify)
                                         iRe = 1
@@ -469,14 +469,14 @@ Partial Public Class uSubJoCheckCreateIndex
                 ' copies.
                 If sampleHeadType.IndexOf("총리령") >= 0 Or sampleHeadType.IndexOf("부령") >= 0 Or sampleHeadType.IndexOf("시행규칙") >= 0 Then
                     If iLaw > 0 Then
-                        arSample.Insert(i + 1, tmpStrLine)
+                        arSample.Insert(i + 1, sampleHeadType.Replace("법률", "") + tmpStrLine.Substring(tmpStrLine.IndexOf("]") + 1))
                         iLaw = 0
                     End If
                 End If
 
                 If sampleHeadType.IndexOf("대통령령") >= 0 Or sampleHeadType.IndexOf("시행령") >= 0 Then
                     If iLaw > 0 Then
-                        arSample.Insert(i + 1, tmpStrLine)
+                        arSample.Insert(i + 1, sampleHeadType.Replace("법률", "") + tmpStrLine.Substring(tmpStrLine.IndexOf("]") + 1))
                         iLaw = 0
                     End If
                 End If
@@ -494,6 +494,7 @@ Partial Public Class uSubJoCheckCreateIndex
             arrange += 1
             AttContentType = ""
             sampleLaw = ""
+            Dim sampleTitle As String = in_sampleTitle
             ' Samples that begin with "종전" are never uploaded.
             If Not LawEditor.FrameWork.Com.UtilString.removeBlank(tmpStrLine.Trim).IndexOf("종전") = 0 Then
                 If LawEditor.FrameWork.Com.UtilString.removeBlank(tmpStrLine.Trim).IndexOf("[별표") = 0 Then
@@ -523,7 +524,7 @@ Partial Public Class uSubJoCheckCreateIndex
                         ElseIf sampleHeadType.IndexOf("총리령") >= 0 Or sampleHeadType.IndexOf("부령") >= 0 Or sampleHeadType.IndexOf("시행규칙") >= 0 Then
                             sampleLaw = "부령"
                         Else
-                            in_sampleTitle += " - " + tmpStrLine.Substring(0, tmpStrLine.IndexOf("]") + 1).Trim
+                            sampleTitle += " - " + tmpStrLine.Substring(0, tmpStrLine.IndexOf("]") + 1).Trim
                         End If
                         tmpStrLine = LawEditor.FrameWork.Com.UtilString.NTrim(tmpStrLine.Substring(tmpStrLine.IndexOf("]") + 1), False).Trim
                     End If
@@ -559,7 +560,7 @@ Partial Public Class uSubJoCheckCreateIndex
                 Next
 
                 web.WebParameter.Add("ARRANGE", arrange)
-                web.WebParameter.Add("IDX_TITLE", in_sampleTitle)
+                web.WebParameter.Add("IDX_TITLE", sampleTitle)
                 web.WebParameter.Add("LAW_NAME", in_lawName)
                 web.WebParameter.Add("DOC_TYPE", AttContentType)
                 web.WebParameter.Add("LS_CLS_TYPE", sampleLaw)
