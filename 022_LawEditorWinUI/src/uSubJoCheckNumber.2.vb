@@ -112,10 +112,10 @@ Partial Public Class uSubJoCheckNumber
             procTotalStep = procTotalStep - 1
         End If
         If cb_checkATT.Checked = True Then
-            If workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttView, Nothing).GetLawDataList.Count > 0 Then
+            If workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AttView, Nothing).GetLawDataList.Count = 0 Then
                 procTotalStep = procTotalStep - 1
             End If
-            If workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.ApView, Nothing).GetLawDataList.Count > 0 Then
+            If workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.ApView, Nothing).GetLawDataList.Count = 0 Then
                 procTotalStep = procTotalStep - 1
             End If
         Else
