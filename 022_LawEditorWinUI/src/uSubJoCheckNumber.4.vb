@@ -53,7 +53,7 @@ Partial Public Class uSubJoCheckNumber
                     If (partType_queue(idx) = LawPartType.Jo) Then
                         nextSubIdxSymbol = IndexParser.getIndexStandardSymbol(LawPartType.Jo, idxNo_queue(idx) + 1, 0)
                         nextMulIdxSymbol = IndexParser.getIndexStandardSymbol(LawPartType.Jo, idxNo_queue(idx), idxSn_queue(idx) + 1)
-                        If (searchTextSubIndex = 0) Then nextMulIdxSymbol = IndexParser.getIndexStandardSymbol(LawPartType.Jo, idxNo_queue(idx), 2)
+                        If (idxSn_queue(idx) = 0) Then nextMulIdxSymbol = IndexParser.getIndexStandardSymbol(LawPartType.Jo, idxNo_queue(idx), 2)
                         Exit For
                     End If
                 Next
@@ -325,7 +325,8 @@ Partial Public Class uSubJoCheckNumber
                 Dim insertIdx As Integer = tbl_DetectErrorList.Rows.Count
                 For idx_CK As Integer = 0 To tbl_DetectErrorList.Rows.Count - 1
                     Dim rowChk As DataRow = tbl_DetectErrorList.Rows(idx_CK)
-                    If rowChk(9) = errorData.viewType Then
+                    If IsDBNull(rowChk(9)) Then Continue For
+                    If rowChk(9) = errorData.viewType AndAlso errorData.LawData IsNot Nothing Then
                         If rowChk(5) > errorData.LawData.m_pos_list Then
                             insertIdx = idx_CK
                             Exit For
@@ -334,7 +335,7 @@ Partial Public Class uSubJoCheckNumber
                             Exit For
                         ElseIf rowChk(5) = errorData.LawData.m_pos_list _
                         And rowChk(6) = errorData.LawData.m_pos_para _
-                        And rowChk(7) > errorData.LawData.m_pos_posi Then
+                        And rowChk(7) > errorData.stPos Then
                             insertIdx = idx_CK
                             Exit For
                         End If
@@ -357,6 +358,7 @@ Partial Public Class uSubJoCheckNumber
 
     Private Sub grd_checkErrorList_doubleClick(sender As Object, e As EventArgs) Handles gv_detectErrorList.DoubleClick
 
+        If IsDBNull(gv_detectErrorList.GetFocusedRowCellValue("col_para")) Then Exit Sub
         Dim para As Integer = CType(gv_detectErrorList.GetFocusedRowCellValue("col_para"), Integer)
         Dim pos As Integer = CType(gv_detectErrorList.GetFocusedRowCellValue("col_pos"), Integer)
         Dim selectCount As Integer = CType(gv_detectErrorList.GetFocusedRowCellValue("col_length"), Integer)
@@ -374,8 +376,8 @@ Partial Public Class uSubJoCheckNumber
                     Dim keyValue As String = focusedRow(4)
                     CType(Me.ParentForm, frmMain).mainBackWorker.ATFMDownLoad(keyValue, viewType, CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.LawViewMainLawData)
                     CType(Me.ParentForm, frmMain).mainBackWorker.LawAtFmDataLoad(viewType, keyValue)
-                    If viewType = LawViewType.FMView Then CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.UMainDocList.AT_LawKeyNow = keyValue _
-                    Else CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.UMainDocList.FM_LawKeyNow = keyValue
+                    If viewType = LawViewType.FMView Then CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.UMainDocList.FM_LawKeyNow = keyValue _
+                    Else CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.UMainDocList.AT_LawKeyNow = keyValue
 
                     ' 삭제된 부분이 선택되었을 경우 재로딩한다
                     CType(Me.ParentForm, frmMain).workspaceEditorTab.LawEditorMain.UMainDocList.SetATFMDataLoad()
@@ -419,7 +421,7 @@ Partial Public Class uSubJoCheckNumber
                 For index As Integer = 0 To Me.gv_detectErrorList.RowCount - 1
 
                     Dim col1 As String = Me.gv_detectErrorList.GetRowCellValue(index, "col_errorType").trim()
-                    Dim col2 As String = Me.gv_detectErrorList.GetRowCellValue(index, "col_indexDesc").trim()
+                    Dim col2 As String = Convert.ToString(Me.gv_detectErrorList.GetRowCellValue(index, "col_indexDesc")).Trim()
                     Dim col3 As String = Me.gv_detectErrorList.GetRowCellValue(index, "col_errorDesc").trim()
 
                     Dim tmpContent As New List(Of ExcelCellData)
