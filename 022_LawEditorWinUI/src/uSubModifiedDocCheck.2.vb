@@ -135,13 +135,18 @@ Partial Public Class uSubModifiedDocCheck
         End If
 
         If procTotalStep > 0 Then
-            If LawEditorProgramInfo.isPossibletoUseThread() = False Then
-                process()
-            Else
-                Dim workThread = New ThreadHelper(Me.ParentForm, AddressOf process)
-                workThread.IsThreadWait = True
-                workThread.AnalyzerWorkStart()
-            End If
+            Try
+                If LawEditorProgramInfo.isPossibletoUseThread() = False Then
+                    process()
+                Else
+                    Dim workThread = New ThreadHelper(Me.ParentForm, AddressOf process)
+                    workThread.IsThreadWait = True
+                    workThread.AnalyzerWorkStart()
+                End If
+            Catch
+                LoadingHelper.LoadingClose()
+                Throw
+            End Try
         End If
 
         ' The lines below read the errorList fields that process() fills, so the work must have
@@ -268,7 +273,7 @@ Partial Public Class uSubModifiedDocCheck
         If cb_selectBody.Checked And procTotalStep > 0 Then
             procTotalStep += 1
         End If
-        If cb_selectAD.Checked And procTotalStep > 1 Then
+        If cb_selectAD.Checked And procTotalStep > 0 Then
             procTotalStep += 1
         End If
 
