@@ -146,7 +146,7 @@ Partial Public Class uSubModifiedDocCheck
                                         addErrorToList(Me.errorList_blank, partLaw, CheckProcessType.BLANK, "조문번호와 제목 사이에는 공백이 없어야 합니다.", baseInVal + txt.IndexOf("("), 0, True)
 
                                     End If
-                                    If cont.Trim.IndexOf("(") = 0 AndAlso cont.IndexOf(")") > 0 AndAlso cont.Trim.IndexOf(")") <> cont.Length - 1 Then
+                                    If cont.Trim.IndexOf("(") = 0 AndAlso cont.IndexOf(")") > 0 AndAlso cont.Trim.IndexOf(")") <> cont.Trim.Length - 1 Then
                                         ' The text after the title's closing parenthesis must
                                         ' begin with a space.
                                         If cont.Substring(cont.IndexOf(")") + 1).IndexOf(" ") <> 0 Then
