@@ -88,39 +88,21 @@ Partial Public Class uSubModifiedDocCheck
                                 Else
                                     If found_word_list.Count > 0 Then
 
-                                        For Each item As KeyValuePair(Of String, String) In found_list_dic
-                                            If item.Key.Length > 0 Then
-
-                                                If Not abbress_symbol_list.Contains(item.Key) Then
-                                                    '//이걸 어디에 넣어야할지가 난제....
-                                                    Dim symbolDesc As String =
-                                                        IndexParser.getIndexSymbolDesc(lawPart, -1, -1)
-                                                    abbress_symbol_list.Add(item.Key)
-                                                    abbress_desc_list.Add(symbolDesc)
-                                                End If
-                                            End If
-                                        Next
-
-                                        ' Any word used in this part that matches a registered
-                                        ' symbol is reported as a duplicate.
+                                        ' Each term that this part defines a second time is
+                                        ' reported as a duplicate.
                                         For Each item As String In found_word_list
-                                            Dim idx_abbress As Integer = abbress_symbol_list.IndexOf(item)
-                                            If (idx_abbress >= 0) AndAlso (abbress_desc_list.Count > idx_abbress) Then
+                                            Dim errCollectData As New ErrorCollectData
+                                            errCollectData.chekProcessType = CheckProcessType.CHECK_ABBRESS
+                                            errCollectData.LawData = lawPart
+                                            errCollectData.errorTypedesc = "단축용어 검사"
+                                            errCollectData.errorDesc =
+                                                "본문내에서 ""(" & item & ")""의 내용이 중복 되었습니다."
+                                            errCollectData.has_error = True
 
-                                                Dim errCollectData As New ErrorCollectData
-                                                errCollectData.chekProcessType = CheckProcessType.CHECK_ABBRESS
-                                                errCollectData.LawData = lawPart
-                                                errCollectData.errorTypedesc = "단축용어 검사"
-                                                errCollectData.errorDesc =
-                                                    "본문내에서 ""(" & item & ")""의 내용이 중복 되었습니다."
-                                                errCollectData.has_error = True
-
-                                                errorList_abbrWords.Add(errCollectData)
-                                            End If
+                                            errorList_abbrWords.Add(errCollectData)
                                         Next
 
                                     End If
-                                End If
 
                                 ' A key already registered is reported as a duplicate. An
                                 ' unregistered key is an error when the part type is from HO up to
@@ -163,6 +145,7 @@ Partial Public Class uSubModifiedDocCheck
                                         End If
                                     End If
                                 Next
+                                End If
                             End If
 
                             'abbress 단어가 (부터 )까지 다음의 글자가 있으면 abbres로 인식됨 이상한

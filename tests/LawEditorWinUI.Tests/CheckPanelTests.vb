@@ -129,6 +129,29 @@ Public Class CheckPanelTests
     End Sub
 
     ''' <summary>
+    ''' 조문 검사's 단축용어 step on an article that defines a term twice ("시설") beside another term ("장소"): the
+    ''' second definition is the one duplicate reported, once.
+    ''' </summary>
+    <Fact>
+    Public Sub AbbreviationCheckReportsATermDefinedTwiceInOneArticleOnce()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+        Using host As New ReviewPanelTests.HostMain(), workspace As New uWorkspaceMainTab(), panel As New uSubModifiedDocCheck()
+            host.workspaceEditorTab = workspace
+            workspace.SelectLawViewType = LawViewType.HtmlEditor
+            host.Controls.Add(panel)
+            Using hwp As New LEHwpEdit
+                hwp.UtilHwp.InsertText(String.Join(vbCrLf, {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 공원(이하 ""시설""이라 한다)과 광장(이하 ""장소""라 한다) 및 정원(이하 ""시설""이라 한다)을 둔다."}))
+                panel.revCoreData.getDocumentParser(LawWorkDetType.ModifiedJoMun, LawViewType.bodyJo, True).toObject(hwp.UtilHwp.GetData(False), True, False)
+            End Using
+
+            panel.단축용어()
+
+            Dim found = CType(GetType(uSubModifiedDocCheck).GetField("errorList_abbrWords", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), List(Of LawEditor.Biz.Structure.ErrorCollectData))
+            Assert.Equal("본문내에서 ""(시설)""의 내용이 중복 되었습니다.", Assert.Single(found).errorDesc)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A check that a window runs on a worker while it waits (조문 검사) and that fails is reported
     ''' as the program's other handlers report theirs, and the window goes on.
     ''' </summary>
