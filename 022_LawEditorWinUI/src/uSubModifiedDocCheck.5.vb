@@ -187,7 +187,7 @@ Partial Public Class uSubModifiedDocCheck
 
                         ' Text after the first masked note means the note sits inside the body,
                         ' unless the line ends with "]".
-                        If str_only_matched.IndexOf("@") >= 0 And str_only_matched.Substring(str_only_matched.IndexOf("@")).Replace("@", "").Trim.Length > 0 And Not str_only_matched.EndsWith("]") Then
+                        If str_only_matched.IndexOf("@") >= 0 AndAlso str_only_matched.Substring(str_only_matched.IndexOf("@")).Replace("@", "").Trim.Length > 0 AndAlso Not str_only_matched.EndsWith("]") Then
                             addErrorToList(errorList_joContext, parent_law, CheckProcessType.AUTO_CONFIRM, "본문 내에 개정이력이 기술되어 있습니다. 개정이력은 본문 마지막에 기술하여야 합니다.", wbHeadStr.IndexOf(matchObjects(0)), matchObjects(0).Length, True)
                         ElseIf str_only_matched.Trim.EndsWith("@") AndAlso Not wbHeadStr.Trim.EndsWith(">") Then
                             addErrorToList(errorList_joContext, parent_law, CheckProcessType.AUTO_CONFIRM, "조문 이외의 개정이력은 ""<"" 및 "">""를 이용하여 기술해야 합니다.", wbHeadStr.IndexOf(matchObjects(0)), matchObjects(0).Length, True)
