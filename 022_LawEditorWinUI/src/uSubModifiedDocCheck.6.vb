@@ -140,13 +140,14 @@ Partial Public Class uSubModifiedDocCheck
                 insertIndex = dt_targetList.Rows.Count
 
                 IndexParser.getIndexInfo(CStr(row(3)), index_type, only_namo, only_moksura)
+                Dim rowViewType As LawViewType = CType(CInt(row(11)), LawViewType)
                 For n2 As Integer = 0 To dt_targetList.Rows.Count - 1
                     o_rowNow = dt_targetList.Rows(n2)
 
-                    ' Grouping and ordering use data.viewType, not the value placed in column 11,
-                    ' so the scan can differ from the view type shown in the row.
-                    If o_rowNow(11) = data.viewType Then
-                        If data.viewType = LawViewType.별표 Or data.viewType = LawViewType.별지서식 Then
+                    ' Grouping and ordering use the view type placed in column 11, so the scan
+                    ' matches the view type shown in the row.
+                    If o_rowNow(11) = rowViewType Then
+                        If rowViewType = LawViewType.별표 Or rowViewType = LawViewType.별지서식 Then
                             ' 같은타입일때는 같은별표에서 순번 비교
                             IndexParser.getIndexInfo(CStr(o_rowNow(3)), index_type_now, only_namo_now, only_namo_moksura)
                             If index_type = index_type_now Then
@@ -176,7 +177,7 @@ Partial Public Class uSubModifiedDocCheck
                             End If
 
                         End If
-                    ElseIf o_rowNow(11) > data.viewType Then
+                    ElseIf o_rowNow(11) > rowViewType Then
                         insertIndex = n2
                         Exit For
                     End If
