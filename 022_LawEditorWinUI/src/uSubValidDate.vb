@@ -35,9 +35,9 @@ Public Class uSubValidDate
         Try
             ' A null table fails here, and the error is logged and rethrown.
             Dim dtAD As DataTable = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.부칙별_기본정보_목록_및_시행일자_항목)
-            Dim ADValidDate As String = ""
             Dim lawUtilCom As New LawPGUtilComWork
             For Each r As DataRow In dtAD.Rows
+                Dim ADValidDate As String = ""
                 Dim ancIndex As String = r(2)
 
                 Dim lawDiffAll As String = ""
@@ -138,11 +138,9 @@ Public Class uSubValidDate
                     Dim iRow As Integer = e.RowHandle
                     Dim u As New LawPGUtilComWork
                     Dim newDate = u.makeDateFormat((e.Value).ToString).ToString("yyyy. M. d.")
-                    Dim dtAD As DataTable = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.부칙별_기본정보_목록_및_시행일자_항목)
-                    ' The row handle serves as the DataTable row index and the column handle as
-                    ' its column ordinal, so this relies on the view showing rows in table order
-                    ' and Val5 being column 4.
-                    dtAD.Rows(iRow)(e.Column.ColumnHandle) = newDate
+                    ' The row handle is resolved to its bound DataRow and the column handle serves
+                    ' as its column ordinal, so this relies on Val5 being column 4.
+                    gv_validDate.GetDataRow(iRow)(e.Column.ColumnHandle) = newDate
                     updateList()
                 End If
         End Select

@@ -70,6 +70,25 @@ Public Class PromulgationInfoTests
         End Using
     End Sub
 
+    ''' <summary>유효기간's date picked in a row of the list sorted by its header goes to that row's 항.</summary>
+    <Fact>
+    Public Sub AValidityDatePickedInTheSortedListGoesToItsRow()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        list.LawViewMainLawDataList.LawName = "도서관이용자보호법" : list.LawViewMainLawDataList.LawANCDate = "2026. 11. 24."
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText(String.Join(vbCrLf, "부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.",
+                                                "제2조(유효기간) 제3조제1항, 제2항 및 제3항의 개정규정은 2029년 12월 31일까지 효력을 가진다."))
+            Call New LawPGUtilComWork().ADParse(edit.UtilHwp.GetData(), "20261124", list, New List(Of String))
+        End Using
+        Using main As New ReviewPanelTests.HostMain(), info As New frmPGAnalyzeResultPop(main, list, False)
+            info.Show()
+            Dim grid = CType(info.uSubValidDate.GetType().GetProperty("grd_validDate", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(info.uSubValidDate), DevExpress.XtraGrid.GridControl)
+            grid.Sort(grid.Columns("Val3"), ComponentModel.ListSortDirection.Descending)
+            CType(grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).SetRowCellValue(0, "Val5", "2030-06-30 오전 12:00:00")
+            Assert.Equal({"제2항|2029. 12. 31.", "제3항|2030. 6. 30."}, CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("Val3") & "|" & r("Val5")))
+        End Using
+    End Sub
+
     ''' <summary>The editor tabs of a PG draft (현행, 공포) shown in the host, as the main window holds them.</summary>
     Friend Shared Function PGWorkspace(ByVal host As ReviewPanelTests.HostMain) As uWorkspaceMainTab
         LawEditorProgramInfo.LawConfigWorkTab = New List(Of Dictionary(Of LawWorkDetType, String)) From {
