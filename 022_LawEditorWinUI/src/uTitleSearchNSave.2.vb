@@ -241,7 +241,7 @@ Partial Public Class uTitleSearchNSave
                     Exit For
                 End If
                 '20160308수정 첫번째 부만 0style 이후 첫번째 조 모두 0
-                If contentsText.Length > 2 AndAlso contentsText.Trim().IndexOf("제") > 0 AndAlso IsNumeric(contentsText.Substring(1, 1)) Then
+                If contentsText.Length > 2 AndAlso contentsText.Trim().IndexOf("제") = 0 AndAlso IsNumeric(contentsText.Substring(1, 1)) Then
                     isFirstJo = True
                 End If
                 If isFirstJo Then
