@@ -123,20 +123,20 @@ Partial Public Class uTitleSearchNSave
         If isIncBody Then WebRequestStep += 1
         If isIncAD Then WebRequestStep += 1
 
-        '별표, 서식 목록을 국가법령정보센터에서 가져온다.
-        If (isIncAT Or isIncFM) Then '별표, 서식 가져오는 경우 
-            ' This request runs before the Try, so a failure here reaches the caller unwrapped
-            ' rather than as the "failed to fetch" message.
-            Dim lawIdKeyCollect As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LawAtFmList, HttpWebHelper.HttpWebServerType.SERVER_JOINKOR)
-            lawIdKeyCollect.WebParameter.Add("LS_ID", LS_ID)
-            lawIdKeyCollect.WebParameter.Add("LSI_SEQ", LSI_SEQ)
-            lawIdKeyCollect.WebParameter.Add("EF_YD", EF_YD)
-            BYL_DATATABLE = lawIdKeyCollect.HttpWebRequest()
-
-            If BYL_DATATABLE.Rows.Count > 0 Then WebRequestStep += 1 '별표, 서식 있으면, step증가
-        End If
-
         Try
+            '별표, 서식 목록을 국가법령정보센터에서 가져온다.
+            If (isIncAT Or isIncFM) Then '별표, 서식 가져오는 경우 
+                ' This request runs inside the Try, so a failure here reaches the caller as the
+                ' "failed to fetch" message.
+                Dim lawIdKeyCollect As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.LawAtFmList, HttpWebHelper.HttpWebServerType.SERVER_JOINKOR)
+                lawIdKeyCollect.WebParameter.Add("LS_ID", LS_ID)
+                lawIdKeyCollect.WebParameter.Add("LSI_SEQ", LSI_SEQ)
+                lawIdKeyCollect.WebParameter.Add("EF_YD", EF_YD)
+                BYL_DATATABLE = lawIdKeyCollect.HttpWebRequest()
+
+                If BYL_DATATABLE IsNot Nothing AndAlso BYL_DATATABLE.Rows.Count > 0 Then WebRequestStep += 1 '별표, 서식 있으면, step증가
+            End If
+
             AllAxis.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder(), FrameWork.Resource.RFiles.COM_TMPT_02), FrameWork.HwpControl.UtilHwpCtrl.OpenModeType.FHWPX_SHADOW, False)
 
             ' Progress share per step of one law. For example, gCount=2 with body, supplementary
@@ -382,6 +382,9 @@ Partial Public Class uTitleSearchNSave
 
         End If
     End Sub
+
+    Private m_helpSearchToolTip As Windows.Forms.ToolTip
+
     ''' <summary>
     ''' 검색어 입력 ToolTip
     ''' </summary>
@@ -389,7 +392,8 @@ Partial Public Class uTitleSearchNSave
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btn_helpSearch_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_helpSearch.MouseHover
-        Dim tp As New Windows.Forms.ToolTip
+        If m_helpSearchToolTip Is Nothing Then m_helpSearchToolTip = New Windows.Forms.ToolTip
+        Dim tp As Windows.Forms.ToolTip = m_helpSearchToolTip
         tp.SetToolTip(btn_helpSearch, "검색어 입력 - OR는 '+'로, AND는 '*' 기호로 입력하세요")
     End Sub
     ''' <summary>
