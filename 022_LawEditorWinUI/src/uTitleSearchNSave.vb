@@ -200,7 +200,7 @@ Partial Public Class uTitleSearchNSave
             ElseIf type.EndsWith("규칙") Then
                 ltype = LawTopType.Org_Rule
             ElseIf type.EndsWith("지침") Then
-                ltype = LawTopType.Org_Rule
+                ltype = LawTopType.Guid
             End If
 
         End If
