@@ -406,7 +406,7 @@ Partial Public Class frmSentenceExamine
 
     ''' <summary>
     ''' Builds the one-row context grid for the focused term and the radio items for its
-    ''' alternatives. Any exception leaves GridControl4 showing its previous data.
+    ''' alternatives. Any exception clears GridControl4 and turns off the replace button.
     ''' </summary>
     Private Sub InsertSelectRow()
         Try
@@ -466,9 +466,8 @@ Partial Public Class frmSentenceExamine
 
                 Dim newDr As DataRow = table.NewRow()
                 Dim B_value As String = dr.Item(1)
-                ' Parentheses in the term are escaped so they match literally in the context
-                ' regex.
-                B_value = B_value.Replace("(", "\(").Replace(")", "\)")
+                ' The term is escaped so it matches literally in the context regex.
+                B_value = Regex.Escape(B_value)
                 Dim val As String = System.Text.RegularExpressions.Regex.Match((dr.Item(6)), "((\S+(\s{1,})?)?|(\S+\s\S+)?)" & B_value & "(\s\S+|\S+)?").Value
                 Dim val2 As String = val.Replace(dr.Item(1).trim(), "/")
                 Dim z As String() = val2.Split("/")
@@ -489,7 +488,9 @@ Partial Public Class frmSentenceExamine
             GridControl4.DataSource = table
 
         Catch ex As Exception
-
+            GridControl4.DataSource = Nothing
+            Me.LbtnReplaceWord.Enabled = False
+            Me.LbtnReplaceWord.BackColor = Color.Gray
         End Try
 
 
