@@ -253,7 +253,7 @@ Partial Public Class uSubJoCheckNumber : Inherits UserControl
                                     tmpCtxt = tmpCtxt.Substring(0, tmpCtxt.LastIndexOf("<")).Trim()
                                 Loop
 
-                                If tmpCtxt.IndexOf("@") >= 0 And tmpCtxt.Substring(tmpCtxt.IndexOf("@")).Replace("@", "").Trim().Length > 0 Then
+                                If tmpCtxt.IndexOf("@") >= 0 AndAlso tmpCtxt.Substring(tmpCtxt.IndexOf("@")).Replace("@", "").Trim().Length > 0 Then
                                     ' Body-level errors attach to parentLawPart itself, while the
                                     ' article-level ones above attach to its root.
                                     addErrorToList(errorList_joContext, parentLawPart, "조문번호 인식", "본문 내에 개정이력이 기술되어 있습니다. 개정이력은 본문 마지막에 기술하여야 합니다.", context.IndexOf(gaejungArr(0)), gaejungArr(0).Length)
