@@ -365,7 +365,8 @@ Partial Public Class uSubCheckWords
                         End If
                     Next
                     ' Splitting on "]" removes the closing brackets from the pieces. They are
-                    ' added back below only when resultTmpBracket is set.
+                    ' added back below, to all pieces but the text after the last bracket, only
+                    ' when resultTmpBracket is set.
                     Dim arrFinalSetAfterWord() As String = FinalAfterWord.Split("]")   '최종후처리단어
                     Dim WordArrMatchingWord() As String = matchinWord.Split(" ") 'matchinWord를 공백기준으로 끊어놈
                     Dim resultTmpBracket As Boolean = False
@@ -384,7 +385,7 @@ Partial Public Class uSubCheckWords
                                 Next
                             Next
                             If resultTmpBracket Then
-                                For adjustOneTokenIdx As Integer = 0 To arrFinalSetAfterWord.Length - 1
+                                For adjustOneTokenIdx As Integer = 0 To arrFinalSetAfterWord.Length - 2
                                     If arrFinalSetAfterWord(adjustOneTokenIdx).Length > 0 Then '전처리 []가 아마 편장절관조항호 foreach Idx이 먹혀서 add된것같다
                                         arrFinalSetAfterWord(adjustOneTokenIdx) = arrFinalSetAfterWord(adjustOneTokenIdx) & "]"
                                     End If
