@@ -120,8 +120,9 @@ Partial Public Class uSubCheckWordsNew
                     End If
 
                     If dbladd < 10 Then strFormat = strFormat.Replace("#,#", "#") '소숫점 단위가 작으면 세자리 콤마 제거
-                    ' # and $ become zero-padded digit placeholders.
-                    strFormat = strFormat.Replace("#", "0").Replace("$", "0")
+                    ' $ becomes #, so the number is not zero-padded; the third section
+                    ' ";;0" still shows a zero result as 0.
+                    strFormat = strFormat.Replace("$", "#") & ";;0"
 
                     Return dbladd.ToString(strFormat) & stradd & _
                         strAfter.Substring(strAfter.IndexOf(IIf(strAfter.Substring(0, 1) = "(", ")", "]")) + 1)
