@@ -107,8 +107,8 @@ Partial Public Class uSubCheckWordsRep
                                 Dim subCol As String = table.Rows(stcnt).Item(1)
                                 Dim wordCol As String = table.Rows(stcnt).Item(2)
 
-                                ' A rule is conditional only when column 4 has "if " and no
-                                ' "facts". All other rows are matched plainly at 158.
+                                ' A rule is conditional only when column 4 has "if ", " in " and
+                                ' no "facts". All other rows are matched plainly.
                                 If table.Rows(stcnt).Item(4).ToString().IndexOf("if ") > -1 And table.Rows(stcnt).Item(4).ToString().IndexOf("facts") < 0 Then
                                     If table.Rows(stcnt).Item(4).ToString().IndexOf(" in ") > -1 Then
 
@@ -125,9 +125,9 @@ Partial Public Class uSubCheckWordsRep
                                         isApply = True.ToString
 
                                         Dim direct As String
-                                        If textAreaInfo.Substring(textAreaInfo.IndexOf("in")).Trim().StartsWith("in post") Then
+                                        If textAreaInfo.Substring(textAreaInfo.IndexOf(" in ")).Trim().StartsWith("in post") Then
                                             direct = "post"
-                                        ElseIf textAreaInfo.Substring(textAreaInfo.IndexOf("in")).Trim().StartsWith("in pre") Then
+                                        ElseIf textAreaInfo.Substring(textAreaInfo.IndexOf(" in ")).Trim().StartsWith("in pre") Then
                                             direct = "pre"
                                         Else
                                             direct = ""
@@ -154,6 +154,9 @@ Partial Public Class uSubCheckWordsRep
 
                                         End If
 
+                                        If isApply = False.ToString Then
+                                            Continue For
+                                        End If
 
                                         ' The condition text is expected to start with "if ".
                                         ' Example: "if abc in post sen" yields Substring(3, 6
@@ -166,6 +169,8 @@ Partial Public Class uSubCheckWordsRep
                                         If _tmpfindCols.Count = 0 Then
                                             Continue For
                                         End If
+                                    Else
+                                        findCols = Regex.Matches(part.m_ctxt_cont, wordCol)
                                     End If
                                 Else
                                     findCols = Regex.Matches(part.m_ctxt_cont, wordCol)
