@@ -79,11 +79,11 @@ Partial Public Class uSubCheckWordsRep : Inherits DevExpress.XtraEditors.XtraUse
                                 Dim NewRow As DataRow = table3.NewRow()
                                 NewRow(0) = table.Rows(Idx)(0)
                                 NewRow(1) = table.Rows(Idx)(1)
-                                NewRow(2) = Match(0).Value.Trim()
+                                NewRow(2) = Match(j).Value.Trim()
                                 NewRow(3) = 0
                                 NewRow(4) = 0
 
-                                NewRow(5) = Match(0).Index
+                                NewRow(5) = Match(j).Index
                                 NewRow(6) = lawtext
                                 NewRow(7) = law.m_law_key
 
