@@ -383,6 +383,7 @@ MokcheoListLoopFinished:
                 End If
             Next
         Catch ex1 As Exception
+            Throw
 
         End Try
     End Sub
