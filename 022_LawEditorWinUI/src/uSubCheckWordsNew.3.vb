@@ -140,6 +140,8 @@ Partial Public Class uSubCheckWordsNew
                                 End If
                             ElseIf compName.EndsWith("word") Then
 
+                            Else
+                                Continue For
                             End If
 
                             ' The condition regex sits between "if " and " in ". Example: "if abc
