@@ -296,6 +296,7 @@ Partial Public Class uSubCheckWordsNew
 
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
