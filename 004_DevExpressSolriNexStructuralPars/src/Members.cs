@@ -237,7 +237,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 						// unknown is treated as matching, so several overloads can survive instead
 						// of one being picked too early.
 						if (_ArgumentCanBeUnresolved)
-							continue;	// #127295: we should not match with one overload yet
+							continue;	// we should not match with one overload yet
 					}
 					// When the direct conversion fails the member is not rejected outright; the
 					// base or interface declaration gets a second chance to supply the parameter

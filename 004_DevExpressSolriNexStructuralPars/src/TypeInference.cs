@@ -395,7 +395,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                 if (returnType == null)
                     return;
 
-                // Fix for Notification 332950 (like in Foo(params DateTime[]), Foo({1, 2}))
+                // Params argument (like in Foo(params DateTime[]), Foo({1, 2}))
                 ITypeReferenceExpression returnReference = returnType as ITypeReferenceExpression;
                 // An array expression passed as the last argument of a params parameter bounds the
                 // element type, e.g. Foo(params T[]) with an int[] gives int for T.

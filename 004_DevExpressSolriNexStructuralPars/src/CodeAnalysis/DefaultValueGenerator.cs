@@ -308,7 +308,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
     /// TypeName()" expression.
     /// </summary>
     private static Expression GetEmptyInitializerForReferenceType(ITypeElement type, string sourceName,InitialzeOptions options) {
-      // WARNING! DO NOT CHANGE arguments order (bug 1-6HL4Z)
+      // WARNING! DO NOT CHANGE arguments order
       if (type != null) {
         // When a type is given but no name, the name is generated from the type's declaration.
         if (sourceName == null || sourceName.Length == 0) {
@@ -442,7 +442,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
         return false;
       // Arrays are checked with Length without resolving the type.
       if (type.IsArrayType) {
-        // bug 1-34KS6. Native C++ array has can not be empty
+        // Native C++ array has can not be empty
         if (ParserServices.HasLanguageService && ParserServices.LanguageService.IsCPlusPlus && type.GCType == GCReferenceType.None) {
           return false;
         }

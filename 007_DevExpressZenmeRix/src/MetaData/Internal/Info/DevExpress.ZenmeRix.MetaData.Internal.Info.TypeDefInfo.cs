@@ -474,7 +474,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info {
 		/// same FullName. A new array is built on every call; the m_Interfaces cache is not used.
 		/// </summary>
 		public override ITypeInfo[] GetInterfaces() {
-			// NOTE: VISBUG#301872: some interfaces can be absent in list of direct interfaces
+			// NOTE: some interfaces can be absent in list of direct interfaces
 			// if their declarations are repeated in inheritance chain
 			ArrayList list = DevExpress.ZenmeRix.MetaData.Internal.MemoryHelper.RequestArrayList();
 			try {
