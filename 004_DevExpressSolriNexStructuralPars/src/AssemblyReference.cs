@@ -447,12 +447,12 @@ namespace DevExpress.SolriNex.StructuralParser {
       if (results != null && results.Count > 0)
         return AddToCacheAndReturn(nameSpace, name, isCaseSensitive, results);
 
-      string nameWitoutAlias = GetNameWithoutAlias(nameSpace);
+      string nameWithoutAlias = GetNameWithoutAlias(nameSpace);
       // No alias matched, so the null miss is cached.
-      if (string.IsNullOrEmpty(nameWitoutAlias))
+      if (string.IsNullOrEmpty(nameWithoutAlias))
         return AddToCacheAndReturn(nameSpace, name, isCaseSensitive, null);
 
-      return AddToCacheAndReturn(nameSpace, name, isCaseSensitive, model.FindExtensionMethods(nameWitoutAlias, name, isCaseSensitive));
+      return AddToCacheAndReturn(nameSpace, name, isCaseSensitive, model.FindExtensionMethods(nameWithoutAlias, name, isCaseSensitive));
     }
 
     public virtual void InvalidateAssembly() {

@@ -90,19 +90,19 @@ namespace DevExpress.SolriNex.StructuralParser {
 			return result.ToArray();
 		}
 
-		private bool ContainsAncestor(ITypeElement target, string ancetorName, Hashtable typesPerAncestors) {
-			if(target == null || string.IsNullOrEmpty(ancetorName))
+		private bool ContainsAncestor(ITypeElement target, string ancestorName, Hashtable typesPerAncestors) {
+			if(target == null || string.IsNullOrEmpty(ancestorName))
 				return false;
 			if(typesPerAncestors != null)
 				SaveTargetInHash(target, typesPerAncestors);
 			ITypeReferenceExpression primaryAncestor = target.PrimaryAncestor;
-			if(primaryAncestor != null && CompareStrings(primaryAncestor.Name, ancetorName))
+			if(primaryAncestor != null && CompareStrings(primaryAncestor.Name, ancestorName))
 				return true;
 			ITypeReferenceExpressionCollection secondaryAncestors = target.SecondaryAncestors;
 			if(secondaryAncestors != null && secondaryAncestors.Count > 0) {
 				for(int i = 0; i < secondaryAncestors.Count; i++) {
 					ITypeReferenceExpression secondaryAncestor = secondaryAncestors[i];
-					if(secondaryAncestor != null && CompareStrings(secondaryAncestor.Name, ancetorName))
+					if(secondaryAncestor != null && CompareStrings(secondaryAncestor.Name, ancestorName))
 						return true;
 				}
 			}

@@ -13,7 +13,7 @@ namespace DevExpress.SolriNex.StructuralParser {
         private Dictionary<ITypeElement, Dictionary<IMemberElement, SearchTask>> _TaskMap;
         private List<SearchTask> _TaskList;
         private Dictionary<IMemberElement, SearchTarget> _Members;
-        private Dictionary<ITypeElement, ITypeElement[]> _DescendantsCashe;
+        private Dictionary<ITypeElement, ITypeElement[]> _DescendantsCache;
         private SearchTarget _Target;
 
         public CascadeMemberSearcher() {
@@ -23,7 +23,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             _TaskMap = new Dictionary<ITypeElement, Dictionary<IMemberElement, SearchTask>>();
             _TaskList = new List<SearchTask>();
             _Members = new Dictionary<IMemberElement, SearchTarget>();
-            _DescendantsCashe = new Dictionary<ITypeElement, ITypeElement[]>();
+            _DescendantsCache = new Dictionary<ITypeElement, ITypeElement[]>();
         }
 
         private void ProcessTasks() {
@@ -208,15 +208,15 @@ namespace DevExpress.SolriNex.StructuralParser {
             activatedType = null;
             if (list == null || typeToFind == null)
                 return null;
-            foreach (IExpression exression in list) {
-                ITypeElement type = GetTypeFromImplemet(exression);
+            foreach (IExpression expression in list) {
+                ITypeElement type = GetTypeFromImplemet(expression);
                 if (type != null) {
                     // canBeDescendant also accepts an implemented type that derives from the one
                     // looked for, so implementing a derived interface counts as implementing its
                     // base.
                     if (LiteModelUtils.DeclarationsMatch(Resolver, typeToFind, type) || (canBeDescendant && type.DescendsFrom(Resolver, typeToFind))) {
                         activatedType = type;
-                        return exression;
+                        return expression;
                     }
                 }
             }
@@ -490,12 +490,12 @@ namespace DevExpress.SolriNex.StructuralParser {
             if (type == null)
                 return null;
             ITypeElement[] result;
-            if (_DescendantsCashe.TryGetValue(type, out result))
+            if (_DescendantsCache.TryGetValue(type, out result))
                 return result;
             // Descendants are cached per type for one search, because the same type can be reached
             // from many tasks; the cache is emptied by ClearData.
             result = _DescendantSearcher.GetDescendants(type);
-            _DescendantsCashe.Add(type, result);
+            _DescendantsCache.Add(type, result);
             return result;
         }
         private IMemberElement[] GetRelatedExplicitMembers(ITypeElement type, IMemberElement member) {
@@ -734,7 +734,7 @@ namespace DevExpress.SolriNex.StructuralParser {
             _TaskMap.Clear();
             _TaskList.Clear();
             _Members.Clear();
-            _DescendantsCashe.Clear();
+            _DescendantsCache.Clear();
         }
         private ITypeElement GetParentType(IMemberElement member) {
             if (member == null)

@@ -1881,13 +1881,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			AddElementNodes(le, liteWithStatement.GetBlockChildren());
 			return le;
 		}
-		static Lock ConvertToStatement(ILockStatement liteLockStatenent) {
-			if (liteLockStatenent == null) return null;
-			Expression expression = ConvertExpression(liteLockStatenent.Expression);
+		static Lock ConvertToStatement(ILockStatement liteLockStatement) {
+			if (liteLockStatement == null) return null;
+			Expression expression = ConvertExpression(liteLockStatement.Expression);
 			Lock le = new Lock(expression);
-			ConvertLocation(le, liteLockStatenent);
-			ConvertFakeFlag(le, liteLockStatenent);
-			AddElementNodes(le, liteLockStatenent.GetBlockChildren());
+			ConvertLocation(le, liteLockStatement);
+			ConvertFakeFlag(le, liteLockStatement);
+			AddElementNodes(le, liteLockStatement.GetBlockChildren());
 			return le;
 		}
 		static Continue ConvertToStatement(IContinueStatement liteContinueStatement) {
@@ -1946,8 +1946,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			le.StepExpression = stepExpression;
 			LanguageElementCollection nextVariables = ConvertElementList(liteForStatement.NextExpressions);
 			le.AddNextExpressions(nextVariables);
-			LanguageElementCollection incrementores = ConvertElementList(liteForStatement.Incrementors);
-			le.AddIncrementors(incrementores);
+			LanguageElementCollection incrementors = ConvertElementList(liteForStatement.Incrementors);
+			le.AddIncrementors(incrementors);
 			ConvertLocation(le, liteForStatement);
 			ConvertFakeFlag(le, liteForStatement);
 			AddElementNodes(le, liteForStatement.GetBlockChildren());

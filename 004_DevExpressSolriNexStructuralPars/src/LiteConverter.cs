@@ -2919,10 +2919,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public ICatchStatement ConvertToStatement(Catch catchSt) {
 			if (catchSt == null) 
 				return null;
-			LiteElement catchedElement = null;
+			LiteElement caughtElement = null;
 			if (catchSt.DetailNodeCount > 0)
-				catchedElement = ConvertElement(catchSt.DetailNodes[0] as LanguageElement) as LiteElement;
-			LiteCatchStatement result = new LiteCatchStatement(catchedElement);
+				caughtElement = ConvertElement(catchSt.DetailNodes[0] as LanguageElement) as LiteElement;
+			LiteCatchStatement result = new LiteCatchStatement(caughtElement);
 			//Process condition
 			LanguageElement conditionElement = catchSt.Condition;
 			if (conditionElement != null) {
@@ -3458,8 +3458,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if (expression == null)
 				return null;
 			LiteTypeReferenceExpression typeReference = ConvertExpression(expression.BaseType) as LiteTypeReferenceExpression;
-			LiteArrayInitializerExpression initializerReferencs = ConvertExpression(expression.Initializer) as LiteArrayInitializerExpression;
-			LiteArrayCreateExpression result = new LiteArrayCreateExpression(typeReference, initializerReferencs);
+			LiteArrayInitializerExpression initializer = ConvertExpression(expression.Initializer) as LiteArrayInitializerExpression;
+			LiteArrayCreateExpression result = new LiteArrayCreateExpression(typeReference, initializer);
 			ConvertLocation(result, expression);
 			ConvertFakeFlag(result, expression);
 			if (expression.Dimensions != null) {

@@ -287,9 +287,9 @@ namespace DevExpress.SolriNex.StructuralParser {
             _BaseType = baseType;
             if (baseType == null)
                 return;
-            IElementModifier modifer = baseType as IElementModifier;
-            if (modifer != null)
-                modifer.SetParent(this);
+            IElementModifier modifier = baseType as IElementModifier;
+            if (modifier != null)
+                modifier.SetParent(this);
         }
 
         protected override void CloneDataFrom(LiteElement source, ElementCloneOptions options) {

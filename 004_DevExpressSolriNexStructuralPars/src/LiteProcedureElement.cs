@@ -22,9 +22,9 @@ namespace DevExpress.SolriNex.StructuralParser
 		{
 			// Clone builds a fresh instance of this exact type so the copy keeps its runtime kind,
 			// then lets CloneDataFrom fill in the inherited state.
-			LiteProcedureElement proceduceElement = new LiteProcedureElement();
-			proceduceElement.CloneDataFrom(this, options);
-			return proceduceElement;
+			LiteProcedureElement procedureElement = new LiteProcedureElement();
+			procedureElement.CloneDataFrom(this, options);
+			return procedureElement;
 		}
 
 		//======================================================

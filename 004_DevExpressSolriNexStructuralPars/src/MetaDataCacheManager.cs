@@ -154,9 +154,9 @@ namespace DevExpress.SolriNex.StructuralParser {
             IElementCollection rootElements = new IElementCollection();
             int count = reader.ReadInt32();
             for(int i = 0; i < count; i++) {
-                IElement liteMetaElemenet = LiteMetaDataElement.Read(reader);
-                if(liteMetaElemenet != null)
-                    rootElements.Add(liteMetaElemenet);
+                IElement liteMetaElement = LiteMetaDataElement.Read(reader);
+                if(liteMetaElement != null)
+                    rootElements.Add(liteMetaElement);
             }
             return rootElements;
         }

@@ -737,11 +737,11 @@ namespace DevExpress.SolriNex.StructuralParser{
         }
 
         /// <summary>
-        /// Returns the names in deficientColl that have no match in collForSeach. A null
-        /// deficientColl gives null, while a null or empty collForSeach returns every name.
+        /// Returns the names in deficientColl that have no match in collForSearch. A null
+        /// deficientColl gives null, while a null or empty collForSearch returns every name.
         /// </summary>
         private List<String> GetDeficientDefines(bool compareOnlyNames, 
-            Dictionary<string, object> collForSeach,
+            Dictionary<string, object> collForSearch,
             Dictionary<string, object> deficientColl) 
         {
             if (deficientColl == null)
@@ -749,7 +749,7 @@ namespace DevExpress.SolriNex.StructuralParser{
             List<String> result = new List<String>();
             foreach (string name in deficientColl.Keys) {
                 object def = deficientColl[name];
-                if (HasDefine(collForSeach, name, def, compareOnlyNames))
+                if (HasDefine(collForSearch, name, def, compareOnlyNames))
                     continue;
                 if(!result.Contains(name))
                     result.Add(name);

@@ -2002,11 +2002,11 @@ namespace DevExpress.SolriNex.StructuralParser {
       HtmlAttribute typeAttribute = control.Attributes["type"];
       if(typeAttribute != null)
         type = typeAttribute.Value;
-      int delimeterIndex = name.IndexOf(":");
-      if(delimeterIndex <= 0)
+      int delimiterIndex = name.IndexOf(":");
+      if(delimiterIndex <= 0)
         return GetHtmlControlType(name, type);
-      String controlName = name.Substring(delimeterIndex + 1);
-      String controlNamespaceAlias = name.Substring(0, delimeterIndex);
+      String controlName = name.Substring(delimiterIndex + 1);
+      String controlNamespaceAlias = name.Substring(0, delimiterIndex);
       if(String.Compare(controlNamespaceAlias, "asp", true) == 0)
         return GetFullName("System.Web.UI.WebControls", controlName);
       else if(tagPrefixHash.Contains(controlNamespaceAlias)) {
@@ -2024,8 +2024,8 @@ namespace DevExpress.SolriNex.StructuralParser {
       HtmlAttribute typeAttribute = control.Attributes["type"];
       if (typeAttribute != null)
         type = typeAttribute.Value;
-      int delimeterIndex = name.IndexOf(":");
-      if (delimeterIndex <= 0)
+      int delimiterIndex = name.IndexOf(":");
+      if (delimiterIndex <= 0)
         return GetHtmlControlType(name, type);
 
       return name;
@@ -3007,7 +3007,7 @@ namespace DevExpress.SolriNex.StructuralParser {
     private bool DesignerFileIsPresent(SourceFile file) {
       String filePath = file.FilePath;
       ISourceFileCollection allFiles = this.Project.GetAllFiles();
-      String desingerFullName = Path.ChangeExtension(filePath, STR_Designer);
+      String designerFullName = Path.ChangeExtension(filePath, STR_Designer);
       int allFilesCount = allFiles.Count;
       for (int i = 0; i < allFilesCount; i++) {
         SourceFile fileInProject = allFiles[i] as SourceFile;
@@ -3015,7 +3015,7 @@ namespace DevExpress.SolriNex.StructuralParser {
           continue;
         if (String.IsNullOrEmpty(fileInProject.FilePath))
           continue;
-        if (fileInProject.FilePath.StartsWith(desingerFullName))
+        if (fileInProject.FilePath.StartsWith(designerFullName))
           return true;
       }
       return false;

@@ -18,7 +18,7 @@ namespace DevExpress.SolriNex.StructuralParser
 		ScopeReferencesFlags _Flags;
 		Hashtable _ElementsCache;
 		ScopeResolveResult _ResolvedResultCache;
-		ISourceTreeResolver _ExternalResovler;
+		ISourceTreeResolver _ExternalResolver;
 
 		/// <summary>
 		/// Parameterless form: no filter and no flags, so every element is resolved and neither
@@ -43,8 +43,8 @@ namespace DevExpress.SolriNex.StructuralParser
 		}
 		ISourceTreeResolver CreateResolver()
 		{
-			if (_ExternalResovler != null)
-				return _ExternalResovler;
+			if (_ExternalResolver != null)
+				return _ExternalResolver;
 
 			SourceTreeResolver resolver = new SourceTreeResolver();
 			IResolvingCache cache = SourceModelUtils.CreateResolvingCache();
@@ -462,9 +462,9 @@ namespace DevExpress.SolriNex.StructuralParser
 			ScopeResolveResult result = new ScopeResolveResult(scope);
 			_IsAborted = false;
 			_ElementsCache = new Hashtable();
-			_ExternalResovler = externalResolver;
-			bool useExternalResolver = _ExternalResovler != null;
-			// Read after _ExternalResovler is set so the lazy Resolver getter can pick up the
+			_ExternalResolver = externalResolver;
+			bool useExternalResolver = _ExternalResolver != null;
+			// Read after _ExternalResolver is set so the lazy Resolver getter can pick up the
 			// external resolver on first use. Once created, _Resolver is kept for later runs, so a
 			// later external resolver is not used.
 			ISourceTreeResolver resolver = this.Resolver;
@@ -491,7 +491,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				if (useProjectCache)
 					this.EnableProjectSymbolsSync();
 				_ElementsCache = null;
-				_ExternalResovler = null;
+				_ExternalResolver = null;
 			}
 			// Read after the finally block, so a StopResolving call made at any point during the
 			// walk is reported.

@@ -831,13 +831,13 @@ namespace DevExpress.SolriNex.StructuralParser {
             return FindDeclarations(start, expr, arguments, name, isNamespace, true, true);
         }
 
-        private IElementCollection FindDeclarations(IElement start, IExpression expr, IExpressionCollection arguments, string name, bool isNamespace, bool filterByArgumens, bool resolveMethodGroup) {
+        private IElementCollection FindDeclarations(IElement start, IExpression expr, IExpressionCollection arguments, string name, bool isNamespace, bool filterByArguments, bool resolveMethodGroup) {
             // The whole lookup runs under a lock on this resolver, so the shared caches
             // (named-argument, declaration and local-declaration caches) are never touched by two
             // lookups at once.
             lock (this) {
                 if (expr != null) {
-                    IElementCollection results = SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArgumens, resolveMethodGroup);
+                    IElementCollection results = SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArguments, resolveMethodGroup);
                     if (results != null && results.Count != 0) {
                         return results;
                     }
@@ -894,14 +894,14 @@ namespace DevExpress.SolriNex.StructuralParser {
                     if (_DeclarationsCache.GetDeclarations(start, name, isCaseInsensitive, out results)) {
                         return results;
                     } else {
-                        results = SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArgumens, resolveMethodGroup);
+                        results = SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArguments, resolveMethodGroup);
                         // The result is stored even when it is null or empty, so a failed lookup
                         // is not repeated for the same start and name.
                         _DeclarationsCache.PutDeclarations(start, name, results);
                         return results;
                     }
                 }
-                return SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArgumens, resolveMethodGroup);
+                return SearchForDeclarations(start, expr, arguments, name, isNamespace, filterByArguments, resolveMethodGroup);
             }
         }
 

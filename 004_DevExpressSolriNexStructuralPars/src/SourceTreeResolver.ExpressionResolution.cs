@@ -445,7 +445,7 @@ namespace DevExpress.SolriNex.StructuralParser
 			if(initExp == null)
 				return null;
 			IExpressionCollection initializers = initExp.Initializers;
-			TypeInference typeInfernce = new TypeInference();
+			TypeInference typeInference = new TypeInference();
 			ITypeReferenceExpression bestCommonType = GetBestCommonType(initializers);
 			return CreateArrayTypeRef(expression, bestCommonType);
 		}

@@ -638,8 +638,8 @@ namespace DevExpress.SolriNex.StructuralParser {
 
 		public ITypeElement[] ResolveAllBaseTypes(ITypeElement type) {
 			ArrayList result = new ArrayList();
-			Hashtable tablle = new Hashtable();
-			ResolveAllBaseTypes(result, tablle, type);
+			Hashtable hash = new Hashtable();
+			ResolveAllBaseTypes(result, hash, type);
 			return (ITypeElement[])result.ToArray(typeof(ITypeElement));
 		}
 

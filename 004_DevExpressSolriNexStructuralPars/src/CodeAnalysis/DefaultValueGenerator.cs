@@ -215,14 +215,14 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
     private static IEnumElement GetDefaultEnumElement(IEnumerationElement type) {
       if(type == null)
         return null;
-      IElementCollection evalues = type.Children;
-      if(evalues == null)
+      IElementCollection enumValues = type.Children;
+      if(enumValues == null)
         return null;
 
       IEnumElement first = null;
-      int count = evalues.Count;
+      int count = enumValues.Count;
       for(int i = 0; i < count; ++i) {
-        IEnumElement val = evalues[i] as IEnumElement;
+        IEnumElement val = enumValues[i] as IEnumElement;
         if(val == null)
           continue;
         if(first == null)
@@ -231,7 +231,7 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
           return val;
       }
       IEnumElement minElement;
-      if(EnumsHaveValue(evalues, out minElement))
+      if(EnumsHaveValue(enumValues, out minElement))
         return minElement;
       return first;
     }

@@ -250,14 +250,14 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
             return AssignmentAnalysisResult.ReferencedOnly;
         }
 
-        private AssignmentAnalysisResult GetDetectionResultForExpressions(ArrayList exrpessions, string refName, ISourceTreeResolver resolver) {
+        private AssignmentAnalysisResult GetDetectionResultForExpressions(ArrayList expressions, string refName, ISourceTreeResolver resolver) {
             AssignmentAnalysisResult result = AssignmentAnalysisResult.NotReferencedAndNotAssigned;
-            if(exrpessions == null || exrpessions.Count == 0)
+            if(expressions == null || expressions.Count == 0)
                 return result;
 
             // References are combined in search order, which is the element's tree order.
-            for(int i = 0; i < exrpessions.Count; i++) {
-                ElementReferenceExpression aRefExpr = exrpessions[i] as ElementReferenceExpression;
+            for(int i = 0; i < expressions.Count; i++) {
+                ElementReferenceExpression aRefExpr = expressions[i] as ElementReferenceExpression;
 
                 if(aRefExpr == null)
                     continue;

@@ -315,7 +315,7 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 		/// For aggregates whose argument is just the lambda parameter itself, the body becomes
 		/// "param &gt; 0" instead of the bare parameter; the literal is typed Int32.
 		/// </summary>
-		protected LambdaExpression CreateLambdaExpression(TypeReferenceExpression paramType, string paramName, SourceRange paramNameRange, Expression expr, bool isAggregare)
+		protected LambdaExpression CreateLambdaExpression(TypeReferenceExpression paramType, string paramName, SourceRange paramNameRange, Expression expr, bool isAggregate)
 		{
 			LambdaExpression lambda = LambdaFunctionExpressionHelper.CreateLambdaFunction(); ;
 			if(paramName != null)
@@ -327,7 +327,7 @@ namespace DevExpress.SolriNex.StructuralParser.Query
 				lambda.AddParameter(param);
 			}
 			ElementReferenceExpression er = expr as ElementReferenceExpression;
-			if(isAggregare && (er != null) && paramName != null && String.Compare(er.Name, paramName, false) == 0)
+			if(isAggregate && (er != null) && paramName != null && String.Compare(er.Name, paramName, false) == 0)
 			{
 				PrimitiveExpression primExpr = new PrimitiveExpression("0");
 				primExpr.PrimitiveType = PrimitiveType.Int32;
