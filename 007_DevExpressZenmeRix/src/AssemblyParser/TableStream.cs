@@ -476,9 +476,9 @@ namespace DevExpress.ZenmeRix.AssemblyParser
 				CustomAttributeScheme scheme = list[i] as CustomAttributeScheme;
 				uint ownerToken = scheme.Parent;
 				// One-based CustomAttribute row id, stored as the element instead of a token.
-				uint customAtributeRid = (uint)(i + 1);
+				uint customAttributeRid = (uint)(i + 1);
 
-				AddCustomAttribute(ownerToken, (uint)DECORATED_REFERENCE_TYPE.HasCustomAttribute, customAtributeRid);
+				AddCustomAttribute(ownerToken, (uint)DECORATED_REFERENCE_TYPE.HasCustomAttribute, customAttributeRid);
 			}
 		}
 		#endregion

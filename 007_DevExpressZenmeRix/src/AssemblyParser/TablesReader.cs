@@ -78,12 +78,12 @@ namespace DevExpress.ZenmeRix.AssemblyParser {
             if(allTables == null)
                 return null;
 
-            int numbetOfTables = allTables.Length;
-            if(numbetOfTables <= 0)
+            int numberOfTables = allTables.Length;
+            if(numberOfTables <= 0)
                 return null;
 
-            TableType[] tableTypes = new TableType[numbetOfTables];
-            for(int i = 0; i < numbetOfTables; i++) {
+            TableType[] tableTypes = new TableType[numberOfTables];
+            for(int i = 0; i < numberOfTables; i++) {
                 BaseTableScheme table = allTables[i];
                 if(table != null)
                     tableTypes[i] = table.TableType;

@@ -495,14 +495,14 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
         #region Constructing Caches
         private void LoadGenericArguments()
         {
-            uint[] uGeneircs = this.Row.GenericArguments;
-            int length = uGeneircs.Length;
+            uint[] genericArgumentTokens = this.Row.GenericArguments;
+            int length = genericArgumentTokens.Length;
             m_GenericArguments = new GenericParamInfo[length];
             for (int i = 0; i < length; i++)
             {
                 // Each generic argument is built from its token and resolved against this method's
                 // module.
-                m_GenericArguments[i] = new GenericParamInfo(this.Scope, uGeneircs[i], Module);
+                m_GenericArguments[i] = new GenericParamInfo(this.Scope, genericArgumentTokens[i], Module);
             }
         }
         #endregion Constructing Caches
