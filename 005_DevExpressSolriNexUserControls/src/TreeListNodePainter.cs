@@ -26,7 +26,7 @@ namespace DevExpress.SolriNex.UserControls {
         bool _HasUpperCaseMatch;
         bool _DrawSelector;
         StringFormat _StringFormat;
-        Color _FocucedNodeColor;
+        Color _FocusedNodeColor;
         Color _NodeColor;
         Color _FilterTextColor;
         Color _NodeTextColor;
@@ -34,7 +34,7 @@ namespace DevExpress.SolriNex.UserControls {
         Color _NotMatchedUpperCharColor;
 
         public TreeListNodePainter() {
-            _FocucedNodeColor = Color.Lavender;
+            _FocusedNodeColor = Color.Lavender;
             _NodeColor = Color.White;
             _FilterTextColor = Color.Red;
             _NodeTextColor = Color.Black;
@@ -300,7 +300,7 @@ namespace DevExpress.SolriNex.UserControls {
         private void PaintSelector(Graphics gr, Rectangle bounds) {
             // Taken off by 1 so the bottom line falls inside the node area.
             bounds.Height -= 1;
-            using(Brush selectBrush = new SolidBrush(_FocucedNodeColor))
+            using(Brush selectBrush = new SolidBrush(_FocusedNodeColor))
             using(Pen linePen = new Pen(Color.LightSteelBlue, 1)) {
                 gr.FillRectangle(selectBrush, bounds);
                 gr.DrawLine(linePen, bounds.Left, bounds.Top, bounds.Right, bounds.Top);

@@ -56,10 +56,10 @@ namespace DevExpress.SolriNex.PlugInCore
 			StartCore(textView);
 			// The view is handed to the adornment only after StartCore created it; if the arrow
 			// was already active this sets the view on the old adornment.
-			ArrowAdornment currentCoarseSelectionAdorment = _Adornment as ArrowAdornment;
-			if(currentCoarseSelectionAdorment == null)
+			ArrowAdornment currentCoarseSelectionAdornment = _Adornment as ArrowAdornment;
+			if(currentCoarseSelectionAdornment == null)
 				return;
-			currentCoarseSelectionAdorment.View = textView;
+			currentCoarseSelectionAdornment.View = textView;
 		}
 		public double GetAngle(TextView view)
 		{

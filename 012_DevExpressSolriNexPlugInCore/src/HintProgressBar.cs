@@ -113,16 +113,16 @@ namespace DevExpress.SolriNex.PlugInCore {
 
 			return new Size(width, height);
 		}
-		private void DrawCaption(Graphics gr, ref Point point, out Size cationSize)
+		private void DrawCaption(Graphics gr, ref Point point, out Size captionSize)
 		{
-			cationSize = Size.Empty;
+			captionSize = Size.Empty;
 			// Point.Empty doubles as "no position", so a caption at (0,0) is never drawn.
 			if(!_DrawRateCaption || gr == null || point == Point.Empty) return;
 			using (SolidBrush captionBrush = new SolidBrush(_RateCaptionColor))
 				gr.DrawString(RateCaption, _RateCaptionFont, captionBrush, point);
 
 			SizeF rateCaptionSize = gr.MeasureString(RateCaption, _RateCaptionFont);
-			cationSize = rateCaptionSize.ToSize();
+			captionSize = rateCaptionSize.ToSize();
 			// Moves the point below the caption so the bar is drawn under it.
 			point.Offset(0, (int)rateCaptionSize.Height + INT_Border);
 		}

@@ -486,8 +486,8 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit.RtfExport.Native {
 		void IRtfContentExporter.Export(RtfBuilder rtfBuilder, InlinePictureRange range) {
 			RtfPictureExporter.Export(rtfBuilder, range);
 		}
-		void WriteWmfPicture(RtfBuilder rtfBuidler, InlinePictureRange range) {
-			RtfWmfPictureExporter wmfExporter = new RtfWmfPictureExporter(rtfBuidler, range);
+		void WriteWmfPicture(RtfBuilder rtfBuilder, InlinePictureRange range) {
+			RtfWmfPictureExporter wmfExporter = new RtfWmfPictureExporter(rtfBuilder, range);
 			wmfExporter.Export();
 		}
 		void IRtfContentExporter.Export(RtfBuilder rtfBuilder, ParagraphRange range) {
