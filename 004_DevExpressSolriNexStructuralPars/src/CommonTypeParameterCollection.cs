@@ -11,40 +11,40 @@ namespace DevExpress.SolriNex.StructuralParser
     {
         #region ITypeParameterCollection Members
 
-        public int Add(CommonTypeParameter commonElementWithTypeParameters)
+        public int Add(CommonTypeParameter typeParameter)
         {
-            return List.Add(commonElementWithTypeParameters);
+            return List.Add(typeParameter);
         }
 
         /// <summary>
         /// Matches by reference, so an equal but separate instance is not found.
         /// </summary>
-        public int IndexOf(CommonTypeParameter commonElementWithTypeParameters)
+        public int IndexOf(CommonTypeParameter typeParameter)
         {
             for (int i = 0; i < List.Count; i++)
-                if (this[i] == commonElementWithTypeParameters)
+                if (this[i] == typeParameter)
                     return i;
             return -1;
         }
 
-        public void Insert(int index, CommonTypeParameter commonElementWithTypeParameters)
+        public void Insert(int index, CommonTypeParameter typeParameter)
         {
-            List.Insert(index, commonElementWithTypeParameters);
+            List.Insert(index, typeParameter);
         }
 
-        public void Remove(CommonTypeParameter commonElementWithTypeParameters)
+        public void Remove(CommonTypeParameter typeParameter)
         {
-            List.Remove(commonElementWithTypeParameters);
+            List.Remove(typeParameter);
         }
 
         /// <summary>
         /// Returns its argument when that reference is present, or null otherwise.
         /// </summary>
-        public CommonTypeParameter Find(CommonTypeParameter commonElementWithTypeParameters)
+        public CommonTypeParameter Find(CommonTypeParameter typeParameter)
         {
-            foreach (CommonTypeParameter temp in this)
-                if (temp == commonElementWithTypeParameters)
-                    return temp;
+            foreach (CommonTypeParameter item in this)
+                if (item == typeParameter)
+                    return item;
             return null;
         }
 

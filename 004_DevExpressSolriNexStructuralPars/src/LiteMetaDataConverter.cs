@@ -646,10 +646,10 @@ namespace DevExpress.SolriNex.StructuralParser {
       if(excludedParams == null || paramName == null || paramName.Length == 0)
         return false;
       for(int i = 0; i < excludedParams.Count; i++) {
-        ITypeInfo temp = excludedParams[i] as ITypeInfo;
-        if(temp == null)
+        ITypeInfo excludedParam = excludedParams[i] as ITypeInfo;
+        if(excludedParam == null)
           continue;
-        if(temp.Name == paramName) {
+        if(excludedParam.Name == paramName) {
           excludedParams.RemoveAt(i);
           return true;
         }

@@ -501,13 +501,13 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if(namespaceFullName == null || namespaceFullName.Length == 0)
 				return null;
 
-			string temp = namespaceFullName;
-			while(temp.Length > 0) {
-				IElement element = this.FindElementInsideNamespaceInternal(temp, name, isCaseSensitive);
+			string currentNamespace = namespaceFullName;
+			while(currentNamespace.Length > 0) {
+				IElement element = this.FindElementInsideNamespaceInternal(currentNamespace, name, isCaseSensitive);
 				if(element != null)
 					return element;
 
-				temp = this.GetParentName(temp);
+				currentNamespace = this.GetParentName(currentNamespace);
 			}
 
 			return null;

@@ -843,7 +843,7 @@ namespace DevExpress.SolriNex.StructuralParser
 				return null;
 			if (!ParserServices.SupportsPrototypesAndImplementations(start))
 				return declarations;
-			IElementCollection tmp = new IElementCollection();
+			IElementCollection result = new IElementCollection();
 			foreach (IElement duplicatedElement in declarations)
 			{
 				IMethodElement methodDef = duplicatedElement as IMethodElement;
@@ -851,16 +851,16 @@ namespace DevExpress.SolriNex.StructuralParser
 				{
 					IMethodPrototypeElement[] prototypes = FindPrototypes(methodDef);
 					if (prototypes != null)
-						tmp.AddRange(prototypes);
+						result.AddRange(prototypes);
 					else
-						tmp.Add(methodDef);
+						result.Add(methodDef);
 				}
 				else
 				{
-					tmp.Add(duplicatedElement);
+					result.Add(duplicatedElement);
 				}
 			}
-			return tmp;
+			return result;
 		}
 
 		private IElementCollection FindExtensionMethodDeclarations(IExpression element, IExpressionCollection arguments, bool filterByArguments, bool resolveMethodGroup)
