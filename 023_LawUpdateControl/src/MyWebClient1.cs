@@ -22,7 +22,7 @@ namespace LawUpdateControl
       // Milliseconds, so the default 20000 gives 20 seconds for each request.
       webRequest.Timeout = TimeOut;
       // A null proxy sends requests directly, ignoring the system proxy.
-      webRequest.Proxy = (IWebProxy)null;
+      webRequest.Proxy = null;
       return webRequest;
     }
   }
