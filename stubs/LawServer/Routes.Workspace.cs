@@ -296,12 +296,12 @@ namespace LawServer
         /// XML's file paths there and keeps it as the draft's XML. SUCCESS, or FAIL when nothing was uploaded.</summary>
         Reply Commit(Dictionary<string, string> d, string tmpFilePath, string editType, string status)
         {
-            string tmp = data.StoreFile(tmpFilePath);
-            if (d == null || tmpFilePath == "" || !Directory.Exists(tmp) || Directory.GetFiles(tmp).Length == 0) return Reply.Text("FAIL");
-            string guid = Path.GetFileName(tmp.TrimEnd('/', '\\'));
+            string uploadFolder = data.StoreFile(tmpFilePath);
+            if (d == null || tmpFilePath == "" || !Directory.Exists(uploadFolder) || Directory.GetFiles(uploadFolder).Length == 0) return Reply.Text("FAIL");
+            string guid = Path.GetFileName(uploadFolder.TrimEnd('/', '\\'));
             string home = "/gli2007/" + d["KIND"] + "/" + d["LBIC_ID"] + "/" + guid + "/";
             Directory.CreateDirectory(Path.GetDirectoryName(data.StoreFile(home).TrimEnd('/', '\\')));
-            Directory.Move(tmp, data.StoreFile(home));
+            Directory.Move(uploadFolder, data.StoreFile(home));
             // The system file (the draft itself) is kept under a name of its own with no extension, and the XML points
             // there: the program stores such a download as a .law file, the draft file it opens (022 LawServerDataOpen).
             Func<string, bool> isSystem = n => n.StartsWith("system", StringComparison.OrdinalIgnoreCase) || n.EndsWith(".law");
