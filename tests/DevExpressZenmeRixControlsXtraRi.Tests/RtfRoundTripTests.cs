@@ -2,7 +2,7 @@ using DevExpress.ZenmeRix.Controls.XtraRichTextEdit;
 using DevExpress.ZenmeRix.Controls.XtraRichTextEdit.RtfExport.Native;
 using Xunit;
 
-// RtfImporter → RtfExporter rounds (issue 51): the exporter ends every paragraph with \par, so the importer
+// RtfImporter → RtfExporter rounds: the exporter ends every paragraph with \par, so the importer
 // opens no paragraph for the last one.
 public class RtfRoundTripTests {
 	static string Round(string rtf, int paragraphs) {
