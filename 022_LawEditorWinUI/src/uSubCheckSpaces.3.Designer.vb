@@ -1,4 +1,0 @@
-Partial Class uSubCheckSpaces
-    Inherits DevExpress.XtraEditors.XtraUserControl
-
-End Class
