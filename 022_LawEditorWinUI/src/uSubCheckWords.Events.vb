@@ -21,7 +21,7 @@ Partial Public Class uSubCheckWords
 
             ' A fresh editor is built on each call; CustomRowCellEdit swaps it in as
             ' RepositoryItemRadioGroup1.
-            x = New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
+            choiceRadioGroup = New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
 
             Dim row As DataRow = GridView3.GetFocusedDataRow()
             ' Copy then Clear gives an empty table with newTable's columns for the single-row
@@ -34,17 +34,17 @@ Partial Public Class uSubCheckWords
                 row.Item(15) = "확인완료"
             End If
 
-            Dim tergetword() As String
+            Dim targetWords() As String
             Dim newRow As DataRow
             Dim sentencestart() As String
-            Dim serchword As String
+            Dim choiceText As String
             Dim s As String
 
             ' Column 11 holds the replacement candidates separated by "/". With more than one,
             ' each becomes its own radio item.
             If row.Item(11).ToString().Split("/").Length > 1 Then
 
-                tergetword = row.Item(11).ToString().Split("/")
+                targetWords = row.Item(11).ToString().Split("/")
                 newRow = newTable1.NewRow()
 
                 Dim wd As String = Regex.Escape(row.Item(1).ToString())
@@ -62,19 +62,19 @@ Partial Public Class uSubCheckWords
                 newRow.Item(10) = row.Item(10)
                 newTable1.Rows.Add(newRow)
 
-                For i = 0 To tergetword.Length - 1
+                For i = 0 To targetWords.Length - 1
                     ' Skips empty pieces, such as those left by a leading, trailing or doubled
                     ' "/".
-                    If tergetword(i) = "" Then
+                    If targetWords(i) = "" Then
                         Continue For
                     End If
-                    Dim tmpword As String = tergetword(i).Trim()
+                    Dim tmpword As String = targetWords(i).Trim()
 
                     ' The radio item's value is the bare candidate, and its caption is the context
                     ' with the candidate in place of the term. Example: "fee forthwith to" with
                     ' candidate "at once" gives "fee at once to".
-                    serchword = String.Format("{0}{1}{2}", sentencestart(0), tmpword, sentencestart(1))
-                    x.Items.Add(New RadioGroupItem(tergetword(i).Trim(), serchword))
+                    choiceText = String.Format("{0}{1}{2}", sentencestart(0), tmpword, sentencestart(1))
+                    choiceRadioGroup.Items.Add(New RadioGroupItem(targetWords(i).Trim(), choiceText))
                 Next
             Else
                 Dim row1 As DataRow = newTable1.NewRow()
@@ -89,8 +89,8 @@ Partial Public Class uSubCheckWords
 
                 Dim tmp1 As String = row.Item(11).ToString()
 
-                serchword = String.Format("{0}{1}{2}", sentencestart(0), tmp1, sentencestart(1))
-                x.Items.Add(New RadioGroupItem(row.Item(11), serchword))
+                choiceText = String.Format("{0}{1}{2}", sentencestart(0), tmp1, sentencestart(1))
+                choiceRadioGroup.Items.Add(New RadioGroupItem(row.Item(11), choiceText))
                 newTable1.Rows.Add(row1)
             End If
 
@@ -107,7 +107,7 @@ Partial Public Class uSubCheckWords
         Dim view As GridView = CType(sender, GridView)
         Select Case e.Column.Name
             Case "GridColumn17"
-                Me.RepositoryItemRadioGroup1 = x
+                Me.RepositoryItemRadioGroup1 = choiceRadioGroup
                 Me.RepositoryItemRadioGroup1.LookAndFeel.Style = LookAndFeelStyle.Flat
                 Me.RepositoryItemRadioGroup1.LookAndFeel.UseDefaultLookAndFeel = False
                 Me.RepositoryItemRadioGroup1.BorderStyle = BorderStyles.NoBorder
@@ -129,7 +129,7 @@ Partial Public Class uSubCheckWords
     Private Sub GridView4_CalcRowHeight(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles GridView4.CalcRowHeight
         ' 21 pixels per candidate so every radio item is visible; with no candidates the height is
         ' 0.
-        e.RowHeight = x.Items.Count * 21
+        e.RowHeight = choiceRadioGroup.Items.Count * 21
     End Sub
 
     Private Sub RepositoryItemRadioGroup1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RepositoryItemRadioGroup1.SelectedIndexChanged
@@ -191,14 +191,14 @@ Partial Public Class uSubCheckWords
             Dim sourcedt As DataTable = GridControl3.DataSource
             Dim rowCount As Integer = sourcedt.Rows.Count
 
-            Dim serchword As String = TxtSearchWord.Text.Trim()
+            Dim searchText As String = TxtSearchWord.Text.Trim()
 
-            Dim selectMehod As ComboBoxData = CboSearchMethod.SelectedItem
+            Dim selectMethod As ComboBoxData = CboSearchMethod.SelectedItem
 
             Dim resultdt As DataTable = newTable.Copy()
             resultdt.Clear()
 
-            If serchword = "" Then
+            If searchText = "" Then
 
 
                 ' With an empty search word, if the grid shows fewer rows than newTable, the full
@@ -216,11 +216,11 @@ Partial Public Class uSubCheckWords
             Else
                 ' ID is the item's position in the first list in ComBoDataSet: 0 searches term and
                 ' candidates, 1 only the term (column 1), and 2 only the candidates (column 11).
-                Select Case selectMehod.ID
+                Select Case selectMethod.ID
                     Case 0
                         For Each row As DataRow In newTable.Rows
                             Dim inrow As DataRow = resultdt.NewRow()
-                            If row.Item(1).ToString().Contains(serchword) Or row.Item(11).ToString().Contains(serchword) Then
+                            If row.Item(1).ToString().Contains(searchText) Or row.Item(11).ToString().Contains(searchText) Then
                                 ' Values are copied into a new row because a DataRow belongs to
                                 ' one table only.
                                 inrow.ItemArray = row.ItemArray
@@ -230,7 +230,7 @@ Partial Public Class uSubCheckWords
                     Case 1
                         For Each row As DataRow In newTable.Rows
                             Dim inrow As DataRow = resultdt.NewRow()
-                            If row.Item(1).ToString().Contains(serchword) Then
+                            If row.Item(1).ToString().Contains(searchText) Then
                                 inrow.ItemArray = row.ItemArray
                                 resultdt.Rows.Add(inrow)
                             End If
@@ -238,7 +238,7 @@ Partial Public Class uSubCheckWords
                     Case 2
                         For Each row As DataRow In newTable.Rows
                             Dim inrow As DataRow = resultdt.NewRow()
-                            If row.Item(11).ToString().Contains(serchword) Then
+                            If row.Item(11).ToString().Contains(searchText) Then
                                 inrow.ItemArray = row.ItemArray
                                 resultdt.Rows.Add(inrow)
                             End If
@@ -293,7 +293,7 @@ Partial Public Class uSubCheckWords
             Return
         End If
 
-        x = New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
+        choiceRadioGroup = New DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
         ' On the first row, focus stays put and that row is searched again.
         If FocuseIndex = 0 Then
             Call InsertSelectRow()

@@ -55,8 +55,8 @@ Partial Public Class uSubCheckWords
                 End If
                 LoadingHelper.LoadingClose()
             End If
-            Dim x As String = ""
-            Dim y As Integer = 0
+            Dim lastIndexDesc As String = ""
+            Dim lastHitOffset As Integer = 0
             ' Run state is reset so that numbering and row colours start fresh on each run.
             Paraidx = 0
             nextCnt = 0
@@ -116,8 +116,8 @@ Partial Public Class uSubCheckWords
                             ' groups supply the bracket pieces below.
                             Regms = Regex.Matches(lawPart.m_ctxt_cont, TargetText)
                             If Regms.Count <> 0 Then
-                                y = 0
-                                x = ""
+                                lastHitOffset = 0
+                                lastIndexDesc = ""
                                 For matchCount As Integer = 0 To Regms.Count - 1
                                     ' Length filters on the trimmed match: methods 1 and 2 need at
                                     ' least 3 characters, method 4 exactly 2, and method 3 needs
@@ -196,15 +196,15 @@ Partial Public Class uSubCheckWords
 
                                         ' Offsets are taken in the trimmed paragraph text. When
                                         ' the hit is in the same paragraph as the previous row,
-                                        ' the search starts past y plus the match length so that a
-                                        ' repeated word is not found again at the same place. y
+                                        ' the search starts past lastHitOffset plus the match length so that a
+                                        ' repeated word is not found again at the same place. lastHitOffset
                                         ' keeps the offset of the last hit.
-                                        If x = IndexParser.getFullIndexDesc(lawPart, False) Then
-                                            dr(5) = UtilString.toInt(lawPart.m_ctxt_cont.Trim.IndexOf(Regms(matchCount).Value, y + Regms(matchCount).Value.Length))
-                                            y = UtilString.toInt(dr(5))
+                                        If lastIndexDesc = IndexParser.getFullIndexDesc(lawPart, False) Then
+                                            dr(5) = UtilString.toInt(lawPart.m_ctxt_cont.Trim.IndexOf(Regms(matchCount).Value, lastHitOffset + Regms(matchCount).Value.Length))
+                                            lastHitOffset = UtilString.toInt(dr(5))
                                         Else
                                             dr(5) = UtilString.toInt(lawPart.m_ctxt_cont.Trim.IndexOf(Regms(matchCount).Value))
-                                            y = UtilString.toInt(dr(5))
+                                            lastHitOffset = UtilString.toInt(dr(5))
                                         End If
 
 
@@ -225,7 +225,7 @@ Partial Public Class uSubCheckWords
                                         ' Stored as "index description&offset". The part before
                                         ' '&' later becomes the paragraph label in the grid.
                                         dr(12) = IndexParser.getFullIndexDesc(lawPart, False) & "&" & lawPart.m_ctxt_cont.IndexOf(CStr(dr(2)))
-                                        x = IndexParser.getFullIndexDesc(lawPart, False)
+                                        lastIndexDesc = IndexParser.getFullIndexDesc(lawPart, False)
                                         dr(13) = False
                                         dr(14) = ComboBasicValue(dr(0), dr(1), table2)
                                         ' If table3 rejects the row, it is dropped without notice

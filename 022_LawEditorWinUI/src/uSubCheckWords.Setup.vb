@@ -25,7 +25,7 @@ Partial Public Class uSubCheckWords
 
     Dim RowColorChk As Boolean = False
 
-    Dim x As RepositoryItemRadioGroup = New RepositoryItemRadioGroup()
+    Dim choiceRadioGroup As RepositoryItemRadioGroup = New RepositoryItemRadioGroup()
 
     Public Sub New(ByVal MainHwpCtrl As LawEditor.FrameWork.HwpControl.LEHwpEdit)
 
