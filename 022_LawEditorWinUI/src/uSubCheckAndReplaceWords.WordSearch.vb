@@ -131,14 +131,14 @@ Partial Public Class uSubCheckAndReplaceWords
         If EasyLawTable.Rows.Count = 0 Then
             GetTextValue()
         End If
-        Dim FearchTable As frmEasyLawSearch = New frmEasyLawSearch(Me.EasyLawTable)
+        Dim searchForm As frmEasyLawSearch = New frmEasyLawSearch(Me.EasyLawTable)
 
         ' returnDr is a new detached row and is never Nothing here. Its No stays DBNull, reading
         ' as "", unless a matching row's values are copied in; that empty value is what opens the
         ' search dialog.
         returnDr = EasyLawTable.NewRow
 
-        FearchTable.TxtTerm.EditValue = BlockText
+        searchForm.TxtTerm.EditValue = BlockText
 
         If BlockText IsNot Nothing Then
             For Each row As DataRow In EasyLawTable.Rows
@@ -152,15 +152,15 @@ Partial Public Class uSubCheckAndReplaceWords
                 If returnDr(0).ToString() <> "" Then
                     setCboData()
                 Else
-                    If FearchTable.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                        returnDr = CType(FearchTable.SelectGridView, DataRow)
+                    If searchForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        returnDr = CType(searchForm.SelectGridView, DataRow)
                         FindDr = returnDr
                         setCboData()
                     End If
                 End If
             End If
         End If
-        FearchTable.Dispose()
+        searchForm.Dispose()
         ' FindDr holds the dialog's row only while setCboData runs above. It is always Nothing
         ' after this method.
         FindDr = Nothing

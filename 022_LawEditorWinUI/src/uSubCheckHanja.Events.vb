@@ -111,23 +111,23 @@ Partial Public Class uSubCheckHanja
         Try
 
 
-            Dim DrowRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
+            Dim focusedRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
 
 
-            FindText(True, DrowRow)
+            FindText(True, focusedRow)
 
             ' With a single candidate, refinetext (index 11) is the replacement. With several,
             ' Replace_Word was already set by the candidate grid's focus or radio handlers.
-            If GridView4.RowCount = 1 Then Replace_Word = DrowRow(11)
+            If GridView4.RowCount = 1 Then Replace_Word = focusedRow(11)
 
-            CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceOneString(DrowRow("val2").ToString().Trim(), Replace_Word.Trim())
+            CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceOneString(focusedRow("val2").ToString().Trim(), Replace_Word.Trim())
             CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.Cancel()
-            DrowRow("state") = "변경완료"
-            DrowRow("UserSelection") = Replace_Word
+            focusedRow("state") = "변경완료"
+            focusedRow("UserSelection") = Replace_Word
             LbtnReplaceWord.Enabled = False
             Me.GridControl4.Enabled = False
             LbtnRestoreWord.Enabled = True
-            FindText(True, DrowRow)
+            FindText(True, focusedRow)
             '현재 node 파란색으로 변경
             CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
 
@@ -135,7 +135,7 @@ Partial Public Class uSubCheckHanja
             ' State was set to "변경완료" above, so the focused row is not counted. Only other rows
             ' with the same val1 and refinetext that are not yet changed are counted.
             For j = 0 To GridView3.RowCount
-                If GridView3.GetRowCellValue(j, GridColumn16) = DrowRow(1) And GridView3.GetRowCellValue(j, GridColumn17) = DrowRow(11) And GridView3.GetRowCellValue(j, GridColumn21) <> "변경완료" Then
+                If GridView3.GetRowCellValue(j, GridColumn16) = focusedRow(1) And GridView3.GetRowCellValue(j, GridColumn17) = focusedRow(11) And GridView3.GetRowCellValue(j, GridColumn21) <> "변경완료" Then
                     Savecount += 1
                 End If
             Next
@@ -144,14 +144,14 @@ Partial Public Class uSubCheckHanja
                 If msg = MsgBoxResult.Yes Then
                     ' ReplaceString replaces every occurrence in one call. Each matching row is
                     ' then marked and coloured one by one so the list matches the document.
-                    CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceString(DrowRow("val2").ToString().Trim(), Replace_Word.Trim())
+                    CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceString(focusedRow("val2").ToString().Trim(), Replace_Word.Trim())
                     CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.Cancel()
                     For j = 0 To GridView3.RowCount
-                        If GridView3.GetRowCellValue(j, GridColumn16) = DrowRow(1) And GridView3.GetRowCellValue(j, GridColumn17) = DrowRow(11) And GridView3.GetRowCellValue(j, GridColumn21) <> "변경완료" Then
-                            Dim AllDrowRow As System.Data.DataRow = Me.GridView3.GetDataRow(j)
-                            AllDrowRow("state") = "변경완료"
-                            AllDrowRow("UserSelection") = Replace_Word
-                            FindText(True, AllDrowRow)
+                        If GridView3.GetRowCellValue(j, GridColumn16) = focusedRow(1) And GridView3.GetRowCellValue(j, GridColumn17) = focusedRow(11) And GridView3.GetRowCellValue(j, GridColumn21) <> "변경완료" Then
+                            Dim sameWordRow As System.Data.DataRow = Me.GridView3.GetDataRow(j)
+                            sameWordRow("state") = "변경완료"
+                            sameWordRow("UserSelection") = Replace_Word
+                            FindText(True, sameWordRow)
                             CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
                         End If
                     Next
@@ -160,7 +160,7 @@ Partial Public Class uSubCheckHanja
 
             ' Return to the row the user started from after the bulk loop moved through other
             ' rows.
-            FindText(True, DrowRow)
+            FindText(True, focusedRow)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -168,9 +168,9 @@ Partial Public Class uSubCheckHanja
     End Sub
     '선택단어 원어로 되돌리기
     Private Sub LbtnRestoreWord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LbtnRestoreWord.Click
-        Dim DrowRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
-        FindText(True, DrowRow)
-        CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceOneString(DrowRow("UserSelection"), DrowRow("val2").ToString().Trim())
+        Dim focusedRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
+        FindText(True, focusedRow)
+        CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.ReplaceOneString(focusedRow("UserSelection"), focusedRow("val2").ToString().Trim())
         CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.Cancel()
         '12.12.19 UserSelection값 가져오기
         For j = 0 To GridView4.RowCount
@@ -180,12 +180,12 @@ Partial Public Class uSubCheckHanja
             End If
         Next
         ' Leaving "변경완료" makes this row count again in a later bulk replace.
-        DrowRow("state") = "확인완료"
-        DrowRow("UserSelection") = ""
+        focusedRow("state") = "확인완료"
+        focusedRow("UserSelection") = ""
         Me.LbtnReplaceWord.Enabled = True
         Me.GridControl4.Enabled = True
         Me.LbtnRestoreWord.Enabled = False
-        FindText(True, DrowRow)
+        FindText(True, focusedRow)
         '현재 node 검은색으로 변경
         CType(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.EditorPage).UtilHwp.setFontColor(ConsoleColor.Black, "", False)
 
@@ -203,7 +203,7 @@ Partial Public Class uSubCheckHanja
 
     Private Sub RepositoryItemRadioGroup1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RepositoryItemRadioGroup1.Click
 
-        Dim DrowRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
+        Dim focusedRow As System.Data.DataRow = Me.GridView3.GetFocusedDataRow
 
         For i = 0 To GridView4.RowCount - 1
             ' Only the focused candidate stays checked, so the radio column acts as a single
@@ -213,7 +213,7 @@ Partial Public Class uSubCheckHanja
         Next
 
         ' Once the row is changed, the candidate choice is locked until it is restored.
-        If DrowRow(15) = "변경완료" Then
+        If focusedRow(15) = "변경완료" Then
             Exit Sub
         Else
             Replace_Word = GridView4.GetRowCellValue(GridView4.GetSelectedRows()(0), "ReplaceWord")

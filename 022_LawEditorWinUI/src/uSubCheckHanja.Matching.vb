@@ -30,7 +30,7 @@ Partial Public Class uSubCheckHanja
 				Dim i2 As Integer = 0
 				Dim StartPosition As Integer = 0           '찾을 단어 시작 (
 				Dim StartSearch As Integer = 0             '찾기 시작 위치
-				Dim setSeach As Integer = 0
+				Dim groupSearchStart As Integer = 0
 				Dim Keyidx As Integer = 0                  '조사1 또는 조사2 시작 위치(StartPosition보다 같거나 크다.
 				Dim MarkCount As Integer = 0
 				Dim chkIndex As Integer = 0
@@ -79,7 +79,7 @@ Partial Public Class uSubCheckHanja
 					' Keyidx is the whole "(...)".
 					If StartPosition = 0 Then
 						ReDim Preserve MatchWordBW(UBound(MatchWordBW) + 1)
-						If ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx), setSeach) = -1 Then
+						If ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx), groupSearchStart) = -1 Then
 
 							If MatchWordBW.Length = 1 Then
 								StartSearch = 0
@@ -108,7 +108,7 @@ Partial Public Class uSubCheckHanja
 
 									' Later groups are searched from here, so replacement groups
 									' are matched in order.
-									setSeach = i2
+									groupSearchStart = i2
 									Exit For
 								End If
 							Next
@@ -128,7 +128,7 @@ Partial Public Class uSubCheckHanja
 							End If
 						Else
 							ichkidx = i + 1 - Keyidx
-							StartSearch = ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx), setSeach)
+							StartSearch = ReplaceWord.IndexOf(BeforeWord.Substring(Keyidx, i + 1 - Keyidx), groupSearchStart)
 							MatchWordBW(UBound(MatchWordBW)) = New String() {BeforeWord.Substring(Keyidx, i + 1 - Keyidx), Keyidx, ichkidx, "", StartSearch, ichkidx} '조사1
 						End If
 						If MatchWordBW.Length > 1 Then

@@ -63,9 +63,9 @@ Partial Public Class uSubCheckHanja
             LoadingHelper.NowLoading("용어/표현 검토", "개정본문에서 바꿀 말을 추출하고 있습니다.", False, False)
             Me.HwpData = HwpCtrl.UtilHwp.GetData(False)
 
-            Dim roce As New RevCoreData()
+            Dim coreData As New RevCoreData()
 
-            roce.getDocumentParser(LawWorkDetType.RevCurrent, LawViewType.RevMain, True).toObject(Me.HwpData, False, False)
+            coreData.getDocumentParser(LawWorkDetType.RevCurrent, LawViewType.RevMain, True).toObject(Me.HwpData, False, False)
             ' The range allows two steps per rule. The first pass steps once per rule, and the
             ' grid pass steps once per finding.
             LoadingHelper.ProgressBarInitSecond(0, (table.Rows.Count * 2) - 1, 1)
@@ -76,7 +76,7 @@ Partial Public Class uSubCheckHanja
             For i = 0 To table.Rows.Count - 1
 
                 LoadingHelper.ProgressBarPerformStep("")
-                For Each partPrint As LawPart In roce.m_body_ctxt_data.ModifiedPart.PartLawList
+                For Each partPrint As LawPart In coreData.m_body_ctxt_data.ModifiedPart.PartLawList
 
                     ' Parts whose m_item_mno is 0 are skipped.
                     If (DirectCast(partPrint, LawPartDtl)).m_item_mno <> 0 Then

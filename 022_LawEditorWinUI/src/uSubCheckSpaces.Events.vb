@@ -143,10 +143,10 @@ Partial Public Class uSubCheckSpaces
                     DirectCast(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.word).UtilHwp.Cancel()
                     For j As Integer = 0 To GridView3.RowCount
                         If GridView3.GetRowCellValue(j, GridColumn16) = row(1) And GridView3.GetRowCellValue(j, GridColumn17) = row(11) And GridView3.GetRowCellValue(j, GridColumn21) <> "변경완료" Then
-                            Dim ro As DataRow = GridView3.GetDataRow(j)
-                            ro("state") = "변경완료"
-                            ro("UserSelection") = Replace_Word
-                            FindText(True, ro)
+                            Dim sameWordRow As DataRow = GridView3.GetDataRow(j)
+                            sameWordRow("state") = "변경완료"
+                            sameWordRow("UserSelection") = Replace_Word
+                            FindText(True, sameWordRow)
                             '' 바꿀말 블루로 변경
                             DirectCast(Me.ParentForm, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.word).UtilHwp.setFontColor(RGB(0, 0, 255), "", False)
                         End If

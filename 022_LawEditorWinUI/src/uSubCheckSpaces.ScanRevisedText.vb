@@ -282,9 +282,9 @@ Partial Public Class uSubCheckSpaces
 
             ' table3 is ByRef, so the caller receives the filtered table.
             If CType(WordCombo.ID, Double) = 1 Then
-                Dim testtable As New DataTable
-                testtable = table3.Copy
-                table3 = ChkFoundRow(testtable, TmpList)
+                Dim table3Copy As New DataTable
+                table3Copy = table3.Copy
+                table3 = ChkFoundRow(table3Copy, TmpList)
             End If
 
             ' Cleared before the empty check so an empty result also empties the grid, and

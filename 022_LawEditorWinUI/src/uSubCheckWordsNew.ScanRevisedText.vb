@@ -396,11 +396,11 @@ Partial Public Class uSubCheckWordsNew
                     '' '=========================================================================================
                     '' '용어(정) 검색 및 데이터 입력
                     '' '=========================================================================================
-                    Dim testRow = table2.Select(String.Format("key = '{0}'", value(0)))
+                    Dim keyRows = table2.Select(String.Format("key = '{0}'", value(0)))
 
                     ' table2 is looked up by change number; column 1 holds the alternative
                     ' replacements separated by "/".
-                    Dim SpltRow = testRow(0)(1).ToString().Split("/"c)
+                    Dim SpltRow = keyRows(0)(1).ToString().Split("/"c)
 
                     ' Each hit row alternates between dark grey and white.
                     Dim rowColor As Color
@@ -551,96 +551,96 @@ Partial Public Class uSubCheckWordsNew
                     Next
 
 
-                    Dim ry = newTable.NewRow()
+                    Dim suggestionRow = newTable.NewRow()
 
-                    ry(0) = value(0).ToString()
+                    suggestionRow(0) = value(0).ToString()
 
-                    ry(1) = value(2).ToString()
-                    ry(2) = value(2).ToString() '변경대상 단어 값(실제 검색된 값)
+                    suggestionRow(1) = value(2).ToString()
+                    suggestionRow(2) = value(2).ToString() '변경대상 단어 값(실제 검색된 값)
 
 
-                    ry(3) = value(3).ToString()
-                    ry(4) = value(4).ToString()
-                    ry(5) = value(5).ToString()
-                    ry(6) = value(6).ToString()
-                    ry(15) = value(15).ToString()
+                    suggestionRow(3) = value(3).ToString()
+                    suggestionRow(4) = value(4).ToString()
+                    suggestionRow(5) = value(5).ToString()
+                    suggestionRow(6) = value(6).ToString()
+                    suggestionRow(15) = value(15).ToString()
 
                     Dim szValue As String = value(12).ToString().IndexOf("&")
 
                     ' Grid index column: two spaces plus the key text before "&".
-                    ry(10) = String.Format("  {0}", value(12).ToString().Substring(0, szValue))
+                    suggestionRow(10) = String.Format("  {0}", value(12).ToString().Substring(0, szValue))
 
                     If rrdata.Trim().EndsWith("/") Then
 
                         rrdata = rrdata.Remove(rrdata.Length - 2, 2).Trim()
                     End If
 
-                    ry(11) = rrdata.Trim() '순화단어
+                    suggestionRow(11) = rrdata.Trim() '순화단어
 
 
-                    If value.ItemArray(1).IndexOf("<") > -1 And ry(11).ToString().IndexOf("(") > -1 And ry(11).ToString().IndexOf("($") = -1 Then 'IF조건 변경단어 명령어 처리
+                    If value.ItemArray(1).IndexOf("<") > -1 And suggestionRow(11).ToString().IndexOf("(") > -1 And suggestionRow(11).ToString().IndexOf("($") = -1 Then 'IF조건 변경단어 명령어 처리
                         ' Rules whose target contains "<" get their wording resolved against the
                         ' snippet in column 15. It must run before column 15 is overwritten below.
-                        ry(11) = CheckPostWords(ry(11), value.ItemArray(1))
-                        ry(11) = FindMatch(ry(15), value.ItemArray(10), ry(11))
-                    ElseIf ry(11).ToString().IndexOf("($") > -1 Then
+                        suggestionRow(11) = CheckPostWords(suggestionRow(11), value.ItemArray(1))
+                        suggestionRow(11) = FindMatch(suggestionRow(15), value.ItemArray(10), suggestionRow(11))
+                    ElseIf suggestionRow(11).ToString().IndexOf("($") > -1 Then
 
-                    ElseIf ry(11).ToString().IndexOf("|") > -1 Then
-                        ry(11) = FindMatch(ry(15), value.ItemArray(10), rrdata.Trim())
-                        ry(11) = ry(11).Replace("\(", "(")
+                    ElseIf suggestionRow(11).ToString().IndexOf("|") > -1 Then
+                        suggestionRow(11) = FindMatch(suggestionRow(15), value.ItemArray(10), rrdata.Trim())
+                        suggestionRow(11) = suggestionRow(11).Replace("\(", "(")
                     End If
 
                     '앞의 ( 제거, 순화단어의 "어쨌든(하지만) / 무엇입니다" / 순화단어의 ( 제거
-                    If ry(1).ToString().StartsWith("(") Then
-                        ry(1) = ry(1).ToString.Substring(1)
-                        ry(2) = ry(1)
-                        ry(11) = ry(11).ToString.Substring(1).Replace("/ (", "/ ")
+                    If suggestionRow(1).ToString().StartsWith("(") Then
+                        suggestionRow(1) = suggestionRow(1).ToString.Substring(1)
+                        suggestionRow(2) = suggestionRow(1)
+                        suggestionRow(11) = suggestionRow(11).ToString.Substring(1).Replace("/ (", "/ ")
 
                         ' ㄱ,ㄴ,ㄷ..../(미확인..), 어쨌든/(미확인..) 이면) 제거
                     ElseIf _
-                        ((System.Char.GetUnicodeCategory(ry(1).ToString.Trim()(ry(1).ToString.Trim().Length - 1)) =
+                        ((System.Char.GetUnicodeCategory(suggestionRow(1).ToString.Trim()(suggestionRow(1).ToString.Trim().Length - 1)) =
                           System.Globalization.UnicodeCategory.OtherLetter _
-                          OrElse System.Char.GetUnicodeCategory(ry(1).ToString.Trim()(ry(1).ToString.Trim().Length - 1)) =
+                          OrElse System.Char.GetUnicodeCategory(suggestionRow(1).ToString.Trim()(suggestionRow(1).ToString.Trim().Length - 1)) =
                           System.Globalization.UnicodeCategory.LowercaseLetter _
-                          OrElse System.Char.GetUnicodeCategory(ry(1).ToString.Trim()(ry(1).ToString.Trim().Length - 1)) =
+                          OrElse System.Char.GetUnicodeCategory(suggestionRow(1).ToString.Trim()(suggestionRow(1).ToString.Trim().Length - 1)) =
                           System.Globalization.UnicodeCategory.DecimalDigitNumber _
                          ) = False) _
-                        AndAlso Not (ry(1).ToString.Trim().Chars(ry(1).ToString.Trim().Length - 1) = "」" Or ry(1).ToString.Trim().Chars(ry(1).ToString.Trim().Length - 1) = "』") Then
-                        ry(1) = ry(1).ToString.Substring(0, ry(1).ToString.Length - 1)
-                        ry(2) = ry(1)
+                        AndAlso Not (suggestionRow(1).ToString.Trim().Chars(suggestionRow(1).ToString.Trim().Length - 1) = "」" Or suggestionRow(1).ToString.Trim().Chars(suggestionRow(1).ToString.Trim().Length - 1) = "』") Then
+                        suggestionRow(1) = suggestionRow(1).ToString.Substring(0, suggestionRow(1).ToString.Length - 1)
+                        suggestionRow(2) = suggestionRow(1)
                     End If
 
                     '0316
-                    If ry(11).ToString().IndexOf("\") > 0 Then
+                    If suggestionRow(11).ToString().IndexOf("\") > 0 Then
                         ' Every occurrence of the first backslash pair is removed. Example:
                         ' "a\(b\(" becomes "ab".
-                        ry(11) = ry(11).ToString.Replace(ry(11).ToString.Substring(ry(11).ToString.IndexOf("\"), 2), "")
+                        suggestionRow(11) = suggestionRow(11).ToString.Replace(suggestionRow(11).ToString.Substring(suggestionRow(11).ToString.IndexOf("\"), 2), "")
                     End If
 
-                    ry(14) = rowColor
+                    suggestionRow(14) = rowColor
                     ' Column 15 now holds the review status. Column 6 takes the snippet only after
                     ' the check above has used the part text.
-                    ry(15) = "미확인"
-                    ry(16) = testRow(0)(2).ToString() '용어 구분 보통명사,어미,외국어..
-                    ry(17) = testRow(0)(1) '대상단어에 해당하는 제목 여부(TBL_WORD[key])
-                    ry(19) = value.ItemArray(1)
+                    suggestionRow(15) = "미확인"
+                    suggestionRow(16) = keyRows(0)(2).ToString() '용어 구분 보통명사,어미,외국어..
+                    suggestionRow(17) = keyRows(0)(1) '대상단어에 해당하는 제목 여부(TBL_WORD[key])
+                    suggestionRow(19) = value.ItemArray(1)
 
-                    If ry(11).ToString.Split("/"c).Length = 2 Then
-                        If ((ry(6).ToString.IndexOf(ry(11).ToString.Split("/"c)(0)) > 0) And ry(6).ToString.IndexOf(ry(11).ToString.Split("/"c)(1)) > 0) And (ry(11).ToString.Split("/"c)(1).IndexOf(ry(11).ToString.Split("/"c)(0).Trim()) >= 0 Or ry(11).ToString.Split("/"c)(0).IndexOf(ry(11).ToString.Split("/"c)(1).Trim()) >= 0) Then
+                    If suggestionRow(11).ToString.Split("/"c).Length = 2 Then
+                        If ((suggestionRow(6).ToString.IndexOf(suggestionRow(11).ToString.Split("/"c)(0)) > 0) And suggestionRow(6).ToString.IndexOf(suggestionRow(11).ToString.Split("/"c)(1)) > 0) And (suggestionRow(11).ToString.Split("/"c)(1).IndexOf(suggestionRow(11).ToString.Split("/"c)(0).Trim()) >= 0 Or suggestionRow(11).ToString.Split("/"c)(0).IndexOf(suggestionRow(11).ToString.Split("/"c)(1).Trim()) >= 0) Then
 
                         End If
                     End If
 
-                    ry(6) = value(15).ToString()
+                    suggestionRow(6) = value(15).ToString()
 
                     ' Rows whose wording still has unresolved "($", "|" or "[", or equals the
                     ' target, are not shown.
-                    If ry(11).ToString.IndexOf("($") >= 0 Or ry(11).ToString().IndexOf("|") >= 0 Or ry(11).ToString().IndexOf("[") >= 0 Then
+                    If suggestionRow(11).ToString.IndexOf("($") >= 0 Or suggestionRow(11).ToString().IndexOf("|") >= 0 Or suggestionRow(11).ToString().IndexOf("[") >= 0 Then
 
-                    ElseIf RTrim(ry(2).ToString()) = ry(11).ToString Then
+                    ElseIf RTrim(suggestionRow(2).ToString()) = suggestionRow(11).ToString Then
 
                     Else
-                        newTable.Rows.Add(ry)
+                        newTable.Rows.Add(suggestionRow)
                     End If
 
                 Next
