@@ -1,4 +1,0 @@
-Partial Class uCommandDetailSearch
-    Inherits System.Windows.Forms.UserControl
-
-End Class
