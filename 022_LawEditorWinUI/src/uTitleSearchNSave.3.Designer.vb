@@ -1,4 +1,0 @@
-Partial Class uTitleSearchNSave
-    Inherits System.Windows.Forms.UserControl
-
-End Class
