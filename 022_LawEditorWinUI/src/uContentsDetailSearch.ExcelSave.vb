@@ -114,16 +114,16 @@ Partial Public Class uContentsDetailSearch
                     Dim revType As String = ""
                     Dim revNo As String = ""
                     Dim revDate As String = ""
-                    Dim efferDate As String = ""
+                    Dim enforcementDate As String = ""
 
-                    Dim fiindex As Integer
+                    Dim bracketIndex As Integer
                     ' ancInfo is read as "[시행 date] [kind number, date, type]". Each later field
                     ' is taken only if its delimiter was found, so a missing space or comma leaves
                     ' the remaining fields empty.
-                    fiindex = ancInfo.IndexOf("]")
-                    If fiindex >= 0 Then
-                        efferDate = ancInfo.Substring(0, ancInfo.IndexOf("]"))
-                        efferDate = efferDate.Replace("[", "").Replace("]", "").Replace("시행", "").Trim
+                    bracketIndex = ancInfo.IndexOf("]")
+                    If bracketIndex >= 0 Then
+                        enforcementDate = ancInfo.Substring(0, ancInfo.IndexOf("]"))
+                        enforcementDate = enforcementDate.Replace("[", "").Replace("]", "").Replace("시행", "").Trim
 
 
                         ' Example: "[법률 제100호, 2012. 2. 1., 일부개정]" gives lawKind "법률", revNo
@@ -151,14 +151,14 @@ Partial Public Class uContentsDetailSearch
                     If revDate.Trim.EndsWith(".") Then
                         revDate = revDate.Substring(0, revDate.LastIndexOf("."))
                     End If
-                    If efferDate.Trim.EndsWith(".") Then
-                        efferDate = efferDate.Substring(0, efferDate.LastIndexOf("."))
+                    If enforcementDate.Trim.EndsWith(".") Then
+                        enforcementDate = enforcementDate.Substring(0, enforcementDate.LastIndexOf("."))
                     End If
 
                     ' Example: "2012. 2. 22" becomes "'2012-2-22". The leading apostrophe marks
                     ' the cell as text in Excel. Values without a dot are left as they are.
                     If revDate.Contains(".") Then revDate = "'" + UtilString.removeBlank(UtilString.replaceAll(revDate, ".", "-"))
-                    If efferDate.Contains(".") Then efferDate = "'" + UtilString.removeBlank(UtilString.replaceAll(efferDate, ".", "-"))
+                    If enforcementDate.Contains(".") Then enforcementDate = "'" + UtilString.removeBlank(UtilString.replaceAll(enforcementDate, ".", "-"))
                     '법령종류
                     row.Add(New ExcelCellData(lawKind, 0, 6, 1, 0, "", True))
                     '제개정구분
@@ -168,7 +168,7 @@ Partial Public Class uContentsDetailSearch
                     '공포일자
                     row.Add(New ExcelCellData(revDate, 0, 6, 1, 0, "", True))
                     '시행일자
-                    row.Add(New ExcelCellData(efferDate, 0, 6, 1, 0, "", True))
+                    row.Add(New ExcelCellData(enforcementDate, 0, 6, 1, 0, "", True))
                     '유형
                     row.Add(New ExcelCellData(CStr(gv_joContentsList_gv.GetRowCellValue(i, "col_contType")), 0, 6, 1, 0, "", True))
                     Dim contents As String = ""

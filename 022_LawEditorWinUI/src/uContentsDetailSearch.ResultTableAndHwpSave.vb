@@ -512,7 +512,7 @@ Partial Public Class uContentsDetailSearch
                         hwp.UtilHwp.SaveAs(saveFileName, "HWPX", "lock:FALSE")
                     End If
 
-                    Dim asdf As New DgSearchPopShow(AddressOf openHwpView)
+                    Dim showHwpView As New DgSearchPopShow(AddressOf openHwpView)
                     System.Diagnostics.Process.Start(saveFD_gv.FileName)
                 End If
             End If
@@ -521,8 +521,8 @@ Partial Public Class uContentsDetailSearch
             ' is read before Finally disposes hwp. openHwpView then runs on requestForm_gv's
             ' thread.
             If Not title Is Nothing AndAlso title.Length > 0 AndAlso Not hwp Is Nothing AndAlso hwp.UtilHwp.GetText(False).Trim.Length > 0 Then
-                Dim asdf As New DgSearchPopShow(AddressOf openHwpView)
-                requestForm_gv.BeginInvoke(asdf, New Object() {hwp.UtilHwp.GetData(False), title})
+                Dim showHwpView As New DgSearchPopShow(AddressOf openHwpView)
+                requestForm_gv.BeginInvoke(showHwpView, New Object() {hwp.UtilHwp.GetData(False), title})
             End If
 
         Catch ex As System.Threading.ThreadInterruptedException

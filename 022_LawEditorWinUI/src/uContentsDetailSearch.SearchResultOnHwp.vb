@@ -41,7 +41,7 @@ Partial Public Class uContentsDetailSearch
         Dim d1 As DateTime = Now
         Dim start_all As DateTime = Now
         Dim selectedRowHwpCtrl As New LEHwpEdit
-        Dim SavedPath__ As Integer = 0
+        Dim bufferedRowCount As Integer = 0
 
         Dim titleData As String = ""
 
@@ -51,7 +51,7 @@ Partial Public Class uContentsDetailSearch
         Dim split_count As Integer = 10
         Dim save_count As Integer = 200
 
-        UtilLog.DateLog("###################[ " & Me.Name & "  한글 저장( total:" & printSpotList.Count & ", split: " & SavedPath__ & ") ]#############")
+        UtilLog.DateLog("###################[ " & Me.Name & "  한글 저장( total:" & printSpotList.Count & ", split: " & bufferedRowCount & ") ]#############")
 
         ' printSpotList holds 1-based row numbers. An empty list is filled in place with every
         ' row, and the caller's list changes with it.
@@ -336,9 +336,9 @@ Partial Public Class uContentsDetailSearch
 
                     End If
 
-                    ' SavedPath__ counts rows sitting in the buffer that have not yet been copied;
+                    ' bufferedRowCount counts rows sitting in the buffer that have not yet been copied;
                     ' 0 means the buffer has just been flushed.
-                    SavedPath__ = 0
+                    bufferedRowCount = 0
 
                     ' The buffer is reopened from the same template used at the start, so every
                     ' chunk begins from the same base document.
@@ -346,7 +346,7 @@ Partial Public Class uContentsDetailSearch
                     selectedRowHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_02))
 
                 Else
-                    SavedPath__ = SavedPath__ + 1
+                    bufferedRowCount = bufferedRowCount + 1
                 End If
 
                 ' 파일 저장
@@ -366,7 +366,7 @@ Partial Public Class uContentsDetailSearch
                         selectedListHwpCtrl.UtilHwp.Clear()
                         selectedListHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_02))
                         count = count + 1
-                        SavedPath__ = 0
+                        bufferedRowCount = 0
 
                         selectedRowHwpCtrl.UtilHwp.Clear()
                         selectedRowHwpCtrl.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, RFiles.COM_TMPT_02))
@@ -381,9 +381,9 @@ Partial Public Class uContentsDetailSearch
             UtilLog.DateLog("    ## 끝(split:" & split_count & "):" & String.Format("Struct: {0}", Now - d1) & vbTab)
             d1 = Now
 
-            ' A nonzero SavedPath__ means rows were written to the buffer after the last flush.
+            ' A nonzero bufferedRowCount means rows were written to the buffer after the last flush.
             ' They go to the output after a line break, so the tail is not lost.
-            If SavedPath__ > 0 Then
+            If bufferedRowCount > 0 Then
                 selectedRowHwpCtrl.UtilHwp.SelectAll()
                 Dim hasObj As Boolean = False
 
