@@ -159,9 +159,9 @@ Partial Public Class uReferTHDCMPLawList
                         Dim error_desc As String = referdata.error_desc
 
 
-                        Dim obj2 As Object() = {String.Format("「{0}」 - {1}개 조문", referdata.law_name.Trim, ref_cnt), referdata.request_index, revid, anc_no, anc_yd, error_desc}
+                        Dim nodeValues As Object() = {String.Format("「{0}」 - {1}개 조문", referdata.law_name.Trim, ref_cnt), referdata.request_index, revid, anc_no, anc_yd, error_desc}
 
-                        tree_referLawList.AppendNode(obj2, pnode)
+                        tree_referLawList.AppendNode(nodeValues, pnode)
 
                     Next
                 End If
@@ -197,7 +197,7 @@ Partial Public Class uReferTHDCMPLawList
 
             ' This counts the checked scopes, from 1 to 3. findReferLaw is only started after at
             ' least one box is checked, so the divisor is never zero. With two scopes and
-            ' currentCnt 1, ecc is 100 * 1 / 2 = 50.
+            ' currentCnt 1, endLoadingRate is 100 * 1 / 2 = 50.
             Dim total_count As Integer = 0
 
             If cb_selectBody.Checked Then
@@ -269,9 +269,9 @@ Partial Public Class uReferTHDCMPLawList
                 Dim rByEF_YD As String = rByItem("EF_YD")
                 Dim rByFILE_PATH As String = rByItem("FILE_PATH")
 
-                Dim z_lawTypeStr As String = rByItem("LS_CLS_NM")
-                Dim z_lawShtTypeStr = ""
-                revLawTopType = UtilContents.ConvertStrToLawType(z_lawTypeStr, z_lawShtTypeStr)
+                Dim rByLawTypeStr As String = rByItem("LS_CLS_NM")
+                Dim rByLawShtTypeStr = ""
+                revLawTopType = UtilContents.ConvertStrToLawType(rByLawTypeStr, rByLawShtTypeStr)
 
                 '법령Type수정
                 lawViewList = New LawViewMainList
@@ -289,9 +289,9 @@ Partial Public Class uReferTHDCMPLawList
                 '본문 참조찾기
                 referIndexList = findReferIndex(coreData, bodyContextPartList, Me.gv_select_ls_nm, revLawTopType, Me.gv_select_ls_id, Me.gv_select_lsi_seq, Me.gv_select_ef_yd, Nothing, "", 5, 8)
 
-                Dim refrelist = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.본문)
+                Dim bodyReferChecker = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.본문)
                 ' 참조목록'
-                referLawList = refrelist.getReferList(referIndexList, IndexReferData.ReferLawType.시행법령)
+                referLawList = bodyReferChecker.getReferList(referIndexList, IndexReferData.ReferLawType.시행법령)
 
 
                 Dim rbylDataTable = dataload.GetAtFmInfoList(gv_select_ls_id, gv_select_lsi_seq, Nothing)
@@ -362,8 +362,8 @@ Partial Public Class uReferTHDCMPLawList
                     LoadingHelper.ProgressBarPerformStepAdd(CInt(80 / rcLawDt.Rows.Count), String.Format("{0}/{1} 「{2}」 에서 참조하는 조문을 분석하고 있습니다.", rowIdx + 2, rcLawDt.Rows.Count + 1, rCLS_NM))
 
                     '진행율
-                    Dim scc As Integer = 10
-                    Dim ecc As Integer = 100
+                    Dim stLoadingRate As Integer = 10
+                    Dim endLoadingRate As Integer = 100
 
                     LoadingHelper.ProgressBarInitFirst(0, 100, 10)
                     Dim findReferLawType As Integer = 0 '-1:상위법  0:자신의 법인경우에만  1:모든법령 
@@ -401,9 +401,9 @@ Partial Public Class uReferTHDCMPLawList
 
                     If Me.cb_selectBody.Checked Then
                         LoadingHelper.ProgressBarPerformStepAddFirst(5, String.Format("{0} 내용을 분석하고 있습니다.", "본문"))
-                        scc += 10
+                        stLoadingRate += 10
                         bodyContextPartList = parseBodyContextPartList(lawViewList, rCLS_ID, rCLSI_SEQ, rcEF_YD, rcFILE_PATH)
-                        ecc = CInt(100 * (currentCnt / total_count))
+                        endLoadingRate = CInt(100 * (currentCnt / total_count))
 
                         '참조찾기
                         If findReferLawType < 0 Then
@@ -422,11 +422,11 @@ Partial Public Class uReferTHDCMPLawList
                         ElseIf findReferLawType > 0 Then
                             ' For a lower law, the row's whole body is scanned for citations. A
                             ' value of 0 does no body search at all.
-                            findReferIndex(workingCoreData, bodyContextPartList, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, Nothing, "", scc, ecc)
+                            findReferIndex(workingCoreData, bodyContextPartList, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, Nothing, "", stLoadingRate, endLoadingRate)
                         End If
 
                         currentCnt += 1
-                        scc = ecc + 1
+                        stLoadingRate = endLoadingRate + 1
                     End If
 
 
@@ -451,21 +451,21 @@ Partial Public Class uReferTHDCMPLawList
 
                             If cb_selectAT.Checked Then
 
-                                ecc = CInt(100 * (currentCnt / total_count))
+                                endLoadingRate = CInt(100 * (currentCnt / total_count))
                                 LoadingHelper.ProgressBarPerformStepAddFirst(0, String.Format("{0} 내용을 분석하고 있습니다.", "별표"))
 
                                 If findReferLawType < 0 Then
                                 Else
-                                    findReferAttIndex(workingCoreData, bylDataTable, LawViewType.별표, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, scc, ecc)
+                                    findReferAttIndex(workingCoreData, bylDataTable, LawViewType.별표, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, stLoadingRate, endLoadingRate)
                                 End If
                                 currentCnt += 1
-                                scc = ecc + 1
+                                stLoadingRate = endLoadingRate + 1
                             End If
 
                             If cb_selectFM.Checked Then
-                                ecc = CInt(100 * (currentCnt / total_count))
+                                endLoadingRate = CInt(100 * (currentCnt / total_count))
                                 LoadingHelper.ProgressBarPerformStepAddFirst(0, String.Format("{0} 내용을 분석하고 있습니다.", "별지서식"))
-                                findReferAttIndex(workingCoreData, bylDataTable, LawViewType.서식, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, scc, ecc)
+                                findReferAttIndex(workingCoreData, bylDataTable, LawViewType.서식, rCLS_NM, rclawTopType, rCLS_ID, rCLSI_SEQ, rcEF_YD, stLoadingRate, endLoadingRate)
                             End If
                         Else
 
@@ -474,7 +474,7 @@ Partial Public Class uReferTHDCMPLawList
                                 If Not (referAttIndexList Is Nothing OrElse referAttIndexList.Count <= 0) Then
 
                                     '참조찾기
-                                    Dim refrelist2 = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.별표)
+                                    Dim attReferChecker = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.별표)
                                     For Each referIndexList_tmp In referAttIndexList
                                         ' Skip buckets that are empty or whose first request index
                                         ' is not one of the target articles.
@@ -482,7 +482,7 @@ Partial Public Class uReferTHDCMPLawList
                                             Continue For
                                         End If
 
-                                        Dim referList_att = refrelist2.getReferList(referIndexList_tmp, IndexReferData.ReferLawType.시행법령)
+                                        Dim referList_att = attReferChecker.getReferList(referIndexList_tmp, IndexReferData.ReferLawType.시행법령)
                                         For Each referIdx In referList_att
 
                                             'requestindex
@@ -511,9 +511,9 @@ Partial Public Class uReferTHDCMPLawList
                                 If Not (referFMIndexList Is Nothing OrElse referFMIndexList.Count <= 0) Then
 
                                     '참조찾기
-                                    Dim refrelist3 = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.별표)
+                                    Dim formReferChecker = New ReferenceContentsChecker(coreData.workspaceDataList.LawViewMainLawDataList, LawViewType.별표)
                                     For Each referIndexList_tmp In referFMIndexList
-                                        Dim referList_fm = refrelist3.getReferList(referIndexList_tmp, IndexReferData.ReferLawType.시행법령)
+                                        Dim referList_fm = formReferChecker.getReferList(referIndexList_tmp, IndexReferData.ReferLawType.시행법령)
                                         For Each referIdx In referList_fm
 
                                             'requestindex

@@ -39,7 +39,7 @@ Partial Public Class uReferTHDCMPLawList
                     LoadingHelper.ProgressBarPerformStep(25, "")
 
                     Dim focusedNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tree_referLawList.FocusedNode
-                    Dim chileCount As Integer
+                    Dim stepPerChild As Integer
                     If focusedNode Is Nothing Then
                         ' Leaving here still disposes the HWP control and closes the loading
                         ' dialog in Finally. Callers receive Nothing, not an empty string.
@@ -47,13 +47,13 @@ Partial Public Class uReferTHDCMPLawList
                     ElseIf focusedNode.Level = 0 Then
                         ' VB "/" divides as floating point and the assignment rounds to Integer,
                         ' so 4 children give 12.5, stored as 12, and 3 children give 17.
-                        If focusedNode.Nodes.Count > 0 Then chileCount = 50 / focusedNode.Nodes.Count
+                        If focusedNode.Nodes.Count > 0 Then stepPerChild = 50 / focusedNode.Nodes.Count
 
                         For m As Integer = 0 To focusedNode.Nodes.Count - 1
-                            If chileCount > 0 Then
-                                LoadingHelper.ProgressBarPerformStep(chileCount, "")
+                            If stepPerChild > 0 Then
+                                LoadingHelper.ProgressBarPerformStep(stepPerChild, "")
                             Else
-                                LoadingHelper.ProgressBarPerformStep(chileCount, "")
+                                LoadingHelper.ProgressBarPerformStep(stepPerChild, "")
                             End If
 
                             Dim childNode As DevExpress.XtraTreeList.Nodes.TreeListNode = focusedNode.Nodes(m)
@@ -402,7 +402,7 @@ Partial Public Class uReferTHDCMPLawList
     ''' <remarks></remarks>
     Public Function parseJoIndexList(ByVal joIndexDesc As String) As List(Of String)
 
-        Dim astr_buide As New List(Of String)
+        Dim indexList As New List(Of String)
         Dim item As String = joIndexDesc
 
         For Each reqITem As String In item.Split(",")
@@ -458,11 +458,11 @@ Partial Public Class uReferTHDCMPLawList
             ' entry whose part type compares lower, or, for the same part type, whose first level
             ' number is larger at the first position where the numbers differ. With no such entry
             ' it is appended at 467.
-            For indx As Integer = 0 To astr_buide.Count - 1
-                Dim matchDigit As List(Of Integer) = UtilString.getMatchDigits(astr_buide(indx))
+            For indx As Integer = 0 To indexList.Count - 1
+                Dim matchDigit As List(Of Integer) = UtilString.getMatchDigits(indexList(indx))
                 Dim levelList As New List(Of String)
                 Dim lawPartList As New List(Of LawPartType)
-                IndexParser.PARSE_ITEM_FROM_ROW(astr_buide(indx), levelList, lawPartList)
+                IndexParser.PARSE_ITEM_FROM_ROW(indexList(indx), levelList, lawPartList)
 
                 If searchLawPartList.Count > 0 And lawPartList.Count > 0 Then
                     If searchLawPartList(0) > lawPartList(0) Then
@@ -502,19 +502,19 @@ Partial Public Class uReferTHDCMPLawList
             Next
 
             ' Exact-string duplicates are skipped, so an index listed twice appears once.
-            If astr_buide.Contains(strITem.Trim) = False Then
+            If indexList.Contains(strITem.Trim) = False Then
                 '찾은 Index가 있을때만 insert
                 If findIndex >= 0 Then
-                    astr_buide.Insert(findIndex, strITem.Trim)
+                    indexList.Insert(findIndex, strITem.Trim)
                 Else
-                    astr_buide.Add(strITem.Trim)
+                    indexList.Add(strITem.Trim)
                 End If
 
             End If
         Next
 
 
-        Return astr_buide
+        Return indexList
     End Function
 
     Public Function parseBodyContextPartList(ByVal workspaceDataList_part As LawViewMainList, ByVal LS_ID As String, ByVal LSI_SEQ As String, ByVal EF_YD As String, ByVal DOWNLOAD_URL As String) As List(Of Biz.Structure.LawPart)
