@@ -144,9 +144,9 @@ Partial Public Class uRelRevisionSampling
         If srcWords.Length <= 1 Then Return
 
 
-        Dim c2tmp As Integer
-        Dim c3tmp As Integer
-        Dim c4tmp As Integer
+        Dim foundListId As Integer
+        Dim foundPara As Integer
+        Dim foundPos As Integer
 
         Dim i As Integer
         Dim ncnt As Integer = 0
@@ -160,30 +160,30 @@ Partial Public Class uRelRevisionSampling
 
             Do While True
                 If tmpLEhwp.UtilHwp.findText(srcWords(i)) = True Then
-                    tmpLEhwp.UtilHwp.GetPos(c2tmp, c3tmp, c4tmp)
+                    tmpLEhwp.UtilHwp.GetPos(foundListId, foundPara, foundPos)
                     ' findText wraps to the start of the document, so a hit in an earlier
                     ' paragraph than the last replacement ends the search for this word.
-                    If starx >= 0 And c3tmp < starx Then
+                    If starx >= 0 And foundPara < starx Then
                         Exit Do
                     End If
                     '도돌이
-                    If findList.Contains(c3tmp & "_" & c4tmp) Or findList.Contains(c3tmp & "_" & c4tmp - 1) Or findList.Contains(c3tmp & "_" & c4tmp - 2) Then
+                    If findList.Contains(foundPara & "_" & foundPos) Or findList.Contains(foundPara & "_" & foundPos - 1) Or findList.Contains(foundPara & "_" & foundPos - 2) Then
                         Exit Do
                     End If
                     tmpLEhwp.UtilHwp.Delete()
 
                     tmpLEhwp.UtilHwp.InsertText(dstWords(i))
-                    ' c4tmp is treated as the end of the match. With a 2-character match ending at
+                    ' foundPos is treated as the end of the match. With a 2-character match ending at
                     ' offset 10 and a 3-character replacement, the text is inserted at 8 and
-                    ' offsets 8 to 11 of paragraph c3tmp are coloured blue.
-                    tmpLEhwp.UtilHwp.SetPos(c2tmp, c3tmp, c4tmp - dstWords(i).Length)
+                    ' offsets 8 to 11 of paragraph foundPara are coloured blue.
+                    tmpLEhwp.UtilHwp.SetPos(foundListId, foundPara, foundPos - dstWords(i).Length)
                     tmpLEhwp.UtilHwp.setFontColor(RGB(0, 0, 255), dstWords(i))
-                    tmpLEhwp.UtilHwp.SelectBlock(c3tmp, c4tmp - srcWords(i).Length, c3tmp, c4tmp - srcWords(i).Length + dstWords(i).Length)
+                    tmpLEhwp.UtilHwp.SelectBlock(foundPara, foundPos - srcWords(i).Length, foundPara, foundPos - srcWords(i).Length + dstWords(i).Length)
                     tmpLEhwp.UtilHwp.setFontColor(RGB(0, 0, 255), "")
-                    tmpLEhwp.UtilHwp.SetPos(c2tmp, c3tmp, c4tmp + dstWords(i).Length)
-                    findList.Add(c3tmp & "_" & c4tmp)
-                    starx = c3tmp
-                    stary = c4tmp
+                    tmpLEhwp.UtilHwp.SetPos(foundListId, foundPara, foundPos + dstWords(i).Length)
+                    findList.Add(foundPara & "_" & foundPos)
+                    starx = foundPara
+                    stary = foundPos
                 Else
                     Exit Do
                 End If

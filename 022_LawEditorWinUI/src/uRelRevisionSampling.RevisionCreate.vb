@@ -570,11 +570,11 @@ Partial Public Class uRelRevisionSampling
         ' position in OtherLawList.
         Me.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.OtherLawList).Rows(row_index).Delete()
         Me.grd_otherLawList.DataSource = Me.workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.OtherLawList)
-        Dim cou As Integer = 1
+        Dim rowNumber As Integer = 1
         ' The remaining rows are renumbered in column 0 from 1.
         For i = 0 To SourcDt.Rows.Count - 1
-            SourcDt.Rows(i).Item(0) = cou
-            cou = cou + 1
+            SourcDt.Rows(i).Item(0) = rowNumber
+            rowNumber = rowNumber + 1
         Next
     End Sub
 

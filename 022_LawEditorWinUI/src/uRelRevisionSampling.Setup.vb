@@ -130,11 +130,11 @@ Partial Public Class uRelRevisionSampling
 
                 For i As Integer = 0 To lstRevDic.Count - 1
                     '2015-06-18 제개정사유때문에 수정
-                    Dim ss As String = "Val1 = '" + Replace(lstRevDic(i).m_curr_data, "'", "''") + "'"
+                    Dim revFilter As String = "Val1 = '" + Replace(lstRevDic(i).m_curr_data, "'", "''") + "'"
 
                     ' A word already present in Val1 is skipped, so each current word is added at
                     ' most once.
-                    If dtAmendProvisions.Select(ss).Length > 0 Then
+                    If dtAmendProvisions.Select(revFilter).Length > 0 Then
 
                     Else
                         workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.AddRowItemTermList(lstRevDic(i).m_curr_data, lstRevDic(i).m_revv_data, lstRevDic(i).m_rev_type)
