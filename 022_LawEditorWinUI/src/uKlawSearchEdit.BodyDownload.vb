@@ -125,13 +125,13 @@ Partial Public Class uKlawSearchEdit
                 End If
             End While
 
-            Dim rcm As New HwpRevisedCommand(workspaceDataList.LawViewMainLawDataList.LawName,
+            Dim revisedCommand As New HwpRevisedCommand(workspaceDataList.LawViewMainLawDataList.LawName,
                         workspaceDataList.LawViewMainLawDataList.LawTopType,
                         workspaceDataList.LawViewMainLawDataList.LawType,
                         workspaceDataList.LawViewMainLawDataList.LawCPTOFINM,
                         workspaceDataList.LawViewMainLawDataList.LawRevType,
                         workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName)
-            rcm.updateCommandTitle(lehwpctrl)
+            revisedCommand.updateCommandTitle(lehwpctrl)
 
             strContent = lehwpctrl.UtilHwp.GetData(False)
 

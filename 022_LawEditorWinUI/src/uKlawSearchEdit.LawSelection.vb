@@ -95,10 +95,10 @@ Partial Class uKlawSearchEdit
     ''' inside a row starts a workspace.
     ''' </summary>
     Private Sub GrdLwList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrdLwList.DoubleClick
-        Dim ghi As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo
-        ghi = GridView2.CalcHitInfo(mMouseHitPoint)
+        Dim hitInfo As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo
+        hitInfo = GridView2.CalcHitInfo(mMouseHitPoint)
 
-        If ghi.InRow Then
+        If hitInfo.InRow Then
             BtnLwWrite_Click(sender, EventArgs.Empty)
         End If
     End Sub
@@ -248,9 +248,9 @@ Partial Class uKlawSearchEdit
             End If
 
             If workspaceDataList.LawViewMainLawDataList.LawType = FrameWork.Com.LawType.국가법령 Then
-                Dim kstatus1 As Boolean = klawType = "AdmrulAll" Or klawType = "Admrul" Or klawType = "Etc"
+                Dim isAdmrulOrEtc As Boolean = klawType = "AdmrulAll" Or klawType = "Admrul" Or klawType = "Etc"
 
-                If kstatus1 Then
+                If isAdmrulOrEtc Then
                     ' The column is read by position: index 2 for administrative rules and index 3
                     ' otherwise. Reordering the grid's source table changes which value is stored.
                     workspaceDataList.LawViewMainLawDataList.LawLawTypeEtcName = CStr(rowView.Item(2))
