@@ -44,9 +44,9 @@ Partial Public Class uTitleSearchNSave
                     ' Column index 13 is passed on as LawWriteFile's anc_no, so the grid's column
                     ' order must keep that value at position 13.
                     Dim a_titlims As String = gv_lawList.GetFocusedRowCellValue(13)
-                    Dim savefilenanme As String = GetSaveFileName(gv_lawList.GetFocusedRow)
-                    LawWriteFile(1, 1, a_file_path, a_lsid, a_lsiseq, a_LawTitle, a_efyd, a_titlims, incBody, incAD, incAT, incFM, savefilenanme, a_ANC_INFO)
-                    anc_no2 = savefilenanme
+                    Dim a_saveFileName As String = GetSaveFileName(gv_lawList.GetFocusedRow)
+                    LawWriteFile(1, 1, a_file_path, a_lsid, a_lsiseq, a_LawTitle, a_efyd, a_titlims, incBody, incAD, incAT, incFM, a_saveFileName, a_ANC_INFO)
+                    anc_no2 = a_saveFileName
                 Else
                     For rowIndex As Integer = 0 To m_grid_chkm.selection.Count - 1
                         Dim row As DataRowView = m_grid_chkm.selection.Item(rowIndex)

@@ -37,22 +37,22 @@ Partial Public Class uTitleSearchNSave
         Try
 
             Dim isMoving As Boolean = False
-            Dim wdObj As String = ""
+            Dim bodyFilePath As String = ""
             Try
                 ' The file server is tried first. If it returns nothing, the body is fetched over
                 ' HTTP from FILE_PATH, and isMoving stays False so the XML branch below may fetch
                 ' again.
-                wdObj = FileServerLoadUtil.downloadLEOriginalBodyDownload(LawTopType.LawEditorProduct, LS_ID, LSI_SEQ, EF_YD)
-                If wdObj Is Nothing OrElse wdObj.Length = 0 Then
+                bodyFilePath = FileServerLoadUtil.downloadLEOriginalBodyDownload(LawTopType.LawEditorProduct, LS_ID, LSI_SEQ, EF_YD)
+                If bodyFilePath Is Nothing OrElse bodyFilePath.Length = 0 Then
                     Dim fileGbn As Boolean = True
-                    wdObj = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
+                    bodyFilePath = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
                 Else
                     isMoving = True
                 End If
             Catch ex As Exception
                 ' When the first download throws, retry once with the efYd value emptied and any
                 ' later parameters kept. For example, "...&efYd=N&x=1" becomes "...&efYd=&x=1". If
-                ' "&efYd=" is missing or at index 0, no retry is made, wdObj stays empty and
+                ' "&efYd=" is missing or at index 0, no retry is made, bodyFilePath stays empty and
                 ' neither format branch below runs.
                 Dim nPos As Integer = FILE_PATH.IndexOf("&efYd=")
                 If nPos > 0 Then
@@ -60,7 +60,7 @@ Partial Public Class uTitleSearchNSave
                     FILE_PATH = FILE_PATH.Substring(0, nPos) & "&efYd="
                     If tempFILE_PATH.Contains("&") Then FILE_PATH += tempFILE_PATH.Substring(tempFILE_PATH.IndexOf("&"))
                     Dim fileGbn As Boolean = True
-                    wdObj = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
+                    bodyFilePath = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
                 End If
             End Try
             ' The merge type is only in effect while the body is parsed; it is switched to
@@ -75,20 +75,20 @@ Partial Public Class uTitleSearchNSave
 
             ' The format is taken from the extension of the downloaded file path. Anything other
             ' than .xml, .hwp or .hwpx leaves LawBodyStr empty for the parser.
-            Dim sfileNm As String = Path.GetExtension(wdObj)
+            Dim sfileNm As String = Path.GetExtension(bodyFilePath)
             If sfileNm = ".xml" Then
                 '20160217 수정(eflaw -> eflawdown)
                 'OpenApi에는 eflawdown Full URL Data 필요
                 If Not isMoving And FILE_PATH.Contains("eflawdown") Then
                     FILE_PATH = FILE_PATH.Replace("eflawdown", "eflaw")
                     Dim fileGbn As Boolean = True
-                    wdObj = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
+                    bodyFilePath = UtilHttpWeb.HttpKlawFileDownLoad(FILE_PATH, , fileGbn)
                 End If
 
                 Dim oLawXml As New Xml.XmlDocument
                 Try
 
-                    Call UtilContents.loadXml(oLawXml, wdObj)
+                    Call UtilContents.loadXml(oLawXml, bodyFilePath)
                     'xmldocment loadxml하면 일부 특수문자 버그 발생
                 Catch ArgEx As Xml.XmlException
                     ' Malformed XML is reported to the user as a missing body, not as a parser
@@ -100,7 +100,7 @@ Partial Public Class uTitleSearchNSave
                 LawBodyStr = oLawXml.OuterXml
             ElseIf sfileNm = ".hwp" OrElse sfileNm = ".hwpx" Then
                 '20141027 hwp파일에서 로딩
-                ADHwpCtrl.UtilHwp.Open(wdObj, UtilHwpCtrl.OpenModeType.binary)
+                ADHwpCtrl.UtilHwp.Open(bodyFilePath, UtilHwpCtrl.OpenModeType.binary)
                 LawBodyStr = ADHwpCtrl.UtilHwp.GetData
             End If
             Call oTempParser.parseDocument(LawBodyStr, True)
