@@ -402,7 +402,7 @@ Public Class uInnerBylList
     Public Function Grid_Download_Chk(ByVal Chk_Type As Integer)
         Dim hitInfo As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo
         Dim PassChk As Boolean = True
-        Dim yahResult As Boolean
+        Dim answeredYes As Boolean
         hitInfo = GridView2.CalcHitInfo(mMouseHitPoint)
         ' Acts only when the hit point lies on a data row and a valid row is focused.
         If hitInfo.InRow Then
@@ -440,24 +440,24 @@ Public Class uInnerBylList
                         Case 0
                             SetDataDownLoad()
                         Case 1
-                            yahResult = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 삭제하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
-                            If yahResult Then
+                            answeredYes = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 삭제하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
+                            If answeredYes Then
                                 SetDataDownLoad()
                             Else
                                 PassChk = False
                                 Return PassChk
                             End If
                         Case 2
-                            yahResult = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 이동하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
-                            If yahResult Then
+                            answeredYes = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 이동하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
+                            If answeredYes Then
                                 SetDataDownLoad()
                             Else
                                 PassChk = False
                                 Return PassChk
                             End If
                         Case 3
-                            yahResult = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 개정하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
-                            If yahResult Then
+                            answeredYes = MessageHelper.openMessageYesNo("파일이 다운로드 되지 않았습니다. 다운로드 후 개정하시겠습니까?", MessageHelper.DialogType.YesNo) = Windows.Forms.DialogResult.Yes
+                            If answeredYes Then
                                 SetDataDownLoad()
                             Else
                                 PassChk = False
@@ -607,11 +607,11 @@ Public Class uInnerBylList
                     Exit Sub
                 End If
 
-                Dim yahHwpData As String = LawViewMainLawData.LawViewLawSubUtil(Me._lawViewType, Nothing).GetLawData(Val8).LawViewHwpData(FrameWork.Com.LawWorkDetType.One).HwpDataORG
+                Dim orgHwpData As String = LawViewMainLawData.LawViewLawSubUtil(Me._lawViewType, Nothing).GetLawData(Val8).LawViewHwpData(FrameWork.Com.LawWorkDetType.One).HwpDataORG
 
                 ' With neither a source nor a stored original there is nothing to fetch. The entry
                 ' is marked Null, made this view's current entry, and the list is rebuilt.
-                If UtilString.nvl(Val9).Trim = "" AndAlso UtilString.nvl(yahHwpData).Trim = "" Then
+                If UtilString.nvl(Val9).Trim = "" AndAlso UtilString.nvl(orgHwpData).Trim = "" Then
                     LawViewMainLawData.LawViewLawSubUtil(lawViewType, Nothing).GetLawData(Val8).LawViewDataFileStateType = LawViewDataFileStateType.Null
 
                     If Me._lawViewType = Com.LawViewType.ATView Then

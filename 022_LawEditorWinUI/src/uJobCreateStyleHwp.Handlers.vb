@@ -330,8 +330,8 @@ Partial Public Class uJobCreateStyleHwp
     End Sub
 
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
-        Dim aa As New HwpRelLawAndJo
-        aa.makesRelLawDocList()
+        Dim relLawAndJo As New HwpRelLawAndJo
+        relLawAndJo.makesRelLawDocList()
     End Sub
 
 #End Region

@@ -367,8 +367,8 @@ Partial Public Class uReferCheckOtherLaw
         Me.select_ls_id = ""
         Me.btn_findRefer.Select()
 
-        Dim testKla As frmLawSearchPop = New frmLawSearchPop(Me.workspaceDataList, Me.frmMain, Me.parentForm, "uReferCheckOtherLaw", Me.cb_LawType.SelectedIndex, Me.cb_LawSubType.SelectedIndex, Me.txt_lawName.Text)
-        LawUtilCom.FormShow(testKla, Me.parentForm, False, False)
+        Dim lawSearchPop As frmLawSearchPop = New frmLawSearchPop(Me.workspaceDataList, Me.frmMain, Me.parentForm, "uReferCheckOtherLaw", Me.cb_LawType.SelectedIndex, Me.cb_LawSubType.SelectedIndex, Me.txt_lawName.Text)
+        LawUtilCom.FormShow(lawSearchPop, Me.parentForm, False, False)
     End Sub
 #End Region
 

@@ -713,7 +713,7 @@ Public Class uReferRevIndexHistory
         Dim ef_yd As String = reqNode.GetDisplayText(4)     '시행일
         Dim ls_ctxt_seq As String = reqNode.GetDisplayText(0)     '법령본문이력순번
         Dim item_data_path = reqNode.GetDisplayText(5)
-        Dim content_titile As New List(Of String)
+        Dim content_title As New List(Of String)
         Dim content_res As String()
 
         Dim revision_ctxt As String = ""
@@ -754,7 +754,7 @@ Public Class uReferRevIndexHistory
                 If i < sa_jo.Length Then
                     content_itm = content_itm.Replace(sa_jo(i), RevisionResouce.REV_MARKTAG_PAIR(5, 0) & sa_jo(i) & RevisionResouce.REV_MARKTAG_PAIR(5, 1))
                 End If
-                content_titile.Add(content_itm)
+                content_title.Add(content_itm)
             Next
         Next
 
@@ -774,7 +774,7 @@ Public Class uReferRevIndexHistory
         requestHwpCtrl.UtilHwp.InsertEnter(True)
         requestHwpCtrl.UtilHwp.InsertEnter(True)
 
-        uContentsDetailSearch.updateHwpData(requestHwpCtrl, "BODY", content_titile.ToArray, content)
+        uContentsDetailSearch.updateHwpData(requestHwpCtrl, "BODY", content_title.ToArray, content)
 
     End Sub
 
@@ -894,11 +894,11 @@ Public Class uReferRevIndexHistory
                     ' Both sides drop revision-history notes and collapse double spaces before
                     ' comparing. A version that differs only in those notes therefore counts as
                     ' unchanged. foundBodyContents keeps the unstripped text.
-                    Dim ncalla As String = UtilString.removeRevisionHistory(bodyContent)
-                    bodyContent = UtilString.TrimDblSpace(ncalla).Trim
+                    Dim bodyWithoutHistory As String = UtilString.removeRevisionHistory(bodyContent)
+                    bodyContent = UtilString.TrimDblSpace(bodyWithoutHistory).Trim
 
-                    Dim requestcalla As String = UtilString.removeRevisionHistory(requestIndexContents)
-                    requestIndexContents = UtilString.TrimDblSpace(requestcalla).Trim
+                    Dim requestWithoutHistory As String = UtilString.removeRevisionHistory(requestIndexContents)
+                    requestIndexContents = UtilString.TrimDblSpace(requestWithoutHistory).Trim
 
                     '=========================================================================================================
                     If bodyContent.Equals(requestIndexContents) Then

@@ -265,18 +265,18 @@ Public Class uSubAncList
                     End If
 
                     For Each efcondition As String In CONDITION_DATE.Split(",")
-                        Dim cpnt As Integer = 0
-                        cpnt = UtilString.getMatchFirstDigit(efcondition)
+                        Dim periodCount As Integer = 0
+                        periodCount = UtilString.getMatchFirstDigit(efcondition)
 
 
                         ' A condition containing both Y and M applies only the years. A count of
                         ' zero leaves the date unchanged.
-                        If efcondition.Contains("Y") And cpnt > 0 Then
-                            rawAncYd = rawAncYd.AddYears(cpnt)
-                        ElseIf efcondition.Contains("M") And cpnt > 0 Then
-                            rawAncYd = rawAncYd.AddMonths(cpnt)
-                        ElseIf efcondition.Contains("D") And cpnt > 0 Then
-                            rawAncYd = rawAncYd.AddDays(cpnt)
+                        If efcondition.Contains("Y") And periodCount > 0 Then
+                            rawAncYd = rawAncYd.AddYears(periodCount)
+                        ElseIf efcondition.Contains("M") And periodCount > 0 Then
+                            rawAncYd = rawAncYd.AddMonths(periodCount)
+                        ElseIf efcondition.Contains("D") And periodCount > 0 Then
+                            rawAncYd = rawAncYd.AddDays(periodCount)
                         End If
                     Next
 
