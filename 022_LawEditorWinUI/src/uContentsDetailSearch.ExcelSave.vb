@@ -47,13 +47,13 @@ Partial Public Class uContentsDetailSearch
 
     '2012.6.14 추가
     '프로토타입 엑셀생성
-    '<param name="searTypeDesc">타 시스템과 연계할 목적으로 검색 조문 설명 예) "[시행 2012. 2. 22.]" </param>
+    '<param name="searchTypeDesc">타 시스템과 연계할 목적으로 검색 조문 설명 예) "[시행 2012. 2. 22.]" </param>
     Private Sub btn_saveExcel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_saveExcel.Click
         requestSaveExcel("본문") '본문
     End Sub
 
     Sub requestSaveExcel( _
-          ByVal searTypeDesc As String _
+          ByVal searchTypeDesc As String _
         )
 
         ' An empty grid shows a message and writes no file.
@@ -246,7 +246,7 @@ Partial Public Class uContentsDetailSearch
                 Next
 
                 'Excel로 내보내기
-                UtilExcel.saveExcel(Me.saveFD_gv, reqJobTitle_gv & " 목록 저장(" & searTypeDesc & ", " & saveFileName & " 외)", xlsCellList, xlsData, True)
+                UtilExcel.saveExcel(Me.saveFD_gv, reqJobTitle_gv & " 목록 저장(" & searchTypeDesc & ", " & saveFileName & " 외)", xlsCellList, xlsData, True)
             Catch tEx As ThreadInterruptedException
                 'NULL LOG
             Catch tEx As ThreadAbortException

@@ -253,7 +253,7 @@ Public Class uInnerBylList
         End Try
     End Sub
 
-    Public Sub SetChangeCurrent(ByVal ChangeType As String, ByVal CurLawKey As String, Optional ByVal CurrentColunm As String = "", Optional ByVal RevisionColunm As String = "")
+    Public Sub SetChangeCurrent(ByVal ChangeType As String, ByVal CurLawKey As String, Optional ByVal CurrentColumn As String = "", Optional ByVal RevisionColumn As String = "")
         Dim tblLaw As New DataTable
         tblLaw.Clear()
         tblLaw = LawViewMainLawData.LawViewLawSubUtil(lawViewType, Nothing).GetLawDataTable
@@ -978,17 +978,17 @@ Public Class uInnerBylList
     ''' <summary>
     ''' Looks for an exact Val1 match in the AT list first, then in the FM list, either as given or
     ''' rewritten from "별지 제N호서식" to "서식 N호". The index is within whichever table matched, so it
-    ''' alone does not tell which list. The row comes back through adobtData, which is Nothing
+    ''' alone does not tell which list. The row comes back through adoptData, which is Nothing
     ''' alongside -1 when nothing matches.
     ''' </summary>
-    Public Function getAdoptATFMObject(ByRef adobtData As DataRow, ByVal indexDesc As String) As Integer
+    Public Function getAdoptATFMObject(ByRef adoptData As DataRow, ByVal indexDesc As String) As Integer
         Dim _copyGadoTable As DataTable = LawViewMainLawData.LawViewLawSubUtil(Com.LawViewType.ATView, Nothing).GetLawDataTable
         Dim _copySikTable As DataTable = LawViewMainLawData.LawViewLawSubUtil(Com.LawViewType.FMView, Nothing).GetLawDataTable
 
         For index As Integer = 0 To _copyGadoTable.Rows.Count - 1
             Dim dr As DataRow = _copyGadoTable.Rows(index)
             If dr("Val1").Equals(indexDesc) Then
-                adobtData = dr
+                adoptData = dr
                 Return index
 
             End If
@@ -997,12 +997,12 @@ Public Class uInnerBylList
         For index As Integer = 0 To _copySikTable.Rows.Count - 1
             Dim dr As DataRow = _copySikTable.Rows(index)
             If dr("Val1").Equals(indexDesc) Or dr("Val1").Equals(indexDesc.Replace("서식", "").Replace("별지 제", "서식 ")) Then
-                adobtData = dr
+                adoptData = dr
                 Return index
             End If
         Next
 
-        adobtData = Nothing
+        adoptData = Nothing
         Return -1
     End Function
 

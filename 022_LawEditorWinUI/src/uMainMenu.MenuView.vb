@@ -200,10 +200,10 @@ Partial Public Class uMainMenu
     ''' Recursive. It sums the widths of visible controls whose exact type is MenuGroupControl, at
     ''' every nesting level. Subclasses do not match the type-name comparison.
     ''' </summary>
-    Private Function GetGroupTotSize(ByVal contols As Control.ControlCollection) As Integer
+    Private Function GetGroupTotSize(ByVal controls As Control.ControlCollection) As Integer
         Dim nTotSize As Integer = 0
 
-        For Each ctl As Control In contols
+        For Each ctl As Control In controls
             If ctl.Visible AndAlso ctl.GetType().ToString() = gettype(MenuGroupControl).ToString() Then
                 nTotSize += ctl.Width
             End If

@@ -77,10 +77,10 @@ Partial Public Class uMainMenu
     ' ★★★★★★ 메뉴 사이즈 동적 조정 ★★★★★★★ 
     ' ★★★★★★ 메뉴 사이즈 동적 조정 ★★★★★★★ 
     ' 새로운 메뉴 추가시 폰트 사이즈 조절 하여 원하는 위치로 조정
-    Public Sub LawFormInit(ByVal contols As  _
+    Public Sub LawFormInit(ByVal controls As  _
                            Control.ControlCollection)
 
-        For Each ctrl As Control In contols
+        For Each ctrl As Control In controls
             Dim sType As String = ctrl.GetType.ToString
             ' Types are compared by full name, so only exact types match here. A control derived
             ' from MenuGroupControl, SimpleButton, LabelControl or FlowLayoutPanel gets none of

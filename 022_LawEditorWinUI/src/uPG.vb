@@ -219,6 +219,6 @@ Public Class uPG
         End Try
     End Sub
 
-    Public Delegate Sub DelegateRemoveItems(ByVal ConuntNo As String, ByVal obj As uPG)
+    Public Delegate Sub DelegateRemoveItems(ByVal CountNo As String, ByVal obj As uPG)
     Public Delegate Sub DelegateOrgName(ByVal strCurrentOrgName As String, ByRef obj As uPG)
 End Class
