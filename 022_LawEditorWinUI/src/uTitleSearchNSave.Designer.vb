@@ -91,7 +91,7 @@ Partial Class uTitleSearchNSave
     Friend WithEvents bt_search As LawEditor.FrameWork.Com.LawBtn
     Friend WithEvents LayoutControlItem17 As DevExpress.XtraLayout.LayoutControlItem
 
-    Public m_data_tble As DataTable
+    Public m_data_table As DataTable
     Private m_grid_chkm As GridCheckMarksSelection
     Private ParentForm As System.Windows.Forms.Form
 End Class

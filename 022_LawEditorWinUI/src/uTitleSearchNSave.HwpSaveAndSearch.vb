@@ -351,9 +351,9 @@ Partial Public Class uTitleSearchNSave
 
         ' The count label is filled only when a result table exists; otherwise it stays blank from
         ' the reset above.
-        If m_data_tble Is Nothing OrElse m_data_tble.Rows Is Nothing Then
+        If m_data_table Is Nothing OrElse m_data_table.Rows Is Nothing Then
         Else
-            lbl_TotalCount.Text = " * 검색결과 : " & m_data_tble.Rows.Count & "개 법령"
+            lbl_TotalCount.Text = " * 검색결과 : " & m_data_table.Rows.Count & "개 법령"
         End If
 
     End Sub

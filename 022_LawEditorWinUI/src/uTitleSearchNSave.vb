@@ -17,10 +17,10 @@ Partial Public Class uTitleSearchNSave
     Private m_file_path As String = ""
 #End Region
 
-    Public Sub New(ByVal innn As Form)
+    Public Sub New(ByVal ownerForm As Form)
         InitializeComponent()
 
-        ParentForm = innn
+        ParentForm = ownerForm
 
         ' The check-mark selection attaches to the grid view, which exists only after
         ' InitializeComponent.
@@ -320,8 +320,8 @@ Partial Public Class uTitleSearchNSave
 
             Dim lawTypeStr As String = fn_lawTypeChk(selectType)
             '화면 목록 초기화 및 선택해제
-            m_data_tble = gd_lawList.DataSource
-            m_data_tble.Clear()
+            m_data_table = gd_lawList.DataSource
+            m_data_table.Clear()
             m_grid_chkm.ClearSelection()
 
             Dim strText As String = getstrText
@@ -375,11 +375,11 @@ Partial Public Class uTitleSearchNSave
 
                 For Each drw As DataRow In httpHtml.Rows
                     Dim rowt As DataRow
-                    rowt = m_data_tble.NewRow
+                    rowt = m_data_table.NewRow
                     ' Each row's cnt is the table's row count before the add, so numbering is
                     ' zero-based and restarts per search: the first result gets 0 and the third
                     ' gets 2.
-                    rowt(0) = m_data_tble.Rows.Count          'cnt
+                    rowt(0) = m_data_table.Rows.Count          'cnt
                     ' These positional indexes follow the order in which SetGridColumn adds the
                     ' columns, so reordering columns there shifts every value here. Index 13 is
                     ' the lawshow column, and lawDelete at 14 is never filled.
@@ -398,7 +398,7 @@ Partial Public Class uTitleSearchNSave
                     rowt(13) = drw("ANC_NO") '발령번호
 
                     m_row_cnt = m_row_cnt + 1
-                    m_data_tble.Rows.Add(rowt)
+                    m_data_table.Rows.Add(rowt)
 
                 Next
             Catch thex As Threading.ThreadAbortException
@@ -422,7 +422,7 @@ Partial Public Class uTitleSearchNSave
         End Try
 
         ' Columns are fitted after the rows are in, so long titles set the width.
-        Me.gd_lawList.DataSource = m_data_tble
+        Me.gd_lawList.DataSource = m_data_table
 
         ' 제목길이가 길어서 다시..
         Me.gv_lawList.BestFitColumns()
