@@ -64,7 +64,7 @@ Partial Public Class uCommandDetailSearch
         ' month, and it relies on an implicit String-to-Date conversion under the current
         ' culture.
         dtpStart.Value = (Now.Year - 5).ToString & "-" & Now.Month.ToString & "-01"
-        strStartData = Format(dtpStart.Value, "yyyyMMdd").ToString
+        strStartDate = Format(dtpStart.Value, "yyyyMMdd").ToString
         ' InitializeComponent() 호출 뒤에 초기화 코드를 추가하십시오.
         detail_search = New uContentsDetailSearch(ParentForm, Me, Me.saveFD, "개정문 검색", Me.gv_joContentsList, Me.txt_searchText_lawName, Me.txt_searchText_except, Me.txt_searchText_contents, Me.txt_searchText_title, Me.cb_incSpecChars, Me.cb_banAllJoContents, Me.cb_searchWholeIndex, Me.cb_LawType, Me.cb_LawSubType, Me.cb_orgcd, Me.lbl_TotalCount, "19000101")
         ' The parameter has the same name as this field, so Me. is required here. Load casts
@@ -95,12 +95,12 @@ Partial Public Class uCommandDetailSearch
         If chkDate.Checked Then
             ' The date filter applies only while chkDate is checked. Otherwise the search
             ' starts at 19010101.
-            strStartData = Format(dtpStart.Value, "yyyyMMdd").ToString
+            strStartDate = Format(dtpStart.Value, "yyyyMMdd").ToString
         Else
-            strStartData = "19010101"
+            strStartDate = "19010101"
         End If
         ' This must be set before requestSearchDetail. It always holds eight digits, yyyyMMdd.
-        detail_search.strStartDate = strStartData
+        detail_search.strStartDate = strStartDate
 
         detail_search.requestSearchDetail()
 

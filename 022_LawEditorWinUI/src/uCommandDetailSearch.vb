@@ -8,7 +8,7 @@ Partial Public Class uCommandDetailSearch
 
     Public lawSubType As String
     '' 기존 컨트롤 내용
-    Public strStartData As String
+    Public strStartDate As String
 
     Public Property HwpData As String
 
