@@ -96,25 +96,25 @@ Partial Public Class uMainMenu
 
         Dim fnt As New Font("굴림", 9)
 
-        Dim btnNewFolder As New BarButtonItem()
-        btnNewFolder.Name = "btnPmOpenListDel"
-        btnNewFolder.Caption = "비우기"
-        btnNewFolder.Appearance.Font = fnt
-        btnNewFolder.Tag = LawMenuEventType.FileOpenListDel
+        Dim btnOpenListDel As New BarButtonItem()
+        btnOpenListDel.Name = "btnPmOpenListDel"
+        btnOpenListDel.Caption = "비우기"
+        btnOpenListDel.Appearance.Font = fnt
+        btnOpenListDel.Tag = LawMenuEventType.FileOpenListDel
 
         ' A separator is added only when file entries exist above it.
         If pmOpen.ItemLinks.Count > 0 Then
-            pmOpen.AddItem(btnNewFolder).BeginGroup = True
+            pmOpen.AddItem(btnOpenListDel).BeginGroup = True
         Else
-            pmOpen.AddItem(btnNewFolder)
+            pmOpen.AddItem(btnOpenListDel)
         End If
 
-        Dim btnNewFolder2 As New BarButtonItem()
-        btnNewFolder2.Name = "btnPmOpenListNotExistDel"
-        btnNewFolder2.Caption = "존재하지 않는 파일 지우기"
-        btnNewFolder2.Appearance.Font = fnt
-        btnNewFolder2.Tag = LawMenuEventType.FileOpenListNotExistDel
-        pmOpen.AddItem(btnNewFolder2)
+        Dim btnOpenListNotExistDel As New BarButtonItem()
+        btnOpenListNotExistDel.Name = "btnPmOpenListNotExistDel"
+        btnOpenListNotExistDel.Caption = "존재하지 않는 파일 지우기"
+        btnOpenListNotExistDel.Appearance.Font = fnt
+        btnOpenListNotExistDel.Tag = LawMenuEventType.FileOpenListNotExistDel
+        pmOpen.AddItem(btnOpenListNotExistDel)
 
 
         ' The server open entry is the menu's own item, which SetMenuServer enables for a signed-in user.

@@ -97,16 +97,16 @@ Partial Public Class uMainMenu
                 CType(ctrl, MenuGroupControl).Appearance.Font = New Font("굴림", 9.0!)
 
                 For Each o As Object In CType(ctrl, MenuGroupControl).Controls
-                    Dim t1 As String = o.GetType.ToString
-                    If t1 = GetType(SimpleButton).ToString Then
+                    Dim childType As String = o.GetType.ToString
+                    If childType = GetType(SimpleButton).ToString Then
                         CType(o, SimpleButton).Font = New Font("굴림", 5.0!)
-                    ElseIf t1 = GetType(LabelControl).ToString Then
+                    ElseIf childType = GetType(LabelControl).ToString Then
                         CType(o, LabelControl).Font = New Font("굴림", 5.0!)
-                    ElseIf t1 = GetType(BarButtonItem).ToString Then
+                    ElseIf childType = GetType(BarButtonItem).ToString Then
                         CType(o, BarButtonItem).Appearance.Font = New Font("굴림", 9.0!)
-                    ElseIf t1 = GetType(BarSubItem).ToString Then
+                    ElseIf childType = GetType(BarSubItem).ToString Then
                         CType(o, BarSubItem).Appearance.Font = New Font("굴림", 9.0!)
-                    ElseIf t1 = GetType(DropDownButton).ToString Then
+                    ElseIf childType = GetType(DropDownButton).ToString Then
                         CType(o, DropDownButton).Appearance.Font = New Font("굴림", 5.0!)
                     End If
                 Next
