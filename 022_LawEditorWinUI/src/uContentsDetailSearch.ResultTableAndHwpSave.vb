@@ -478,20 +478,20 @@ Partial Public Class uContentsDetailSearch
         Try
             hwp.UtilHwp.Open(String.Format("{0}\{1}", UtilFolder.GetDocFolder, LawEditor.FrameWork.Resource.RFiles.COM_TMPT_02), OpenModeType.View, False)
 
-            Dim t1 As String = txt_searchText_contents_gv.Text.Trim
+            Dim searchTitle As String = txt_searchText_contents_gv.Text.Trim
             ' The name becomes the contents text, the title text, or "contents, title" when both
             ' are filled.
-            If t1.Length = 0 And txt_searchText_title_gv.Text.Trim.Length > 0 Then
-                t1 = txt_searchText_title_gv.Text.Trim
+            If searchTitle.Length = 0 And txt_searchText_title_gv.Text.Trim.Length > 0 Then
+                searchTitle = txt_searchText_title_gv.Text.Trim
             ElseIf txt_searchText_title_gv.Text.Trim.Length > 0 Then
-                t1 = t1 + ", " + txt_searchText_title_gv.Text.Trim
+                searchTitle = searchTitle + ", " + txt_searchText_title_gv.Text.Trim
             End If
 
             ' The title is also the default file name below, so "*", which Windows file names
             ' cannot contain, is replaced.
-            t1 = t1.Replace("*", " ")
+            searchTitle = searchTitle.Replace("*", " ")
 
-            Dim str As String = reqJobTitle_gv & " 결과 (" & Chr(-24144) & UtilString.replaceAll(t1, ", ", Chr(-24144) & ", " & Chr(-24144)) & Chr(-24143) & ")"
+            Dim str As String = reqJobTitle_gv & " 결과 (" & Chr(-24144) & UtilString.replaceAll(searchTitle, ", ", Chr(-24144) & ", " & Chr(-24144)) & Chr(-24143) & ")"
             title = str
 
             saveFD_gv.Title = reqJobTitle_gv & " 결과 PC저장"

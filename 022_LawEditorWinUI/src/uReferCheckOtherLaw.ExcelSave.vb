@@ -131,9 +131,9 @@ Partial Public Class uReferCheckOtherLaw
                 head_hwp.UtilHwp.hwpCtrlSetFont(10, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2, False, False, False, "")
 
                 '첨부했있는 목록 처리
-                Dim mpChk As Boolean = True
-                Dim sHstr As String = ""
-                Dim mpHstr As String = ""
+                Dim noBodyRowSelected As Boolean = True
+                Dim attachedIndexList As String = ""
+                Dim prevTargetIndex As String = ""
                 For intX As Integer = 0 To gv_referList.RowCount - 1
                     If gridCheckMarksSelection.IsRowSelected(intX) = True Then
 
@@ -141,28 +141,28 @@ Partial Public Class uReferCheckOtherLaw
                         Dim targetType As String = gv_referList.GetRowCellValue(intX, "col_targetType")
 
                         If targetType = "본문" Or targetType = "부칙" Then
-                            mpChk = False
+                            noBodyRowSelected = False
                         Else
                             ' Only a change from the previous selected row's index adds an entry,
                             ' so indices A, A, B, A list as A, B, A; body and addendum rows also
-                            ' update mpHstr.
-                            If mpHstr <> targetIndex Then
-                                sHstr = sHstr & vbCrLf & "    - " & targetIndex
+                            ' update prevTargetIndex.
+                            If prevTargetIndex <> targetIndex Then
+                                attachedIndexList = attachedIndexList & vbCrLf & "    - " & targetIndex
                             End If
                         End If
 
-                        mpHstr = targetIndex
+                        prevTargetIndex = targetIndex
                     End If
                 Next
 
 
                 ' The attachment list is written only when no selected row is body or addendum
                 ' text; with nothing selected the heading is still written with an empty list.
-                If mpChk Then
+                If noBodyRowSelected Then
                     head_hwp.UtilHwp.InsertEnter(True)
                     head_hwp.UtilHwp.InsertEnter(True)
                     head_hwp.UtilHwp.InsertText("■ 첨부 별지목록")
-                    head_hwp.UtilHwp.InsertText(sHstr)
+                    head_hwp.UtilHwp.InsertText(attachedIndexList)
                 End If
 
                 Dim cur_select_parti As String = ""
