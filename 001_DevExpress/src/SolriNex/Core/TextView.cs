@@ -1605,7 +1605,7 @@ namespace DevExpress.SolriNex.Core
 			int baseLineIndexOffset	= offset - 1;
 			// The NEAREST flag maps a hidden position to the closest visible position in the top
 			// layer.
-			Option<DevExpress.ZenmeRix.Common.Tuple<int, int>> deepLineInfo = TextLayerUtils.DeeperLayerLineIndexToLocal(visibleLayer, DeeperLayerLineIndexToLocalFlags.DLLILTLF_NEAREST, vsTextLayer, baseLineIndex, baseLineIndexOffset);
+			Option<DevExpress.ZenmeRix.Common.Tuple<int, int>> deepLineInfo = TextLayerUtils.DeeperLayerLineIndexToLocal(visibleLayer, DeeperLayerLineIndexToLocalFlags.DLI_CLOSEST, vsTextLayer, baseLineIndex, baseLineIndexOffset);
 			if (deepLineInfo.IsNone)
 				return SourcePoint.Empty;
 
@@ -3427,11 +3427,11 @@ namespace DevExpress.SolriNex.Core
 			get
 			{
 				// Falls back to false if the property container or the property cannot be read.
-				return GetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewGeneral_VirtualSpace, false);
+				return GetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewLangOpt_VirtualSpace, false);
 			}
 			set
 			{
-				SetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewGeneral_VirtualSpace, value);
+				SetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewLangOpt_VirtualSpace, value);
 			}
 		}
 
@@ -3443,11 +3443,11 @@ namespace DevExpress.SolriNex.Core
 		{
 			get
 			{
-				return GetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewGeneral_WordWrap, false);
+				return GetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewLangOpt_WordWrap, false);
 			}
 			set
 			{
-				SetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewGeneral_WordWrap, value);
+				SetBooleanProperty(VSEDITPROPID.VSEDITPROPID_ViewLangOpt_WordWrap, value);
 			}
 		}
 

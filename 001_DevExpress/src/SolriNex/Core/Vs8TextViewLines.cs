@@ -332,7 +332,7 @@ namespace DevExpress.SolriNex.Core
 					continue;
 
 				LineStateFlags flags = LineStateFlags.InRegion;
-				if (regionState == (uint)_HIDDENREGION_STATE.hrsExpanded)
+				if (regionState == (uint)HIDDEN_REGION_STATE.hrsExpanded)
 					flags |= LineStateFlags.RegionExpanded;
 
 				// Span lines are zero-based and index _LineStates directly. Public line numbers

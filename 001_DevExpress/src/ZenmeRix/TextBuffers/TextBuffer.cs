@@ -585,7 +585,7 @@ namespace DevExpress.ZenmeRix.TextBuffers {
         void IVsFinalTextChangeCommitEvents.OnChangesCommitted(uint dwGestureFlags, TextSpan[] ptsChanged) {
             // Only the first changed span is reported.
             TextSpan span = ptsChanged[0];
-            EventNexus.OnTextBufferChangesCommitted(new TextBufferChangesCommittedEventArgs(this, (ChangeCommitFlags)dwGestureFlags, new SourceRange(span.iStartLine + 1, span.iStartIndex + 1, span.iEndLine + 1, span.iEndIndex + 1)));
+            EventNexus.OnTextBufferChangesCommitted(new TextBufferChangesCommittedEventArgs(this, (ChangeCommitGestureFlags)dwGestureFlags, new SourceRange(span.iStartLine + 1, span.iStartIndex + 1, span.iEndLine + 1, span.iEndIndex + 1)));
         }
 
         public ITextBufferLock AddLock() {

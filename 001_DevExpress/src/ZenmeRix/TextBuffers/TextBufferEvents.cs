@@ -1,5 +1,6 @@
 using System;
 using System.Text;
+using Microsoft.VisualStudio.TextManager.Interop;
 
 using DevExpress.SolriNex.Core;
 using DevExpress.SolriNex.StructuralParser;
@@ -212,10 +213,10 @@ namespace DevExpress.ZenmeRix.TextBuffers
 	/// </summary>
 	public class TextBufferChangesCommittedEventArgs : TextBufferEventArgs
 	{
-		private ChangeCommitFlags m_Flags;
+		private ChangeCommitGestureFlags m_Flags;
 		private SourceRange m_Range;
 
-		internal TextBufferChangesCommittedEventArgs(ITextBuffer textBuffer, ChangeCommitFlags flags, SourceRange range) : base(textBuffer)
+		internal TextBufferChangesCommittedEventArgs(ITextBuffer textBuffer, ChangeCommitGestureFlags flags, SourceRange range) : base(textBuffer)
 		{
 			m_Flags = flags;
 			m_Range = range;
@@ -229,7 +230,7 @@ namespace DevExpress.ZenmeRix.TextBuffers
 		/// <summary>
 		/// Gets the object's flags.
 		/// </summary>
-		public ChangeCommitFlags Flags
+		public ChangeCommitGestureFlags Flags
 		{
 			get { return m_Flags; }
 		}
