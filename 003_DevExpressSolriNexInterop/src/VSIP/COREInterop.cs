@@ -119,7 +119,7 @@ namespace DevExpress.SolriNex.Interop.VSIP
 		int SetClientData(int data);
 
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int Invalidate(vsChangeSyntheticRegionFlags flags);
+		int Invalidate(CHANGE_SYNTHETIC_REGION_FLAGS flags);
 
 		[MethodImpl(MethodImplOptions.PreserveSig)]
 		int IsValid([MarshalAs(UnmanagedType.Bool)]out bool valid);
@@ -144,7 +144,7 @@ namespace DevExpress.SolriNex.Interop.VSIP
 		/// produces cannot be reported back to the host.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		void OnSyntheticRegionChange([MarshalAs(UnmanagedType.Interface)]IVsSyntheticRegion syntheticRegion, vsSyntheticRegionEvent eventCode);
+		void OnSyntheticRegionChange([MarshalAs(UnmanagedType.Interface)]IVsSyntheticRegion syntheticRegion, SYNTHETIC_REGION_EVENT eventCode);
 
 		[MethodImpl(MethodImplOptions.PreserveSig)]
 		int GetTipText([MarshalAs(UnmanagedType.Interface)]IVsSyntheticRegion syntheticRegion, out string text);
@@ -192,14 +192,14 @@ namespace DevExpress.SolriNex.Interop.VSIP
 		/// pointer is not meant to be read.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int AddSyntheticRegions(vsChangeSyntheticRegionFlags flags, int regionCount, IntPtr regions, [MarshalAs(UnmanagedType.Interface)] out IVsEnumSyntheticRegions syntheticRegionEnum);
+		int AddSyntheticRegions(CHANGE_SYNTHETIC_REGION_FLAGS flags, int regionCount, IntPtr regions, [MarshalAs(UnmanagedType.Interface)] out IVsEnumSyntheticRegions syntheticRegionEnum);
 
 		/// <summary>
 		/// range is passed by ref, so the TextSpan is copied in, and any change the host makes to
 		/// it is copied back out.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int EnumSyntheticRegions(vsFindSyntheticRegionFlags flags, int cookie, ref TextSpan range, [MarshalAs(UnmanagedType.Interface)] out IVsEnumSyntheticRegions syntheticRegionEnum);
+		int EnumSyntheticRegions(FIND_SYNTHETIC_REGION_FLAGS flags, int cookie, ref TextSpan range, [MarshalAs(UnmanagedType.Interface)] out IVsEnumSyntheticRegions syntheticRegionEnum);
 
 		[MethodImpl(MethodImplOptions.PreserveSig)]
 		int UnadviseClient();
@@ -403,17 +403,17 @@ namespace DevExpress.SolriNex.Interop.VSIP
 	public interface IVsTextEditorPropertyContainer
 	{
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int GetProperty(vsEditPropId propId, out object value);
+		int GetProperty(VSEDITPROPID propId, out object value);
 
 		/// <summary>
 		/// value is marshalled as a VARIANT. It must hold the type the property expects, or the
 		/// host returns a failure code.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int SetProperty(vsEditPropId propId, object value);
+		int SetProperty(VSEDITPROPID propId, object value);
 
 		[MethodImpl(MethodImplOptions.PreserveSig)]
-		int RemoveProperty(vsEditPropId propId);
+		int RemoveProperty(VSEDITPROPID propId);
 	}
 	
 	[Guid("0BF16544-9CEC-40E1-80B1-E467E21B97FE")]

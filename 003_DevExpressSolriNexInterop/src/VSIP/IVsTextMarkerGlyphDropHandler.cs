@@ -20,8 +20,8 @@ namespace DevExpress.SolriNex.Interop.VSIP
         /// performs it; both return the outcome in dropResult.
         /// </summary>
         [PreserveSig]
-        int QueryDropLocation(int reserved, [MarshalAs(UnmanagedType.Interface)] IVsTextView view, [MarshalAs(UnmanagedType.Interface)] IVsTextBuffer buffer, int line, int index, out vsCustomDropHandlerFlags dropResult);
+        int QueryDropLocation(int reserved, [MarshalAs(UnmanagedType.Interface)] IVsTextView view, [MarshalAs(UnmanagedType.Interface)] IVsTextBuffer buffer, int line, int index, out CUSTOM_DROP_HANDLER_FLAGS dropResult);
         [PreserveSig]
-        int DropAtLocation(int reserved, [MarshalAs(UnmanagedType.Interface)] IVsTextView view, [MarshalAs(UnmanagedType.Interface)] IVsTextBuffer buffer, int line, int index, out vsCustomDropHandlerFlags dropResult);
+        int DropAtLocation(int reserved, [MarshalAs(UnmanagedType.Interface)] IVsTextView view, [MarshalAs(UnmanagedType.Interface)] IVsTextBuffer buffer, int line, int index, out CUSTOM_DROP_HANDLER_FLAGS dropResult);
     }
 }

@@ -10,15 +10,15 @@ namespace DevExpress.SolriNex.Interop.VSIP
     public interface IVsTextSelectionAction
     {
         [PreserveSig]
-        int GetOrigin(out SelectionState selState);
+        int GetOrigin(out SELECTIONSTATE selState);
         [PreserveSig]
-        int GetDestination(out SelectionState selState);
+        int GetDestination(out SELECTIONSTATE selState);
         /// <summary>
         /// The Set methods take the state by ref to match the native pointer signature.
         /// </summary>
         [PreserveSig]
-        int SetOrigin(ref SelectionState selState);
+        int SetOrigin(ref SELECTIONSTATE selState);
         [PreserveSig]
-        int SetDestination(ref SelectionState selState);
+        int SetDestination(ref SELECTIONSTATE selState);
     }
 }

@@ -11,13 +11,13 @@ namespace DevExpress.SolriNex.Interop.VSIP
     public interface IVsRunningDocumentTable
     {
         [PreserveSig]
-        int RegisterAndLockDocument(VSRDTFLAGS grfRDTLockType, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocument, IntPtr pHier, int itemid, IntPtr punkDocData, out int pdwCookie);
+        int RegisterAndLockDocument(_VSRDTFLAGS grfRDTLockType, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocument, IntPtr pHier, int itemid, IntPtr punkDocData, out int pdwCookie);
         [PreserveSig]
-        int LockDocument(VSRDTFLAGS grfRDTLockType, int dwCookie);
+        int LockDocument(_VSRDTFLAGS grfRDTLockType, int dwCookie);
         [PreserveSig]
-        int UnlockDocument(VSRDTFLAGS grfRDTLockType, int dwCookie);
+        int UnlockDocument(_VSRDTFLAGS grfRDTLockType, int dwCookie);
         [PreserveSig]
-        int FindAndLockDocument(VSRDTFLAGS dwRDTLockType, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocument, out IntPtr ppHier, out int pitemid, out IntPtr ppunkDocData, out int pdwCookie);
+        int FindAndLockDocument(_VSRDTFLAGS dwRDTLockType, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocument, out IntPtr ppHier, out int pitemid, out IntPtr ppunkDocData, out int pdwCookie);
         [PreserveSig]
         int RenameDocument([MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentOld, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentNew, IntPtr pHier, int itemidNew);
         [PreserveSig]
@@ -30,13 +30,13 @@ namespace DevExpress.SolriNex.Interop.VSIP
     public interface IVsRunningDocTableEvents
     {
         [PreserveSig]
-        int OnAfterFirstDocumentLock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        int OnAfterFirstDocumentLock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
-        int OnBeforeLastDocumentUnlock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        int OnBeforeLastDocumentUnlock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
         int OnAfterSave(int docCookie);
         [PreserveSig]
-        int OnAfterAttributeChange(int docCookie, VSRDTATTRIB grfAttribs);
+        int OnAfterAttributeChange(int docCookie, __VSRDTATTRIB grfAttribs);
         [PreserveSig]
         int OnBeforeDocumentWindowShow(int docCookie, [MarshalAs(UnmanagedType.Bool)] bool fFirstShow, [MarshalAs(UnmanagedType.Interface)] IVsWindowFrame pFrame);
         [PreserveSig]
@@ -50,38 +50,38 @@ namespace DevExpress.SolriNex.Interop.VSIP
     public interface IVsRunningDocTableEvents2 : IVsRunningDocTableEvents
     {
         [PreserveSig]
-        new int OnAfterFirstDocumentLock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        new int OnAfterFirstDocumentLock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
-        new int OnBeforeLastDocumentUnlock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        new int OnBeforeLastDocumentUnlock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
         new int OnAfterSave(int docCookie);
         [PreserveSig]
-        new int OnAfterAttributeChange(int docCookie, VSRDTATTRIB grfAttribs);
+        new int OnAfterAttributeChange(int docCookie, __VSRDTATTRIB grfAttribs);
         [PreserveSig]
         new int OnBeforeDocumentWindowShow(int docCookie, [MarshalAs(UnmanagedType.Bool)] bool fFirstShow, [MarshalAs(UnmanagedType.Interface)] IVsWindowFrame pFrame);
         [PreserveSig]
         new int OnAfterDocumentWindowHide(int docCookie, [MarshalAs(UnmanagedType.Interface)] IVsWindowFrame pFrame);
         [PreserveSig]
-        int OnAfterAttributeChangeEx(int docCookie, VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentNew);
+        int OnAfterAttributeChangeEx(int docCookie, __VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentNew);
     }
 
     [Guid("376ED667-F576-458F-B991-2CFD3EBC7B08"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
     public interface IVsRunningDocTableEvents3 : IVsRunningDocTableEvents2
     {
         [PreserveSig]
-        new int OnAfterFirstDocumentLock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        new int OnAfterFirstDocumentLock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
-        new int OnBeforeLastDocumentUnlock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
+        new int OnBeforeLastDocumentUnlock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining);
         [PreserveSig]
         new int OnAfterSave(int docCookie);
         [PreserveSig]
-        new int OnAfterAttributeChange(int docCookie, VSRDTATTRIB grfAttribs);
+        new int OnAfterAttributeChange(int docCookie, __VSRDTATTRIB grfAttribs);
         [PreserveSig]
         new int OnBeforeDocumentWindowShow(int docCookie, [MarshalAs(UnmanagedType.Bool)] bool fFirstShow, [MarshalAs(UnmanagedType.Interface)] IVsWindowFrame pFrame);
         [PreserveSig]
         new int OnAfterDocumentWindowHide(int docCookie, [MarshalAs(UnmanagedType.Interface)] IVsWindowFrame pFrame);
         [PreserveSig]
-        new int OnAfterAttributeChangeEx(int docCookie, VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentNew);
+        new int OnAfterAttributeChangeEx(int docCookie, __VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, [MarshalAs(UnmanagedType.LPWStr)] string pszMkDocumentNew);
         [PreserveSig]
         int OnBeforeSave(int docCookie);
     }

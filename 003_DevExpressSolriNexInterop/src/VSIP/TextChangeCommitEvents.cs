@@ -10,13 +10,13 @@ namespace DevExpress.SolriNex.Interop.VSIP
     [Guid("CE62717C-797D-445F-BC89-1D02C54CCF96"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
     public interface IVsFinalTextChangeCommitEvents
     {
-        void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed);
+        void OnChangesCommitted(ChangeCommitGestureFlags flags, ref TextSpan changed);
     }
 
     [Guid("7F57B996-148B-46DE-A261-B1A02E6D9DBA"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComVisible(true)]
     public interface IVsPreliminaryTextChangeCommitEvents
     {
         [PreserveSig]
-        void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed);
+        void OnChangesCommitted(ChangeCommitGestureFlags flags, ref TextSpan changed);
     }
 }

@@ -530,9 +530,9 @@ namespace DevExpress.SolriNex.Interop.VSIP
 		/// which they arrive.
 		/// </summary>
 		[PreserveSig]
-		void OnChangeClusterOpening( vsChangeClusterFlags flags );
+		void OnChangeClusterOpening( ChangeClusterFlags flags );
 
 		[PreserveSig]
-		void OnChangeClusterClosing( vsChangeClusterFlags flags );
+		void OnChangeClusterClosing( ChangeClusterFlags flags );
 	}
 }

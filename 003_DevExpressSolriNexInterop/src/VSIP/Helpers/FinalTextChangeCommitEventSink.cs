@@ -60,7 +60,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// The span arrives by reference but is passed to handlers by value, so changes a handler
         /// makes to it do not reach the caller.
         /// </summary>
-        public void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed) {
+        public void OnChangesCommitted(ChangeCommitGestureFlags flags, ref TextSpan changed) {
             TextChangeCommittedEventhandler handler = changesCommitted;
             if (handler != null)
                 handler(flags, changed);

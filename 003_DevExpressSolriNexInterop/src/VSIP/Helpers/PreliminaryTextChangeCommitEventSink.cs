@@ -63,7 +63,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// Serves both commit interfaces through one method; handlers cannot tell which interface
         /// made the call.
         /// </summary>
-        public void OnChangesCommitted(vsChangeCommitGestureFlags flags, ref TextSpan changed) {
+        public void OnChangesCommitted(ChangeCommitGestureFlags flags, ref TextSpan changed) {
             TextChangeCommittedEventhandler handler = changesCommitted;
             if (handler != null)
                 handler(flags, changed);

@@ -224,7 +224,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// hidden from IntelliSense so they are not called directly.
         /// </summary>
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public int OnAfterFirstDocumentLock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
+        public int OnAfterFirstDocumentLock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
             // The field is read once, so a removal on another thread between the check and the
             // call cannot leave a null delegate being invoked.
             DocCookieLockEventHandler handler = afterFirstDocumentLock;
@@ -236,7 +236,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
-		public int OnBeforeLastDocumentUnlock(int docCookie, VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
+		public int OnBeforeLastDocumentUnlock(int docCookie, _VSRDTFLAGS dwRDTLockType, int dwReadLocksRemaining, int dwEditLocksRemaining) {
             DocCookieLockEventHandler handler = beforeLastDocumentUnlock;
             if (handler != null)
                 handler(docCookie, dwRDTLockType, dwReadLocksRemaining, dwEditLocksRemaining);
@@ -252,7 +252,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public int OnAfterAttributeChange(int docCookie, VSRDTATTRIB grfAttribs) {
+        public int OnAfterAttributeChange(int docCookie, __VSRDTATTRIB grfAttribs) {
             DocCookieAttribChangeEventHandler handler = afterAttributeChange;
             if (handler != null)
                 handler(docCookie, grfAttribs);
@@ -280,7 +280,7 @@ namespace DevExpress.SolriNex.Interop.VSIP.Helpers {
         /// values. Handlers get them unchanged and must not assume they hold a reference.
         /// </summary>
         [EditorBrowsable(EditorBrowsableState.Never)]
-        public int OnAfterAttributeChangeEx(int docCookie, VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, string pszMkDocumentNew) {
+        public int OnAfterAttributeChangeEx(int docCookie, __VSRDTATTRIB grfAttribs, IntPtr pHierOld, int itemidOld, string pszMkDocumentOld, IntPtr pHierNew, int itemidNew, string pszMkDocumentNew) {
             DocCookieAttribChangeExEventHandler handler = afterAttributeChangeEx;
             if (handler != null)
                 handler(docCookie, grfAttribs, pHierOld, itemidOld, pszMkDocumentOld, pHierNew, itemidNew, pszMkDocumentNew);
