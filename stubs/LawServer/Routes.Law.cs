@@ -408,7 +408,7 @@ namespace LawServer
                 // One row per kind of piece, one per 부칙; a 부칙 or 개정문 row is headed "부칙 <제N호, 2020. 3. 10.>".
                 Func<string, string> dotted = d => d.Length < 8 ? d : int.Parse(d.Substring(0, 4)) + ". " + int.Parse(d.Substring(4, 2)) + ". " + int.Parse(d.Substring(6, 2)) + ".";
                 string yd = law["ANC_YD"], anc = yd.Length < 8 ? "" : " <제" + law["ANC_NO"] + "호, " + dotted(yd) + ">";
-                // 공포정보 as a law's heading prints it, "[시행 2021. 10. 21.] [법률 제18010호, 2021. 4. 20., 제정]": 022 uContentsDetailSearch.7's
+                // 공포정보 as a law's heading prints it, "[시행 2021. 10. 21.] [법률 제18010호, 2021. 4. 20., 제정]": 022 uContentsDetailSearch.ExcelSave's
                 // 목록 저장 reads its kind, number, dates and revision from it.
                 string ancInfo = "[시행 " + dotted(law["EF_YD"]) + "] [" + law["LS_CLS_NM"] + " 제" + law["ANC_NO"] + "호, " + dotted(yd) + ", " + law["RR_CLS_NM"] + "]";
                 foreach (var g in found.GroupBy(p => p.Code == "AD" ? p.Key : p.Type))
