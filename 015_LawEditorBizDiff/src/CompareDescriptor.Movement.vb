@@ -19,7 +19,6 @@ Partial Public Class CompareDescriptor
 
         Dim revvDesc As String = ""
 
-        '[ISSUE-QA-2014-0949] 문제의 핵심 == Bug
         'Category1 : "이동"
         'Category2 : "다른 차수"
         'Category3 : "무관한 Part 간 비교 후 추가 개정문 작성"
@@ -43,7 +42,6 @@ Partial Public Class CompareDescriptor
         'Set up 2014-06-26
         'Change from (m_indx_symb)-->(m_indx_symb_desc)
         '"제2조(정의) ... "를 "제2조의 순번-3"에서 "제2조의 순번-2"로 이동 
-        '2017-09-25 [ISSUE-QA-2017-0034]
         '자 ->나목로 이동되는 경우 정확한 indx_symb_desc를 추출해야함.
         '안그랬다가 나가면 가짜, 가. 가나다 숫자로는 (2)번째이지만 인덱스가 나목로로 나와서 나오는 index가 나목로.
         '추후, 이동 전의 위치가 자목이고 이동후 위치가 나목로인 경우 케이스에서 가짜, 나목로로 기재되어 이상해진다.
@@ -67,7 +65,6 @@ Partial Public Class CompareDescriptor
         End If
 
         '하위 계층 차이가 있거나 개정정보가 두건 이하이면서 별표이면 원문색인을 별표로 출력해야 한다
-        '[ISSUE-QA-2014-0949] 문제의 핵심 == Bug
         'Category1 : "이동"
         'Category2 : "다른 차수"
         'Category3 : "무관한 Part 간 비교 후 추가 개정문 작성"
@@ -136,7 +133,6 @@ Partial Public Class CompareDescriptor
                 ' included, and the last matching prop wins.
                 For Each oDiffProp As DiffProps In currLaw.m_diff_prop_list
                     If oDiffProp.m_rev_type = LawRevPartType.MOVEMENT OrElse oDiffProp.m_rev_type = LawRevPartType.CHANGE_SYMB_LIST OrElse oDiffProp.m_rev_type = LawRevPartType.APPEND_PART Then
-                        '2016-01-08 [ISSUE-QA-2015-0022]-(2)	
                         Dim strTmpIndxSymb As String = IndexParser.getLawSymbol(oDiffProp.refIndexDesc)
                         If CType(currLaw, LawPartDtl).m_indx_type = LawPartType.SECT_HO_LIST OrElse CType(currLaw, LawPartDtl).m_indx_type = LawPartType.SUB_HO_LIST Then
                             revvDesc = RevMarkerUtils.setMark(strTmpIndxSymb.Replace(".", ""), RevMartType.ADV_REV_PART, True, True) & "."
@@ -419,7 +415,6 @@ Partial Public Class CompareDescriptor
 
                             If DiffUtils.hasDiffType(currLaw3rd, LawRevPartType.CHANGE_CONTENTS, LawRevPartArea.NONE, Nothing) = False Then Exit While
 
-                            '[ISSUE-QA-2014-0949] 문제의 핵심 == Bug
                             'Category1 : "이동"
                             'Category2 : "다른 차수"
                             'Category3 : "무관한 Part 간 비교 후 추가 개정문 작성"
@@ -437,13 +432,11 @@ Partial Public Class CompareDescriptor
                     If DiffUtils.hasDiffType(afterLaw, LawRevPartType.MOVEMENT) Then
                         canContinue = True
 
-                        '2016-01-07,[ISSUE-QA-2015-0022]-(5)
                         If hasOtherDiff(afterLaw, LawRevPartType.MOVEMENT) Then
                             Dim tmpAftLaw As LawPart = afterLaw.m_conn_lawi
                             Dim tmpBefLaw As LawPart = afterLaw
                             Dim tmtLawPart As LawPart = New LawPart()
                             If DiffUtils.findOtherDiffInSameIndex(tmpAftLaw, tmpBefLaw, tmtLawPart, LawRevPartType.CHANGE_PART, LawRevPartArea.NONE) = False Then
-                                '2016-01-06, [ISSUE-QA-2015-0022] - (5)
                                 canContinue = False
                             End If
                         End If
@@ -503,7 +496,6 @@ Partial Public Class CompareDescriptor
 
                     If afterLaw.m_next_lawi Is Nothing Then Exit While
 
-                    '[ISSUE-QA-2014-0949] 문제의 핵심 == Bug
                     'Category1 : "이동"
                     'Category2 : "다른 차수"
                     'Category3 : "무관한 Part 간 비교 후 추가 개정문 작성"

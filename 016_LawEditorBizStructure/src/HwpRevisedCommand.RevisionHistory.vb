@@ -101,7 +101,7 @@ Partial Public Class HwpRevisedCommand
                         cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.CENTER)
                         cmdHwpCtrl.UtilHwp.hwpCtrlSetFont(16, ContentsDefined.DOCUMENT_TYPO_FONT_SHINMYUNGJO, 2)
                         cmdHwpCtrl.UtilHwp.setFontSize(16)
-                        'BUG#2732(관련 개정이력 제목 bold 처리)
+                        '관련 개정이력 제목 bold 처리
                         cmdHwpCtrl.UtilHwp.setFontBold(True)
                     Else
                         cmdHwpCtrl.UtilHwp.SetAlignType(UtilHwpCtrl.AlignType.LEFT)
@@ -195,7 +195,7 @@ Partial Public Class HwpRevisedCommand
 
                                         If revLawGrp.m_rev_area = LawRevPartArea.BASE_ARTICLE Then
                                             cmdHwpCtrl.UtilHwp.setHwpStyle(revLawPart.m_indx_type, LawWorkDetType.INSERT, LawViewType.entire)
-                                            '별표 TypeCode2 원문복사후 붙여넣기 BUG#2205
+                                            '별표 TypeCode2 원문복사후 붙여넣기
                                             '별표삽입 항목에 cell 로우코드 처리 추가(2011-06-01)
                                             If TableCellUtils.hasTablePart(revLawPart) AndAlso revLawPart.m_child_list IsNot Nothing AndAlso revLawPart.m_child_list.Count > 0 _
                                                 AndAlso revLawPart.m_pppp_lawi IsNot Nothing AndAlso revLawPart.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso TableCellUtils.getChildContentsCount(revLawPart.m_pppp_lawi) = 1 AndAlso TableCellUtils.firstChildContentsLaw(revLawPart.m_pppp_lawi, True).Equals(revLawPart) Then

@@ -3,7 +3,7 @@ Imports LawEditor.FrameWork.Com.Structure
 Imports LawEditor.FrameWork.Com.Serialization
 Imports LawEditor.FrameWork.Com
 
-'Issue : 22972 - 에러 로그
+'에러 로그
 <Serializable()> _
 Public Class LawError
     Public Property LawViewErrorGb As Integer
