@@ -175,7 +175,7 @@ Public Class PGDocumentLaw
                 ' Every enum value is visited, but only these four context types are extracted.
                 ' The others are deliberately left as no-ops.
                 For Each OnePlanContextType In [Enum].GetValues(GetType(RevionPlanContextType)).Cast(Of RevionPlanContextType)().Distinct()
-                    Select Case CType(OnePlanContextType, RevionPlanContextType)
+                    Select Case OnePlanContextType
                         Case RevionPlanContextType.NONE
                         Case RevionPlanContextType.Subtitled_ReasonAndSummary
                             Exit Select
@@ -192,8 +192,8 @@ Public Class PGDocumentLaw
                                 ' m_cont_para_beg and m_cont_para_end are set by this call and
                                 ' read right after it. The next getContentsData call overwrites
                                 ' them, so reading them later would give another section's range.
-                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), DirectCast(OnePlanContextType, RevionPlanContextType), 11, True, .HasATFMAttachedText)
-                                .RevPlanContextType = CType(OnePlanContextType, RevionPlanContextType)
+                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), OnePlanContextType, 11, True, .HasATFMAttachedText)
+                                .RevPlanContextType = OnePlanContextType
                                 .RevPlanContextBeginPara = Me._HwpLawReviedPlan.m_cont_para_beg
                                 .RevPlanContextEndPara = Me._HwpLawReviedPlan.m_cont_para_end
                                 PGDataCtrl.UtilHwp.SetData(.RevPlanContextHwpData, False)
@@ -202,8 +202,8 @@ Public Class PGDocumentLaw
                             End With
                         Case RevionPlanContextType.PrefixOnly_PGReason
                             With Me._BodyreasonPGHwpData
-                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), DirectCast(OnePlanContextType, RevionPlanContextType), 11, True, .HasATFMAttachedText)
-                                .RevPlanContextType = CType(OnePlanContextType, RevionPlanContextType)
+                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), OnePlanContextType, 11, True, .HasATFMAttachedText)
+                                .RevPlanContextType = OnePlanContextType
                                 .RevPlanContextBeginPara = Me._HwpLawReviedPlan.m_cont_para_beg
                                 .RevPlanContextEndPara = Me._HwpLawReviedPlan.m_cont_para_end
                                 PGDataCtrl.UtilHwp.SetData(.RevPlanContextHwpData, False)
@@ -218,8 +218,8 @@ Public Class PGDocumentLaw
                             Exit Select
                         Case RevionPlanContextType.PrefixOnly_Summary
                             With Me._BodySummaryHwpData
-                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), DirectCast(OnePlanContextType, RevionPlanContextType), 11, True, .HasATFMAttachedText)
-                                .RevPlanContextType = CType(OnePlanContextType, RevionPlanContextType)
+                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), OnePlanContextType, 11, True, .HasATFMAttachedText)
+                                .RevPlanContextType = OnePlanContextType
                                 .RevPlanContextBeginPara = Me._HwpLawReviedPlan.m_cont_para_beg
                                 .RevPlanContextEndPara = Me._HwpLawReviedPlan.m_cont_para_end
                                 PGDataCtrl.UtilHwp.SetData(.RevPlanContextHwpData, False)
@@ -228,8 +228,8 @@ Public Class PGDocumentLaw
                             End With
                         Case RevionPlanContextType.HwpText_CommandEnt
                             With Me._CommandEntHwpData
-                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), DirectCast(OnePlanContextType, RevionPlanContextType), 11, True, .HasATFMAttachedText)
-                                .RevPlanContextType = CType(OnePlanContextType, RevionPlanContextType)
+                                .RevPlanContextHwpData = Me._HwpLawReviedPlan.getContentsData(Me.GetPlanHwpData(), OnePlanContextType, 11, True, .HasATFMAttachedText)
+                                .RevPlanContextType = OnePlanContextType
                                 .RevPlanContextBeginPara = Me._HwpLawReviedPlan.m_cont_para_beg
                                 .RevPlanContextEndPara = Me._HwpLawReviedPlan.m_cont_para_end
                                 PGDataCtrl.UtilHwp.SetData(.RevPlanContextHwpData, False)
