@@ -702,8 +702,6 @@ Public Class LawUtil
                             adStruc01 = New UtilLawStyle.adStructure
                             adStruc01.jomunGubun = 12
                             adStruc01.jomunStr = contentString.Trim()
-                            Dim aaa As MatchCollection
-                            aaa = Regex.Matches(contentString, tempJo)
 
                             adStruc01.otherLawFlag = orgLawCheck
                             adStruc01.beforeJomunGubun = lastJomun

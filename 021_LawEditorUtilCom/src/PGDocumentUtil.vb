@@ -1185,7 +1185,6 @@ Public MustInherit Class PGDocumentUtil
     Public ReadOnly Property AncInfo As String Implements IPGDocumentUtil.AncInfo
         Get
             Try
-                Dim AncInfo401 As String
                 Dim strLsClsNm As String = LawTypeSubDesc.ToString
                 Dim LawAncSchNoDesc As String = LawAncSchNo.Trim.ToString
                 Dim strTodayDate As String = Me.LawAncSchDate(-1).ToString
@@ -1199,9 +1198,7 @@ Public MustInherit Class PGDocumentUtil
                     LawAncSchNoDesc = "제○○○○호"
                 End If
 
-                AncInfo401 = (LawAncSchNoDesc & "_" & LawTitle.ToString & "_" & DeptDescList & "_" & strTodayDate).Trim.ToString
-
-                Return AncInfo401
+                Return (LawAncSchNoDesc & "_" & LawTitle.ToString & "_" & DeptDescList & "_" & strTodayDate).Trim.ToString
             Catch ex As Exception
                 Throw ex
             End Try
