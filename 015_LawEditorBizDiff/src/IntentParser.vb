@@ -203,48 +203,48 @@ Public Class IntentParser
 
             '[  ] 입력 값 추가
             For index As Integer = 0 To PatternDefined.INTNT_PTTN_LIST.Length - 1
-                Dim sibaldanja As String = ""
-                sibaldanja = PatternDefined.INTNT_PTTN_LIST.GetValue(index)
+                Dim intentWord As String = ""
+                intentWord = PatternDefined.INTNT_PTTN_LIST.GetValue(index)
                 ' The first pattern found before a closing "]" or ">" wins. With no match,
                 ' both ByRef values are left as passed in and False is returned.
-                If UtilString.TrimAll(inStr).EndsWith(sibaldanja & "]") Or UtilString.TrimAll(inStr).EndsWith(sibaldanja & ">") Then
+                If UtilString.TrimAll(inStr).EndsWith(intentWord & "]") Or UtilString.TrimAll(inStr).EndsWith(intentWord & ">") Then
                     '지정영역 초기화 ....
                     revArea = LawRevPartArea.NONE
 
-                    Dim sibaldanja_mark_1 As String = "[" & sibaldanja & "]"
-                    Dim sibaldanja_mark_2 As String = "<" & sibaldanja & ">"
+                    Dim intentMark1 As String = "[" & intentWord & "]"
+                    Dim intentMark2 As String = "<" & intentWord & ">"
 
-                    Dim sibaldanja_mark_3 As String = "전단 " & sibaldanja & "]"
-                    Dim sibaldanja_mark_4 As String = "전단 " & sibaldanja & ">"
+                    Dim intentMark3 As String = "전단 " & intentWord & "]"
+                    Dim intentMark4 As String = "전단 " & intentWord & ">"
 
-                    Dim sibaldanja_mark_5 As String = "본문 " & sibaldanja & "]"
-                    Dim sibaldanja_mark_6 As String = "본문 " & sibaldanja & ">"
+                    Dim intentMark5 As String = "본문 " & intentWord & "]"
+                    Dim intentMark6 As String = "본문 " & intentWord & ">"
 
-                    Dim sibaldanja_mark_7 As String = "단서 " & sibaldanja & "]"
-                    Dim sibaldanja_mark_8 As String = "단서 " & sibaldanja & ">"
+                    Dim intentMark7 As String = "단서 " & intentWord & "]"
+                    Dim intentMark8 As String = "단서 " & intentWord & ">"
 
-                    Dim sibaldanja_mark_9 As String = "후단 " & sibaldanja & "]"
-                    Dim sibaldanja_mark_10 As String = "후단 " & sibaldanja & ">"
+                    Dim intentMark9 As String = "후단 " & intentWord & "]"
+                    Dim intentMark10 As String = "후단 " & intentWord & ">"
 
                     '전문 or 편명 (제목)
-                    Dim sibaldanja_mark_11 As String = "외 " & sibaldanja & "]"
-                    Dim sibaldanja_mark_12 As String = "외 " & sibaldanja & ">"
+                    Dim intentMark11 As String = "외 " & intentWord & "]"
+                    Dim intentMark12 As String = "외 " & intentWord & ">"
 
                     ' The bare "[pattern]" form is tested first and gives NONE. Otherwise the
                     ' word before the pattern picks the area, and an ending with none of these
                     ' words also stays NONE.
-                    If UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_1) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_2) Then
+                    If UtilString.TrimAll(inStr).EndsWith(intentMark1) Or UtilString.TrimAll(inStr).EndsWith(intentMark2) Then
                         revArea = LawRevPartArea.NONE
-                    ElseIf UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_3) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_4) Then
+                    ElseIf UtilString.TrimAll(inStr).EndsWith(intentMark3) Or UtilString.TrimAll(inStr).EndsWith(intentMark4) Then
                         revArea = LawRevPartArea.FRHD_INDX
-                    ElseIf UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_5) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_6) Then
+                    ElseIf UtilString.TrimAll(inStr).EndsWith(intentMark5) Or UtilString.TrimAll(inStr).EndsWith(intentMark6) Then
                         revArea = LawRevPartArea.MAIN_INDX
-                    ElseIf UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_7) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_8) Then
+                    ElseIf UtilString.TrimAll(inStr).EndsWith(intentMark7) Or UtilString.TrimAll(inStr).EndsWith(intentMark8) Then
                         revArea = LawRevPartArea.DANSE_INDX
-                    ElseIf UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_9) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_10) Then
+                    ElseIf UtilString.TrimAll(inStr).EndsWith(intentMark9) Or UtilString.TrimAll(inStr).EndsWith(intentMark10) Then
                         revArea = LawRevPartArea.ANDTR_INDX
                         '전문 or 편명 (제목)
-                    ElseIf UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_11) Or UtilString.TrimAll(inStr).EndsWith(sibaldanja_mark_12) Then
+                    ElseIf UtilString.TrimAll(inStr).EndsWith(intentMark11) Or UtilString.TrimAll(inStr).EndsWith(intentMark12) Then
                         revArea = LawRevPartArea.PRMBL_INDX
                     End If
                     ' The cases are positions in PatternDefined.INTNT_PTTN_LIST, so reordering
