@@ -168,8 +168,8 @@ Public Class CommandATMapper
                                 ' data already loaded by SetData.
                                 Dim curr_cdata As String = raw_hwp_ctrl.UtilHwp.GetData(False)
                                 raw_hwp_ctrl.UtilHwp.Clear()
-                                Dim qq As New CheckQMark
-                                curr_cdata = qq.CheckReplace(curr_cdata, True)
+                                Dim qMarkCheck As New CheckQMark
+                                curr_cdata = qMarkCheck.CheckReplace(curr_cdata, True)
 
                                 curr_cdata = u_text_util.updateSpecCharsHwp(curr_cdata, 0, Nothing, 0, True)
                                 viewata.LawViewHwpData(LawWorkDetType.CURR_ORIGIN).HwpData = curr_cdata
@@ -182,7 +182,7 @@ Public Class CommandATMapper
                                 Dim prev_cdata As String = raw_hwp_ctrl.UtilHwp.GetData(False)
                                 raw_hwp_ctrl.UtilHwp.Clear()
 
-                                prev_cdata = qq.CheckReplace(prev_cdata, True)
+                                prev_cdata = qMarkCheck.CheckReplace(prev_cdata, True)
 
                                 prev_cdata = u_text_util.updateSpecCharsHwp(prev_cdata, 0, Nothing, 0, True)
                                 viewata.LawViewHwpData(LawWorkDetType.PREV_ORIGIN).HwpData = prev_cdata

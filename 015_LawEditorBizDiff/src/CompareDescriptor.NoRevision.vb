@@ -7,7 +7,7 @@ Imports LawEditor.Util.Com
 
 Partial Public Class CompareDescriptor
 
-    Public Sub getIndexListDesc_XXXXXX(ByVal law_list As List(Of LawPart), ByRef save_desc_cur As String, ByRef save_desc_rev As String)
+    Public Sub getIndexListDesc(ByVal law_list As List(Of LawPart), ByRef save_desc_cur As String, ByRef save_desc_rev As String)
         Try
             ' An empty list leaves both ByRef outputs untouched.
             If law_list.Count = 0 Then Return
@@ -433,29 +433,29 @@ skip_up:
                 ElseIf lstTempLaw(0).m_prev_lawi.m_has_child_diff Then
                     GoTo same_sub
                 End If
-                Dim iTemp2 As LawPart = Nothing
+                Dim lawItem As LawPart = Nothing
                 For iIndex As Integer = 0 To lstTempLaw.Count - 1
-                    iTemp2 = lstTempLaw(iIndex)
-                    If iTemp2.m_indx_else Is Nothing OrElse UtilString.removeBlank(iTemp2.m_indx_else) <> "삭제" Then
+                    lawItem = lstTempLaw(iIndex)
+                    If lawItem.m_indx_else Is Nothing OrElse UtilString.removeBlank(lawItem.m_indx_else) <> "삭제" Then
                         Exit For
                     End If
-                    lstDEL_LISTT.Add(iTemp2)
+                    lstDEL_LISTT.Add(lawItem)
                 Next
             End If
 same_sub:
             If lstDEL_LISTT.Count < lstTempLaw.Count Then
                 Dim bMeetExit As Boolean = False
-                Dim iTemp2 As LawPart = Nothing
+                Dim lawItem As LawPart = Nothing
                 ' Scans backward from the end of the run. A deleted item is collected only if it
                 ' is the last in the sibling chain or follows one that was. A run cut short by a
                 ' changed item collects nothing here, and items are added last-first.
                 For iIndex As Integer = lstTempLaw.Count - 1 To lstDEL_LISTT.Count Step -1
-                    iTemp2 = Nothing
-                    iTemp2 = lstTempLaw(iIndex)
-                    If iTemp2.m_indx_else Is Nothing OrElse UtilString.removeBlank(iTemp2.m_indx_else) <> "삭제" Then
+                    lawItem = Nothing
+                    lawItem = lstTempLaw(iIndex)
+                    If lawItem.m_indx_else Is Nothing OrElse UtilString.removeBlank(lawItem.m_indx_else) <> "삭제" Then
                         Exit For
-                    ElseIf iTemp2.m_next_lawi Is Nothing Or bMeetExit Then
-                        lstNO_REV_LISTT_AFTER_DEL.Add(iTemp2)
+                    ElseIf lawItem.m_next_lawi Is Nothing Or bMeetExit Then
+                        lstNO_REV_LISTT_AFTER_DEL.Add(lawItem)
                         bMeetExit = True
                     End If
                 Next
@@ -466,17 +466,17 @@ same_sub:
                 ' where items 0 and 1 are deleted, 2 and 3 are normal, and 4 is deleted and last:
                 ' DEL=[0,1], AFTER_DEL=[4], and this loop covers indexes 2 to 3.
                 For iIndex As Integer = lstDEL_LISTT.Count To lstTempLaw.Count - lstNO_REV_LISTT_AFTER_DEL.Count - 1
-                    Dim iTempx As LawPart = Nothing
-                    iTempx = lstTempLaw(iIndex)
-                    If iTempx.m_conn_lawi Is Nothing Then Exit For
-                    lstNO_REV_LISTT.Add(iTempx)
+                    Dim lawItem As LawPart = Nothing
+                    lawItem = lstTempLaw(iIndex)
+                    If lawItem.m_conn_lawi Is Nothing Then Exit For
+                    lstNO_REV_LISTT.Add(lawItem)
                 Next
                 ' Deleted items at the tail of the middle range move to lstFULL_LISTT. Insert(0)
                 ' keeps their original order.
                 For iIndex As Integer = lstNO_REV_LISTT.Count - 1 To 0 Step -1
-                    Dim iTempx As LawPart = Nothing
-                    iTempx = lstNO_REV_LISTT(iIndex)
-                    If UtilString.removeBlank(iTempx.m_indx_else) <> "삭제" Then Exit For
+                    Dim lawItem As LawPart = Nothing
+                    lawItem = lstNO_REV_LISTT(iIndex)
+                    If UtilString.removeBlank(lawItem.m_indx_else) <> "삭제" Then Exit For
                     lstFULL_LISTT.Insert(0, lstNO_REV_LISTT(iIndex))
                     lstNO_REV_LISTT.RemoveAt(iIndex)
                 Next
