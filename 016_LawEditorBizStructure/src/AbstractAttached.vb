@@ -281,14 +281,14 @@ Public MustInherit Class AbstractAttached
                 ' The text comes from tmpHwp, whose cursor is the one the loop advances.
                 Dim act_nSort As Integer = tmpHwp.UtilHwp.GetTextPara(sentence)
 
-                ' xx, cut to start at "[", is used only for the header test. The full trimmed line
-                ' xx2 is what SetIdxInfo stores.
-                Dim xx2 As String = sentence.Trim
-                Dim xx As String = xx2.Trim
+                ' headerText, cut to start at "[", is used only for the header test. The full trimmed line
+                ' lineText is what SetIdxInfo stores.
+                Dim lineText As String = sentence.Trim
+                Dim headerText As String = lineText.Trim
 
-                If Not xx Is Nothing Then
-                    If xx.Contains("[") Then
-                        xx = xx.Substring(xx.IndexOf("["))
+                If Not headerText Is Nothing Then
+                    If headerText.Contains("[") Then
+                        headerText = headerText.Substring(headerText.IndexOf("["))
                     End If
 
                 End If
@@ -301,8 +301,8 @@ Public MustInherit Class AbstractAttached
                     hasIndexCont = True
                 End If
 
-                If Regex.IsMatch(xx, PatternDefined.DOC_AT_FM_INDEX_SYMBOL) And hasIndexCont = False Then
-                    SetIdxInfo(rtAttachedTableDtl, xx2, curHwpPos)
+                If Regex.IsMatch(headerText, PatternDefined.DOC_AT_FM_INDEX_SYMBOL) And hasIndexCont = False Then
+                    SetIdxInfo(rtAttachedTableDtl, lineText, curHwpPos)
 
                     ' A table is processed only when one is anchored at this exact list and
                     ' paragraph.

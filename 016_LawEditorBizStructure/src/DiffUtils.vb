@@ -2487,8 +2487,8 @@ FIND_END_INDX:
                 row_one_desc = row_one_desc.Substring(0, row_one_desc.IndexOf(" "))
             End If
             Dim bunho As Integer = 0
-            Dim hoho As Integer = 0
-            IndexParser.PARSE_ITEM_FROM_ROW(row_one_desc, row_indx_smbl, rev_indx_type, bunho, hoho)
+            Dim subNo As Integer = 0
+            IndexParser.PARSE_ITEM_FROM_ROW(row_one_desc, row_indx_smbl, rev_indx_type, bunho, subNo)
             ' Lines are used starting from the one carrying pLaw's own symbol, or from the first
             ' line with makesChildren. They stop at a later index line whose type value is not
             ' greater than pLaw's.

@@ -283,9 +283,9 @@ Public Class IndexStyleUtil
                     Dim sTmp As String = sTmpTarget.Replace(matches(0).Value, "#@#")
                     '날짜 패턴 있는 경우 
                     If UtilString.hasMatches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN) Then
-                        Dim re2 As MatchCollection
-                        re2 = System.Text.RegularExpressions.Regex.Matches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN)
-                        If re2.Count > 0 Then
+                        Dim dateMatches As MatchCollection
+                        dateMatches = System.Text.RegularExpressions.Regex.Matches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN)
+                        If dateMatches.Count > 0 Then
 
                             ' The whole line becomes "삭제 <date>" using the first date match.
                             ' If the line contains the first HANG symbol, it keeps the text up
@@ -295,7 +295,7 @@ Public Class IndexStyleUtil
                             Dim idxType As LawPartType, item_no As Integer, sub_no As Integer
                             Call IndexParser.getIndexInfo(sTmpTarget, idxType, item_no, sub_no)
                             Dim sIdxName As String = IndexParser.getIndexStandardSymbol(idxType, item_no, sub_no)
-                            Dim sDateName As String = re2(0).Value
+                            Dim sDateName As String = dateMatches(0).Value
                             sTmpTarget = "삭제 <" & sDateName & ">"
                             If sIdxName IsNot Nothing AndAlso sIdxName.Trim.Length > 0 Then
                                 If sText.Contains(PatternDefined.INDEX_GIHO_LIST_HANG(0)) Then
@@ -386,11 +386,11 @@ Public Class IndexStyleUtil
                     Dim sTmp As String = sTmpTarget.Replace(matches(0).Value, "#@#")
                     '날짜 패턴 있는 경우 
                     If UtilString.hasMatches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN) Then
-                        Dim re2 As MatchCollection
-                        re2 = System.Text.RegularExpressions.Regex.Matches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN)
-                        If re2.Count > 0 Then
+                        Dim dateMatches As MatchCollection
+                        dateMatches = System.Text.RegularExpressions.Regex.Matches(sTmpTarget, PatternDefined.REVISION_HISTORY_DATE_PATTERN)
+                        If dateMatches.Count > 0 Then
 
-                            If Not rltn.Contains(re2(0).Value) Then rltn.Add(re2(0).Value)
+                            If Not rltn.Contains(dateMatches(0).Value) Then rltn.Add(dateMatches(0).Value)
 
                         End If
                     End If

@@ -1522,8 +1522,8 @@ Public Class LawUtil
         hwpCtrl.UtilHwp.MoveParaBegin()
         Dim itCont2 As LawPart
         Dim itCont As String
-        Dim itCont21 As LawPart
-        Dim itCont21Text As String
+        Dim parsedItem As LawPart
+        Dim parsedItemText As String
 
         hwpCtrl.UtilHwp.GetPos(doclist, docpara, docpos)
         revHwpLawIdx = New HwpLawIdx
@@ -1592,23 +1592,23 @@ Public Class LawUtil
             While posPara <> prevPosPara
 
                 hwpCtrl.UtilHwp.GetTextPara(strBuf)
-                itCont21Text = strBuf
-                itCont21 = IndexParser.PARSE_ITEM_CONT(strBuf)
+                parsedItemText = strBuf
+                parsedItem = IndexParser.PARSE_ITEM_CONT(strBuf)
                 If detType = LawWorkDetType.OriginalJoMun Or detType = LawWorkDetType.ModifiedJoMun Then
-                    srchLawPart.SetHwpLawIdx(itCont21)
+                    srchLawPart.SetHwpLawIdx(parsedItem)
                     If srchLawPart.HwpIdxType = LawPartType.JO AndAlso (searchHwpLawIdx.HwpIdxType = LawPartType.HA And searchHwpLawIdx.HwpHangNo = 1) Then
                         srchLawPart.HwpIdxType = LawPartType.HA
                         srchLawPart.HwpHangNo = 1
                         srchLawPart.m_item_mno = 1
                         srchLawPart.m_indx_symb = PatternDefined.INDEX_GIHO_LIST_HANG(0)
-                        curSrchPos_posi = itCont21Text.Length + 1
+                        curSrchPos_posi = parsedItemText.Length + 1
 
                     End If
 
                     srchLawPart.nHwpList = curSrchPos_list
                     srchLawPart.nHwpPara = curSrchPos_para
                     srchLawPart.nHwpPos = curSrchPos_posi
-                    srchLawPart.HwpIdxType = itCont21.m_indx_type
+                    srchLawPart.HwpIdxType = parsedItem.m_indx_type
                     nEqual2 = CInt(searchHwpLawIdx.HwpLawIdxEquals(srchLawPart))
                     ' With RepeatYN, a result above 1 returns findLawPart. That holds the
                     ' paragraph read in the previous pass, not the matching one, and on the first
@@ -1643,21 +1643,21 @@ Public Class LawUtil
                             Dim typeList As List(Of LawPartType) = New List(Of LawPartType)
                             IndexParser.PARSE_ITEM_FROM_ROW(revCmdList(0).m_indx_desc_rev_list(0), labelList, typeList)
                             If labelList.Count > 0 Then
-                                itCont21 = IndexParser.PARSE_ITEM_CONT(labelList(0))
+                                parsedItem = IndexParser.PARSE_ITEM_CONT(labelList(0))
                             Else
-                                itCont21 = IndexParser.PARSE_ITEM_CONT(strBuf)
+                                parsedItem = IndexParser.PARSE_ITEM_CONT(strBuf)
                             End If
                         Else
-                            itCont21 = IndexParser.PARSE_ITEM_CONT(strBuf)
+                            parsedItem = IndexParser.PARSE_ITEM_CONT(strBuf)
                         End If
                     End If
 
-                    srchLawPart.SetHwpLawIdx(itCont21)
+                    srchLawPart.SetHwpLawIdx(parsedItem)
                     srchLawPart.nHwpList = curSrchPos_list
                     srchLawPart.nHwpPara = curSrchPos_para
                     srchLawPart.nHwpPos = curSrchPos_posi
-                    srchLawPart.HwpIdxType = itCont21.m_indx_type
-                    If itCont21.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso itCont21.m_indx_type = LawPartType.JO Then
+                    srchLawPart.HwpIdxType = parsedItem.m_indx_type
+                    If parsedItem.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso parsedItem.m_indx_type = LawPartType.JO Then
                         nEqual2 = CInt(mokHwpLawIdx.HwpLawIdxEquals(srchLawPart))
                         If nEqual2 > 0 Then
                             nEqual = nEqual2
