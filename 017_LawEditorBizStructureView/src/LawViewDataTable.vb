@@ -697,13 +697,13 @@ Public Class LawViewDataTable
 
         Dim dr As DataRow = dt.NewRow()
         ' 자구변경 is the label for every LawRevPartType except 조문이동.
-        Dim v6 As String = "자구변경"
-        If lawRevPartType = LawRevPartType.MOVE_REVT Then v6 = "조문이동"
+        Dim kindLabel As String = "자구변경"
+        If lawRevPartType = LawRevPartType.MOVE_REVT Then kindLabel = "조문이동"
 
         ' If an assignment in this layout throws, the row is filled again with the values in
         ' other columns, and then in a layout that leaves 구분 unset.
         Try
-            dr.Item(0) = v6
+            dr.Item(0) = kindLabel
             dr.Item(1) = CurrenTerm
             dr.Item(2) = RevisionTerm
             dr.Item(3) = "삭제"
@@ -716,7 +716,7 @@ Public Class LawViewDataTable
                 dr.Item(0) = CurrenTerm
                 dr.Item(1) = RevisionTerm
                 dr.Item(2) = "삭제"
-                dr.Item(5) = v6
+                dr.Item(5) = kindLabel
                 dr.Item(3) = lawRevPartType
                 dr.Item(4) = dt.Rows.Count + 1
 

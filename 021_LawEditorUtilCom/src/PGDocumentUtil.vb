@@ -170,9 +170,9 @@ Public MustInherit Class PGDocumentUtil
             Dim newObj As PGDocumentLawInfo = ObjLawInfo
             If (Me._DeptDescList IsNot Nothing AndAlso Me._DeptDescList.Trim.Length > 0) Then
 
-                Dim httpWeb28 As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.SelectListOrgListByOrgNmParse, HttpWebHelper.HttpWebServerType.ApiEdit)
-                httpWeb28.WebParameter.Add("ORG_NM", Me._DeptDescList.Trim)
-                dtResult = httpWeb28.HttpWebRequest
+                Dim httpWeb As New HttpWebHelper(HttpWebHelper.HttpWebHelperType.SelectListOrgListByOrgNmParse, HttpWebHelper.HttpWebServerType.ApiEdit)
+                httpWeb.WebParameter.Add("ORG_NM", Me._DeptDescList.Trim)
+                dtResult = httpWeb.HttpWebRequest
 
                 If Not dtResult Is Nothing Then
                     For Each dRow As DataRow In dtResult.Rows
