@@ -1524,8 +1524,8 @@ Public MustInherit Class AbstractAttached
             ' name.
             If UnformalIndexParser.hasUnformalIndexType(sentence.Trim, "기타") Then
                 Dim tmp As String = sentence.Trim
-                Dim tmp2 As String = ""
-                Dim unformalIndexInfo As SubIndexType = UnformalIndexParser.getUnformalIndexInfo(tmp, tmp2)
+                Dim originalName As String = ""
+                Dim unformalIndexInfo As SubIndexType = UnformalIndexParser.getUnformalIndexInfo(tmp, originalName)
                 If sentence.Trim.StartsWith(unformalIndexInfo.Name) Then
                     mainNum = 0
                     subNum = 0

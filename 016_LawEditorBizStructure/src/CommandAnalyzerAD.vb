@@ -144,8 +144,8 @@ Public Class CommandAnalyzerAD
                                         If ((commandDesc.Substring(currOperFinalChk).Contains(Chr(-24143)) And commandDesc.Substring(currOperFinalChk).Contains(Chr(-24144)) = False) Or (commandDesc.Substring(currOperFinalChk).Contains(Chr(-24144)) And commandDesc.Substring(currOperFinalChk).Contains(Chr(-24143)) And commandDesc.Substring(currOperFinalChk).IndexOf(Chr(-24144)) > commandDesc.Substring(currOperFinalChk).IndexOf(Chr(-24143)))) Then
                                             currOperRoopStartPos = currOperFinalChk + 1
                                         ElseIf commandDesc.Substring(currOperFinalChk).Contains("""") Then
-                                            Dim sibalMltDblQuatCnt As Integer = UtilString.containCount(commandDesc.Substring(currOperFinalChk), """")
-                                            If sibalMltDblQuatCnt Mod 2 = 0 Then
+                                            Dim mltDblQuatCnt As Integer = UtilString.containCount(commandDesc.Substring(currOperFinalChk), """")
+                                            If mltDblQuatCnt Mod 2 = 0 Then
                                                 Exit While
                                             End If
                                             currOperRoopStartPos = currOperFinalChk + 1
@@ -181,8 +181,8 @@ Public Class CommandAnalyzerAD
                                         If ((commandDesc.Substring(currOperFinalChk).Contains(Chr(-24143)) And commandDesc.Substring(currOperFinalChk).Contains(Chr(-24144)) = False) Or (commandDesc.Substring(currOperFinalChk).Contains(Chr(-24144)) And commandDesc.Substring(currOperFinalChk).Contains(Chr(-24143)) And commandDesc.Substring(currOperFinalChk).IndexOf(Chr(-24144)) > commandDesc.Substring(currOperFinalChk).IndexOf(Chr(-24143)))) Then
                                             currOperRoopStartPos = currOperFinalChk + 1
                                         ElseIf commandDesc.Substring(currOperFinalChk).Contains("""") Then
-                                            Dim sibalMltDblQuatCnt As Integer = UtilString.containCount(commandDesc.Substring(currOperFinalChk), """")
-                                            If sibalMltDblQuatCnt Mod 2 = 0 Then
+                                            Dim mltDblQuatCnt As Integer = UtilString.containCount(commandDesc.Substring(currOperFinalChk), """")
+                                            If mltDblQuatCnt Mod 2 = 0 Then
                                                 Exit While
                                             End If
                                             currOperRoopStartPos = currOperFinalChk + 1

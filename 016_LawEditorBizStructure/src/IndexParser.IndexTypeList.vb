@@ -148,12 +148,12 @@ Partial Public Class IndexParser
         ElseIf indexTexts.Trim.EndsWith(".") Then
             '1. 2.....
             If Regex.IsMatch(indexTexts.Trim, "^\d{1,}") Then  'startwith 숫자로 시작하면
-                Dim temp1 As String = indexTexts.Substring(0, indexTexts.IndexOf(".") + 1)
-                Dim temp2 As String = indexDesc.Substring(indexTexts.IndexOf(".") + 1)
+                Dim numberText As String = indexTexts.Substring(0, indexTexts.IndexOf(".") + 1)
+                Dim restText As String = indexDesc.Substring(indexTexts.IndexOf(".") + 1)
                 ' Dropping "의" lets a branch number pass: "1의2." becomes "12", which is numeric,
                 ' so it is HO.
-                temp1 = temp1.Replace("의", "").Replace(".", "").Replace(" ", "").Trim
-                If IsNumeric(temp1) Then
+                numberText = numberText.Replace("의", "").Replace(".", "").Replace(" ", "").Trim
+                If IsNumeric(numberText) Then
                     Return LawPartType.HO
                 Else
                     Return LawPartType.NULL
@@ -173,9 +173,9 @@ Partial Public Class IndexParser
             If indexTexts.Trim.StartsWith("(") Then
                 '(1),(2)....
                 If Regex.IsMatch(indexTexts, "\d{1,}") Then
-                    Dim temp1 As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
-                    temp1 = temp1.Replace("의", "").Replace("(", "").Replace(")", "").Replace(" ", "").Trim
-                    If IsNumeric(temp1) Then
+                    Dim numberText As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
+                    numberText = numberText.Replace("의", "").Replace("(", "").Replace(")", "").Replace(" ", "").Trim
+                    If IsNumeric(numberText) Then
                         Return LawPartType.SSHO
                     Else
                         Return LawPartType.NULL
@@ -188,9 +188,9 @@ Partial Public Class IndexParser
             Else
                 '1), 2).... or 가), 나)...
                 If Regex.IsMatch(indexTexts.Trim, "\d{1,}") Then
-                    Dim temp1 As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
-                    temp1 = temp1.Replace("의", "").Replace(")", "").Replace(" ", "").Trim
-                    If IsNumeric(temp1) Then
+                    Dim numberText As String = indexTexts.Substring(0, indexTexts.IndexOf(")") + 1)
+                    numberText = numberText.Replace("의", "").Replace(")", "").Replace(" ", "").Trim
+                    If IsNumeric(numberText) Then
                         Return LawPartType.SHO
                     Else
                         Return LawPartType.NULL

@@ -460,14 +460,14 @@ Public Class TextCorrectUtil
     Public Function getUnicodeByHexChar(hex_str As String, Optional chk As Boolean = True) As String
         If hex_str Is Nothing OrElse hex_str.Trim.Length = 0 Then Return ""
         ' CInt throws when the text is not valid hex.
-        Dim kk As Integer = CInt(String.Format("&H{0}", hex_str))
+        Dim codePoint As Integer = CInt(String.Format("&H{0}", hex_str))
         Dim str As String = ""
         If chk Then
-            Dim org_encoding() As Byte = System.BitConverter.GetBytes(kk)
+            Dim org_encoding() As Byte = System.BitConverter.GetBytes(codePoint)
             str = System.Text.Encoding.UTF32.GetString(org_encoding)
 
         Else
-            str = String.Format("&#{0};", kk)
+            str = String.Format("&#{0};", codePoint)
         End If
         Return str
     End Function
