@@ -634,7 +634,7 @@ Partial Public Class HwpRevisedCommand
                                             If Not revHwpCtrl Is Nothing Then
 
                                                 ' Nothing is written unless revHwpCtrl is given.
-                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf fineTableArea)
+                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf findTableArea)
                                                 Dim val As String = ""
                                                 Dim tableLawPart As LawPart = TableCellUtils.getTablePart(v_LawPart_addenda)
                                                 ' If no caption table child is found, the table's
@@ -666,7 +666,7 @@ Partial Public Class HwpRevisedCommand
 
                                                 ' The first subtitle table child gives the row that
                                                 ' is read.
-                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf fineTableArea)
+                                                Dim contLawPart As LawPart = v_LawPart_addenda.m_child_list.Find(AddressOf findTableArea)
                                                 Dim val As String = ""
 
                                                 If contLawPart IsNot Nothing Then

@@ -481,7 +481,7 @@ Partial Public Class HwpRevisedCommand
                                 ' Nothing.
                                 If revLawGrp.m_rev_area = LawRevPartArea.TABLE_NAME_ROW Then
                                     If Not revHwpCtrl Is Nothing Then
-                                        Dim tmpLawPartChild As LawPart = tmpLawPart.m_child_list.Find(AddressOf fineTableArea)
+                                        Dim tmpLawPartChild As LawPart = tmpLawPart.m_child_list.Find(AddressOf findTableArea)
                                         Dim MultiTable As String = ""
                                         Dim LawPartTable As LawPart = TableCellUtils.getTablePart(tmpLawPart)
                                         If tmpLawPartChild Is Nothing Then
@@ -592,7 +592,7 @@ Partial Public Class HwpRevisedCommand
     ''' Predicates for the table areas of a 표 revision: the table itself, a header (name) cell and
     ''' a value cell.
     ''' </summary>
-    Private Function fineTableArea(ByVal part As LawPart) As Boolean
+    Private Function findTableArea(ByVal part As LawPart) As Boolean
         Return part.m_ctxt_type = LawCommonCd.ContextType.TableCode
     End Function
 
