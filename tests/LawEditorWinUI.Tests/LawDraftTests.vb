@@ -239,7 +239,7 @@ Public Class LawDraftTests
             main.mainBackWorker.LawModeChange()
 
             Assert.Equal(LawMainDataWorkType.PG, main.workspaceDataList.LawMainDataType)
-            ' The mode button offers the other work by its name (frmMain.8: the 법령안 work is RivisionLaw).
+            ' The mode button offers the other work by its name (frmMain.ViewMainUtilAction: the 법령안 work is RivisionLaw).
             Assert.Equal("법령안 작성", part(ribbon, "btnModeChange").Caption)
             Assert.True(CType(part(ribbon, "mnuLawInfo"), Control).Visible)
             Assert.False(CType(part(ribbon, "mnuRevisionProcess"), Control).Visible)

@@ -68,8 +68,8 @@ Public Class MenuDispatchTests
 
     <Fact>
     Public Sub EveryMenuCommandReachesOneHandler()
-        Dim menuCases As HashSet(Of LawMenuEventType) = HandledCases("frmMain.6.vb", "Public Function MenuProcess(")
-        Dim dropCases As HashSet(Of LawMenuEventType) = HandledCases("ULawEditorMain.v4.vb", "Private Sub UMainMenu_OnMenuShowDropDownItemClick(")
+        Dim menuCases As HashSet(Of LawMenuEventType) = HandledCases("frmMain.MenuProcess.vb", "Public Function MenuProcess(")
+        Dim dropCases As HashSet(Of LawMenuEventType) = HandledCases("frmMain.MenuDropDown.vb", "Private Sub UMainMenu_OnMenuShowDropDownItemClick(")
 
         Dim menu As New uMainMenu()
         menu.SetRecentFilesList(New LawRecentFiles With {.RecentFiles = {"C:\법령안.law3"}, .RecentFilesPG = {}})
