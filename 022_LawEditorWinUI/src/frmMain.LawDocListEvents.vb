@@ -124,13 +124,13 @@ Partial Public Class frmMain
                             ' The button's AccessibleDescription is used as the paragraph
                             ' position, and its ToolTip holds the heading text expected there.
                             ctl.LeHwpEdit.UtilHwp.SetPos(0, args.Btn.AccessibleDescription, 0)
-                            Dim s1 As String = args.Btn.ToolTip
-                            Dim s2 As String = ctl.LeHwpEdit.UtilHwp.GetParaText(-1)
+                            Dim expectedHeading As String = args.Btn.ToolTip
+                            Dim paraText As String = ctl.LeHwpEdit.UtilHwp.GetParaText(-1)
 
                             ' If the paragraph at the cursor no longer matches the expected
                             ' heading, the content buttons are reset. Both texts are trimmed, so a
                             ' difference in outer blanks alone does not trigger this.
-                            If s1.Trim() <> s2.Trim() Then mainBackWorker.LawContentButtons(False)
+                            If expectedHeading.Trim() <> paraText.Trim() Then mainBackWorker.LawContentButtons(False)
                             Exit For
                         End If
                     Next

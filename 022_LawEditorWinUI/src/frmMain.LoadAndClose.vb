@@ -88,9 +88,8 @@ Partial Public Class frmMain
         Try
 
             ' The batch form starts at the drive root.
-            Dim aaa As String = "C:\"
             Dim requestForm As frmPGBatch = New frmPGBatch(Me)
-            requestForm.DefaultFolder = aaa
+            requestForm.DefaultFolder = "C:\"
 
             LawUtilCom.FormShow(requestForm, Me, True, False)
 

@@ -371,13 +371,13 @@ Partial Public Class frmMain
                 ' GetTextBlock fills txt with the current block, which the dialog receives as
                 ' stxt.
                 Me.workspaceEditorTab.GetSelectedHwpControl().UtilHwp.GetTextBlock(txt)
-                Dim sizi As New frmBundleRevision(Me.workspaceDataList)
+                Dim bundleRevisionForm As New frmBundleRevision(Me.workspaceDataList)
 
                 '선택된 텍스트 정보표시
-                sizi.stxt = txt
+                bundleRevisionForm.stxt = txt
 
-                If sizi.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    sizi.Close()
+                If bundleRevisionForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    bundleRevisionForm.Close()
                 End If
 
             Case LawMenuEventType.RevisionToolRangeChange  '조문관리 본문에 가져오기   

@@ -36,12 +36,12 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                         Else
 
-                            Dim aryz As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
+                            Dim fileAnalyzer As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
                                                                               , workspaceEditorTab.LawEditorMain.LawViewMainLawData _
                                                                               , workspaceEditorTab.SelectLawViewType _
                                                                               , workspaceEditorTab.SelectlawWorkDetType)
 
-                            aryz.AnalyzerWorkStart()
+                            fileAnalyzer.AnalyzerWorkStart()
 
                             ' Reference checks run only for a single run on main data in AT or FM
                             ' view. They read the results of the analyzer that has just finished.
@@ -60,8 +60,8 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
                                     Dim hasAT As Boolean = True
                                     Dim hasATContents As Boolean = False
 
-                                    If Not aryz Is Nothing AndAlso Not aryz.AzUtil Is Nothing AndAlso Not aryz.AzUtil.AzData Is Nothing AndAlso Not aryz.AzUtil.AzData.revCoreData Is Nothing AndAlso Not aryz.AzUtil.AzData.revCoreData.m_byla_tbl_list Is Nothing Then
-                                        For Each at As AttachedTable In aryz.AzUtil.AzData.revCoreData.m_byla_tbl_list
+                                    If Not fileAnalyzer Is Nothing AndAlso Not fileAnalyzer.AzUtil Is Nothing AndAlso Not fileAnalyzer.AzUtil.AzData Is Nothing AndAlso Not fileAnalyzer.AzUtil.AzData.revCoreData Is Nothing AndAlso Not fileAnalyzer.AzUtil.AzData.revCoreData.m_byla_tbl_list Is Nothing Then
+                                        For Each at As AttachedTable In fileAnalyzer.AzUtil.AzData.revCoreData.m_byla_tbl_list
                                             If at.m_law_key = strLawKey Then
                                                 hasATContents = True
                                                 If at.m_rev_grp_list Is Nothing OrElse at.m_rev_grp_list.Count = 0 Then
@@ -110,12 +110,12 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                     Case LawEditor.FrameWork.Com.LawMenuEventType.LawRevExecActToAct
 
-                        Dim aryz As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
+                        Dim fileAnalyzer As New LawFileAnalyzer(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerAFToBF, workspaceDataList _
                                                                                     , workspaceEditorTab.LawEditorMain.LawViewMainLawData _
                                                                                     , workspaceEditorTab.SelectLawViewType _
                                                                                     , workspaceEditorTab.SelectlawWorkDetType)
 
-                        aryz.AnalyzerWorkStart()
+                        fileAnalyzer.AnalyzerWorkStart()
 
 
                 End Select
@@ -147,14 +147,14 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
                         ' The promulgation analyzer always uses BF view and HwpPromulgation,
                         ' whatever view is selected.
-                        Dim aryz As New LawFileAnalyzerPG(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
+                        Dim fileAnalyzer As New LawFileAnalyzerPG(Me, LawEditor.FrameWork.Com.LawAnalyzerType.AnalyzerBFToAF, workspaceDataList _
                                                                            , workspaceEditorTab.LawEditorMain.LawViewMainLawData, LawViewType.BF, LawWorkDetType.HwpPromulgation)
 
-                        aryz.AnalyzerWorkStart()
+                        fileAnalyzer.AnalyzerWorkStart()
 
                         ' After a cancelled analysis, no promulgation data is updated and the
                         ' loading dialog is left as the analyzer left it.
-                        If Not aryz.IsWorkCanCel Then
+                        If Not fileAnalyzer.IsWorkCanCel Then
                             LoadingHelper.ProgressBarPerformStepAddFirst(10)
                             LoadingHelper.NowLoading("공포정보 업데이트", "공포정보를 업데이트 중입니다.")
 

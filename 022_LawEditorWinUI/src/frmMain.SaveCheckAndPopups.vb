@@ -157,12 +157,12 @@ Partial Public Class frmMain
 #Region "이벤트 - 버튼 클릭"
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim aa As String = ""
+        Dim countMessage As String = ""
 
         ' Diagnostic output: shows how many HwpCtl instances were not disposed, and logs part of
         ' the stack trace for each one still open.
-        aa = String.Format("메모리 해제 안된 HwpCtl : {0} 개{1}소스위치 : VS 출력창에 참조", LEHwpEditGlobal.HwpCtlCloseDisposeCount, vbCrLf)
-        MessageBox.Show(aa, "법령안편집기")
+        countMessage = String.Format("메모리 해제 안된 HwpCtl : {0} 개{1}소스위치 : VS 출력창에 참조", LEHwpEditGlobal.HwpCtlCloseDisposeCount, vbCrLf)
+        MessageBox.Show(countMessage, "법령안편집기")
 
         Dim tmpList = LEHwpEditGlobal.openHwpCtrlList
 
