@@ -30,11 +30,11 @@ Public MustInherit Class LawFileAnalyzerBase
             If LawEditorProgramInfo.isPossibletoUseThread() = False Then
                 Return False
             End If
-            Return Thhp.IsWorkCanCel
+            Return workThreadHelper.IsWorkCanCel
         End Get
     End Property
 
-    Private Thhp As ThreadHelper
+    Private workThreadHelper As ThreadHelper
 
 
     ''' <summary>
@@ -79,12 +79,12 @@ Public MustInherit Class LawFileAnalyzerBase
             WorkComplete()
 
         Else
-            Thhp = New ThreadHelper(frmMain, AddressOf AnalyzerExecWork)
-            Thhp.IsThreadWait = True
-            Thhp.AnalyzerWorkStart()
+            workThreadHelper = New ThreadHelper(frmMain, AddressOf AnalyzerExecWork)
+            workThreadHelper.IsThreadWait = True
+            workThreadHelper.AnalyzerWorkStart()
             ' WorkComplete runs only when the threaded work was not cancelled. On cancel
             ' IsSingleExec is reset and the menu and tab are enabled again.
-            If Thhp.IsWorkCanCel = False Then
+            If workThreadHelper.IsWorkCanCel = False Then
                 WorkComplete()
             Else
                 frmMain.IsSingleExec = False

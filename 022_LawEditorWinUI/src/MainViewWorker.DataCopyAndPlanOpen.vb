@@ -379,9 +379,9 @@ Partial Public Class MainViewWorker
 
                     '파일다운로드
                     Dim strFullPath As String = String.Format("{0}\{1}", UtilFolder.GetTmpFolder(), "Temp.hwp")
-                    Dim wtmp As New HttpWebHelper(HttpWebHelperType.파일공통서블릿, HttpWebServerType.기본서버)
-                    wtmp.WebParameter.Add("COMMON_FILE_PATH", COMMON_FILE_PATH)
-                    wtmp.HttpWebDownLoad(strFullPath)
+                    Dim fileWebHelper As New HttpWebHelper(HttpWebHelperType.파일공통서블릿, HttpWebServerType.기본서버)
+                    fileWebHelper.WebParameter.Add("COMMON_FILE_PATH", COMMON_FILE_PATH)
+                    fileWebHelper.HttpWebDownLoad(strFullPath)
 
                     '법령편집기open
                     If Not strFullPath Is Nothing AndAlso strFullPath.Trim.Length > 0 AndAlso IO.File.Exists(strFullPath) Then

@@ -1052,15 +1052,15 @@ Public Class PlanDocumentParser
                     Dim objrevCmd As RevCommandParser = New RevCommandParser
                     While (True)
                         tempHwpCtrl.UtilHwp.GetPos(0, BUPARANO, 0)
-                        Dim terxt As String = tempHwpCtrl.UtilHwp.GetParaText(-1)
-                        If terxt.Trim().EndsWith("안") Then
+                        Dim paraText As String = tempHwpCtrl.UtilHwp.GetParaText(-1)
+                        If paraText.Trim().EndsWith("안") Then
                             tempHwpCtrl.UtilHwp.SelectBlock(0, 0, BUPARANO, 0)
 
                             tempHwpCtrl.UtilHwp.Delete()
                             Exit While
                         Else
 
-                            Dim RecoreNumber = objrevCmd.getCommandType(terxt, Nothing)
+                            Dim RecoreNumber = objrevCmd.getCommandType(paraText, Nothing)
                             If RecoreNumber = RevCommandDescType.N Or RecoreNumber = RevCommandDescType.ETC_COMMAND Then
                                 Exit While
                             End If

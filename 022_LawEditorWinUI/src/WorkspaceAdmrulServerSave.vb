@@ -330,8 +330,8 @@ Public Class WorkspaceAdmrulServerSave
             xmlDoc.LoadXml(Xmlhwp)
 
             ' UTF-8 without a byte order mark.
-            Dim utfe8 As System.Text.Encoding = New System.Text.UTF8Encoding(False)
-            Using Writer As IO.TextWriter = New IO.StreamWriter(SavePathXml, False, utfe8)
+            Dim utf8WithoutBom As System.Text.Encoding = New System.Text.UTF8Encoding(False)
+            Using Writer As IO.TextWriter = New IO.StreamWriter(SavePathXml, False, utf8WithoutBom)
                 Writer.Write(xmlDoc.InnerXml)
                 Writer.Flush()
                 Writer.Close()

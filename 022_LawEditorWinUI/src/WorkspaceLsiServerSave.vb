@@ -440,12 +440,12 @@ Public Class WorkspaceLsiServerSave : Inherits WorkspaceServerSaveIF
 
             docXml.LoadXml(lawdata.LawinfoXmlString)
             Dim sw As System.IO.TextWriter
-            Dim Uni8un As System.Text.Encoding = Nothing
+            Dim utf8WithoutBom As System.Text.Encoding = Nothing
             sw = Nothing
-            Uni8un = New System.Text.UTF8Encoding(False)
+            utf8WithoutBom = New System.Text.UTF8Encoding(False)
 
             ' UTF-8 without a byte order mark.
-            sw = New System.IO.StreamWriter(SavePathXml, False, Uni8un)
+            sw = New System.IO.StreamWriter(SavePathXml, False, utf8WithoutBom)
             Using sw
                 sw.Write(docXml.InnerXml)
                 sw.Flush()

@@ -111,7 +111,7 @@ Public Class frmBundleRevision
         ' This is an index into the data source, not the row's position on screen.
         Dim focusnum As Integer = Me.GridView1.GetFocusedDataSourceRowIndex
         LawEditorProgramInfo.BundleRevChk = False
-        Dim x As DataRow = compareTable.NewRow()
+        Dim compareRow As DataRow = compareTable.NewRow()
         Try
             ' Column 4 holds the status. A "1" row is dropped from the live list outright, while a
             ' "0" row is marked "2" and kept in compareTable for BundleRevision.
@@ -119,12 +119,12 @@ Public Class frmBundleRevision
                 workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.UserBundleRevision).Rows(focusnum).Delete()
             ElseIf TempTable.Rows(focusnum)(4) = "0" Then
                 TempTable.Rows(focusnum)(4) = "2"
-                x(0) = TempTable.Rows(focusnum)(0)
-                x(1) = TempTable.Rows(focusnum)(1)
-                x(2) = TempTable.Rows(focusnum)(2)
-                x(3) = TempTable.Rows(focusnum)(3)
-                x(4) = TempTable.Rows(focusnum)(4)
-                compareTable.Rows.Add(x)
+                compareRow(0) = TempTable.Rows(focusnum)(0)
+                compareRow(1) = TempTable.Rows(focusnum)(1)
+                compareRow(2) = TempTable.Rows(focusnum)(2)
+                compareRow(3) = TempTable.Rows(focusnum)(3)
+                compareRow(4) = TempTable.Rows(focusnum)(4)
+                compareTable.Rows.Add(compareRow)
                 chk = True
                 TempTable.Rows(focusnum).Delete()
 

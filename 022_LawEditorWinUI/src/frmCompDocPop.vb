@@ -10,7 +10,7 @@ Public Class frmCompDocPop
     '/* ============================================================================== */
     '/* 멤버변수                                                                       */
     '/* ============================================================================== */
-    Public m_pppp_form As frmMain                       '// frmMain 폼의 변수
+    Public m_main_form As frmMain                       '// frmMain 폼의 변수
 
     Private m_wspc_data As LawViewMainList              '// 법령 객체
 
@@ -28,8 +28,8 @@ Public Class frmCompDocPop
     '/* ============================================================================== */
     '/* 생성자                                                                         */
     '/* ============================================================================== */
-    Public Sub New(ByVal ppppForm As Form, ByVal baseData As LawViewMainList)
-        m_pppp_form = ppppForm
+    Public Sub New(ByVal mainForm As Form, ByVal baseData As LawViewMainList)
+        m_main_form = mainForm
         m_wspc_data = baseData
 
         m_ocx_act = Nothing
@@ -47,8 +47,8 @@ Public Class frmCompDocPop
         End If
 
         ' The size follows the calling form. For example, a 1000x800 parent gives a 700x720 popup.
-        Dim m_height_F = CInt(ppppForm.Size.Height * 0.9)
-        Dim m_width_G = CInt(ppppForm.Size.Width * 0.7)
+        Dim m_height_F = CInt(mainForm.Size.Height * 0.9)
+        Dim m_width_G = CInt(mainForm.Size.Width * 0.7)
 
         Me.Size = New Drawing.Size(m_width_G, m_height_F)
 

@@ -50,12 +50,12 @@ Partial Public Class frmRelRevisionList
     ''' </summary>
     Private Sub RowUp()
         Dim tmptable As DataTable = CType(GrdRelvisionLwList.DataSource, DataTable)
-        Dim a As Integer = GridView1.GetFocusedDataSourceRowIndex
+        Dim focusedIndex As Integer = GridView1.GetFocusedDataSourceRowIndex
 
 
         Dim orirownum As Integer = 0
-        If a > 0 Then
-            orirownum = a - 1
+        If focusedIndex > 0 Then
+            orirownum = focusedIndex - 1
         Else
             Exit Sub
         End If
@@ -68,9 +68,9 @@ Partial Public Class frmRelRevisionList
         tmptrans = workspaceDataList.GetLawViewMainDataTabeobItem(tmptable.Rows(orirownum)(4))
         '첫번째 list의 라인을 position 변경해준다
         workspaceDataList.LawViewMainDataListTabeob.Remove(tmptrans)
-        ' Example: the list is [A,B,C] with C focused (a=2). Removing B gives [A,C], and inserting
+        ' Example: the list is [A,B,C] with C focused (focusedIndex=2). Removing B gives [A,C], and inserting
         ' at 2 gives [A,C,B].
-        workspaceDataList.LawViewMainDataListTabeob.Insert(a, tmptrans)
+        workspaceDataList.LawViewMainDataListTabeob.Insert(focusedIndex, tmptrans)
 
         ' Both rows' values are taken before either row is overwritten. Assigning one row directly
         ' over the other would lose the second row's values.
@@ -79,9 +79,9 @@ Partial Public Class frmRelRevisionList
 
 
         rowa2 = tmptable.NewRow
-        rowa2.ItemArray = tmptable.Rows(a).ItemArray
+        rowa2.ItemArray = tmptable.Rows(focusedIndex).ItemArray
 
-        tmptable.Rows(a).ItemArray = row.ItemArray
+        tmptable.Rows(focusedIndex).ItemArray = row.ItemArray
         tmptable.Rows(orirownum).ItemArray = rowa2.ItemArray
         ' Moves the focus along with the row, so repeated clicks keep moving the same entry.
         GridView1.MovePrev()
@@ -99,30 +99,30 @@ Partial Public Class frmRelRevisionList
 
         Dim tmptable As DataTable = CType(GrdRelvisionLwList.DataSource, DataTable)
 
-        Dim a As Integer = GridView1.GetFocusedDataSourceRowIndex
+        Dim focusedIndex As Integer = GridView1.GetFocusedDataSourceRowIndex
         Dim orirownum As Integer = 0
         If tmptable.Rows.Count = 0 Then
             Exit Sub
         End If
-        If a >= tmptable.Rows.Count - 1 Then
+        If focusedIndex >= tmptable.Rows.Count - 1 Then
             Exit Sub
         End If
-        orirownum = a + 1
+        orirownum = focusedIndex + 1
         Dim tmptrans As LawViewMainLawData
         tmptrans = workspaceDataList.GetLawViewMainDataTabeobItem(tmptable.Rows(orirownum)(4))
         workspaceDataList.LawViewMainDataListTabeob.Remove(tmptrans)
-        ' Example: the list is [A,B,C] with A focused (a=0). Removing B gives [A,C], and inserting
+        ' Example: the list is [A,B,C] with A focused (focusedIndex=0). Removing B gives [A,C], and inserting
         ' at 0 gives [B,A,C].
-        workspaceDataList.LawViewMainDataListTabeob.Insert(a, tmptrans)
+        workspaceDataList.LawViewMainDataListTabeob.Insert(focusedIndex, tmptrans)
 
         Dim rowa1 As DataRow
         Dim rowa2 As DataRow
         rowa1 = tmptable.NewRow
         rowa1.ItemArray = tmptable.Rows(orirownum).ItemArray
         rowa2 = tmptable.NewRow
-        rowa2.ItemArray = tmptable.Rows(a).ItemArray
+        rowa2.ItemArray = tmptable.Rows(focusedIndex).ItemArray
 
-        tmptable.Rows(a).ItemArray = rowa1.ItemArray
+        tmptable.Rows(focusedIndex).ItemArray = rowa1.ItemArray
         tmptable.Rows(orirownum).ItemArray = rowa2.ItemArray
         GridView1.MoveNext()
         For g As Integer = 0 To tmptable.Rows.Count - 1
@@ -139,11 +139,11 @@ Partial Public Class frmRelRevisionList
     End Sub
     Private Sub RepositoryItemHyperLinkEdit1_Click(sender As Object, e As EventArgs) Handles RepositoryItemHyperLinkEdit1.Click
         Dim tmptable As DataTable = CType(GrdRelvisionLwList.DataSource, DataTable)
-        Dim a As Integer = GridView1.GetFocusedDataSourceRowIndex
+        Dim focusedIndex As Integer = GridView1.GetFocusedDataSourceRowIndex
         ' Deletes from the workspace table itself, then rebinds the grid so it redraws.
-        Dim tmptrans As LawViewMainLawData = workspaceDataList.GetLawViewMainDataTabeobItem(tmptable.Rows(a)(4))
+        Dim tmptrans As LawViewMainLawData = workspaceDataList.GetLawViewMainDataTabeobItem(tmptable.Rows(focusedIndex)(4))
         workspaceDataList.LawViewMainDataListTabeob.Remove(tmptrans)
-        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows.RemoveAt(a)
+        workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw).Rows.RemoveAt(focusedIndex)
         GrdRelvisionLwList.DataSource = workspaceDataList.LawViewMainLawDataList.LawViewLawDataList.DataTable(LawViewDataListType.RelRevLw)
 
         Dim tmpnum As Integer = 1
@@ -161,7 +161,7 @@ Partial Public Class frmRelRevisionList
 
     Private Sub GridView1_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles GridView1.DoubleClick
         Dim tmptable As DataTable = CType(GrdRelvisionLwList.DataSource, DataTable)
-        Dim a As Integer = GridView1.GetFocusedDataSourceRowIndex
+        Dim focusedIndex As Integer = GridView1.GetFocusedDataSourceRowIndex
 
         Dim MainLawDataTabeob As LawViewMainLawData = Nothing
         Using tmpLEhwp As New LEHwpEdit
@@ -194,9 +194,9 @@ Partial Public Class frmRelRevisionList
                     LoadingHelper.ProgressBarPerformStep("현행법령의 형식을 검사하고 스타일링하고 있습니다.")
                     ' Column 7 is the download path, column 4 is the LS_ID used for lookup and for
                     ' the annex request, and column 1 is the law name.
-                    Dim tmpstr As String = CType(tmptable.Rows(a)(7), String)
-                    Dim tmpstr2 As String = CType(tmptable.Rows(a)(4), String)
-                    Dim tmpstr3 As String = CType(tmptable.Rows(a)(1), String)
+                    Dim tmpstr As String = CType(tmptable.Rows(focusedIndex)(7), String)
+                    Dim tmpstr2 As String = CType(tmptable.Rows(focusedIndex)(4), String)
+                    Dim tmpstr3 As String = CType(tmptable.Rows(focusedIndex)(1), String)
                     Dim filename As String = Nothing
 
                     MainLawDataTabeob = workspaceDataList.GetLawViewMainDataTabeobItem(tmpstr2)
@@ -290,7 +290,7 @@ Partial Public Class frmRelRevisionList
                     replStringLehwp(tmpLEhwp, column1, column2)
                     colorringLehwp(tmpLEhwp, column2, RGB(255, 0, 0))
                     DirectCast(Me.Owner, frmMain).workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.Table).UtilHwp.SetData(tmpLEhwp.UtilHwp.GetData(False), False)
-                    LawIDNow = tmptable.Rows(a)(4)
+                    LawIDNow = tmptable.Rows(focusedIndex)(4)
                     GridView1.RefreshData()
                     ' The amendment editor is rewritten only when it already holds text. An empty
                     ' editor stays empty in both revision types.

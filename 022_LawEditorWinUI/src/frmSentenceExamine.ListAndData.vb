@@ -179,13 +179,13 @@ Partial Public Class frmSentenceExamine
     End Sub
     Private Sub DataSet(ByRef table As DataTable, ByRef table2 As DataTable)
         ' 설정에서 파일 불러오기
-        Dim Tex As String = LawEditorProgramInfo.wordAnalysis
+        Dim wordAnalysisText As String = LawEditorProgramInfo.wordAnalysis
 
         Try
 
             ' A CR LF pair is split by vbCr first, which leaves an empty piece between CR and LF.
             ' RemoveEmptyEntries drops it along with blank lines.
-            Dim arr() As String = Tex.Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim arr() As String = wordAnalysisText.Split(New String() {vbCr, vbLf, vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
             ' Keys start at 1 and are shared by table and table2, so a term and its suggestions
             ' pair up by key.
             Dim i2 As Integer = 1
@@ -214,7 +214,7 @@ Partial Public Class frmSentenceExamine
         Catch ex1 As System.Threading.ThreadAbortException
         Catch ex2 As System.Threading.ThreadInterruptedException
         Catch ex3 As NullReferenceException
-            ' A missing setting leaves Tex as Nothing, so Split throws and this message is shown.
+            ' A missing setting leaves wordAnalysisText as Nothing, so Split throws and this message is shown.
             ' Any other exception shows its message, and rows added before it stay.
             MessageHelper.openMessageBox("알법검토를 실행하기 위한 Text파일이 없습니다. Conf 폴더의 '알법검토.txt'파일이 있는지 확인바랍니다")
         Catch ex4 As Exception

@@ -291,17 +291,17 @@ Partial Public Class frmSentenceExamine
             LoadingHelper.LoadingClose()
 
             ''2018 지방선거 해결방안
-            Dim asd As Integer = 0
+            Dim rowSeq As Integer = 0
             Dim startIdx As Integer = 1
 
-            asd = 0
+            rowSeq = 0
             startIdx = 1
 
             ' Column 7 is a 0-based sequence over all rows. Column 8 counts 1-based within runs of
             ' adjacent rows sharing column 1, so keys A, A, B give 1, 2, 1.
             For i As Integer = 0 To table3.Rows.Count - 1
-                table3.Rows(i).Item(7) = asd
-                asd += 1
+                table3.Rows(i).Item(7) = rowSeq
+                rowSeq += 1
                 If i = table3.Rows.Count - 1 Then
                     table3.Rows(i).Item(8) = startIdx
                     Exit For
