@@ -145,7 +145,6 @@ Public Class KeyboardHook
     End Sub
 
     Private Function GetCurrentFileName() As String
-        Dim a As Long
         Dim sb As New StringBuilder(255)
 
         'sb 에 경로 + 파일명을 읽어옵니다.
