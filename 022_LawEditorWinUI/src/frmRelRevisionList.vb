@@ -207,8 +207,8 @@ Partial Public Class frmRelRevisionList
                         LoadingHelper.ProgressBarPerformStep("개정법령을 작성하고 있습니다.")
                         Dim ishtml As Boolean = True
                         Dim pathlm As String = FrameWork.Com.UtilHttpWeb.HttpKlawFileDownLoad(tmpstr, Nothing, ishtml, Nothing)
-                        Dim namelm As String = Path.GetExtension(pathlm)
-                        If namelm = ".xml" Then
+                        Dim fileExtension As String = Path.GetExtension(pathlm)
+                        If fileExtension = ".xml" Then
                             ' When an xml file comes back for an "eflawdown" path, the file is
                             ' fetched again from the "eflaw" path before it is parsed.
                             If tmpstr.Contains("eflawdown") Then
@@ -226,7 +226,7 @@ Partial Public Class frmRelRevisionList
                             Else
                                 MainLawDataTabeob.LawViewLawSubUtil(LawViewType.MainLaw, Nothing).LawDataAdd(tmpstr3, "본문1", True, filename, tmpstr, tmpstr, LawViewDataFileStateType.None, LawViewDataFileType.XML, LawRevPartType.None, "")
                             End If
-                        ElseIf namelm = ".hwp" Then
+                        ElseIf fileExtension = ".hwp" Then
                             Using revMainContentEdit As New LawEditor.FrameWork.HwpControl.LEHwpEdit
                                 Try
                                     revMainContentEdit.UtilHwp.Open(pathlm, UtilHwpCtrl.OpenModeType.Normal, False)
