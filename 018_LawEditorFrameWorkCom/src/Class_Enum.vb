@@ -95,7 +95,7 @@ Public Enum LawMainDataWorkType
 	[ORIGINAL]
 	[Proposer]
 	[REV_CMD]
-	[RealMaster] = PG    ' the PG work, whose own recent list 비우기 empties (022 ULawEditorMain.v4 l.319)
+	[RealMaster] = PG    ' the PG work, whose own recent list 비우기 empties (022 frmMain.MenuDropDown l.319)
 	[Registration] = REV_CMD + 2
 	[Revision]
 	[SUPP] = Revision + 2
@@ -115,7 +115,7 @@ Public Enum LawMainDataWorkType
 	[법령초기배치]
 	[법률]
 	[현행법령]
-	[Consult] = Plan    ' the 작성 work, whose draft opens with its 타법개정 tab where it holds other laws (022 MainViewWorker.5 l.291)
+	[Consult] = Plan    ' the 작성 work, whose draft opens with its 타법개정 tab where it holds other laws (022 MainViewWorker.OpenLawData l.291)
 	[ViewOther] = 현행법령 + 2
 	[PromulgationData] = PG
 	[PromulagtionData] = PG
@@ -132,7 +132,7 @@ Public Enum LawMainDataWorkType
 	[WorkTypeNewPLAN] = Plan
 	[LAW] = Plan
 	[Write] = Plan
-	[RivisionLaw] = Plan    ' the 법령안 work, which frmMain.8 names for the mode button and opens on its 현행/개정 tab (l.101-109, 125, 153)
+	[RivisionLaw] = Plan    ' the 법령안 work, which frmMain.ViewMainUtilAction names for the mode button and opens on its 현행/개정 tab (l.101-109, 125, 153)
 	[LAW_FILE] = File
 	[KLawWork] = 0
 	[PCLoadWork] = 1
@@ -143,7 +143,7 @@ Public Enum LawMainDataWorkType
 	[Make_Ad_Optional] = LAW
 	[품질관리] = LAW
 	[현장설명] = PG
-	[GOBUpdate] = PG    ' a 공포안 in the PG work, which 저장 names "(공포안) …", adds to the PG recent list and offers to save to the center (022 MainViewWorker.6 l.74, 94, 209, 224)
+	[GOBUpdate] = PG    ' a 공포안 in the PG work, which 저장 names "(공포안) …", adds to the PG recent list and offers to save to the center (022 MainViewWorker.SaveAndScreenInit l.74, 94, 209, 224)
 	[Revision_Sub_Prof] = PG
 	[ReviseEdit] = PG
 	[lawTitle] = PG
@@ -778,10 +778,10 @@ Public Enum LawContentPlanType
 	[MUNIC] = PlanTypeAssG    ' 022 MainViewWorker l.55-72: each kind hides its own conversion button (MUNIC: btnConvertPlanToAssG)
 	[COMMITTEEPLAN] = PlanTypeAssC
 	[PARTPLAN] = PlanTypeAssC
-	[MUNIC_COUNCIL] = PlanTypeAssC    ' 의회발의안, paired with 의원발의법률안 (022 frmMain.3 l.70); no 표지, as the 의안 layouts have no cover (016 appendDefaultContext)
+	[MUNIC_COUNCIL] = PlanTypeAssC    ' 의회발의안, paired with 의원발의법률안 (022 frmMain.LawDocListEvents l.70); no 표지, as the 의안 layouts have no cover (016 appendDefaultContext)
 	[PROMULGATIONPLAN] = PlanTypeCou
 	[PLANEXAMANNO] = PlanTypeCou
-	[PROMULGATION] = PlanTypeCou    ' 공포안, paired with 국무회의공포안 (022 frmMain.3 l.72)
+	[PROMULGATION] = PlanTypeCou    ' 공포안, paired with 국무회의공포안 (022 frmMain.LawDocListEvents l.72)
 End Enum
 
 ''' <summary>
@@ -886,7 +886,7 @@ Public Enum LawViewType
 	[CurrentView] = BODY
 	[DEFAULT] = BODY
 	[DIFF] = BODY
-	[DOCUMENT] = AD    ' the 부칙 entry that the plan's and the 타법개정's addenda history (LawPGUtilComWork.3) adds
+	[DOCUMENT] = AD    ' the 부칙 entry that the plan's and the 타법개정's addenda history (LawPGUtilComWork.AdPlanContents) adds
 	[DocCompare] = BODY
 	[EditView] = FM
 	[FMLaw] = FM
@@ -2789,7 +2789,7 @@ Public Enum LawRevPartType
     [AllModify] = FULL_REVT
     [全部改正] = FULL_REVT
     [whole_revision] = FULL_REVT
-    ' getRevPartTypeString's kinds (022 LawPGUtilComWork.7), at the values its comments give them.
+    ' getRevPartTypeString's kinds (022 LawPGUtilComWork.TabeobData), at the values its comments give them.
     [renewal_revision] = PART_REVT
     [delete_set] = ETC_FULL
     [나1_FULL_REV] = FULL_REVT
@@ -3536,7 +3536,7 @@ Public Enum CommandDocumentType
 	[BYUL_1] = AT_REV
 	[BYUL_3] = FM_REV
 	' The parts of a 별표 and of a 서식 command (016 CommandAnalyzerAT, CommandAnalyzerFM), which 015 CommandMapper hands to the
-	' 별표/서식 mapper and 연혁관리 (022 LawPGUtilComWork.9) notes in the 별표/서식.
+	' 별표/서식 mapper and 연혁관리 (022 LawPGUtilComWork.RevHistoryIndex) notes in the 별표/서식.
 	[OCRContents] = AT_REV
 	[NAS] = FM_REV
 	' The 별표 command's groups (016 RevCommandParser), to whose parts 015 CommandATMapper.setCommandMapKey gives their 별표's key.
