@@ -7,7 +7,7 @@ using Host = DevExpressSolriNexStructuralPars.Tests.ParameterTests.Host;
 
 namespace DevExpressSolriNexStructuralPars.Tests
 {
-    // IElement.FindAllReferences on the full tree (issues 51, 58): a class Cart with a field used four times and a
+    // IElement.FindAllReferences on the full tree: a class Cart with a field used four times and a
     // method called twice, as a statement and inside an expression.
     public class FindAllReferencesTests : IDisposable
     {

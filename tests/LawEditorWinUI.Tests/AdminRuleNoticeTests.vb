@@ -62,7 +62,7 @@ Public Class AdminRuleNoticeTests
         End Using
     End Function
 
-    ''' <summary>행정규칙 → 행정규칙: the 행정규칙 form, with its 개정문 (issue 107, item 1).</summary>
+    ''' <summary>행정규칙 → 행정규칙: the 행정규칙 form, with its 개정문.</summary>
     <Fact>
     Public Sub AnAdministrativeRulesNoticeIsTheAdministrativeRuleForm()
         Dim text As String = Notice(2, "행정규칙")
@@ -71,19 +71,19 @@ Public Class AdminRuleNoticeTests
         Assert.Matches("안\s+공공도서관 운영 지침 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), text)
     End Sub
 
-    ''' <summary>행정규칙 → 행정규칙: its 관보게재문 is the 행정규칙 gazette with its title and 개정문, not empty (issue 107, item 1).</summary>
+    ''' <summary>행정규칙 → 행정규칙: its 관보게재문 is the 행정규칙 gazette with its title and 개정문, not empty.</summary>
     <Fact>
     Public Sub AnAdministrativeRulesGazetteHoldsItsAmendment()
         Assert.Matches("제\s*호\s+공공도서관 운영 지침 \S+\s+공공도서관 운영 지침 일부를 다음과 같이 개정한다\.\s+" & Regex.Escape(Sentence), Notice(2, "행정규칙", True))
     End Sub
 
-    ''' <summary>행정규칙 → 행정규칙: the 입법예고문 holds the plan's whole 개정문, its new 부칙 too (issue 109).</summary>
+    ''' <summary>행정규칙 → 행정규칙: the 입법예고문 holds the plan's whole 개정문, its new 부칙 too.</summary>
     <Fact>
     Public Sub AnAdministrativeRulesNoticeHoldsItsNewAddendum()
         Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+<[^>]*>\s+이 \S+은 \S+부터 시행한다\.", Notice(2, "행정규칙"))
     End Sub
 
-    ''' <summary>시행 → 대통령훈령: the 행정규칙 form, with its 개정문, and no error (issue 107, item 2).</summary>
+    ''' <summary>시행 → 대통령훈령: the 행정규칙 form, with its 개정문, and no error.</summary>
     <Fact>
     Public Sub APresidentialDirectivesNoticeIsTheAdministrativeRuleForm()
         Dim text As String = Notice(1, "대통령훈령")
@@ -92,7 +92,7 @@ Public Class AdminRuleNoticeTests
     End Sub
 
     ''' <summary>시행 → 대통령령 titled with "장 관" (a line that holds 장관 only without its blanks): its 입법예고문 holds its
-    ''' 개정문 and its 관보게재문 its title, 개정문 and 부칙 (the 법령 group's 령 template), with no error (issue 117, item 2).</summary>
+    ''' 개정문 and its 관보게재문 its title, 개정문 and 부칙 (the 법령 group's 령 template), with no error.</summary>
     <Fact>
     Public Sub APresidentialDecreeTitledWithABlankInJangGwanGetsItsNotices()
         Const Title As String = "해변 야영장 관리법"

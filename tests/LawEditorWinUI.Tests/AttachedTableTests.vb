@@ -221,7 +221,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after 이동 of the ticked 별표 1 (or 서식 1) to 3 gives its one sentence, and its row stays 이동: the heading's new number
-    ''' is no change of words (issue 90), and a moved 서식 gets no whole-서식 sentence (issue 140). An edit of a line as well gives
+    ''' is no change of words, and a moved 서식 gets no whole-서식 sentence. An edit of a line as well gives
     ''' that line's sentence under the new number after it.
     ''' </summary>
     <Theory>
@@ -253,7 +253,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after 삭제 of the ticked 별표 1, with a new 별표 2 beside it: "별표 1을 삭제한다." alone for it (its heading "[별표 1]
-    ''' &lt;삭 제&gt;" is no change of words), then the new one's sentence and page once (issue 90).
+    ''' &lt;삭 제&gt;" is no change of words), then the new one's sentence and page once.
     ''' </summary>
     <Fact>
     Public Sub RunAfterADeletionGivesItsOneSentence()
@@ -288,7 +288,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after a new last 호 is added to the ticked 별표: the 개정 pane shows that 호 in blue (the 개정안's colouring of a
-    ''' 신설), as it shows a changed word (issue 161, item 4).
+    ''' 신설), as it shows a changed word.
     ''' </summary>
     <Fact>
     Public Sub RunAfterANewItemShowsItBlueInTheAmendedText()
@@ -324,7 +324,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 on the 서식 view after one line of the ticked 서식 is edited (no 전문개정): the 개정문 names the 서식 and the changed
-    ''' words (issue 79).
+    ''' words.
     ''' </summary>
     <Fact>
     Public Sub RunOnTheFormViewWritesTheEditedLine()
@@ -343,7 +343,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 서식 추가 of a 서식 taken from a 한글 file, an edit of it in 개정 and 실행 on the 서식 view: the 개정문 names the 서식 and
-    ''' the changed words, as for a 별표 taken from a file (issue 108).
+    ''' the changed words, as for a 별표 taken from a file.
     ''' </summary>
     <Fact>
     Public Sub AnEditOfAFormTakenFromAFileGetsItsSentence()
@@ -364,7 +364,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 on the 서식 view, twice, after 삭제 of the ticked 서식: "별지 제1호서식을 삭제한다." alone (its heading is no change of
-    ''' words), and its row stays 삭제 (issue 98).
+    ''' words), and its row stays 삭제.
     ''' </summary>
     <Fact>
     Public Sub RunAfterAFormIsDeletedGivesItsOneSentence()
@@ -423,7 +423,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' A 서식 numbered 1의2, by 서식 추가 or by 서식 이동 of 별지 제2호서식, is "별지 제1호의2서식" in its row of the list and in its
-    ''' heading in 개정, as its sentence names it (issue 146, item 4).
+    ''' heading in 개정, as its sentence names it.
     ''' </summary>
     <Theory>
     <InlineData(False)>
@@ -467,7 +467,7 @@ Public Class AttachedTableTests
         Assert.DoesNotContain("변경 수수료", amendment)
     End Sub
 
-    ''' <summary>An edit in 개정 of the ticked 별표 1 stays when 별표 2 is ticked before 실행: its sentence comes (issue 90).</summary>
+    ''' <summary>An edit in 개정 of the ticked 별표 1 stays when 별표 2 is ticked before 실행: its sentence comes.</summary>
     <Fact>
     Public Sub AnEditStaysWhenAnotherTableIsTickedBeforeTheRun()
         Using main As New ReviewPanelTests.HostMain()
@@ -509,7 +509,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 again on the 별표 view, with no change, after a further edit and after 전문개정, leaves one 개정문 for the 별표:
-    ''' the sentences of the run before are taken out of it (issue 74).
+    ''' the sentences of the run before are taken out of it.
     ''' </summary>
     <Fact>
     Public Sub RunAgainOnTheTableViewLeavesOneAmendment()
@@ -539,7 +539,7 @@ Public Class AttachedTableTests
     ''' <summary>
     ''' 실행 on the 서식 view after one on the 별표 view (an edit of the 별표, or its 전문개정 first), and again, with no change
     ''' and after a further edit, then on the 별표 view, leaves each sentence, the 별표 and the 서식 once, the 서식's sentence
-    ''' after the 별표's: the sentences and pages of the run before are taken out of it (issue 79).
+    ''' after the 별표's: the sentences and pages of the run before are taken out of it.
     ''' </summary>
     <Theory>
     <InlineData(False)>
@@ -576,7 +576,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 on the 서식 view after a new 서식, a new 별표 and an edit of 별표 1, each run on its own view: the new 별표's
-    ''' sentence stays, once, after 별표 1's and before the 서식's (issue 90).
+    ''' sentence stays, once, after 별표 1's and before the 서식's.
     ''' </summary>
     <Fact>
     Public Sub ANewTableKeepsItsSentenceBeforeTheFormsAfterRunsOnBothViews()
@@ -723,7 +723,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after a cell of a plain 별표 table (no 정원표) is emptied: the one sentence that deletes that cell, and no "별표 1을
-    ''' 삭제한다." beside it (issue 108).
+    ''' 삭제한다." beside it.
     ''' </summary>
     <Fact>
     Public Sub AnEmptiedCellOfATableGivesItsOneSentence()
@@ -756,7 +756,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after 제3호 of a text 별표 is deleted and an unlike 제5호 added: "별표 1 제3호를 삭제한다." and "별표 1에 제5호를 다음과
-    ''' 같이 신설한다.", each once, no move of the one to the other (issue 116).
+    ''' 같이 신설한다.", each once, no move of the one to the other.
     ''' </summary>
     <Fact>
     Public Sub ADeletedItemBesideANewItemGivesTheirTwoSentences()
@@ -778,7 +778,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after two new 호 of a text 별표 in one edit (a 제2호의2 and a new last 제5호): each its own sentence with its own
-    ''' text, not the later one's with the text of both and the 호 between (issue 166, item 2).
+    ''' text, not the later one's with the text of both and the 호 between.
     ''' </summary>
     <Fact>
     Public Sub TwoNewItemsGiveEachItsOwnSentenceAndText()
@@ -797,7 +797,7 @@ Public Class AttachedTableTests
 
     ''' <summary>
     ''' 실행 after 제2호 of a text 별표 is deleted, 제3호 changed and a 제5호 added: their sentences stand in the order of the 호,
-    ''' as the body's do, the new 호's last (issue 128).
+    ''' as the body's do, the new 호's last.
     ''' </summary>
     <Fact>
     Public Sub TheSentencesOfDeletedChangedAndNewItemsStandInTheOrderOfTheItems()

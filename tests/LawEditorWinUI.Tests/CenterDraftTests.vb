@@ -100,7 +100,7 @@ Public Class CenterDraftTests
 
     ''' <summary>
     ''' After 법령안분해 and 법령안작성 (the draft's information card made anew from Conf/lawinfo.xml), 저장하기(센터) uploads
-    ''' into the draft chosen, and that draft opened by its link shows the plan (issue 151, item 1).
+    ''' into the draft chosen, and that draft opened by its link shows the plan.
     ''' </summary>
     <Fact>
     Public Sub ADraftSplitAndDraftedIsSavedToTheCenterAndOpensWithItsPlan()
@@ -158,7 +158,7 @@ Public Class CenterDraftTests
         End Using
     End Sub
 
-    ''' <summary>A center draft of 마을텃밭운영법 (its [별표 1] on the server) opened by its link: a double-click on its row in the 별표 list opens the 별표 with its text (issue 124, item 3).</summary>
+    ''' <summary>A center draft of 마을텃밭운영법 (its [별표 1] on the server) opened by its link: a double-click on its row in the 별표 list opens the 별표 with its text.</summary>
     <Fact>
     Public Sub ALinkedDraftsTableOpensWithItsText()
         Assert.True(main.mainBackWorker.openLawData(True, "lbicId=9900000000850#editorType=DS#usrSeq=1001"))
@@ -171,7 +171,7 @@ Public Class CenterDraftTests
     ''' <summary>
     ''' A center draft of 도서관이용자보호법 시행령 saved to the PC while its law had no 별표 (its lists empty) and opened from
     ''' the .law3: the 별표 tab fetches the 별표 from the server (AtAndFmAdd; its file starts with its title, no "[별표 1]"),
-    ''' and 실행 after an edit of it gives the edit's sentence, as in the draft opened by its link (issue 135, item 2).
+    ''' and 실행 after an edit of it gives the edit's sentence, as in the draft opened by its link.
     ''' </summary>
     <Fact>
     Public Sub AnEditOfATableFetchedForADraftFromThePCGetsItsSentence()
@@ -188,8 +188,8 @@ Public Class CenterDraftTests
 
     ''' <summary>
     ''' A center draft of 도서관이용자보호법 시행규칙, a 문화체육관광부령, opened by its link is a 부령 as one loaded from the PC is:
-    ''' its plan (법령안작성) is numbered "문화체육관광부령 제   호", its ministry's also for a user of 행정안전부 (issue 146), and
-    ''' its new 부칙 says "이 규칙은" (issue 141).
+    ''' its plan (법령안작성) is numbered "문화체육관광부령 제   호", its ministry's also for a user of 행정안전부, and
+    ''' its new 부칙 says "이 규칙은".
     ''' </summary>
     <Fact>
     Public Sub AMinistrysOrdinanceOpenedByItsLinkIsAnOrdinance()
@@ -222,7 +222,7 @@ Public Class CenterDraftTests
 
     ''' <summary>
     ''' A center draft of 골목책방지원법 opened by its link: its 별표 edited and 실행, then its 서식 (not opened before) opened,
-    ''' edited and 실행: the 서식's sentence stands beside the 별표's (issue 135, item 1).
+    ''' edited and 실행: the 서식's sentence stands beside the 별표's.
     ''' </summary>
     <Fact>
     Public Sub AFormOpenedAfterARunOnTheTableGetsItsSentence()

@@ -251,7 +251,7 @@ Public Class LawDraftTests
 
     ''' <summary>
     ''' 공포법령 작성 (ModeChange) with the 용어검토 panel open and the editor focused: the law draft's workspace is closed
-    ''' without an error and the PG work opens (issue 101).
+    ''' without an error and the PG work opens.
     ''' </summary>
     <Fact>
     Public Sub ModeChangeWithTheTermPanelOpenOpensThePGWork()
@@ -281,7 +281,7 @@ Public Class LawDraftTests
     End Sub
 
     ''' <summary>
-    ''' 법령안분해 of the plan made from a law loaded from the PC (issue 144): the law is not on the server, so the 부칙
+    ''' 법령안분해 of the plan made from a law loaded from the PC: the law is not on the server, so the 부칙
     ''' view's 현행 is its 부칙 history from the server, empty, and shows none of the law's articles (styling that empty
     ''' history pastes what 016 KlawDocParser.disposeHwpCtrl copies from it, with nothing selected: no earlier copy).
     ''' </summary>
@@ -305,7 +305,7 @@ Public Class LawDraftTests
     ''' The plan of a 부령 loaded from the PC (시행, 부령: the plan kind None, the 안's, so the draft opens with the 안's plan), emptied
     ''' by hand: 표지 clicked after 실행 lists it again from the empty plan; after 법령안작성 (which builds an emptied plan again as
     ''' the 안) a click on 표지 finds the cover's first line at paragraph 0, where its entry holds an empty one, and lists the
-    ''' plan's parts, each at its heading (issue 152).
+    ''' plan's parts, each at its heading.
     ''' </summary>
     <Fact>
     Public Sub TheCoverOfAPcLoadedOrdinancesPlanListsItsParts()

@@ -307,7 +307,7 @@ Public Class OtherLawTabTests
         Dim addendum As LawViewMainLawDataSub = main.workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD).GetLawData()
         Dim command As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.RevisionCommand).HwpData)
         Dim table As String = UtilHwpCtrl.getHwpText(addendum.LawViewHwpData(LawWorkDetType.CompareTable).HwpData)
-        ' The 부칙's 개정문 has no heading of its own (the body's has it, issue 109), and its 대비표 is the body's.
+        ' The 부칙's 개정문 has no heading of its own (the body's has it), and its 대비표 is the body's.
         Assert.DoesNotContain("공공데이터활용촉진법", command & table)
         Assert.Contains("이 법은 공포 후 3개월이 경과한 날부터 시행한다.", command)
         ' 실행 on the 본문 then gives the draft's 개정문, headed by the draft's law.

@@ -3,7 +3,7 @@ Imports LawEditor.Biz.Structure.View
 Imports LawEditor.FrameWork.HwpControl
 
 ''' <summary>
-''' The PG work on a gazette that amends a 별표 (issue 117): 분석 lists the law's 별표 in the 별표 tab, the list fetches it
+''' The PG work on a gazette that amends a 별표: 분석 lists the law's 별표 in the 별표 tab, the list fetches it
 ''' (현행 and 공포), and 업데이트 (with its 〈개정〉 note) or 일괄실행 changes its 호 as the gazette says; 결과저장 writes it.
 ''' </summary>
 Public Class PGAttachmentTests
@@ -106,7 +106,7 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
-    ''' <summary>A gazette that amends the 서식 (issue 123, item 1), its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
+    ''' <summary>A gazette that amends the 서식, its row not opened: 업데이트 changes it and 결과저장 writes it.</summary>
     <Fact>
     Public Sub UpdatingChangesTheFormAndSavingWritesIt()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
@@ -119,7 +119,7 @@ Public Class PGAttachmentTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 lists no error row ("확인하세요", or one with no text) for the 별표 호, the 서식 (its row not opened) and the body 항 it changed (issue 123, item 4).</summary>
+    ''' <summary>업데이트 lists no error row ("확인하세요", or one with no text) for the 별표 호, the 서식 (its row not opened) and the body 항 it changed.</summary>
     <Fact>
     Public Sub UpdatingListsNoCheckRowForTheChangesItMade()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain()
@@ -132,7 +132,7 @@ Public Class PGAttachmentTests
     End Sub
 
     ''' <summary>
-    ''' 업데이트 of a 별표 whose row was never opened (issue 123, item 2) changes its whole text, which 결과저장 writes; the
+    ''' 업데이트 of a 별표 whose row was never opened changes its whole text, which 결과저장 writes; the
     ''' 서식, which the gazette does not touch, is not written.
     ''' </summary>
     <Fact>
@@ -182,7 +182,7 @@ Public Class PGAttachmentTests
     End Sub
 
     ''' <summary>
-    ''' The same on the stand-in's 마을축제지원법, whose 제2조 has 호 (issue 162, item 2): the 서식 is deleted, not read as 제2조제1호,
+    ''' The same on the stand-in's 마을축제지원법, whose 제2조 has 호: the 서식 is deleted, not read as 제2조제1호,
     ''' no error row is listed, and 결과저장 writes its page under its own heading with one note.
     ''' </summary>
     <Fact>
@@ -200,7 +200,7 @@ Public Class PGAttachmentTests
     End Sub
 
     ''' <summary>
-    ''' 업데이트 of "별표 1 제2호 중 …" on 마을축제지원법, whose 제2조 has a 제2호 too (issue 175): the 별표's 호 is changed, not
+    ''' 업데이트 of "별표 1 제2호 중 …" on 마을축제지원법, whose 제2조 has a 제2호 too: the 별표's 호 is changed, not
     ''' 제2조제2호, and no error row is listed.
     ''' </summary>
     <Fact>

@@ -25,7 +25,7 @@ Public Class PGEachWordTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 of 항 orders of two and three word pairs, the words side by side (issue 132): made, they list no
+    ''' <summary>업데이트 of 항 orders of two and three word pairs, the words side by side: made, they list no
     ''' "확인하세요" row; an order naming a word not in the text still gets its row.</summary>
     <Fact>
     Public Sub OrdersOfSeveralWordPairsInAClauseListNoCheckRow()
@@ -46,7 +46,7 @@ Public Class PGEachWordTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 run again (issue 167): the rows of the run before are cleared, each "개정문 분석오류" row is listed once.</summary>
+    ''' <summary>업데이트 run again: the rows of the run before are cleared, each "개정문 분석오류" row is listed once.</summary>
     <Fact>
     Public Sub UpdatingAgainListsEachCheckRowOnce()
         Dim commands As String() = {"자전거법 일부개정법률", "자전거법 일부를 다음과 같이 개정한다.",
@@ -62,7 +62,7 @@ Public Class PGEachWordTests
         End Using
     End Sub
 
-    ''' <summary>업데이트 of an order naming two 항 where the word stands in one (issue 132): its row (the analyzer's CHANGE,
+    ''' <summary>업데이트 of an order naming two 항 where the word stands in one: its row (the analyzer's CHANGE,
     ''' PGRevision's 참조) says what to check.</summary>
     <Fact>
     Public Sub AnOrderNamingAParagraphWithoutItsWordGetsAWordedRow()

@@ -3,7 +3,7 @@ Imports LawEditor.FrameWork.HwpControl
 Imports LawEditor.Util.Analyzer
 
 ''' <summary>
-''' 업데이트 and 연혁관리 of a whole gazette (issue 59): a word, a 호 deleted, a 항 and an article given anew, a new
+''' 업데이트 and 연혁관리 of a whole gazette: a word, a 호 deleted, a 항 and an article given anew, a new
 ''' article, a move, and a 항 added to an article that ends with its note, as the main window runs them
 ''' (PGNotePlacementTests' walk).
 ''' </summary>

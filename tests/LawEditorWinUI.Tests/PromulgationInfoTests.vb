@@ -226,7 +226,7 @@ Public Class PromulgationInfoTests
 
     <Fact>
     Public Sub APlansAddendaStartAtTheirHeading()
-        ' The 개정문's last command line stands right above the 부칙 (issue 59).
+        ' The 개정문's last command line stands right above the 부칙.
         Dim plan As New List(Of String) From {"도서관법 일부개정법률안"}
         plan.AddRange(Enumerable.Repeat("", 39))
         plan.AddRange({"1. 제안이유", "기준을 정하려는 것임.", "법률 제   호", "도서관법 일부개정법률안", "도서관법 일부를 다음과 같이 개정한다.",

@@ -235,7 +235,7 @@ Public Class ServerDraftRunTests
         Assert.Contains("개   정   안", plan)
     End Sub
 
-    ''' <summary>실행 on the 본문, then 법령안작성 on the 부칙 view (its 실행 first): the plan's 개정문 has its heading once, the 부칙 after the sentence (issue 109).</summary>
+    ''' <summary>실행 on the 본문, then 법령안작성 on the 부칙 view (its 실행 first): the plan's 개정문 has its heading once, the 부칙 after the sentence.</summary>
     <Fact>
     Public Sub ARunOnTheAddendumViewLeavesOneHeadingInThePlan()
         main.MenuProcess(LawMenuEventType.RevisionProProcess)
@@ -263,7 +263,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 실행 on the 본문, on a 별표 and on the 부칙 view, then 법령안작성 and 관보게재문: the gazette holds the plan's whole 개정문,
-    ''' the body's and the 별표's sentences and the new 부칙, under its own title only (issue 109).
+    ''' the body's and the 별표's sentences and the new 부칙, under its own title only.
     ''' </summary>
     <Fact>
     Public Sub TheGazetteHoldsEverySentenceOfThePlanAfterARunOnTheAddendumView()
@@ -285,7 +285,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안작성 with no 실행 on the 부칙 view: the plan's new 부칙 is the one made from that view's template, its 시행일
-    ''' alone, not the template's unfilled articles (issue 109).
+    ''' alone, not the template's unfilled articles.
     ''' </summary>
     <Fact>
     Public Sub WithoutARunOnTheAddendumViewThePlansNewAddendumIsMadeFromItsTemplate()
@@ -317,7 +317,7 @@ Public Class ServerDraftRunTests
             Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
             Assert.Contains(Sentence, text)
             Assert.Contains("2030년 12월 15일", text)
-            ' As a gazette prints it: the title (not the plan's "…법률안"), the 개정문, then its 부칙 (issue 59).
+            ' As a gazette prints it: the title (not the plan's "…법률안"), the 개정문, then its 부칙.
             Assert.Matches("제\s*호\s+도서관이용자보호법 일부개정법률\s+도서관이용자보호법 일부를 다음과 같이 개정한다\.", text)
             Assert.Matches(Regex.Escape(Sentence) & "\s+부\s*칙\s+", text)
             Assert.DoesNotContain("법률안", text)
@@ -326,7 +326,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' The 공포안 of the law-making site's link (openType=PG), saved to the server (서버저장), opens again by the same link with its
-    ''' 소관 and the whole 공포안 of its plan (issue 146, item 1).
+    ''' 소관 and the whole 공포안 of its plan.
     ''' </summary>
     <Fact>
     Public Sub AGazetteSavedToTheServerOpensAgainByItsLink()
@@ -377,7 +377,7 @@ Public Class ServerDraftRunTests
         Return file
     End Function
 
-    ''' <summary>법령안 추가 of 일괄처리 adds a plan titled with "장 관" (a line that holds 장관 only without its blanks) as a row (issue 127, item 1).</summary>
+    ''' <summary>법령안 추가 of 일괄처리 adds a plan titled with "장 관" (a line that holds 장관 only without its blanks) as a row.</summary>
     <Fact>
     Public Sub TheBatchAddsAPlanTitledWithABlankInJangGwan()
         Dim file As String = PlanFile(Path.GetTempPath(), "도서관이용자보호법", "전통시장 관리법", "법률 제   호", "법률 제21901호")
@@ -390,7 +390,7 @@ Public Class ServerDraftRunTests
         IO.File.Delete(file)
     End Sub
 
-    ''' <summary>A row's 소관부처 (uDeptList), clicked before any gazette was made, lists the central ministries (issue 127, item 2).</summary>
+    ''' <summary>A row's 소관부처 (uDeptList), clicked before any gazette was made, lists the central ministries.</summary>
     <Fact>
     Public Sub ARowsMinistryListHoldsTheMinistriesOnItsFirstClick()
         Using list As New uDeptList(New GwanboInfo With {.ANC_NO = "21901", .LS_Nm = "전통시장 관리법 일부개정법률", .ANC_YD = New Date(2030, 12, 15)}, main)
@@ -399,8 +399,7 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
-    ''' <summary>일괄처리 of a 부령 and of a 총리령 plan writes its gazette: its number, title, 개정문 and 부칙 (issue 127, item 3;
-    ''' issue 132, item 2).</summary>
+    ''' <summary>일괄처리 of a 부령 and of a 총리령 plan writes its gazette: its number, title, 개정문 and 부칙.</summary>
     <Fact>
     Public Sub TheBatchGazetteOfAMinistryOrPrimeMinisterialOrdinanceHoldsItsAmendment()
         For Each ordinance As String() In {New String() {"601", "문화체육관광부", "문화체육관광부령"}, New String() {"1801", "국무총리", "총리령"}}
@@ -475,7 +474,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안 종류 변환 of the plan that 법령안작성 made to 정부제출법률안 (the ribbon's PlanConvertToAssG): the document list's
-    ''' 제ㆍ개정문 goes to the converted plan's "법률 제 호" line, not to its 주요내용 (issue 163).
+    ''' 제ㆍ개정문 goes to the converted plan's "법률 제 호" line, not to its 주요내용.
     ''' </summary>
     <Fact>
     Public Sub TheConvertedPlansAmendmentEntryGoesToItsNumberLine()
@@ -557,8 +556,8 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안분해 (the ribbon's LawPgAnalyzer) of the plan that 법령안작성 made, a sentence deleting a 항 typed into it in the
-    ''' 법령안 tab (issue 144): 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once;
-    ''' then another edit and 실행 give one 개정문 with each sentence once, and 법령안작성 one plan with one 부칙 (issue 151).
+    ''' 법령안 tab: 현행 is the law, 개정 the law with the plan's 개정문 carried out, the 개정문 pane its sentences once;
+    ''' then another edit and 실행 give one 개정문 with each sentence once, and 법령안작성 one plan with one 부칙.
     ''' </summary>
     <Fact>
     Public Sub SplittingThePlanCarriesOutItsAmendment()
@@ -637,7 +636,7 @@ Public Class ServerDraftRunTests
     ''' <summary>
     ''' 법령안분해 of a plan of the user's own pasted in place of the 개정문 of the 법령안 tab, on 마을텃밭운영법 (its [별표 1] on
     ''' the server): the 별표's 개정 carries out the plan's sentence on it, and the plan that 법령안작성 makes after an edit and
-    ''' 실행 holds that sentence once (issue 144).
+    ''' 실행 holds that sentence once.
     ''' </summary>
     <Fact>
     Public Sub SplittingAPastedPlanChangesTheTableItNames()
@@ -670,7 +669,7 @@ Public Class ServerDraftRunTests
     ''' <summary>
     ''' After 법령안분해 of a plan of the user's own with a 별표 and a 서식 sentence, 실행 on the 서식 (or the 별표) view and 법령안작성
     ''' give each sentence once, one a line, 별표 before 별지, then one blank line and the plan's one 부칙; a further word changed
-    ''' in that view gives its sentences, old and new, once each there, the other's as it was (issues 176, 179, 189).
+    ''' in that view gives its sentences, old and new, once each there, the other's as it was.
     ''' </summary>
     <Theory>
     <InlineData(LawViewType.FM, "성명:", "성명(법인명):", "별지 제1호서식 중 \W성명:\W을 \W성명\(법인명\):\W으로 한다\.\r\n")>
@@ -732,7 +731,7 @@ Public Class ServerDraftRunTests
     End Sub
 
     ''' <summary>
-    ''' 법령안분해 of a whole plan of the user's own, with no cover page, pasted over all of the 법령안 tab (issue 163): 개정 carries
+    ''' 법령안분해 of a whole plan of the user's own, with no cover page, pasted over all of the 법령안 tab: 개정 carries
     ''' out its sentence, and the 부칙 view's 개정 holds the law's two 부칙 and the plan's.
     ''' </summary>
     <Fact>
@@ -756,7 +755,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안분해 of the plan that 법령안작성 made on 마을텃밭운영법 after 실행 on the 본문, on its 별표 1 and on its 별지 제1호서식, whose
-    ''' 별표/서식 sentences stand before its new 부칙 (issue 151): the 별표's and the 서식's 개정 carry out their sentences, and the
+    ''' 별표/서식 sentences stand before its new 부칙: the 별표's and the 서식's 개정 carry out their sentences, and the
     ''' 부칙 view's 개정 ends with the plan's 부칙, without them.
     ''' </summary>
     <Fact>
@@ -785,7 +784,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 법령안분해 of the plan made after 실행 on two words of 별표 1 and three of 별지 제1호서식 of 마을텃밭운영법, a sentence each
-    ''' (issue 172): the 별표's and the 서식's 개정 carry out every one of their sentences.
+    ''': the 별표's and the 서식's 개정 carry out every one of their sentences.
     ''' </summary>
     <Fact>
     Public Sub SplittingThePlanCarriesOutEachSentenceOnOneTableAndForm()
@@ -814,7 +813,7 @@ Public Class ServerDraftRunTests
 
     ''' <summary>
     ''' 실행 on the 별표 view of the draft opened by its link (마을텃밭운영법) after a new last 호 is added to its 별표 1: that
-    ''' 호's 신설 sentence, no error (issue 161, item 3).
+    ''' 호's 신설 sentence, no error.
     ''' </summary>
     <Fact>
     Public Sub ANewLastItemOfTheDraftsTableGetsItsSentence()
