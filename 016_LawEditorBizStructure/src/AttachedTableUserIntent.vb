@@ -110,7 +110,6 @@ Public Class AttachedTableUserIntent
         Dim nSubNo As Integer = 0
 
         Dim myHwp As LEHwpEdit = Nothing
-        '버그리스트 9660번 관련 2016.06.30
         Dim intTmptValue As Integer = 0
 
         Try

@@ -41,7 +41,7 @@ Partial Public Class HwpRevisedCommand
                 ' When the current line holds an object, a new paragraph is opened past it. The
                 ' style and paragraph selection applied further down then act on the new paragraph
                 ' and leave that line alone.
-                cmdHwpCtrl.UtilHwp.GetPos(rowpos, colpos, htmlposy) 'BUG 1107. 개정이력항목에 제목이 있으면 제목을 지워버리는 문제발생
+                cmdHwpCtrl.UtilHwp.GetPos(rowpos, colpos, htmlposy) '개정이력항목에 제목이 있으면 제목을 지워버리는 문제발생
                 If cmdHwpCtrl.UtilHwp.hasObjectInLine(colpos) Then
                     '현재 줄에 객체가 있다면 
                     cmdHwpCtrl.UtilHwp.MoveParaEnd()
@@ -201,7 +201,6 @@ Partial Public Class HwpRevisedCommand
                                                 AndAlso revLawPart.m_pppp_lawi IsNot Nothing AndAlso revLawPart.m_pppp_lawi.m_ctxt_type = LawCommonCd.ContextType.CellCode AndAlso TableCellUtils.getChildContentsCount(revLawPart.m_pppp_lawi) = 1 AndAlso TableCellUtils.firstChildContentsLaw(revLawPart.m_pppp_lawi, True).Equals(revLawPart) Then
                                                 Dim Multi As Boolean = TableCellUtils.GetMultiRowData(revHwpCtrl, revLawPart)
                                                 If Multi Then
-                                                    'Bug 984
                                                     If Not cmdHwpCtrl.UtilHwp.PasteClip() Then
                                                         revHwpCtrl.UtilHwp.Copy()
                                                         cmdHwpCtrl.UtilHwp.Paste()
@@ -210,7 +209,7 @@ Partial Public Class HwpRevisedCommand
                                                     ' No Copy precedes this Paste, so it inserts
                                                     ' whatever the clipboard holds after
                                                     ' GetMultiRowData.
-                                                    cmdHwpCtrl.UtilHwp.Paste()    'Bug 963
+                                                    cmdHwpCtrl.UtilHwp.Paste()
                                                 End If
                                                 cmdHwpCtrl.UtilHwp.InsertEnter(True)
                                             ElseIf bNextLineFirst Then
@@ -219,13 +218,12 @@ Partial Public Class HwpRevisedCommand
                                                 ' different list position.
                                                 Dim Multi As Boolean = TableCellUtils.GetMultiRowData(revHwpCtrl, revLawPart)
                                                 If Multi Then
-                                                    'Bug 984
                                                     If Not cmdHwpCtrl.UtilHwp.PasteClip() Then
                                                         revHwpCtrl.UtilHwp.Copy()
                                                         cmdHwpCtrl.UtilHwp.Paste()
                                                     End If
                                                 Else
-                                                    cmdHwpCtrl.UtilHwp.Paste()    'Bug 963
+                                                    cmdHwpCtrl.UtilHwp.Paste()
                                                 End If
                                                 cmdHwpCtrl.UtilHwp.InsertEnter(True)
                                             ElseIf revLawPart.m_is_indx_symb_prn Then
@@ -439,7 +437,6 @@ Partial Public Class HwpRevisedCommand
                                                 If revLawPart.m_ctxt_cont.IndexOf("<img") >= 0 Then
                                                     setImageContentsToCommand(revHwpCtrl, cmdHwpCtrl, revLawPart, revLawGrp.m_rev_area)
                                                 Else
-                                                    'Bug 958
                                                     Dim strContText As String = revLawPart.m_ctxt_cont.Trim()
                                                     If Not (revLawPart.m_ctxt_type = LawCommonCd.ContextType.IndexCode AndAlso revLawPart.m_indx_type = LawPartType.Detail_Sub_Y_Item) Then
                                                         strContText = IndexStyleUtil.RemoveRevisionHistory(strContText, lawType)
@@ -503,7 +500,6 @@ Partial Public Class HwpRevisedCommand
                                                 cmdHwpCtrl.UtilHwp.MoveParaEnd()
                                                 cmdHwpCtrl.UtilHwp.InsertText(vbCrLf)
                                             End If
-                                            'Bug 984
                                             If Not cmdHwpCtrl.UtilHwp.PasteClip() Then
                                                 revHwpCtrl.UtilHwp.Copy()
                                                 cmdHwpCtrl.UtilHwp.Paste()

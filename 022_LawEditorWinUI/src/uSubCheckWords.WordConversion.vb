@@ -79,7 +79,7 @@ Partial Public Class uSubCheckWords
     ''' <param name="BeforeAfterChk">전처리의 경우 true, 후처리의 경우 false</param>
     ''' <returns>정규식 만들어진 스트링과 치환해야될 정규식개수 리턴(스트링배열 리턴)</returns>
     Friend Shared Function ConvertRegex(ByVal BeforeWord As String, ByVal BeforeAfterChk As Boolean) As String()
-        ' QA-787 : 용어검토 체크 박스 클릭 후 우측 기준으로 검토가 소극적이라 규칙 변경 변경
+        ' 용어검토 체크 박스 클릭 후 우측 기준으로 검토가 소극적이라 규칙 변경 변경
         ' ex ) BeforeWord : 5년 이내의 자격정지
         '      FinalAfterWord : 5년 이상의 자격정지 이면 "필수 ( 5년(이상 로 변환되어야 함
         Dim tmpStr As String = ""
@@ -161,7 +161,7 @@ Partial Public Class uSubCheckWords
             Else '후처리 경우
                 eachStr = BeforeWord(chkWordIdx)
                 Select Case eachStr
-                    'QA-737 : 용어검토 체크 박스 클릭 후 우측 기준이 한마디로 미친듯이 등장하는데 이건수정해주세요 수정 수정수정
+                    '용어검토 체크 박스 클릭 후 우측 기준이 한마디로 미친듯이 등장하는데 이건수정해주세요 수정 수정수정
                     Case "∨" '후처리 ∨가 나올 경우 : 공백으로 변환해서 넣어준다.
                         If chkNull = False Then
                             tmpStr = String.Format("{0}{1}", tmpStr, " ")
@@ -241,7 +241,7 @@ Partial Public Class uSubCheckWords
             Else
                 '[]가 있는 경우는 앞에서 치환해준것이나 뒤에서 치환하니 []순서대로 안 들어가므로 따로 체크해줘야한다.
                 If Regex.Matches(tmpStr, "\[").Count <> Regex.Matches(resultStr, "\[").Count Then
-                    'QA-737 : 용어검토 체크 박스 클릭 후 우측 기준이 한마디로 미친듯이 등장하는데 이건수정해주세요 수정 수정수정
+                    '용어검토 체크 박스 클릭 후 우측 기준이 한마디로 미친듯이 등장하는데 이건수정해주세요 수정 수정수정
                     '● AS-IS : 관서장, 소속기관의 장, 교육감 등") 단어의 기준으로 인해 단어가 사라지는 문제 TO-BE : ∨,~ 단어 삭제하도록 수정
                     tmpStr = Regex.Replace(tmpStr, "∨|△", " ").Replace("~", "").Trim
                     ' The bracket counts differ, so the alternatives cannot be paired in order.
@@ -269,7 +269,7 @@ Partial Public Class uSubCheckWords
                     Dim bracketCnt As Integer = 0
                     Dim responseBracketCnt As Integer = 0
                     Dim totalChkCnt As Integer = 0
-                    'QA-501 [지자체] 훈령 용어검토 후 우측문자 클릭 후 선택시 오류 현상 
+                    '[지자체] 훈령 용어검토 후 우측문자 클릭 후 선택시 오류 현상 
                     For initIdx As Integer = 0 To tmpList.Count - 1
                         If tmpList(initIdx).Contains("]") Then
                             bracketCnt += 1
