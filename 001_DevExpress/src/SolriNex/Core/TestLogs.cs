@@ -125,12 +125,11 @@ namespace DevExpress.SolriNex.Core
             }
             set
             {
-                // Switching to a name that already exists does nothing: the active log stays on
-                // the previous name and the existing text is kept. Only a new name becomes active
-                // and starts empty.
+                // Switching to a name that already exists keeps that log's text; a new name
+                // starts empty.
+                _ActiveLogName = value;
                 if (!_TestLogs.ContainsKey(value))
                 {
-                    _ActiveLogName = value;
                     _TestLogs[_ActiveLogName] = "";
                 }
             }
