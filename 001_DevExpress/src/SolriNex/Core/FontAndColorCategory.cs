@@ -79,7 +79,6 @@ namespace DevExpress.SolriNex.Core
         private void LoadData(IVsFontAndColorStorage storage)
         {
             _LocalName = null;
-            _PlainTextSetting = null;
 
             // This must be computed before the early returns below, which can leave the item
             // collections null.
@@ -114,6 +113,7 @@ namespace DevExpress.SolriNex.Core
 
             if (current)
             {
+                _PlainTextSetting = null;
                 int count;
                 try
                 {
