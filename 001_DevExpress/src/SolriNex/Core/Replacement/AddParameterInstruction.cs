@@ -387,11 +387,9 @@ namespace DevExpress.SolriNex.Core.Replacement {
 			param.Direction = _Direction;
 			if (_DefaultParameterExpression != null)
 				param.IsOptional = true;
-			// Extension methods carry the extended "this" parameter first, which callers never see
-			// in the parameter index, so the declaration index is shifted by one.
+			// The index already counts an extension method's "this" parameter, as the call sites
+			// and the doc comment take it.
 			int paramIndex = _ParamIndex;
-			if (method.HasCharacteristics(StructuralParser.MethodCharacteristics.Extension))
-				paramIndex++;
 			var paramPos = GetElementPosition(method.Parameters.Count, paramIndex);
 			if (ShouldBeDefaultParameter(method.Parameters, paramIndex, paramPos))
 				param.DefaultValueExpression = GetDefaultValueForParameter(resolver, method);
