@@ -90,11 +90,9 @@ namespace DevExpress.SolriNex.Core
 
 					TimeSpan timeSinceMouseMove = now - _LastMouseMove;
 
-					// Counts consecutive idle notifications; DisableIdleTimer resets it, so
+					// Counts consecutive idle notifications from 0; DisableIdleTimer resets it, so
 					// handlers can tell a first idle from a repeat.
-					_IdleRepeatCount++;
-
-					_Args.SetValues((int)timeSinceResume.TotalMilliseconds, _IdleRepeatCount, timeSinceMouseMove);
+					_Args.SetValues((int)timeSinceResume.TotalMilliseconds, _IdleRepeatCount++, timeSinceMouseMove);
 					EventNexus.OnEditorIdle(_Args);
 				}
 				finally
