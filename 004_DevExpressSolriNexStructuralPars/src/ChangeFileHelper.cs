@@ -25,10 +25,10 @@ namespace DevExpress.SolriNex.StructuralParser {
 				return string.Empty;
 			string text = string.Empty;
 			// The true flag lets the reader detect a byte order mark, so CurrentEncoding is only
-			// meaningful after the read below.
+			// meaningful after the read.
 			using(StreamReader reader = new StreamReader(path, true)) {
-				encoding = reader.CurrentEncoding;
 				text = reader.ReadToEnd();
+				encoding = reader.CurrentEncoding;
 			}
 			return text;
 		}
