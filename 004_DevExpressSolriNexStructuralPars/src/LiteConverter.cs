@@ -4344,11 +4344,11 @@ namespace DevExpress.SolriNex.StructuralParser {
 				case XmlNodeType.Attribute:
 					return Convert(xmlNode as XmlAttributeDeclaration) as LiteBaseXmlNode;
 				case XmlNodeType.AttributeList:
-					return Convert(xmlNode as XmlAttributeListDeclaration as BaseXmlNode) as LiteBaseXmlNode;
+					return Convert(xmlNode as XmlAttributeListDeclaration) as LiteBaseXmlNode;
 				case XmlNodeType.NewExternalIDPublicLink:
-					return Convert(xmlNode as NewExternalIDPublicLink as BaseXmlNode) as LiteBaseXmlNode;
+					return Convert(xmlNode as NewExternalIDPublicLink) as LiteBaseXmlNode;
 				case XmlNodeType.NewExternalIDSystemLink:
-					return Convert(xmlNode as NewExternalIDSystemLink as BaseXmlNode) as LiteBaseXmlNode;
+					return Convert(xmlNode as NewExternalIDSystemLink) as LiteBaseXmlNode;
 			}
 			return null;
 		}
@@ -4356,6 +4356,30 @@ namespace DevExpress.SolriNex.StructuralParser {
 			if (xmlNode == null)
 				return null;
 			LiteXmlAttributeDeclaration result = new LiteXmlAttributeDeclaration();
+			ConvertLocation(result, xmlNode);
+			ConvertFakeFlag(result, xmlNode);
+			return result;
+		}
+		public IBaseXmlNode Convert(XmlAttributeListDeclaration xmlNode) {
+			if (xmlNode == null)
+				return null;
+			LiteXmlAttributeListDeclaration result = new LiteXmlAttributeListDeclaration();
+			ConvertLocation(result, xmlNode);
+			ConvertFakeFlag(result, xmlNode);
+			return result;
+		}
+		public IBaseXmlNode Convert(NewExternalIDPublicLink xmlNode) {
+			if (xmlNode == null)
+				return null;
+			LiteNewExternalPublicLink result = new LiteNewExternalPublicLink();
+			ConvertLocation(result, xmlNode);
+			ConvertFakeFlag(result, xmlNode);
+			return result;
+		}
+		public IBaseXmlNode Convert(NewExternalIDSystemLink xmlNode) {
+			if (xmlNode == null)
+				return null;
+			LiteNewExternalIDSystemLink result = new LiteNewExternalIDSystemLink();
 			ConvertLocation(result, xmlNode);
 			ConvertFakeFlag(result, xmlNode);
 			return result;

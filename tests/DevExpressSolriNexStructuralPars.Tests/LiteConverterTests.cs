@@ -17,5 +17,16 @@ namespace DevExpressSolriNexStructuralPars.Tests
 
             Assert.Equal(2.5m, lite.Value);
         }
+
+        [Fact]
+        public void TheNodesOfADocumentTypeDeclarationGetTheirLiteForms()
+        {
+            // <!ATTLIST ...> and the PUBLIC and SYSTEM ids of a declaration
+            LiteConverter converter = new LiteConverter();
+
+            Assert.IsType<LiteXmlAttributeListDeclaration>(converter.ConvertElement(new XmlAttributeListDeclaration()));
+            Assert.IsType<LiteNewExternalPublicLink>(converter.ConvertElement(new NewExternalIDPublicLink()));
+            Assert.IsType<LiteNewExternalIDSystemLink>(converter.ConvertElement(new NewExternalIDSystemLink()));
+        }
     }
 }
