@@ -148,17 +148,19 @@ namespace DevExpress.SolriNex.StructuralParser
     }
 
     /// <summary>
-    /// Only base data is serialized; the constant value is not written, so a read-back element has
-    /// a null Expression.
+    /// The constant value is written after the base data, and ReadData reads it back at that same
+    /// position.
     /// </summary>
     public override void ReadData(BinaryReader reader)
     {
       base.ReadData(reader);
+      SetExpression(LiteMetaDataElement.Read(reader) as IExpression);
     }
 
     public override void WriteData(BinaryWriter writer)
     {
       base.WriteData(writer);
+      LiteMetaDataElement.Write(writer, _Expression as LiteMetaDataElement);
     }
 
     public override IExpression Expression

@@ -45,13 +45,13 @@ namespace DevExpress.SolriNex.StructuralParser {
             // The type byte must be read before the value, because the value's encoding depends on
             // it.
             _PrimitiveType = (PrimitiveType)reader.ReadByte();
-            _Value = LitePrimitiveExpression.ReadValue(reader, _PrimitiveType);
+            _Value = LitePrimitiveExpression.ReadValue(reader, PrimitiveTypeUtils.ToValueType(_PrimitiveType));
         }
 
         public override void WriteData(BinaryWriter writer) {
             base.WriteData(writer);
             writer.Write((byte)_PrimitiveType);
-            LitePrimitiveExpression.WriteValue(writer, _PrimitiveType, _Value);
+            LitePrimitiveExpression.WriteValue(writer, PrimitiveTypeUtils.ToValueType(_PrimitiveType), _Value);
         }
         #endregion
 

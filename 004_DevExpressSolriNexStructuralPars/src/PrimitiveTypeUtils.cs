@@ -68,7 +68,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 		public static PrimitiveType ToPrimitiveType(IElement type) {
 			return type == null ? PrimitiveType.Unknown : ToPrimitiveType(type.FullName);
 		}
-		static PrimitiveType ToValueType(PrimitiveType type) {
+		internal static PrimitiveType ToValueType(PrimitiveType type) {
 			switch(type) {
 				case PrimitiveType.ByteExpression: return PrimitiveType.Byte;
 				case PrimitiveType.SByteExpression: return PrimitiveType.SByte;

@@ -45,5 +45,23 @@ namespace DevExpressSolriNexStructuralPars.Tests
                 File.Delete(path);
             }
         }
+
+        [Fact]
+        public void AConstantOfTheMetadataCacheKeepsItsValue()
+        {
+            // const string Title = "Invoice";
+            Assert.NotNull(AssemblyReferenceManager.Instance);
+            LiteMetaDataFieldConstElement title = new LiteMetaDataFieldConstElement("Title", new LiteMetaDataSimpleTypeReferenceExpression("System.String"), "Invoice");
+            MemoryStream stream = new MemoryStream();
+            LiteMetaDataElement.Write(new BinaryWriter(stream), title);
+            stream.Position = 0;
+
+            IConstElement read = Assert.IsAssignableFrom<IConstElement>(LiteMetaDataElement.Read(new BinaryReader(stream)));
+
+            Assert.Equal("Title", read.Name);
+            Assert.Equal("System.String", ((IHasType)read).Type.Name);
+            Assert.Equal("Invoice", Assert.IsAssignableFrom<IPrimitiveExpression>(read.Expression).Value);
+            Assert.Equal(stream.Length, stream.Position);
+        }
     }
 }
