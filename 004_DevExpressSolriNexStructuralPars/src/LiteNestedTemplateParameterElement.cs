@@ -73,14 +73,16 @@ namespace DevExpress.SolriNex.StructuralParser {
 		#endregion
 		#region Overriden Methods
 		/// <summary>
-		/// Nothing beyond the base data is written, so nested parameters are not saved and are
-		/// absent after ReadData.
+		/// The nested parameters are written after the base data, and ReadData reads them back at
+		/// that same position.
 		/// </summary>
 		public override void WriteData(BinaryWriter writer) {
 			base.WriteData(writer);
+			Write(writer, _ParametersList);
 		}
 		public override void ReadData(BinaryReader reader) {
 			base.ReadData(reader);
+			ReadElements<IElementCollection>(ref _ParametersList, reader, FirstFile as SourceFile);
 		}
 		#endregion
 		#region Properties

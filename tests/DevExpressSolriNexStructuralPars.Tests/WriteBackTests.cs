@@ -63,5 +63,22 @@ namespace DevExpressSolriNexStructuralPars.Tests
             Assert.Equal("Invoice", Assert.IsAssignableFrom<IPrimitiveExpression>(read.Expression).Value);
             Assert.Equal(stream.Length, stream.Position);
         }
+
+        [Fact]
+        public void ANestedTemplateParameterKeepsItsParameters()
+        {
+            // template <template <class U> class T> (the nested parameter T with its own U)
+            LiteNestedTemplateParameterElement nested = new LiteNestedTemplateParameterElement("T", null);
+            nested.AddParameter(new LiteClassTemplateParameterElement("U", null));
+            MemoryStream stream = new MemoryStream();
+            nested.Write(new BinaryWriter(stream));
+            stream.Position = 0;
+
+            LiteNestedTemplateParameterElement read = Assert.IsType<LiteNestedTemplateParameterElement>(LiteElement.Read(new BinaryReader(stream)));
+
+            Assert.Equal("T", read.Name);
+            Assert.Equal("U", Assert.Single(read.Parameters).Name);
+            Assert.Equal(stream.Length, stream.Position);
+        }
     }
 }
