@@ -53,8 +53,12 @@ namespace DevExpress.SolriNex.StructuralParser {
 					writer.Write(((DateTime)value).Ticks);
 					break;
 				case PrimitiveType.Float:
-				case PrimitiveType.Integer:
 				case PrimitiveType.Real:
+					// Kept as double, which holds NaN, the infinities and values beyond decimal's
+					// range.
+					writer.Write(Convert.ToDouble(value));
+					break;
+				case PrimitiveType.Integer:
 				case PrimitiveType.UInt:
 				case PrimitiveType.Long:
 				case PrimitiveType.SByte:
@@ -62,7 +66,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 				case PrimitiveType.Short:
 				case PrimitiveType.UShort:
 				case PrimitiveType.Byte:
-					// Every numeric kind is widened to decimal, so reading returns a decimal, not
+					// Every integral kind is widened to decimal, so reading returns a decimal, not
 					// the original type; for example an int 5 reads back as 5m.
 					writer.Write(Convert.ToDecimal(value));
 					break;
@@ -94,6 +98,7 @@ namespace DevExpress.SolriNex.StructuralParser {
 					}
 				case PrimitiveType.Float:
 				case PrimitiveType.Real:
+					return reader.ReadDouble();
 				case PrimitiveType.UInt:
 				case PrimitiveType.ULong:
 				case PrimitiveType.Short:
