@@ -171,9 +171,7 @@ namespace DevExpress.SolriNex.StructuralParser {
                     // them rather than being overwritten.
                     TryAddWindowsRTXamlNamespaces();
                     MetaDataAssemblyContext context = new MetaDataAssemblyContext(scope);
-                    // Invalid types are loaded only when both flags are set; LoadInvalidTypes
-                    // alone, as LoadFromMetaData passes it, leaves this false.
-                    context.LoadInvalidTypes = ((options & (ScopeOptions.LoadInvalidTypes | ScopeOptions.AlwaysLoadArrayTypes)) == (ScopeOptions.LoadInvalidTypes | ScopeOptions.AlwaysLoadArrayTypes));
+                    context.LoadInvalidTypes = ((options & ScopeOptions.LoadInvalidTypes) == ScopeOptions.LoadInvalidTypes);
                     context.Load(RootElements);
                     AddElementsToNodes(this.RootElements);
 
