@@ -75,14 +75,13 @@ namespace DevExpress.SolriNex.StructuralParser{
             if (property == null)
                 return;
             VSLangProj.prjOptionStrict value = (VSLangProj.prjOptionStrict)property.Value;
-            // The mapping is inverted: prjOptionStrictOn sets Off and prjOptionStrictOff sets On.
             // Any other value keeps the On default.
             switch (value) {
                 case prjOptionStrict.prjOptionStrictOn:
-                    projectElement.OptionStrict = OptionStrict.Off;
+                    projectElement.OptionStrict = OptionStrict.On;
                     break;
                 case prjOptionStrict.prjOptionStrictOff:
-                    projectElement.OptionStrict = OptionStrict.On;
+                    projectElement.OptionStrict = OptionStrict.Off;
                     break;
             }
         }
