@@ -107,6 +107,13 @@ namespace DevExpressZenmeRix.Tests {
 		}
 
 		[Fact]
+		public void AConstraintFromAnotherAssemblyNamesItsType() {
+			IMethodInfo show = ScopeManager.FromFile(AssemblyPath, All).FindType(SampleName).Methods.Single(m => m.Name == "Show");
+			ITypeInfo[] constraints = ((IGenericParamInfo)show.GenericArguments[0]).GenericParamConstraints;
+			Assert.Equal(new[] { "System.IComparable" }, constraints.Select(c => c.FullName));
+		}
+
+		[Fact]
 		public void TypeMatchOptionsChooseTheVisibilitiesOfTheTypes() {
 			IAssemblyInfo assembly = ScopeManager.FromFile(AssemblyPath, All).Assembly;
 			string[] publicOnly = assembly.GetTypes(new TypeMatchOptions()).Select(t => t.Name).ToArray();

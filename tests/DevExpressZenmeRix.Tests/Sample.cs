@@ -25,6 +25,7 @@ namespace DevExpressZenmeRix.Tests.Data {
 			catch (System.NullReferenceException) { return -1; }
 			catch (System.Exception e) when (e.Message != null) { return -2; }
 		}
+		public static string Show<TItem>(TItem item) where TItem : System.IComparable { return item.ToString(); }
 		internal void Hidden() { }
 		private void Secret() { }
 	}

@@ -102,7 +102,7 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Info
 					switch (MetaDataToken.TypeFromToken(constraint))
 					{
 						case CorTokenType.mdtTypeRef:
-							MetaDataTypeDefRow typeRow = Scope.FindRowByToken(constraint) as MetaDataTypeDefRow;
+							MetaDataTypeRefRow typeRow = Scope.FindRowByToken(constraint) as MetaDataTypeRefRow;
 							if (typeRow != null)
 							{
 								typeInfo = Module.GetType(typeRow.Token);
