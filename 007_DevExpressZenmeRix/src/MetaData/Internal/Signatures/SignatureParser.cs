@@ -470,6 +470,8 @@ namespace DevExpress.ZenmeRix.MetaData.Internal.Signatures
 						return new GenericInstanceTypeElement(owner, this);
 					case CorElementType.ELEMENT_TYPE_VAR:
 						return new GenericVarTypeElement(owner, this);
+					case CorElementType.ELEMENT_TYPE_MVAR:
+						return new GenericMVarTypeElement(owner, this);
 					default:
 						throw new InvalidOperationException("Next element in signature is not a type spec.");
 				}
