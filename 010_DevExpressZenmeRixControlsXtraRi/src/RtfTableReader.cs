@@ -55,11 +55,13 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			State.OnEndNestedCell();
 		}
 		public void OnTableRowDefaults() {
-			// With the iterator cleared, the next cellx property makes BeginPropertiesUpdate build
-			// a fresh one.
+			// With the iterator cleared, BeginPropertiesUpdate builds a fresh one on the row that
+			// the following properties describe, and that row's old properties are reset.
 			this.CellIterator = null;
-			if (CurrentTable != null)
+			if (TableController.CurrentTable != null) {
+				BeginPropertiesUpdate();
 				ResetTableProperties();
+			}
 		}
 		/// <summary>
 		/// Each cellx value sets the right edge of the current cell and then advances. Next appends
