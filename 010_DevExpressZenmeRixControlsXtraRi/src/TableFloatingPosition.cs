@@ -95,14 +95,11 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 			info.RightFromText = value;
 		}
 		/// <summary>
-		/// Negative positions are rejected here as well. A table cannot be placed left of or above
-		/// its anchor through this setter.
+		/// A negative position places the table left of its anchor.
 		/// </summary>
 		public int TableHorizontalPosition {
 			get { return Info.TableHorizontalPosition; }
 			set {
-				if (value < 0)
-					Exceptions.ThrowArgumentException("TableHorizontalPosition", value);
 				BeginChanging();
 				if (value == Info.TableHorizontalPosition) {
 					EndChanging();

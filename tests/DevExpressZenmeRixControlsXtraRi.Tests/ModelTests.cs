@@ -38,6 +38,13 @@ public class ModelTests {
 	}
 
 	[Fact]
+	public void AFloatingTableMayStandLeftOfItsAnchor() {
+		TableFloatingPosition position = new TableFloatingPosition(new DocumentModel(), null);
+		position.TableHorizontalPosition = -720;
+		Assert.Equal(-720, position.TableHorizontalPosition);
+	}
+
+	[Fact]
 	public void CompressTableGridShrinksOnlyTheColumnsOfItsRange() {
 		TableGrid grid = new TableGrid();
 		foreach (int width in new[] { 100, 100, 300 })
