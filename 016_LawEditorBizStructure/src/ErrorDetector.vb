@@ -405,11 +405,11 @@ Public Class ErrorDetector
 
                 End If
 
-                ' A part that exists only as a REVISION diff and not in the original gets no
-                ' key. It is never found as an existing number by the gap and duplicate
-                ' lookups. indxKeyList can then hold fewer entries than pLawList.
+                ' A part that exists only as a REVISION diff and not in the original gets an
+                ' empty key. It is never found as an existing number by the gap and duplicate
+                ' lookups, and indxKeyList keeps one entry for each part of pLawList.
                 If DiffUtils.hasDiffType(pLaw, LawRevPartType.REVISION, LawRevPartArea.ALL, Nothing) AndAlso pLaw.m_is_exist_ori = False Then
-
+                    indxKeyList.Add("")
                 Else
 
                     ' The key of a cell-level part contains m_cell_uppr_indx, so it has to be
