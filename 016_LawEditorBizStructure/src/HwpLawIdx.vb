@@ -1261,14 +1261,15 @@ Public Class HwpLawIdx
         ' The untrimmed paragraph text is appended, and no separator is inserted between
         ' paragraphs here.
         AllCont = AllCont & c1
-
-        '다음 문단으로 이동
-        hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
-        hwpCtrl.UtilHwp.GetPos(nCurrCtlHwpList, nCurrCtlHwpPara, nCurrCtlHwpPos)
-
-        nPrevHwpPara = nCurrHwpPara
-        hwpCtrl.UtilHwp.GetPos(nCurrHwpList, nCurrHwpPara, nCurrHwpPos)
       End If
+
+      ' A paragraph without text is passed over, and the scan moves on from it too.
+      '다음 문단으로 이동
+      hwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0)
+      hwpCtrl.UtilHwp.GetPos(nCurrCtlHwpList, nCurrCtlHwpPara, nCurrCtlHwpPos)
+
+      nPrevHwpPara = nCurrHwpPara
+      hwpCtrl.UtilHwp.GetPos(nCurrHwpList, nCurrHwpPara, nCurrHwpPos)
 
     Loop
 
