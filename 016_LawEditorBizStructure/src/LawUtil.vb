@@ -282,7 +282,7 @@ Public Class LawUtil
         Else
             Dim strArg As String() = New String() {"의"}
             Dim arrMokSplit As String() = sRevHoSub.Split(strArg, StringSplitOptions.RemoveEmptyEntries)
-            Dim strRevMok = arrMokSplit(0).Replace("제", "").Replace("조", "")
+            Dim strRevMok = arrMokSplit(0).Replace("제", "").Replace("호", "")
             Integer.TryParse(strRevMok, nHoNo)
             Dim strRevMokSub As String = ""
             If arrMokSplit.Length = 1 Then
