@@ -237,7 +237,7 @@ Public Class LawContentsErrorDetector
                             hasNumList.Add(div & "-" & CInt(0))
                         Next
                         If refContCode.m_item_sno > 0 Then
-                            hasNumList.Add(error_col_data.LawData.m_item_mno)
+                            hasNumList.Add(error_col_data.LawData.m_item_mno & "-" & CInt(0))
                             For div = 2 To error_col_data.LawData.m_item_sno - 1
                                 hasNumList.Add(error_col_data.LawData.m_item_mno & "-" & div)
                             Next
