@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Formatters.Binary
 
 Public Class LawViewMainDataFileSave
@@ -37,6 +38,7 @@ Public Class LawViewMainDataFileSave
 
         Try
             Dim binary As New BinaryFormatter()
+            binary.Binder = New SavedTypeBinder()
 
             If stream.Length = 0 Then
                 Return True
@@ -55,5 +57,36 @@ Public Class LawViewMainDataFileSave
 
         Return True
     End Function
+
+    ''' <summary>
+    ''' Binds only the types that Save writes: the program's own classes and enums, and the
+    ''' strings, numbers, lists, dictionaries and data sets that hold them. Any other type in
+    ''' the file stops the read.
+    ''' </summary>
+    Private Class SavedTypeBinder
+        Inherits SerializationBinder
+
+        Private Shared ReadOnly FrameworkTypes As Type() = {GetType(String), GetType(Decimal), GetType(DateTime), GetType(Version), GetType(Text.StringBuilder),
+            GetType(List(Of )), GetType(Dictionary(Of ,)), GetType(KeyValuePair(Of ,)), GetType(DataSet), GetType(DataTable),
+            Type.GetType("System.Collections.Generic.EnumEqualityComparer`1"), Type.GetType("System.Collections.Generic.GenericEqualityComparer`1"),
+            Type.GetType("System.Collections.Generic.ObjectEqualityComparer`1")}
+
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            Dim savedType As Type = Type.GetType(typeName & ", " & assemblyName)
+            If savedType Is Nothing OrElse Not IsSaved(savedType) Then
+                Throw New SerializationException("The file holds a type that is not saved here: " & typeName)
+            End If
+            Return savedType
+        End Function
+
+        Private Shared Function IsSaved(savedType As Type) As Boolean
+            If savedType.IsArray Then Return IsSaved(savedType.GetElementType())
+            If savedType.IsGenericType AndAlso Not savedType.IsGenericTypeDefinition Then
+                Return IsSaved(savedType.GetGenericTypeDefinition()) AndAlso savedType.GetGenericArguments().All(AddressOf IsSaved)
+            End If
+            Return savedType.IsPrimitive OrElse savedType.IsEnum OrElse FrameworkTypes.Contains(savedType) _
+                OrElse savedType.Assembly.GetName().Name.StartsWith("LawEditor")
+        End Function
+    End Class
 
 End Class

@@ -93,4 +93,17 @@ Public Class LawViewMainDataFileSaveTests
         Assert.Same(before, recent.RecentFiles)
     End Sub
 
+    <Fact>
+    Public Sub AFileHoldingATypeThatSaveNeverWritesDoesNotOpen()
+        ' A list of another program, not a draft: Open answers False and leaves the target empty.
+        Dim other As String = Path.Combine(folder, "other.law3x")
+        Using stream As FileStream = File.Create(other)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(stream, New Collections.ArrayList From {"도로법"})
+        End Using
+
+        Dim opened As Object = Nothing
+        Assert.False(LawViewMainDataFileSave.Open(other, opened))
+        Assert.Null(opened)
+    End Sub
+
 End Class
