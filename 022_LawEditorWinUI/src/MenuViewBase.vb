@@ -337,9 +337,9 @@ Public MustInherit Class MenuViewBase
             Next
         End If
 
-        ' This loop runs at each level of the recursion, so the bar items are scanned again
-        ' for every visited control, with the same result each time. Bar items use Visibility
-        ' rather than Visible.
+        ' The bar items are scanned once, at the top of the recursion: a scan at every visited
+        ' control gives the same result each time. Bar items use Visibility rather than Visible.
+        If con IsNot MVData.MainMenuObj Then Return
         For i As Integer = 0 To MVData.MainMenuObj.BarManager.Items.Count - 1
             If Not IsNothing(MVData.MainMenuObj.BarManager.Items(i).Tag) AndAlso _
                 MVData.MainMenuObj.BarManager.Items(i).Tag.GetType().ToString() = MenuEventType.GetType().ToString AndAlso _
