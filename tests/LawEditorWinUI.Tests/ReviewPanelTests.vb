@@ -19,6 +19,11 @@ Public Class ReviewPanelTests
         End Sub
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         End Sub
+        ''' <summary>The program stops its autosave watcher when the main window closes; a test disposes its window unclosed, so it stops it here.</summary>
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso fileException IsNot Nothing Then fileException.WorkStop()
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     Private Shared Function ConfPath(ByVal name As String) As String
