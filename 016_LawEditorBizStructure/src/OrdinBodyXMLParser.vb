@@ -75,9 +75,11 @@ Public Class OrdinBodyXMLParser
 
                     Dim item_text As String = UtilString.removeCDATA(xmlReader.ReadInnerXml)
 
-                    item_text = IndexStyleUtil.RemoveRevisionHistory(item_text, Me.m_rev_core_data.workspaceDataList.LawMainDataType, False) 'RevisionHistory 시작, 끝 제거
+                    If m_rev_core_data IsNot Nothing AndAlso m_rev_core_data.workspaceDataList IsNot Nothing Then
+                        item_text = IndexStyleUtil.RemoveRevisionHistory(item_text, Me.m_rev_core_data.workspaceDataList.LawMainDataType, False) 'RevisionHistory 시작, 끝 제거
+                    End If
 
-                    Me.m_rev_core_data.m_doc_name = item_text
+                    If m_rev_core_data IsNot Nothing Then Me.m_rev_core_data.m_doc_name = item_text
 
                     ' prev_item_levl keeps the value returned for the previous 조내용 block. Clearing
                     ' it keeps that value from being recorded as an error on the title.
@@ -167,11 +169,11 @@ Public Class OrdinBodyXMLParser
             Next
 
             result.PartLawList = body_part_list
-            ' Only these two work types store the result on the revision data. For any other type
-            ' the parts are still returned but not stored.
-            If Me.m_subw_type = LawWorkDetType.OriginalJoMun Then
+            ' Only these two work types store the result on the revision data, when there is one.
+            ' For any other type the parts are still returned but not stored.
+            If m_rev_core_data IsNot Nothing AndAlso Me.m_subw_type = LawWorkDetType.OriginalJoMun Then
                 m_rev_core_data.m_body_ctxt_data.OriginalPart = result
-            ElseIf Me.m_subw_type = LawWorkDetType.ModifiedJoMun Then
+            ElseIf m_rev_core_data IsNot Nothing AndAlso Me.m_subw_type = LawWorkDetType.ModifiedJoMun Then
                 m_rev_core_data.m_body_ctxt_data.ModifiedPart = result
             End If
         Catch e As Threading.ThreadAbortException

@@ -51,6 +51,14 @@ Public Class ParsingTests
     End Sub
 
     <Fact>
+    Public Sub AnOrdinanceSentAsXmlIsReadWithNoDraftBehindIt()
+        ' The 자치법규 text the law server sends, read as the reference list reads it: by a parser with no revision data.
+        Dim parser As New KlawDocParser()
+        parser.parseDocument("<?xml version=""1.0"" encoding=""UTF-8""?><LawService><자치법규명>도로 조례</자치법규명><조문><조내용>" & Jo1 & "</조내용><조내용>" & Jo3 & "</조내용></조문></LawService>", False)
+        Assert.Equal({"제1조", "제3조"}, TopParts(parser.m_law_list).Select(Function(p) p.m_indx_symb))
+    End Sub
+
+    <Fact>
     Public Sub AddendaHeadingGivesNumberAndDateAndTheArticlesUnderIt()
         Dim core As New RevCoreData()
         Dim addenda As New List(Of LawAD)
