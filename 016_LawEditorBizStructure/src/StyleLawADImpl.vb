@@ -208,6 +208,7 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                                                             adHwpCtl.UtilHwp.InsertText(vbCrLf)
                                                         End If
                                                     Next
+                                                    lastPara = adHwpCtl.UtilHwp.getLastPara()
                                                 End If
                                             End If
                                         End If

@@ -875,9 +875,10 @@ END_FORM:
                 reqHwpCtrl.UtilHwp.InsertEnter(True)
             End If
 
-            reqHwpCtrl.UtilHwp.InsertText(curLine)
+            reqHwpCtrl.UtilHwp.InsertText(inText)
             updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.COMMENT)
 
+            reqHwpCtrl.UtilHwp.MoveParaEnd()
             reqHwpCtrl.UtilHwp.InsertEnter(True)
 
         ElseIf styleType = ContextStyleType.COMMENT_MAIN Then
@@ -891,9 +892,10 @@ END_FORM:
                 reqHwpCtrl.UtilHwp.InsertEnter(True)
             End If
 
-            reqHwpCtrl.UtilHwp.InsertText(curLine)
+            reqHwpCtrl.UtilHwp.InsertText(inText)
             updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.COMMENT_MAIN)
 
+            reqHwpCtrl.UtilHwp.MoveParaEnd()
             reqHwpCtrl.UtilHwp.InsertEnter(True)
 
         ElseIf styleType = ContextStyleType.TBL_IN Then
@@ -902,7 +904,7 @@ END_FORM:
                 reqHwpCtrl.UtilHwp.InsertEnter(True)
             End If
 
-            reqHwpCtrl.UtilHwp.InsertData(curLine)
+            reqHwpCtrl.UtilHwp.InsertData(inText)
             updateStyle(reqHwpCtrl, LawPartType.NULL, ContextStyleType.TBL_IN)
 
             reqHwpCtrl.UtilHwp.InsertEnter(True)

@@ -26,4 +26,23 @@ Public Class StylingTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ACommentIsWrittenOnItsOwnLineBelowTheText()
+        Dim factory As New StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, New View.LawViewMainList With {.LawMainDataType = LawMainDataWorkType.SUPP}, OutDocumentType.BODY, False)
+        Using editor As New LEHwpEdit
+            factory.addContents(editor, Jo1)
+            factory.addContents(editor, "※ 도로의 범위는 대통령령으로 정한다.", ContextStyleType.COMMENT)
+            Assert.Equal({Jo1, "※ 도로의 범위는 대통령령으로 정한다."}, {editor.UtilHwp.GetParaText(0, 0).Trim(), editor.UtilHwp.GetParaText(0, 1).Trim()})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryJoinedArticleOfTheEarlierAddendaIsSplitIntoItsOwnLine()
+        ' 분석 of a gazette or plan (022 PlanDocumentParser) rebuilds the law's earlier 부칙, read from the server, with the split option on.
+        Dim rebuilt As String = New StyleLawADImpl(Nothing, LawViewType.AD, LawWorkDetType.ORIGINAL, OutDocumentType.LIKEHWP, False).rebuildADHwpData(
+            HwpData("부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조ㆍ제3조 생략", "제4조(경과조치) 종전의 도로는 이 법에 따른 도로로 본다.", "제5조ㆍ제6조 생략"), LawWorkDetType.ORIGINAL, "", True)
+        Assert.Equal({"제2조 생략", "제3조 생략", "제4조(경과조치) 종전의 도로는 이 법에 따른 도로로 본다.", "제5조 생략", "제6조 생략"},
+                     UtilHwpCtrl.getHwpText(rebuilt).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Trim()))
+    End Sub
+
 End Class
