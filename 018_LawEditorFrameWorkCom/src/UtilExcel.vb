@@ -112,7 +112,7 @@ Public Class UtilExcel
         lstContents.Add("<meta http-equiv=3D'Content-Type' content=3D'text/html; charset=3Dus-ascii'>")
         lstContents.Add("<meta name=3D'ProgId' content=3D'Excel.Sheet'>")
         lstContents.Add("<meta name=3D'Generator' content=3D'Microsoft Excel 12'>")
-        lstContents.Add("<link id=3D'Main-File' rel=3D'Main-File' href=3D'../CustomExcel.htm>")
+        lstContents.Add("<link id=3D'Main-File' rel=3D'Main-File' href=3D'../CustomExcel.htm'>")
         lstContents.Add("<link rel=3D'File-List' href=3D'filelist.xml'>")
         lstContents.Add("<style>")
         lstContents.Add(".style0	{mso-number-format:General; vertical-align:middle; white-space:nowrap; mso-rotate:0; mso-background-source:auto; mso-pattern:auto; color:black; font-size:11.0pt; font-weight:400; font-style:normal; text-decoration:none; font-family:'Malgun Gothic', monospace; mso-font-charset:129; border:none; mso-protection:locked visible; mso-style-name:\D45C\C900; mso-style-id:0;}")

@@ -24,6 +24,15 @@ Public Class ContentsTests
     End Sub
 
     <Fact>
+    Public Sub ExcelSheetHeadClosesEveryAttributeValue()
+        ' An open quote would run the sheet's head markup into one attribute value.
+        Dim lines As List(Of String) = UtilExcel.makesGrid(New List(Of ExcelCellData) From {New ExcelCellData("조문")}, New List(Of List(Of ExcelCellData)))
+        For Each line As String In lines
+            Assert.True(line.Count(Function(c) c = "'"c) Mod 2 = 0, line)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ServerDraftEditorCodesAreTheTypesTheServerOpenReads()
         ' A draft of the drafting editor (DS) is read as a 법령안, one of the review editor (SS) as a 심사안.
         Assert.Equal(CType(LawEditorType.LawContent, Object), UtilLawTypeNameCode.GetLawTypeDataCodeToType(GetType(LawEditorType), "DS"))
