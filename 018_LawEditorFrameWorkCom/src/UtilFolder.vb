@@ -262,7 +262,7 @@ Public Class UtilFolder
             Case DatFolderType.Doc
                 sFolder = String.Format("{0}\Doc", sFolder)
             Case DatFolderType.Tmp
-                sFolder = String.Format("{0}\Bak", sFolder)
+                sFolder = String.Format("{0}\Tmp", sFolder)
             Case Else
         End Select
 

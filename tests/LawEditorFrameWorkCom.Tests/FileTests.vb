@@ -34,4 +34,11 @@ Public Class FileTests
         Assert.False(File.Exists(Path.Combine(target, "..", "escaped.txt")))
     End Sub
 
+    <Fact>
+    Public Sub TemporaryDataFoldersLieApartFromTheBackups()
+        Dim backups As String = UtilFolder.GetDatFolder(UtilFolder.DatFolderType.Bak)
+        Assert.NotEqual(backups, UtilFolder.GetDatFolder(UtilFolder.DatFolderType.Tmp))
+        Assert.False(UtilFolder.GetDatTmpFolder(UtilFolder.DatTmpFolderType.Xml).StartsWith(backups))
+    End Sub
+
 End Class
