@@ -191,11 +191,6 @@ Public Class FileServerLoadUtil
 
             lawBody_FilePath = UtilHttpWeb.HttpLEFileDownLoadToLocalFile(sDirPath & "/" & sFileName & ".hwp", Nothing, Nothing)
             If lawBody_FilePath IsNot Nothing AndAlso lawBody_FilePath.Length > 0 Then
-                ' Returning here still runs the Finally block, which deletes the downloaded hwp,
-                ' so the ByRef path then names a file that no longer exists.
-                If onlyUseHwp = False Then
-                    Return Nothing
-                End If
                 hwpEditor.UtilHwp.Open(lawBody_FilePath, UtilHwpCtrl.OpenModeType.modeReadOnly, False)
                 Call hwpEditor.UtilHwp.SetHwpPaperWidth(180)
 

@@ -31,6 +31,17 @@ Public Class FileServerTests
     End Sub
 
     <Fact>
+    Public Sub TheOriginalBodyOfAStatuteIsReadFromItsHwpCopy()
+        ' A statute of the server's data set has an hwp copy, so its contents are read from that one.
+        Dim local As String = Nothing
+        Dim data As String = FileServerLoadUtil.downloadLEOriginalBodyContents(LawTopType.Law, "001001", "100102", "20230704", local)
+        Using editor As New LEHwpEdit
+            editor.UtilHwp.SetData(data, False)
+            Assert.Contains("제1조(목적) 이 법은 도서관 이용자의 개인정보와 열람 기록을 보호하여", editor.UtilHwp.GetText(False))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AStyledBodyUploadedToTheFileServerComesBackFromIt()
         Dim text As String = "제1조(목적) 이 법은 도서관 이용자의 개인정보를 보호함을 목적으로 한다."
         Dim data As String
