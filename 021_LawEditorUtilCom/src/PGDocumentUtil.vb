@@ -700,7 +700,7 @@ Public MustInherit Class PGDocumentUtil
 
             '타입
             If Not REV_TYPE Is Nothing AndAlso REV_TYPE.Trim.Length > 0 Then
-                LawEditor.FrameWork.Com.UtilContents.getLawRevType(REV_TYPE)
+                Me._RevisionType = LawEditor.FrameWork.Com.UtilContents.getLawRevType(REV_TYPE)
             End If
 
             '부령인경우

@@ -34,4 +34,17 @@ Public Class PlanDocumentTests
         Assert.Equal("제정", builder.RevisionTypeDescOfIssue)
     End Sub
 
+    <Fact>
+    Public Sub TheGazettesKindOfRevisionGivesTheNoticeItsWording()
+        ' The notice form first hands the builder its draft (022 frmPGN.SetMetaData, by InitContents), then the gazette's data.
+        Dim list As New LawEditor.Biz.Structure.View.LawViewMainList
+        list.LawViewMainLawDataList.LawName = "도로법"
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도로법", "도로법")
+        Dim builder As New PGDocumentLaw
+        builder.InitContents(New RevCoreData(list))
+        builder.SetMetaData("1", "도로법", "폐지", "법률", "12345", "20240101", "국토교통부")
+        Assert.Equal(LawRevType.REPEALED, builder.RevisionType)
+        Assert.Equal("폐지", builder.RevisionTypeDescOfIssue)
+    End Sub
+
 End Class
