@@ -150,13 +150,13 @@ Partial Public Class uContentsDetailSearch
                 End If
                 ReturnDESC = ReturnDESC & "서식"
             End If
-            If is_selectMainDesc_gv = "Y" Then
+            If is_selectReason_gv = "Y" Then
                 If ReturnDESC.Length > 0 Then
                     ReturnDESC = ReturnDESC & ", "
                 End If
                 ReturnDESC = ReturnDESC & "개정이유"
             End If
-            If is_selectReason_gv = "Y" Then
+            If is_selectMainDesc_gv = "Y" Then
                 If ReturnDESC.Length > 0 Then
                     ReturnDESC = ReturnDESC & ", "
                 End If

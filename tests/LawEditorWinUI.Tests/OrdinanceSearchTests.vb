@@ -73,21 +73,37 @@ Public Class OrdinanceSearchTests
         IO.File.Delete(file)
     End Sub
 
+    ''' <summary>The search panel, shown in main, searched for the contents in the law named; gives the panel's search.</summary>
+    Private Shared Function Searched(ByVal main As Form, ByVal panel As UserControl, ByVal lawName As String, ByVal contents As String) As uContentsDetailSearch
+        main.Controls.Add(panel)
+        main.Show()
+        panel.Controls.Find("txt_searchText_lawName", True).Single().Text = lawName
+        panel.Controls.Find("txt_searchText_contents", True).Single().Text = contents
+        CType(panel.Controls.Find("bt_searchDetail", True).Single(), Button).PerformClick()
+        Return CType(panel.GetType().GetField("detail_search", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), uContentsDetailSearch)
+    End Function
+
     ''' <summary>부칙 검색's text of a 부칙 found (its double-click and 저장) gives the 부칙's heading once, then its articles.</summary>
     <Fact>
     Public Sub AddendumSearchWritesTheAddendumUnderItsHeadingOnce()
         Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), search As New uADDetailSearch(main), found As New LEHwpEdit
-            main.Controls.Add(search)
-            main.Show()
-            search.Controls.Find("txt_searchText_lawName", True).Single().Text = "어촌체험마을법"
-            search.Controls.Find("txt_searchText_contents", True).Single().Text = "동의"
-            CType(search.Controls.Find("bt_searchDetail", True).Single(), Button).PerformClick()
-            Dim detail = CType(GetType(uADDetailSearch).GetField("detail_search", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(search), uContentsDetailSearch)
-            detail.updateHwpContentsSelectedRow(0, found, "", "", False)
+            Searched(main, search, "어촌체험마을법", "동의").updateHwpContentsSelectedRow(0, found, "", "", False)
 
             Dim text As String = found.UtilHwp.GetText(False)
             Assert.Equal(1, Regex.Matches(text, "부칙 <제18201호, 2021\. 6\. 8\.>").Count)
             Assert.Contains("제2조(동의에 관한 경과조치) 이 법 시행 전에", text)
+        End Using
+    End Sub
+
+    ''' <summary>개정이유 및 주요내용 검색 with its boxes as they open (주요내용 ticked) names 주요내용 as the 검색범위 of its 한글 저장.</summary>
+    <Fact>
+    Public Sub TheReasonSearchDocumentNamesTheScopeSearched()
+        Using server As New StandInServer, main As New ReviewPanelTests.HostMain(), search As New uReasonDetailSearch(main), found As New LEHwpEdit
+            ' 한글 저장's call for every row found.
+            GetType(uContentsDetailSearch).GetMethod("getSearchResultOnHwp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(
+                Searched(main, search, "공공데이터활용촉진법", "데이터"), {found, "", New List(Of Integer), ""})
+
+            Assert.Contains(" ⊙ 검색범위 : 주요내용" & vbCrLf, found.UtilHwp.GetText(False))
         End Using
     End Sub
 
