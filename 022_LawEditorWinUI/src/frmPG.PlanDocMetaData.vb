@@ -7,7 +7,7 @@ Partial Public Class frmPG
     Inherits DevExpress.XtraEditors.XtraForm
 
     Sub init(ByVal revCoreData_in As RevCoreData)
-        Dim strDeptDesc As String = If(IsNothing(revCoreData_in.cptOfiNm.ToString.Trim), "", revCoreData_in.cptOfiNm.ToString.Trim) '입력된 소관부처명
+        Dim strDeptDesc As String = If(IsNothing(revCoreData_in) OrElse IsNothing(revCoreData_in.cptOfiNm), "", revCoreData_in.cptOfiNm.ToString.Trim) '입력된 소관부처명
 
         '제 안 문
         gv_planHwpData = Me.MainLawData.LawViewLawSubUtil(LawViewType.PresentDB, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.LawANCDoc).HwpData

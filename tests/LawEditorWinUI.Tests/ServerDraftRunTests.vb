@@ -324,6 +324,18 @@ Public Class ServerDraftRunTests
         End Using
     End Sub
 
+    ''' <summary>The 관보게재문 given no plan record (frmPG.setMetaData with Nothing, as 적용 passes before one is set) reads its title from the plan.</summary>
+    <Fact>
+    Public Sub TheGazetteWithNoPlanRecordReadsThePlan()
+        MakePlan(main)
+        Using gazette As New frmPG(main.workspaceDataList.LawViewMainLawDataList)
+            gazette.setMetaData(Nothing, "", "2030.12.15.")
+            Dim text As String = CType(gazette.Controls.Find("pg_HwpEdit", True).Single(), LawEditor.FrameWork.HwpControl.LEHwpEdit).UtilHwp.GetText(False)
+            Assert.Matches("제\s*호\s+도서관이용자보호법 일부개정법률\s+도서관이용자보호법 일부를 다음과 같이 개정한다\.", text)
+            Assert.Contains(Sentence, text)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The 공포안 of the law-making site's link (openType=PG), saved to the server (서버저장), opens again by the same link with its
     ''' 소관 and the whole 공포안 of its plan.
