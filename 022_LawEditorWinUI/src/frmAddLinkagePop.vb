@@ -177,7 +177,7 @@ Public Class frmAddLinkagePop
                                 ' paragraph.
                                 If para <> paranum Or iCount > 100 Or startpos = endpos Then Exit While
 
-                                util.addPGHyperLink(LawEditorMainTab.GetSelectedHwpControl(), "", txt_sourceText.Text, txt_targetLawName.Text, txt_targetIndex.Text, linkageType, 0, paranum, endpos - indexName.Length - 2, False)
+                                util.addPGHyperLink(LawEditorMainTab.GetSelectedHwpControl(), "", txt_sourceText.Text, txt_targetLawName.Text, txt_targetIndex.Text, linkageType, 0, paranum, endpos - txt_sourceText.Text.Length, False)
                                 iCount = iCount + 1
                                 startpos = endpos
                             End While
