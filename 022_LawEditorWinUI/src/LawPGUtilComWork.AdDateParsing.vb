@@ -38,7 +38,7 @@ Partial Public Class LawPGUtilComWork
                     conStr = conStr.Replace("그러나,", "").Trim
                 End If
                 If conStr.StartsWith("(시행일)") Then
-                    conStr = conStr.Substring(0, conStr.IndexOf("(시행일)") + 5).Trim
+                    conStr = conStr.Substring(conStr.IndexOf("(시행일)") + 5).Trim
                 End If
                 ' The delimiter wording is removed, so a piece that held only that wording is
                 ' now empty and skipped.

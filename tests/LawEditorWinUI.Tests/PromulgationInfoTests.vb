@@ -240,10 +240,12 @@ Public Class PromulgationInfoTests
         Assert.Single(Regex.Matches(UtilHwpCtrl.getHwpText(revision), "③ 제1항에 따른"))
     End Sub
 
-    ''' <summary>A period of years and months adds both to the 공포일, as 분석's list of 시행일 does (frmAnalyzePGInfo.getEfYdDateStr).</summary>
+    ''' <summary>A period of years and months adds both to the 공포일, as 분석's list of 시행일 does (frmAnalyzePGInfo.getEfYdDateStr),
+    ''' also in a rule that begins with its (시행일) heading.</summary>
     <Theory>
     <InlineData("이 법은 공포한 날부터 시행한다.", "20261215")>
     <InlineData("이 법은 공포 후 1년 6개월이 경과한 날부터 시행한다.", "20280615")>
+    <InlineData("(시행일) 이 법은 공포 후 1년 6개월이 경과한 날부터 시행한다.", "20280615")>
     Public Sub TheAnalysisTakesItsEffectiveDateFromTheAddendaRows(ByVal effect As String, ByVal efDate As String)
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
         Dim addenda As String
