@@ -1485,8 +1485,8 @@ Public Enum LawViewDataListType
 	[ALL] = 14
 	[ChangeList] = 16
 	[CurLawAmendment]
-	[Dae]
-	[ListConstitutionResult]
+	[Dae] = LawPGLink    ' the 연결정보 rows that 결과저장 sends to the server (LawPGUtilComWork.insertPGLink)
+	[ListConstitutionResult] = 19
 	[PGData] = LawPGEFDate    ' the 시행일 rows, whose date before the chosen one MainViewWorker.PGDataCopy copies the law text from
 	[RevWord] = ListConstitutionResult + 2
 	[SubItemUnsang]

@@ -323,8 +323,8 @@ Partial Public Class LawPGUtilComWork
                         LoadingHelper.ProgressBarInitSecond(0, total + 2)
 
                         Dim pgLinkHttp As HttpWebHelper
-                        ' Existing links for this LS_ID are deleted on the editor server before
-                        ' the new rows are built.
+                        ' Existing links for this LS_ID are deleted on the editor server, then the
+                        ' new rows are built and sent in one request.
                         pgLinkHttp = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.DeletePGLink, HttpWebHelper.HttpWebServerType.LawEditorConn)
                         pgLinkHttp.WebParameter.Add(HttpWebHelper.KLawParamKeyType.LS_ID, LS_ID)
                         pgLinkHttp.HttpWebRequest()
@@ -347,6 +347,9 @@ Partial Public Class LawPGUtilComWork
 
                             LoadingHelper.ProgressBarPerformStep("")
                         Next
+                        pgLinkHttp = New HttpWebHelper(HttpWebHelper.HttpWebHelperType.InsertLawLinkage, HttpWebHelper.HttpWebServerType.LawEditorConn)
+                        pgLinkHttp.WebParameter_Jobject.Add("LINK_LIST", linkRows)
+                        pgLinkHttp.HttpWebRequestJObject(UtilHttpWeb.HttpWebMethodType.HttpPost)
 
                         LoadingHelper.ProgressBarPerformStep("")
                     End If

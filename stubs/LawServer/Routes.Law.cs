@@ -91,6 +91,13 @@ namespace LawServer
                 data.Linkages.Save();
                 return T(Row("DELETED", n.ToString()));
             };
+            // 결과저장's 연결정보 (022 LawPGUtilComWork.insertPGLink): its rows, LINK_LIST, after the delete above; answered as HttpWebRequestJObject reads.
+            editor["law/insertLawLinkage"] = r =>
+            {
+                data.Linkages.Rows.AddRange(r.Items("LINK_LIST"));
+                data.Linkages.Save();
+                return Reply.Text(Wire.Found(new List<Dictionary<string, string>>()));
+            };
             editor["law/getScheduledJoChange"] = ScheduledChanges;
             editor["law/getOrdinPlanLawName"] = r => T(Versions(r["LS_ID"]).Take(1).Select(l => Row("LS_NM", l["LS_NM"])));
             editor["law/getRelTHDCMPLawList"] = r => T(Family(r).Select(data.LawRow));

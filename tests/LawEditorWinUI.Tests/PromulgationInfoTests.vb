@@ -278,14 +278,18 @@ Public Class PromulgationInfoTests
         Assert.Equal(unread, String.Join("|", unreadList))
     End Sub
 
+    ''' <summary>결과저장 writes the law text with its contacts and, for a law with an ID, puts its links of the latest 시행일 on the
+    ''' server in place of the ones there.</summary>
     <Fact>
     Public Sub SavingWritesTheLawTextUnderItsContacts()
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PGWORK}
         Dim law As LawViewMainLawData = list.LawViewMainLawDataList
-        law.LawName = "도서관이용자보호법" : law.LawANCNO = "19999" : law.LawANCDate = "2026. 12. 1." : law.LawEFDate = "2026. 12. 15."
+        law.LawName = "도서관이용자보호법" : law.LawLSID = "001001" : law.LawANCNO = "19999" : law.LawANCDate = "2026. 12. 1." : law.LawEFDate = "2026. 12. 15."
         law.LawSelectEFDate = "20261215" : law.LawRevType = LawRevType.PARTREVISION
         law.LawViewLawDataList.AddRowLawPGEFDate("기본", "20261215", "Y", "ANC", "", "")
         law.LawViewLawDataList.AddRowLawPGTelList(1, "제3조", "문화체육관광부 도서관정책과", "044-203-2601", "20261215")
+        law.LawViewLawDataList.AddRowLawPGLink(1, "대통령령으로 정하는", "제2조", "도서관이용자보호법 시행령", "제3조", "위임", "20261215", "", "")
+        law.LawViewLawDataList.AddRowLawPGLink(2, "같은 법", "제6조", "도서관이용자보호법", "제7조", "준용", "20261215", "", "")
         Using edit As New LEHwpEdit
             edit.UtilHwp.InsertText("도서관이용자보호법" & vbCrLf & "제1조(목적) 이 법은 이용자를 보호한다.")
             law.LawViewLawSubUtil(LawViewType.LAW, Nothing).LawDataAdd(law.LawName, "본문1", True, "", "", "", LawViewDataFileStateType.ORI, LawViewDataFileType.HWP, LawRevPartType.TITLE, law.LawSelectEFDate)
@@ -294,8 +298,15 @@ Public Class PromulgationInfoTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(folder)
 
-        Call New LawPGUtilComWork().savePG(list, folder & "\결과")
+        Using server As New StandInServer
+            Call New LawPGUtilComWork().savePG(list, folder & "\결과")
 
+            Dim stored As String() = IO.File.ReadAllLines(IO.Path.Combine(server.store, "law_linkage.tsv"))
+            Dim head As String() = stored(0).Split(ControlChars.Tab)
+            Assert.Equal({"제2조 도서관이용자보호법 시행령 제3조 위임", "제6조 도서관이용자보호법 제7조 준용"},
+                         stored.Skip(1).Select(Function(l) l.Split(ControlChars.Tab)).Where(Function(c) c(Array.IndexOf(head, "LS_ID")) = "001001").
+                         Select(Function(c) String.Join(" ", {"TG_JO", "LNK_LAW", "LNK_JO", "LNK_TYPE"}.Select(Function(n) c(Array.IndexOf(head, n))))))
+        End Using
         Dim bodies As String() = IO.Directory.GetFiles(folder, "개정법령 본문.hwp", IO.SearchOption.AllDirectories)
         Assert.Single(bodies)
         Using saved As New LEHwpEdit
