@@ -161,8 +161,10 @@ Public Class uLawErrorList
 
                 Case FrameWork.Com.ErrorType.TitleError
                     '제목오류
+                    notSave = {1, 2, 3, 4}
                 Case FrameWork.Com.ErrorType.ReferenceError
                         '참조오류
+                    notSave = {1, 2, 3, 4}
             End Select
 
             colWidths = {50, 150, 200, 800}

@@ -302,6 +302,34 @@ Public Class AttachedTableTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 실행 of the ticked 별표 alone, whose title names an article the law doesn't hold, lists that in 오류목록 (별표 관련조문
+    ''' 참조); 엑셀 저장 with a file name given writes the list's row, under its four columns, to that file.
+    ''' </summary>
+    <Fact>
+    Public Sub ATableNamingAMissingArticleIsListedAndSavedToExcel()
+        Using main As New ReviewPanelTests.HostMain()
+            OpenDraftOnTheTableView(main, Table1.Replace("제4조", "제9조"))
+            Tick(main)
+            Pane(main, LawWorkDetType.ModifiedJoMun).ReplaceString("500원", "700원")
+            ' RevExec checks the 별표's 관련조문 on a run of the 별표 alone (IsSingleExec), as such a run sets it.
+            main.workspaceEditorTab.IsSingleExec = True
+            Answering(Sub() main.MenuProcess(LawMenuEventType.RevisionProProcess), Function(f) Press(f, "OK"))
+
+            Dim file As String = Path.Combine(Path.GetTempPath(), "수수료법 참조오류.xls")
+            IO.File.Delete(file)
+            Answering(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.Controls.Find("ErrorSaveExcelBtn", True).Single(), {EventArgs.Empty}),
+                      Function(form)
+                          If form.Text <> "오류목록 저장" Then Return False
+                          AllControls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                          Return Press(form, "Save")
+                      End Function)
+            ' The sheet's cells (header, then the row), each as character references.
+            Assert.Equal({"번호", "오류항목", "조문번호", "오류내용", "1", "별표 관련조문 참조", "별표 1", "제9조가 존재하지 않습니다."},
+                         Regex.Matches(IO.File.ReadAllText(file), "<td class=3D'xl\w+'[^>]*>(.*?)</td>").Cast(Of Match).Select(Function(m) Net.WebUtility.HtmlDecode(m.Groups(1).Value)))
+        End Using
+    End Sub
+
     ''' <summary>The texts of the pane in that colour.</summary>
     Private Shared Function Coloured(ByVal main As ReviewPanelTests.HostMain, ByVal kind As LawWorkDetType, ByVal colour As Integer) As String()
         Dim doc As New Xml.XmlDocument
