@@ -245,7 +245,7 @@ Partial Public Class uRelRevisionSampling
             '현행법령의 경우에는 유지.
             If LawViewType <> LawViewType.개정법령 Then
                 '개정법령의 경우 조문데이터는 유지.
-                ListSource.AddRange(ViewMainLawData.LawViewLawJoMunList.FindAll(AddressOf LawViewType.이상_개정서식.Equals))
+                ListSource.AddRange(ViewMainLawData.LawViewLawJoMunList.FindAll(Function(x) x.lawViewType = LawViewType.개정법령))
             End If
             ' Retained entries are copied into ListSource before clearing, and the finished
             ' ListSource replaces this list at the end.
