@@ -109,7 +109,7 @@ Partial Public Class uSubCheckWordsNew
                         If table.Rows(i).Item(4).ToString.IndexOf(" in ") > -1 Then
                             Dim compName = table.Rows(i).Item(4).ToString()
                             Dim strPosIf As String
-                            Dim strFindIf As String
+                            Dim strFindIf As String = ""
 
                             pCollection = Regex.Matches(partItem.m_ctxt_cont, table.Rows(i).Item(2))
 
