@@ -255,9 +255,9 @@ namespace DevExpress.SolriNex.UserControls {
       OnShowingColorPicker(this);
       LayoutPopupControls();
       _IsFromHover = aFromHover;
-      // Clearing these lets the first Color change in this session record the pre-popup color in
-      // _OriginalColor.
-      _RestoreColor = Color.Empty;
+      // Escape gives back the color the popup opens with. Clearing _OriginalColor lets the first
+      // Color change in this session record the pre-popup color in it.
+      _RestoreColor = Color;
       _OriginalColor = Color.Empty;
       ColorGrid1.SelectedColor = Color;
     }

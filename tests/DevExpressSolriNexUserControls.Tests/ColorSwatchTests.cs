@@ -29,6 +29,22 @@ public class ColorSwatchTests {
 	}
 
 	[Fact]
+	public void EscapeInTheGridGivesBackTheColourTheSwatchOpenedWith() {
+		using (Form form = new Form()) {
+			ColorSwatch swatch = new ColorSwatch();
+			form.Controls.Add(swatch);
+			swatch.Color = Color.Navy;
+			swatch.PrepareForPopup(false);
+			ColorGridPicker grid = Grid(swatch);
+			var onKeyDown = grid.GetType().GetMethod("OnKeyDown", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+			onKeyDown.Invoke(grid, new object[] { new KeyEventArgs(Keys.Right) });
+			Assert.Equal(Color.Indigo, swatch.Color);
+			onKeyDown.Invoke(grid, new object[] { new KeyEventArgs(Keys.Escape) });
+			Assert.Equal(Color.Navy, swatch.Color);
+		}
+	}
+
+	[Fact]
 	public void ColourNameIsItsRgbAndOnlyAChangeIsReported() {
 		ColorSwatch swatch = new ColorSwatch();
 		int changes = 0;
