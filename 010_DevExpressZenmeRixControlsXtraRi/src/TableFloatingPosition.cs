@@ -115,8 +115,6 @@ namespace DevExpress.ZenmeRix.Controls.XtraRichTextEdit {
 		public int TableVerticalPosition {
 			get { return Info.TableVerticalPosition; }
 			set {
-				if (value < 0)
-					Exceptions.ThrowArgumentException("TableVerticalPosition", value);
 				BeginChanging();
 				if (value == Info.TableVerticalPosition) {
 					EndChanging();

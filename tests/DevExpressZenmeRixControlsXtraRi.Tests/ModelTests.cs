@@ -38,10 +38,12 @@ public class ModelTests {
 	}
 
 	[Fact]
-	public void AFloatingTableMayStandLeftOfItsAnchor() {
+	public void AFloatingTableMayStandLeftOfOrAboveItsAnchor() {
 		TableFloatingPosition position = new TableFloatingPosition(new DocumentModel(), null);
 		position.TableHorizontalPosition = -720;
+		position.TableVerticalPosition = -360;
 		Assert.Equal(-720, position.TableHorizontalPosition);
+		Assert.Equal(-360, position.TableVerticalPosition);
 	}
 
 	[Fact]
