@@ -396,7 +396,7 @@ namespace DevExpress.SolriNex.Interop.VSIP
 			[In, MarshalAs(UnmanagedType.LPWStr)]	string	lpstrPath,
 			[In, MarshalAs(UnmanagedType.LPWStr)]	string	lpstrDllName,
 			[In]			uint	dwExFlags,
-				[Out]			System.IntPtr	phinstOut);
+				[Out]			out System.IntPtr	phinstOut);
 
 		/// <summary>
 		/// The munged template comes back as a raw pointer that the caller owns.
