@@ -266,7 +266,7 @@ namespace DevExpress.SolriNex.Core.Replacement {
 			StructuralParser.IHasParens parametrized = (reference.ToLanguageElement() as StructuralParser.IHasParens);
 			if(parametrized == null) {
 				// Elements without parens: append after the last argument, or for a bare reference
-				// fall back to that reference's own start position.
+				// after the reference itself, where AddCommaIfNeeded's "(...)" goes.
 				if (argCount > 0) {
 					StructuralParser.IExpression lastArg = arguments[argCount - 1];
 					if (lastArg != null)
@@ -274,7 +274,7 @@ namespace DevExpress.SolriNex.Core.Replacement {
 				}
 				else if (reference is StructuralParser.IElementReferenceExpression) {
 					StructuralParser.IElementReferenceExpression exp = (StructuralParser.IElementReferenceExpression)reference;
-					return GetArgumentLocation(exp);
+					return exp.FirstRange.End;
 				}
 				return StructuralParser.SourcePoint.Empty;
 			}
