@@ -119,7 +119,7 @@ namespace DevExpress.SolriNex.Core.Replacement
 
 		private void FormatCode (DevExpress.SolriNex.StructuralParser.SourceRange range)
 		{
-			if (range == DevExpress.SolriNex.StructuralParser.SourceRange.Empty || _Document == null) return;
+			if (!_FormatNecessity || range == DevExpress.SolriNex.StructuralParser.SourceRange.Empty || _Document == null) return;
 			_Document.Format(range);
 		}
 
@@ -260,8 +260,8 @@ namespace DevExpress.SolriNex.Core.Replacement
 			}
 			finally
 			{
-				// Binding is dropped before formatting, and formatting plus the done flag run even
-				// if a change throws.
+				// Binding is dropped before formatting, and formatting (where FormatNecessity asks
+				// for it) plus the done flag run even if a change throws.
 				if (!formatRange.IsEmpty && formatRange.IsBoundToCode)
 					formatRange.RemoveBinding();
 				FormatCode(formatRange);
