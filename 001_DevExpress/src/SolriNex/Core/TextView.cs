@@ -3105,9 +3105,9 @@ namespace DevExpress.SolriNex.Core
 			{
 				if (!CachedCoordinatesValid)
 					CalcCoordinates();
-				// Top plus count, plus 1 for one-based numbering. For example, top index 9 with 30
-				// visible lines gives 40.
-				return CachedDisplayTopLine + CachedVisibleLineCount + 1;
+				// The one-based top line plus count minus 1. For example, top index 9 with 30
+				// visible lines gives 39.
+				return CachedDisplayTopLine + CachedVisibleLineCount;
 			}
 		}
 
