@@ -17,10 +17,11 @@ namespace DevExpress.SolriNex.StructuralParser {
         private List<CacheFileInfo> _FileInfoList;
         private Dictionary<int, int> _FileInfoPositions;
         /// <summary>
-        /// String.GetHashCode is not guaranteed stable across runtimes or processes, so the stored
-        /// key only matches while it hashes the same way.
+        /// The key the index files hold for the free-cluster entry ("FREE_CLUSTERS".GetHashCode()
+        /// under Mono, where the program runs), kept as a number so that every process finds the
+        /// entry, also where string hashing changes from one process to the next.
         /// </summary>
-        private int INT_FreeClustersId = "FREE_CLUSTERS".GetHashCode();
+        private int INT_FreeClustersId = 1420192480;
 
         public CacheFileTable(Stream indexStream) {
             _FileInfoList = new List<CacheFileInfo>();
