@@ -46,6 +46,25 @@ namespace DevExpressSolriNexStructuralPars.Tests
             Assert.Equal(AssignmentAnalysisResult.PossiblyAssigned, AssignmentAnalysis.Detect(Method(ifAssigns, new Else()), "x"));
         }
 
+        // void M(ref int x) { if (c) x = 1; else { } }: where c is false the caller's x comes back, so x can't
+        // become the return value; void M(ref int x) { x = 1; } can.
+        [Fact]
+        public void ARefParameterAssignedOnSomePathsOnlyIsNotReturnable()
+        {
+            If ifAssigns = new If();
+            ifAssigns.Expression = new ElementReferenceExpression("c");
+            ifAssigns.AddNode(AssignX());
+            Param partly = new Param("int", "x");
+            partly.Direction = ArgumentDirection.Ref;
+            Method(ifAssigns, new Else()).AddParameter(partly);
+            Param always = new Param("int", "x");
+            always.Direction = ArgumentDirection.Ref;
+            Method(AssignX()).AddParameter(always);
+
+            Assert.False(AssignmentAnalysis.ParamererCanBeReturn(partly));
+            Assert.True(AssignmentAnalysis.ParamererCanBeReturn(always));
+        }
+
         [Fact]
         public void AWhileOrForEachLoopMayNotRunItsBody()
         {

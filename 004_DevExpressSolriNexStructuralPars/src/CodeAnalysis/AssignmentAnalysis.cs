@@ -66,7 +66,8 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 				return false;
 			// These results mean the incoming value is never read before being written, or may not
 			// be read at all; every reference-first or undetermined result keeps the parameter by
-			// reference.
+			// reference, and so does an assignment on some paths only (the others pass the incoming
+			// value back).
 			AssignmentAnalysisResult detectionResult = AssignmentAnalysis.Detect(methodParent, param.Name);
 			switch (detectionResult)
 			{
@@ -74,7 +75,6 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis
 				case AssignmentAnalysisResult.AssignedOnly:
 				case AssignmentAnalysisResult.FirstUseIsAssignment:
 				case AssignmentAnalysisResult.NotReferencedAndNotAssigned:
-				case AssignmentAnalysisResult.PossiblyAssigned:
 					return true;
 				default:
 					return false;
