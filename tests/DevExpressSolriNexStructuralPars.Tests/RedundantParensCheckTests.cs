@@ -4,7 +4,8 @@ using Xunit;
 
 namespace DevExpressSolriNexStructuralPars.Tests
 {
-    // Whether the parentheses around the right operand of a binary operator can go without changing the value.
+    // Whether the parentheses around an operand (of a binary operator, of a member access) can go without
+    // changing the value.
     public class RedundantParensCheckTests
     {
         static bool CanRemove(BinaryOperatorType outer, BinaryOperatorType inner)
@@ -24,6 +25,16 @@ namespace DevExpressSolriNexStructuralPars.Tests
             // a + (b * c) and a * (b * c) mean the same without them.
             Assert.True(CanRemove(BinaryOperatorType.Add, BinaryOperatorType.Multiply));
             Assert.True(CanRemove(BinaryOperatorType.Multiply, BinaryOperatorType.Multiply));
+        }
+
+        [Fact]
+        public void ParenthesesAroundAComplementThatAMemberIsReadFromStay()
+        {
+            // (~x).Length: ~x.Length would take the complement of x.Length.
+            ParenthesizedExpression parens = new ParenthesizedExpression(
+                new UnaryOperatorExpression(new ElementReferenceExpression("x"), UnaryOperatorType.BitwiseNot));
+            new QualifiedElementReference(parens, "Length", SourceRange.Empty);
+            Assert.False(new RedundantParensCheck().IsAvailable(parens));
         }
     }
 }

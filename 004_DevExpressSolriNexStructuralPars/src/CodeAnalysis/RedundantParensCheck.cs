@@ -117,13 +117,13 @@ namespace DevExpress.SolriNex.StructuralParser.CodeAnalysis {
         }
         private bool CanRemoveParensFromUnaryOperator(UnaryOperatorExpression unaryOp) {
             if (unaryOp == null) return false;
-            if (unaryOp.UnaryOperator == UnaryOperatorType.Negate) {
+            if (!unaryOp.IsPostOperator) {
                 LanguageElement op = unaryOp.Parent;
                 LanguageElement parent = op.Parent;
                 IReferenceExpression refExpr = parent as IReferenceExpression;
-                // A negation used as the target of a member access, as in (-x).Foo, would become
-                // -x.Foo and negate the member instead. The exception is when the parenthesized
-                // node is a detail node of the reference.
+                // A prefix operator used as the target of a member access, as in (-x).Foo or
+                // (~x).Foo, would become -x.Foo and apply to the member instead. The exception is
+                // when the parenthesized node is a detail node of the reference.
                 if (refExpr != null && !op.IsDetailNode) {
                     return false;
                 }
