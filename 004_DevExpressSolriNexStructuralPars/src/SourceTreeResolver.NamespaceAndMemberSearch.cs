@@ -1071,9 +1071,9 @@ namespace DevExpress.SolriNex.StructuralParser
 			if (inSameTypeOrDerived == false)
 				availableVisibilities.Add(MemberVisibility.Protected);
 
-			// ProtectedInternal is hidden only when internals are not visible; a derived type in
-			// another assembly without friend access therefore still loses it.
-			if (internalsAreVisible == false)
+			// ProtectedInternal is hidden only when both tests fail; a derived type in another
+			// assembly without friend access therefore still sees it.
+			if (inSameTypeOrDerived == false && internalsAreVisible == false)
 				availableVisibilities.Add(MemberVisibility.ProtectedInternal);
 
 			// Internal members are hidden only when both the same-type-or-derived test and the

@@ -153,6 +153,52 @@ namespace DevExpressSolriNexStructuralPars.Tests
             }
         }
 
+        // class Meter { protected internal int fare; } in the project Counter, and class TaxiMeter : Meter in the
+        // project Kiosk that references Counter, reading self.fare: a derived type sees the member from another
+        // assembly.
+        [Fact]
+        public void ADerivedTypeInAnotherProjectResolvesAProtectedInternalMember()
+        {
+            ParserServices.RegisterLanguageService((ILanguageService)new CSharpHost().GetTransparentProxy());
+            ParserServices.RegisterSourceTreeResolver(new SourceTreeResolver());
+            try
+            {
+                Variable fare = new Variable("int", "fare");
+                fare.Visibility = MemberVisibility.ProtectedInternal;
+                Class meter = new Class("Meter");
+                meter.AddNode(fare);
+                SourceFile meterFile = new SourceFile("Meter.cs");
+                meterFile.AddNode(meter);
+                QualifiedElementReference use = new QualifiedElementReference(new ElementReferenceExpression("self", At(3, 12, "self")), "fare", At(3, 17, "fare"));
+                Method read = new Method("int", "Read");
+                read.MethodType = MethodTypeEnum.Function;
+                read.AddParameter(new Param("TaxiMeter", "self"));
+                read.AddNode(new Return(use));
+                Class taxiMeter = Type(new Class("TaxiMeter"), read);
+                taxiMeter.PrimaryAncestorType = new TypeReferenceExpression("Meter", At(1, 24, "Meter"));
+                SourceFile taxiMeterFile = new SourceFile("TaxiMeter.cs");
+                taxiMeterFile.AddNode(taxiMeter);
+                ProjectElement counter = new ProjectElement("Counter", "/src/Counter/Counter.csproj");
+                counter.AddSourceFile(meterFile);
+                ProjectElement kiosk = new ProjectElement("Kiosk", "/src/Kiosk/Kiosk.csproj");
+                kiosk.AddSourceFile(taxiMeterFile);
+                SolutionElement solution = new SolutionElement();
+                solution.AddNode(counter);
+                solution.AddNode(kiosk);
+                AssemblyReference reference = new AssemblyReference("/src/Counter/bin/Counter.dll");
+                reference.SetSourceProjectFullName(counter.FullName);
+                kiosk.AddReference(reference);
+
+                IElement declaration = new SourceTreeResolver().GetDeclaration(use);
+                Assert.NotNull(declaration);
+                Assert.Equal("fare", declaration.Name);
+            }
+            finally
+            {
+                ParserServices.UnregisterSourceTreeResolver();
+            }
+        }
+
         static Method Procedure(string name, Param parameter)
         {
             Method method = new Method("void", name);
