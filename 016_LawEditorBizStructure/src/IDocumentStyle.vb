@@ -157,7 +157,7 @@ Public MustInherit Class IDocumentStyle
                                 ' leaves the Buchik workspace unchanged.
                                 workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.AD, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = buchikHwp.UtilHwp.GetData(False)
                             Catch ex As Exception
-
+                                Throw ex
                             End Try
                         End Using
                     End If

@@ -30,4 +30,22 @@ Public Class SplitBodyTests
         Assert.Equal({"별지 제1호서식"}, law.LawViewLawSubUtil(LawViewType.FM).GetLawDataList().Select(Function(s) s.LawItemName.Trim()))
     End Sub
 
+    ''' <summary>The 부칙 of the body can't be put in the 부칙 list when the PG work has no 부칙 entry (분석 of a plan without
+    ''' 부칙 adds none, 022 PlanDocumentParser): the split fails with an error, and the body keeps its 부칙.</summary>
+    <Fact>
+    Public Sub AFailedCopyOfThe부칙LeavesItInTheBody()
+        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.PG}
+        Dim law As LawViewMainLawData = list.LawViewMainLawDataList
+        law.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd("도서관법", "도서관법", True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
+        Using edit As New LEHwpEdit
+            edit.UtilHwp.InsertText("도서관법" & vbCrLf & "제1조(목적) 이 법은 도서관을 정한다." & vbCrLf & "부칙 <제100호, 2024. 1. 2.>" & vbCrLf & "이 법은 공포한 날부터 시행한다.")
+            law.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = edit.UtilHwp.GetData()
+        End Using
+
+        Dim styler As New LawEditor.Biz.Structure.StyleFactory(LawViewType.BODY, LawWorkDetType.ModifiedJoMun, list, OutDocumentType.PromulgationStyle, False)
+        Assert.ThrowsAny(Of Exception)(Sub() AttachedTableTests.Answering(Sub() styler.splitBody(), Function(form) AttachedTableTests.Press(form, "Yes")))
+
+        Assert.Contains("이 법은 공포한 날부터 시행한다.", UtilHwpCtrl.getHwpText(law.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    End Sub
+
 End Class
