@@ -2821,7 +2821,7 @@ Public Class HwpRevisedLawPlan
             Else
                 country_manager = String.Format("{0} {1}", "국무위원", "○○○")
             End If
-            If LawEditorProgramInfo.LawUserInfo.SelfOrgName.EndsWith("처") Or LawEditorProgramInfo.LawUserInfo.SelfOrgName.EndsWith("부") Then
+            If AddressInfo.EndsWith("처") Or AddressInfo.EndsWith("부") Then
                 submit_content = country_manager & vbCrLf & "(" & LawEditorProgramInfo.LawUserInfo.SelfOrgName & "장관)"
             Else
                 submit_content = country_manager & vbCrLf & "(○○○○○장관)"
