@@ -133,11 +133,11 @@ Partial Public Class IndexParser
 
             ElseIf currentParent.m_ctxt_type = inLawPart.m_ctxt_type And _
                currentParent.m_indx_type = inLawPart.m_indx_type And _
-               ((currentParent.m_item_mno + 1 = inLawPart.m_item_mno) Or (currentParent.m_item_mno = inLawPart.m_item_mno And currentParent.m_item_mno < inLawPart.m_item_mno)) Then
+               ((currentParent.m_item_mno + 1 = inLawPart.m_item_mno) Or (currentParent.m_item_mno = inLawPart.m_item_mno And currentParent.m_item_sno < inLawPart.m_item_sno)) Then
 
                 ' When compareLaw itself precedes the moved part, the parent is taken only if its
                 ' blank-stripped text equals the moved part's text and compareLaw's text differs.
-                If (compareLaw.m_item_mno + 1 = inLawPart.m_item_mno) Or (compareLaw.m_item_mno = inLawPart.m_item_mno And compareLaw.m_item_mno < inLawPart.m_item_mno) Then
+                If (compareLaw.m_item_mno + 1 = inLawPart.m_item_mno) Or (compareLaw.m_item_mno = inLawPart.m_item_mno And compareLaw.m_item_sno < inLawPart.m_item_sno) Then
 
                     Dim parentContTemp As String = UtilString.getBlank(currentParent.m_ctxt_cont, True)
                     Dim compareContTemp As String = UtilString.getBlank(compareLaw.m_ctxt_cont, True)
