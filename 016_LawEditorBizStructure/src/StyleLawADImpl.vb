@@ -160,10 +160,13 @@ Public Class StyleLawADImpl : Inherits IDocumentStyle
                                 ' next one, so the whole paragraph goes and the following one
                                 ' moves up. Stepping back makes MoveNextPara land on that
                                 ' moved paragraph, and lastPara is read again because the
-                                ' document is now shorter.
+                                ' document is now shorter. currentPara steps back with each
+                                ' paragraph removed, so a moved-up last paragraph is still
+                                ' read; the last paragraph itself is only emptied.
                                 adHwpCtl.UtilHwp.SelectBlock(currentPara, 0, currentPara + 1, 0)
                                 adHwpCtl.UtilHwp.Delete()
                                 adHwpCtl.UtilHwp.MovePrevPara()
+                                currentPara -= lastPara - adHwpCtl.UtilHwp.getLastPara()
                                 lastPara = adHwpCtl.UtilHwp.getLastPara()
                             End If
                         Else

@@ -45,4 +45,14 @@ Public Class StylingTests
                      UtilHwpCtrl.getHwpText(rebuilt).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Trim()))
     End Sub
 
+    <Fact>
+    Public Sub TheEarlierAddendaKeepNoLineOfAnotherLawsAmendment()
+        ' The same rebuild drops the amendment text of another law under its "(다른 법률의 개정)" heading, to the last line.
+        Dim rebuilt As String = New StyleLawADImpl(Nothing, LawViewType.AD, LawWorkDetType.ORIGINAL, OutDocumentType.LIKEHWP, False).rebuildADHwpData(
+            HwpData("부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 도로교통법 일부를 다음과 같이 개정한다.",
+                    "제5조 중 ""도로""를 ""길""로 한다.", "② 교통법 일부를 다음과 같이 개정한다."), LawWorkDetType.ORIGINAL, "", True)
+        Assert.Equal({"부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) 생략"},
+                     UtilHwpCtrl.getHwpText(rebuilt).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).Where(Function(l) l.Length > 0))
+    End Sub
+
 End Class
