@@ -32,16 +32,16 @@ Public Class StyleFactory
         Me.showLoading = showLoading
         Me.OutDocumentType = OutDocumentType
 
-        ' styler must be built before the field is overwritten below, so it gets the original work
-        ' type. stylerRc is built afterwards and so gets the REVCOMMAND controller.
+        ' styler gets the given work type. stylerRc is built while the field reads REVCOMMAND and so
+        ' gets the REVCOMMAND controller.
         styler = StyleUtilCreate()
         If LawWorkDetType = Com.LawWorkDetType.OriginalJoMun Or LawWorkDetType = Com.LawWorkDetType.ModifiedJoMun Then
             If LawViewType = Com.LawViewType.BODY Or LawViewType = Com.LawViewType.AD Then
-                ' From here on the field reads REVCOMMAND for these combinations. Every later
-                ' check of LawWorkDetType in this class sees that value, not the constructor
-                ' argument.
+                ' The field reads REVCOMMAND only while stylerRc is built; it then takes the
+                ' constructor argument again, which the later checks of LawWorkDetType read.
                 Me.LawWorkDetType = Com.LawWorkDetType.RevisionCommand
                 stylerRc = StyleUtilCreate()
+                Me.LawWorkDetType = LawWorkDetType
             End If
         End If
     End Sub
@@ -352,7 +352,7 @@ Public Class StyleFactory
     End Sub
 
     Public Function onStyleHwp(ByVal sData As String, Optional ByVal doSimple As Boolean = False) As String
-        ' Passes the field, which may be REVCOMMAND after the constructor.
+        ' Passes the field, the work type the factory was built with.
         Return styler.onStyleHwp(sData, LawWorkDetType, doSimple)
     End Function
 

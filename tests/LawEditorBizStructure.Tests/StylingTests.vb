@@ -37,6 +37,27 @@ Public Class StylingTests
     End Sub
 
     <Fact>
+    Public Sub StylingTheBodyPutsAnArticleNumberWrittenOutOfFormIntoItsStandardForm()
+        ' 스타일링 of the body (updateStyleAll) checks the article numbers first and, when the drafter answers yes, writes them in form.
+        Dim list As New View.LawViewMainList
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(Title, Title)
+        Dim body As View.LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+        body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpData(Jo1, "제2 조(정의) 이 법에서 쓰는 용어의 뜻은 대통령령으로 정한다.")
+        body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = HwpData(Jo1)
+        Using timer As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                        If form.Modal AndAlso form.Visible Then form.DialogResult = Windows.Forms.DialogResult.Yes
+                    Next
+                End Sub
+            timer.Start()
+            Call New StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.BODY, False).checkIndexDescError()
+        End Using
+        Assert.Contains("제2조(정의)", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    End Sub
+
+    <Fact>
     Public Sub EveryJoinedArticleOfTheEarlierAddendaIsSplitIntoItsOwnLine()
         ' 분석 of a gazette or plan (022 PlanDocumentParser) rebuilds the law's earlier 부칙, read from the server, with the split option on.
         Dim rebuilt As String = New StyleLawADImpl(Nothing, LawViewType.AD, LawWorkDetType.ORIGINAL, OutDocumentType.LIKEHWP, False).rebuildADHwpData(
