@@ -1118,8 +1118,8 @@ Public Class ReverseConverter
                         Me.hwpCtrl.UtilHwp.GetPos(nStartList2, nStartPara2, nStartLPos2)
 
                         ' And binds tighter than Or. The mark applies when the found paragraph
-                        ' equals tmpPosParaStart, or when the match is at list 0, paragraph 0.
-                        If (nStartPara2 = tmpPosParaStart Or nStartList2 = 0 And nStartPara2 = 0) Then
+                        ' is the original item's own, or when the match is at list 0, paragraph 0.
+                        If (nStartPara2 = nStartPara Or nStartList2 = 0 And nStartPara2 = 0) Then
 
                             Me.hwpCtrl.UtilHwp.setUnderLine(True)
                             Me.hwpCtrl.UtilHwp.setShadeColor(RGB(255, 204, 204))
