@@ -373,19 +373,20 @@ Public Class LawContentsErrorDetector
                         hwpEditInstance.UtilHwp.Cancel()
                         ' A hit in a paragraph before the entry's own is treated as the wrong
                         ' occurrence. The search is redone from the position that
-                        ' findIndexPosition returns.
+                        ' findIndexPosition returns; a placeholder not found again is skipped,
+                        ' and the ones already inserted are still written back.
                         If hwpEditInstance.UtilHwp.GetPara() < omitPartItem.errorLawPart.m_pos_para - 1 Then
                             Dim cmp_pos_para As Integer
                             Dim cmp_pos_posi As Integer
                             If Not HwpPositionController.findIndexPosition(hwpEditInstance, omitPartItem.errorLawPart, _
                                                                            0, cmp_pos_para, cmp_pos_posi, 0, True, True) Then
-                                Exit Sub
+                                Continue For
                             End If
                             If cmp_pos_para > 0 Then
                                 hwpEditInstance.UtilHwp.SetPos(0, cmp_pos_para - 1, 0)
                             End If
                             If Not hwpEditInstance.UtilHwp.findText(stdIdxSymbol, UtilHwpCtrl.SEARCH_DIRECTION.down) Then
-                                Exit Sub
+                                Continue For
                             End If
                         End If
                         hwpEditInstance.UtilHwp.Cancel()
