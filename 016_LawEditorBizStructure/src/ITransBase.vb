@@ -1969,6 +1969,7 @@ Public MustInherit Class ITransBase
             End If
             ' 개정문 전부 개정일 때...
             reqHwpCtrl.UtilHwp.InsertEnter(True)
+            reqHwpCtrl.UtilHwp.GetPos(prevPosListPos, prevPosParaPos, prevPosInPara)
             ' append
             ' 항/호.
             If revCmdPart.m_revv_data IsNot Nothing Then
