@@ -37,12 +37,43 @@ Public Class StylingTests
     End Sub
 
     <Fact>
+    Public Sub StylingTheBodyPutsAnArticleNumberWrittenOutOfFormIntoItsStandardForm()
+        ' 스타일링 of the body (updateStyleAll) checks the article numbers first and, when the drafter answers yes, writes them in form.
+        Dim list As New View.LawViewMainList
+        list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(Title, Title)
+        Dim body As View.LawViewMainLawDataSub = list.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.BODY).GetLawData("")
+        body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData = HwpData(Jo1, "제2 조(정의) 이 법에서 쓰는 용어의 뜻은 대통령령으로 정한다.")
+        body.LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData = HwpData(Jo1)
+        Using timer As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                        If form.Modal AndAlso form.Visible Then form.DialogResult = Windows.Forms.DialogResult.Yes
+                    Next
+                End Sub
+            timer.Start()
+            Call New StyleFactory(LawViewType.BODY, LawWorkDetType.OriginalJoMun, list, OutDocumentType.BODY, False).checkIndexDescError()
+        End Using
+        Assert.Contains("제2조(정의)", UtilHwpCtrl.getHwpText(body.LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData))
+    End Sub
+
+    <Fact>
     Public Sub EveryJoinedArticleOfTheEarlierAddendaIsSplitIntoItsOwnLine()
         ' 분석 of a gazette or plan (022 PlanDocumentParser) rebuilds the law's earlier 부칙, read from the server, with the split option on.
         Dim rebuilt As String = New StyleLawADImpl(Nothing, LawViewType.AD, LawWorkDetType.ORIGINAL, OutDocumentType.LIKEHWP, False).rebuildADHwpData(
             HwpData("부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조ㆍ제3조 생략", "제4조(경과조치) 종전의 도로는 이 법에 따른 도로로 본다.", "제5조ㆍ제6조 생략"), LawWorkDetType.ORIGINAL, "", True)
         Assert.Equal({"제2조 생략", "제3조 생략", "제4조(경과조치) 종전의 도로는 이 법에 따른 도로로 본다.", "제5조 생략", "제6조 생략"},
                      UtilHwpCtrl.getHwpText(rebuilt).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub TheEarlierAddendaKeepNoLineOfAnotherLawsAmendment()
+        ' The same rebuild drops the amendment text of another law under its "(다른 법률의 개정)" heading, to the last line.
+        Dim rebuilt As String = New StyleLawADImpl(Nothing, LawViewType.AD, LawWorkDetType.ORIGINAL, OutDocumentType.LIKEHWP, False).rebuildADHwpData(
+            HwpData("부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) ① 도로교통법 일부를 다음과 같이 개정한다.",
+                    "제5조 중 ""도로""를 ""길""로 한다.", "② 교통법 일부를 다음과 같이 개정한다."), LawWorkDetType.ORIGINAL, "", True)
+        Assert.Equal({"부칙", "제1조(시행일) 이 법은 공포한 날부터 시행한다.", "제2조(다른 법률의 개정) 생략"},
+                     UtilHwpCtrl.getHwpText(rebuilt).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).Where(Function(l) l.Length > 0))
     End Sub
 
 End Class
