@@ -567,15 +567,16 @@ goto_xx23:
 
                     Dim is_both_opened As Boolean = False
                     ' For additions, skip_same_desc is set for every part except the first part on
-                    ' the revision side.
+                    ' the revision side; for other types, for a later part of the command whose parent
+                    ' has the index of the last part's parent.
                     If indexResultList.Count > 0 Or iii_Law_Part > 0 Or isRevision = False Then
 
                         If innn_rev_type = LawRevPartType.Added And (iii_Law_Part > 0 Or isRevision = False) Then
                             is_both_opened = True
 
                         ElseIf innn_rev_type <> LawRevPartType.Added And innn_last_lawi IsNot Nothing Then
-                            If innn_last_lawi.m_pppp_lawi IsNot Nothing AndAlso part_general.m_pppp_lawi IsNot Nothing Then
-                                innn_last_lawi.m_pppp_lawi.sameIndexAs(part_general.m_pppp_lawi)
+                            If iii_Law_Part > 0 AndAlso innn_last_lawi.m_pppp_lawi IsNot Nothing AndAlso part_general.m_pppp_lawi IsNot Nothing Then
+                                is_both_opened = innn_last_lawi.m_pppp_lawi.sameIndexAs(part_general.m_pppp_lawi)
                             End If
                         End If
                     End If

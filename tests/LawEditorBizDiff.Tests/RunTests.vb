@@ -691,8 +691,8 @@ Public Class RunTests
         ' In a sentence of several parts a 항 changed in its 본문 and its 단서 is named whole, as it is alone; one changed in its 단서 alone, as its 단서.
         Dim current As String() = {"공유부엌법", "제5조(관리) ① 운영자는 위생 수칙을 지킨다.", "② 위생 점검은 매월 한다. 다만, 위생 사고가 나면 위생 담당자가 한다."}
         Dim changed = Function(main As String) Sentences(Compare(current, {current(0), current(1).Replace("위생", "보건"), main & " 다만, 보건 사고가 나면 보건 담당자가 한다."}))
-        Assert.Equal({"제5조제1항 및 같은 조 제2항 중 " & Quote("<R>위생</R>") & "을 각각 " & Quote("<B>보건</B>") & "으로 한다."}, changed("② 보건 점검은 매월 한다."))
-        Assert.Equal({"제5조제1항 및 같은 조 제2항 단서 중 " & Quote("<R>위생</R>") & "을 각각 " & Quote("<B>보건</B>") & "으로 한다."}, changed("② 위생 점검은 매월 한다."))
+        Assert.Equal({"제5조제1항 및 제2항 중 " & Quote("<R>위생</R>") & "을 각각 " & Quote("<B>보건</B>") & "으로 한다."}, changed("② 보건 점검은 매월 한다."))
+        Assert.Equal({"제5조제1항 및 제2항 단서 중 " & Quote("<R>위생</R>") & "을 각각 " & Quote("<B>보건</B>") & "으로 한다."}, changed("② 위생 점검은 매월 한다."))
     End Sub
 
     <Fact>

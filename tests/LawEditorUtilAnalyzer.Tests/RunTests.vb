@@ -99,12 +99,12 @@ Public Class RunTests
     <Fact>
     Public Sub ABatchWordChangeInTitlesAndInSeveralParagraphsStatesEachChangeOnce()
         ' The term in an article's title (named "제N조 각 조 외의 부분" by the 일괄변경) and in two 항 of an article, one with 호
-        ' (one sentence "제5조제1항 및 같은 조 제2항 …"): the 일괄변경 line of each gives way to the article's own sentence.
+        ' (one sentence "제5조제1항 및 제2항 …"): the 일괄변경 line of each gives way to the article's own sentence.
         Dim lines As String() = RunAfterABatchWordChange({"정원법", "제3조(관리인의 자격) 관리인은 구민이어야 한다. 다만, 관리인이 승인을 받으면 그러하지 아니하다.",
                                "제5조(업무) ① 관리인은 정원을 돌본다.", "② 관리인은 다음 각 호의 일을 한다.", "1. 청소", "2. 점검"}, "관리인", "관리원").Replace(vbCrLf, vbLf).Split(ChrW(10))
         Assert.Contains("제3조의 제목 중 " & ChrW(&H201C) & "관리인의" & ChrW(&H201D) & "를 " & ChrW(&H201C) & "관리원의" & ChrW(&H201D) & "로 한다.", lines)
         Assert.Equal(3, lines.Count(Function(l) l.StartsWith("제3조")))
-        Assert.StartsWith("제5조제1항 및 같은 조 제2항 각 호 외의 부분 중 ", lines.Single(Function(l) l.StartsWith("제5조")))
+        Assert.StartsWith("제5조제1항 및 제2항 각 호 외의 부분 중 ", lines.Single(Function(l) l.StartsWith("제5조")))
     End Sub
 
     <Fact>
@@ -113,7 +113,7 @@ Public Class RunTests
         Dim q = Function(word As String) ChrW(&H201C) & word & ChrW(&H201D)
         Dim lines As String() = RunAfterABatchWordChange({"텃밭법", "제5조(운영) ① 구청장은 텃밭을 운영한다.", "② 구청장은 다음 각 호의 교육 계획을 세운다.", "1. 기초", "2. 심화",
                                "③ 교육 시간은 연 2회로 한다. 다만, 교육을 받은 사람은 교육을 면제한다."}, "교육", "강습").Replace(vbCrLf, vbLf).Split(ChrW(10))
-        Assert.Contains("제5조제2항 각 호 외의 부분 및 같은 조 제3항 본문 중 " & q("교육") & "을 각각 " & q("강습") & "으로 한다.", lines)
+        Assert.Contains("제5조제2항 각 호 외의 부분 및 제3항 본문 중 " & q("교육") & "을 각각 " & q("강습") & "으로 한다.", lines)
         Assert.Contains("제5조제3항 단서 중 " & q("교육을") & "을 각각 " & q("강습을") & "로 한다.", lines)
         Assert.Equal(2, lines.Count(Function(l) l.StartsWith("제5조")))
     End Sub
