@@ -56,8 +56,8 @@ Public Class CompareDoc
         UtilLog.DateLog("")
         UtilLog.DateLog("StructCreate() 시작")
         ' A ThreadAbortException is raised again by the runtime at the end of its Catch, so an
-        ' abort still stops the thread. Other exceptions end the stage without colouring or
-        ' progress, and only the completion log line follows.
+        ' abort still stops the thread. Other exceptions go on to the caller, so the diff and
+        ' marking stages do not run on structures that were never built.
         Try
             Dim strCaption As String = "문서비교"
             Dim strMessage As String = ""
@@ -81,6 +81,7 @@ Public Class CompareDoc
         Catch ex As Threading.ThreadAbortException
         Catch ex As Threading.ThreadInterruptedException
         Catch ex As Exception
+            Throw ex
         Finally
         End Try
         UtilLog.DateLog("StructCreate() 완료")
@@ -195,7 +196,7 @@ Public Class CompareDoc
         Catch ex As Threading.ThreadAbortException
         Catch ex As Threading.ThreadInterruptedException
         Catch ex As Exception
-            ' Passes the failure to the caller, where the stage's own handler ends it.
+            ' Passes the failure to the caller, and the stage passes it on.
             Throw ex
         Finally
         End Try
