@@ -296,6 +296,7 @@ Partial Public Class MainViewWorker
                 Dim gObj = CType(colObj(gJpGb), GwanboInfo)
                 gObj.LocateSaveLawFilePath = strPath
                 If IO.File.Exists(gObj.LocatedLoadLawFilePath) Then
+                    If LeHwp IsNot Nothing Then LeHwp.Dispose()
                     LeHwp = New LEHwpEdit
                     LeHwp.UtilHwp.Open(gObj.LocatedLoadLawFilePath, UtilHwpCtrl.OpenModeType.Normal, False)
                     Me.frmMain.workspaceEditorTab.LawEditorMain.LawViewMainLawData.LawViewLawSubUtil(LawViewType.LawMAData, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Plan).HwpData = LeHwp.UtilHwp.GetData(False)
@@ -306,6 +307,7 @@ Partial Public Class MainViewWorker
                     With Me.frmMain.workspaceDataList.LawViewMainLawDataList
                         Dim TmpString As String = .LawViewLawSubUtil(LawViewType.LawMAData, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.Plan).HwpData
 
+                        LeHwp.Dispose()
                         LeHwp = New LEHwpEdit
                         LeHwp.UtilHwp.SetData(TmpString, False)
                         Dim reChar() As String

@@ -402,6 +402,24 @@ Public Class ServerDraftRunTests
         IO.File.Delete(file)
     End Sub
 
+    ''' <summary>
+    ''' 관보게재문 일괄 작성 of plans from the server (MainViewWorker.batchPlanFileFromServer, for each row) names each row by
+    ''' the title of its plan and leaves none of the editors it opened the plans in behind it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheBatchOfPlansFromTheServerNamesEachRowAndLeavesNoEditorOpen()
+        Dim rows As New Dictionary(Of String, IGwanbo) From {
+            {"21901", New GwanboInfo With {.ANC_NO = "21901", .LocatedLoadLawFilePath = PlanFile(Path.GetTempPath(), "도서관이용자보호법", "전통시장 관리법")}},
+            {"21902", New GwanboInfo With {.ANC_NO = "21902", .LocatedLoadLawFilePath = PlanFile(Path.GetTempPath(), "도서관이용자보호법", "지역서점 진흥법")}}}
+        Dim open As Integer = LEHwpEditGlobal.HwpCtlCloseDisposeCount
+        main.mainBackWorker.batchPlanFileFromServer(Path.GetTempPath(), rows)
+        Assert.Equal({"전통시장 관리법 일부개정법률안", "지역서점 진흥법 일부개정법률안"}, rows.Values.Select(Function(row) row.LS_Nm))
+        Assert.Equal(open, LEHwpEditGlobal.HwpCtlCloseDisposeCount)
+        For Each row As GwanboInfo In rows.Values
+            IO.File.Delete(row.LocatedLoadLawFilePath)
+        Next
+    End Sub
+
     ''' <summary>A row's 소관부처 (uDeptList), clicked before any gazette was made, lists the central ministries.</summary>
     <Fact>
     Public Sub ARowsMinistryListHoldsTheMinistriesOnItsFirstClick()
