@@ -220,14 +220,7 @@ Public Class RunTests
     Public Sub RunUnderlinesAndShadesTheNumberOfTheMovedArticleInTheCurrentText()
         ' 조문이동 of 제3조 to 제5조, as the 개정 pane holds it: the 현행 pane marks the article it moves from.
         Dim law As String() = {"도로법", "제1조(목적) 이 법은 도로에 관하여 규정한다.", "제2조(정의) 도로란 차도를 말한다.", "제3조(적용) 이 법은 도로에 적용한다.", "제4조(위임) 그 밖의 사항은 대통령령으로 정한다."}
-        Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
-        Dim data As LawViewMainLawData = list.LawViewMainLawDataList
-        data.LawRevType = LawRevType.PARTREVISION
-        data.LawViewLawSubUtil(LawViewType.BODY).LawDataAdd(law(0), law(0), True, "", "", "", LawViewDataFileStateType.NONE, LawViewDataFileType.NONE)
-        Dim process As ProcessBase = ProcessFactory.AnalyzerUtilCreate(LawAnalyzerType.AnalyzerBFToAF, list, data, LawViewType.BODY, LawWorkDetType.NOT_SET)
-        process.AzData.HwpCurHwpData = HwpDoc.Data(law)
-        process.AzData.HwpRevHwpData = HwpDoc.Data(law(0), law(1), law(2), law(4), "제5조(적용) 이 법은 도로에 적용한다.", "  [종전의 제3조에서 이동]")
-        process.AnalyzerExec()
+        Dim data As LawViewMainLawData = LawDraftAfterRun(law, {law(0), law(1), law(2), law(4), "제5조(적용) 이 법은 도로에 적용한다.", "  [종전의 제3조에서 이동]"})
         Dim current As String = data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.OriginalJoMun).HwpData
         Assert.Equal("제3조", HwpDoc.Colours(current, "ShadeColor").Single(Function(p) p.Text.StartsWith("제3조")).Coloured(RGB(255, 204, 204)))
         Assert.Equal("제3조", HwpDoc.Colours(current, "UnderlineType").Single(Function(p) p.Text.StartsWith("제3조")).Coloured(1))
@@ -235,6 +228,11 @@ Public Class RunTests
 
     ''' <summary>The paragraphs of the 개정 pane that 실행 on a law draft leaves, from the current text law to the amended text rev.</summary>
     Private Shared Function AmendedPaneAfterRun(law As String(), rev As String()) As List(Of HwpDoc.Paragraph)
+        Return HwpDoc.Colours(LawDraftAfterRun(law, rev).LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+    End Function
+
+    ''' <summary>A law draft after 실행 from the current text law to the amended text rev.</summary>
+    Private Shared Function LawDraftAfterRun(law As String(), rev As String()) As LawViewMainLawData
         Dim list As New LawViewMainList With {.LawMainDataType = LawMainDataWorkType.LAW}
         Dim data As LawViewMainLawData = list.LawViewMainLawDataList
         data.LawRevType = LawRevType.PARTREVISION
@@ -243,7 +241,7 @@ Public Class RunTests
         process.AzData.HwpCurHwpData = HwpDoc.Data(law)
         process.AzData.HwpRevHwpData = HwpDoc.Data(rev)
         process.AnalyzerExec()
-        Return HwpDoc.Colours(data.LawViewLawSubUtil(LawViewType.BODY).GetLawData().LawViewHwpData(LawWorkDetType.ModifiedJoMun).HwpData)
+        Return data
     End Function
 
     ''' <summary>The 개정문 of 실행 on a law draft whose 일괄변경 changes term to newTerm throughout (or whose amended text is rev).</summary>
