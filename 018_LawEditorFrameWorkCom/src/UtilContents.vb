@@ -629,8 +629,8 @@ Public Class UtilContents
 
     Public Shared Function getLawType(ByVal typeDesc As String) As LawType
         Dim retVal As LawType = LawType.ACT
-        ' Branches are tested in order and the first match wins, so a code shared by two types
-        ' always yields the earlier branch.
+        ' Branches are tested in order and the first match wins. A code that getLawTypeCode gives
+        ' two types (BA0101, RA0901) reads back as the specific type, DT or MO.
         If typeDesc = "GB0101" Then
             retVal = LawType.CSD
         ElseIf typeDesc = "PA1201" Or typeDesc = "AA0101" Then
@@ -642,7 +642,7 @@ Public Class UtilContents
         ElseIf typeDesc = "PA1204" Or typeDesc = "AA0104" Then
             retVal = LawType.OM
         ElseIf typeDesc = "BA0101" Then
-            retVal = LawType.ADR
+            retVal = LawType.DT
         ElseIf typeDesc = "PA1207" Or typeDesc = "BA0101" Then
             retVal = LawType.DT
         ElseIf typeDesc = "PA1208" Or typeDesc = "BA0102" Then
@@ -652,7 +652,7 @@ Public Class UtilContents
         ElseIf typeDesc = "PA1210" Or typeDesc = "BA0104" Then
             retVal = LawType.NC
         ElseIf typeDesc = "RA0901" Then
-            retVal = LawType.AL
+            retVal = LawType.MO
         ElseIf typeDesc = "RA0901" Then
             retVal = LawType.MO
         ElseIf typeDesc = "RA0902" Then

@@ -73,8 +73,8 @@ Public Class UtilExcel
         ' Content-Location names the part inside this file. The relative HRefs below resolve
         ' against these locations, so a renamed part needs every HRef to it changed too.
         lstContents.Add("Content-Location: file:///C:/B43F52D5/CustomExcel.htm")
-        ' Parts are quoted-printable, so a literal = is written as =3D. That is why every
-        ' attribute below uses =3D, and why a bare = in cell text would be read as an escape.
+        ' Parts are quoted-printable, so a literal = is written as =3D: in every attribute below,
+        ' and in the encoded cell text and link URLs.
         lstContents.Add("Content-Transfer-Encoding: quoted-printable")
         lstContents.Add("Content-Type: text/html; charset=""us-ascii""")
         lstContents.Add("")
@@ -159,7 +159,7 @@ Public Class UtilExcel
             totalWidth += excelData.size
             ' mso-width-alt is size times 32, so a size of 100 gives 3200.
             lstColgroup.Add("    <col width=3D'" & excelData.size.ToString & "' style=3D'mso-width-source:userset;mso-width-alt:" + CInt((excelData.size * 32)).ToString + ";'>")
-            lstTh.Add("        <td class=3D'xlTitle' style=3D'border-left:none;'>" & UtilString.xmlEncoding(excelData.contents) & "</td>")
+            lstTh.Add("        <td class=3D'xlTitle' style=3D'border-left:none;'>" & UtilString.xmlEncoding(excelData.contents).Replace("=", "=3D") & "</td>")
         Next
 
         lstContents.Add("<table border=3D'0' cellpadding=3D'0' cellspacing=3D'0' width=3D'" & totalWidth.ToString & "' style=3D'border-collapse:collapse;table-layout:fixed;'>")
@@ -222,18 +222,18 @@ Public Class UtilExcel
                     ' markup, inside or outside the font tag.
                     If strColor.Length > 0 Then
                         If excelData.useEncode Then
-                            contents = "<font class=3D'" & strColor & "'>" & UtilString.xmlEncoding(excelData.contents) & "</font>"
+                            contents = "<font class=3D'" & strColor & "'>" & UtilString.xmlEncoding(excelData.contents).Replace("=", "=3D") & "</font>"
                         Else
                             contents = "<font class=3D'" & strColor & "'>" & excelData.contents & "</font>"
                         End If
                     Else
                         If excelData.useEncode Then
-                            contents = UtilString.xmlEncoding(contents)
+                            contents = UtilString.xmlEncoding(contents).Replace("=", "=3D")
                         End If
                     End If
                 Else
                     If excelData.useEncode Then
-                        contents = UtilString.xmlEncoding(contents)
+                        contents = UtilString.xmlEncoding(contents).Replace("=", "=3D")
                     End If
                 End If
 
@@ -252,7 +252,7 @@ Public Class UtilExcel
                     lstContents.Add("        <td class=3D'xlLink' " & align & " style=3D'border-top:none;border-left:none;white-space:normal;" + bgColor + "'>")
                     ' The link URL is always XML-encoded, whatever useEncode says. The title is
                     ' written as character references.
-                    lstContents.Add("            <a href=3D'" & UtilString.xmlEncoding(excelData.linkUrl) & "' target=3D'_parent' title=3D'&#53364;&#47533;&#49884; &#54644;&#45817; &#48277;&#47161;&#51004;&#47196; &#51060;&#46041;&#54633;&#45768;&#45796;.'>")
+                    lstContents.Add("            <a href=3D'" & UtilString.xmlEncoding(excelData.linkUrl).Replace("=", "=3D") & "' target=3D'_parent' title=3D'&#53364;&#47533;&#49884; &#54644;&#45817; &#48277;&#47161;&#51004;&#47196; &#51060;&#46041;&#54633;&#45768;&#45796;.'>")
                     lstContents.Add("                <span>" & contents & "</span>")
                     lstContents.Add("            </a>")
                     lstContents.Add("        </td>")

@@ -47,4 +47,24 @@ Public Class ContentsTests
         Assert.Equal("법규", UtilContents.getLawTypeAbbrDesc_2(LawTopType.ADR, LawType.ETC, Nothing))
     End Sub
 
+    <Fact>
+    Public Sub ServerLawTypeCodesReadBackAsTheirKindAndGroup()
+        ' The server's 법종구분코드 of a 훈령 (BA0101) and of a 조례 (RA0901), as a draft's 법안정보카드 carries it.
+        Assert.Equal(LawType.DT, UtilContents.getLawType("BA0101"))
+        Assert.Equal(LawTopType.AL, UtilContents.getLawTopType(UtilContents.getLawType("BA0101")))
+        Assert.Equal(LawType.MO, UtilContents.getLawType("RA0901"))
+        Assert.Equal(LawTopType.ADR, UtilContents.getLawTopType(UtilContents.getLawType("RA0901")))
+    End Sub
+
+    <Fact>
+    Public Sub ExcelSheetKeepsEqualsSignsInLinksAndCellText()
+        ' The sheet's parts are quoted-printable: decoded as the spreadsheet reads them, a link's query and a cell's "=" stay.
+        Dim row As New List(Of ExcelCellData) From {New ExcelCellData("a=1B", CellType:=ExcelCellData.ExcelCellType.Link, LinkUrl:="http://x/lsInfo.do?lsiSeq=12345&efYd=20230704"), New ExcelCellData("A=B")}
+        Dim text As String = String.Join(vbCrLf, UtilExcel.makesGrid(New List(Of ExcelCellData) From {New ExcelCellData(100, "법령")}, New List(Of List(Of ExcelCellData)) From {row}))
+        Dim decoded As String = System.Text.RegularExpressions.Regex.Replace(text, "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)).ToString)
+        Assert.Contains("href='http://x/lsInfo.do?lsiSeq=12345&amp;efYd=20230704'", decoded)
+        Assert.Contains("<span>a=1B</span>", decoded)
+        Assert.Contains(">A=B</td>", decoded)
+    End Sub
+
 End Class

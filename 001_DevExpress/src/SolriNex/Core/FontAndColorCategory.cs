@@ -153,9 +153,11 @@ namespace DevExpress.SolriNex.Core
         }
         private void RefreshData()
         {
-            // Every OpenStorage call is paired with CloseStorage in a finally block. Storage is
-            // not null-checked here, unlike Load.
+            // Every successful OpenStorage call is paired with CloseStorage in a finally block. A
+            // storage the host could not open is not closed, as in Load.
             IVsFontAndColorStorage storage = SolriNex.VSSettings.OpenStorage(_ID);
+            if (storage == null)
+                return;
             try
             {
                 LoadData(storage);
