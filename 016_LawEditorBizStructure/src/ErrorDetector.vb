@@ -1669,9 +1669,8 @@ Public Class ErrorDetector
             parentIndxDesc = pLaw.m_cell_uppr_indx
         End If
 
-        ' Falls back to the upper index and then to 본문. m_cell_uppr_indx must not be Nothing
-        ' when the text built above is blank.
-        If parentIndxDesc.Trim.Length = 0 And pLaw.m_cell_uppr_indx.Trim.Length > 0 Then parentIndxDesc = pLaw.m_cell_uppr_indx
+        ' Falls back to the upper index, when one is set, and then to 본문.
+        If parentIndxDesc.Trim.Length = 0 AndAlso pLaw.m_cell_uppr_indx IsNot Nothing AndAlso pLaw.m_cell_uppr_indx.Trim.Length > 0 Then parentIndxDesc = pLaw.m_cell_uppr_indx
         If parentIndxDesc.Trim.Length = 0 Then parentIndxDesc = "본문"
 
         Return parentIndxDesc

@@ -1715,8 +1715,8 @@ Public MustInherit Class ITransBase
 
                         Dim strText As String = ""
                         Dim iIndexType As LawPartType = Nothing, iItemMno As Integer, iItemSno As Integer
-                        ' This walk has no counter. It ends only at a paragraph that is not a
-                        ' lower-numbered sibling of the same type.
+                        ' The walk ends at a paragraph that is not a lower-numbered sibling of
+                        ' the same type, or at the end of the document.
                         Do While True
                             strText = reqHwpCtrl.UtilHwp.GetParaText(-1)
                             IndexParser.getIndexInfo(strText, iIndexType, iItemMno, iItemSno)
@@ -1728,7 +1728,10 @@ Public MustInherit Class ITransBase
                             If iIndexType = newPart.m_indx_type And _
                                 (iItemMno < newPart.m_item_mno Or iItemMno = newPart.m_item_mno And _
                                     iItemSno < newPart.m_item_sno) Then
-                                reqHwpCtrl.UtilHwp.MoveNextPara()
+                                If Not reqHwpCtrl.UtilHwp.MovePos(UtilHwpCtrl.MOVE_POS_E.moveNextPara, 0, 0) Then
+                                    reqHwpCtrl.UtilHwp.MoveParaEnd()
+                                    Exit Do
+                                End If
                             Else
                                 ' The stop paragraph is the first one that must follow the new
                                 ' part, so the cursor steps back to the end of the paragraph

@@ -110,6 +110,7 @@ Public Class ReverseConverter
                         ' The paragraph text is read once per part. It is reused for the
                         ' hang-symbol gap and for the presence test of each change below.
                         Me.hwpCtrl.UtilHwp.GetTextPara(sAllText)
+                        Dim startP As Integer = endP
 
                         '수정법률 내용 
                         If (curPart.m_diff_prop_list IsNot Nothing) Then
@@ -145,10 +146,10 @@ Public Class ReverseConverter
                                                 ' symbol, the symbol and the change offset. Example:
                                                 ' endP 0, article text "제1조(목적)" (7 chars), gap 1,
                                                 ' symbol "①" (1 char) and nRevCont 4 give 13.
-                                                endP = endP + curPart.m_pppp_lawi.m_ctxt_cont.Length + nFindIdx + curPart.m_indx_symb.Length + nRevCont
+                                                endP = startP + curPart.m_pppp_lawi.m_ctxt_cont.Length + nFindIdx + curPart.m_indx_symb.Length + nRevCont
                                             Else
                                                 '문장(조문내용)내 "①②" 같은 항번호 없는 경우
-                                                endP = endP + curPart.m_pppp_lawi.m_ctxt_cont.Length + nRevCont
+                                                endP = startP + curPart.m_pppp_lawi.m_ctxt_cont.Length + nRevCont
                                             End If
                                         Else
 
@@ -156,10 +157,10 @@ Public Class ReverseConverter
                                             If (curPart.m_indx_symb Is Nothing = True) Then
                                                 ' With no index symbol, only the indentation text
                                                 ' and the offset are skipped.
-                                                endP = endP + IndexParser.ITEM_TYPE_INDT_TEXT(curPart.m_indx_type).Length + nRevCont
+                                                endP = startP + IndexParser.ITEM_TYPE_INDT_TEXT(curPart.m_indx_type).Length + nRevCont
                                             Else
                                                 '㉠ ~ ㉮ 호번호의 경우
-                                                endP = endP + curPart.m_indx_symb.Length + IndexParser.ITEM_TYPE_INDT_TEXT(curPart.m_indx_type).Length + nRevCont
+                                                endP = startP + curPart.m_indx_symb.Length + IndexParser.ITEM_TYPE_INDT_TEXT(curPart.m_indx_type).Length + nRevCont
                                             End If
                                         End If
                                     Else
