@@ -472,10 +472,14 @@ Public MustInherit Class LawFileAnalyzerBase
 
 
     ''' <summary>
-    ''' The modified flags, including those of every linked law, are cleared before Save. If
-    ''' Save throws, they stay cleared and the exception propagates.
+    ''' The modified flags, including those of every linked law, are cleared before Save, so the
+    ''' file holds them cleared. If Save fails, the path and the flags are put back and False is
+    ''' returned.
     ''' </summary>
     Public Function LawFileSave(ByVal sSaveFilePath As String, ByVal workspaceDataList As LawViewMainList) As Boolean
+        Dim sOldFilePath As String = workspaceDataList.LawViewMainLawDataList.LawFilePath
+        Dim oldModify As List(Of Boolean) = workspaceDataList.LawViewMainDataListTabeob.ConvertAll(Function(x) x.LawFileModify)
+        oldModify.Insert(0, workspaceDataList.LawViewMainLawDataList.LawFileModify)
         workspaceDataList.LawViewMainLawDataList.LawFilePath = sSaveFilePath
         workspaceDataList.LawViewMainLawDataList.LawFileModify = False
         For I As Integer = 0 To workspaceDataList.LawViewMainDataListTabeob.Count - 1
@@ -483,7 +487,14 @@ Public MustInherit Class LawFileAnalyzerBase
             workspaceDataList.LawViewMainDataListTabeob(I).LawFileModify = False
 
         Next
-        LawViewMainDataFileSave.Save(sSaveFilePath, workspaceDataList)
+        If Not LawViewMainDataFileSave.Save(sSaveFilePath, workspaceDataList) Then
+            workspaceDataList.LawViewMainLawDataList.LawFilePath = sOldFilePath
+            workspaceDataList.LawViewMainLawDataList.LawFileModify = oldModify(0)
+            For I As Integer = 0 To workspaceDataList.LawViewMainDataListTabeob.Count - 1
+                workspaceDataList.LawViewMainDataListTabeob(I).LawFileModify = oldModify(I + 1)
+            Next
+            Return False
+        End If
         Return True
     End Function
 

@@ -80,11 +80,11 @@ Public Class frmAddLinkagePop
                         gv_indexParaList.Add("" & curPara & "")
                         gv_indexDescList.Add(indexDesc)
                     Else
-                        ' A repeated index adds the paragraph to the most recent entry.
+                        ' A repeated index adds the paragraph to that index's own entry.
                         If gv_indexParaList.Count > 0 Then
-                            Dim paraList = UtilString.split(gv_indexParaList(gv_indexParaList.Count - 1), ",", True)
+                            Dim paraList = UtilString.split(gv_indexParaList(gv_indexDescList.IndexOf(indexDesc)), ",", True)
                             If Not paraList.Contains("" & curPara & "") Then
-                                gv_indexParaList(gv_indexParaList.Count - 1) &= "," & curPara
+                                gv_indexParaList(gv_indexDescList.IndexOf(indexDesc)) &= "," & curPara
                             End If
                         End If
                     End If

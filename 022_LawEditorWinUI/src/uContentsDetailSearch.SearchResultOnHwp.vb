@@ -210,7 +210,7 @@ Partial Public Class uContentsDetailSearch
 
 
             ' 키워드가 있는지 확인
-            dKey = UtilString.replaceAll(dKey, "*", "+")
+            dKey = UtilString.replaceAll(txt_searchText_contents_gv.Text.Trim, "*", "+")
             If txt_searchText_title_gv.Text.Trim.Length > 0 Then
                 If dKey.Trim.Length > 0 Then dKey = dKey & "+"
                 dKey = dKey & txt_searchText_title_gv.Text.Trim

@@ -292,10 +292,9 @@ Partial Public Class uSubModifiedDocCheck
                 tmpHwp.UtilHwp.SelectAll()
                 tmpHwp.UtilHwp.setUnderLine(False, "", False)
                 tmpHwp.UtilHwp.Cancel()
+                ' Only the parse below gets the cleaned body; the stored body keeps its hyperlinks
+                ' and underlining.
                 hwpLaw_stmp = tmpHwp.UtilHwp.GetData(False)
-                ' The cleaned body is written back into the workspace's orgData, so the stored
-                ' body loses its hyperlinks and underlining for good, not only for this check.
-                workspaceDataList.LawViewMainLawDataList.LawViewLawSubUtil(LawViewType.bodyJo, Nothing).GetLawData("").LawViewHwpData(LawWorkDetType.orgData).HwpData = hwpLaw_stmp
             Catch ex As Exception
 
             Finally
