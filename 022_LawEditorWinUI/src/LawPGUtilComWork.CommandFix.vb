@@ -298,11 +298,12 @@ Partial Public Class LawPGUtilComWork
                 End If
             Next
 
-            ' The result is written only when bCopyToOriginal is set, and then to the AS_IS data
-            ' rather than the AS_IS_TOOL data it was read from. Otherwise the edits are lost with
-            ' the temporary control.
+            ' With bCopyToOriginal the result goes to the AS_IS data, otherwise back to the
+            ' AS_IS_TOOL data it was read from.
             If bCopyToOriginal = True Then
                 rawData.LawViewHwpData(LawWorkDetType.AS_IS).HwpData = modifiedHwpCtrl.UtilHwp.GetData()
+            Else
+                rawData.LawViewHwpData(LawWorkDetType.AS_IS_TOOL).HwpData = modifiedHwpCtrl.UtilHwp.GetData()
             End If
         Catch e As System.Threading.ThreadInterruptedException
             Exit Sub

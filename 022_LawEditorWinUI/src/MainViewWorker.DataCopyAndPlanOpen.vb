@@ -330,7 +330,8 @@ Partial Public Class MainViewWorker
                 End If
             Next
         Catch ex As Exception
-            '처리한 내용이 없으므로 Exception 없음
+            UtilLog.DateLog(ex)
+            Throw ex
         Finally
             If LeHwp IsNot Nothing Then
                 LeHwp.Dispose()

@@ -296,6 +296,7 @@ Public Class frmPGBatch
                 cLawTotal.cptOfiNm = obj.CPT_OFI_ORG_NM
                 ' The display date is not padded, so month 3 and day 5 give "3.5." after the year.
                 frmPG.setMetaData(cLawTotal, planFilename, String.Concat(obj.ANC_YD.Year.ToString, ".", obj.ANC_YD.Month.ToString, ".", obj.ANC_YD.Day.ToString, "."))
+                obj.blnSaved = True
 
 
             End If
@@ -398,7 +399,6 @@ Public Class frmPGBatch
             For Each strPat As String In ObjList.Keys
                 Dim itemData As GwanboInfo = ObjList(strPat)
                 MakingPlanDocument(itemData)
-                itemData.blnSaved = True
                 DirectCast(itemData.ctrl, uPG).RefreshControl()
             Next
 
