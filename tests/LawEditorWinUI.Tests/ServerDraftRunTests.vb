@@ -420,6 +420,16 @@ Public Class ServerDraftRunTests
         Next
     End Sub
 
+    ''' <summary>관보게재문 일괄 작성 of plans from the server whose plan file is damaged (cut short) reports the failure to its caller, which shows it.</summary>
+    <Fact>
+    Public Sub TheBatchOfPlansFromTheServerReportsADamagedPlanFile()
+        Dim damaged As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".hwp")
+        IO.File.WriteAllText(damaged, "<hwpstub><p>전통시장 관리법")
+        Dim rows As New Dictionary(Of String, IGwanbo) From {{"21901", New GwanboInfo With {.ANC_NO = "21901", .LocatedLoadLawFilePath = damaged}}}
+        Assert.ThrowsAny(Of Exception)(Sub() main.mainBackWorker.batchPlanFileFromServer(Path.GetTempPath(), rows))
+        IO.File.Delete(damaged)
+    End Sub
+
     ''' <summary>A row's 소관부처 (uDeptList), clicked before any gazette was made, lists the central ministries.</summary>
     <Fact>
     Public Sub ARowsMinistryListHoldsTheMinistriesOnItsFirstClick()
