@@ -191,7 +191,7 @@ Partial Public Class MainViewWorker
 
         Dim fileAnalyzer As New LawFileAnalyzer(Me.frmMain)
 
-        fileAnalyzer.LawFileSave(initSelectFileName, Me.frmMain.workspaceDataList)
+        Dim bSaved As Boolean = fileAnalyzer.LawFileSave(initSelectFileName, Me.frmMain.workspaceDataList)
 
         If (Not Me.frmMain.workspaceEditorTab.bTabeob AndAlso _
             Me.frmMain.workspaceEditorTab.SelectLawViewType = LawViewType.Revision) Or _
@@ -200,6 +200,13 @@ Partial Public Class MainViewWorker
             If Me.frmMain.workspaceEditorTab.HeaderTop.SelectIndex = 5 Or Me.frmMain.workspaceEditorTab.HeaderTop.SelectIndex = 6 Then
                 Me.frmMain.workspaceEditorTab.GetSelectedHwpControl(LawWorkDetType.Revision).UtilHwp.SetHwpPaperWidth("210")
             End If
+        End If
+
+        ' A file that could not be written is not counted as saved.
+        If Not bSaved Then
+            MessageHelper.openMessageBox(String.Format("법령안파일을 저장할 수 없습니다.{0}""{1}""", vbCrLf, initSelectFileName), "파일저장 오류")
+            Me.frmMain.Cursor = Cursors.Default
+            Return Windows.Forms.DialogResult.Cancel
         End If
 
         ' Every save goes into the general recent-files list here. Promulgation saves are also

@@ -283,9 +283,9 @@ Partial Public Class uContentsDetailSearch
 
 
         Dim url As String = UtilHttpWeb.getKlawVewLinkUrl(ls_nm, mSORTI_NO, lawType)
-        ' =3D is the quoted-printable escape for "=", so the attributes read correctly once the
-        ' saved content is decoded as quoted-printable.
-        Return "<a href=3D'" + UtilString.xmlEncoding(url) + "' target=3D'_parent' title=3D'&#53364;&#47533;&#49884; &#54644;&#45817; &#48277;&#47161;&#51004;&#47196; &#51060;&#46041;&#54633;&#45768;&#45796;.'> <span>" + UtilString.xmlEncoding(titleDesc) + "</span> </a>"
+        ' =3D is the quoted-printable escape for "=", so the attributes and the URL read correctly
+        ' once the saved content is decoded as quoted-printable.
+        Return "<a href=3D'" + UtilString.xmlEncoding(url).Replace("=", "=3D") + "' target=3D'_parent' title=3D'&#53364;&#47533;&#49884; &#54644;&#45817; &#48277;&#47161;&#51004;&#47196; &#51060;&#46041;&#54633;&#45768;&#45796;.'> <span>" + UtilString.xmlEncoding(titleDesc) + "</span> </a>"
     End Function
 
 #End Region
