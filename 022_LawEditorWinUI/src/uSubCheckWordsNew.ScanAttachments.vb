@@ -147,8 +147,9 @@ Partial Public Class uSubCheckWordsNew
                 ' expression.
                 Dim decribe As DataRow() = table2.Select(String.Format("key = '{0}'", row.Item(0).ToString().Replace("'", "''")))  ' 바뀐단어              table2.Select("key = '아니여'") key행이 바뀐단어니까 
 
-                ' This assumes the key exists in table2. If it does not, the Catch below shows the
-                ' error and ends the whole pass, leaving newTable only partly filled.
+                ' This assumes the key exists in table2. If it does not, the exception goes to the
+                ' empty Catch below, which ends the whole pass and leaves newTable only partly
+                ' filled.
                 Dim ChangeWord As String() = decribe(0)(1).ToString.Split("/"c)
 
                 Dim Color As System.Drawing.Color
@@ -350,7 +351,7 @@ Partial Public Class uSubCheckWordsNew
 
             Next
         Catch ex As Exception
-            MsgBox(ex.Message)
+
         Finally
         End Try
 
