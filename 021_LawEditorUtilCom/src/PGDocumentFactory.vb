@@ -36,6 +36,8 @@ Public Class PGDocumentFactory
 
 
             If Not strPlantexts Is Nothing Then
+                _LawRevTitle = ""
+                _LawTypeSubDesc = ""
                 Dim rtnMatch As Match
                 For Each item As String In strPlantexts
                     ' Takes the first line that ends in "안". A leading "(" stays in the group and

@@ -419,7 +419,7 @@ Public MustInherit Class PGDocumentUtil
     ''' <remarks></remarks>
     Friend Function GetLawInfoByLawName(Optional ByRef ObjLawInfo As PGDocumentLawInfo = Nothing) As Boolean
         If ObjLawInfo Is Nothing Then ObjLawInfo = New PGDocumentLawInfo
-        Me.GetRepDeptName(Me._lstLawInfo)
+        Me.GetRepDeptName(ObjLawInfo)
         Dim dt As DataTable
 
         Dim httpWebSvc As HttpWebHelper = Nothing
@@ -708,7 +708,7 @@ Public MustInherit Class PGDocumentUtil
                 Dim sPlanList() As String = UtilHwpCtrl.getHwpText(Me._planHwpData).Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.RemoveEmptyEntries)
                 Dim sPlanDeptDesc As String = getPlanDeptDesc(sPlanList)
                 If sPlanDeptDesc IsNot Nothing AndAlso sPlanDeptDesc.ToString.Trim.Length > 0 Then
-                    CPT_OFI_ORG_NM = sPlanDeptDesc
+                    Me.DeptDescList = sPlanDeptDesc
                 End If
 
             End If

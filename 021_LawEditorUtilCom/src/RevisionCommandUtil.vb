@@ -301,20 +301,20 @@ LOOP_PARA:
                                             ' postposition, then " 같이". With two items it becomes
                                             ' "별지 3 및 4", a postposition, then " 같이". With five
                                             ' items it becomes "별지 3부터 7까지와 같이".
-                                            HwpEdit.UtilHwp.replaceAllText(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
+                                            HwpEdit.UtilHwp.replaceText10(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
                                                                     ("별지 " & attach_count + 1) & _
-                                                                    UtilString.getPostPosition(attach_count + 1 & "", RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 3, False) & " 같이", True)
+                                                                    UtilString.getPostPosition(attach_count + 1 & "", RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 3, False) & " 같이", False)
                                         ElseIf rev_cmd_data.m_indx_desc_rev_list.Count = 2 Then
-                                            HwpEdit.UtilHwp.replaceAllText(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
+                                            HwpEdit.UtilHwp.replaceText10(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
                                                                     "별지 " & attach_count + 1 & _
                                                                     " 및 " & attach_count + 2 & _
-                                                                    UtilString.getPostPosition(attach_count + 2 & "", RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 3, False) & " 같이", True)
+                                                                    UtilString.getPostPosition(attach_count + 2 & "", RevisionCompareDefine.APPEND_JOSA_TRANS_PAIR, 3, False) & " 같이", False)
                                         Else
                                             If (rev_cmd_data.m_indx_desc_rev_list.Count >= 3) Then
-                                                HwpEdit.UtilHwp.replaceAllText(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
+                                                HwpEdit.UtilHwp.replaceText10(RevisionCompareDefine.DOC_COMMAND_PRESERVED_TEXT.AsBelowAttached, _
                                                                                "별지 " & attach_count + 1 & _
                                                                                "부터 " & attach_count + rev_cmd_data.m_indx_desc_rev_list.Count & _
-                                                                               "까지와 같이", True)
+                                                                               "까지와 같이", False)
                                             End If
 
                                         End If
