@@ -338,8 +338,8 @@ Partial Public Class uSubCheckSpaces
         Dim strHelp As String = LawEditorProgramInfo.wordAnalysisNewHelp
 
         Try
-            ' Any exception other than NullReferenceException is swallowed and ends the loop, so
-            ' rows already added stay and later lines are lost.
+            ' Any exception other than NullReferenceException shows its message and ends the loop,
+            ' so rows already added stay and later lines are not read.
             Dim lines As String() = strData.Split(SymbolDefined.NEWLINE_SEPERATE_SYMBOL, StringSplitOptions.RemoveEmptyEntries)
             Dim idx As Integer = 1
             For i As Integer = 0 To lines.Length - 1
@@ -387,6 +387,7 @@ Partial Public Class uSubCheckSpaces
         Catch ex As NullReferenceException
             MessageHelper.openMessageBox("용어검토를 실행하기 위한 파일이 없습니다.")
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
