@@ -540,4 +540,21 @@ Public Class LawDraftTests
             If main.fileException IsNot Nothing Then main.fileException.WorkStop() : main.fileException.Delete()
         End Using
     End Sub
+
+    ''' <summary>A save whose .law3 file cannot be written returns False and leaves the draft modified under its old path.</summary>
+    <Fact>
+    Public Sub ASaveThatCannotWriteItsFileKeepsTheDraftModified()
+        Using main As New ReviewPanelTests.HostMain()
+            LawViewMainDataFileSave.Open(Path.Combine(Path.GetDirectoryName(GetType(LawDraftTests).Assembly.Location), "Conf", "sample.law3"), main.workspaceDataList)
+            Dim law As LawViewMainLawData = main.workspaceDataList.LawViewMainLawDataList
+            law.LawFileModify = True
+            Dim oldPath As String = law.LawFilePath
+            ' A folder that does not exist: the file cannot be created.
+            Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "draft.law3")
+
+            Assert.False(New LawFileAnalyzer(main).LawFileSave(target, main.workspaceDataList))
+            Assert.True(law.LawFileModify)
+            Assert.Equal(oldPath, law.LawFilePath)
+        End Using
+    End Sub
 End Class
